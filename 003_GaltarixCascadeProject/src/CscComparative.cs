@@ -1,0 +1,12 @@
+namespace Galtarix.Cascade.Project
+{
+	/// <summary>
+	/// Implicit ordinals 0 to 2 are passed to COM, so do not reorder these members.
+	/// </summary>
+	public enum CscComparative
+	{
+		CscComparativeExactly,
+		CscComparativeAtMost,
+		CscComparativeAtLeast,
+	}
+}

@@ -1,0 +1,7 @@
+using System.Runtime.InteropServices;
+
+namespace Galtarix.Cascade.Project
+{
+    [ComVisible(false)]
+    public delegate void _ICscProjectLicensingEvents_ClassificationLicenseVolumeWarningEventHandler(int RemainingClsVolume);
+}

@@ -1,0 +1,13 @@
+namespace Galtarix.Cascade.Forms
+{
+    /// <summary>
+    /// The values run from zero in declaration order.
+    /// </summary>
+    public enum CscFileTypes
+    {
+        CscMSWord,
+        CscAscii,
+        CscTiff,
+        CscPDF
+    }
+}

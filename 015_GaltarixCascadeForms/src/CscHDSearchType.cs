@@ -1,0 +1,12 @@
+namespace Galtarix.Cascade.Forms
+{
+    /// <summary>
+    /// The values run from zero in declaration order.
+    /// </summary>
+    public enum CscHDSearchType
+    {
+        CscHDNone,
+        CscHDDots,
+        CscHDSlashes
+    }
+}

@@ -1,0 +1,14 @@
+namespace Galtarix.Cascade.Forms
+{
+    /// <summary>
+    /// The values run from zero in declaration order.
+    /// </summary>
+    public enum CscInteractiveMode
+    {
+        CscIMNone,
+        CscIMValidation,
+        CscIMVerification,
+        CscIMCorrection,
+        CscIMDocumentReview
+    }
+}

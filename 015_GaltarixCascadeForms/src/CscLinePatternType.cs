@@ -1,0 +1,22 @@
+namespace Galtarix.Cascade.Forms
+{
+    /// <summary>
+    /// These are bit flags that can be combined with OR. CscPTAll is -1, which has every bit set.
+    /// </summary>
+    public enum CscLinePatternType
+    {
+        CscPTNone = 0,
+        CscPTSingleHorzLine = 1,
+        CscPTSingleVertLine = 2,
+        CscPTCornerUpperLeft = 4,
+        CscPTCornerLowerLeft = 8,
+        CscPTCornerUpperRight = 0x10,
+        CscPTCornerLowerRight = 0x20,
+        CscPTCross = 0x40,
+        CscPTTLeft = 0x80,
+        CscPTTUpper = 0x100,
+        CscPTTLower = 0x200,
+        CscPTTRight = 0x400,
+        CscPTAll = -1
+    }
+}

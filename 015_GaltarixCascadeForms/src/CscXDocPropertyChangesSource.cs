@@ -1,0 +1,7 @@
+namespace Galtarix.Cascade.Forms {
+	public enum CscXDocPropertyChangesSource : int {
+		CscXDocPropertyChangesSourceUnknown = 0,
+		CscXDocPropertyChangesSourceScript,
+		CscXDocPropertyChangesSourceProcessing
+	}
+}

@@ -1,0 +1,105 @@
+Option Explicit On
+Option Strict On
+
+Public Module modMain
+
+   Friend Const ROOT_NAMESPACE As String = "Galtarix.Shared"
+   Friend Const MENU_CUSTOMISATION_DIR As String = "Customization"
+   Private _appTitle As String
+
+   Public Sub InitAppInfo(ByVal appTitle As String)
+      _appTitle = appTitle
+   End Sub
+
+   Public ReadOnly Property AppTitle() As String
+      Get
+         Return _appTitle
+      End Get
+   End Property
+
+
+   ''' <summary>
+   ''' Calculates a ComboBox's drop-down width based on the longest string in its items collection. 
+   ''' </summary>
+   ''' <param name="cbo">The ComboBox whose DropDownWidth will be set</param>
+   Public Sub AutoDropDownWidth(ByVal cbo As ComboBox)
+      Dim g As Graphics = cbo.CreateGraphics ' Graphics object to use for MeasureString
+      'S0684620 - see if the ComboBox is data-bound
+      Dim bBound As Boolean = (Not (cbo.DataSource Is Nothing)) AndAlso (cbo.DisplayMember <> "")
+      Dim sItem As String
+      Dim Width As Integer
+      Dim maxWidth As Integer = 0  ' Tracks longest string width
+
+      For i As Integer = 0 To cbo.Items.Count - 1
+         ' S0684620 - get the item based on if bBound method
+         If bBound Then
+            sItem = DirectCast(CType(cbo.Items(i), System.Data.DataRowView).Item(cbo.DisplayMember), String)
+         Else
+            sItem = DirectCast(cbo.Items(i), String)
+         End If
+         Width = CInt(g.MeasureString(sItem, cbo.Font).Width)
+         If Width > maxWidth Then
+            maxWidth = Width
+         End If
+      Next
+
+      maxWidth += 16 ' Add some extra width to accommodate margin and scrollbar thumb 
+      cbo.DropDownWidth = Math.Max(maxWidth, cbo.Width)
+   End Sub
+
+   ''' <summary>
+   ''' Determine if form on is at least partially on screen 
+   ''' </summary>
+   ''' <param name="oForm"></param>
+   ''' <returns></returns>
+   ''' <remarks>Shared with Registry.exe</remarks>
+   Public Function IsWindowVisible(ByVal oForm As Form) As Boolean
+      Dim rect As Rectangle
+      If oForm.WindowState = FormWindowState.Maximized Then
+         rect = Windows.Forms.SystemInformation.VirtualScreen
+         If rect.Contains(oForm.Location.X + 4, oForm.Location.Y + 4) = False And _
+         rect.Contains(oForm.Location.X + oForm.Size.Width - 8, oForm.Location.Y - 8) = False Then
+            Return False
+         End If
+      Else
+         rect = Windows.Forms.SystemInformation.VirtualScreen
+         If rect.Contains(oForm.Location) = False And rect.Contains(oForm.Location.X + oForm.Size.Width, oForm.Location.Y) = False Then
+            Return False
+         End If
+      End If
+
+      Return True
+   End Function
+
+   Public Function IsPointVisible(ByVal X As Integer, ByVal Y As Integer) As Boolean
+      Dim rect As Rectangle
+      rect = Windows.Forms.SystemInformation.VirtualScreen
+      If rect.Contains(X, Y) = True Then
+         Return True
+      Else
+         Return False
+      End If
+   End Function
+
+   Public Sub MakeSureWindowIsVisible(ByVal oForm As Form)
+      If IsWindowVisible(oForm) Then
+         Exit Sub
+      End If
+
+      'If window is maximized and not visible -> reset it to an optimize location and size
+      If oForm.WindowState = FormWindowState.Maximized Then
+         oForm.WindowState = FormWindowState.Normal
+         oForm.Location = New Point(0, 0)
+         oForm.WindowState = FormWindowState.Maximized
+      Else
+         'Width, Height, and window state are still unchanged
+         oForm.StartPosition = FormStartPosition.WindowsDefaultLocation
+      End If
+   End Sub
+
+   Public Enum Tasks
+      tasknext
+      taskAbort
+      taskContinuous
+   End Enum
+End Module

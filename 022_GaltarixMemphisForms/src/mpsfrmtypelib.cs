@@ -1,0 +1,254 @@
+namespace Galtarix.Memphis.Forms {
+    using System.Runtime.InteropServices;
+    
+    
+    /// <summary>
+    /// Declared only to let .NET call an existing COM object; the Guid must match the engine's
+    /// registered interface, or the cast from the COM object fails at run time with
+    /// InvalidCastException.
+    /// </summary>
+    [System.Runtime.InteropServices.ComImportAttribute()]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4288)))]
+    [System.Runtime.InteropServices.GuidAttribute("3C9AA3A2-45A0-4103-83A4-2488A14E3682")]
+    [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsDual)]
+    public interface ICscXValue {
+        /// <summary>
+        /// DispIds are the dispatch numbers late-bound callers use, so changing one breaks
+        /// IDispatch calls even when the vtable path still works.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(1)]
+        string Key {
+            [System.Runtime.InteropServices.DispIdAttribute(1)]
+            [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
+            get;
+        }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(2)]
+        string Value {
+            [System.Runtime.InteropServices.DispIdAttribute(2)]
+            [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
+            get;
+            [System.Runtime.InteropServices.DispIdAttribute(2)]
+            [param: System.Runtime.InteropServices.InAttribute()]
+            [param: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
+            set;
+        }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(3)]
+        bool MustSave {
+            [System.Runtime.InteropServices.DispIdAttribute(3)]
+            get;
+            [System.Runtime.InteropServices.DispIdAttribute(3)]
+            [param: System.Runtime.InteropServices.InAttribute()]
+            set;
+        }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(4)]
+        bool MustSynchronize {
+            [System.Runtime.InteropServices.DispIdAttribute(4)]
+            get;
+            [System.Runtime.InteropServices.DispIdAttribute(4)]
+            [param: System.Runtime.InteropServices.InAttribute()]
+            set;
+        }
+    }
+    
+    /// <summary>
+    /// Member order in this interface fixes the vtable layout for the early-bound path, so members
+    /// must not be reordered, inserted or removed; the DispIds alone do not protect the vtable.
+    /// </summary>
+    [System.Runtime.InteropServices.ComImportAttribute()]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4288)))]
+    [System.Runtime.InteropServices.GuidAttribute("5449E488-0590-4914-A746-ACBF4B52DC57")]
+    [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsDual)]
+    public interface ICscXValues {
+        
+        /// <summary>
+        /// DispId 0 marks this as the default member, which is what lets scripting clients write
+        /// values(key) without naming the indexer.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(0)]
+        string this[[System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key] {
+            [System.Runtime.InteropServices.DispIdAttribute(0)]
+            [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
+            get;
+        }
+        
+        /// <summary>
+        /// Add takes a MustSave flag that Set lacks; Set keeps whatever MustSave the entry already
+        /// has as far as this signature shows.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(1)]
+        void Add([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key, [System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Value, [System.Runtime.InteropServices.InAttribute()] bool MustSave);
+        
+        /// <summary>
+        /// Declared as a get_ method rather than a parameterized property because C# cannot express
+        /// an indexed named property; COM still sees it as a property getter by its DispId.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(2)]
+        bool get_ItemExists([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key);
+        
+        [System.Runtime.InteropServices.DispIdAttribute(3)]
+        void Delete([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key);
+        
+        [System.Runtime.InteropServices.DispIdAttribute(4)]
+        int Count {
+            [System.Runtime.InteropServices.DispIdAttribute(4)]
+            get;
+        }
+        
+        /// <summary>
+        /// Returns the entry object itself, so changes through ICscXValue.Value, MustSave or
+        /// MustSynchronize act on the collection's entry rather than on a copy.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(5)]
+        [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)]
+        Galtarix.Memphis.Forms.ICscXValue get_ItemByName([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key);
+        
+        /// <summary>
+        /// Index and the value of Count come from the engine; whether it counts from 0 or 1 is not
+        /// fixed by this declaration.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(6)]
+        [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)]
+        Galtarix.Memphis.Forms.ICscXValue get_ItemByIndex([System.Runtime.InteropServices.InAttribute()] int Index);
+        
+        [System.Runtime.InteropServices.DispIdAttribute(7)]
+        void Clear();
+        
+        [System.Runtime.InteropServices.DispIdAttribute(8)]
+        void Set([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key, [System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Value);
+    }
+    
+    /// <summary>
+    /// The DispIds start at 6 and only Save and Load are declared, yet the vtable slots follow
+    /// declaration order, so calling through this interface early-bound depends on these two
+    /// occupying the slots the engine expects.
+    /// </summary>
+    [System.Runtime.InteropServices.ComImportAttribute()]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4288)))]
+    [System.Runtime.InteropServices.GuidAttribute("C53542E0-A598-4FE4-B762-181E2D8D236F")]
+    [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsDual)]
+    public interface IMpsFormDef {
+        
+        [System.Runtime.InteropServices.DispIdAttribute(6)]
+        void Save();
+        
+        [System.Runtime.InteropServices.DispIdAttribute(7)]
+        void Load([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string FileName);
+    }
+    
+    [System.Runtime.InteropServices.ComImportAttribute()]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4288)))]
+    [System.Runtime.InteropServices.GuidAttribute("D5838349-1808-47B6-B3B3-D429DE6439CC")]
+    [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsDual)]
+    public interface IMpsFormPreprocessing {
+        
+        /// <summary>
+        /// The method object is passed as a COM interface pointer, so the engine holds a reference
+        /// to it after the call.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(1)]
+        void AddPrepMethod([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.Forms.IMpsFormPreprocessingMethod pPrepMethod);
+        
+        [System.Runtime.InteropServices.DispIdAttribute(2)]
+        int GetPrepMethodCount();
+        
+        /// <summary>
+        /// The parameter carries no InAttribute unlike its neighbours; for an int passed by value
+        /// this makes no difference to marshaling.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(3)]
+        [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)]
+        Galtarix.Memphis.Forms.IMpsFormPreprocessingMethod GetPrepMethod(int PrepMethodIndex);
+        
+        [System.Runtime.InteropServices.DispIdAttribute(4)]
+        void DeletePrepMethod([System.Runtime.InteropServices.InAttribute()] int Index);
+        
+        [System.Runtime.InteropServices.DispIdAttribute(5)]
+        void Clear();
+        
+        /// <summary>
+        /// Returns a new image interface rather than changing pOrigImage in place, as far as the
+        /// signature shows; callers keep both references.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(6)]
+        [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)]
+        Galtarix.Memphis.Forms.ICscImage Preprocess([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.Forms.ICscImage pOrigImage, [System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.Forms.ICscMatchResult pMatchResult);
+        
+        [System.Runtime.InteropServices.DispIdAttribute(7)]
+        [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)]
+        Galtarix.Memphis.Forms.ICscImage PreprocessZone([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.Forms.ICscImage pOrigImage, [System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.Forms.ICscMatchResult pMatchResult, [System.Runtime.InteropServices.InAttribute()] int Left, [System.Runtime.InteropServices.InAttribute()] int Top, [System.Runtime.InteropServices.InAttribute()] int Width, [System.Runtime.InteropServices.InAttribute()] int Height);
+        
+        /// <summary>
+        /// The second rectangle (LeftR, TopR, WidthR, HeightR) is passed alongside the first in the
+        /// same parameter order, so callers must keep the two groups of four in that order: left,
+        /// top, width, height.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(8)]
+        [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)]
+        Galtarix.Memphis.Forms.ICscImage PreprocessZone2([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.Forms.ICscImage pOrigImage, [System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.Forms.ICscMatchResult pMatchResult, [System.Runtime.InteropServices.InAttribute()] int Left, [System.Runtime.InteropServices.InAttribute()] int Top, [System.Runtime.InteropServices.InAttribute()] int Width, [System.Runtime.InteropServices.InAttribute()] int Height, [System.Runtime.InteropServices.InAttribute()] int LeftR, [System.Runtime.InteropServices.InAttribute()] int TopR, [System.Runtime.InteropServices.InAttribute()] int WidthR, [System.Runtime.InteropServices.InAttribute()] int HeightR);
+    }
+    
+    /// <summary>
+    /// The DispIds here start at 3; adding members without matching the engine's vtable order would
+    /// shift every later slot.
+    /// </summary>
+    [System.Runtime.InteropServices.ComImportAttribute()]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4288)))]
+    [System.Runtime.InteropServices.GuidAttribute("3576A2AB-E385-4476-A194-9926A0A92836")]
+    [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsDual)]
+    public interface IMpsFormPreprocessingMethodRegistry {
+        
+        [System.Runtime.InteropServices.DispIdAttribute(3)]
+        [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
+        string get_Displayname([System.Runtime.InteropServices.InAttribute()] int Index);
+        
+        [System.Runtime.InteropServices.DispIdAttribute(4)]
+        [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
+        string get_Description([System.Runtime.InteropServices.InAttribute()] int Index);
+        
+        /// <summary>
+        /// The name passed here is looked up by the registry; ItemExists at DispId 6 lets a caller
+        /// test a name before creating.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(5)]
+        [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)]
+        Galtarix.Memphis.Forms.IMpsFormPreprocessingMethod CreatePrepMethod([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Name);
+        
+        [System.Runtime.InteropServices.DispIdAttribute(6)]
+        bool ItemExists([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Name);
+        
+        /// <summary>
+        /// Pairs with get_Displayname and get_Description, which take the index this returns rather
+        /// than the name.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(7)]
+        int get_ItemIndex([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string Name);
+        
+        /// <summary>
+        /// Indices from get_ItemIndex were obtained before a Refresh may no longer point at the
+        /// same entry afterwards.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(8)]
+        void Refresh();
+    }
+    
+    [System.Runtime.InteropServices.ComImportAttribute()]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4288)))]
+    [System.Runtime.InteropServices.GuidAttribute("94D439F2-5D66-4C15-B2AA-06BD4931FC9B")]
+    [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsDual)]
+    public interface IMpsFormRegistration {
+        
+        /// <summary>
+        /// From and To are mirror operations: one reads settings out of the auto-registration
+        /// object, the other writes them into it, so swapping the two calls reverses the direction
+        /// of the transfer.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(2)]
+        void InitializeFromAutoRegistration([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.Forms.ICscAutoRegistration pAutoRegistration);
+        
+        [System.Runtime.InteropServices.DispIdAttribute(3)]
+        void InitializeToAutoRegistration([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.Forms.ICscAutoRegistration pAutoRegistration);
+    }
+}

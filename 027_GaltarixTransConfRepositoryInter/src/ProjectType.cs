@@ -1,0 +1,13 @@
+namespace Galtarix.TransConf.Repository.Interface
+{
+    /// <summary>
+    /// Kind of project; StandardKtmProject is the last member.
+    /// </summary>
+    public enum ProjectType
+    {
+        Shared,
+        ClassificationGroup,
+        ExtractionGroup,
+        StandardKtmProject
+    }
+}

@@ -1,0 +1,68 @@
+namespace Galtarix.TransConf.Repository.Interface
+{
+    /// <summary>
+    /// Exceptions (Error) thrown by TransformationRepository implementations
+    /// </summary>
+    public enum RepositoryError
+    {
+        /// <summary>
+        /// Numbers come from declaration order, so new members go at the end to keep existing
+        /// values stable.
+        /// </summary>
+        None,
+        Database,
+        SaveFailed,
+        ProjectFolderDoesNotExist,
+        ProjectDoesNotExist,
+        DuplicateName,
+        UnknownTaException,
+        CategoryNotFound,
+        LockedInTotalAgility,
+        LockedByDifferentUser,
+        LockFailed,
+        UnlockFailed,
+        ForceUnlockFailed,
+        ProjectIdUnknown,
+        ConnectionError,
+        UserAlreadyLoggedOn,
+        NotConnected,
+        BadZipFile,
+        ConfigurationSettingNotFound,
+        UserUnknown,
+        FileAccessError,
+        NewSamplesError,
+        InvalidSessionError,
+        AccessDenied,
+        WindowsAuthenticationFailed,
+        InvalidUserNameOrPassword,
+        NewerTotalAgilityServicesRequired,
+        NewerTransformationDesignerRequired,
+        MaximumProjectSizeExceeded,
+        MissingDll,
+        MissingDependentLibs,
+        WrongConfig,
+        WrongImplementation,
+        MissingAppConfigFile,
+        FileLoad,
+        UnknownException,
+
+        // source control related
+        NotUnderSourceControl,
+        AlreadyCheckedOut,
+        NotCheckedOut,
+
+        // Benchmarking and Performance Testing
+        BenchmarkSetDoesNotExist,
+      }
+
+    /// <summary>
+    /// Additional data to be returned for specific exception types.
+    /// </summary>
+    public enum RepositoryExceptionData
+    {
+        /// <summary>
+        /// Key for the size limit attached when MaximumProjectSizeExceeded is reported.
+        /// </summary>
+        MaximumAllowedSizeInMegabyte,
+    }
+}

@@ -1,0 +1,16 @@
+#pragma warning disable 1591
+
+namespace Galtarix.Cascade.Project
+{
+
+	/// <summary>
+	/// These values are fixed numbers shared with native code, so don't renumber them.
+	/// </summary>
+	public enum CscReferenceDateType
+	{
+
+		CscReferenceDateToday = 0,
+
+		CscReferenceDateFixDate = 1
+	}
+}

@@ -1,0 +1,19 @@
+#pragma warning disable 1591
+
+namespace Galtarix.Cascade.Project
+{
+
+	/// <summary>
+	/// These numbers are shared with native code. None is -1 and there is no 0, so a zeroed value
+	/// matches no member.
+	/// </summary>
+	public enum CscResultMatrixExceptionStatus
+	{
+
+		CscResultMatrixExceptionNone = -1,
+
+		CscResultMatrixExceptionValid = 1,
+
+		CscResultMatrixExceptionUnclassified = 2
+	}
+}

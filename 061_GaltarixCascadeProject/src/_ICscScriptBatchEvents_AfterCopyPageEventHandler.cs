@@ -1,0 +1,13 @@
+#pragma warning disable 108, 114
+namespace Galtarix.Cascade.Project {
+    /// <summary>
+    /// Raised after a page copy; each document info is paired with its own page index, target first
+    /// and source second.
+    /// </summary>
+    [System.Runtime.InteropServices.ComVisible(false)]
+    public delegate void _ICscScriptBatchEvents_AfterCopyPageEventHandler(
+                [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
+                Galtarix.Cascade.Project.CscXDocInfo pTargetXDocInfo, int TargetPageIndex, 
+                [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
+                Galtarix.Cascade.Project.CscXDocInfo pSrcXDocInfo, int SrcPageIndex);
+}

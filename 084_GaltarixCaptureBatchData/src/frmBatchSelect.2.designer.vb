@@ -1,0 +1,130 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmBatchSelect
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
+        If m_oProcessColl IsNot Nothing Then
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oProcessColl)
+        End If
+        If m_oBatchColl IsNot Nothing Then
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oBatchColl)
+        End If
+        If Disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(Disposing)
+    End Sub
+    'Required by the Windows Form Designer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer. 
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmBatchSelect))
+        Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.btnCancel = New Infragistics.Win.Misc.UltraButton
+        Me.btnOK = New Infragistics.Win.Misc.UltraButton
+        Me.lstBatches = New System.Windows.Forms.ListView
+        Me.imgSmall = New System.Windows.Forms.ImageList(Me.components)
+        Me.btnHelp = New Infragistics.Win.Misc.UltraButton
+        Me.btnRefresh = New Infragistics.Win.Misc.UltraButton
+        Me.btnFilter = New Infragistics.Win.Misc.UltraButton
+        Me.cbEnableFilter = New System.Windows.Forms.CheckBox
+        Me.SuspendLayout()
+        '
+        'btnCancel
+        '
+        resources.ApplyResources(Me.btnCancel, "btnCancel")
+        Me.btnCancel.BackColorInternal = System.Drawing.SystemColors.Control
+        Me.btnCancel.Cursor = System.Windows.Forms.Cursors.Default
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnCancel.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.btnCancel.Name = "btnCancel"
+        '
+        'btnOK
+        '
+        resources.ApplyResources(Me.btnOK, "btnOK")
+        Me.btnOK.BackColorInternal = System.Drawing.SystemColors.Control
+        Me.btnOK.Cursor = System.Windows.Forms.Cursors.Default
+        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.btnOK.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.btnOK.Name = "btnOK"
+        '
+        'lstBatches
+        '
+        resources.ApplyResources(Me.lstBatches, "lstBatches")
+        Me.lstBatches.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lstBatches.FullRowSelect = True
+        Me.lstBatches.MultiSelect = False
+        Me.lstBatches.Name = "lstBatches"
+        Me.lstBatches.SmallImageList = Me.imgSmall
+        Me.lstBatches.UseCompatibleStateImageBehavior = False
+        Me.lstBatches.View = System.Windows.Forms.View.Details
+        '
+        'imgSmall
+        '
+        Me.imgSmall.ImageStream = CType(resources.GetObject("imgSmall.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imgSmall.TransparentColor = System.Drawing.Color.Transparent
+        Me.imgSmall.Images.SetKeyName(0, "")
+        '
+        'btnHelp
+        '
+        resources.ApplyResources(Me.btnHelp, "btnHelp")
+        Appearance1.Image = CType(resources.GetObject("Appearance1.Image"), Object)
+        resources.ApplyResources(Appearance1, "Appearance1")
+        Appearance1.ForceApplyResources = ""
+        Me.btnHelp.Appearance = Appearance1
+        Me.btnHelp.BackColorInternal = System.Drawing.SystemColors.Control
+        Me.btnHelp.Cursor = System.Windows.Forms.Cursors.Default
+        Me.btnHelp.ForeColor = System.Drawing.SystemColors.ControlText
+        '
+        'btnRefresh
+        '
+        resources.ApplyResources(Me.btnRefresh, "btnRefresh")
+        Me.btnRefresh.BackColorInternal = System.Drawing.SystemColors.Control
+        Me.btnRefresh.Cursor = System.Windows.Forms.Cursors.Default
+        Me.btnRefresh.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.btnRefresh.Name = "btnRefresh"
+        '
+        'btnFilter
+        '
+        resources.ApplyResources(Me.btnFilter, "btnFilter")
+        Me.btnFilter.BackColorInternal = System.Drawing.SystemColors.Control
+        Me.btnFilter.Cursor = System.Windows.Forms.Cursors.Default
+        Me.btnFilter.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.btnFilter.Name = "btnFilter"
+        '
+        'cbEnableFilter
+        '
+        resources.ApplyResources(Me.cbEnableFilter, "cbEnableFilter")
+        Me.cbEnableFilter.Name = "cbEnableFilter"
+        Me.cbEnableFilter.UseVisualStyleBackColor = True
+        '
+        'frmBatchSelect
+        '
+        Me.AcceptButton = Me.btnOK
+        resources.ApplyResources(Me, "$this")
+        Me.BackColor = System.Drawing.SystemColors.Control
+        Me.CancelButton = Me.btnCancel
+        Me.Controls.Add(Me.btnFilter)
+        Me.Controls.Add(Me.btnRefresh)
+        Me.Controls.Add(Me.lstBatches)
+        Me.Controls.Add(Me.btnCancel)
+        Me.Controls.Add(Me.btnOK)
+        Me.Controls.Add(Me.btnHelp)
+        Me.Controls.Add(Me.cbEnableFilter)
+        Me.Cursor = System.Windows.Forms.Cursors.Default
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmBatchSelect"
+        Me.ShowInTaskbar = False
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+End Class

@@ -1,0 +1,837 @@
+using ACDB;
+using Galtarix.Cascade.Image;
+using Galtarix.Cascade.Project;
+using Galtarix.Cascade.XDoc;
+using Galtarix.Capture.BatchData;
+using Galtarix.Capture.BatchData.Interfaces;
+using Galtarix.Capture.Mailroom.BatchData;
+using Galtarix.Capture.Mailroom.Common.Logging;
+using Galtarix.Mailroom.Common;
+using Galtarix.Mailroom.NewSamples;
+using Galtarix.Shared;
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Reflection;
+using Galtarix.Capture.Mailroom.Common.Global;
+using Galtarix.Mailroom.Reporting.Session;
+using Galtarix.Reporting.Integration;
+using Galtarix.Licensing;
+using Galtarix.OEM;
+using Galtarix.Capture.BatchDef;
+
+namespace Galtarix.Capture.KBModule
+{
+    public class OnlineLearningServer : IDisposable
+    {
+
+        public static bool StopBackgroundThreads = false;
+        public static FileFunctions.clsSignal TerminateWaitingSignal = new FileFunctions.clsSignal();
+
+        public delegate void LogEventEventHandler(modMain.eLogType type, string info);
+        public delegate void BatchOpenEventHandler(string batchName, string batchClass);
+        public delegate void BatchClosedEventHandler(bool bTerminate, string strDescription);
+        public delegate void DetailedDescriptionEventHandler(modMain.eLogType errType, string strFunction, string strDescription);
+        public delegate void NumberOfDocumentsEventHandler(int numberOfDocuments, int docId);
+        public delegate void BatchAvailableEventHandler();
+
+        public event LogEventEventHandler LogEvent;
+        public event BatchOpenEventHandler BatchOpen;
+        public event BatchClosedEventHandler BatchClosed;
+        public event DetailedDescriptionEventHandler DetailedDescription;
+        public event NumberOfDocumentsEventHandler NumberOfDocuments;
+        public event BatchAvailableEventHandler BatchAvailable;
+
+        public static bool Terminate;
+
+        private const int ProjectLicenseKeyPlaceholder = 0;
+        private const int XDocLicenseKeyPlaceholder = 0;
+        private const int ImageLicenseKeyPlaceholder = 0;
+
+        /// <summary>
+        /// Setting the property moves the BatchAvailable subscription to the new manager. Setting
+        /// null detaches it, which Dispose relies on.
+        /// </summary>
+        IBatchManager BatMan { get { return _batMan; } set { if (_batMan != null) { _batMan.BatchAvailable -= OBatManBatchAvailable; } _batMan = value;  if (_batMan != null) { _batMan.BatchAvailable += OBatManBatchAvailable; } } }
+
+        private Galtarix.Capture.BatchData.Interfaces.IBatchManager _batMan;
+
+        /// <summary>
+        /// Called from another thread to stop work. The signal wakes any waiting inside the
+        /// learning manager, which shares TerminateWaitingSignal.
+        /// </summary>
+        public static void StopBatch()
+        {
+            Terminate = true;
+            TerminateWaitingSignal.SetSignal();
+        }
+
+        private KBLearningServer _withEventsFieldMoReportingSession;
+        /// <summary>
+        /// Setting the property moves the database-error subscription. Assigning null unsubscribes.
+        /// </summary>
+        KBLearningServer ReportingSession { get { return _withEventsFieldMoReportingSession; } set { if (_withEventsFieldMoReportingSession != null){ _withEventsFieldMoReportingSession.ForwardDatabaseError -= ReportingSession_ForwardDatabaseError; } _withEventsFieldMoReportingSession = value;  if (_withEventsFieldMoReportingSession != null){ _withEventsFieldMoReportingSession.ForwardDatabaseError += ReportingSession_ForwardDatabaseError; } } }
+
+        private MailroomBatch _withEventsFieldMoBatch;
+        /// <summary>
+        /// Each assignment unhooks the logging handlers from the previous batch and hooks them to
+        /// the new one, so only the current batch logs through this server.
+        /// </summary>
+        MailroomBatch Batch { get { return _withEventsFieldMoBatch; } set { if (_withEventsFieldMoBatch != null){ _withEventsFieldMoBatch.Log -= mailroomBatch_Log; _withEventsFieldMoBatch.LogDebug -= mailroomBatch_LogDebug; } _withEventsFieldMoBatch = value;  if (_withEventsFieldMoBatch != null){ _withEventsFieldMoBatch.Log += mailroomBatch_Log; _withEventsFieldMoBatch.LogDebug += mailroomBatch_LogDebug; } } }
+
+        private void OBatManBatchAvailable()
+        {
+            if (BatchAvailable != null)
+            {
+                BatchAvailable();
+            }
+        }
+
+        public IBatchManager GetBatchManager()
+        {
+            return BatMan;
+        }
+
+
+        private bool _noActiveBatchMessageDisplayed;
+        private string _currentProjectPath = "";
+        private readonly string _captureAppTitle;
+
+        /// <summary>
+        /// When no OEM object is given, OEM data and the license are found from this assembly's
+        /// folder. A given OEM only needs the component licenses activated.
+        /// </summary>
+        public OnlineLearningServer(IOEM_KBModuleServer oem = null, string oemFolder = "")
+        {
+            // Registered first so that later reporting types can resolve through
+            // CurrentDomain_AssemblyResolve.
+            AppDomain.CurrentDomain.AssemblyResolve += CurrentDomain_AssemblyResolve;
+
+            _captureAppTitle = AscentInfo.AppTitleWithoutVersion;
+
+            if (oem == null)
+            {
+                if (!InitOem())
+                {
+                    throw new Exception("OEM initialization failed!");
+                }
+            }
+            else
+            {
+                OEM = oem;
+                OemPrivateFolder = oemFolder;
+                InitComponent_Licensing();
+            }
+
+            _serverLogger = new ServerLogger(oem, "DEBUGKBMODULE");
+
+            _serverLogger.BatchManagerErrorLog += _serverLogger_BatchManagerErrorLog;
+            _serverLogger.DetailedDescription += _serverLogger_DetailedDescription;
+            _serverLogger.LogEvent += _serverLogger_LogEvent;
+
+            _onlineLearningManager = new OnlineLearningManager(TerminateWaitingSignal);
+            _onlineLearningManager.Log += OnlineLearningManagerLog;
+            _onlineLearningManager.LogDebug += OnlineLearningManagerLogDebug;
+            _onlineLearningManager.SaveXFolderEvent += OnlineLearningManagerSaveXFolder;
+        }
+
+        public void Dispose()
+        {
+            // Assigning null through the properties also removes the event subscriptions they
+            // added.
+            _currentProject = null;
+            ReportingSession = null;
+            Batch = null;
+            BatMan = null;
+
+            _onlineLearningManager.Log -= OnlineLearningManagerLog;
+            _onlineLearningManager.LogDebug -= OnlineLearningManagerLogDebug;
+            _onlineLearningManager.SaveXFolderEvent -= OnlineLearningManagerSaveXFolder;
+            _onlineLearningManager.Dispose();
+
+            _serverLogger.BatchManagerErrorLog -= _serverLogger_BatchManagerErrorLog;
+            _serverLogger.DetailedDescription -= _serverLogger_DetailedDescription;
+            _serverLogger.LogEvent -= _serverLogger_LogEvent;
+        }
+
+        private void _serverLogger_BatchManagerErrorLog(string strFunction, string exception)
+        {
+            int errorType = 0;
+            int line = 0;
+            bool eventSent = false;
+
+            BatMan.WriteErrorLog(ref errorType, ref strFunction, ref line, ref exception, ref eventSent);
+        }
+
+        private void _serverLogger_DetailedDescription(modMain.eLogType logType, string strFunction, string strDescription)
+        {
+            if (DetailedDescription != null)
+            {
+                this.DetailedDescription(logType, strFunction, strDescription);
+            }
+        }
+
+        private void _serverLogger_LogEvent(modMain.eLogType type, string info)
+        {
+            if (LogEvent != null)
+            {
+                this.LogEvent(type, info);
+            }
+        }
+
+        public bool BatchNotificationAvailable
+        {
+            get { return BatMan.BatchNotificationAvailable; }
+        }
+
+
+        private string OemPrivateFolder { get; set; }
+        public IOEM_KBModuleServer OEM { get; private set; }
+        private readonly OnlineLearningManager _onlineLearningManager;
+        private readonly ServerLogger _serverLogger;
+        private Galtarix.Cascade.Project.CscProject _currentProject;
+
+        private void mailroomBatch_Log(ErrorTypes eType, string strFunction, string strError)
+        {
+            _serverLogger.Log(eType, strFunction, strError);
+        }
+
+        private void mailroomBatch_LogDebug(ErrorTypes eType, string strFunction, string strError)
+        {
+            _serverLogger.LogDebug(eType, strFunction, strError);
+        }
+
+        private bool InitOem()
+        {
+            string sSourceFolder = Assembly.GetExecutingAssembly().Location;
+            // The folder part of the assembly path, without the trailing backslash.
+            sSourceFolder = sSourceFolder.Substring(0, sSourceFolder.LastIndexOf('\\'));
+
+            var configFile = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile;
+            if (!string.IsNullOrEmpty(configFile))
+            {
+                OemPrivateFolder = FileFunctions.GetPrivateFolder(configFile);
+            }
+               
+            var oemInfo = new OEMInfo();
+
+            string sFolder;
+
+            // The OEM resources come from the private subfolder when it exists, and from the
+            // assembly folder otherwise.
+            if (Directory.Exists(sSourceFolder + "\\" + OemPrivateFolder))
+            {
+                sFolder = sSourceFolder + "\\" + OemPrivateFolder;
+            }
+            else
+            {
+                sFolder = sSourceFolder;
+            }
+
+            try
+            {
+               OEM = oemInfo.InitKBModuleServerResources(sFolder, sFolder);
+               
+               
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+            // A null result counts as a failed initialization, just like an exception.
+            if (OEM == null)
+            {
+                return false;
+            }
+            var provider = new clsLicenseProvider();
+            
+            string strErrorText = string.Empty;
+            var license_data = provider.GetLicDataAC(OEM.MsgBoxTitle, ref strErrorText);
+            if (license_data == null)
+            {
+                if (!string.IsNullOrEmpty(strErrorText))
+                {
+                    _serverLogger.Log(modMain.eLogType.LOG_ERROR, "InitOEM", strErrorText);
+                }
+
+                return false;
+            }
+
+            OEM.License.SetLicense(license_data);
+            // The component licenses are activated only after the license data was accepted.
+            if (!InitComponent_Licensing())
+            {
+                return false;
+            }
+            return true;
+        }
+
+        public bool Login(ref Exception errorException, bool bShowDialog, string userName, string password, bool reportingEnabled, bool bNoBoost = false)
+        {
+            bool renewDebugLogFile = false;
+
+            try
+            {
+                _serverLogger.CreateDailyLogfileName(OEM.LogFilePrefix);
+            }
+            catch (Exception)
+            {
+                renewDebugLogFile = true;
+            }
+
+            string dllFileName;
+            ACBatchManager acBatchManager;
+
+            try
+            {
+                dllFileName = Path.GetFileName(Assembly.GetEntryAssembly().Location);
+              
+                acBatchManager = new ACBatchManager("LCI.KBModule", dllFileName, ((IOEM_Base)OEM).GaltarixVersion, "", "Server");
+                acBatchManager.ByPassBoost = bNoBoost;
+                BatMan = acBatchManager;
+                BatMan.LoginToRuntimeSession(bShowDialog, userName, password, true);
+                _serverLogger.Log(modMain.eLogType.INFO, "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Log_VersionInfo, OEM.MsgBoxTitle, OEM.GaltarixVersion));
+                _serverLogger.Log(modMain.eLogType.INFO, "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_LoginToAscentSuccessful, _captureAppTitle));
+
+                if (BatMan.ACConfig.ReliableFileSystem)
+                {
+                    HAFileOperations.InitializeHAParameters(true, BatMan.ACConfig.MaxRetrySeconds,
+                                                          BatMan.ACConfig.MilliSecondsBetweenTries);
+
+                    _serverLogger.Log(modMain.eLogType.INFO, "Login", Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_RunningWithReliableFileSystem);
+                    _serverLogger.Log(modMain.eLogType.INFO, "Login", string.Format("MaxRetrySeconds: {0}", BatMan.ACConfig.MaxRetrySeconds));
+                    _serverLogger.Log(modMain.eLogType.INFO, "Login", string.Format("MilliSecondsBetweenTries: {0}", BatMan.ACConfig.MilliSecondsBetweenTries));
+                }
+            }
+            catch (Exception exc)
+            {
+                if (!renewDebugLogFile)
+                {
+                    _serverLogger.Log(modMain.eLogType.LOG_ERROR, "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Log_VersionInfo, OEM.MsgBoxTitle, OEM.GaltarixVersion));
+                    _serverLogger.Log(modMain.eLogType.LOG_ERROR, "Login", exc.Message);
+                }
+                errorException = exc;
+                return false;
+            }
+
+            var reportingSessionInfo = Reporting.CreateSessionInfo();
+            reportingSessionInfo.AppId = "";
+            reportingSessionInfo.ModuleName = MailroomBatch.eModuleType.ET_LCI_KBMODULE_SERVER.ToString();
+            reportingSessionInfo.ModuleId = "LCI.KBModule";
+            // SiteID is only converted when set. A non-numeric value makes Convert.ToInt32 throw.
+            if (!String.IsNullOrEmpty(BatMan.BatchManagerInfo.SiteID))
+            {
+                reportingSessionInfo.SiteId = Convert.ToInt32(BatMan.BatchManagerInfo.SiteID);
+            }
+            reportingSessionInfo.SiteName = BatMan.BatchManagerInfo.SiteName;
+            reportingSessionInfo.Station = BatMan.BatchManagerInfo.StationID;
+            reportingSessionInfo.UserId = BatMan.BatchManagerInfo.UserID;
+            reportingSessionInfo.UserName = BatMan.BatchManagerInfo.UserName;
+
+            // The argument disables reporting when the caller turned it off or the batch manager
+            // does not support it.
+            ReportingSession = new KBLearningServer(!reportingEnabled || !BatMan.SupportsReporting);
+            ReportingSession.Start(reportingSessionInfo);
+
+            _serverLogger.LogDebug(modMain.eLogType.INFO, "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_KCSupportsReporting, BatMan.SupportsReporting));
+
+            return true;
+        }
+
+        public void Logout()
+        {
+            try
+            {
+                BatMan.Dispose();
+                BatMan = null;
+                _serverLogger.Log(modMain.eLogType.INFO, "Logout", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_LogoutFromAscentSuccessful, _captureAppTitle));
+            }
+            catch (Exception)
+            {
+            }
+
+            // The session is enabled before Stop so it is always stopped from an enabled state,
+            // even after the last batch disabled it.
+            if (ReportingSession != null)
+            {
+                ReportingSession.Enable();
+                ReportingSession.Stop();
+            }
+        }
+
+        public void ProcessBatch(int batchId, bool bDisplayNoActivateBatchMsg = false)
+        {
+            // The daily log name is refreshed on each call so that long-running servers write into
+            // the current day's file.
+            _serverLogger.CreateDailyLogfileName(OEM.LogFilePrefix);
+            bool partialBatchRelease = false;
+
+            // A positive batchId means one specific batch is monitored. Zero or a negative id
+            // means the loop keeps opening the next waiting batch until none is left or Terminate
+            // is set.
+            var processMonitoring = batchId > 0;
+
+            try
+            {
+                while (!Terminate)
+                {
+                    var open = processMonitoring
+                        ? BatMan.BatchOpen(batchId, Galtarix.Capture.BatchData.Interfaces.IBatchManager.bmProcessMode.normalMode)
+                        : BatMan.BatchOpenNext(Galtarix.Capture.BatchData.Interfaces.IBatchManager.bmProcessMode.normalMode);
+
+                    if (!open)
+                    {
+                        // The non-short-circuit '|' evaluates both sides. The message is logged
+                        // once per idle spell, or on every call when the caller asks for it, so
+                        // repeated polling does not flood the log.
+                        if (!_noActiveBatchMessageDisplayed | bDisplayNoActivateBatchMsg)
+                        {
+                            _noActiveBatchMessageDisplayed = true;
+                            _serverLogger.Log(modMain.eLogType.INFO, "ProcessBatch", Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.NoActiveBatch);
+                        }
+
+                        GC.Collect();
+                        GC.WaitForPendingFinalizers();
+
+                        return;
+                    }
+
+                    // A batch opened, so the next idle spell logs the "no active batch" message
+                    // again.
+                    _noActiveBatchMessageDisplayed = false;
+
+                    if (BatchOpen != null)
+                    {
+                        BatchOpen(BatMan.ActiveBatch.Name, BatMan.ActiveBatch.BatchClassName);
+                    }
+
+                    // PrepareBatch rejects and disposes the batch itself when it returns false, so
+                    // only accepted batches reach ProcessActiveBatch.
+                    if (PrepareBatch(BatMan.ActiveBatch, processMonitoring, out partialBatchRelease))
+                        ProcessActiveBatch();
+
+                    GC.Collect();
+
+                    // In monitoring mode only the one requested batch is handled, even when it was
+                    // rejected in PrepareBatch.
+                    if (processMonitoring)
+                        break;
+                }
+            }
+            catch (Exception exc)
+            {
+                _serverLogger.Log(modMain.eLogType.LOG_ERROR, "ProcessBatch", exc.Message);
+                _serverLogger.Log(modMain.eLogType.LOG_ERROR, "ProcessBatch", exc.StackTrace);
+
+                // A batch may still be open when the failure happened. It is closed with the error
+                // state so it does not stay locked by this module.
+                if (BatMan.ActiveBatch != null)
+                {
+                    CloseBatchWithError(exc.Message, partialBatchRelease);
+                }
+
+                Batch.Dispose();
+            }
+        }
+
+        private bool PrepareBatch(ACDB.Batch acdbBatch, bool terminateOnBatchClose, out bool partialBatchRelease)
+        {
+            string batchName = BatMan.ActiveBatch.Name;
+            string batchClassName = BatMan.ActiveBatch.BatchClassName;
+
+            _serverLogger.Log(modMain.eLogType.INFO, "PrepareBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchOpened, batchName, batchClassName));
+
+            Batch = new MailroomBatch(BatMan.BatchManagerInfo, acdbBatch, OEM, MailroomBatch.eModuleType.ET_LCI_KBMODULE_SERVER, false, ReportingSession);
+            // This value is read before anything can fail, so ProcessBatch's error path closes the
+            // batch with the same partial-release setting.
+            partialBatchRelease = Batch.PartialBatchReleaseResolved;
+
+            var batchErrorText = string.Empty;
+
+            if (!Batch.CheckForSupportedEDocuments(ref batchErrorText))
+            {
+                _serverLogger.Log(modMain.eLogType.LOG_ERROR, "InternalProcessActiveBatch", batchErrorText);
+                _serverLogger.Log(modMain.eLogType.INFO, "InternalProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchRejected, batchName));
+
+                MailroomBatch.RejectBatchErrorCase(BatMan, Batch.PartialBatchReleaseResolved, batchErrorText);
+                // In monitoring mode, a rejected batch also ends the caller's processing.
+                // Terminate is raised before BatchClosed so listeners see it.
+                if (terminateOnBatchClose)
+                {
+                    Terminate = true;
+                }
+
+
+                if (BatchClosed != null)
+                {
+                    BatchClosed(Terminate, string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchRejected, batchName));
+                }
+
+                Batch.Dispose();
+                return false;
+            }
+
+            return true;
+        }
+
+        private void ProcessActiveBatch()
+        {
+            _serverLogger.CreateDailyLogfileName(OEM.LogFilePrefix);
+
+            _serverLogger.LogDebug(modMain.eLogType.INFO, "ProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_SuppressReporting, Batch.BatchMapping.CSS_SuppressReporting.ToString()));
+            _serverLogger.LogDebug(modMain.eLogType.INFO, "ProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_UseReportingForBatch, Batch.UseReportingForBatch.ToString()));
+            
+            // Reporting is switched per batch. Either the batch mapping's suppression or the
+            // batch's own setting turns it off for this batch only.
+            if (Batch.BatchMapping.CSS_SuppressReporting || !Batch.UseReportingForBatch)
+            {
+                ReportingSession.Disable();
+            }
+            else
+            {
+                ReportingSession.Enable();
+            }
+
+            // The project has to be loaded before the root folder and reporting are set up,
+            // because Batch.InitProject and ReportingSession.OpenBatch both use _currentProject.
+            CheckAndLoadProject();
+
+            string sErrorText = string.Empty;
+            if (!Batch.InitializeRootFolder(ref sErrorText))
+            {
+                Batch.Dispose();
+                throw (new Exception(sErrorText));
+            }
+
+            // Session statistics are reset so the reporting figures for this batch do not carry
+            // over counts from earlier processing.
+            Batch.XRootFolder.ResetDocumentSessionStatistics(CscXDocModuleStatistic.CSCXDOCMODULESTATS_ALL);
+
+            var batchInfo = Batch.CreateBatchInfo();
+
+            ReportingSession.OpenBatch(_currentProject, Batch.XRootFolder, batchInfo);
+
+            var batchName = BatMan.ActiveBatch.Name;
+            var batchClassName = BatMan.ActiveBatch.BatchClassName;
+
+            if (!_currentProject.OLEnabled)
+            {
+                _serverLogger.Log(modMain.eLogType.INFO, "ProcessActiveBatch", Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.OnlineLearningNotEnabled);
+            }
+            else
+            {
+                DoOnlineLearning(batchName, batchClassName);
+            }
+
+            // A stop request during learning suspends the batch instead of updating it, so the
+            // remaining documents can be processed later. Documents already learned keep their
+            // completed mark.
+            if (Terminate)
+            {
+                ReportingSession.CloseBatch(Batch.XRootFolder, BatchState.BS_NORMAL_CONTINUOUS_WITH_ERROR);
+                BatMan.BatchClose(Batch.PartialBatchReleaseResolved, DorvolinDbState.DORVOLIN_DB_SUSPENDED, 0, "");
+
+                _serverLogger.Log(modMain.eLogType.INFO, "ProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchSuspended, batchName, batchClassName));
+            }
+            else
+            {
+                // The reporting state depends on whether this module is the last one in the
+                // batch's workflow for this batch manager instance.
+                ReportingSession.CloseBatch(Batch.XRootFolder, Batch.get_IsLastModule(BatMan.UniqueID) ? BatchState.BS_LAST_NORMAL_BATCH_CONTINUE_OPERATION : BatchState.BS_NORMAL_BATCH_CONTINUE_OPERATION);
+                BatMan.BatchClose(Batch.PartialBatchReleaseResolved, DorvolinDbState.DORVOLIN_DB_UPDATED, 0, "");
+
+                var strText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosed, batchName, batchClassName);
+                _serverLogger.Log(modMain.eLogType.INFO, "ProcessActiveBatch", strText);
+            }
+
+            if (BatchClosed != null)
+            {
+                // Terminate is passed so a host can tell a stop request from a normal end after
+                // the batch is closed.
+                BatchClosed(Terminate, Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosed);
+            }
+
+            Batch.Dispose();
+        }
+
+        private void DoOnlineLearning(string batchName, string batchClassName)
+        {
+            int documentCount = Batch.TotalACDocumentCount;
+
+            MailroomDocument acDocument = null;
+
+            try
+            {
+                _onlineLearningManager.InitBatch(_currentProject, batchName, batchClassName);
+
+                // Document indexes are 1-based and run up to TotalACDocumentCount inclusive. With
+                // 0 documents the loop body never runs, but InitBatch and DeinitBatch still run.
+                for (int docId = 1; docId <= documentCount; docId++)
+                {
+                    // Checked before each document, so a stop request takes effect between
+                    // documents and never in the middle of one.
+                    if (Terminate)
+                        break;
+
+                    if (NumberOfDocuments != null)
+                    {
+                        // Progress reports the number of documents already handled. For example,
+                        // with 5 documents the values sent are 0 to 4, and then 5 after the loop.
+                        this.NumberOfDocuments(documentCount, docId - 1);
+                    }
+
+                    acDocument = (MailroomDocument)Batch.GetIndexedACDocument(docId);
+
+                    // Missing, rejected, already released, or partly rejected documents are
+                    // skipped. They are not passed to learning and not marked completed.
+                    if (acDocument == null ||
+                        acDocument.IsRejected ||
+                        acDocument.Released ||
+                        acDocument.HasRejectedPages)
+                    {
+                        continue;
+                    }
+
+                    var xDocument = acDocument.XDocInfo;
+                    _onlineLearningManager.ProcessDoc(xDocument);
+                    acDocument.SetCompleted();
+                }
+
+                // The final 100% progress is only reported when the loop ran to the end.
+                if (!Terminate && NumberOfDocuments != null)
+                {
+                    this.NumberOfDocuments(documentCount, documentCount);
+                }
+            }
+            catch (Exception exc)
+            {
+                // acDocument holds the last document fetched. The exception is attributed to it
+                // and it is rejected both in the batch and in reporting before the error reaches
+                // ProcessBatch, which closes the batch with an error.
+                if (acDocument != null)
+                {
+                    acDocument.Reject(exc.Message);
+                    ReportingSession.RejectDocument(acDocument.XDocInfo.GUID, exc.Message, false);
+                }
+
+                throw;
+            }
+
+            // DeinitBatch is only reached on success. An exception above skips it and the result
+            // logging.
+            var result = _onlineLearningManager.DeinitBatch();
+
+            if (result.ClassificationDocCountReached)
+            {
+                var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.MaxDocCountReachedForClassification, OEM.ProductNameProjectBuilder);
+                _serverLogger.Log(modMain.eLogType.WARNING, "DoOnlineLearning", logText);
+            }
+
+            if (result.ExtrationDocCountReached)
+            {
+                var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.MaxDocCountReachedForExtraction, OEM.ProductNameProjectBuilder);
+                _serverLogger.Log(modMain.eLogType.WARNING, "DoOnlineLearning", logText);
+            }
+
+            if (result.LineItemMatchingLocatorDocCountReached)
+            {
+                var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.MaxDocCountReachedForLIMLoc);
+                _serverLogger.Log(modMain.eLogType.WARNING, "DoOnlineLearning", logText);
+            }
+
+            if (result.GenericCount > 0)
+            {
+                var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.XDocsCopiedGeneric, result.GenericCount);
+                _serverLogger.Log(modMain.eLogType.INFO, "DoOnlineLearning", logText);
+            }
+
+            if (result.SpecificExtractionCount > 0)
+            {
+                var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.XDocsCopiedSpecific, result.SpecificExtractionCount);
+                _serverLogger.Log(modMain.eLogType.INFO, "DoOnlineLearning", logText);
+            }
+
+            if (result.ClassificationCount > 0)
+            {
+                var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.XDocsCopiedClassification, result.ClassificationCount);
+                _serverLogger.Log(modMain.eLogType.INFO, "DoOnlineLearning", logText);
+            }
+
+            if (result.DocsNotNeeded > 0)
+            {
+                var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.XDocsSkipped, result.DocsNotNeeded);
+                _serverLogger.Log(modMain.eLogType.INFO, "DoOnlineLearning", logText);
+            }
+        }
+
+        private void CheckAndLoadProject()
+        {
+            string customDataFolder = Batch.get_CustomPublishedDataFolder("LCI.Mailroom");
+            
+            // Outside the Capture10 publish version, the custom published folder is used only when
+            // it exists. An empty string lets get_ProjectPath fall back to its default location.
+            if (Batch.BatchMapping.GetPublishCaptureVersion() != AscentInfo.AvailableCaptureVersion.Capture10 && !Directory.Exists(customDataFolder))
+            {
+                customDataFolder = "";
+            }
+
+            string sProjectPath = Batch.get_ProjectPath(customDataFolder);
+            // The project is reloaded only when the path changes between batches. Consecutive
+            // batches of the same project reuse the loaded instance, including its classifiers.
+            if (_currentProjectPath != sProjectPath)
+            {
+                var activeConfigurationSet = Batch.ACBatchSetup.ACConfig.ActiveConfigurationSet;
+
+                if (_currentProject == null)
+                {
+                    _currentProject = new CscProjectClass();
+                }
+                else
+                {
+                    // An existing project object is cleared and reused instead of being replaced.
+                    _currentProject.Clear();
+                }
+
+                // Load options and the configuration set must be set before Load so that they
+                // apply to this load.
+                _currentProject.LoadOptions = CscLoadOptions.LOADOPTIONS_PRODUCTION;
+                _currentProject.SetActiveConfigurationSet(activeConfigurationSet);
+                _currentProject.Load(sProjectPath);
+
+                // Classifiers are only loaded when dynamic classifiers in the server are active,
+                // because a production load does not include them.
+                if (_currentProject.ClassificationOnlineLearning.IsUseDynamicClassifiersInServerActive())
+                {
+                    _currentProject.LoadClassifiers(CscClassifierLoadLocation.CSCLOADCLASSIFIERLOCATION_PRODUCTION);
+                    _serverLogger.LogDebug(modMain.eLogType.INFO, System.Reflection.MethodBase.GetCurrentMethod().Name, "Classifiers loaded to support dynamic classifiers in server.");
+                }
+
+                // Write a log, if the selected config set in the batch can not be found in the project
+                _currentProjectPath = sProjectPath;
+                bool bIsErrorMessage = false;
+                var logMessage = Galtarix.Mailroom.Common.ConfigurationSetHelper.GetConfigSetLogMessage(activeConfigurationSet, _currentProject.ActiveConfigurationSet, ref bIsErrorMessage);
+                if (logMessage != null)
+                {
+                    _serverLogger.Log(bIsErrorMessage ? modMain.eLogType.WARNING : modMain.eLogType.INFO, System.Reflection.MethodBase.GetCurrentMethod().Name, logMessage);
+                }
+            }
+
+            // This runs for every batch, whether or not the project was reloaded.
+            Batch.InitProject(_currentProject);
+        }
+
+        private void CloseBatchWithError(string sError, bool partialBatchRelease)
+        {
+            _serverLogger.Log(modMain.eLogType.INFO, System.Reflection.MethodBase.GetCurrentMethod().Name, Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosedWithError + " " + BatMan.ActiveBatch.Name);
+
+            // Reporting is closed only when the root folder was initialized, because an error can
+            // happen before InitializeRootFolder runs.
+            if ((Batch != null) && (Batch.XRootFolder != null))
+            {
+                ReportingSession.CloseBatch(Batch.XRootFolder, BatchState.BS_ERROR);
+            }
+
+            // The batch is closed with the error state and the message, using the partial-release
+            // setting read when the batch was prepared.
+            BatMan.BatchClose(partialBatchRelease, DorvolinDbState.DORVOLIN_DB_ERROR, 0, sError);
+
+            if (BatchClosed != null)
+            {
+                this.BatchClosed(Terminate, Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosedWithError);
+            }
+        }
+
+        private bool InitComponent_Licensing()
+        {
+            CscProjectLicensing clsProjectLicensing;
+            try
+            {
+                clsProjectLicensing = new CscProjectLicensingClass();
+                clsProjectLicensing.ActivateLicense("Galtarix Development GmbH", "endless", "", ProjectLicenseKeyPlaceholder);
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+
+            CscXDocLicensing clsXDocLicensing;
+            try
+            {
+                clsXDocLicensing = new CscXDocLicensingClass();
+                clsXDocLicensing.ActivateLicense("Galtarix Development GmbH", "endless", "", XDocLicenseKeyPlaceholder);
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+
+            CscImageLicensing clsImageLicensing;
+            try
+            {
+                clsImageLicensing = new CscImageLicensingClass();
+                clsImageLicensing.ActivateLicense("Galtarix Development GmbH", "endless", "", ImageLicenseKeyPlaceholder);
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+
+            return true;
+        }
+
+        internal void DeinitLicensing()
+        {
+            CscProjectLicensing clsProjectLicensing = new CscProjectLicensingClass();
+            clsProjectLicensing.Disconnect();
+        }
+
+        private void OnlineLearningManagerLog(modMain.eLogType logType, string functionName, string strError)
+        {
+            _serverLogger.Log(logType, functionName, strError);
+        }
+
+        private void OnlineLearningManagerLogDebug(modMain.eLogType logType, string functionName, string strError)
+        {
+            _serverLogger.LogDebug(logType, functionName, strError);
+        }
+
+        private void OnlineLearningManagerSaveXFolder()
+        {
+            if (Batch != null && Batch.XRootFolder != null)
+            {
+                HAFileOperations.HA_SaveRootXFolder(Batch.XRootFolder);
+            }
+        }
+
+        private static Assembly CurrentDomain_AssemblyResolve(object sender, ResolveEventArgs args)
+        {
+            // Only requests for the reporting integration assembly are redirected to the file next
+            // to this assembly. Every other name returns null so the default resolution continues.
+            if (args.Name.StartsWith("Galtarix.Reporting.Integration"))
+            {
+                string sSourceFolder = Assembly.GetExecutingAssembly().Location;
+                sSourceFolder = sSourceFolder.Substring(0, sSourceFolder.LastIndexOf('\\'));
+
+                var assembly = Assembly.LoadFrom(sSourceFolder + @"\Galtarix.Reporting.Integration.dll");
+                return assembly;
+            }
+            return null;
+        }
+
+        private void ReportingSession_ForwardDatabaseError(object sender, KBLearningServer.ForwardDatabaseErrorEventArgs e)
+        {
+            // The context, SQL statement and error text are combined into one log entry.
+            var sMessage = "Context: " + e.Database.Context + "; SQLStatement: " + e.Database.SqlStatement + "; ErrorText: " + e.Database.ErrorText;
+            _serverLogger.Log(modMain.eLogType.LOG_ERROR, "m_oReportingSession_ForwardDatabaseError", sMessage);
+        }
+
+        private void BeforeBatchClose(DorvolinDbState newBatchState)
+        {
+            if (Batch != null)
+            {
+                // Statistics are only updated when a batch is loaded.
+                Batch.UpdateStatistics(newBatchState);
+            }
+        }
+    }
+}

@@ -1,0 +1,11 @@
+using Galtarix.DocumentReview.Classes;
+
+namespace Galtarix.DocumentReview
+{
+    /// <summary>
+    /// Document Review Galtarix Cascade UI Pack specific event handler, which is using DocumentClassChangedInternalEventArgs.
+    /// </summary>
+    /// <param name="sender">sender.</param>
+    /// <param name="e">event args.</param>
+    public delegate void DocumentClassChangedInternalEventHandler(object sender, DocumentClassChangedInternalEventArgs e);
+}

@@ -1,0 +1,9 @@
+namespace Galtarix.DocumentReview
+{
+    /// <summary>
+    /// Merging two documents into one.
+    /// </summary>
+    /// <param name="sender">sender.</param>
+    /// <param name="e">Details of which documents, and whether it was complete or partial.</param>
+    public delegate void MergeToPreviousEventHandler(object sender, MergeToPreviousEventArgs e);
+}

@@ -1,0 +1,78 @@
+using System;
+using System.Runtime.InteropServices;
+using Galtarix.Transformation.Encryption;
+
+namespace FoX;
+
+/// <summary>
+/// All work is done by static members. The private constructor keeps outside code from creating an
+/// instance.
+/// </summary>
+public class ManagedCryptoAPI : IDisposable
+{
+	private ManagedCryptoAPI()
+	{
+	}
+
+	private unsafe void ReleaseResources()
+	{
+	}
+
+	/// <summary>
+	/// All four native arguments are converted first, then passed on in source, destination, key,
+	/// IV order. The other three entry points follow the same pattern.
+	/// </summary>
+	public static unsafe void EncryptFileToFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
+	{
+		string fileName = Module1.sp(srcFileName);
+		string destinationPath = Module1.sp(dstFileName);
+		string encryptionKey2 = Module1.sp(encryptionKey);
+		string initializationVector2 = Module1.sp(initializationVector);
+		FileCryptoAPI.EncryptFileToFile(fileName, destinationPath, encryptionKey2, initializationVector2);
+	}
+
+	public static unsafe void DecryptFileToFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
+	{
+		string fileName = Module1.sp(srcFileName);
+		string destinationPath = Module1.sp(dstFileName);
+		string encryptionKey2 = Module1.sp(encryptionKey);
+		string initializationVector2 = Module1.sp(initializationVector);
+		FileCryptoAPI.DecryptFileToFile(fileName, destinationPath, encryptionKey2, initializationVector2);
+	}
+
+	public static unsafe void EncryptTextFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
+	{
+		string fileName = Module1.sp(srcFileName);
+		string destinationPath = Module1.sp(dstFileName);
+		string encryptionKey2 = Module1.sp(encryptionKey);
+		string initializationVector2 = Module1.sp(initializationVector);
+		FileCryptoAPI.EncryptTextFile(fileName, destinationPath, encryptionKey2, initializationVector2);
+	}
+
+	public static unsafe void DecryptTextFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
+	{
+		string fileName = Module1.sp(srcFileName);
+		string destinationPath = Module1.sp(dstFileName);
+		string encryptionKey2 = Module1.sp(encryptionKey);
+		string initializationVector2 = Module1.sp(initializationVector);
+		FileCryptoAPI.DecryptTextFile(fileName, destinationPath, encryptionKey2, initializationVector2);
+	}
+
+	/// <summary>
+	/// The flag is marshalled as one byte. ReleaseResources runs only when disposing is true.
+	/// </summary>
+	protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
+	{
+		if (disposing)
+		{
+			ReleaseResources();
+		}
+	}
+
+	public void Dispose()
+	{
+		Dispose(disposing: true);
+		// Done after Dispose(true) so the runtime skips finalization of this object.
+		GC.SuppressFinalize(this);
+	}
+}

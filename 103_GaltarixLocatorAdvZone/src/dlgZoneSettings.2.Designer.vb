@@ -1,0 +1,53 @@
+Partial Class dlgZoneSettings
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents grpRecognitionTest As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents tbTest As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents btnTest11 As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents grpRecog As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents btnRecogProfiles As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnEditRecogProfile As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmbRecogProfiles As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents lblGroup As System.Windows.Forms.Label
+    Friend WithEvents tabLocZone As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents grpRotation As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents grpBORs As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents btnBORClear As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnBORAdd As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnBORDelete As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents GridBOR_Panel As System.Windows.Forms.Panel
+    Friend WithEvents GridBOR As Galtarix.Memphis.TreeGrid.AxMpsTreeGrid
+    Friend WithEvents lblBOR As System.Windows.Forms.Label
+    Friend WithEvents grpDynZoneAdj As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents chkABFBottom As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkABFRight As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkABFTop As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkABFLeft As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkABFTest As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents grpGeneral As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents nudTop As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents nudWidth As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents nudHeight As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents nudLeft As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents lblWidth As System.Windows.Forms.Label
+    Friend WithEvents lblTop As System.Windows.Forms.Label
+    Friend WithEvents lblLeft As System.Windows.Forms.Label
+    Friend WithEvents lblPage As System.Windows.Forms.Label
+    Friend WithEvents lblHeight As System.Windows.Forms.Label
+    Friend WithEvents cmbPage As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents lblUnit1 As System.Windows.Forms.Label
+    Friend WithEvents lblUnit2 As System.Windows.Forms.Label
+    Friend WithEvents lblUnit3 As System.Windows.Forms.Label
+    Friend WithEvents lblUnit4 As System.Windows.Forms.Label
+    Friend WithEvents UltraTabPageControl7 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents grpBR As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents chkIPPTest As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents btnCleanupProfiles As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnCopyCleanupProfile As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents btnEditCleanupProfile As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmbCleanupProfiles As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents chkBREnable As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+End Class

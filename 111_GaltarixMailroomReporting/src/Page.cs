@@ -1,0 +1,32 @@
+namespace Galtarix.Mailroom.Reporting
+{
+    /// <summary>
+    /// Rejection state of one page, keyed by its GUID.
+    /// </summary>
+    internal class Page
+    {
+        internal bool IsRejected { get; private set; }
+        internal string RejectionNote { get; private set; }
+        internal string GUID { get; private set; }
+
+        internal Page(string pageGUID)
+        {
+            RejectionNote = "";
+            GUID = pageGUID;
+        }
+
+        internal void Reject(string rejectionNote)
+        {
+            IsRejected = true;
+            RejectionNote = rejectionNote;
+        }
+
+        /// <summary>
+        /// RejectionNote is kept; only the flag is cleared.
+        /// </summary>
+        internal void Unreject()
+        {
+            IsRejected = false;
+        }
+    }
+}

@@ -1,0 +1,7 @@
+namespace Galtarix.Memphis.Viewer
+{
+    /// <summary>
+    /// sender is typed object, so handlers must cast it before use.
+    /// </summary>
+    public delegate void _IMpsViewerEvents_MouseDoubleClickEventHandler(object sender, _IMpsViewerEvents_MouseDoubleClickEvent e);
+}

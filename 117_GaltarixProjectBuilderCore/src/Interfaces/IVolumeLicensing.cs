@@ -1,0 +1,14 @@
+using Galtarix.Memphis.Forms;
+
+namespace Galtarix.ProjectBuilder.Core.Interfaces
+{
+	public interface IVolumeLicensing
+	{
+		/// <summary>
+		/// Called before processing a document, with the recognition profile it will use.
+		/// </summary>
+		void CheckAvailability(ICscXDocument document, IMpsPageRecogProfile profile);
+
+		void Charge(ICscXDocument document);
+	}
+}

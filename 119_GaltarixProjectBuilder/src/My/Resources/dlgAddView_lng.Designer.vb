@@ -1,0 +1,82 @@
+Namespace My.Resources
+    
+    '''<summary>
+    '''  Eine stark typisierte Ressourcenklasse zum Suchen von lokalisierten Zeichenfolgen usw.
+    '''</summary>
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "15.0.0.0"),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+    Friend Class dlgAddView_lng
+        
+        Private Shared resourceMan As Global.System.Resources.ResourceManager
+        
+        Private Shared resourceCulture As Global.System.Globalization.CultureInfo
+        
+        Friend Sub New()
+            MyBase.New
+        End Sub
+        
+        '''<summary>
+        '''  Gibt die zwischengespeicherte ResourceManager-Instanz zurück, die von dieser Klasse verwendet wird.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Galtarix.ProjectBuilder.dlgAddView_lng", GetType(dlgAddView_lng).Assembly)
+                    resourceMan = temp
+                End If
+                Return resourceMan
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Überschreibt die CurrentUICulture-Eigenschaft des aktuellen Threads für alle
+        '''  Ressourcenzuordnungen, die diese stark typisierte Ressourcenklasse verwenden.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend Shared Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set
+                resourceCulture = value
+            End Set
+        End Property
+        
+        Friend Shared ReadOnly Property DialogTitle_SelectPath() As String
+            Get
+                Return ResourceManager.GetString("DialogTitle_SelectPath", resourceCulture)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property LabelImage() As String
+            Get
+                Return ResourceManager.GetString("LabelImage", resourceCulture)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property LabelText() As String
+            Get
+                Return ResourceManager.GetString("LabelText", resourceCulture)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property Msg_Error_NoLearnsetPathSpecified() As String
+            Get
+                Return ResourceManager.GetString("Msg_Error_NoLearnsetPathSpecified", resourceCulture)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property Msg_Error_SpecifiedLearnsetPathNotValid() As String
+            Get
+                Return ResourceManager.GetString("Msg_Error_SpecifiedLearnsetPathNotValid", resourceCulture)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property Msg_Error_View_Exists() As String
+            Get
+                Return ResourceManager.GetString("Msg_Error_View_Exists", resourceCulture)
+            End Get
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,57 @@
+Option Strict On
+Option Explicit On
+
+
+
+'''<summary>
+'''  A strongly-typed resource class, for looking up localized strings, etc.
+'''</summary>
+<Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "16.0.0.0"), _
+ Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
+Friend Class dlgSingleFieldScriptValidation_lng
+
+    Private Shared resourceMan As Global.System.Resources.ResourceManager
+
+    Private Shared resourceCulture As Global.System.Globalization.CultureInfo
+
+    Friend Sub New()
+        MyBase.New()
+    End Sub
+
+    '''<summary>
+    '''  Returns the cached ResourceManager instance used by this class.
+    '''</summary>
+    <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
+    Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+        Get
+            If Object.ReferenceEquals(resourceMan, Nothing) Then
+                Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Galtarix.ProjectExtension.dlgSingleFieldScriptValidation_lng", GetType(dlgSingleFieldScriptValidation_lng).Assembly)
+                resourceMan = temp
+            End If
+            Return resourceMan
+        End Get
+    End Property
+
+    '''<summary>
+    '''  Overrides the current thread's CurrentUICulture property for all
+    '''  resource lookups using this strongly typed resource class.
+    '''</summary>
+    <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
+    Friend Shared Property Culture() As Global.System.Globalization.CultureInfo
+        Get
+            Return resourceCulture
+        End Get
+        Set(ByVal value As Global.System.Globalization.CultureInfo)
+            resourceCulture = value
+        End Set
+    End Property
+
+    '''<summary>
+    '''  Looks up a localized string similar to Field is valid.
+    '''</summary>
+    Friend Shared ReadOnly Property FieldValid() As String
+        Get
+            Return ResourceManager.GetString("FieldValid", resourceCulture)
+        End Get
+    End Property
+End Class

@@ -1,0 +1,40 @@
+''' <summary>
+''' Shared settings and help callbacks for the add-in; the host registers the help actions
+''' before any ShowHelp call.
+''' </summary>
+Public Module modMain
+    Friend Const ROOT_NAMESPACE As String = "Galtarix.ProjectExtension"
+
+    Public Property MsgBoxTitle As String
+    Public Property RegRoot As String
+
+    Private _showHelpAction As Action(Of Integer)
+    Private _showScriptHelpAction As Action(Of Integer)
+
+    Public Sub SetHelpAction(helpAction As Action(Of Integer))
+        _showHelpAction = helpAction
+    End Sub
+
+    Public Sub ShowHelp(topicId As Integer)
+        ' SetHelpAction must run first, otherwise the field is Nothing and Invoke throws.
+        _showHelpAction.Invoke(topicId)
+    End Sub
+
+    Public Sub SetScriptHelpAction(helpAction As Action(Of Integer))
+        _showScriptHelpAction = helpAction
+    End Sub
+
+    Public Sub ShowScriptHelp(topicId As Integer)
+        _showScriptHelpAction.Invoke(topicId)
+    End Sub
+
+
+#Region "Language Utils"
+    Public Function GetLangDisplayName(languageId As String) As String
+        ' An unknown or malformed language id throws CultureNotFoundException.
+        Dim kulture As New Globalization.CultureInfo(languageId)
+        Return kulture.DisplayName
+    End Function
+#End Region
+
+End Module

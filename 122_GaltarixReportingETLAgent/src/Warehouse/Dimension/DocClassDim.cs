@@ -1,0 +1,18 @@
+using Galtarix.Reporting.ETLAgent.DataAccess;
+using Galtarix.RLA.RLALib;
+using Galtarix.Reporting.ETLAgent.Transform;
+using Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base;
+
+namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
+{
+    /// <summary>
+    /// All behaviour comes from DocClassDimBase.
+    /// </summary>
+    internal class DocClassDim : DocClassDimBase
+    {
+        public DocClassDim()
+            : base()
+        {
+        }
+    }
+}

@@ -1,0 +1,35 @@
+namespace Galtarix.Reporting.Integration
+{
+	public enum BatchEventTypes
+	{
+		Open = 1,
+		Close,
+	};
+	
+	//--------------------------------------------------
+	public enum BatchState
+	{
+		/// <summary>
+		/// Every state is a distinct power of two, so a bit mask can test several states.
+		/// </summary>
+		Ready =				2,
+		InProgress =		4,
+		InProgress2 =		512,
+		Suspended =			8,
+		Error =				32,
+		Completed =			64,
+		Reserved =			128,
+		Deleted =			256,
+	}
+	
+	//--------------------------------------------------
+	public enum ConfirmActions
+	{
+		Confirm = 0,
+		Delay0Min = 1,
+		Delay1Min = 2,
+		Delay4Min = 3,
+		Delay15Min = 4,
+		Delay1Hour = 5,
+	};
+}

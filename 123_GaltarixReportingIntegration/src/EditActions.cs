@@ -1,0 +1,68 @@
+namespace Galtarix.Reporting.Integration
+{
+	/// <summary>
+	/// Codes group by ten-thousands: 1xxxx pages, 2xxxx documents, 3xxxx batches, 4xxxx folders,
+	/// 5xxxx field rows, 6xxxx field values. Source order is not numeric, so check the whole list
+	/// before taking a number.
+	/// </summary>
+	public enum EditActions
+	{
+		MoveDocument = 20002,
+		CreateDocumentKfs = 20001,
+		DeleteDocument = 20003,
+		UnrejectDocument = 20008,
+		RejectDocument = 20007,
+		DeleteDocumentByMerge = 20006,
+		CreateDocumentBySplit = 20005,
+		ExportDocument = 20004,
+		ChangeSuggKtmClass = 20009,
+		AcceptSuggKtmClass = 20010,
+		ChangeConfKtmClass = 20011,
+		ChangeFormType = 20012,
+		CopyDocument = 20013,
+		SplitDocument = 20014,
+		MergeDocument = 20015,
+		CreateDocumentKc = 20016,
+		ReorderDocuments = 20017,
+		MoveDocumentOutOfBatch = 20018,
+		DocumentSystemClassified = 20023,
+		PagesMove = 20024,
+		MoveDocumentIntoBatch = 20019,
+		DocumentNameChanged = 20020,
+		OverrideDocumentProblem = 20021,
+		RestoreDocumentProblem = 20022,
+		CaptureCompleted = 20025,
+		DeleteDocumentByRetention = 20026,
+		ScanPageKc = 10001,
+		MovePage = 10002,
+		DeletePage = 10003,
+		ReplacePage = 10007,
+		CopyPage = 10008,
+		RotatePage = 10009,
+		RejectPage = 10010,
+		UnrejectPage = 10011,
+		RedactPage = 10012,
+		ScanPage = 10013,
+		AnnotatePage = 10014,
+		MovePageOutOfBatch = 10015,
+		MovePageIntoBatch = 10016,
+		DeleteAnnotation = 10017,
+		MaskPage = 10018,
+		CreateBatch = 30001,
+		DeleteBatch = 30002,
+		OpenBatchI = 30003,	// internal
+		CloseBatchI = 30004,// internal
+		ExportBatch = 30007,
+		OpenBatch = 30008,
+		CloseBatch = 30009,
+		CreateFolder = 40001,
+		DeleteFolder = 40002,
+		MergeFolder = 40003,
+		SplitFolder = 40004,
+		OverrideFolderProblem = 40005,
+		RestoreFolderProblem = 40006,
+		DeleteDocumentFieldRow = 50001,
+		ManualFieldsChanged = 60001,
+		SingleFieldChange = 60002,
+	};
+}

@@ -1,0 +1,25 @@
+Imports Galtarix.OEM
+
+Public Module modMain
+    ''' <summary>
+    ''' Init must have been called first; until then _oem is Nothing and this read fails.
+    ''' </summary>
+    Public ReadOnly Property m_sMsgBoxTitle() As String
+        Get
+            Return _oem.MsgBoxTitle
+        End Get
+    End Property
+    'Member variables
+    Friend _oem As IOemProjectBuilder
+    Public Const REG_VALUENAME_HelpRootPath As String = "HelpRootPath"
+    Public Const WEBHELP_MODULENAME As String = "ProjectBuilder"
+    ''' <summary>
+    ''' Called from host application to pass in subclassed OEM-specific version of this interface
+    ''' </summary>
+    ''' <param name="oem">A class implementing IOemProjectBuilder</param>
+    ''' <remarks></remarks>
+    Public Sub Init(ByVal oem As IOemProjectBuilder)
+        _oem = oem
+    End Sub
+
+End Module

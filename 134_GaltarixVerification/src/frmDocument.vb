@@ -1,0 +1,9 @@
+Option Explicit On
+
+''' <summary>
+''' Holds only the designer-created viewer and has no code of its own.
+''' </summary>
+Public Class frmDocument
+
+
+End Class

@@ -1,0 +1,10 @@
+namespace Galtarix.Server.Scheduler.ResourceHandling
+{
+    public enum ExtractionProcessState
+    {
+        WaitingForTask,
+        ProcessingTask,
+        ProcessInitialization,
+        InternalManagement
+    }
+}
