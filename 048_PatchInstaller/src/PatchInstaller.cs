@@ -234,9 +234,9 @@ namespace PatchInstaller
                     {
                         MessageBox.Show(null, patchInstallerHelper.ErrorMessage, patchInstallerHelper.ErrorMessageBoxTitle,
                             MessageBoxButtons.OK, MessageBoxIcon.Error);
-                        log.message(patchInstallerHelper.ErrorMessage);
-                        return;
                     }
+                    log.message(patchInstallerHelper.ErrorMessage);
+                    return;
                 }
 
                 if (isInteractive)

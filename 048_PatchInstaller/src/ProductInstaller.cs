@@ -135,11 +135,13 @@ namespace PatchInstaller
         private static IntPtr _getRegistryKeyHandle(RegistryKey registryKey)
         {
             Type regKeyType = typeof(RegistryKey);
-            // Reads RegistryKey's private "hkey" field by reflection; this throws if that field is
-            // absent.
-            System.Reflection.FieldInfo fieldInfo = regKeyType.GetField("hkey", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
-            System.Runtime.InteropServices.SafeHandle regKeyHandler = (System.Runtime.InteropServices.SafeHandle)fieldInfo.GetValue(registryKey);
-            IntPtr pointer = regKeyHandler.DangerousGetHandle();
+            // Reads RegistryKey's private "hkey" field by reflection; Mono has none and keeps a root
+            // key's handle as an IntPtr in "handle".
+            System.Reflection.FieldInfo fieldInfo = regKeyType.GetField("hkey", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
+                ?? regKeyType.GetField("handle", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
+            object handle = fieldInfo.GetValue(registryKey);
+            System.Runtime.InteropServices.SafeHandle regKeyHandler = handle as System.Runtime.InteropServices.SafeHandle;
+            IntPtr pointer = regKeyHandler != null ? regKeyHandler.DangerousGetHandle() : (IntPtr)handle;
             return pointer;
         }
     }

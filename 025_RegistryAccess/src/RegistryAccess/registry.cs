@@ -7,16 +7,6 @@ namespace RegistryAccess
 {
     class registry
     {
-        [DllImport("advapi32.dll", CharSet = CharSet.Auto)]
-        static extern int RegOpenKeyEx(IntPtr hKey, string subKey, int ulOptions, int samDesired,
-          out int phkResult);
-
-        private enum RegistryRights : int
-        {
-            ReadKey = 131097,   // KEY_READ
-            WriteKey = 131078   // KEY_WRITE
-        }
-
         private enum RegWow64Options : int
         {
             None = 0x0000,
@@ -25,67 +15,38 @@ namespace RegistryAccess
         }
 
         /// <summary>
-        /// Returns null when the parent has no handle or RegOpenKeyEx fails; callers treat null as
-        /// "key does not exist".
+        /// Returns null when the parent has no handle or the subkey cannot be opened; callers treat
+        /// null as "key does not exist".
         /// </summary>
         private static RegistryKey _openSubKey(RegistryKey parentKey, string subKeyName, bool writable, RegWow64Options options)
         {
             if (parentKey == null || _getRegistryKeyHandle(parentKey) == IntPtr.Zero) return null;
 
-            int result = (int)RegistryRights.ReadKey;
-            if (writable) result = (int)RegistryRights.WriteKey;
-            int subKeyHandle, errorCode;
-            // Call The Win 32 API RegOpenkeyEx to open the SubKey with the desired RegistryKeyPermissionCheck Access and the RedWoW options (force use to 64 bit Subkey)
-            errorCode = RegOpenKeyEx(_getRegistryKeyHandle(parentKey), subKeyName, 0, result | (int)options, out subKeyHandle);
-            // Any nonzero Win32 error (missing key, access denied) is collapsed into null.
-            if (errorCode != 0) return null;
-
-            // ownsHandle is true here, so the returned RegistryKey closes the handle obtained from
-            // RegOpenKeyEx when it is closed.
-            RegistryKey subKey = _pointerToRegistryKey((IntPtr)subKeyHandle, writable, false);
-            return subKey;
+            // Opens the SubKey in the view the RegWow options ask for (force use to 64 bit Subkey) through
+            // RegistryView, which also works where advapi32 is absent (Mono); a missing key gives null.
+            RegistryHive hive = parentKey == Registry.CurrentUser ? RegistryHive.CurrentUser : RegistryHive.LocalMachine;
+            RegistryView view = options == RegWow64Options.KEY_WOW64_64KEY ? RegistryView.Registry64 : RegistryView.Default;
+            return RegistryKey.OpenBaseKey(hive, view).OpenSubKey(subKeyName, writable);
         }
 
         /// <summary>
         /// Reads RegistryKey's private "hkey" field by reflection because the .NET Framework 4.0
-        /// RegistryKey does not expose its native handle; a runtime without that field makes
-        /// GetField return null and this throws.
+        /// RegistryKey does not expose its native handle.
         /// </summary>
         private static IntPtr _getRegistryKeyHandle(RegistryKey registryKey)
         {
             //get the type of the RegistryKey
             Type registryKeyType = typeof(RegistryKey);
             // get FieldInfo of the private member hkey 
-            FieldInfo fieldInfo = registryKeyType.GetField("hkey", BindingFlags.NonPublic | BindingFlags.Instance);
+            // (Mono has no "hkey": it keeps a root key's handle as an IntPtr in "handle")
+            FieldInfo fieldInfo = registryKeyType.GetField("hkey", BindingFlags.NonPublic | BindingFlags.Instance)
+                ?? registryKeyType.GetField("handle", BindingFlags.NonPublic | BindingFlags.Instance);
             // get the hkey of the Registry key using reflection
-            SafeHandle saferegistryHandle = (SafeHandle)fieldInfo.GetValue(registryKey);
+            object handle = fieldInfo.GetValue(registryKey);
+            SafeHandle saferegistryHandle = handle as SafeHandle;
             // get the IntPtr handle to the unmanaged registry key
-            IntPtr hKey = saferegistryHandle.DangerousGetHandle();
+            IntPtr hKey = saferegistryHandle != null ? saferegistryHandle.DangerousGetHandle() : (IntPtr)handle;
             return hKey;
-        }
-
-        /// <summary>
-        /// Builds a RegistryKey around a raw handle using the non-public SafeRegistryHandle(IntPtr,
-        /// bool) and RegistryKey(SafeRegistryHandle, bool) constructors, since the 64-bit view
-        /// opened with KEY_WOW64_64KEY cannot be reached through the public API here.
-        /// </summary>
-        private static RegistryKey _pointerToRegistryKey(IntPtr hKey, bool writable, bool ownsHandle)
-        {
-            // Get the type of a SafeHandles.SafeRegistryHandle. This is an internal class. 
-            BindingFlags privateConstructors = BindingFlags.Instance | BindingFlags.NonPublic;
-            var safeRegistryHandleType = typeof(Microsoft.Win32.SafeHandles.SafeHandleZeroOrMinusOneIsInvalid).Assembly.GetType("Microsoft.Win32.SafeHandles.SafeRegistryHandle");
-            // Get the type of the first paramter for the constructor
-            Type[] safeRegistryHandleConstructorTypes = new Type[] { typeof(IntPtr), typeof(Boolean) };
-            ConstructorInfo safeRegistryHandleConstructor = safeRegistryHandleType.GetConstructor(privateConstructors, null, safeRegistryHandleConstructorTypes, null);
-            object safeHandle = safeRegistryHandleConstructor.Invoke(new object[] { hKey, ownsHandle });
-
-            // Get the type of a Microsoft.Win32.RegistryKey
-            Type registryKeyType = typeof(RegistryKey);
-            // Get the type of the first paramter for the constructor
-            Type[] registryKeyConstructorTypes = new Type[] { safeRegistryHandleType, typeof(Boolean) };
-            ConstructorInfo registryKeyConstructor = registryKeyType.GetConstructor(privateConstructors, null, registryKeyConstructorTypes, null);
-            RegistryKey result = (RegistryKey)registryKeyConstructor.Invoke(new object[] { safeHandle, writable });
-            return result;
         }
 
         public static string readRegistryKey(string hk_key, string hk_path, string hk_keyname, string hk_default)
