@@ -336,5 +336,49 @@ namespace Galtarix.Reporting.Integration
         }
 
         public String AppId { get; set; }
+
+        private static readonly Dictionary<string, ApplicationWsaUrls> _appUrls = new Dictionary<string, ApplicationWsaUrls>();
+
+        /// <summary>
+        /// The WSA URLs registered for an application in targets.xml of the configuration folder,
+        /// as &lt;targets&gt;&lt;target appId="..."&gt;url&lt;/target&gt;&lt;/targets&gt;; an empty
+        /// list when there are none. The file is read again once the last read is five seconds old.
+        /// </summary>
+        internal static IList<string> GetTargetUrls( string appId )
+        {
+            appId = appId ?? string.Empty;
+            lock ( _myLock )
+            {
+                ApplicationWsaUrls urls;
+                if ( !_appUrls.TryGetValue( appId, out urls ) )
+                {
+                    urls = new ApplicationWsaUrls { AppId = appId };
+                    _appUrls[appId] = urls;
+                }
+                DateTime now = DateTime.Now;
+                if ( urls.NeedToReload( now ) )
+                {
+                    urls.TargetUrls.Clear();
+                    string file = _configFolder + "\\targets.xml";
+                    if ( File.Exists( file ) )
+                    {
+                        var xmldoc = new System.Xml.XmlDocument { XmlResolver = null };
+                        using ( var fs = new FileStream( file, FileMode.Open, FileAccess.Read, FileShare.Read ) )
+                        {
+                            xmldoc.Load( fs );
+                        }
+                        foreach ( System.Xml.XmlElement target in xmldoc.GetElementsByTagName( "target" ) )
+                        {
+                            if ( target.GetAttribute( "appId" ) == appId && target.InnerText.Trim().Length > 0 )
+                            {
+                                urls.TargetUrls.Add( target.InnerText.Trim() );
+                            }
+                        }
+                    }
+                    urls.LastReadTime = now;
+                }
+                return new List<string>( urls.TargetUrls );
+            }
+        }
     }
 }

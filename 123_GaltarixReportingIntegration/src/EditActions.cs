@@ -52,6 +52,7 @@ namespace Galtarix.Reporting.Integration
 		DeleteBatch = 30002,
 		OpenBatchI = 30003,	// internal
 		CloseBatchI = 30004,// internal
+		ResumeBatch = 30005,
 		ExportBatch = 30007,
 		OpenBatch = 30008,
 		CloseBatch = 30009,

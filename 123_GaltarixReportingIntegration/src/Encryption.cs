@@ -65,7 +65,7 @@ namespace Galtarix.Reporting.Integration
             catch (Exception ex)
             {
                 var msg = string.Format("Exception in Decrypt: {0}", ex.Message);
-                Logger.LogError(typeof(Encryption), msg);
+                Reporting.Logger.LogError(typeof(Encryption), msg);
                 // On any failure the padded input is returned as-is, so callers cannot tell failed
                 // decryption from plaintext by return value alone.
                 content = input;

@@ -186,12 +186,12 @@ namespace Galtarix.Reporting.Integration
                     // Deserialize.
                     if (input == null)
                     {
-                        Logger.LogError(typeof(Receiver),
+                        Reporting.Logger.LogError(typeof(Receiver),
                             $"Data was decrypted but was not decompressed for message of following type: {msg.function}");
                     }
                     else
                     {
-                        Logger.LogDebug(typeof(Receiver), $"Data was successfully decompressed for message of following type: {msg.function}");
+                        Reporting.Logger.LogDebug(typeof(Receiver), $"Data was successfully decompressed for message of following type: {msg.function}");
                     }
                 }
             }
@@ -246,7 +246,7 @@ namespace Galtarix.Reporting.Integration
                     return TryDeserializeWithPatchingXml(e, stream, serializer);
                 } catch (Exception e)
                 {
-                    Logger.LogError(typeof(Receiver), $"Error during Deserialize: {e.Message} ");
+                    Reporting.Logger.LogError(typeof(Receiver), $"Error during Deserialize: {e.Message} ");
                     throw;
                 }
             }
@@ -407,9 +407,9 @@ namespace Galtarix.Reporting.Integration
                         maxentriesSpecified = true
                     };
 
-                    Logger.LogDebug(typeof(Receiver), "WSA bulkreceive starts");
+                    Reporting.Logger.LogDebug(typeof(Receiver), "WSA bulkreceive starts");
                     var response = wsaService.ReceiveMessages2(getMessagesArgs);
-                    Logger.LogDebug(typeof(Receiver), "WSA bulkreceive ends");
+                    Reporting.Logger.LogDebug(typeof(Receiver), "WSA bulkreceive ends");
 
                     // From here on, failures are treated as post-receive and no longer throw.
                     ++receiverPhase;  // unpacked data
@@ -444,14 +444,14 @@ namespace Galtarix.Reporting.Integration
                                     // equal length. A failed item still advances i, so later items
                                     // keep pairing with their own correlation.
                                     string correlation = response.Corr[i];
-                                    Logger.LogError(GetType(), $"Error during data extraction for message: {correlation}, function: {message.function}");
+                                    Reporting.Logger.LogError(GetType(), $"Error during data extraction for message: {correlation}, function: {message.function}");
                                     failedCorrelations.Add(correlation);
                                     i++;
                                 }
                             }
                         } else
                         {
-                            Logger.LogError(GetType(), "WSA bulkreceive got message without data");
+                            Reporting.Logger.LogError(GetType(), "WSA bulkreceive got message without data");
                         }
                     }
 
@@ -543,7 +543,7 @@ namespace Galtarix.Reporting.Integration
                     wsaService.ConfirmMessages2(confirmInfo);
                 } catch (Exception ex)
                 {
-                    Logger.LogError(GetType(), $"ConfirmMessages: {ex.Message}");
+                    Reporting.Logger.LogError(GetType(), $"ConfirmMessages: {ex.Message}");
                     success = false;
                 } finally
                 {
@@ -580,7 +580,7 @@ namespace Galtarix.Reporting.Integration
                 receivedData = new List<Tuple<string, byte[], bool, string, int>>();
                 receivedCorrelations = new List<string>();
 
-                Logger.LogDebug(typeof(Receiver), "TA env bulkreceive starts");
+                Reporting.Logger.LogDebug(typeof(Receiver), "TA env bulkreceive starts");
                 try
                 {
                     using (var connection =
@@ -603,9 +603,9 @@ namespace Galtarix.Reporting.Integration
                             try
                             {
                                 if (reader.HasRows)
-                                    Logger.LogDebug(typeof(Receiver), "Fetch query returned messages for processing");
+                                    Reporting.Logger.LogDebug(typeof(Receiver), "Fetch query returned messages for processing");
                                 else
-                                    Logger.LogDebug(typeof(Receiver), "Fetch query returned 0 rows");
+                                    Reporting.Logger.LogDebug(typeof(Receiver), "Fetch query returned 0 rows");
 
                                 while (reader.Read())
                                 {
@@ -637,7 +637,7 @@ namespace Galtarix.Reporting.Integration
                                 // A read error partway through discards everything gathered so
                                 // far, so a partial batch is never returned. Errors raised before
                                 // or around the reader become ReportingException.
-                                Logger.LogError(GetType(), $"ReceiveBulkDataUnpacked: {e}");
+                                Reporting.Logger.LogError(GetType(), $"ReceiveBulkDataUnpacked: {e}");
                                 receivedData.Clear();
                                 receivedCorrelations.Clear();
                             }
@@ -648,7 +648,7 @@ namespace Galtarix.Reporting.Integration
                     throw new ReportingException(ex.Message);
                 }
 
-                Logger.LogDebug(typeof(Receiver), "TA env bulkreceive ends");
+                Reporting.Logger.LogDebug(typeof(Receiver), "TA env bulkreceive ends");
 
                 return receivedData.Count > 0;
             }
@@ -656,7 +656,7 @@ namespace Galtarix.Reporting.Integration
             public override bool ReceiveBulkData(int maxEntries, out List<object> outReceivedData,
                 out List<string> outReceivedCorrelations, out List<string> outFailedCorrelations)
             {
-                Logger.LogDebug(typeof(Receiver), "TA env bulkreceive starts");
+                Reporting.Logger.LogDebug(typeof(Receiver), "TA env bulkreceive starts");
                 // We COULD share this ugliness with methods from On premise receiver
                 var receivedData = new List<object>();
                 var receivedCorrelations = new List<string>();
@@ -714,7 +714,7 @@ namespace Galtarix.Reporting.Integration
                                         receivedCorrelations.Add(strCorr);
                                     };
 
-                                    Logger.LogDebug(GetType(), $"Received message with key = '{ strCorr }', function name = '{ reportData.function }', is_compressed = '{ isCompressed }'");
+                                    Reporting.Logger.LogDebug(GetType(), $"Received message with key = '{ strCorr }', function name = '{ reportData.function }', is_compressed = '{ isCompressed }'");
 
                                     // Stop receiving data after specified amount of files is successfully downloaded.
                                     if (index % 100 == 0 && _manualStop)
@@ -736,7 +736,7 @@ namespace Galtarix.Reporting.Integration
                                             //   so print and clear tries. Bitmask would be 0000 0001
                                             if (tries == 1)
                                             {
-                                                Logger.LogWarning(GetType(),
+                                                Reporting.Logger.LogWarning(GetType(),
                                                     $"Message '{ strCorr }' was successfully extracted using reverted value of compressed flag");
                                             }
 
@@ -746,7 +746,7 @@ namespace Galtarix.Reporting.Integration
                                         // to Xml*Exception    
                                         catch (System.Xml.XmlException ex)
                                         {
-                                            Logger.LogWarning(GetType(), $"Corrupted message with id {correlation} found: {ex.Message} , deleting");
+                                            Reporting.Logger.LogWarning(GetType(), $"Corrupted message with id {correlation} found: {ex.Message} , deleting");
                                             // There should be a way to cleanup messages that can not be deserialized
                                             receivedCorrelations.Add(strCorr);
                                             //brutal stop
@@ -756,12 +756,12 @@ namespace Galtarix.Reporting.Integration
                                         {
                                             if (tries == 2)
                                             {
-                                                Logger.LogWarning(GetType(), $"Error during data message extraction: { ex.Message }");
-                                                Logger.LogWarning(GetType(), $"Compressed flag was '{ isCompressed.ToString() }', trying to retry using reverted value of compressed flag. Message id = '{ strCorr }'");
+                                                Reporting.Logger.LogWarning(GetType(), $"Error during data message extraction: { ex.Message }");
+                                                Reporting.Logger.LogWarning(GetType(), $"Compressed flag was '{ isCompressed.ToString() }', trying to retry using reverted value of compressed flag. Message id = '{ strCorr }'");
                                                 isCompressed = ! isCompressed;
                                             }else
                                             {
-                                                Logger.LogError(GetType(), $"Error during data extraction on message using reverted compressed flag: { ex.Message }");
+                                                Reporting.Logger.LogError(GetType(), $"Error during data extraction on message using reverted compressed flag: { ex.Message }");
                                                 failedCorrelations.Add(strCorr);
                                             }
                                             tries--;
@@ -774,7 +774,7 @@ namespace Galtarix.Reporting.Integration
                     }
                 } catch (Exception ex)
                 {
-                    Logger.LogError(GetType(), $"ReceiveBulkData: { ex.Message }");
+                    Reporting.Logger.LogError(GetType(), $"ReceiveBulkData: { ex.Message }");
                     throw new ReportingException(ex.Message);
                 }
                 
@@ -782,7 +782,7 @@ namespace Galtarix.Reporting.Integration
                 outReceivedCorrelations = receivedCorrelations;
                 outReceivedData = receivedData;
 
-                Logger.LogDebug(typeof(Receiver), "TA env bulkreceive ends");
+                Reporting.Logger.LogDebug(typeof(Receiver), "TA env bulkreceive ends");
 
                 // True only when at least one message was extracted. Keys of corrupted messages
                 // may still be returned when this is false.
@@ -828,7 +828,7 @@ namespace Galtarix.Reporting.Integration
                     }
                 } catch (Exception ex)
                 {
-                    Logger.LogError(GetType(), $"ConfirmMessages: { ex.Message }");
+                    Reporting.Logger.LogError(GetType(), $"ConfirmMessages: { ex.Message }");
                     success = false;
                 }
 
@@ -872,7 +872,7 @@ namespace Galtarix.Reporting.Integration
                     }
                 } catch (Exception ex)
                 {
-                    Logger.LogError(GetType(), $"ResheduleMessages: { ex.Message }");
+                    Reporting.Logger.LogError(GetType(), $"ResheduleMessages: { ex.Message }");
                     throw new ReportingException("ResheduleMessages: " + ex.Message);
                 }
             }
@@ -881,12 +881,12 @@ namespace Galtarix.Reporting.Integration
             {
                 try
                 {
-                    Logger.LogDebug(GetType(), "Started DeleteProcessedMessages");
+                    Reporting.Logger.LogDebug(GetType(), "Started DeleteProcessedMessages");
 
                     using (var connection = new SqlConnection(_tenantInfo.StagingConnectionString.PatchConnectionString()))
                     {
                         connection.Open();
-                        Logger.LogDebug(GetType(), "Deleting processed messages");
+                        Reporting.Logger.LogDebug(GetType(), "Deleting processed messages");
                         const string commandSqlformat = "delete from wsa_messages where message_key in (select id from {0})";
                         // Deletes run in chunks of 1000 keys. For example, 2500 keys give three
                         // commands of 1000, 1000 and 500. Earlier chunks stay deleted if a later
@@ -917,11 +917,11 @@ namespace Galtarix.Reporting.Integration
                             }
                         }
 
-                        Logger.LogDebug(GetType(), "Finished DeleteProcessedMessages");
+                        Reporting.Logger.LogDebug(GetType(), "Finished DeleteProcessedMessages");
                     }
                 } catch (Exception ex)
                 {
-                    Logger.LogError(GetType(), $"DeleteProcessedMessages: { ex.Message }");
+                    Reporting.Logger.LogError(GetType(), $"DeleteProcessedMessages: { ex.Message }");
                     throw new ReportingException(ex.Message);
                 }
             }

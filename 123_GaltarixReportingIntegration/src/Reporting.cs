@@ -2,14 +2,9 @@ using System;
 using System.Collections.Generic;
 using Galtarix.Reporting.Common;
 using System.Reflection;
-using Galtarix.Reporting.Common.DTO;
-using Galtarix.Reporting.Common.DTO.V2_0_0_0;
-using Galtarix.Reporting.Common.Server.Infrastructure;
-using Galtarix.Reporting.Common.Server.Infrastructure.Models;
 using Galtarix.Reporting.Common.Utils;
 using Galtarix.Reporting.Integration.DTO;
 using Galtarix.Reporting.Integration.Logging;
-using Galtarix.Reporting.Integration.Serialization;
 using CallTracker = Galtarix.Reporting.Integration.Logging.CallTracker;
 
 namespace Galtarix.Reporting.Integration

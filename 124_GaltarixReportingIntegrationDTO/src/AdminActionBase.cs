@@ -1,3 +1,4 @@
+using Galtarix.Reporting.Integration.DataLayer;
 using Galtarix.Reporting.Integration.DTO.Interfaces;
 using System;
 using System.ComponentModel;

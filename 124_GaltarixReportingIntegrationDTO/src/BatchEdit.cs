@@ -1,3 +1,4 @@
+using Galtarix.Reporting.Integration.DataLayer;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -1,3 +1,4 @@
+using Galtarix.Reporting.Integration.DataLayer;
 using System;
 using System.Xml.Serialization;
 namespace Galtarix.Reporting.Integration.DTO {

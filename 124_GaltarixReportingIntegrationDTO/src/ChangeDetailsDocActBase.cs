@@ -1,3 +1,4 @@
+using Galtarix.Reporting.Integration.DataLayer;
 using System;
 using System.Xml.Serialization;
 using Galtarix.Reporting.Integration.DTO.Interfaces;

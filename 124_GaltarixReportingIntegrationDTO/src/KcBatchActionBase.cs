@@ -1,3 +1,4 @@
+using Galtarix.Reporting.Integration.DataLayer;
 using System.Collections.Generic;
 using System.Xml.Serialization;
 using Galtarix.Reporting.Integration.DTO.Interfaces;

@@ -1,3 +1,4 @@
+using Galtarix.Reporting.Integration.DataLayer;
 using System;
 using Galtarix.Reporting.Integration.DTO.Interfaces;
 using System.Xml;

@@ -1,3 +1,4 @@
+using Galtarix.Reporting.Integration.DataLayer;
 namespace Galtarix.Reporting.Integration.DTO
 {
   using System;

@@ -43,7 +43,7 @@ namespace Galtarix.Reporting.Integration.Internal
             catch (Exception ex)
             {
                 var exceptionString = string.Format("Exception in Deserialize: {0}", ex.Message);
-                Galtarix.Reporting.Logger.LogError(typeof(BatchSerializer), exceptionString);
+                Reporting.Logger.LogError(typeof(BatchSerializer), exceptionString);
             }
 
             return batchSummary;

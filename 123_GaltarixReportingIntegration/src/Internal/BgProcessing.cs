@@ -35,7 +35,7 @@ namespace Galtarix.Reporting.Integration.Internal
 		/// </summary>
 		internal static IBgRunnable Runnable { get; set; } = new BgRunnable((string appId, string tenantId, string environmentName) => _senderCache.GetOrAdd((appId + tenantId, environmentName), delegate (ValueTuple<string, string> key)
 		{
-			return new TAEnvSender(appId, AzureTransport.TenantInformation.GetTenant(tenantId, environmentName));
+			return SenderFactory.CreateSender(appId, tenantId, environmentName);
 		}));
 
 

@@ -59,6 +59,14 @@ namespace Galtarix.Reporting.Integration.Internal
             }
         }
 
+        public string EnvironmentName
+        {
+            get
+            {
+                return null;
+            }
+        }
+
         public string TargetUrl
         {
             set { _targetUrl = value; }
@@ -68,7 +76,7 @@ namespace Galtarix.Reporting.Integration.Internal
         /// This method sends a previously packed message to the web reporting integration service
         /// </summary>   
         /// <param name="packedDatalist"></param>
-        public void SendBulk(List<PackedData> packedDatalist)
+        public void SendBulk(List<InsertPackedData> packedDatalist)
         {
             if (_targetUrl.Length != 0)
             {
@@ -106,6 +114,14 @@ namespace Galtarix.Reporting.Integration.Internal
                     ws.Dispose();
                 }
             }
+        }
+
+        /// <summary>
+        /// The web service has no call that withdraws stored messages, so the messages of an
+        /// abandoned batch stay with it.
+        /// </summary>
+        public void SendBulk(List<DeletePackedData> packedDatalist)
+        {
         }
 
         /// <summary>

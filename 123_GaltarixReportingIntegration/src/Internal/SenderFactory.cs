@@ -5,7 +5,7 @@ namespace Galtarix.Reporting.Integration.Internal
 {
     public class SenderFactory
     {
-        internal static ISender CreateSender(string appId, string tenantCode)
+        internal static ISender CreateSender(string appId, string tenantCode, string environmentName)
         {
             if( !TenantInformation.IsTAEnvironment )
             {
@@ -13,13 +13,13 @@ namespace Galtarix.Reporting.Integration.Internal
             }
             else
             {
-                return CreateTAEnvSender(appId, tenantCode);
+                return CreateTAEnvSender(appId, tenantCode, environmentName);
             }
         }
 
-        static private ISender CreateTAEnvSender(string appId, string tenantCode)
+        static private ISender CreateTAEnvSender(string appId, string tenantCode, string environmentName)
         {
-            return new TAEnvSender(appId, TenantInformation.GetTenant(tenantCode));
+            return new TAEnvSender(appId, TenantInformation.GetTenant(tenantCode, environmentName));
         }
 
         static private ISender CreateWsaSender(string appId)

@@ -19,7 +19,7 @@ namespace Galtarix.Reporting.Integration.Logging {
         public void Log(Object caller, MethodBase method) {
             // Nothing is built unless the shared trace level compares at or above Debug. This
             // keeps the reflection and string building off the normal path.
-            if (Galtarix.Reporting.Logger.TraceLevel < Common.Level.Debug) {
+            if (Reporting.Logger.TraceLevel < Level.Debug) {
                 return;
             }
             // Null names and values make WriteMessage write just Type.Method().
@@ -36,7 +36,7 @@ namespace Galtarix.Reporting.Integration.Logging {
         /// <param name="method">Getmethod of the caller</param>
         /// <param name="t1">First parameter</param>
         public void Log<T1>(Object caller, MethodBase method, T1 t1) {
-            if (Galtarix.Reporting.Logger.TraceLevel < Common.Level.Debug) {
+            if (Reporting.Logger.TraceLevel < Level.Debug) {
                 return;
             }
             // Names come from the declared parameters of method, in declaration order, and are
@@ -58,7 +58,7 @@ namespace Galtarix.Reporting.Integration.Logging {
         /// <param name="t1">First parameter</param>
         /// <param name="t2">Second parameter</param>
         public void Log<T1, T2>(Object caller, MethodBase method, T1 t1, T2 t2) {
-            if (Galtarix.Reporting.Logger.TraceLevel < Common.Level.Debug) {
+            if (Reporting.Logger.TraceLevel < Level.Debug) {
                 return;
             }
             IEnumerable<string> items = GetMethodParameters(method);
@@ -80,7 +80,7 @@ namespace Galtarix.Reporting.Integration.Logging {
         /// <param name="t2">Second parameter</param>
         /// <param name="t3">Third parameter</param>
         public void Log<T1, T2, T3>(Object caller, MethodBase method, T1 t1, T2 t2, T3 t3) {
-            if (Galtarix.Reporting.Logger.TraceLevel < Common.Level.Debug) {
+            if (Reporting.Logger.TraceLevel < Level.Debug) {
                 return;
             }
             IEnumerable<string> items = GetMethodParameters(method);
@@ -105,7 +105,7 @@ namespace Galtarix.Reporting.Integration.Logging {
         /// <param name="t3">Third parameter</param>
         /// <param name="t4">Fourth parameter</param>
         public void Log<T1, T2, T3, T4>(Object caller, MethodBase method, T1 t1, T2 t2, T3 t3, T4 t4) {
-            if (Galtarix.Reporting.Logger.TraceLevel < Common.Level.Debug) {
+            if (Reporting.Logger.TraceLevel < Level.Debug) {
                 return;
             }
             IEnumerable<string> items = GetMethodParameters(method);
@@ -132,7 +132,7 @@ namespace Galtarix.Reporting.Integration.Logging {
         /// <param name="t5">Fifth parameter</param>
         public void Log<T1, T2, T3, T4,T5>(Object caller, MethodBase method, T1 t1, T2 t2, T3 t3, T4 t4,
                                          T5 t5) {
-            if (Galtarix.Reporting.Logger.TraceLevel < Common.Level.Debug) {
+            if (Reporting.Logger.TraceLevel < Level.Debug) {
                 return;
             }
             IEnumerable<string> items = GetMethodParameters(method);
@@ -160,7 +160,7 @@ namespace Galtarix.Reporting.Integration.Logging {
         /// <param name="t6">Sixth parameter</param>
         public void Log<T1, T2, T3, T4, T5, T6>(Object caller, MethodBase method, T1 t1, T2 t2, T3 t3,
                                                       T4 t4, T5 t5, T6 t6) {
-            if (Galtarix.Reporting.Logger.TraceLevel < Common.Level.Debug) {
+            if (Reporting.Logger.TraceLevel < Level.Debug) {
                 return;
             }
             IEnumerable<string> items = GetMethodParameters(method);
@@ -215,7 +215,7 @@ namespace Galtarix.Reporting.Integration.Logging {
             methodBuilder.Append(")");
 
             // Sent as information with the fixed name "Reporting API".
-            Galtarix.Reporting.Logger.LogInfo("Reporting API" , methodBuilder.ToString());
+            Reporting.Logger.LogInfo("Reporting API" , methodBuilder.ToString());
         }
 
         private void SendMessageToRemoteTracker(Object caller, MethodBase method,

@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using DTO = Galtarix.Reporting.Common.DTO;
 using Common = Galtarix.Reporting.Common;
 using System;
 using System.Diagnostics;

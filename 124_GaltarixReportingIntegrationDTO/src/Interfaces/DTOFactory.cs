@@ -11,6 +11,15 @@ namespace Galtarix.Reporting.Integration.DTO.Interfaces
         #region Methods
 
         /// <summary>
+        /// Creates an instance of IAdminAction.
+        /// </summary>
+        /// <returns>An IAdminAction reference.</returns>
+        public IAdminAction CreateAdminAction()
+        {
+            return new AdminAction();
+        }
+
+        /// <summary>
         /// Creates an instance of IBatchEdit.
         /// </summary>
         /// <returns>An IBatchEdit reference.</returns>
