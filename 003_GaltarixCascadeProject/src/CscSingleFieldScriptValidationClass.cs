@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
     /// events.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("Galtarix.Cascade.Project._ICscSingleFieldScriptValidationEvents\0\0"), Guid("10365A8B-81C5-4BFF-AE92-07853AA3042D"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscSingleFieldScriptValidationClass : ICscSingleFieldScriptValidation, CscSingleFieldScriptValidation, _ICscSingleFieldScriptValidationEvents_Event
+    public partial class CscSingleFieldScriptValidationClass : ICscSingleFieldScriptValidation, CscSingleFieldScriptValidation, _ICscSingleFieldScriptValidationEvents_Event
     {
         /// <summary>
         /// Returns false to reject the value. The reason comes back through ErrDescription, which

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project {
     [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     [Guid("8B04DC32-C8C1-4288-925A-B2AE68E04AD1")]
     [ComImport]
-    public interface ICscNumberFormatter : ICscFieldFormatter
+    public partial interface ICscNumberFormatter : ICscFieldFormatter
     {
         /// <summary>
         /// Ids 1 to 3 belong to the inherited ICscFieldFormatter members, so this interface's own

@@ -78,7 +78,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [ComImport, TypeLibType((short) 0x10c0), Guid("189F1C1A-3AD7-417F-B3C4-41AC63249293")]
-    public interface ICscTableModels
+    public partial interface ICscTableModels
     {
         [MethodImpl(MethodImplOptions.InternalCall), DispId(2)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -221,7 +221,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [Guid("108B9D77-C07E-4C9A-BAAC-D371554C034D"), TypeLibType((short) 0x10c0), ComImport]
-    public interface ICscValidationButton
+    public partial interface ICscValidationButton
     {
         /// <summary>
         /// Each mapping is a triple of source, destination and flag. GetMapping and DeleteMapping

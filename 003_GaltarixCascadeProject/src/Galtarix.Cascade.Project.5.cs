@@ -1,9 +1,5 @@
 using System.Runtime.InteropServices;
 
-using Galtarix.CaptiveApplicationInterface;
-using Galtarix.Cascade.ExecutionEngine;
-using Galtarix.ImageProcessing;
-using Galtarix.ReleaseLib;
 
 namespace Galtarix.Cascade.Project {
     /// <summary>

@@ -85,7 +85,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [TypeLibType((short) 0x10c0), Guid("1DB498C7-BCD3-4984-AFAD-F96D4C0A0B76"), ComImport]
-    public interface ICscLocatorDef
+    public partial interface ICscLocatorDef
     {
         /// <summary>
         /// The method object is passed by interface pointer. Whether it is copied or shared is
@@ -112,7 +112,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [ComImport, TypeLibType((short) 0x10c0), Guid("5DD61172-065B-45EA-8985-CE0C675DCDFB")]
-    public interface ICscLocatorDefs
+    public partial interface ICscLocatorDefs
     {
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), SpecialName]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -211,7 +211,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [ComImport, Guid("531700ED-0CAB-4CAF-A1E4-75D2630F0CF9"), TypeLibType((short) 0x10c0)]
-    public interface ICscModelColumns
+    public partial interface ICscModelColumns
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(2)]
         void RemoveByIndex([In] int Index);
@@ -236,7 +236,7 @@ namespace Galtarix.Cascade.Project
     /// The members below begin after them.
     /// </summary>
     [TypeLibType((short) 0x10c0), Guid("2A4EE5BE-3014-40A9-B67F-FF062F5BBD06"), ComImport]
-    public interface ICscMultiFieldScriptValidation : ICscValidationMethod
+    public partial interface ICscMultiFieldScriptValidation : ICscValidationMethod
     {
         /// <summary>
         /// The result is returned as VARIANT_BOOL, and ErrDescription is an out BSTR filled by the

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project {
     [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     [Guid("B5B4F113-62A1-4767-9BEE-71E9B2AB4A77")]
     [ComImport]
-    public interface ICscPercentageFormatter : ICscFieldFormatter
+    public partial interface ICscPercentageFormatter : ICscFieldFormatter
     {
         /// <summary>
         /// Returns false on failure, with the reason in ErrDescription; both out strings are

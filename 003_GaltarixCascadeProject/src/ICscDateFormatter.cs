@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
 	[ComImport]
 	[Guid("08D5DE5F-9628-43F6-8430-86C0C60BBF2A")]
 	[TypeLibType(((short)(4288)))]
-	public interface ICscDateFormatter : ICscFieldFormatter
+	public partial interface ICscDateFormatter : ICscFieldFormatter
 	{
 	
 		/// <summary>

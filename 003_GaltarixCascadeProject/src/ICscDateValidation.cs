@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
 	[ComImport]
 	[Guid("16FC33DD-A8BA-45DF-A658-F2B03A50FEF3")]
 	[TypeLibType(((short)(4288)))]
-	public interface ICscDateValidation : ICscValidationMethod
+	public partial interface ICscDateValidation : ICscValidationMethod
 	{
 	
 		/// <summary>

@@ -13,10 +13,11 @@ namespace Galtarix.Cascade.Project
 	/// declaration order does.
 	/// </summary>
 	[ComImport, Guid("7066FD56-540D-400A-8994-C33B8F3E4A79"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-	public interface ICscProject
+	public partial interface ICscProject
 	{
 		[DispId(1)]
-		void AddClass([MarshalAs(UnmanagedType.BStr)] string ClassName, [MarshalAs(UnmanagedType.BStr)] string ParentClassName);
+		[return: MarshalAs(UnmanagedType.Interface)]
+		CscClass AddClass([MarshalAs(UnmanagedType.BStr)] string ClassName, [MarshalAs(UnmanagedType.BStr)] string ParentClassName);
 		[DispId(4)]
 		[return: MarshalAs(UnmanagedType.Interface)]
 		CscClass get_ClassByID(int ClassID);

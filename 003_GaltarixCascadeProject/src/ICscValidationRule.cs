@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [Guid("5D74D8FD-BE86-4678-A253-937C7ABFA7A0")]
     [TypeLibType(4288)]
-    public interface ICscValidationRule
+    public partial interface ICscValidationRule
     {
         /// <summary>
         /// Strings without [In] still marshal in only, as BSTRs passed by value.

@@ -8,7 +8,7 @@ namespace Galtarix.Cascade.Project
     [System.Runtime.InteropServices.ComImport]
     [System.Runtime.InteropServices.Guid("AEFF3F9A-C55F-4208-98AD-38E523A9F6F7")]
     [System.Runtime.InteropServices.TypeLibType((System.Int16)(4288))]
-    public interface ICscDictionaries
+    public partial interface ICscDictionaries
     {
         /// <summary>
         /// InternalCall on each member tells the runtime the body lives in COM. A ComImport
@@ -99,7 +99,7 @@ namespace Galtarix.Cascade.Project
     [System.Runtime.InteropServices.ComImport]
     [System.Runtime.InteropServices.Guid("95C0052A-B6AA-4ADF-8B26-1BFCD1A5BA3F")]
     [System.Runtime.InteropServices.TypeLibType((System.Int16)(4288))]
-    public interface ICscDictionary
+    public partial interface ICscDictionary
     {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId((int)10)]
@@ -244,7 +244,7 @@ namespace Galtarix.Cascade.Project
     [System.Runtime.InteropServices.ComImport]
     [System.Runtime.InteropServices.Guid("1876EE31-84B9-45AA-9AF3-40436C2D80BC")]
     [System.Runtime.InteropServices.TypeLibType((System.Int16)(4288))]
-    public interface ICscDocStructureRules
+    public partial interface ICscDocStructureRules
     {
         /// <summary>
         /// The rule is typed as the ICscDocStructureRule interface rather than a coclass, so any
@@ -462,23 +462,5 @@ namespace Galtarix.Cascade.Project
             Galtarix.Cascade.Project.CscProject pProject, 
             [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)]
             string RepTag = "Asci");
-    }
-
-    [System.Runtime.InteropServices.ComImport]
-    [System.Runtime.InteropServices.TypeLibType((System.Int16)(4160))]
-    [System.Runtime.InteropServices.Guid("3E31E3DF-2E98-4716-9D41-147792454003")]
-    public interface ICscErrorMatrixRep
-    {
-        /// <summary>
-        /// The value comes back through a ref double that native code writes into. The caller must
-        /// pass an initialized variable. The valid ranges of x and y are set by the native matrix,
-        /// and out-of-range indexes surface as a COMException.
-        /// </summary>
-        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [System.Runtime.InteropServices.DispId((int)1)]
-        void GetValue(
-            int x, 
-            int y, 
-            ref double pValue);
     }
 }

@@ -13,7 +13,7 @@ namespace Galtarix.Cascade.Project
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
 	[System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
 	[System.Runtime.InteropServices.Guid("54EC96B2-0B68-492C-8B7B-40CE46F68EA8")]
-	public class CscProjectLicensingClass : ICscProjectLicensing, CscProjectLicensing, _ICscProjectLicensingEvents_Event
+	public partial class CscProjectLicensingClass : ICscProjectLicensing, CscProjectLicensing, _ICscProjectLicensingEvents_Event
 	{
 
 		/// <summary>

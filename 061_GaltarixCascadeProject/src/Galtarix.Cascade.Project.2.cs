@@ -263,7 +263,7 @@ namespace Galtarix.Cascade.Project
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComSourceInterfaces("Galtarix.Cascade.Project._ICscMultiFieldScriptValidationEvents\0\0")]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscMultiFieldScriptValidationClass : ICscMultiFieldScriptValidation, CscMultiFieldScriptValidation, _ICscMultiFieldScriptValidationEvents_Event
+	public partial class CscMultiFieldScriptValidationClass : ICscMultiFieldScriptValidation, CscMultiFieldScriptValidation, _ICscMultiFieldScriptValidationEvents_Event
 
 	{
 		/// <summary>

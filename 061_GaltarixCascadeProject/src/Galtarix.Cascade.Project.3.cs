@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
     /// interface name is parsed.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("09EFAFA2-A3DA-4999-BFD1-A939007B6DCD"), ComSourceInterfaces("Galtarix.Cascade.Project._ICscScriptFormatterEvents\0\0"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscScriptFormatterClass : ICscScriptFormatter, CscScriptFormatter, _ICscScriptFormatterEvents_Event
+    public partial class CscScriptFormatterClass : ICscScriptFormatter, CscScriptFormatter, _ICscScriptFormatterEvents_Event
     {
         /// <summary>
         /// DispIds are the dispatch contract with the native type library; renumbering any member

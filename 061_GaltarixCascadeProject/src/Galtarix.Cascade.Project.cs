@@ -66,7 +66,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("Galtarix.Cascade.Project._ICscLocatorDefEvents\0\0")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    public class CscLocatorDefClass : ICscLocatorDef, CscLocatorDef, _ICscLocatorDefEvents_Event {
+    public partial class CscLocatorDefClass : ICscLocatorDef, CscLocatorDef, _ICscLocatorDefEvents_Event {
         
         /// <summary>
         /// The optional VARIANT parameter "force" is marshaled as a Struct VARIANT. A C# caller

@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.Guid("1050A40F-98D2-41D3-9AA3-4FD598D460FA")]
     [System.Runtime.InteropServices.ComSourceInterfaces("Galtarix.Cascade.Project._ICscProjectEvents\0\0")]
-    public class CscProjectClass : ICscProject, CscProject, _ICscProjectEvents_Event {
+    public partial class CscProjectClass : ICscProject, CscProject, _ICscProjectEvents_Event {
         /// <summary>
         /// Both names go to the engine as BSTR copies. The returned class is a COM interface
         /// reference that the runtime wraps in a managed object.

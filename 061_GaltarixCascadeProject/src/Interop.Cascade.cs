@@ -12,7 +12,7 @@ namespace Galtarix.Cascade.Project
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ClassInterface(ClassInterfaceType.None)]
     [ComSourceInterfaces("Galtarix.Cascade.Project._ICscScriptBatchEvents\0\0")]
-    public class CscScriptBatchClass : ICscScriptBatch, CscScriptBatch, _ICscScriptBatchEvents_Event
+    public partial class CscScriptBatchClass : ICscScriptBatch, CscScriptBatch, _ICscScriptBatchEvents_Event
     {
         /// <summary>
         /// DispIds fix late-bound dispatch for scripts, so each number must stay tied to its

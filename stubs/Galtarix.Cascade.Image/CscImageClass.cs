@@ -1,0 +1,178 @@
+// Stand-in for the native engine's image coclass (Galtarix.Cascade.Image.CscImageClass): a plain managed
+// image over System.Drawing, so that code creating a CscImage runs under Mono. Only what callers use.
+namespace Galtarix.Cascade.Image
+{
+    using System;
+    using System.Drawing;
+    using System.Drawing.Imaging;
+    using System.IO;
+    using System.Runtime.InteropServices;
+
+    public class CscImageClass : CscImage, ICscImageBitmap
+    {
+        private Bitmap bitmap;
+        private string fileName = string.Empty;
+        private CscImageFileFormat fileFormat;
+
+        private Bitmap Bits => bitmap ?? throw new InvalidOperationException("No image is loaded.");
+
+        public virtual void Load(string FileName, int PageIndex = 0)
+        {
+            using (var source = System.Drawing.Image.FromFile(FileName))
+            {
+                if (PageIndex > 0) source.SelectActiveFrame(FrameDimension.Page, PageIndex);
+                SetBitmap(new Bitmap(source));
+                CopyResolution(source, bitmap);
+                fileFormat = FormatOf(source.RawFormat);
+            }
+            fileName = FileName;
+        }
+
+        public virtual void Save(string FileName, CscImageFileFormat FileFormat = CscImageFileFormat.CscImgFileFormatUnknown)
+        {
+            var format = FileFormat == CscImageFileFormat.CscImgFileFormatUnknown ? fileFormat : FileFormat;
+            Bits.Save(FileName, ImageFormatOf(format));
+            fileName = FileName;
+            fileFormat = format;
+        }
+
+        public virtual int Width => Bits.Width;
+        public virtual int Height => Bits.Height;
+        public virtual int BitsPerSample => IsColor ? 8 : IsBinary ? 1 : 8;
+        public virtual int SamplesPerPixel => IsColor ? 3 : 1;
+        public virtual double XResolution => Bits.HorizontalResolution;
+        public virtual double YResolution => Bits.VerticalResolution;
+        public virtual CscImageFileFormat FileFormat => fileFormat;
+        public virtual string Filename => fileName;
+        public virtual bool IsBinary => Bits.PixelFormat == PixelFormat.Format1bppIndexed;
+        public virtual bool IsColor => !IsBinary && Bits.PixelFormat != PixelFormat.Format8bppIndexed && Bits.PixelFormat != PixelFormat.Format16bppGrayScale;
+        public virtual bool SupportsMultiplePages => fileFormat != CscImageFileFormat.CscImgFileFormatUnknown && fileFormat <= CscImageFileFormat.CscImgFileFormatTIFFPACKBITS;
+
+        /// <summary>Storage control of multi-page files: the page count is read from the file, the other options need no work here.</summary>
+        public virtual int StgFilterControl(CscImageFileFormat FileFormat, CscStgControlOptions Opt, string path, int Arg1 = 0, int Arg2 = 0)
+        {
+            if (Opt != CscStgControlOptions.CscStgCtrlTIFFGetPageCount) return 0;
+            using (var source = System.Drawing.Image.FromFile(path)) return source.GetFrameCount(FrameDimension.Page);
+        }
+
+        public virtual void CreateImage(CscImageColorFormat ColorFormat, int Width, int Height, double XRes, double YRes)
+        {
+            var image = new Bitmap(Width, Height, PixelFormat.Format24bppRgb);
+            using (var g = Graphics.FromImage(image)) g.Clear(Color.White);
+            image.SetResolution((float)XRes, (float)YRes);
+            SetBitmap(ColorFormat == CscImageColorFormat.CscImgColFormatBinary ? ToBinary(image) : image);
+        }
+
+        public virtual void CopyRect(ICscImage pSrcImage, int SrcX, int SrcY, int DestX, int DestY, int Width, int Height)
+        {
+            var source = ((CscImageClass)pSrcImage).Bits;
+            var target = new Bitmap(Bits.Width, Bits.Height, PixelFormat.Format24bppRgb);
+            CopyResolution(Bits, target);
+            using (var g = Graphics.FromImage(target))
+            {
+                g.DrawImageUnscaled(Bits, 0, 0);
+                g.DrawImage(source, new Rectangle(DestX, DestY, Width, Height), new Rectangle(SrcX, SrcY, Width, Height), GraphicsUnit.Pixel);
+            }
+            SetBitmap(IsBinary ? ToBinary(target) : target);
+        }
+
+        /// <summary>CopyRect clipped to both images; Clear first whitens the target rectangle.</summary>
+        public virtual void CopyRectSafe(ICscImage pSrcImage, int SrcX, int SrcY, int DestX, int DestY, int Width, int Height, bool Clear)
+        {
+            if (Clear)
+                using (var g = Graphics.FromImage(Bits.PixelFormat == PixelFormat.Format24bppRgb ? Bits : Replace24()))
+                    g.FillRectangle(Brushes.White, DestX, DestY, Width, Height);
+            Width = Math.Min(Width, Math.Min(pSrcImage.Width - SrcX, this.Width - DestX));
+            Height = Math.Min(Height, Math.Min(pSrcImage.Height - SrcY, this.Height - DestY));
+            if (Width > 0 && Height > 0) CopyRect(pSrcImage, SrcX, SrcY, DestX, DestY, Width, Height);
+        }
+
+        public virtual void RotateImage(CscRotationInfo Rotation)
+        {
+            switch (Rotation)
+            {
+                case CscRotationInfo.CscImgRotation90Right: Bits.RotateFlip(RotateFlipType.Rotate90FlipNone); break;
+                case CscRotationInfo.CscImgRotation90Left: Bits.RotateFlip(RotateFlipType.Rotate270FlipNone); break;
+                case CscRotationInfo.CscImgRotation180: Bits.RotateFlip(RotateFlipType.Rotate180FlipNone); break;
+            }
+        }
+
+        /// <summary>A bitonal copy of the image (threshold at half brightness).</summary>
+        public virtual CscImage BinarizeWithVRS()
+        {
+            var result = new CscImageClass { fileName = fileName, fileFormat = fileFormat };
+            result.SetBitmap(ToBinary(Bits));
+            return result;
+        }
+
+        /// <summary>Takes a BITMAPINFOHEADER and 24-bit bottom-up pixel rows from unmanaged memory.</summary>
+        public virtual void ImportBitmap(int BitmapInfoHeader, int ImageData)
+        {
+            var header = new IntPtr(BitmapInfoHeader);
+            int width = Marshal.ReadInt32(header, 4), height = Marshal.ReadInt32(header, 8);
+            int xPelsPerMeter = Marshal.ReadInt32(header, 24), yPelsPerMeter = Marshal.ReadInt32(header, 28);
+            int stride = (width * 3 + 3) & ~3;
+            var image = new Bitmap(width, Math.Abs(height), PixelFormat.Format24bppRgb);
+            var data = image.LockBits(new Rectangle(0, 0, width, Math.Abs(height)), ImageLockMode.WriteOnly, PixelFormat.Format24bppRgb);
+            var row = new byte[stride];
+            for (int y = 0; y < Math.Abs(height); y++)
+            {
+                Marshal.Copy(new IntPtr(ImageData + y * stride), row, 0, stride);
+                Marshal.Copy(row, 0, data.Scan0 + (height > 0 ? Math.Abs(height) - 1 - y : y) * data.Stride, stride);
+            }
+            image.UnlockBits(data);
+            if (xPelsPerMeter > 0 && yPelsPerMeter > 0) image.SetResolution(xPelsPerMeter * 0.0254f, yPelsPerMeter * 0.0254f);
+            SetBitmap(image);
+        }
+
+        private void SetBitmap(Bitmap image)
+        {
+            bitmap?.Dispose();
+            bitmap = image;
+        }
+
+        private Bitmap Replace24()
+        {
+            var image = new Bitmap(Bits.Width, Bits.Height, PixelFormat.Format24bppRgb);
+            CopyResolution(Bits, image);
+            using (var g = Graphics.FromImage(image)) g.DrawImageUnscaled(Bits, 0, 0);
+            SetBitmap(image);
+            return image;
+        }
+
+        private static Bitmap ToBinary(Bitmap source)
+        {
+            var result = new Bitmap(source.Width, source.Height, PixelFormat.Format1bppIndexed);
+            CopyResolution(source, result);
+            var data = result.LockBits(new Rectangle(0, 0, result.Width, result.Height), ImageLockMode.WriteOnly, PixelFormat.Format1bppIndexed);
+            var row = new byte[data.Stride];
+            for (int y = 0; y < source.Height; y++)
+            {
+                Array.Clear(row, 0, row.Length);
+                for (int x = 0; x < source.Width; x++)
+                    if (source.GetPixel(x, y).GetBrightness() >= 0.5f) row[x >> 3] |= (byte)(0x80 >> (x & 7));
+                Marshal.Copy(row, 0, data.Scan0 + y * data.Stride, row.Length);
+            }
+            result.UnlockBits(data);
+            return result;
+        }
+
+        private static void CopyResolution(System.Drawing.Image from, Bitmap to)
+        {
+            if (from.HorizontalResolution > 0 && from.VerticalResolution > 0) to.SetResolution(from.HorizontalResolution, from.VerticalResolution);
+        }
+
+        private static CscImageFileFormat FormatOf(ImageFormat format) =>
+            format.Equals(ImageFormat.Tiff) ? CscImageFileFormat.CscImgFileFormatTIFFFaxG4 :
+            format.Equals(ImageFormat.Bmp) ? CscImageFileFormat.CscImgFileFormatBMP :
+            format.Equals(ImageFormat.Jpeg) ? CscImageFileFormat.CscImgFileFormatJPG :
+            format.Equals(ImageFormat.Png) ? CscImageFileFormat.CscImgFileFormatPNG :
+            format.Equals(ImageFormat.Gif) ? CscImageFileFormat.CscImgFileFormatGIF : CscImageFileFormat.CscImgFileFormatUnknown;
+
+        private static ImageFormat ImageFormatOf(CscImageFileFormat format) =>
+            format == CscImageFileFormat.CscImgFileFormatBMP ? ImageFormat.Bmp :
+            format == CscImageFileFormat.CscImgFileFormatJPG ? ImageFormat.Jpeg :
+            format == CscImageFileFormat.CscImgFileFormatPNG ? ImageFormat.Png :
+            format == CscImageFileFormat.CscImgFileFormatGIF ? ImageFormat.Gif : ImageFormat.Tiff;
+    }
+}

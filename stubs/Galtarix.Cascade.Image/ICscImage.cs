@@ -1,0 +1,61 @@
+// Stand-in for the native engine's image type library wrapper Galtarix.Cascade.Image (ICscImage and its
+// coclass interface CscImage), which no file of the suite holds: only the members that callers use.
+namespace Galtarix.Cascade.Image
+{
+    using System.Runtime.InteropServices;
+
+    [ComImport, Guid("60625B09-783A-4B2D-9023-75EDA32D4992"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
+    public interface ICscImage
+    {
+        [DispId(1)]
+        void Load([MarshalAs(UnmanagedType.BStr)] string FileName, int PageIndex = 0);
+        [DispId(2)]
+        void Save([MarshalAs(UnmanagedType.BStr)] string FileName, CscImageFileFormat FileFormat = CscImageFileFormat.CscImgFileFormatUnknown);
+        [DispId(3)]
+        int Width { get; }
+        [DispId(4)]
+        int Height { get; }
+        [DispId(5)]
+        int BitsPerSample { get; }
+        [DispId(6)]
+        int SamplesPerPixel { get; }
+        [DispId(7)]
+        double XResolution { get; }
+        [DispId(8)]
+        double YResolution { get; }
+        [DispId(9)]
+        CscImageFileFormat FileFormat { get; }
+        [DispId(12)]
+        int StgFilterControl(CscImageFileFormat FileFormat, CscStgControlOptions Opt, [MarshalAs(UnmanagedType.BStr)] string path, int Arg1 = 0, int Arg2 = 0);
+        [DispId(13)]
+        void CreateImage(CscImageColorFormat ColorFormat, int Width, int Height, double XRes, double YRes);
+        [DispId(14)]
+        void CopyRect([MarshalAs(UnmanagedType.Interface)] ICscImage pSrcImage, int SrcX, int SrcY, int DestX, int DestY, int Width, int Height);
+        [DispId(16)]
+        string Filename { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        [DispId(17)]
+        void RotateImage(CscRotationInfo Rotation);
+        [DispId(21)]
+        void CopyRectSafe([MarshalAs(UnmanagedType.Interface)] ICscImage pSrcImage, int SrcX, int SrcY, int DestX, int DestY, int Width, int Height, bool Clear);
+        [DispId(22)]
+        bool IsBinary { get; }
+        [DispId(24)]
+        bool IsColor { get; }
+        bool SupportsMultiplePages { get; }
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscImage BinarizeWithVRS();
+    }
+
+    /// <summary>Creating CscImage goes through CoClass to the managed CscImageClass.</summary>
+    [ComImport, Guid("3F6F1C2E-8D4B-3A57-B0C2-9E1D7A4F6B20"), CoClass(typeof(CscImageClass))]
+    public interface CscImage : ICscImage
+    {
+    }
+
+    /// <summary>Import of a device-independent bitmap, reached by casting a CscImage.</summary>
+    [ComImport, Guid("0B1D6E5A-52E1-3F0C-9C1B-6A3E2F8D4C71"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
+    public interface ICscImageBitmap
+    {
+        void ImportBitmap(int BitmapInfoHeader, int ImageData);
+    }
+}
