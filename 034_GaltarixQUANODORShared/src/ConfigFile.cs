@@ -16,6 +16,21 @@ namespace Galtarix.QUANODOR.Shared
     /// </summary>
     public static class ConfigFile
     {
+        /// <summary>
+        /// Keeps the default in the in-memory appSettings. Mono hands these out read-only (and anew
+        /// on each read), so there the default is only returned.
+        /// </summary>
+        private static void StoreDefault(string key, string value)
+        {
+            try
+            {
+                ConfigurationManager.AppSettings[key] = value;
+            }
+            catch (NotSupportedException)
+            {
+            }
+        }
+
         public static string GetQuanodorAdministratorsGroupNameIfExistsOrSetDefault(string defaultValue)
         {
             string tempValue;
@@ -39,7 +54,7 @@ namespace Galtarix.QUANODOR.Shared
             }
 
             // Writing into AppSettings changes only the in-memory collection for this process.
-            ConfigurationManager.AppSettings["QuanodorAdministratorsGroupName"] = defaultValue;
+            StoreDefault("QuanodorAdministratorsGroupName", defaultValue);
             return defaultValue;
         }
 
@@ -63,7 +78,7 @@ namespace Galtarix.QUANODOR.Shared
                 return int.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["QuanodorMaximumResultCountThreshold"] = defaultValue.ToString();
+            StoreDefault("QuanodorMaximumResultCountThreshold", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -85,7 +100,7 @@ namespace Galtarix.QUANODOR.Shared
                 return tempValue.Trim();
             }
 
-            ConfigurationManager.AppSettings["Language"] = defaultValue;
+            StoreDefault("Language", defaultValue);
             return defaultValue;
         }
 
@@ -108,7 +123,7 @@ namespace Galtarix.QUANODOR.Shared
             }
 
             // Stores the default as text so later reads go through the same parse path.
-            ConfigurationManager.AppSettings["AutomaticUpdateThreadTimingInSecs"] = defaultValue.ToString();
+            StoreDefault("AutomaticUpdateThreadTimingInSecs", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -130,7 +145,7 @@ namespace Galtarix.QUANODOR.Shared
                 return int.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["Port"] = defaultValue.ToString();
+            StoreDefault("Port", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -152,7 +167,7 @@ namespace Galtarix.QUANODOR.Shared
                 return tempValue.Trim();
             }
 
-            ConfigurationManager.AppSettings["InstanceName"] = defaultValue;
+            StoreDefault("InstanceName", defaultValue);
             return defaultValue;
         }
 
@@ -176,7 +191,7 @@ namespace Galtarix.QUANODOR.Shared
                 return Galtarix.QUANODOR.Global.Converter.StringToRunningMode(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["RunningMode"] = Galtarix.QUANODOR.Global.Converter.RunningModeToString(defaultValue);
+            StoreDefault("RunningMode", Galtarix.QUANODOR.Global.Converter.RunningModeToString(defaultValue));
             return defaultValue;
         }
 
@@ -201,7 +216,7 @@ namespace Galtarix.QUANODOR.Shared
                 return int.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["Port"] = defaultValue.ToString();
+            StoreDefault("Port", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -225,7 +240,7 @@ namespace Galtarix.QUANODOR.Shared
                 return bool.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["SecureSearchEnabled"] = defaultValue.ToString();
+            StoreDefault("SecureSearchEnabled", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -247,7 +262,7 @@ namespace Galtarix.QUANODOR.Shared
                 return int.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["WcfThrottlingMaxConcurrentCalls"] = defaultValue.ToString();
+            StoreDefault("WcfThrottlingMaxConcurrentCalls", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -269,7 +284,7 @@ namespace Galtarix.QUANODOR.Shared
                 return int.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["WcfThrottlingMaxConcurrentInstances"] = defaultValue.ToString();
+            StoreDefault("WcfThrottlingMaxConcurrentInstances", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -291,7 +306,7 @@ namespace Galtarix.QUANODOR.Shared
                 return int.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["WcfThrottlingMaxConcurrentSessions"] = defaultValue.ToString();
+            StoreDefault("WcfThrottlingMaxConcurrentSessions", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -315,7 +330,7 @@ namespace Galtarix.QUANODOR.Shared
                 return Galtarix.QUANODOR.Shared.Converter.StringToLogLevel(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["LogLevel"] = Galtarix.QUANODOR.Shared.Converter.LogLevelToString(defaultValue);
+            StoreDefault("LogLevel", Galtarix.QUANODOR.Shared.Converter.LogLevelToString(defaultValue));
             return defaultValue;
         }
 
@@ -337,7 +352,7 @@ namespace Galtarix.QUANODOR.Shared
                 return tempValue.Trim();
             }
 
-            ConfigurationManager.AppSettings["LogFilePath"] = defaultValue;
+            StoreDefault("LogFilePath", defaultValue);
             return defaultValue;
         }
 
@@ -359,7 +374,7 @@ namespace Galtarix.QUANODOR.Shared
                 return int.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["RollingLogfileSizeInMB"] = defaultValue.ToString();
+            StoreDefault("RollingLogfileSizeInMB", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -381,7 +396,7 @@ namespace Galtarix.QUANODOR.Shared
                 return int.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["RollingLogfileCount"] = defaultValue.ToString();
+            StoreDefault("RollingLogfileCount", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -405,7 +420,7 @@ namespace Galtarix.QUANODOR.Shared
                 return bool.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["LogThreaIdInfo"] = defaultValue.ToString();
+            StoreDefault("LogThreaIdInfo", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -427,7 +442,7 @@ namespace Galtarix.QUANODOR.Shared
                 return bool.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["LogMutexInfo"] = defaultValue.ToString();
+            StoreDefault("LogMutexInfo", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -449,7 +464,7 @@ namespace Galtarix.QUANODOR.Shared
                 return tempValue.Trim();
             }
 
-            ConfigurationManager.AppSettings["DataRootDirectory"] = defaultValue;
+            StoreDefault("DataRootDirectory", defaultValue);
             return defaultValue;
         }
 
@@ -471,7 +486,7 @@ namespace Galtarix.QUANODOR.Shared
                 return int.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["ClusterStateCheckFrequencyInSecs"] = defaultValue.ToString();
+            StoreDefault("ClusterStateCheckFrequencyInSecs", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -493,7 +508,7 @@ namespace Galtarix.QUANODOR.Shared
                 return tempValue.Trim();
             }
 
-            ConfigurationManager.AppSettings["StatisticsLoggingDelimiter"] = defaultValue;
+            StoreDefault("StatisticsLoggingDelimiter", defaultValue);
             return defaultValue;
         }
 
@@ -515,7 +530,7 @@ namespace Galtarix.QUANODOR.Shared
                 return bool.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["StatisticsLoggingEnabled"] = defaultValue.ToString();
+            StoreDefault("StatisticsLoggingEnabled", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -537,7 +552,7 @@ namespace Galtarix.QUANODOR.Shared
                 return tempValue.Trim();
             }
 
-            ConfigurationManager.AppSettings["StatisticsLoggingFilename"] = defaultValue;
+            StoreDefault("StatisticsLoggingFilename", defaultValue);
             return defaultValue;
         }
 
@@ -562,7 +577,7 @@ namespace Galtarix.QUANODOR.Shared
             }
 
             // TimeSpan.ToString writes the constant "c" format, which TimeSpan.Parse reads back.
-            ConfigurationManager.AppSettings["StatisticsLoggingReportingFrequency"] = defaultValue.ToString();
+            StoreDefault("StatisticsLoggingReportingFrequency", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -584,7 +599,7 @@ namespace Galtarix.QUANODOR.Shared
                 return TimeSpan.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["StatisticsLoggingResourcesReportingFrequency"] = defaultValue.ToString();
+            StoreDefault("StatisticsLoggingResourcesReportingFrequency", defaultValue.ToString());
 
             return defaultValue;
         }
@@ -633,7 +648,7 @@ namespace Galtarix.QUANODOR.Shared
 
             // An empty default list is stored as "", which reads as missing next time and returns
             // the caller's default again.
-            ConfigurationManager.AppSettings["StatisticsLoggingDatabaseNamesFiltered"] = defaultEntry;
+            StoreDefault("StatisticsLoggingDatabaseNamesFiltered", defaultEntry);
             return defaultValue;
         }
 
@@ -655,7 +670,7 @@ namespace Galtarix.QUANODOR.Shared
                 return bool.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["StatisticsLoggingFilterAllDatabases"] = defaultValue.ToString();
+            StoreDefault("StatisticsLoggingFilterAllDatabases", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -705,7 +720,7 @@ namespace Galtarix.QUANODOR.Shared
                 }
             }
 
-            ConfigurationManager.AppSettings["StatisticsLoggingOperationsFiltered"] = defaultEntry;
+            StoreDefault("StatisticsLoggingOperationsFiltered", defaultEntry);
             return defaultValue;
         }
 
@@ -727,7 +742,7 @@ namespace Galtarix.QUANODOR.Shared
                 return bool.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["StatisticsLoggingLimitReportingPeriod"] = defaultValue.ToString();
+            StoreDefault("StatisticsLoggingLimitReportingPeriod", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -753,7 +768,7 @@ namespace Galtarix.QUANODOR.Shared
             }
 
             // Invariant formatting gives for example "12/31/2015 23:00:00", month before day.
-            ConfigurationManager.AppSettings["StatisticsLoggingStartTime"] = defaultValue.ToString(CultureInfo.InvariantCulture);
+            StoreDefault("StatisticsLoggingStartTime", defaultValue.ToString(CultureInfo.InvariantCulture));
             return defaultValue;
         }
 
@@ -775,7 +790,7 @@ namespace Galtarix.QUANODOR.Shared
                 return DateTime.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["StatisticsLoggingEndTime"] = defaultValue.ToString(CultureInfo.InvariantCulture);
+            StoreDefault("StatisticsLoggingEndTime", defaultValue.ToString(CultureInfo.InvariantCulture));
             return defaultValue;
         }
 
@@ -797,7 +812,7 @@ namespace Galtarix.QUANODOR.Shared
                 return bool.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["ShowTimingStatistics"] = defaultValue.ToString();
+            StoreDefault("ShowTimingStatistics", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -819,7 +834,7 @@ namespace Galtarix.QUANODOR.Shared
                 return bool.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["ShowIoTimingStatistics"] = defaultValue.ToString();
+            StoreDefault("ShowIoTimingStatistics", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -841,7 +856,7 @@ namespace Galtarix.QUANODOR.Shared
                 return bool.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["ShowSynchTimingStatistics"] = defaultValue.ToString();
+            StoreDefault("ShowSynchTimingStatistics", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -863,7 +878,7 @@ namespace Galtarix.QUANODOR.Shared
                 return bool.Parse(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["LogAllQueries"] = defaultValue.ToString();
+            StoreDefault("LogAllQueries", defaultValue.ToString());
             return defaultValue;
         }
 
@@ -888,7 +903,7 @@ namespace Galtarix.QUANODOR.Shared
                 return Galtarix.QUANODOR.Shared.Parser.StringToTimeSpan(tempValue.Trim());
             }
 
-            ConfigurationManager.AppSettings["LogQueriesIfOverTimeThreshold"] = defaultValue.ToString();
+            StoreDefault("LogQueriesIfOverTimeThreshold", defaultValue.ToString());
             return defaultValue;
         }
     }

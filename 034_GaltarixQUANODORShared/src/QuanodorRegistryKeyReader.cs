@@ -34,6 +34,7 @@ namespace Galtarix.QUANODOR.Shared
         private const string DatabaseDirectoryRegistryKeyName = "DataRootDirectory";
         private const string LogfilePathRegistryKeyName = "LogfilePath";
         private const string AutoUpdateThreadTimingRegistryKeyName = "DebugAutoUpdateThreadTiming";
+        private const string ServiceRunningModeRegistryKeyName = "ServiceRunningMode";
 
         /// <summary>
         /// Returns the unversioned root. The readers in this class use only the versioned root.
@@ -212,6 +213,26 @@ namespace Galtarix.QUANODOR.Shared
 
             string subKeyPath = SubKeyPath(isGlobalKey, instanceName);
             return RegistryKeyReader.GetAndParseBooleanRegistryValue(subKeyPath, SecureSearchRegistryKeyName);
+        }
+
+        /// <summary>
+        /// Global value read from the versioned root: "Normal" or "Restricted" (or their numbers).
+        /// A missing value means Normal, so the service starts without it.
+        /// </summary>
+        public static ServiceMode ServiceRunningMode()
+        {
+            var key = Registry.LocalMachine.OpenSubKey(SubKeyPath(true, ""));
+            object value = (key != null) ? key.GetValue(ServiceRunningModeRegistryKeyName) : null;
+            if (value == null)
+            {
+                return ServiceMode.Normal;
+            }
+            ServiceMode mode;
+            if (!Enum.TryParse(value.ToString(), true, out mode) || !Enum.IsDefined(typeof(ServiceMode), mode))
+            {
+                throw new Exception(string.Format(Shared_lng.RegistryKeyCannotBeParsed, ServiceRunningModeRegistryKeyName));
+            }
+            return mode;
         }
 
         /// <summary>

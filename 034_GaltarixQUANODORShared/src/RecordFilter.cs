@@ -450,7 +450,7 @@ namespace Galtarix.QUANODOR.Shared
             return FormatField(fieldText, _removeCharacters, _ignoreCharacterCase, _formattedSelectableSubstitutionPairs, HandlePredefinedSubstitutionStrings);
         }
 
-        public List<string> SplitLine(string text, int? expectedItemCount)
+        public List<string> SplitLine(string text, int? expectedItemCount = null)
         {
             return SplitLine(text, UseMultipleDelimiters, DelimiterItem, _delimitersArray,
                              HandleProtectionItem, FieldProtectionItem, _removeCharacters, _ignoreCharacterCase,

@@ -96,6 +96,41 @@ namespace Galtarix.QUANODOR.Shared
         }
 
         /// <summary>
+        /// The settings come from the registry of the current instance; a value that cannot be read
+        /// falls back to 10 files of 10 MB at level WARN, a missing log folder to the program's own
+        /// folder. The load balancer always logs under ProgramData\Galtarix\LoadBalancer\Logs.
+        /// </summary>
+        public ServerLogging(string fileName, eServerType serverType, bool testMode)
+            : this(Path.Combine(serverType == eServerType.LoadBalancer
+                        ? Path.Combine(GlobalSettings.GetGaltarixProgramDataPath(), "LoadBalancer", "Logs")
+                        : ReadOrDefault(() => QuanodorRegistryKeyReader.LogfilePath(GlobalSettings.CurrentInstanceName), ""), fileName),
+                   ReadOrDefault(() => QuanodorRegistryKeyReader.LogLevel(GlobalSettings.CurrentInstanceName), LogLevel.Warn),
+                   ReadOrDefault(() => QuanodorRegistryKeyReader.RollingFileSize(GlobalSettings.CurrentInstanceName), 10),
+                   ReadOrDefault(() => QuanodorRegistryKeyReader.RollingFileCount(GlobalSettings.CurrentInstanceName), 10),
+                   ReadOrDefault(() => QuanodorRegistryKeyReader.LogThreaIdInfo(GlobalSettings.CurrentInstanceName), false),
+                   ReadOrDefault(() => QuanodorRegistryKeyReader.LogMutexInfo(GlobalSettings.CurrentInstanceName), false),
+                   testMode, GetLoggingSource)
+        {
+        }
+
+        private static T ReadOrDefault<T>(Func<T> readRegistry, T defaultValue)
+        {
+            try
+            {
+                return readRegistry();
+            }
+            catch (Exception)
+            {
+                return defaultValue;
+            }
+        }
+
+        public static string GetLoggingSource
+        {
+            get { return GlobalSettings.LogSource; }
+        }
+
+        /// <summary>
         /// The cast holds because the logger comes from the default hierarchy repository set up in
         /// the constructor.
         /// </summary>

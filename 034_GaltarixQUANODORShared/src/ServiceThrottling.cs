@@ -76,6 +76,16 @@ namespace Galtarix.QUANODOR.Shared
         }
 
         /// <summary>
+        /// The limits of the instance from the configuration file, each falling back to defaultValue.
+        /// </summary>
+        public static ServiceThrottlingBehavior CreateServiceThrottlingBehavior(string instanceName, int defaultValue)
+        {
+            return CreateServiceThrottlingBehavior(GetLoadBalancerThrottlingBehaviorMaxConcurrentCalls(instanceName, defaultValue),
+                GetLoadBalancerThrottlingBehaviorMaxConcurrentInstances(instanceName, defaultValue),
+                GetLoadBalancerThrottlingBehaviorMaxConcurrentSessions(instanceName, defaultValue));
+        }
+
+        /// <summary>
         /// Values are passed through unchanged; callers should take them from the getters above,
         /// which guarantee positive numbers.
         /// </summary>

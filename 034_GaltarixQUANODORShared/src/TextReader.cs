@@ -71,6 +71,33 @@ namespace Galtarix.QUANODOR.Shared
             };
         }
 
+        /// <summary>
+        /// The forms below detect the file encoding and leave out the statistics timing.
+        /// </summary>
+        public void Open(string filePath)
+        {
+            StatisticsTiming statisticsTiming;
+            Open(filePath, null, out statisticsTiming);
+        }
+
+        public List<TextFileLine> GetLines(int count, long position)
+        {
+            StatisticsTiming statisticsTiming;
+            return GetLines(count, position, out statisticsTiming);
+        }
+
+        public static List<TextFileLine> GetLines(string filePath, int count, long position, bool convertToLowerCase)
+        {
+            StatisticsTiming statisticsTiming;
+            return GetLines(filePath, count, position, convertToLowerCase, null, out statisticsTiming);
+        }
+
+        public static string GetLine(string filePath, long position)
+        {
+            StatisticsTiming statisticsTiming;
+            return GetLine(filePath, position, false, null, out statisticsTiming);
+        }
+
         public void Close()
         {
             if (_streamReader != null)

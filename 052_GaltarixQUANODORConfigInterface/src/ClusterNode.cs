@@ -80,7 +80,7 @@ namespace Galtarix.QUANODOR.ConfigInterface
     public QUANODORStreamingProxy StreamingProxy { get; set; }
 
     public ClusterNode(string servername, string instanceName, int port, bool singleSignOn, string domain, string clientUsername, string clientUserPassword)
-      : this(servername, instanceName, port, singleSignOn, domain, clientUsername, clientUserPassword, eClusterNodeStatus.Offline) { }
+      : this(servername, instanceName, port, singleSignOn, domain, clientUsername, clientUserPassword, eClusterNodeStatus.Locked) { }
 
     public ClusterNode(string servername, string instanceName, int port, bool singleSignOn, string domain, string clientUsername, string clientUserPassword, eClusterNodeStatus status)
     {
@@ -115,7 +115,7 @@ namespace Galtarix.QUANODOR.ConfigInterface
     {
       NodeIdentifier = new Guid();
       ConfigProxy = null;
-      ClusterNodeStatus = eClusterNodeStatus.Offline;
+      ClusterNodeStatus = eClusterNodeStatus.Locked;
     }
 
     /// <summary>

@@ -1,6 +1,7 @@
 using System;
 using System.ServiceModel;
 using System.ServiceModel.Description;
+using Galtarix.QUANODOR.Global;
 
 namespace Galtarix.QUANODOR.ConfigInterface
 {
@@ -143,7 +144,7 @@ namespace Galtarix.QUANODOR.ConfigInterface
     /// <summary>
     /// returns the standard Binding for the client
     /// </summary>
-    public static NetTcpBinding CreateTcpBinding()
+    public static NetTcpBinding CreateTcpBinding(TcpBindingTimeouts timeouts = null)
     {
       NetTcpBinding binding;
       try
@@ -162,6 +163,8 @@ namespace Galtarix.QUANODOR.ConfigInterface
         binding.SendTimeout = new TimeSpan(24, 0, 0);
         // 2147483647 is Int32.MaxValue, so buffered messages of any size up to that are accepted.
         binding.MaxReceivedMessageSize = 2147483647;
+        if (timeouts != null)
+          SetTimeouts(binding, timeouts.ConfigInterfaceReceiveTimeoutInSecs, timeouts.ConfigInterfaceOpenTimeoutInSecs, timeouts.ConfigInterfaceSendTimeoutInSecs, timeouts.ConfigInterfaceCloseTimeoutInSecs);
       }
       return binding;
     }
@@ -169,7 +172,7 @@ namespace Galtarix.QUANODOR.ConfigInterface
     /// <summary>
     /// returns the binding with streaming mode
     /// </summary>
-    public static NetTcpBinding CreateTcpBindingForStreaming()
+    public static NetTcpBinding CreateTcpBindingForStreaming(TcpBindingTimeouts timeouts = null)
     {
       NetTcpBinding binding;
       try
@@ -189,8 +192,21 @@ namespace Galtarix.QUANODOR.ConfigInterface
         // Streamed mode lets large files move without being buffered whole, and that is why these
         // limits are raised to the maximum.
         binding.TransferMode = TransferMode.Streamed;
+        if (timeouts != null)
+          SetTimeouts(binding, timeouts.StreamingInterfaceReceiveTimeoutInSecs, timeouts.StreamingInterfaceOpenTimeoutInSecs, timeouts.StreamingInterfaceSendTimeoutInSecs, timeouts.StreamingInterfaceCloseTimeoutInSecs);
       }
       return binding;
+    }
+
+    /// <summary>
+    /// Given timeouts (in seconds) replace the defaults of a binding that does not come from the config file.
+    /// </summary>
+    private static void SetTimeouts(NetTcpBinding binding, int receiveInSecs, int openInSecs, int sendInSecs, int closeInSecs)
+    {
+      binding.ReceiveTimeout = TimeSpan.FromSeconds(receiveInSecs);
+      binding.OpenTimeout = TimeSpan.FromSeconds(openInSecs);
+      binding.SendTimeout = TimeSpan.FromSeconds(sendInSecs);
+      binding.CloseTimeout = TimeSpan.FromSeconds(closeInSecs);
     }
 
     public static void AdjustProxySettings(ref QUANODORConfigProxy proxy)

@@ -53,7 +53,7 @@ namespace Galtarix.QUANODOR.ConfigInterface
 			// over from the previous entry when one omits it.
 			string DatabaseName = string.Empty;	
 			string DatabaseFolder = string.Empty;
-			eDatabaseType DatabaseType = eDatabaseType.QuanodorDatabase;
+			eDatabaseType DatabaseType = eDatabaseType.TextFile;
 			bool FullExport = false;
 			DatabaseImportExportSettings elem = null;
 	

@@ -28,7 +28,7 @@ namespace Galtarix.QUANODOR.ClientInterface
     /// <param name="instanceName">Instance name - obsolete, use an empty string</param>
     /// <param name="port">Port used for communication</param>
     /// <returns>A client proxy that can be used to communicate with QUANODOR</returns>
-    public static QuanodorQueryProxy Connect(string serverName, string instanceName, Int32 port)
+    public static QUANODORQueryProxy Connect(string serverName, string instanceName, Int32 port)
     {
       return Connect(serverName, instanceName, port, null);
     }
@@ -41,7 +41,7 @@ namespace Galtarix.QUANODOR.ClientInterface
     /// <param name="port">Port used for communication</param>
     /// <param name="credentials">Can be used to specify credentials, specifically useful for authentication in a proxy environment.</param>
     /// <returns>A client proxy that can be used to communicate with QUANODOR</returns>
-    public static QuanodorQueryProxy Connect(string serverName, string instanceName, Int32 port, NetworkCredential credentials)
+    public static QUANODORQueryProxy Connect(string serverName, string instanceName, Int32 port, NetworkCredential credentials)
     {
       try
       {
@@ -62,7 +62,7 @@ namespace Galtarix.QUANODOR.ClientInterface
     /// <param name="credentials">Can be used to specify credentials, specifically useful for authentication in a proxy environment.</param>
     /// <param name="optionalTcpBindingTimeouts">Optional timeouts for the tcp binding; can be null.</param>
     /// <returns>A client proxy that can be used to communicate with QUANODOR port.</returns>
-    public static QuanodorQueryProxy Connect(string serverName, string instanceName, Int32 port, NetworkCredential credentials, TcpBindingTimeouts optionalTcpBindingTimeouts)
+    public static QUANODORQueryProxy Connect(string serverName, string instanceName, Int32 port, NetworkCredential credentials, TcpBindingTimeouts optionalTcpBindingTimeouts)
     {
       try
       {
@@ -81,7 +81,7 @@ namespace Galtarix.QUANODOR.ClientInterface
     /// <param name="port">port number</param>
     /// <param name="credentials">Can be used to specify credentials, specifically useful for authentication in a proxy environment.</param>
     /// <returns>A client proxy that can be used to communicate with QUANODOR port.</returns>
-    private static QuanodorQueryProxy CreateClientProxy(string serverName, Int32 port, NetworkCredential credentials)
+    private static QUANODORQueryProxy CreateClientProxy(string serverName, Int32 port, NetworkCredential credentials)
     {
       return CreateClientProxy(serverName, port, credentials, null);
     }
@@ -94,7 +94,7 @@ namespace Galtarix.QUANODOR.ClientInterface
     /// <param name="credentials">Can be used to specify credentials, specifically useful for authentication in a proxy environment.</param>
     /// <param name="optionalTcpBindingTimeouts">Optional timeouts for the tcp binding; can be null.</param>
     /// <returns>A client proxy that can be used to communicate with QUANODOR port.</returns>
-    private static QuanodorQueryProxy CreateClientProxy(string serverName, Int32 port, NetworkCredential credentials, TcpBindingTimeouts optionalTcpBindingTimeouts)
+    private static QUANODORQueryProxy CreateClientProxy(string serverName, Int32 port, NetworkCredential credentials, TcpBindingTimeouts optionalTcpBindingTimeouts)
     {
       try
       {
@@ -111,7 +111,7 @@ namespace Galtarix.QUANODOR.ClientInterface
         EndpointAddress address = new EndpointAddress(uri,identity);
 
         // Pass as parameters to the constructor the binding and the endpoint address
-        var clientService = new QuanodorQueryProxy(binding, address);
+        var clientService = new QUANODORQueryProxy(binding, address);
         if (credentials != null && clientService.ClientCredentials != null)
         {
           clientService.ClientCredentials.Windows.ClientCredential = credentials;
@@ -132,7 +132,7 @@ namespace Galtarix.QUANODOR.ClientInterface
         if (knownWindowsException)
         {
           binding = CreateTcpBinding(optionalTcpBindingTimeouts);
-          clientService = new QuanodorQueryProxy(binding, address);
+          clientService = new QUANODORQueryProxy(binding, address);
           try
           {
             clientService.Open();
@@ -162,7 +162,7 @@ namespace Galtarix.QUANODOR.ClientInterface
     /// </summary>
     /// <param name="optionalTcpBindingTimeouts">Optional timeouts; can be null (<see cref="TcpBindingTimeouts"/>)</param>
     /// <returns>the NetTcpBinding tcp binding, either set using config file or set using provided timeouts</returns>
-    public static NetTcpBinding CreateTcpBinding(TcpBindingTimeouts optionalTcpBindingTimeouts)
+    public static NetTcpBinding CreateTcpBinding(TcpBindingTimeouts optionalTcpBindingTimeouts = null)
     {
       try
       {
@@ -178,7 +178,8 @@ namespace Galtarix.QUANODOR.ClientInterface
       }
       catch (System.Exception sex)
       {
-        if (sex.GetType() == typeof(KeyNotFoundException) && sex.Message.Contains("netTcpBindingClientInterface"))
+        // Mono reports a binding name that the config file lacks with a NullReferenceException
+        if ((sex.GetType() == typeof(KeyNotFoundException) && sex.Message.Contains("netTcpBindingClientInterface")) || sex is NullReferenceException)
         {
           //Ignore, this config setting is optional for clients
           //Since tcp binding config section does not exist, the default timeouts defined here will be used
@@ -224,7 +225,7 @@ namespace Galtarix.QUANODOR.ClientInterface
     /// <summary>
     /// This method first try to create a secure binding with configuration file and if it does not exit then creates a secure NetTCP binding 
     /// </summary>
-    public static NetTcpBinding CreateSecureTcpBinding(TcpBindingTimeouts optionalTcpBindingTimeouts)
+    public static NetTcpBinding CreateSecureTcpBinding(TcpBindingTimeouts optionalTcpBindingTimeouts = null)
     {
       NetTcpBinding tcpBinding;
       try
@@ -233,7 +234,8 @@ namespace Galtarix.QUANODOR.ClientInterface
       }
       catch (System.Exception sex)
       {
-        if (sex.GetType() == typeof(KeyNotFoundException) && sex.Message.Contains("netTcpBindingClientInterface"))
+        // Mono reports a binding name that the config file lacks with a NullReferenceException
+        if ((sex.GetType() == typeof(KeyNotFoundException) && sex.Message.Contains("netTcpBindingClientInterface")) || sex is NullReferenceException)
         {
           //Ignore, this config setting is optional for clients
           tcpBinding = CreateNewNetTcpBinding(optionalTcpBindingTimeouts);
@@ -259,7 +261,7 @@ namespace Galtarix.QUANODOR.ClientInterface
     /// Raises the maximum number of items in the object graph for every operation of the proxy contract
     /// </summary>
     /// <param name="quanodorQueryProxy">Reference to a client proxy object</param>
-    public static void AdjustFactorySettings(ref QuanodorQueryProxy quanodorQueryProxy)
+    public static void AdjustFactorySettings(ref QUANODORQueryProxy quanodorQueryProxy)
     {
       foreach (System.ServiceModel.Description.OperationDescription op in quanodorQueryProxy.Endpoint.Contract.Operations)
       {

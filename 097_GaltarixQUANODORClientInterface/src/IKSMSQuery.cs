@@ -26,7 +26,7 @@ namespace Galtarix.QUANODOR.ClientInterface
 		eKSSStatus GetSearchServerStatus();
 		[OperationContract]
 		[FaultContract(typeof (ServerExceptions))]
-		SearchResult Search(string DatabaseName, SearchQuery Query);
+		SearchResult Search(string DatabaseName, Galtarix.QUANODOR.SearchQuery Query);
 		[OperationContract]
 		[FaultContract(typeof (ServerExceptions))]
 		List<string> GetSplitLineToRecordID(string DatabaseName, ulong RecordID,

@@ -98,7 +98,7 @@ namespace Galtarix.QUANODOR.ClientInterface
 			return Channel.GetSearchServerStatus();
 		}
 
-		public SearchResult Search(string databaseName, SearchQuery query)
+		public SearchResult Search(string databaseName, Galtarix.QUANODOR.SearchQuery query)
 		{
 			return Channel.Search(databaseName, query);
 		}

@@ -2,6 +2,9 @@ using System;
 using System.IO;
 using System.IO.Compression;
 using System.Linq;
+using FastZip = ICSharpCode.SharpZipLib.Zip.FastZip;
+using ZipEntry = ICSharpCode.SharpZipLib.Zip.ZipEntry;
+using ZipOutputStream = ICSharpCode.SharpZipLib.Zip.ZipOutputStream;
 
 namespace Galtarix.QUANODOR.Shared.FileOperations
 {
@@ -145,6 +148,73 @@ namespace Galtarix.QUANODOR.Shared.FileOperations
                 // left. This also happens if the folder existed before.
                 FileOperation.DeleteFolder(outputDirectoryPath, new HighAvailabilitySettings(true, new TimeSpan(0, 0, 5)));
                 throw new Exception(string.Format(Shared_lng.ZipInvalidDataExceptionByOpening, zipFilePath, e.Message, Shared_lng.AskToUnzipAndZipWhenRequired));
+            }
+            catch (Exception)
+            {
+                FileOperation.DeleteFolder(outputDirectoryPath, new HighAvailabilitySettings(true, new TimeSpan(0, 0, 5)));
+                throw;
+            }
+        }
+
+        /// <summary>
+        /// The items go into a zip stream that may be password protected (the export of
+        /// databases), with the same entry names as AddZipItemsToZipArchive gives them.
+        /// </summary>
+        public static void AddZipItemsToZipStream(System.Collections.Generic.List<ZipItem> zipItems, ZipOutputStream zipStream)
+        {
+            foreach (ZipItem zipItem in zipItems)
+            {
+                if (zipItem.IsFileItem())
+                {
+                    using (Stream fileStream = File.OpenRead(zipItem.SourceFilePath))
+                    {
+                        AddStreamToZipStream(fileStream, Path.GetFileName(zipItem.SourceFilePath), zipItem.FolderPathInZip, zipStream);
+                    }
+                }
+                else if (zipItem.IsFolderItem())
+                {
+                    string folderPath = Path.GetFullPath(zipItem.SourceFolderPath);
+                    foreach (string filePath in Directory.GetFiles(folderPath, "*", SearchOption.AllDirectories))
+                    {
+                        string relativeFolder = Path.GetDirectoryName(filePath).Substring(folderPath.Length).TrimStart(Path.DirectorySeparatorChar);
+                        string folderPathInZip = string.IsNullOrEmpty(zipItem.FolderPathInZip) ? relativeFolder : Path.Combine(zipItem.FolderPathInZip, relativeFolder);
+                        using (Stream fileStream = File.OpenRead(filePath))
+                        {
+                            AddStreamToZipStream(fileStream, Path.GetFileName(filePath), folderPathInZip, zipStream);
+                        }
+                    }
+                }
+                else if (zipItem.IsStreamItem())
+                {
+                    zipItem.SourceStream.Position = 0;
+                    AddStreamToZipStream(zipItem.SourceStream, zipItem.SourceFilePath, zipItem.FolderPathInZip, zipStream);
+                }
+            }
+        }
+
+        private static void AddStreamToZipStream(Stream sourceStream, string fileName, string directoryPathInZip, ZipOutputStream zipStream)
+        {
+            string entryNameWithPath = !string.IsNullOrEmpty(directoryPathInZip) ? Path.Combine(directoryPathInZip, fileName) : fileName;
+            zipStream.PutNextEntry(new ZipEntry(ZipEntry.CleanName(entryNameWithPath)) { DateTime = DateTime.Now });
+            StreamOperations.CopyStream(sourceStream, zipStream, false);
+            zipStream.CloseEntry();
+        }
+
+        /// <summary>
+        /// Extracts a zip that may be password protected; as with the form above, a failure leaves
+        /// no output folder behind.
+        /// </summary>
+        public static void UnzipDirectory(string zipFilePath, string outputDirectoryPath, string password)
+        {
+            if (string.IsNullOrEmpty(zipFilePath) ||
+                !File.Exists(zipFilePath))
+            {
+                throw new ArgumentNullException("zipFilePath");
+            }
+
+            try
+            {
+                new FastZip { Password = string.IsNullOrEmpty(password) ? null : password }.ExtractZip(zipFilePath, outputDirectoryPath, null);
             }
             catch (Exception)
             {

@@ -8,7 +8,7 @@ namespace Galtarix.QUANODOR.Shared.Statistics
     /// </summary>
     public enum QueryInterfaceOperation
     {
-        ServerSearch = 0,
+        Search = 0,
         ValidationSearch = 1,
         GetRecordSplitLine = 2,
         GetRecordLine = 3,

@@ -1,0 +1,62 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+using Galtarix.QUANODOR;
+using Xunit;
+
+namespace Galtarix.QUANODOR.Shared.Tests
+{
+    public class RecordFilterTests
+    {
+        private static RecordFilter VendorFilter()
+        {
+            var filter = new RecordFilter { Delimiters = ";,", RemoveCharacters = "." };
+            filter.AddSubstitutionString(new SubstitutionPair("Str", "strasse"));
+            filter.AddSubstitutionString(new SubstitutionPair("gmbh", "gmbh"));
+            return filter;
+        }
+
+        [Fact]
+        public void DelimitedRecordSplitIntoFormattedFieldsWithSubstitutions()
+        {
+            List<string> fields = VendorFilter().SplitLine("Müller GmbH;\"Haupt-Str. 5; Hof\",,Köln");
+
+            Assert.Equal(new List<string> { "müller gmbh", "haupt-strasse 5; hof", "", "köln" }, fields);
+        }
+
+        [Fact]
+        public void WrongSubstitutionIndexAndMissingDelimiterAreRefused()
+        {
+            RecordFilter filter = VendorFilter();
+            Assert.Throws<Exception>(() => filter.RemoveSubstitutionString(2));
+            Assert.Throws<Exception>(() => filter.GetSubstitutionString(5));
+
+            filter.Delimiters = "";
+            Assert.Throws<Exception>(() => filter.SplitLine("a;b"));
+        }
+
+        [Fact]
+        public void DatabaseFileReadInChunksAndLinesFetchedAgainByPosition()
+        {
+            string file = Path.GetTempFileName();
+            try
+            {
+                File.WriteAllText(file, "Name;City\r\nMüller;Köln\r\nSchmidt;Bonn\r\n", new UTF8Encoding(true));
+                using (var reader = new TextReader { IgnoreCharacterCase = true })
+                {
+                    reader.Open(file);
+                    List<TextFileLine> lines = reader.GetLines(10, TextReader.GetFileBomSize(file));
+
+                    Assert.Equal(new[] { "name;city", "müller;köln", "schmidt;bonn" }, lines.ConvertAll(l => l.Line));
+                    Assert.Equal(lines[2].FilePosition, lines[1].NextLinePosition);
+                    Assert.Equal("Schmidt;Bonn", TextReader.GetLine(file, lines[2].FilePosition));
+                }
+            }
+            finally
+            {
+                File.Delete(file);
+            }
+        }
+    }
+}
