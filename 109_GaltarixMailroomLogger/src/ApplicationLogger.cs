@@ -25,6 +25,14 @@ namespace Galtarix.Mailroom.Logger
             _logger.InitLogger(oem, moduleName);
         }
 
+        /// <summary>
+        /// The application logger, null before InitLogger and after DeInitLogger.
+        /// </summary>
+        public static Interfaces.ILogger GetLogger()
+        {
+            return _logger;
+        }
+
         public static void LogError(string className, string methodName, string errorMessage,
             MethodStartEnd startStop = MethodStartEnd.None)
         {

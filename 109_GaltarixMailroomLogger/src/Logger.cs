@@ -191,6 +191,9 @@ namespace Galtarix.Mailroom.Logger
 
             string fullpath = GetLogsFullpath(logFilename, logPath);
             _loggerWrapper.Log = SetupLogger(fullpath, moduleName, _loggerType);
+            // The appender is also on the root logger, so without this each row was written twice
+            // and reached every other logger's file.
+            _loggerWrapper.Additivity = false;
         }
 
         /// <summary>

@@ -1,0 +1,11 @@
+namespace Galtarix.Transformation.Shared.CommandLine
+{
+    /// <summary>
+    /// A switch such as "/o" or a positional value.
+    /// </summary>
+    public enum TokenType
+    {
+        Option,
+        Value
+    }
+}

@@ -1,0 +1,20 @@
+namespace Galtarix.Transformation.Shared
+{
+  /// <summary>
+  /// Kinds of document file that FileExtension groups its extensions by; NotSupported is 0.
+  /// </summary>
+  public enum DocumentType
+  {
+    NotSupported,
+    Image,
+    Text,
+    PDF,
+    DocumentTypePdfCdocImageOnly,
+    Project,
+    Classifier,
+    XDocument,
+    XFolder,
+    XML,
+    Lock
+  }
+}
