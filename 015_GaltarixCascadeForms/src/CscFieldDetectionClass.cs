@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Forms
     /// detection events.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("9244F7E5-F995-4EFE-B5A3-84403D42F0FF"), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("Galtarix.Cascade.Forms._ICscFieldDetectionEvents\x0\0")]
-    public class CscFieldDetectionClass : ICscFieldDetection, CscFieldDetection, _ICscFieldDetectionEvents_Event
+    public partial class CscFieldDetectionClass : ICscFieldDetection, CscFieldDetection, _ICscFieldDetectionEvents_Event
     {
         /// <summary>
         /// Detection compares the sample images with the reference image, so the reference is set

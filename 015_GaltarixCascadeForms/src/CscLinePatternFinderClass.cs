@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Forms
     /// empties them, and results are read back by index.
     /// </summary>
     [ComImport, Guid("C4D42B6B-41F8-4134-939D-B6F142FCAF13"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-    public class CscLinePatternFinderClass : ICscLinePatternFinder, CscLinePatternFinder
+    public partial class CscLinePatternFinderClass : ICscLinePatternFinder, CscLinePatternFinder
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(6)]
         public virtual extern void Clear();

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Forms
     /// with AddLine.
     /// </summary>
     [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), Guid("5ED7881E-7BE5-499D-9288-D2877D4B185C")]
-    public class CscLinePatternInfoClass : ICscLinePatternInfo, CscLinePatternInfo
+    public partial class CscLinePatternInfoClass : ICscLinePatternInfo, CscLinePatternInfo
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(10)]
         [return: MarshalAs(UnmanagedType.Interface)]

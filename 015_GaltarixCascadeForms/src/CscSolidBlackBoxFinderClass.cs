@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Forms
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
-	public class CscSolidBlackBoxFinderClass : ICscSolidBlackBoxFinder, CscSolidBlackBoxFinder
+	public partial class CscSolidBlackBoxFinderClass : ICscSolidBlackBoxFinder, CscSolidBlackBoxFinder
 	{
 		[DispId(5)]
 		public virtual extern  void Clear();

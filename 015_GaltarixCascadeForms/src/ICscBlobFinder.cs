@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Forms
 	[Guid("7F65420E-102F-474C-BB7B-EE2C7E6F1D1F")]
 	[TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
 	[ComImport]
-	public interface ICscBlobFinder
+	public partial interface ICscBlobFinder
 	{
 		[DispId(1)]
 		void Clear();

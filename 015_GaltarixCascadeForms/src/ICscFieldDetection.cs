@@ -13,7 +13,7 @@ namespace Galtarix.Cascade.Forms {
     [ComImport()]
     [Guid("BF5633C3-D40D-4DDE-B946-285024733FDE")]
     [TypeLibType((TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable))]
-    public interface ICscFieldDetection {
+    public partial interface ICscFieldDetection {
       
       #region Functions
       /// <summary>

@@ -12,7 +12,7 @@ namespace Galtarix.Memphis.Forms {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
     [System.Runtime.InteropServices.GuidAttribute("06F1822D-F40F-413D-BD8B-38C8CEC1CF61")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class MpsPageRecogProfileRegistryClass : IMpsPageRecogProfileRegistry, MpsPageRecogProfileRegistry {
+    public partial class MpsPageRecogProfileRegistryClass : IMpsPageRecogProfileRegistry, MpsPageRecogProfileRegistry {
         
         /// <summary>
         /// Every member is an extern InternalCall, so the runtime forwards each call to the COM
@@ -83,7 +83,7 @@ namespace Galtarix.Memphis.Forms {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
     [System.Runtime.InteropServices.GuidAttribute("D40A5DB7-CBD9-46B7-B43A-067F1E6D32F6")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class MpsPageRecognizingClass : IMpsPageRecognizing, MpsPageRecognizing, _IMpsPageRecognizingEvents_Event {
+    public partial class MpsPageRecognizingClass : IMpsPageRecognizing, MpsPageRecognizing, _IMpsPageRecognizingEvents_Event {
         
         /// <summary>
         /// Init and Deinit bracket the use of this recognizer. Keep each Recognize call between
@@ -132,7 +132,7 @@ namespace Galtarix.Memphis.Forms {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
     [System.Runtime.InteropServices.GuidAttribute("B37BD6FC-6141-450D-B839-184B3571F8C5")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class MpsRecogProfilesClass : IMpsRecogProfiles, MpsRecogProfiles {
+    public partial class MpsRecogProfilesClass : IMpsRecogProfiles, MpsRecogProfiles {
         
         /// <summary>
         /// Stream is an int handle handed to the engine, not a .NET Stream, so no managed stream
@@ -316,7 +316,7 @@ namespace Galtarix.Memphis.Forms {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
     [System.Runtime.InteropServices.GuidAttribute("64F4E412-D6B2-438B-8FCC-5E875591D9E5")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class MpsTextFinderClass : IMpsTextFinder, MpsTextFinder {
+    public partial class MpsTextFinderClass : IMpsTextFinder, MpsTextFinder {
         
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(1)]
@@ -367,7 +367,7 @@ namespace Galtarix.Memphis.Forms {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
     [System.Runtime.InteropServices.GuidAttribute("F05FEA98-106C-46FA-8EF6-59C245F0A55C")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class MpsZoneRecogProfileRegistryClass : IMpsZoneRecogProfileRegistry, MpsZoneRecogProfileRegistry {
+    public partial class MpsZoneRecogProfileRegistryClass : IMpsZoneRecogProfileRegistry, MpsZoneRecogProfileRegistry {
         
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.CompilerServices.SpecialNameAttribute()]
@@ -427,7 +427,7 @@ namespace Galtarix.Memphis.Forms {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
     [System.Runtime.InteropServices.GuidAttribute("0C5A48D9-41FF-4CB0-AB3A-E7DF5631C02C")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class MpsZoneRecognizingClass : IMpsZoneRecognizing, MpsZoneRecognizing, _IMpsZoneRecognizingEvents_Event {
+    public partial class MpsZoneRecognizingClass : IMpsZoneRecognizing, MpsZoneRecognizing, _IMpsZoneRecognizingEvents_Event {
         
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(1)]

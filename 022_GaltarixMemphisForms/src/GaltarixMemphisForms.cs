@@ -10,7 +10,7 @@ namespace Galtarix.Memphis.Forms
 	/// class.
 	/// </summary>
 	[ComImport, ClassInterface(ClassInterfaceType.None), Guid("E2A5B109-33D4-4AE0-BC34-B09232E577BD"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class MpsIPPFilter7Class : IMpsIPPFilter7, MpsIPPFilter7
+	public partial class MpsIPPFilter7Class : IMpsIPPFilter7, MpsIPPFilter7
 	{
         /// <summary>
         /// InternalCall on an extern method means there is no managed body. Each call is routed
@@ -61,7 +61,7 @@ namespace Galtarix.Memphis.Forms
 	/// carry over to the other.
 	/// </summary>
 	[ComImport, Guid("0F564897-8FDE-4BD7-B52D-D4B6B7C4B7E0"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class MpsIPPRemoveLinesClass : IMpsIPPRemoveLines, MpsIPPRemoveLines
+	public partial class MpsIPPRemoveLinesClass : IMpsIPPRemoveLines, MpsIPPRemoveLines
 	{
         [MethodImpl(MethodImplOptions.InternalCall), DispId(200)]
 		public extern virtual void GetControlInfo([MarshalAs(UnmanagedType.BStr)] out string pDllname, [MarshalAs(UnmanagedType.BStr)] out string pClassname);
@@ -98,7 +98,7 @@ namespace Galtarix.Memphis.Forms
     }
 
 	[ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("972026A3-48B2-4E51-B9DE-166D6C8DDE60")]
-	public class MpsImageCleanupProfileClass : IMpsImageCleanupProfile, MpsImageCleanupProfile
+	public partial class MpsImageCleanupProfileClass : IMpsImageCleanupProfile, MpsImageCleanupProfile
 	{
         /// <summary>
         /// The returned interface pointer is wrapped in a runtime callable wrapper. The native
@@ -123,7 +123,7 @@ namespace Galtarix.Memphis.Forms
     }
 
 	[ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("CE0F993A-0438-41A2-9D9D-AA22702A6DD1"), ClassInterface(ClassInterfaceType.None)]
-	public class MpsImageCleanupProfilesClass : IMpsImageCleanupProfiles, MpsImageCleanupProfiles
+	public partial class MpsImageCleanupProfilesClass : IMpsImageCleanupProfiles, MpsImageCleanupProfiles
 	{
         /// <summary>
         /// Stream is passed by value as a 32-bit integer, not as a managed Stream object. Whatever

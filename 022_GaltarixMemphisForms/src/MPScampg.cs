@@ -26,7 +26,7 @@ namespace Galtarix.Memphis.Forms
     [ComImport, Guid("DEB43603-A6E1-4C68-A64A-A5949DB79591")]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ClassInterface(ClassInterfaceType.None)]
-    public class MpsIPPFilter0Class : IMpsIPPFilter0, MpsIPPFilter0
+    public partial class MpsIPPFilter0Class : IMpsIPPFilter0, MpsIPPFilter0
     {
         /// <summary>
         /// Slots 6 to 20 are hidden placeholders, so the class's members keep the dispatch ids its
@@ -93,7 +93,7 @@ namespace Galtarix.Memphis.Forms
     [ComImport, Guid("69472269-677E-40C7-9994-F8096A0A5171")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class MpsIPPDespeckleClass : IMpsIPPDespeckle, MpsIPPDespeckle
+    public partial class MpsIPPDespeckleClass : IMpsIPPDespeckle, MpsIPPDespeckle
     {
         /// <summary>
         /// These are placeholders that keep the dispatch ids in line with the despeckle interface.
@@ -154,7 +154,7 @@ namespace Galtarix.Memphis.Forms
     [ComImport, Guid("ADCE7CAC-40ED-4D83-866B-6C2C1A20A955")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class MpsIPPFilter1Class : IMpsIPPFilter1, MpsIPPFilter1
+    public partial class MpsIPPFilter1Class : IMpsIPPFilter1, MpsIPPFilter1
     {
         /// <summary>
         /// These are placeholders that keep dispatch ids 6 to 20 reserved so that GetControlInfo
@@ -254,7 +254,7 @@ namespace Galtarix.Memphis.Forms
     [ComImport, Guid("F350EBB0-524A-4FC1-8BD8-4EA507B971F3")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class MpsIPPBlobRemovalClass : IMpsIPPBlobRemoval, MpsIPPBlobRemoval
+    public partial class MpsIPPBlobRemovalClass : IMpsIPPBlobRemoval, MpsIPPBlobRemoval
     {
         /// <summary>
         /// These are placeholders for reserved dispatch ids. Keep them so that later ids do not

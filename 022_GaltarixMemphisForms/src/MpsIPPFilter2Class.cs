@@ -11,7 +11,7 @@ namespace Galtarix.Memphis.Forms
     /// exposed; callers work only through the filter interfaces listed.
     /// </summary>
     [Guid("6D92EE31-E43F-4446-B5BD-B809E9F77D94"), ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-    public class MpsIPPFilter2Class : IMpsIPPFilter2, MpsIPPFilter2
+    public partial class MpsIPPFilter2Class : IMpsIPPFilter2, MpsIPPFilter2
     {
         /// <summary>
         /// Hidden placeholders for DispIds 6 through 20. The runtime supplies the extern bodies and

@@ -11,7 +11,7 @@ namespace Galtarix.Memphis.Forms
     /// exposed; callers work only through the filter interfaces listed.
     /// </summary>
     [ClassInterface(ClassInterfaceType.None), Guid("33693A2B-D328-43E5-9BD7-D71ACA5B870C"), ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class MpsIPPFilter3Class : IMpsIPPFilter3, MpsIPPFilter3
+    public partial class MpsIPPFilter3Class : IMpsIPPFilter3, MpsIPPFilter3
     {
         /// <summary>
         /// Hidden placeholders for DispIds 6 through 20. The runtime supplies the extern bodies and

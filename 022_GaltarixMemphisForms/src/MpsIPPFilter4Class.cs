@@ -11,7 +11,7 @@ namespace Galtarix.Memphis.Forms
     /// exposed; callers work only through the filter interfaces listed.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("5738E712-10D9-4286-81BE-025416FF066E"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class MpsIPPFilter4Class : IMpsIPPFilter4, MpsIPPFilter4
+    public partial class MpsIPPFilter4Class : IMpsIPPFilter4, MpsIPPFilter4
     {
         /// <summary>
         /// Hidden placeholders for DispIds 6 through 20. The runtime supplies the extern bodies and

@@ -11,7 +11,7 @@ namespace Galtarix.Memphis.Forms
     /// exposed; callers work only through the filter interfaces listed.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("A1D0B670-5004-4FB4-8B67-E06EAA6175D9"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class MpsIPPFilter5Class : IMpsIPPFilter5, MpsIPPFilter5
+    public partial class MpsIPPFilter5Class : IMpsIPPFilter5, MpsIPPFilter5
     {
         /// <summary>
         /// Hidden placeholders for DispIds 6 through 20. The runtime supplies the extern bodies and

@@ -11,7 +11,7 @@ namespace Galtarix.Memphis.Forms
     /// exposed; callers work only through the filter interfaces listed.
     /// </summary>
     [ClassInterface(ClassInterfaceType.None), ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("B388E4F6-8D5E-42A3-B980-D030CBB74B36")]
-    public class MpsIPPFilter6Class : IMpsIPPFilter6, MpsIPPFilter6
+    public partial class MpsIPPFilter6Class : IMpsIPPFilter6, MpsIPPFilter6
     {
         /// <summary>
         /// Hidden placeholders for DispIds 6 through 20. The runtime supplies the extern bodies and

@@ -129,7 +129,7 @@ namespace Galtarix.Memphis.Forms {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("C53542E0-A598-4FE4-B762-181E2D8D236F")]
     [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsDual)]
-    public interface IMpsFormDef {
+    public partial interface IMpsFormDef {
         
         [System.Runtime.InteropServices.DispIdAttribute(6)]
         void Save();

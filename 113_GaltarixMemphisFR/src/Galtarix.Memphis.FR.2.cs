@@ -225,7 +225,7 @@ namespace Galtarix.Memphis.FR
 	[ComSourceInterfaces(typeof(_IMpsOCRFREvents))]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
-	public class MpsOCRFRClass : IMpsOCRFR, MpsOCRFR, _IMpsOCRFREvents_Event
+	public partial class MpsOCRFRClass : IMpsOCRFR, MpsOCRFR, _IMpsOCRFREvents_Event
 	{
 		/// <summary>
 		/// DispIds on this class are not in call order; they must stay as the type library assigns
@@ -344,7 +344,7 @@ namespace Galtarix.Memphis.FR
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
-	public class MpsPageRecogProfileFRClass : IMpsPageRecogProfileFR, MpsPageRecogProfileFR
+	public partial class MpsPageRecogProfileFRClass : IMpsPageRecogProfileFR, MpsPageRecogProfileFR
 	{
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
@@ -413,7 +413,7 @@ namespace Galtarix.Memphis.FR
 	[ComSourceInterfaces(typeof(_IMpsPageRecognizerEventsFR))]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
-	public class MpsPageRecognizerFRClass : IMpsPageRecognizerFR, MpsPageRecognizerFR, _IMpsPageRecognizerEventsFR_Event
+	public partial class MpsPageRecognizerFRClass : IMpsPageRecognizerFR, MpsPageRecognizerFR, _IMpsPageRecognizerEventsFR_Event
 	{
 		[DispId(4)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]

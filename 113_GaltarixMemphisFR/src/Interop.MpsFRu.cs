@@ -109,7 +109,7 @@ namespace Galtarix.Memphis.FR
     [Guid("8F40FEF9-73C6-431D-95D1-7F9F48B6806C")]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ClassInterface(ClassInterfaceType.None)]
-    public class MpsZoneRecogProfileFRClass : IMpsZoneRecogProfileFR, MpsZoneRecogProfileFR {
+    public partial class MpsZoneRecogProfileFRClass : IMpsZoneRecogProfileFR, MpsZoneRecogProfileFR {
         
         /// <summary>
         /// Every extern here has no managed body and is forwarded to the COM object. Strings go
@@ -202,7 +202,7 @@ namespace Galtarix.Memphis.FR
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(6)]
-        public virtual extern void Recognize([In] [MarshalAs(UnmanagedType.Interface)] Galtarix.cscImage.ICscImage pImage, [In] [MarshalAs(UnmanagedType.Interface)] IMpsZoneRecogProfile pMpsProfile, [In] int Left, [In] int Top, [In] int Width, [In] int Height, [MarshalAs(UnmanagedType.BStr)] out string pResultText, out double pResultConf, [In] [MarshalAs(UnmanagedType.Interface)] Galtarix.cscCommon.ICscXDocChars pCscChars);
+        public virtual extern void Recognize([In] [MarshalAs(UnmanagedType.Interface)] ICscImage pImage, [In] [MarshalAs(UnmanagedType.Interface)] IMpsZoneRecogProfile pMpsProfile, [In] int Left, [In] int Top, [In] int Width, [In] int Height, [MarshalAs(UnmanagedType.BStr)] out string pResultText, out double pResultConf, [In] [MarshalAs(UnmanagedType.Interface)] ICscXDocChars pCscChars);
         
         /// <summary>
         /// Four parallel SAFEARRAYs of ints carry the zone rectangles, one entry per zone at the
@@ -211,7 +211,7 @@ namespace Galtarix.Memphis.FR
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(7)]
-        public virtual extern void Recognize2([In] [MarshalAs(UnmanagedType.Interface)] Galtarix.cscImage.ICscImage pImage, [In] [MarshalAs(UnmanagedType.Interface)] IMpsZoneRecogProfile pMpsProfile, [In] int Count, [In] [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_I4)] ref int[] pLefts, [In] [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_I4)] ref int[] pTops, [In] [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_I4)] ref int[] pWidths, [In] [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_I4)] ref int[] pHeights, [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)] out string[] pResultTexts, [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_R8)] out double[] pResultConfs);
+        public virtual extern void Recognize2([In] [MarshalAs(UnmanagedType.Interface)] ICscImage pImage, [In] [MarshalAs(UnmanagedType.Interface)] IMpsZoneRecogProfile pMpsProfile, [In] int Count, [In] [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_I4)] ref int[] pLefts, [In] [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_I4)] ref int[] pTops, [In] [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_I4)] ref int[] pWidths, [In] [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_I4)] ref int[] pHeights, [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)] out string[] pResultTexts, [MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_R8)] out double[] pResultConfs);
 
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(8)]

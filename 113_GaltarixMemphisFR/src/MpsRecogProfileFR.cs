@@ -13,7 +13,7 @@ namespace Galtarix.Memphis.FR
 	/// keep the hidden members ahead of the visible ones.
 	/// </summary>
 	[ComImport, Guid("E5F4B606-289B-4EAE-9461-65F68BDEFCA4"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-	public interface IMpsRecogProfile
+	public partial interface IMpsRecogProfile
 	{
 		[DispId(6), MethodImpl(MethodImplOptions.InternalCall), TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		void ActivateLicense([In, MarshalAs(UnmanagedType.BStr)] string CompanyName, [In, MarshalAs(UnmanagedType.BStr)] string DeveloperName, [In, MarshalAs(UnmanagedType.BStr)] string ExpirationDate, [In] int CheckSum);

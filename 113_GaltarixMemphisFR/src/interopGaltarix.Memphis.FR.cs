@@ -241,7 +241,7 @@ namespace Galtarix.Memphis.FR {
     [System.Runtime.InteropServices.ComImport()]
     [System.Runtime.InteropServices.Guid("5A855C32-6956-4A2F-B372-32E3C5EE651E")]
     [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FDual | System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)]
-    public interface IMpsPageRecogProfile : Galtarix.Memphis.FR.IMpsRecogProfile {
+    public partial interface IMpsPageRecogProfile : Galtarix.Memphis.FR.IMpsRecogProfile {
         /// <summary>
         /// The new keyword hides the inherited declaration to restate the slot. Removing it or
         /// reordering it would shift every later vtable entry.
@@ -311,7 +311,7 @@ namespace Galtarix.Memphis.FR {
     [System.Runtime.InteropServices.ComImport()]
     [System.Runtime.InteropServices.Guid("B145A6A6-6B18-4746-8614-B037490D334B")]
     [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FDual | System.Runtime.InteropServices.TypeLibTypeFlags.FNonExtensible | System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)]
-    public interface IMpsPageRecogProfileFR : Galtarix.Memphis.FR.IMpsPageRecogProfile {
+    public partial interface IMpsPageRecogProfileFR : Galtarix.Memphis.FR.IMpsPageRecogProfile {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(6)]
         [System.Runtime.InteropServices.TypeLibFunc(System.Runtime.InteropServices.TypeLibFuncFlags.FHidden)]
