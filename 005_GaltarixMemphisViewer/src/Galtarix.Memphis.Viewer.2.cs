@@ -7,7 +7,7 @@ namespace Galtarix.Memphis.Viewer {
   [System.Runtime.InteropServices.Guid("D5C5D3CE-F099-49DB-BF1B-42E873832061")]
   [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
   [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
-  public class MpsAnnotationsClass : Galtarix.Memphis.Viewer.IMpsAnnotations, Galtarix.Memphis.Viewer.MpsAnnotations {
+  public partial class MpsAnnotationsClass : Galtarix.Memphis.Viewer.IMpsAnnotations, Galtarix.Memphis.Viewer.MpsAnnotations {
     /// <summary>
     /// Every member here is extern InternalCall. The runtime forwards the call to the COM object,
     /// and DispId must equal the id in the type library or the dispatch reaches the wrong member.
@@ -84,7 +84,7 @@ namespace Galtarix.Memphis.Viewer {
   [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
   [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
   [System.Runtime.InteropServices.Guid("A5C5D7CE-C091-69D9-BF1C-B2E878832061")]
-  public class MpsDocPropsClass : Galtarix.Memphis.Viewer.IMpsDocProps, Galtarix.Memphis.Viewer.MpsDocProps {
+  public partial class MpsDocPropsClass : Galtarix.Memphis.Viewer.IMpsDocProps, Galtarix.Memphis.Viewer.MpsDocProps {
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
     [System.Runtime.InteropServices.DispId(6)]
     public virtual extern void Clean();
@@ -123,7 +123,7 @@ namespace Galtarix.Memphis.Viewer {
   [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
   [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
   [System.Runtime.InteropServices.Guid("74C80466-5E68-419A-99D4-9C8FB8260F9F")]
-  public class MpsSelectionZoneClass : Galtarix.Memphis.Viewer.IMpsSelectionZone, Galtarix.Memphis.Viewer.MpsSelectionZone {
+  public partial class MpsSelectionZoneClass : Galtarix.Memphis.Viewer.IMpsSelectionZone, Galtarix.Memphis.Viewer.MpsSelectionZone {
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
     [System.Runtime.InteropServices.DispId(26)]
     public virtual extern void UpdateFromInnerZone();
@@ -133,7 +133,7 @@ namespace Galtarix.Memphis.Viewer {
   [System.Runtime.InteropServices.Guid("401E26EE-3241-484D-8B7A-C0F05B7A159D")]
   [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
   [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
-  public class MpsSelectionZonesClass : Galtarix.Memphis.Viewer.IMpsSelectionZones, Galtarix.Memphis.Viewer.MpsSelectionZones {
+  public partial class MpsSelectionZonesClass : Galtarix.Memphis.Viewer.IMpsSelectionZones, Galtarix.Memphis.Viewer.MpsSelectionZones {
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
     [System.Runtime.InteropServices.DispId(3)]
     public virtual extern void Clear();
@@ -149,7 +149,7 @@ namespace Galtarix.Memphis.Viewer {
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
     [System.Runtime.InteropServices.DispId(5)]
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
-    public virtual extern Galtarix.Memphis.Viewer.MpsSelectionZone Append([System.Runtime.InteropServices.In()] int Left, [System.Runtime.InteropServices.In()] int Top, [System.Runtime.InteropServices.In()] int Width, [System.Runtime.InteropServices.In()] int Height, [System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Text);
+    public virtual extern Galtarix.Memphis.Viewer.MpsSelectionZone Append([System.Runtime.InteropServices.In()] int Left, [System.Runtime.InteropServices.In()] int Top, [System.Runtime.InteropServices.In()] int Width, [System.Runtime.InteropServices.In()] int Height, [System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] [System.Runtime.InteropServices.Optional()] [System.Runtime.InteropServices.DefaultParameterValue("")] string Text);
     
     /// <summary>
     /// Optional and DefaultParameterValue(true) let callers omit the flag. Omitting it behaves as
@@ -264,7 +264,7 @@ namespace Galtarix.Memphis.Viewer {
   [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate | System.Runtime.InteropServices.TypeLibTypeFlags.FLicensed)]
   [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
   [System.Runtime.InteropServices.ComSourceInterfaces("Galtarix.Memphis.Viewer._IMpsViewerEvents\0\0")]
-  public class MpsViewerClass : Galtarix.Memphis.Viewer.IMpsViewer, Galtarix.Memphis.Viewer.MpsViewer, Galtarix.Memphis.Viewer._IMpsViewerEvents_Event {
+  public partial class MpsViewerClass : Galtarix.Memphis.Viewer.IMpsViewer, Galtarix.Memphis.Viewer.MpsViewer, Galtarix.Memphis.Viewer._IMpsViewerEvents_Event {
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
     [System.Runtime.InteropServices.DispId(5)]
     public virtual extern void ZoomIn();

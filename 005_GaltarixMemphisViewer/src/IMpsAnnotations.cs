@@ -9,7 +9,7 @@ namespace Galtarix.Memphis.Viewer
 	/// its native member, or late-bound calls reach the wrong method.
 	/// </summary>
 	[ComImport, TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable), Guid("93D3C166-7579-480A-9201-7020DAB858B8")]
-	public interface IMpsAnnotations
+	public partial interface IMpsAnnotations
 	{
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(2)]
 		void Clear();

@@ -5,7 +5,7 @@ using System.Runtime.InteropServices;
 namespace Galtarix.Memphis.Viewer
 {
 	[ComImport, Guid("43D3C167-8571-580B-1202-8020EAB918BA"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-	public interface IMpsDocProps
+	public partial interface IMpsDocProps
 	{
 		/// <summary>
 		/// DispId 6 must stay in step with the native type library. DispIds need not start at 1.

@@ -5,7 +5,7 @@ using System.Runtime.InteropServices;
 namespace Galtarix.Memphis.Viewer
 {
 	[ComImport, Guid("99A287B5-400B-46A1-861B-DD96D326788B"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-	public interface IMpsSelectionZones
+	public partial interface IMpsSelectionZones
 	{
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(3)]
 		void Clear();
@@ -13,7 +13,7 @@ namespace Galtarix.Memphis.Viewer
 		void Remove([In] int Index);
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(5)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		MpsSelectionZone Append([In] int Left, [In] int Top, [In] int Width, [In] int Height, [In, MarshalAs(UnmanagedType.BStr)] string Text);
+		MpsSelectionZone Append([In] int Left, [In] int Top, [In] int Width, [In] int Height, [In, MarshalAs(UnmanagedType.BStr), Optional, DefaultParameterValue("")] string Text);
 		/// <summary>
 		/// DeselectPreviousZone is optional. Callers that omit it pass true to the native side.
 		/// </summary>

@@ -13,7 +13,7 @@ namespace Galtarix.Cascade.AFC
 	[ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("81C91EDF-90F8-44D5-8EA5-E74B731709E5"), 
 	 ClassInterface(ClassInterfaceType.None), 
 	 ComSourceInterfaces("Galtarix.Cascade.AFC._ICscAFClassifierEvents\0\0")]
-	public class CscAFClassifierClass : ICscAFClassifier, CscAFClassifier, 
+	public partial class CscAFClassifierClass : ICscAFClassifier, CscAFClassifier, 
 		_ICscAFClassifierEvents_Event
 	{
 		/// <summary>

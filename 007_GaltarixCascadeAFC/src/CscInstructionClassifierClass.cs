@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.AFC
 	/// </summary>
 	[ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("09F83542-C0DB-4EEB-84DB-86DB4A22DA50"), 
 	 ClassInterface(ClassInterfaceType.None)]
-	public class CscInstructionClassifierClass : ICscInstructionClassifier, 
+	public partial class CscInstructionClassifierClass : ICscInstructionClassifier, 
 		CscInstructionClassifier
 	{
 		[DispId(9), MethodImpl(MethodImplOptions.InternalCall, 

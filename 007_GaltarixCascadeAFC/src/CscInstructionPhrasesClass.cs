@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.AFC
 	/// </summary>
 	[ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("842D724E-14EF-4BA1-BDCC-071CA901417E"), 
 	 ClassInterface(ClassInterfaceType.None)]
-	public class CscInstructionPhrasesClass : ICscInstructionPhrases, 
+	public partial class CscInstructionPhrasesClass : ICscInstructionPhrases, 
 		CscInstructionPhrases
 	{
 		[DispId(2), MethodImpl(MethodImplOptions.InternalCall, 

@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.AFC
 	/// </summary>
 	[ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("C2DABC27-9A55-4EE2-8FAF-D3A17A632D70"), 
 	 ClassInterface(ClassInterfaceType.None)]
-	public class CscInstructionsClass : ICscInstructions, CscInstructions
+	public partial class CscInstructionsClass : ICscInstructions, CscInstructions
 	{
 		[DispId(1), MethodImpl(MethodImplOptions.InternalCall, 
 		 MethodCodeType=MethodCodeType.Runtime)]

@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.AFC
     /// follow the server's layout; moving, adding or deleting a member shifts every later slot.
     /// </summary>
     [ComImport, Guid("74EBAB9C-F7FD-4DBB-8E73-5AD3DBCD9EE4"), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual)]
-    public interface ICscAFClassifier : Galtarix.Cascade.AFC.ICscView
+    public partial interface ICscAFClassifier : Galtarix.Cascade.AFC.ICscView
     {
         /// <summary>
         /// DispIds 13, 15 and 16 are left unused on purpose, so the numbering here follows the
@@ -175,7 +175,7 @@ namespace Galtarix.Cascade.AFC
     /// same ordering rules apply to both.
     /// </summary>
     [ComImport, Guid("8DD67761-9BFC-49EB-9CEF-308B1C47ADF3"), TypeLibType(TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual)]
-    public interface ICscInstructionClassifier : Galtarix.Cascade.AFC.ICscView
+    public partial interface ICscInstructionClassifier : Galtarix.Cascade.AFC.ICscView
     {
         [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void Classify([In, MarshalAs(UnmanagedType.Interface)] Galtarix.Cascade.AFC.ICscDocNode pDocNode);
@@ -269,7 +269,7 @@ namespace Galtarix.Cascade.AFC
     /// clients cannot add members at run time.
     /// </summary>
     [ComImport, Guid("558ABD01-5C3E-4D7C-AE85-95397F3A5004"), TypeLibType(TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual)]
-    public interface ICscInstructionPhrases
+    public partial interface ICscInstructionPhrases
     {
         /// <summary>
         /// Takes the phrase coclass type, so the marshaller passes its default COM interface.

@@ -30,7 +30,7 @@ namespace Galtarix.Cascade.AFC
 
         public void Dispose()
         {
-            Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
             // Stops the finalizer from repeating this cleanup.
             System.GC.SuppressFinalize(this);
         }

@@ -15,7 +15,7 @@ namespace Galtarix.Cascade.InfoDiscovery
     ClassInterface(ClassInterfaceType.None),
     Guid("AF4CB2DF-0293-433C-9FC4-D2ACDD54B259"), 
     TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscInformationDiscoveryClass : ICscInformationDiscovery, CscInformationDiscovery, _ICscInformationDiscoveryEvents_Event
+    public partial class CscInformationDiscoveryClass : ICscInformationDiscovery, CscInformationDiscovery, _ICscInformationDiscoveryEvents_Event
     {
         /// <summary>
         /// DispIds must match the server's type library. They run from 5 to 40 with gaps such as

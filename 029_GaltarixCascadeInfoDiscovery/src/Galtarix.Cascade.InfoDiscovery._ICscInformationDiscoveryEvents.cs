@@ -211,7 +211,7 @@ namespace Galtarix.Cascade.InfoDiscovery
         
         public void Dispose()
         {
-			this.Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			GC.SuppressFinalize(this);
 			return;
 		}

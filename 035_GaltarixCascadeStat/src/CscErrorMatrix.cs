@@ -22,25 +22,25 @@ namespace Galtarix.Cascade.Stat
 		public Galtarix.Cascade.Stat._ICscErrorMatrixEvents_MouseOutOfBoxEventHandler m_MouseOutOfBoxDelegate = null;
 		public int m_dwCookie;
 		/// <summary>
-		/// Called by the control through the connection point; the four integers are passed to the
-		/// subscriber unchanged.
+		/// Called by the control through the connection point; the four integers reach the subscriber
+		/// unchanged in its event argument, with this sink as sender.
 		/// </summary>
 		public void BoxClicked(int a, int b, int c, int d)
 		{
 			if (m_BoxClickedDelegate != null) 
-				m_BoxClickedDelegate(a, b, c, d);
+				m_BoxClickedDelegate(this, new _ICscErrorMatrixEvents_BoxClickedEvent(a, b, c, d));
 		}
 
 		public void BoxDblClicked(int a, int b, int c, int d)
 		{
 			if (m_BoxDblClickedDelegate != null) 
-				m_BoxDblClickedDelegate(a, b, c, d);
+				m_BoxDblClickedDelegate(this, new _ICscErrorMatrixEvents_BoxDblClickedEvent(a, b, c, d));
 		}
 
 		public void MouseOverBox(int a, int b, int c, int d)
 		{
 			if (m_MouseOverBoxDelegate != null) 
-				m_MouseOverBoxDelegate(a, b, c, d);
+				m_MouseOverBoxDelegate(this, new _ICscErrorMatrixEvents_MouseOverBoxEvent(a, b, c, d));
 		}
 
 		public void MouseOutOfBox()
@@ -251,7 +251,7 @@ namespace Galtarix.Cascade.Stat
 		}
 		public void Dispose()
 		{
-			this.Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 	}
@@ -281,7 +281,7 @@ namespace Galtarix.Cascade.Stat
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComSourceInterfaces("Galtarix.Cascade.Stat._ICscErrorMatrixEvents\0\0")]
 	[Guid("8223ABC0-EBDB-4AE7-8F6F-F993C3C3B5F3")]
-	public class CscErrorMatrixClass : ICscErrorMatrix, CscErrorMatrix, _ICscErrorMatrixEvents_Event {
+	public partial class CscErrorMatrixClass : ICscErrorMatrix, CscErrorMatrix, _ICscErrorMatrixEvents_Event {
 		/// <summary>
 		/// These extern methods are implemented by the COM control. Their DispId values are not
 		/// contiguous and must stay equal to the control's dispatch IDs.

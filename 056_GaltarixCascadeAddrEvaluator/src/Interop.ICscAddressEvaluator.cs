@@ -36,7 +36,7 @@ namespace Galtarix.Cascade.AddrEvaluator {
     [ComImport]
     [Guid("83923E0D-A322-4C9F-8D9B-52361EDE6346")]
     [TypeLibType(TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscAddressEvaluator : ICscExtractionMethod {
+    public partial interface ICscAddressEvaluator : ICscExtractionMethod {
         /// <summary>
         /// Like the other bool results without MarshalAs, this uses the default 4-byte BOOL
         /// marshaling. ValidateDefinition alone is a VARIANT_BOOL, and each attribute must match
@@ -72,16 +72,14 @@ namespace Galtarix.Cascade.AddrEvaluator {
         /// property. The same applies to 129 and 140.
         /// </summary>
         [DispId(128)]
-        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]
-        string[] get_TextFields();
+        string[] TextFields { [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)] get; }
         /// <summary>
         /// The array crosses as a SAFEARRAY of BSTR and is passed by reference.
         /// </summary>
         [DispId(128)]
         void set_TextFields([In, MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]ref string[] Texts);
         [DispId(129)]
-        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]
-        string[] get_NumericFields();
+        string[] NumericFields { [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)] get; }
         [DispId(129)]
         void set_NumericFields([In, MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]ref string[] Numbers);
         /// <summary>
@@ -103,8 +101,7 @@ namespace Galtarix.Cascade.AddrEvaluator {
         [DispId(138)]
         void AddSubstitutionPair([MarshalAs(UnmanagedType.BStr)]string SearchText, [MarshalAs(UnmanagedType.BStr)]string ReplaceText);
         [DispId(140)]
-        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]
-        string[] get_FieldNames();
+        string[] FieldNames { [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)] get; }
         [DispId(140)]
         void set_FieldNames([In, MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]ref string[] FieldNames);
         [DispId(141)]
@@ -182,17 +179,13 @@ namespace Galtarix.Cascade.AddrEvaluator {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(127)]
         public virtual extern void ImportDatabase([In, MarshalAs(UnmanagedType.BStr)]string strDBName);
-        [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(128)]
-        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]
-        public virtual extern string[] get_TextFields();
+        public virtual extern string[] TextFields { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)] get; }
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(128)]
         public virtual extern void set_TextFields([In, MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]ref string[] Texts);
-        [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(129)]
-        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]
-        public virtual extern string[] get_NumericFields();
+        public virtual extern string[] NumericFields { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)] get; }
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(129)]
         public virtual extern void set_NumericFields([In, MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]ref string[] Numbers);
@@ -211,10 +204,8 @@ namespace Galtarix.Cascade.AddrEvaluator {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(138)]
         public virtual extern void AddSubstitutionPair([MarshalAs(UnmanagedType.BStr)]string SearchText, [MarshalAs(UnmanagedType.BStr)]string ReplaceText);
-        [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(140)]
-        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]
-        public virtual extern string[] get_FieldNames();
+        public virtual extern string[] FieldNames { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)] get; }
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(140)]
         public virtual extern void set_FieldNames([In, MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]ref string[] FieldNames);

@@ -36,6 +36,6 @@ namespace Galtarix.Cascade.NLP
 			GC.SuppressFinalize(this);
 		}
 
-		private readonly v _extractor;
+		private readonly IDisposable _extractor;
 	}
 }
