@@ -1,0 +1,72 @@
+// Stand-in for Infragistics.Win.Appearance: the colours, image and font that a control, an item or a
+// part of a grid is drawn with. The control that owns it listens to Changed and applies the values
+// to its WinForms control.
+using System;
+using System.Drawing;
+
+namespace Infragistics.Win
+{
+    public class Appearance
+    {
+        private Color backColor = Color.Empty;
+        private Color backColor2 = Color.Empty;
+        private Color foreColor = Color.Empty;
+        private GradientStyle backGradientStyle;
+        private Alpha themedElementAlpha;
+        private object image;
+
+        public Appearance()
+        {
+            FontData = new FontData();
+        }
+
+        public Color BackColor
+        {
+            get { return backColor; }
+            set { backColor = value; OnChanged(); }
+        }
+
+        public Color BackColor2
+        {
+            get { return backColor2; }
+            set { backColor2 = value; OnChanged(); }
+        }
+
+        public GradientStyle BackGradientStyle
+        {
+            get { return backGradientStyle; }
+            set { backGradientStyle = value; OnChanged(); }
+        }
+
+        public Color ForeColor
+        {
+            get { return foreColor; }
+            set { foreColor = value; OnChanged(); }
+        }
+
+        public Alpha ThemedElementAlpha
+        {
+            get { return themedElementAlpha; }
+            set { themedElementAlpha = value; OnChanged(); }
+        }
+
+        /// <summary>An Image, or Nothing; designers assign what their resources hold.</summary>
+        public object Image
+        {
+            get { return image; }
+            set { image = value; OnChanged(); }
+        }
+
+        public FontData FontData { get; }
+
+        /// <summary>Names the sub-objects whose resources the designer applies; nothing reads it here.</summary>
+        public string ForceApplyResources { get; set; }
+
+        internal event EventHandler Changed;
+
+        private void OnChanged()
+        {
+            Changed?.Invoke(this, EventArgs.Empty);
+        }
+    }
+}

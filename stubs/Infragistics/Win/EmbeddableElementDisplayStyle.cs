@@ -1,0 +1,10 @@
+// Stand-in for Infragistics.Win.EmbeddableElementDisplayStyle: the look an editor is drawn in.
+
+namespace Infragistics.Win
+{
+    public enum EmbeddableElementDisplayStyle
+    {
+        Default,
+        OfficeXP
+    }
+}

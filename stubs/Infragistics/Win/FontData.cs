@@ -1,0 +1,15 @@
+// Stand-in for Infragistics.Win.FontData: the font settings of an Appearance (name, size, bold),
+// each left empty to take the control's own font.
+
+namespace Infragistics.Win
+{
+    public class FontData
+    {
+        /// <summary>"True", "False" or "Default".</summary>
+        public string BoldAsString { get; set; } = "Default";
+
+        public string Name { get; set; }
+
+        public float SizeInPoints { get; set; }
+    }
+}

@@ -1,0 +1,50 @@
+// Stand-in for Infragistics.Win.Misc.UltraButton: a push button on the plain WinForms Button (so it
+// serves as a form's AcceptButton or CancelButton and closes it with its DialogResult), drawn with
+// the image and colours of its Appearance.
+using System;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.Misc
+{
+    public class UltraButton : Button
+    {
+        private Appearance appearance;
+
+        public UltraButton()
+        {
+            Appearance = new Appearance();
+        }
+
+        public Appearance Appearance
+        {
+            get { return appearance; }
+            set
+            {
+                if (appearance != null)
+                {
+                    appearance.Changed -= AppearanceChanged;
+                }
+
+                appearance = value ?? new Appearance();
+                appearance.Changed += AppearanceChanged;
+                AppearanceChanged(appearance, EventArgs.Empty);
+            }
+        }
+
+        private void AppearanceChanged(object sender, EventArgs e)
+        {
+            Image = appearance.Image as Image;
+            TextImageRelation = Image != null ? TextImageRelation.ImageBeforeText : TextImageRelation.Overlay;
+            if (!appearance.ForeColor.IsEmpty)
+            {
+                ForeColor = appearance.ForeColor;
+            }
+
+            if (!appearance.BackColor.IsEmpty)
+            {
+                BackColor = appearance.BackColor;
+            }
+        }
+    }
+}

@@ -1,0 +1,20 @@
+// Stand-in for Infragistics.Win.Misc.UltraGroupBox: a captioned frame around other controls, on the
+// plain WinForms GroupBox; the view style is kept but all styles draw as the GroupBox does.
+using System.ComponentModel;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.Misc
+{
+    public class UltraGroupBox : GroupBox, ISupportInitialize
+    {
+        public GroupBoxViewStyle ViewStyle { get; set; }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
+    }
+}

@@ -1,0 +1,10 @@
+// Stand-in for Infragistics.Win.UIElementBorderStyle: the border a control draws around itself.
+
+namespace Infragistics.Win
+{
+    public enum UIElementBorderStyle
+    {
+        Default,
+        None
+    }
+}

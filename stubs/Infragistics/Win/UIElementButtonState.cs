@@ -1,0 +1,11 @@
+// Stand-in for Infragistics.Win.UIElementButtonState: the state a button element is drawn in.
+
+namespace Infragistics.Win
+{
+    [System.Flags]
+    public enum UIElementButtonState
+    {
+        None = 0,
+        HotTracked = 1
+    }
+}

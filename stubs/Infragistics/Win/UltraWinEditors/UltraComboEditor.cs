@@ -1,0 +1,114 @@
+// Stand-in for Infragistics.Win.UltraWinEditors.UltraComboEditor: a drop-down editor on the plain
+// WinForms ComboBox whose entries are the items of its ValueList (a data value each, shown by its
+// text). The ComboBox's own list mirrors the ValueList in its order; SelectedItem is the ValueListItem
+// chosen, and ValueChanged is raised when the choice or the typed text changes.
+using System;
+using System.ComponentModel;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinEditors
+{
+    public class UltraComboEditor : ComboBox, ISupportInitialize
+    {
+        private bool mirroring;
+
+        public UltraComboEditor()
+        {
+            ValueList = new ValueList();
+            ValueList.Changed += (sender, e) => MirrorItems();
+        }
+
+        public ValueList ValueList { get; }
+
+        public new ValueListItemsCollection Items
+        {
+            get { return ValueList.ValueListItems; }
+        }
+
+        public new ValueListItem SelectedItem
+        {
+            get { return base.SelectedItem as ValueListItem; }
+            set { base.SelectedItem = value; }
+        }
+
+        public ValueListSortStyle SortStyle
+        {
+            get { return ValueList.SortStyle; }
+            set { ValueList.SortStyle = value; }
+        }
+
+        public new DropDownStyle DropDownStyle
+        {
+            get { return base.DropDownStyle == ComboBoxStyle.DropDownList ? DropDownStyle.DropDownList : DropDownStyle.DropDown; }
+            set { base.DropDownStyle = value == DropDownStyle.DropDownList ? ComboBoxStyle.DropDownList : ComboBoxStyle.DropDown; }
+        }
+
+        /// <summary>Kept as set; the ComboBox completes nothing itself.</summary>
+        public new AutoCompleteMode AutoCompleteMode { get; set; }
+
+        public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
+
+        public event EventHandler ValueChanged;
+
+        protected override void OnSelectedIndexChanged(EventArgs e)
+        {
+            base.OnSelectedIndexChanged(e);
+            if (!mirroring)
+            {
+                ValueChanged?.Invoke(this, EventArgs.Empty);
+            }
+        }
+
+        protected override void OnTextChanged(EventArgs e)
+        {
+            base.OnTextChanged(e);
+            if (!mirroring && base.DropDownStyle != ComboBoxStyle.DropDownList && SelectedIndex < 0)
+            {
+                ValueChanged?.Invoke(this, EventArgs.Empty);
+            }
+        }
+
+        private void MirrorItems()
+        {
+            if (mirroring)
+            {
+                return;
+            }
+
+            mirroring = true;
+            try
+            {
+                object selected = base.SelectedItem;
+                string text = base.Text;
+                BeginUpdate();
+                base.Items.Clear();
+                foreach (ValueListItem item in ValueList.ValueListItems)
+                {
+                    base.Items.Add(item);
+                }
+
+                EndUpdate();
+                if (selected != null && base.Items.Contains(selected))
+                {
+                    base.SelectedItem = selected;
+                }
+                else if (base.DropDownStyle != ComboBoxStyle.DropDownList && base.Text != text)
+                {
+                    base.Text = text;
+                }
+            }
+            finally
+            {
+                mirroring = false;
+            }
+        }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
+    }
+}

@@ -1,0 +1,137 @@
+// Stand-in for Infragistics.Win.UltraWinEditors.UltraOptionSet: a set of option (radio) buttons, one
+// plain WinForms RadioButton per item of its ValueList, stacked top-down ItemSpacingVertical apart.
+// Value is the DataValue of the checked item (Nothing when none is); setting it checks the item with
+// that value. ValueChanged is raised whenever the checked item changes.
+using System;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinEditors
+{
+    public class UltraOptionSet : Control, ISupportInitialize
+    {
+        private int itemSpacingVertical;
+        private Color backColorInternal = Color.Empty;
+        private bool checking;
+
+        public UltraOptionSet()
+        {
+            SetStyle(ControlStyles.SupportsTransparentBackColor, true);
+            ValueList = new ValueList();
+            ValueList.Changed += (sender, e) => CreateButtons();
+        }
+
+        public ValueList ValueList { get; }
+
+        public ValueListItemsCollection Items
+        {
+            get { return ValueList.ValueListItems; }
+        }
+
+        public object Value
+        {
+            get
+            {
+                foreach (RadioButton button in Controls)
+                {
+                    if (button.Checked)
+                    {
+                        return ((ValueListItem)button.Tag).DataValue;
+                    }
+                }
+
+                return null;
+            }
+            set
+            {
+                object old = Value;
+                checking = true;
+                try
+                {
+                    foreach (RadioButton button in Controls)
+                    {
+                        button.Checked = Equals(((ValueListItem)button.Tag).DataValue, value);
+                    }
+                }
+                finally
+                {
+                    checking = false;
+                }
+
+                if (!Equals(old, Value))
+                {
+                    OnValueChanged(EventArgs.Empty);
+                }
+            }
+        }
+
+        public int ItemSpacingVertical
+        {
+            get { return itemSpacingVertical; }
+            set { itemSpacingVertical = value; LayoutButtons(); }
+        }
+
+        public Color BackColorInternal
+        {
+            get { return backColorInternal; }
+            set { backColorInternal = value; BackColor = value; }
+        }
+
+        public UIElementBorderStyle BorderStyle { get; set; }
+
+        public event EventHandler ValueChanged;
+
+        protected virtual void OnValueChanged(EventArgs e)
+        {
+            ValueChanged?.Invoke(this, e);
+        }
+
+        private void CreateButtons()
+        {
+            object value = Value;
+            Controls.Clear();
+            foreach (ValueListItem item in ValueList.ValueListItems)
+            {
+                var button = new RadioButton
+                {
+                    Text = item.DisplayText,
+                    Tag = item,
+                    AutoSize = true,
+                    BackColor = Color.Transparent,
+                    Checked = value != null && Equals(item.DataValue, value)
+                };
+                button.CheckedChanged += ButtonCheckedChanged;
+                Controls.Add(button);
+            }
+
+            LayoutButtons();
+        }
+
+        private void LayoutButtons()
+        {
+            int top = 0;
+            foreach (Control button in Controls)
+            {
+                button.Location = new Point(0, top);
+                top += button.Height + itemSpacingVertical;
+            }
+        }
+
+        private void ButtonCheckedChanged(object sender, EventArgs e)
+        {
+            if (!checking && ((RadioButton)sender).Checked)
+            {
+                OnValueChanged(EventArgs.Empty);
+            }
+        }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
+    }
+}

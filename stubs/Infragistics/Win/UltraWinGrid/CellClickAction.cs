@@ -1,0 +1,11 @@
+// Stand-in for Infragistics.Win.UltraWinGrid.CellClickAction: what a click on a cell does: start editing it, or select its row.
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public enum CellClickAction
+    {
+        Default,
+        Edit,
+        RowSelect
+    }
+}

@@ -1,0 +1,14 @@
+// Stand-in for Infragistics.Win.UltraWinGrid.Selected: what is selected in a grid.
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public class Selected
+    {
+        internal Selected(UltraGrid grid)
+        {
+            Rows = new SelectedRowsCollection(grid);
+        }
+
+        public SelectedRowsCollection Rows { get; }
+    }
+}

@@ -1,0 +1,727 @@
+// Stand-in for Infragistics.Win.UltraWinGrid.UltraGrid: a data grid shown through a plain WinForms
+// DataGridView. The grid keeps its own layout (bands, columns), rows and cells as callers use them.
+// Setting DataSource (any IList or IListSource) lays out band 0 with a bound column per property of
+// the items (designer columns of the same key take the property), raises InitializeLayout, makes a
+// row per item and raises InitializeRow for each. The shown columns and rows, the cell texts, value
+// lists, activation and selection are mirrored into the DataGridView; what the user edits there goes
+// back into the cells (and so into the bound items). Clicking, moving and editing raise the grid's
+// events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
+// BeforeExitEditMode and KeyDown.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public class UltraGrid : Control, ISupportInitialize
+    {
+        private readonly GridView view;
+        private readonly HashSet<Control> hookedEditors = new HashSet<Control>();
+        private readonly HashSet<UltraGridRow> changedRows = new HashSet<UltraGridRow>();
+        private object dataSource;
+        private object laidOutSource;
+        private UltraGridBand designedBand;
+        private List<UltraGridColumn> designedColumns;
+        private ValueList editingValueList;
+        private int suspended;
+        private int writingView;
+        private bool viewOutdated;
+        private bool exitingEditMode;
+
+        public UltraGrid()
+        {
+            DisplayLayout = new UltraGridLayout(this);
+            Rows = new RowsCollection(this);
+            Selected = new Selected(this);
+            view = new GridView(this)
+            {
+                Dock = DockStyle.Fill,
+                AllowUserToAddRows = false,
+                AllowUserToDeleteRows = false,
+                AllowUserToResizeRows = false,
+                SelectionMode = DataGridViewSelectionMode.FullRowSelect,
+                MultiSelect = false,
+                EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2,
+                BackgroundColor = SystemColors.Window
+            };
+            view.CurrentCellChanged += ViewCurrentCellChanged;
+            view.CellClick += ViewCellClick;
+            view.SelectionChanged += ViewSelectionChanged;
+            view.CellValueChanged += ViewCellValueChanged;
+            view.EditingControlShowing += ViewEditingControlShowing;
+            view.CellEndEdit += ViewCellEndEdit;
+            view.CellValidating += ViewCellValidating;
+            view.KeyDown += (sender, e) => OnKeyDown(e);
+            view.DataError += (sender, e) => e.ThrowException = false;
+            Controls.Add(view);
+        }
+
+        public event InitializeLayoutEventHandler InitializeLayout;
+
+        public event InitializeRowEventHandler InitializeRow;
+
+        public event CellEventHandler AfterCellListCloseUp;
+
+        public event EventHandler AfterCellActivate;
+
+        public event EventHandler AfterRowActivate;
+
+        public event BeforeExitEditModeEventHandler BeforeExitEditMode;
+
+        public UltraGridLayout DisplayLayout { get; }
+
+        public RowsCollection Rows { get; }
+
+        public Selected Selected { get; }
+
+        public UltraGridRow ActiveRow { get; private set; }
+
+        public UltraGridCell ActiveCell { get; private set; }
+
+        public UpdateMode UpdateMode { get; set; }
+
+        public DefaultableBoolean UseFlatMode { get; set; }
+
+        /// <summary>The list shown; setting it lays the grid out anew for the list's items.</summary>
+        public object DataSource
+        {
+            get { return dataSource; }
+            set
+            {
+                dataSource = value;
+                Bind(true);
+            }
+        }
+
+        /// <summary>Reads the rows from the data source again (laying the grid out if it was not yet).</summary>
+        public void DataBind()
+        {
+            Bind(!ReferenceEquals(laidOutSource, dataSource));
+        }
+
+        public bool PerformAction(UltraGridAction action, bool shiftKeyDown, bool ctlKeyDown)
+        {
+            if (action == UltraGridAction.ExitEditMode)
+            {
+                return exitingEditMode || (view.IsCurrentCellInEditMode && view.EndEdit());
+            }
+
+            return false;
+        }
+
+        private void Bind(bool newLayout)
+        {
+            suspended++;
+            try
+            {
+                if (newLayout || dataSource == null)
+                {
+                    Rows.Sync(new object[0]);
+                    ActiveRow = null;
+                    ActiveCell = null;
+                    laidOutSource = null;
+                }
+
+                if (dataSource == null)
+                {
+                    return;
+                }
+
+                if (newLayout)
+                {
+                    LayOutBand();
+                    laidOutSource = dataSource;
+                    InitializeLayout?.Invoke(this, new InitializeLayoutEventArgs(DisplayLayout));
+                }
+
+                Rows.Sync(ListOf(dataSource));
+            }
+            finally
+            {
+                viewOutdated = true;
+                Resume();
+            }
+        }
+
+        private static IList ListOf(object source)
+        {
+            object list = ListBindingHelper.GetList(source);
+            return list as IList ?? (list as IEnumerable)?.Cast<object>().ToList() ?? new List<object> { list };
+        }
+
+        private void LayOutBand()
+        {
+            BandsCollection bands = DisplayLayout.Bands;
+            if (designedBand == null && bands.Count > 0)
+            {
+                designedBand = bands[0];
+                designedColumns = designedBand.Columns.ToList();
+            }
+
+            UltraGridBand band = designedBand ?? new UltraGridBand(ListBindingHelper.GetListName(dataSource, null), -1);
+            band.Columns.Reset(designedColumns ?? new List<UltraGridColumn>());
+            foreach (PropertyDescriptor property in ListBindingHelper.GetListItemProperties(dataSource))
+            {
+                UltraGridColumn column = band.Columns.Find(property.Name);
+                if (column == null)
+                {
+                    column = new UltraGridColumn(property.Name);
+                    band.Columns.Append(column);
+                }
+
+                column.PropertyDescriptor = property;
+            }
+
+            bands.Reset(band);
+        }
+
+        internal void RefreshRows()
+        {
+            suspended++;
+            try
+            {
+                Rows.Sync(dataSource == null ? (IList)new object[0] : ListOf(dataSource));
+                if (ActiveRow != null && ActiveRow.Index < 0)
+                {
+                    ActiveRow = null;
+                    ActiveCell = null;
+                }
+            }
+            finally
+            {
+                viewOutdated = true;
+                Resume();
+            }
+        }
+
+        internal void FireInitializeRow(UltraGridRow row)
+        {
+            suspended++;
+            try
+            {
+                InitializeRow?.Invoke(this, new InitializeRowEventArgs(row));
+            }
+            finally
+            {
+                changedRows.Add(row);
+                Resume();
+            }
+        }
+
+        private void Resume()
+        {
+            if (--suspended > 0)
+            {
+                return;
+            }
+
+            if (viewOutdated)
+            {
+                RefreshView();
+                return;
+            }
+
+            UltraGridRow[] rows = changedRows.ToArray();
+            changedRows.Clear();
+            foreach (UltraGridRow row in rows)
+            {
+                ShowRow(row);
+            }
+        }
+
+        /// <summary>Shows the layout, rows and cells anew in the DataGridView.</summary>
+        internal void RefreshView()
+        {
+            if (suspended > 0)
+            {
+                viewOutdated = true;
+                return;
+            }
+
+            viewOutdated = false;
+            changedRows.Clear();
+            writingView++;
+            try
+            {
+                if (view.IsCurrentCellInEditMode)
+                {
+                    view.EndEdit();
+                }
+
+                view.Rows.Clear();
+                view.Columns.Clear();
+                ShowLayout();
+                UltraGridBand band = DisplayLayout.Bands.Count > 0 ? DisplayLayout.Bands[0] : null;
+                if (band == null)
+                {
+                    return;
+                }
+
+                foreach (UltraGridColumn column in band.Columns.Where(c => !c.Hidden).OrderBy(c => c.Header.VisiblePosition))
+                {
+                    view.Columns.Add(NewViewColumn(column));
+                }
+
+                if (view.Columns.Count == 0)
+                {
+                    return;
+                }
+
+                foreach (UltraGridRow row in Rows)
+                {
+                    view.Rows[view.Rows.Add()].Tag = row;
+                    ShowRow(row);
+                }
+
+                DataGridViewRow activeViewRow = ViewRow(ActiveRow);
+                if (activeViewRow != null)
+                {
+                    DataGridViewColumn activeColumn = ViewColumn(ActiveCell?.Column) ?? view.Columns[0];
+                    view.CurrentCell = activeViewRow.Cells[activeColumn.Index];
+                }
+
+                ShowSelection();
+            }
+            finally
+            {
+                writingView--;
+            }
+        }
+
+        private void ShowLayout()
+        {
+            UltraGridOverride settings = DisplayLayout.Override;
+            view.RowHeadersVisible = settings.RowSelectors != DefaultableBoolean.False;
+            view.AutoSizeColumnsMode = DisplayLayout.AutoFitStyle == AutoFitStyle.ResizeAllColumns
+                ? DataGridViewAutoSizeColumnsMode.Fill
+                : DataGridViewAutoSizeColumnsMode.None;
+            if (!DisplayLayout.Appearance.BackColor.IsEmpty)
+            {
+                view.BackgroundColor = DisplayLayout.Appearance.BackColor;
+            }
+
+            Appearance selectedRow = settings.SelectedRowAppearance;
+            if (!selectedRow.BackColor.IsEmpty)
+            {
+                view.DefaultCellStyle.SelectionBackColor = selectedRow.BackColor;
+                view.DefaultCellStyle.SelectionForeColor = selectedRow.ForeColor.IsEmpty ? SystemColors.ControlText : selectedRow.ForeColor;
+            }
+        }
+
+        private static DataGridViewColumn NewViewColumn(UltraGridColumn column)
+        {
+            DataGridViewColumn viewColumn;
+            if (column.Style == ColumnStyle.DropDownList)
+            {
+                viewColumn = new DataGridViewComboBoxColumn
+                {
+                    DisplayStyle = column.ButtonDisplayStyle == ButtonDisplayStyle.OnCellActivate
+                        ? DataGridViewComboBoxDisplayStyle.Nothing
+                        : DataGridViewComboBoxDisplayStyle.DropDownButton
+                };
+            }
+            else
+            {
+                viewColumn = new DataGridViewTextBoxColumn();
+            }
+
+            viewColumn.Tag = column;
+            viewColumn.Name = column.Key;
+            viewColumn.SortMode = DataGridViewColumnSortMode.NotSortable;
+            ShowColumn(column, viewColumn);
+            return viewColumn;
+        }
+
+        private static void ShowColumn(UltraGridColumn column, DataGridViewColumn viewColumn)
+        {
+            viewColumn.HeaderText = column.Header.Caption;
+            viewColumn.ToolTipText = column.Header.ToolTipText ?? string.Empty;
+            if (column.Width > 0)
+            {
+                viewColumn.Width = column.Width;
+                viewColumn.FillWeight = Math.Min(column.Width, 65535);
+            }
+        }
+
+        private void ShowRow(UltraGridRow row)
+        {
+            DataGridViewRow viewRow = ViewRow(row);
+            if (viewRow == null)
+            {
+                return;
+            }
+
+            writingView++;
+            try
+            {
+                foreach (DataGridViewColumn viewColumn in view.Columns)
+                {
+                    ShowCell(row.Cells[(UltraGridColumn)viewColumn.Tag], viewRow.Cells[viewColumn.Index]);
+                }
+            }
+            finally
+            {
+                writingView--;
+            }
+        }
+
+        private void ShowCell(UltraGridCell cell, DataGridViewCell viewCell)
+        {
+            string text = cell.DisplayText;
+            bool editing = view.IsCurrentCellInEditMode && view.CurrentCell == viewCell;
+            if (editing)
+            {
+                ShowInEditor(cell, text);
+            }
+            else
+            {
+                var comboCell = viewCell as DataGridViewComboBoxCell;
+                if (comboCell != null)
+                {
+                    comboCell.Items.Clear();
+                    comboCell.Items.AddRange(ItemTexts(cell.ValueList));
+                    if (!comboCell.Items.Contains(text))
+                    {
+                        comboCell.Items.Add(text);
+                    }
+                }
+
+                viewCell.Value = text;
+                viewCell.ReadOnly = !cell.CanEdit;
+            }
+
+            viewCell.ToolTipText = cell.ToolTipText ?? string.Empty;
+            viewCell.Style.ForeColor = cell.EffectiveActivation == Activation.Disabled ? SystemColors.GrayText : Color.Empty;
+        }
+
+        private static object[] ItemTexts(IValueList valueList)
+        {
+            var items = valueList as ValueList;
+            return items == null ? new object[0] : items.ValueListItems.Select(item => (object)item.DisplayText).ToArray();
+        }
+
+        /// <summary>Keeps the drop-down of the edited cell showing the cell's value list and value.</summary>
+        private void ShowInEditor(UltraGridCell cell, string text)
+        {
+            var editor = view.EditingControl as ComboBox;
+            if (editor == null)
+            {
+                if (view.EditingControl != null)
+                {
+                    view.EditingControl.Text = text;
+                }
+
+                return;
+            }
+
+            var valueList = cell.ValueList as ValueList;
+            if (valueList != editingValueList)
+            {
+                if (editingValueList != null)
+                {
+                    editingValueList.Editor = null;
+                }
+
+                editingValueList = valueList;
+                if (valueList != null)
+                {
+                    valueList.Editor = editor;
+                }
+            }
+
+            object[] texts = ItemTexts(valueList);
+            if (!editor.Items.Cast<object>().SequenceEqual(texts))
+            {
+                editor.Items.Clear();
+                editor.Items.AddRange(texts);
+            }
+
+            editor.SelectedIndex = Array.IndexOf(texts, text);
+        }
+
+        private void ShowSelection()
+        {
+            writingView++;
+            try
+            {
+                foreach (DataGridViewRow viewRow in view.Rows)
+                {
+                    viewRow.Selected = ((UltraGridRow)viewRow.Tag).IsSelected;
+                }
+            }
+            finally
+            {
+                writingView--;
+            }
+        }
+
+        private DataGridViewRow ViewRow(UltraGridRow row)
+        {
+            if (row == null || row.Index < 0 || row.Index >= view.Rows.Count)
+            {
+                return null;
+            }
+
+            DataGridViewRow viewRow = view.Rows[row.Index];
+            return viewRow.Tag == row ? viewRow : null;
+        }
+
+        private DataGridViewColumn ViewColumn(UltraGridColumn column)
+        {
+            return column == null ? null : view.Columns.Cast<DataGridViewColumn>().FirstOrDefault(c => c.Tag == column);
+        }
+
+        private static UltraGridCell ModelCell(DataGridViewCell viewCell)
+        {
+            var row = viewCell?.OwningRow?.Tag as UltraGridRow;
+            var column = viewCell?.OwningColumn?.Tag as UltraGridColumn;
+            return row == null || column == null ? null : row.Cells[column];
+        }
+
+        internal void OnCellChanged(UltraGridCell cell)
+        {
+            OnRowChanged(cell.Row);
+        }
+
+        internal void OnRowChanged(UltraGridRow row)
+        {
+            if (suspended > 0)
+            {
+                changedRows.Add(row);
+            }
+            else
+            {
+                ShowRow(row);
+            }
+        }
+
+        internal void OnColumnChanged(UltraGridColumn column, bool changesLayout)
+        {
+            DataGridViewColumn viewColumn = ViewColumn(column);
+            if (changesLayout || suspended > 0 || (viewColumn == null && !column.Hidden))
+            {
+                RefreshView();
+                return;
+            }
+
+            if (viewColumn != null)
+            {
+                ShowColumn(column, viewColumn);
+                foreach (UltraGridRow row in Rows)
+                {
+                    ShowRow(row);
+                }
+            }
+        }
+
+        /// <summary>Selects or unselects the row (only one row is selected at a time); a row of Nothing unselects all.</summary>
+        internal void SelectRow(UltraGridRow row, bool selected)
+        {
+            foreach (UltraGridRow other in Rows)
+            {
+                if (other == row)
+                {
+                    other.IsSelected = selected;
+                }
+                else if (selected || row == null)
+                {
+                    other.IsSelected = false;
+                }
+            }
+
+            ShowSelection();
+        }
+
+        internal void ActivateRow(UltraGridRow row)
+        {
+            DataGridViewRow viewRow = ViewRow(row);
+            if (viewRow != null && suspended == 0 && (view.CurrentCell == null || view.CurrentCell.RowIndex != viewRow.Index))
+            {
+                if (view.IsCurrentCellInEditMode)
+                {
+                    view.EndEdit();
+                }
+
+                writingView++;
+                try
+                {
+                    view.CurrentCell = viewRow.Cells[view.CurrentCell?.ColumnIndex ?? 0];
+                }
+                finally
+                {
+                    writingView--;
+                }
+            }
+
+            SetActive(row, row == ActiveRow ? ActiveCell : null);
+        }
+
+        private void SetActive(UltraGridRow row, UltraGridCell cell)
+        {
+            bool rowChanged = row != ActiveRow;
+            bool cellChanged = cell != ActiveCell;
+            ActiveRow = row;
+            ActiveCell = cell;
+            if (rowChanged && row != null)
+            {
+                AfterRowActivate?.Invoke(this, EventArgs.Empty);
+            }
+
+            if (cellChanged && cell != null)
+            {
+                AfterCellActivate?.Invoke(this, EventArgs.Empty);
+            }
+        }
+
+        /// <summary>The editor's text while the cell is edited, else Nothing.</summary>
+        internal string EditorText(UltraGridCell cell)
+        {
+            if (view.IsCurrentCellInEditMode && view.EditingControl != null && ModelCell(view.CurrentCell) == cell)
+            {
+                return view.EditingControl.Text;
+            }
+
+            return null;
+        }
+
+        /// <summary>Raises BeforeExitEditMode; True when a handler cancelled leaving edit mode.</summary>
+        internal bool RaiseBeforeExitEditMode(bool cancellingEditOperation)
+        {
+            if (exitingEditMode)
+            {
+                return false;
+            }
+
+            exitingEditMode = true;
+            try
+            {
+                var e = new BeforeExitEditModeEventArgs(cancellingEditOperation);
+                BeforeExitEditMode?.Invoke(this, e);
+                return e.Cancel;
+            }
+            finally
+            {
+                exitingEditMode = false;
+            }
+        }
+
+        private void ViewCurrentCellChanged(object sender, EventArgs e)
+        {
+            if (writingView == 0)
+            {
+                UltraGridCell cell = ModelCell(view.CurrentCell);
+                SetActive(cell?.Row, cell);
+            }
+        }
+
+        private void ViewCellClick(object sender, DataGridViewCellEventArgs e)
+        {
+            if (e.RowIndex < 0 || e.ColumnIndex < 0)
+            {
+                return;
+            }
+
+            DataGridViewCell viewCell = view.Rows[e.RowIndex].Cells[e.ColumnIndex];
+            UltraGridCell cell = ModelCell(viewCell);
+            if (cell == null)
+            {
+                return;
+            }
+
+            SetActive(cell.Row, cell);
+            if (cell.Column.CellClickAction != CellClickAction.RowSelect && cell.CanEdit
+                && view.CurrentCell == viewCell && !view.IsCurrentCellInEditMode)
+            {
+                view.BeginEdit(true);
+            }
+        }
+
+        private void ViewSelectionChanged(object sender, EventArgs e)
+        {
+            if (writingView > 0)
+            {
+                return;
+            }
+
+            foreach (DataGridViewRow viewRow in view.Rows)
+            {
+                ((UltraGridRow)viewRow.Tag).IsSelected = viewRow.Selected;
+            }
+        }
+
+        private void ViewCellValueChanged(object sender, DataGridViewCellEventArgs e)
+        {
+            if (writingView > 0 || e.RowIndex < 0 || e.ColumnIndex < 0)
+            {
+                return;
+            }
+
+            DataGridViewCell viewCell = view.Rows[e.RowIndex].Cells[e.ColumnIndex];
+            ModelCell(viewCell)?.SetValueFromText(Convert.ToString(viewCell.Value));
+        }
+
+        private void ViewEditingControlShowing(object sender, DataGridViewEditingControlShowingEventArgs e)
+        {
+            var editor = e.Control as ComboBox;
+            if (hookedEditors.Add(e.Control))
+            {
+                e.Control.KeyDown += (control, key) => OnKeyDown(key);
+                if (editor != null)
+                {
+                    editor.DropDownClosed += EditorDropDownClosed;
+                }
+            }
+
+            editingValueList = ModelCell(view.CurrentCell)?.ValueList as ValueList;
+            if (editor != null && editingValueList != null)
+            {
+                editingValueList.Editor = editor;
+            }
+        }
+
+        private void EditorDropDownClosed(object sender, EventArgs e)
+        {
+            UltraGridCell cell = ModelCell(view.CurrentCell);
+            if (cell != null && view.IsCurrentCellInEditMode)
+            {
+                AfterCellListCloseUp?.Invoke(this, new CellEventArgs(cell));
+            }
+        }
+
+        private void ViewCellEndEdit(object sender, DataGridViewCellEventArgs e)
+        {
+            if (editingValueList != null)
+            {
+                editingValueList.Editor = null;
+                editingValueList = null;
+            }
+
+            UltraGridCell cell = ModelCell(view.Rows[e.RowIndex].Cells[e.ColumnIndex]);
+            if (cell != null)
+            {
+                OnCellChanged(cell);
+            }
+        }
+
+        private void ViewCellValidating(object sender, DataGridViewCellValidatingEventArgs e)
+        {
+            if (writingView == 0 && view.IsCurrentCellInEditMode && RaiseBeforeExitEditMode(false))
+            {
+                e.Cancel = true;
+            }
+        }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+            RefreshView();
+        }
+    }
+}

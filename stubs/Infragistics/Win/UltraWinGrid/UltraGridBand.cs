@@ -1,0 +1,22 @@
+// Stand-in for Infragistics.Win.UltraWinGrid.UltraGridBand: one level of a grid's data, with its columns.
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public class UltraGridBand
+    {
+        /// <summary>parentIndex is the index of the parent band, -1 for the top band (the only one here).</summary>
+        public UltraGridBand(string key, int parentIndex)
+        {
+            Key = key;
+            Columns = new ColumnsCollection(this);
+        }
+
+        public string Key { get; }
+
+        public ColumnsCollection Columns { get; }
+
+        public string SummaryFooterCaption { get; set; }
+
+        internal UltraGridLayout Layout { get; set; }
+    }
+}

@@ -1,0 +1,144 @@
+// Stand-in for Infragistics.Win.UltraWinGrid.UltraGridCell: the cell of a row in a column. A bound
+// cell reads and writes its item's property; an unbound cell holds its own value (the column's
+// DefaultCellValue until set). With a value list, the cell shows the list's text for its value and
+// drops the list down while edited; Text is what the cell shows, or the editor's text while edited.
+using System;
+using System.Globalization;
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public class UltraGridCell
+    {
+        private object value;
+        private bool hasValue;
+        private Activation activation;
+        private string toolTipText;
+        private IValueList valueList;
+
+        internal UltraGridCell(UltraGridRow row, UltraGridColumn column)
+        {
+            Row = row;
+            Column = column;
+        }
+
+        public UltraGridRow Row { get; }
+
+        public UltraGridColumn Column { get; }
+
+        public object Value
+        {
+            get
+            {
+                if (Column.PropertyDescriptor != null && Row.ListObject != null)
+                {
+                    return Column.PropertyDescriptor.GetValue(Row.ListObject);
+                }
+
+                return hasValue ? value : Column.DefaultCellValue;
+            }
+            set
+            {
+                if (Column.PropertyDescriptor != null && Row.ListObject != null)
+                {
+                    Column.PropertyDescriptor.SetValue(Row.ListObject, value);
+                }
+                else
+                {
+                    this.value = value;
+                    hasValue = true;
+                }
+
+                Row.Grid.OnCellChanged(this);
+            }
+        }
+
+        public string Text
+        {
+            get { return Row.Grid.EditorText(this) ?? DisplayText; }
+        }
+
+        public object Tag { get; set; }
+
+        public Activation Activation
+        {
+            get { return activation; }
+            set { activation = value; Row.Grid.OnCellChanged(this); }
+        }
+
+        public string ToolTipText
+        {
+            get { return toolTipText; }
+            set { toolTipText = value; Row.Grid.OnCellChanged(this); }
+        }
+
+        public IValueList ValueList
+        {
+            get { return valueList; }
+            set { valueList = value; Row.Grid.OnCellChanged(this); }
+        }
+
+        /// <summary>True while this is the grid's active cell.</summary>
+        public bool Activated
+        {
+            get { return Row.Grid.ActiveCell == this; }
+        }
+
+        /// <summary>The most restricted of the cell's, its row's and its column's activation.</summary>
+        internal Activation EffectiveActivation
+        {
+            get { return (Activation)Math.Max(Math.Max((int)activation, (int)Row.Activation), (int)Column.CellActivation); }
+        }
+
+        internal bool CanEdit
+        {
+            get
+            {
+                return EffectiveActivation == Activation.AllowEdit
+                    && Row.Grid.DisplayLayout.Override.AllowUpdate != DefaultableBoolean.False;
+            }
+        }
+
+        internal string DisplayText
+        {
+            get
+            {
+                object shown = Value;
+                if (valueList != null)
+                {
+                    int index = -1;
+                    string text = valueList.GetText(shown, ref index);
+                    if (index >= 0)
+                    {
+                        return text;
+                    }
+                }
+
+                return shown == null || shown is DBNull ? string.Empty : Convert.ToString(shown, CultureInfo.CurrentCulture);
+            }
+        }
+
+        /// <summary>Takes a text the user entered or picked: the value list's value for it, else the text read as the column's type.</summary>
+        internal void SetValueFromText(string text)
+        {
+            int index = -1;
+            object newValue = valueList != null ? valueList.GetValue(text, ref index) : null;
+            if (index < 0)
+            {
+                Type type = Nullable.GetUnderlyingType(Column.DataType) ?? Column.DataType;
+                try
+                {
+                    newValue = type == typeof(object) || type == typeof(string)
+                        ? text
+                        : Convert.ChangeType(text, type, CultureInfo.CurrentCulture);
+                }
+                catch (Exception e) when (e is FormatException || e is InvalidCastException || e is OverflowException)
+                {
+                    Row.Grid.OnCellChanged(this);
+                    return;
+                }
+            }
+
+            Value = newValue;
+        }
+    }
+}

@@ -1,0 +1,87 @@
+// Stand-in for Infragistics.Win.UltraWinGrid.UltraGridColumn: a column of a band, known by its Key.
+// A bound column shows a property of the list items (found by name when a list is bound); an unbound
+// one (made by Columns.Add or the designer) shows what its cells hold. Hidden columns are not shown.
+using System;
+using System.ComponentModel;
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public class UltraGridColumn
+    {
+        private string key;
+        private bool hidden;
+        private int width;
+        private Type dataType;
+        private Activation cellActivation;
+        private ColumnStyle style;
+        private ButtonDisplayStyle buttonDisplayStyle;
+
+        public UltraGridColumn(string key)
+        {
+            this.key = key;
+            Header = new ColumnHeader(this);
+        }
+
+        public string Key
+        {
+            get { return key; }
+            set { key = value; OnChanged(true); }
+        }
+
+        public ColumnHeader Header { get; }
+
+        public bool Hidden
+        {
+            get { return hidden; }
+            set { hidden = value; OnChanged(true); }
+        }
+
+        public int Width
+        {
+            get { return width; }
+            set { width = value; OnChanged(false); }
+        }
+
+        /// <summary>The type cell texts are read back as; a bound column's defaults to its property's type.</summary>
+        public Type DataType
+        {
+            get { return dataType ?? PropertyDescriptor?.PropertyType ?? typeof(string); }
+            set { dataType = value; }
+        }
+
+        /// <summary>The value of an unbound cell that was never set.</summary>
+        public object DefaultCellValue { get; set; }
+
+        public Activation CellActivation
+        {
+            get { return cellActivation; }
+            set { cellActivation = value; OnChanged(false); }
+        }
+
+        public CellClickAction CellClickAction { get; set; }
+
+        public ColumnStyle Style
+        {
+            get { return style; }
+            set { style = value; OnChanged(true); }
+        }
+
+        public ButtonDisplayStyle ButtonDisplayStyle
+        {
+            get { return buttonDisplayStyle; }
+            set { buttonDisplayStyle = value; OnChanged(true); }
+        }
+
+        public AutoCompleteMode AutoCompleteMode { get; set; }
+
+        /// <summary>The list items' property that a bound column shows; Nothing for an unbound column.</summary>
+        internal PropertyDescriptor PropertyDescriptor { get; set; }
+
+        internal UltraGridBand Band { get; set; }
+
+        internal void OnChanged(bool changesLayout)
+        {
+            Band?.Layout?.Grid.OnColumnChanged(this, changesLayout);
+        }
+    }
+}

@@ -1,0 +1,61 @@
+// Stand-in for Infragistics.Win.UltraWinGrid.UltraGridOverride: the settings that all bands of a grid
+// share: what the user may change, how rows and cells are selected and the appearances of parts.
+// AllowUpdate False makes every cell read-only; RowSelectors False hides the row headers.
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public class UltraGridOverride
+    {
+        private readonly UltraGridLayout layout;
+        private DefaultableBoolean allowUpdate;
+        private DefaultableBoolean rowSelectors;
+        private Appearance selectedRowAppearance = new Appearance();
+
+        internal UltraGridOverride(UltraGridLayout layout)
+        {
+            this.layout = layout;
+        }
+
+        public DefaultableBoolean AllowUpdate
+        {
+            get { return allowUpdate; }
+            set { allowUpdate = value; layout.Grid.RefreshView(); }
+        }
+
+        public DefaultableBoolean RowSelectors
+        {
+            get { return rowSelectors; }
+            set { rowSelectors = value; layout.Grid.RefreshView(); }
+        }
+
+        public Appearance SelectedRowAppearance
+        {
+            get { return selectedRowAppearance; }
+            set { selectedRowAppearance = value ?? new Appearance(); layout.Grid.RefreshView(); }
+        }
+
+        public DefaultableBoolean AllowDelete { get; set; }
+
+        public DefaultableBoolean AllowGroupBy { get; set; }
+
+        public AllowColMoving AllowColMoving { get; set; }
+
+        public AllowColSwapping AllowColSwapping { get; set; }
+
+        public AllowGroupMoving AllowGroupMoving { get; set; }
+
+        public AllowGroupSwapping AllowGroupSwapping { get; set; }
+
+        public Appearance CardAreaAppearance { get; set; } = new Appearance();
+
+        public Appearance HeaderAppearance { get; set; } = new Appearance();
+
+        public Appearance RowSelectorAppearance { get; set; } = new Appearance();
+
+        public SelectType SelectTypeCell { get; set; }
+
+        public SelectType SelectTypeCol { get; set; }
+
+        public SelectType SelectTypeRow { get; set; }
+    }
+}

@@ -1,0 +1,57 @@
+// Stand-in for Infragistics.Win.UltraWinGrid.UltraGridRow: the row of one list item (ListObject),
+// with a cell per column of the band, its place among the rows (Index, -1 once its item left the
+// list), its activation (what the user may do with all its cells) and its selection.
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public class UltraGridRow
+    {
+        private Activation activation;
+
+        internal UltraGridRow(UltraGrid grid, object listObject)
+        {
+            Grid = grid;
+            ListObject = listObject;
+            Cells = new CellsCollection(this);
+        }
+
+        public object ListObject { get; }
+
+        public int Index { get; internal set; } = -1;
+
+        public CellsCollection Cells { get; }
+
+        public Activation Activation
+        {
+            get { return activation; }
+            set { activation = value; Grid.OnRowChanged(this); }
+        }
+
+        public bool Selected
+        {
+            get { return IsSelected; }
+            set { Grid.SelectRow(this, value); }
+        }
+
+        /// <summary>Makes this the grid's active row.</summary>
+        public void Activate()
+        {
+            Grid.ActivateRow(this);
+        }
+
+        /// <summary>Raises InitializeRow for this row again and shows what its cells then hold.</summary>
+        public void Refresh(RefreshRow action)
+        {
+            Grid.FireInitializeRow(this);
+        }
+
+        internal UltraGrid Grid { get; }
+
+        internal bool IsSelected { get; set; }
+
+        internal UltraGridBand Band
+        {
+            get { return Grid.DisplayLayout.Bands[0]; }
+        }
+    }
+}

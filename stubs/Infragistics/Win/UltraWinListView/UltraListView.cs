@@ -1,0 +1,120 @@
+// Stand-in for Infragistics.Win.UltraWinListView.UltraListView: a list of items on the plain WinForms
+// ListView (list view, one column). Items are found by index or by Key; SelectedItems selects them;
+// ActiveItem is the focused item. Each item shows its Appearance image, else ItemSettings.DefaultImage.
+using System;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinListView
+{
+    public class UltraListView : ListView, ISupportInitialize
+    {
+        private Appearance appearance;
+        private UltraListViewItem activatedItem;
+
+        public UltraListView()
+        {
+            View = View.List;
+            SmallImageList = new ImageList { ColorDepth = ColorDepth.Depth32Bit };
+            Items = new UltraListViewItemsCollection(this);
+            SelectedItems = new UltraListViewSelectedItemsCollection(this);
+            ItemSettings = new UltraListViewItemSettings(this);
+            MainColumn = new UltraListViewMainColumn(this);
+            Appearance = new Appearance();
+        }
+
+        public new UltraListViewItemsCollection Items { get; }
+
+        public new UltraListViewSelectedItemsCollection SelectedItems { get; }
+
+        public UltraListViewItemSettings ItemSettings { get; }
+
+        public UltraListViewMainColumn MainColumn { get; }
+
+        /// <summary>The focused item, which keyboard moves start from (else the item last activated).</summary>
+        public UltraListViewItem ActiveItem
+        {
+            get
+            {
+                return FocusedItem as UltraListViewItem
+                    ?? (activatedItem != null && activatedItem.ListView == this ? activatedItem : null);
+            }
+        }
+
+        internal void Activate(UltraListViewItem item)
+        {
+            activatedItem = item;
+            FocusedItem = item;
+        }
+
+        public Appearance Appearance
+        {
+            get { return appearance; }
+            set
+            {
+                if (appearance != null)
+                {
+                    appearance.Changed -= AppearanceChanged;
+                }
+
+                appearance = value ?? new Appearance();
+                appearance.Changed += AppearanceChanged;
+                AppearanceChanged(appearance, EventArgs.Empty);
+            }
+        }
+
+        private void AppearanceChanged(object sender, EventArgs e)
+        {
+            if (!appearance.BackColor.IsEmpty)
+            {
+                BackColor = appearance.BackColor;
+            }
+
+            if (!appearance.ForeColor.IsEmpty)
+            {
+                ForeColor = appearance.ForeColor;
+            }
+        }
+
+        /// <summary>Gives the item its image: its own appearance's, else the default item image.</summary>
+        internal void ShowImage(UltraListViewItem item)
+        {
+            var image = (item.Appearance != null ? item.Appearance.Image as Image : null) ?? ItemSettings.DefaultImage;
+            if (image == null)
+            {
+                item.ImageKey = string.Empty;
+                return;
+            }
+
+            string key = "image" + image.GetHashCode();
+            if (!SmallImageList.Images.ContainsKey(key))
+            {
+                SmallImageList.Images.Add(key, image);
+            }
+
+            item.ImageKey = key;
+        }
+
+        internal void ShowImages()
+        {
+            foreach (ListViewItem item in base.Items)
+            {
+                ShowImage((UltraListViewItem)item);
+            }
+        }
+
+        internal ListViewItemCollection BaseItems
+        {
+            get { return base.Items; }
+        }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
+    }
+}

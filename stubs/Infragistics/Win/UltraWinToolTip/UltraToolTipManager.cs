@@ -1,0 +1,51 @@
+// Stand-in for Infragistics.Win.UltraWinToolTip.UltraToolTipManager: gives controls tooltips with a
+// title and an icon, through one plain WinForms ToolTip whose title and icon are set for the control
+// whose tip pops up.
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinToolTip
+{
+    public class UltraToolTipManager : Component
+    {
+        private readonly ToolTip toolTip = new ToolTip();
+        private readonly Dictionary<Control, UltraToolTipInfo> infos = new Dictionary<Control, UltraToolTipInfo>();
+
+        public UltraToolTipManager()
+        {
+            toolTip.Popup += ToolTipPopup;
+        }
+
+        public UltraToolTipManager(IContainer container) : this()
+        {
+            container.Add(this);
+        }
+
+        public void SetUltraToolTip(Control control, UltraToolTipInfo toolTipInfo)
+        {
+            infos[control] = toolTipInfo;
+            toolTip.SetToolTip(control, toolTipInfo == null ? null : toolTipInfo.ShownText);
+        }
+
+        private void ToolTipPopup(object sender, PopupEventArgs e)
+        {
+            UltraToolTipInfo info;
+            if (e.AssociatedControl != null && infos.TryGetValue(e.AssociatedControl, out info) && info != null)
+            {
+                toolTip.ToolTipTitle = info.ToolTipTitle ?? string.Empty;
+                toolTip.ToolTipIcon = info.ToolTipImage == ToolTipImage.Error ? ToolTipIcon.Error : ToolTipIcon.None;
+            }
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing)
+            {
+                toolTip.Dispose();
+            }
+
+            base.Dispose(disposing);
+        }
+    }
+}

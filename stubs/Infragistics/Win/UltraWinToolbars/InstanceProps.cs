@@ -1,0 +1,10 @@
+// Stand-in for the instance properties of an Infragistics.Win.UltraWinToolbars tool: the caption this
+// one instance shows in place of the shared caption.
+
+namespace Infragistics.Win.UltraWinToolbars
+{
+    public class InstanceProps
+    {
+        public string Caption { get; set; } = string.Empty;
+    }
+}

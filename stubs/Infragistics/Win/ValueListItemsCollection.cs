@@ -1,0 +1,85 @@
+// Stand-in for Infragistics.Win.ValueListItemsCollection: the items of a ValueList.
+using System.Collections;
+using System.Collections.Generic;
+using System.Linq;
+
+namespace Infragistics.Win
+{
+    public class ValueListItemsCollection : IEnumerable<ValueListItem>
+    {
+        private readonly List<ValueListItem> items = new List<ValueListItem>();
+
+        internal ValueListItemsCollection(ValueList valueList)
+        {
+            ValueList = valueList;
+        }
+
+        public ValueList ValueList { get; }
+
+        public int Count
+        {
+            get { return items.Count; }
+        }
+
+        public ValueListItem this[int index]
+        {
+            get { return items[index]; }
+        }
+
+        public ValueListItem Add(object dataValue)
+        {
+            return Add(dataValue, null);
+        }
+
+        public ValueListItem Add(object dataValue, string displayText)
+        {
+            var item = new ValueListItem(dataValue, displayText);
+            AddRange(new[] { item });
+            return item;
+        }
+
+        public void AddRange(ValueListItem[] newItems)
+        {
+            foreach (ValueListItem item in newItems)
+            {
+                item.Owner = ValueList;
+                items.Add(item);
+            }
+
+            ValueList.OnItemChanged();
+        }
+
+        public void Clear()
+        {
+            foreach (ValueListItem item in items)
+            {
+                item.Owner = null;
+            }
+
+            items.Clear();
+            ValueList.OnItemChanged();
+        }
+
+        public ValueListItemEnumerator GetEnumerator()
+        {
+            return new ValueListItemEnumerator(items);
+        }
+
+        IEnumerator<ValueListItem> IEnumerable<ValueListItem>.GetEnumerator()
+        {
+            return GetEnumerator();
+        }
+
+        IEnumerator IEnumerable.GetEnumerator()
+        {
+            return GetEnumerator();
+        }
+
+        internal void Reorder(IEnumerable<ValueListItem> order)
+        {
+            List<ValueListItem> sorted = order.ToList();
+            items.Clear();
+            items.AddRange(sorted);
+        }
+    }
+}
