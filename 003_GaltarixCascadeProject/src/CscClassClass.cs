@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
 	/// match the registered class or activation fails.
 	/// </summary>
 	[ComImport, Guid("E8FBEA7C-A426-423B-817B-3E2A9B01C931"), TypeLibType((short) 2), ClassInterface((short) 0)]
-	public class CscClassClass : ICscClass, CscClass
+	public partial class CscClassClass : ICscClass, CscClass
 	{
 		/// <summary>
 		/// DispIds must match the type library, because late-bound callers dispatch by number

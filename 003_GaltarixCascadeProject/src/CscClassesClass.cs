@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
 	/// component.
 	/// </summary>
 	[ComImport, ClassInterface((short) 0), Guid("2AD918B5-CF80-46B8-B009-C94F07FE7D76"), TypeLibType((short) 2)]
-	public class CscClassesClass : ICscClasses, CscClasses
+	public partial class CscClassesClass : ICscClasses, CscClasses
 	{
 		/// <summary>
 		/// Index, name and ID are three separate keys; an index is a position, not an ID.

@@ -9,5 +9,12 @@ namespace Galtarix.Cascade.Project
 		CscContentClsEachPage,
 		CscContentClsAllPagesAtOnce,
 		CscContentClsNoPage,
+		// Further names that callers use.
+		oclNone = CscContentClsNoPage,
+		ClsContentClassificationNone = CscContentClsNoPage,
+		DocMinerContentClassificatonType_None = CscContentClsNoPage,
+		NoContent = CscContentClsNoPage,
+		CCL_SelfTrained = 4,
+		csContentClassificationTypeOCRKeywordsAndImage = 5
 	}
 }

@@ -8,5 +8,8 @@ namespace Galtarix.Cascade.Project
 		CscByDoc,
 		CscByField,
 		CscUnordered,
+		// Further names that callers use.
+		csc_A2iA = 3,
+		csc_Instinct = 4
 	}
 }

@@ -9,5 +9,7 @@ namespace Galtarix.Cascade.Project
 		CscFullKey,
 		CscCharacter,
 		CscProportion,
+		// Further names that callers use.
+		Threshold = 4
 	}
 }

@@ -8,7 +8,7 @@ namespace Galtarix.Cascade.Project
 	/// Coclass wrapper for country settings that are keyed by GeoID.
 	/// </summary>
 	[ComImport, ClassInterface((short) 0), TypeLibType((short) 2), Guid("9266875A-2E72-48F7-97E6-A7A59A045C46")]
-	public class CscCountrySettingsClass : ICscCountrySettings, CscCountrySettings
+	public partial class CscCountrySettingsClass : ICscCountrySettings, CscCountrySettings
 	{
 		[DispId(2), MethodImpl(MethodImplOptions.InternalCall)]
 		public virtual extern void RemoveByIndex([In] int Index);

@@ -9,5 +9,18 @@ namespace Galtarix.Cascade.Project
 		CscDBLookupAlternatives,
 		CscDBLookupFuzzy,
 		CscDBLookupSQL,
+		// Further names that callers use.
+		CscDBLookupAssociateSearch = 4,
+		CscDBLookupConnectionUndefined = CscDBLookupNone,
+		CscDBLookupConnectionAlternatives = CscDBLookupAlternatives,
+		CscDBLookupConnectionFuzzydb = CscDBLookupFuzzy,
+		CscDBLookupConnectionSqlDatabase = CscDBLookupSQL,
+		ADOLookup = CscDBLookupSQL,
+		DBLookupRelationalDB = CscDBLookupSQL,
+		CscDBLookupConnectionAssociateSearch = CscDBLookupAssociateSearch,
+		// Further names that callers use.
+		cscDBL_Sybase = 5,
+		cscDBL_IBMDB2 = 6,
+		cscDBL_Odbc = 7
 	}
 }

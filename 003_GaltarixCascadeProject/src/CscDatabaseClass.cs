@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
 	/// not the C# order, identify each method and must match the type library.
 	/// </summary>
 	[ComImport, Guid("4A8914B5-F505-41D2-B9CE-12CAD4755E21"), ComSourceInterfaces("Galtarix.Cascade.Project._ICscDatabaseEvents\0\0"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-	public class CscDatabaseClass : ICscDatabase, CscDatabase, _ICscDatabaseEvents_Event
+	public partial class CscDatabaseClass : ICscDatabase, CscDatabase, _ICscDatabaseEvents_Event
 	{
 		// Methods
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(8)]

@@ -8,6 +8,14 @@ namespace Galtarix.Cascade.Project
 	{
 		CscDatabaseFieldTypeDefault,
 		CscDatabaseFieldTypeDate,
-		CscDatabaseFieldTypeNotOnDocument
+		CscDatabaseFieldTypeNotOnDocument,
+		// Further names that callers use.
+		FieldTypeUndefined = CscDatabaseFieldTypeDefault,
+		DatabaseFieldTypeInternal = CscDatabaseFieldTypeNotOnDocument,
+		cscDBFieldTypeIgnore = CscDatabaseFieldTypeNotOnDocument,
+		cscDatabaseSearchTextField = 3,
+		cscDatabaseTextField = 4,
+		cscDBFieldTypeAddress = 5,
+		cdbFieldTypeNumber = 6
 	}
 }

@@ -8,7 +8,7 @@ namespace Galtarix.Cascade.Project
 	/// Result list wrapper; Add and Remove change the list in place by index.
 	/// </summary>
 	[ComImport, Guid("2EBAB895-1ED8-4B71-86B7-1066195DE131"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-	public class CscDatabaseResItemsClass : ICscDatabaseResItems, CscDatabaseResItems
+	public partial class CscDatabaseResItemsClass : ICscDatabaseResItems, CscDatabaseResItems
 	{
 		// Methods
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(3)]

@@ -10,6 +10,30 @@ namespace Galtarix.Cascade.Project
 		CscFUZZYLocalType = 0,
 		CscSQLType = 1,
 		CscFUZZYRemoteType = 2,
-		CscUndefinedType = 3
+		CscUndefinedType = 3,
+		// Further names that callers use.
+		CscAssociativeSearchType = 4,
+		CscAssociativeSearch = CscAssociativeSearchType,
+		cscDbTypeAss = CscAssociativeSearchType,
+		SQL = CscSQLType,
+		CscSQL = CscSQLType,
+		cscDbTypeSQL = CscSQLType,
+		CscLocalFUZZY = CscFUZZYLocalType,
+		CscREMOTEFUZZY = CscFUZZYRemoteType,
+		cscDatabaseTypeRemoteFuzzy = CscFUZZYRemoteType,
+		cdbTypeRemoteFuzzySearch = CscFUZZYRemoteType,
+		CscDatabaseCsv = CscFUZZYLocalType,
+		cscUseTextFile = CscFUZZYLocalType,
+		cscDatabaseFlat = CscFUZZYLocalType,
+		cscDbTypeAcc = 5,
+		CscDatabaseTable = 6,
+		CscDatabaseSpreadsheet = 7,
+		cscDtXmlDatabase = 8,
+		eCSCStatEtranetLookup = 9,
+		// Further names that callers use.
+		cscDatabaseTypeDelimited = CscFUZZYLocalType,
+		cscDatabaseTypeSQL = CscSQLType,
+		cscDatabaseTypeFuzzySearch = CscAssociativeSearchType,
+		cscDatabaseTypeODBC = 10
 	}
 }

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
 	/// the same engine objects.
 	/// </summary>
 	[ComImport, Guid("73C43954-DCDB-41C6-A7E5-297C451A198C"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscDatabasesClass : ICscDatabases, CscDatabases
+	public partial class CscDatabasesClass : ICscDatabases, CscDatabases
 	{
 		// Methods
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(2), SpecialName][return: MarshalAs(UnmanagedType.Interface)]

@@ -8,6 +8,17 @@ namespace Galtarix.Cascade.Project
 		CscDateFormatDelimiterNone,
 		CscDateFormatDelimiterPunct,
 		CscDateFormatDelimiterMinus,
-		CscDateFormatDelimiterSlash
+		CscDateFormatDelimiterSlash,
+		// Further names that callers use.
+		CscDateFormatDelimiterDash = CscDateFormatDelimiterMinus,
+		CscDateFormatDelimiterPeriod = CscDateFormatDelimiterPunct,
+		CscDelimiterNone = CscDateFormatDelimiterNone,
+		CscDelimiterDot = CscDateFormatDelimiterPunct,
+		CscDelimiterHyphen = CscDateFormatDelimiterMinus,
+		CscDelimiterSlash = CscDateFormatDelimiterSlash,
+		NONE = CscDateFormatDelimiterNone,
+		DOT = CscDateFormatDelimiterPunct,
+		DASH = CscDateFormatDelimiterMinus,
+		SLASH = CscDateFormatDelimiterSlash
 	}
 }

@@ -8,6 +8,16 @@ namespace Galtarix.Cascade.Project
 	{
 		DateFormatDDMMYYYY,
 		DateFormatMMDDYYYY,
-		DateFormatYYYYMMDD
+		DateFormatYYYYMMDD,
+		// Further names that callers use.
+		CscDateFormatTypeDDMMYYYY = DateFormatDDMMYYYY,
+		CscDateFormatTypeMMDDYYYY = DateFormatMMDDYYYY,
+		CscDateFormatTypeYYYYMMDD = DateFormatYYYYMMDD,
+		CscDDMMYYYY = DateFormatDDMMYYYY,
+		CscMMDDYYYY = DateFormatMMDDYYYY,
+		CscYYYYMMDD = DateFormatYYYYMMDD,
+		DDMMYYYY = DateFormatDDMMYYYY,
+		MMDDYYYY = DateFormatMMDDYYYY,
+		YYYYMMDD = DateFormatYYYYMMDD
 	}
 }

@@ -13,7 +13,7 @@ namespace Galtarix.Cascade.Project {
     [Guid("B6AE7B07-0105-4F0E-8A4B-EAF550CB05DB")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscGlobalColumnsClass : ICscGlobalColumns, CscGlobalColumns {
+    public partial class CscGlobalColumnsClass : ICscGlobalColumns, CscGlobalColumns {
         /// <summary>
         /// Looks a column up by its ID, which is distinct from its position in the collection.
         /// </summary>

@@ -13,5 +13,10 @@ namespace Galtarix.Cascade.Project {
         CscGroupBehaviourOpenWhenInvalid = 2,
         
         CscGroupBehaviourOpenWhenFilled = 3,
+        // Further names that callers use.
+        kCscGroupAlwaysOpen = CscGroupBehaviourAlwaysOpen,
+        kCscGroupAlwaysClosed = CscGroupBehaviourAlwaysClosed,
+        kCscGroupOpenWhenInvalid = CscGroupBehaviourOpenWhenInvalid,
+        kCscGroupOpenWhenFilled = CscGroupBehaviourOpenWhenFilled
     }
 }

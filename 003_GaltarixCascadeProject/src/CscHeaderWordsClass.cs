@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project {
     [Guid("3B359195-9F1E-410C-80FB-56C1F5CFCD2E")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscHeaderWordsClass : ICscHeaderWords, CscHeaderWords {
+    public partial class CscHeaderWordsClass : ICscHeaderWords, CscHeaderWords {
         [DispId(1)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Add([In] [MarshalAs(UnmanagedType.BStr)] string HeaderWord);

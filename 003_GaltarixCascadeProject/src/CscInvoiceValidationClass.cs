@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project {
     [Guid("643CB1F5-5289-4DC1-BF56-A7F2F23F093F")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscInvoiceValidationClass : ICscInvoiceValidation, CscInvoiceValidation {
+    public partial class CscInvoiceValidationClass : ICscInvoiceValidation, CscInvoiceValidation {
         /// <summary>
         /// Checks one item; returns false on failure and passes the reason back through
         /// ErrDescription.

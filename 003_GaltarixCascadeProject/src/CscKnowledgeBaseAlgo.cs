@@ -9,5 +9,13 @@ namespace Galtarix.Cascade.Project {
         CscKBAlgoGeneral = 0,
         
         CscKBAlgoSpecific = 1,
+        // Further names that callers use.
+        GeneralTraining = CscKBAlgoGeneral,
+        SpecificTraining = CscKBAlgoSpecific,
+        CSC_KBA_GENERAL = CscKBAlgoGeneral,
+        CSC_KBA_SPECIFIC = CscKBAlgoSpecific,
+        cscKnowledgeBaseAlgoStatistical = 2,
+        CKBA_FOX4 = 3,
+        CKBA_FOX5 = 4
     }
 }

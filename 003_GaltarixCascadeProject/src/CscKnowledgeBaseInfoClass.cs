@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project {
     [Guid("13780F2A-A5FB-474F-8B2D-BA563DE66556")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscKnowledgeBaseInfoClass : ICscKnowledgeBaseInfo, CscKnowledgeBaseInfo {
+    public partial class CscKnowledgeBaseInfoClass : ICscKnowledgeBaseInfo, CscKnowledgeBaseInfo {
         /// <summary>
         /// Begins a training session; TrainDocument calls are expected between this call and
         /// StopTraining.

@@ -12,7 +12,7 @@ namespace Galtarix.Cascade.Project {
     [Guid("5DAE800D-0663-4BD1-96C6-34DC38FE4C1E")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscLanguagePackageClass : ICscLanguagePackage, CscLanguagePackage {
+    public partial class CscLanguagePackageClass : ICscLanguagePackage, CscLanguagePackage {
         [DispId(1)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Save([In] [MarshalAs(UnmanagedType.BStr)] string path);

@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project {
     [Guid("EA316B73-85F9-4F79-AD77-8B16ED63FB62")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscLanguagePackagesClass : ICscLanguagePackages, CscLanguagePackages {
+    public partial class CscLanguagePackagesClass : ICscLanguagePackages, CscLanguagePackages {
         [DispId(2)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]

@@ -11,5 +11,12 @@ namespace Galtarix.Cascade.Project {
         CscLayoutClsEachPage = 1,
         
         CscLayoutClsNoPage = 2,
+        // Further names that callers use.
+        oclltNone = CscLayoutClsNoPage,
+        ClsLayoutClassificatonNone = CscLayoutClsNoPage,
+        DocMinerLayoutClassificatonType_None = CscLayoutClsNoPage,
+        NoLayout = CscLayoutClsNoPage,
+        LCL_SelfTrained = 3,
+        csLayoutClassificationTypeAllRegions = 4
     }
 }

@@ -24,5 +24,16 @@ namespace Galtarix.Cascade.Project {
         CscLoadOptionsWithKnowledgeBases = 64,
         
         CscLoadOptionsAll = -1,
+        // Further names that callers use.
+        eLoadAll = CscLoadOptionsAll,
+        eLoadLocatorData = CscLoadOptionsWithLocator,
+        eLoadNoSampleData = 0x200,
+        eLoadForRuntimeUse = 0x400,
+        cscLoadUnused = 0x800,
+        cscLoadOptionNoProjectSettings = 0x1000,
+        CscLoadOptionRuntimeSettings = 0x2000,
+        CscLoadOptionRuntime = 0x4000,
+        LOADOPTIONS_PRODUCTION = 0x8000,
+        CscLoadOptionsProjectFile = 0x10000
     }
 }

@@ -12,7 +12,7 @@ namespace Galtarix.Cascade.Project {
     [Guid("4E03434D-D01B-427C-9A5B-9FEB8E5E28FF")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscLocalizableNamesClass : ICscLocalizableNames, CscLocalizableNames {
+    public partial class CscLocalizableNamesClass : ICscLocalizableNames, CscLocalizableNames {
         [DispId(2)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [TypeLibFunc(TypeLibFuncFlags.FHidden)]

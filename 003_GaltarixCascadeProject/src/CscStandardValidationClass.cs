@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
     /// without an event source.
     /// </summary>
     [ComImport, Guid("D5ED3A74-D7AE-41E9-8D02-B3FC61DD61FC"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-    public class CscStandardValidationClass : ICscStandardValidation, CscStandardValidation
+    public partial class CscStandardValidationClass : ICscStandardValidation, CscStandardValidation
     {
         /// <summary>
         /// A false return means the field failed, and ErrDescription carries the reason as a BSTR.

@@ -8,7 +8,7 @@ namespace Galtarix.Cascade.Project
     /// A single submenu. Only the caption localization setter is declared on this class.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("43636390-D72C-4A0F-80F7-9E7C24D1B1A9")]
-    public class CscSubMenuClass : ICscSubMenu, CscSubMenu
+    public partial class CscSubMenuClass : ICscSubMenu, CscSubMenu
     {
         /// <summary>
         /// Replaces the caption translations with the localization set that is passed in.

@@ -6,7 +6,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
     [System.Runtime.InteropServices.GuidAttribute("4C2133AB-1158-4086-8101-89C6A8936C41")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(((short)(0)))]
-    public class CscValidationFieldLabelsClass : ICscValidationFieldLabels, CscValidationFieldLabels {
+    public partial class CscValidationFieldLabelsClass : ICscValidationFieldLabels, CscValidationFieldLabels {
         
         /// <summary>
         /// Adds a label as a COM interface pointer; the label must be a COM object, since only the

@@ -7,5 +7,13 @@ namespace Galtarix.Cascade.Project {
         CscValidationFieldStyleStandard = 0,
         CscValidationFieldStyleCheckbox = 1,
         CscValidationFieldStyleCombo = 2,
+        // Further names that callers use.
+        cscFieldComboBox = CscValidationFieldStyleCombo,
+        cvfsCurrencyValue = 3,
+        cvfsDateValue = 4,
+        // Further names that callers use.
+        ValidationFieldStyleTextBox = CscValidationFieldStyleStandard,
+        ValidationFieldStyleCheckBox = CscValidationFieldStyleCheckbox,
+        ValidationFieldStyleComboBox = CscValidationFieldStyleCombo
     }
 }

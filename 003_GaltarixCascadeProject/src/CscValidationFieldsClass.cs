@@ -6,7 +6,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
     [System.Runtime.InteropServices.GuidAttribute("6B7CA471-6D79-4C60-83DC-699D696F7EFD")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(((short)(0)))]
-    public class CscValidationFieldsClass : ICscValidationFields, CscValidationFields {
+    public partial class CscValidationFieldsClass : ICscValidationFields, CscValidationFields {
         
         /// <summary>
         /// Adds a field as a COM interface pointer; managed-only implementations cannot be

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
     /// collections.
     /// </summary>
     [ClassInterface(ClassInterfaceType.None), TypeLibType((short) 2), Guid("D786C603-15B3-4621-A783-4E8A09512FFB"), ComImport]
-    public class CscVerificationFieldsClass : ICscVerificationFields, CscVerificationFields
+    public partial class CscVerificationFieldsClass : ICscVerificationFields, CscVerificationFields
     {
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void Add([In, MarshalAs(UnmanagedType.Interface)] CscVerificationField pNewField);

@@ -63,7 +63,7 @@ namespace Galtarix.Cascade.Project
     /// listed. Names cannot be added at run time through IDispatch.
     /// </summary>
     [InterfaceType(ComInterfaceType.InterfaceIsDual), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual), Guid("0FB8A157-B1EE-4C11-8D3C-9765AD3409C7"), ComImport]
-    public interface ICscFieldFormatters
+    public partial interface ICscFieldFormatters
     {
         /// <summary>
         /// Accessor-style names with SpecialName keep metadata parity with the native property. The
@@ -104,7 +104,7 @@ namespace Galtarix.Cascade.Project
     /// stay unique across this interface and ICscDocumentSet for late-bound calls.
     /// </summary>
     [InterfaceType(ComInterfaceType.InterfaceIsDual), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual), ComImport, Guid("0303B243-BF96-42ED-90EE-FCBAE18C2280")]
-    public interface ICscFileDocSet : ICscDocumentSet
+    public partial interface ICscFileDocSet : ICscDocumentSet
     {
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -168,7 +168,7 @@ namespace Galtarix.Cascade.Project
     /// (32), and 0x22 (34). Keep new ids clear of the whole set.
     /// </summary>
     [TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual), Guid("300BC3F7-D085-43CA-86CE-A40F87C27415"), ComImport, InterfaceType(ComInterfaceType.InterfaceIsDual)]
-    public interface ICscFolderDef
+    public partial interface ICscFolderDef
     {
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -224,7 +224,7 @@ namespace Galtarix.Cascade.Project
     /// collection.
     /// </summary>
     [Guid("57836D2E-DEF7-40B4-8567-2AC87A2BFCA3"), ComImport, TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual), InterfaceType(ComInterfaceType.InterfaceIsDual)]
-    public interface ICscFolderFieldDefs
+    public partial interface ICscFolderFieldDefs
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(2)]
         void Add([In, MarshalAs(UnmanagedType.Interface)] CscFolderFieldDef pField);
@@ -255,7 +255,7 @@ namespace Galtarix.Cascade.Project
     /// second.
     /// </summary>
     [Guid("625F44D4-6585-47C5-B4E6-40659542ED35"), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual), ComImport, InterfaceType(ComInterfaceType.InterfaceIsDual)]
-    public interface ICscFolderStructureRules
+    public partial interface ICscFolderStructureRules
     {
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void Add([In, MarshalAs(UnmanagedType.Interface)] ICscFolderStructureRule pNewRule);

@@ -51,7 +51,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [TypeLibType((short) 0x10c0), ComImport, Guid("88652F82-0BC1-4BE5-84A3-B9B263BB32DD")]
-    public interface ICscSubMenu
+    public partial interface ICscSubMenu
     {
         /// <summary>
         /// This replaces the caption localizations as a whole rather than one language at a time.
@@ -61,7 +61,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [ComImport, Guid("07D2B294-B6AA-4C78-B08A-D32DBD79A752"), TypeLibType((short) 0x10c0)]
-    public interface ICscSubMenus
+    public partial interface ICscSubMenus
     {
         [MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -117,7 +117,7 @@ namespace Galtarix.Cascade.Project
     /// not listed again here.
     /// </summary>
     [ComImport, Guid("04395D55-019C-4FB8-8DE4-67F54DB0F217"), TypeLibType((short) 0x10c0)]
-    public interface ICscTextHighlighting : ICscRepresentation
+    public partial interface ICscTextHighlighting : ICscRepresentation
     {
         [DispId(110), MethodImpl(MethodImplOptions.InternalCall)]
         void ClearItems();
@@ -244,7 +244,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [Guid("B43730D9-603F-45F8-BCAA-E1A70550E876"), TypeLibType((short) 0x10c0), ComImport]
-    public interface ICscValidationButtons
+    public partial interface ICscValidationButtons
     {
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall)]
         void Add([In, MarshalAs(UnmanagedType.Interface)] CscValidationButton pNewButton);
@@ -263,7 +263,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [Guid("1B2BDE51-F139-4265-87A5-8B18535E2A47"), TypeLibType((short) 0x10c0), ComImport]
-    public interface ICscValidationComboSettings
+    public partial interface ICscValidationComboSettings
     {
         /// <summary>
         /// With no MarshalAs attribute, the array comes back as a SAFEARRAY of BSTR and is
@@ -280,7 +280,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [Guid("C4D684E8-BA9B-405F-BEC8-2AA34A3EADAC"), TypeLibType((short) 0x10c0), ComImport]
-    public interface ICscValidationField
+    public partial interface ICscValidationField
     {
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall)]
         string[] GetComboStrings();
@@ -293,7 +293,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [Guid("010FA31F-C04A-4A7F-B39F-78577B4BC6A3"), ComImport, TypeLibType((short) 0x10c0)]
-    public interface ICscValidationFieldLabels
+    public partial interface ICscValidationFieldLabels
     {
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall)]
         void Add([In, MarshalAs(UnmanagedType.Interface)] CscValidationFieldLabel pNewFieldLabel);
@@ -311,7 +311,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [Guid("656862B9-E3AE-4903-AB58-3D6D22BE2091"), TypeLibType((short) 0x10c0), ComImport]
-    public interface ICscValidationFields
+    public partial interface ICscValidationFields
     {
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall)]
         void Add([In, MarshalAs(UnmanagedType.Interface)] CscValidationField pNewField);

@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
     /// every later slot and sends calls to the wrong native method.
     /// </summary>
     [ComImport, Guid("1AC19645-0D53-48DD-9644-1D4B8C4174BC"), TypeLibType((short) 0x10c0)]
-    public interface ICscLanguagePackages
+    public partial interface ICscLanguagePackages
     {
         /// <summary>
         /// Methods with SpecialName and a get_ prefix are property getters declared as plain
@@ -50,7 +50,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [TypeLibType((short) 0x10c0), Guid("3E4E594C-CF4D-4C81-A42B-E6E6EB47ACC2"), ComImport]
-    public interface ICscLocalizableNames
+    public partial interface ICscLocalizableNames
     {
         /// <summary>
         /// TypeLibFunc 0x40 marks the member as hidden in the type library. It is still callable
@@ -68,7 +68,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [TypeLibType((short) 0x10c0), Guid("6369A161-03E0-4926-94C5-585B4E7DC92C"), ComImport]
-    public interface ICscLocalizations
+    public partial interface ICscLocalizations
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(2)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -146,7 +146,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [Guid("776125B8-AE8C-40C8-A4A9-5E3F7D44161E"), ComImport, TypeLibType((short) 0x10c0)]
-    public interface ICscLocatorRegions
+    public partial interface ICscLocatorRegions
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(1)]
         void Clear();
@@ -177,7 +177,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [ComImport, TypeLibType((short) 0x10c0), Guid("2C0DB017-EF97-44C4-9AE3-D2E8D4A4A4A6")]
-    public interface ICscMainMenu
+    public partial interface ICscMainMenu
     {
         /// <summary>
         /// The localizations object is passed in as a whole, with no per-language setter on this
@@ -202,7 +202,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [ComImport, TypeLibType((short) 0x10c0), Guid("A5FAD588-2A64-4DC1-9330-96B0F2FF9604")]
-    public interface ICscMaskedAreas
+    public partial interface ICscMaskedAreas
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(1)]
         void Add([In, MarshalAs(UnmanagedType.Interface)] CscMaskedArea pNewZone);

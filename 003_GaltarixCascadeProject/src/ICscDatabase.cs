@@ -14,7 +14,7 @@ namespace Galtarix.Cascade.Project
 	[ComImport]
 	[Guid("C36CAE05-EABC-40C3-B034-A9F636ED8F86")]
 	[TypeLibType(((short)(4288)))]
-	public interface ICscDatabase
+	public partial interface ICscDatabase
 	{
 	
 		/// <summary>

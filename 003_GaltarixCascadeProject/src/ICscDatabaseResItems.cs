@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
 	[ComImport]
 	[Guid("7D92BC5B-BE80-4F24-BE83-8F881391C834")]
 	[TypeLibType(((short)(4288)))]
-	public interface ICscDatabaseResItems
+	public partial interface ICscDatabaseResItems
 	{
 	
 		[DispId(3)]

@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
 	[ComImport]
 	[Guid("CF154105-EE4A-4FD2-A5DB-E65A28A78C28")]
 	[TypeLibType(((short)(4288)))]
-	public interface ICscDatabases
+	public partial interface ICscDatabases
 	{
 	
 		/// <summary>

@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
     /// </summary>
     [ComImport, Guid("0F347A2E-818E-4D0B-958D-6FEA6FCB97B0"), InterfaceType(ComInterfaceType.InterfaceIsDual)]
     [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscInvoiceValidation : ICscValidationMethod
+    public partial interface ICscInvoiceValidation : ICscValidationMethod
     {
         [DispId(4)]
         new bool ValidateSingleField([In, MarshalAs(UnmanagedType.Interface)] ICscXDocValidationItem pValItem, [MarshalAs(UnmanagedType.BStr)] out string ErrDescription);

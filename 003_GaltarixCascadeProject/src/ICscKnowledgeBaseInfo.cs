@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
     /// </summary>
     [ComImport, Guid("AF09AC19-AB1E-4F25-A364-97DB99C072BD"), InterfaceType(ComInterfaceType.InterfaceIsDual)]
     [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscKnowledgeBaseInfo
+    public partial interface ICscKnowledgeBaseInfo
     {
         /// <summary>
         /// Training runs as StartTraining, then TrainDocument for each document, then StopTraining.

@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
     /// </summary>
     [ComImport, Guid("AC7C4DA7-FE3D-4A82-814E-F53F8A597D47"), InterfaceType(ComInterfaceType.InterfaceIsDual)]
     [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscLanguagePackage
+    public partial interface ICscLanguagePackage
     {
         [DispId(1)]
         void Save([In, MarshalAs(UnmanagedType.BStr)] string path);

@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [TypeLibType(4288)]
     [Guid("E00867DF-6774-4D08-B562-1D55C56CCF0F")]
-    public interface ICscValidationMethods
+    public partial interface ICscValidationMethods
     {
         [DispId(2)][return: MarshalAs(UnmanagedType.Interface)][method: MethodImpl(MethodImplOptions.InternalCall)]
         ICscValidationMethod get_ItemByIndex([In] int Index);

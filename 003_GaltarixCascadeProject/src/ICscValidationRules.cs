@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [TypeLibType(4288)]
     [Guid("189751F0-5A2D-4D33-AF2A-33A2C137A524")]
-    public interface ICscValidationRules
+    public partial interface ICscValidationRules
     {
         [DispId(2)][return: MarshalAs(UnmanagedType.Interface)][method: MethodImpl(MethodImplOptions.InternalCall)]
         CscValidationRule get_ItemByIndex([In] int Index);

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [Guid("F361729F-D899-4D3B-8DB9-F8777AF87C2B")]
     [TypeLibType(4288)]
-    public interface ICscValidationTab
+    public partial interface ICscValidationTab
     {
         [DispId(7)][method: MethodImpl(MethodImplOptions.InternalCall)]
         void Clear();

@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [TypeLibType(4288)]
     [Guid("DEA99E18-BA17-44E8-B2E2-08EAD025FF05")]
-    public interface ICscValidationTableColumns
+    public partial interface ICscValidationTableColumns
     {
         [DispId(1)][method: MethodImpl(MethodImplOptions.InternalCall)]
         void Add([In][MarshalAs(UnmanagedType.Interface)] CscValidationTableColumn pNewTableColumn);

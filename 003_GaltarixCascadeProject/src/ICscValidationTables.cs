@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [TypeLibType(4288)]
     [Guid("6C542932-B86D-424F-A523-5CF6459F2448")]
-    public interface ICscValidationTables
+    public partial interface ICscValidationTables
     {
         [DispId(1)][method: MethodImpl(MethodImplOptions.InternalCall)]
         void Add([In][MarshalAs(UnmanagedType.Interface)] CscValidationTable pNewTable);

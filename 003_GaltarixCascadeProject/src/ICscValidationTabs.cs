@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [TypeLibType(4288)]
     [Guid("1DE91414-30AD-4C2C-950E-65679B7FDC5D")]
-    public interface ICscValidationTabs
+    public partial interface ICscValidationTabs
     {
         [DispId(1)][method: MethodImpl(MethodImplOptions.InternalCall)]
         void Add([In][MarshalAs(UnmanagedType.Interface)] CscValidationTab pNewTab);

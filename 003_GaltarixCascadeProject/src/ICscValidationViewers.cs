@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [Guid("4D7D0746-6049-4F45-8923-8B119CE40FFE")]
     [TypeLibType(4288)]
-    public interface ICscValidationViewers
+    public partial interface ICscValidationViewers
     {
         [DispId(1)][method: MethodImpl(MethodImplOptions.InternalCall)]
         void Add([In][MarshalAs(UnmanagedType.Interface)] CscValidationViewer pNewViewer);

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [TypeLibType(4288)]
     [Guid("47D686F9-8C2B-4816-BB0B-870133181F26")]
-    public interface ICscVerificationFields
+    public partial interface ICscVerificationFields
     {
         [DispId(1)][method: MethodImpl(MethodImplOptions.InternalCall)]
         void Add([In][MarshalAs(UnmanagedType.Interface)] CscVerificationField pNewField);

@@ -104,7 +104,7 @@ namespace Galtarix.Cascade.Project
 
     [ComImport]
     [Guid("8E6D0AB8-657F-4419-9E73-F98714D861B7"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscRegExps
+    public partial interface ICscRegExps
     {
         [DispId(2)]
         void Remove([In] int Index);
@@ -119,7 +119,7 @@ namespace Galtarix.Cascade.Project
     [Guid("F2C04F92-DE32-4407-A6CD-775ED5636C2D"), 
         TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     [ComImport]
-    public interface ICscRepresentations
+    public partial interface ICscRepresentations
     {
         [DispId(3)]
         void Append([MarshalAs(UnmanagedType.Interface)] CscRepresentation pRepresentation);
@@ -287,7 +287,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [Guid("8F160451-46B7-4A05-B173-8CC122AE62A8"), 
         TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscSQLDataTable
+    public partial interface ICscSQLDataTable
     {
         [DispId(4)]
         [return: MarshalAs(UnmanagedType.Interface)]

@@ -183,7 +183,7 @@ namespace Galtarix.Cascade.Project
     [System.Runtime.InteropServices.ComImport]
     [System.Runtime.InteropServices.Guid("AED633E2-9E9B-4DE4-9008-E1E048ACE648")]
     [System.Runtime.InteropServices.TypeLibType((System.Int16)(4160))]
-    public interface ICscDocNode
+    public partial interface ICscDocNode
     {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
@@ -203,7 +203,7 @@ namespace Galtarix.Cascade.Project
     [System.Runtime.InteropServices.ComImport]
     [System.Runtime.InteropServices.Guid("0548A991-3FCB-458F-8B39-94D2736664C6")]
     [System.Runtime.InteropServices.TypeLibType((System.Int16)(4160))]
-    public interface ICscDocNodes
+    public partial interface ICscDocNodes
     {
         /// <summary>
         /// Append returns an int from the native side. The interface shows no further rule for what

@@ -9,7 +9,7 @@ using System.Runtime.InteropServices;
 /// ICscCDocPage.
 /// </summary>
 [ComImport, Guid("B84BAFA9-73E6-47D8-BFA5-BADC8F520243"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-public class CscCDocPageClass : ICscCDocPage, CscCDocPage
+public partial class CscCDocPageClass : ICscCDocPage, CscCDocPage
 {
     /// <summary>
     /// The body lives in the COM object. A failing HRESULT is thrown as COMException, and the

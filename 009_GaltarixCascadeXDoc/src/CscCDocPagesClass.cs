@@ -8,7 +8,7 @@ using System.Runtime.InteropServices;
 /// still callable.
 /// </summary>
 [ComImport, Guid("0994730B-1143-4C59-82D0-E5065A880247"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-public class CscCDocPagesClass : ICscCDocPages, CscCDocPages
+public partial class CscCDocPagesClass : ICscCDocPages, CscCDocPages
 {
     /// <summary>
     /// Takes the coclass interface CscCDocPage, so a CscCDocPageClass instance can be passed

@@ -4,7 +4,7 @@ using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
 [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("3CF94E43-3767-4205-A478-311ACB0AF2B2"), ClassInterface(ClassInterfaceType.None)]
-public class CscCDocSourceFileClass : ICscCDocSourceFile, CscCDocSourceFile
+public partial class CscCDocSourceFileClass : ICscCDocSourceFile, CscCDocSourceFile
 {
     [MethodImpl(MethodImplOptions.InternalCall)]
     [DispId(10)]

@@ -7,7 +7,7 @@ using System.Runtime.InteropServices;
 /// Source-file list coclass. Every index below is passed to the engine unchecked.
 /// </summary>
 [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("76B07E64-2A9F-456A-AA4B-E6720B72E14D")]
-public class CscCDocSourceFilesClass : ICscCDocSourceFiles, CscCDocSourceFiles
+public partial class CscCDocSourceFilesClass : ICscCDocSourceFiles, CscCDocSourceFiles
 {
     [MethodImpl(MethodImplOptions.InternalCall)]
     [DispId(1)]

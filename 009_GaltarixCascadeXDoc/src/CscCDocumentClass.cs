@@ -8,7 +8,7 @@ using System.Runtime.InteropServices;
 /// released or collected.
 /// </summary>
 [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("2DD7A622-4395-46AD-B4A9-53EA07801BB8"), ClassInterface(ClassInterfaceType.None)]
-public class CscCDocumentClass : ICscCDocument, CscCDocument
+public partial class CscCDocumentClass : ICscCDocument, CscCDocument
 {
     /// <summary>
     /// FileName is sent as a BSTR, so a null string arrives as a null BSTR. Failures surface as

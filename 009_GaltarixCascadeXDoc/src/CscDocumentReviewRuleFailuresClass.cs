@@ -4,7 +4,7 @@ using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
 [ComImport, ClassInterface(ClassInterfaceType.None), Guid("4CF5A181-58E0-47EB-8878-384D14EC6B2A"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-public class CscDocumentReviewRuleFailuresClass : ICscDocumentReviewRuleFailures, CscDocumentReviewRuleFailures
+public partial class CscDocumentReviewRuleFailuresClass : ICscDocumentReviewRuleFailures, CscDocumentReviewRuleFailures
 {
     /// <summary>
     /// ConfirmAllowed is marshaled as VARIANT_BOOL, the COM-interop default for bool, so true

@@ -8,7 +8,7 @@ using System.Runtime.InteropServices;
 /// members take a CscXDocTableCell interface instead.
 /// </summary>
 [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), Guid("95876105-F811-4CA5-803C-995E872AD21C")]
-public class CscFieldStatisticsClass : ICscFieldStatistics, CscFieldStatistics
+public partial class CscFieldStatisticsClass : ICscFieldStatistics, CscFieldStatistics
 {
     [MethodImpl(MethodImplOptions.InternalCall)]
     [DispId(3)]

@@ -24,7 +24,7 @@ namespace Galtarix.Cascade.XDoc
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[Guid("E71DAB52-BDFA-44F6-924B-BD34C0872C34")]
-	public class CscXDocFieldClass : ICscXDocField, CscXDocField
+	public partial class CscXDocFieldClass : ICscXDocField, CscXDocField
 	{
 		/// <summary>
 		/// DispId values identify members for late-bound callers. Renumbering them breaks dispatch
@@ -93,7 +93,7 @@ namespace Galtarix.Cascade.XDoc
 	[Guid("809366E5-2D12-4564-9EDD-3ACE5A65FF05")]
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocFieldsClass : ICscXDocFields, CscXDocFields
+	public partial class CscXDocFieldsClass : ICscXDocFields, CscXDocFields
 	{
 		/// <summary>
 		/// SpecialName with a get_ prefix marks the getter of a parameterised COM property, here
@@ -155,7 +155,7 @@ namespace Galtarix.Cascade.XDoc
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[Guid("E890A945-91FE-4C0E-A2E6-F9562BF0339D")]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class CscXDocImagesClass : ICscXDocImages, CscXDocImages
+	public partial class CscXDocImagesClass : ICscXDocImages, CscXDocImages
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1)]
@@ -185,7 +185,7 @@ namespace Galtarix.Cascade.XDoc
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[Guid("982C0E52-0471-45BC-8000-FF5A46C97A2D")]
-	public class CscXDocInfoClass : ICscXDocInfo, CscXDocInfo
+	public partial class CscXDocInfoClass : ICscXDocInfo, CscXDocInfo
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(7)]
@@ -392,7 +392,15 @@ namespace Galtarix.Cascade.XDoc
 		/// </summary>
 		CscXDocIIMFromText = 4,
 
-		CscXDocIIMFromPDF = 8
+		CscXDocIIMFromPDF = 8,
+		// Further names that callers use.
+		CscXDocInfoInitExtraction = 16,
+		XIM_FolderDocWorkset = 32,
+		eCscXDocInfoInfoInitModeClassificationFailed = 64,
+		// Further names that callers use.
+		XDocInfoInitMode_DefaultFromTiff = CscXDocIIMFromImage,
+		XDocInfoInitMode_DefaultFromText = CscXDocIIMFromText,
+		XDocInfoInitMode_DefaultFromPdf = CscXDocIIMFromPDF
 	}
 
 	[Guid("874B3F68-4A73-496A-B394-F47FA2D1DD32")]
@@ -405,7 +413,7 @@ namespace Galtarix.Cascade.XDoc
 	[Guid("874B3F68-4A73-496A-B394-F47FA2D1DD32")]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class CscXDocInfosClass : ICscXDocInfos, CscXDocInfos
+	public partial class CscXDocInfosClass : ICscXDocInfos, CscXDocInfos
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1)]
@@ -485,7 +493,15 @@ namespace Galtarix.Cascade.XDoc
 
 		CscXDocICQuantity,
 
-		CscXDocICNotManual
+		CscXDocICNotManual,
+		// Further names that callers use.
+		ICManual = CscXDocICManual,
+		ICSinglePrice = CscXDocICSinglePrice,
+		ICTotalPrice = CscXDocICTotalPrice,
+		ICDiscount = CscXDocICDiscount,
+		ICPosition = CscXDocICPosition,
+		ICDescription = CscXDocICDescription,
+		ICQuantity = CscXDocICQuantity
 	}
 
 	[Guid("9CF5CB45-9281-407C-8C69-7B16B42F6589")]
@@ -523,7 +539,12 @@ namespace Galtarix.Cascade.XDoc
 
 		CscXDocKeywordsAutoDetected,
 
-		CscXDocKeywordsManualSelected
+		CscXDocKeywordsManualSelected,
+		// Further names that callers use.
+		CscXDocKeywordState_NoKeywords = CscXDocKeywordsEmpty,
+		eXDocNone = CscXDocKeywordsEmpty,
+		CscXDocKeywordState_DefinedKeyword = CscXDocKeywordsManualSelected,
+		CscKeywordState_Valid = 3
 	}
 
 	[Guid("510CAC30-49D3-469E-9F19-58CC04CA9F00")]
@@ -536,7 +557,7 @@ namespace Galtarix.Cascade.XDoc
 	[ClassInterface(ClassInterfaceType.None)]
 	[Guid("510CAC30-49D3-469E-9F19-58CC04CA9F00")]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocKeywordsClass : ICscXDocKeywords, CscXDocKeywords
+	public partial class CscXDocKeywordsClass : ICscXDocKeywords, CscXDocKeywords
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(2)]

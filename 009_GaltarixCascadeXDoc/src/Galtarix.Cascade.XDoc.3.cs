@@ -47,7 +47,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocLinesClass : ICscXDocLines, CscXDocLines {
+	public partial class CscXDocLinesClass : ICscXDocLines, CscXDocLines {
 		// Void Append(CscXDocLine)
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
 		public virtual extern void Append([In, MarshalAs(UnmanagedType.Interface)] CscXDocLine pWord);
@@ -75,7 +75,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocMentionsClass : ICscXDocMentions, CscXDocMentions {
+	public partial class CscXDocMentionsClass : ICscXDocMentions, CscXDocMentions {
 		// Void Append(CscXDocMention)
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(2)]
 		public virtual extern void Append([In, MarshalAs(UnmanagedType.Interface)] CscXDocMention pXDocMention);
@@ -111,6 +111,10 @@ namespace Galtarix.Cascade.XDoc {
 		/// while none is added after it.
 		/// </summary>
 		CscXDocServerKBLearning,
+		// Further names that callers use.
+		CscModuleServer1 = CscXDocServerInstance1,
+		CscModuleServer2 = CscXDocServerInstance2,
+		cscXDocStatLastModification = 8
 	}
 	// CscXDocNamedEntities
 	[Guid("57E2441A-B577-4445-A296-C0FAE01E4587")]
@@ -133,7 +137,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocPageClass : ICscXDocPage, CscXDocPage {
+	public partial class CscXDocPageClass : ICscXDocPage, CscXDocPage {
 		// Void AddWord(CscXDocWord)
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(8)]
 		public virtual extern void AddWord([MarshalAs(UnmanagedType.Interface)] CscXDocWord pWord);
@@ -159,7 +163,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocPagesClass : ICscXDocPages, CscXDocPages {
+	public partial class CscXDocPagesClass : ICscXDocPages, CscXDocPages {
 		// Void Append(CscXDocPage)
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(1), TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		public virtual extern void Append([In, MarshalAs(UnmanagedType.Interface)] CscXDocPage pPage);
@@ -213,6 +217,10 @@ namespace Galtarix.Cascade.XDoc {
 		CscXDocPropertyChangesSourceUnknown,
 		CscXDocPropertyChangesSourceScript,
 		CscXDocPropertyChangesSourceProcessing,
+		// Further names that callers use.
+		cscXDocPropertyChangesSourceScript = CscXDocPropertyChangesSourceScript,
+		cscXDocPropertyChangesSourceValidation = 3,
+		cscXDocPropertyChangesSourceRepair = 4
 	}
 	/// <summary>
 	/// The implicit values are Unknown 0, String 1, Bool 2 and PercentAsDouble 3. A default value
@@ -230,13 +238,18 @@ namespace Galtarix.Cascade.XDoc {
 		/// must pick the double path for this member and not the string one.
 		/// </summary>
 		CscXDocPropertyDataTypePercentAsDouble,
+		// Further names that callers use.
+		cscXDocPropertyDataTypeString = CscXDocPropertyDataTypeString,
+		cscXDocPropertyDataTypeBool = CscXDocPropertyDataTypeBool,
+		cscXDocPropertyDataTypeRef = 4,
+		cscXDocPropertyDataTypeInt = 5
 	}
 	// CscXDocRepresentation
 	[Guid("97FBA294-16DB-43FE-90DC-C0A899BAEED8")]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocRepresentationClass : ICscXDocRepresentation, CscXDocRepresentation {
+	public partial class CscXDocRepresentationClass : ICscXDocRepresentation, CscXDocRepresentation {
 		// Void AnalyzeLines()
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(2)]
 		public virtual extern void AnalyzeLines();
@@ -270,7 +283,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocRepresentationsClass : ICscXDocRepresentations, CscXDocRepresentations {
+	public partial class CscXDocRepresentationsClass : ICscXDocRepresentations, CscXDocRepresentations {
 		// CscXDocRepresentation Create(BSTR)
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
 		[return: MarshalAs(UnmanagedType.Interface)]
@@ -310,7 +323,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocSubFieldClass : ICscXDocSubField, CscXDocSubField {
+	public partial class CscXDocSubFieldClass : ICscXDocSubField, CscXDocSubField {
 		// Void CopyTo(CscXDocSubField)
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(31)]
 		public virtual extern void CopyTo([In, MarshalAs(UnmanagedType.Interface)] CscXDocSubField pXDocSubField);
@@ -320,7 +333,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocSubFieldsClass : ICscXDocSubFields, CscXDocSubFields {
+	public partial class CscXDocSubFieldsClass : ICscXDocSubFields, CscXDocSubFields {
 		// CscXDocSubField get_ItemByName(BSTR)
 		[MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(3)]
 		[return: MarshalAs(UnmanagedType.Interface)]
@@ -344,7 +357,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocTableCellClass : ICscXDocTableCell, CscXDocTableCell {
+	public partial class CscXDocTableCellClass : ICscXDocTableCell, CscXDocTableCell {
 		// Void AddWordData(CscXDocWord)
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(13)]
 		public virtual extern void AddWordData([In, MarshalAs(UnmanagedType.Interface)] CscXDocWord pWord);
@@ -357,7 +370,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocTableCellTemplateClass : ICscXDocTableCellTemplate, CscXDocTableCellTemplate {
+	public partial class CscXDocTableCellTemplateClass : ICscXDocTableCellTemplate, CscXDocTableCellTemplate {
 		// Void CalcCellType(BSTR)
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(10)]
 		public virtual extern void CalcCellType([In, MarshalAs(UnmanagedType.BStr)] string CellText);
@@ -370,7 +383,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocTableCellTemplatesClass : ICscXDocTableCellTemplates, CscXDocTableCellTemplates {
+	public partial class CscXDocTableCellTemplatesClass : ICscXDocTableCellTemplates, CscXDocTableCellTemplates {
 		// Void Append(CscXDocTableCellTemplate)
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
 		public virtual extern void Append([In, MarshalAs(UnmanagedType.Interface)] CscXDocTableCellTemplate pCell);
@@ -393,7 +406,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocTableCellsClass : ICscXDocTableCells, CscXDocTableCells {
+	public partial class CscXDocTableCellsClass : ICscXDocTableCells, CscXDocTableCells {
 		// CscXDocTableCell get_ItemByName(BSTR)
 		[MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(2)]
 		[return: MarshalAs(UnmanagedType.Interface)]

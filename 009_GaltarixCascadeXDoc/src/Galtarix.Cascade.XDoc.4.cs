@@ -63,7 +63,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("CC0AC735-419F-4C47-9C0B-7972D67F4231")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocRepresentation {
+    public partial interface ICscXDocRepresentation {
         
         [System.Runtime.InteropServices.DispIdAttribute(2)]
         void AnalyzeLines();
@@ -113,7 +113,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("59BA05E7-B810-44AC-A0B4-20906AB078DF")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocRepresentations {
+    public partial interface ICscXDocRepresentations {
         
         /// <summary>
         /// Name is marshalled as a BSTR; the returned representation is owned through a COM
@@ -143,7 +143,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("2F28534A-3413-49A2-AB6C-448CF68DEFE7")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocSubFields {
+    public partial interface ICscXDocSubFields {
         
         [System.Runtime.InteropServices.DispIdAttribute(3)]
         [return: MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
@@ -175,7 +175,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("FFE9940D-6A2A-48A7-AAB8-6C494C57086A")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocSubField {
+    public partial interface ICscXDocSubField {
         
         [System.Runtime.InteropServices.DispIdAttribute(31)]
         void CopyTo([In()] [MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.CscXDocSubField pXDocSubField);
@@ -188,7 +188,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("DC4E4DCF-F0A4-4C84-92B8-48F3C7212504")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocTable {
+    public partial interface ICscXDocTable {
         
         [System.Runtime.InteropServices.DispIdAttribute(1)]
         void QuickCreate([In()] int Columns, [In()] int Rows);
@@ -248,7 +248,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("8A0A1932-A799-4AF9-8577-52688A3E4E91")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocTableCell {
+    public partial interface ICscXDocTableCell {
         
         [System.Runtime.InteropServices.DispIdAttribute(13)]
         void AddWordData([In()] [MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.CscXDocWord pWord);
@@ -264,7 +264,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("D31B87E4-7830-44FA-8C91-4254DA9EF7FE")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocTableCellTemplate {
+    public partial interface ICscXDocTableCellTemplate {
         
         [System.Runtime.InteropServices.DispIdAttribute(10)]
         void CalcCellType([In()] [MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string CellText);
@@ -280,7 +280,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("9672F7F8-6AA4-4DB0-B44A-44CF5840213E")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocTableCellTemplates {
+    public partial interface ICscXDocTableCellTemplates {
         
         [System.Runtime.InteropServices.DispIdAttribute(1)]
         void Append([In()] [MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.CscXDocTableCellTemplate pCell);
@@ -306,7 +306,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("5DD107A7-EC05-42E3-A53C-5C9EFF7510CD")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocTableCells {
+    public partial interface ICscXDocTableCells {
         
         [System.Runtime.InteropServices.DispIdAttribute(2)]
         [return: MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
@@ -320,7 +320,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("6AF91785-38F7-42AC-950B-A3647C23665D")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocTableColumn {
+    public partial interface ICscXDocTableColumn {
         
         [System.Runtime.InteropServices.DispIdAttribute(6)]
         int get_Top([In()] int PageIndex);
@@ -335,7 +335,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("70EB3BAA-B4A3-4981-9704-1F142127FA7C")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocTableColumns {
+    public partial interface ICscXDocTableColumns {
         
         [System.Runtime.InteropServices.DispIdAttribute(1)]
         [return: MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
@@ -370,7 +370,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("E4F83B45-2A64-4D66-8BD7-B09A45787C48")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocTableLineItemTemplate {
+    public partial interface ICscXDocTableLineItemTemplate {
         
         /// <summary>
         /// Set the line count before SetLineOptional or IsLineOptional, since both address lines by
@@ -402,7 +402,7 @@ namespace Galtarix.Cascade.XDoc {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4288)))]
     [System.Runtime.InteropServices.GuidAttribute("8BA04A2D-B628-41FC-80A0-038722D7477C")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public interface ICscXDocTableRow {
+    public partial interface ICscXDocTableRow {
         
         [System.Runtime.InteropServices.DispIdAttribute(2)]
         int get_Top([In()] int PageIndex);

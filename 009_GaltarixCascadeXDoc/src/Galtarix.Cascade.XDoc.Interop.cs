@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.XDoc {
     [TypeLibTypeAttribute(TypeLibTypeFlags.FCanCreate)]
     [ClassInterfaceAttribute(ClassInterfaceType.None)]
     [ComImportAttribute()]
-    public class CscDocumentReviewClass : CscDocumentReview, ICscDocumentReview {
+    public partial class CscDocumentReviewClass : CscDocumentReview, ICscDocumentReview {
         
         /// <summary>
         /// Dispatch ID 6 binds this call to the engine's method by number, so the name can change
@@ -77,6 +77,8 @@ namespace Galtarix.Cascade.XDoc {
         CscCTTNormal = 0,
         
         CscCCTTAnchor = 1,
+        // Further names that callers use.
+        CellTmplt_Type_Writein = 2
     }
     
     public enum CscImageColorFormat {
@@ -160,6 +162,10 @@ namespace Galtarix.Cascade.XDoc {
         CscFieldTypeFieldGroup = 2,
         
         CscFieldTypeTable = 3,
+        // Further names that callers use.
+        cscFieldSingleValue = CscFieldTypeSimpleField,
+        cscFieldTable = CscFieldTypeTable,
+        CscExtractionFieldTypeXDocValidation = 4
     }
     
     public enum CscExtractionSubFieldType {
@@ -195,5 +201,7 @@ namespace Galtarix.Cascade.XDoc {
         CscIMCorrection = 3,
         
         CscIMDocumentReview = 4,
+        // Further names that callers use.
+        cscInteractive = 5
     }
 }

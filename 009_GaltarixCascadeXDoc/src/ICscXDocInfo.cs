@@ -13,7 +13,7 @@ namespace Galtarix.Cascade.XDoc
     /// calls through IDispatch.
     /// </summary>
     [ComImport, Guid("3E7B9E3C-2DA1-474E-B641-2B64DB807215"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscXDocInfo
+    public partial interface ICscXDocInfo
     {
         /// <summary>
         /// Every member is InternalCall, so the runtime forwards the call to the COM object. A

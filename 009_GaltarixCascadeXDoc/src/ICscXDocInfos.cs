@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.XDoc
     /// return nothing.
     /// </summary>
     [ComImport, TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable), Guid("BC49A347-3A12-4196-93D9-5DA644B6C508")]
-    public interface ICscXDocInfos
+    public partial interface ICscXDocInfos
     {
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall)]
         void Add([In, MarshalAs(UnmanagedType.Interface)] CscXDocInfo pDocInfo);

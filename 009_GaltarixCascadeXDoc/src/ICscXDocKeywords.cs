@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.XDoc
     using System.Runtime.InteropServices;
 
     [ComImport, Guid("F6151105-8789-416B-93CC-28AB9198CA38"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscXDocKeywords
+    public partial interface ICscXDocKeywords
     {
         [MethodImpl(MethodImplOptions.InternalCall), DispId(2)]
         void Clear();

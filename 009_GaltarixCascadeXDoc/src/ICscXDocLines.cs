@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.XDoc
     using System.Runtime.InteropServices;
 
     [ComImport, Guid("5FAC77F9-7EEE-4C1C-BC43-6B31BC776354"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscXDocLines
+    public partial interface ICscXDocLines
     {
         /// <summary>
         /// Lines are added with Append and removed by index, and this interface declares no Insert.

@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.XDoc
     using System.Runtime.InteropServices;
 
     [ComImport, TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable), Guid("DD89840B-F26C-4B12-B27F-0C6F8C25AB48")]
-    public interface ICscXDocMentions
+    public partial interface ICscXDocMentions
     {
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall)]
         void Append([In, MarshalAs(UnmanagedType.Interface)] CscXDocMention pXDocMention);

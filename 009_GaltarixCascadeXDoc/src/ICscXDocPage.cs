@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.XDoc
     using System.Runtime.InteropServices;
 
     [ComImport, TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable), Guid("DE78EA2F-4F28-4F35-A250-2CFD8CFC98A9")]
-    public interface ICscXDocPage
+    public partial interface ICscXDocPage
     {
         /// <summary>
         /// AddWord has no [In] marker, but that is the default direction for an interface

@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.XDoc
     /// vtable and IDispatch.
     /// </summary>
     [ComImport, Guid("B8BA6B34-46E4-42D8-ABEC-2E0637BCF7CA"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscXDocPages
+    public partial interface ICscXDocPages
     {
         [TypeLibFunc(TypeLibFuncFlags.FHidden), DispId(1), MethodImpl(MethodImplOptions.InternalCall)]
         void Append([In, MarshalAs(UnmanagedType.Interface)] CscXDocPage pPage);

@@ -13,7 +13,7 @@ namespace Galtarix.Cascade.XDoc
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [Guid("A58859BA-164F-46E2-864E-03A28FD9A1F8")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscXDocTableClass : ICscXDocTable, CscXDocTable
+  public partial class CscXDocTableClass : ICscXDocTable, CscXDocTable
   {
     /// <summary>
     /// Both arguments are passed with Columns first and Rows second, the reverse of the usual
@@ -91,7 +91,7 @@ namespace Galtarix.Cascade.XDoc
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [Guid("1BCDBBB3-6BEC-49C1-BCD8-97D0CABA026D")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscXDocTableColumnClass : ICscXDocTableColumn, CscXDocTableColumn
+  public partial class CscXDocTableColumnClass : ICscXDocTableColumn, CscXDocTableColumn
   {
     [DispId(6)]
     [MethodImpl(MethodImplOptions.InternalCall)]
@@ -113,7 +113,7 @@ namespace Galtarix.Cascade.XDoc
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [Guid("6F902FEB-BA79-425F-B310-E0C92B932554")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscXDocTableColumnsClass : ICscXDocTableColumns, CscXDocTableColumns
+  public partial class CscXDocTableColumnsClass : ICscXDocTableColumns, CscXDocTableColumns
   {
     /// <summary>
     /// The column is looked up by name. Call get_ItemExists first if you don't know whether the
@@ -152,7 +152,7 @@ namespace Galtarix.Cascade.XDoc
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [Guid("E41A6508-A843-4635-A985-BC91D02454FE")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscXDocTableLineItemTemplateClass : ICscXDocTableLineItemTemplate, CscXDocTableLineItemTemplate
+  public partial class CscXDocTableLineItemTemplateClass : ICscXDocTableLineItemTemplate, CscXDocTableLineItemTemplate
   {
     /// <summary>
     /// The line count here and the per-line optional flags below use the same index range. Set the
@@ -191,7 +191,7 @@ namespace Galtarix.Cascade.XDoc
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [Guid("86AD37BF-A5B2-4F13-A5FA-02E779FDF3F5")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscXDocTableRowClass : ICscXDocTableRow, CscXDocTableRow
+  public partial class CscXDocTableRowClass : ICscXDocTableRow, CscXDocTableRow
   {
     [DispId(2)]
     [MethodImpl(MethodImplOptions.InternalCall)]
@@ -226,7 +226,7 @@ namespace Galtarix.Cascade.XDoc
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [Guid("5745EF1F-4356-460E-BCF7-14C1C81B7F47")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscXDocTableRowsClass : ICscXDocTableRows, CscXDocTableRows
+  public partial class CscXDocTableRowsClass : ICscXDocTableRows, CscXDocTableRows
   {
     [DispId(3)]
     [MethodImpl(MethodImplOptions.InternalCall)]
@@ -276,7 +276,7 @@ namespace Galtarix.Cascade.XDoc
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [Guid("438BD48C-1820-43CE-9991-760839F6A6C7")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscXDocTextLinesClass : ICscXDocTextLines, CscXDocTextLines
+  public partial class CscXDocTextLinesClass : ICscXDocTextLines, CscXDocTextLines
   {
     [DispId(1)]
     [MethodImpl(MethodImplOptions.InternalCall)]
@@ -322,7 +322,7 @@ namespace Galtarix.Cascade.XDoc
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [Guid("C0A96995-2CFE-42FE-9AFA-3E2983BB6DCB")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscXDocValidationItemsClass : ICscXDocValidationItems, CscXDocValidationItems
+  public partial class CscXDocValidationItemsClass : ICscXDocValidationItems, CscXDocValidationItems
   {
     [DispId(2)]
     [MethodImpl(MethodImplOptions.InternalCall)]
@@ -352,7 +352,7 @@ namespace Galtarix.Cascade.XDoc
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [Guid("98FF10DC-0284-46DD-9E8D-66647027F0AA")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscXDocWordsClass : ICscXDocWords, CscXDocWords
+  public partial class CscXDocWordsClass : ICscXDocWords, CscXDocWords
   {
     [DispId(1)]
     [MethodImpl(MethodImplOptions.InternalCall)]
@@ -383,7 +383,7 @@ namespace Galtarix.Cascade.XDoc
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [Guid("840F0445-6E48-4A6F-BEB8-81F29A1FE724")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscXDocZonesClass : ICscXDocZones, CscXDocZones
+  public partial class CscXDocZonesClass : ICscXDocZones, CscXDocZones
   {
     [DispId(1)]
     [MethodImpl(MethodImplOptions.InternalCall)]

@@ -13,7 +13,7 @@ namespace Galtarix.Cascade.XDoc
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
-	public class CscLocatorAlternativesFinderClass : CscLocatorAlternativesFinder, ICscLocatorAlternativesFinder
+	public partial class CscLocatorAlternativesFinderClass : CscLocatorAlternativesFinder, ICscLocatorAlternativesFinder
 	{
 		//
 		// Summary:
@@ -114,7 +114,7 @@ namespace Galtarix.Cascade.XDoc
 	[Guid("81CAA875-CCA1-9011-AB06-551B2D7B878A")]
 	[ComImport]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class CscUsrStatisticClass : CscUsrStatistic, ICscUsrStatistic
+	public partial class CscUsrStatisticClass : CscUsrStatistic, ICscUsrStatistic
 	{
 		//
 		// Summary:
@@ -155,13 +155,15 @@ namespace Galtarix.Cascade.XDoc
 	public enum CscValidationItemOwnerType
 	{
 		CscValidationItemOwnerTypeXDoc,
-		CscValidationItemOwnerTypeXFolder
+		CscValidationItemOwnerTypeXFolder,
+		// Further names that callers use.
+		vioDocumentField = CscValidationItemOwnerTypeXDoc
 	}
 	[Guid("44A663D2-E8D3-44FF-A7F3-430F0428A1C4")]
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
-	public class CscVerificationItemsClass : CscVerificationItems, ICscXDocVerificationItems
+	public partial class CscVerificationItemsClass : CscVerificationItems, ICscXDocVerificationItems
 	{
 		//
 		// Summary:
@@ -205,7 +207,7 @@ namespace Galtarix.Cascade.XDoc
 	[ComImport]
 	[ClassInterface(ClassInterfaceType.None)]
 	[Guid("B9FA3835-BC11-4EC8-864D-E42AA7EC024E")]
-	public class CscXDocAnchorZonesClass : CscXDocAnchorZones, ICscXDocAnchorZones
+	public partial class CscXDocAnchorZonesClass : CscXDocAnchorZones, ICscXDocAnchorZones
 	{
 		//
 		// Summary:
@@ -240,7 +242,7 @@ namespace Galtarix.Cascade.XDoc
 	[Guid("924DDCCC-DFED-4001-9DC1-C1D29234B013")]
 	[ComImport]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class CscXDocAnnotationsClass : CscXDocAnnotations, ICscXDocAnnotations
+	public partial class CscXDocAnnotationsClass : CscXDocAnnotations, ICscXDocAnnotations
 	{
 		//
 		// Summary:
@@ -326,7 +328,7 @@ namespace Galtarix.Cascade.XDoc
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[Guid("D9D0D5EA-F7C8-4ADA-81EF-43D9D5707CB3")]
-	public class CscXDocBarcodesClass : CscXDocBarcodes, ICscXDocBarcodes
+	public partial class CscXDocBarcodesClass : CscXDocBarcodes, ICscXDocBarcodes
 	{
 		//
 		// Summary:
@@ -353,7 +355,7 @@ namespace Galtarix.Cascade.XDoc
 	[Guid("DE60388E-7A40-4B0D-87B5-3557CFD81D0D")]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocBlocksClass : CscXDocBlocks, ICscXDocBlocks
+	public partial class CscXDocBlocksClass : CscXDocBlocks, ICscXDocBlocks
 	{
 		//
 		// Summary:
@@ -423,7 +425,7 @@ namespace Galtarix.Cascade.XDoc
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ClassInterface(ClassInterfaceType.None)]
 	[Guid("9CA45A99-6CA8-4F1F-BBDB-D96A720537DA")]
-	public class CscXDocBoxesClass : CscXDocBoxes, ICscXDocBoxes
+	public partial class CscXDocBoxesClass : CscXDocBoxes, ICscXDocBoxes
 	{
 		//
 		// Summary:
@@ -458,7 +460,7 @@ namespace Galtarix.Cascade.XDoc
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocCharClass : CscXDocChar, ICscXDocChar
+	public partial class CscXDocCharClass : CscXDocChar, ICscXDocChar
 	{
 		//
 		// Summary:
@@ -482,7 +484,7 @@ namespace Galtarix.Cascade.XDoc
 	[Guid("FC3F85F3-B3CB-48D2-9979-6382C21FD93A")]
 	[ComImport]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class CscXDocCharsClass : CscXDocChars, ICscXDocChars
+	public partial class CscXDocCharsClass : CscXDocChars, ICscXDocChars
 	{
 		//
 		// Summary:
@@ -532,7 +534,7 @@ namespace Galtarix.Cascade.XDoc
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
-	public class CscXDocFieldAlternativesClass : CscXDocFieldAlternatives, ICscXDocFieldAlternatives
+	public partial class CscXDocFieldAlternativesClass : CscXDocFieldAlternatives, ICscXDocFieldAlternatives
 	{
 		//
 		// Summary:

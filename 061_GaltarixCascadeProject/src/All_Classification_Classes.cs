@@ -14,7 +14,7 @@ namespace Galtarix.Cascade.Project
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [DefaultMember("Name")]
   [ClassInterface(ClassInterfaceType.None)]
-  public class CscConnectionClass : ICscConnection, CscConnection
+  public partial class CscConnectionClass : ICscConnection, CscConnection
   {
     /// <summary>Closes the connection.</summary>
     /// <remarks>This method disconnects the connection.</remarks>
@@ -92,7 +92,7 @@ namespace Galtarix.Cascade.Project
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [ClassInterface(ClassInterfaceType.None)]
   [Guid("4AC74720-73A2-4D5A-BA92-A5EE6500E850")]
-  public class CscClassificationOnlineLearningClass : ICscClassificationOnlineLearning, CscClassificationOnlineLearning
+  public partial class CscClassificationOnlineLearningClass : ICscClassificationOnlineLearning, CscClassificationOnlineLearning
   {
     /// <summary>
     /// Does incremental training of the top level layout classifier.
@@ -163,6 +163,9 @@ namespace Galtarix.Cascade.Project
     /// failure when no generation exists.
     /// </summary>
     FromOLPathWithoutFallback,
+    // Further names that callers use.
+    CSCLOADCLASSIFIERLOCATION_PRODUCTION = FromProjectPath,
+    oclLocateInTmp = 3
   }
 
   /// <summary>Specifies how color images are to be treated.</summary>
@@ -189,6 +192,9 @@ namespace Galtarix.Cascade.Project
     /// </summary>
     CscComboboxFillStyleFillInScript,
     CscComboboxFillStyleDictionary,
+    // Further names that callers use.
+    cscComboboxFillStyleFixed = CscComboboxFillStyleFixedList,
+    cscComboboxFillStyleScript = CscComboboxFillStyleFillInScript
   }
 
   /// <summary>
@@ -209,5 +215,12 @@ namespace Galtarix.Cascade.Project
     /// The result string must be greater than the base string based on string comparison order.
     /// </summary>
     CscComparativeAtLeast,
+    // Further names that callers use.
+    cscEqualTo = CscComparativeExactly,
+    cscGreaterThanOrEqualTo = CscComparativeAtLeast,
+    cscLessThanOrEqualTo = CscComparativeAtMost,
+    CscComparative_Exact = CscComparativeExactly,
+    CscComparative_MostLikely = CscComparativeAtMost,
+    CscComparative_LeastLikely = CscComparativeAtLeast
   }
 }

@@ -24,5 +24,14 @@ namespace Galtarix.Cascade.Project
 		/// Indicates that the connection is disabled.
 		/// </summary>
 		CscDisabled,
+		// Further names that callers use.
+		CscDatabaseConnectionNotConfigured = CscUninitialized,
+		CscDatabaseConnectionEstablished = CscSuccess,
+		CscDatabaseConnectionStateSucceeded = CscSuccess,
+		CscDatabaseConnectionStateFailed = CscFaulted,
+		eCscDatabaseOk = CscSuccess,
+		eCscDatabaseError = CscFaulted,
+		csdbConnectionValid = CscSuccess,
+		csdbConnectionError = CscFaulted
 	}
 }

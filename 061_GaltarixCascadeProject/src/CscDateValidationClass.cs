@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
 	[Guid("16d3d18e-02bb-40ee-a71a-24b53d213371")]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
-	public class CscDateValidationClass : ICscDateValidation, CscDateValidation
+	public partial class CscDateValidationClass : ICscDateValidation, CscDateValidation
 	{
 		/// <summary>
 		/// These methods report failure through a false return and ErrDescription, not through

@@ -14,7 +14,7 @@ namespace Galtarix.Cascade.Project
 	[ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
-	public class CscDictionariesClass : ICscDictionaries, CscDictionaries
+	public partial class CscDictionariesClass : ICscDictionaries, CscDictionaries
 	{
 		[DispId(2)]
 		[return: MarshalAs(UnmanagedType.Interface)]

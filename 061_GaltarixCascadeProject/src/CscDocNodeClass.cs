@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
 	[ComImport]
-	public class CscDocNodeClass : ICscDocNode, CscDocNode
+	public partial class CscDocNodeClass : ICscDocNode, CscDocNode
 	{
 		/// <summary>
 		/// Looks up a representation and a result by type name string.

@@ -13,7 +13,7 @@ namespace Galtarix.Cascade.Project
     [Guid("EF74724F-ED6A-4DD2-AE9D-7DE1ED276257")]
     [ClassInterface(ClassInterfaceType.None)]
     [ComImport()]
-    public class CscDocNodesClass : ICscDocNodes, CscDocNodes
+    public partial class CscDocNodesClass : ICscDocNodes, CscDocNodes
     {
         
         // Methods

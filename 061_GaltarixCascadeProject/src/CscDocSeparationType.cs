@@ -16,5 +16,11 @@ namespace Galtarix.Cascade.Project
         CscDocSepTypeLastPage = 2,
         
         CscDocSepTypeIgnore = 3,
+        // Further names that callers use.
+        CscDSAll = 4,
+        // Further names that callers use.
+        CscDSFirstPage = CscDocSepTypeFirstPage,
+        CscDSLastPage = CscDocSepTypeLastPage,
+        CscDSSinglePages = 5
     }
 }

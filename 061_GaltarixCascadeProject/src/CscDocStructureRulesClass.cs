@@ -13,7 +13,7 @@ namespace Galtarix.Cascade.Project
     [Guid("E44542D5-C925-4F0D-B68D-4025352911C6")]
     [ClassInterface(ClassInterfaceType.None)]
     [ComImport()]
-    public class CscDocStructureRulesClass : ICscDocStructureRules, CscDocStructureRules
+    public partial class CscDocStructureRulesClass : ICscDocStructureRules, CscDocStructureRules
     {
         
         // Methods

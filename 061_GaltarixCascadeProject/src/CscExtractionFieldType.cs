@@ -16,5 +16,31 @@ namespace Galtarix.Cascade.Project
         CscFieldTypeFieldGroup = 2,
         
         CscFieldTypeTable = 3,
+        // Further names that callers use.
+        eCscFieldTypeTable = CscFieldTypeTable,
+        Table = CscFieldTypeTable,
+        CscExtractionFieldTypeTable = CscFieldTypeTable,
+        ceftTable = CscFieldTypeTable,
+        cnTable = CscFieldTypeTable,
+        CscExtractionFieldType_Table = CscFieldTypeTable,
+        kscftTable = CscFieldTypeTable,
+        CscFieldTable = CscFieldTypeTable,
+        cscExtractionFieldTable = CscFieldTypeTable,
+        cettTable = CscFieldTypeTable,
+        CscFieldTypeField = CscFieldTypeSimpleField,
+        Value = CscFieldTypeSimpleField,
+        CscExtractionSingleFieldType = CscFieldTypeSimpleField,
+        cscFieldTypeScalar = CscFieldTypeSimpleField,
+        FLD_EXT_SINGLESTRING = CscFieldTypeSimpleField,
+        eExFldRegular = CscFieldTypeSimpleField,
+        CscFieldNormal = CscFieldTypeSimpleField,
+        eCscFixField = CscFieldTypeSimpleField,
+        CscExtractionMultiFieldType = CscFieldTypeFieldGroup,
+        kGroup = CscFieldTypeFieldGroup,
+        EFT_IMAGEONLY = 4,
+        eDocumentField = 5,
+        kscftDocument = 6,
+        kscftPage = 7,
+        cscFieldButtonRadioGroup = 8
     }
 }

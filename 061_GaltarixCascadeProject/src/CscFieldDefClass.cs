@@ -14,7 +14,7 @@ namespace Galtarix.Cascade.Project
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ComImport()]
-    public class CscFieldDefClass : ICscFieldDef, CscFieldDef, _ICscFieldEvents_Event
+    public partial class CscFieldDefClass : ICscFieldDef, CscFieldDef, _ICscFieldEvents_Event
     {
         
         // Methods

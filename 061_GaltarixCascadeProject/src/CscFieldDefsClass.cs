@@ -12,7 +12,7 @@ namespace Galtarix.Cascade.Project
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [Guid("703F2264-56DA-4B64-854D-42A6BE901A2B")]
     [ComImport()]
-    public class CscFieldDefsClass : ICscFieldDefs, CscFieldDefs
+    public partial class CscFieldDefsClass : ICscFieldDefs, CscFieldDefs
     {
         
         // Properties

@@ -12,7 +12,7 @@ namespace Galtarix.Cascade.Project
     [ClassInterface(ClassInterfaceType.None)]
     [Guid("0A78EA5D-3A85-4DF4-9920-1EF1066686A8")]
     [ComImport()]
-    public class CscFieldFormattersClass : ICscFieldFormatters, CscFieldFormatters
+    public partial class CscFieldFormattersClass : ICscFieldFormatters, CscFieldFormatters
     {
         
         // Properties

@@ -13,6 +13,8 @@ namespace Galtarix.Cascade.Project
 
 		CscProjectWarningMisc = 1,
 
-		CscProjectLoadErrors = 2
+		CscProjectLoadErrors = 2,
+		// Further names that callers use.
+		cscProjWarnUpgrade = CscProjectWarningUpgrade
 	}
 }

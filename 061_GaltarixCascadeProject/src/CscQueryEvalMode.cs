@@ -13,6 +13,9 @@ namespace Galtarix.Cascade.Project
 
 		CscEvalMatchQuery = 1,
 
-		CscEvalMatchRecord = 2
+		CscEvalMatchRecord = 2,
+		// Further names that callers use.
+		CscQueryModeFuzzyMetaphone = 3,
+		EvalModeMedium = 4
 	}
 }

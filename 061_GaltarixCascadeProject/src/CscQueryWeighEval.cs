@@ -17,6 +17,8 @@ namespace Galtarix.Cascade.Project
 
 		CscWeightEvalUserDef = 3,
 
-		CscWeightEvalDatabase = 4
+		CscWeightEvalDatabase = 4,
+		// Further names that callers use.
+		csc_qw_User = CscWeightEvalUserDef
 	}
 }

@@ -11,6 +11,9 @@ namespace Galtarix.Cascade.Project
 
 		CscReferenceDateToday = 0,
 
-		CscReferenceDateFixDate = 1
+		CscReferenceDateFixDate = 1,
+		// Further names that callers use.
+		cscDateToday = CscReferenceDateToday,
+		cscDateFix = CscReferenceDateFixDate
 	}
 }

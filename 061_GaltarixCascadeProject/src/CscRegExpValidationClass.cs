@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
 	[System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
 	[System.Runtime.InteropServices.Guid("1C4B501D-46BD-43B2-AE49-4798140BDDAF")]
-	public class CscRegExpValidationClass : ICscRegExpValidation, CscRegExpValidation
+	public partial class CscRegExpValidationClass : ICscRegExpValidation, CscRegExpValidation
 	{
 
 		/// <summary>

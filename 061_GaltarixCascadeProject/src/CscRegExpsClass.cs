@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
 	[System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
 	[System.Runtime.InteropServices.Guid("2126DF9E-C546-49E8-9F5B-4F44B05BF204")]
-	public class CscRegExpsClass : ICscRegExps, CscRegExps
+	public partial class CscRegExpsClass : ICscRegExps, CscRegExps
 	{
 
 		/// <summary>

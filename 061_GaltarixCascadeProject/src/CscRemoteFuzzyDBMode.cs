@@ -14,6 +14,12 @@ namespace Galtarix.Cascade.Project
 
 		eDBExtraction = 2,
 
-		eDBAny = 255
+		eDBAny = 255,
+		// Further names that callers use.
+		eRemoteValidationDB = eDBValidation,
+		eRemoteExtractionDB = eDBExtraction,
+		eRemoteAnyDB = eDBAny,
+		cscRemoteFuzzyDBModeUnknown = 0,
+		cscRemoteFuzzyDBModeEnd = 3
 	}
 }

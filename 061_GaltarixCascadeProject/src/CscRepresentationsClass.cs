@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
 	[System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
 	[System.Runtime.InteropServices.Guid("91A6C2D3-0ADA-44D7-A647-884E115865D5")]
-	public class CscRepresentationsClass : ICscRepresentations, CscRepresentations
+	public partial class CscRepresentationsClass : ICscRepresentations, CscRepresentations
 	{
 
 		[System.Runtime.InteropServices.DispId(3)]

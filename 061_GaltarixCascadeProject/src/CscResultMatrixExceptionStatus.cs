@@ -14,6 +14,8 @@ namespace Galtarix.Cascade.Project
 
 		CscResultMatrixExceptionValid = 1,
 
-		CscResultMatrixExceptionUnclassified = 2
+		CscResultMatrixExceptionUnclassified = 2,
+		// Further names that callers use.
+		cscResultMatrixExceptionStatus_Accept = CscResultMatrixExceptionValid
 	}
 }

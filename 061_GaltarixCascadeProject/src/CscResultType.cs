@@ -21,6 +21,18 @@ namespace Galtarix.Cascade.Project
         CscResultTypeRedirected = 0x20,
         CscResultTypeSubtree = 0x100,
         CscResultTypeUnknown = 0,
-        CscResultTypeWeighted = 2
+        CscResultTypeWeighted = 2,
+        // Further names that callers use.
+        csResFinal = CscResultTypeFinalResult,
+        csResLNo = CscResultTypeLocalNo,
+        csResYes = CscResultTypeLocalYes,
+        CSCRESULT_TYPE_VALID = CscResultTypeLocalValid,
+        csResRedirect = CscResultTypeRedirected,
+        csResDefault = CscResultTypeDefault,
+        csResPNo = CscResultTypePropagatedNo,
+        csResSubtree = CscResultTypeSubtree,
+        csResWinsParent = CscResultTypeParentRepChilds,
+        csResWinsChild = CscResultTypeChildOverrulesParent,
+        csResSubRedirect = 32768
     }
 }

@@ -8,6 +8,16 @@ namespace Galtarix.Cascade.Project
         /// </summary>
         CscMSSQL,
         CscODBC,
-        CscOracle
+        CscOracle,
+        // Further names that callers use.
+        cnSQL = CscMSSQL,
+        CscSQLCNTypeMSSQL = CscMSSQL,
+        Odbc = CscODBC,
+        CscSQLCNTypeODBC = CscODBC,
+        CscSQLCNTypeOracle = CscOracle,
+        csdbOracle = CscOracle,
+        SQLORACLE = CscOracle,
+        OleDb = 3,
+        CscSQLCNTypeDB2 = 4
     }
 }

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
     /// interfaces.
     /// </summary>
     [ComImport, Guid("6d390d1e-022f-41e5-be9e-5a2f7f0820e3"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscSQLDataTableClass : ICscSQLDataTable, CscSQLDataTable
+    public partial class CscSQLDataTableClass : ICscSQLDataTable, CscSQLDataTable
     {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall), DispId(4)][return: MarshalAs(UnmanagedType.Interface)]

@@ -9,6 +9,14 @@ namespace Galtarix.Cascade.Project
         CscSQLDate = 1,
         CscSQLNumeric = 3,
         CscSQLString = 0,
-        CscSQLUnkown = -1
+        CscSQLUnkown = -1,
+        // Further names that callers use.
+        kCscSFT_String = CscSQLString,
+        kCscSFT_DateTime = CscSQLDate,
+        kCscSFT_BooleanAsInt = CscSQLBool,
+        kCscSFT_Double = CscSQLNumeric,
+        SQL_DateTime = CscSQLDate,
+        SQL_Boolean = CscSQLBool,
+        SQL_Numeric = CscSQLNumeric
     }
 }

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
     /// every field and condition first.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("ca14fe9a-ec40-472d-96b9-43c57d7b2ec8"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscSQLQueryClass : ICscSQLQuery, CscSQLQuery
+    public partial class CscSQLQueryClass : ICscSQLQuery, CscSQLQuery
     {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall), DispId(1)]

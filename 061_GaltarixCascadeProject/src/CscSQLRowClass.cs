@@ -8,7 +8,7 @@ namespace Galtarix.Cascade.Project
     /// Cells can be read either by column name or by position.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("8a3b1ca3-a43a-43b6-bdf8-676df5de4a42"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class CscSQLRowClass : ICscSQLRow, CscSQLRow
+    public partial class CscSQLRowClass : ICscSQLRow, CscSQLRow
     {
         // Methods
         [DispId(3), MethodImpl(MethodImplOptions.InternalCall)][return: MarshalAs(UnmanagedType.Interface)]

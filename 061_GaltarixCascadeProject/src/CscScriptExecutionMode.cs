@@ -17,6 +17,21 @@ namespace Galtarix.Cascade.Project
         CscScriptModeVerification = 5,
         CscScriptModeVerificationDesign = 6,
         CscScriptModeDocumentReview = 7,
-        CscScriptModeCorrection = 8
+        CscScriptModeCorrection = 8,
+        // Further names that callers use.
+        ServerMode = CscScriptModeServer,
+        ValidationMode = CscScriptModeValidation,
+        VerificationMode = CscScriptModeVerification,
+        ReviewMode = CscScriptModeDocumentReview,
+        eclScriptValidation = CscScriptModeValidation,
+        eclScriptVerification = CscScriptModeVerification,
+        eclScriptTesting = 9,
+        cscScriptExecutionModeStandard = 10,
+        cscScriptExecutionModeEnableEvents = 11,
+        cscScriptExecutionModeCheckpoints = 12,
+        cscScriptExecutionBasic = 13,
+        SEM_ScriptLine = 14,
+        STATIC_CodeAndSubclasses = 15,
+        eScriptExecutionAllRemote = 16
     }
 }

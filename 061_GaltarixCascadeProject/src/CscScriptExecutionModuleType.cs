@@ -6,6 +6,9 @@ namespace Galtarix.Cascade.Project
     public enum CscScriptExecutionModuleType
     {
         CscScriptModuleTypeThinClient = 0,
-        CscScriptModuleTypeRichClient = 1
+        CscScriptModuleTypeRichClient = 1,
+        // Further names that callers use.
+        Rich = CscScriptModuleTypeRichClient,
+        Classic = 2
     }
 }

@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project {
     /// </summary>
     [Guid("E948D507-36A2-4335-957B-5BCC77BCCF9D"), TypeLibType((TypeLibTypeFlags.FCanCreate)), ClassInterface(ClassInterfaceType.None)]
     [ComImport()]
-    public class CscValidationLabelsClass : ICscValidationLabels, CscValidationLabels {
+    public partial class CscValidationLabelsClass : ICscValidationLabels, CscValidationLabels {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
         public virtual extern void Add([MarshalAs(UnmanagedType.Interface), In] CscValidationLabel pNewLabel);

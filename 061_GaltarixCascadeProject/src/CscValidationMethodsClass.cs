@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project {
     /// </summary>
     [Guid("B252DB29-10B4-4488-B169-519578CB4382"), TypeLibType((TypeLibTypeFlags.FCanCreate)), ClassInterface(ClassInterfaceType.None)]
     [ComImport()]
-    public class CscValidationMethodsClass : ICscValidationMethods, CscValidationMethods {
+    public partial class CscValidationMethodsClass : ICscValidationMethods, CscValidationMethods {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall), DispId(2)]
         [return: MarshalAs(UnmanagedType.Interface)]

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project {
     /// </summary>
     [Guid("A4C629A0-E3CA-4CD5-BC74-B4DFC7E33B8B"), TypeLibType((TypeLibTypeFlags.FCanCreate)), ClassInterface(ClassInterfaceType.None)]
     [ComImport()]
-    public class CscValidationRulesClass : ICscValidationRules, CscValidationRules {
+    public partial class CscValidationRulesClass : ICscValidationRules, CscValidationRules {
         // Methods
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Interface)]

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project {
     /// </summary>
     [Guid("0765C1C3-4BE7-44F3-A8DF-E3D71D721541"), ClassInterface(ClassInterfaceType.None), TypeLibType((TypeLibTypeFlags.FCanCreate))]
     [ComImport()]
-    public class CscValidationTabClass : ICscValidationTab, CscValidationTab {
+    public partial class CscValidationTabClass : ICscValidationTab, CscValidationTab {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall), DispId(7)]
         public virtual extern void Clear();

@@ -5,6 +5,11 @@ namespace Galtarix.Cascade.Project {
     public enum CscValidationTableColumnStyle {
         CscValidationTableColumnStyleStandard = 0,
         CscValidationTableColumnStyleCheckbox = 1,
-        CscValidationTableColumnStyleCombobox = 2
+        CscValidationTableColumnStyleCombobox = 2,
+        // Further names that callers use.
+        Standard = CscValidationTableColumnStyleStandard,
+        Checkbox = CscValidationTableColumnStyleCheckbox,
+        Combobox = CscValidationTableColumnStyleCombobox,
+        ctsEdit = CscValidationTableColumnStyleStandard
     }
 }

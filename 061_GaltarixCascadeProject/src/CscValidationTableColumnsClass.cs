@@ -8,7 +8,7 @@ namespace Galtarix.Cascade.Project {
     /// </summary>
     [TypeLibType((TypeLibTypeFlags.FCanCreate)), Guid("6252B270-CC7B-4EB7-A06A-05B647248B87"), ClassInterface(ClassInterfaceType.None)]
     [ComImport()]
-    public class CscValidationTableColumnsClass : ICscValidationTableColumns, CscValidationTableColumns {
+    public partial class CscValidationTableColumnsClass : ICscValidationTableColumns, CscValidationTableColumns {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
         public virtual extern void Add([MarshalAs(UnmanagedType.Interface), In] CscValidationTableColumn pNewTableColumn);

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project {
     /// </summary>
     [Guid("F2C2BEE3-ABAF-4268-8FB8-1105C656C552"), TypeLibType((TypeLibTypeFlags.FCanCreate)), ClassInterface(ClassInterfaceType.None)]
     [ComImport()]
-    public class CscValidationTablesClass : ICscValidationTables, CscValidationTables {
+    public partial class CscValidationTablesClass : ICscValidationTables, CscValidationTables {
         // Methods
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void Add([MarshalAs(UnmanagedType.Interface), In] CscValidationTable pNewTable);

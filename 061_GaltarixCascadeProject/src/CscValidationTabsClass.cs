@@ -8,7 +8,7 @@ namespace Galtarix.Cascade.Project {
     /// </summary>
     [TypeLibType((TypeLibTypeFlags.FCanCreate)), ClassInterface(ClassInterfaceType.None), Guid("70E06107-5A42-4E02-9493-FD68BF4A89B1")]
     [ComImport()]
-    public class CscValidationTabsClass : ICscValidationTabs, CscValidationTabs {
+    public partial class CscValidationTabsClass : ICscValidationTabs, CscValidationTabs {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
         public virtual extern void Add([MarshalAs(UnmanagedType.Interface), In] CscValidationTab pNewTab);

@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project {
     /// </summary>
     [Guid("EBE9E9E3-35C1-46F9-8A56-5AA31D05DEB4"), TypeLibType((TypeLibTypeFlags.FCanCreate)), ClassInterface(ClassInterfaceType.None)]
     [ComImport()]
-    public class CscValidationViewersClass : ICscValidationViewers, CscValidationViewers {
+    public partial class CscValidationViewersClass : ICscValidationViewers, CscValidationViewers {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
         public virtual extern void Add([MarshalAs(UnmanagedType.Interface), In] CscValidationViewer pNewViewer);

@@ -16,7 +16,15 @@ namespace Galtarix.Cascade.Project
 		CscGreaterEqual = 5,
 		CscLessEqual = 6,
 		CscLessGreater = 7,
-		CscLike = 8
+		CscLike = 8,
+		// Further names that callers use.
+		kCscOpEqual = CscEqual,
+		kCscOpNotEqual = CscNotEqual,
+		kCscOpGreater = CscGreaterThan,
+		kCscOpLess = CscLessThan,
+		kCscOpGreaterOrEqual = CscGreaterEqual,
+		kCscOpLessOrEqual = CscLessEqual,
+		kCscOpLike = CscLike
 	}
 
 	/// <summary>
@@ -177,7 +185,7 @@ namespace Galtarix.Cascade.Project
 	[Guid("E6A7CD34-5995-42AD-8AA1-83DA0DAF9479")]
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscPercentageFormatterClass : ICscPercentageFormatter, CscPercentageFormatter
+	public partial class CscPercentageFormatterClass : ICscPercentageFormatter, CscPercentageFormatter
 
 	{
 		[DispId(4)]
@@ -375,7 +383,7 @@ namespace Galtarix.Cascade.Project
 	[Guid("339D8EAC-D34D-11E0-B521-89104924019B")]
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscOLProblemCommentsClass : ICscOLProblemComments, CscOLProblemComments
+	public partial class CscOLProblemCommentsClass : ICscOLProblemComments, CscOLProblemComments
 
 	{
 		[DispId(1)]
@@ -396,7 +404,7 @@ namespace Galtarix.Cascade.Project
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[Guid("C7506E40-D301-11E0-9572-0800200C9A66")]
-	public class CscOLProblemCommentClass : ICscOLProblemComment, CscOLProblemComment
+	public partial class CscOLProblemCommentClass : ICscOLProblemComment, CscOLProblemComment
 
 	{
 		[DispId(3)]

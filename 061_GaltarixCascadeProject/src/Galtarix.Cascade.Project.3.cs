@@ -85,7 +85,11 @@ namespace Galtarix.Cascade.Project
     {
         CscScriptEventTypeDate = 2,
         CscScriptEventTypeDouble = 1,
-        CscScriptEventTypeText = 0
+        CscScriptEventTypeText = 0,
+        // Further names that callers use.
+        _ScriptFormatterEventText = CscScriptEventTypeText,
+        _ScriptFormatterEventDouble = CscScriptEventTypeDouble,
+        _ScriptFormatterEventDate = CscScriptEventTypeDate
     }
 
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("4A65B539-51A1-438D-B4A9-410ED8C269AE"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
@@ -112,7 +116,11 @@ namespace Galtarix.Cascade.Project
     public enum CscScriptStructureMethodEventType
     {
         CscScriptStructureMethodEventTypeDocument = 0,
-        CscScriptStructureMethodEventTypeFolder = 1
+        CscScriptStructureMethodEventTypeFolder = 1,
+        // Further names that callers use.
+        ScriptSMEVENT_DOCUMENT = CscScriptStructureMethodEventTypeDocument,
+        ScriptSMEVENT_FOLDER = CscScriptStructureMethodEventTypeFolder,
+        cssmeDetermineNewFolderStructure = 2
     }
 
     [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), Guid("97FDB0E9-7A0D-4401-9187-6E24641776C7")]
@@ -174,7 +182,11 @@ namespace Galtarix.Cascade.Project
     public enum CscScriptValidationEventType
     {
         CscScriptEventTypeDocument = 0,
-        CscScriptEventTypeFolder = 1
+        CscScriptEventTypeFolder = 1,
+        // Further names that callers use.
+        CscScriptValidationDocumentEvent = CscScriptEventTypeDocument,
+        CscScriptValidationFolderEvent = CscScriptEventTypeFolder,
+        CscScriptEventDocument = CscScriptEventTypeDocument
     }
 
     [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("3E3F7221-5E4E-423B-B4FD-47261392648D")]

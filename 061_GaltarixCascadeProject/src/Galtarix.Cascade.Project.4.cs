@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
   /// object.
   /// </summary>
   [ComImport, Guid("B1B59513-AB2D-410C-98A7-6BDD7D0EFCDF"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-  public class CscSubMenusClass : ICscSubMenus, CscSubMenus
+  public partial class CscSubMenusClass : ICscSubMenus, CscSubMenus
   {
     /// <summary>
     /// DispIds identify members for late-bound IDispatch callers. Renumbering one sends script
@@ -29,7 +29,7 @@ namespace Galtarix.Cascade.Project
   }
 
   [ComImport, ClassInterface(ClassInterfaceType.None), Guid("0DBDF2FA-EC17-4968-B448-EF1E3FC45246"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-  public class CscSubTreeClassifiersClass : ICscSubTreeClassifiers, CscSubTreeClassifiers
+  public partial class CscSubTreeClassifiersClass : ICscSubTreeClassifiers, CscSubTreeClassifiers
   {
     /// <summary>
     /// This class starts its DispIds at 3. The numbers come from the type library, so they must not
@@ -47,7 +47,7 @@ namespace Galtarix.Cascade.Project
   }
 
   [ComImport, Guid("8FF59766-49C7-4476-87AB-998A5E3AE2F8"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-  public class CscTableModelClass : ICscTableModel, CscTableModel
+  public partial class CscTableModelClass : ICscTableModel, CscTableModel
   {
     /// <summary>
     /// Hidden in the type library (FHidden), so browsers and IntelliSense over the COM type do not
@@ -67,7 +67,7 @@ namespace Galtarix.Cascade.Project
   }
 
   [ComImport, Guid("35A9EE20-6C7F-47F1-807F-2599ACC426F1"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-  public class CscTableModelsClass : ICscTableModels, CscTableModels
+  public partial class CscTableModelsClass : ICscTableModels, CscTableModels
   {
     [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
     [return: MarshalAs(UnmanagedType.Interface)]
@@ -108,7 +108,14 @@ namespace Galtarix.Cascade.Project
   public enum CscTaxModel
   {
     CscTaxModelVAT,
-    CscTaxModelSalesAndUseTax
+    CscTaxModelSalesAndUseTax,
+    // Further names that callers use.
+    CT_VAT = CscTaxModelVAT,
+    ctmVAT = CscTaxModelVAT,
+    ctmSalesTax = CscTaxModelSalesAndUseTax,
+    cscTaxModelBasic = 2,
+    cscTaxModelTaxFree = 3,
+    csTaxModelSimple = 4
   }
 
   /// <summary>
@@ -123,11 +130,17 @@ namespace Galtarix.Cascade.Project
     TextEncodingUTF16_BE,
     TextEncodingUTF32_LE,
     TextEncodingUTF32_BE,
-    TextEncodingUTF8
+    TextEncodingUTF8,
+    // Further names that callers use.
+    CscTextEncodingUSASCII = TextEncodingASCII,
+    CscTextEncodingUnicodeLittleEndian = TextEncodingUTF16_LE,
+    CscTextEncodingUnicodeBigEndian = TextEncodingUTF16_BE,
+    CscTextEncodingUTF_8 = TextEncodingUTF8,
+    CscTextEncodingAnsi = 7
   }
 
   [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("630F6C89-E18D-4272-BA87-40D566709895")]
-  public class CscTextHighlightingClass : ICscTextHighlighting, CscTextHighlighting
+  public partial class CscTextHighlightingClass : ICscTextHighlighting, CscTextHighlighting
   {
     [DispId(110), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
     public virtual extern void ClearItems();
@@ -204,11 +217,15 @@ namespace Galtarix.Cascade.Project
   {
     CscUClsPagesAlwaysAttach,
     CscUClsPagesAlwaysNewDoc,
-    CscUClsPagesNewDocIfFirstUnclassified
+    CscUClsPagesNewDocIfFirstUnclassified,
+    // Further names that callers use.
+    CSC_UCP_New_Document_With_Unclassified = CscUClsPagesAlwaysNewDoc,
+    CSC_UCP_Automatic_Treatment = 3,
+    CSC_UCP_All_Unclassified = 4
   }
 
   [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("0B472F61-84F7-4B70-B969-5946D04EF415")]
-  public class CscValidationButtonClass : ICscValidationButton, CscValidationButton
+  public partial class CscValidationButtonClass : ICscValidationButton, CscValidationButton
   {
     /// <summary>
     /// The DispIds are hexadecimal: 0x14 is 20, up to 0x18 = 24, then 0x29 = 41 to 0x2e = 46. Write
@@ -255,13 +272,27 @@ namespace Galtarix.Cascade.Project
   public enum CscValidationButtonSearchMode
   {
     CscValidationButtonSearchAllColumns,
-    CscValidationButtonSearchPerColumn
+    CscValidationButtonSearchPerColumn,
+    // Further names that callers use.
+    cscSearchOverAllColumns = CscValidationButtonSearchAllColumns,
+    ValidationButtonSearchModeSearchAllColumns = CscValidationButtonSearchAllColumns,
+    csc_vbsm_ConcatenatedQuery = CscValidationButtonSearchAllColumns,
+    kCscVBSM_Separate = CscValidationButtonSearchPerColumn,
+    ValidationButtonSearchModeSearchRow = 2
   }
 
   public enum CscValidationButtonType
   {
     CscValidationButtonStandard,
-    CscValidationButtonDBLookup
+    CscValidationButtonDBLookup,
+    // Further names that callers use.
+    CscValidationButtonTypeStandard = CscValidationButtonStandard,
+    CscValidationButtonTypeDBLookup = CscValidationButtonDBLookup,
+    cscButtonTypeDbLookup = CscValidationButtonDBLookup,
+    cscButtonDBLookupButton = CscValidationButtonDBLookup,
+    ValidationButtonTypeImage = 2,
+    Multiple = 3,
+    cvbDBReset = 4
   }
 
   /// <summary>
@@ -273,11 +304,24 @@ namespace Galtarix.Cascade.Project
     CscValidationButtonWildcardNone,
     CscValidationButtonWildcardStart,
     CscValidationButtonWildcardEnd,
-    CscValidationButtonWildcardStartEnd
+    CscValidationButtonWildcardStartEnd,
+    // Further names that callers use.
+    kCscVBW_None = CscValidationButtonWildcardNone,
+    kCscVBW_Start = CscValidationButtonWildcardStart,
+    kCscVBW_End = CscValidationButtonWildcardEnd,
+    kCscVBW_Both = CscValidationButtonWildcardStartEnd,
+    CscWildcardUndefined = CscValidationButtonWildcardNone,
+    CscWildcardAtFirst = CscValidationButtonWildcardStart,
+    CscWildcardAtLast = CscValidationButtonWildcardEnd,
+    CscWildcardAtBothEnds = CscValidationButtonWildcardStartEnd,
+    None = CscValidationButtonWildcardNone,
+    First = CscValidationButtonWildcardStart,
+    Last = CscValidationButtonWildcardEnd,
+    Both = CscValidationButtonWildcardStartEnd
   }
 
   [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("AFDE20A2-C5DF-4EC1-B215-479B446D330F")]
-  public class CscValidationButtonsClass : ICscValidationButtons, CscValidationButtons
+  public partial class CscValidationButtonsClass : ICscValidationButtons, CscValidationButtons
   {
     [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
     public virtual extern void Add([In, MarshalAs(UnmanagedType.Interface)] CscValidationButton pNewButton);
@@ -292,7 +336,7 @@ namespace Galtarix.Cascade.Project
   }
 
   [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("A91DD34A-2438-4BE8-8F70-6A1CFBBA4464")]
-  public class CscValidationComboSettingsClass : ICscValidationComboSettings, CscValidationComboSettings
+  public partial class CscValidationComboSettingsClass : ICscValidationComboSettings, CscValidationComboSettings
   {
     [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
     [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType=VarEnum.VT_BSTR)]
@@ -306,7 +350,7 @@ namespace Galtarix.Cascade.Project
   }
 
   [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), Guid("3769AC41-9940-49FC-9C3C-7D99AA001D1B")]
-  public class CscValidationFieldClass : ICscValidationField, CscValidationField
+  public partial class CscValidationFieldClass : ICscValidationField, CscValidationField
   {
     /// <summary>
     /// Same SAFEARRAY-of-BSTR marshalling as the combo settings. Each call returns a fresh managed

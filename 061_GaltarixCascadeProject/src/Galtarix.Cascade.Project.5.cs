@@ -200,7 +200,7 @@ namespace Galtarix.Cascade.Project
                     | (TypeLibTypeFlags.FNonExtensible 
                     | TypeLibTypeFlags.FDual))))]
     [Guid("97857E31-FEF2-4FA6-BD17-2073E5249D9D")]
-    public interface ICscFieldDef
+    public partial interface ICscFieldDef
     {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(21)]

@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.GuidAttribute("F6497582-D446-47B1-81B7-07297A82484F")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    public class CscLocalizationsClass : ICscLocalizations, CscLocalizations {
+    public partial class CscLocalizationsClass : ICscLocalizations, CscLocalizations {
         
         /// <summary>
         /// Both strings are marshaled as BSTR, and a null C# string arrives as a null BSTR. The
@@ -196,7 +196,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.GuidAttribute("E59DFD34-0808-47CC-9D59-2799D2FED0F9")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    public class CscLocatorDefsClass : ICscLocatorDefs, CscLocatorDefs {
+    public partial class CscLocatorDefsClass : ICscLocatorDefs, CscLocatorDefs {
         
         /// <summary>
         /// This is the getter of an indexed property, ItemByIndex(Index). The index base is decided
@@ -312,7 +312,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.GuidAttribute("C0F71AB3-3F15-4B17-AD48-6024A2E9941A")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    public class CscLocatorFieldInfosClass : ICscLocatorFieldInfos, CscLocatorFieldInfos {
+    public partial class CscLocatorFieldInfosClass : ICscLocatorFieldInfos, CscLocatorFieldInfos {
         
         /// <summary>
         /// This is the getter of an indexed property, ItemByLocatorFieldName(name).
@@ -336,6 +336,9 @@ namespace Galtarix.Cascade.Project {
         CscLocRegionBackgroundAllow = 0,
         
         CscLocRegionBackgroundDeny = 1,
+        // Further names that callers use.
+        CSC_LOC_REGION_BACKGROUND_TYPE_INCLUDE = CscLocRegionBackgroundAllow,
+        CSC_LOC_REGION_BACKGROUND_TYPE_EXCLUDE = CscLocRegionBackgroundDeny
     }
     
     /// <summary>
@@ -365,6 +368,11 @@ namespace Galtarix.Cascade.Project {
         /// uses.
         /// </summary>
         CscLocRegionPageAll = 255,
+        // Further names that callers use.
+        CSC_LOC_REGION_PAGE_FIRST = CscLocRegionPageFirst,
+        CSC_LOC_REGION_PAGE_MIDDLE = CscLocRegionPageMiddle,
+        CSC_LOC_REGION_PAGE_LAST = CscLocRegionPageLast,
+        CSC_LOC_REGION_PAGE_FIRST_LAST = CscLocRegionPageFirstLast
     }
 
     /// <summary>
@@ -391,6 +399,11 @@ namespace Galtarix.Cascade.Project {
         /// The four named flags OR to 15. All (255) sets the whole low byte.
         /// </summary>
         CscLocRegionUnitPercentAll = 255,
+        // Further names that callers use.
+        CSC_LOC_REGION_UNIT_PERCENTX = CscLocRegionUnitPercentLeft,
+        CSC_LOC_REGION_UNIT_PERCENTY = CscLocRegionUnitPercentTop,
+        CSC_LOC_REGION_UNIT_PERCENTW = CscLocRegionUnitPercentWidth,
+        CSC_LOC_REGION_UNIT_PERCENTH = CscLocRegionUnitPercentHeight
     }
 
     /// <summary>
@@ -401,7 +414,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.GuidAttribute("1FC2C7BA-AF99-44EE-9BE0-0A164308B02C")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    public class CscLocatorRegionsClass : ICscLocatorRegions, CscLocatorRegions {
+    public partial class CscLocatorRegionsClass : ICscLocatorRegions, CscLocatorRegions {
         
         /// <summary>
         /// This clears the regions of this collection.
@@ -502,7 +515,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.GuidAttribute("4E9E9E04-9884-44F8-ACF9-2B1D40891333")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    public class CscMainMenuClass : ICscMainMenu, CscMainMenu {
+    public partial class CscMainMenuClass : ICscMainMenu, CscMainMenu {
         
         /// <summary>
         /// This takes the coclass interface CscLocalizations, so either a CscLocalizationsClass or
@@ -548,7 +561,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.GuidAttribute("91EF6B21-48B3-4700-97FA-2842D141F2E2")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    public class CscMaskedAreasClass : ICscMaskedAreas, CscMaskedAreas {
+    public partial class CscMaskedAreasClass : ICscMaskedAreas, CscMaskedAreas {
         
         /// <summary>
         /// The area is passed as a COM interface pointer. Remove then works by int index.
@@ -569,7 +582,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.GuidAttribute("AC03294D-3F22-451B-9B6A-8247C67C0132")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    public class CscModelColumnsClass : ICscModelColumns, CscModelColumns {
+    public partial class CscModelColumnsClass : ICscModelColumns, CscModelColumns {
         
         /// <summary>
         /// Removal is by position. To find an item by ID first, use ItemIDExists or ItemByGuid.

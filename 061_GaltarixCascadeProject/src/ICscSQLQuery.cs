@@ -12,7 +12,7 @@ namespace Galtarix.Cascade.Project
 	[Guid("DFA5BD3E-AF50-43B1-B1EB-49E3C35BB949")]
 	[InterfaceType(ComInterfaceType.InterfaceIsDual)]
 	[TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible)]
-	public interface ICscSQLQuery
+	public partial interface ICscSQLQuery
 	{
 		/// <summary>
 		/// InternalCall with ComImport means the call goes through the COM vtable; the body lives

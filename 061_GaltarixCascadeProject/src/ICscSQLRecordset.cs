@@ -11,7 +11,7 @@ namespace Galtarix.Cascade.Project
 	[ComImport]
 	[Guid("7CB43E15-1CD7-47D4-9689-2C58023ECFFC")]
 	[TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible)]
-	public interface ICscSQLRecordset
+	public partial interface ICscSQLRecordset
 	{
 		/// <summary>
 		/// DispId 3 is fixed by the type library; renumbering breaks late-bound callers.

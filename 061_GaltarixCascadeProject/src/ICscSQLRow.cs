@@ -12,7 +12,7 @@ namespace Galtarix.Cascade.Project
 	[InterfaceType(ComInterfaceType.InterfaceIsDual)]
 	[Guid("73EB55EA-4B45-46CB-B394-8D3AB9F2F521")]
 	[TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-	public interface ICscSQLRow
+	public partial interface ICscSQLRow
 	{
 		/// <summary>
 		/// Name crosses as a BSTR.

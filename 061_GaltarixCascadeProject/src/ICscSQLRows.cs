@@ -14,7 +14,7 @@ namespace Galtarix.Cascade.Project
 	[Guid("B6C29CFF-22E4-485B-A991-1F7CA41E97E6")]
 	[TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible)]
 	[DefaultMember("ItemByIndex")]
-	public interface ICscSQLRows
+	public partial interface ICscSQLRows
 	{
 		/// <summary>
 		/// DispId 0 is the dispatch value member; changing it removes the default indexing.

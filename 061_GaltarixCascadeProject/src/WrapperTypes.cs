@@ -10,21 +10,6 @@ namespace Galtarix.Cascade.Project
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
 
-    [ComImport, Guid("7BDA0A73-423C-31F3-B1E5-B33D3A96482F"), CoClass(typeof(CscAmbiguousDateFormatsClass))]
-    public partial interface CscAmbiguousDateFormats : ICscAmbiguousDateFormats
-    {
-    }
-
-    [ComImport, Guid("9ABEB37D-0811-3ECA-B73A-8C762FBB7398"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscAmbiguousDateFormats
-    {
-    }
-
-    [ComImport, Guid("D6B76C7D-CD84-3029-B88D-AD514BD38C42"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public partial class CscAmbiguousDateFormatsClass : ICscAmbiguousDateFormats, CscAmbiguousDateFormats
-    {
-    }
-
     [ComImport, Guid("C8E9DFAE-D7C9-3825-895A-8B78D5B47F06"), CoClass(typeof(CscAmountFormatterClass))]
     public partial interface CscAmountFormatter : ICscAmountFormatter
     {
@@ -52,21 +37,6 @@ namespace Galtarix.Cascade.Project
 
     [ComImport, Guid("A553D43C-53FB-3BEC-ACC3-F0602A5207F9"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
     public partial class CscAssociativeSearchDatabaseClass : ICscAssociativeSearchDatabase, CscAssociativeSearchDatabase
-    {
-    }
-
-    [ComImport, Guid("6D8CD4B7-D2AD-383B-8AB5-2476857651CC"), CoClass(typeof(CscAutoRotationClass))]
-    public partial interface CscAutoRotation : ICscAutoRotation
-    {
-    }
-
-    [ComImport, Guid("539D1F20-0786-330A-8B9F-826A928702E6"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscAutoRotation
-    {
-    }
-
-    [ComImport, Guid("DD753969-91EA-33FE-9A26-25FEB8B3628D"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public partial class CscAutoRotationClass : ICscAutoRotation, CscAutoRotation
     {
     }
 
@@ -1425,21 +1395,6 @@ namespace Galtarix.Cascade.Project
     {
     }
 
-    [ComImport, Guid("1216CDEB-7F44-33AA-A0A0-BC0BB6391C94"), CoClass(typeof(CscViewLearnsetManagementClass))]
-    public partial interface CscViewLearnsetManagement : ICscViewLearnsetManagement
-    {
-    }
-
-    [ComImport, Guid("3131275D-7DFE-3C76-B105-8A76F99B47DC"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscViewLearnsetManagement
-    {
-    }
-
-    [ComImport, Guid("C5615B63-4058-3970-816F-1C2D8124E0B9"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public partial class CscViewLearnsetManagementClass : ICscViewLearnsetManagement, CscViewLearnsetManagement
-    {
-    }
-
     [ComImport, Guid("E71DAB52-BDFA-44F6-924B-BD34C0872C34"), CoClass(typeof(Galtarix.Cascade.XDoc.CscXDocFieldClass))]
     public partial interface CscXDocField : Galtarix.Cascade.XDoc.CscXDocField
     {
@@ -1497,6 +1452,14 @@ namespace Galtarix.Cascade.Project
 
     [ComImport, Guid("C78BA993-77C9-367E-B8FA-FF1F5F1FC6E3"), CoClass(typeof(Galtarix.Cascade.XDoc.CscXDocumentClass))]
     public partial interface CscXDocument : Galtarix.Cascade.XDoc.CscXDocument
+    {
+    }
+
+    /// <summary>
+    /// The XDoc library's document coclass as this namespace names it: it is that class (same engine object),
+    /// and it is the CscXDocument of this namespace too. A ComImport class cannot derive, so this one is plain.
+    /// </summary>
+    public partial class CscXDocumentClass : Galtarix.Cascade.XDoc.CscXDocumentClass, CscXDocument
     {
     }
 

@@ -17,7 +17,22 @@ namespace Galtarix.Database
     {
         eCTSQL,
         eCTODBC,
-        eCTORACLE
+        eCTORACLE,
+        // The same three values under the names that DBGeneral and the wizard use.
+        eCTMSSQL = eCTSQL,
+        MSSQLServer = eCTSQL,
+        ODBC = eCTODBC,
+        Oracle = eCTORACLE
+    }
+
+    /// <summary>
+    /// Sign-in kind of a parsed connection string: 0 for Windows (integrated) security, 1 for a
+    /// database login, as MSsql.ParseConnStr and the wizard's server page count them.
+    /// </summary>
+    public enum authTyp
+    {
+        eWinAuth,
+        eSQLAuth
     }
 
     /// <summary>

@@ -125,6 +125,33 @@ namespace Galtarix.Cascade.Image
             SetBitmap(image);
         }
 
+        /// <summary>A GDI bitmap of the image; the caller hands it back to DeleteHbitmap.</summary>
+        public virtual IntPtr GetHbitmap() => Bits.GetHbitmap();
+
+        /// <summary>Frees a handle from GetHbitmap: a GDI object on Windows, a GDI+ image under Mono's libgdiplus.</summary>
+        public virtual void DeleteHbitmap(IntPtr ppHbitmap)
+        {
+            if (Environment.OSVersion.Platform == PlatformID.Win32NT) DeleteObject(ppHbitmap);
+            else GdipDisposeImage(ppHbitmap);
+        }
+
+        /// <summary>Loads one page scaled down, keeping its proportions, to fit MaxWidth x MaxHeight.</summary>
+        public virtual void LoadAsThumbnail(string FileName, int PageIndex, int MaxWidth, int MaxHeight)
+        {
+            Load(FileName, PageIndex);
+            double scale = Math.Min(1.0, Math.Min((double)MaxWidth / Bits.Width, (double)MaxHeight / Bits.Height));
+            if (scale >= 1.0) return;
+            var thumbnail = new Bitmap(Bits, Math.Max(1, (int)(Bits.Width * scale)), Math.Max(1, (int)(Bits.Height * scale)));
+            thumbnail.SetResolution((float)(Bits.HorizontalResolution * scale), (float)(Bits.VerticalResolution * scale));
+            SetBitmap(thumbnail);
+        }
+
+        [DllImport("gdi32.dll")]
+        private static extern bool DeleteObject(IntPtr hObject);
+
+        [DllImport("gdiplus")]
+        private static extern int GdipDisposeImage(IntPtr image);
+
         private void SetBitmap(Bitmap image)
         {
             bitmap?.Dispose();

@@ -28,7 +28,10 @@ namespace Galtarix.Cascade.Image
         CSC_IFF_TIFF_LZW_Singlepage = CscImgFileFormatTIFFLZW,
         CSC_IFF_TIFF_LZW_MultiPage = CscImgFileFormatTIFFLZW,
         CSC_IFF_TIFF_JPEG_Singlepage = CscImgFileFormatTIFFJPG,
-        CSC_IFF_TIFF_JPEG_MultiPage = CscImgFileFormatTIFFJPG
+        CSC_IFF_TIFF_JPEG_MultiPage = CscImgFileFormatTIFFJPG,
+        // Further names that callers use.
+        CICF_TIFF = CscImgFileFormatTIFFFaxG4,
+        CICF_AUTO_DETECT = CscImgFileFormatUnknown
     }
 
     public enum CscImageColorFormat
@@ -57,7 +60,11 @@ namespace Galtarix.Cascade.Image
         CscSTGControl_Restore = 7,
         CscSTGControl_SplitIntoFiles = 8,
         CscSctDeallocateInformation = 9,
-        CscSctForceDelete = 10
+        CscSctForceDelete = 10,
+        // Further names that callers use.
+        CISTGC_GETPAGECOUNT = CscStgCtrlTIFFGetPageCount,
+        CISTGC_OPEN = CscStgCtrlTIFFKeepFileOpen,
+        CISTGC_FINISH = CscStgCtrlTIFFCloseFile
     }
 
     /// <summary>The colour mode callers pass as Load's second argument.</summary>

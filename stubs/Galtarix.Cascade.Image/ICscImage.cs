@@ -44,6 +44,12 @@ namespace Galtarix.Cascade.Image
         bool SupportsMultiplePages { get; }
         [return: MarshalAs(UnmanagedType.Interface)]
         CscImage BinarizeWithVRS();
+        [DispId(30)]
+        System.IntPtr GetHbitmap();
+        [DispId(31)]
+        void DeleteHbitmap(System.IntPtr ppHbitmap);
+        [DispId(33)]
+        void LoadAsThumbnail([MarshalAs(UnmanagedType.BStr)] string FileName, int PageIndex, int MaxWidth, int MaxHeight);
     }
 
     /// <summary>Creating CscImage goes through CoClass to the managed CscImageClass.</summary>

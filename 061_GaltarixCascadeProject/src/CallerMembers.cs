@@ -1,0 +1,5319 @@
+// Members that callers in the suite use on this type library's types and that no file of the first commit holds
+// (the wrapper files hold few of the properties): written from the calls, with the types that the calls give
+// (object where they give none). Each sits on the interface that the caller's expression has, and each
+// coclass ...Class that implements that interface implements it. DispIds that no file gives follow the highest
+// one of the type.
+namespace Galtarix.Cascade.Project
+{
+    using System;
+    using System.Runtime.CompilerServices;
+    using System.Runtime.InteropServices;
+
+    public partial interface ICscAmountFormatter
+    {
+        [DispId(1)]
+        void AddCurrency([In, MarshalAs(UnmanagedType.BStr)] string Arg1);
+
+        [DispId(2)]
+        object Allow3DecimalPlaces { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(3)]
+        object AllowEmptyField { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(4)]
+        object AllowNegativeAmounts { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(5)]
+        CscAmountFormatType AmountFormat { get; [param: In] set; }
+
+        [DispId(6)]
+        void ClearCurrencies();
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object Currency([In] int Index);
+
+        [DispId(8)]
+        int CurrencyCount { get; }
+
+        [DispId(9)]
+        bool FormatFieldText([In, MarshalAs(UnmanagedType.BStr)] string FieldText, [MarshalAs(UnmanagedType.BStr)] out string FormattedText, [MarshalAs(UnmanagedType.BStr)] out string ErrDescription);
+
+        [DispId(10)]
+        object NumberDecimalPlaces { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(11)]
+        object RequireDecimalPoint { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(12)]
+        string TypeName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscAmountFormatterClass
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void AddCurrency([In, MarshalAs(UnmanagedType.BStr)] string Arg1);
+
+        [DispId(2)]
+        public virtual extern object Allow3DecimalPlaces { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(3)]
+        public virtual extern object AllowEmptyField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(4)]
+        public virtual extern object AllowNegativeAmounts { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(5)]
+        public virtual extern CscAmountFormatType AmountFormat { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ClearCurrencies();
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object Currency([In] int Index);
+
+        [DispId(8)]
+        public virtual extern int CurrencyCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool FormatFieldText([In, MarshalAs(UnmanagedType.BStr)] string FieldText, [MarshalAs(UnmanagedType.BStr)] out string FormattedText, [MarshalAs(UnmanagedType.BStr)] out string ErrDescription);
+
+        [DispId(10)]
+        public virtual extern object NumberDecimalPlaces { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(11)]
+        public virtual extern object RequireDecimalPoint { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(12)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscAssociativeSearchDatabase
+    {
+        [DispId(1)]
+        string AssetFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        object AutomaticUpdate { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(3)]
+        int ColumnCount { get; }
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string ColumnName([In] int Index);
+
+        [DispId(5)]
+        bool FirstLineContainsCaptions { get; [param: In] set; }
+
+        [DispId(6)]
+        string IdColumnName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(7)]
+        void ImportColumnNames();
+
+        [DispId(8)]
+        string ImportFilename { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(9)]
+        object ImportFromAsset { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(10)]
+        CscAssociativeSearchDatabaseImportType ImportType { get; }
+
+        [DispId(11)]
+        object SettingsFileIsAvailable { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial class CscAssociativeSearchDatabaseClass
+    {
+        [DispId(1)]
+        public virtual extern string AssetFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        public virtual extern object AutomaticUpdate { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(3)]
+        public virtual extern int ColumnCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string ColumnName([In] int Index);
+
+        [DispId(5)]
+        public virtual extern bool FirstLineContainsCaptions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(6)]
+        public virtual extern string IdColumnName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ImportColumnNames();
+
+        [DispId(8)]
+        public virtual extern string ImportFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(9)]
+        public virtual extern object ImportFromAsset { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(10)]
+        public virtual extern CscAssociativeSearchDatabaseImportType ImportType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(11)]
+        public virtual extern object SettingsFileIsAvailable { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial interface ICscClass
+    {
+        [DispId(63)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object AllLocatorsBeforeIndex([In] int Index);
+
+        [DispId(64)]
+        int ClassID { get; }
+
+        [DispId(65)]
+        int CorrespondingFirstPageClassId { get; [param: In] set; }
+
+        [DispId(66)]
+        string DefaultTrainingFolder { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(67)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object DependentLocators([In, MarshalAs(UnmanagedType.Interface)] CscLocatorDef CscLocatorDef);
+
+        [DispId(68)]
+        CscDocSeparationType DocSeparationType { get; [param: In] set; }
+
+        [DispId(69)]
+        CscDocStructureRules DocStructureRules { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(70)]
+        string FieldUsedAsGroupValue { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(71)]
+        bool FieldUsedAsGroupValueIsInherited { get; }
+
+        [DispId(72)]
+        CscFieldDefs Fields { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(73)]
+        int FixPageCount { get; [param: In] set; }
+
+        [DispId(74)]
+        object HasFieldsToCorrect { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(75)]
+        bool HasScriptCode { get; }
+
+        [DispId(76)]
+        bool IsDocSampleSetModified { get; [param: In] set; }
+
+        [DispId(34)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationForm LocalValidationForm([In, MarshalAs(UnmanagedType.Struct)] object InstanceID = null);
+
+        [DispId(77)]
+        CscLocatorDefs Locators { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(78)]
+        double MinClsConfidenceContent { get; [param: In] set; }
+
+        [DispId(79)]
+        double MinClsConfidenceLayout { get; [param: In] set; }
+
+        [DispId(80)]
+        double MinClsConfidenceTDS { get; [param: In] set; }
+
+        [DispId(81)]
+        double MinSubClsConfidence { get; [param: In] set; }
+
+        [DispId(82)]
+        double MinSubClsDistance { get; [param: In] set; }
+
+        [DispId(83)]
+        bool MonitorForClassificationOnlineLearning { get; }
+
+        [DispId(84)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(85)]
+        int PageRecogProfileId { get; [param: In] set; }
+
+        [DispId(86)]
+        object PageSequences { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(87)]
+        CscClass ParentClass { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(88)]
+        object ROOT_INDEX { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(89)]
+        int RedirectionClassId { get; [param: In] set; }
+
+        [DispId(90)]
+        int RequiredSubtreeClsID { get; [param: In] set; }
+
+        [DispId(91)]
+        CscSampleSet SampleSet { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(92)]
+        string ScriptCode { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(93)]
+        bool ShowInKeyingModules { get; [param: In] set; }
+
+        [DispId(94)]
+        CscClasses SubClasses { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(95)]
+        object TrainForContentClassification { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(96)]
+        object TrainForLayoutClassification { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(97)]
+        CscTrainset TrainSet { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(98)]
+        string[] TrainableLocatorNameInfoToFieldNameMappings { get; }
+
+        [DispId(99)]
+        bool UseProjectThresholdsOnly { get; [param: In] set; }
+
+        [DispId(100)]
+        bool UseSubClassification { get; [param: In] set; }
+
+        [DispId(101)]
+        bool ValidClassificationResult { get; [param: In] set; }
+
+        [DispId(102)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationForm ValidationForm([In, MarshalAs(UnmanagedType.Struct)] object InstanceID = null);
+
+        [DispId(103)]
+        CscValidationRules ValidationRules { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(104)]
+        CscVerificationForm VerificationForm { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscClassClass
+    {
+        [DispId(63), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object AllLocatorsBeforeIndex([In] int Index);
+
+        [DispId(64)]
+        public virtual extern int ClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(65)]
+        public virtual extern int CorrespondingFirstPageClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(66)]
+        public virtual extern string DefaultTrainingFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(67), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object DependentLocators([In, MarshalAs(UnmanagedType.Interface)] CscLocatorDef CscLocatorDef);
+
+        [DispId(68)]
+        public virtual extern CscDocSeparationType DocSeparationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(69)]
+        public virtual extern CscDocStructureRules DocStructureRules { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(70)]
+        public virtual extern string FieldUsedAsGroupValue { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(71)]
+        public virtual extern bool FieldUsedAsGroupValueIsInherited { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(72)]
+        public virtual extern CscFieldDefs Fields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(73)]
+        public virtual extern int FixPageCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(74)]
+        public virtual extern object HasFieldsToCorrect { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(75)]
+        public virtual extern bool HasScriptCode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(76)]
+        public virtual extern bool IsDocSampleSetModified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(34), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationForm LocalValidationForm([In, MarshalAs(UnmanagedType.Struct)] object InstanceID = null);
+
+        [DispId(77)]
+        public virtual extern CscLocatorDefs Locators { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(78)]
+        public virtual extern double MinClsConfidenceContent { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(79)]
+        public virtual extern double MinClsConfidenceLayout { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(80)]
+        public virtual extern double MinClsConfidenceTDS { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(81)]
+        public virtual extern double MinSubClsConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(82)]
+        public virtual extern double MinSubClsDistance { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(83)]
+        public virtual extern bool MonitorForClassificationOnlineLearning { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(84)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(85)]
+        public virtual extern int PageRecogProfileId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(86)]
+        public virtual extern object PageSequences { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(87)]
+        public virtual extern CscClass ParentClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(88)]
+        public virtual extern object ROOT_INDEX { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(89)]
+        public virtual extern int RedirectionClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(90)]
+        public virtual extern int RequiredSubtreeClsID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(91)]
+        public virtual extern CscSampleSet SampleSet { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(92)]
+        public virtual extern string ScriptCode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(93)]
+        public virtual extern bool ShowInKeyingModules { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(94)]
+        public virtual extern CscClasses SubClasses { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(95)]
+        public virtual extern object TrainForContentClassification { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(96)]
+        public virtual extern object TrainForLayoutClassification { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(97)]
+        public virtual extern CscTrainset TrainSet { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(98)]
+        public virtual extern string[] TrainableLocatorNameInfoToFieldNameMappings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(99)]
+        public virtual extern bool UseProjectThresholdsOnly { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(100)]
+        public virtual extern bool UseSubClassification { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(101)]
+        public virtual extern bool ValidClassificationResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(102), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationForm ValidationForm([In, MarshalAs(UnmanagedType.Struct)] object InstanceID = null);
+
+        [DispId(103)]
+        public virtual extern CscValidationRules ValidationRules { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(104)]
+        public virtual extern CscVerificationForm VerificationForm { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscClassFolderRule
+    {
+        [DispId(1)]
+        string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscClassFolderRuleClass
+    {
+        [DispId(1)]
+        public virtual extern string FixedDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscClasses
+    {
+        [DispId(10)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscClass ItemByIndex([In] int Index);
+
+        [DispId(0)]
+        CscClass this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscClassesClass
+    {
+        [DispId(10)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscClass ItemByIndex([In] int Index);
+
+        [DispId(0)]
+        public virtual extern CscClass this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscClassificationOnlineLearning
+    {
+        [DispId(10)]
+        bool Enabled { get; [param: In] set; }
+
+        [DispId(11)]
+        int Generation { get; }
+
+        [DispId(12)]
+        string GenerationPath { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(13)]
+        int MaxDocCount { get; [param: In] set; }
+
+        [DispId(14)]
+        int MinNumberCollectedDocs { get; [param: In] set; }
+
+        [DispId(15)]
+        bool UseDynamicClassifiersInServer { get; [param: In] set; }
+    }
+
+    public partial class CscClassificationOnlineLearningClass
+    {
+        [DispId(10)]
+        public virtual extern bool Enabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(11)]
+        public virtual extern int Generation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(12)]
+        public virtual extern string GenerationPath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(13)]
+        public virtual extern int MaxDocCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(14)]
+        public virtual extern int MinNumberCollectedDocs { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(15)]
+        public virtual extern bool UseDynamicClassifiersInServer { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscCollection
+    {
+        [DispId(1)]
+        int Add([In, MarshalAs(UnmanagedType.Struct)] object Field, [In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(2)]
+        int Count { get; }
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object ItemByIndex([In] int Index);
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object ItemName([In] int CurrentDisplayZone);
+
+        [DispId(5)]
+        void MoveItem([In] int FromIndex, [In] int ToIndex);
+
+        [DispId(6)]
+        void Remove([In, MarshalAs(UnmanagedType.BStr)] string FieldName);
+    }
+
+    public partial class CscCollectionClass
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int Add([In, MarshalAs(UnmanagedType.Struct)] object Field, [In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(2)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object ItemByIndex([In] int Index);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object ItemName([In] int CurrentDisplayZone);
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void MoveItem([In] int FromIndex, [In] int ToIndex);
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Remove([In, MarshalAs(UnmanagedType.BStr)] string FieldName);
+    }
+
+    public partial interface ICscConnection
+    {
+        [DispId(1000)]
+        string ConnectionString { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1001)]
+        object ConnectionString1 { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1002)]
+        CscSQLCNType ConnectionType { get; [param: In] set; }
+
+        [DispId(1003)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        CscInitializationState State { get; [param: In] set; }
+    }
+
+    public partial class CscConnectionClass
+    {
+        [DispId(1000)]
+        public virtual extern string ConnectionString { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1001)]
+        public virtual extern object ConnectionString1 { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1002)]
+        public virtual extern CscSQLCNType ConnectionType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1003)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        public virtual extern CscInitializationState State { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscConnections
+    {
+        [DispId(1)]
+        void Add([In, MarshalAs(UnmanagedType.Interface)] CscConnection Conn);
+
+        [DispId(2)]
+        int Count { get; }
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscConnection ItemByIndex([In] int Index);
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscConnection ItemByName([In, MarshalAs(UnmanagedType.BStr)] string ConnectionName);
+
+        [DispId(5)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscConnection ItemExists([In, MarshalAs(UnmanagedType.BStr)] string NewName);
+
+        [DispId(6)]
+        void RemoveByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(7)]
+        void Rename([In, MarshalAs(UnmanagedType.BStr)] string OldName, [In, MarshalAs(UnmanagedType.BStr)] string NewName);
+    }
+
+    public partial class CscConnectionsClass
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Add([In, MarshalAs(UnmanagedType.Interface)] CscConnection Conn);
+
+        [DispId(2)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscConnection ItemByIndex([In] int Index);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscConnection ItemByName([In, MarshalAs(UnmanagedType.BStr)] string ConnectionName);
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscConnection ItemExists([In, MarshalAs(UnmanagedType.BStr)] string NewName);
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void RemoveByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Rename([In, MarshalAs(UnmanagedType.BStr)] string OldName, [In, MarshalAs(UnmanagedType.BStr)] string NewName);
+    }
+
+    public partial interface ICscCountrySetting
+    {
+        [DispId(6)]
+        int GeoID { get; [param: In] set; }
+
+        [DispId(7)]
+        double GetTax([In] int Index);
+
+        [DispId(8)]
+        double MaxRoundingError { get; [param: In] set; }
+
+        [DispId(9)]
+        CscRoundingMode RoundingMode { get; [param: In] set; }
+
+        [DispId(10)]
+        int TaxCount { get; }
+
+        [DispId(11)]
+        CscTaxModel TaxModel { get; [param: In] set; }
+    }
+
+    public partial class CscCountrySettingClass
+    {
+        [DispId(6)]
+        public virtual extern int GeoID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern double GetTax([In] int Index);
+
+        [DispId(8)]
+        public virtual extern double MaxRoundingError { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(9)]
+        public virtual extern CscRoundingMode RoundingMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(10)]
+        public virtual extern int TaxCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(11)]
+        public virtual extern CscTaxModel TaxModel { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscCountrySettings
+    {
+        [DispId(6)]
+        int Count { get; }
+
+        [DispId(5)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscCountrySetting ItemByGeoID([In] int GeoID);
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscCountrySetting ItemByIndex([In] int SelectedIndex);
+    }
+
+    public partial class CscCountrySettingsClass
+    {
+        [DispId(6)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscCountrySetting ItemByGeoID([In] int GeoID);
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscCountrySetting ItemByIndex([In] int SelectedIndex);
+    }
+
+    public partial interface ICscDatabase
+    {
+        [DispId(63)]
+        void ADBSAddHostWithCredentials([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] decimal NewValue, [In] CscRemoteFuzzyDBMode RemoteFuzzyDBMode, [In, MarshalAs(UnmanagedType.BStr)] string Masterinstance, [In, MarshalAs(UnmanagedType.Interface)] CscNetworkCredential CurrentCredentials);
+
+        [DispId(64)]
+        string ADBSDatabaseName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(65)]
+        bool ADBSOffline { get; [param: In] set; }
+
+        [DispId(66)]
+        CscDatabaseConnectionState ConnectionState { get; [param: In] set; }
+
+        [DispId(67)]
+        CscDatabaseType DatabaseType { get; [param: In] set; }
+
+        [DispId(68)]
+        int FieldCount { get; }
+
+        [DispId(69)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscDatabaseClass
+    {
+        [DispId(63), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ADBSAddHostWithCredentials([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] decimal NewValue, [In] CscRemoteFuzzyDBMode RemoteFuzzyDBMode, [In, MarshalAs(UnmanagedType.BStr)] string Masterinstance, [In, MarshalAs(UnmanagedType.Interface)] CscNetworkCredential CurrentCredentials);
+
+        [DispId(64)]
+        public virtual extern string ADBSDatabaseName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(65)]
+        public virtual extern bool ADBSOffline { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(66)]
+        public virtual extern CscDatabaseConnectionState ConnectionState { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(67)]
+        public virtual extern CscDatabaseType DatabaseType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(68)]
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(69)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial interface ICscDatabaseResItem
+    {
+        [DispId(1)]
+        int RecID { get; }
+
+        [DispId(2)]
+        object RecID64 { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(3)]
+        object Score { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial class CscDatabaseResItemClass
+    {
+        [DispId(1)]
+        public virtual extern int RecID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2)]
+        public virtual extern object RecID64 { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(3)]
+        public virtual extern object Score { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial interface ICscDatabaseResItems
+    {
+        [DispId(5)]
+        int Count { get; }
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscDatabaseResItem get_Item([In] int Index);
+    }
+
+    public partial class CscDatabaseResItemsClass
+    {
+        [DispId(5)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscDatabaseResItem get_Item([In] int Index);
+    }
+
+    public partial interface ICscDatabases
+    {
+        [DispId(13)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscDatabase ItemByIndex([In] int Index);
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscDatabase ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        CscDatabase this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscDatabasesClass
+    {
+        [DispId(13)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscDatabase ItemByIndex([In] int Index);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscDatabase ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        public virtual extern CscDatabase this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscDateValidation
+    {
+        [DispId(1000)]
+        object AllowEmptyField { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1001)]
+        object CheckFuture { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1002)]
+        bool CheckPast { get; [param: In] set; }
+
+        [DispId(1003)]
+        string DateFormatterName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        object MaxDaysFuture { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1005)]
+        int MaxDaysPast { get; [param: In] set; }
+
+        [DispId(1006)]
+        int RefDateDay { get; }
+
+        [DispId(1007)]
+        int RefDateMonth { get; }
+
+        [DispId(1008)]
+        int RefDateYear { get; }
+
+        [DispId(1009)]
+        CscReferenceDateType ReferenceDateType { get; [param: In] set; }
+    }
+
+    public partial class CscDateValidationClass
+    {
+        [DispId(1000)]
+        public virtual extern object AllowEmptyField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1001)]
+        public virtual extern object CheckFuture { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1002)]
+        public virtual extern bool CheckPast { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1003)]
+        public virtual extern string DateFormatterName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        public virtual extern object MaxDaysFuture { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1005)]
+        public virtual extern int MaxDaysPast { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1006)]
+        public virtual extern int RefDateDay { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1007)]
+        public virtual extern int RefDateMonth { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1008)]
+        public virtual extern int RefDateYear { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1009)]
+        public virtual extern CscReferenceDateType ReferenceDateType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscDictionaries
+    {
+        [DispId(14)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscDictionary ItemByIndex([In] int Index);
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscDictionary ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        CscDictionary this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscDictionariesClass
+    {
+        [DispId(14)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscDictionary ItemByIndex([In] int Index);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscDictionary ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        public virtual extern CscDictionary this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscDisambiguationField
+    {
+        [DispId(1)]
+        object ContentType { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(2)]
+        bool Enabled { get; [param: In] set; }
+    }
+
+    public partial class CscDisambiguationFieldClass
+    {
+        [DispId(1)]
+        public virtual extern object ContentType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(2)]
+        public virtual extern bool Enabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscDocNode
+    {
+        [DispId(6)]
+        int DefClassID { get; [param: In] set; }
+
+        [DispId(7)]
+        object LongTag { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(8)]
+        CscRepresentations Representations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(9)]
+        CscDocNodes Subnodes { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscDocNodeClass
+    {
+        [DispId(6)]
+        public virtual extern int DefClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(7)]
+        public virtual extern object LongTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(8)]
+        public virtual extern CscRepresentations Representations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(9)]
+        public virtual extern CscDocNodes Subnodes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscDocNodes
+    {
+        [DispId(8)]
+        int Count { get; }
+
+        [DispId(0)]
+        CscDocNode this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscDocNodesClass
+    {
+        [DispId(8)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscDocNode this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscDocStructureRule
+    {
+        [DispId(1)]
+        CscLocalizations DescriptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(2)]
+        string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(4)]
+        CscStructureMethod StructureMethod { [return: MarshalAs(UnmanagedType.Interface)] get; [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+    }
+
+    public partial interface ICscDocStructureRules
+    {
+        [DispId(8)]
+        int Count { get; }
+
+        [DispId(9)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscDocStructureRule ItemByIndex([In] int Index);
+    }
+
+    public partial class CscDocStructureRulesClass
+    {
+        [DispId(8)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern ICscDocStructureRule ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscFieldDef
+    {
+        [DispId(1000)]
+        int ClassID { get; }
+
+        [DispId(1001)]
+        bool Derived { get; }
+
+        [DispId(1002)]
+        CscExtractionFieldType FieldType { get; }
+
+        [DispId(1003)]
+        string Locator { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        string LocatorSubField { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1005)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1006)]
+        object ShowInTrainingDialog { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1007)]
+        string TableModelName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1008)]
+        bool UseForStatistics { get; }
+
+        [DispId(1009)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+    }
+
+    public partial class CscFieldDefClass
+    {
+        [DispId(1000)]
+        public virtual extern int ClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1001)]
+        public virtual extern bool Derived { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1002)]
+        public virtual extern CscExtractionFieldType FieldType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1003)]
+        public virtual extern string Locator { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        public virtual extern string LocatorSubField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1005)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1006)]
+        public virtual extern object ShowInTrainingDialog { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1007)]
+        public virtual extern string TableModelName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1008)]
+        public virtual extern bool UseForStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+    }
+
+    public partial interface ICscFieldDefs
+    {
+        [DispId(16)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscFieldDef ItemByIndex([In] int Index);
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscFieldDef ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        CscFieldDef this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(0)]
+        CscFieldDef this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscFieldDefsClass
+    {
+        [DispId(16)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscFieldDef ItemByIndex([In] int Index);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscFieldDef ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        public virtual extern CscFieldDef this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(0)]
+        public virtual extern CscFieldDef this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscFieldFormatters
+    {
+        [DispId(13)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscFieldFormatter ItemByIndex([In] int Index);
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscFieldFormatter ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(14)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(0)]
+        ICscFieldFormatter this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(0)]
+        ICscFieldFormatter this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscFieldFormattersClass
+    {
+        [DispId(13)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern ICscFieldFormatter ItemByIndex([In] int Index);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern ICscFieldFormatter ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(14)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(0)]
+        public virtual extern ICscFieldFormatter this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(0)]
+        public virtual extern ICscFieldFormatter this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscFileDocSet
+    {
+        [DispId(104)]
+        CscDocNode RootDoc { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscFileDocSetClass
+    {
+        [DispId(104)]
+        public virtual extern CscDocNode RootDoc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscFolderDef
+    {
+        [DispId(35)]
+        bool CanContainDocuments { get; [param: In] set; }
+
+        [DispId(36)]
+        CscFolderDef ChildFolder { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(37)]
+        CscFolderFieldDefs FolderFields { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(38)]
+        ICscFolderStructureRules FolderStructureRules { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(39)]
+        CscFolderValidationPanel FolderValidationPanel { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(40)]
+        CscFolderVerificationPanel FolderVerificationPanel { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(41)]
+        bool HasScriptCode { get; }
+
+        [DispId(42)]
+        int Level { get; }
+
+        [DispId(43)]
+        object LocalFolderValidationPanel { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(44)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(45)]
+        CscFolderDef ParentFolder { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(46)]
+        string ScriptCode { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(47)]
+        CscValidationRules ValidationRules { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscFolderDefClass
+    {
+        [DispId(35)]
+        public virtual extern bool CanContainDocuments { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(36)]
+        public virtual extern CscFolderDef ChildFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(37)]
+        public virtual extern CscFolderFieldDefs FolderFields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(38)]
+        public virtual extern ICscFolderStructureRules FolderStructureRules { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(39)]
+        public virtual extern CscFolderValidationPanel FolderValidationPanel { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(40)]
+        public virtual extern CscFolderVerificationPanel FolderVerificationPanel { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(41)]
+        public virtual extern bool HasScriptCode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(42)]
+        public virtual extern int Level { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(43)]
+        public virtual extern object LocalFolderValidationPanel { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(44)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(45)]
+        public virtual extern CscFolderDef ParentFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(46)]
+        public virtual extern string ScriptCode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(47)]
+        public virtual extern CscValidationRules ValidationRules { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscFolderFieldDef
+    {
+        [DispId(1)]
+        object AlwaysValid { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(2)]
+        string DefaultResult { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        bool Derived { get; }
+
+        [DispId(4)]
+        CscLocalizations DisplayNameLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(5)]
+        object Displayname { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(6)]
+        string FieldFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(7)]
+        object ForceCapital { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(8)]
+        string GroupName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(9)]
+        int Index { get; }
+
+        [DispId(10)]
+        object MustConfirmField { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(11)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(12)]
+        object UseDefaultResult { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(13)]
+        CscVerificationMode VerificationMode { get; [param: In] set; }
+    }
+
+    public partial class CscFolderFieldDefClass
+    {
+        [DispId(1)]
+        public virtual extern object AlwaysValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(2)]
+        public virtual extern string DefaultResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        public virtual extern bool Derived { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(4)]
+        public virtual extern CscLocalizations DisplayNameLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(5)]
+        public virtual extern object Displayname { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(6)]
+        public virtual extern string FieldFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(7)]
+        public virtual extern object ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(8)]
+        public virtual extern string GroupName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(9)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(10)]
+        public virtual extern object MustConfirmField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(11)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(12)]
+        public virtual extern object UseDefaultResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(13)]
+        public virtual extern CscVerificationMode VerificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscFolderFieldDefs
+    {
+        [DispId(11)]
+        int Count { get; }
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscFolderFieldDef ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        CscFolderFieldDef this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscFolderFieldDefsClass
+    {
+        [DispId(11)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscFolderFieldDef ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        public virtual extern CscFolderFieldDef this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscFolderStructureRule
+    {
+        [DispId(1)]
+        CscLocalizations DescriptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(2)]
+        string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(4)]
+        CscStructureMethod StructureMethod { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscFolderStructureRules
+    {
+        [DispId(7)]
+        int Count { get; }
+
+        [DispId(8)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscFolderStructureRule ItemByIndex([In] int Folder);
+    }
+
+    public partial interface ICscFolderValidationPanel
+    {
+        [DispId(1)]
+        string BackColor { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        string Backcolor2 { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(4)]
+        void CreateDefaultLayout();
+
+        [DispId(5)]
+        object DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(6)]
+        object DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(7)]
+        bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(8)]
+        bool LabelNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(9)]
+        bool SupportForceValid { get; [param: In] set; }
+
+        [DispId(10)]
+        bool UseGradient { get; [param: In] set; }
+
+        [DispId(11)]
+        CscValidationButtons ValidationButtons { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(12)]
+        CscValidationFieldLabels ValidationFieldLabels { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(13)]
+        CscValidationFields ValidationFields { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(14)]
+        CscValidationGroups ValidationGroups { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(15)]
+        CscValidationLabels ValidationLabels { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscFolderValidationPanelClass
+    {
+        [DispId(1)]
+        public virtual extern string BackColor { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        public virtual extern string Backcolor2 { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void CreateDefaultLayout();
+
+        [DispId(5)]
+        public virtual extern object DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(6)]
+        public virtual extern object DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool LabelNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(9)]
+        public virtual extern bool SupportForceValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(10)]
+        public virtual extern bool UseGradient { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(11)]
+        public virtual extern CscValidationButtons ValidationButtons { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(12)]
+        public virtual extern CscValidationFieldLabels ValidationFieldLabels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(13)]
+        public virtual extern CscValidationFields ValidationFields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(14)]
+        public virtual extern CscValidationGroups ValidationGroups { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(15)]
+        public virtual extern CscValidationLabels ValidationLabels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscFolderVerificationPanel
+    {
+        [DispId(1)]
+        string BackColor { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        string Backcolor2 { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        CscVerificationFields Fields { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscVerificationField GetField([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(5)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(6)]
+        object Labels { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(7)]
+        void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
+
+        [DispId(8)]
+        void ScriptFireAfterFieldConfirmed([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
+
+        [DispId(9)]
+        void ScriptFireFieldGotFocus([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
+
+        [DispId(10)]
+        void ScriptFireFolderLoaded([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder);
+
+        [DispId(11)]
+        bool UseGradient { get; }
+    }
+
+    public partial class CscFolderVerificationPanelClass
+    {
+        [DispId(1)]
+        public virtual extern string BackColor { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        public virtual extern string Backcolor2 { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        public virtual extern CscVerificationFields Fields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscVerificationField GetField([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(6)]
+        public virtual extern object Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ScriptFireAfterFieldConfirmed([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
+
+        [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ScriptFireFieldGotFocus([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
+
+        [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ScriptFireFolderLoaded([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder);
+
+        [DispId(11)]
+        public virtual extern bool UseGradient { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscGlobalColumn
+    {
+        [DispId(1)]
+        string DisplayName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        CscLocalizations DisplayNameLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(3)]
+        int ID { get; }
+
+        [DispId(4)]
+        object IsDefault { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(5)]
+        CscLocalizableNames LocalizableNames { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscGlobalColumnClass
+    {
+        [DispId(1)]
+        public virtual extern string DisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        public virtual extern CscLocalizations DisplayNameLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(3)]
+        public virtual extern int ID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(4)]
+        public virtual extern object IsDefault { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(5)]
+        public virtual extern CscLocalizableNames LocalizableNames { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscGlobalColumns
+    {
+        [DispId(9)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscGlobalColumn ItemByID([In] int ID);
+
+        [DispId(10)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscGlobalColumn ItemByIndex([In] int Index);
+    }
+
+    public partial class CscGlobalColumnsClass
+    {
+        [DispId(9)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscGlobalColumn ItemByID([In] int ID);
+
+        [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscGlobalColumn ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscHeaderWords
+    {
+        [DispId(5)]
+        int Count { get; }
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string ItemByIndex([In] int Index);
+    }
+
+    public partial class CscHeaderWordsClass
+    {
+        [DispId(5)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscHighAvailability
+    {
+        [DispId(1)]
+        void Initialize([In] bool UseHighAvailability, [In] int MaxRetrySeconds, [In] int MaxMillSecondsBetweenRetries);
+
+        [DispId(2)]
+        bool IsActive { get; }
+
+        [DispId(3)]
+        double MaxRetrySeconds { get; }
+
+        [DispId(4)]
+        int MilliSecondsBetweenRetries { get; }
+    }
+
+    public partial class CscHighAvailabilityClass
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Initialize([In] bool UseHighAvailability, [In] int MaxRetrySeconds, [In] int MaxMillSecondsBetweenRetries);
+
+        [DispId(2)]
+        public virtual extern bool IsActive { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(3)]
+        public virtual extern double MaxRetrySeconds { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(4)]
+        public virtual extern int MilliSecondsBetweenRetries { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscInvoiceValidation
+    {
+        [DispId(45)]
+        object AllowFieldReconstruction { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(46)]
+        object AllowTaxesOnReducedAmounts { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(47)]
+        object AllowTotalOnly { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(48)]
+        object FillEmptyFields { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(49)]
+        int RoundingMode { get; [param: In] set; }
+    }
+
+    public partial class CscInvoiceValidationClass
+    {
+        [DispId(45)]
+        public virtual extern object AllowFieldReconstruction { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(46)]
+        public virtual extern object AllowTaxesOnReducedAmounts { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(47)]
+        public virtual extern object AllowTotalOnly { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(48)]
+        public virtual extern object FillEmptyFields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(49)]
+        public virtual extern int RoundingMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscKnowledgeBaseInfo
+    {
+        [DispId(19)]
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(20)]
+        int DocumentCount { get; }
+
+        [DispId(21)]
+        ICscExtractionMethod ExtractionMethod { [return: MarshalAs(UnmanagedType.Interface)] get; [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+
+        [DispId(22)]
+        string FileName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(23)]
+        bool IsLicenseProtected { get; }
+
+        [DispId(24)]
+        CscKnowledgeBaseAlgo KnowledgeBaseAlgo { get; }
+
+        [DispId(25)]
+        string KnowledgeBaseType { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(26)]
+        object KnowledgeBaseTypeDisplayName { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(27)]
+        string License { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(28)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(29)]
+        string Owner { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(30)]
+        object description { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(31)]
+        string license { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(32)]
+        string name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(33)]
+        object owner { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+    }
+
+    public partial class CscKnowledgeBaseInfoClass
+    {
+        [DispId(19)]
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(20)]
+        public virtual extern int DocumentCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(21)]
+        public virtual extern ICscExtractionMethod ExtractionMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+
+        [DispId(22)]
+        public virtual extern string FileName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(23)]
+        public virtual extern bool IsLicenseProtected { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(24)]
+        public virtual extern CscKnowledgeBaseAlgo KnowledgeBaseAlgo { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(25)]
+        public virtual extern string KnowledgeBaseType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(26)]
+        public virtual extern object KnowledgeBaseTypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(27)]
+        public virtual extern string License { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(28)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(29)]
+        public virtual extern string Owner { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(30)]
+        public virtual extern object description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(31)]
+        public virtual extern string license { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(32)]
+        public virtual extern string name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(33)]
+        public virtual extern object owner { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+    }
+
+    public partial interface ICscLanguagePackage
+    {
+        [DispId(20)]
+        int HeaderLineCount { get; }
+
+        [DispId(21)]
+        string HeaderText { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(22)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscHeaderWords HeaderWords([In] int GCID);
+
+        [DispId(23)]
+        string LanguageName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(24)]
+        int NonHeaderLineCount { get; }
+
+        [DispId(25)]
+        string NonHeaderText { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(26)]
+        string Notes { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(27)]
+        object Quality { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial class CscLanguagePackageClass
+    {
+        [DispId(20)]
+        public virtual extern int HeaderLineCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(21)]
+        public virtual extern string HeaderText { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(22), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscHeaderWords HeaderWords([In] int GCID);
+
+        [DispId(23)]
+        public virtual extern string LanguageName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(24)]
+        public virtual extern int NonHeaderLineCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(25)]
+        public virtual extern string NonHeaderText { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(26)]
+        public virtual extern string Notes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(27)]
+        public virtual extern object Quality { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial interface ICscLanguagePackages
+    {
+        [DispId(13)]
+        int Count { get; }
+
+        [DispId(0)]
+        CscLanguagePackage this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscLanguagePackagesClass
+    {
+        [DispId(13)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscLanguagePackage this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscLocalizableName
+    {
+        [DispId(1)]
+        string LanguageID { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscLocalizableNameClass
+    {
+        [DispId(1)]
+        public virtual extern string LanguageID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial interface ICscLocalizableNames
+    {
+        [DispId(7)]
+        int Count { get; }
+
+        [DispId(8)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscLocalizableName ItemByIndex([In] int Index);
+    }
+
+    public partial class CscLocalizableNamesClass
+    {
+        [DispId(7)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscLocalizableName ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscLocalizations
+    {
+        [DispId(9)]
+        string Default { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(10)]
+        bool IsDefault([In, MarshalAs(UnmanagedType.BStr)] string Lang);
+
+        [DispId(6)]
+        bool IsDefined([In, MarshalAs(UnmanagedType.BStr)] string LangID);
+    }
+
+    public partial class CscLocalizationsClass
+    {
+        [DispId(9)]
+        public virtual extern string Default { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool IsDefault([In, MarshalAs(UnmanagedType.BStr)] string Lang);
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool IsDefined([In, MarshalAs(UnmanagedType.BStr)] string LangID);
+    }
+
+    public partial interface ICscLocatorDef
+    {
+        [DispId(1000)]
+        int ClassID { get; }
+
+        [DispId(1001)]
+        bool Derived { get; }
+
+        [DispId(1002)]
+        bool FireScriptEvent { get; [param: In] set; }
+
+        [DispId(1003)]
+        int Index { get; }
+
+        [DispId(1004)]
+        ICscExtractionMethod LocatorMethod { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1005)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1006)]
+        int SubFieldCount { get; }
+
+        [DispId(1007)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string SubFieldName([In] int Index);
+
+        [DispId(1008)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string get_SubFieldName([In] int Index);
+    }
+
+    public partial class CscLocatorDefClass
+    {
+        [DispId(1000)]
+        public virtual extern int ClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1001)]
+        public virtual extern bool Derived { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1002)]
+        public virtual extern bool FireScriptEvent { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1003)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1004)]
+        public virtual extern ICscExtractionMethod LocatorMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1005)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1006)]
+        public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1007), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string SubFieldName([In] int Index);
+
+        [DispId(1008), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string get_SubFieldName([In] int Index);
+    }
+
+    public partial interface ICscLocatorDefs
+    {
+        [DispId(18)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscLocatorDef ItemByIndex([In] int Index);
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscLocatorDef ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        CscLocatorDef this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(0)]
+        CscLocatorDef this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscLocatorDefsClass
+    {
+        [DispId(18)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscLocatorDef ItemByIndex([In] int Index);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscLocatorDef ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        public virtual extern CscLocatorDef this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(0)]
+        public virtual extern CscLocatorDef this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscLocatorFieldInfo
+    {
+        [DispId(1)]
+        string LocatorFieldName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        string SubFieldName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscLocatorFieldInfoClass
+    {
+        [DispId(1)]
+        public virtual extern string LocatorFieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        public virtual extern string SubFieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscLocatorFieldInfos
+    {
+        [DispId(3)]
+        int Count { get; }
+    }
+
+    public partial class CscLocatorFieldInfosClass
+    {
+        [DispId(3)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscLocatorRegion
+    {
+        [DispId(1)]
+        int Height { get; [param: In] set; }
+
+        [DispId(2)]
+        int Left { get; [param: In] set; }
+
+        [DispId(3)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(4)]
+        int Pages { get; }
+
+        [DispId(5)]
+        int Top { get; [param: In] set; }
+
+        [DispId(6)]
+        CscLocatorRegionUnitPercent UnitPercent([In] CscLocatorRegionUnitPercent LocatorRegionUnitPercent);
+
+        [DispId(7)]
+        int Width { get; [param: In] set; }
+    }
+
+    public partial class CscLocatorRegionClass
+    {
+        [DispId(1)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(2)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(4)]
+        public virtual extern int Pages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern CscLocatorRegionUnitPercent UnitPercent([In] CscLocatorRegionUnitPercent LocatorRegionUnitPercent);
+
+        [DispId(7)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscLocatorRegions
+    {
+        [DispId(9)]
+        int ActivePages { get; [param: In] set; }
+    }
+
+    public partial class CscLocatorRegionsClass
+    {
+        [DispId(9)]
+        public virtual extern int ActivePages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscMainMenu
+    {
+        [DispId(6)]
+        CscLocalizations CaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7)]
+        string Key { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(8)]
+        CscSubMenus SubMenus { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscMainMenuClass
+    {
+        [DispId(6)]
+        public virtual extern CscLocalizations CaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7)]
+        public virtual extern string Key { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(8)]
+        public virtual extern CscSubMenus SubMenus { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscMaskedArea
+    {
+        [DispId(1)]
+        int Height { get; }
+
+        [DispId(2)]
+        int Left { get; }
+
+        [DispId(3)]
+        int PageIndex { get; }
+
+        [DispId(4)]
+        int Top { get; }
+
+        [DispId(5)]
+        int Width { get; }
+    }
+
+    public partial class CscMaskedAreaClass
+    {
+        [DispId(1)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(3)]
+        public virtual extern int PageIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(4)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscMaskedAreas
+    {
+        [DispId(3)]
+        int Count { get; }
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscMaskedArea ItemByIndex([In] int Index);
+    }
+
+    public partial class CscMaskedAreasClass
+    {
+        [DispId(3)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscMaskedArea ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscMaskingSettings
+    {
+        [DispId(1)]
+        bool Masked { get; [param: In] set; }
+
+        [DispId(2)]
+        CscMaskedAreas MaskedAreas { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscMaskingSettingsClass
+    {
+        [DispId(1)]
+        public virtual extern bool Masked { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(2)]
+        public virtual extern CscMaskedAreas MaskedAreas { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscModelColumn
+    {
+        [DispId(1)]
+        string DefaultValue { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        CscGlobalColumnIDs GlobalColumnID { get; [param: In] set; }
+
+        [DispId(3)]
+        bool Visible { get; [param: In] set; }
+    }
+
+    public partial class CscModelColumnClass
+    {
+        [DispId(1)]
+        public virtual extern string DefaultValue { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        public virtual extern CscGlobalColumnIDs GlobalColumnID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern bool Visible { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscModelColumns
+    {
+        [DispId(10)]
+        int Count { get; }
+
+        [DispId(11)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscModelColumn ItemByIndex([In] int Index);
+
+        [DispId(12)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscModelColumn get_ItemByIndex([In] int Index);
+    }
+
+    public partial class CscModelColumnsClass
+    {
+        [DispId(10)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscModelColumn ItemByIndex([In] int Index);
+
+        [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscModelColumn get_ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscNetworkCredential
+    {
+        [DispId(1)]
+        string Password { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        bool UseWindowsAuthentication { get; [param: In] set; }
+
+        [DispId(3)]
+        string UserName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscNetworkCredentialClass
+    {
+        [DispId(1)]
+        public virtual extern string Password { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        public virtual extern bool UseWindowsAuthentication { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern string UserName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial interface ICscOLProblemComment
+    {
+        [DispId(4)]
+        object DisplayText { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(5)]
+        CscLocalizations Localizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscOLProblemCommentClass
+    {
+        [DispId(4)]
+        public virtual extern object DisplayText { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(5)]
+        public virtual extern CscLocalizations Localizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscOLProblemComments
+    {
+        [DispId(4)]
+        int Count { get; }
+
+        [DispId(5)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscOLProblemComment ItemByIndex([In] int Index);
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscOLProblemComment get_ItemByIndex([In] int Index);
+    }
+
+    public partial class CscOLProblemCommentsClass
+    {
+        [DispId(4)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscOLProblemComment ItemByIndex([In] int Index);
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscOLProblemComment get_ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscPercentageFormatter
+    {
+        [DispId(1000)]
+        string TypeName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscPercentageFormatterClass
+    {
+        [DispId(1000)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscProject
+    {
+        [DispId(357)]
+        object ADSEnabled { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(358)]
+        bool ActivateDocumentSeparation { get; }
+
+        [DispId(359)]
+        object ActiveConfigurationSet { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(360)]
+        CscClasses BaseClasses { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(361)]
+        int ClassCount { get; }
+
+        [DispId(362)]
+        CscClassificationOnlineLearning ClassificationOnlineLearning { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(363)]
+        string ClsResultRepTag { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(364)]
+        Galtarix.Cascade.XDoc.ICscColorConversion ColorConversion { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(365)]
+        CscConnections Connections { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(366)]
+        CscContentClassificationType ContentClassificationType { get; }
+
+        [DispId(367)]
+        CscContentTrainingType ContentTrainingType { get; }
+
+        [DispId(368)]
+        object CorrectionSettings { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(369)]
+        CscCountrySettings CountrySettings { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(370)]
+        CscDatabases Databases { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(371)]
+        string DefaultAmountFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(372)]
+        CscDictionaries Dictionaries { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(373)]
+        object DocSetPathClassificationTraining { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(374)]
+        object DocumentReviewAllowForce { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(375)]
+        bool DocumentReviewAutomaticNavigation { get; }
+
+        [DispId(376)]
+        CscAutoNavMode DocumentReviewAutomaticNavigationMode { get; }
+
+        [DispId(377)]
+        object DocumentReviewShowConfidence { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(378)]
+        CscFieldFormatters FieldFormatters { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(379)]
+        string FileName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(380)]
+        System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames();
+
+        [DispId(381)]
+        CscGlobalColumns GlobalColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(382)]
+        bool HasScriptCode { get; }
+
+        [DispId(383)]
+        object ImageCleanupProfiles { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(384)]
+        CscLanguagePackages LanguagePackages { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(385)]
+        object LayoutClassificationType { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(386)]
+        CscLoadOptions LoadOptions { get; [param: In] set; }
+
+        [DispId(387)]
+        object OLAutomaticTrainingEnabled { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(388)]
+        object OLCustomReasonEnabled { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(389)]
+        bool OLEnabled { get; }
+
+        [DispId(390)]
+        int OLGeneration { get; }
+
+        [DispId(391)]
+        object OLGenericEnabled { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(392)]
+        string OLGroup { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(393)]
+        int OLMaxDocCount { get; }
+
+        [DispId(394)]
+        string OLPath { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(395)]
+        CscOLProblemComments OLProblemComments { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(396)]
+        object OLSpecificEnabled { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(397)]
+        object RecogProfiles { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(398)]
+        CscClass RootClass { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(399)]
+        CscScriptBatch ScriptBatch { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(400)]
+        string ScriptCode { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(401)]
+        int ScriptExecutionInstance { get; }
+
+        [DispId(402)]
+        CscScriptVariables ScriptVariables { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(403)]
+        CscSubTreeClassifiers SubTreeClassifiers { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(404)]
+        object TDSPageClassifiers { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(405)]
+        CscTableModels TableModels { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(406)]
+        string UATPath { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(407)]
+        bool UseClsResultAsGroupValueForReporting { get; }
+
+        [DispId(408)]
+        bool UseGroupValueForReporting { get; }
+
+        [DispId(409)]
+        object UseIntegratedTDS { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(410)]
+        CscValidationMethods ValidationMethods { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(411)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscClass get_ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
+    }
+
+    public partial class CscProjectClass
+    {
+        [DispId(357)]
+        public virtual extern object ADSEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(358)]
+        public virtual extern bool ActivateDocumentSeparation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(359)]
+        public virtual extern object ActiveConfigurationSet { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(360)]
+        public virtual extern CscClasses BaseClasses { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(361)]
+        public virtual extern int ClassCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(362)]
+        public virtual extern CscClassificationOnlineLearning ClassificationOnlineLearning { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(363)]
+        public virtual extern string ClsResultRepTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(364)]
+        public virtual extern Galtarix.Cascade.XDoc.ICscColorConversion ColorConversion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(365)]
+        public virtual extern CscConnections Connections { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(366)]
+        public virtual extern CscContentClassificationType ContentClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(367)]
+        public virtual extern CscContentTrainingType ContentTrainingType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(368)]
+        public virtual extern object CorrectionSettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(369)]
+        public virtual extern CscCountrySettings CountrySettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(370)]
+        public virtual extern CscDatabases Databases { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(371)]
+        public virtual extern string DefaultAmountFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(372)]
+        public virtual extern CscDictionaries Dictionaries { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(373)]
+        public virtual extern object DocSetPathClassificationTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(374)]
+        public virtual extern object DocumentReviewAllowForce { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(375)]
+        public virtual extern bool DocumentReviewAutomaticNavigation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(376)]
+        public virtual extern CscAutoNavMode DocumentReviewAutomaticNavigationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(377)]
+        public virtual extern object DocumentReviewShowConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(378)]
+        public virtual extern CscFieldFormatters FieldFormatters { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(379)]
+        public virtual extern string FileName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(380), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames();
+
+        [DispId(381)]
+        public virtual extern CscGlobalColumns GlobalColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(382)]
+        public virtual extern bool HasScriptCode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(383)]
+        public virtual extern object ImageCleanupProfiles { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(384)]
+        public virtual extern CscLanguagePackages LanguagePackages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(385)]
+        public virtual extern object LayoutClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(386)]
+        public virtual extern CscLoadOptions LoadOptions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(387)]
+        public virtual extern object OLAutomaticTrainingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(388)]
+        public virtual extern object OLCustomReasonEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(389)]
+        public virtual extern bool OLEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(390)]
+        public virtual extern int OLGeneration { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(391)]
+        public virtual extern object OLGenericEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(392)]
+        public virtual extern string OLGroup { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(393)]
+        public virtual extern int OLMaxDocCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(394)]
+        public virtual extern string OLPath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(395)]
+        public virtual extern CscOLProblemComments OLProblemComments { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(396)]
+        public virtual extern object OLSpecificEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(397)]
+        public virtual extern object RecogProfiles { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(398)]
+        public virtual extern CscClass RootClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(399)]
+        public virtual extern CscScriptBatch ScriptBatch { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(400)]
+        public virtual extern string ScriptCode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(401)]
+        public virtual extern int ScriptExecutionInstance { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(402)]
+        public virtual extern CscScriptVariables ScriptVariables { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(403)]
+        public virtual extern CscSubTreeClassifiers SubTreeClassifiers { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(404)]
+        public virtual extern object TDSPageClassifiers { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(405)]
+        public virtual extern CscTableModels TableModels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(406)]
+        public virtual extern string UATPath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(407)]
+        public virtual extern bool UseClsResultAsGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(408)]
+        public virtual extern bool UseGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(409)]
+        public virtual extern object UseIntegratedTDS { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(410)]
+        public virtual extern CscValidationMethods ValidationMethods { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(411), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscClass get_ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
+    }
+
+    public partial interface ICscProjectLicensing
+    {
+        [DispId(15)]
+        bool Validation { get; }
+    }
+
+    public partial class CscProjectLicensingClass
+    {
+        [DispId(15)]
+        public virtual extern bool Validation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscProjectWarning
+    {
+        [DispId(1)]
+        object Header { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(2)]
+        string Hints { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        object Message { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(4)]
+        CscProjectWarningType Type { get; }
+    }
+
+    public partial class CscProjectWarningClass
+    {
+        [DispId(1)]
+        public virtual extern object Header { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(2)]
+        public virtual extern string Hints { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        public virtual extern object Message { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(4)]
+        public virtual extern CscProjectWarningType Type { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscRecordFilter
+    {
+        [DispId(1)]
+        void AddSubstitutionPair([In, MarshalAs(UnmanagedType.BStr)] string SearchText, [In, MarshalAs(UnmanagedType.BStr)] string ReplaceText);
+
+        [DispId(2)]
+        bool ConvertToLower { get; [param: In] set; }
+
+        [DispId(3)]
+        string DelimiterChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
+        bool HandleQuotes { get; [param: In] set; }
+
+        [DispId(5)]
+        bool KeepEmptyFields { get; [param: In] set; }
+
+        [DispId(6)]
+        string RemoveChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(7)]
+        string[] SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
+    }
+
+    public partial class CscRecordFilterClass
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void AddSubstitutionPair([In, MarshalAs(UnmanagedType.BStr)] string SearchText, [In, MarshalAs(UnmanagedType.BStr)] string ReplaceText);
+
+        [DispId(2)]
+        public virtual extern bool ConvertToLower { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
+        public virtual extern bool HandleQuotes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(5)]
+        public virtual extern bool KeepEmptyFields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(6)]
+        public virtual extern string RemoveChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern string[] SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
+    }
+
+    public partial interface ICscRegExpValidation
+    {
+        [DispId(1000)]
+        object AllowEmptyField { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1001)]
+        object ErrorDescription { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1002)]
+        CscLocalizations ErrorDescriptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1003)]
+        CscRegExps RegularExpressions { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscRegExpValidationClass
+    {
+        [DispId(1000)]
+        public virtual extern object AllowEmptyField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1001)]
+        public virtual extern object ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1002)]
+        public virtual extern CscLocalizations ErrorDescriptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1003)]
+        public virtual extern CscRegExps RegularExpressions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscRegExps
+    {
+        [DispId(4)]
+        int Count { get; }
+
+        [DispId(5)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object ItemByIndex([In] int Index);
+    }
+
+    public partial class CscRegExpsClass
+    {
+        [DispId(4)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscRepresentations
+    {
+        [DispId(7)]
+        int Count { get; }
+
+        [DispId(0)]
+        CscRepresentation this[[In, MarshalAs(UnmanagedType.Struct)] object Key] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscRepresentationsClass
+    {
+        [DispId(7)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscRepresentation this[[In, MarshalAs(UnmanagedType.Struct)] object Key] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscResultMatrixException
+    {
+        [DispId(1)]
+        string Comment { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        int DestinationClassID { get; [param: In] set; }
+
+        [DispId(3)]
+        int ExceptionStatus { get; [param: In] set; }
+
+        [DispId(4)]
+        int SourceClassID { get; [param: In] set; }
+    }
+
+    public partial class CscResultMatrixExceptionClass
+    {
+        [DispId(1)]
+        public virtual extern string Comment { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        public virtual extern int DestinationClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern int ExceptionStatus { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(4)]
+        public virtual extern int SourceClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscSQLCell
+    {
+        [DispId(1)]
+        string Value { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscSQLCellClass
+    {
+        [DispId(1)]
+        public virtual extern string Value { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscSQLDataTable
+    {
+        [DispId(8)]
+        string ConnectionString { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(9)]
+        object ConnectionType { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(10)]
+        string TableName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscSQLDataTableClass
+    {
+        [DispId(8)]
+        public virtual extern string ConnectionString { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(9)]
+        public virtual extern object ConnectionType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(10)]
+        public virtual extern string TableName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial interface ICscSQLQuery
+    {
+        [DispId(12)]
+        string Query { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscSQLQueryClass
+    {
+        [DispId(12)]
+        public virtual extern string Query { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscSQLRecordset
+    {
+        [DispId(4)]
+        int RecordCount { get; }
+
+        [DispId(5)]
+        CscSQLRows Rows { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscSQLRecordsetClass
+    {
+        [DispId(4)]
+        public virtual extern int RecordCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5)]
+        public virtual extern CscSQLRows Rows { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscSQLRow
+    {
+        [DispId(5)]
+        int CellCount { get; }
+    }
+
+    public partial class CscSQLRowClass
+    {
+        [DispId(5)]
+        public virtual extern int CellCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscSQLRows
+    {
+        [DispId(1)]
+        int Count { get; }
+    }
+
+    public partial class CscSQLRowsClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscSQLTableField
+    {
+        [DispId(1)]
+        string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        CscSQLFieldType FieldType { get; }
+    }
+
+    public partial class CscSQLTableFieldClass
+    {
+        [DispId(1)]
+        public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        public virtual extern CscSQLFieldType FieldType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscSampleSet
+    {
+        [DispId(1)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        Galtarix.Cascade.XDoc.CscXDocSequenceDocRef AddByDocNode([In, MarshalAs(UnmanagedType.Interface)] CscDocNode DocNode, [In] bool Arg2, [In, MarshalAs(UnmanagedType.Interface)] Galtarix.Cascade.XDoc.CscXDocSequence DocSeq);
+
+        [DispId(2)]
+        int Count { get; }
+    }
+
+    public partial class CscSampleSetClass
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern Galtarix.Cascade.XDoc.CscXDocSequenceDocRef AddByDocNode([In, MarshalAs(UnmanagedType.Interface)] CscDocNode DocNode, [In] bool Arg2, [In, MarshalAs(UnmanagedType.Interface)] Galtarix.Cascade.XDoc.CscXDocSequence DocSeq);
+
+        [DispId(2)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscScriptDocRule
+    {
+        [DispId(1)]
+        string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscScriptDocRuleClass
+    {
+        [DispId(1)]
+        public virtual extern string FixedDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscScriptFolderRule
+    {
+        [DispId(1)]
+        string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscScriptFolderRuleClass
+    {
+        [DispId(1)]
+        public virtual extern string FixedDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscStandardDocRule
+    {
+        [DispId(1)]
+        CscComparative Comparative { get; [param: In] set; }
+
+        [DispId(2)]
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(4)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(5)]
+        decimal NumberOfPages { get; [param: In] set; }
+    }
+
+    public partial class CscStandardDocRuleClass
+    {
+        [DispId(1)]
+        public virtual extern CscComparative Comparative { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(2)]
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        public virtual extern string FixedDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(4)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(5)]
+        public virtual extern decimal NumberOfPages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscStandardFolderRule
+    {
+        [DispId(1)]
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscStandardFolderRuleClass
+    {
+        [DispId(1)]
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        public virtual extern string FixedDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial interface ICscStandardValidation
+    {
+        [DispId(21)]
+        object AllowEmptyField { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(22)]
+        object AllowedCharacters { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(23)]
+        object CheckAllowedCharacters { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(24)]
+        object CheckDisallowedCharacters { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(25)]
+        object CheckMaxLength { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(26)]
+        object CheckMinLength { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(27)]
+        object DisallowedCharacters { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(28)]
+        int MaxLength { get; [param: In] set; }
+
+        [DispId(29)]
+        int MinLength { get; [param: In] set; }
+
+        [DispId(30)]
+        object TypeDisplayName { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(31)]
+        string TypeName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscStandardValidationClass
+    {
+        [DispId(21)]
+        public virtual extern object AllowEmptyField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(22)]
+        public virtual extern object AllowedCharacters { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(23)]
+        public virtual extern object CheckAllowedCharacters { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(24)]
+        public virtual extern object CheckDisallowedCharacters { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(25)]
+        public virtual extern object CheckMaxLength { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(26)]
+        public virtual extern object CheckMinLength { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(27)]
+        public virtual extern object DisallowedCharacters { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(28)]
+        public virtual extern int MaxLength { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(29)]
+        public virtual extern int MinLength { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(30)]
+        public virtual extern object TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(31)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscStructureMethod
+    {
+        [DispId(1)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        int ScriptEventType { get; [param: In] set; }
+
+        [DispId(3)]
+        object TypeDisplayName { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial class CscStructureMethodClass
+    {
+        [DispId(1)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        public virtual extern int ScriptEventType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern object TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial interface ICscSubMenu
+    {
+        [DispId(5)]
+        string Caption { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(6)]
+        CscLocalizations CaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7)]
+        string Key { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscSubMenuClass
+    {
+        [DispId(5)]
+        public virtual extern string Caption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(6)]
+        public virtual extern CscLocalizations CaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7)]
+        public virtual extern string Key { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial interface ICscSubMenus
+    {
+        [DispId(5)]
+        int Count { get; }
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscSubMenu ItemByIndex([In] int Index);
+    }
+
+    public partial class CscSubMenusClass
+    {
+        [DispId(5)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscSubMenu ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscSubTreeClassifiers
+    {
+        [DispId(7)]
+        int Count { get; }
+
+        [DispId(8)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscView ItemByIndex([In] int SubtreeClassifierIndex);
+    }
+
+    public partial class CscSubTreeClassifiersClass
+    {
+        [DispId(7)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern ICscView ItemByIndex([In] int SubtreeClassifierIndex);
+    }
+
+    public partial interface ICscTableModel
+    {
+        [DispId(1000)]
+        ICscModelColumns ModelColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1001)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscTableModelClass
+    {
+        [DispId(1000)]
+        public virtual extern ICscModelColumns ModelColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1001)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial interface ICscTableModels
+    {
+        [DispId(14)]
+        int Count { get; }
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscTableModel ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        CscTableModel this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscTableModelsClass
+    {
+        [DispId(14)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscTableModel ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        public virtual extern CscTableModel this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscTextHighlighting
+    {
+        [DispId(116)]
+        int ItemCount { get; }
+
+        [DispId(113)]
+        int ItemLength([In] int Index);
+
+        [DispId(117)]
+        int ItemOffset([In] int HighlightIdx);
+
+        [DispId(114)]
+        int ItemRelevance([In] int Index);
+
+        [DispId(118)]
+        int get_ItemOffset([In] int HighlightIdx);
+    }
+
+    public partial class CscTextHighlightingClass
+    {
+        [DispId(116)]
+        public virtual extern int ItemCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(113), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int ItemLength([In] int Index);
+
+        [DispId(117), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int ItemOffset([In] int HighlightIdx);
+
+        [DispId(114), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int ItemRelevance([In] int Index);
+
+        [DispId(118), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int get_ItemOffset([In] int HighlightIdx);
+    }
+
+    public partial interface ICscTextReader
+    {
+        [DispId(1)]
+        void Close();
+
+        [DispId(2)]
+        bool ConvertToLower { get; [param: In] set; }
+
+        [DispId(3)]
+        void Open([In, MarshalAs(UnmanagedType.BStr)] string Text);
+
+        [DispId(4)]
+        string ReadNextLine { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscTextReaderClass
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Close();
+
+        [DispId(2)]
+        public virtual extern bool ConvertToLower { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Open([In, MarshalAs(UnmanagedType.BStr)] string Text);
+
+        [DispId(4)]
+        public virtual extern string ReadNextLine { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscTextRepresentation
+    {
+        [DispId(1)]
+        string FileName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        string Filename { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
+        CscTextEncoding TextEncoding { get; }
+    }
+
+    public partial class CscTextRepresentationClass
+    {
+        [DispId(1)]
+        public virtual extern string FileName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        public virtual extern string Filename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
+        public virtual extern CscTextEncoding TextEncoding { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscTrainset
+    {
+        [DispId(1)]
+        CscDocNodes DocNodes { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscTrainsetClass
+    {
+        [DispId(1)]
+        public virtual extern CscDocNodes DocNodes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscValidationButton
+    {
+        [DispId(47)]
+        bool AllowMultiselect { get; [param: In] set; }
+
+        [DispId(48)]
+        int Anchoring { get; [param: In] set; }
+
+        [DispId(49)]
+        int BottomGap { get; [param: In] set; }
+
+        [DispId(50)]
+        CscDBLookupConnectionType ConnType { get; [param: In] set; }
+
+        [DispId(51)]
+        string DataSource { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(52)]
+        string DialogCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(53)]
+        CscLocalizations DialogCaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(54)]
+        CscQueryEvalMode FuzzyEvalMode { get; }
+
+        [DispId(55)]
+        int Height { get; [param: In] set; }
+
+        [DispId(56)]
+        bool ImmediateSearch { get; [param: In] set; }
+
+        [DispId(57)]
+        int Index { get; }
+
+        [DispId(58)]
+        string InitialColumn { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(59)]
+        string InitialColumnForSearchAllColumns { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(60)]
+        string InvisibleColumns { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(61)]
+        int Left { get; [param: In] set; }
+
+        [DispId(62)]
+        string ListCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(63)]
+        CscLocalizations ListCaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(64)]
+        int MaxDisplayResults { get; [param: In] set; }
+
+        [DispId(65)]
+        int MaxResults { get; [param: In] set; }
+
+        [DispId(66)]
+        int MinQuerySizeToAllowSearch { get; [param: In] set; }
+
+        [DispId(67)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(68)]
+        bool OptimizeForPrecision { get; [param: In] set; }
+
+        [DispId(69)]
+        bool RTL { get; [param: In] set; }
+
+        [DispId(70)]
+        int RightGap { get; [param: In] set; }
+
+        [DispId(71)]
+        bool SearchAsYouType { get; [param: In] set; }
+
+        [DispId(72)]
+        CscValidationButtonSearchMode SearchMode { get; [param: In] set; }
+
+        [DispId(73)]
+        string Shortcut { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(74)]
+        bool ShowResultsByStep { get; [param: In] set; }
+
+        [DispId(75)]
+        int TabIndex { get; }
+
+        [DispId(76)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(77)]
+        CscLocalizations TextLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(78)]
+        int Top { get; [param: In] set; }
+
+        [DispId(79)]
+        CscValidationButtonType Type { get; [param: In] set; }
+
+        [DispId(80)]
+        int Width { get; [param: In] set; }
+
+        [DispId(81)]
+        CscValidationButtonWildcard WildcardType { get; [param: In] set; }
+    }
+
+    public partial class CscValidationButtonClass
+    {
+        [DispId(47)]
+        public virtual extern bool AllowMultiselect { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(48)]
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(49)]
+        public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(50)]
+        public virtual extern CscDBLookupConnectionType ConnType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(51)]
+        public virtual extern string DataSource { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(52)]
+        public virtual extern string DialogCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(53)]
+        public virtual extern CscLocalizations DialogCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(54)]
+        public virtual extern CscQueryEvalMode FuzzyEvalMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(55)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(56)]
+        public virtual extern bool ImmediateSearch { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(57)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(58)]
+        public virtual extern string InitialColumn { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(59)]
+        public virtual extern string InitialColumnForSearchAllColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(60)]
+        public virtual extern string InvisibleColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(61)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(62)]
+        public virtual extern string ListCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(63)]
+        public virtual extern CscLocalizations ListCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(64)]
+        public virtual extern int MaxDisplayResults { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(65)]
+        public virtual extern int MaxResults { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(66)]
+        public virtual extern int MinQuerySizeToAllowSearch { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(67)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(68)]
+        public virtual extern bool OptimizeForPrecision { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(69)]
+        public virtual extern bool RTL { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(70)]
+        public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(71)]
+        public virtual extern bool SearchAsYouType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(72)]
+        public virtual extern CscValidationButtonSearchMode SearchMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(73)]
+        public virtual extern string Shortcut { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(74)]
+        public virtual extern bool ShowResultsByStep { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(75)]
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(76)]
+        public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(77)]
+        public virtual extern CscLocalizations TextLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(78)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(79)]
+        public virtual extern CscValidationButtonType Type { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(80)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(81)]
+        public virtual extern CscValidationButtonWildcard WildcardType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscValidationButtons
+    {
+        [DispId(6)]
+        int Count { get; }
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationButton ItemByIndex([In] int IndexNext);
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationButton ItemByTabIndex([In] int Index);
+    }
+
+    public partial class CscValidationButtonsClass
+    {
+        [DispId(6)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationButton ItemByIndex([In] int IndexNext);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationButton ItemByTabIndex([In] int Index);
+    }
+
+    public partial interface ICscValidationComboSettings
+    {
+        [DispId(5)]
+        string DictionaryName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(6)]
+        string DisplayDelimiter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(7)]
+        CscComboboxFillStyle FillStyle { get; [param: In] set; }
+
+        [DispId(8)]
+        bool FreeContent { get; [param: In] set; }
+
+        [DispId(9)]
+        string ItemDelimiter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(10)]
+        bool ShowValueAndDescription { get; [param: In] set; }
+
+        [DispId(11)]
+        bool SortByDescription { get; [param: In] set; }
+
+        [DispId(12)]
+        bool UseDescriptions { get; [param: In] set; }
+
+        [DispId(13)]
+        string ValueDelimiter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscValidationComboSettingsClass
+    {
+        [DispId(5)]
+        public virtual extern string DictionaryName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(6)]
+        public virtual extern string DisplayDelimiter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(7)]
+        public virtual extern CscComboboxFillStyle FillStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(8)]
+        public virtual extern bool FreeContent { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(9)]
+        public virtual extern string ItemDelimiter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(10)]
+        public virtual extern bool ShowValueAndDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(11)]
+        public virtual extern bool SortByDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(12)]
+        public virtual extern bool UseDescriptions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(13)]
+        public virtual extern string ValueDelimiter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial interface ICscValidationField
+    {
+        [DispId(17)]
+        int Anchoring { get; }
+
+        [DispId(18)]
+        int BottomGap { get; [param: In] set; }
+
+        [DispId(19)]
+        object DefaultAreaHeight { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(20)]
+        object DefaultAreaLeft { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(21)]
+        object DefaultAreaTop { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(22)]
+        object DefaultAreaWidth { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(23)]
+        string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(24)]
+        CscValidationFieldStyle FieldStyle { get; }
+
+        [DispId(25)]
+        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(26)]
+        int Height { get; [param: In] set; }
+
+        [DispId(27)]
+        int Index { get; }
+
+        [DispId(28)]
+        int Left { get; [param: In] set; }
+
+        [DispId(29)]
+        int RightGap { get; [param: In] set; }
+
+        [DispId(30)]
+        int TabIndex { get; [param: In] set; }
+
+        [DispId(31)]
+        int Top { get; [param: In] set; }
+
+        [DispId(32)]
+        int Width { get; [param: In] set; }
+    }
+
+    public partial class CscValidationFieldClass
+    {
+        [DispId(17)]
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(18)]
+        public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(19)]
+        public virtual extern object DefaultAreaHeight { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(20)]
+        public virtual extern object DefaultAreaLeft { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(21)]
+        public virtual extern object DefaultAreaTop { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(22)]
+        public virtual extern object DefaultAreaWidth { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(23)]
+        public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(24)]
+        public virtual extern CscValidationFieldStyle FieldStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(25)]
+        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(26)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(27)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(28)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(29)]
+        public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(30)]
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(31)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(32)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscValidationFieldLabel
+    {
+        [DispId(1)]
+        int Anchoring { get; [param: In] set; }
+
+        [DispId(2)]
+        int BottomGap { get; [param: In] set; }
+
+        [DispId(3)]
+        string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
+        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(5)]
+        int Height { get; [param: In] set; }
+
+        [DispId(6)]
+        int Index { get; }
+
+        [DispId(7)]
+        int Left { get; [param: In] set; }
+
+        [DispId(8)]
+        bool RTL { get; [param: In] set; }
+
+        [DispId(9)]
+        int RightGap { get; [param: In] set; }
+
+        [DispId(10)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(11)]
+        int Top { get; [param: In] set; }
+
+        [DispId(12)]
+        int Width { get; [param: In] set; }
+    }
+
+    public partial class CscValidationFieldLabelClass
+    {
+        [DispId(1)]
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(2)]
+        public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
+        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(5)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(6)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(7)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(8)]
+        public virtual extern bool RTL { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(9)]
+        public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(10)]
+        public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(11)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(12)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscValidationFieldLabels
+    {
+        [DispId(6)]
+        int Count { get; }
+
+        [DispId(5)]
+        bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationFieldLabel ItemByIndex([In] int Index);
+    }
+
+    public partial class CscValidationFieldLabelsClass
+    {
+        [DispId(6)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationFieldLabel ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscValidationFields
+    {
+        [DispId(6)]
+        int Count { get; }
+
+        [DispId(5)]
+        bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationField ItemByIndex([In] int IndexNext);
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationField ItemByTabIndex([In] int Index);
+    }
+
+    public partial class CscValidationFieldsClass
+    {
+        [DispId(6)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationField ItemByIndex([In] int IndexNext);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationField ItemByTabIndex([In] int Index);
+    }
+
+    public partial interface ICscValidationForm
+    {
+        [DispId(1)]
+        int ActiveTabIndex { get; }
+
+        [DispId(2)]
+        bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(3)]
+        void CopyLayoutFromClass([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(4)]
+        void CopyLayoutFromInstance([In] int InstanceId);
+
+        [DispId(5)]
+        void CreateDefaultLayout();
+
+        [DispId(6)]
+        void CreateDefaultLayout2();
+
+        [DispId(7)]
+        object DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(8)]
+        object DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(9)]
+        bool DetailedFieldStatus { get; [param: In] set; }
+
+        [DispId(10)]
+        bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(11)]
+        bool Initialized { get; }
+
+        [DispId(12)]
+        bool LabelNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(13)]
+        CscMaskingSettings MaskingSettings { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(14)]
+        object OwnerClassId { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(15)]
+        string SelectionPaneCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(16)]
+        object SelectionPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(17)]
+        int SelectionPaneDocking { get; [param: In] set; }
+
+        [DispId(18)]
+        bool SelectionPaneVisible { get; [param: In] set; }
+
+        [DispId(19)]
+        object SeparatorStyle { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(20)]
+        bool ShowTabHeaderFieldDetails { get; [param: In] set; }
+
+        [DispId(21)]
+        bool ShowToolTip { get; [param: In] set; }
+
+        [DispId(22)]
+        bool SupportCharacterExactEditing { get; [param: In] set; }
+
+        [DispId(23)]
+        bool SupportForceValid { get; [param: In] set; }
+
+        [DispId(24)]
+        bool TabsHorizontal { get; [param: In] set; }
+
+        [DispId(25)]
+        CscValidationTabs ValidationTabs { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(26)]
+        bool ViewerPaneAllowUserDocking { get; [param: In] set; }
+
+        [DispId(27)]
+        string ViewerPaneCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(28)]
+        object ViewerPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(29)]
+        int ViewerPaneDocking { get; [param: In] set; }
+
+        [DispId(30)]
+        bool ViewerPaneVisible { get; [param: In] set; }
+    }
+
+    public partial class CscValidationFormClass
+    {
+        [DispId(1)]
+        public virtual extern int ActiveTabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void CopyLayoutFromClass([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void CopyLayoutFromInstance([In] int InstanceId);
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void CreateDefaultLayout();
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void CreateDefaultLayout2();
+
+        [DispId(7)]
+        public virtual extern object DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(8)]
+        public virtual extern object DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(9)]
+        public virtual extern bool DetailedFieldStatus { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(11)]
+        public virtual extern bool Initialized { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool LabelNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+
+        [DispId(13)]
+        public virtual extern CscMaskingSettings MaskingSettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(14)]
+        public virtual extern object OwnerClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(15)]
+        public virtual extern string SelectionPaneCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(16)]
+        public virtual extern object SelectionPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(17)]
+        public virtual extern int SelectionPaneDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(18)]
+        public virtual extern bool SelectionPaneVisible { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(19)]
+        public virtual extern object SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(20)]
+        public virtual extern bool ShowTabHeaderFieldDetails { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(21)]
+        public virtual extern bool ShowToolTip { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(22)]
+        public virtual extern bool SupportCharacterExactEditing { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(23)]
+        public virtual extern bool SupportForceValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(24)]
+        public virtual extern bool TabsHorizontal { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(25)]
+        public virtual extern CscValidationTabs ValidationTabs { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(26)]
+        public virtual extern bool ViewerPaneAllowUserDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(27)]
+        public virtual extern string ViewerPaneCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(28)]
+        public virtual extern object ViewerPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(29)]
+        public virtual extern int ViewerPaneDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(30)]
+        public virtual extern bool ViewerPaneVisible { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscValidationGroup
+    {
+        [DispId(1)]
+        bool AllowCollapse { get; [param: In] set; }
+
+        [DispId(2)]
+        int Anchoring { get; [param: In] set; }
+
+        [DispId(3)]
+        CscGroupBehaviour Behaviour { get; [param: In] set; }
+
+        [DispId(4)]
+        int BottomGap { get; [param: In] set; }
+
+        [DispId(5)]
+        int Height { get; [param: In] set; }
+
+        [DispId(6)]
+        int Index { get; }
+
+        [DispId(7)]
+        int Left { get; [param: In] set; }
+
+        [DispId(8)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(9)]
+        bool RTL { get; [param: In] set; }
+
+        [DispId(10)]
+        int RightGap { get; [param: In] set; }
+
+        [DispId(11)]
+        int TabIndex { get; [param: In] set; }
+
+        [DispId(12)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(13)]
+        int Top { get; [param: In] set; }
+
+        [DispId(14)]
+        CscValidationButtons ValidationButtons { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(15)]
+        CscValidationFieldLabels ValidationFieldLabels { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(16)]
+        CscValidationFields ValidationFields { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(17)]
+        CscValidationLabels ValidationLabels { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(18)]
+        CscValidationViewers ValidationViewers { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(19)]
+        int Width { get; [param: In] set; }
+    }
+
+    public partial class CscValidationGroupClass
+    {
+        [DispId(1)]
+        public virtual extern bool AllowCollapse { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(2)]
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern CscGroupBehaviour Behaviour { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(4)]
+        public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(5)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(6)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(7)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(8)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(9)]
+        public virtual extern bool RTL { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(10)]
+        public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(11)]
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(12)]
+        public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(13)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(14)]
+        public virtual extern CscValidationButtons ValidationButtons { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(15)]
+        public virtual extern CscValidationFieldLabels ValidationFieldLabels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(16)]
+        public virtual extern CscValidationFields ValidationFields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(17)]
+        public virtual extern CscValidationLabels ValidationLabels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(18)]
+        public virtual extern CscValidationViewers ValidationViewers { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(19)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscValidationGroups
+    {
+        [DispId(1)]
+        void Add([In, MarshalAs(UnmanagedType.Interface)] CscValidationGroup VG);
+
+        [DispId(2)]
+        int Count { get; }
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationGroup ItemByIndex([In] int GrpIndex);
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationGroup ItemByTabIndex([In] int Index);
+
+        [DispId(5)]
+        void Remove([In] int Index);
+    }
+
+    public partial class CscValidationGroupsClass
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Add([In, MarshalAs(UnmanagedType.Interface)] CscValidationGroup VG);
+
+        [DispId(2)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationGroup ItemByIndex([In] int GrpIndex);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationGroup ItemByTabIndex([In] int Index);
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Remove([In] int Index);
+    }
+
+    public partial interface ICscValidationLabel
+    {
+        [DispId(1)]
+        int Anchoring { get; [param: In] set; }
+
+        [DispId(2)]
+        int BottomGap { get; [param: In] set; }
+
+        [DispId(3)]
+        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(4)]
+        int Height { get; [param: In] set; }
+
+        [DispId(5)]
+        int Index { get; }
+
+        [DispId(6)]
+        int Left { get; [param: In] set; }
+
+        [DispId(7)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(8)]
+        bool RTL { get; [param: In] set; }
+
+        [DispId(9)]
+        int RightGap { get; [param: In] set; }
+
+        [DispId(10)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(11)]
+        int Top { get; [param: In] set; }
+
+        [DispId(12)]
+        int Width { get; [param: In] set; }
+    }
+
+    public partial class CscValidationLabelClass
+    {
+        [DispId(1)]
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(2)]
+        public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(4)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(5)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(6)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(7)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(8)]
+        public virtual extern bool RTL { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(9)]
+        public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(10)]
+        public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(11)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(12)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscValidationLabels
+    {
+        [DispId(5)]
+        int Count { get; }
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationLabel ItemByIndex([In] int Index);
+    }
+
+    public partial class CscValidationLabelsClass
+    {
+        [DispId(5)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationLabel ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscValidationMethod
+    {
+        [DispId(1000)]
+        int FieldCount { get; }
+
+        [DispId(1001)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string FieldName([In] int Index);
+
+        [DispId(1002)]
+        bool IsSingleFieldMethod { get; }
+
+        [DispId(1003)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        object TypeDisplayName { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1005)]
+        string TypeName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscDateValidationClass
+    {
+        [DispId(1000)]
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(1002)]
+        public virtual extern bool IsSingleFieldMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1003)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        public virtual extern object TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1005)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscInvoiceValidationClass
+    {
+        [DispId(1000)]
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(1002)]
+        public virtual extern bool IsSingleFieldMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1003)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        public virtual extern object TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1005)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscMultiFieldScriptValidationClass
+    {
+        [DispId(1000)]
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(1002)]
+        public virtual extern bool IsSingleFieldMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1003)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        public virtual extern object TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1005)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscRegExpValidationClass
+    {
+        [DispId(1000)]
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(1002)]
+        public virtual extern bool IsSingleFieldMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1003)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        public virtual extern object TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1005)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscValidationMethodClass
+    {
+        [DispId(1000)]
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(1002)]
+        public virtual extern bool IsSingleFieldMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1003)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1004)]
+        public virtual extern object TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1005)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscValidationMethods
+    {
+        [DispId(13)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscValidationMethod ItemByIndex([In] int Index);
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscValidationMethod ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        ICscValidationMethod this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(0)]
+        ICscValidationMethod this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscValidationMethodsClass
+    {
+        [DispId(13)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern ICscValidationMethod ItemByIndex([In] int Index);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern ICscValidationMethod ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        public virtual extern ICscValidationMethod this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(0)]
+        public virtual extern ICscValidationMethod this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscValidationRules
+    {
+        [DispId(13)]
+        int Count { get; }
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationRule ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        CscValidationRule this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscValidationRulesClass
+    {
+        [DispId(13)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationRule ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(0)]
+        public virtual extern CscValidationRule this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscValidationTab
+    {
+        [DispId(8)]
+        int Height { get; [param: In] set; }
+
+        [DispId(9)]
+        object IndexOnValidationForm { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(10)]
+        bool TabSizeInitialized { get; [param: In] set; }
+
+        [DispId(11)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(12)]
+        CscLocalizations TextLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(13)]
+        CscValidationButtons ValidationButtons { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(14)]
+        CscValidationFieldLabels ValidationFieldLabels { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(15)]
+        ICscValidationFields ValidationFields { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(16)]
+        ICscValidationGroups ValidationGroups { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(17)]
+        CscValidationLabels ValidationLabels { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(18)]
+        ICscValidationTables ValidationTables { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(19)]
+        CscValidationViewers ValidationViewers { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(20)]
+        int Width { get; [param: In] set; }
+    }
+
+    public partial class CscValidationTabClass
+    {
+        [DispId(8)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(9)]
+        public virtual extern object IndexOnValidationForm { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(10)]
+        public virtual extern bool TabSizeInitialized { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(11)]
+        public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(12)]
+        public virtual extern CscLocalizations TextLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(13)]
+        public virtual extern CscValidationButtons ValidationButtons { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(14)]
+        public virtual extern CscValidationFieldLabels ValidationFieldLabels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(15)]
+        public virtual extern ICscValidationFields ValidationFields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(16)]
+        public virtual extern ICscValidationGroups ValidationGroups { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(17)]
+        public virtual extern CscValidationLabels ValidationLabels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(18)]
+        public virtual extern ICscValidationTables ValidationTables { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(19)]
+        public virtual extern CscValidationViewers ValidationViewers { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(20)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscValidationTable
+    {
+        [DispId(1)]
+        int Anchoring { get; [param: In] set; }
+
+        [DispId(2)]
+        bool AutoFittingColumns { get; [param: In] set; }
+
+        [DispId(3)]
+        int BottomGap { get; [param: In] set; }
+
+        [DispId(4)]
+        string Caption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(5)]
+        string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(6)]
+        int Height { get; [param: In] set; }
+
+        [DispId(7)]
+        int Index { get; }
+
+        [DispId(8)]
+        int Left { get; [param: In] set; }
+
+        [DispId(9)]
+        int RightGap { get; [param: In] set; }
+
+        [DispId(10)]
+        int TabIndex { get; }
+
+        [DispId(11)]
+        string TableModelName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(12)]
+        bool TableSizeInitialized { get; [param: In] set; }
+
+        [DispId(13)]
+        bool ToolbarVisible { get; [param: In] set; }
+
+        [DispId(14)]
+        int Top { get; [param: In] set; }
+
+        [DispId(15)]
+        CscValidationTableColumns ValidationTableColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(16)]
+        int Width { get; [param: In] set; }
+    }
+
+    public partial class CscValidationTableClass
+    {
+        [DispId(1)]
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(2)]
+        public virtual extern bool AutoFittingColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(4)]
+        public virtual extern string Caption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(5)]
+        public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(6)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(7)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(8)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(9)]
+        public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(10)]
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(11)]
+        public virtual extern string TableModelName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(12)]
+        public virtual extern bool TableSizeInitialized { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(13)]
+        public virtual extern bool ToolbarVisible { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(14)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(15)]
+        public virtual extern CscValidationTableColumns ValidationTableColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(16)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscValidationTableColumn
+    {
+        [DispId(1)]
+        object ColumnID { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(2)]
+        CscValidationTableColumnStyle ColumnStyle { get; [param: In] set; }
+
+        [DispId(3)]
+        int ColumnWidth { get; [param: In] set; }
+
+        [DispId(4)]
+        CscValidationComboSettings ComboSettings { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(5)]
+        bool ReadOnly { get; [param: In] set; }
+    }
+
+    public partial class CscValidationTableColumnClass
+    {
+        [DispId(1)]
+        public virtual extern object ColumnID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(2)]
+        public virtual extern CscValidationTableColumnStyle ColumnStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern int ColumnWidth { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(4)]
+        public virtual extern CscValidationComboSettings ComboSettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(5)]
+        public virtual extern bool ReadOnly { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscValidationTableColumns
+    {
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationTableColumn ItemByID([In] int ID);
+    }
+
+    public partial class CscValidationTableColumnsClass
+    {
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationTableColumn ItemByID([In] int ID);
+    }
+
+    public partial interface ICscValidationTables
+    {
+        [DispId(7)]
+        int Count { get; }
+
+        [DispId(8)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationTable ItemByIndex([In] int IndexNext);
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationTable ItemByTabIndex([In] int Index);
+    }
+
+    public partial class CscValidationTablesClass
+    {
+        [DispId(7)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationTable ItemByIndex([In] int IndexNext);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationTable ItemByTabIndex([In] int Index);
+    }
+
+    public partial interface ICscValidationTabs
+    {
+        [DispId(6)]
+        int Count { get; }
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationTab ItemByIndex([In] int X);
+    }
+
+    public partial class CscValidationTabsClass
+    {
+        [DispId(6)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationTab ItemByIndex([In] int X);
+    }
+
+    public partial interface ICscValidationViewer
+    {
+        [DispId(1)]
+        int Anchoring { get; [param: In] set; }
+
+        [DispId(2)]
+        int BottomGap { get; [param: In] set; }
+
+        [DispId(3)]
+        string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
+        int Height { get; [param: In] set; }
+
+        [DispId(5)]
+        int Index { get; }
+
+        [DispId(6)]
+        int Left { get; [param: In] set; }
+
+        [DispId(7)]
+        int RightGap { get; [param: In] set; }
+
+        [DispId(8)]
+        int Top { get; [param: In] set; }
+
+        [DispId(9)]
+        int Width { get; [param: In] set; }
+    }
+
+    public partial class CscValidationViewerClass
+    {
+        [DispId(1)]
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(2)]
+        public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(5)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(6)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(7)]
+        public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(8)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(9)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscValidationViewers
+    {
+        [DispId(5)]
+        int Count { get; }
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscValidationViewer ItemByIndex([In] int Index);
+    }
+
+    public partial class CscValidationViewersClass
+    {
+        [DispId(5)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscValidationViewer ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscVerificationField
+    {
+        [DispId(1)]
+        int Anchoring { get; }
+
+        [DispId(2)]
+        string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(4)]
+        int Height { get; }
+
+        [DispId(5)]
+        int Left { get; }
+
+        [DispId(6)]
+        bool ReadOnly { get; }
+
+        [DispId(7)]
+        int Top { get; }
+
+        [DispId(8)]
+        CscFieldVerificationMode VerificationMode { get; }
+
+        [DispId(9)]
+        int Width { get; }
+    }
+
+    public partial class CscVerificationFieldClass
+    {
+        [DispId(1)]
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2)]
+        public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(4)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(6)]
+        public virtual extern bool ReadOnly { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(7)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(8)]
+        public virtual extern CscFieldVerificationMode VerificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(9)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscVerificationFields
+    {
+        [DispId(5)]
+        int Count { get; }
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscVerificationField ItemByIndex([In] int Index);
+    }
+
+    public partial class CscVerificationFieldsClass
+    {
+        [DispId(5)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscVerificationField ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscVerificationForm
+    {
+        [DispId(1)]
+        CscVerificationFields Fields { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscVerificationField GetField([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(4)]
+        object Labels { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(5)]
+        void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
+
+        [DispId(6)]
+        void ScriptFireAfterFieldConfirmed([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
+
+        [DispId(7)]
+        void ScriptFireBeforeFieldGetFocus([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.BStr)] string Name, [In, MarshalAs(UnmanagedType.BStr)] string Name2);
+
+        [DispId(8)]
+        void ScriptFireDocumentLoaded([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument);
+
+        [DispId(9)]
+        void ScriptFireFieldGotFocus([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
+
+        [DispId(10)]
+        object SeparatorStyle { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial class CscVerificationFormClass
+    {
+        [DispId(1)]
+        public virtual extern CscVerificationFields Fields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscVerificationField GetField([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(4)]
+        public virtual extern object Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ScriptFireAfterFieldConfirmed([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ScriptFireBeforeFieldGetFocus([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.BStr)] string Name, [In, MarshalAs(UnmanagedType.BStr)] string Name2);
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ScriptFireDocumentLoaded([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument);
+
+        [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ScriptFireFieldGotFocus([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
+
+        [DispId(10)]
+        public virtual extern object SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial interface ICscVerificationLabel
+    {
+        [DispId(1)]
+        int Anchoring { get; }
+
+        [DispId(2)]
+        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(3)]
+        int Height { get; }
+
+        [DispId(4)]
+        int Left { get; }
+
+        [DispId(5)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(6)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(7)]
+        int Top { get; }
+
+        [DispId(8)]
+        int Width { get; }
+    }
+
+    public partial class CscVerificationLabelClass
+    {
+        [DispId(1)]
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2)]
+        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(3)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(4)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(6)]
+        public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(7)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(8)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscView
+    {
+        [DispId(1)]
+        int ClassID { get; }
+
+        [DispId(2)]
+        string ClassifierFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        string ClsResultRepTag { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(4)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(5)]
+        void Save([In, MarshalAs(UnmanagedType.BStr)] string GenerationPath);
+    }
+
+    public partial interface ICscXDocNode
+    {
+        [DispId(1)]
+        bool DeleteFieldsOnLoad { get; [param: In] set; }
+
+        [DispId(2)]
+        string FileName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3)]
+        void SetFileName([In, MarshalAs(UnmanagedType.Struct)] object XDCFilePath, [In] CscXDocNodeFileType NodeFileType);
+
+        [DispId(4)]
+        void UnloadDocument();
+
+        [DispId(5)]
+        CscXDocument XDoc { [return: MarshalAs(UnmanagedType.Interface)] get; [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+    }
+
+    public partial class CscXDocNodeClass
+    {
+        [DispId(1)]
+        public virtual extern bool DeleteFieldsOnLoad { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(2)]
+        public virtual extern string FileName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void SetFileName([In, MarshalAs(UnmanagedType.Struct)] object XDCFilePath, [In] CscXDocNodeFileType NodeFileType);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void UnloadDocument();
+
+        [DispId(5)]
+        public virtual extern CscXDocument XDoc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+    }
+
+    public partial interface ICscXmlNode
+    {
+        [DispId(1)]
+        string Content { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXmlNode CreateChild([In, MarshalAs(UnmanagedType.BStr)] string Key);
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXmlNodes FilterChildNodes([In, MarshalAs(UnmanagedType.BStr)] string Key);
+    }
+
+    public partial class CscXmlNodeClass
+    {
+        [DispId(1)]
+        public virtual extern string Content { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXmlNode CreateChild([In, MarshalAs(UnmanagedType.BStr)] string Key);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXmlNodes FilterChildNodes([In, MarshalAs(UnmanagedType.BStr)] string Key);
+    }
+
+    public partial interface ICscXmlNodes
+    {
+        [DispId(1)]
+        int Count { get; }
+
+        [DispId(0)]
+        CscXmlNode this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscXmlNodesClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXmlNode this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+}
