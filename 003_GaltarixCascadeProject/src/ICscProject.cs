@@ -421,7 +421,7 @@ namespace Galtarix.Cascade.Project
 		[return: MarshalAs(UnmanagedType.BStr)]
 		string GetExportedLanguage([In, MarshalAs(UnmanagedType.BStr)] string LanguageID);
 		[DispId(256)]
-		void CreateProjectWarning([In, MarshalAs(UnmanagedType.BStr)] string Message, [In, MarshalAs(UnmanagedType.BStr)] string Header, [In, MarshalAs(UnmanagedType.BStr)] string Hints, [In] CscProjectWarningType eWarningType);
+		void CreateProjectWarning([In, MarshalAs(UnmanagedType.BStr)] string Message, [In, MarshalAs(UnmanagedType.BStr)] string Header, [In, MarshalAs(UnmanagedType.BStr)] string Hints, [In] CscProjectWarningType eWarningType = CscProjectWarningType.CscProjectWarningMisc);
 		[DispId(258)][TypeLibFunc((short)64)]
 		void SaveLocalizationsTo([In, MarshalAs(UnmanagedType.BStr)] string ProjectFilename, [In, MarshalAs(UnmanagedType.BStr)] string LanguageID);
 	}

@@ -112,14 +112,14 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(6)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        ICscCDocPage ItemByIndex([In] int CurrentDisplayPage);
+        ICscCDocPage ItemByIndex([In] int Index);
 
         [DispId(0)]
         CscCDocPage this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(8)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        ICscCDocPage get_ItemByIndex([In] int CurrentDisplayPage);
+        ICscCDocPage get_ItemByIndex([In] int Index);
     }
 
     public partial class CscCDocPagesClass
@@ -129,14 +129,14 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern ICscCDocPage ItemByIndex([In] int CurrentDisplayPage);
+        public virtual extern ICscCDocPage ItemByIndex([In] int Index);
 
         [DispId(0)]
         public virtual extern CscCDocPage this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern ICscCDocPage get_ItemByIndex([In] int CurrentDisplayPage);
+        public virtual extern ICscCDocPage get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscCDocSourceFile
@@ -170,14 +170,14 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(10)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscCDocSourceFile ItemByIndex([In] int IndexOfSourceFile);
+        CscCDocSourceFile ItemByIndex([In] int Index);
 
         [DispId(0)]
         CscCDocSourceFile this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(12)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscCDocSourceFile get_ItemByIndex([In] int IndexOfSourceFile);
+        CscCDocSourceFile get_ItemByIndex([In] int Index);
     }
 
     public partial class CscCDocSourceFilesClass
@@ -187,14 +187,14 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscCDocSourceFile ItemByIndex([In] int IndexOfSourceFile);
+        public virtual extern CscCDocSourceFile ItemByIndex([In] int Index);
 
         [DispId(0)]
         public virtual extern CscCDocSourceFile this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscCDocSourceFile get_ItemByIndex([In] int IndexOfSourceFile);
+        public virtual extern CscCDocSourceFile get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscCDocument
@@ -332,10 +332,16 @@ namespace Galtarix.Cascade.XDoc
         int BitsPerSample { get; }
 
         [DispId(2)]
-        object IsBinary { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int Height { get; }
 
         [DispId(3)]
+        object IsBinary { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(4)]
         int SamplesPerPixel { get; }
+
+        [DispId(5)]
+        int Width { get; }
     }
 
     public partial interface ICscLocatorAlternativesFinder
@@ -425,25 +431,25 @@ namespace Galtarix.Cascade.XDoc
     public partial interface ICscParagraphDetectionParams
     {
         [DispId(1)]
-        object HorizontalSpacingSensitivity { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        double HorizontalSpacingSensitivity { get; }
 
         [DispId(2)]
-        object IndentationSpacingSensitivity { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        double IndentationSpacingSensitivity { get; }
 
         [DispId(3)]
-        object VerticalSpacingSensitivity { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        double VerticalSpacingSensitivity { get; }
     }
 
     public partial class CscParagraphDetectionParamsClass
     {
         [DispId(1)]
-        public virtual extern object HorizontalSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern double HorizontalSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object IndentationSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern double IndentationSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
-        public virtual extern object VerticalSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern double VerticalSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscResult
@@ -455,9 +461,12 @@ namespace Galtarix.Cascade.XDoc
         int Confidence([In] int SuggestedClass);
 
         [DispId(3)]
-        int FinalClassId([In] int Index);
+        int FinalClassCount { get; }
 
         [DispId(4)]
+        int FinalClassId([In] int Index);
+
+        [DispId(5)]
         int get_BestClassId([In] int Index);
     }
 
@@ -874,19 +883,19 @@ namespace Galtarix.Cascade.XDoc
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(70)]
-        object OriginalHeight { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int OriginalHeight { get; }
 
         [DispId(71)]
-        object OriginalLeft { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int OriginalLeft { get; }
 
         [DispId(72)]
-        object OriginalPageIndex { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int OriginalPageIndex { get; }
 
         [DispId(73)]
         object OriginalText { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(74)]
-        object OriginalTop { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int OriginalTop { get; }
 
         [DispId(75)]
         object OriginalValid { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
@@ -895,7 +904,7 @@ namespace Galtarix.Cascade.XDoc
         object OriginalVerified { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(77)]
-        object OriginalWidth { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int OriginalWidth { get; }
 
         [DispId(78)]
         int PageIndex { get; [param: In] set; }
@@ -973,19 +982,19 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(70)]
-        public virtual extern object OriginalHeight { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int OriginalHeight { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(71)]
-        public virtual extern object OriginalLeft { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int OriginalLeft { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(72)]
-        public virtual extern object OriginalPageIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int OriginalPageIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(73)]
         public virtual extern object OriginalText { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(74)]
-        public virtual extern object OriginalTop { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int OriginalTop { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(75)]
         public virtual extern object OriginalValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
@@ -994,7 +1003,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern object OriginalVerified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(77)]
-        public virtual extern object OriginalWidth { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int OriginalWidth { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(78)]
         public virtual extern int PageIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -1240,83 +1249,77 @@ namespace Galtarix.Cascade.XDoc
         string DisplayName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(75)]
-        string Displayname { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
-
-        [DispId(76)]
         CscDocumentReview DocumentReview { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(77)]
+        [DispId(76)]
         string ExtractionClass { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
-        [DispId(78)]
+        [DispId(77)]
         string FileName { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
-        [DispId(79)]
-        string Filename { [return: MarshalAs(UnmanagedType.BStr)] get; }
-
-        [DispId(80)]
+        [DispId(78)]
         bool ForceClassificationOnlineLearning { get; }
 
-        [DispId(81)]
+        [DispId(79)]
         string GUID { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
-        [DispId(82)]
+        [DispId(80)]
         int GlobalIndex { get; }
 
-        [DispId(83)]
+        [DispId(81)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string ImageFilename([In] int Page);
 
-        [DispId(84)]
+        [DispId(82)]
         int IndexInFolder { get; }
 
-        [DispId(85)]
+        [DispId(83)]
         CscXDocInfoInitMode InitMode { get; }
 
-        [DispId(86)]
+        [DispId(84)]
         object IsClassificationUnconfident { [return: MarshalAs(UnmanagedType.Struct)] get; }
 
-        [DispId(87)]
+        [DispId(85)]
         bool IsDocumentLoaded { get; }
 
-        [DispId(88)]
+        [DispId(86)]
         bool IsPageStructureReadOnly { get; }
 
-        [DispId(89)]
+        [DispId(87)]
         int LongTag { get; [param: In] set; }
 
-        [DispId(90)]
+        [DispId(88)]
         bool Modified { get; }
 
-        [DispId(91)]
+        [DispId(89)]
         int NextValidationInstance { get; [param: In] set; }
 
-        [DispId(92)]
+        [DispId(90)]
         object OrgClassificationClass { [return: MarshalAs(UnmanagedType.Struct)] get; }
 
-        [DispId(93)]
+        [DispId(91)]
         int PageCount { get; }
 
         [DispId(53)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string PageGUID([In] int PageIndex);
 
-        [DispId(94)]
+        [DispId(92)]
         CscXFolder ParentFolder { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(95)]
+        [DispId(93)]
         bool Valid { get; }
 
-        [DispId(96)]
+        [DispId(94)]
         bool Verified { get; }
 
-        [DispId(97)]
+        [DispId(95)]
         CscXDocument XDocument { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(98)]
+        [DispId(96)]
         ICscXValues XValues { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(99)]
+        [DispId(97)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string get_ImageFilename([In] int Page);
     }
@@ -1342,83 +1345,77 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern string DisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(75)]
-        public virtual extern string Displayname { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
-
-        [DispId(76)]
         public virtual extern CscDocumentReview DocumentReview { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(77)]
+        [DispId(76)]
         public virtual extern string ExtractionClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
-        [DispId(78)]
+        [DispId(77)]
         public virtual extern string FileName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
-        [DispId(79)]
-        public virtual extern string Filename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
-
-        [DispId(80)]
+        [DispId(78)]
         public virtual extern bool ForceClassificationOnlineLearning { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(81)]
+        [DispId(79)]
         public virtual extern string GUID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
-        [DispId(82)]
+        [DispId(80)]
         public virtual extern int GlobalIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(83), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(81), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string ImageFilename([In] int Page);
 
-        [DispId(84)]
+        [DispId(82)]
         public virtual extern int IndexInFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(85)]
+        [DispId(83)]
         public virtual extern CscXDocInfoInitMode InitMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(86)]
+        [DispId(84)]
         public virtual extern object IsClassificationUnconfident { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
 
-        [DispId(87)]
+        [DispId(85)]
         public virtual extern bool IsDocumentLoaded { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(88)]
+        [DispId(86)]
         public virtual extern bool IsPageStructureReadOnly { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(89)]
+        [DispId(87)]
         public virtual extern int LongTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(90)]
+        [DispId(88)]
         public virtual extern bool Modified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(91)]
+        [DispId(89)]
         public virtual extern int NextValidationInstance { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(92)]
+        [DispId(90)]
         public virtual extern object OrgClassificationClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
 
-        [DispId(93)]
+        [DispId(91)]
         public virtual extern int PageCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(53), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string PageGUID([In] int PageIndex);
 
-        [DispId(94)]
+        [DispId(92)]
         public virtual extern CscXFolder ParentFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(95)]
+        [DispId(93)]
         public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(96)]
+        [DispId(94)]
         public virtual extern bool Verified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(97)]
+        [DispId(95)]
         public virtual extern CscXDocument XDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(98)]
+        [DispId(96)]
         public virtual extern ICscXValues XValues { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(99), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(97), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_ImageFilename([In] int Page);
     }
@@ -1430,14 +1427,14 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(13)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocInfo ItemByIndex([In] int DocIndex);
+        CscXDocInfo ItemByIndex([In] int Index);
 
         [DispId(0)]
         CscXDocInfo this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(15)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocInfo get_ItemByIndex([In] int DocIndex);
+        CscXDocInfo get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocInfosClass
@@ -1447,14 +1444,14 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(13), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocInfo ItemByIndex([In] int DocIndex);
+        public virtual extern CscXDocInfo ItemByIndex([In] int Index);
 
         [DispId(0)]
         public virtual extern CscXDocInfo this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocInfo get_ItemByIndex([In] int DocIndex);
+        public virtual extern CscXDocInfo get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocKeyword
@@ -1577,7 +1574,7 @@ namespace Galtarix.Cascade.XDoc
         object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(40)]
-        object OCRPerformed { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool OCRPerformed { get; }
 
         [DispId(41)]
         object RightToLeft { [return: MarshalAs(UnmanagedType.Struct)] get; }
@@ -1619,7 +1616,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(40)]
-        public virtual extern object OCRPerformed { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool OCRPerformed { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(41)]
         public virtual extern object RightToLeft { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
@@ -1644,14 +1641,14 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(6)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocPage ItemByIndex([In] int PageIndex);
+        CscXDocPage ItemByIndex([In] int Index);
 
         [DispId(0)]
         CscXDocPage this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(8)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocPage get_ItemByIndex([In] int PageIndex);
+        CscXDocPage get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocPagesClass
@@ -1661,14 +1658,14 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocPage ItemByIndex([In] int PageIndex);
+        public virtual extern CscXDocPage ItemByIndex([In] int Index);
 
         [DispId(0)]
         public virtual extern CscXDocPage this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocPage get_ItemByIndex([In] int PageIndex);
+        public virtual extern CscXDocPage get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocPropertyChange
@@ -1789,7 +1786,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(8)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocRepresentation ItemByIndex([In] int IndexRepresentation);
+        CscXDocRepresentation ItemByIndex([In] int Index);
 
         [DispId(0)]
         CscXDocRepresentation this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1805,7 +1802,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocRepresentation ItemByIndex([In] int IndexRepresentation);
+        public virtual extern CscXDocRepresentation ItemByIndex([In] int Index);
 
         [DispId(0)]
         public virtual extern CscXDocRepresentation this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1975,7 +1972,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(9)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocSubField ItemByIndex([In] int SubField);
+        CscXDocSubField ItemByIndex([In] int Index);
 
         [DispId(3)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -1986,7 +1983,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(11)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocSubField get_ItemByIndex([In] int SubField);
+        CscXDocSubField get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocSubFieldsClass
@@ -1999,7 +1996,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocSubField ItemByIndex([In] int SubField);
+        public virtual extern CscXDocSubField ItemByIndex([In] int Index);
 
         [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -2010,7 +2007,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocSubField get_ItemByIndex([In] int SubField);
+        public virtual extern CscXDocSubField get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocTable
@@ -2610,14 +2607,14 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(10)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocTableRow ItemByIndex([In] int Row);
+        CscXDocTableRow ItemByIndex([In] int Index);
 
         [DispId(0)]
         CscXDocTableRow this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(12)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocTableRow get_ItemByIndex([In] int Row);
+        CscXDocTableRow get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocTableRowsClass
@@ -2627,14 +2624,14 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocTableRow ItemByIndex([In] int Row);
+        public virtual extern CscXDocTableRow ItemByIndex([In] int Index);
 
         [DispId(0)]
         public virtual extern CscXDocTableRow this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocTableRow get_ItemByIndex([In] int Row);
+        public virtual extern CscXDocTableRow get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocTextLine
@@ -2698,11 +2695,11 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(6)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocTextLine ItemByIndex([In] int Line);
+        CscXDocTextLine ItemByIndex([In] int Index);
 
         [DispId(7)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXDocTextLine get_ItemByIndex([In] int Line);
+        CscXDocTextLine get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocTextLinesClass
@@ -2712,11 +2709,11 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocTextLine ItemByIndex([In] int Line);
+        public virtual extern CscXDocTextLine ItemByIndex([In] int Index);
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscXDocTextLine get_ItemByIndex([In] int Line);
+        public virtual extern CscXDocTextLine get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocTrackedProperty
@@ -2924,7 +2921,7 @@ namespace Galtarix.Cascade.XDoc
         CscCDocument CDoc { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(3)]
-        object ClassificationResult { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        ICscResult ClassificationResult { [return: MarshalAs(UnmanagedType.Interface)] get; [param: In, MarshalAs(UnmanagedType.Interface)] set; }
 
         [DispId(4)]
         void CopyPages([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDoc, [In] int Index, [In] int Count);
@@ -3001,8 +2998,7 @@ namespace Galtarix.Cascade.XDoc
         CscXDocRepresentations Representations { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(28)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        object Save();
+        void Save();
 
         [DispId(29)]
         void SaveAs([In, MarshalAs(UnmanagedType.BStr)] string NewFilename);
@@ -3051,7 +3047,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscCDocument CDoc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(3)]
-        public virtual extern object ClassificationResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern ICscResult ClassificationResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Interface)] set; }
 
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void CopyPages([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDoc, [In] int Index, [In] int Count);
@@ -3128,8 +3124,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocRepresentations Representations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(28), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        public virtual extern object Save();
+        public virtual extern void Save();
 
         [DispId(29), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void SaveAs([In, MarshalAs(UnmanagedType.BStr)] string NewFilename);
@@ -3552,7 +3547,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(3)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        ICscXFolderField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string XFolderFieldName);
+        ICscXFolderField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(4)]
         bool get_Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
@@ -3587,7 +3582,7 @@ namespace Galtarix.Cascade.XDoc
         string Key { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(2)]
-        object MustSynchronize { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool MustSynchronize { get; }
 
         [DispId(3)]
         string Value { [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -3599,7 +3594,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern string Key { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(2)]
-        public virtual extern object MustSynchronize { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool MustSynchronize { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern string Value { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -3622,7 +3617,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(5)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscXValue ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Key);
+        CscXValue ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(6)]
         bool ItemExists([In, MarshalAs(UnmanagedType.BStr)] string Arg1);

@@ -28,10 +28,12 @@ Public Module Culture
     Private m_oldUICulture As String
 
     ''' <summary>
-    ''' Declared with the ANSI entry point, so name and value are passed as ANSI strings. It
-    ''' sets a variable for this process only.
+    ''' Sets a variable for this process only. The framework's call in place of kernel32's
+    ''' SetEnvironmentVariableA, which Mono does not have.
     ''' </summary>
-    Private Declare Function SetEnvironmentVariable Lib "kernel32.dll" Alias "SetEnvironmentVariableA" (ByVal lpName As String, ByVal lpValue As String) As Long
+    Private Sub SetEnvironmentVariable(ByVal lpName As String, ByVal lpValue As String)
+        Environment.SetEnvironmentVariable(lpName, lpValue)
+    End Sub
 
 #End Region
 
@@ -131,7 +133,7 @@ Public Module Culture
             ' The offered languages come from HKLM, while the chosen one is stored per user
             ' under HKCU with the same key path. Each value name is a culture ID and its data
             ' is the display name.
-            languageKey = Registry.LocalMachine.OpenSubKey(sRegKeyCurrentLanguage)
+            languageKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(sRegKeyCurrentLanguage)
             If Not languageKey Is Nothing Then
                 Dim values() As String = languageKey.GetValueNames()
                 Dim counter As Integer
@@ -174,7 +176,7 @@ Public Module Culture
     ''' these cases apart.
     ''' </summary>
     Public Function GetActiveLanguage(ByVal sRegKeyCurrentLanguage As String) As String
-        Dim UserKey As RegistryKey = Registry.CurrentUser
+        Dim UserKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser
         Dim OurKey As RegistryKey
         Try
             ' OpenSubKey opens read-only and returns Nothing for a missing key; permission
@@ -202,7 +204,7 @@ Public Module Culture
     ''' NewVal makes SetValue throw ArgumentNullException.
     ''' </summary>
     Public Sub SetActiveLanguage(ByVal sRegKeyCurrentLanguage As String, ByVal NewVal As String)
-        Dim UserRoot As RegistryKey = Registry.CurrentUser
+        Dim UserRoot As RegistryKey = Microsoft.Win32.Registry.CurrentUser
         Dim OurKey As RegistryKey
         Try
             OurKey = UserRoot.CreateSubKey(sRegKeyCurrentLanguage)
@@ -237,8 +239,8 @@ Public Module Culture
     Private Sub InitializeCultureInternal(ByVal sRegKeyCurrentLanguage As String, ByVal bIsService As Boolean)
 
         Dim LangName As String = ""
-        Dim UserRoot As RegistryKey = Registry.LocalMachine
-        Dim CurrentUserRoot As RegistryKey = Registry.CurrentUser
+        Dim UserRoot As RegistryKey = Microsoft.Win32.Registry.LocalMachine
+        Dim CurrentUserRoot As RegistryKey = Microsoft.Win32.Registry.CurrentUser
         Dim OurKey As RegistryKey
         ' A service first looks for ServiceLanguage under HKLM\<key>\Server. Only if that
         ' value is missing, empty or unreadable does it fall through to the per-user Language

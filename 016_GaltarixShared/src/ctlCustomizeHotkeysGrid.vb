@@ -29,7 +29,7 @@ Public Class ctlCustomizeHotkeysGrid
     ''' Localized texts for headers, tooltips and messages, read from the "_lng" resource in this
     ''' assembly.
     ''' </summary>
-    Private resMgr As New Resources.ResourceManager("Galtarix.Shared.ctlCustomizeHotkeysGrid_lng", GetType(ctlCustomizeHotkeysGrid).Module.Assembly)
+    Private resMgr As New System.Resources.ResourceManager("Galtarix.Shared.ctlCustomizeHotkeysGrid_lng", GetType(ctlCustomizeHotkeysGrid).Module.Assembly)
 
 #End Region
 
@@ -832,7 +832,7 @@ Public Class ctlCustomizeHotkeysGrid
             shortcutKey.Header.ToolTipText = CType(resMgr.GetString("ColumnShortcutTooltip"), String)
             shortcutKey.Width = 120
             shortcutKey.DataType = GetType(Integer)
-            shortcutKey.Style = ColumnStyle.DropDownList
+            shortcutKey.Style = UltraWinGrid.ColumnStyle.DropDownList
             shortcutKey.ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.OnCellActivate
             shortcutKey.CellClickAction = CellClickAction.Edit
 
@@ -843,7 +843,7 @@ Public Class ctlCustomizeHotkeysGrid
             hotkey.Header.ToolTipText = CType(resMgr.GetString("ColumnHotkeyTooltip"), String)
             hotkey.Width = 120
             hotkey.DataType = GetType(Integer)
-            hotkey.Style = ColumnStyle.DropDownList
+            hotkey.Style = UltraWinGrid.ColumnStyle.DropDownList
             hotkey.ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.OnCellActivate
             hotkey.CellClickAction = CellClickAction.Edit
 

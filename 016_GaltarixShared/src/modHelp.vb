@@ -202,4 +202,50 @@ Public Module modHelp
       Return result
    End Function
 
+   Private Const WEB_HELP_FILE As String = "Help.html"
+
+   ''' <summary>
+   ''' Shows the web help of a module at a topic. The help root is read from HKLM (regKey,
+   ''' regValueName), else it is the Help folder beside the application. The page is
+   ''' root\culture\module\Help.html for the UI culture, then its main culture, then "en". If there is
+   ''' none, the user may look for it. The browser opens it with "?cs=topic" for a topic above 0.
+   ''' </summary>
+   Public Sub ShowWebHelp(ByVal lHelpID As Integer, ByVal sModuleName As String, ByVal sRegKey As String, ByVal sRegValueName As String, ByVal sMsgBoxTitle As String)
+      Dim sRootPath As String = Nothing
+      Try
+         Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(sRegKey)
+            If key IsNot Nothing Then sRootPath = CStr(key.GetValue(sRegValueName, Nothing))
+         End Using
+      Catch
+         ' An unreadable key counts as no root.
+      End Try
+      If String.IsNullOrEmpty(sRootPath) Then sRootPath = Path.Combine(Application.StartupPath, "Help")
+
+      Dim sCurrentCulture As String = Thread.CurrentThread.CurrentUICulture.Name
+      Dim sHelpFile As String = Nothing
+      For Each sCulture As String In New String() {sCurrentCulture, GetMainCulture(sCurrentCulture), "en"}
+         sHelpFile = Path.Combine(Path.Combine(Path.Combine(sRootPath, sCulture), sModuleName), WEB_HELP_FILE)
+         If File.Exists(sHelpFile) Then Exit For
+      Next
+
+      If Not File.Exists(sHelpFile) Then
+         If MessageBox.Show(String.Format(Resources.modHelp_lng.Cannot_find_file, sHelpFile), sMsgBoxTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return
+         Using dlgHelpFile As New OpenFileDialog
+            dlgHelpFile.Filter = Resources.modHelp_lng.Help_Files & " (*.html)|*.html"
+            dlgHelpFile.InitialDirectory = sRootPath
+            dlgHelpFile.FileName = WEB_HELP_FILE
+            If dlgHelpFile.ShowDialog() <> DialogResult.OK Then Return
+            sHelpFile = dlgHelpFile.FileName
+         End Using
+      End If
+
+      Dim sUrl As String = New Uri(sHelpFile).AbsoluteUri
+      If lHelpID > 0 Then sUrl &= "?cs=" & lHelpID
+      Try
+         Process.Start(sUrl)
+      Catch
+         MessageBox.Show(Resources.modHelp_lng.Cannot_find_browser, sMsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+      End Try
+   End Sub
+
 End Module

@@ -11,6 +11,31 @@ Public Module modMain
       _appTitle = appTitle
    End Sub
 
+   ''' <summary>
+   ''' Also keeps where the web help's root folder is stored: the HKLM key and its value name, which
+   ''' callers hand on to modHelp.ShowWebHelp.
+   ''' </summary>
+   Public Sub InitAppInfo(ByVal appTitle As String, ByVal regHelpKey As String, ByVal regHelpValueName As String)
+      _appTitle = appTitle
+      _regHelpKey = regHelpKey
+      _regHelpValueName = regHelpValueName
+   End Sub
+
+   Private _regHelpKey As String
+   Private _regHelpValueName As String
+
+   Public ReadOnly Property RegHelpKey() As String
+      Get
+         Return _regHelpKey
+      End Get
+   End Property
+
+   Public ReadOnly Property RegHelpValueName() As String
+      Get
+         Return _regHelpValueName
+      End Get
+   End Property
+
    Public ReadOnly Property AppTitle() As String
       Get
          Return _appTitle

@@ -117,7 +117,7 @@ namespace Galtarix.Cascade.Project
         string ImportFilename { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(9)]
-        object ImportFromAsset { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool ImportFromAsset { get; }
 
         [DispId(10)]
         CscAssociativeSearchDatabaseImportType ImportType { get; }
@@ -154,7 +154,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string ImportFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(9)]
-        public virtual extern object ImportFromAsset { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool ImportFromAsset { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(10)]
         public virtual extern CscAssociativeSearchDatabaseImportType ImportType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -268,10 +268,10 @@ namespace Galtarix.Cascade.Project
         CscClasses SubClasses { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(95)]
-        object TrainForContentClassification { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool TrainForContentClassification { get; }
 
         [DispId(96)]
-        object TrainForLayoutClassification { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool TrainForLayoutClassification { get; }
 
         [DispId(97)]
         CscTrainset TrainSet { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -404,10 +404,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscClasses SubClasses { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(95)]
-        public virtual extern object TrainForContentClassification { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool TrainForContentClassification { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(96)]
-        public virtual extern object TrainForLayoutClassification { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool TrainForLayoutClassification { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(97)]
         public virtual extern CscTrainset TrainSet { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -438,13 +438,43 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscClassFolderRule
     {
         [DispId(1)]
+        string ClassName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        CscComparative Comparative { get; [param: In] set; }
+
+        [DispId(3)]
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
         string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(5)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(6)]
+        decimal NumberOfDocuments { get; [param: In] set; }
     }
 
     public partial class CscClassFolderRuleClass
     {
         [DispId(1)]
+        public virtual extern string ClassName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        public virtual extern CscComparative Comparative { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(3)]
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
         public virtual extern string FixedDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(5)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(6)]
+        public virtual extern decimal NumberOfDocuments { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscClasses
@@ -611,11 +641,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(4)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscConnection ItemByName([In, MarshalAs(UnmanagedType.BStr)] string ConnectionName);
+        CscConnection ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(5)]
-        [return: MarshalAs(UnmanagedType.Interface)]
-        CscConnection ItemExists([In, MarshalAs(UnmanagedType.BStr)] string NewName);
+        bool ItemExists([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(6)]
         void RemoveByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
@@ -638,11 +667,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscConnection ItemByName([In, MarshalAs(UnmanagedType.BStr)] string ConnectionName);
+        public virtual extern CscConnection ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscConnection ItemExists([In, MarshalAs(UnmanagedType.BStr)] string NewName);
+        public virtual extern bool ItemExists([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void RemoveByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
@@ -704,7 +732,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(7)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscCountrySetting ItemByIndex([In] int SelectedIndex);
+        CscCountrySetting ItemByIndex([In] int Index);
     }
 
     public partial class CscCountrySettingsClass
@@ -718,7 +746,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscCountrySetting ItemByIndex([In] int SelectedIndex);
+        public virtual extern CscCountrySetting ItemByIndex([In] int Index);
     }
 
     public partial interface ICscDatabase
@@ -1069,7 +1097,7 @@ namespace Galtarix.Cascade.Project
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(1006)]
-        object ShowInTrainingDialog { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool ShowInTrainingDialog { get; }
 
         [DispId(1007)]
         string TableModelName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -1079,7 +1107,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1009)]
         [return: MarshalAs(UnmanagedType.Struct)]
-        object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+        object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial class CscFieldDefClass
@@ -1103,7 +1131,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(1006)]
-        public virtual extern object ShowInTrainingDialog { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool ShowInTrainingDialog { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(1007)]
         public virtual extern string TableModelName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -1113,7 +1141,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
-        public virtual extern object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
+        public virtual extern object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial interface ICscFieldDefs
@@ -1430,7 +1458,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(8)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        ICscFolderStructureRule ItemByIndex([In] int Folder);
+        ICscFolderStructureRule ItemByIndex([In] int Index);
     }
 
     public partial interface ICscFolderValidationPanel
@@ -1789,18 +1817,6 @@ namespace Galtarix.Cascade.Project
 
         [DispId(29)]
         string Owner { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
-
-        [DispId(30)]
-        object description { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
-
-        [DispId(31)]
-        string license { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
-
-        [DispId(32)]
-        string name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
-
-        [DispId(33)]
-        object owner { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
     }
 
     public partial class CscKnowledgeBaseInfoClass
@@ -1837,18 +1853,6 @@ namespace Galtarix.Cascade.Project
 
         [DispId(29)]
         public virtual extern string Owner { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
-
-        [DispId(30)]
-        public virtual extern object description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
-
-        [DispId(31)]
-        public virtual extern string license { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
-
-        [DispId(32)]
-        public virtual extern string name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
-
-        [DispId(33)]
-        public virtual extern object owner { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
     }
 
     public partial interface ICscLanguagePackage
@@ -2416,7 +2420,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscProject
     {
         [DispId(357)]
-        object ADSEnabled { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool ADSEnabled { get; }
 
         [DispId(358)]
         bool ActivateDocumentSeparation { get; }
@@ -2434,7 +2438,7 @@ namespace Galtarix.Cascade.Project
         CscClassificationOnlineLearning ClassificationOnlineLearning { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(363)]
-        string ClsResultRepTag { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        object ClsResultRepTag { [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(364)]
         Galtarix.Cascade.XDoc.ICscColorConversion ColorConversion { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2467,7 +2471,7 @@ namespace Galtarix.Cascade.Project
         object DocSetPathClassificationTraining { [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(374)]
-        object DocumentReviewAllowForce { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool DocumentReviewAllowForce { get; }
 
         [DispId(375)]
         bool DocumentReviewAutomaticNavigation { get; }
@@ -2476,7 +2480,7 @@ namespace Galtarix.Cascade.Project
         CscAutoNavMode DocumentReviewAutomaticNavigationMode { get; }
 
         [DispId(377)]
-        object DocumentReviewShowConfidence { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool DocumentReviewShowConfidence { get; }
 
         [DispId(378)]
         CscFieldFormatters FieldFormatters { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2494,22 +2498,22 @@ namespace Galtarix.Cascade.Project
         bool HasScriptCode { get; }
 
         [DispId(383)]
-        object ImageCleanupProfiles { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        IMpsImageCleanupProfiles ImageCleanupProfiles { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(384)]
         CscLanguagePackages LanguagePackages { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(385)]
-        object LayoutClassificationType { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscLayoutClassificatonType LayoutClassificationType { get; }
 
         [DispId(386)]
         CscLoadOptions LoadOptions { get; [param: In] set; }
 
         [DispId(387)]
-        object OLAutomaticTrainingEnabled { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool OLAutomaticTrainingEnabled { get; }
 
         [DispId(388)]
-        object OLCustomReasonEnabled { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool OLCustomReasonEnabled { get; }
 
         [DispId(389)]
         bool OLEnabled { get; }
@@ -2518,7 +2522,7 @@ namespace Galtarix.Cascade.Project
         int OLGeneration { get; }
 
         [DispId(391)]
-        object OLGenericEnabled { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool OLGenericEnabled { get; }
 
         [DispId(392)]
         string OLGroup { [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -2533,10 +2537,10 @@ namespace Galtarix.Cascade.Project
         CscOLProblemComments OLProblemComments { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(396)]
-        object OLSpecificEnabled { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool OLSpecificEnabled { get; }
 
         [DispId(397)]
-        object RecogProfiles { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        IMpsRecogProfiles RecogProfiles { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(398)]
         CscClass RootClass { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2572,7 +2576,7 @@ namespace Galtarix.Cascade.Project
         bool UseGroupValueForReporting { get; }
 
         [DispId(409)]
-        object UseIntegratedTDS { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool UseIntegratedTDS { get; }
 
         [DispId(410)]
         CscValidationMethods ValidationMethods { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2585,7 +2589,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscProjectClass
     {
         [DispId(357)]
-        public virtual extern object ADSEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool ADSEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(358)]
         public virtual extern bool ActivateDocumentSeparation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -2603,7 +2607,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscClassificationOnlineLearning ClassificationOnlineLearning { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(363)]
-        public virtual extern string ClsResultRepTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern object ClsResultRepTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(364)]
         public virtual extern Galtarix.Cascade.XDoc.ICscColorConversion ColorConversion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2636,7 +2640,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern object DocSetPathClassificationTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(374)]
-        public virtual extern object DocumentReviewAllowForce { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool DocumentReviewAllowForce { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(375)]
         public virtual extern bool DocumentReviewAutomaticNavigation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -2645,7 +2649,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscAutoNavMode DocumentReviewAutomaticNavigationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(377)]
-        public virtual extern object DocumentReviewShowConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool DocumentReviewShowConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(378)]
         public virtual extern CscFieldFormatters FieldFormatters { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2663,22 +2667,22 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool HasScriptCode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(383)]
-        public virtual extern object ImageCleanupProfiles { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern IMpsImageCleanupProfiles ImageCleanupProfiles { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(384)]
         public virtual extern CscLanguagePackages LanguagePackages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(385)]
-        public virtual extern object LayoutClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscLayoutClassificatonType LayoutClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(386)]
         public virtual extern CscLoadOptions LoadOptions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(387)]
-        public virtual extern object OLAutomaticTrainingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool OLAutomaticTrainingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(388)]
-        public virtual extern object OLCustomReasonEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool OLCustomReasonEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(389)]
         public virtual extern bool OLEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -2687,7 +2691,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern int OLGeneration { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(391)]
-        public virtual extern object OLGenericEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool OLGenericEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(392)]
         public virtual extern string OLGroup { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -2702,10 +2706,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscOLProblemComments OLProblemComments { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(396)]
-        public virtual extern object OLSpecificEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool OLSpecificEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(397)]
-        public virtual extern object RecogProfiles { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern IMpsRecogProfiles RecogProfiles { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(398)]
         public virtual extern CscClass RootClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2741,7 +2745,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool UseGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(409)]
-        public virtual extern object UseIntegratedTDS { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool UseIntegratedTDS { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(410)]
         public virtual extern CscValidationMethods ValidationMethods { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3071,24 +3075,42 @@ namespace Galtarix.Cascade.Project
     {
         [DispId(1)]
         string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial class CscScriptDocRuleClass
     {
         [DispId(1)]
         public virtual extern string FixedDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial interface ICscScriptFolderRule
     {
         [DispId(1)]
         string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        string StructureMethod { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial class CscScriptFolderRuleClass
     {
         [DispId(1)]
         public virtual extern string FixedDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        public virtual extern string StructureMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial interface ICscStandardDocRule
@@ -3130,25 +3152,37 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscStandardFolderRule
     {
         [DispId(1)]
-        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        CscComparative Comparative { get; [param: In] set; }
 
         [DispId(2)]
-        string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(3)]
+        string FixedDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(4)]
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(5)]
+        decimal NumberOfDocuments { get; [param: In] set; }
     }
 
     public partial class CscStandardFolderRuleClass
     {
         [DispId(1)]
-        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern CscComparative Comparative { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(2)]
-        public virtual extern string FixedDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(3)]
+        public virtual extern string FixedDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(4)]
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(5)]
+        public virtual extern decimal NumberOfDocuments { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscStandardValidation
@@ -3298,7 +3332,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(8)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        ICscView ItemByIndex([In] int SubtreeClassifierIndex);
+        ICscView ItemByIndex([In] int Index);
     }
 
     public partial class CscSubTreeClassifiersClass
@@ -3308,7 +3342,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern ICscView ItemByIndex([In] int SubtreeClassifierIndex);
+        public virtual extern ICscView ItemByIndex([In] int Index);
     }
 
     public partial interface ICscTableModel
@@ -3427,12 +3461,9 @@ namespace Galtarix.Cascade.Project
         string FileName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(2)]
-        string Filename { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
-
-        [DispId(3)]
         string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
-        [DispId(4)]
+        [DispId(3)]
         CscTextEncoding TextEncoding { get; }
     }
 
@@ -3442,12 +3473,9 @@ namespace Galtarix.Cascade.Project
         public virtual extern string FileName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(2)]
-        public virtual extern string Filename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
-
-        [DispId(3)]
         public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
-        [DispId(4)]
+        [DispId(3)]
         public virtual extern CscTextEncoding TextEncoding { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
@@ -3686,7 +3714,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(7)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscValidationButton ItemByIndex([In] int IndexNext);
+        CscValidationButton ItemByIndex([In] int Index);
 
         [DispId(4)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -3700,7 +3728,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscValidationButton ItemByIndex([In] int IndexNext);
+        public virtual extern CscValidationButton ItemByIndex([In] int Index);
 
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -3983,7 +4011,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(7)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscValidationField ItemByIndex([In] int IndexNext);
+        CscValidationField ItemByIndex([In] int Index);
 
         [DispId(4)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -4000,7 +4028,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscValidationField ItemByIndex([In] int IndexNext);
+        public virtual extern CscValidationField ItemByIndex([In] int Index);
 
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -4323,11 +4351,11 @@ namespace Galtarix.Cascade.Project
 
         [DispId(3)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscValidationGroup ItemByIndex([In] int GrpIndex);
+        CscValidationGroup ItemByIndex([In] int Index);
 
         [DispId(4)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscValidationGroup ItemByTabIndex([In] int Index);
+        CscValidationGroup ItemByTabIndex([In] int TabIndex);
 
         [DispId(5)]
         void Remove([In] int Index);
@@ -4343,11 +4371,11 @@ namespace Galtarix.Cascade.Project
 
         [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscValidationGroup ItemByIndex([In] int GrpIndex);
+        public virtual extern CscValidationGroup ItemByIndex([In] int Index);
 
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscValidationGroup ItemByTabIndex([In] int Index);
+        public virtual extern CscValidationGroup ItemByTabIndex([In] int TabIndex);
 
         [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void Remove([In] int Index);
@@ -4892,7 +4920,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(8)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscValidationTable ItemByIndex([In] int IndexNext);
+        CscValidationTable ItemByIndex([In] int Index);
 
         [DispId(4)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -4906,7 +4934,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscValidationTable ItemByIndex([In] int IndexNext);
+        public virtual extern CscValidationTable ItemByIndex([In] int Index);
 
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -4920,7 +4948,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(7)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscValidationTab ItemByIndex([In] int X);
+        CscValidationTab ItemByIndex([In] int Index);
     }
 
     public partial class CscValidationTabsClass
@@ -4930,7 +4958,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscValidationTab ItemByIndex([In] int X);
+        public virtual extern CscValidationTab ItemByIndex([In] int Index);
     }
 
     public partial interface ICscValidationViewer
@@ -5037,7 +5065,7 @@ namespace Galtarix.Cascade.Project
         int Top { get; }
 
         [DispId(8)]
-        CscFieldVerificationMode VerificationMode { get; }
+        CscVerificationMode VerificationMode { get; }
 
         [DispId(9)]
         int Width { get; }
@@ -5067,7 +5095,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(8)]
-        public virtual extern CscFieldVerificationMode VerificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscVerificationMode VerificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(9)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -5220,19 +5248,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscView
     {
         [DispId(1)]
-        int ClassID { get; }
-
-        [DispId(2)]
-        string ClassifierFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
-
-        [DispId(3)]
-        string ClsResultRepTag { [return: MarshalAs(UnmanagedType.BStr)] get; }
-
-        [DispId(4)]
-        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
-
-        [DispId(5)]
-        void Save([In, MarshalAs(UnmanagedType.BStr)] string GenerationPath);
+        void Save([In, MarshalAs(UnmanagedType.BStr)] string FileName);
     }
 
     public partial interface ICscXDocNode
@@ -5315,5 +5331,139 @@ namespace Galtarix.Cascade.Project
 
         [DispId(0)]
         public virtual extern CscXmlNode this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface IMpsImageCleanupProfiles
+    {
+        [DispId(1)]
+        object Clone { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(2)]
+        void Copy([In, MarshalAs(UnmanagedType.Struct)] object CleanupProfiles);
+
+        [DispId(3)]
+        int GetNextId([In] bool Arg1);
+    }
+
+    public partial interface IMpsRecogProfile
+    {
+        [DispId(1)]
+        string ClassName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        object Displayname { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(3)]
+        int FeatureLicenseId { get; }
+
+        [DispId(4)]
+        int ID { get; }
+
+        [DispId(5)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(6)]
+        object Subtype { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(7)]
+        object Type { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial interface IMpsRecogProfiles
+    {
+        [DispId(1)]
+        void Append([In, MarshalAs(UnmanagedType.Struct)] object NewProfile);
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        MpsRecogProfiles Clone();
+
+        [DispId(3)]
+        void Copy([In, MarshalAs(UnmanagedType.Interface)] MpsRecogProfiles MpsRecogProfiles);
+
+        [DispId(4)]
+        int Count { get; }
+
+        [DispId(5)]
+        int DefaultProfileIdPr { get; }
+
+        [DispId(6)]
+        int DefaultProfileIdZrOcr { get; }
+
+        [DispId(7)]
+        object DefaultProfileIdZrOmr { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(8)]
+        int GetNextId([In] bool Arg1);
+
+        [DispId(9)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        IMpsRecogProfile ItemByID([In] int ID);
+
+        [DispId(10)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object ItemExistsById([In, MarshalAs(UnmanagedType.Struct)] object HandPrintProfileID);
+
+        [DispId(11)]
+        void RemoveById([In, MarshalAs(UnmanagedType.Struct)] object ID);
+
+        [DispId(12)]
+        bool UsesOcrFeatureId([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string ProjClarity);
+
+        [DispId(0)]
+        IMpsRecogProfile this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(14)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        IMpsRecogProfile get_ItemByID([In] int ID);
+    }
+
+    public partial class MpsRecogProfilesClass
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Append([In, MarshalAs(UnmanagedType.Struct)] object NewProfile);
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern MpsRecogProfiles Clone();
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Copy([In, MarshalAs(UnmanagedType.Interface)] MpsRecogProfiles MpsRecogProfiles);
+
+        [DispId(4)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5)]
+        public virtual extern int DefaultProfileIdPr { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(6)]
+        public virtual extern int DefaultProfileIdZrOcr { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(7)]
+        public virtual extern object DefaultProfileIdZrOmr { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetNextId([In] bool Arg1);
+
+        [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern IMpsRecogProfile ItemByID([In] int ID);
+
+        [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object ItemExistsById([In, MarshalAs(UnmanagedType.Struct)] object HandPrintProfileID);
+
+        [DispId(11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void RemoveById([In, MarshalAs(UnmanagedType.Struct)] object ID);
+
+        [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool UsesOcrFeatureId([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string ProjClarity);
+
+        [DispId(0)]
+        public virtual extern IMpsRecogProfile this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(14), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern IMpsRecogProfile get_ItemByID([In] int ID);
     }
 }

@@ -1175,7 +1175,7 @@ namespace Galtarix.Cascade.Project {
             [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Header, 
             [System.Runtime.InteropServices.In()]
             [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Hints, 
-            [System.Runtime.InteropServices.In()] CscProjectWarningType eWarningType);
+            [System.Runtime.InteropServices.In()] CscProjectWarningType eWarningType = CscProjectWarningType.CscProjectWarningMisc);
 
         [System.Runtime.InteropServices.DispId(258)]
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]

@@ -2618,4 +2618,31 @@ namespace Galtarix.Cascade.Project
     public partial interface _ICscValidationRuleEvents_Event
     {
     }
+
+    // The recognition profile collections as the project type library declares them (callers name
+    // Galtarix.Cascade.Project.IMpsRecogProfile(s) and IMpsImageCleanupProfiles); their members are the ones callers use.
+    [ComImport, Guid("762C50A0-99BA-3F25-968A-4B12A6C6C047"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface IMpsRecogProfile
+    {
+    }
+
+    [ComImport, Guid("F258EF91-11D6-385D-9295-093A2F1476D9"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface IMpsRecogProfiles
+    {
+    }
+
+    [ComImport, Guid("FE303C13-7205-347A-AF76-9F015D265B21"), CoClass(typeof(MpsRecogProfilesClass))]
+    public partial interface MpsRecogProfiles : IMpsRecogProfiles
+    {
+    }
+
+    [ComImport, Guid("C213179C-CD51-390D-B0F4-758195247BE8"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class MpsRecogProfilesClass : IMpsRecogProfiles, MpsRecogProfiles
+    {
+    }
+
+    [ComImport, Guid("AE5C2402-84B0-3EE2-A14B-0F6C5C4AE9DD"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface IMpsImageCleanupProfiles
+    {
+    }
 }

@@ -1,0 +1,65 @@
+Imports System.IO
+Imports Galtarix.Shared
+
+Public Class HotkeyTests
+
+    <Fact>
+    Public Sub ExportedHotkeySettingsAreImportedAgain()
+        Dim file As String = Path.GetTempFileName()
+        Try
+            Using grid As New ctlCustomizeHotkeysGrid()
+                Dim defaults As List(Of CustomKeyCodeUIRow) = ctlCustomizeHotkeysGrid.GetUIRowDefaultDataList()
+                grid.DataSource = defaults
+
+                Assert.True(grid.SaveUIRowDataListToFile(file, False, False))
+                Dim rows As List(Of CustomKeyCodeUIRow) = grid.GetUIRowDataFromXmlFile(Nothing, file)
+
+                ' The custom menu is left out of this export; an empty custom row takes its place.
+                Assert.Equal(defaults.Count, rows.Count)
+                For i As Integer = 0 To defaults.Count - 2
+                    Assert.Equal({defaults(i).MenuName, defaults(i).ToolName, CStr(defaults(i).ShortcutKeyCode), CStr(defaults(i).HotkeyKeyCode), CStr(defaults(i).IsFirst), CStr(defaults(i).IsCustom)},
+                                 {rows(i).MenuName, rows(i).ToolName, CStr(rows(i).ShortcutKeyCode), CStr(rows(i).HotkeyKeyCode), CStr(rows(i).IsFirst), CStr(rows(i).IsCustom)})
+                Next
+                Dim custom As CustomKeyCodeUIRow = rows(rows.Count - 1)
+                Assert.Equal({CustomMenu.KEY_CUSTOM, "", "True", "True"}, {custom.MenuName, custom.ToolName, CStr(custom.IsCustom), CStr(custom.IsFirst)})
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnUnreadableSettingsFileIsReportedAndGivesNothing()
+        InitAppInfo("Document Review")
+        Dim caption As String = Nothing
+        Using grid As New ctlCustomizeHotkeysGrid()
+            Dim rows As List(Of CustomKeyCodeUIRow) = WhenShown(
+                Function() grid.GetUIRowDataFromXmlFile(Nothing, Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")),
+                Sub(box)
+                    caption = box.Text
+                    box.Close()
+                End Sub)
+
+            Assert.Null(rows)
+            Assert.Equal("Document Review", caption)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryDefaultKeyIsOfferedAndKeypadPlusStandsForPlus()
+        Dim shortcuts As CustomKeyCodeUI() = CustomShortcut.GetShortcutItemList()
+        Dim hotkeys As CustomKeyCodeUI() = CustomHotkey.GetHotkeyItemList()
+        For Each row As CustomKeyCodeUIRow In ctlCustomizeHotkeysGrid.GetUIRowDefaultDataList()
+            Assert.Contains(row.ShortcutKeyCode, shortcuts.Select(Function(s) s.Keycode))
+            Assert.Contains(row.HotkeyKeyCode, hotkeys.Select(Function(h) h.Keycode))
+        Next
+        Assert.All(shortcuts.Concat(hotkeys), Sub(k) Assert.False(String.IsNullOrEmpty(k.DisplayText)))
+        Assert.Equal("Ctrl+F12", shortcuts.First(Function(s) s.Keycode = (Keys.Control Or Keys.F12)).DisplayText)
+
+        Assert.Equal(Keys.Control Or Keys.Oemplus, CType(CustomShortcut.GetKeyCodeByAlternative(Keys.Control Or Keys.Add), Keys))
+        Assert.Equal(Keys.Control Or Keys.Shift Or Keys.Subtract, CType(CustomShortcut.GetAlternativeKeyCode(Keys.Control Or Keys.Shift Or Keys.OemMinus), Keys))
+        Assert.Equal(Shortcut.None, CustomShortcut.GetAlternativeKeyCode(Keys.Control Or Keys.A))
+        Assert.Equal(Shortcut.None, CustomShortcut.GetKeyCodeByAlternative(Keys.Control Or Keys.A))
+    End Sub
+
+End Class
