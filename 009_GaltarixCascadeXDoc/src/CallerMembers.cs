@@ -318,12 +318,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(26)]
         int Count { get; }
+
+        [DispId(0)]
+        CscFieldStatistic this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscFieldStatisticsClass
     {
         [DispId(26)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscFieldStatistic this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscImage
@@ -431,25 +437,25 @@ namespace Galtarix.Cascade.XDoc
     public partial interface ICscParagraphDetectionParams
     {
         [DispId(1)]
-        double HorizontalSpacingSensitivity { get; }
+        double HorizontalSpacingSensitivity { get; [param: In] set; }
 
         [DispId(2)]
-        double IndentationSpacingSensitivity { get; }
+        double IndentationSpacingSensitivity { get; [param: In] set; }
 
         [DispId(3)]
-        double VerticalSpacingSensitivity { get; }
+        double VerticalSpacingSensitivity { get; [param: In] set; }
     }
 
     public partial class CscParagraphDetectionParamsClass
     {
         [DispId(1)]
-        public virtual extern double HorizontalSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern double HorizontalSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(2)]
-        public virtual extern double IndentationSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern double IndentationSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(3)]
-        public virtual extern double VerticalSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern double VerticalSpacingSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscResult
@@ -486,12 +492,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(6)]
         int Count { get; }
+
+        [DispId(0)]
+        CscXDocAnchorZone this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocAnchorZonesClass
     {
         [DispId(6)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocAnchorZone this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocAnnotation
@@ -544,6 +556,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(6)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXDocAnnotation ItemByIndex([In] int Index);
+
+        [DispId(0)]
+        CscXDocAnnotation this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocAnnotationsClass
@@ -554,6 +569,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXDocAnnotation ItemByIndex([In] int Index);
+
+        [DispId(0)]
+        public virtual extern CscXDocAnnotation this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocBarcode
@@ -608,12 +626,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(5)]
         int Count { get; }
+
+        [DispId(0)]
+        CscXDocBarcode this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocBarcodesClass
     {
         [DispId(5)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocBarcode this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocBlock
@@ -674,12 +698,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(5)]
         int Count { get; }
+
+        [DispId(0)]
+        CscXDocBlock this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocBlocksClass
     {
         [DispId(5)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocBlock this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocBox
@@ -734,12 +764,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(6)]
         int Count { get; }
+
+        [DispId(0)]
+        CscXDocBox this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocBoxesClass
     {
         [DispId(6)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocBox this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocChar
@@ -1148,6 +1184,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(7)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXDocFieldAlternative ItemByIndex([In] int Index);
+
+        [DispId(0)]
+        CscXDocFieldAlternative this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocFieldAlternativesClass
@@ -1158,6 +1197,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXDocFieldAlternative ItemByIndex([In] int Index);
+
+        [DispId(0)]
+        public virtual extern CscXDocFieldAlternative this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocFieldStateLog
@@ -1176,12 +1218,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(1)]
         int Count { get; }
+
+        [DispId(0)]
+        CscXDocTrackedProperty this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocFieldTrackedPropertiesClass
     {
         [DispId(1)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocTrackedProperty this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocFields
@@ -1220,12 +1268,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(4)]
         int Count { get; }
+
+        [DispId(0)]
+        CscXDocImage this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocImagesClass
     {
         [DispId(4)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocImage this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocInfo
@@ -1488,12 +1542,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(5)]
         int Count { get; }
+
+        [DispId(0)]
+        CscXDocLine this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocLinesClass
     {
         [DispId(5)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocLine this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocMention
@@ -1634,19 +1694,19 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocWords Words { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
-    public partial interface ICscXDocPages
+    public partial interface ICscXDocPages : System.Collections.IEnumerable
     {
         [DispId(5)]
         int Count { get; }
 
-        [DispId(6)]
+        [DispId(7)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXDocPage ItemByIndex([In] int Index);
 
         [DispId(0)]
         CscXDocPage this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(8)]
+        [DispId(9)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXDocPage get_ItemByIndex([In] int Index);
     }
@@ -1656,14 +1716,17 @@ namespace Galtarix.Cascade.XDoc
         [DispId(5)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(-4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern System.Collections.IEnumerator GetEnumerator();
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXDocPage ItemByIndex([In] int Index);
 
         [DispId(0)]
         public virtual extern CscXDocPage this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXDocPage get_ItemByIndex([In] int Index);
     }
@@ -2302,12 +2365,34 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(8)]
         int Count { get; }
+
+        [DispId(9)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocTableCellTemplate ItemByIndex([In] int Index);
+
+        [DispId(0)]
+        CscXDocTableCellTemplate this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(11)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocTableCellTemplate get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocTableCellTemplatesClass
     {
         [DispId(8)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocTableCellTemplate ItemByIndex([In] int Index);
+
+        [DispId(0)]
+        public virtual extern CscXDocTableCellTemplate this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocTableCellTemplate get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocTableCells
@@ -2407,7 +2492,10 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXDocTableColumn ItemByIndex([In] int Index);
 
-        [DispId(6)]
+        [DispId(0)]
+        CscXDocTableColumn this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXDocTableColumn get_ItemByIndex([In] int Index);
     }
@@ -2421,7 +2509,10 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXDocTableColumn ItemByIndex([In] int Index);
 
-        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(0)]
+        public virtual extern CscXDocTableColumn this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXDocTableColumn get_ItemByIndex([In] int Index);
     }
@@ -2430,12 +2521,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(1)]
         int Count { get; }
+
+        [DispId(0)]
+        CscXDocTableHeaderCell this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocTableHeaderLines
     {
         [DispId(1)]
         int Count { get; }
+
+        [DispId(0)]
+        ICscXDocTableHeaderLine this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocTableLineItemTemplate
@@ -2462,7 +2559,7 @@ namespace Galtarix.Cascade.XDoc
         object ManyComments { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(30)]
-        object MasterCells { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscXDocTableCellTemplates MasterCells { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(31)]
         decimal MaxHorizontalOffset { get; [param: In] set; }
@@ -2513,7 +2610,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern object ManyComments { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(30)]
-        public virtual extern object MasterCells { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscXDocTableCellTemplates MasterCells { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(31)]
         public virtual extern decimal MaxHorizontalOffset { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -2697,7 +2794,10 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXDocTextLine ItemByIndex([In] int Index);
 
-        [DispId(7)]
+        [DispId(0)]
+        CscXDocTextLine this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(8)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXDocTextLine get_ItemByIndex([In] int Index);
     }
@@ -2711,7 +2811,10 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXDocTextLine ItemByIndex([In] int Index);
 
-        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(0)]
+        public virtual extern CscXDocTextLine this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXDocTextLine get_ItemByIndex([In] int Index);
     }
@@ -2738,12 +2841,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(7)]
         int Count { get; }
+
+        [DispId(0)]
+        CscXDocField this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocValidationItemsClass
     {
         [DispId(7)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocField this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocVerificationItem
@@ -2792,12 +2901,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(7)]
         int Count { get; }
+
+        [DispId(0)]
+        ICscXDocVerificationItem this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscVerificationItemsClass
     {
         [DispId(7)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern ICscXDocVerificationItem this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocWord
@@ -2878,7 +2993,10 @@ namespace Galtarix.Cascade.XDoc
         [DispId(9)]
         string Text { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
-        [DispId(10)]
+        [DispId(0)]
+        CscXDocWord this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(11)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXDocWord get_ItemByIndex([In] int Index);
     }
@@ -2895,7 +3013,10 @@ namespace Galtarix.Cascade.XDoc
         [DispId(9)]
         public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
-        [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(0)]
+        public virtual extern CscXDocWord this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXDocWord get_ItemByIndex([In] int Index);
     }
@@ -2904,12 +3025,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(4)]
         int Count { get; }
+
+        [DispId(0)]
+        CscXDocZone this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocZonesClass
     {
         [DispId(4)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocZone this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocument
@@ -3534,6 +3661,9 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(1)]
         int Count { get; }
+
+        [DispId(0)]
+        ICscXFolderFieldStatistic this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXFolderFields
@@ -3549,7 +3679,10 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.Interface)]
         ICscXFolderField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
-        [DispId(4)]
+        [DispId(0)]
+        CscXFolderField this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(5)]
         bool get_Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 

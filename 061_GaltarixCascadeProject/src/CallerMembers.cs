@@ -1091,10 +1091,10 @@ namespace Galtarix.Cascade.Project
         string Locator { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1004)]
-        string LocatorSubField { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string LocatorSubField { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1005)]
-        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1006)]
         bool ShowInTrainingDialog { get; }
@@ -1125,10 +1125,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern string Locator { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1004)]
-        public virtual extern string LocatorSubField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string LocatorSubField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1005)]
-        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1006)]
         public virtual extern bool ShowInTrainingDialog { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -2000,25 +2000,28 @@ namespace Galtarix.Cascade.Project
         bool Derived { get; }
 
         [DispId(1002)]
-        bool FireScriptEvent { get; [param: In] set; }
+        CscExtractionFieldType FieldType { get; }
 
         [DispId(1003)]
-        int Index { get; }
+        bool FireScriptEvent { get; [param: In] set; }
 
         [DispId(1004)]
-        ICscExtractionMethod LocatorMethod { [return: MarshalAs(UnmanagedType.Interface)] get; }
+        int Index { get; }
 
         [DispId(1005)]
-        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        ICscExtractionMethod LocatorMethod { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(1006)]
-        int SubFieldCount { get; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1007)]
+        int SubFieldCount { get; }
+
+        [DispId(1008)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string SubFieldName([In] int Index);
 
-        [DispId(1008)]
+        [DispId(1009)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string get_SubFieldName([In] int Index);
     }
@@ -2032,25 +2035,28 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool Derived { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(1002)]
-        public virtual extern bool FireScriptEvent { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern CscExtractionFieldType FieldType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(1003)]
-        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool FireScriptEvent { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1004)]
-        public virtual extern ICscExtractionMethod LocatorMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(1005)]
-        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern ICscExtractionMethod LocatorMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(1006)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1007)]
         public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(1007), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(1008), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string SubFieldName([In] int Index);
 
-        [DispId(1008), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_SubFieldName([In] int Index);
     }
@@ -3477,6 +3483,24 @@ namespace Galtarix.Cascade.Project
 
         [DispId(3)]
         public virtual extern CscTextEncoding TextEncoding { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscTrainingDocument
+    {
+        [DispId(9)]
+        int ClassID { get; [param: In] set; }
+
+        [DispId(10)]
+        bool IsProtected { get; [param: In] set; }
+    }
+
+    public partial class CscTrainingDocumentClass
+    {
+        [DispId(9)]
+        public virtual extern int ClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(10)]
+        public virtual extern bool IsProtected { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscTrainset

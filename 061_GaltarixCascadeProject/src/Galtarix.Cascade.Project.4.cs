@@ -159,7 +159,7 @@ namespace Galtarix.Cascade.Project
   }
 
   [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), Guid("08D67B6B-2CF5-4E8A-9BBE-19BC98776228")]
-  public class CscTrainingDocumentClass : ICscTrainingDocument, CscTrainingDocument
+  public partial class CscTrainingDocumentClass : ICscTrainingDocument, CscTrainingDocument
   {
     /// <summary>
     /// Both paths are relative and cross as BSTRs. GetXDocFullPath takes the base directory from
