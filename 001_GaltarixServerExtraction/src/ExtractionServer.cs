@@ -23,8 +23,8 @@ using Galtarix.Shared;
 using FileFunctions = Galtarix.Shared.FileFunctions;
 using CscXDocument = Galtarix.Cascade.XDoc.CscXDocument;
 using CscXFolder = Galtarix.Cascade.XDoc.CscXFolder;
-using ProjectXDocument = Galtarix.Cascade.Project.CscXDocument;
-using ProjectXFolder = Galtarix.Cascade.Project.CscXFolder;
+using ProjectXDocument = Galtarix.Cascade.XDoc.CscXDocument;
+using ProjectXFolder = Galtarix.Cascade.XDoc.CscXFolder;
 
 namespace Galtarix.Server.Extraction
 {

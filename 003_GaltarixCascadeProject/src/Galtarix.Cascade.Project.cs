@@ -244,7 +244,7 @@ namespace Galtarix.Cascade.Project {
         ///</summary>
         public int m_dwCookie;
 
-        public void Validate(Galtarix.Cascade.Project.ICscXDocValidationItem pValidationItem, ref string bsErrorMessage, ref bool pbDisplayErrorDialog)
+        public void Validate(Galtarix.Cascade.XDoc.ICscXDocValidationItem pValidationItem, ref string bsErrorMessage, ref bool pbDisplayErrorDialog)
         {
             // With no handler, the message and dialog flag passed by reference are returned
             // unchanged to the caller.

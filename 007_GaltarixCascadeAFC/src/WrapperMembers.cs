@@ -27,6 +27,8 @@ namespace Galtarix.Cascade.AFC
 
     public partial class CscAFClassifierClass
     {
+        [DispId(2)]
+        public virtual extern string ClassifierFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
         [DispId(41)]
         public virtual extern int MaxFeatures { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] set; }
         [DispId(42)]
@@ -51,6 +53,8 @@ namespace Galtarix.Cascade.AFC
 
     public partial class CscInstructionClassifierClass
     {
+        [DispId(2)]
+        public virtual extern string ClassifierFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
         [DispId(48)]
         public virtual extern CscInstructions Instructions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }

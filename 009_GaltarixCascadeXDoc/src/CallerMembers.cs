@@ -894,9 +894,6 @@ namespace Galtarix.Cascade.XDoc
         [DispId(61)]
         bool ExtractionConfident { get; [param: In] set; }
 
-        [DispId(62)]
-        object FieldType { [return: MarshalAs(UnmanagedType.Struct)] get; }
-
         [DispId(63)]
         int Height { get; [param: In] set; }
 
@@ -960,9 +957,6 @@ namespace Galtarix.Cascade.XDoc
         [DispId(83)]
         int Top { get; [param: In] set; }
 
-        [DispId(84)]
-        CscXDocPropertyChanges TrackedPropertyChanges { [return: MarshalAs(UnmanagedType.Interface)] get; }
-
         [DispId(85)]
         bool TrainingNeeded { get; [param: In] set; }
 
@@ -992,9 +986,6 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(61)]
         public virtual extern bool ExtractionConfident { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
-
-        [DispId(62)]
-        public virtual extern object FieldType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(63)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -1058,9 +1049,6 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(83)]
         public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
-
-        [DispId(84)]
-        public virtual extern CscXDocPropertyChanges TrackedPropertyChanges { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(85)]
         public virtual extern bool TrainingNeeded { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -2841,18 +2829,12 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(7)]
         int Count { get; }
-
-        [DispId(0)]
-        CscXDocField this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocValidationItemsClass
     {
         [DispId(7)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
-
-        [DispId(0)]
-        public virtual extern CscXDocField this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocVerificationItem
@@ -3757,9 +3739,6 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(7)]
         void Set([In, MarshalAs(UnmanagedType.BStr)] string Key, [In, MarshalAs(UnmanagedType.BStr)] string NewValue);
-
-        [DispId(0)]
-        string this[[In] int Index] { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(0)]
         string this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [return: MarshalAs(UnmanagedType.BStr)] get; }

@@ -98,6 +98,11 @@ namespace Galtarix.Cascade.XDoc {
         CscImgColFormatRGB24 = 16,
         
         CscImgColFormatYCBCR = 32,
+        // Further names that callers use.
+        A2iACF_BINARY = CscImgColFormatBinary,
+        eImageColorFormatBilevel = CscImgColFormatBinary,
+        eImageColorFormatGrayscale = CscImgColFormatGray8,
+        eImageColorFormat8bitPalletized = CscImgColFormatGray8
     }
     
     public enum CscImageFileFormat {
@@ -140,6 +145,20 @@ namespace Galtarix.Cascade.XDoc {
         CscImgFileFormatGIF = 15,
         
         CscImgFileFormatDCX = 16,
+        // Further names that callers use.
+        CI_TIFF = CscImgFileFormatTIFFFaxG4,
+        CiffTIFF = CscImgFileFormatTIFFFaxG4,
+        CSC_IMAGE_FILE_FORMAT_TIFF = CscImgFileFormatTIFFFaxG4,
+        CSC_IFF_TIFFBE_Singlepage = CscImgFileFormatTIFFFaxG4,
+        CSC_IFF_TIFFBE_MultiPage = CscImgFileFormatTIFFFaxG4,
+        CSC_IFF_TIFFLE_Singlepage = CscImgFileFormatTIFFFaxG4,
+        CSC_IFF_TIFFLE_MultiPage = CscImgFileFormatTIFFFaxG4,
+        CSC_IFF_TIFF_LZW_Singlepage = CscImgFileFormatTIFFLZW,
+        CSC_IFF_TIFF_LZW_MultiPage = CscImgFileFormatTIFFLZW,
+        CSC_IFF_TIFF_JPEG_Singlepage = CscImgFileFormatTIFFJPG,
+        CSC_IFF_TIFF_JPEG_MultiPage = CscImgFileFormatTIFFJPG,
+        CICF_TIFF = CscImgFileFormatTIFFFaxG4,
+        CICF_AUTO_DETECT = CscImgFileFormatUnknown
     }
     
     public enum CscCDocSourceFileType {
@@ -165,7 +184,32 @@ namespace Galtarix.Cascade.XDoc {
         // Further names that callers use.
         cscFieldSingleValue = CscFieldTypeSimpleField,
         cscFieldTable = CscFieldTypeTable,
-        CscExtractionFieldTypeXDocValidation = 4
+        CscExtractionFieldTypeXDocValidation = 4,
+        eCscFieldTypeTable = CscFieldTypeTable,
+        Table = CscFieldTypeTable,
+        CscExtractionFieldTypeTable = CscFieldTypeTable,
+        ceftTable = CscFieldTypeTable,
+        cnTable = CscFieldTypeTable,
+        CscExtractionFieldType_Table = CscFieldTypeTable,
+        kscftTable = CscFieldTypeTable,
+        CscFieldTable = CscFieldTypeTable,
+        cscExtractionFieldTable = CscFieldTypeTable,
+        cettTable = CscFieldTypeTable,
+        CscFieldTypeField = CscFieldTypeSimpleField,
+        Value = CscFieldTypeSimpleField,
+        CscExtractionSingleFieldType = CscFieldTypeSimpleField,
+        cscFieldTypeScalar = CscFieldTypeSimpleField,
+        FLD_EXT_SINGLESTRING = CscFieldTypeSimpleField,
+        eExFldRegular = CscFieldTypeSimpleField,
+        CscFieldNormal = CscFieldTypeSimpleField,
+        eCscFixField = CscFieldTypeSimpleField,
+        CscExtractionMultiFieldType = CscFieldTypeFieldGroup,
+        kGroup = CscFieldTypeFieldGroup,
+        EFT_IMAGEONLY = 4,
+        eDocumentField = 5,
+        kscftDocument = 6,
+        kscftPage = 7,
+        cscFieldButtonRadioGroup = 8
     }
     
     public enum CscExtractionSubFieldType {

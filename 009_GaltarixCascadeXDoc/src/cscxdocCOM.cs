@@ -55,36 +55,16 @@ namespace Galtarix.Cascade.XDoc
 		CscPlanarConfigContig = 1,
 		CscPlanarConfigSeparate
 	}
-	/// <summary>
-	/// From LocalNo on, members are single bits (4 through 0x4000) and can be combined. Unknown,
-	/// FinalResult and Weighted are 0, 1 and 2, so FinalResult and Weighted share no bit with the
-	/// flags but do overlap each other. Test them by comparing equality, not by masking.
-	/// </summary>
-	public enum CscResultType
-	{
-		CscResultTypeUnknown,
-		CscResultTypeFinalResult,
-		CscResultTypeWeighted,
-		CscResultTypeLocalNo = 4,
-		CscResultTypeLocalYes = 8,
-		CscResultTypeLocalValid = 0x10,
-		CscResultTypeRedirected = 0x20,
-		CscResultTypeDefault = 0x40,
-		CscResultTypePropagatedNo = 0x80,
-		CscResultTypeSubtree = 0x100,
-		CscResultTypeParentRepChilds = 0x200,
-		CscResultTypeChildOverrulesParent = 0x400,
-		CscResultTypeReclassification = 0x800,
-		CscResultTypeFirstPage = 0x1000,
-		CscResultTypeMiddlePage = 0x2000,
-		CscResultTypeLastPage = 0x4000
-	}
 	public enum CscRotationInfo
 	{
 		CscImgRotation0,
 		CscImgRotation90Right,
 		CscImgRotation90Left,
-		CscImgRotation180
+		CscImgRotation180,
+		// Further names that callers use.
+		A2iAINFO_ROTATE_RIGHT = CscImgRotation90Right,
+		A2iAINFO_ROTATE_LEFT = CscImgRotation90Left,
+		A2iAINFO_ROTATE_180 = CscImgRotation180
 	}
 	public enum CscStgControlOptions
 	{
@@ -101,7 +81,18 @@ namespace Galtarix.Cascade.XDoc
 		[TypeLibVar(TypeLibVarFlags.FHidden)]
 		CscStgCtrlTIFFSetNextPageOffset,
 		CscStgCtrlTIFFKeepExistingPages,
-		CscStgCtrlTIFFColorType
+		CscStgCtrlTIFFColorType,
+		// Further names that callers use.
+		CI_STG_SINGLEFILE_SAVE_INIT = CscStgCtrlTIFFKeepFileOpen,
+		CI_STG_SINGLEFILE_SAVE_END = CscStgCtrlTIFFCloseFile,
+		CscSTGControl_EnumerateActive = 6,
+		CscSTGControl_Restore = 7,
+		CscSTGControl_SplitIntoFiles = 8,
+		CscSctDeallocateInformation = 9,
+		CscSctForceDelete = 10,
+		CISTGC_GETPAGECOUNT = CscStgCtrlTIFFGetPageCount,
+		CISTGC_OPEN = CscStgCtrlTIFFKeepFileOpen,
+		CISTGC_FINISH = CscStgCtrlTIFFCloseFile
 	}
 
 

@@ -12,7 +12,7 @@ Public Class dlgEvalDatabase
 
 #Region "Member variables"
 
-    Private m_oXDoc As Galtarix.Cascade.Project.CscXDocument
+    Private m_oXDoc As Galtarix.Cascade.XDoc.CscXDocument
     Private m_oProject As CscProject
     Private m_oLocatorDef As CscLocatorDef
     Private m_oDatabaseEval As CscDatabaseEvaluator

@@ -602,7 +602,7 @@ sleepDelete:
             Return False
         End Try
         If oImage.SupportsMultiplePages Then
-            enumImage = oImage.StgFilterControl(CType(1, Galtarix.Cascade.Image.CscImageFileFormat), Galtarix.Cascade.Image.CscStgControlOptions.CscSTGControl_EnumerateActive, sourceTif)
+            enumImage = oImage.StgFilterControl(CType(1, Galtarix.Cascade.XDoc.CscImageFileFormat), Galtarix.Cascade.XDoc.CscStgControlOptions.CscSTGControl_EnumerateActive, sourceTif)
         Else
             'Nothing to do in this case, not supported.
             Return False
@@ -611,24 +611,24 @@ sleepDelete:
         ' no such files beforehand, copiedTif becomes out.tif, out_1.tif, out_2.tif.
         If enumImage > 1 Then
             ReDim copiedTif(enumImage - 1)
-            oImage.StgFilterControl(oImage.FileFormat, Galtarix.Cascade.Image.CscStgControlOptions.CscSTGControl_SplitIntoFiles, sourceTif)
+            oImage.StgFilterControl(oImage.FileFormat, Galtarix.Cascade.XDoc.CscStgControlOptions.CscSTGControl_SplitIntoFiles, sourceTif)
             For nImageIndex As Integer = 0 To enumImage - 1
                 If nImageIndex = 0 Then
                     ' Page 0 is still loaded from the first Load, so it is saved without being
                     ' reloaded.
-                    oImage.Save(destinationTif, CType(0, Galtarix.Cascade.Image.CscImageFileFormat))
+                    oImage.Save(destinationTif, CType(0, Galtarix.Cascade.XDoc.CscImageFileFormat))
                     copiedTif(nImageIndex) = destinationTif
                 Else
                     ' The name is picked after the previous page was saved, so each page gets the
                     ' next free suffix.
                     Dim sCopiedTif As String = GetUniqueFilename(destinationTif)
                     oImage.Load(sourceTif, nImageIndex)
-                    oImage.Save(sCopiedTif, CType(0, Galtarix.Cascade.Image.CscImageFileFormat))
+                    oImage.Save(sCopiedTif, CType(0, Galtarix.Cascade.XDoc.CscImageFileFormat))
                     copiedTif(nImageIndex) = sCopiedTif
                 End If
             Next
             ' This runs only after every page has been loaded and saved in the loop above.
-            oImage.StgFilterControl(oImage.FileFormat, Galtarix.Cascade.Image.CscStgControlOptions.CscSTGControl_Restore, sourceTif)
+            oImage.StgFilterControl(oImage.FileFormat, Galtarix.Cascade.XDoc.CscStgControlOptions.CscSTGControl_Restore, sourceTif)
         Else
             ' With one page or fewer, this is a plain copy under the HA retry rules, and copiedTif
             ' is never assigned.

@@ -8,7 +8,7 @@ Public Module Testing
 	''' <param name="cscClass">Current CascadeClass.</param>
 	''' <param name="cscLocatorDef">Current CascadeLocator.</param>
 	''' <param name="xDoc">Current XDocument.</param>
-	Public Sub ExecuteInputLocators(testExecutionMode As ILocatorDialog.eTestExecutionMode, cscClass As CscClass, cscLocatorDef As CscLocatorDef, xDoc As Galtarix.Cascade.Project.CscXDocument)
+	Public Sub ExecuteInputLocators(testExecutionMode As ILocatorDialog.eTestExecutionMode, cscClass As CscClass, cscLocatorDef As CscLocatorDef, xDoc As Galtarix.Cascade.XDoc.CscXDocument)
 		' A fresh empty list, so only the locators chosen by the mode are run.
 		Dim additionalDependentLocator As New List(Of String)()
 		ExecuteInputLocators(testExecutionMode, cscClass, cscLocatorDef, xDoc, additionalDependentLocator)
@@ -23,7 +23,7 @@ Public Module Testing
 	''' <param name="xDoc">Current XDocument.</param>
 	''' <param name="additionalDependentLocator">Additional internal locator to be locate with the class.
 	''' Like the default location, or "key specific strings" of clauses training.</param>
-	Public Sub ExecuteInputLocators(testExecutionMode As ILocatorDialog.eTestExecutionMode, cscClass As CscClass, cscLocatorDef As CscLocatorDef, xDoc As Galtarix.Cascade.Project.CscXDocument, additionalDependentLocator As List(Of String))
+	Public Sub ExecuteInputLocators(testExecutionMode As ILocatorDialog.eTestExecutionMode, cscClass As CscClass, cscLocatorDef As CscLocatorDef, xDoc As Galtarix.Cascade.XDoc.CscXDocument, additionalDependentLocator As List(Of String))
 		' Local mode returns without locating anything.
 		If testExecutionMode <> ILocatorDialog.eTestExecutionMode.Local Then
 			' This is the caller's own list, not a copy, so it is appended to. Reusing one list

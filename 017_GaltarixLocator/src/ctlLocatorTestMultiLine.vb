@@ -41,7 +41,7 @@ Public Class ctlLocatorTestMultiLine
         m_bTables = False
         ' m_bTables must be set before InitTreeGrid, because the column headers depend on it.
         ' Clear does not reset it, so cleared headers follow the last displayed locator.
-        If oLocatorDef.LocatorMethod IsNot Nothing AndAlso (oLocatorDef.LocatorMethod.RequiredFieldType = Project.CscExtractionFieldType.eCscFieldTypeTable) Then
+        If oLocatorDef.LocatorMethod IsNot Nothing AndAlso (oLocatorDef.LocatorMethod.RequiredFieldType = XDoc.CscExtractionFieldType.eCscFieldTypeTable) Then
             m_bTables = True
         End If
 

@@ -287,7 +287,7 @@ Public Class dlgCreateKnowledgeBase
 						Dim locatorNameFieldNameMap As IDictionary(Of LocatorNameInfo, String) = m_oSelectedClass.CreateTrainableLocatorNameInfoToFieldNameMappings()
 
 						' get the training field
-						Dim tField As Galtarix.Cascade.Project.CscXDocField = _
+						Dim tField As Galtarix.Cascade.XDoc.CscXDocField = _
 							TrainingFieldGenerator.CreateTrainingData(Me.m_locatorDef, m_oSelectedClass, doc.XDocument, locatorNameFieldNameMap)
 
 						'/// train document

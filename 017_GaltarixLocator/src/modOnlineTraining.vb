@@ -1,5 +1,6 @@
 Imports Galtarix.Cascade
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 ''' <summary>
 ''' Helpers for online training: they decide which locators and subfields are trained from the
 ''' confirmed fields, copy field content into them, and tag each trained locator with its extraction

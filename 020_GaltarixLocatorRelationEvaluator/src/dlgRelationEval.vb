@@ -261,10 +261,10 @@ Public Class dlgRelationEval
             Try
                 Cursor = Cursors.WaitCursor
 
-                Call Testing.ExecuteInputLocators(testExecutionMode, m_oClass, m_oLocatorDef, CType(m_oXDoc, Galtarix.Cascade.Project.CscXDocument))
+                Call Testing.ExecuteInputLocators(testExecutionMode, m_oClass, m_oLocatorDef, CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument))
                 ' Input locators run first so this locator finds their results in the document
                 ' when it runs.
-                m_oClass.Locate(CType(m_oXDoc, Galtarix.Cascade.Project.CscXDocument), m_oLocatorDef.Index)
+                m_oClass.Locate(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), m_oLocatorDef.Index)
                 If m_oXDoc.Locators.Exists(m_oRelationEval.Locator1) Then
                     Dim oXDocField As Galtarix.Cascade.XDoc.CscXDocField
                     oXDocField = m_oXDoc.Locators.ItemByName(m_oRelationEval.Locator1)

@@ -1,6 +1,7 @@
 Imports System.Runtime.InteropServices
 Imports Galtarix.Cascade.LineItemMatchingLocator
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Transformation
 Imports Galtarix.Shared
 Imports Galtarix.Transformation.Shared.Registry

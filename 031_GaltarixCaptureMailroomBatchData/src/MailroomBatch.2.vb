@@ -241,7 +241,7 @@ Partial Public Class MailroomBatch
                     If oPageTracker.Count > 0 Then
                         ' search for page images that are part of a xdoc
                         For i As Integer = 0 To m_oXRootFolder.GetTotalDocumentCount - 1
-                            Dim oXDocInfo As Galtarix.Cascade.Project.CscXDocInfo = m_oXRootFolder.GetDocInfoByGlobalIndex(i)
+                            Dim oXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo = m_oXRootFolder.GetDocInfoByGlobalIndex(i)
                             For k As Integer = 0 To oXDocInfo.PageCount - 1
                                 If oPageTracker.ContainsKey(oXDocInfo.ImageFilename(k)) Then
                                     ' remove all found ones which does not mean that this is the complete list of 

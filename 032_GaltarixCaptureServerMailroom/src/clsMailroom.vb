@@ -1652,7 +1652,7 @@ Public Class clsMailroom
     End Sub
 #End Region
 
-    Private Function GetBatchStructure(ByVal oRootFolder As Galtarix.Cascade.Project.CscXFolder) As List(Of Integer)
+    Private Function GetBatchStructure(ByVal oRootFolder As Galtarix.Cascade.XDoc.CscXFolder) As List(Of Integer)
         Dim oListOfPageCountForEachDocument As New List(Of Integer)
         Dim iPageCount As Integer
         ' Entry i holds the page count of the document with global index i.
@@ -2375,7 +2375,7 @@ Public Class clsMailroom
         'Change to use XValues which are saved back with the document
         'Set the DocumentClassificationModified flag now that we are updating the values
 
-        Dim sGuidValue As String = CType(m_oBatch.XRootFolder.GetDocInfoByGlobalIndex(iDocIndex), Galtarix.Cascade.Project.CscXDocInfo).XValues.Item("__DOCGUID")
+        Dim sGuidValue As String = CType(m_oBatch.XRootFolder.GetDocInfoByGlobalIndex(iDocIndex), Galtarix.Cascade.XDoc.CscXDocInfo).XValues.Item("__DOCGUID")
 
         m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessResults", String.Format("Getting xDoc with GUID: {0} from the batch", sGuidValue), MethodStartEnd.None, False)
 

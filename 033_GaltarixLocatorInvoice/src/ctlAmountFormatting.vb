@@ -52,11 +52,11 @@ Public Class ctlAmountFormatting
         '   1: Decimal is '.'
         '   2: Decimal is ','
         Select Case m_oAmountLoc.AmountFormat
-            Case Galtarix.Cascade.InvoiceLoc.CscAmountFormatType.AmountFormatTypeLikeOS
+            Case Galtarix.Cascade.Project.CscAmountFormatType.AmountFormatTypeLikeOS
                 uceDecimalSymbol.SelectedIndex = 0
-            Case Galtarix.Cascade.InvoiceLoc.CscAmountFormatType.AmountFormatTypeDot
+            Case Galtarix.Cascade.Project.CscAmountFormatType.AmountFormatTypeDot
                 uceDecimalSymbol.SelectedIndex = 1
-            Case Galtarix.Cascade.InvoiceLoc.CscAmountFormatType.AmountFormatTypeComma
+            Case Galtarix.Cascade.Project.CscAmountFormatType.AmountFormatTypeComma
                 uceDecimalSymbol.SelectedIndex = 2
         End Select
 
@@ -82,7 +82,7 @@ Public Class ctlAmountFormatting
         ' and step by 1.
         m_oAmountLoc.DecimalPlacesAmounts = uceNoSymbolsAmounts.SelectedIndex
         m_oAmountLoc.DecimalPlacesTaxRates = uceNoSymbolsTaxRates.SelectedIndex
-        m_oAmountLoc.AmountFormat = CType(uceDecimalSymbol.SelectedItem.DataValue, Galtarix.Cascade.InvoiceLoc.CscAmountFormatType)
+        m_oAmountLoc.AmountFormat = CType(uceDecimalSymbol.SelectedItem.DataValue, Galtarix.Cascade.Project.CscAmountFormatType)
     End Sub
 
     Private Sub chkNegativeAmounts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNegativeAmounts.CheckedChanged

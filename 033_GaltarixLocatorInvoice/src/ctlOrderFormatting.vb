@@ -37,9 +37,9 @@ Public Class ctlOrderFormatting
         ' These indexes must match the order of the Items.Add calls above; reordering the items
         ' means changing these indexes too.
         Select Case m_oOrderLoc.DateFormatType
-            Case Galtarix.Cascade.InvoiceLoc.CscDateFormatType.CscDateFormatTypeDDMMYYYY : Me.uceDateFormat.SelectedIndex = 0
-            Case Galtarix.Cascade.InvoiceLoc.CscDateFormatType.CscDateFormatTypeMMDDYYYY : Me.uceDateFormat.SelectedIndex = 1
-            Case Galtarix.Cascade.InvoiceLoc.CscDateFormatType.CscDateFormatTypeYYYYMMDD : Me.uceDateFormat.SelectedIndex = 2
+            Case Galtarix.Cascade.Project.CscDateFormatType.CscDateFormatTypeDDMMYYYY : Me.uceDateFormat.SelectedIndex = 0
+            Case Galtarix.Cascade.Project.CscDateFormatType.CscDateFormatTypeMMDDYYYY : Me.uceDateFormat.SelectedIndex = 1
+            Case Galtarix.Cascade.Project.CscDateFormatType.CscDateFormatTypeYYYYMMDD : Me.uceDateFormat.SelectedIndex = 2
         End Select
 
         Me.uceDateDelimiter.Items.Add(Galtarix.Cascade.Project.CscDateFormatDelimiter.CscDateFormatDelimiterDash, "-")
@@ -48,10 +48,10 @@ Public Class ctlOrderFormatting
         Me.uceDateDelimiter.Items.Add(Galtarix.Cascade.Project.CscDateFormatDelimiter.CscDateFormatDelimiterSlash, "/")
         ' Indexes follow the Add order above: dash, none, period, slash.
         Select Case m_oOrderLoc.DateFormatDelimiter
-            Case Galtarix.Cascade.InvoiceLoc.CscDateFormatDelimiter.CscDateFormatDelimiterDash : Me.uceDateDelimiter.SelectedIndex = 0
-            Case Galtarix.Cascade.InvoiceLoc.CscDateFormatDelimiter.CscDateFormatDelimiterNone : Me.uceDateDelimiter.SelectedIndex = 1
-            Case Galtarix.Cascade.InvoiceLoc.CscDateFormatDelimiter.CscDateFormatDelimiterPeriod : Me.uceDateDelimiter.SelectedIndex = 2
-            Case Galtarix.Cascade.InvoiceLoc.CscDateFormatDelimiter.CscDateFormatDelimiterSlash : Me.uceDateDelimiter.SelectedIndex = 3
+            Case Galtarix.Cascade.Project.CscDateFormatDelimiter.CscDateFormatDelimiterDash : Me.uceDateDelimiter.SelectedIndex = 0
+            Case Galtarix.Cascade.Project.CscDateFormatDelimiter.CscDateFormatDelimiterNone : Me.uceDateDelimiter.SelectedIndex = 1
+            Case Galtarix.Cascade.Project.CscDateFormatDelimiter.CscDateFormatDelimiterPeriod : Me.uceDateDelimiter.SelectedIndex = 2
+            Case Galtarix.Cascade.Project.CscDateFormatDelimiter.CscDateFormatDelimiterSlash : Me.uceDateDelimiter.SelectedIndex = 3
         End Select
         UpdateDateSample()
 
@@ -62,8 +62,8 @@ Public Class ctlOrderFormatting
     Public Sub Save()
         ' DataValue holds a Cascade.Project enum value that is converted by its number, so both
         ' enum types must use the same numbers.
-        m_oOrderLoc.DateFormatType = CType(Me.uceDateFormat.SelectedItem.DataValue, Galtarix.Cascade.InvoiceLoc.CscDateFormatType)
-        m_oOrderLoc.DateFormatDelimiter = CType(Me.uceDateDelimiter.SelectedItem.DataValue, Galtarix.Cascade.InvoiceLoc.CscDateFormatDelimiter)
+        m_oOrderLoc.DateFormatType = CType(Me.uceDateFormat.SelectedItem.DataValue, Galtarix.Cascade.Project.CscDateFormatType)
+        m_oOrderLoc.DateFormatDelimiter = CType(Me.uceDateDelimiter.SelectedItem.DataValue, Galtarix.Cascade.Project.CscDateFormatDelimiter)
     End Sub
 
     Private Sub UpdateDateSample()

@@ -518,7 +518,7 @@ Partial Public Class frmDocReview
 
       ' Keystrokes are counted only while a document is selected and its XDoc info can be found.
       If CtlDocumentReview1.SelectedDocumentIndex >= 0 Then
-         Dim xDocInfo As Galtarix.Cascade.Project.CscXDocInfo = CtlDocumentReview1.GetXDocInfoByIndex(CtlDocumentReview1.SelectedDocumentIndex)
+         Dim xDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo = CtlDocumentReview1.GetXDocInfoByIndex(CtlDocumentReview1.SelectedDocumentIndex)
 
          If xDocInfo IsNot Nothing Then
             Galtarix.Mailroom.Common.HelperFunctions.CountKeyStroke(xDocInfo, e)

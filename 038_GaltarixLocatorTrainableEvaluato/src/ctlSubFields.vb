@@ -3,6 +3,7 @@ Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinEditors
 Imports Infragistics.Win.UltraWinGrid
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.TrainableEvaluator
 Imports Galtarix.Shared
 Imports Galtarix.Locator.TrainableEvaluator.My.Resources

@@ -18,7 +18,7 @@ Public Class dlgLocClassification
     Private m_OnInit As Boolean = False
     Private m_oDocNode As Project.CscDocNode
     Private m_oViewer As IDocumentViewer
-    Private m_oXDoc As Project.CscXDocument
+    Private m_oXDoc As XDoc.CscXDocument
     Private m_oClass As CscClass
     Const HELP_CONTEXT_ID_CLASSIFICATION = 1101
     Const TAB_CLASSIFICATION As Integer = 0

@@ -1,4 +1,5 @@
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.FormatLoc
 Imports Galtarix.Shared.modTooltip
 Imports System.Windows.Forms

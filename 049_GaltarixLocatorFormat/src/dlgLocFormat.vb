@@ -23,7 +23,7 @@ Partial Public Class dlgLocFormat
 
 #Region "Members"
   Private _locatorDef As CscLocatorDef
-  Private _xDocument As Galtarix.Cascade.Project.CscXDocument
+  Private _xDocument As Galtarix.Cascade.XDoc.CscXDocument
   Private _cscClass As CscClass
   Private _cscDocNode As CscDocNode
   Private _viewer As IDocumentViewer
@@ -155,7 +155,7 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
         Dim oTiffRep As CscTiffRepresentation = _cscDocNode.GetRepresentation("Tiff")
         If oTiffRep IsNot Nothing Then
           If oTiffRep.FileName IsNot Nothing Then
-            _xDocument = New Galtarix.Cascade.Project.CscXDocument
+            _xDocument = New Galtarix.Cascade.XDoc.CscXDocument
             Try
               _xDocument.Load(System.IO.Path.ChangeExtension(oTiffRep.FileName, "xdc"))
               EnableTestResults(True)
@@ -247,7 +247,7 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
       If _xDocument IsNot Nothing Then
         If _xDocument.Locators.Exists(_locatorDef.Name) Then
           _viewer.HighlightMode = eHighlightMode.alternativeLocator
-          _viewer.CurrentLocatorIndex = CType(_xDocument.Locators.ItemByName(_locatorDef.Name), Galtarix.Cascade.Project.ICscXDocField).Index
+          _viewer.CurrentLocatorIndex = CType(_xDocument.Locators.ItemByName(_locatorDef.Name), Galtarix.Cascade.XDoc.ICscXDocField).Index
           _viewer.DisplayXDocPage(-1, False)
         End If
       End If

@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports System.Windows.Forms
 Imports System.Resources
 Imports Galtarix.Transformation.Shared.Registry

@@ -134,14 +134,14 @@ Public Class frmMain
     ''' </summary>
     Private Sub DisplayBatchInformation()
         Dim numFields As Double
-        Dim oCsDoc As New Galtarix.Cascade.Project.CscXDocument
+        Dim oCsDoc As New Galtarix.Cascade.XDoc.CscXDocument
         Dim nItem As Integer
         Dim nCount As Integer = 0
         Dim returnVal As Double
         Dim nTotal As Integer
         Dim pageIDX As Integer
         Dim highlight As Integer
-        Dim itmCascade As Galtarix.Cascade.Project.CscXDocField
+        Dim itmCascade As Galtarix.Cascade.XDoc.CscXDocField
         Dim i, leftPos, topPos, width, height As Integer
         Dim zone As Galtarix.Memphis.Viewer.MpsSelectionZone
 
@@ -172,7 +172,7 @@ Public Class frmMain
             Tree_Fields.CellForeColor(nItem, 1) = RGB(0, 0, 255)
             numFields = 0
             For nCount = 0 To oCsDoc.Fields.Count - 1
-                If CType(oCsDoc.Fields.ItemByIndex(nCount), Galtarix.Cascade.Project.ICscXDocField).Valid Then nTotal += 1
+                If CType(oCsDoc.Fields.ItemByIndex(nCount), Galtarix.Cascade.XDoc.ICscXDocField).Valid Then nTotal += 1
                 nItem = Tree_Fields.AddItem(oCsDoc.Fields.ItemByIndex(nCount).Name)
                 Tree_Fields.CellText(nItem, 1) = oCsDoc.Fields.ItemByIndex(nCount).Text
                 numFields += 1

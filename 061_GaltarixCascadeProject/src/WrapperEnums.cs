@@ -50,32 +50,6 @@ namespace Galtarix.Cascade.Project
         CscBatchCloseModeClosed = 10
     }
 
-    public enum CscXDocRotationTypeEnum
-    {
-        Csc_RT_NoRotation = Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum.Csc_RT_NoRotation,
-        Csc_RT_Clockwise = Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum.Csc_RT_Clockwise,
-        Csc_RT_Counterclockwise = Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum.Csc_RT_Counterclockwise,
-        Csc_RT_Upsidedown = Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum.Csc_RT_Upsidedown,
-        Csc_RT_Unknown = Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum.Csc_RT_Unknown
-    }
-
-    public enum CscXFolderAccessPermissions
-    {
-        Denied = Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.Denied,
-        AddDocument = Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.AddDocument,
-        DeleteDocument = Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.DeleteDocument,
-        MoveDocument = Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.MoveDocument,
-        AddFolder = Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.AddFolder,
-        DeleteFolder = Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.DeleteFolder,
-        MoveFolder = Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.MoveFolder,
-        ModifyPage = Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.ModifyPage,
-        // Further names that callers use.
-        CscXFolderAccessAllowAll = AddDocument | DeleteDocument | MoveDocument | AddFolder | DeleteFolder | MoveFolder | ModifyPage,
-        FAP_NoAccess = Denied,
-        XferAccess_None = Denied,
-        XferAccess_Full = CscXFolderAccessAllowAll
-    }
-
     /// <summary>Source file kinds that AddDocument and AddPage take; no caller names a member.</summary>
     public enum CscXDocSourceFileType
     {

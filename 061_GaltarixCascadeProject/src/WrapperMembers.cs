@@ -1,5 +1,7 @@
 // Members that a ...Class coclass and its I... interfaces hold on one side only (the cuts of the type library
-// differ): each is added to the other side, so that every class implements its interfaces.
+// differ): each is added to the other side, so that every class implements its interfaces. Further, members
+// that C# callers reach in the form C# can declare (get_X for an indexed property), and members of interfaces
+// that another library's classes implement (ICscView: the AFC classifiers).
 namespace Galtarix.Cascade.Project
 {
     using System;
@@ -990,5 +992,23 @@ namespace Galtarix.Cascade.Project
 
         [MethodImpl(MethodImplOptions.InternalCall)] [DispId(65)] 
         public virtual extern bool SupportSpecificTraining(int SubFieldIndex);
+    }
+
+    public partial interface ICscClass
+    {
+        [DispId(105)]
+        string[] get_TrainableLocatorNameInfos([In, MarshalAs(UnmanagedType.BStr)] string LocatorName, [In, MarshalAs(UnmanagedType.BStr)] string SubFieldName, [In] bool HasTableOutput);
+    }
+
+    public partial class CscClassClass
+    {
+        [DispId(105), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern string[] get_TrainableLocatorNameInfos([In, MarshalAs(UnmanagedType.BStr)] string LocatorName, [In, MarshalAs(UnmanagedType.BStr)] string SubFieldName, [In] bool HasTableOutput);
+    }
+
+    public partial interface ICscView
+    {
+        [DispId(2)]
+        string ClassifierFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 }

@@ -2,8 +2,7 @@
 // commit holds, written from the files beside them: coclass interfaces (the Guid and interfaces of their ...Class),
 // I... interfaces (the members of the ...Class that implements them), ..._Event interfaces and delegates (from the
 // ..._Events source interfaces or sink helpers); where neither exists, the interface and coclass that callers name,
-// with the members that callers use. A type of the XDoc library that callers reach through another namespace is
-// declared there again, deriving from it. Guids that no file gives are derived from the type's name.
+// with the members that callers use. Guids that no file gives are derived from the type's name.
 namespace Galtarix.Cascade.Project
 {
     using System;
@@ -1395,31 +1394,6 @@ namespace Galtarix.Cascade.Project
     {
     }
 
-    [ComImport, Guid("E71DAB52-BDFA-44F6-924B-BD34C0872C34"), CoClass(typeof(Galtarix.Cascade.XDoc.CscXDocFieldClass))]
-    public partial interface CscXDocField : Galtarix.Cascade.XDoc.CscXDocField
-    {
-    }
-
-    [ComImport, Guid("7E4C2F4E-5E80-4843-8F25-F39ADC586845"), CoClass(typeof(Galtarix.Cascade.XDoc.CscXDocInfoClass))]
-    public partial interface CscXDocInfo : Galtarix.Cascade.XDoc.CscXDocInfo
-    {
-    }
-
-    [ComImport, Guid("18CBE26B-ED22-3256-9007-0C7A6ED7E60E"), CoClass(typeof(CscXDocModuleStatisticClass))]
-    public partial interface CscXDocModuleStatistic : ICscXDocModuleStatistic
-    {
-    }
-
-    [ComImport, Guid("C4794D1B-F70C-3936-BFAD-2AB08313062C"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscXDocModuleStatistic
-    {
-    }
-
-    [ComImport, Guid("1D0A31D1-271E-342C-A69C-CADBC176E353"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public partial class CscXDocModuleStatisticClass : ICscXDocModuleStatistic, CscXDocModuleStatistic
-    {
-    }
-
     [ComImport, Guid("F3DDE693-72B3-35A7-BF67-59F2642BBC97"), CoClass(typeof(CscXDocNodeClass))]
     public partial interface CscXDocNode : ICscXDocNode
     {
@@ -1432,44 +1406,6 @@ namespace Galtarix.Cascade.Project
 
     [ComImport, Guid("2CCE46A8-D9DF-3FBF-8D31-E52EABB9B1A6"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
     public partial class CscXDocNodeClass : ICscXDocNode, CscXDocNode
-    {
-    }
-
-    [ComImport, Guid("7AE376B8-B4DF-366C-92C5-E5308CC9E65C"), CoClass(typeof(Galtarix.Cascade.XDoc.CscXDocPropertyChangesClass))]
-    public partial interface CscXDocPropertyChanges : Galtarix.Cascade.XDoc.CscXDocPropertyChanges
-    {
-    }
-
-    [ComImport, Guid("467B5EB6-F2D9-4980-BF34-B9941AD7D140"), CoClass(typeof(Galtarix.Cascade.XDoc.CscXDocTableCellClass))]
-    public partial interface CscXDocTableCell : Galtarix.Cascade.XDoc.CscXDocTableCell
-    {
-    }
-
-    [ComImport, Guid("C0A96995-2CFE-42FE-9AFA-3E2983BB6DCB"), CoClass(typeof(Galtarix.Cascade.XDoc.CscXDocValidationItemsClass))]
-    public partial interface CscXDocValidationItems : Galtarix.Cascade.XDoc.CscXDocValidationItems
-    {
-    }
-
-    [ComImport, Guid("C78BA993-77C9-367E-B8FA-FF1F5F1FC6E3"), CoClass(typeof(Galtarix.Cascade.XDoc.CscXDocumentClass))]
-    public partial interface CscXDocument : Galtarix.Cascade.XDoc.CscXDocument
-    {
-    }
-
-    /// <summary>
-    /// The XDoc library's document coclass as this namespace names it: it is that class (same engine object),
-    /// and it is the CscXDocument of this namespace too. A ComImport class cannot derive, so this one is plain.
-    /// </summary>
-    public partial class CscXDocumentClass : Galtarix.Cascade.XDoc.CscXDocumentClass, CscXDocument
-    {
-    }
-
-    [ComImport, Guid("9FC41AF0-C700-310C-867C-029F4E13E6BD"), CoClass(typeof(Galtarix.Cascade.XDoc.CscXFolderClass))]
-    public partial interface CscXFolder : Galtarix.Cascade.XDoc.CscXFolder
-    {
-    }
-
-    [ComImport, Guid("8FBDCF7F-B926-3DE2-A296-05E2ED5E5858"), CoClass(typeof(Galtarix.Cascade.XDoc.CscXFolderFieldClass))]
-    public partial interface CscXFolderField : Galtarix.Cascade.XDoc.CscXFolderField
     {
     }
 
@@ -1500,26 +1436,6 @@ namespace Galtarix.Cascade.Project
 
     [ComImport, Guid("9E3366D9-4729-3AFC-8F71-0212A048B75B"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
     public partial class CscXmlNodesClass : ICscXmlNodes, CscXmlNodes
-    {
-    }
-
-    [ComImport, Guid("4576748E-A653-34D2-9D01-D409942785EF")]
-    public partial interface ICscCDocPage : Galtarix.Cascade.XDoc.ICscCDocPage
-    {
-    }
-
-    [ComImport, Guid("69D876A0-67BE-37D6-B66B-39BDDEB9B110")]
-    public partial interface ICscCDocPages : Galtarix.Cascade.XDoc.ICscCDocPages
-    {
-    }
-
-    [ComImport, Guid("05CC647E-B0B2-3305-BF40-760FAD4767E5")]
-    public partial interface ICscCDocSourceFile : Galtarix.Cascade.XDoc.ICscCDocSourceFile
-    {
-    }
-
-    [ComImport, Guid("EDF62464-F853-3B24-8EDA-1CDE9CCE9FD3")]
-    public partial interface ICscCDocSourceFiles : Galtarix.Cascade.XDoc.ICscCDocSourceFiles
     {
     }
 
@@ -1711,11 +1627,6 @@ namespace Galtarix.Cascade.Project
         CscCountrySetting get_ItemByGeoID([In] int GeoID);
     }
 
-    [ComImport, Guid("0CAC2E51-E45B-3EAF-9C4B-BE1413630E64")]
-    public partial interface ICscDecryptionToken : Galtarix.Cascade.XDoc.ICscDecryptionToken
-    {
-    }
-
     [ComImport, Guid("534AAE11-79B3-3FEF-B007-8C4D6BAC2C99"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     public partial interface ICscDocStructureRule
     {
@@ -1790,16 +1701,6 @@ namespace Galtarix.Cascade.Project
 
         [MethodImpl(MethodImplOptions.InternalCall)] [DispId(15)] [TypeLibFunc(TypeLibFuncFlags.FHidden)] 
         void Insert([In()] int Index, [MarshalAs(UnmanagedType.Interface), In()] CscFieldDef pNewField, [In()] CscExtractionFieldType FieldType);
-    }
-
-    [ComImport, Guid("E408103D-0FE9-30DB-A6D6-64679144A452")]
-    public partial interface ICscFieldStatistic : Galtarix.Cascade.XDoc.ICscFieldStatistic
-    {
-    }
-
-    [ComImport, Guid("586A048E-B13C-30F4-8861-50CFC1552CF5")]
-    public partial interface ICscFieldStatistics : Galtarix.Cascade.XDoc.ICscFieldStatistics
-    {
     }
 
     [ComImport, Guid("FC8278B0-891A-3F68-8FF7-C3BAAF602D3F"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
@@ -2166,281 +2067,6 @@ namespace Galtarix.Cascade.Project
 
     [ComImport, Guid("4E7F6DED-92C8-391A-BF8D-CABE975C3E75"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     public partial interface ICscView
-    {
-    }
-
-    [ComImport, Guid("F818FCD6-731E-3D19-AD50-36B3D47E8139")]
-    public partial interface ICscXDocAnchorZone : Galtarix.Cascade.XDoc.ICscXDocAnchorZone
-    {
-    }
-
-    [ComImport, Guid("AA58AF8D-4672-3B1C-A4F1-894EEEA580D3")]
-    public partial interface ICscXDocAnchorZones : Galtarix.Cascade.XDoc.ICscXDocAnchorZones
-    {
-    }
-
-    [ComImport, Guid("EC347F78-3845-34EA-BD3D-F1C4AE1E72E7")]
-    public partial interface ICscXDocAnnotation : Galtarix.Cascade.XDoc.ICscXDocAnnotation
-    {
-    }
-
-    [ComImport, Guid("286E6AA9-0EFB-3056-A1C8-B84FB12606B4")]
-    public partial interface ICscXDocAnnotations : Galtarix.Cascade.XDoc.ICscXDocAnnotations
-    {
-    }
-
-    [ComImport, Guid("1033C5C5-6677-3777-B5EC-FA4CD48ABF38")]
-    public partial interface ICscXDocBarcode : Galtarix.Cascade.XDoc.ICscXDocBarcode
-    {
-    }
-
-    [ComImport, Guid("79E56376-AA06-398A-BF5A-7C5D8BA9545B")]
-    public partial interface ICscXDocBarcodes : Galtarix.Cascade.XDoc.ICscXDocBarcodes
-    {
-    }
-
-    [ComImport, Guid("A0999953-F243-3DAA-8486-7E96AB2CB5C9")]
-    public partial interface ICscXDocBlock : Galtarix.Cascade.XDoc.ICscXDocBlock
-    {
-    }
-
-    [ComImport, Guid("178B984C-8EBE-357E-A719-A3898C2CA79C")]
-    public partial interface ICscXDocBlocks : Galtarix.Cascade.XDoc.ICscXDocBlocks
-    {
-    }
-
-    [ComImport, Guid("FDE72286-CA96-3642-8FC6-00253DD8D0B7")]
-    public partial interface ICscXDocBox : Galtarix.Cascade.XDoc.ICscXDocBox
-    {
-    }
-
-    [ComImport, Guid("59F945FB-A5CD-3C61-8C7E-73CFD64F3815")]
-    public partial interface ICscXDocBoxes : Galtarix.Cascade.XDoc.ICscXDocBoxes
-    {
-    }
-
-    [ComImport, Guid("EA5FC80C-EF01-3950-B5A3-79FA99C57463")]
-    public partial interface ICscXDocField : Galtarix.Cascade.XDoc.ICscXDocField
-    {
-    }
-
-    [ComImport, Guid("61CAE260-88C0-3AD2-B9FF-4CA305EDD08C")]
-    public partial interface ICscXDocFieldAlternative : Galtarix.Cascade.XDoc.ICscXDocFieldAlternative
-    {
-    }
-
-    [ComImport, Guid("0184B6CB-068E-3B73-8E2B-F2037091CD47")]
-    public partial interface ICscXDocFieldAlternatives : Galtarix.Cascade.XDoc.ICscXDocFieldAlternatives
-    {
-    }
-
-    [ComImport, Guid("F3625BB7-3AEB-3B84-9A8F-6FF74D294CED")]
-    public partial interface ICscXDocFields : Galtarix.Cascade.XDoc.ICscXDocFields
-    {
-    }
-
-    [ComImport, Guid("1A014FE2-486A-3695-BD86-8E1BA49AA8E5")]
-    public partial interface ICscXDocImage : Galtarix.Cascade.XDoc.ICscXDocImage
-    {
-    }
-
-    [ComImport, Guid("D6CD114C-3C38-3939-845C-4E34C83CF913")]
-    public partial interface ICscXDocImages : Galtarix.Cascade.XDoc.ICscXDocImages
-    {
-    }
-
-    [ComImport, Guid("3E7B9E3C-2DA1-474E-B641-2B64DB807215")]
-    public partial interface ICscXDocInfo : Galtarix.Cascade.XDoc.ICscXDocInfo
-    {
-    }
-
-    [ComImport, Guid("BC49A347-3A12-4196-93D9-5DA644B6C508")]
-    public partial interface ICscXDocInfos : Galtarix.Cascade.XDoc.ICscXDocInfos
-    {
-    }
-
-    [ComImport, Guid("A5C4B08C-DEAE-39D8-A609-431B00122011")]
-    public partial interface ICscXDocLine : Galtarix.Cascade.XDoc.ICscXDocLine
-    {
-    }
-
-    [ComImport, Guid("5FAC77F9-7EEE-4C1C-BC43-6B31BC776354")]
-    public partial interface ICscXDocLines : Galtarix.Cascade.XDoc.ICscXDocLines
-    {
-    }
-
-    [ComImport, Guid("DE78EA2F-4F28-4F35-A250-2CFD8CFC98A9")]
-    public partial interface ICscXDocPage : Galtarix.Cascade.XDoc.ICscXDocPage
-    {
-    }
-
-    [ComImport, Guid("B8BA6B34-46E4-42D8-ABEC-2E0637BCF7CA")]
-    public partial interface ICscXDocPages : Galtarix.Cascade.XDoc.ICscXDocPages
-    {
-    }
-
-    [ComImport, Guid("CC0AC735-419F-4C47-9C0B-7972D67F4231")]
-    public partial interface ICscXDocRepresentation : Galtarix.Cascade.XDoc.ICscXDocRepresentation
-    {
-    }
-
-    [ComImport, Guid("59BA05E7-B810-44AC-A0B4-20906AB078DF")]
-    public partial interface ICscXDocRepresentations : Galtarix.Cascade.XDoc.ICscXDocRepresentations
-    {
-    }
-
-    [ComImport, Guid("FFE9940D-6A2A-48A7-AAB8-6C494C57086A")]
-    public partial interface ICscXDocSubField : Galtarix.Cascade.XDoc.ICscXDocSubField
-    {
-    }
-
-    [ComImport, Guid("2F28534A-3413-49A2-AB6C-448CF68DEFE7")]
-    public partial interface ICscXDocSubFields : Galtarix.Cascade.XDoc.ICscXDocSubFields
-    {
-    }
-
-    [ComImport, Guid("8A0A1932-A799-4AF9-8577-52688A3E4E91")]
-    public partial interface ICscXDocTableCell : Galtarix.Cascade.XDoc.ICscXDocTableCell
-    {
-    }
-
-    [ComImport, Guid("D31B87E4-7830-44FA-8C91-4254DA9EF7FE")]
-    public partial interface ICscXDocTableCellTemplate : Galtarix.Cascade.XDoc.ICscXDocTableCellTemplate
-    {
-    }
-
-    [ComImport, Guid("9672F7F8-6AA4-4DB0-B44A-44CF5840213E")]
-    public partial interface ICscXDocTableCellTemplates : Galtarix.Cascade.XDoc.ICscXDocTableCellTemplates
-    {
-    }
-
-    [ComImport, Guid("5DD107A7-EC05-42E3-A53C-5C9EFF7510CD")]
-    public partial interface ICscXDocTableCells : Galtarix.Cascade.XDoc.ICscXDocTableCells
-    {
-    }
-
-    [ComImport, Guid("6AF91785-38F7-42AC-950B-A3647C23665D")]
-    public partial interface ICscXDocTableColumn : Galtarix.Cascade.XDoc.ICscXDocTableColumn
-    {
-    }
-
-    [ComImport, Guid("70EB3BAA-B4A3-4981-9704-1F142127FA7C")]
-    public partial interface ICscXDocTableColumns : Galtarix.Cascade.XDoc.ICscXDocTableColumns
-    {
-    }
-
-    [ComImport, Guid("49E0D0EA-CF94-4174-99FF-3567B0BB6C17")]
-    public partial interface ICscXDocTableHeaderCell : Galtarix.Cascade.XDoc.ICscXDocTableHeaderCell
-    {
-    }
-
-    [ComImport, Guid("A8519C77-44B6-38A7-9E83-29C24CDD266B")]
-    public partial interface ICscXDocTableHeaderCells : Galtarix.Cascade.XDoc.ICscXDocTableHeaderCells
-    {
-    }
-
-    [ComImport, Guid("82D028E6-5461-318C-82AE-0B8A97761CA1")]
-    public partial interface ICscXDocTableHeaderLine : Galtarix.Cascade.XDoc.ICscXDocTableHeaderLine
-    {
-    }
-
-    [ComImport, Guid("2F5A0B01-F0B7-30FF-913F-73FBE0E4A9FA")]
-    public partial interface ICscXDocTableHeaderLines : Galtarix.Cascade.XDoc.ICscXDocTableHeaderLines
-    {
-    }
-
-    [ComImport, Guid("8BA04A2D-B628-41FC-80A0-038722D7477C")]
-    public partial interface ICscXDocTableRow : Galtarix.Cascade.XDoc.ICscXDocTableRow
-    {
-    }
-
-    [ComImport, Guid("38826DA9-BD14-33A8-8945-565603B16D92")]
-    public partial interface ICscXDocTableRows : Galtarix.Cascade.XDoc.ICscXDocTableRows
-    {
-    }
-
-    [ComImport, Guid("2D3F1ED1-A7CB-30CF-BC36-24C7CF9B8D95")]
-    public partial interface ICscXDocTextLine : Galtarix.Cascade.XDoc.ICscXDocTextLine
-    {
-    }
-
-    [ComImport, Guid("1F86D299-2D68-3BEB-ACA5-1DEE3966CD5B")]
-    public partial interface ICscXDocTextLines : Galtarix.Cascade.XDoc.ICscXDocTextLines
-    {
-    }
-
-    [ComImport, Guid("0DA5CEE2-C465-31C1-85CF-2574550A9C1C")]
-    public partial interface ICscXDocValidationItem : Galtarix.Cascade.XDoc.ICscXDocValidationItem
-    {
-    }
-
-    [ComImport, Guid("57957466-7AC9-3F4B-8EE5-ADECDC8F5DE1")]
-    public partial interface ICscXDocValidationItems : Galtarix.Cascade.XDoc.ICscXDocValidationItems
-    {
-    }
-
-    [ComImport, Guid("F7C6DF17-CD73-39A8-9057-B9AE388BEAD4")]
-    public partial interface ICscXDocWord : Galtarix.Cascade.XDoc.ICscXDocWord
-    {
-    }
-
-    [ComImport, Guid("66D1930F-E569-3F98-8014-D20D3D1AAE71")]
-    public partial interface ICscXDocWords : Galtarix.Cascade.XDoc.ICscXDocWords
-    {
-    }
-
-    [ComImport, Guid("259AA3AC-3802-3B6A-9B85-6E4BC6F5E312")]
-    public partial interface ICscXDocZone : Galtarix.Cascade.XDoc.ICscXDocZone
-    {
-    }
-
-    [ComImport, Guid("1DC4198A-B318-34B8-B525-EFEEB510DF3C")]
-    public partial interface ICscXDocZones : Galtarix.Cascade.XDoc.ICscXDocZones
-    {
-    }
-
-    [ComImport, Guid("8BB48FB5-8205-39A4-825E-675AA63AA1C6")]
-    public partial interface ICscXDocument : Galtarix.Cascade.XDoc.ICscXDocument
-    {
-    }
-
-    [ComImport, Guid("3F5D10B7-9E0A-3743-81C1-B886DDA2702D")]
-    public partial interface ICscXFolder : Galtarix.Cascade.XDoc.ICscXFolder
-    {
-    }
-
-    [ComImport, Guid("F3E67D22-EB7B-3333-BE71-958584008967")]
-    public partial interface ICscXFolderField : Galtarix.Cascade.XDoc.ICscXFolderField
-    {
-    }
-
-    [ComImport, Guid("AF696616-E40F-38AB-9D80-378ECB2E7AA1")]
-    public partial interface ICscXFolderFieldStatistic : Galtarix.Cascade.XDoc.ICscXFolderFieldStatistic
-    {
-    }
-
-    [ComImport, Guid("D8275731-5B21-3243-927E-686D475A705E")]
-    public partial interface ICscXFolderFieldStatistics : Galtarix.Cascade.XDoc.ICscXFolderFieldStatistics
-    {
-    }
-
-    [ComImport, Guid("ADAD269E-5DBD-3435-A685-DFB7DE9C40BF")]
-    public partial interface ICscXFolderFields : Galtarix.Cascade.XDoc.ICscXFolderFields
-    {
-    }
-
-    [ComImport, Guid("2A372B22-52C2-3080-931D-394701483DB9")]
-    public partial interface ICscXFolders : Galtarix.Cascade.XDoc.ICscXFolders
-    {
-    }
-
-    [ComImport, Guid("E511F90D-A781-3788-9FB0-18CF0A1023AB")]
-    public partial interface ICscXValue : Galtarix.Cascade.XDoc.ICscXValue
-    {
-    }
-
-    [ComImport, Guid("72694A8A-C8FD-356A-ACF5-0A3493CABBDA")]
-    public partial interface ICscXValues : Galtarix.Cascade.XDoc.ICscXValues
     {
     }
 

@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_AfterCopyDocumentEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pNewXDocInfo, 
+                Galtarix.Cascade.XDoc.CscXDocInfo pNewXDocInfo, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pSrcXDocInfo);
+                Galtarix.Cascade.XDoc.CscXDocInfo pSrcXDocInfo);
 }

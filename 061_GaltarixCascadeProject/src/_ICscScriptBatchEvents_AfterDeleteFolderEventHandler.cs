@@ -7,5 +7,5 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_AfterDeleteFolderEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pParentXFolder, int DeletedFolderIndex);
+                Galtarix.Cascade.XDoc.CscXFolder pParentXFolder, int DeletedFolderIndex);
 }

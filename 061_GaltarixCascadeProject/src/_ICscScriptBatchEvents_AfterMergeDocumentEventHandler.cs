@@ -7,5 +7,5 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_AfterMergeDocumentEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pMergedXDocInfo, int MergedPageIndex);
+                Galtarix.Cascade.XDoc.CscXDocInfo pMergedXDocInfo, int MergedPageIndex);
 }

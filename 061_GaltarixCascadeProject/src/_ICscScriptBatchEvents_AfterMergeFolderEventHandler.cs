@@ -7,5 +7,5 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_AfterMergeFolderEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pMergedXFolder, int MergedDocumentIndex);
+                Galtarix.Cascade.XDoc.CscXFolder pMergedXFolder, int MergedDocumentIndex);
 }

@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_AfterSplitFolderEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pFirstXFolder, 
+                Galtarix.Cascade.XDoc.CscXFolder pFirstXFolder, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pSecondXFolder);
+                Galtarix.Cascade.XDoc.CscXFolder pSecondXFolder);
 }

@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeCreateDocumentEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pNewXDocInfo, int TotalPageCount, 
+                Galtarix.Cascade.XDoc.CscXDocInfo pNewXDocInfo, int TotalPageCount, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] 
                 ref string sClassname, ref bool bCancel);
 }

@@ -7,6 +7,6 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeCreateFolderEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pNewXFolder, int TotalDocumentCount, 
+                Galtarix.Cascade.XDoc.CscXFolder pNewXFolder, int TotalDocumentCount, 
                 ref bool bCancel);
 }

@@ -8,9 +8,9 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeCreateFolderMovingDocumentEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pXDocInfo, 
+                Galtarix.Cascade.XDoc.CscXDocInfo pXDocInfo, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pTargetXFolder, int TargetDocIndex, 
+                Galtarix.Cascade.XDoc.CscXFolder pTargetXFolder, int TargetDocIndex, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pSrcXFolder, int SrcDocIndex, ref bool bCancel);
+                Galtarix.Cascade.XDoc.CscXFolder pSrcXFolder, int SrcDocIndex, ref bool bCancel);
 }

@@ -6,5 +6,5 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeDeleteFolderEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pXFolder, ref bool bCancel);
+                Galtarix.Cascade.XDoc.CscXFolder pXFolder, ref bool bCancel);
 }

@@ -7,5 +7,5 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeDeletePageEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pXDocInfo, int PageIndex, ref bool bCancel);
+                Galtarix.Cascade.XDoc.CscXDocInfo pXDocInfo, int PageIndex, ref bool bCancel);
 }

@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeMergeDocumentEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pFirstXDocInfo, 
+                Galtarix.Cascade.XDoc.CscXDocInfo pFirstXDocInfo, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pSecondXDocInfo, ref bool bCancel);
+                Galtarix.Cascade.XDoc.CscXDocInfo pSecondXDocInfo, ref bool bCancel);
 }

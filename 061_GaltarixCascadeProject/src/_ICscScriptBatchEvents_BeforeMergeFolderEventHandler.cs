@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeMergeFolderEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pFirstXFolder, 
+                Galtarix.Cascade.XDoc.CscXFolder pFirstXFolder, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pSecondXFolder, ref bool bCancel);
+                Galtarix.Cascade.XDoc.CscXFolder pSecondXFolder, ref bool bCancel);
 }

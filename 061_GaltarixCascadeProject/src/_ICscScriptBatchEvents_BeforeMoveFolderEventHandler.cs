@@ -7,10 +7,10 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeMoveFolderEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pXFolder, 
+                Galtarix.Cascade.XDoc.CscXFolder pXFolder, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pTargetParentXFolder, int TargetFolderIndex, 
+                Galtarix.Cascade.XDoc.CscXFolder pTargetParentXFolder, int TargetFolderIndex, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pSrcParentXFolder, int SrcFolderIndex, 
+                Galtarix.Cascade.XDoc.CscXFolder pSrcParentXFolder, int SrcFolderIndex, 
                 ref bool bCancel);
 }

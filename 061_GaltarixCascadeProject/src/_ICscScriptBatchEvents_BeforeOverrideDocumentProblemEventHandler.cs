@@ -6,5 +6,5 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeOverrideDocumentProblemEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pXDocInfo, ref bool bCancel);
+                Galtarix.Cascade.XDoc.CscXDocInfo pXDocInfo, ref bool bCancel);
 }

@@ -6,5 +6,5 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeOverrideFolderProblemEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pFolder, ref bool bCancel);
+                Galtarix.Cascade.XDoc.CscXFolder pFolder, ref bool bCancel);
 }

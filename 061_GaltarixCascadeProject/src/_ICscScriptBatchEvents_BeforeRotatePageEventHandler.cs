@@ -7,6 +7,6 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeRotatePageEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pXDocInfo, int RotatedPageIndex, 
-                Galtarix.Cascade.Project.CscXDocRotationTypeEnum Rotation, ref bool bCancel);
+                Galtarix.Cascade.XDoc.CscXDocInfo pXDocInfo, int RotatedPageIndex, 
+                Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum Rotation, ref bool bCancel);
 }

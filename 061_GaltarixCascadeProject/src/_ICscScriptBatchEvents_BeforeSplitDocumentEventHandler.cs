@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeSplitDocumentEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXDocInfo pSrcXDocInfo, int PageIndex, 
+                Galtarix.Cascade.XDoc.CscXDocInfo pSrcXDocInfo, int PageIndex, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] 
                 ref string sClassname, ref bool bCancel);
 }

@@ -7,6 +7,6 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_BeforeSplitFolderEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pSrcXFolder, int DocumentIndex, 
+                Galtarix.Cascade.XDoc.CscXFolder pSrcXFolder, int DocumentIndex, 
                 ref bool bCancel);
 }

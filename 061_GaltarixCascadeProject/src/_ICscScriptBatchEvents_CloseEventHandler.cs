@@ -7,6 +7,6 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_CloseEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pXRootFolder, 
+                Galtarix.Cascade.XDoc.CscXFolder pXRootFolder, 
                 Galtarix.Cascade.Project.CscBatchCloseMode CloseMode);
 }

@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ICscScriptBatchEvents_InteractiveClosingEventHandler(
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-                Galtarix.Cascade.Project.CscXFolder pXRootFolder, 
+                Galtarix.Cascade.XDoc.CscXFolder pXRootFolder, 
                 Galtarix.Cascade.Project.CscBatchCloseMode CloseMode, ref bool bCancel, 
                 [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] 
                 ref string sMessage);

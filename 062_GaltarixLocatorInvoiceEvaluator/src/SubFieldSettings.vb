@@ -1,5 +1,6 @@
 Imports Galtarix.Cascade.InvoiceEvaluator
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Shared
 Imports Infragistics.Win.UltraWinEditors
 

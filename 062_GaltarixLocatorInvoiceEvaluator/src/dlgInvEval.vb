@@ -29,7 +29,7 @@ Public Class dlgInvEval
 
     Private m_oProject As CscProject
     Private m_oField As CscXDocField
-    Private m_oXDoc As Galtarix.Cascade.Project.CscXDocument
+    Private m_oXDoc As Galtarix.Cascade.XDoc.CscXDocument
     Private m_oDocNode As CscDocNode
     Private m_oViewer As IDocumentViewer
     ''' <summary>
@@ -286,7 +286,7 @@ Public Class dlgInvEval
                 tifRep = CType(m_oDocNode.GetRepresentation("Tiff"), CscTiffRepresentation)
 
                 If Not tifRep Is Nothing AndAlso Not tifRep.FileName Is Nothing Then
-                    m_oXDoc = New Galtarix.Cascade.Project.CscXDocument
+                    m_oXDoc = New Galtarix.Cascade.XDoc.CscXDocument
                     Try
                         ' Only the last three characters of the TIFF file name are replaced. For
                         ' example, "scan.tif" becomes "scan.xdc".
@@ -451,7 +451,7 @@ Public Class dlgInvEval
     ''' Updates Treegrid
     ''' </summary>
     ''' <param name="oXDoc">XDoc document</param>
-    Private Sub UpdateTreeAlternatives(ByVal oXDoc As Galtarix.Cascade.Project.CscXDocument)
+    Private Sub UpdateTreeAlternatives(ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument)
 
         Tree_Alternatives.Clear()
         ' Bulk update is switched off again at the end of SetTreeGridColumnWidth, so that call has

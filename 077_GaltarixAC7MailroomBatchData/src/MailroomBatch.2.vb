@@ -41,7 +41,7 @@ Partial Public Class MailroomBatch
         Dim iPriority As Integer
         Dim sNewXDocFilename As String
         Dim sDocFilename As String
-        Dim oDoc As Galtarix.Cascade.Project.CscXDocInfo
+        Dim oDoc As Galtarix.Cascade.XDoc.CscXDocInfo
         Dim oXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo
         Dim iCntPages As Integer
         Dim sNewFilename As String
@@ -210,7 +210,7 @@ Partial Public Class MailroomBatch
             ' earlier in this pass, has no capture document of its own, so one is created.
             ' Only the first XDoc carrying a GUID keeps the existing document.
             For iCount = 0 To m_oXRootFolder.GetTotalDocumentCount() - 1 Step 1
-                oDoc = CType(m_oXRootFolder.GetDocInfoByGlobalIndex(iCount), Galtarix.Cascade.Project.CscXDocInfo)
+                oDoc = CType(m_oXRootFolder.GetDocInfoByGlobalIndex(iCount), Galtarix.Cascade.XDoc.CscXDocInfo)
                 sGuid = String.Empty
                 Dim bDocCreated As Boolean
 
@@ -230,13 +230,13 @@ Partial Public Class MailroomBatch
                 If bDocCreated = True Then
                     SynchronizeXRootFolderToKCBatch = True
                     oParentFolder = Nothing
-                    If CType(oDoc.ParentFolder, Galtarix.Cascade.Project.ICscXFolder).IsRootFolder Then
+                    If CType(oDoc.ParentFolder, Galtarix.Cascade.XDoc.ICscXFolder).IsRootFolder Then
                         oXDocData2 = CreateDocumentElement()
                         oMailDoc = CType(AddDocumentElement(oXDocData2, Nothing, -1), MailroomDocument)
                     Else
                         ' The parent capture folder is found through the XDoc folder's
                         ' __FLDGUID. If none is found, the document is created at batch level.
-                        oParentFolder = GetMailroomFolderByGUID(CType(oDoc.ParentFolder, Galtarix.Cascade.Project.ICscXFolder).XValues.Item("__FLDGUID"))
+                        oParentFolder = GetMailroomFolderByGUID(CType(oDoc.ParentFolder, Galtarix.Cascade.XDoc.ICscXFolder).XValues.Item("__FLDGUID"))
                         If (oParentFolder Is Nothing) Then
                             oXDocData3 = CreateDocumentElement()
                             oMailDoc = CType(AddDocumentElement(oXDocData3, Nothing, -1), MailroomDocument)
@@ -283,7 +283,7 @@ Partial Public Class MailroomBatch
 
                         'Move Documents
 
-                        If CType(oDoc.ParentFolder, Galtarix.Cascade.Project.ICscXFolder).IsRootFolder Then
+                        If CType(oDoc.ParentFolder, Galtarix.Cascade.XDoc.ICscXFolder).IsRootFolder Then
                             ' IndexInFolder is 0-based and capture positions are 1-based, so
                             ' index 0 becomes position 1.
                             MoveDocument(oMailDoc, oDoc.IndexInFolder + 1)
@@ -389,7 +389,7 @@ Partial Public Class MailroomBatch
 
                             'Save XDoc the same way as in PW.
                             HAFileOperations.HA_SaveXDocument(oXDoc)
-                            CType(oDoc, Galtarix.Cascade.Project.ICscXDocInfo).UnloadDocument()
+                            CType(oDoc, Galtarix.Cascade.XDoc.ICscXDocInfo).UnloadDocument()
 
                             oXDocFileInfo = New IO.FileInfo(sNewFilename)
                             If oXDocFileInfo.IsReadOnly Then

@@ -67,7 +67,7 @@ Partial Public Class MailroomBatch
 
             If oDoc.XValues.ItemExists("KTM_DOCUMENTROUTING") Then
 
-                Dim oDocParent As Galtarix.Cascade.Project.CscXFolder = oDoc.ParentFolder
+                Dim oDocParent As Galtarix.Cascade.XDoc.CscXFolder = oDoc.ParentFolder
                 ' Routing set on a level-1 folder overrides routing on the documents inside it.
                 ' The document's key is deleted and the document is skipped, so the folder loop
                 ' below supplies the identifier and the whole folder moves as one unit. Documents

@@ -153,16 +153,16 @@ Partial Public Class MailroomBatch
     ''' </summary>
     Private Sub CopyFolderProperties(ByVal oNewFolder As CscXFolder, ByVal oOldFolder As CscXFolder)
         Dim i As Integer
-        Dim oNewField As Galtarix.Cascade.Project.CscXFolderField
-        Dim oOldField As Galtarix.Cascade.Project.CscXFolderField
+        Dim oNewField As Galtarix.Cascade.XDoc.CscXFolderField
+        Dim oOldField As Galtarix.Cascade.XDoc.CscXFolderField
         Dim oOldValue As CscXValue
         'Copy the folder attributes
         oNewFolder.Displayname = oOldFolder.Displayname
 
         ' Copy the FolderFieldAttributes
         For i = 0 To oNewFolder.Fields.Count - 1
-            oNewField = DirectCast(oNewFolder.Fields.ItemByIndex(i), Galtarix.Cascade.Project.CscXFolderField)
-            oOldField = DirectCast(oOldFolder.Fields.ItemByIndex(i), Galtarix.Cascade.Project.CscXFolderField)
+            oNewField = DirectCast(oNewFolder.Fields.ItemByIndex(i), Galtarix.Cascade.XDoc.CscXFolderField)
+            oOldField = DirectCast(oOldFolder.Fields.ItemByIndex(i), Galtarix.Cascade.XDoc.CscXFolderField)
             oNewField.Confidence = oOldField.Confidence
             oNewField.DateFormatted = oOldField.DateFormatted
             oNewField.DateValue = oOldField.DateValue

@@ -7,6 +7,7 @@ Imports System.ServiceProcess
 Imports Galtarix.AC7.BatchData
 Imports Galtarix.Mailroom.Common
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Server.Scheduler.[Interface]
 Imports Galtarix.Licensing
 Imports Galtarix.AC7.BatchDef

@@ -195,16 +195,16 @@ Partial Public Class frmValidation
     ''' True for all eight TIFF variants: big- and little-endian, JPEG and LZW, each single- or
     ''' multi-page.
     ''' </summary>
-    Friend Function IsTIF(ByVal eImgFileFormat As Galtarix.Cascade.Image.CscImageFileFormat) As Boolean
+    Friend Function IsTIF(ByVal eImgFileFormat As Galtarix.Cascade.XDoc.CscImageFileFormat) As Boolean
         Select Case eImgFileFormat
-            Case Galtarix.Cascade.Image.CscImageFileFormat.CSC_IFF_TIFFBE_MultiPage, _
-                 Galtarix.Cascade.Image.CscImageFileFormat.CSC_IFF_TIFFBE_Singlepage, _
-                 Galtarix.Cascade.Image.CscImageFileFormat.CSC_IFF_TIFFLE_MultiPage, _
-                 Galtarix.Cascade.Image.CscImageFileFormat.CSC_IFF_TIFFLE_Singlepage, _
-                 Galtarix.Cascade.Image.CscImageFileFormat.CSC_IFF_TIFF_JPEG_MultiPage, _
-                 Galtarix.Cascade.Image.CscImageFileFormat.CSC_IFF_TIFF_JPEG_Singlepage, _
-                 Galtarix.Cascade.Image.CscImageFileFormat.CSC_IFF_TIFF_LZW_MultiPage, _
-                 Galtarix.Cascade.Image.CscImageFileFormat.CSC_IFF_TIFF_LZW_Singlepage
+            Case Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IFF_TIFFBE_MultiPage, _
+                 Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IFF_TIFFBE_Singlepage, _
+                 Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IFF_TIFFLE_MultiPage, _
+                 Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IFF_TIFFLE_Singlepage, _
+                 Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IFF_TIFF_JPEG_MultiPage, _
+                 Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IFF_TIFF_JPEG_Singlepage, _
+                 Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IFF_TIFF_LZW_MultiPage, _
+                 Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IFF_TIFF_LZW_Singlepage
                 Return True
             Case Else
                 Return False

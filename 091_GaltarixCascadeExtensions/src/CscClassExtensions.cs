@@ -56,7 +56,7 @@ namespace Galtarix.Cascade.Extensions
             {
                 return null;
             }
-            return cscClass.Fields.ItemByName[fieldDefName];
+            return cscClass.Fields.get_ItemByName(fieldDefName);
         }
 
         /// <summary>
@@ -141,7 +141,7 @@ namespace Galtarix.Cascade.Extensions
             List<LocatorNameInfo> layoutLocatorNameInfos = new List<LocatorNameInfo>();
 
             // Each returned entry has the form "class.locator", for example "Invoice.AllText".
-            string[] layoutLocatorNamess = cscClass.TrainableLocatorNameInfos[locatorNameInfo.Name, locatorNameInfo.SubFieldName, locatorHasTableOutput];
+            string[] layoutLocatorNamess = cscClass.get_TrainableLocatorNameInfos(locatorNameInfo.Name, locatorNameInfo.SubFieldName, locatorHasTableOutput);
             foreach (string layoutLocatorName in layoutLocatorNamess)
             {
                 // Only the first two dot-separated parts are used. A name with fewer than two
@@ -244,7 +244,7 @@ namespace Galtarix.Cascade.Extensions
         public static void GetAllTrainableExtractionMethodsForField(this ICscClass curClass, string fieldName, ICscProject cscProject, List<ICscTrainableExtractionMethod> trainableExtractionMethods)
         {
             // Get the trainable extraction method for current class and add to list.
-            var cscFieldDef = curClass.Fields.ItemByName[fieldName];
+            var cscFieldDef = curClass.Fields.get_ItemByName(fieldName);
             // Appends this class's methods first and then recurses into subclasses with the same
             // list, so the list ends up in pre-order. The field must exist on every subclass for
             // its lookup to succeed.
@@ -269,7 +269,7 @@ namespace Galtarix.Cascade.Extensions
             List<string> fieldNamesList = fieldnames ?? new List<string>();
             for (int fieldIndex = 0; fieldIndex < cscClass.Fields.Count; fieldIndex++)
             {
-                string fieldName = cscClass.Fields.ItemByIndex[fieldIndex].Name;
+                string fieldName = cscClass.Fields.get_ItemByIndex(fieldIndex).Name;
                 // Contains is a linear scan, so collecting names costs O(n²) in the total number
                 // of fields.
                 if (!fieldNamesList.Contains(fieldName))
@@ -284,7 +284,7 @@ namespace Galtarix.Cascade.Extensions
             for (int subClassIndex = 0; subClassIndex < cscClass.SubClasses.Count; subClassIndex++)
             {
                 // The loop counts from 0, but SubClasses is read from 1, hence the +1.
-                ICscClass subClass = cscClass.SubClasses.ItemByIndex[subClassIndex + 1];
+                ICscClass subClass = cscClass.SubClasses.get_ItemByIndex(subClassIndex + 1);
                 GetFieldnames(subClass, true, fieldNamesList);
             }
             return fieldNamesList;
@@ -313,7 +313,7 @@ namespace Galtarix.Cascade.Extensions
         public static bool HasMaskingAreas(this ICscClass cscClass, int scriptExecutionInstance)
         {
             // scriptExecutionInstance starts at 1, but ValidationForm is indexed from 0.
-            return cscClass.ValidationForm[scriptExecutionInstance - 1].MaskingSettings.MaskedAreas.Count > 0;
+            return cscClass.ValidationForm(scriptExecutionInstance - 1).MaskingSettings.MaskedAreas.Count > 0;
         }
     }
 }

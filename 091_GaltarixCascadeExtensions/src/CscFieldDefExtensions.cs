@@ -1,4 +1,5 @@
 using Galtarix.Cascade.Project;
+using Galtarix.Cascade.XDoc;
 using System.Collections.Generic;
 using System.Diagnostics.CodeAnalysis;
 
@@ -40,8 +41,8 @@ namespace Galtarix.Cascade.Extensions
 
             // When locatorNameInfo is not null, cscProject is not null either, because
             // GetLocatorNameInfo only returns null for derived fields when no project is given.
-            var owningClass = cscProject.ClassByID[cscFieldDef.ClassID];
-            var cscLocatorDef = owningClass.Locators.ItemByName[locatorNameInfo.Name];
+            var owningClass = cscProject.get_ClassByID(cscFieldDef.ClassID);
+            var cscLocatorDef = owningClass.Locators.get_ItemByName(locatorNameInfo.Name);
 
             var theLocatorDef = cscLocatorDef.GetDefinition();
             // A locator whose definition resolves to the root class is not trainable.
@@ -90,7 +91,7 @@ namespace Galtarix.Cascade.Extensions
             }
             else
             {
-                ICscClass owningClass = cscProject.ClassByID[cscFieldDef.ClassID];
+                ICscClass owningClass = cscProject.get_ClassByID(cscFieldDef.ClassID);
                 for (int subClassIndex = 1; subClassIndex <= owningClass.SubClasses.Count; subClassIndex++)
                 {
                     CscClass cscSubClass = owningClass.SubClasses[subClassIndex];
@@ -151,7 +152,7 @@ namespace Galtarix.Cascade.Extensions
                 return null;
             }
 
-            var cscClass = cscProject.ClassByID[cscFieldDef.ClassID];
+            var cscClass = cscProject.get_ClassByID(cscFieldDef.ClassID);
             // Inherited fields are resolved recursively up the parent chain until a field with an
             // explicit locator is found.
             if (cscClass.ParentClass != null && cscClass.ParentClass.Fields.ItemExists(cscFieldDef.Name))
@@ -188,7 +189,7 @@ namespace Galtarix.Cascade.Extensions
                 return false;
             }
 
-            var owningClass = cscProject.ClassByID[cscFieldDef.ClassID];
+            var owningClass = cscProject.get_ClassByID(cscFieldDef.ClassID);
             var locatorDef = owningClass.GetLocatorDef(locatorName);
             if (locatorDef == null)
             {
@@ -228,7 +229,7 @@ namespace Galtarix.Cascade.Extensions
                 return string.Empty;
             }
 
-            var cscClass = cscProject.ClassByID[cscFieldDef.ClassID];
+            var cscClass = cscProject.get_ClassByID(cscFieldDef.ClassID);
             var parentClass = cscClass.ParentClass;
             if (parentClass != null && parentClass.Fields.ItemExists(cscFieldDef.Name))
             {
@@ -271,7 +272,7 @@ namespace Galtarix.Cascade.Extensions
 
             // Here table output comes from the field type, while IsTrainable uses TableModelName.
             bool hasTableOutput = cscFieldDef.FieldType == CscExtractionFieldType.cnTable;
-            var owningClass = cscProject.ClassByID[cscFieldDef.ClassID];
+            var owningClass = cscProject.get_ClassByID(cscFieldDef.ClassID);
             var trainableLocatorNameInfos = owningClass.GetTrainableLocatorNameInfos(locatorNameInfo, hasTableOutput);
             if (trainableLocatorNameInfos.Count == 0)
             {

@@ -26,7 +26,7 @@ namespace Galtarix.Cascade.Extensions
         {
             // The folder type from the XDoc namespace is cast through object to the Project type
             // of the same name, which works only if both name the same runtime COM object.
-            var flag = current.Validate((Galtarix.Cascade.Project.CscXFolder)(object)xFolder);
+            var flag = current.Validate((Galtarix.Cascade.XDoc.CscXFolder)(object)xFolder);
             if (!flag)
             {
                 //stops if any validation returns false, i.e. cancels the rest.

@@ -19,7 +19,7 @@ namespace Galtarix.Cascade.Extensions
             {
                 return cscProject.RootClass;
             }
-            return cscProject.ClassByID[cscLocatorDef.ClassID];
+            return cscProject.get_ClassByID(cscLocatorDef.ClassID);
         }
 
         /// <summary>

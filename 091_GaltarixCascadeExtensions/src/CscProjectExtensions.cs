@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Extensions
         {
             // The folder definition is chosen by the depth of the document folder. A missing level
             // means nothing is validated.
-            var folderDef = current.FolderByLevel[xFolder.Level];
+            var folderDef = current.get_FolderByLevel(xFolder.Level);
             if (folderDef == null)
             {
                 return;
@@ -24,7 +24,7 @@ namespace Galtarix.Cascade.Extensions
             var result = new Dictionary<string, int>();
             for (var i = 0; i < project.ClassCount; i++)
             {
-                var cscClass = project.ClassByIndex[i];
+                var cscClass = project.get_ClassByIndex(i);
                 // A later class with the same name overwrites the earlier one, so the last one
                 // wins.
                 result[cscClass.Name] = cscClass.ClassID;
@@ -40,7 +40,7 @@ namespace Galtarix.Cascade.Extensions
             AddClassifierFilename(project.GetTopLevelContentClassifier(), classifierFilenames);
             for (var subtreeClassifierIndex = 0; subtreeClassifierIndex < project.SubTreeClassifiers.Count; subtreeClassifierIndex++)
             {
-                AddClassifierFilename(project.SubTreeClassifiers.ItemByIndex[subtreeClassifierIndex], classifierFilenames);
+                AddClassifierFilename(project.SubTreeClassifiers.ItemByIndex(subtreeClassifierIndex), classifierFilenames);
             }
             return classifierFilenames;
         }
@@ -93,7 +93,7 @@ namespace Galtarix.Cascade.Extensions
 
             for (int idx = 0; idx < current.ClassCount; idx++)
             {
-                var cscClass = current.ClassByIndex[idx];
+                var cscClass = current.get_ClassByIndex(idx);
                 cscClass.ClearScript();
             }
 
@@ -101,7 +101,7 @@ namespace Galtarix.Cascade.Extensions
             // to have a definition.
             for (int level = 0; level <= current.GetMaxFolderLevel(); level++)
             {
-                var cscFolderDef = current.FolderByLevel[level];
+                var cscFolderDef = current.get_FolderByLevel(level);
                 cscFolderDef.ClearScript();
             }
 
@@ -121,13 +121,13 @@ namespace Galtarix.Cascade.Extensions
 
             for (int idx = 0; idx < current.ClassCount; idx++)
             {
-                var cscClass = current.ClassByIndex[idx];
+                var cscClass = current.get_ClassByIndex(idx);
                 cscClass.SaveScript(path);
             }
 
             for (int level = 0; level <= current.GetMaxFolderLevel(); level++)
             {
-                var cscFolderDef = current.FolderByLevel[level];
+                var cscFolderDef = current.get_FolderByLevel(level);
                 cscFolderDef.SaveScript(path);
             }
         }
@@ -147,13 +147,13 @@ namespace Galtarix.Cascade.Extensions
         /// <returns></returns>
         public static CscValidationForm GetValidationForm(this CscProject current, string className)
         {
-            CscClass cscClass = current.ClassByName[className];
+            CscClass cscClass = current.get_ClassByName(className);
             if (cscClass == null)
             {
                 return null;
             }
             // ScriptExecutionInstance starts at 1, but ValidationForm is indexed from 0.
-            return cscClass.ValidationForm[(int)current.ScriptExecutionInstance - 1];
+            return cscClass.ValidationForm((int)current.ScriptExecutionInstance - 1);
         }
     }
 }

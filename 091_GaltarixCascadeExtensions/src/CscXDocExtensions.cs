@@ -4,14 +4,13 @@ using System.Drawing;
 using Galtarix.Cascade.Extensions.Properties;
 using Galtarix.Cascade.Extensions.ProtectedProject;
 using Galtarix.Cascade.XDoc;
-using IProject = Galtarix.Cascade.Project.ICscXDocument;
 
 namespace Galtarix.Cascade.Extensions
 {
     /// <summary>
     /// Provides extension members for an XDocument of XDoc.
     /// </summary>
-    public static class CscXDocExtensions
+    public static partial class CscXDocExtensions
     {
         /// <summary>
         /// Check whether the xDoc contains images in all of its pages.
@@ -83,18 +82,6 @@ namespace Galtarix.Cascade.Extensions
 
             return result;
         }
-        /// <summary>
-        /// Get the image to be displayed if the user has protected the PRODOC using a <c>IScriptHandler</c> (if user doesn't
-        /// implement a IScriptHandler, nothing will be protected).
-        /// </summary>
-        /// <param name="xDocument">The CSC project</param>
-        /// <returns>The image</returns>
-        public static Galtarix.Cascade.Image.ICscImage GetProtectedDisplayImage(this IProject xDocument)
-        {
-            // The xDocument is not used; both overloads return the same icon image.
-            return GetProtectedImage();
-        }
-
         /// <summary>
         /// Get the image to be displayed if the user has protected the PRODOC using a <c>IScriptHandler</c> (if user doesn't
         /// implement a IScriptHandler, nothing will be protected).

@@ -53,7 +53,7 @@ namespace Galtarix.Cascade.Extensions
             if (subFieldIndex == -1)
                 return;
 
-            trainableExtractionMethod.DetectKeywords((ProjectPoco.CscXDocument) cscXDocument, cscXDocField.Index, subFieldIndex);
+            trainableExtractionMethod.DetectKeywords((IProject.CscXDocument) cscXDocument, cscXDocField.Index, subFieldIndex);
         }
 
         public static int GetSubFieldIndexFromLocatorType(this IProject.ICscXDocField cscXDocField)

@@ -3,8 +3,8 @@ using Galtarix.Cascade.ImageClassifier;
 using Galtarix.Cascade.Project;
 using Galtarix.Cascade.XDoc;
 using ICscXDocInfo = Galtarix.Cascade.XDoc.ICscXDocInfo;
-using CscXDocInfo = Galtarix.Cascade.Project.CscXDocInfo;
-using CscXDocument = Galtarix.Cascade.Project.CscXDocument;
+using CscXDocInfo = Galtarix.Cascade.XDoc.CscXDocInfo;
+using CscXDocument = Galtarix.Cascade.XDoc.CscXDocument;
 using ICscResult = Galtarix.Cascade.XDoc.ICscResult;
 
 namespace Galtarix.Cascade.Extensions

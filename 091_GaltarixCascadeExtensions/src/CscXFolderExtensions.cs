@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Extensions
 	/// <summary>
 	/// Provides extension members for an XdocFolder from XDoc or from Project
 	/// </summary>
-	public static class CscXFolderExtensions
+	public static partial class CscXFolderExtensions
 	{
         /// <summary>
         /// Gets Xdoc Infos that trained for layout classification
@@ -18,7 +18,7 @@ namespace Galtarix.Cascade.Extensions
         /// <param name="project">current project</param>
         /// <param name="useForClassification">func that checks if doc should be used for classification and for layout</param>
         /// <returns></returns>
-        public static IEnumerable<IProject.CscXDocInfo> GetXDocInfosForLayoutClassificationTraining(this IProject.CscXFolder xFolder, IProject.ICscProject project, Func<IXDoc.ICscXDocInfo, IProject.ICscProject, bool> useForClassification)
+        public static IEnumerable<IXDoc.CscXDocInfo> GetXDocInfosForLayoutClassificationTraining(this IXDoc.CscXFolder xFolder, IProject.ICscProject project, Func<IXDoc.ICscXDocInfo, IProject.ICscProject, bool> useForClassification)
         {
             var docInfos = xFolder.DocInfos;
             // The count is taken once. Document infos added to the folder during enumeration are
@@ -55,29 +55,17 @@ namespace Galtarix.Cascade.Extensions
         /// <summary>
         /// Check if docInfo with passed file name exist.
         /// </summary>
-        /// <param name="xFolder">current folder</param>
-		/// <param name="filename">filename of DocInfo</param>
-        /// <returns>true is DocInfo is found, otherwise false</returns>
-        public static bool Contains(this IXDoc.CscXFolder xFolder, string filename)
-        {
-            IProject.CscXFolder folder = (IProject.CscXFolder) xFolder;
-            return Contains(folder, filename);
-        }
-
-        /// <summary>
-        /// Check if docInfo with passed file name exist.
-        /// </summary>
         /// <param name="xFolder">current project folder</param>
 		/// <param name="filename">filename of DocInfo</param>
         /// <returns>true is DocInfo is found, otherwise false</returns>
-        public static bool Contains(this IProject.CscXFolder xFolder, string filename)
+        public static bool Contains(this IXDoc.CscXFolder xFolder, string filename)
         {
             // The search covers every document at all levels of the folder by global index, not
             // only this folder's own DocInfos. The total count is read again on every pass. The
             // name comparison is ordinal and case-sensitive.
             for (int docIndx = 0; docIndx < xFolder.GetTotalDocumentCount(); docIndx++)
             {
-                IProject.CscXDocInfo xDocInfo = xFolder.GetDocInfoByGlobalIndex(docIndx);
+                IXDoc.CscXDocInfo xDocInfo = xFolder.GetDocInfoByGlobalIndex(docIndx);
                 if (xDocInfo.FileName.Equals(filename))
                 {
                     return true;

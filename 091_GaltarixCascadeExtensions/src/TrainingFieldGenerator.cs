@@ -20,16 +20,16 @@ namespace Galtarix.Cascade.Extensions
         /// (root field represent the collection of all fields extracted from the training)</param>
         /// <param name="allLocatorToFieldMappings">List of locator to fields which map every Locator name to a respective field name</param>
         /// <returns>The XDoc field which contains the train data</returns>
-        public static Project.CscXDocField CreateTrainingData(this ICscLocatorDef cscLocatorDef, ICscClass cscClass, Project.ICscXDocument xDocument, IDictionary<LocatorNameInfo, string> allLocatorToFieldMappings)
+        public static XDoc.CscXDocField CreateTrainingData(this ICscLocatorDef cscLocatorDef, ICscClass cscClass, XDoc.ICscXDocument xDocument, IDictionary<LocatorNameInfo, string> allLocatorToFieldMappings)
         {
             // Throws before anything is created if the locator method cannot train in the default
             // mode, so no partial field is ever returned.
             ICscExtractionMethod method = cscLocatorDef.LocatorMethod;
             
-            if (!method.SupportTraining(Cascade.Image.CscTrainingMode.cstmDefault))
+            if (!method.SupportTraining((int)Cascade.Image.CscTrainingMode.cstmDefault))
                 throw new Exception("Given locator does not support training.");
 
-            Project.CscXDocField trainedField = new Project.CscXDocFieldClass();
+            XDoc.CscXDocField trainedField = new XDoc.CscXDocFieldClass();
 
             // init the XDoc and training field with const values.
             cscLocatorDef.InitXDocField(trainedField);
@@ -141,7 +141,7 @@ namespace Galtarix.Cascade.Extensions
         }
 
 
-        private static void CalculateMaxGapsToNeighborWords(Project.ICscXDocField field, XDoc.ICscXDocSubField subfield, Project.ICscXDocument xDoc)
+        private static void CalculateMaxGapsToNeighborWords(XDoc.ICscXDocField field, XDoc.ICscXDocSubField subfield, XDoc.ICscXDocument xDoc)
         {
             // A field with no page or an out-of-range page gets no gap values, leaving the
             // sub-field's existing gaps unchanged.

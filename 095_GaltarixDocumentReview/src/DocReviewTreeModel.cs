@@ -133,7 +133,7 @@ namespace Galtarix.DocumentReview
             {
                 // The validator's count comes first. The script-driven count below can only raise
                 // it, never lower it.
-                this._numberOfProblems = ((CscProject)this._cscProject).get_FolderByLevel(0).ValidateRules((Galtarix.Cascade.Project.CscXFolder)this.XFolder);//validate running consistency rules here, whenever review pane is opened
+                this._numberOfProblems = ((CscProject)this._cscProject).get_FolderByLevel(0).ValidateRules((Galtarix.Cascade.XDoc.CscXFolder)this.XFolder);//validate running consistency rules here, whenever review pane is opened
 
                 // The document recount only runs when someone handles UpdateConsistencyRules,
                 // because only those handlers can change the per-document problem state after the
@@ -575,7 +575,7 @@ namespace Galtarix.DocumentReview
             }
         }
 
-        public bool RaiseEventBeforeForceDocument(Galtarix.Cascade.Project.CscXDocInfo xDocInfo)
+        public bool RaiseEventBeforeForceDocument(Galtarix.Cascade.XDoc.CscXDocInfo xDocInfo)
         {
             var disableForcing = false;
 
@@ -595,7 +595,7 @@ namespace Galtarix.DocumentReview
             return !disableForcing;
         }
 
-        public bool RaiseEventBeforeUnForceDocument(Galtarix.Cascade.Project.CscXDocInfo xDocInfo)
+        public bool RaiseEventBeforeUnForceDocument(Galtarix.Cascade.XDoc.CscXDocInfo xDocInfo)
         {
             var disableForcing = false;
 
@@ -612,7 +612,7 @@ namespace Galtarix.DocumentReview
             return !disableForcing;
         }
 
-        public bool RaiseEventBeforeForceFolder(Galtarix.Cascade.Project.CscXFolder xFolder)
+        public bool RaiseEventBeforeForceFolder(Galtarix.Cascade.XDoc.CscXFolder xFolder)
         {
             var disableForcing = false;
 
@@ -629,7 +629,7 @@ namespace Galtarix.DocumentReview
             return !disableForcing;
         }
 
-        public bool RaiseEventBeforeUnForceFolder(Galtarix.Cascade.Project.CscXFolder xFolder)
+        public bool RaiseEventBeforeUnForceFolder(Galtarix.Cascade.XDoc.CscXFolder xFolder)
         {
             var disableForcing = false;
 
@@ -660,7 +660,7 @@ namespace Galtarix.DocumentReview
             {
                 // The script runs inside ExecuteWithFolderAccessDenied, so the folder cannot be
                 // changed while it runs. The returned flag stays false when the script throws.
-                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventBeforeCustomMenuDropDown(menuName, (Galtarix.Cascade.Project.CscXFolder)rootXFolder, docIndex, pageIndex,
+                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventBeforeCustomMenuDropDown(menuName, (Galtarix.Cascade.XDoc.CscXFolder)rootXFolder, docIndex, pageIndex,
                      ref disable));
             }
             catch (Exception ex)
@@ -685,7 +685,7 @@ namespace Galtarix.DocumentReview
                     return;     //exception for menu item clicked from annotation ctx menu with no page selected
                 }
 
-                xRootFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventCustomMenuClicked(menuName, (Galtarix.Cascade.Project.CscXFolder)xRootFolder, docIndex, pageIndex, bDocSelected,
+                xRootFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventCustomMenuClicked(menuName, (Galtarix.Cascade.XDoc.CscXFolder)xRootFolder, docIndex, pageIndex, bDocSelected,
                     ref localMustRefreshUi));
             }
             catch (Exception ex)
@@ -707,7 +707,7 @@ namespace Galtarix.DocumentReview
 
             try
             {
-                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventAnnotationSaved((Galtarix.Cascade.Project.CscXDocument)xDoc, antIndex));
+                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventAnnotationSaved((Galtarix.Cascade.XDoc.CscXDocument)xDoc, antIndex));
             }
             catch (Exception ex)
             {
@@ -730,7 +730,7 @@ namespace Galtarix.DocumentReview
 
             try
             {
-                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventAnnotationCreated((Galtarix.Cascade.Project.CscXDocument)xDoc, antIndex));
+                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventAnnotationCreated((Galtarix.Cascade.XDoc.CscXDocument)xDoc, antIndex));
             }
             catch (Exception ex)
             {

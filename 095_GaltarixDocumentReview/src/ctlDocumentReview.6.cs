@@ -418,7 +418,7 @@ namespace Galtarix.DocumentReview
 
 		private void UnForceDocument( DocReviewNode node )
 		{
-			if ( _treeModel.RaiseEventBeforeUnForceDocument( node.XDocInfo as Galtarix.Cascade.Project.CscXDocInfo ) )
+			if ( _treeModel.RaiseEventBeforeUnForceDocument( node.XDocInfo as Galtarix.Cascade.XDoc.CscXDocInfo ) )
 			{
 				// The reason is cleared before the flag, so a later force falls back to the
 				// default reason.
@@ -438,7 +438,7 @@ namespace Galtarix.DocumentReview
 
 		private void UnForceFolder( DocReviewBatchNode node )
 		{
-			if ( _treeModel.RaiseEventBeforeUnForceFolder( (Galtarix.Cascade.Project.CscXFolder) node.XFolder ) )
+			if ( _treeModel.RaiseEventBeforeUnForceFolder( (Galtarix.Cascade.XDoc.CscXFolder) node.XFolder ) )
 			{
 				node.XFolder.DocumentReviewForceValidReason = "";
 				node.XFolder.SetDocumentReviewForceValid( false );
@@ -460,7 +460,7 @@ namespace Galtarix.DocumentReview
 				return;
 			}
 			// Subscribers can veto forcing. UpdateProblems still runs when they do.
-			if ( _treeModel.RaiseEventBeforeForceDocument( node.XDocInfo as Galtarix.Cascade.Project.CscXDocInfo ) )
+			if ( _treeModel.RaiseEventBeforeForceDocument( node.XDocInfo as Galtarix.Cascade.XDoc.CscXDocInfo ) )
 			{
 				node.XDocInfo.XDocument.SetDocumentReviewForceValid( true );
 				// An existing reason is kept. The default is used only when no reason was given.
@@ -484,7 +484,7 @@ namespace Galtarix.DocumentReview
 
 		private void ForceFolder( DocReviewBatchNode node )
 		{
-			if ( _treeModel.RaiseEventBeforeForceFolder( (Galtarix.Cascade.Project.CscXFolder) node.XFolder ) )
+			if ( _treeModel.RaiseEventBeforeForceFolder( (Galtarix.Cascade.XDoc.CscXFolder) node.XFolder ) )
 			{
 				node.XFolder.SetDocumentReviewForceValid( true );
 				if ( node.XFolder.DocumentReviewForceValidReason == "" )

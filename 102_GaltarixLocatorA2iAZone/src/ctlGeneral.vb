@@ -23,7 +23,7 @@ Public Class ctlGeneral
     Dim m_Project As Galtarix.Cascade.Project.CscProject
     Dim m_Class As Galtarix.Cascade.Project.CscClass
     Dim m_BR As clsBR
-    Dim m_XDoc As Galtarix.Cascade.Project.CscXDocument
+    Dim m_XDoc As Galtarix.Cascade.XDoc.CscXDocument
     Dim m_ZoneViewer As frmZoneView
     Dim m_dlgLocZone As dlgLocZone
 
@@ -58,8 +58,8 @@ Public Class ctlGeneral
             m_BR = Value
         End Set
     End Property
-    Public WriteOnly Property XDoc() As Galtarix.Cascade.Project.CscXDocument
-        Set(ByVal Value As Galtarix.Cascade.Project.CscXDocument)
+    Public WriteOnly Property XDoc() As Galtarix.Cascade.XDoc.CscXDocument
+        Set(ByVal Value As Galtarix.Cascade.XDoc.CscXDocument)
             If Not (m_XDoc Is Nothing) Then
                 ' Unloads the images of the previous document before it is replaced.
                 m_XDoc.CDoc.UnloadImages()
@@ -141,7 +141,7 @@ Public Class ctlGeneral
 
         m_Project.AddSampleDoc(m_Class.Name, m_XDoc)
         ' Assumes AddSampleDoc appends, so the new sample is read back at index count - 1.
-        Dim XDocSample As Galtarix.Cascade.Project.CscXDocument = m_Project.GetSampleDoc(m_Class.Name, m_Project.GetSampleDocCount(m_Class.Name) - 1)
+        Dim XDocSample As Galtarix.Cascade.XDoc.CscXDocument = m_Project.GetSampleDoc(m_Class.Name, m_Project.GetSampleDocCount(m_Class.Name) - 1)
 
         TreeSamples_Add(XDocSample.FileName)
         TreeSamples.ListIndex = TreeSamples.ListCount - 1
@@ -201,7 +201,7 @@ Public Class ctlGeneral
         Dim Index As Integer
         TreeSamples.Clear()
         For Index = 0 To m_Project.GetSampleDocCount(m_Class.Name) - 1
-            Dim XDocSample As Galtarix.Cascade.Project.CscXDocument = m_Project.GetSampleDoc(m_Class.Name, Index)
+            Dim XDocSample As Galtarix.Cascade.XDoc.CscXDocument = m_Project.GetSampleDoc(m_Class.Name, Index)
             TreeSamples_Add(XDocSample.FileName)
             XDocSample.CDoc.UnloadImages()
         Next
@@ -241,7 +241,7 @@ Public Class ctlGeneral
         End If
 
         If Index >= 0 And Index < TreeSamples.ListCount Then
-            Dim XDocSample As Galtarix.Cascade.Project.CscXDocument = m_Project.GetSampleDoc(m_Class.Name, Index)
+            Dim XDocSample As Galtarix.Cascade.XDoc.CscXDocument = m_Project.GetSampleDoc(m_Class.Name, Index)
             Dim DocNode As New CscDocNode
             Dim XDocNode As New CscXDocNode
             DocNode.Representations.Append(XDocNode)
@@ -312,8 +312,8 @@ Public Class ctlGeneral
     End Sub
 
     Private Sub GenerateFO()
-        Dim RefXDoc As Galtarix.Cascade.Project.CscXDocument = New Galtarix.Cascade.Project.CscXDocument
-        Dim SampleXDoc As Galtarix.Cascade.Project.CscXDocument = New Galtarix.Cascade.Project.CscXDocument
+        Dim RefXDoc As Galtarix.Cascade.XDoc.CscXDocument = New Galtarix.Cascade.XDoc.CscXDocument
+        Dim SampleXDoc As Galtarix.Cascade.XDoc.CscXDocument = New Galtarix.Cascade.XDoc.CscXDocument
 
         If TreeSamples.ListCount < 5 Then
             MsgBox(m_ResMgr.GetString("FivePagesNeeded"), MsgBoxStyle.OkOnly, AppTitle)
@@ -382,8 +382,8 @@ Public Class ctlGeneral
     '''''''''''''''''''''''''''''''''''''''''''''''
     '   FO Generation Function pass -1 for last segmentation adjustment
     '''''''''''''''''''''''''''''''''''''''''''''''
-    Private Function GenerateFO(ByVal XDocRef As Galtarix.Cascade.Project.CscXDocument, ByVal MP As Integer) As Boolean
-        Dim SampleXDoc As Galtarix.Cascade.Project.CscXDocument = New Galtarix.Cascade.Project.CscXDocument
+    Private Function GenerateFO(ByVal XDocRef As Galtarix.Cascade.XDoc.CscXDocument, ByVal MP As Integer) As Boolean
+        Dim SampleXDoc As Galtarix.Cascade.XDoc.CscXDocument = New Galtarix.Cascade.XDoc.CscXDocument
         Dim FieldDetection As Galtarix.Cascade.Forms.CscFieldDetection
         Dim AutoReg As Galtarix.Cascade.Forms.CscAutoRegistration = New Galtarix.Cascade.Forms.CscAutoRegistration
         Dim FormPreProcessing As CscAutoFormsPreprocessing = New CscAutoFormsPreprocessing
@@ -488,12 +488,12 @@ ExitFunction:
     End Function
 
     Private Sub EraseSeg()
-        Dim XDocSample As Galtarix.Cascade.Project.CscXDocument = New Galtarix.Cascade.Project.CscXDocument
+        Dim XDocSample As Galtarix.Cascade.XDoc.CscXDocument = New Galtarix.Cascade.XDoc.CscXDocument
         Dim Path As String
         Dim Index As Integer
         Dim PageNum As Integer
 
-        Dim SampleXDoc As Galtarix.Cascade.Project.CscXDocument
+        Dim SampleXDoc As Galtarix.Cascade.XDoc.CscXDocument
 
         SampleXDoc = GetDecryptXDoc(TreeSamples.ItemDataString(0))
 

@@ -2,6 +2,7 @@ Imports Galtarix.Cascade.A2iAZoneLoc
 Imports System.IO
 Imports Galtarix.Shared
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.AutoFormsPreProc
 Imports Galtarix.Memphis.TreeGrid
 Imports Galtarix.Memphis.Forms

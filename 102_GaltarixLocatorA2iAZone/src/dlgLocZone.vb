@@ -23,7 +23,7 @@ Public Class dlgLocZone
     Private m_LocatorDef As CscLocatorDef
 
     Private m_Class As CscClass
-    Private m_XDoc As Galtarix.Cascade.Project.CscXDocument
+    Private m_XDoc As Galtarix.Cascade.XDoc.CscXDocument
 
     Private m_Viewer As IDocumentViewer
     Private m_ViewerProps As IDocumentViewerProperties
@@ -255,7 +255,7 @@ Public Class dlgLocZone
                 If Not TiffRep Is Nothing Then
                     If TiffRep.FileName Is Nothing Then
                     Else
-                        m_XDoc = New Galtarix.Cascade.Project.CscXDocument()
+                        m_XDoc = New Galtarix.Cascade.XDoc.CscXDocument()
 
                         Try
                             ' If the import fails, m_XDoc ends as Nothing, so the controls below
@@ -288,7 +288,7 @@ Public Class dlgLocZone
         Me.Cursor = Cursors.Default
     End Sub
 
-    Public Function IsSourceFileTypeAscii(ByVal XDoc As Galtarix.Cascade.Project.CscXDocument) As Boolean
+    Public Function IsSourceFileTypeAscii(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument) As Boolean
         Dim bResult As Boolean
 
         ' Only the first source file decides, compared case-insensitively, so .TXT counts. A
@@ -584,7 +584,7 @@ Public Class dlgLocZone
         If Not m_Project Is Nothing AndAlso Not m_Class Is Nothing Then
             ' XDoc is only not nothing if samples exist
             If m_Project.GetSampleDocCount(m_Class.Name) > 0 Then
-                Dim XDoc As Galtarix.Cascade.Project.CscXDocument
+                Dim XDoc As Galtarix.Cascade.XDoc.CscXDocument
                 XDoc = m_Project.GetSampleDoc(m_Class.Name, 0)
                 If Not XDoc Is Nothing Then
                     XDoc.CDoc.UnloadImages()

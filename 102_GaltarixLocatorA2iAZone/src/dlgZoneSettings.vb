@@ -273,22 +273,22 @@ Public Class dlgZoneSettings
         ' no document, and MmToPixel and PixelToMm return 0.
         If (m_ZWidthR > 0 And m_ZHeightR > 0) Then
             m_ZoneImageSmall = New Image.CscImage
-            m_ZoneImageSmall.CreateImage(Image.CscImageColorFormat.A2iACF_BINARY, m_ZWidthR, m_ZHeightR, m_Image.XResolution, m_Image.YResolution)
+            m_ZoneImageSmall.CreateImage(XDoc.CscImageColorFormat.A2iACF_BINARY, m_ZWidthR, m_ZHeightR, m_Image.XResolution, m_Image.YResolution)
 
             m_ZoneImageSmall.CopyRectSafe(m_Image, m_ZLeftR, m_ZTopR, 0, 0, m_ZWidthR, m_ZHeightR, True)
 
             m_ZoneImageSmallRotated = New Image.CscImage
-            m_ZoneImageSmallRotated.CreateImage(Image.CscImageColorFormat.A2iACF_BINARY, m_ZWidthR, m_ZHeightR, m_Image.XResolution, m_Image.YResolution)
+            m_ZoneImageSmallRotated.CreateImage(XDoc.CscImageColorFormat.A2iACF_BINARY, m_ZWidthR, m_ZHeightR, m_Image.XResolution, m_Image.YResolution)
             ' The rotation is applied to a copy so that m_ZoneImageSmall keeps the page
             ' orientation. 90 rotates left, 270 rotates right, and 0 leaves the copy as it is.
             m_ZoneImageSmallRotated.CopyRectSafe(m_ZoneImageSmall, 0, 0, 0, 0, m_ZWidthR, m_ZHeightR, False)
             Select Case m_ZoneParent.Rotation
                 Case A2iAZoneLoc.CscA2iAZoneLocZoneRotation.A2IAZL_ROTATION_90
-                    m_ZoneImageSmallRotated.RotateImage(Image.CscRotationInfo.A2iAINFO_ROTATE_LEFT)
+                    m_ZoneImageSmallRotated.RotateImage(XDoc.CscRotationInfo.A2iAINFO_ROTATE_LEFT)
                 Case A2iAZoneLoc.CscA2iAZoneLocZoneRotation.A2IAZL_ROTATION_180
-                    m_ZoneImageSmallRotated.RotateImage(Image.CscRotationInfo.A2iAINFO_ROTATE_180)
+                    m_ZoneImageSmallRotated.RotateImage(XDoc.CscRotationInfo.A2iAINFO_ROTATE_180)
                 Case A2iAZoneLoc.CscA2iAZoneLocZoneRotation.A2IAZL_ROTATION_270
-                    m_ZoneImageSmallRotated.RotateImage(Image.CscRotationInfo.A2iAINFO_ROTATE_RIGHT)
+                    m_ZoneImageSmallRotated.RotateImage(XDoc.CscRotationInfo.A2iAINFO_ROTATE_RIGHT)
             End Select
         Else
             m_ZoneImageSmall = Nothing
@@ -836,7 +836,7 @@ Public Class dlgZoneSettings
                 ' Without BR the whole page is copied, so the crop below works the same way in
                 ' both branches.
                 m_ZoneImageFOLarge = New Image.CscImage
-                m_ZoneImageFOLarge.CreateImage(Image.CscImageColorFormat.A2iACF_BINARY, m_Image.Width, m_Image.Height, m_Image.XResolution, m_Image.YResolution)
+                m_ZoneImageFOLarge.CreateImage(XDoc.CscImageColorFormat.A2iACF_BINARY, m_Image.Width, m_Image.Height, m_Image.XResolution, m_Image.YResolution)
                 m_ZoneImageFOLarge.CopyRectSafe(m_Image, 0, 0, 0, 0, m_Image.Width, m_Image.Height, True)
             End If
 
@@ -859,20 +859,20 @@ Public Class dlgZoneSettings
 
             If (m_ZWidthR > 0 And m_ZHeightR > 0) Then
                 m_ZoneImageFOSmall = New Image.CscImage
-                m_ZoneImageFOSmall.CreateImage(Image.CscImageColorFormat.A2iACF_BINARY, m_ZWidthR, m_ZHeightR, m_Image.XResolution, m_Image.YResolution)
+                m_ZoneImageFOSmall.CreateImage(XDoc.CscImageColorFormat.A2iACF_BINARY, m_ZWidthR, m_ZHeightR, m_Image.XResolution, m_Image.YResolution)
                 m_ZoneImageFOSmall.CopyRectSafe(m_ZoneImageFOLarge, m_ZLeftR, m_ZTopR, 0, 0, m_ZWidthR, m_ZHeightR, True)
                 m_ZoneImageFOSmallRotated = New Image.CscImage
-                m_ZoneImageFOSmallRotated.CreateImage(Image.CscImageColorFormat.A2iACF_BINARY, m_ZWidthR, m_ZHeightR, m_Image.XResolution, m_Image.YResolution)
+                m_ZoneImageFOSmallRotated.CreateImage(XDoc.CscImageColorFormat.A2iACF_BINARY, m_ZWidthR, m_ZHeightR, m_Image.XResolution, m_Image.YResolution)
                 m_ZoneImageFOSmallRotated.CopyRectSafe(m_ZoneImageFOSmall, 0, 0, 0, 0, m_ZWidthR, m_ZHeightR, False)
                 Select Case m_ZoneParent.Rotation
                     Case A2iAZoneLoc.CscA2iAZoneLocZoneRotation.A2IAZL_ROTATION_0
 
                     Case A2iAZoneLoc.CscA2iAZoneLocZoneRotation.A2IAZL_ROTATION_90
-                        m_ZoneImageFOSmallRotated.RotateImage(Image.CscRotationInfo.A2iAINFO_ROTATE_LEFT)
+                        m_ZoneImageFOSmallRotated.RotateImage(XDoc.CscRotationInfo.A2iAINFO_ROTATE_LEFT)
                     Case A2iAZoneLoc.CscA2iAZoneLocZoneRotation.A2IAZL_ROTATION_180
-                        m_ZoneImageFOSmallRotated.RotateImage(Image.CscRotationInfo.A2iAINFO_ROTATE_180)
+                        m_ZoneImageFOSmallRotated.RotateImage(XDoc.CscRotationInfo.A2iAINFO_ROTATE_180)
                     Case A2iAZoneLoc.CscA2iAZoneLocZoneRotation.A2IAZL_ROTATION_270
-                        m_ZoneImageFOSmallRotated.RotateImage(Image.CscRotationInfo.A2iAINFO_ROTATE_RIGHT)
+                        m_ZoneImageFOSmallRotated.RotateImage(XDoc.CscRotationInfo.A2iAINFO_ROTATE_RIGHT)
                 End Select
             Else
                 m_ZoneImageFOLarge = Nothing

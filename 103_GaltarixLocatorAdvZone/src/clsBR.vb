@@ -115,7 +115,7 @@ Public Class clsBR
     ''' <summary>
     ''' MP is a page index or -1 for the last page. TXTMP is the file suffix for that value.
     ''' </summary>
-    Private Sub Save(ByVal SamplePath As String, ByVal XDoc As Project.CscXDocument, ByVal MP As Integer)
+    Private Sub Save(ByVal SamplePath As String, ByVal XDoc As XDoc.CscXDocument, ByVal MP As Integer)
         Dim Sfile As String
         Dim AFP As AFP.CscAutoFormsPreprocessing
         Dim FD As MpsForms.MpsFormDef
@@ -207,7 +207,7 @@ Public Class clsBR
     ''' Returns Nothing if the project or class is missing, registration is off, there is no BR file
     ''' or AutoFormsPrep method, or matching fails.
     ''' </summary>
-    Public Function Process(ByVal XDoc As Project.CscXDocument, ByVal TP As Integer) As Image.CscImage
+    Public Function Process(ByVal XDoc As XDoc.CscXDocument, ByVal TP As Integer) As Image.CscImage
         Dim AFP As AFP.CscAutoFormsPreprocessing = Nothing
         Dim FD As MpsForms.MpsFormDef
         Dim Sfile As String

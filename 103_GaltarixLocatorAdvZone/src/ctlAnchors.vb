@@ -20,7 +20,7 @@ Public Class ctlAnchors
     Private _zoneViewer As Galtarix.Locator.AdvZone.frmZoneView
     Private _zoneLoc As CscAdvZoneLocator
     Private _cscProject As CscProject
-    Private _xDoc As Galtarix.Cascade.Project.CscXDocument
+    Private _xDoc As Galtarix.Cascade.XDoc.CscXDocument
     Private _cscClass As CscClass
     Private _validImage As Image = Nothing
     Private _invalidImage As Image = Nothing
@@ -115,8 +115,8 @@ Public Class ctlAnchors
         ' nothing to do
     End Sub
 
-    Public WriteOnly Property XDoc() As Galtarix.Cascade.Project.CscXDocument
-        Set(ByVal value As Galtarix.Cascade.Project.CscXDocument)
+    Public WriteOnly Property XDoc() As Galtarix.Cascade.XDoc.CscXDocument
+        Set(ByVal value As Galtarix.Cascade.XDoc.CscXDocument)
             _xDoc = value
         End Set
     End Property

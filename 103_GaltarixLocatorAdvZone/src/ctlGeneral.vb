@@ -1,4 +1,5 @@
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.Forms
 Imports Galtarix.Memphis.Forms
 Imports Galtarix.Memphis.TreeGrid

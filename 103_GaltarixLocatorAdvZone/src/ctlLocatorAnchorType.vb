@@ -9,6 +9,7 @@ Imports Infragistics.Win.UltraWinToolTip
 
 Imports Galtarix.Cascade.AdvZoneLoc
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Locator.Viewer
 Imports Galtarix.Memphis.Forms
 Imports Galtarix.Memphis.Viewer

@@ -1,5 +1,6 @@
 Imports Galtarix.Cascade.AdvZoneLoc
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Locator.ZoneWizard
 Imports Galtarix.Locator.ZoneWizard.Profiling
 Imports Galtarix.Locator.ZoneWizard.Interfaces

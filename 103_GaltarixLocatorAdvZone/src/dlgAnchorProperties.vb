@@ -82,7 +82,7 @@ Public Class dlgAnchorProperties
     ''' <summary>
     ''' The reference document of the anchor.
     ''' </summary>
-    Private _referenceXDoc As Galtarix.Cascade.Project.CscXDocument
+    Private _referenceXDoc As Galtarix.Cascade.XDoc.CscXDocument
 
     ''' <summary>
     ''' Identify the image cleanup profile options should be shown.
@@ -140,7 +140,7 @@ Public Class dlgAnchorProperties
         _isInitializing = True
         DialogSizeFromUserRegistry.Load(Me, MODINFO.REG_ROOT, MODINFO.REG_SEC_SETTINGS, REGISTRY_KEY_PREFIX)
         _anchorWrapper = New AnchorZoneWrapper(advZoneLocAnchor)
-        _referenceXDoc = CType(xDoc, Galtarix.Cascade.Project.CscXDocument)
+        _referenceXDoc = CType(xDoc, Galtarix.Cascade.XDoc.CscXDocument)
         _referencePage.InitFromXDocument(xDoc, _anchorWrapper.PageIndex, cscProject.ColorConversion)
         _cscProject = cscProject
         _advZoneLoc = advZoneLoc

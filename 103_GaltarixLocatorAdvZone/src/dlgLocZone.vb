@@ -16,7 +16,7 @@ Partial Public Class dlgLocZone
     Private _project As CscProject
     Private _locatorDef As CscLocatorDef
     Private _class As CscClass
-    Private _xDoc As Galtarix.Cascade.Project.CscXDocument
+    Private _xDoc As Galtarix.Cascade.XDoc.CscXDocument
     Private _viewer As IDocumentViewer
     Private _viewerProps As IDocumentViewerProperties
     Private _zoneViewer As frmZoneView
@@ -314,7 +314,7 @@ Partial Public Class dlgLocZone
                 Dim tiffRep As Galtarix.Cascade.ImageClassifier.CscTiffRepresentation = DirectCast(docNode.GetRepresentation("Tiff"), Galtarix.Cascade.ImageClassifier.CscTiffRepresentation)
                 If Not tiffRep Is Nothing Then
                     If Not tiffRep.FileName Is Nothing Then
-                        _xDoc = New Galtarix.Cascade.Project.CscXDocumentClass
+                        _xDoc = New Galtarix.Cascade.XDoc.CscXDocumentClass
                         Try
                             _xDoc.Import(tiffRep.FileName, "TIFF")
 
@@ -375,7 +375,7 @@ Partial Public Class dlgLocZone
     ''' <summary>
     ''' Check if the document needs OCR and perform it
     ''' </summary>
-    Public Sub CheckXDocForOCR(ByVal xDoc As Galtarix.Cascade.Project.CscXDocument)
+    Public Sub CheckXDocForOCR(ByVal xDoc As Galtarix.Cascade.XDoc.CscXDocument)
         If xDoc Is Nothing Then
             Exit Sub
         End If
@@ -706,7 +706,7 @@ Partial Public Class dlgLocZone
             If sPath <> "" Then
                 Try
                     xDoc.Load(Path.Combine(sPath, "Sample0.xdc"))
-                    CheckXDocForOCR(CType(xDoc, Galtarix.Cascade.Project.CscXDocument))
+                    CheckXDocForOCR(CType(xDoc, Galtarix.Cascade.XDoc.CscXDocument))
                 Catch ex As Exception
                     xDoc = Nothing
                 End Try

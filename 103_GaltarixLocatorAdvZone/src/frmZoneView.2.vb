@@ -1,6 +1,7 @@
 Imports Infragistics.Win.UltraWinToolbars
 Imports Galtarix.Cascade.AdvZoneLoc
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Locator.AdvZone.Zones
 Imports Galtarix.Memphis.Viewer
 Imports Galtarix.Shared
@@ -334,7 +335,7 @@ Partial Public Class frmZoneView
             page = m_SampleRefXDoc.CDoc.Pages.Count - 1
         End If
 
-        Dim img As ICscImage = m_SampleRefXDoc.CDoc.Pages.ItemByIndex(page).GetImage()
+        Dim img As Galtarix.Cascade.XDoc.ICscImage = m_SampleRefXDoc.CDoc.Pages.ItemByIndex(page).GetImage()
         ' Pixel size is converted to millimetres using the page resolution. For example, 2480
         ' px at 300 dpi is about 210 mm. Anchor references are therefore kept in physical
         ' units, not pixels.

@@ -1,5 +1,6 @@
 Imports Galtarix.Cascade.AdvZoneLoc
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.Image
 Imports Infragistics.Win.UltraWinToolbars
 Imports Galtarix.Shared

@@ -7,6 +7,7 @@ using Galtarix.Transformation.UI.Core;
 using Galtarix.Cascade.Extensions;
 using Galtarix.Cascade.NamedEntityLocator;
 using Galtarix.Cascade.Project;
+using Galtarix.Cascade.XDoc;
 using Galtarix.Locator.Core.ViewModels;
 using Galtarix.Locator.NamedEntity.Properties;
 

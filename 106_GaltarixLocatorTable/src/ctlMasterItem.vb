@@ -36,7 +36,7 @@ Partial Public Class ctlMasterItem
     Private m_MouseOverZone As Integer = -1
     Private m_bTraining As Boolean = False
     Private m_oViewer As IDocViewer
-    Private m_oXDocSample As Galtarix.Cascade.Project.CscXDocument
+    Private m_oXDocSample As Galtarix.Cascade.XDoc.CscXDocument
     Private m_oTableLoc As CscTableLocator
     Private m_bDuringLoad As Boolean = True
     Private m_TableLocIndex As Integer

@@ -411,12 +411,12 @@ Partial Public Class dlgLocTable
         ' 8-bit palettized.
         If CreateImage.SamplesPerPixel = 1 Then
             If CreateImage.BitsPerSample = 1 Then
-                NewImage.CreateImage(Galtarix.Cascade.Image.CscImageColorFormat.eImageColorFormatBilevel, oMI.Width, oMI.Height, CreateImage.XResolution, CreateImage.YResolution)
+                NewImage.CreateImage(Galtarix.Cascade.XDoc.CscImageColorFormat.eImageColorFormatBilevel, oMI.Width, oMI.Height, CreateImage.XResolution, CreateImage.YResolution)
             Else
-                NewImage.CreateImage(Galtarix.Cascade.Image.CscImageColorFormat.eImageColorFormatGrayscale, oMI.Width, oMI.Height, CreateImage.XResolution, CreateImage.YResolution)
+                NewImage.CreateImage(Galtarix.Cascade.XDoc.CscImageColorFormat.eImageColorFormatGrayscale, oMI.Width, oMI.Height, CreateImage.XResolution, CreateImage.YResolution)
             End If
         Else
-            NewImage.CreateImage(Galtarix.Cascade.Image.CscImageColorFormat.eImageColorFormat8bitPalletized, oMI.Width, oMI.Height, CreateImage.XResolution, CreateImage.YResolution)
+            NewImage.CreateImage(Galtarix.Cascade.XDoc.CscImageColorFormat.eImageColorFormat8bitPalletized, oMI.Width, oMI.Height, CreateImage.XResolution, CreateImage.YResolution)
         End If
 
         Try
@@ -490,7 +490,7 @@ Partial Public Class dlgLocTable
 
             ' Input locators run before Locate so their results are in the document when the table
             ' locator reads them.
-            Testing.ExecuteInputLocators(eTestMode, Me.m_oClass, Me.m_oLocatorDef, CType(m_oXDoc, Galtarix.Cascade.Project.CscXDocument), GetInputLocators)
+            Testing.ExecuteInputLocators(eTestMode, Me.m_oClass, Me.m_oLocatorDef, CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), GetInputLocators)
 
             ' AndAlso keeps Length from being read when the order number locator name is Nothing.
             If m_oTableLoc.SearchOrderNumbers = True And m_oTableLoc.OrderNumberLocatorName Is Nothing = False AndAlso m_oTableLoc.OrderNumberLocatorName.Length > 0 Then
@@ -526,7 +526,7 @@ Partial Public Class dlgLocTable
 
             ' 0 comes from the normal test button, 1 to 5 from the debug panel buttons.
             m_oTableLoc.Algorithm = algorithm
-            m_oClass.Locate(CType(m_oXDoc, Galtarix.Cascade.Project.CscXDocument), m_oLocatorDef.Index)
+            m_oClass.Locate(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), m_oLocatorDef.Index)
 
             If m_oXDoc.Locators.ItemByName(m_oLocatorDef.Name).Alternatives.Count > 0 Then
                 ' Debug text is taken from the first alternative's table only.

@@ -1,5 +1,6 @@
 Imports Galtarix.Memphis.Mixed
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.AdvZoneLoc
 
 ''' <summary>

@@ -166,13 +166,13 @@ Public Class NewSamplesDatabase
                 If i = 0 Then
                     ' create new filename for the cp tiff
                     sNewFileName = GetUniqueFilename(TargetPath, sNewExtension)
-                    oImage.StgFilterControl(Cascade.Image.CscImageFileFormat.CI_TIFF, Cascade.Image.CscStgControlOptions.CI_STG_SINGLEFILE_SAVE_INIT, sNewFileName, 0, 0)
+                    oImage.StgFilterControl(Cascade.XDoc.CscImageFileFormat.CI_TIFF, Cascade.XDoc.CscStgControlOptions.CI_STG_SINGLEFILE_SAVE_INIT, sNewFileName, 0, 0)
                 End If
                 'Concat the pages
                 oImage.Load(XDoc.CDoc.Pages(i).SourceFileName, XDoc.CDoc.Pages(i).SourceFileIndex)
-                oImage.Save(sNewFileName, Cascade.Image.CscImageFileFormat.CI_TIFF)
+                oImage.Save(sNewFileName, Cascade.XDoc.CscImageFileFormat.CI_TIFF)
             Next
-            oImage.StgFilterControl(Cascade.Image.CscImageFileFormat.CI_TIFF, Cascade.Image.CscStgControlOptions.CI_STG_SINGLEFILE_SAVE_END, sNewFileName, 0, 0)
+            oImage.StgFilterControl(Cascade.XDoc.CscImageFileFormat.CI_TIFF, Cascade.XDoc.CscStgControlOptions.CI_STG_SINGLEFILE_SAVE_END, sNewFileName, 0, 0)
             ' The old source list is replaced by the single merged TIFF.
             XDoc.CDoc.SourceFiles.Clear()
 

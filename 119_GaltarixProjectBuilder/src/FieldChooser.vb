@@ -4,6 +4,7 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports System.Xml.Serialization
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Validation
 Imports Galtarix.Shared.WPF.Services
 ''' <summary>

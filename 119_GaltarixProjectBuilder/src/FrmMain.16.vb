@@ -141,7 +141,7 @@ Partial Friend Class frmMain
 
     Private Sub DisplayValidationFormDesigner(ByVal InstanceID As Integer)
         Dim frm As New Galtarix.Validation.Design.frmValidationDesign()
-        Dim xDoc As Galtarix.Cascade.Project.CscXDocument = Nothing
+        Dim xDoc As Galtarix.Cascade.XDoc.CscXDocument = Nothing
         If Not m_SelectedClass Is Nothing Then
             Dim docNode As CscDocNode = Me.CtlFileLists.DocNode
             If Not (docNode Is Nothing) Then
@@ -195,7 +195,7 @@ Partial Friend Class frmMain
 
     Private Sub DocSepDisplay(ByVal bSeparate As Boolean)
 
-        Dim xDoc As Galtarix.Cascade.Project.CscXDocument
+        Dim xDoc As Galtarix.Cascade.XDoc.CscXDocument
         Dim docNode As CscDocNode = Me.CtlFileLists.DocNode
 
         If docNode Is Nothing Then Exit Sub

@@ -52,7 +52,7 @@ Partial Class frmMain
 #Region " Rotation Handler "
 
     ' Handle request to rotate page in display
-    Public Sub OnPageRecognizingRotate(ByVal XDoc As Galtarix.Cascade.Project.CscXDocument, _
+    Public Sub OnPageRecognizingRotate(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument, _
                      ByVal Index As Integer, _
                      ByVal Rotation As Galtarix.Memphis.Forms.MpsRotationType, _
                      ByRef bRotated As Boolean, _
@@ -119,9 +119,9 @@ Partial Class frmMain
     End Sub
 
     Private Sub m_Project_XDocPageRotated(ByVal RotationBy As Galtarix.Cascade.Project.CscAutoRotation, _
-                                          ByVal pXDoc As Galtarix.Cascade.Project.CscXDocument, _
+                                          ByVal pXDoc As Galtarix.Cascade.XDoc.CscXDocument, _
                                           ByVal PageNr As Integer, _
-                                          ByVal RotationType As Galtarix.Cascade.Project.CscXDocRotationTypeEnum, _
+                                          ByVal RotationType As Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum, _
                                           ByRef vbRotatedOnDisk As Boolean)
 
         m_ViewerControl.RefreshImage(PageNr)
@@ -315,7 +315,7 @@ Partial Class frmMain
 
 #Region " Read Doc Node "
 
-    Private Sub CtlFileLists_ReadDocNode(ByVal oXDocInfo As Galtarix.Cascade.Project.CscXDocInfo, _
+    Private Sub CtlFileLists_ReadDocNode(ByVal oXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, _
                 ByVal ProfileId As Integer) _
         Handles CtlFileLists.ReadDocNode
 
@@ -330,7 +330,7 @@ Partial Class frmMain
 
     End Sub
 
-    Private Sub ReadDocNode(ByVal XDoc As Galtarix.Cascade.Project.CscXDocument, ByVal ProfileId As Integer)
+    Private Sub ReadDocNode(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal ProfileId As Integer)
 
         Dim strCurFilePath As String
         Dim frp As Galtarix.Memphis.Forms.IMpsPageRecogProfile

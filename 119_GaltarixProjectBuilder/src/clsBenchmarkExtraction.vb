@@ -479,8 +479,8 @@ Imports Galtarix.TransConf.Repository.Interface
         Dim CountMissingFields As Integer
 
         Dim oField As CscFieldDef
-        Dim oCollFieldOld As Galtarix.Cascade.Project.CscXDocField = Nothing
-        Dim oCollFieldNew As Galtarix.Cascade.Project.CscXDocField = Nothing
+        Dim oCollFieldOld As Galtarix.Cascade.XDoc.CscXDocField = Nothing
+        Dim oCollFieldNew As Galtarix.Cascade.XDoc.CscXDocField = Nothing
         Dim FieldOldValue As String = String.Empty
         Dim FieldNewValue As String = String.Empty
         Dim FieldNewConfidence As String = String.Empty
@@ -838,7 +838,7 @@ Imports Galtarix.TransConf.Repository.Interface
             ' True only when classification yields at least one final class. Any exception
             ' gives False.
             If Not XDocNode Is Nothing Then
-                Dim xdoc As Galtarix.Cascade.Project.CscXDocument = XDocNode.XDoc
+                Dim xdoc As Galtarix.Cascade.XDoc.CscXDocument = XDocNode.XDoc
                 If Not xdoc Is Nothing Then
                     project.ClassifyXDoc(xdoc)
                     If Not xdoc.ClassificationResult Is Nothing Then

@@ -3,6 +3,7 @@
 Imports System.Resources
 Imports Galtarix.Cascade
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 
 
 Imports System.Text

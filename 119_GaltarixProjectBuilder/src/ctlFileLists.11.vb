@@ -89,7 +89,7 @@ Partial Friend Class ctlFileLists
 
         'iterate all selected docs
         Dim slSourceFiles As List(Of String)
-        Dim oXDocInfo As Galtarix.Cascade.Project.CscXDocInfo
+        Dim oXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo
         Dim iSourceFiles As Integer
         Dim bIsNormalized As Boolean
         Dim e1 As Exception
@@ -742,9 +742,9 @@ Partial Friend Class ctlFileLists
         'This will delete the referenced xDoc entirely, including all pages and XDC
         'file, and will properly update its treegrid list.
         Dim CDocIndex As Integer
-        Dim xDoc As Galtarix.Cascade.Project.CscXDocument
+        Dim xDoc As Galtarix.Cascade.XDoc.CscXDocument
 
-        xDoc = New Galtarix.Cascade.Project.CscXDocument
+        xDoc = New Galtarix.Cascade.XDoc.CscXDocument
         xDoc.Load(TrainDoc.XDCFilePath)
 
         For CDocIndex = 0 To xDoc.CDoc.SourceFiles.Count - 1

@@ -377,7 +377,7 @@ Partial Friend Class ctlFileLists
                         ' Conflicts on table locators are left out of the list and only recorded
                         ' in the skipped flag. Cancel is also checked here, so a file holding only
                         ' table conflicts can still be stopped.
-                        If DirectCast(oFieldDef.FieldType, Galtarix.Cascade.Project.CscExtractionFieldType) = Galtarix.Cascade.Project.CscExtractionFieldType.CscExtractionFieldTypeTable Then
+                        If DirectCast(oFieldDef.FieldType, Galtarix.Cascade.XDoc.CscExtractionFieldType) = Galtarix.Cascade.XDoc.CscExtractionFieldType.CscExtractionFieldTypeTable Then
                             bTableConflictsSkipped = True
 
                             Try

@@ -20,7 +20,7 @@ Partial Friend Class ctlFileLists
     Public Delegate Sub CreateClassAndTableLocatorEventHandler(ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument)
     Public Delegate Sub ProjectChangedEventHandler()
     Public Delegate Sub UpdateStatusBarPanel2EventHandler(ByVal strText As String)
-    Public Delegate Sub ReadDocNodeEventHandler(ByVal oXDocInfo As Galtarix.Cascade.Project.CscXDocInfo, ByVal ProfileId As Integer)
+    Public Delegate Sub ReadDocNodeEventHandler(ByVal oXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal ProfileId As Integer)
     Public Delegate Sub DisplayDocNodeEventHandler(ByVal oDocNode As Galtarix.Cascade.Project.CscDocNode, ByVal MakeDocViewerVisible As Boolean)
     Public Delegate Sub DisplayDocNodePageEventHandler(ByVal oDocNode As Galtarix.Cascade.Project.CscDocNode, ByVal PageIndex As Integer, ByVal MakeDocViewerVisible As Boolean)
     Public Delegate Sub DisplayClassNameEventHandler(ByVal ClassName As String, ByVal ClassID As Integer)

@@ -99,7 +99,7 @@ Partial Friend Class ctlFileLists
         End If
         m_XRootFolder = XFolder
         m_XRootFolder.Displayname = m_oProject.RootFolder.Name
-        m_oProject.InitializeFolderFieldsRecursive(CType(CObj(m_XRootFolder), Galtarix.Cascade.Project.CscXFolder))
+        m_oProject.InitializeFolderFieldsRecursive(CType(CObj(m_XRootFolder), Galtarix.Cascade.XDoc.CscXFolder))
         BatchView.AllowBatchEditing = (m_ViewMode = eViewMode.Batch)
         BatchView.InitBatch(m_XRootFolder, m_oProject)
         ' This is the document count right after loading, before any editing in the batch view.
@@ -342,7 +342,7 @@ Partial Friend Class ctlFileLists
             Case DocViewerSource.DocViewerFromXFolder
                 If BatchView.XDocInfo Is Nothing Then Exit Sub
                 sPath = BatchView.XDocInfo.FileName
-                RaiseEvent ReadDocNode(CType(CObj(BatchView.XDocInfo), Galtarix.Cascade.Project.CscXDocInfo), ProfileId)
+                RaiseEvent ReadDocNode(CType(CObj(BatchView.XDocInfo), Galtarix.Cascade.XDoc.CscXDocInfo), ProfileId)
         End Select
     End Sub
 

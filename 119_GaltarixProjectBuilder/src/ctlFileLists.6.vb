@@ -316,7 +316,7 @@ Partial Friend Class ctlFileLists
         Dim FileSelCount As Integer
         Dim FInfo As FileInfo
         Dim Filename As String
-        Dim oDoc As Galtarix.Cascade.Project.CscXDocument
+        Dim oDoc As Galtarix.Cascade.XDoc.CscXDocument
         Dim oXDocInfo As CscXDocInfo
         Dim TreeToHandle As AxMpsTreeGrid = Nothing
 
@@ -361,7 +361,7 @@ Partial Friend Class ctlFileLists
                 ' classification unless its first page comes from a .txt source. The extension
                 ' checks are case-insensitive.
                 If LCase(FInfo.Extension) = ".xdc" Then
-                    oDoc = New Galtarix.Cascade.Project.CscXDocument
+                    oDoc = New Galtarix.Cascade.XDoc.CscXDocument
                     oDoc.Load(FInfo.FullName)
                     If Not LCase(oDoc.CDoc.Pages.ItemByIndex(0).SourceFileName).EndsWith(".txt") Then
                         bHasTiffImg = True
@@ -402,7 +402,7 @@ Partial Friend Class ctlFileLists
                 Filelist(iFile) = Filename
                 FInfo = New FileInfo(Filename)
                 If LCase(FInfo.Extension) = ".xdc" Then
-                    oDoc = New Galtarix.Cascade.Project.CscXDocument
+                    oDoc = New Galtarix.Cascade.XDoc.CscXDocument
                     oDoc.Load(FInfo.FullName)
                     If Not LCase(oDoc.CDoc.Pages.ItemByIndex(0).SourceFileName).EndsWith(".txt") Then
                         bHasTiffImg = True

@@ -18,7 +18,7 @@ Partial Friend Class ctlFileLists
 
         Dim hInstance As Integer
         Dim oTrainDoc As TrainDoc
-        Dim oTmpXDoc As Galtarix.Cascade.Project.CscXDocument
+        Dim oTmpXDoc As Galtarix.Cascade.XDoc.CscXDocument
 
         ' The write-protection check runs before the index check, so the message appears even
         ' when no row is chosen.
@@ -36,7 +36,7 @@ Partial Friend Class ctlFileLists
         ' it to the row's own list position.
         oTrainDoc = CType(m_oTrainDocs.Item(Tree_NewSamples.ItemData(TreeIndex)), TrainDoc)
         ' The handler receives a new document object loaded from the sample's XDC file.
-        oTmpXDoc = New Galtarix.Cascade.Project.CscXDocument
+        oTmpXDoc = New Galtarix.Cascade.XDoc.CscXDocument
         oTmpXDoc.Load(oTrainDoc.XDCFilePath)
 
         RaiseEvent CreateClassAndTableLocator(oTmpXDoc)

@@ -1,6 +1,7 @@
 Imports System.IO
 Imports Infragistics.Win.UltraWinToolbars
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Shared
 Imports Galtarix.Locator
 Imports Galtarix.Mailroom.Common

@@ -161,7 +161,7 @@ Public Class frmAutoClustering
         If Not oImg.IsBinary Then
             strTempFile = Galtarix.ProjectExtension.modFiles.CreateTempFilename(strCurFilename) & ".tif"
             oBinarizedImage = oImg.BinarizeWithVRS
-            oBinarizedImage.Save(strTempFile, Galtarix.Cascade.Image.CscImageFileFormat.CSC_IMAGE_FILE_FORMAT_TIFF)
+            oBinarizedImage.Save(strTempFile, Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IMAGE_FILE_FORMAT_TIFF)
             oTiffRep.FileName = strTempFile
         Else
             oTiffRep.FileName = strCurFilename
@@ -217,7 +217,7 @@ Public Class frmAutoClustering
                     If Not oImg.IsBinary Then
                         strTempFile = Galtarix.ProjectExtension.modFiles.CreateTempFilename(strCurFilename) & ".tif"
                         oBinarizedImage = oImg.BinarizeWithVRS
-                        oBinarizedImage.Save(strTempFile, Galtarix.Cascade.Image.CscImageFileFormat.CSC_IMAGE_FILE_FORMAT_TIFF)
+                        oBinarizedImage.Save(strTempFile, Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IMAGE_FILE_FORMAT_TIFF)
                         oTiffRep.FileName = strTempFile
                     Else
                         oTiffRep.FileName = strCurFilename

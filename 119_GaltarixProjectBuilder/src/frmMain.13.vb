@@ -3,6 +3,7 @@ Option Explicit On
 
 
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.AFC
 Imports Galtarix.Shared
 Imports Galtarix.OEM

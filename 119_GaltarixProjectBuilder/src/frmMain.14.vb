@@ -4,6 +4,7 @@ Imports System.IO
 
 Imports Galtarix.Cascade.Stat
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Infragistics.Win.UltraWinToolbars
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinTree

@@ -210,7 +210,7 @@ Partial Friend Class frmMain
                 ' without a message. The match ignores case.
                 Case ".xdc"
                     If File.Exists(sExistingLearnsetFilemask) Then
-                        Dim oXDoc As Galtarix.Cascade.Project.CscXDocument = New Galtarix.Cascade.Project.CscXDocument
+                        Dim oXDoc As Galtarix.Cascade.XDoc.CscXDocument = New Galtarix.Cascade.XDoc.CscXDocument
 
                         oXDoc.Load(sExistingLearnsetFilemask)
                         If (DropMode = FileDropMode.FileDropModeImageOnly) _

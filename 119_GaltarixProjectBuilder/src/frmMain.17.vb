@@ -52,9 +52,9 @@ Partial Friend Class frmMain
         '*-------------------------------------------------*
         If Not CType(CtlFileLists.BatchView.XDocInfo, ICscXDocInfo).XDocument.ValidateAllPerformed Then
 
-            Dim oXDoc As Galtarix.Cascade.Project.CscXDocument
+            Dim oXDoc As Galtarix.Cascade.XDoc.CscXDocument
             Dim nFolderOldLevel As UInt32
-            Dim oXFolder As Galtarix.Cascade.Project.CscXFolder
+            Dim oXFolder As Galtarix.Cascade.XDoc.CscXFolder
 
             ' current file might be in a folder - check the parent folder
             ' we do this because if we don't, it may take forever to set the
@@ -109,7 +109,7 @@ Partial Friend Class frmMain
     ''' Returns Nothing when no project is loaded or the node has no XDoc representation. Separation
     ''' errors are shown to the user, not raised, and the XDoc is returned either way.
     ''' </summary>
-    Public Function DocSep(ByRef pDocNode As CscDocNode, ByVal bSeparate As Boolean) As Galtarix.Cascade.Project.CscXDocument
+    Public Function DocSep(ByRef pDocNode As CscDocNode, ByVal bSeparate As Boolean) As Galtarix.Cascade.XDoc.CscXDocument
         Dim DocNode As Galtarix.Cascade.Project.CscXDocNode
 
         If m_Project Is Nothing Then Return Nothing
@@ -512,7 +512,7 @@ Partial Friend Class frmMain
         Dim j As Integer, LastEntry As Integer
         Dim ext As String
         Dim AddSingleFile As Boolean = False
-        Dim oXDoc As Galtarix.Cascade.Project.CscXDocument
+        Dim oXDoc As Galtarix.Cascade.XDoc.CscXDocument
         Dim EditRes As dlgEditDocument.eEditResult
         Dim oClass As CscClass
         Dim bAllowPageBack As Boolean
@@ -558,7 +558,7 @@ Partial Friend Class frmMain
             DisplayStatusMessage(status)
             ext = LCase(New System.IO.FileInfo(sFilename).Extension)
             If ext = ".xdc" Then
-                oXDoc = New Galtarix.Cascade.Project.CscXDocument
+                oXDoc = New Galtarix.Cascade.XDoc.CscXDocument
                 oXDoc.Load(sFilename)
 
                 ' AddCurrentDocumentToTrainingSet reads the class from this field, so it is set

@@ -31,7 +31,7 @@ Partial Friend Class frmMain
     ''' Only records that OCR is wanted. AddTrainingFiles checks and clears this flag after
     ''' adding files.
     ''' </summary>
-    Private Sub m_Project_PerformOCROnDemand(ByVal pXDoc As Galtarix.Cascade.Project.CscXDocument, ByVal PageNr As Integer)
+    Private Sub m_Project_PerformOCROnDemand(ByVal pXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal PageNr As Integer)
         m_bOCRRequired = True
     End Sub
 
@@ -972,7 +972,7 @@ Partial Friend Class frmMain
 
         ' Folder fields are reinitialized only when the batch view has a root folder loaded.
         If Not CtlFileLists.BatchView.XRootFolder Is Nothing Then
-            m_Project.InitializeFolderFieldsRecursive(CType(CtlFileLists.BatchView.XRootFolder, Galtarix.Cascade.Project.CscXFolder))
+            m_Project.InitializeFolderFieldsRecursive(CType(CtlFileLists.BatchView.XRootFolder, Galtarix.Cascade.XDoc.CscXFolder))
         End If
 
     End Sub

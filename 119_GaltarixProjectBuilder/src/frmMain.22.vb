@@ -138,7 +138,7 @@ Partial Friend Class frmMain
         If m_Project Is Nothing OrElse oDocNode Is Nothing Then Return
         Dim oXDocNode As CscXDocNode = oDocNode.GetRepresentation("XDoc")
         If oXDocNode IsNot Nothing Then
-            Dim oXDoc As Galtarix.Cascade.Project.CscXDocument = oXDocNode.XDoc
+            Dim oXDoc As Galtarix.Cascade.XDoc.CscXDocument = oXDocNode.XDoc
             If oXDoc IsNot Nothing Then
                 ' Classify its image
                 Dim ToolEnabled As Boolean = utmMain.Enabled
@@ -147,14 +147,14 @@ Partial Friend Class frmMain
                 ' Backup permissions to reply on them
                 ' Disallow renaming or deleting the XDoc or the folder while it is classified
                 Dim originalPermission As UInteger = oXDoc.GetFolderAccessPermissions()
-                Dim oRootFolder As Galtarix.Cascade.Project.CscXFolder = HelperFunctions.GetRootFolder(oXDoc)
+                Dim oRootFolder As Galtarix.Cascade.XDoc.CscXFolder = HelperFunctions.GetRootFolder(oXDoc)
                 ' The lock goes on the root folder when there is one, otherwise on the XDoc
                 ' itself. The Finally block restores the same object, so the two branches must
                 ' stay paired.
                 If oRootFolder IsNot Nothing Then
-                    oRootFolder.SetFolderAccessPermission(Galtarix.Cascade.Project.CscXFolderAccessPermissions.XferAccess_None)
+                    oRootFolder.SetFolderAccessPermission(Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.XferAccess_None)
                 Else
-                    oXDoc.SetFolderAccessPermission(Galtarix.Cascade.Project.CscXFolderAccessPermissions.XferAccess_None)
+                    oXDoc.SetFolderAccessPermission(Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.XferAccess_None)
                 End If
                 Try
                     m_Project.ClassifyXDoc(oXDoc)
@@ -323,7 +323,7 @@ Partial Friend Class frmMain
         ' The root folder is locked for the whole extraction and restored in Finally, even if
         ' extraction fails.
         originalPermission = CtlFileLists.XRootFolder.GetFolderAccessPermissions()
-        CtlFileLists.XRootFolder.SetFolderAccessPermissions(Galtarix.Cascade.Project.CscXFolderAccessPermissions.XferAccess_None)
+        CtlFileLists.XRootFolder.SetFolderAccessPermissions(Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.XferAccess_None)
         Try
             dlgProgress.ExtractFolderRecursive(m_Project, CtlFileLists.XRootFolder, CAPTION_ExtractingFolders, STATUS_ExtractingXFolders, Me)
         Catch ex As Exception
@@ -392,13 +392,13 @@ Partial Friend Class frmMain
                 Case "Application_InitializeBatch"
                     ' InitializeBatch runs with no folder access, while Open and Close get full
                     ' access. The Finally block restores the original permissions in every case.
-                    CtlFileLists.XRootFolder.SetFolderAccessPermissions(Galtarix.Cascade.Project.CscXFolderAccessPermissions.XferAccess_None)
+                    CtlFileLists.XRootFolder.SetFolderAccessPermissions(Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.XferAccess_None)
                     ' Single-document mode is switched on only around the InitializeBatch event.
                     CtlFileLists.XRootFolder.SetSingleDocumentMode(True)
                     m_Project.RaiseEventApplicationInitializeBatch(CtlFileLists.XRootFolder)
                     CtlFileLists.XRootFolder.SetSingleDocumentMode(False)
                 Case "Batch_Open"
-                    CtlFileLists.XRootFolder.SetFolderAccessPermissions(Galtarix.Cascade.Project.CscXFolderAccessPermissions.XferAccess_Full)
+                    CtlFileLists.XRootFolder.SetFolderAccessPermissions(Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.XferAccess_Full)
                     m_Project.RaiseEventBatchOpen(CtlFileLists.XRootFolder)
                     ValidateAfterBatchRestructuring = m_Project.ValidateAfterBatchRestructuring
                 Case "Batch_Close"
@@ -416,7 +416,7 @@ Partial Friend Class frmMain
                         Case "Parent"
                             eCloseMode = CscBatchCloseMode.BatchCloseModeParentSplit
                     End Select
-                    CtlFileLists.XRootFolder.SetFolderAccessPermissions(Galtarix.Cascade.Project.CscXFolderAccessPermissions.XferAccess_Full)
+                    CtlFileLists.XRootFolder.SetFolderAccessPermissions(Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.XferAccess_Full)
                     m_Project.RaiseEventBatchClose(CtlFileLists.XRootFolder, eCloseMode)
                     ValidateAfterBatchRestructuring = m_Project.ValidateAfterBatchRestructuring
                 Case "Application_DeinitializeScript"

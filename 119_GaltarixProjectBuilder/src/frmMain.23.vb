@@ -1,4 +1,5 @@
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 
 Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form

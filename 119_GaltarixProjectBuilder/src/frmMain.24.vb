@@ -41,7 +41,7 @@ Partial Friend Class frmMain
         If oXDocNode Is Nothing Then
             m_Project.ClassifyNode(oDocNode, Nothing, False)
         Else
-            Dim oXDoc As Galtarix.Cascade.Project.CscXDocument
+            Dim oXDoc As Galtarix.Cascade.XDoc.CscXDocument
             Dim bToolsEnabled As Boolean
             Dim lFolderAccessPermissions As UInteger
 

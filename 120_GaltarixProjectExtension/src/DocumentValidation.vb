@@ -2,6 +2,7 @@ Imports System.Collections.Generic
 Imports System.Linq
 Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 
 
 ''' <summary>

@@ -1,5 +1,6 @@
 #Region " Imports statements "
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Memphis
 Imports System.Windows.Forms
 Imports Galtarix.IPP

@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Infragistics.Win.UltraWinToolbars
 Imports System.Resources
 

@@ -1,6 +1,7 @@
 Imports System.Resources
 Imports System.IO
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Locator.modExtrTrainSet
 Imports Galtarix.Shared.modHelp
 Imports Galtarix.OEM

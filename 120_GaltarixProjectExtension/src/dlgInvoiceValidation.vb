@@ -1,6 +1,7 @@
 Imports Infragistics.Win.UltraWinEditors
 Imports Galtarix.Cascade.InvoiceLoc
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Shared
 Imports Galtarix.Shared.WPF.Services

@@ -228,7 +228,7 @@ Public Class dlgMultiFieldScriptValidation
                 bResult = m_oScriptValidation.ValidateMultipleFields(oValItems, oXDoc, sErrorLabel)
             Else
                 ' used to validate XFolder fields
-                Dim oXFolder As New Galtarix.Cascade.Project.CscXFolder
+                Dim oXFolder As New Galtarix.Cascade.XDoc.CscXFolder
 
                 Dim nFieldIndex As Integer
                 ' we're passing validation items to the validation method/script. The fields in the validation items

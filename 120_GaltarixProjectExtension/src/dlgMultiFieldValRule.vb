@@ -1,4 +1,5 @@
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Shared
 Imports System.Windows.Forms
 Imports System.Data

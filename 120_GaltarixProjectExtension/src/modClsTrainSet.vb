@@ -1,4 +1,5 @@
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.Image
 Imports Galtarix.Cascade.ImageClassifier
 Imports Galtarix.Shared

@@ -375,7 +375,7 @@ Public Module modInvoiceTraining
         Public CollectDocuments As Boolean
     End Class
 
-    Public Function CheckFieldsOfClass(ByVal XDoc As Galtarix.Cascade.Project.CscXDocument, ByVal oClass As CscClass) As Boolean
+    Public Function CheckFieldsOfClass(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oClass As CscClass) As Boolean
         Dim FieldCount As Integer
         Dim i As Integer
         Dim FieldName As String
@@ -390,7 +390,7 @@ Public Module modInvoiceTraining
         Return True
     End Function
 
-    Public Function CopyToTrainingSet(ByVal XDoc As Galtarix.Cascade.Project.CscXDocument, ByVal oTargetClass As CscClass, ByVal oProject As CscProject) As String
+    Public Function CopyToTrainingSet(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oTargetClass As CscClass, ByVal oProject As CscProject) As String
         Dim path As String = Galtarix.ProjectExtension.modInvoiceTraining.GetDefaultTrainingPath(oProject, oTargetClass)
 
         If Not System.IO.Directory.Exists(path) Then

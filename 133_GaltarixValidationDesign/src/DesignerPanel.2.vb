@@ -5,6 +5,7 @@ Imports Infragistics.Win.UltraWinDock
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinTabs
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.Image
 Imports Galtarix.Shared
 Imports Galtarix.Locator

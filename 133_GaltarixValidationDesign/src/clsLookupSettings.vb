@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Shared
 
 ' This class provides access to the properties that configure a validation button.

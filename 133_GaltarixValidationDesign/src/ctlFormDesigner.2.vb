@@ -14,6 +14,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Infragistics.Win.UltraWinToolbars
 Imports System.Windows.Forms
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Memphis.TreeGrid
 Imports Galtarix.Memphis.Viewer
 Imports Infragistics.Win

@@ -1,5 +1,6 @@
 Option Explicit On
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 
 Imports Infragistics.Win.UltraWinTabControl
 Imports Infragistics.Win.UltraWinTabs

@@ -1,4 +1,5 @@
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports System.Runtime.InteropServices.Marshal
 Imports System.Globalization.CultureInfo
 Imports Infragistics.Win

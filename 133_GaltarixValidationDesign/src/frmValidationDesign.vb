@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports System.Globalization
 Imports Infragistics.Win.UltraWinToolbars
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Mailroom.Common
 Imports Galtarix.OEM
 Imports Galtarix.Shared

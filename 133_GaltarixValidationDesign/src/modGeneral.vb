@@ -1,6 +1,7 @@
 Option Strict On
 
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports System.Globalization
 Imports System.ComponentModel
 

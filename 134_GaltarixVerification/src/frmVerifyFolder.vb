@@ -503,7 +503,7 @@ Public Class frmVerifyFolder
     Private Sub BatchView1_LoadDocument(ByVal oXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo) Handles BatchView1.LoadDocument
         ' An invalid document only triggers a warning. It is still displayed below.
         If Nothing IsNot oXDocInfo Then
-            If Not m_oProject.IsDocumentValidForThisProject(DirectCast(oXDocInfo.XDocument(), Galtarix.Cascade.Project.CscXDocument), True) Then
+            If Not m_oProject.IsDocumentValidForThisProject(DirectCast(oXDocInfo.XDocument(), Galtarix.Cascade.XDoc.CscXDocument), True) Then
                 MessageBox.Show(My.Resources.Msg_InvalidDocument, Main.m_sMsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End If

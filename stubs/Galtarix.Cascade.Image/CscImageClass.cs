@@ -7,6 +7,7 @@ namespace Galtarix.Cascade.Image
     using System.Drawing.Imaging;
     using System.IO;
     using System.Runtime.InteropServices;
+    using Galtarix.Cascade.XDoc;
 
     public class CscImageClass : CscImage, ICscImageBitmap
     {

@@ -3,6 +3,7 @@
 namespace Galtarix.Cascade.Image
 {
     using System.Runtime.InteropServices;
+    using Galtarix.Cascade.XDoc;
 
     [ComImport, Guid("60625B09-783A-4B2D-9023-75EDA32D4992"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface ICscImage

@@ -52,24 +52,15 @@ Public Module ExtensionMethods
     End Function
 
     <System.Runtime.CompilerServices.Extension()> _
-    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.Project.ICscXDocInfos) As ComReleaser(Of Galtarix.Cascade.Project.ICscXDocInfos)
-        Return ComReleaser(Of Galtarix.Cascade.Project.ICscXDocInfos).Wrap(comObject)
+    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.XDoc.ICscXDocInfos) As ComReleaser(Of Galtarix.Cascade.XDoc.ICscXDocInfos)
+        Return ComReleaser(Of Galtarix.Cascade.XDoc.ICscXDocInfos).Wrap(comObject)
     End Function
 
     <System.Runtime.CompilerServices.Extension()> _
-    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.Project.ICscXDocInfo) As ComReleaser(Of Galtarix.Cascade.Project.ICscXDocInfo)
-        Return ComReleaser(Of Galtarix.Cascade.Project.ICscXDocInfo).Wrap(comObject)
+    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.XDoc.ICscXDocInfo) As ComReleaser(Of Galtarix.Cascade.XDoc.ICscXDocInfo)
+        Return ComReleaser(Of Galtarix.Cascade.XDoc.ICscXDocInfo).Wrap(comObject)
     End Function
 
-    <System.Runtime.CompilerServices.Extension()> _
-    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.Project.ICscXDocument) As ComReleaser(Of Galtarix.Cascade.Project.ICscXDocument)
-        Return ComReleaser(Of Galtarix.Cascade.Project.ICscXDocument).Wrap(comObject)
-    End Function
-
-    ''' <summary>
-    ''' Two interfaces named ICscXDocument exist, one in Project and one in XDoc. The argument's
-    ''' static type decides which overload runs and which wrapper type comes back.
-    ''' </summary>
     <System.Runtime.CompilerServices.Extension()> _
     Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.XDoc.ICscXDocument) As ComReleaser(Of Galtarix.Cascade.XDoc.ICscXDocument)
         Return ComReleaser(Of Galtarix.Cascade.XDoc.ICscXDocument).Wrap(comObject)
@@ -86,18 +77,18 @@ Public Module ExtensionMethods
     End Function
 
     <System.Runtime.CompilerServices.Extension()> _
-    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.Project.ICscXFolder) As ComReleaser(Of Galtarix.Cascade.Project.ICscXFolder)
-        Return ComReleaser(Of Galtarix.Cascade.Project.ICscXFolder).Wrap(comObject)
+    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.XDoc.ICscXFolder) As ComReleaser(Of Galtarix.Cascade.XDoc.ICscXFolder)
+        Return ComReleaser(Of Galtarix.Cascade.XDoc.ICscXFolder).Wrap(comObject)
     End Function
 
     <System.Runtime.CompilerServices.Extension()> _
-    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.Project.ICscXFolderFields) As ComReleaser(Of Galtarix.Cascade.Project.ICscXFolderFields)
-        Return ComReleaser(Of Galtarix.Cascade.Project.ICscXFolderFields).Wrap(comObject)
+    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.XDoc.ICscXFolderFields) As ComReleaser(Of Galtarix.Cascade.XDoc.ICscXFolderFields)
+        Return ComReleaser(Of Galtarix.Cascade.XDoc.ICscXFolderFields).Wrap(comObject)
     End Function
 
     <System.Runtime.CompilerServices.Extension()> _
-    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.Project.ICscXFolderField) As ComReleaser(Of Galtarix.Cascade.Project.ICscXFolderField)
-        Return ComReleaser(Of Galtarix.Cascade.Project.ICscXFolderField).Wrap(comObject)
+    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.XDoc.ICscXFolderField) As ComReleaser(Of Galtarix.Cascade.XDoc.ICscXFolderField)
+        Return ComReleaser(Of Galtarix.Cascade.XDoc.ICscXFolderField).Wrap(comObject)
     End Function
 
     <System.Runtime.CompilerServices.Extension()> _

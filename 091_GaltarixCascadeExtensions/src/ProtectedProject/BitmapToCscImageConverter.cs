@@ -5,6 +5,7 @@ using System.Drawing.Imaging;
 using System.Runtime.InteropServices;
 using Galtarix.Cascade.Image;
 using Galtarix.Cascade.Project;
+using ICscImage = Galtarix.Cascade.Image.ICscImage;
 
 namespace Galtarix.Cascade.Extensions.ProtectedProject
 {

@@ -1,5 +1,6 @@
 Imports Galtarix.Cascade.Forms
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Locator.AdvZone.Interfaces
 Imports Galtarix.Locator.AdvZone.Recognizing
 Imports Galtarix.Locator.ZoneWizard.Interfaces

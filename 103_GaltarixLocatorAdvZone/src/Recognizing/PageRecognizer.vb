@@ -1,4 +1,5 @@
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Locator.AdvZone.Interfaces
 Imports Galtarix.Memphis.Forms
 Imports Galtarix.Transformation

@@ -1,4 +1,5 @@
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Memphis.Forms
 Imports Galtarix.Cascade.AdvZoneLoc
 Imports Galtarix.Locator.AdvZone.Converter

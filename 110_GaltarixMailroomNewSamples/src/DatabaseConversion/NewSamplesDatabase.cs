@@ -95,7 +95,7 @@ public class NewSamplesDatabase : INewSamplesDatabase
                         sDestPath = FileFunctions.CreateUniqueFilename(Path.Combine(TargetPath, sTimeStampFileName));
                         // Creation of a new destination .TIF per page of the original .XDC, because we cant append
                         // when the source TIF has only 8 bit bitonal depth. (only 2, 4, 8, 16 or 24 possible with Append
-                        TempImage.StgFilterControl(Galtarix.Cascade.Image.CscImageFileFormat.CiffTIFF, Galtarix.Cascade.Image.CscStgControlOptions.CscSctForceDelete, sDestPath);
+                        TempImage.StgFilterControl(Galtarix.Cascade.XDoc.CscImageFileFormat.CiffTIFF, Galtarix.Cascade.XDoc.CscStgControlOptions.CscSctForceDelete, sDestPath);
                     }
 
                     // AppendPage did not work anymore when using this .XDC, because TifCodec desides that it has only
@@ -103,12 +103,12 @@ public class NewSamplesDatabase : INewSamplesDatabase
                     TempImage.Load(XDoc.CDoc.Pages[iPageNo].SourceFileName, XDoc.CDoc.Pages[iPageNo].SourceFileIndex);
 
                     // Append this page into the new single page TIF-File
-                    TempImage.Save(sDestPath, Galtarix.Cascade.Image.CscImageFileFormat.CiffTIFF);
+                    TempImage.Save(sDestPath, Galtarix.Cascade.XDoc.CscImageFileFormat.CiffTIFF);
                 }
 
                 // Releases the storage filter state held for sDestPath so the file is complete
                 // before it is attached.
-                TempImage.StgFilterControl(Galtarix.Cascade.Image.CscImageFileFormat.CiffTIFF, Galtarix.Cascade.Image.CscStgControlOptions.CscSctDeallocateInformation, sDestPath);
+                TempImage.StgFilterControl(Galtarix.Cascade.XDoc.CscImageFileFormat.CiffTIFF, Galtarix.Cascade.XDoc.CscStgControlOptions.CscSctDeallocateInformation, sDestPath);
 
                 // The old source list is cleared before the merged TIFF is attached, so the
                 // document ends with exactly one source file.

@@ -414,7 +414,7 @@ namespace Galtarix.Mailroom.NewSamples.Dskb
       try
       {
         var locatorFieldNameMappings = GetLocatorFieldNameMappingsForClass(cscClassDef);
-        var xDocField = TrainingFieldGenerator.CreateTrainingData(cscLocatorDef, cscClassDef, (Galtarix.Cascade.Project.ICscXDocument)xDoc, locatorFieldNameMappings);
+        var xDocField = TrainingFieldGenerator.CreateTrainingData(cscLocatorDef, cscClassDef, (Galtarix.Cascade.XDoc.ICscXDocument)xDoc, locatorFieldNameMappings);
 
         //Split logic into two parts, so every root field has its chance to make a decision whether or not
         //the whole root field (with all subfields) goes into training. 
@@ -443,7 +443,7 @@ namespace Galtarix.Mailroom.NewSamples.Dskb
 
         if (!result)
         {
-          var locatorTrainingInfo = dskb.TrainDocument((Galtarix.Cascade.Project.CscXDocument)xDoc, xDocField, CscSpecificTrainingMode.Exact);
+          var locatorTrainingInfo = dskb.TrainDocument((Galtarix.Cascade.XDoc.CscXDocument)xDoc, xDocField, CscSpecificTrainingMode.Exact);
           return locatorTrainingInfo.UsedInTraining;
         }
       }

@@ -6,6 +6,7 @@ using System.Linq;
 using Galtarix.Cascade.Extensions;
 using Galtarix.Cascade.LineItemMatchingLocator;
 using Galtarix.Cascade.Project;
+using Galtarix.Cascade.XDoc;
 using Galtarix.Mailroom.Logger;
 using Galtarix.Transformation.Product;
 using Galtarix.Transformation.Shared;

@@ -89,7 +89,7 @@ namespace Galtarix.ProjectBuilder.Panes.ExtractionBenchmark
             var documentProcessingsService = new DocumentProcessing(project);
             // The double cast through object converts between the two CscXDocument types this call
             // expects.
-            documentProcessingsService.ExtractDocument((Galtarix.Cascade.Project.CscXDocument)(object)xdocument, extractionclass, null);
+            documentProcessingsService.ExtractDocument((Galtarix.Cascade.XDoc.CscXDocument)(object)xdocument, extractionclass, null);
             
         }
 

@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using Galtarix.Cascade.Project;
+using Galtarix.Cascade.XDoc;
 using Galtarix.Locator;
 using Galtarix.ProjectBuilder.Core.Services;
 using Galtarix.ProjectBuilder.Core.ViewModels.Base;

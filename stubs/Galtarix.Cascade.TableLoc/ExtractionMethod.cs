@@ -1,0 +1,51 @@
+// Stand-in for the part of the native engine's locators that every locator type library shares: the
+// extraction method interface (Galtarix.Cascade.Project.ICscExtractionMethod) that a locator definition
+// holds. Compiled into each locator stand-in (TableLoc, InvoiceLoc, DBLoc, FormatLoc, AdvZoneLoc,
+// StandardEvaluator, InvoiceEvaluator); a locator only says what differs from these plain answers.
+namespace Galtarix.Cascade.StandIn
+{
+    using System;
+    using Galtarix.Cascade.Project;
+    using Galtarix.Cascade.XDoc;
+
+    public abstract class ExtractionMethod : ICscExtractionMethod
+    {
+        private readonly string name;
+
+        protected ExtractionMethod(string name)
+        {
+            this.name = name;
+        }
+
+        public virtual string Name => name;
+        public virtual string DisplayName => name;
+        public virtual string Description => string.Empty;
+        public virtual CscExtractionFieldType RequiredFieldType => CscExtractionFieldType.CscFieldTypeSimpleField;
+        public virtual bool SupportTraining(int SubFieldIndex) => false;
+        public virtual bool CanLocate => true;
+        public virtual bool CanExtract => true;
+        public virtual bool CanEvaluate => false;
+        public virtual string ConfigDll => string.Empty;
+        public virtual string ConfigClass => string.Empty;
+        public virtual nint this[bool Valid] => IntPtr.Zero;
+        public virtual string TableModelName { get; set; } = string.Empty;
+        public virtual bool IsDeprecated => false;
+
+        public virtual bool ValidateDefinition(out string pErrorMessage)
+        {
+            pErrorMessage = string.Empty;
+            return true;
+        }
+
+        public virtual int GetInputLocatorCount(int SubFieldIndex) => 0;
+
+        public virtual string GetInputLocator(int SubFieldIndex, int InputLocatorIndex, ref string InputLocatorSubFieldName)
+        {
+            throw new ArgumentOutOfRangeException(nameof(InputLocatorIndex));
+        }
+
+        public virtual bool SupportCharacterInfo() => false;
+        public virtual string GetSubTypeName() => string.Empty;
+        public virtual bool SupportRules(int SubFieldIndex) => false;
+    }
+}
