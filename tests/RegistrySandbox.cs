@@ -1,0 +1,24 @@
+using System;
+using System.IO;
+
+namespace System.Runtime.CompilerServices
+{
+    [AttributeUsage(AttributeTargets.Method)]
+    internal sealed class ModuleInitializerAttribute : Attribute { }
+}
+
+/// <summary>
+/// Gives each test assembly a registry of its own under Mono (MONO_REGISTRY_PATH is read on the first
+/// registry access), so that test projects running side by side don't change each other's keys.
+/// </summary>
+internal static class RegistrySandbox
+{
+    [System.Runtime.CompilerServices.ModuleInitializer]
+    internal static void Use()
+    {
+        string path = Path.Combine(Path.GetTempPath(), "galtarix-test-registry", typeof(RegistrySandbox).Assembly.GetName().Name);
+        if (Directory.Exists(path))
+            Directory.Delete(path, true);
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", path);
+    }
+}
