@@ -1,6 +1,10 @@
 using System;
 using System.IO;
 
+// Test classes of one assembly run one after another: Mono's runtime now and then crashes (SIGSEGV) when the file and
+// registry tests of one assembly run side by side.
+[assembly: Xunit.CollectionBehavior(DisableTestParallelization = true)]
+
 namespace System.Runtime.CompilerServices
 {
     [AttributeUsage(AttributeTargets.Method)]
@@ -9,14 +13,14 @@ namespace System.Runtime.CompilerServices
 
 /// <summary>
 /// Gives each test assembly a registry of its own under Mono (MONO_REGISTRY_PATH is read on the first
-/// registry access), so that test projects running side by side don't change each other's keys.
+/// registry access), so that test projects and test runs side by side don't change each other's keys.
 /// </summary>
 internal static class RegistrySandbox
 {
     [System.Runtime.CompilerServices.ModuleInitializer]
     internal static void Use()
     {
-        string path = Path.Combine(Path.GetTempPath(), "galtarix-test-registry", typeof(RegistrySandbox).Assembly.GetName().Name);
+        string path = Path.Combine(Path.GetTempPath(), "galtarix-test-registry", typeof(RegistrySandbox).Assembly.GetName().Name + "-" + System.Diagnostics.Process.GetCurrentProcess().Id);
         if (Directory.Exists(path))
             Directory.Delete(path, true);
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", path);

@@ -1183,7 +1183,7 @@ namespace Galtarix.Server.Extraction
                 // _xDoc has to be set before Recognize, because the rotate callback works on the
                 // document stored there.
                 _xDoc = xDoc;
-                PageRecognizing.Recognize((Galtarix.Memphis.Forms.ICscXDocument)xDoc, (IMpsPageRecogProfile)oProfile, pageNr);
+                PageRecognizing.Recognize((Galtarix.Cascade.XDoc.ICscXDocument)xDoc, (IMpsPageRecogProfile)oProfile, pageNr);
                 xDoc.TimeOCR += (int)stopwatch.ElapsedMilliseconds;
 
                 message = "BeforeUnloadingImages";

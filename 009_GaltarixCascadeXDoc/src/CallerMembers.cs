@@ -17,6 +17,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(37)]
         bool ExecuteOCR { get; [param: In] set; }
 
+        [DispId(51)]
+        string GUID { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
         [DispId(38)]
         int Height { get; }
 
@@ -64,6 +67,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(37)]
         public virtual extern bool ExecuteOCR { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(51)]
+        public virtual extern string GUID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(38)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -348,12 +354,57 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(5)]
         int Width { get; }
+
+        [DispId(6)]
+        double XResolution { get; }
+
+        [DispId(7)]
+        double YResolution { get; }
+    }
+
+    public partial interface ICscLocatorAlternative
+    {
+        [DispId(1)]
+        double Confidence { get; }
+
+        [DispId(2)]
+        int Height { get; }
+
+        [DispId(3)]
+        int Left { get; }
+
+        [DispId(4)]
+        int Top { get; }
+
+        [DispId(5)]
+        int Width { get; }
+    }
+
+    public partial class CscLocatorAlternativeClass
+    {
+        [DispId(1)]
+        public virtual extern double Confidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(3)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(4)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscLocatorAlternativesFinder
     {
         [DispId(6)]
         int AlternativeCount { get; }
+
+        [DispId(8)]
+        string LocatorName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         int Threshold { get; }
@@ -363,6 +414,9 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(6)]
         public virtual extern int AlternativeCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(8)]
+        public virtual extern string LocatorName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         public virtual extern int Threshold { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -463,6 +517,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(1)]
         int BestClassId([In] int Index);
 
+        [DispId(6)]
+        double BestConfidence([In] int Index);
+
         [DispId(2)]
         int Confidence([In] int SuggestedClass);
 
@@ -478,14 +535,26 @@ namespace Galtarix.Cascade.XDoc
 
     public partial interface ICscUsrStatistic
     {
+        [DispId(8)]
+        CscFieldStatistics FieldStatistics { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(7)]
         int Keystrokes { get; [param: In] set; }
+
+        [DispId(9)]
+        int TimeSpan { get; }
     }
 
     public partial class CscUsrStatisticClass
     {
+        [DispId(8)]
+        public virtual extern CscFieldStatistics FieldStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(7)]
         public virtual extern int Keystrokes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(9)]
+        public virtual extern int TimeSpan { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscXDocAnchorZones
@@ -889,10 +958,16 @@ namespace Galtarix.Cascade.XDoc
         CscXDocChars Chars { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(60)]
-        object Confidence { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        double Confidence { get; }
 
         [DispId(61)]
         bool ExtractionConfident { get; [param: In] set; }
+
+        [DispId(90)]
+        bool ForcedValid { get; }
+
+        [DispId(91)]
+        string ForcedValidDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(63)]
         int Height { get; [param: In] set; }
@@ -916,19 +991,19 @@ namespace Galtarix.Cascade.XDoc
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(70)]
-        int OriginalHeight { get; }
+        int OriginalHeight { get; [param: In] set; }
 
         [DispId(71)]
-        int OriginalLeft { get; }
+        int OriginalLeft { get; [param: In] set; }
 
         [DispId(72)]
-        int OriginalPageIndex { get; }
+        int OriginalPageIndex { get; [param: In] set; }
 
         [DispId(73)]
         object OriginalText { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(74)]
-        int OriginalTop { get; }
+        int OriginalTop { get; [param: In] set; }
 
         [DispId(75)]
         object OriginalValid { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
@@ -937,16 +1012,19 @@ namespace Galtarix.Cascade.XDoc
         object OriginalVerified { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(77)]
-        int OriginalWidth { get; }
+        int OriginalWidth { get; [param: In] set; }
 
         [DispId(78)]
         int PageIndex { get; [param: In] set; }
+
+        [DispId(92)]
+        bool ShowInCorrection { get; }
 
         [DispId(79)]
         CscXDocSubFields SubFields { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(80)]
-        object SuppressTraining { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        bool SuppressTraining { get; [param: In] set; }
 
         [DispId(81)]
         CscXDocTable Table { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -982,10 +1060,16 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocChars Chars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(60)]
-        public virtual extern object Confidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern double Confidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(61)]
         public virtual extern bool ExtractionConfident { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(90)]
+        public virtual extern bool ForcedValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(91)]
+        public virtual extern string ForcedValidDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(63)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -1009,19 +1093,19 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(70)]
-        public virtual extern int OriginalHeight { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int OriginalHeight { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(71)]
-        public virtual extern int OriginalLeft { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int OriginalLeft { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(72)]
-        public virtual extern int OriginalPageIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int OriginalPageIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(73)]
         public virtual extern object OriginalText { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(74)]
-        public virtual extern int OriginalTop { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int OriginalTop { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(75)]
         public virtual extern object OriginalValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
@@ -1030,16 +1114,19 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern object OriginalVerified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(77)]
-        public virtual extern int OriginalWidth { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int OriginalWidth { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(78)]
         public virtual extern int PageIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(92)]
+        public virtual extern bool ShowInCorrection { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(79)]
         public virtual extern CscXDocSubFields SubFields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(80)]
-        public virtual extern object SuppressTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern bool SuppressTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(81)]
         public virtual extern CscXDocTable Table { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1175,6 +1262,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         CscXDocFieldAlternative this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(9)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocFieldAlternative get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocFieldAlternativesClass
@@ -1188,6 +1279,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocFieldAlternative this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocFieldAlternative get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocFieldStateLog
@@ -1281,17 +1376,26 @@ namespace Galtarix.Cascade.XDoc
         [DispId(71)]
         int CorrectionFieldsCount { get; }
 
+        [DispId(98)]
+        CscXDocument CscXDocument { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(72)]
         bool DeleteClassOnLoad { get; [param: In] set; }
 
         [DispId(73)]
         bool DeleteFieldsOnLoad { get; [param: In] set; }
 
+        [DispId(99)]
+        void DeleteOllInfo();
+
         [DispId(74)]
         string DisplayName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(75)]
         CscDocumentReview DocumentReview { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(100)]
+        int ExternalID { get; }
 
         [DispId(76)]
         string ExtractionClass { [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -1346,11 +1450,20 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.BStr)]
         string PageGUID([In] int PageIndex);
 
+        [DispId(101)]
+        bool PageStructureEdited { get; }
+
         [DispId(92)]
         CscXFolder ParentFolder { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        [DispId(102)]
+        void RenameOllInfoFile([In, MarshalAs(UnmanagedType.BStr)] string OllInfoFilenameOld, [In, MarshalAs(UnmanagedType.BStr)] string OllInfoFilenameNew);
+
         [DispId(93)]
         bool Valid { get; }
+
+        [DispId(31)]
+        bool ValidForInstance([In] int InstanceIndex);
 
         [DispId(94)]
         bool Verified { get; }
@@ -1377,17 +1490,26 @@ namespace Galtarix.Cascade.XDoc
         [DispId(71)]
         public virtual extern int CorrectionFieldsCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
+        [DispId(98)]
+        public virtual extern CscXDocument CscXDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(72)]
         public virtual extern bool DeleteClassOnLoad { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(73)]
         public virtual extern bool DeleteFieldsOnLoad { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
+        [DispId(99), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void DeleteOllInfo();
+
         [DispId(74)]
         public virtual extern string DisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(75)]
         public virtual extern CscDocumentReview DocumentReview { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(100)]
+        public virtual extern int ExternalID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(76)]
         public virtual extern string ExtractionClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -1442,11 +1564,20 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string PageGUID([In] int PageIndex);
 
+        [DispId(101)]
+        public virtual extern bool PageStructureEdited { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
         [DispId(92)]
         public virtual extern CscXFolder ParentFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        [DispId(102), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void RenameOllInfoFile([In, MarshalAs(UnmanagedType.BStr)] string OllInfoFilenameOld, [In, MarshalAs(UnmanagedType.BStr)] string OllInfoFilenameNew);
+
         [DispId(93)]
         public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(31), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ValidForInstance([In] int InstanceIndex);
 
         [DispId(94)]
         public virtual extern bool Verified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -1636,8 +1767,17 @@ namespace Galtarix.Cascade.XDoc
         [DispId(44)]
         bool Valid { get; }
 
+        [DispId(46)]
+        int Width { get; }
+
         [DispId(45)]
         CscXDocWords Words { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(47)]
+        int XRes { get; }
+
+        [DispId(48)]
+        int YRes { get; }
     }
 
     public partial class CscXDocPageClass
@@ -1678,8 +1818,17 @@ namespace Galtarix.Cascade.XDoc
         [DispId(44)]
         public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
+        [DispId(46)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
         [DispId(45)]
         public virtual extern CscXDocWords Words { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(47)]
+        public virtual extern int XRes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(48)]
+        public virtual extern int YRes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscXDocPages : System.Collections.IEnumerable
@@ -1756,9 +1905,6 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(4)]
         CscXDocPropertyChangesSource Source { get; }
-
-        [DispId(0)]
-        CscXDocPropertyChange this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscXDocPropertyChangesClass
@@ -1774,9 +1920,6 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(4)]
         public virtual extern CscXDocPropertyChangesSource Source { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
-
-        [DispId(0)]
-        public virtual extern CscXDocPropertyChange this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocRepresentation
@@ -1841,6 +1984,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         CscXDocRepresentation this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(10)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocRepresentation get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocRepresentationsClass
@@ -1857,6 +2004,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocRepresentation this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocRepresentation get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocSequence
@@ -1938,7 +2089,7 @@ namespace Galtarix.Cascade.XDoc
         string StringTag { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(46)]
-        object SuppressTraining { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        bool SuppressTraining { get; [param: In] set; }
 
         [DispId(47)]
         string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -1998,7 +2149,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern string StringTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(46)]
-        public virtual extern object SuppressTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern bool SuppressTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(47)]
         public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -2145,7 +2296,7 @@ namespace Galtarix.Cascade.XDoc
         object ForcedValid { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(39)]
-        object ForcedValidDescription { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        string ForcedValidDescription { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(40)]
         object FormattingFailed { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
@@ -2220,7 +2371,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern object ForcedValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(39)]
-        public virtual extern object ForcedValidDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern string ForcedValidDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(40)]
         public virtual extern object FormattingFailed { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
@@ -2392,6 +2543,10 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXDocTableCell ItemByIndex([In] int Index);
 
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocTableCell ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
         [DispId(0)]
         CscXDocTableCell this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
@@ -2411,6 +2566,10 @@ namespace Galtarix.Cascade.XDoc
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXDocTableCell ItemByIndex([In] int Index);
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocTableCell ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(0)]
         public virtual extern CscXDocTableCell this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3032,6 +3191,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(3)]
         ICscResult ClassificationResult { [return: MarshalAs(UnmanagedType.Interface)] get; [param: In, MarshalAs(UnmanagedType.Interface)] set; }
 
+        [DispId(41)]
+        bool ClassificationUnconfident { get; }
+
         [DispId(4)]
         void CopyPages([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDoc, [In] int Index, [In] int Count);
 
@@ -3137,6 +3299,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(37)]
         int TimeOCR { get; [param: In] set; }
 
+        [DispId(42)]
+        CscUsrStatistics UsrStatistics { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(38)]
         bool Valid { get; }
 
@@ -3157,6 +3322,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(3)]
         public virtual extern ICscResult ClassificationResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+
+        [DispId(41)]
+        public virtual extern bool ClassificationUnconfident { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void CopyPages([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDoc, [In] int Index, [In] int Count);
@@ -3263,6 +3431,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(37)]
         public virtual extern int TimeOCR { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
+        [DispId(42)]
+        public virtual extern CscUsrStatistics UsrStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(38)]
         public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
@@ -3275,6 +3446,9 @@ namespace Galtarix.Cascade.XDoc
 
     public partial interface ICscXFolder
     {
+        [DispId(33)]
+        CscUsrStatistic ActiveSessionStatistics { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(1)]
         string Displayname { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
@@ -3307,6 +3481,9 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXFolder GetFolderByGlobalIndex([In] int GlobalFolderIndex);
 
+        [DispId(34)]
+        int GetNotVerifiedDocumentCount();
+
         [DispId(11)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscXFolder GetRootFolder();
@@ -3328,6 +3505,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(17)]
         void InitFromDirectoryMixedFiles([In, MarshalAs(UnmanagedType.BStr)] string Path, [In] bool LoadTif, [In] bool LoadTxt, [In] bool LoadPDF, [In] bool ReadRecursive, [In] bool ReadRecursiveAsFolders);
+
+        [DispId(35)]
+        CscXDocInfoInitMode InitMode { get; }
 
         [DispId(18)]
         bool IsRootFolder { get; }
@@ -3377,6 +3557,9 @@ namespace Galtarix.Cascade.XDoc
 
     public partial class CscXFolderClass
     {
+        [DispId(33)]
+        public virtual extern CscUsrStatistic ActiveSessionStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(1)]
         public virtual extern string Displayname { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
@@ -3409,6 +3592,9 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXFolder GetFolderByGlobalIndex([In] int GlobalFolderIndex);
 
+        [DispId(34), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetNotVerifiedDocumentCount();
+
         [DispId(11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscXFolder GetRootFolder();
@@ -3430,6 +3616,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(17), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void InitFromDirectoryMixedFiles([In, MarshalAs(UnmanagedType.BStr)] string Path, [In] bool LoadTif, [In] bool LoadTxt, [In] bool LoadPDF, [In] bool ReadRecursive, [In] bool ReadRecursiveAsFolders);
+
+        [DispId(35)]
+        public virtual extern CscXDocInfoInitMode InitMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(18)]
         public virtual extern bool IsRootFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -3504,7 +3693,7 @@ namespace Galtarix.Cascade.XDoc
         object ForcedValid { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(9)]
-        object ForcedValidDescription { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        string ForcedValidDescription { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(10)]
         object FormattingFailed { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
@@ -3585,7 +3774,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern object ForcedValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(9)]
-        public virtual extern object ForcedValidDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern string ForcedValidDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(10)]
         public virtual extern object FormattingFailed { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
@@ -3652,6 +3841,9 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(1)]
         int Count { get; }
+
+        [DispId(6)]
+        bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(2)]
         [return: MarshalAs(UnmanagedType.Interface)]

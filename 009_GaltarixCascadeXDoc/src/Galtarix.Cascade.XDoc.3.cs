@@ -114,7 +114,14 @@ namespace Galtarix.Cascade.XDoc {
 		// Further names that callers use.
 		CscModuleServer1 = CscXDocServerInstance1,
 		CscModuleServer2 = CscXDocServerInstance2,
-		cscXDocStatLastModification = 8
+		cscXDocStatLastModification = 8,
+		eXDocStatsMailroomServer = CscXDocServerInstance1,
+		eXDocStatsMailroomServer2 = CscXDocServerInstance2,
+		cscOemNone = CscXDocModuleUnknown,
+		cscOemCorrectionDocumentData = CscXDocCorrection,
+		cscOemValidationDocumentData = CscXDocValidation,
+		cscOemDocumentReviewData = CscXDocDocumentReview,
+		cscOemVerificationDocumentData = CscXDocVerification
 	}
 	// CscXDocNamedEntities
 	[Guid("57E2441A-B577-4445-A296-C0FAE01E4587")]
@@ -317,6 +324,16 @@ namespace Galtarix.Cascade.XDoc {
 		/// before it would shift it and change what stored or native values mean.
 		/// </summary>
 		Csc_RT_Unknown,
+		// Further names that callers use.
+		CscXDocRotationDegrees0 = Csc_RT_NoRotation,
+		CscXDocRotationDegrees90 = Csc_RT_Clockwise,
+		CscXDocRotationDegrees180 = Csc_RT_Upsidedown,
+		CscXDocRotationDegrees270 = Csc_RT_Counterclockwise,
+		CscXDocRotateTextRep90Degree = Csc_RT_Clockwise,
+		CscXDocRotateTextRep270Degree = Csc_RT_Counterclockwise,
+		eCscXDocRotationType90 = Csc_RT_Clockwise,
+		eCscXDocRotationType180 = Csc_RT_Upsidedown,
+		eCscXDocRotationType270 = Csc_RT_Counterclockwise
 	}
 	// CscXDocSubField
 	[Guid("F80F1EC7-2479-44D9-A841-059167003AFC")]

@@ -158,7 +158,18 @@ namespace Galtarix.Cascade.XDoc {
         CSC_IFF_TIFF_JPEG_Singlepage = CscImgFileFormatTIFFJPG,
         CSC_IFF_TIFF_JPEG_MultiPage = CscImgFileFormatTIFFJPG,
         CICF_TIFF = CscImgFileFormatTIFFFaxG4,
-        CICF_AUTO_DETECT = CscImgFileFormatUnknown
+        CICF_AUTO_DETECT = CscImgFileFormatUnknown,
+        eCscImageFileFormatTIFF_UNCOMPRESSED = CscImgFileFormatTIFFUncompressed,
+        eCscImageFileFormatTIFF_GROUP4 = CscImgFileFormatTIFFFaxG4,
+        eCscImageFileFormatTIFF_LZW = CscImgFileFormatTIFFLZW,
+        CIFF_TIF_G4 = CscImgFileFormatTIFFFaxG4,
+        CscImageFileFormatTIFFG4 = CscImgFileFormatTIFFFaxG4,
+        CscImageFileFormatBMP = CscImgFileFormatBMP,
+        cscIFTIFFHC = CscImgFileFormatTIFFFaxG4,
+        cscIFTIFFMULTIHC = CscImgFileFormatTIFFFaxG4,
+        cscIFJPEG = CscImgFileFormatJPG,
+        cscIFNone = CscImgFileFormatUnknown,
+        cscImageFileFormatTIFF = CscImgFileFormatTIFFFaxG4
     }
     
     public enum CscCDocSourceFileType {
@@ -209,7 +220,15 @@ namespace Galtarix.Cascade.XDoc {
         eDocumentField = 5,
         kscftDocument = 6,
         kscftPage = 7,
-        cscFieldButtonRadioGroup = 8
+        cscFieldButtonRadioGroup = 8,
+        cscEFT_Table = CscFieldTypeTable,
+        cscEFTpTable = CscFieldTypeTable,
+        cscFTTable = CscFieldTypeTable,
+        CscTableField = CscFieldTypeTable,
+        eTable = CscFieldTypeTable,
+        CscExtractionFT_Table = CscFieldTypeTable,
+        CscExtractionFT_Field = CscFieldTypeSimpleField,
+        CscExtractionFT_Document = eDocumentField
     }
     
     public enum CscExtractionSubFieldType {
@@ -246,6 +265,7 @@ namespace Galtarix.Cascade.XDoc {
         
         CscIMDocumentReview = 4,
         // Further names that callers use.
-        cscInteractive = 5
+        cscInteractive = 5,
+        Enabled = cscInteractive
     }
 }

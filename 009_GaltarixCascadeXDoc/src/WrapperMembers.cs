@@ -1,6 +1,6 @@
 // Members that C# callers use with a type that their calls cannot tell (they index or compare the value):
 // typed as the callers use them. A field's tracked property changes are a list of change sets, each of which
-// holds the property changes of one scope.
+// holds the property changes of one scope, read by index.
 namespace Galtarix.Cascade.XDoc
 {
     using System;
@@ -48,6 +48,18 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocPropertyChanges this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscXDocPropertyChanges
+    {
+        [DispId(0)]
+        CscXDocPropertyChange this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscXDocPropertyChangesClass
+    {
+        [DispId(0)]
+        public virtual extern CscXDocPropertyChange this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocValidationItems

@@ -64,7 +64,11 @@ namespace Galtarix.Cascade.XDoc
 		// Further names that callers use.
 		A2iAINFO_ROTATE_RIGHT = CscImgRotation90Right,
 		A2iAINFO_ROTATE_LEFT = CscImgRotation90Left,
-		A2iAINFO_ROTATE_180 = CscImgRotation180
+		A2iAINFO_ROTATE_180 = CscImgRotation180,
+		CscRotateNone = CscImgRotation0,
+		CscRotateRight = CscImgRotation90Right,
+		CscRotateLeft = CscImgRotation90Left,
+		CscRotate180 = CscImgRotation180
 	}
 	public enum CscStgControlOptions
 	{
@@ -92,7 +96,16 @@ namespace Galtarix.Cascade.XDoc
 		CscSctForceDelete = 10,
 		CISTGC_GETPAGECOUNT = CscStgCtrlTIFFGetPageCount,
 		CISTGC_OPEN = CscStgCtrlTIFFKeepFileOpen,
-		CISTGC_FINISH = CscStgCtrlTIFFCloseFile
+		CISTGC_FINISH = CscStgCtrlTIFFCloseFile,
+		CSC_STGCTRL_PAGECOUNT = CscStgCtrlTIFFGetPageCount,
+		CSC_STGCTRL_OPEN = CscStgCtrlTIFFKeepFileOpen,
+		CSC_STGCTRL_CLOSE = CscStgCtrlTIFFCloseFile,
+		cscStgControlCountPages = CscStgCtrlTIFFGetPageCount,
+		cscStgControlOpen = CscStgCtrlTIFFKeepFileOpen,
+		cscStgControlClose = CscStgCtrlTIFFCloseFile,
+		cscSTPMultipage1 = CscStgCtrlTIFFKeepFileOpen,
+		cscSTPMultipage2 = CscStgCtrlTIFFCloseFile,
+		cscStgCtrlFileFormat = CscStgCtrlTIFFColorType
 	}
 
 
@@ -148,7 +161,13 @@ namespace Galtarix.Cascade.XDoc
 		CscValidationItemOwnerTypeXDoc,
 		CscValidationItemOwnerTypeXFolder,
 		// Further names that callers use.
-		vioDocumentField = CscValidationItemOwnerTypeXDoc
+		vioDocumentField = CscValidationItemOwnerTypeXDoc,
+		xvoFields = CscValidationItemOwnerTypeXDoc,
+		xvoFolderFields = CscValidationItemOwnerTypeXFolder,
+		CscOwnerDocument = CscValidationItemOwnerTypeXDoc,
+		CscOwnerFolder = CscValidationItemOwnerTypeXFolder,
+		CscVIOwnerDocType = CscValidationItemOwnerTypeXDoc,
+		CscVIOwnerFolderType = CscValidationItemOwnerTypeXFolder
 	}
 	[Guid("44A663D2-E8D3-44FF-A7F3-430F0428A1C4")]
 	[ClassInterface(ClassInterfaceType.None)]

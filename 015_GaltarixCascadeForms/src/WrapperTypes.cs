@@ -2,9 +2,7 @@
 // commit holds, written from the files beside them: coclass interfaces (the Guid and interfaces of their ...Class),
 // I... interfaces (the members of the ...Class that implements them), ..._Event interfaces (from the ..._Events
 // source interfaces and their delegates); where neither exists, the type that callers name, with the members that
-// callers use. An engine type that this library's files name in its own namespace is declared here again, deriving
-// from the library that holds it (as tlbimp re-declares an embedded type). Guids that no file gives are derived
-// from the type's name.
+// callers use. Guids that no file gives are derived from the type's name.
 namespace Galtarix.Cascade.Forms
 {
     using System;
@@ -233,26 +231,6 @@ namespace Galtarix.Cascade.Forms
 
     [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
     public partial interface _ICscFieldDetectionEvents_Event
-    {
-    }
-
-    [ComImport, Guid("60625B09-783A-4B2D-9023-75EDA32D4992"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscImage : Galtarix.Cascade.Image.ICscImage
-    {
-    }
-
-    [ComImport, Guid("8BB48FB5-8205-39A4-825E-675AA63AA1C6"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscXDocument : Galtarix.Cascade.XDoc.ICscXDocument
-    {
-    }
-
-    [ComImport, Guid("69D876A0-67BE-37D6-B66B-39BDDEB9B110"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscCDocPages : Galtarix.Cascade.XDoc.ICscCDocPages
-    {
-    }
-
-    [ComImport, Guid("05CC647E-B0B2-3305-BF40-760FAD4767E5"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscCDocSourceFile : Galtarix.Cascade.XDoc.ICscCDocSourceFile
     {
     }
 

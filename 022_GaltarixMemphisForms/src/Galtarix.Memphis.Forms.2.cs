@@ -28,15 +28,15 @@ namespace Galtarix.Memphis.Forms {
         void OnReportPercentage(int Percentage, ref bool bCancel);
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(5)]
-        void OnRotate(int Index, Galtarix.Memphis.Forms.MpsRotationType Rotation, ref bool bRotated, ref bool bCancel);
+        void OnRotate(int Index, Galtarix.Memphis.FR.MpsRotationType Rotation, ref bool bRotated, ref bool bCancel);
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(6)]
         void OnGetRecogProfileByID(int ID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-            ref Galtarix.Memphis.Forms.IMpsRecogProfile ppProfile);
+            ref Galtarix.Memphis.FR.IMpsRecogProfile ppProfile);
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(7)]
         void OnGetRecogProfileByGuid([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] 
-            string GUID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] ref Galtarix.Memphis.Forms.IMpsRecogProfile ppProfile);
+            string GUID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] ref Galtarix.Memphis.FR.IMpsRecogProfile ppProfile);
     }
     
     /// <summary>
@@ -48,11 +48,11 @@ namespace Galtarix.Memphis.Forms {
     
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _IMpsPageRecognizingEvents_OnGetRecogProfileByGuidEventHandler([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] 
-        string GUID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] ref Galtarix.Memphis.Forms.IMpsRecogProfile ppProfile);
+        string GUID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] ref Galtarix.Memphis.FR.IMpsRecogProfile ppProfile);
     
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _IMpsPageRecognizingEvents_OnGetRecogProfileByIDEventHandler(int ID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-        ref Galtarix.Memphis.Forms.IMpsRecogProfile ppProfile);
+        ref Galtarix.Memphis.FR.IMpsRecogProfile ppProfile);
     
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _IMpsPageRecognizingEvents_OnReportPercentageEventHandler(int Percentage, ref bool bCancel);
@@ -62,7 +62,7 @@ namespace Galtarix.Memphis.Forms {
         ref bool bCancel);
     
     [System.Runtime.InteropServices.ComVisible(false)]
-    public delegate void _IMpsPageRecognizingEvents_OnRotateEventHandler(int Index, Galtarix.Memphis.Forms.MpsRotationType Rotation, ref bool bRotated, 
+    public delegate void _IMpsPageRecognizingEvents_OnRotateEventHandler(int Index, Galtarix.Memphis.FR.MpsRotationType Rotation, ref bool bRotated, 
         ref bool bCancel);
     
     [System.Runtime.InteropServices.ComVisible(false)]
@@ -80,19 +80,19 @@ namespace Galtarix.Memphis.Forms {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(1)]
         void OnGetRecogProfileByID(int ID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-            ref Galtarix.Memphis.Forms.IMpsRecogProfile ppProfile);
+            ref Galtarix.Memphis.FR.IMpsRecogProfile ppProfile);
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(2)]
         void OnGetRecogProfileByGuid([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] 
             string GUID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-            ref Galtarix.Memphis.Forms.IMpsRecogProfile ppProfile);
+            ref Galtarix.Memphis.FR.IMpsRecogProfile ppProfile);
     }
     
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _IMpsZoneRecognizingEvents_OnGetRecogProfileByGuidEventHandler([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] 
-        string GUID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] ref Galtarix.Memphis.Forms.IMpsRecogProfile ppProfile);
+        string GUID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] ref Galtarix.Memphis.FR.IMpsRecogProfile ppProfile);
     
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _IMpsZoneRecognizingEvents_OnGetRecogProfileByIDEventHandler(int ID, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] 
-        ref Galtarix.Memphis.Forms.IMpsRecogProfile ppProfile);
+        ref Galtarix.Memphis.FR.IMpsRecogProfile ppProfile);
 }

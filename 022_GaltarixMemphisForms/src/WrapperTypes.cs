@@ -2,9 +2,7 @@
 // commit holds, written from the files beside them: coclass interfaces (the Guid and interfaces of their ...Class),
 // I... interfaces (the members of the ...Class that implements them), ..._Event interfaces (from the ..._Events
 // source interfaces and their delegates); where neither exists, the type that callers name, with the members that
-// callers use. An engine type that this library's files name in its own namespace is declared here again, deriving
-// from the library that holds it (as tlbimp re-declares an embedded type). Guids that no file gives are derived
-// from the type's name.
+// callers use. Guids that no file gives are derived from the type's name.
 namespace Galtarix.Memphis.Forms
 {
     using System;
@@ -581,41 +579,6 @@ namespace Galtarix.Memphis.Forms
     {
         event _IMpsZoneRecognizingEvents_OnGetRecogProfileByIDEventHandler OnGetRecogProfileByID;
         event _IMpsZoneRecognizingEvents_OnGetRecogProfileByGuidEventHandler OnGetRecogProfileByGuid;
-    }
-
-    [ComImport, Guid("60625B09-783A-4B2D-9023-75EDA32D4992"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscImage : Galtarix.Cascade.Image.ICscImage
-    {
-    }
-
-    [ComImport, Guid("8BB48FB5-8205-39A4-825E-675AA63AA1C6"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscXDocument : Galtarix.Cascade.XDoc.ICscXDocument
-    {
-    }
-
-    [ComImport, Guid("3247228B-29C7-322C-9622-58CC64837AB6"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscXDocChars : Galtarix.Cascade.XDoc.ICscXDocChars
-    {
-    }
-
-    [ComImport, Guid("89F85E5A-0417-48B2-A29B-E296D11AEFC7"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscAutoRegistration : Galtarix.Cascade.Forms.ICscAutoRegistration
-    {
-    }
-
-    [ComImport, Guid("E5F4B606-289B-4EAE-9461-65F68BDEFCA4"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public partial interface IMpsRecogProfile : Galtarix.Memphis.FR.IMpsRecogProfile
-    {
-    }
-
-    [ComImport, Guid("5A855C32-6956-4A2F-B372-32E3C5EE651E"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public partial interface IMpsPageRecogProfile : Galtarix.Memphis.FR.IMpsPageRecogProfile, IMpsRecogProfile
-    {
-    }
-
-    [ComImport, Guid("1A8E5D4B-E195-4488-825B-C720C5E560BA"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public partial interface IMpsZoneRecogProfile : Galtarix.Memphis.FR.IMpsZoneRecogProfile, IMpsRecogProfile
-    {
     }
 
     [ComImport, Guid("3DB906F7-1746-343C-AF9D-A14DE35A3E51"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]

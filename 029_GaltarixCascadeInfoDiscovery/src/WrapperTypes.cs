@@ -1,7 +1,6 @@
 // Wrapper types of this type library that its own files use and that no file of the first commit holds, written
 // from the files beside them: coclass interfaces (the Guid and interfaces of their ...Class), the ..._Events source
-// interface (from the sink helper and the event provider's connection point), and the events of the ...Class. The
-// XDoc and Image libraries' types that this library's interfaces name are declared here again, deriving from them.
+// interface (from the sink helper and the event provider's connection point), and the events of the ...Class.
 namespace Galtarix.Cascade.InfoDiscovery
 {
     using System;
@@ -32,20 +31,5 @@ namespace Galtarix.Cascade.InfoDiscovery
         public virtual extern event _ICscInformationDiscoveryEvents_OnProgressEventHandler OnProgress;
 
         public virtual extern event _ICscInformationDiscoveryEvents_OnPerformOCREventHandler OnPerformOCR;
-    }
-
-    [ComImport, Guid("60625B09-783A-4B2D-9023-75EDA32D4992"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscImage : Galtarix.Cascade.Image.ICscImage
-    {
-    }
-
-    [ComImport, Guid("8BB48FB5-8205-39A4-825E-675AA63AA1C6"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscXDocument : Galtarix.Cascade.XDoc.ICscXDocument
-    {
-    }
-
-    [ComImport, Guid("3F5D10B7-9E0A-3743-81C1-B886DDA2702D"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscXFolder : Galtarix.Cascade.XDoc.ICscXFolder
-    {
     }
 }

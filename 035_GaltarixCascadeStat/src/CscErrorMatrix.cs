@@ -288,7 +288,7 @@ namespace Galtarix.Cascade.Stat
 		/// </summary>
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1)]
-		public virtual extern void  Display([MarshalAs(UnmanagedType.Interface)]  Galtarix.Cascade.Stat.ICscProject pProject, [MarshalAs(UnmanagedType.Interface)]  Galtarix.Cascade.Stat.ICscDocNode pRootNode);
+		public virtual extern void  Display([MarshalAs(UnmanagedType.Interface)]  Galtarix.Cascade.Project.ICscProject pProject, [MarshalAs(UnmanagedType.Interface)]  Galtarix.Cascade.Project.ICscDocNode pRootNode);
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(2)]
 		public virtual extern void  Clear();
@@ -297,13 +297,13 @@ namespace Galtarix.Cascade.Stat
 		public virtual extern int  GetDocumentCount(int Row, int Column);
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(9)]
-		public virtual extern void  FilterDocNodes([In] int DefClassID, [In] int ClsClassId, [MarshalAs(UnmanagedType.SafeArray,SafeArraySubType=VarEnum.VT_DISPATCH)] out Galtarix.Cascade.Stat.ICscDocNode[] ppDocNodes);
+		public virtual extern void  FilterDocNodes([In] int DefClassID, [In] int ClsClassId, [MarshalAs(UnmanagedType.SafeArray,SafeArraySubType=VarEnum.VT_DISPATCH)] out Galtarix.Cascade.Project.ICscDocNode[] ppDocNodes);
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(32)]
 		public virtual extern void  RefreshDisplay();
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(34)]
-		public virtual extern void  Calculate([MarshalAs(UnmanagedType.Interface)]  Galtarix.Cascade.Stat.ICscProject pProject, [MarshalAs(UnmanagedType.Interface)]  Galtarix.Cascade.Stat.ICscDocNode pRootNode);
+		public virtual extern void  Calculate([MarshalAs(UnmanagedType.Interface)]  Galtarix.Cascade.Project.ICscProject pProject, [MarshalAs(UnmanagedType.Interface)]  Galtarix.Cascade.Project.ICscDocNode pRootNode);
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(35)]
 		public virtual extern void  ReleaseMouseStatus();

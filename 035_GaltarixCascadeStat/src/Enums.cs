@@ -176,13 +176,6 @@ public enum CscContentClassificationType
 	 CscContentClsNoPage        =  3
 	} // typedef enum	
 
-// CscContentClassifierType
-public enum CscContentClassifierType
-	{
-	TopLevelTypeAFC = 0,
-	TopLevelTypeTextClassifier = 1
-	} // typedef enum	
-
 // CscContentTrainingType
 public enum CscContentTrainingType
 	{

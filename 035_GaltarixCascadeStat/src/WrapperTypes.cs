@@ -2,13 +2,14 @@
 // of the first commit holds, written from those files: the control's interface (the members of the ActiveX wrapper,
 // with the DispIds it gives, and of the ...Class), its coclass interface (the Guid and interfaces of the ...Class),
 // the ..._Events source interface (from the event multicaster and the event provider's connection point), and the
-// members of the ...Class that it lacks. The project library's types that the control takes are declared here
-// again, deriving from them. The Guid that no file gives is derived from the type's name.
+// members of the ...Class that it lacks. The control takes the project library's types. The Guid that no file
+// gives is derived from the type's name.
 namespace Galtarix.Cascade.Stat
 {
     using System;
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
+    using Galtarix.Cascade.Project;
 
     [ComImport, Guid("E6C93D7D-0FEE-39F9-B6F7-8136D0E30539"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     public partial interface ICscErrorMatrix
@@ -242,14 +243,4 @@ namespace Galtarix.Cascade.Stat
 
     [ComVisible(false)]
     public delegate void _ICscErrorMatrixEvents_MouseOutOfBoxEventHandler();
-
-    [ComImport, Guid("7066FD56-540D-400A-8994-C33B8F3E4A79"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscProject : Galtarix.Cascade.Project.ICscProject
-    {
-    }
-
-    [ComImport, Guid("AED633E2-9E9B-4DE4-9008-E1E048ACE648"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscDocNode : Galtarix.Cascade.Project.ICscDocNode
-    {
-    }
 }

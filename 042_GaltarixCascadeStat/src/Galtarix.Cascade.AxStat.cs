@@ -2,6 +2,7 @@ using System;
 using System.ComponentModel;
 using System.Runtime.InteropServices;
 using System.Windows.Forms;
+using Galtarix.Cascade.Project;
 namespace Galtarix.Cascade.Stat
 {
 	/// <summary>

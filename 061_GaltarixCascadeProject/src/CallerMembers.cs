@@ -2447,7 +2447,7 @@ namespace Galtarix.Cascade.Project
         object ClsResultRepTag { [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(364)]
-        Galtarix.Cascade.XDoc.ICscColorConversion ColorConversion { [return: MarshalAs(UnmanagedType.Interface)] get; }
+        ICscColorConversion ColorConversion { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(365)]
         CscConnections Connections { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2616,7 +2616,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern object ClsResultRepTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(364)]
-        public virtual extern Galtarix.Cascade.XDoc.ICscColorConversion ColorConversion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        public virtual extern ICscColorConversion ColorConversion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(365)]
         public virtual extern CscConnections Connections { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3061,7 +3061,7 @@ namespace Galtarix.Cascade.Project
     {
         [DispId(1)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        Galtarix.Cascade.XDoc.CscXDocSequenceDocRef AddByDocNode([In, MarshalAs(UnmanagedType.Interface)] CscDocNode DocNode, [In] bool Arg2, [In, MarshalAs(UnmanagedType.Interface)] Galtarix.Cascade.XDoc.CscXDocSequence DocSeq);
+        CscXDocSequenceDocRef AddByDocNode([In, MarshalAs(UnmanagedType.Interface)] CscDocNode DocNode, [In] bool Arg2, [In, MarshalAs(UnmanagedType.Interface)] CscXDocSequence DocSeq);
 
         [DispId(2)]
         int Count { get; }
@@ -3071,7 +3071,7 @@ namespace Galtarix.Cascade.Project
     {
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern Galtarix.Cascade.XDoc.CscXDocSequenceDocRef AddByDocNode([In, MarshalAs(UnmanagedType.Interface)] CscDocNode DocNode, [In] bool Arg2, [In, MarshalAs(UnmanagedType.Interface)] Galtarix.Cascade.XDoc.CscXDocSequence DocSeq);
+        public virtual extern CscXDocSequenceDocRef AddByDocNode([In, MarshalAs(UnmanagedType.Interface)] CscDocNode DocNode, [In] bool Arg2, [In, MarshalAs(UnmanagedType.Interface)] CscXDocSequence DocSeq);
 
         [DispId(2)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }

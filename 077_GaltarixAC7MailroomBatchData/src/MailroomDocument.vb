@@ -1295,7 +1295,7 @@ Public Class MailroomDocument
                 If m_oMailroomBatch.CascadeProject.RecogProfiles.Count > 0 Then
                     nIndex = m_oMailroomBatch.CascadeProject.RecogProfiles.DefaultProfileIdPr
                     If nIndex >= 0 Then
-                        xms = CType(m_oMailroomBatch.CascadeProject.RecogProfiles.ItemByID(nIndex), Galtarix.Memphis.Forms.IMpsPageRecogProfile).GetWordSeparators
+                        xms = CType(m_oMailroomBatch.CascadeProject.RecogProfiles.ItemByID(nIndex), Galtarix.Memphis.FR.IMpsPageRecogProfile).GetWordSeparators
                         xDoc.Representations.CreateFromPDF(xms)
                     End If
                 End If
@@ -1418,7 +1418,7 @@ Public Class MailroomDocument
             ' batch allows PDF import.
             If bImportPDF AndAlso m_oMailroomBatch.ImportPDF Then
                 Dim n1 As Integer = m_oMailroomBatch.CascadeProject.RecogProfiles.DefaultProfileIdPr
-                Dim sSep As String = CType(m_oMailroomBatch.CascadeProject.RecogProfiles.ItemByID(n1), Galtarix.Memphis.Forms.IMpsPageRecogProfile).GetWordSeparators
+                Dim sSep As String = CType(m_oMailroomBatch.CascadeProject.RecogProfiles.ItemByID(n1), Galtarix.Memphis.FR.IMpsPageRecogProfile).GetWordSeparators
                 oXDoc.Representations.CreateFromPDF(sSep)
             End If
 

@@ -71,7 +71,7 @@ namespace Galtarix.Cascade.Extensions
 
             CscRepresentations representations = imageDocNode.Representations;
             CscTiffRepresentation tifFile = new CscTiffRepresentationClass();
-            tifFile.Image = (Galtarix.Cascade.ImageClassifier.ICscImage)image;
+            tifFile.Image = (Galtarix.Cascade.Image.ICscImage)image;
             representations.Append((Galtarix.Cascade.Project.CscRepresentation)tifFile);
 
             CscClass cscClass = cscProject.get_ClassByName(xDocInfo.ExtractionClass);

@@ -29,7 +29,7 @@ namespace Galtarix.Cascade.Extensions
         /// <param name="profileSource">source profile</param>
         /// <param name="profileDest">destination profile</param>
         /// <param name="profileName">set the name of tdestination profile.</param>
-        public static void CopyProfile(this Galtarix.Memphis.Forms.IMpsRecogProfiles recogProfiles, Galtarix.Memphis.Forms.IMpsRecogProfile profileSource, Galtarix.Memphis.Forms.IMpsRecogProfile profileDest, string profileName)
+        public static void CopyProfile(this Galtarix.Memphis.Forms.IMpsRecogProfiles recogProfiles, Galtarix.Memphis.FR.IMpsRecogProfile profileSource, Galtarix.Memphis.FR.IMpsRecogProfile profileDest, string profileName)
         {
             // The source DataXML must be well-formed, or Parse throws. The copy gets the
             // destination's GUID, and a missing guid attribute is added.

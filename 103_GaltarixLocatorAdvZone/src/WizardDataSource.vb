@@ -41,7 +41,7 @@ Public Class WizardDataSource
     ''' colour conversion setting.
     ''' </summary>
     Private Function GetBitonalImage(sampleDocIndex As Integer, pageIndex As Integer) As ICscImage
-        Return CType(_cscProject.GetSampleDoc(_className, sampleDocIndex), ICscXDocument).CDoc.Pages.ItemByIndex(pageIndex).GetBitonalImage(_cscProject.ColorConversion)
+        Return CType(_cscProject.GetSampleDoc(_className, sampleDocIndex), Galtarix.Cascade.XDoc.ICscXDocument).CDoc.Pages.ItemByIndex(pageIndex).GetBitonalImage(_cscProject.ColorConversion)
     End Function
 
     Public ReadOnly Property ReferenceDocument As IZoneWizardDocument Implements IZoneWizardDataSource.ReferenceDocument

@@ -403,7 +403,7 @@ Public Class ctlZones
         If AdvancedZoneConverter.IsMemberZone(zone) Then
             TreeGrid.CellText(treeGridIndex, 2) = "-"
         Else
-            Dim prof As Galtarix.Memphis.Forms.IMpsRecogProfile
+            Dim prof As Galtarix.Memphis.FR.IMpsRecogProfile
 
             ' The special ids mean "use the default OCR/OMR profile". The name shown is that of
             ' the current default, looked up each time the row is drawn.
@@ -535,10 +535,10 @@ Public Class ctlZones
         End If
 
         For i As Integer = 0 To _mpsRecogProfiles.Count - 1
-            Dim profile As Galtarix.Memphis.Forms.IMpsRecogProfile = _mpsRecogProfiles.Item(i)
+            Dim profile As Galtarix.Memphis.FR.IMpsRecogProfile = _mpsRecogProfiles.Item(i)
 
             ' Only Fr-type profiles are listed. Zones in voting also need subtype Fr.
-            If (profile.Type = Galtarix.Memphis.Forms.MpsRecogType.mpsRecogTypeFr) AndAlso ((profile.Subtype = Galtarix.Memphis.Forms.MpsRecogSubtype.mpsRecogSubtypeFr) Or (Not parentZone)) Then
+            If (profile.Type = Galtarix.Memphis.FR.MpsRecogType.mpsRecogTypeFr) AndAlso ((profile.Subtype = Galtarix.Memphis.FR.MpsRecogSubtype.mpsRecogSubtypeFr) Or (Not parentZone)) Then
                 If _mpsRecogProfiles.DefaultProfileIdZrOcr = profile.ID Then
                     profileString = profile.Name & " (" & profile.Displayname & ") (" & My.Resources.ctlZones_lng.DefaultOcr & ")"
                 ElseIf _mpsRecogProfiles.DefaultProfileIdZrOmr = profile.ID Then
@@ -733,7 +733,7 @@ Public Class ctlZones
                 Dim zone As CscAdvZoneLocZone = TreeGrid.ItemDataTag(TreeGrid.ListIndex)
 
                 ' Voting copies are only made for zones whose profile has subtype Fr.
-                If _dlgLocZone.GetRecogProfile(zone.RecogProfileId).Subtype = Galtarix.Memphis.Forms.MpsRecogSubtype.mpsRecogSubtypeFr Then
+                If _dlgLocZone.GetRecogProfile(zone.RecogProfileId).Subtype = Galtarix.Memphis.FR.MpsRecogSubtype.mpsRecogSubtypeFr Then
                     CopyZoneAsChild(TreeGrid.ListIndex)
                     _dlgLocZone.UpdateZones(False, True)
                 Else

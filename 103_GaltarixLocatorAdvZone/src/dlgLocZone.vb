@@ -441,8 +441,8 @@ Partial Public Class dlgLocZone
         Return retVal
     End Function
 
-    Public Function GetRecogProfile(ByVal recogProfileId As Int32) As Galtarix.Memphis.Forms.IMpsRecogProfile Implements ILocatorDialog.GetRecogProfile
-        Dim RecogProfile As Galtarix.Memphis.Forms.IMpsRecogProfile
+    Public Function GetRecogProfile(ByVal recogProfileId As Int32) As Galtarix.Memphis.FR.IMpsRecogProfile Implements ILocatorDialog.GetRecogProfile
+        Dim RecogProfile As Galtarix.Memphis.FR.IMpsRecogProfile
         If recogProfileId = -2 Then 'For some reasons, Galtarix.Cascade.Project.MpsDefaultRecogProfile.mpsDefRecogZoneLocOCR is getting stored as -2 not -4
             RecogProfile = _project.RecogProfiles.ItemByID(_project.RecogProfiles.DefaultProfileIdZrOcr)
         ElseIf recogProfileId = -3 Then 'For some reasons, Galtarix.Cascade.Project.MpsDefaultRecogProfile.mpsDefRecogZoneLocOMR is getting stored as -3 not -5

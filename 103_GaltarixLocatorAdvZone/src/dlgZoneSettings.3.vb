@@ -2,6 +2,7 @@ Imports Galtarix.Cascade.AdvZoneLoc
 Imports Galtarix.Locator.Viewer
 Imports Galtarix.Memphis
 Imports Galtarix.Memphis.Forms
+Imports Galtarix.Memphis.FR
 Imports Galtarix.Memphis.TreeGrid
 Imports Galtarix.Memphis.Viewer
 

@@ -14,12 +14,12 @@ Partial Public Class dlgZoneSettings
     Private Sub btnEditRecogProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditRecogProfile.Click
         Dim bNoFurtherRecognition As Boolean
         Dim nIndex As Integer
-        Dim profile1 As Galtarix.Memphis.Forms.IMpsZoneRecogProfile
+        Dim profile1 As Galtarix.Memphis.FR.IMpsZoneRecogProfile
         Dim profiles As Galtarix.Memphis.Forms.MpsRecogProfiles
         Dim bIsGlobal As Boolean
         Dim dlgZoneRecogProfile As Galtarix.Recognizer.dlgZoneRecogProfile
         Dim strOldRecogProfile As String
-        Dim newProfile As Galtarix.Memphis.Forms.IMpsZoneRecogProfile
+        Dim newProfile As Galtarix.Memphis.FR.IMpsZoneRecogProfile
         Dim zone As CscAdvZoneLocZone
 
         If m_ZoneParent Is Nothing Or m_ZoneChild Is Nothing Then
@@ -36,7 +36,7 @@ Partial Public Class dlgZoneSettings
 
         ' The check-box matrix test always uses the child zone's own profile, even when a member
         ' zone edits its group's profile.
-        bNoFurtherRecognition = _recognitionProfilesWrapper.GetRecogProfile(m_ZoneChild.RecogProfileId).Subtype = Galtarix.Memphis.Forms.MpsRecogSubtype.MpsRecogSubtypeCheckboxMatrix
+        bNoFurtherRecognition = _recognitionProfilesWrapper.GetRecogProfile(m_ZoneChild.RecogProfileId).Subtype = Galtarix.Memphis.FR.MpsRecogSubtype.MpsRecogSubtypeCheckboxMatrix
 
         ' A member zone edits the recognition profile of its group, not its own.
         If m_IsMember Then
@@ -644,7 +644,7 @@ Partial Public Class dlgZoneSettings
 
         ' Rotation is enabled only for non-child zones whose chosen profile has the hash matrix
         ' subtype. This is checked before the index test below.
-        grpRotation.Enabled = Not m_IsChild And _recognitionProfilesWrapper.GetRecogProfile(CInt(cmbRecogProfiles.Value)).Subtype = Galtarix.Memphis.Forms.MpsRecogSubtype.MpsRecogSubtypeHashMatrix
+        grpRotation.Enabled = Not m_IsChild And _recognitionProfilesWrapper.GetRecogProfile(CInt(cmbRecogProfiles.Value)).Subtype = Galtarix.Memphis.FR.MpsRecogSubtype.MpsRecogSubtypeHashMatrix
 
         If cmbRecogProfiles.SelectedIndex >= 0 Then
             For Each zone In m_vSelectedZones

@@ -2,6 +2,7 @@ using System;
 using System.Windows.Interop;
 using System.Windows.Media.Imaging;
 using Galtarix.Cascade.Forms;
+using Galtarix.Cascade.Image;
 using Galtarix.Locator.ZoneWizard.Properties;
 
 namespace Galtarix.Locator.ZoneWizard

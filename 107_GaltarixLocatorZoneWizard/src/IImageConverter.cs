@@ -1,4 +1,5 @@
 using Galtarix.Cascade.Forms;
+using Galtarix.Cascade.Image;
 using System.Windows.Media;
 
 namespace Galtarix.Locator.ZoneWizard

@@ -1,4 +1,5 @@
 using Galtarix.Cascade.Forms;
+using Galtarix.Cascade.Image;
 using Galtarix.Locator.ZoneWizard.Interfaces;
 using Galtarix.Locator.Viewer;
 using System;

@@ -2,9 +2,7 @@
 // commit holds, written from the files beside them: coclass interfaces (the Guid and interfaces of their ...Class),
 // I... interfaces (the members of the ...Class that implements them), ..._Event interfaces (from the ..._Events
 // source interfaces and their delegates); where neither exists, the type that callers name, with the members that
-// callers use. An engine type that this library's files name in its own namespace is declared here again, deriving
-// from the library that holds it (as tlbimp re-declares an embedded type). Guids that no file gives are derived
-// from the type's name.
+// callers use. Guids that no file gives are derived from the type's name.
 namespace Galtarix.Memphis.FR
 {
     using System;
@@ -68,26 +66,6 @@ namespace Galtarix.Memphis.FR
         event _IMpsPageRecognizerEventsFR_OnReportRecognizedRectEventHandler OnReportRecognizedRect;
         event _IMpsPageRecognizerEventsFR_OnReportPercentageEventHandler OnReportPercentage;
         event _IMpsPageRecognizerEventsFR_OnRotateEventHandler OnRotate;
-    }
-
-    [ComImport, Guid("60625B09-783A-4B2D-9023-75EDA32D4992"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscImage : Galtarix.Cascade.Image.ICscImage
-    {
-    }
-
-    [ComImport, Guid("8BB48FB5-8205-39A4-825E-675AA63AA1C6"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscXDocument : Galtarix.Cascade.XDoc.ICscXDocument
-    {
-    }
-
-    [ComImport, Guid("3247228B-29C7-322C-9622-58CC64837AB6"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscXDocChars : Galtarix.Cascade.XDoc.ICscXDocChars
-    {
-    }
-
-    [ComImport, Guid("FFE9940D-6A2A-48A7-AAB8-6C494C57086A"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public partial interface ICscXDocSubField : Galtarix.Cascade.XDoc.ICscXDocSubField
-    {
     }
 
     [ComImport, Guid("5FF3C7D4-D96D-301D-AAEE-4B03E07B77F1"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]

@@ -1,125 +1,5 @@
 namespace Galtarix.Memphis.FR {
     [System.Runtime.InteropServices.ComImport()]
-    [System.Runtime.InteropServices.Guid("3C9AA3A2-45A0-4103-83A4-2488A14E3682")]
-    [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FDual | System.Runtime.InteropServices.TypeLibTypeFlags.FNonExtensible | System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)]
-    public interface ICscXValue {
-        [System.Runtime.InteropServices.DispId(1)]
-        string Key {
-            // InternalCall with ComImport means the runtime forwards each call to the COM object,
-            // so these members have no managed body and must keep exactly this signature.
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-            [System.Runtime.InteropServices.DispId(1)]
-            [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)]
-            get;
-        }
-        
-        [System.Runtime.InteropServices.DispId(2)]
-        string Value {
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-            [System.Runtime.InteropServices.DispId(2)]
-            [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)]
-            get;
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-            [System.Runtime.InteropServices.DispId(2)]
-            [param: System.Runtime.InteropServices.In()]
-            [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)]
-            set;
-        }
-        
-        [System.Runtime.InteropServices.DispId(3)]
-        bool MustSave {
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-            [System.Runtime.InteropServices.DispId(3)]
-            get;
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-            [System.Runtime.InteropServices.DispId(3)]
-            [param: System.Runtime.InteropServices.In()]
-            set;
-        }
-        
-        [System.Runtime.InteropServices.DispId(4)]
-        bool MustSynchronize {
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-            [System.Runtime.InteropServices.DispId(4)]
-            get;
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-            [System.Runtime.InteropServices.DispId(4)]
-            [param: System.Runtime.InteropServices.In()]
-            set;
-        }
-    }
-    
-    [System.Runtime.InteropServices.ComImport()]
-    [System.Runtime.InteropServices.Guid("5449E488-0590-4914-A746-ACBF4B52DC57")]
-    [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FDual | System.Runtime.InteropServices.TypeLibTypeFlags.FNonExtensible | System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)]
-    public interface ICscXValues {
-        [System.Runtime.InteropServices.DispId(0)]
-        string this[[System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key] {
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-            [System.Runtime.InteropServices.DispId(0)]
-            [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)]
-            get;
-        }
-        
-        /// <summary>
-        /// Add carries a MustSave flag but Set does not, so use Add when that flag matters at
-        /// creation time.
-        /// </summary>
-        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [System.Runtime.InteropServices.DispId(1)]
-        void Add([System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key, [System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Value, [System.Runtime.InteropServices.In()] bool MustSave);
-        
-        /// <summary>
-        /// The get_ prefix comes from how the type library exposes an indexed property. It stays a
-        /// plain method here because C# cannot declare a parameterised property other than the
-        /// indexer.
-        /// </summary>
-        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [System.Runtime.InteropServices.DispId(2)]
-        bool get_ItemExists([System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key);
-        
-        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [System.Runtime.InteropServices.DispId(3)]
-        void Delete([System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key);
-        
-        [System.Runtime.InteropServices.DispId(4)]
-        int Count {
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-            [System.Runtime.InteropServices.DispId(4)]
-            get;
-        }
-        
-        /// <summary>
-        /// Returns the entry object rather than its string, so a caller can read or change MustSave
-        /// and MustSynchronize on an existing key.
-        /// </summary>
-        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [System.Runtime.InteropServices.DispId(5)]
-        [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
-        Galtarix.Memphis.FR.ICscXValue get_ItemByName([System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key);
-        
-        /// <summary>
-        /// The index is a plain int passed by value. Whether it counts from zero or one is decided
-        /// by the COM object, so pair it with Count.
-        /// </summary>
-        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [System.Runtime.InteropServices.DispId(6)]
-        [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
-        Galtarix.Memphis.FR.ICscXValue get_ItemByIndex([System.Runtime.InteropServices.In()] int Index);
-        
-        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [System.Runtime.InteropServices.DispId(7)]
-        void Clear();
-        
-        /// <summary>
-        /// Set takes only a key and a value, leaving the entry's flags as the COM side decides.
-        /// </summary>
-        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [System.Runtime.InteropServices.DispId(8)]
-        void Set([System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Key, [System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Value);
-    }
-    
-    [System.Runtime.InteropServices.ComImport()]
     [System.Runtime.InteropServices.Guid("2B94CCCB-7427-4707-B460-8FC36772E782")]
     [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FDual | System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)]
     public interface IMpsOCRFR {
@@ -137,7 +17,7 @@ namespace Galtarix.Memphis.FR {
         /// </summary>
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(3)]
-        void ReadDocument([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.ICscXDocument pDocument, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.MpsOCRFRSettings pSettings);
+        void ReadDocument([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.ICscXDocument pDocument, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.MpsOCRFRSettings pSettings);
         
         /// <summary>
         /// The licence file and its type go through this call, while
@@ -154,7 +34,7 @@ namespace Galtarix.Memphis.FR {
         /// </summary>
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(7)]
-        void ReadZone([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.ICscXDocument pDocument, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.MpsOCRFRZoneSettings pZoneSettings, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.ICscXDocSubField pResult);
+        void ReadZone([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.ICscXDocument pDocument, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.MpsOCRFRZoneSettings pZoneSettings, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.ICscXDocSubField pResult);
         
         /// <summary>
         /// FHidden keeps this member out of type-library browsers. DispIds 13 and 14 provide a
@@ -193,7 +73,7 @@ namespace Galtarix.Memphis.FR {
         /// </summary>
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(10)]
-        void ReadZoneImage(ref int pImage, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.MpsOCRFRZoneSettings pZoneSettings, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.ICscXDocSubField pResult);
+        void ReadZoneImage(ref int pImage, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.MpsOCRFRZoneSettings pZoneSettings, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.ICscXDocSubField pResult);
         
         /// <summary>
         /// DispId 11 is distinct from ReadZone's DispId 7. Late-bound callers must pick by id, not
@@ -201,7 +81,7 @@ namespace Galtarix.Memphis.FR {
         /// </summary>
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(11)]
-        void ReadZone2([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.ICscXDocument pDocument, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.MpsOCRFRZoneSettings pZoneSettings, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.ICscXDocSubField pResult);
+        void ReadZone2([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.ICscXDocument pDocument, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.MpsOCRFRZoneSettings pZoneSettings, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.ICscXDocSubField pResult);
     }
     
     [System.Runtime.InteropServices.ComImport()]
@@ -383,7 +263,7 @@ namespace Galtarix.Memphis.FR {
         /// </summary>
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(6)]
-        void Recognize([System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.ICscXDocument pCscXDoc, [System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.IMpsPageRecogProfile pMpsProfile, [System.Runtime.InteropServices.In()] int PageNr);
+        void Recognize([System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.ICscXDocument pCscXDoc, [System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.IMpsPageRecogProfile pMpsProfile, [System.Runtime.InteropServices.In()] int PageNr);
         
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(7)]
@@ -405,6 +285,6 @@ namespace Galtarix.Memphis.FR {
         /// </summary>
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(10)]
-        void Recognize2([System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.ICscXDocument pCscXDoc, [System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.IMpsPageRecogProfile pMpsProfile, [System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.IMpsParagraphDetectionParams pMpsParagraphDetectionParams, [System.Runtime.InteropServices.In()] int PageNr, [System.Runtime.InteropServices.In()] bool handleSporadicErrorAsEmptyPage);
+        void Recognize2([System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Cascade.XDoc.ICscXDocument pCscXDoc, [System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.IMpsPageRecogProfile pMpsProfile, [System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Galtarix.Memphis.FR.IMpsParagraphDetectionParams pMpsParagraphDetectionParams, [System.Runtime.InteropServices.In()] int PageNr, [System.Runtime.InteropServices.In()] bool handleSporadicErrorAsEmptyPage);
     }
 }

@@ -29,7 +29,7 @@ Public Class ctlPrProfileFR
         Me.BackColor = Color.Transparent
     End Sub
 
-    Public Sub Init(ByRef Profile As Galtarix.Memphis.Forms.IMpsPageRecogProfile, ByVal Profiles As Galtarix.Memphis.Forms.MpsRecogProfiles, ByVal productName As String) Implements Galtarix.Recognizer.IPageRecogProfileControl.Init
+    Public Sub Init(ByRef Profile As Galtarix.Memphis.FR.IMpsPageRecogProfile, ByVal Profiles As Galtarix.Memphis.Forms.MpsRecogProfiles, ByVal productName As String) Implements Galtarix.Recognizer.IPageRecogProfileControl.Init
         ' Holds off Modified while the controls are filled from the profile.
         m_bLoading = True
         Localize()

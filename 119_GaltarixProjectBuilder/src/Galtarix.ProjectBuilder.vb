@@ -54,7 +54,7 @@ Partial Class frmMain
     ' Handle request to rotate page in display
     Public Sub OnPageRecognizingRotate(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument, _
                      ByVal Index As Integer, _
-                     ByVal Rotation As Galtarix.Memphis.Forms.MpsRotationType, _
+                     ByVal Rotation As Galtarix.Memphis.FR.MpsRotationType, _
                      ByRef bRotated As Boolean, _
                      ByRef bCancel As Boolean) _
                      Implements IDisable.OnPageRecognizingRotate
@@ -333,7 +333,7 @@ Partial Class frmMain
     Private Sub ReadDocNode(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal ProfileId As Integer)
 
         Dim strCurFilePath As String
-        Dim frp As Galtarix.Memphis.Forms.IMpsPageRecogProfile
+        Dim frp As Galtarix.Memphis.FR.IMpsPageRecogProfile
 
         frp = m_Project.RecogProfiles.ItemByID(ProfileId)
         If frp Is Nothing Then

@@ -3,6 +3,7 @@ Option Strict On
 
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Memphis.Forms
+Imports Galtarix.Memphis.FR
 Imports Galtarix.Recognizer
 Imports Galtarix.Locator
 Imports Infragistics.Win

@@ -262,7 +262,7 @@ Friend Partial Class ctlFileLists
 
     End Function
 
-    Public Sub CopySelNodes(ByVal NodeList() As Galtarix.Cascade.Stat.ICscDocNode, ByVal bIsTrainingSet As Boolean, ByVal DefClassId As Integer, ByVal SelectedViewIndex As Integer)
+    Public Sub CopySelNodes(ByVal NodeList() As Galtarix.Cascade.Project.ICscDocNode, ByVal bIsTrainingSet As Boolean, ByVal DefClassId As Integer, ByVal SelectedViewIndex As Integer)
         ' An empty array has UBound -1, which gives a count of 0 and clears the selection.
         Dim nDocNodeCount As Integer = UBound(NodeList) + 1
 

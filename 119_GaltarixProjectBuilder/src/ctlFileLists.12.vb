@@ -108,7 +108,7 @@ Partial Friend Class ctlFileLists
         ' gives an upper bound of 6, which is 7 slots. The loop below uses the row index directly
         ' as the index into m_SelNodeList, so the rows must be in m_SelNodeList order.
         lSelected = UBound(Me.m_SelNodeList) + 1 - Me.Tree_Selection.SelCount
-        Dim cDocsRemaining(UBound(Me.m_SelNodeList) - Me.Tree_Selection.SelCount) As Galtarix.Cascade.Stat.ICscDocNode
+        Dim cDocsRemaining(UBound(Me.m_SelNodeList) - Me.Tree_Selection.SelCount) As Galtarix.Cascade.Project.ICscDocNode
         For lIndex = 0 To Me.Tree_Selection.ListCount - 1
             If Not Me.Tree_Selection.Selected(lIndex) Then
                 cDocsRemaining(lCount) = Me.m_SelNodeList(lIndex)

@@ -148,7 +148,7 @@ Partial Friend Class ctlFileLists
             ' But use them from the proper ProfileIfnormation if available	
             If Not (m_oProject Is Nothing) Then
                 Dim profileId As Int32 = m_oProject.RecogProfiles.DefaultProfileIdPr
-                searchChars = (CType(m_oProject.RecogProfiles.ItemByID(profileId), Galtarix.Memphis.Forms.IMpsPageRecogProfile)).GetWordSeparators
+                searchChars = (CType(m_oProject.RecogProfiles.ItemByID(profileId), Galtarix.Memphis.FR.IMpsPageRecogProfile)).GetWordSeparators
             End If
 
             document.Representations.CreateFromPDF(searchChars)

@@ -626,7 +626,7 @@ Friend Class dlgProgress
 
         If m_XDocInfos.Count = 0 Then Exit Sub
 
-        Dim oProfile As Galtarix.Memphis.Forms.IMpsPageRecogProfile
+        Dim oProfile As Galtarix.Memphis.FR.IMpsPageRecogProfile
 
         Dim totalcount As Integer
         Dim i As Integer

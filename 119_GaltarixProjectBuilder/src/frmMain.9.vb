@@ -124,7 +124,7 @@ Partial Friend Class frmMain
 
 #Region "Result Matrix"
     Private Sub CtlResultMatrix1_BoxClicked1(ByVal e As ctlResultMatrix.BoxClickArgs) Handles CtlResultMatrix.BoxClicked
-        Dim FileNodes() As Galtarix.Cascade.Stat.ICscDocNode = Nothing
+        Dim FileNodes() As Galtarix.Cascade.Project.ICscDocNode = Nothing
 
         e.ResMatrix.FilterDocNodes(e.SrcClassId, e.ClsClassId, FileNodes)
 

@@ -4,6 +4,7 @@ Imports System.Windows.Forms
 Imports Galtarix.Cascade.Collection
 Imports Galtarix.Memphis.Extensions
 Imports Galtarix.Memphis.Forms
+Imports Galtarix.Memphis.FR
 Imports Galtarix.OEM
 Imports Galtarix.Recognizer.View
 Imports Galtarix.Recognizer.Interfaces

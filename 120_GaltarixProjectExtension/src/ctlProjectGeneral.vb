@@ -390,9 +390,9 @@ Public Class ctlProjectGeneral
         ' Profiles of other types are left untouched. AllowRotationByOcr is assigned first so the
         ' loop reads the new value.
         For i As Integer = 0 To m_Project.RecogProfiles.Count - 1
-            Dim recogProfile As Galtarix.Memphis.Forms.IMpsRecogProfile = CType(m_Project.RecogProfiles.Item(i), Galtarix.Memphis.Forms.IMpsRecogProfile)
-            If recogProfile.Type = Memphis.Forms.MpsRecogType.MpsPageRecog Then
-                CType(recogProfile, Galtarix.Memphis.Forms.IMpsPageRecogProfile).DetectOrientation = m_Project.AllowRotationByOcr
+            Dim recogProfile As Galtarix.Memphis.FR.IMpsRecogProfile = CType(m_Project.RecogProfiles.Item(i), Galtarix.Memphis.FR.IMpsRecogProfile)
+            If recogProfile.Type = Memphis.FR.MpsRecogType.MpsPageRecog Then
+                CType(recogProfile, Galtarix.Memphis.FR.IMpsPageRecogProfile).DetectOrientation = m_Project.AllowRotationByOcr
             End If
         Next
 

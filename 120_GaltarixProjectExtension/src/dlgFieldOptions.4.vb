@@ -13,6 +13,7 @@ Imports Infragistics.Win.UltraWinTabControl
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Locator
 Imports Galtarix.Memphis.Forms
+Imports Galtarix.Memphis.FR
 Imports Galtarix.Mailroom.Common
 Imports Galtarix.Recognizer
 Imports Galtarix.Shared

@@ -1,16 +1,11 @@
 // Stand-in for the native engine's image classifier type library wrapper (Galtarix.Cascade.ImageClassifier),
-// which no file of the suite holds: the TIFF representation of a document node, the image classifier view's
-// settings and the image interface as that library names it, with only the members that callers use.
+// which no file of the suite holds: the TIFF representation of a document node and the image classifier view's
+// settings, with only the members that callers use.
 namespace Galtarix.Cascade.ImageClassifier
 {
     using System.Runtime.InteropServices;
     using Galtarix.Cascade.Project;
-
-    /// <summary>The engine's image interface as the image classifier library imports it.</summary>
-    [ComImport, Guid("725DF309-EDB0-31A2-95FE-4EAC06542E59"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscImage : Galtarix.Cascade.Image.ICscImage
-    {
-    }
+    using ICscImage = Galtarix.Cascade.Image.ICscImage;
 
     [ComImport, Guid("B71F354C-2B41-32BA-91E4-C17240271BCC"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface ICscTiffRepresentation : ICscRepresentation

@@ -1,8 +1,5 @@
 using Xunit;
 
-// The dialogs and the connections they test share static state (one ODBC connection, one UI).
-[assembly: CollectionBehavior(DisableTestParallelization = true)]
-
 namespace Galtarix.Database.Tests
 {
     /// <summary>

@@ -39,7 +39,7 @@ Namespace Globals
         ''' -2, -3 and -1 are mapped to the current default IDs. Any other value is passed to
         ''' ItemByID unchanged.
         ''' </summary>
-        Public Function GetRecogProfile(recogProfileId As Integer) As Memphis.Forms.IMpsRecogProfile
+        Public Function GetRecogProfile(recogProfileId As Integer) As Memphis.FR.IMpsRecogProfile
             If recogProfileId = -2 Then
                 Return _mpsRecognitionProfiles.ItemByID(_mpsRecognitionProfiles.DefaultProfileIdZrOcr)
             ElseIf recogProfileId = -3 Then
@@ -74,7 +74,7 @@ Namespace Globals
         ''' Each entry reads "Name (DisplayName)". Returns an empty list when no profile matches
         ''' both type and subtype.
         ''' </summary>
-        Public Function GetRecognitionProfilesListByType(recogType As Memphis.Forms.MpsRecogType, recogSubType As Memphis.Forms.MpsRecogSubtype) As List(Of RecognitionProfilesWrapper.RecognitionProfileInfo)
+        Public Function GetRecognitionProfilesListByType(recogType As Memphis.FR.MpsRecogType, recogSubType As Memphis.FR.MpsRecogSubtype) As List(Of RecognitionProfilesWrapper.RecognitionProfileInfo)
             Dim profileInfos As New List(Of RecognitionProfilesWrapper.RecognitionProfileInfo)
 
             For i As Integer = 0 To _mpsRecognitionProfiles.Count - 1
@@ -95,7 +95,7 @@ Namespace Globals
         ''' Matches only zone-type profiles by their real ID. Sentinels such as -2 are not mapped
         ''' here, unlike GetRecogProfile. Returns Nothing when no profile matches.
         ''' </summary>
-        Public Function GetZoneRecognitionProfile(zoneRecogProfileId As Integer) As Memphis.Forms.IMpsZoneRecogProfile
+        Public Function GetZoneRecognitionProfile(zoneRecogProfileId As Integer) As Memphis.FR.IMpsZoneRecogProfile
             For i As Integer = 0 To _mpsRecognitionProfiles.Count - 1 Step 1
                 Dim currentRecogProfile As Cascade.Project.IMpsRecogProfile = _mpsRecognitionProfiles.Item(i)
                 If currentRecogProfile.Type = Cascade.Project.MpsRecogType.mpsRecogTypeZone AndAlso currentRecogProfile.ID = zoneRecogProfileId Then
@@ -106,22 +106,22 @@ Namespace Globals
             Return Nothing
         End Function
 
-        Public Function GetRecogProfileById(profileId As Integer) As Galtarix.Memphis.Forms.IMpsRecogProfile Implements IRecognitionProfiles.GetRecogProfileById
+        Public Function GetRecogProfileById(profileId As Integer) As Galtarix.Memphis.FR.IMpsRecogProfile Implements IRecognitionProfiles.GetRecogProfileById
             Return GetRecogProfile(profileId)
         End Function
 
-        Public Function GetDefaultPageProfile() As Galtarix.Memphis.Forms.IMpsPageRecogProfile Implements IRecognitionProfiles.GetDefaultPageProfile
+        Public Function GetDefaultPageProfile() As Galtarix.Memphis.FR.IMpsPageRecogProfile Implements IRecognitionProfiles.GetDefaultPageProfile
             Return GetRecogProfile(-1)
         End Function
 
         ''' <summary>
         ''' Subtypes other than OCR and OMR return Nothing.
         ''' </summary>
-        Public Function GetDefaultZoneProfile(zoneRecognitionSubType As Memphis.Forms.MpsRecogSubtype) As Memphis.Forms.IMpsZoneRecogProfile
+        Public Function GetDefaultZoneProfile(zoneRecognitionSubType As Memphis.FR.MpsRecogSubtype) As Memphis.FR.IMpsZoneRecogProfile
             Select Case zoneRecognitionSubType
-                Case Memphis.Forms.MpsRecogSubtype.mpsRecogSubtypeOcr
+                Case Memphis.FR.MpsRecogSubtype.mpsRecogSubtypeOcr
                     Return GetRecogProfile(-2)
-                Case Memphis.Forms.MpsRecogSubtype.mpsRecogSubtypeOmr
+                Case Memphis.FR.MpsRecogSubtype.mpsRecogSubtypeOmr
                     Return GetRecogProfile(-3)
                 Case Else
                     Return Nothing

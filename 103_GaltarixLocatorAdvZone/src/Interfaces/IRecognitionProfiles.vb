@@ -1,4 +1,5 @@
 Imports Galtarix.Memphis.Forms
+Imports Galtarix.Memphis.FR
 
 Namespace Interfaces
     ''' <summary>

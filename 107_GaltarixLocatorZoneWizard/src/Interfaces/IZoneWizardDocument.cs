@@ -1,4 +1,5 @@
 using Galtarix.Cascade.Forms;
+using Galtarix.Cascade.Image;
 using Galtarix.Locator.Viewer;
 
 namespace Galtarix.Locator.ZoneWizard.Interfaces

@@ -1,4 +1,6 @@
+using Galtarix.Cascade.XDoc;
 using Galtarix.Memphis.Forms;
+using Galtarix.Memphis.FR;
 
 namespace Galtarix.ProjectBuilder.Core.Interfaces
 {
