@@ -1,7 +1,7 @@
 // Stand-in for the part of the native engine's locators that every locator type library shares: the
 // extraction method interface (Galtarix.Cascade.Project.ICscExtractionMethod) that a locator definition
-// holds. Compiled into each locator stand-in (TableLoc, InvoiceLoc, DBLoc, FormatLoc, AdvZoneLoc,
-// StandardEvaluator, InvoiceEvaluator); a locator only says what differs from these plain answers.
+// holds. Built here, once: every locator stand-in (TableLoc, FormatLoc, AdvZoneLoc, StandardEvaluator, InvoiceLoc,
+// DBLoc, InvoiceEvaluator) derives from it and only says what differs from these plain answers.
 namespace Galtarix.Cascade.StandIn
 {
     using System;
