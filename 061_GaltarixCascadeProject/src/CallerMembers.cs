@@ -5273,6 +5273,15 @@ namespace Galtarix.Cascade.Project
     {
         [DispId(1)]
         void Save([In, MarshalAs(UnmanagedType.BStr)] string FileName);
+
+        [DispId(3)]
+        int ClassID { get; }
+
+        [DispId(4)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(5)]
+        string ClsResultRepTag { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscXDocNode
