@@ -25,7 +25,7 @@ Public Module modOnlineTraining
     ''' </summary>
     ''' <param name="XDoc">xDoc instance</param>
     ''' <param name="oClass">current class</param>
-    Public Sub SetupTrainingSubfields(ByVal XDoc As Cascade.Project.CscXDocument, ByVal oClass As Cascade.Project.CscClass)
+    Public Sub SetupTrainingSubfields(ByVal XDoc As Cascade.XDoc.CscXDocument, ByVal oClass As Cascade.Project.CscClass)
         ' Fields whose values are all reset to True first, so that only the locators reached
         ' through a field's assignment are trained afterwards.
         Dim subFieldCount As Integer
@@ -153,7 +153,7 @@ Public Module modOnlineTraining
     ''' <param name="LocatorSubType">Sub type name</param>
     ''' <param name="DefLocName">Default locator name if locator is not found</param>
     ''' <returns>Locator index</returns>
-    Public Function GetLocatorIndexByTypeAndName(ByVal oXDoc As Cascade.Project.CscXDocument, _
+    Public Function GetLocatorIndexByTypeAndName(ByVal oXDoc As Cascade.XDoc.CscXDocument, _
                                            ByVal LocatorTypeName As String, _
                                            ByVal LocatorSubType As String, _
                                            ByVal DefLocName As String) As Integer
@@ -544,7 +544,7 @@ Public Module modOnlineTraining
 
     End Sub
 
-    Private Sub GetMaxGapsToNeighborWords(ByVal field As Cascade.Project.CscXDocField, ByVal subfield As Galtarix.Cascade.XDoc.CscXDocSubField, ByVal xDoc As Cascade.Project.CscXDocument)
+    Private Sub GetMaxGapsToNeighborWords(ByVal field As Cascade.XDoc.CscXDocField, ByVal subfield As Galtarix.Cascade.XDoc.CscXDocSubField, ByVal xDoc As Cascade.XDoc.CscXDocument)
         Dim WordL, WordR As Galtarix.Cascade.XDoc.CscXDocWord
         Dim i As Integer
         Dim Words As Galtarix.Cascade.XDoc.CscXDocWords

@@ -1465,7 +1465,7 @@ Public Class MailroomDocument
                                 bPredefinedFormIdentified = True
                                 oClass = m_oMailroomBatch.CascadeProject.ClassByName(sClassName)
                                 If Not oClass Is Nothing Then
-                                    oClass.InitializeXDocFields(DirectCast(oXDoc, Cascade.Project.CscXDocument))
+                                    oClass.InitializeXDocFields(DirectCast(oXDoc, Cascade.XDoc.CscXDocument))
                                 End If
                             End If
 

@@ -45,7 +45,7 @@ Partial Public Class BackgroundRemoval
 		If m_Project Is Nothing OrElse m_Class Is Nothing OrElse m_Project.GetSampleDocCount(m_Class.Name) = 0 Then Exit Sub
 
 		Dim SP As String = m_dlgLocZone.GetSamplePath(m_Class)
-		Dim XDoc As Cascade.Project.CscXDocument = m_Project.GetSampleDoc(m_Class.Name, 0)
+		Dim XDoc As Cascade.XDoc.CscXDocument = m_Project.GetSampleDoc(m_Class.Name, 0)
 
 		' ReDim takes the upper bound, so this gives Count + 1 slots. Index Count is kept for
 		' Seg_Last.
@@ -90,7 +90,7 @@ Partial Public Class BackgroundRemoval
 		If m_Project Is Nothing OrElse m_Class Is Nothing OrElse m_Project.GetSampleDocCount(m_Class.Name) = 0 Then Exit Sub
 
 		Dim SP As String = m_dlgLocZone.GetSamplePath(m_Class)
-		Dim XDoc As Cascade.Project.CscXDocument = m_Project.GetSampleDoc(m_Class.Name, 0)
+		Dim XDoc As Cascade.XDoc.CscXDocument = m_Project.GetSampleDoc(m_Class.Name, 0)
 		If XDoc.IsProtected Then
 			XDoc = GetDecryptXDoc(XDoc.FileName)
 		End If
@@ -113,7 +113,7 @@ Partial Public Class BackgroundRemoval
 	''' definition. The old file is deleted first, so a page with no usable segmentation ends up
 	''' with no BR file rather than a stale one.
 	''' </summary>
-	Private Sub Save(ByVal SamplePath As String, ByVal XDoc As Cascade.Project.CscXDocument, ByVal MP As Integer)
+	Private Sub Save(ByVal SamplePath As String, ByVal XDoc As Cascade.XDoc.CscXDocument, ByVal MP As Integer)
 
 		Dim PageString As String = m_dlgLocZone.PageToString(MP)
 		Dim IP As Integer = m_dlgLocZone.PageToInt(XDoc, MP)
@@ -200,7 +200,7 @@ Partial Public Class BackgroundRemoval
 	''' Returns the cleaned bitonal page, or Nothing in these cases: no project or class,
 	''' registration off, no BR file, no AutoFormsPrep method, or no registration match.
 	''' </summary>
-	Public Function Process(ByVal XDoc As Cascade.Project.CscXDocument, ByVal TP As Integer) As Cascade.Image.CscImage
+	Public Function Process(ByVal XDoc As Cascade.XDoc.CscXDocument, ByVal TP As Integer) As Cascade.Image.CscImage
 
 		If m_Project Is Nothing OrElse m_Class Is Nothing Then Return Nothing
 		If m_ZoneLoc.RegModes = RegMode.regNone Then Return Nothing

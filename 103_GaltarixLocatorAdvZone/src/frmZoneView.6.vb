@@ -86,7 +86,7 @@ Partial Public Class frmZoneView
 
             If Not TiffRepresentation Is Nothing Then
                If Not TiffRepresentation.FileName Is Nothing Then
-                  XDoc = New Cascade.Project.CscXDocument
+                  XDoc = New Cascade.XDoc.CscXDocument
                   Try
                      ' If the import fails, the images are unloaded and XDoc is set to Nothing, so
                      ' no half-imported document reaches ShowXDoc.

@@ -284,7 +284,7 @@ Partial Public Class BatchEditing
 #End Region
 
 #Region "Private Functions"
-    Private Function InternalRotatePage(ByVal oXDocInfo As CscXDocInfo, ByVal nPageIndex As Integer, ByVal eRotationType As Cascade.Project.CscXDocRotationTypeEnum) As Boolean
+    Private Function InternalRotatePage(ByVal oXDocInfo As CscXDocInfo, ByVal nPageIndex As Integer, ByVal eRotationType As Cascade.XDoc.CscXDocRotationTypeEnum) As Boolean
 
         ' The page index must lie in the range 0 to page count minus 1. Outside that range no
         ' rotation happens and False is returned.
@@ -510,7 +510,7 @@ Partial Public Class BatchEditing
     ''' being read from the instance fields.
     ''' </summary>
     Private Shared Sub RaiseEventBeforeRotatePage(ByVal oProject As Cascade.Project.CscProject, ByVal pXDocInfo As CscXDocInfo, ByVal pageIndex As Integer, _
-                                                  ByVal rot As Cascade.Project.CscXDocRotationTypeEnum, ByVal bScriptEventsEnabled As Boolean, ByVal bThrowScriptErrors As Boolean, _
+                                                  ByVal rot As Cascade.XDoc.CscXDocRotationTypeEnum, ByVal bScriptEventsEnabled As Boolean, ByVal bThrowScriptErrors As Boolean, _
                                                   ByRef bCancel As Boolean)
 
         Dim ex As Exception
