@@ -53,7 +53,7 @@ Public Class clsMailroom
 
 #Region "Private fields"
 
-    Private m_IOEM As Galtarix.OEM.IOemServer
+    Private m_IOEM As Galtarix.OEM.IOEM_Server
     Private ReadOnly m_sCaptureAppTitle As String = String.Empty
     Private m_licenseProvider As ILicenseProvider
 
@@ -170,7 +170,7 @@ Public Class clsMailroom
     ''' A supplied OEM object and folder are used as given, and only component licensing runs.
     ''' Without one, OEM and license data are loaded from disk by InitOem.
     ''' </summary>
-    Public Sub New(ByVal licenseProvider As ILicenseProvider, Optional ByVal BatchMode As eBatchMode = eBatchMode.Both, Optional ByVal OEM As Galtarix.OEM.IOemServer = Nothing, Optional ByVal OEMFolder As String = "")
+    Public Sub New(ByVal licenseProvider As ILicenseProvider, Optional ByVal BatchMode As eBatchMode = eBatchMode.Both, Optional ByVal OEM As Galtarix.OEM.IOEM_Server = Nothing, Optional ByVal OEMFolder As String = "")
         m_sCaptureAppTitle = CaptureBackend.Default.CaptureInfo.AppTitle
         m_licenseProvider = licenseProvider
         m_ServerLogger = New ServerLogger()
@@ -222,7 +222,7 @@ Public Class clsMailroom
         End Get
     End Property
 
-    Public ReadOnly Property OEM() As Galtarix.OEM.IOemServer
+    Public ReadOnly Property OEM() As Galtarix.OEM.IOEM_Server
         Get
             Return m_IOEM
         End Get

@@ -25,7 +25,7 @@ Public Class Oemization
     _help = New Help(_OemDocumentReview.ModuleShortcutName, _OemDocumentReview.DefaultRootHostedHelp, getHelpPathFunc)
   End Sub
 
-  Public ReadOnly Property OemDocumentReview() As IOemDocumentReview Implements Galtarix.OEM.IOemization.OemDocumentReview
+  Public ReadOnly Property OemDocumentReview() As IOEM_DocumentReview
     Get
       Return _OemDocumentReview
     End Get
@@ -121,7 +121,7 @@ Public Class Oemization
   ''' </summary>
   Private _privateFolder As String = String.Empty
   Private ReadOnly _help As Help
-  Private _OemDocumentReview As IOemDocumentReview
+  Private _OemDocumentReview As IOEM_DocumentReview
   ''' <summary>
   ''' Fixed here rather than taken from the branding resources, so rebranding never moves the
   ''' registry location.

@@ -15,7 +15,7 @@ Public Class Oemization
    ''' </summary>
    Private _privateFolder As String = String.Empty
    Private ReadOnly _help As Help
-   Private _OemVerification As IOemVerification
+   Private _OemVerification As IOEM_Verification
 
    ''' <summary>
    ''' The name is stored unchecked, so Nothing or an empty string replaces the default as is.
@@ -36,77 +36,77 @@ Public Class Oemization
       _help = New Help(OemVerification.ModuleShortcutName, OemVerification.DefaultRootHostedHelp, getHelpPathFunc)
    End Sub
 
-   Public ReadOnly Property OemVerification() As IOemVerification
+   Public ReadOnly Property OemVerification() As IOEM_Verification
       Get
          Return _OemVerification
       End Get
    End Property
 
-   Public ReadOnly Property License() As Licensing Implements IOemBase.License
+   Public ReadOnly Property License() As Licensing Implements IOemization.License
       Get
          Return _OemVerification.License
       End Get
    End Property
 
-   Public ReadOnly Property ModuleName() As String Implements IOemBase.ModuleName
+   Public ReadOnly Property ModuleName() As String Implements IOemization.ModuleName
       Get
          Return _OemVerification.ModuleName
       End Get
    End Property
 
-   Public ReadOnly Property ProductGaltarixVersion() As String Implements IOemBase.ProductGaltarixVersion
+   Public ReadOnly Property ProductGaltarixVersion() As String Implements IOemization.ProductGaltarixVersion
       Get
          Return _OemVerification.ProductGaltarixVersion
       End Get
    End Property
 
    Public ReadOnly Property IntegratorName() As String _
-      Implements IOemBase.IntegratorName
+      Implements IOemization.IntegratorName
       Get
          Return _OemVerification.IntegratorName
       End Get
    End Property
 
    Public ReadOnly Property PlatformName() As String _
-      Implements IOemBase.PlatformName
+      Implements IOemization.PlatformName
       Get
          Return _OemVerification.PlatformName
       End Get
    End Property
 
    Public ReadOnly Property ProductName() As String _
-      Implements IOemBase.ProductName
+      Implements IOemization.ProductName
       Get
          Return _OemVerification.ProductName
       End Get
    End Property
 
    Public ReadOnly Property ShowLanguageLink() As Boolean _
-      Implements IOemBaseRichClient.ShowLanguageLink
+      Implements IOemization.ShowLanguageLink
       Get
          Return _OemVerification.ShowLanguageLink
       End Get
    End Property
 
-   Public ReadOnly Property ModuleShortcutName As String Implements IOemBase.ModuleShortcutName
+   Public ReadOnly Property ModuleShortcutName As String Implements IOemization.ModuleShortcutName
       Get
          Return _OemVerification.ModuleShortcutName
       End Get
    End Property
 
-   Public ReadOnly Property MsgBoxTitle As String Implements IOemBase.MsgBoxTitle
+   Public ReadOnly Property MsgBoxTitle As String Implements IOemization.MsgBoxTitle
       Get
          Return _OemVerification.MsgBoxTitle
       End Get
    End Property
 
-   Public ReadOnly Property PrivateFolder As String Implements IOemBase.PrivateFolder
+   Public ReadOnly Property PrivateFolder As String Implements IOemization.PrivateFolder
       Get
          Return _privateFolder
       End Get
    End Property
 
-   Public ReadOnly Property RegRoot As String Implements IOemBase.RegRoot
+   Public ReadOnly Property RegRoot As String Implements IOemization.RegRoot
       Get
          ' This key is fixed here and not read from the loaded branding resources, unlike the
          ' other values.
@@ -114,19 +114,19 @@ Public Class Oemization
       End Get
    End Property
 
-   Public Sub HideSplash() Implements IOemBaseRichClient.HideSplash
+   Public Sub HideSplash() Implements IOemization.HideSplash
       _OemVerification.HideSplash()
    End Sub
 
-   Public Sub ShowAbout(ByVal owner As Form) Implements IOemBaseRichClient.ShowAbout
+   Public Sub ShowAbout(ByVal owner As Form) Implements IOemization.ShowAbout
       _OemVerification.ShowAbout(owner)
    End Sub
 
-   Public Sub ShowHelp(Optional topicId As Integer = 0) Implements IOemBaseRichClient.ShowHelp
+   Public Sub ShowHelp(Optional topicId As Integer = 0) Implements IOemization.ShowHelp
       _help.Show(topicId)
    End Sub
 
-   Public Sub ShowSplash() Implements IOemBaseRichClient.ShowSplash
+   Public Sub ShowSplash() Implements IOemization.ShowSplash
       _OemVerification.ShowSplash()
    End Sub
 

@@ -26,7 +26,7 @@ Module modLicensing
         Catch ex As Exception
             ' Each catch passes its own LicenseError value, so the message names the component
             ' that failed.
-            dlgErrorMessage.ShowErrorEx(ex, "", Main._oem.License.GetLicenseError(LicenseError.CscImaging))
+            dlgErrorMessage.ShowErrorEx(ex, "", Main._oem.License.GetLicenseError(LicenseError.Image))
             ApplicationLogger.LogError("modLicensing", "InitComponent_Licensing", "Image license activation failed with error: " & ex.Message)
             Return False
         End Try
@@ -37,7 +37,7 @@ Module modLicensing
             ApplicationLogger.LogDebug("modLicensing", "InitComponent_Licensing", "ProjectLic.ActivateLicense(): Activating Project licensing.")
             projectLic.ActivateLicense("Sample Licensee GmbH", "endless", "", 0) ' placeholder licence key
         Catch ex As Exception
-            dlgErrorMessage.ShowErrorEx(ex, "", Main._oem.License.GetLicenseError(LicenseError.XProject))
+            dlgErrorMessage.ShowErrorEx(ex, "", Main._oem.License.GetLicenseError(LicenseError.Project))
             ApplicationLogger.LogError("modLicensing", "InitComponent_Licensing", "Project license activation failed with error: " & ex.Message)
             Return False
         End Try

@@ -1168,6 +1168,11 @@ namespace Galtarix.Transformation.Product
         /// <summary>
         /// License-Client-provider
         /// </summary>
-        Kc
+        Kc,
+        /// <summary>
+        /// Provider of the capture platform's own licence (the designer's licence dialog reads the
+        /// platform's title for it)
+        /// </summary>
+        Widc
     }
 }

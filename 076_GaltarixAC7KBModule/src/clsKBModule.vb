@@ -361,7 +361,7 @@ Public Class clsKBModule
     Private Function InitOem() As Boolean
         Dim sLocation As String
         Dim sDirectory As String
-        Dim oLicenceData As Galtarix.OEM.clsLicenceData50
+        Dim oLicenceData As Galtarix.Mailroom.Licensing.LicenseData50
 
         sLocation = System.Reflection.Assembly.GetExecutingAssembly().Location
         sDirectory = sLocation.Substring(0, sLocation.LastIndexOf("\"c))

@@ -263,7 +263,7 @@ Public Class clsMailroom
     Private Sub InitOem()
         Dim sDLLLocation As String = [Assembly].GetExecutingAssembly().Location
         Dim sFolder As String = (sDLLLocation.Substring(0, sDLLLocation.LastIndexOf("\"c)))
-        Dim oLicDataAC As Galtarix.OEM.clsLicenceData50
+        Dim oLicDataAC As Galtarix.Mailroom.Licensing.LicenseData50
         Dim oLicProvider As clsLicenseProvider
         Dim configFile As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
         If configFile IsNot Nothing AndAlso configFile.Length > 0 Then

@@ -366,7 +366,7 @@ Public Class clsKBModule
 
     Private Function InitOem() As Boolean
         Dim objLicenseProvider As Galtarix.Licensing.clsLicenseProvider
-        Dim objLicenseData As clsLicenceData50
+        Dim objLicenseData As Galtarix.Mailroom.Licensing.LicenseData50
         Dim sError As String
         Dim sModulePath As String = System.Reflection.Assembly.GetExecutingAssembly.Location
         Dim sModuleFolder As String = sModulePath.Substring(0, sModulePath.LastIndexOf("\"c))

@@ -36,7 +36,7 @@ namespace Galtarix.Capture.Modules
       public string ModuleId;
       public IWin32Window OwnerWindow;
       public string RegRoot;
-      public IOemBaseRichClient Oem;
+      public IOEM_BaseRichClient Oem;
 
       /// <summary>
       /// If this field is set to an valid batch name the selection of a batch by the user will
@@ -45,7 +45,7 @@ namespace Galtarix.Capture.Modules
       public string SelectedBatchName;
 
       public ShowSelectBatchWindowEventArgs(BatchCollectionInfo batchCollectionInfo, BatchFilteringData filterData, List<string> batchFieldNames,
-        List<string> publishedBatchClasses, string moduleId, string regRoot, IOemBaseRichClient oem)
+        List<string> publishedBatchClasses, string moduleId, string regRoot, IOEM_BaseRichClient oem)
       {
         BatchCollectionInfo = batchCollectionInfo;
         FilteringData = filterData;
@@ -196,7 +196,7 @@ namespace Galtarix.Capture.Modules
     private readonly Timer _timerPolling = new Timer();
     private int _remaingSeconds = -1;
     private readonly ModuleType _moduleType;
-    private readonly IOemBaseRichClient _oem;
+    private readonly IOEM_BaseRichClient _oem;
     private IBatchManager _batchManager;
     private readonly Module _reportingSession;
     private readonly ILicenseProvider _licenseProvider;
@@ -204,7 +204,7 @@ namespace Galtarix.Capture.Modules
     private MailroomBatch _mailroomBatch;
     private readonly BatchSettings _batchSettings;
 
-    public BatchManagement(IBatchManager batchManager, ModuleType moduleType, IOemBaseRichClient oemBaseRichClient, 
+    public BatchManagement(IBatchManager batchManager, ModuleType moduleType, IOEM_BaseRichClient oemBaseRichClient, 
       ILicenseProvider licenseProvider, Module reportingSession, bool justRunOneBatch)
     {
       _batchSettings = new BatchSettings(justRunOneBatch);

@@ -40,7 +40,7 @@ Public Class BatchManagementUi
       moduleId As String, _
                                                         owner As IWin32Window, _
       regRoot As String, _
-                                          oem As IOemBaseRichClient) As String
+                                          oem As IOEM_BaseRichClient) As String
       Using frmST As New FrmBatchSelect(batchCollectionInfo, _
          filterData, batchFieldNames, _
          publishedBatchClasses, _

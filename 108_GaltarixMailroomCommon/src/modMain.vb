@@ -33,6 +33,14 @@ Public Module modMain
 
 #End Region
 
+    ''' <summary>
+    ''' The HKLM key of a product's registry section, where the web help's root (value HelpRootPath)
+    ''' is kept: "Transformation" gives "SOFTWARE\Galtarix\Transformation".
+    ''' </summary>
+    Public Function GetWebHelpRegistryPath(ByVal sRegSection As String) As String
+        Return REG_ROOT_COMPANY & "\" & sRegSection
+    End Function
+
 #Region "Members"
     ''' <summary>
     ''' The base name must match the embedded resource, so ROOT_NAMESPACE has to follow the actual

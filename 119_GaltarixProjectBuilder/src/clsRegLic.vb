@@ -18,7 +18,7 @@ Public Class clsRegLic
     ''' <summary>
     ''' Must run before LoadLic or ChangeLic, because InstallLic calls SetLicense on m_OemLicense.
     ''' </summary>
-    Public Sub Init(ByVal oem As IOemProjectBuilder)
+    Public Sub Init(ByVal oem As IOEM_ProjectBuilder)
         m_OemLicense = oem.License
         m_MsgBoxTitle = oem.MsgBoxTitle
     End Sub

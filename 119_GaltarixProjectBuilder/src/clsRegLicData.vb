@@ -48,7 +48,7 @@ Public Class clsRegLicData
         Company = "DEMO"
         LD.DongleNumber = ""
         LD.Expires = Expires
-        LD.LicType = LicenseType.ltDemo
+        LD.LicType = LicenseType.LicenseDemo
         Valid = True
 
         With LD

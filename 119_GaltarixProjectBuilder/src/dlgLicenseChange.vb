@@ -72,7 +72,7 @@ Public Class dlgLicenseChange
 
         ' A demo license blanks name and company so the user has to type them. The Closing checks
         ' then refuse activation while either field is still empty.
-        If m_RegLicCur.LD.LicType = Mailroom.Licensing.LicenseType.eDemoLicense Then
+        If m_RegLicCur.LD.LicType = Mailroom.Licensing.LicenseType.LicenseDemo Then
             ' Demo license has no name and company, only a dongle number, which will be entered by the user
             ' No name and company has to be provided. We need to do this to avoid prefilled edit boxes.
             m_RegLicNew.Name = ""
@@ -122,13 +122,13 @@ Public Class dlgLicenseChange
 
         ' There is no Case Else, so any other LicType leaves the label text unchanged.
         Select Case m_RegLicCur.LD.LicType
-            Case Mailroom.Licensing.LicenseType.eNoLicense
+            Case Mailroom.Licensing.LicenseType.LicenseNone
                 lblEvalCur.Text = My.Resources.dlgLicenseChange_lng.NoLicense
-            Case Mailroom.Licensing.LicenseType.eDemoLicense
+            Case Mailroom.Licensing.LicenseType.LicenseDemo
                 lblEvalCur.Text = My.Resources.dlgLicenseChange_lng.DemoLicense
-            Case Mailroom.Licensing.LicenseType.eEvaluationLicense
+            Case Mailroom.Licensing.LicenseType.LicenseEvaluation
                 lblEvalCur.Text = My.Resources.dlgLicenseChange_lng.EvaluationLicense
-            Case Mailroom.Licensing.LicenseType.ePermanentLicense
+            Case Mailroom.Licensing.LicenseType.LicensePermanent
                 lblEvalCur.Text = My.Resources.dlgLicenseChange_lng.PermanentLicense
         End Select
 
@@ -172,13 +172,13 @@ Public Class dlgLicenseChange
         End If
 
         Select Case m_RegLicNew.LD.LicType
-            Case Mailroom.Licensing.LicenseType.eNoLicense
+            Case Mailroom.Licensing.LicenseType.LicenseNone
                 lblEvalNew.Text = My.Resources.dlgLicenseChange_lng.NoLicense
-            Case Mailroom.Licensing.LicenseType.eDemoLicense
+            Case Mailroom.Licensing.LicenseType.LicenseDemo
                 lblEvalNew.Text = My.Resources.dlgLicenseChange_lng.DemoLicense
-            Case Mailroom.Licensing.LicenseType.eEvaluationLicense
+            Case Mailroom.Licensing.LicenseType.LicenseEvaluation
                 lblEvalNew.Text = My.Resources.dlgLicenseChange_lng.EvaluationLicense
-            Case Mailroom.Licensing.LicenseType.ePermanentLicense
+            Case Mailroom.Licensing.LicenseType.LicensePermanent
                 lblEvalNew.Text = My.Resources.dlgLicenseChange_lng.PermanentLicense
         End Select
 

@@ -23,7 +23,7 @@ Public Class dlgScriptEvents
     Private _closeModeAvailable As Boolean = False
     Private _scriptPropCloseMode As String = ""
     Private _scriptPropModuleType As String = "Rich"
-    Private _oem As IOemProjectBuilder
+    Private _oem As IOEM_ProjectBuilder
     Private _batchInteractiveClosingIndex As Integer = -1
     Private _closeModeChildIndex As Integer = -1
 
@@ -31,7 +31,7 @@ Public Class dlgScriptEvents
         InitializeComponent()
     End Sub
 
-    Public Sub ShowDialog(ByVal ownerWnd As IWin32Window, ByVal oProject As CscProject, ByVal oOemInfo As IOemProjectBuilder)
+    Public Sub ShowDialog(ByVal ownerWnd As IWin32Window, ByVal oProject As CscProject, ByVal oOemInfo As IOEM_ProjectBuilder)
         _oem = oOemInfo
 
         ' Close mode and rich/thin client type are not offered in this edition.

@@ -1,7 +1,7 @@
 Imports Infragistics.Win.UltraWinGrid
 Imports Infragistics.Win.UltraWinDataSource
 Imports Galtarix.Cascade.Project
-Imports Galtarix.Mailroom.Shared.Licensing
+Imports Galtarix.Transformation.Product
 Imports Galtarix.OEM
 Imports Galtarix.Transformation.Licensing
 Imports Galtarix.Transformation.Shared.Registry

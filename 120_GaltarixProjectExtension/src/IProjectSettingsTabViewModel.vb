@@ -6,7 +6,7 @@ Imports Galtarix.TransConf.Repository.Interface
 ''' the project type.
 ''' </summary>
 Public Interface IProjectSettingsTabViewModel
-    Sub Initialize(project As Cascade.Project.CscProject, ioem As IOemProjectBuilder, projectType As ProjectType)
+    Sub Initialize(project As Cascade.Project.CscProject, ioem As IOEM_ProjectBuilder, projectType As ProjectType)
 
     Function AreChangesIrreversible() As Boolean
 

@@ -37,7 +37,7 @@ Public Class ctlCountrySpecificSettings
     ''' <param name="project">The project to initialize the tab for</param>
     ''' <param name="ioem">The Galtarix Embedded OEM interface</param>
     ''' <remarks></remarks>
-    Public Sub Initialize(ByVal project As CscProject, ByVal ioem As IOemProjectBuilder, ByVal projectType As Galtarix.TransConf.Repository.Interface.ProjectType) Implements IProjectSettingsTabViewModel.Initialize
+    Public Sub Initialize(ByVal project As CscProject, ByVal ioem As IOEM_ProjectBuilder, ByVal projectType As Galtarix.TransConf.Repository.Interface.ProjectType) Implements IProjectSettingsTabViewModel.Initialize
         m_oProject = project
         InitCountryList()
         ' Only from here on do user edits reach the project.

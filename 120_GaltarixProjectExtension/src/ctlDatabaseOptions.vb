@@ -43,7 +43,7 @@ Public Class ctlDatabaseOptions
         BackColor = Color.Transparent
     End Sub
 
-    Public Sub Initialize(project As CscProject, ioem As IOemProjectBuilder, projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
+    Public Sub Initialize(project As CscProject, ioem As IOEM_ProjectBuilder, projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
         _projectIsReadOnly = project.ReadOnly
         _projectType = projectType
         If _projectIsReadOnly Then

@@ -32,7 +32,7 @@ Public Class ctlDictionaryOptions
         Me.BackColor = System.Drawing.Color.Transparent
     End Sub
 
-    Public Sub Initialize(ByVal project As Cascade.Project.CscProject, ByVal ioem As Galtarix.OEM.IOemProjectBuilder, ByVal projectType As TransConf.Repository.Interface.ProjectType) Implements IProjectSettingsTabViewModel.Initialize
+    Public Sub Initialize(ByVal project As Cascade.Project.CscProject, ByVal ioem As Galtarix.OEM.IOEM_ProjectBuilder, ByVal projectType As TransConf.Repository.Interface.ProjectType) Implements IProjectSettingsTabViewModel.Initialize
         ' Cached before InitControlsFromProject, because its call to UpdateButtonStates would
         ' otherwise re-enable the buttons disabled above for a read-only project.
         m_ProjectIsReadOnly = project.ReadOnly

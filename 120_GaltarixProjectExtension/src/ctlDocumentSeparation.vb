@@ -42,14 +42,14 @@ Public Class ctlDocumentSeparation
     ''' </summary>
     Private m_bADSOptionChanged As Boolean = False
     Private m_ProjectType As ProjectType
-    Private m_IOEM As IOemProjectBuilder
+    Private m_IOEM As IOEM_ProjectBuilder
     Private m_classificationOnlineLearningIsActiveInServer As Boolean
 
     ''' <summary>
     ''' LocalizeControls and InitControlsFromProject run with m_bDuringLoad True, so their control
     ''' changes do not count as user edits.
     ''' </summary>
-    Public Sub Initialize(project As CscProject, ioem As IOemProjectBuilder, projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
+    Public Sub Initialize(project As CscProject, ioem As IOEM_ProjectBuilder, projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
         m_ProjectType = projectType
         m_Project = project
         m_IOEM = ioem

@@ -34,7 +34,7 @@ Partial Public Class ctlFieldFormatter
         m_bOnInit = False
     End Sub
 
-    Public Sub Initialize(project As CscProject, ioem As Galtarix.OEM.IOemProjectBuilder, projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
+    Public Sub Initialize(project As CscProject, ioem As Galtarix.OEM.IOEM_ProjectBuilder, projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
         m_Project = project
         m_bDuringLoad = True
 

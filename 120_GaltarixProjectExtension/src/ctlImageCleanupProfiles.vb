@@ -59,7 +59,7 @@ Partial Public Class ctlImageCleanupProfiles
 #Region " Public methods "
 
     Public Sub Initialize(
-            project As CscProject, ioem As IOemProjectBuilder, projectType As ProjectType) _
+            project As CscProject, ioem As IOEM_ProjectBuilder, projectType As ProjectType) _
             Implements IProjectSettingsTabViewModel.Initialize
 
         m_Project = project

@@ -62,7 +62,7 @@ Public Class ctlLocalization
     Public Event SettingsChanged()
     Public Event SettingsChanged2()
 
-    Public Sub Initialize(ByVal project As CscProject, ByVal ioem As Galtarix.OEM.IOemProjectBuilder, ByVal projectType As Galtarix.TransConf.Repository.Interface.ProjectType) Implements IProjectSettingsTabViewModel.Initialize
+    Public Sub Initialize(ByVal project As CscProject, ByVal ioem As Galtarix.OEM.IOEM_ProjectBuilder, ByVal projectType As Galtarix.TransConf.Repository.Interface.ProjectType) Implements IProjectSettingsTabViewModel.Initialize
         ' Set the variables
         m_oProject = project
 

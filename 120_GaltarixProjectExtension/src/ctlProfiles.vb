@@ -25,7 +25,7 @@ Public Class ctlProfiles
     Private _zoneRecogProfileRegistry As MpsZoneRecogProfileRegistry
     Private _pageRecogProfileRegistry As MpsPageRecogProfileRegistry
     Private _sortColumn As Integer
-    Private _iOem As IOemProjectBuilder
+    Private _iOem As IOEM_ProjectBuilder
     Private _readOnlyRecognizers As New HashSet(Of String)
 
     Private Const DEFAULT_RECOG_PAGE As String = "RECOG_PAGE_OCR_OMNIPAGE"
@@ -40,7 +40,7 @@ Public Class ctlProfiles
     End Sub
 
     Public Sub Initialize(ByVal project As Galtarix.Cascade.Project.CscProject, _
-                              ByVal ioem As IOemProjectBuilder, ByVal projectType As ProjectType) Implements Galtarix.ProjectExtension.IProjectSettingsTabViewModel.Initialize
+                              ByVal ioem As IOEM_ProjectBuilder, ByVal projectType As ProjectType) Implements Galtarix.ProjectExtension.IProjectSettingsTabViewModel.Initialize
         _cscProject = project
         _iOem = ioem
 

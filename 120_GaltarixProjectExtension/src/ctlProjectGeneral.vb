@@ -61,7 +61,7 @@ Public Class ctlProjectGeneral
     Private Const ONLINELEARNING_DIRECTORY As String = "\MailroomDB\OnlineLearning\"
     Private Const DFLT_ONLINELEARNING_DIRECTORY As String = "\Galtarix Transformation\OnlineLearning\"
 
-    Private m_IOEM As Galtarix.OEM.IOemProjectBuilder
+    Private m_IOEM As Galtarix.OEM.IOEM_ProjectBuilder
 
 #End Region
 
@@ -110,7 +110,7 @@ Public Class ctlProjectGeneral
     ''' The load flag stays set for the whole fill so no change events reach the host. It is cleared
     ''' only after every control holds the project's value.
     ''' </summary>
-    Public Sub Initialize(ByVal project As CscProject, ByVal ioem As Galtarix.OEM.IOemProjectBuilder, ByVal projectType As TransConf.Repository.Interface.ProjectType) Implements IProjectSettingsTabViewModel.Initialize
+    Public Sub Initialize(ByVal project As CscProject, ByVal ioem As Galtarix.OEM.IOEM_ProjectBuilder, ByVal projectType As TransConf.Repository.Interface.ProjectType) Implements IProjectSettingsTabViewModel.Initialize
         m_Project = project
         m_ProjectType = projectType
         m_IOEM = ioem

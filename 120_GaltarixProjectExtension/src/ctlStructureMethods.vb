@@ -54,7 +54,7 @@ Public Class ctlStructureMethods
 #End Region
 
 #Region "public functions"
-    Public Sub Initialize(project As CscProject, ioem As IOemProjectBuilder, projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
+    Public Sub Initialize(project As CscProject, ioem As IOEM_ProjectBuilder, projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
         m_Project = project
         ' These flags are changed only by the hotkeys dialog and are written back in Save.
         m_AllowCustomKeycodes = m_Project.DocumentReviewAllowCustomKeys

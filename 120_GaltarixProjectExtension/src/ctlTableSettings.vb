@@ -23,7 +23,7 @@ Public Class ctlTableSettings
 
     Private m_oOldViewer As Galtarix.Locator.IDocumentViewer
 
-    Private m_IOEM As IOemProjectBuilder
+    Private m_IOEM As IOEM_ProjectBuilder
 
 #End Region
 
@@ -84,7 +84,7 @@ Public Class ctlTableSettings
     ''' Stores the project and OEM builder before any tree is filled, because every Update method
     ''' reads m_oProject.
     ''' </summary>
-    Public Sub Initialize(ByVal project As CscProject, ByVal ioem As IOemProjectBuilder, ByVal projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
+    Public Sub Initialize(ByVal project As CscProject, ByVal ioem As IOEM_ProjectBuilder, ByVal projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
         m_oProject = project
         m_IOEM = ioem
         InitModelTree()

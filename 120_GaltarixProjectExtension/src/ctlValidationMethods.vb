@@ -27,7 +27,7 @@ Public Class ctlValidationMethods
 #End Region
 
 #Region "IProjectSettingsTabViewModel"
-    Public Sub Initialize(project As CscProject, ioem As IOemProjectBuilder, projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
+    Public Sub Initialize(project As CscProject, ioem As IOEM_ProjectBuilder, projectType As ProjectType) Implements IProjectSettingsTabViewModel.Initialize
         ' project und ioem brauchen wir hier noch
         m_Project = project
         m_bIsCebpm = ioem.IsTotalAgility

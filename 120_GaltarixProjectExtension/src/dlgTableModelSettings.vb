@@ -23,7 +23,7 @@ Public Class dlgTableModelSettings
     Private Const COL_COL As Integer = 0  ' First column in tree
     Private Const COL_VIS As Integer = 1  ' Second column in tree
     Private Const COL_DEF As Integer = 2  ' Third column in tree
-    Private m_IOEM As IOemProjectBuilder
+    Private m_IOEM As IOEM_ProjectBuilder
 
     '========================================================================================
 
@@ -45,7 +45,7 @@ Public Class dlgTableModelSettings
     ''' Edits are written directly into oTableModel as the user makes them. The return value only
     ''' reports whether anything changed, and there is no cancel path.
     ''' </summary>
-    Public Function Start(ByVal oParent As IMetaWindow, ByVal oTableModel As CscTableModel, ByVal oProj As CscProject, ByVal IOEM As IOemProjectBuilder) As Boolean
+    Public Function Start(ByVal oParent As IMetaWindow, ByVal oTableModel As CscTableModel, ByVal oProj As CscProject, ByVal IOEM As IOEM_ProjectBuilder) As Boolean
         ' Project and model must be set before InitTree and InitControls, which read both.
         m_oProject = oProj
         Me.m_oTableModel = oTableModel

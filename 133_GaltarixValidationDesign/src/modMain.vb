@@ -10,15 +10,15 @@ Public Module modMain
         End Get
     End Property
     'Member variables
-    Friend _oem As IOemProjectBuilder
+    Friend _oem As IOEM_ProjectBuilder
     Public Const REG_VALUENAME_HelpRootPath As String = "HelpRootPath"
     Public Const WEBHELP_MODULENAME As String = "ProjectBuilder"
     ''' <summary>
     ''' Called from host application to pass in subclassed OEM-specific version of this interface
     ''' </summary>
-    ''' <param name="oem">A class implementing IOemProjectBuilder</param>
+    ''' <param name="oem">A class implementing IOEM_ProjectBuilder</param>
     ''' <remarks></remarks>
-    Public Sub Init(ByVal oem As IOemProjectBuilder)
+    Public Sub Init(ByVal oem As IOEM_ProjectBuilder)
         _oem = oem
     End Sub
 

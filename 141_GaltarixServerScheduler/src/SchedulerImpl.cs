@@ -62,7 +62,7 @@ namespace Galtarix.Server.Scheduler
             }
 
             ServerStartTime = DateTime.Now;
-            _logger.LogScheduler(LogLevel.Startup, string.Format("Start Scheduler (Components Version: {0})", OEM.OemInfo.ComponentGaltarixVersion));
+            _logger.LogScheduler(LogLevel.Startup, string.Format("Start Scheduler (Components Version: {0})", OEM.OEMInfo.ComponentGaltarixVersion));
 
             _autoStartBatchProcessingProcesses = Configuration.Instance.RegistryKeyAutoStartBatchProcessing;
             _logger.LogScheduler(LogLevel.Debug, "AutoStartBatchProcessing = " + _autoStartBatchProcessingProcesses);

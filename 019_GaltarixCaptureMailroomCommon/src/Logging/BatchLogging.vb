@@ -20,11 +20,11 @@ Public Module BatchLogging
       InternalLog(eType, strFunction, strLogText, nErrNumber, bShowOnUi)
    End Sub
 
-   Public Sub StartBatchLogging(logPath As String, batchId As String, instance As Integer, iOem As IOemBaseRichClient)
+   Public Sub StartBatchLogging(logPath As String, batchId As String, instance As Integer, iOem As IOEM_BaseRichClient)
       Call StartBatchLogging(logPath, batchId, iOem.LogFilePrefix, instance, iOem)
    End Sub
 
-   Public Sub StartBatchLogging(logPath As String, batchId As String, logFilePrefix As String, instance As Integer, iOem As IOemBase)
+   Public Sub StartBatchLogging(logPath As String, batchId As String, logFilePrefix As String, instance As Integer, iOem As IOEM_Base)
       Dim moduleName = GetModuleName(iOem)
       ' DOXIS, alternate stream of galtarix
       Dim prefix = If(iOem.IntegratorName = "SER", iOem.LogFilePrefix.Replace("KTM", "DOXiS"), iOem.LogFilePrefix)
@@ -41,7 +41,7 @@ Public Module BatchLogging
       BatchLogger.LogInformation("BatchLogging", "StartBatchLogging", $"{iOem.MsgBoxTitle} (Product Version: {iOem.ProductGaltarixVersion} - Components Version: {iOem.ComponentGaltarixVersion})", MethodStartEnd.None, False)
    End Sub
 
-   Public Sub EndBatchLogging(iOem As IOemBase)
+   Public Sub EndBatchLogging(iOem As IOEM_Base)
       BatchLogger.DeInit(GetModuleName(iOem).ToString())
    End Sub
 
@@ -50,7 +50,7 @@ Public Module BatchLogging
       BatchLogger.Message(eType, "", strFunction, strLogText, MethodStartEnd.None, bShowOnUi)
    End Sub
 
-   Private Function GetModuleName(iOem As IOemBase) As ModuleNames
+   Private Function GetModuleName(iOem As IOEM_Base) As ModuleNames
       ' Order matters because the first match wins. A prefix containing both "VAL" and "DR" counts
       ' as validation.
       If iOem.LogFilePrefix.Contains("VAL") Then

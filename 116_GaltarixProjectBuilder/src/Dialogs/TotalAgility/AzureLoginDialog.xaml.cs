@@ -1,4 +1,3 @@
-using Galtarix.Mailroom.Shared.Concurrent;
 using Galtarix.Shared.WPF;
 using System.Windows.Controls;
 

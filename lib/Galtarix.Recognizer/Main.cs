@@ -1,0 +1,11 @@
+namespace Galtarix.Recognizer
+{
+    /// <summary>
+    /// Where the recognizers keep their settings: the designer sets its registry root's
+    /// "Recognizers" key at its start.
+    /// </summary>
+    public static class Main
+    {
+        public static string RegSection { get; set; } = @"SOFTWARE\Galtarix\Transformation\4.0\Recognizers";
+    }
+}
