@@ -2,7 +2,7 @@ Imports Microsoft.Win32
 Imports Galtarix.OEM
 
 Public Class clsRegLic
-    Private m_OemLicense As Licensing
+    Private m_OemLicense As Galtarix.OEM.Licensing
 
     'MsgBox title
     Private m_MsgBoxTitle As String
