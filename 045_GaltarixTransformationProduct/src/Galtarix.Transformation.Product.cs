@@ -20,6 +20,14 @@ namespace Galtarix.Transformation.Product
         /// </summary>
         ReducedFeatureList = 0,
         /// <summary>
+        /// Server configuration
+        /// </summary>
+        Server = 0x1,
+        /// <summary>
+        /// Master configuration service
+        /// </summary>
+        MasterConfigurationService = 0x2,
+        /// <summary>
         /// Includes enterprise features of KTM for Business
         /// </summary>
         FullFeatureList = 0xFFFF

@@ -6,10 +6,9 @@ using ProductLicenseProvider = Galtarix.Transformation.Product.ILicenseProvider;
 namespace Galtarix.OEM.Product
 {
     /// <summary>
-    /// The designer. Its licence providers are the licence server's; the product offers the full
-    /// feature list.
+    /// The designer. Its licence providers are the licence server's.
     /// </summary>
-    public class ProjectBuilder : ProductModule, IOEM_ProjectBuilder, IProductConfiguration
+    public class ProjectBuilder : ProductModule, IOEM_ProjectBuilder
     {
         public ProjectBuilder() : base("Project Builder", "ProjectBuilder", "GTX_PB")
         {
@@ -32,11 +31,6 @@ namespace Galtarix.OEM.Product
         public ProductLicenseProvider CreateLicenseProvider(object param)
         {
             return new KcLicenseProvider();
-        }
-
-        public ConfigurationTypes GetProductConfiguration()
-        {
-            return ConfigurationTypes.FullFeatureList;
         }
     }
 
