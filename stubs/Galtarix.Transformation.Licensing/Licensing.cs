@@ -1,3 +1,5 @@
+// Stand-in for the maker's licensing library Galtarix.Transformation.Licensing (not in this tree): the message shown
+// when a component licence cannot be activated.
 namespace Galtarix.Transformation.Licensing
 {
     /// <summary>

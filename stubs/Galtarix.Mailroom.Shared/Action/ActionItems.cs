@@ -1,3 +1,5 @@
+// Stand-in for the maker's shared mailroom library Galtarix.Mailroom.Shared (not in this tree): the edit actions that a
+// batch's events record, saved to and loaded from the tracking file.
 using System.Collections.Generic;
 using System.IO;
 using System.Xml.Serialization;

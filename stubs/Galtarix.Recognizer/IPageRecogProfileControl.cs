@@ -1,3 +1,5 @@
+// Stand-in for the maker's recognizer library Galtarix.Recognizer (not in this tree): its registry section and the
+// contract of a page-recogniser profile control.
 using Galtarix.Memphis.FR;
 using Galtarix.Memphis.Forms;
 

@@ -1,3 +1,5 @@
+// Stand-in for the product's OEM assembly Galtarix.OEM.Product (not in this tree), which OEMInfo loads from the exe's
+// folder: the product's names, registry section, versions and modules; its licence providers refuse.
 using System.Collections.Generic;
 using Galtarix.Mailroom.Licensing;
 using Galtarix.Transformation.Product;
