@@ -11,7 +11,7 @@ namespace Galtarix.Bootstrapper.Ux
         /// <summary>
         /// Any constructor exception, including one for null input, gives false with Guid.Empty.
         /// </summary>
-        public static bool TryParse(string input, out Guid resultingGuid)
+        public static bool TryParse(this string input, out Guid resultingGuid)
         {
             try
             {
@@ -28,12 +28,12 @@ namespace Galtarix.Bootstrapper.Ux
         /// <summary>
         /// Unlike TryParse, this throws on malformed input.
         /// </summary>
-        public static Guid ParseGuid(string input)
+        public static Guid ParseGuid(this string input)
         {
             return new Guid(input);
         }
 
-        public static bool TryParse(string input, out Version resultingVersion)
+        public static bool TryParse(this string input, out Version resultingVersion)
         {
             try
             {

@@ -8,7 +8,7 @@ namespace Galtarix.Bootstrapper.Ux.Blockers
     /// </summary>
     public static class ConvertBlockToInstallerResult
     {
-        public static Result Convert(BlockingCode blockingCode)
+        public static Result Convert(this BlockingCode blockingCode)
         {
             switch (blockingCode)
             {

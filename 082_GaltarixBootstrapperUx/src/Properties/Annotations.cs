@@ -87,4 +87,28 @@ namespace Galtarix.Bootstrapper.Ux.Properties
     public sealed class InstantHandleAttribute : Attribute
     {
     }
+
+    /// <summary>
+    /// Indicates that the marked symbol is used implicitly (through reflection or a binding), so it is not reported as unused.
+    /// </summary>
+    [AttributeUsage(AttributeTargets.All)]
+    public sealed class UsedImplicitlyAttribute : Attribute
+    {
+    }
+
+    /// <summary>
+    /// Marks an attribute whose targets count as used implicitly.
+    /// </summary>
+    [AttributeUsage(AttributeTargets.Class)]
+    public sealed class MeansImplicitUseAttribute : Attribute
+    {
+    }
+
+    /// <summary>
+    /// Indicates that a parameter or method takes a path to a file or folder; the view attributes derive from it.
+    /// </summary>
+    [AttributeUsage(AttributeTargets.Parameter | AttributeTargets.Method)]
+    public class PathReferenceAttribute : Attribute
+    {
+    }
 }

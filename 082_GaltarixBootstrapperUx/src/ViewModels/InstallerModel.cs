@@ -313,7 +313,7 @@ namespace Galtarix.Bootstrapper.Ux.ViewModels
             {
                 // A failed plan becomes an install block, so the UI can stop setup instead of
                 // going on to apply.
-                Model.InstallBlocks.Add(new InstallBlock(Properties.Strings.InstallerModel_HandlePlanCompleteEvent_An_error_occurred_during_the_installation__Please_see_the_installation_log_));
+                Model.InstallBlocks.Add(new InstallBlock(Strings.InstallerModel_HandlePlanCompleteEvent_An_error_occurred_during_the_installation__Please_see_the_installation_log_));
             }
             // The engine state is updated before subscribers are raised, so PlanComplete handlers
             // already see PlanningComplete.
@@ -465,7 +465,7 @@ namespace Galtarix.Bootstrapper.Ux.ViewModels
             // other blocks, so the user sees all of them.
             if (Hresult.Failure(detectCompleteEventArgs.Status))
             {
-                Model.InstallBlocks.Add(new InstallBlock(Properties.Strings.InstallerModel_HandleDetectCompleteEvent_An_error_occurred_during_the_installation__Please_see_the_installation_log));
+                Model.InstallBlocks.Add(new InstallBlock(Strings.InstallerModel_HandleDetectCompleteEvent_An_error_occurred_during_the_installation__Please_see_the_installation_log));
             }
             // Order matters here. Blocks are collected first. Requested states of optional
             // packages must be set before their Burn variables are written from those states.
@@ -581,7 +581,7 @@ namespace Galtarix.Bootstrapper.Ux.ViewModels
                 {
                     // One block is added for each missing required bundle. The log line names the
                     // bundle, but the user message does not.
-                    Model.InstallBlocks.Add(new InstallBlock(string.Format(Properties.Strings.InstallerModel_CheckForRequiredBundles_A_bundle_is_missing_which_is_required_for_this_bundle_)));
+                    Model.InstallBlocks.Add(new InstallBlock(string.Format(Strings.InstallerModel_CheckForRequiredBundles_A_bundle_is_missing_which_is_required_for_this_bundle_)));
                     Model.Logger.Log(LogLevel.Error, string.Format("The bundle with upgrade code '{0}' is missing, but is required for this installation.", Dependency.BundleId));
                 }
             }

@@ -8,7 +8,7 @@ namespace Galtarix.Bootstrapper.Ux.ViewModels
     /// Trims spaces and tabs on each line and drops leading and trailing line breaks, keeping inner
     /// empty lines. Example: " a \n\tb\n" gives "a\nb".
     /// </summary>
-    public static string FormatMessageForUi(string inputMessage)
+    public static string FormatMessageForUi(this string inputMessage)
     {
       var result = string.Empty;
       var lines = inputMessage.Split('\n');
@@ -22,7 +22,7 @@ namespace Galtarix.Bootstrapper.Ux.ViewModels
       return result;
     }
 
-    public static string FormatMessageForLog(string inputMessage)
+    public static string FormatMessageForLog(this string inputMessage)
     {
       // Every whitespace run becomes one space, e.g. "a\r\n\tb" gives "a b".
       var result = Regex.Replace(inputMessage, "\\s+|\\n+|\\r+|\\t+", " ", RegexOptions.Multiline);
