@@ -6,6 +6,7 @@ using System.ComponentModel;
 using System.Linq;
 using System.Windows.Input;
 using Galtarix.ConfigSetManager.Annotations;
+using Galtarix.ConfigSetManager.Properties;
 
 namespace Galtarix.ConfigSetManager.Ui
 {

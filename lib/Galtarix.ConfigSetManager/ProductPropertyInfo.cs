@@ -1,0 +1,14 @@
+namespace Galtarix.ConfigSetManager
+{
+    /// <summary>
+    /// A property that the product offers in a settings group: its key, display name, whether it is hidden, and the
+    /// property whose override it follows.
+    /// </summary>
+    public class ProductPropertyInfo
+    {
+        public string Key { get; set; }
+        public string Name { get; set; }
+        public bool Hidden { get; set; }
+        public string DependentProperty { get; set; }
+    }
+}
