@@ -205,12 +205,12 @@ namespace Galtarix.Bootstrapper.Ux.ViewModels
         }
 
         /// <summary>
-        /// While the engine applies, the next package callback cancels it; otherwise the wizard goes back a page, and on
-        /// the first page it asks whether to quit.
+        /// On the progress page the plan is not applied, or the next package callback cancels the apply; otherwise the
+        /// wizard goes back a page, and on the first page it asks whether to quit.
         /// </summary>
         public void Cancel()
         {
-            if (CurrentState.EngineState == EngineState.Applying)
+            if (CurrentViewModelType == ViewModelType.Progress)
             {
                 _cancelRequested = true;
                 return;
@@ -346,6 +346,13 @@ namespace Galtarix.Bootstrapper.Ux.ViewModels
             if (InstallBlocks.Any())
             {
                 ShowError(InstallBlocks.GetReason());
+                return;
+            }
+
+            if (_cancelRequested)
+            {
+                _cancelRequested = false;
+                ChangeToPreviousViewModel();
                 return;
             }
 
