@@ -111,7 +111,7 @@ namespace Galtarix.Cascade.AFC
     {
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("9C483533-4F13-373C-B9D5-95437ED79F8B")]
     public partial interface _ICscAFClassifierEvents_Event
     {
     }

@@ -3945,53 +3945,102 @@ namespace Galtarix.Cascade.XDoc
 
     public partial class CscXDocumentClass : _ICscXDocumentEvents_Event
     {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern event _ICscXDocumentEvents_FieldTextChangedEventHandler FieldTextChanged;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_FieldStateChangedEventHandler FieldStateChanged;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_TableCellTextChangedEventHandler TableCellTextChanged;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_TableCellStateChangedEventHandler TableCellStateChanged;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_TableRowAddedEventHandler TableRowAdded;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_TableRowDeletedEventHandler TableRowDeleted;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_TableRowsClearedEventHandler TableRowsCleared;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_DocumentStateChangedEventHandler DocumentStateChanged;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_DocumentSavedEventHandler DocumentSaved;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_PageStructureChangedEventHandler PageStructureChanged;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_TableRowMovedEventHandler TableRowMoved;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_TableRowsSwappedEventHandler TableRowsSwapped;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_DocumentNextValidationInstanceChangedEventHandler DocumentNextValidationInstanceChanged;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_FieldVerifiedChangedEventHandler FieldVerifiedChanged;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_DocumentVerifiedChangedEventHandler DocumentVerifiedChanged;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_FieldChangedEventHandler FieldChanged;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_TableCellChangedEventHandler TableCellChanged;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_DocumentClassChangedEventHandler DocumentClassChanged;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_PageRotationChangedEventHandler PageRotationChanged;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_DocumentModifiedEventHandler DocumentModified;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_ForceClassificationOnlineLearningChangedEventHandler ForceClassificationOnlineLearningChanged;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_FieldAddedEventHandler FieldAdded;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_OnLoadAcquireDecryptionTokenEventHandler OnLoadAcquireDecryptionToken;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscXDocumentEvents_OnSaveAcquireDecryptionTokenEventHandler OnSaveAcquireDecryptionToken;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_DocumentValidateExecutedEventHandler DocumentValidateExecuted;
     }

@@ -1471,7 +1471,7 @@ namespace Galtarix.Cascade.XDoc
     {
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), ComEventInterface(typeof(_ICscXDocumentEvents), typeof(_ICscXDocumentEvents_EventProvider))]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), ComEventInterface(typeof(_ICscXDocumentEvents), typeof(_ICscXDocumentEvents_EventProvider)), Guid("89281C9E-FF74-32D6-9C26-F8648B4BD6BB")]
     public partial interface _ICscXDocumentEvents_Event
     {
         event _ICscXDocumentEvents_FieldTextChangedEventHandler FieldTextChanged;

@@ -229,7 +229,7 @@ namespace Galtarix.Cascade.Forms
     {
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("D5786484-A701-3C27-B1E9-3BBDE3E247EA")]
     public partial interface _ICscFieldDetectionEvents_Event
     {
     }

@@ -9,24 +9,40 @@ namespace Galtarix.Memphis.Forms
 
     public partial class MpsPageRecognizingClass
     {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern event _IMpsPageRecognizingEvents_OnStartPageProcessingEventHandler OnStartPageProcessing;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _IMpsPageRecognizingEvents_OnEndPageProcessingEventHandler OnEndPageProcessing;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _IMpsPageRecognizingEvents_OnReportRecognizedRectEventHandler OnReportRecognizedRect;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _IMpsPageRecognizingEvents_OnReportPercentageEventHandler OnReportPercentage;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _IMpsPageRecognizingEvents_OnRotateEventHandler OnRotate;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _IMpsPageRecognizingEvents_OnGetRecogProfileByIDEventHandler OnGetRecogProfileByID;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _IMpsPageRecognizingEvents_OnGetRecogProfileByGuidEventHandler OnGetRecogProfileByGuid;
     }
 
     public partial class MpsZoneRecognizingClass
     {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern event _IMpsZoneRecognizingEvents_OnGetRecogProfileByIDEventHandler OnGetRecogProfileByID;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _IMpsZoneRecognizingEvents_OnGetRecogProfileByGuidEventHandler OnGetRecogProfileByGuid;
     }

@@ -562,7 +562,7 @@ namespace Galtarix.Memphis.Forms
     {
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("2180BEA3-46CD-33F6-9157-0161DD3AAA3B")]
     public partial interface _IMpsPageRecognizingEvents_Event
     {
         event _IMpsPageRecognizingEvents_OnStartPageProcessingEventHandler OnStartPageProcessing;
@@ -574,7 +574,7 @@ namespace Galtarix.Memphis.Forms
         event _IMpsPageRecognizingEvents_OnGetRecogProfileByGuidEventHandler OnGetRecogProfileByGuid;
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("9AF8B4F5-161C-318B-9DD2-336CAF032637")]
     public partial interface _IMpsZoneRecognizingEvents_Event
     {
         event _IMpsZoneRecognizingEvents_OnGetRecogProfileByIDEventHandler OnGetRecogProfileByID;

@@ -388,29 +388,47 @@ namespace Galtarix.Cascade.Project
         [MethodImpl(MethodImplOptions.InternalCall)] [DispId(13)] 
         public virtual extern void SetVolumeLicenseWarningThreshold([In] int VolumeID, [In] int Licenses);
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectLicensingEvents_OCRLicenseVolumeWarningEventHandler OCRLicenseVolumeWarning;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectLicensingEvents_ClassificationLicenseVolumeWarningEventHandler ClassificationLicenseVolumeWarning;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectLicensingEvents_ExtractionLicenseVolumeWarningEventHandler ExtractionLicenseVolumeWarning;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectLicensingEvents_LicenseVolumeWarningEventHandler LicenseVolumeWarning;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectLicensingEvents_FallbackToBackupServerEventHandler FallbackToBackupServer;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectLicensingEvents_BackToPrimaryServerEventHandler BackToPrimaryServer;
     }
 
     public partial class CscMultiFieldScriptValidationClass
     {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern event _ICscMultiFieldScriptValidationEvents_ValidateEventHandler Validate;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscMultiFieldScriptValidationEvents_ValidateFolderFieldsEventHandler ValidateFolderFields;
     }
 
     public partial class CscScriptFormatterClass
     {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern event _ICscScriptFormatterEvents_FormatDoubleFieldEventHandler FormatDoubleField;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptFormatterEvents_FormatDateFieldEventHandler FormatDateField;
     }
@@ -425,6 +443,8 @@ namespace Galtarix.Cascade.Project
 
         [DispId(0x12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] 
         public virtual extern void ImportLocatorMethod([In, MarshalAs(UnmanagedType.BStr)] string FileName, [In, MarshalAs(UnmanagedType.BStr)] string ImportPath);
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscLocatorDefEvents_OnPropertyChangedEventHandler OnPropertyChanged;
     }
@@ -443,182 +463,352 @@ namespace Galtarix.Cascade.Project
         [MethodImpl(MethodImplOptions.InternalCall)] [DispId(113)] 
         public virtual extern bool ValidateLicense2([In, MarshalAs(UnmanagedType.BStr)] string HardwareKey, [In, MarshalAs(UnmanagedType.BStr)] string CustomerName, [In, MarshalAs(UnmanagedType.BStr)] string ExpirationDate, [In] int MaxFields, [In] bool ClsOnly, [In] int CheckSum, [In] int Type, [In] bool LayoutCls, [In] bool AFC, [In] bool Finereader, [In] bool Kadmos, [In] bool TableLocator, [In] bool GroupLocators, [In] bool Validation, [In] bool CJK, [In, MarshalAs(UnmanagedType.BStr)] string SoftwareVersion);
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectEvents_OnSaveEventHandler OnSave;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectEvents_OnLoadEventHandler OnLoad;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectEvents_TrainingDocumentEventHandler TrainingDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectEvents_TrainingStartedEventHandler TrainingStarted;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectEvents_TrainingDoneEventHandler TrainingDone;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectEvents_ClassifyingDocumentEventHandler ClassifyingDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectEvents_ClassifyingStartedEventHandler ClassifyingStarted;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectEvents_ClassifyingDoneEventHandler ClassifyingDone;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectEvents_DoEventsEventHandler DoEvents;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectEvents_ScriptWindowClosedEventHandler ScriptWindowClosed;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectEvents_PerformOCROnDemandEventHandler PerformOCROnDemand;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectEvents_XDocPageRotatedEventHandler XDocPageRotated;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectEvents_AskForWritePasswordEventHandler AskForWritePassword;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectEvents_AskForReadPasswordEventHandler AskForReadPassword;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectEvents_OnPropertyChangedEventHandler OnPropertyChanged;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectEvents_OnCollectionChangedEventHandler OnCollectionChanged;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectEvents_DictionaryAutoUpdatedEventHandler DictionaryAutoUpdated;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscProjectEvents_DatabaseAutoUpdatedEventHandler DatabaseAutoUpdated;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscProjectEvents_ShowInKeyingModulesChangedEventHandler ShowInKeyingModulesChanged;
     }
 
     public partial class CscScriptBatchClass
     {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern event _ICscScriptBatchEvents_BeforeSplitDocumentEventHandler BeforeSplitDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterSplitDocumentEventHandler AfterSplitDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeSplitFolderEventHandler BeforeSplitFolder;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterSplitFolderEventHandler AfterSplitFolder;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeMergeDocumentEventHandler BeforeMergeDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterMergeDocumentEventHandler AfterMergeDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeMergeFolderEventHandler BeforeMergeFolder;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterMergeFolderEventHandler AfterMergeFolder;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeDeletePageEventHandler BeforeDeletePage;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterDeletePageEventHandler AfterDeletePage;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeDeleteDocumentEventHandler BeforeDeleteDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterDeleteDocumentEventHandler AfterDeleteDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeDeleteFolderEventHandler BeforeDeleteFolder;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterDeleteFolderEventHandler AfterDeleteFolder;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeMoveFolderEventHandler BeforeMoveFolder;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterMoveFolderEventHandler AfterMoveFolder;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeMoveDocumentEventHandler BeforeMoveDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterMoveDocumentEventHandler AfterMoveDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeMovePageEventHandler BeforeMovePage;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterMovePageEventHandler AfterMovePage;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeCreateDocumentEventHandler BeforeCreateDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterCreateDocumentEventHandler AfterCreateDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeCreateFolderEventHandler BeforeCreateFolder;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterCreateFolderEventHandler AfterCreateFolder;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeAddPageEventHandler BeforeAddPage;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterAddPageEventHandler AfterAddPage;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeAddDocumentEventHandler BeforeAddDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterAddDocumentEventHandler AfterAddDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeCopyDocumentEventHandler BeforeCopyDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterCopyDocumentEventHandler AfterCopyDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeCreateDocumentMovingPageEventHandler BeforeCreateDocumentMovingPage;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_BeforeCreateFolderMovingDocumentEventHandler BeforeCreateFolderMovingDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_OpenEventHandler Open;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_CloseEventHandler Close;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeChangeClassEventHandler BeforeChangeClass;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterChangeClassEventHandler AfterChangeClass;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeConfirmClassEventHandler BeforeConfirmClass;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterConfirmClassEventHandler AfterConfirmClass;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeOverrideDocumentProblemEventHandler BeforeOverrideDocumentProblem;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_BeforeRestoreDocumentProblemEventHandler BeforeRestoreDocumentProblem;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeOverrideFolderProblemEventHandler BeforeOverrideFolderProblem;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_BeforeRestoreFolderProblemEventHandler BeforeRestoreFolderProblem;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeRotatePageEventHandler BeforeRotatePage;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterRotatePageEventHandler AfterRotatePage;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeCopyPageEventHandler BeforeCopyPage;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_AfterCopyPageEventHandler AfterCopyPage;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_OnAddDocumentEventHandler OnAddDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_OnAddPageEventHandler OnAddPage;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_OnCopyPageEventHandler OnCopyPage;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_OnCopyDocumentEventHandler OnCopyDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_OnSplitDocumentEventHandler OnSplitDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_OnMovePageEventHandler OnMovePage;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_OnMoveDocumentEventHandler OnMoveDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_OnDeletePageEventHandler OnDeletePage;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_OnDeleteDocumentEventHandler OnDeleteDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_OnMergeDocumentEventHandler OnMergeDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_OnRotatePageEventHandler OnRotatePage;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_OnAcceptSuggestedClassEventHandler OnAcceptSuggestedClass;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_OnChangeConfidentClassEventHandler OnChangeConfidentClass;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_OnChangeSuggestedClassEventHandler OnChangeSuggestedClass;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_OnClassChangedEventHandler OnClassChanged;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_InteractiveClosingEventHandler InteractiveClosing;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_BeforeSortDocumentsEventHandler BeforeSortDocuments;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_BeforeCopyPageToNewDocumentEventHandler BeforeCopyPageToNewDocument;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _ICscScriptBatchEvents_AfterCopyPageToNewDocumentEventHandler AfterCopyPageToNewDocument;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscScriptBatchEvents_OnCopyPageToNewDocumentEventHandler OnCopyPageToNewDocument;
     }
 
     public partial class CscSingleFieldScriptValidationClass
     {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern event _ICscSingleFieldScriptValidationEvents_ValidateEventHandler Validate;
     }
 

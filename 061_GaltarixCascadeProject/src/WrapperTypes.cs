@@ -2070,7 +2070,7 @@ namespace Galtarix.Cascade.Project
     {
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("ABE606EA-DD3B-38C9-91C6-C0EFBAFB842C")]
     public partial interface _ICscDatabaseEvents_Event
     {
     }
@@ -2082,7 +2082,7 @@ namespace Galtarix.Cascade.Project
         void OnImportDictionary(int state, ref bool Cancel);
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("3049A669-4509-3779-B163-3047D1559550")]
     public partial interface _ICscDictionaryEvents_Event
     {
     }
@@ -2093,30 +2093,30 @@ namespace Galtarix.Cascade.Project
     [ComVisible(false)]
     public delegate void _ICscDictionaryEvents_OnImportDictionaryEventHandler(int state, ref bool Cancel);
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("474FD25C-BE5F-3134-899A-61319D1E042F")]
     public partial interface _ICscFieldEvents_Event
     {
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("A30E8637-3414-3D96-B8F8-D9FC17FC8DC5")]
     public partial interface _ICscLocatorDefEvents_Event
     {
         event _ICscLocatorDefEvents_OnPropertyChangedEventHandler OnPropertyChanged;
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("8BA85068-4202-3F52-B846-5BF58BA301F6")]
     public partial interface _ICscMultiFieldScriptValidationEvents_Event
     {
         event _ICscMultiFieldScriptValidationEvents_ValidateEventHandler Validate;
         event _ICscMultiFieldScriptValidationEvents_ValidateFolderFieldsEventHandler ValidateFolderFields;
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("791C7495-1EBE-3B59-9B26-C0FCFDE2957B")]
     public partial interface _ICscPPGContainerEvents_Event
     {
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("C90C7248-ACC2-3601-8E18-C04E3C5A19E5")]
     public partial interface _ICscProjectEvents_Event
     {
         event _ICscProjectEvents_OnSaveEventHandler OnSave;
@@ -2140,7 +2140,7 @@ namespace Galtarix.Cascade.Project
         event _ICscProjectEvents_ShowInKeyingModulesChangedEventHandler ShowInKeyingModulesChanged;
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("2FCA0C30-0E68-35B5-A21D-6281777B489D")]
     public partial interface _ICscProjectLicensingEvents_Event
     {
         event _ICscProjectLicensingEvents_OCRLicenseVolumeWarningEventHandler OCRLicenseVolumeWarning;
@@ -2151,12 +2151,12 @@ namespace Galtarix.Cascade.Project
         event _ICscProjectLicensingEvents_BackToPrimaryServerEventHandler BackToPrimaryServer;
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("E15B25C6-BD8F-3E85-8323-3E394DF2BC58")]
     public partial interface _ICscPropertyBagEvents_Event
     {
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("E6482F15-34C5-3B4F-84C6-923A010A76F0")]
     public partial interface _ICscScriptBatchEvents_Event
     {
         event _ICscScriptBatchEvents_BeforeSplitDocumentEventHandler BeforeSplitDocument;
@@ -2227,20 +2227,20 @@ namespace Galtarix.Cascade.Project
         event _ICscScriptBatchEvents_OnCopyPageToNewDocumentEventHandler OnCopyPageToNewDocument;
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("8B49D82D-882B-3D0C-A581-858686C0C64A")]
     public partial interface _ICscScriptFormatterEvents_Event
     {
         event _ICscScriptFormatterEvents_FormatDoubleFieldEventHandler FormatDoubleField;
         event _ICscScriptFormatterEvents_FormatDateFieldEventHandler FormatDateField;
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("C1627AB9-D16F-3F20-A7DB-266193872704")]
     public partial interface _ICscSingleFieldScriptValidationEvents_Event
     {
         event _ICscSingleFieldScriptValidationEvents_ValidateEventHandler Validate;
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("C3D0259E-BDA8-3AE2-B34F-BA86BC6AEF0D")]
     public partial interface _ICscValidationRuleEvents_Event
     {
     }

@@ -1,0 +1,166 @@
+// Stand-in for the native document engine (the COM servers behind the wrapper libraries Galtarix.Cascade.Project,
+// Galtarix.Cascade.XDoc, Galtarix.Cascade.Forms, Galtarix.Memphis.Forms, Galtarix.Memphis.FR, Galtarix.Cascade.AFC):
+// the common part of every stand-in object. An engine object keeps the values that are set on it, makes its
+// sub-objects and collections on first use, keeps the handlers of its events, and does not compute what the engine
+// computes (OCR, classification, locating, training): such a call gives no result.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Runtime.InteropServices;
+
+namespace Galtarix.Cascade.Engine
+{
+    internal abstract class EngineObject
+    {
+        /// <summary>Values set on the object (and its sub-objects), by property name.</summary>
+        internal readonly Dictionary<string, object> Values = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
+
+        /// <summary>Values of indexed properties (get_X(a) / set_X(a, v)), by name and index.</summary>
+        internal readonly Dictionary<string, object> IndexedValues = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
+
+        private readonly Dictionary<string, Delegate> handlers = new Dictionary<string, Delegate>(StringComparer.Ordinal);
+
+        /// <summary>The object that holds this one (the collection, the document, the class), where there is one.</summary>
+        public EngineObject Owner { get; internal set; }
+
+        /// <summary>The object behind a wrapper: an engine object that was created with `new` reaches managed code as
+        /// a COM wrapper around the stand-in; this gives the stand-in itself.</summary>
+        public static object Unwrap(object value)
+        {
+            if (value == null || !Marshal.IsComObject(value)) return value;
+            IntPtr unknown = Marshal.GetIUnknownForObject(value);
+            try
+            {
+                return Marshal.GetObjectForIUnknown(unknown);
+            }
+            finally
+            {
+                Marshal.Release(unknown);
+            }
+        }
+
+        /// <summary>The stand-in behind a value, as the given engine object type, or null.</summary>
+        public static T As<T>(object value) where T : class => Unwrap(value) as T;
+
+        protected virtual object GetValue(string name)
+        {
+            object value;
+            return Values.TryGetValue(name, out value) ? value : null;
+        }
+
+        protected T Get<T>(string name) => Convert<T>(GetValue(name));
+
+        protected virtual void Set(string name, object value)
+        {
+            value = Unwrap(value);
+            Values[name] = value;
+            Adopt(value);
+        }
+
+        /// <summary>A sub-object or collection, made on first use.</summary>
+        protected T Child<T>(string name, Func<object> create)
+        {
+            object value;
+            if (!Values.TryGetValue(name, out value) || value == null)
+            {
+                value = create();
+                Values[name] = value;
+                Adopt(value);
+            }
+            return (T)value;
+        }
+
+        internal void Adopt(object value)
+        {
+            var child = value as EngineObject;
+            if (child != null && child.Owner == null && child != this) child.Owner = this;
+        }
+
+        private static string Key(string name, object[] index) =>
+            name + "(" + string.Join(",", index.Select(i => System.Convert.ToString(Unwrap(i), System.Globalization.CultureInfo.InvariantCulture))) + ")";
+
+        protected virtual object GetIndexedValue(string name, object[] index)
+        {
+            object value;
+            return IndexedValues.TryGetValue(Key(name, index), out value) ? value : null;
+        }
+
+        protected virtual void SetIndexedValue(string name, object[] index, object value)
+        {
+            IndexedValues[Key(name, index)] = Unwrap(value);
+        }
+
+        protected T GetIndexed<T>(string name, object[] index) => Convert<T>(GetIndexedValue(name, index));
+
+        protected void SetIndexed(string name, object[] index, object value) => SetIndexedValue(name, index, value);
+
+        /// <summary>A method of the engine. get_X/set_X keep indexed values; any other call is the engine's own work,
+        /// which the stand-in does not do: it gives no result.</summary>
+        protected virtual object Call(string name, object[] args)
+        {
+            if (name.StartsWith("get_", StringComparison.Ordinal))
+                return GetIndexedValue(name.Substring(4), args);
+            if (name.StartsWith("set_", StringComparison.Ordinal) && args.Length > 0)
+            {
+                SetIndexedValue(name.Substring(4), args.Take(args.Length - 1).ToArray(), args[args.Length - 1]);
+                return null;
+            }
+            return null;
+        }
+
+        protected T Call<T>(string name, object[] args) => Convert<T>(Call(name, args));
+
+        protected static T Out<T>(object value) => Convert<T>(value);
+
+        /// <summary>A value as the type that the member gives: nothing set gives the type's empty value.</summary>
+        protected static T Convert<T>(object value)
+        {
+            if (value is T) return (T)value;
+            Type type = typeof(T);
+            if (value == null || value is DBNull)
+                return type == typeof(string) ? (T)(object)string.Empty : default(T);
+            try
+            {
+                if (type.IsEnum) return (T)Enum.ToObject(type, value);
+                if (type == typeof(object)) return (T)value;
+                if (value is IConvertible && typeof(IConvertible).IsAssignableFrom(type))
+                    return (T)System.Convert.ChangeType(value, type, System.Globalization.CultureInfo.InvariantCulture);
+            }
+            catch (Exception)
+            {
+            }
+            return default(T);
+        }
+
+        protected void AddHandler(string name, Delegate handler)
+        {
+            Delegate old;
+            handlers.TryGetValue(name, out old);
+            handlers[name] = Delegate.Combine(old, handler);
+        }
+
+        protected void RemoveHandler(string name, Delegate handler)
+        {
+            Delegate old;
+            if (handlers.TryGetValue(name, out old)) handlers[name] = Delegate.Remove(old, handler);
+        }
+
+        /// <summary>The handlers of an event, to raise it; null where none is added.</summary>
+        protected T Handler<T>(string name) where T : class
+        {
+            Delegate handler;
+            return handlers.TryGetValue(name, out handler) ? handler as T : null;
+        }
+
+        /// <summary>The name of an engine object, where it has one.</summary>
+        internal string NameOf() => System.Convert.ToString(GetValue("Name"));
+
+        /// <summary>The nearest owner of the given type.</summary>
+        internal T Find<T>() where T : class
+        {
+            for (EngineObject o = Owner; o != null; o = o.Owner)
+                if (o is T) return o as T;
+            return null;
+        }
+    }
+}
