@@ -9,34 +9,60 @@ namespace Galtarix.Memphis.FR
 
     public partial class MpsOCRFRClass
     {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern event _IMpsOCRFREvents_ReportRecognizedRectEventHandler ReportRecognizedRect;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _IMpsOCRFREvents_ReportPercentageEventHandler ReportPercentage;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _IMpsOCRFREvents_ReportRecognizerTipEventHandler ReportRecognizerTip;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _IMpsOCRFREvents_StartPageProcessingEventHandler StartPageProcessing;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _IMpsOCRFREvents_EndPageProcessingEventHandler EndPageProcessing;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _IMpsOCRFREvents_TransformationMadeEventHandler TransformationMade;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _IMpsOCRFREvents_OnProgressEventHandler OnProgress;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _IMpsOCRFREvents_OnWarningEventHandler OnWarning;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _IMpsOCRFREvents_OnPageProcessedEventHandler OnPageProcessed;
     }
 
     public partial class MpsPageRecognizerFRClass
     {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern event _IMpsPageRecognizerEventsFR_OnStartPageProcessingEventHandler OnStartPageProcessing;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _IMpsPageRecognizerEventsFR_OnEndPageProcessingEventHandler OnEndPageProcessing;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _IMpsPageRecognizerEventsFR_OnReportRecognizedRectEventHandler OnReportRecognizedRect;
 
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+
         public virtual extern event _IMpsPageRecognizerEventsFR_OnReportPercentageEventHandler OnReportPercentage;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _IMpsPageRecognizerEventsFR_OnRotateEventHandler OnRotate;
     }

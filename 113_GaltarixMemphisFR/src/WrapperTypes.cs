@@ -44,7 +44,7 @@ namespace Galtarix.Memphis.FR
     {
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), ComEventInterface(typeof(_IMpsOCRFREvents), typeof(_IMpsOCRFREvents_EventProvider))]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), ComEventInterface(typeof(_IMpsOCRFREvents), typeof(_IMpsOCRFREvents_EventProvider)), Guid("EAD84404-9656-31D7-82D1-12F09BA39F83")]
     public partial interface _IMpsOCRFREvents_Event
     {
         event _IMpsOCRFREvents_ReportRecognizedRectEventHandler ReportRecognizedRect;
@@ -58,7 +58,7 @@ namespace Galtarix.Memphis.FR
         event _IMpsOCRFREvents_OnPageProcessedEventHandler OnPageProcessed;
     }
 
-    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), ComEventInterface(typeof(_IMpsPageRecognizerEventsFR), typeof(_IMpsPageRecognizerEventsFR_EventProvider))]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), ComEventInterface(typeof(_IMpsPageRecognizerEventsFR), typeof(_IMpsPageRecognizerEventsFR_EventProvider)), Guid("819BDE64-4DE2-310F-ADAD-2E20880E8A6E")]
     public partial interface _IMpsPageRecognizerEventsFR_Event
     {
         event _IMpsPageRecognizerEventsFR_OnStartPageProcessingEventHandler OnStartPageProcessing;
