@@ -85,7 +85,7 @@ namespace Galtarix.Cascade.Engine
         }
 
         /// <summary>Adds an item at the end (or at a position) and makes it the collection's own.</summary>
-        internal object Insert(object item, int position)
+        internal object AddItem(object item, int position)
         {
             item = Unwrap(item);
             if (position < 0 || position > Items.Count) Items.Add(item); else Items.Insert(position, item);
@@ -141,7 +141,7 @@ namespace Galtarix.Cascade.Engine
                         var text = values.OfType<string>().FirstOrDefault();
                         if (text != null) ((EngineObject)item).Values["Name"] = text;
                     }
-                    return Insert(item, position);
+                    return AddItem(item, position);
                 }
             }
             return base.Call(name, args);

@@ -45,7 +45,11 @@ namespace Galtarix.Cascade.Engine
         protected virtual object GetValue(string name)
         {
             object value;
-            return Values.TryGetValue(name, out value) ? value : null;
+            if (Values.TryGetValue(name, out value)) return value;
+            // XCount of a list of values X that AddX keeps
+            if (name.EndsWith("Count", StringComparison.Ordinal) && Values.TryGetValue(name.Substring(0, name.Length - 5) + "List", out value))
+                return ((object[])value).Length;
+            return null;
         }
 
         protected T Get<T>(string name) => Convert<T>(GetValue(name));
@@ -94,18 +98,85 @@ namespace Galtarix.Cascade.Engine
 
         protected void SetIndexed(string name, object[] index, object value) => SetIndexedValue(name, index, value);
 
-        /// <summary>A method of the engine. get_X/set_X keep indexed values; any other call is the engine's own work,
-        /// which the stand-in does not do: it gives no result.</summary>
+        /// <summary>A method of the engine. get_X/set_X keep indexed values; AddX, InsertX, SetXByIndex, RemoveX,
+        /// DeleteX, MoveX, ClearX(s), GetXByIndex, GetX(index), X(index), GetXCount, XUsed and XExists keep a list of
+        /// values X (AddCurrency, Currency(i), CurrencyCount); any other call is the engine's own work, which the
+        /// stand-in does not do: it gives no result.</summary>
         protected virtual object Call(string name, object[] args)
         {
+            object result;
             if (name.StartsWith("get_", StringComparison.Ordinal))
-                return GetIndexedValue(name.Substring(4), args);
+            {
+                result = GetIndexedValue(name.Substring(4), args);
+                return result == null && ListCall(name.Substring(4), args, out result) ? result : GetIndexedValue(name.Substring(4), args);
+            }
             if (name.StartsWith("set_", StringComparison.Ordinal) && args.Length > 0)
             {
                 SetIndexedValue(name.Substring(4), args.Take(args.Length - 1).ToArray(), args[args.Length - 1]);
                 return null;
             }
-            return null;
+            return ListCall(name, args, out result) ? result : null;
+        }
+
+        private static readonly string[] ListVerbs = { "Add", "Insert", "Set", "Remove", "Delete", "Move", "Clear", "Get", "" };
+
+        private bool ListCall(string name, object[] args, out object result)
+        {
+            result = null;
+            foreach (string verb in ListVerbs)
+            {
+                if (!name.StartsWith(verb, StringComparison.Ordinal) || name.Length == verb.Length) continue;
+                string list = name.Substring(verb.Length);
+                bool byIndex = list.EndsWith("ByIndex", StringComparison.Ordinal);
+                if (byIndex) list = list.Substring(0, list.Length - "ByIndex".Length);
+                string tail = new[] { "Count", "Used", "Exists" }.FirstOrDefault(t => list.EndsWith(t, StringComparison.Ordinal) && list.Length > t.Length);
+                if (tail != null && (verb == "Get" || verb == "") && !byIndex) list = list.Substring(0, list.Length - tail.Length);
+                else tail = null;
+                if (verb == "Clear" && !Values.ContainsKey(list + "List") && list.EndsWith("s", StringComparison.Ordinal)) list = list.Substring(0, list.Length - 1);
+                bool known = Values.ContainsKey(list + "List");
+                var items = known ? ((object[])Values[list + "List"]).ToList() : new List<object>();
+                Func<int, int> at = i => { if (i < 0 || i >= items.Count) throw new ArgumentOutOfRangeException("Index", i, list + " has " + items.Count + " items"); return i; };
+                object value = args.Length == 1 ? Unwrap(args[0]) : args.Length > 1 ? args.Select(Unwrap).ToArray() : null;
+                switch (verb)
+                {
+                    case "Add":
+                        if (args.Length == 0) return false;
+                        items.Add(value);
+                        break;
+                    case "Insert":
+                        if (args.Length != 2 || !(args[1] is int)) return false;
+                        items.Insert(Math.Min((int)args[1], items.Count), Unwrap(args[0]));
+                        break;
+                    case "Set":
+                        if (!byIndex || args.Length != 2) return false;
+                        items[at(System.Convert.ToInt32(args[0]))] = Unwrap(args[1]);
+                        break;
+                    case "Remove":
+                    case "Delete":
+                        if (!known || args.Length != 1) return false;
+                        if (value is int) items.RemoveAt(at((int)value)); else items.Remove(value);
+                        break;
+                    case "Move":
+                        if (!known || args.Length != 2) return false;
+                        var moved = items[at(System.Convert.ToInt32(args[0]))];
+                        items.Remove(moved);
+                        items.Insert(Math.Min(System.Convert.ToInt32(args[1]), items.Count), moved);
+                        break;
+                    case "Clear":
+                        if (args.Length != 0) return false;
+                        items.Clear();
+                        break;
+                    default:
+                        if (tail == "Count" && args.Length == 0) result = items.Count;
+                        else if (tail != null && args.Length == 1) result = items.Contains(value);
+                        else if (tail == null && args.Length == 1 && value is int && known) result = items[at((int)value)];
+                        else return false;
+                        return true;
+                }
+                Values[list + "List"] = items.ToArray();
+                return true;
+            }
+            return false;
         }
 
         protected T Call<T>(string name, object[] args) => Convert<T>(Call(name, args));
@@ -151,6 +222,10 @@ namespace Galtarix.Cascade.Engine
             Delegate handler;
             return handlers.TryGetValue(name, out handler) ? handler as T : null;
         }
+
+        /// <summary>Whether a value is written with the object to its file (EngineFile); a document held by a folder,
+        /// for example, is written to its own file instead.</summary>
+        internal virtual bool Persists(string name) => true;
 
         /// <summary>The name of an engine object, where it has one.</summary>
         internal string NameOf() => System.Convert.ToString(GetValue("Name"));

@@ -1,0 +1,213 @@
+// Stand-in for the native document engine: the project (Galtarix.Cascade.Project.CscProjectClass) with its class
+// tree, and the classes and class collections. A project holds a root class whose sub-classes are the base classes;
+// classes are found by name, ID and index, added, renamed, moved and deleted; the project is saved to and loaded from
+// the stand-in's own XML file (EngineFile), with a read password where one is set. The RaiseEvent... calls fire the
+// matching event of the project's script batch. Classification, training and the script engine are the engine's
+// work: such calls give no result.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Security.Cryptography;
+using System.Text;
+using Galtarix.Cascade.Project;
+
+namespace Galtarix.Cascade.Engine
+{
+    internal partial class CscProjectClass
+    {
+        public override CscClass RootClass => Child<CscClass>("RootClass", () => CscClassClass.Named("", 0));
+
+        public override CscClasses BaseClasses => RootClass.SubClasses;
+
+        /// <summary>Every class of the project, base classes first, each followed by its sub-classes.</summary>
+        internal IEnumerable<CscClassClass> AllClasses()
+        {
+            var pending = new Stack<CscClassClass>(((CscClassesClass)RootClass.SubClasses).Items.Cast<CscClassClass>().Reverse());
+            while (pending.Count > 0)
+            {
+                var next = pending.Pop();
+                yield return next;
+                foreach (var sub in ((CscClassesClass)next.SubClasses).Items.Cast<CscClassClass>().Reverse()) pending.Push(sub);
+            }
+        }
+
+        public override int ClassCount => AllClasses().Count();
+
+        public override CscClass get_ClassByName(string ExtractionClass) =>
+            string.IsNullOrEmpty(ExtractionClass) ? RootClass : AllClasses().FirstOrDefault(c => string.Equals(c.Name, ExtractionClass, StringComparison.OrdinalIgnoreCase));
+
+        public override CscClass get_ClassByID(int ClassID) =>
+            ClassID == 0 ? RootClass : AllClasses().FirstOrDefault(c => c.ClassID == ClassID);
+
+        public override CscClass get_ClassByIndex(int Index) => AllClasses().ElementAt(Index);
+
+        public override CscClass AddClass(string ClassName, string ParentClassName)
+        {
+            if (string.IsNullOrEmpty(ClassName)) throw new ArgumentException("A class needs a name", "ClassName");
+            if (get_ClassByName(ClassName) != RootClass && get_ClassByName(ClassName) != null)
+                throw new ArgumentException("The project already has a class " + ClassName, "ClassName");
+            var parent = get_ClassByName(ParentClassName);
+            if (parent == null) throw new ArgumentException("The project has no class " + ParentClassName, "ParentClassName");
+            var added = CscClassClass.Named(ClassName, NextClassId());
+            ((CscClassesClass)parent.SubClasses).AddItem(added, -1);
+            return added;
+        }
+
+        private int NextClassId()
+        {
+            int id = Get<int>("LastClassID") + 1;
+            Values["LastClassID"] = id;
+            return id;
+        }
+
+        private CscClassClass Existing(string name)
+        {
+            var found = string.IsNullOrEmpty(name) ? null : get_ClassByName(name) as CscClassClass;
+            if (found == null) throw new ArgumentException("The project has no class " + name);
+            return found;
+        }
+
+        public override void DeleteClass(string ClassName)
+        {
+            var found = Existing(ClassName);
+            ((CscClassesClass)found.Owner).Items.Remove(found);
+        }
+
+        public override void RenameClass(string OldName, string NewName)
+        {
+            if (get_ClassByName(NewName) != null) throw new ArgumentException("The project already has a class " + NewName, "NewName");
+            Existing(OldName).Values["Name"] = NewName;
+        }
+
+        public override void MoveClass(string ClassName, string NewParentName)
+        {
+            var moved = Existing(ClassName);
+            var parent = get_ClassByName(NewParentName);
+            if (parent == null) throw new ArgumentException("The project has no class " + NewParentName, "NewParentName");
+            for (var up = parent as EngineObject; up != null; up = up.Owner)
+                if (up == moved) throw new ArgumentException("A class cannot move under its own sub-class", "NewParentName");
+            ((CscClassesClass)moved.Owner).Items.Remove(moved);
+            ((CscClassesClass)parent.SubClasses).AddItem(moved, -1);
+        }
+
+        public override void Clear()
+        {
+            Values.Clear();
+            IndexedValues.Clear();
+        }
+
+        public override void Save(string FileName)
+        {
+            Values["FileName"] = FileName;
+            EngineFile.Save(this, FileName);
+        }
+
+        public override void Load(string FileName)
+        {
+            EngineFile.Load(this, FileName);
+            Values["FileName"] = FileName;
+            CheckReadPassword();
+        }
+
+        public override string SaveToString() => EngineFile.SaveToString(this);
+
+        public override void LoadFromString(string projectXml)
+        {
+            EngineFile.LoadFromString(this, projectXml);
+            CheckReadPassword();
+        }
+
+        public override void Copy(string DestinationPath) => EngineFile.Save(this, DestinationPath);
+
+        private static string Hash(string password) =>
+            System.Convert.ToBase64String(SHA256.Create().ComputeHash(Encoding.UTF8.GetBytes(password ?? "")));
+
+        public override void SetReadPassword(string Password)
+        {
+            if (string.IsNullOrEmpty(Password)) Values.Remove("ReadPassword");
+            else Values["ReadPassword"] = Hash(Password);
+        }
+
+        public override void SetWritePassword(string OldPassword, string NewPassword)
+        {
+            object old;
+            if (Values.TryGetValue("WritePassword", out old) && (string)old != Hash(OldPassword))
+                throw new UnauthorizedAccessException("The old write password is wrong");
+            if (string.IsNullOrEmpty(NewPassword)) Values.Remove("WritePassword");
+            else Values["WritePassword"] = Hash(NewPassword);
+        }
+
+        /// <summary>A project with a read password opens only when AskForReadPassword gives it.</summary>
+        private void CheckReadPassword()
+        {
+            object expected;
+            if (!Values.TryGetValue("ReadPassword", out expected)) return;
+            string password = "";
+            bool cancel = false;
+            Handler<_ICscProjectEvents_AskForReadPasswordEventHandler>("AskForReadPassword")?.Invoke(ref password, ref cancel);
+            if (cancel || Hash(password) != (string)expected)
+            {
+                Values.Clear();
+                IndexedValues.Clear();
+                throw new UnauthorizedAccessException("The project is protected by a read password");
+            }
+        }
+
+        protected override object Call(string name, object[] args)
+        {
+            // RaiseEventX asks the engine to fire the script batch's event X (RaiseEventBatchOpen fires Open).
+            if (name.StartsWith("RaiseEvent", StringComparison.Ordinal))
+            {
+                string eventName = name.Substring("RaiseEvent".Length);
+                if (eventName.StartsWith("Batch", StringComparison.Ordinal)) eventName = eventName.Substring("Batch".Length);
+                ((CscScriptBatchClass)ScriptBatch).Raise(eventName, args);
+                return null;
+            }
+            return base.Call(name, args);
+        }
+    }
+
+    internal partial class CscScriptBatchClass
+    {
+        /// <summary>Fires an event of the script batch; ref arguments come back as the handlers set them.</summary>
+        internal void Raise(string name, object[] args)
+        {
+            var handler = Handler<Delegate>(name);
+            if (handler == null || handler.Method.GetParameters().Length != args.Length) return;
+            foreach (var single in handler.GetInvocationList())
+                single.DynamicInvoke(args);
+        }
+    }
+
+    internal partial class CscClassClass
+    {
+        internal static CscClassClass Named(string name, int id)
+        {
+            var named = new CscClassClass();
+            named.Values["Name"] = name;
+            named.Values["ClassID"] = id;
+            return named;
+        }
+
+        public override CscClass ParentClass
+        {
+            get
+            {
+                var parent = Owner?.Owner as CscClassClass;
+                return parent == null || parent.Owner is CscProjectClass ? null : parent;
+            }
+        }
+    }
+
+    internal partial class CscClassesClass
+    {
+        // The engine counts classes from 1.
+        protected override int IndexBase => 1;
+
+        public override CscClass get_ItemByID(int ID) => Items.Cast<CscClass>().FirstOrDefault(c => c.ClassID == ID);
+
+        public override int get_ItemID(int Index) => ((CscClass)Item("ItemByIndex", Index)).ClassID;
+
+        public override bool ItemIDExists(int ID) => get_ItemByID(ID) != null;
+    }
+}

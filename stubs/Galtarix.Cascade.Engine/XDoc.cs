@@ -1,0 +1,391 @@
+// Stand-in for the native document engine: the document (Galtarix.Cascade.XDoc.CscXDocumentClass), its source files
+// and pages, its fields, and the folder (CscXFolderClass) with its document infos and sub-folders. A document made
+// from image files has one page per page of each image (read with System.Drawing; a PDF's pages are counted from its
+// page objects); fields keep their values and raise the document's change events; documents and folders are saved to
+// and loaded from the stand-in's own XML file (EngineFile), a folder's documents each in its own file. OCR, locating
+// and extraction are the engine's work: pages get no text and fields no value that was not set.
+using System;
+using System.Drawing;
+using System.Drawing.Imaging;
+using System.IO;
+using System.Linq;
+using System.Runtime.InteropServices;
+using System.Text.RegularExpressions;
+using Galtarix.Cascade.XDoc;
+
+namespace Galtarix.Cascade.Engine
+{
+    internal partial class CscXDocumentClass
+    {
+        public CscXDocumentClass()
+        {
+            Values["GUID"] = Guid.NewGuid().ToString("B").ToUpperInvariant();
+        }
+
+        public override void RefreshGuid() => Values["GUID"] = Guid.NewGuid().ToString("B").ToUpperInvariant();
+
+        public override void Load(string FileName)
+        {
+            EngineFile.Load(this, FileName);
+            Values["FileName"] = FileName;
+        }
+
+        public override void Save()
+        {
+            if (string.IsNullOrEmpty(FileName)) throw new InvalidOperationException("The document has no file name to save to");
+            EngineFile.Save(this, FileName);
+            Handler<_ICscXDocumentEvents_DocumentSavedEventHandler>("DocumentSaved")?.Invoke();
+        }
+
+        public override void SaveAs(string NewFilename)
+        {
+            Values["FileName"] = NewFilename;
+            Save();
+        }
+
+        public override string SaveToString() => EngineFile.SaveToString(this);
+
+        public override void LoadFromString(string XmlString) => EngineFile.LoadFromString(this, XmlString);
+
+        /// <summary>Makes the document from a source file (an image, a PDF or a text file), one page per page of it.</summary>
+        public override void Import(string FileName, string SourceFileType)
+        {
+            Values.Remove("CDoc");
+            Values.Remove("Pages");
+            Values.Remove("Fields");
+            CDoc.SourceFiles.AppendFile(FileName, SourceFileType);
+        }
+
+        public override CscXDocPages Pages
+        {
+            get
+            {
+                var pages = Child<CscXDocPagesClass>("Pages", () => new CscXDocPagesClass());
+                // One document page per page of the source files.
+                var sourcePages = ((CscCDocPagesClass)CDoc.Pages).Items;
+                while (pages.Items.Count < sourcePages.Count)
+                {
+                    var page = new CscXDocPageClass();
+                    var source = (CscCDocPageClass)sourcePages[pages.Items.Count];
+                    foreach (var key in new[] { "Width", "XRes", "YRes" }) page.Values[key] = source.Values[key];
+                    pages.AddItem(page, -1);
+                }
+                return pages;
+            }
+        }
+
+        public override CscXFolder ParentFolder => Find<CscXFolderClass>();
+
+        public override int IndexInFolder
+        {
+            get
+            {
+                var info = Find<CscXDocInfoClass>();
+                return info == null ? -1 : info.IndexInFolder;
+            }
+        }
+
+        /// <summary>Raises the document's events for a change of the field at an index.</summary>
+        internal void FieldTextChanged(int fieldIndex)
+        {
+            Handler<_ICscXDocumentEvents_FieldTextChangedEventHandler>("FieldTextChanged")?.Invoke(fieldIndex);
+            Handler<_ICscXDocumentEvents_FieldChangedEventHandler>("FieldChanged")?.Invoke(fieldIndex);
+            Handler<_ICscXDocumentEvents_DocumentModifiedEventHandler>("DocumentModified")?.Invoke();
+        }
+    }
+
+    internal partial class CscXDocFieldsClass
+    {
+        public override CscXDocField Create(string Name)
+        {
+            var field = (CscXDocField)Call("Create", new object[] { Name });
+            var document = Owner as CscXDocumentClass;
+            if (document != null) document.FieldAdded(Name);
+            return field;
+        }
+
+        public override bool get_Exists(string Name) => IndexOf(Name) >= 0;
+    }
+
+    internal partial class CscXDocumentClass
+    {
+        internal void FieldAdded(string fieldName) =>
+            Handler<_ICscXDocumentEvents_FieldAddedEventHandler>("FieldAdded")?.Invoke(fieldName);
+    }
+
+    internal partial class CscXDocFieldClass
+    {
+        public override string Text
+        {
+            get { return Get<string>("Text"); }
+            set
+            {
+                bool changed = Text != (value ?? "");
+                Set("Text", value);
+                var fields = Owner as CscXDocFieldsClass;
+                var document = fields?.Owner as CscXDocumentClass;
+                if (changed && document != null) document.FieldTextChanged(fields.Items.IndexOf(this));
+            }
+        }
+
+        public override int Index
+        {
+            get
+            {
+                var fields = Owner as CscXDocFieldsClass;
+                return fields == null ? Get<int>("Index") : fields.Items.IndexOf(this);
+            }
+        }
+
+        /// <summary>Takes the text, confidence and place of one of the field's alternatives.</summary>
+        public override void InitFromAlternative(int Index, CscXDocField pField)
+        {
+            var source = As<CscXDocFieldClass>(pField) ?? this;
+            var alternative = (EngineObject)((CscXDocFieldAlternativesClass)source.Alternatives).Item("ItemByIndex", Index);
+            foreach (var key in new[] { "Confidence", "Left", "Top", "Width", "Height", "PageIndex" })
+                if (alternative.Values.ContainsKey(key)) Values[key] = System.Convert.ToDouble(alternative.Values[key]);
+            Text = System.Convert.ToString(alternative.Values.ContainsKey("Text") ? alternative.Values["Text"] : "");
+        }
+
+        public override void Clear()
+        {
+            Text = "";
+            Values.Remove("Confidence");
+            Values.Remove("Valid");
+            Values.Remove("Alternatives");
+        }
+    }
+
+    internal partial class CscCDocSourceFilesClass
+    {
+        /// <summary>Adds a source file and a page for each of its pages; gives the file's index.</summary>
+        public override int AppendFile(string FileName, string FileType)
+        {
+            if (!File.Exists(FileName)) throw new FileNotFoundException("File not found: " + FileName, FileName);
+            var source = new CscCDocSourceFileClass();
+            source.Values["FileName"] = FileName;
+            source.Values["FileType"] = FileType ?? "";
+            AddItem(source, -1);
+            int sourceIndex = Items.Count - 1;
+            var pages = (CscCDocPagesClass)((CscCDocumentClass)Owner).Pages;
+            foreach (var page in PagesOf(FileName, FileType))
+            {
+                page.Values["SourceFileName"] = FileName;
+                page.Values["SourceFileIndex"] = sourceIndex;
+                page.Values["IndexOfSourceFile"] = sourceIndex;
+                pages.AddItem(page, -1);
+            }
+            return sourceIndex;
+        }
+
+        public override void AppendText(string Text)
+        {
+            var source = new CscCDocSourceFileClass();
+            source.Values["FileName"] = Text;
+            source.Values["FileType"] = "TEXT";
+            AddItem(source, -1);
+        }
+
+        /// <summary>The pages of a source file with their size and resolution, as far as they can be read here.</summary>
+        private static CscCDocPageClass[] PagesOf(string fileName, string fileType)
+        {
+            if (string.Equals(fileType, "PDF", StringComparison.OrdinalIgnoreCase) || fileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase))
+            {
+                int count = Regex.Matches(File.ReadAllText(fileName, System.Text.Encoding.GetEncoding(28591)), @"/Type\s*/Page(?![a-zA-Z])").Count;
+                return Enumerable.Range(0, Math.Max(count, 1)).Select(i => NewPage(i, 0, 0, 0, 0)).ToArray();
+            }
+            try
+            {
+                using (var image = System.Drawing.Image.FromFile(fileName))
+                {
+                    int count = image.FrameDimensionsList.Contains(FrameDimension.Page.Guid) ? image.GetFrameCount(FrameDimension.Page) : 1;
+                    return Enumerable.Range(0, count).Select(i =>
+                    {
+                        image.SelectActiveFrame(FrameDimension.Page, i);
+                        return NewPage(i, image.Width, image.Height, (int)image.HorizontalResolution, (int)image.VerticalResolution);
+                    }).ToArray();
+                }
+            }
+            catch (Exception e) when (e is OutOfMemoryException || e is ArgumentException || e is ExternalException)
+            {
+                // Not an image (a text file, for example): one page.
+                return new[] { NewPage(0, 0, 0, 0, 0) };
+            }
+        }
+
+        private static CscCDocPageClass NewPage(int index, int width, int height, int xRes, int yRes)
+        {
+            var page = new CscCDocPageClass();
+            page.Values["PageIndexInSourceFile"] = index;
+            page.Values["Width"] = width;
+            page.Values["Height"] = height;
+            page.Values["XRes"] = xRes;
+            page.Values["YRes"] = yRes;
+            page.Values["GUID"] = Guid.NewGuid().ToString("B").ToUpperInvariant();
+            return page;
+        }
+    }
+
+    internal partial class CscXDocInfoClass
+    {
+        /// <summary>A document info's document is written to its own file, where it has one.</summary>
+        internal override bool Persists(string name) =>
+            !(name == "XDocument" || name == "CscXDocument") || string.IsNullOrEmpty(Get<string>("FileName"));
+
+        /// <summary>The document, read from its file on first use (or a new one where the info has no file).</summary>
+        public override CscXDocument XDocument
+        {
+            get
+            {
+                object loaded;
+                if (!Values.TryGetValue("XDocument", out loaded) || loaded == null)
+                {
+                    var document = new CscXDocumentClass();
+                    if (!string.IsNullOrEmpty(FileName)) document.Load(FileName);
+                    Set("XDocument", document);
+                    document.Owner = this;
+                    loaded = document;
+                }
+                return (CscXDocument)loaded;
+            }
+        }
+
+        public override CscXDocument CscXDocument => XDocument;
+
+        public override bool IsDocumentLoaded => Values.ContainsKey("XDocument") && Values["XDocument"] != null;
+
+        public override void UnloadDocument() => Values.Remove("XDocument");
+
+        public override int PageCount => XDocument.CDoc.Pages.Count;
+
+        public override string ImageFilename(int Page) => ((CscCDocPageClass)XDocument.CDoc.Pages.ItemByIndex(Page)).SourceFileName;
+
+        public override string get_ImageFilename(int Page) => ImageFilename(Page);
+
+        public override string GetImageFilename(int PageIndex) => ImageFilename(PageIndex);
+
+        public override CscXFolder ParentFolder => Find<CscXFolderClass>();
+
+        public override int IndexInFolder => (Owner as CscXDocInfosClass)?.Items.IndexOf(this) ?? -1;
+
+        public override CscXFolder GetRootFolder() => ((CscXFolderClass)ParentFolder)?.GetRootFolder();
+
+        public override void ReplaceXDoc(CscXDocument pXDoc)
+        {
+            Set("XDocument", pXDoc);
+            var document = As<CscXDocumentClass>(pXDoc);
+            if (document != null) document.Owner = this;
+        }
+    }
+
+    internal partial class CscXDocInfosClass
+    {
+        public override CscXDocInfo AddByFilename(string XDocFileName) => InsertByFilename(XDocFileName, -1);
+
+        public override CscXDocInfo InsertByFilename(string XDocFileName, int Index)
+        {
+            var info = new CscXDocInfoClass();
+            info.Values["FileName"] = XDocFileName;
+            return (CscXDocInfo)AddItem(info, Index);
+        }
+
+        public override CscXDocInfo CreateByFilename(string XDocFileName, int Index) => InsertByFilename(XDocFileName, Index);
+
+        public override CscXDocInfo AddByXDoc(CscXDocument pXDoc) => InsertByXDoc(pXDoc, -1);
+
+        public override CscXDocInfo InsertByXDoc(CscXDocument pXDoc, int Index)
+        {
+            var info = new CscXDocInfoClass();
+            var document = As<CscXDocumentClass>(pXDoc);
+            info.Values["FileName"] = document?.FileName ?? "";
+            info.ReplaceXDoc(pXDoc);
+            return (CscXDocInfo)AddItem(info, Index);
+        }
+    }
+
+    internal partial class CscXFolderClass
+    {
+        public override void Load(string FileName)
+        {
+            EngineFile.Load(this, FileName);
+            Values["FileName"] = FileName;
+        }
+
+        /// <summary>Saves the folder to its file and each loaded document of it (and of its sub-folders) to its own.</summary>
+        public override void Save()
+        {
+            if (string.IsNullOrEmpty(FileName)) throw new InvalidOperationException("The folder has no file name to save to");
+            SaveDocuments();
+            EngineFile.Save(this, FileName);
+        }
+
+        private void SaveDocuments()
+        {
+            foreach (CscXDocInfoClass info in ((CscXDocInfosClass)DocInfos).Items)
+                if (info.IsDocumentLoaded && !string.IsNullOrEmpty(info.FileName))
+                    EngineFile.Save(As<EngineObject>(info.Values["XDocument"]), info.FileName);
+            foreach (CscXFolderClass folder in ((CscXFoldersClass)Folders).Items)
+                folder.SaveDocuments();
+        }
+
+        public override CscXFolder ParentFolder => Find<CscXFolderClass>();
+
+        public override bool IsRootFolder => ParentFolder == null;
+
+        public override CscXFolder GetRootFolder() => ParentFolder == null ? this : ParentFolder.GetRootFolder();
+
+        public override int Level => ParentFolder == null ? 0 : ParentFolder.Level + 1;
+
+        public override int IndexInFolder => (Owner as CscXFoldersClass)?.Items.IndexOf(this) ?? -1;
+
+        /// <summary>The documents of the folder and its sub-folders, in order.</summary>
+        private System.Collections.Generic.IEnumerable<CscXDocInfoClass> AllDocuments() =>
+            ((CscXDocInfosClass)DocInfos).Items.Cast<CscXDocInfoClass>()
+                .Concat(((CscXFoldersClass)Folders).Items.Cast<CscXFolderClass>().SelectMany(f => f.AllDocuments()));
+
+        private System.Collections.Generic.IEnumerable<CscXFolderClass> AllFolders() =>
+            new[] { this }.Concat(((CscXFoldersClass)Folders).Items.Cast<CscXFolderClass>().SelectMany(f => f.AllFolders()));
+
+        public override int GetTotalDocumentCount() => AllDocuments().Count();
+
+        public override int GetTotalFolderCount() => AllFolders().Count() - 1;
+
+        public override CscXDocInfo GetDocInfoByGlobalIndex(int Index) => AllDocuments().ElementAt(Index);
+
+        public override CscXFolder GetFolderByGlobalIndex(int GlobalFolderIndex) => AllFolders().Skip(1).ElementAt(GlobalFolderIndex);
+
+        public override int GetNotVerifiedDocumentCount() => AllDocuments().Count(d => !d.Verified);
+
+        public override void MoveDocumentIntoFolder(CscXDocInfo XDocInfo, int Index)
+        {
+            var info = As<CscXDocInfoClass>(XDocInfo);
+            (info.Owner as CscXDocInfosClass)?.Items.Remove(info);
+            ((CscXDocInfosClass)DocInfos).AddItem(info, Index);
+        }
+
+        /// <summary>A document for each image file of a folder (and its sub-folders, as documents or as folders).</summary>
+        public override void InitFromDirectory(string Path, bool ReadRecursive, bool ReadRecursiveAsFolders, bool Arg4)
+        {
+            var images = new[] { ".tif", ".tiff", ".png", ".jpg", ".jpeg", ".bmp", ".gif" };
+            foreach (var file in Directory.GetFiles(Path).OrderBy(f => f, StringComparer.OrdinalIgnoreCase)
+                         .Where(f => images.Contains(System.IO.Path.GetExtension(f).ToLowerInvariant())))
+            {
+                var document = new CscXDocumentClass();
+                document.Import(file, "TIFF");
+                var info = (CscXDocInfoClass)((CscXDocInfosClass)DocInfos).AddByXDoc(document);
+                info.Values["FileName"] = "";
+            }
+            if (!ReadRecursive) return;
+            foreach (var directory in Directory.GetDirectories(Path).OrderBy(d => d, StringComparer.OrdinalIgnoreCase))
+            {
+                CscXFolderClass target = this;
+                if (ReadRecursiveAsFolders)
+                {
+                    target = new CscXFolderClass();
+                    ((CscXFoldersClass)Folders).AddItem(target, -1);
+                }
+                target.InitFromDirectory(directory, true, ReadRecursiveAsFolders, Arg4);
+            }
+        }
+    }
+}
