@@ -20,6 +20,11 @@
 #define CLASS_E_NOAGGREGATION ((int32_t)0x80040110)
 #define REGDB_E_CLASSNOTREG ((int32_t)0x80040154)
 
+/* Exported by the runtime, not in its installed headers: a P/Invoke call runs in GC-safe mode, so the runtime's own
+ * functions are called in a GC-unsafe region, as Mono's MONO_ENTER_GC_UNSAFE does. */
+extern void *mono_threads_enter_gc_unsafe_region(void **stackdata);
+extern void mono_threads_exit_gc_unsafe_region(void *cookie, void **stackdata);
+
 typedef struct { uint32_t data1; uint16_t data2, data3; uint8_t data4[8]; } GUID;
 
 static MonoString *guid_string(MonoDomain *domain, const GUID *g)
@@ -43,17 +48,12 @@ static MonoMethod *engine_factory(void)
     return factory ? mono_class_get_method_from_name(factory, "CreateInstance", 2) : NULL;
 }
 
-int32_t CoCreateInstance(const GUID *clsid, void *outer, uint32_t context, const GUID *iid, void **result)
+static int32_t create_instance(const GUID *clsid, const GUID *iid, void **result)
 {
     MonoDomain *domain = mono_domain_get();
-    MonoMethod *create;
+    MonoMethod *create = engine_factory();
     MonoObject *exception = NULL, *pointer;
     void *args[2];
-    (void)context;
-    if (!result) return E_POINTER;
-    *result = NULL;
-    if (outer) return CLASS_E_NOAGGREGATION;
-    create = engine_factory();
     if (!create) return REGDB_E_CLASSNOTREG;
     args[0] = guid_string(domain, clsid);
     args[1] = guid_string(domain, iid);
@@ -61,4 +61,18 @@ int32_t CoCreateInstance(const GUID *clsid, void *outer, uint32_t context, const
     if (exception || !pointer) return E_FAIL;
     *result = *(void **)mono_object_unbox(pointer);
     return *result ? S_OK : REGDB_E_CLASSNOTREG;
+}
+
+int32_t CoCreateInstance(const GUID *clsid, void *outer, uint32_t context, const GUID *iid, void **result)
+{
+    void *stackdata, *cookie;
+    int32_t hr;
+    (void)context;
+    if (!result) return E_POINTER;
+    *result = NULL;
+    if (outer) return CLASS_E_NOAGGREGATION;
+    cookie = mono_threads_enter_gc_unsafe_region(&stackdata);
+    hr = create_instance(clsid, iid, result);
+    mono_threads_exit_gc_unsafe_region(cookie, &stackdata);
+    return hr;
 }
