@@ -100,7 +100,9 @@ namespace Galtarix.Cascade.Engine
             object first = args.Length > 0 ? Unwrap(args[0]) : null;
             if (member == "GetEnumerator" || member == "_NewEnum") return GetEnumerator();
             if (member == "Count") return Items.Count;
-            switch (args.Length == 0 && Verb(member) != "Clear" ? null : Verb(member))
+            string verb = Verb(member);
+            if (args.Length == 0 && verb != "Clear" && verb != "Add") verb = null;
+            switch (verb)
             {
                 case "Exists":
                     return IndexOf(first) >= IndexBase;

@@ -389,3 +389,77 @@ namespace Galtarix.Cascade.Engine
         }
     }
 }
+
+namespace Galtarix.Cascade.Engine
+{
+    using System.Linq;
+    using Galtarix.Cascade.XDoc;
+
+    internal partial class CscXValuesClass
+    {
+        private CscXValueClass Find(string key) =>
+            Items.Cast<CscXValueClass>().FirstOrDefault(v => string.Equals(v.Key, key, System.StringComparison.OrdinalIgnoreCase));
+
+        /// <summary>Sets the value of a key, adding the key where the values have none.</summary>
+        public override void Set(string Key, string NewValue) => Add(Key, NewValue, false);
+
+        public override void Add(string Arg1, string GUID, bool Arg3)
+        {
+            var value = Find(Arg1);
+            if (value == null)
+            {
+                value = new CscXValueClass();
+                value.Values["Key"] = Arg1;
+                AddItem(value, -1);
+            }
+            value.Values["Value"] = GUID;
+            value.Values["MustSynchronize"] = Arg3;
+        }
+
+        public override string this[string Name] => Find(Name)?.Value ?? "";
+
+        public override CscXValue ItemByName(string Name) => Find(Name);
+
+        public override bool ItemExists(string Arg1) => Find(Arg1) != null;
+
+        public override bool get_ItemExists(string Arg1) => Find(Arg1) != null;
+
+        public override void Delete(string Key)
+        {
+            var value = Find(Key);
+            if (value != null) Items.Remove(value);
+        }
+    }
+
+    internal partial class CscXDocTableRowClass
+    {
+        /// <summary>A row has a cell for each column of its table, named as the column.</summary>
+        public override CscXDocTableCells Cells
+        {
+            get
+            {
+                var cells = Child<CscXDocTableCellsClass>("Cells", () => new CscXDocTableCellsClass());
+                var table = Owner?.Owner as CscXDocTableClass;
+                var columns = table == null ? null : ((EngineCollection)table.Columns).Items;
+                while (columns != null && cells.Items.Count < columns.Count)
+                {
+                    var cell = new CscXDocTableCellClass();
+                    cell.Values["ColumnName"] = ((EngineObject)columns[cells.Items.Count]).NameOf();
+                    cell.Values["Name"] = cell.Values["ColumnName"];
+                    cells.AddItem(cell, -1);
+                }
+                return cells;
+            }
+        }
+    }
+
+    internal partial class CscXDocTableRowsClass
+    {
+        public override void Swap(int Index1, int Index2)
+        {
+            var first = Items[Index1];
+            Items[Index1] = Items[Index2];
+            Items[Index2] = first;
+        }
+    }
+}
