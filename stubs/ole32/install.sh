@@ -8,4 +8,4 @@ set -e
 dir=${1:-/usr/local/lib}
 mkdir -p "$dir"
 gcc -shared -fPIC -O2 -Wall $(pkg-config --cflags mono-2) -o "$dir/libole32.so" "$(dirname "$0")/ole32.c"
-if [ -z "$1" ]; then ldconfig; fi
+if [ -z "$1" ]; then ldconfig 2>/dev/null || /sbin/ldconfig; fi
