@@ -1,18 +1,36 @@
+using System;
 using System.IO;
 using System.IO.Pipes;
 using System.Text;
+using Newtonsoft.Json;
+using Newtonsoft.Json.Linq;
 
 namespace Galtarix.NLP.Salience.Server
 {
     public class NamedPipeChannel : ICommunicationChannel
     {
         private readonly NamedPipeServerStream _serverStream;
+        // Set where the pipe is a byte stream: there a request ends where its JSON text ends.
+        private readonly JsonTextReader _byteStreamReader;
 
         public NamedPipeChannel(string pipeName)
         {
-            // Message mode lets ReadRequest rely on IsMessageComplete to find where one request
-            // ends, so each write is one message.
-            _serverStream = new NamedPipeServerStream(pipeName, PipeDirection.InOut, NamedPipeServerStream.MaxAllowedServerInstances, PipeTransmissionMode.Message);
+            try
+            {
+                // Message mode lets ReadRequest rely on IsMessageComplete to find where one request
+                // ends, so each write is one message.
+                _serverStream = new NamedPipeServerStream(pipeName, PipeDirection.InOut, NamedPipeServerStream.MaxAllowedServerInstances, PipeTransmissionMode.Message);
+            }
+            catch (PlatformNotSupportedException)
+            {
+                // Mono on Unix has no message mode: the pipe is a Unix socket, /tmp/CoreFxPipe_<pipeName>.
+                _serverStream = new NamedPipeServerStream(pipeName, PipeDirection.InOut, NamedPipeServerStream.MaxAllowedServerInstances, PipeTransmissionMode.Byte);
+                _byteStreamReader = new JsonTextReader(new StreamReader(_serverStream, new UTF8Encoding(false), false, 1024, true))
+                {
+                    SupportMultipleContent = true,
+                    DateParseHandling = DateParseHandling.None
+                };
+            }
         }
 
         public void WaitForConnection()
@@ -25,6 +43,11 @@ namespace Galtarix.NLP.Salience.Server
             var rawResponse = Encoding.UTF8.GetBytes(response);
             _serverStream.Write(rawResponse, 0, rawResponse.Length);
             _serverStream.Flush();
+            if (_byteStreamReader != null)
+            {
+                // A Unix socket keeps what was written readable for the client; there is no drain to wait for.
+                return;
+            }
             // Blocks until the client has read everything written, so a response is fully
             // delivered before the next read or a process exit.
             _serverStream.WaitForPipeDrain();
@@ -32,6 +55,16 @@ namespace Galtarix.NLP.Salience.Server
 
         public string ReadRequest()
         {
+            if (_byteStreamReader != null)
+            {
+                if (!_byteStreamReader.Read())
+                {
+                    throw new IOException("The client closed the pipe.");
+                }
+                // Text that is no JSON throws here, as its deserializing does after a message.
+                return JToken.ReadFrom(_byteStreamReader).ToString(Formatting.None);
+            }
+
             var buffer = new byte[1024];
 
             using (var ms = new MemoryStream())

@@ -54,7 +54,7 @@ namespace Galtarix.NLP.Salience
                     sDataDirectory = salienceProgramFilesFolderPath,
                     sUserDirectory = customUser,
                     sLogPath = string.Empty,
-                    nMode = SALIENCE_MODE.SALIENCE_MODE_DEFAULT
+                    nMode = SALIENCE_MODE.DEFAULT
                 };
 
                 global::Belnera.Salience salience = new global::Belnera.Salience(fullLicenseFilename, sconfig)
