@@ -30,23 +30,19 @@ namespace Galtarix.NLP.Salience.Process.Tests
         }
 
         [Fact]
-        public void AnswersEntityAndSentimentRequestsThroughItsPipeAndEndsOnTerminate()
+        public void AnswersRequestsThroughItsPipeWithTheEnginesLicenceRefusalAndEndsOnTerminate()
         {
             using (var process = Start(System.Diagnostics.Process.GetCurrentProcess().Id.ToString(), _pipeName, "en"))
             using (var pipe = Connect())
             {
                 var reader = ResponseReader(pipe);
 
+                // The engine's licence check stays in force: no licence is valid here, so the engine is not started
+                // and each request is answered with the reason.
                 Send(pipe, "{\"RequestType\":\"ExtractEntities\",\"Request\":\"Anna Berg met the board in Oslo.\"}");
                 JToken entities = Receive(reader);
-                Assert.Equal(0, (int)entities["ResponseType"]);
-                Assert.Equal("[]", (string)entities["Response"]["EngineOutputAsJson"]);
-                Assert.Empty(entities["Response"]["Entities"]);
-
-                Send(pipe, "{\"RequestType\":\"GetTextSentiment\",\"Request\":\"It went well.\"}");
-                JToken sentiment = Receive(reader);
-                Assert.Equal(1, (int)sentiment["ResponseType"]);
-                Assert.Equal(0d, (double)sentiment["Response"]["TextSentiment"]["Sentiment"]);
+                Assert.Equal(2, (int)entities["ResponseType"]);
+                Assert.Contains("licence", (string)entities["Response"]["ErrorDescription"]);
 
                 // A request type that the server does not know is answered with an error, and serving goes on.
                 Send(pipe, "{\"RequestType\":7}");
