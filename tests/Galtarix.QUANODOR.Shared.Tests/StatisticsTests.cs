@@ -25,7 +25,7 @@ namespace Galtarix.QUANODOR.Shared.Tests
             var settings = new StatisticsManagerSettings
             {
                 Enabled = true,
-                ReportingFrequency = TimeSpan.FromMilliseconds(200),
+                ReportingFrequency = TimeSpan.FromSeconds(1),
                 ProcessResourcesTrackingTime = TimeSpan.FromMilliseconds(50),
                 DatabaseNamesFilter = new List<string> { "Hidden" },
                 OperationsFiltered = new List<QueryInterfaceOperation>()
