@@ -1,8 +1,6 @@
 using Agility.Sdk.Model.Capture;
-using Agility.Sdk.Model.Exceptions;
 using Agility.Sdk.Model.Users;
 using Agility.Server.Common.ErrorHandling;
-using Agility.Server.Common.Exceptions;
 using Galtarix.CEBPM.Server.Repository.Connector.Diagnostics;
 using Galtarix.CEBPM.Server.Repository.Connector.ServiceInterfaces;
 using Galtarix.CEBPM.Server.Repository.ProjectManager.ProjectStructure;
@@ -14,6 +12,7 @@ using System.IO;
 using System.ServiceModel;
 using Galtarix.Utils.Archive;
 using ProjectIdentity = Galtarix.TransConf.Repository.Interface.ProjectIdentity;
+using ProjectInfo = Galtarix.TransConf.Repository.Interface.ProjectInfo;
 using LicenseIdentity = Galtarix.TransConf.Repository.Interface.LicenseIdentity;
 using ProjectType = Galtarix.TransConf.Repository.Interface.ProjectType;
 using ProgressChangedEventArgs = Galtarix.TransConf.Repository.Interface.ProgressChangedEventArgs;

@@ -26,6 +26,10 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
     using ProjectInfo = Galtarix.TransConf.Repository.Interface.ProjectInfo;
     using ServerSettings = Galtarix.TransConf.Repository.Interface.ServerSettings;
     using SystemException = Agility.Server.Common.ErrorHandling.SystemException;
+    using IAssetService = Galtarix.TransConf.Repository.Interface.ServiceInterfaces.IAssetService;
+    using ISourceControlService = Galtarix.TransConf.Repository.Interface.ServiceInterfaces.ISourceControlService;
+    using IAIService = Galtarix.TransConf.Repository.Interface.ServiceInterfaces.IAIService;
+    using IOcrService = Galtarix.TransConf.Repository.Interface.ServiceInterfaces.IOcrService;
 
     /// <summary>
     /// TA server-side Capture Model repository connector..

@@ -12,6 +12,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
 
     using LicenseIdentity = Galtarix.TransConf.Repository.Interface.LicenseIdentity;
     using ProjectInfo = Galtarix.TransConf.Repository.Interface.ProjectInfo;
+    using ProjectIdentity = Agility.Sdk.Model.Capture.ProjectIdentity;
     
     /// <summary>
     /// Packs a project folder and its training sets into two zip archives, checks their combined

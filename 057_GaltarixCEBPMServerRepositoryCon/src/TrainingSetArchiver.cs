@@ -8,6 +8,7 @@ using Galtarix.CEBPM.Server.Repository.Connector.Diagnostics;
 using Galtarix.CEBPM.Server.Repository.ProjectManager;
 using Galtarix.TransConf.Repository.Interface;
 using Galtarix.Utils.Archive;
+using ProjectStructure = Galtarix.CEBPM.Server.Repository.ProjectManager.ProjectStructure;
 using ProgressChangedEventArgs = Galtarix.TransConf.Repository.Interface.ProgressChangedEventArgs;
 
 

@@ -1,7 +1,6 @@
 using Agility.Sdk.Model.AIProxyServices;
 using Agility.Sdk.Model.Lookups;
 using Agility.Sdk.Model.Server;
-using Agility.Sdk.Model.Tenants;
 using Agility.Sdk.Model.Variables;
 using System.Linq;
 

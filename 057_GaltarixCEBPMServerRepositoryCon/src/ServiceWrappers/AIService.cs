@@ -3,10 +3,8 @@ using System.ServiceModel;
 using System.ServiceModel.Channels;
 using System.ServiceModel.Configuration;
 using System.ServiceModel.Description;
-using Agility.Sdk.Contracts.V1_0;
 
 using Agility.Sdk.Model.Integration.GenerativeAI;
-using Agility.Sdk.Model.Integration.SchemaFormats;
 using Galtarix.CEBPM.Server.Repository.Connector.ServiceInterfaces;
 using TotalAgility.Sdk;
 

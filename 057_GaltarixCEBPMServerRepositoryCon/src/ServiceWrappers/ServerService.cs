@@ -2,7 +2,6 @@ using System.ServiceModel.Channels;
 using Agility.Sdk.Model.AIProxyServices;
 using Agility.Sdk.Model.Lookups;
 using Agility.Sdk.Model.Server;
-using Agility.Sdk.Model.Tenants;
 using Agility.Sdk.Model.Variables;
 
 namespace Galtarix.CEBPM.Server.Repository.Connector.ServiceWrappers

@@ -6,6 +6,7 @@ using Galtarix.TransConf.Repository.Interface.ServiceInterfaces;
 using System.IO;
 using System.Linq;
 using Agility.Sdk.Model.Users;
+using CategoryIdentity = Agility.Sdk.Model.Categories.CategoryIdentity;
 
 namespace Galtarix.CEBPM.Server.Repository.Connector.Services
 {

@@ -1,6 +1,5 @@
 using System.IO.Compression;
 using Agility.Server.Common.ErrorHandling;
-using Galtarix.ReWorks.CaptureDesktop.Utilities;
 using Galtarix.TransConf.Repository.Interface.ServiceInterfaces;
 using System;
 using System.Diagnostics;

@@ -19,7 +19,6 @@ using System.Linq;
 using System.ServiceModel;
 using Galtarix.CEBPM.Server.Repository.Connector.Diagnostics;
 using Agility.Server.Common.ErrorHandling;
-using Galtarix.ReWorks.CaptureDesktop.Utilities;
 
 namespace Galtarix.CEBPM.Server.Repository.Connector.Services
 {

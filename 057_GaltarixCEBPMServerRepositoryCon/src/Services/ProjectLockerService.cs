@@ -8,7 +8,6 @@ using Agility.Sdk.Model.Users;
 using Galtarix.CEBPM.Server.Repository.Connector.Diagnostics;
 using Galtarix.CEBPM.Server.Repository.Connector.ServiceInterfaces;
 using Galtarix.TransConf.Repository.Interface;
-using Galtarix.TransConf.Repository.Interface.DataContracts;
 using Galtarix.TransConf.Repository.Interface.ServiceInterfaces;
 using TotalAgility.Sdk.Capture.Helpers;
 using ErrorCode = Agility.Server.Common.ErrorHandling.ErrorCode;

@@ -13,6 +13,7 @@ using Galtarix.TransConf.Repository.Interface.ServiceInterfaces;
 using CaptureProjectInfo = Agility.Sdk.Model.Capture.ProjectInfo;
 using Session = Agility.Sdk.Model.Users.Session;
 using Category = Agility.Sdk.Model.Categories.Category;
+using IAssetService = Galtarix.CEBPM.Server.Repository.Connector.ServiceInterfaces.IAssetService;
 using AgilityServerCommonException = Agility.Server.Common.ErrorHandling.SystemException;
 
 namespace Galtarix.CEBPM.Server.Repository.Connector.Services
