@@ -14,7 +14,11 @@ namespace Galtarix.TransConf.Repository.Interface
         CompressProjectFolder,
         CompressTrainingSets,
         UploadProjectFolder,
-        UploadTrainingSets
+        UploadTrainingSets,
+        ExtractingProjectFolder,
+        ExtractingProjectZip,
+        ExtractingTrainingSets,
+        ExtractingTrainingSetZip
     }
 
     /// <summary>

@@ -12,5 +12,6 @@ namespace Galtarix.TransConf.Repository.Interface
         /// </summary>
         Saved = 0,
         Released = 1,
+        UnderDevelopment = Saved,
     }
 }

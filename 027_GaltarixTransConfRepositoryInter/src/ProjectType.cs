@@ -8,6 +8,16 @@ namespace Galtarix.TransConf.Repository.Interface
         Shared,
         ClassificationGroup,
         ExtractionGroup,
-        StandardKtmProject
+        StandardKtmProject,
+        ClassificationFolder,
+        ExtractionFolder,
+        SharedAssets,
+        QuickProject,
+        Advanced,
+        ClassOnly,
+        FormsProcessingProject,
+        DocumentProject,
+        Classification,
+        Extraction
     }
 }

@@ -7,6 +7,9 @@ namespace Galtarix.TransConf.Repository.Interface
     {
         NotInSourceControl,
         InSourceControl,
-        CheckedOut
+        CheckedOut,
+        Unknown,
+        OnServer = InSourceControl,
+        OutFromServer = CheckedOut
     }
 }

@@ -151,7 +151,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
             var projectDirectory = targetFolder == null ? CreateTemporaryProjectDirectory() : PrepareTargetFolder(targetFolder);
             // Total size counts the project file bytes plus the downloaded zip sizes, not the
             // unpacked sizes; a missing zip adds 0.
-            var totalSize = projectDefinition.ProjectFile.Length;
+            long totalSize = projectDefinition.ProjectFile.Length;
             totalSize += FetchProjectFolder(projectDefinition.Identity, projectDirectory);
 
             if (_withTrainingSet)

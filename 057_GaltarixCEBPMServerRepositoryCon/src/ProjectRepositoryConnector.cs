@@ -30,6 +30,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
     using ISourceControlService = Galtarix.TransConf.Repository.Interface.ServiceInterfaces.ISourceControlService;
     using IAIService = Galtarix.TransConf.Repository.Interface.ServiceInterfaces.IAIService;
     using IOcrService = Galtarix.TransConf.Repository.Interface.ServiceInterfaces.IOcrService;
+    using ApplicationException = System.ApplicationException;
 
     /// <summary>
     /// TA server-side Capture Model repository connector..

@@ -6,6 +6,8 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
     internal enum TotalAgilityEndpointType
     {
         OnPremise = 0,
-        Azure = 1
+        Azure = 1,
+        OnPremises = OnPremise,
+        Local = 2
     }
 }

@@ -30,7 +30,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Capture
             {
                 Name = documentTypeIdentity.Name,
                 Id = GetTotalAgilityFormattedGuid(documentTypeIdentity.Id),
-                Version = documentTypeIdentity.Version
+                Version = (double)documentTypeIdentity.Version
             };
         }
 

@@ -39,3 +39,14 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Diagnostics
       #endregion
    }
 }
+
+namespace Galtarix.CEBPM.Server.Repository.Connector.Diagnostics
+{
+   /// <summary>
+   /// Event ids of the connector's trace entries.
+   /// </summary>
+   internal enum Events
+   {
+      EntryExit = 1
+   }
+}

@@ -266,7 +266,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
 						 (null
 						 , projectInfo.Identity.Id
 						 , (decimal)projectInfo.Identity.Version
-						 , projectInfo.Status == AgilityState.PublishedState
+						 , projectInfo.Status == (short)AgilityState.PublishedState
 						 , projectInfo.Name
 						 , projCategory
 						 , projectInfo.LockedBy != null

@@ -49,7 +49,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
             var captureProject = _captureProjectService.GetProjectInformation(_projectBuilderSession.SessionId, new Agility.Sdk.Model.Capture.ProjectIdentity()
             {
                Id = projectIdentity.Id,
-               Version = projectIdentity.Version
+               Version = (double)projectIdentity.Version
             });
             // Any non-null LockedBy counts as locked, whichever user holds the lock, including the
             // caller.
@@ -87,7 +87,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
          var projectIdentity = new Agility.Sdk.Model.Capture.ProjectIdentity()
          {
             Id = identity.Id,
-            Version = identity.Version
+            Version = (double)identity.Version
          };
 
          try
@@ -131,7 +131,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
          var projectIdentity = new Agility.Sdk.Model.Capture.ProjectIdentity()
          {
             Id = identity.Id,
-            Version = identity.Version
+            Version = (double)identity.Version
          };
 
          try
@@ -174,7 +174,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
          var projectIdentity = new Agility.Sdk.Model.Capture.ProjectIdentity()
          {
             Id = identity.Id,
-            Version = identity.Version
+            Version = (double)identity.Version
          };
          try
          {
