@@ -154,10 +154,17 @@ namespace Agility.Sdk.Model.Capture
         public Stream TrainingSetZip { get; set; }
     }
 
+    /// <summary>
+    /// A benchmark set upload: a named zip, kept as an asset of a category.
+    /// </summary>
     public class BenchmarkSetData
     {
         public string SessionId { get; set; }
-        public ProjectIdentity ProjectIdentity { get; set; }
+        public string Id { get; set; }
+        public string Name { get; set; }
+        public string Description { get; set; }
+        public string CategoryId { get; set; }
+        public bool Overwrite { get; set; }
         public Stream BenchmarkSetZip { get; set; }
     }
 }

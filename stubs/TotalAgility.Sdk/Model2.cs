@@ -127,7 +127,7 @@ namespace Agility.Sdk.Model.Assets
         public AssetIdentity Identity { get; set; } = new AssetIdentity();
         public CategoryIdentity Category { get; set; }
         public string Description { get; set; }
-        public byte[] Data { get; set; }
+        public byte[] AssetData { get; set; }
     }
 
     public class AssetSummary
@@ -216,10 +216,16 @@ namespace Agility.Sdk.Model.Server
         public ServerEntity ServerEntity { get; set; }
     }
 
+    public class AutoUpgradeConfiguration
+    {
+        public string SetupPath { get; set; }
+    }
+
     public class PendingUpgradeConfiguration
     {
-        public string ProductVersion { get; set; }
-        public string DownloadUrl { get; set; }
+        public AutoUpgradeConfiguration AutoUpgradeConfiguration { get; set; }
+        public string AvailableVersion { get; set; }
+        public bool IsUpgradeRequired { get; set; }
     }
 }
 
@@ -242,7 +248,7 @@ namespace Agility.Sdk.Model.Lookups
     public class Lookup
     {
         public LookupIdentity Identity { get; set; } = new LookupIdentity();
-        public List<string> Values { get; set; } = new List<string>();
+        public string DefaultValue { get; set; }
     }
 }
 
@@ -346,7 +352,7 @@ namespace Agility.Sdk.Model.Integration.OCR
         public string Endpoint { get; set; }
         public short AuthenticationType { get; set; }
         public string APIKey { get; set; }
-        public string Model { get; set; }
+        public int Model { get; set; }
     }
 
     public class OCRProvider
@@ -393,7 +399,14 @@ namespace Agility.Sdk.Model.Integration.GenerativeAI
         public short AuthenticationType { get; set; }
     }
 
-    public class AzureOpenAIProviderSettings : ChatGPTOpenAIProviderSettings { }
+    public class AzureOpenAIProviderSettings : AIProviderSettings
+    {
+        public string ApiKey { get; set; }
+        public string ApiUrl { get; set; }
+        public string Model { get; set; }
+        public AITemperatureCollection Temperatures { get; set; }
+        public short AuthenticationType { get; set; }
+    }
 
     public class TungstenAIProviderSettings : AIProviderSettings
     {
@@ -406,6 +419,7 @@ namespace Agility.Sdk.Model.Integration.GenerativeAI
         public AIProviderSummary Summary { get; set; } = new AIProviderSummary();
         public AIProviderSettings Settings { get; set; }
         public string StandardModelAccessToken { get; set; }
+        public bool AIProxyServiceUseAsyncCalls { get; set; }
     }
 }
 
@@ -414,6 +428,7 @@ namespace Agility.Sdk.Model.Capture.Validation
     public class ValidationExecutionContext
     {
         public string SessionId { get; set; }
+        public short Component { get; set; }
     }
 
     public class TableCellValidationResult

@@ -75,6 +75,17 @@ namespace Agility.Server.Common.ErrorHandling
     }
 }
 
+namespace Agility.Server.Common.ErrorHandling
+{
+    /// <summary>
+    /// A failure in data that the server hands out, such as a document type's XML.
+    /// </summary>
+    public class ApplicationException : Exception
+    {
+        public ApplicationException(string message) : base(message) { }
+    }
+}
+
 namespace Agility.Server.Integration.Common.ErrorHandling
 {
     /// <summary>
@@ -100,16 +111,50 @@ namespace Agility.Server.Common.Configuration
 
 namespace Agility.Server.Common.Utilities
 {
+    using System.Collections.Specialized;
+    using System.Configuration;
+    using System.Configuration.Internal;
+    using System.Reflection;
+
     /// <summary>
-    /// The SDK's service registry: nothing is to be registered in this stand-in.
+    /// Sets up the SDK's clients. They read their server from the "SdkServicesLocation" app
+    /// setting, which a client program may set for each call: the program's app settings become
+    /// one collection that can be written (Mono builds a new read-only one on each read).
     /// </summary>
     public static class DependencyInjector
     {
-        public static bool Initialized { get; private set; }
-
         public static void Initialize()
         {
-            Initialized = true;
+            ConfigurationManager.GetSection("appSettings");
+            FieldInfo field = typeof(ConfigurationManager).GetField("configSystem", BindingFlags.NonPublic | BindingFlags.Static)
+                ?? typeof(ConfigurationManager).GetField("s_configSystem", BindingFlags.NonPublic | BindingFlags.Static);
+            var current = (IInternalConfigSystem)field.GetValue(null);
+            if (!(current is WritableAppSettings))
+                field.SetValue(null, new WritableAppSettings(current));
+        }
+
+        private class WritableAppSettings : IInternalConfigSystem
+        {
+            private readonly IInternalConfigSystem _configSystem;
+            private NameValueCollection _appSettings;
+
+            public WritableAppSettings(IInternalConfigSystem configSystem)
+            {
+                _configSystem = configSystem;
+            }
+
+            public bool SupportsUserConfig => _configSystem.SupportsUserConfig;
+
+            public object GetSection(string configKey) => configKey != "appSettings"
+                ? _configSystem.GetSection(configKey)
+                : _appSettings ?? (_appSettings = new NameValueCollection((NameValueCollection)_configSystem.GetSection(configKey)));
+
+            public void RefreshConfig(string sectionName)
+            {
+                if (sectionName == "appSettings")
+                    _appSettings = null;
+                _configSystem.RefreshConfig(sectionName);
+            }
         }
     }
 }

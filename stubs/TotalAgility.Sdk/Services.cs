@@ -224,10 +224,17 @@ namespace TotalAgility.Sdk
             SaveStream(trainingSetData.TrainingSetZip, Path.Combine(ExistingVersionFolder(trainingSetData.ProjectIdentity), "trainingsets.zip"));
         }
 
+        /// <summary>
+        /// A benchmark set is kept as benchmarks/ID.zip with its description in benchmarks/ID.json.
+        /// </summary>
         public void SaveBenchmarkSet(BenchmarkSetData benchmarkSetData)
         {
             Check(benchmarkSetData.SessionId);
-            SaveStream(benchmarkSetData.BenchmarkSetZip, Path.Combine(ExistingVersionFolder(benchmarkSetData.ProjectIdentity), "benchmark.zip"));
+            string zip = Path.Combine(Folder("benchmarks"), benchmarkSetData.Id + ".zip");
+            if (File.Exists(zip) && !benchmarkSetData.Overwrite)
+                throw Fault(ErrorCode.CAPTURE_BENCHMARK_IN_USE, "Benchmark set " + benchmarkSetData.Name + " exists.");
+            SaveStream(benchmarkSetData.BenchmarkSetZip, zip);
+            Save("benchmarks", benchmarkSetData.Id, new BenchmarkSetData { Id = benchmarkSetData.Id, Name = benchmarkSetData.Name, Description = benchmarkSetData.Description, CategoryId = benchmarkSetData.CategoryId });
         }
 
         public Agility.Sdk.Model.Capture.ProjectInfo GetProjectInformation(string sessionId, Agility.Sdk.Model.Capture.ProjectIdentity projectIdentity)
