@@ -95,5 +95,44 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Tests
             var refused = Assert.Throws<RepositoryException>(() => bob.GetProjectLockerService().Lock(saved.Identity));
             Assert.Equal(RepositoryError.ProjectAlreadyLocked, refused.Error);
         }
+
+        [Fact]
+        public void LogOnFailuresAreReportedByCause()
+        {
+            RepositoryError Failure(string server, string user, string password)
+            {
+                IRepositoryConnector connector = RepositoryConnectorFactory.CreateRepositoryConnector(server);
+                return Assert.Throws<RepositoryException>(() => connector.Connect(false, user, password)).Error;
+            }
+
+            Assert.Equal(RepositoryError.InvalidUsernameOrPassword, Failure(new Uri(_server).AbsoluteUri, "alice", "wrong"));
+            Assert.Equal(RepositoryError.UserAuthenticationFailed, Failure(new Uri(_server).AbsoluteUri, "carol", "x"));
+            Assert.Equal(RepositoryError.ServerIsNotAvailable, Failure(new Uri(Path.Combine(_work, "none")).AbsoluteUri, "alice", "secret"));
+
+            IRepositoryConnector alice = Connect("alice", "secret");
+            Assert.Equal(RepositoryError.CannotUseAccount, Failure(new Uri(_server).AbsoluteUri, "alice", "secret"));
+            Assert.True(alice.IsConnected());
+            RepositoryConnectorFactory.CreateRepositoryConnector(new Uri(_server).AbsoluteUri).Connect(true, "alice", "secret");
+            Assert.False(alice.IsConnected());
+        }
+
+        [Fact]
+        public void ProjectIsCheckedOutOnceAndCheckedInByItsUser()
+        {
+            IRepositoryConnector alice = Connect("alice", "secret");
+            var category = alice.GetTotalAgilityCategoryService().GetCategories(null).First();
+            ProjectInfo saved = alice.GetProjectTransferService().Save(new ProjectInfo(WriteProject(), "P2", 0, false, "Letters", category, ProjectType.ExtractionGroup, ProjectLicenseFeatures.None));
+            ISourceControlService sourceControl = alice.GetSourceControlService();
+            ProjectInfo onServer = alice.GetProjectInformationService().GetProjectInformation(saved.Identity);
+            Assert.Equal(SourceControlItemStatus.OnServer, onServer.SourceControlItemStatus);
+
+            ProjectInfo checkedOut = sourceControl.CheckOutProject(onServer);
+            Assert.Equal(SourceControlItemStatus.OutFromServer, alice.GetProjectInformationService().GetProjectInformation(saved.Identity).SourceControlItemStatus);
+            Assert.Equal(RepositoryError.CantCheckoutProjectAlreadyOut, Assert.Throws<RepositoryException>(() => sourceControl.CheckOutProject(checkedOut)).Error);
+            Assert.Throws<System.ServiceModel.FaultException>(() => Connect("bob", "pass").GetSourceControlService().CheckInProject(checkedOut, "not mine"));
+
+            Assert.Equal(SourceControlItemStatus.OnServer, sourceControl.CheckInProject(checkedOut, "done").SourceControlItemStatus);
+            Assert.Equal(SourceControlItemStatus.OnServer, alice.GetProjectInformationService().GetProjectInformation(saved.Identity).SourceControlItemStatus);
+        }
     }
 }
