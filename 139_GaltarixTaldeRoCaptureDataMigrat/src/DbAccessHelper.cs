@@ -28,7 +28,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration
         private static readonly SqlMetaData SqlMetaDataGuidId = new SqlMetaData("ID", System.Data.SqlDbType.UniqueIdentifier);
 
         internal static IEnumerable<SqlDataRecord> GetIdsAsSqlArray(
-            ChunkHierarchiesInfo hierarchyInfo, ObjType? filter = null)
+            this ChunkHierarchiesInfo hierarchyInfo, ObjType? filter = null)
         {
             // One record is reused and overwritten for every row, so a consumer must read each
             // record before moving on and must not keep it.

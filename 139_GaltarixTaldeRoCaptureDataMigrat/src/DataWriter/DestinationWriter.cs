@@ -7,7 +7,6 @@ using System.Threading;
 using System.Threading.Tasks;
 using Galtarix.CEBPM.DataLayer.Common.Diagnostics;
 using Galtarix.CEBPM.DataLayer.Implementation.DAL;
-using Galtarix.TaldeRo.CaptureDataMigration.DataDeleter;
 using Galtarix.TaldeRo.CaptureDataMigration.DestinationDataModel;
 using Galtarix.TaldeRo.CaptureDataMigration.Migration;
 using Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader;

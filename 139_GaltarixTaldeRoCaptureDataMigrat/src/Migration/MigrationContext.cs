@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Threading;
 using Galtarix.TaldeRo.CaptureDataMigration.Api;
-using Galtarix.TaldeRo.CaptureDataMigration.DestinationDbProcessing;
 
 namespace Galtarix.TaldeRo.CaptureDataMigration.Migration
 {

@@ -6,7 +6,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
 {
     internal static class CollectionOrderHelper
     {
-        internal static void RestoreCollectionOrder<T>(IList<T> collection, string order, Func<T, string> getElementId)
+        internal static void RestoreCollectionOrder<T>(this IList<T> collection, string order, Func<T, string> getElementId)
         {
             // An empty or null order string leaves the collection untouched.
             RestoreCollectionOrder(collection, GetDatabaseStringIds(order), getElementId);
@@ -56,7 +56,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
             return string.IsNullOrEmpty(order) ? Enumerable.Empty<string>() : order.Split(new[] { ';' }, StringSplitOptions.RemoveEmptyEntries);
         }
 
-        internal static IList<int> GetDatabaseIntIds(string order)
+        internal static IList<int> GetDatabaseIntIds(this string order)
         {
             // Every entry must be a valid int or int.Parse throws.
             return GetDatabaseStringIds(order).Select(int.Parse).ToList();

@@ -5,7 +5,6 @@ using Galtarix.CEBPM.DataLayer.Implementation;
 using System;
 using System.IO;
 using Galtarix.CEBPM.DataLayer.Common;
-using Galtarix.CEBPM.DataLayer.Common.Exceptions;
 using Galtarix.CEBPM.DataLayer.Properties;
 
 namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData

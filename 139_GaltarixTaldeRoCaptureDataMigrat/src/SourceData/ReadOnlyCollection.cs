@@ -9,7 +9,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
   /// Copies the given entities once on construction, so later changes to the source do not show
   /// here.
   /// </summary>
-  internal class ReadOnlyCollection<TW> : IReadOnlyCollection<TW>
+  internal class ReadOnlyCollection<TW> : Galtarix.CEBPM.DataLayer.Api.IReadOnlyCollection<TW>
   {
     private readonly IList<TW> _wrappers = new List<TW>();
 

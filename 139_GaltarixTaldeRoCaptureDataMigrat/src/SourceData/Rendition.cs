@@ -54,7 +54,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
       }
     }
 
-    public static Rendition Deserialize(string info, IBinaryData data)
+    public static Rendition Deserialize(string info, IBinaryData data = null)
     {
       var serializer = new DataContractJsonSerializer(typeof(Rendition));
 

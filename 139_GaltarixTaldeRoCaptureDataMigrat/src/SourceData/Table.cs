@@ -150,7 +150,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
         /// <summary>
         /// Gets the page rectangles of a multipage data.
         /// </summary>
-        public IReadOnlyCollection<IPageRectangle> PageRectangles
+        public Galtarix.CEBPM.DataLayer.Api.IReadOnlyCollection<IPageRectangle> PageRectangles
         {
             // A new read-only wrapper is returned on every call; callers see later changes to the
             // rectangles but cannot add or remove them.

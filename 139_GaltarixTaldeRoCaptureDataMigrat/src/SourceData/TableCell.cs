@@ -6,7 +6,6 @@ using System.Runtime.Serialization;
 using Galtarix.CEBPM.DataLayer.Api;
 using Galtarix.CEBPM.DataLayer.Implementation;
 using Galtarix.CEBPM.DataLayer.Common;
-using Galtarix.CEBPM.DataLayer.Utils;
 
 namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
 {

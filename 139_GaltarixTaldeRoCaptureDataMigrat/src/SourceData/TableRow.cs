@@ -2,8 +2,6 @@ using System.Collections.Generic;
 using System.Diagnostics.CodeAnalysis;
 using Galtarix.CEBPM.DataLayer.Api;
 using Galtarix.CEBPM.DataLayer.Implementation;
-using Galtarix.CEBPM.DataLayer.Implementation.Model.FieldData.XMLConsts;
-using Galtarix.CEBPM.DataLayer.Utils;
 
 
 namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData

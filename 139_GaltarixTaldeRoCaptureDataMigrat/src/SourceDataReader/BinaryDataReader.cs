@@ -1,8 +1,6 @@
 using Galtarix.CEBPM.DataLayer.Common.Diagnostics;
-using Galtarix.CEBPM.DataLayer.Implementation.Errors;
 using Galtarix.CEBPM.DataLayer.Implementation.Model;
 using Galtarix.CEBPM.DataLayer.Implementation.Model.Atoms;
-using Galtarix.CEBPM.DataLayer.Implementation.Model.Hierarchy;
 using Galtarix.CEBPM.DataLayer.Implementation.SqlTools;
 using Galtarix.TaldeRo.CaptureDataMigration.Database;
 using Galtarix.TaldeRo.CaptureDataMigration.DestinationDataModel;

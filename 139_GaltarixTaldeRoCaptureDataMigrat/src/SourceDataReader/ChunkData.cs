@@ -2,10 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using Galtarix.CEBPM.DataLayer.Common.Diagnostics;
-using Galtarix.TaldeRo.CaptureDataMigration.DestinationDataModel.DestinationBinaryData;
-using Galtarix.TaldeRo.CaptureDataMigration.DestinationDataModel.DestinationDocument;
-using Galtarix.TaldeRo.CaptureDataMigration.DestinationDataModel.DestinationFolder;
-using Galtarix.TaldeRo.CaptureDataMigration.DestinationDataModel.DestinationFolderHierarchy;
+using Galtarix.TaldeRo.CaptureDataMigration.DestinationDataModel;
 using Galtarix.TaldeRo.CaptureDataMigration.Migration;
 
 namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
@@ -29,13 +26,11 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
         }
     }
 
-    class ChunkHierarchiesInfo
+    /// <summary>
+    /// The rest of ChunkHierarchiesInfo, whose fields and GetObjectIds are in ChunkHierarchiesInfo.cs.
+    /// </summary>
+    partial class ChunkHierarchiesInfo
     {
-        public Dictionary<Guid, RootHierarchyObject> Roots;
-        public Dictionary<Guid, RootHierarchyObject> AllHierarchyObjects;
-        public Dictionary<Guid, BinaryRefs> BinaryReferences;
-        public Dictionary<Guid, long> IdMapping { get; set; }
-
         /// <summary>
         /// Returns null rather than an empty list when BinaryReferences is unset. The list is not
         /// de-duplicated, so an id shared by several pages appears once per use.
@@ -83,27 +78,6 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
             }
 
             return ids;
-        }
-
-        /// <summary>
-        /// Lazy iterator: Roots is read only when enumeration starts, and a null Roots throws then.
-        /// With a filter of Folder, root folders are included alongside folder descendants.
-        /// </summary>
-        public IEnumerable<Guid> GetObjectIds(ObjType? filter = null)
-        {
-            foreach (var rootFolder in Roots.Values)
-            {
-                if (filter == null || filter == ObjType.Folder)
-                {
-                    yield return rootFolder.Folder.OriginalId;
-                }
-
-                foreach (var obj in rootFolder.Descendants)
-                {
-                    if (filter != null && obj.Type != filter) continue;
-                    yield return obj.OriginalId;
-                }
-            }
         }
     }
 

@@ -9,7 +9,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
     /// Lookup state for a single chunk, shared by all the readers and released once the chunk has
     /// been read.
     /// </summary>
-    internal class ChunkHierarchiesInfo
+    internal partial class ChunkHierarchiesInfo
     {
         public Dictionary<Guid, RootHierarchyObject> Roots;
         /// <summary>

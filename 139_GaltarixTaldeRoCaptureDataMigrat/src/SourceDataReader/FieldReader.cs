@@ -10,7 +10,6 @@ using Galtarix.CEBPM.DataLayer.Implementation.Model;
 using Galtarix.CEBPM.DataLayer.Implementation.SqlTools;
 using Galtarix.TaldeRo.CaptureDataMigration.Database;
 using Galtarix.TaldeRo.CaptureDataMigration.SourceData;
-using Galtarix.TaldeRo.CaptureDataMigration.Utils;
 
 namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
 {

@@ -5,7 +5,6 @@ using System.IO;
 using Galtarix.CEBPM.DataLayer.Api;
 using Galtarix.CEBPM.DataLayer.Implementation;
 using Galtarix.CEBPM.DataLayer.Implementation.ChangeTracking;
-using Galtarix.CEBPM.DataLayer.Implementation.ChangeTracking.Backup;
 using Galtarix.CEBPM.DataLayer.Implementation.Serialization;
 using Galtarix.TaldeRo.CaptureDataMigration.SourceData;
 using ClassificationResult = Galtarix.CEBPM.DataLayer.Api.ClassificationResult;
