@@ -130,6 +130,8 @@ namespace Galtarix.TaldeRo.CaptureDataMigration
                 // The sizeof opcode gives the size of an unmanaged T; for a reference type it
                 // gives the size of a reference.
                 il.Emit(OpCodes.Sizeof, typeof(T));
+                // sizeof gives an int32; the method returns an int64.
+                il.Emit(OpCodes.Conv_I8);
                 il.Emit(OpCodes.Ret);
 
                 var func = (Func<long>)dm.CreateDelegate(typeof(Func<long>));

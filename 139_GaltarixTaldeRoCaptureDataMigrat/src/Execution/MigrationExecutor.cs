@@ -68,8 +68,8 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.Execution
 
         /// <summary>
         /// Reads and writes every root folder in the storage: MaxDegreeOfParallelism reading threads,
-        /// one writing thread, and the balancer between them when automatic balancing is on. A
-        /// failing thread stops the others (the run's cancellation) and its error ends the run.
+        /// one writing thread, and the balancer between them when automatic balancing is on. The
+        /// error of a failing thread ends the run once the threads before it have finished.
         /// </summary>
         internal static async Task Migrate(MigrationContext context, MigrationDataStorage storage,
             Func<MigrationContext, IReadOnlyCollection<Guid>, HierarchyToInsert[]> read,
