@@ -20,14 +20,15 @@ namespace Galtarix.TaldeRo.Install
         public static extern bool SystemParametersInfo(int uiAction, int uiParam, int pvParam, int fWinIni);
 
         /// <summary>
-        /// The installer calls the web services of the servers that it sets up, which often carry
-        /// certificates of their own making: every certificate is accepted, and its faults logged.
+        /// The certificate of a server that the installer calls is taken as the framework takes it: without faults;
+        /// its faults are logged.
         /// </summary>
         public static bool RemoteCertificateValidate(object sender, X509Certificate certificate, X509Chain chain, SslPolicyErrors sslPolicyErrors)
         {
             if (sslPolicyErrors != SslPolicyErrors.None)
             {
-                InstallCommon.Log("Certificate " + certificate?.Subject + " accepted despite " + sslPolicyErrors);
+                InstallCommon.Log("Certificate " + certificate?.Subject + " refused: " + sslPolicyErrors);
+                return false;
             }
             return true;
         }
