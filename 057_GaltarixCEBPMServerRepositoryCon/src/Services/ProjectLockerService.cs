@@ -8,7 +8,6 @@ using Agility.Sdk.Model.Users;
 using Galtarix.CEBPM.Server.Repository.Connector.Diagnostics;
 using Galtarix.CEBPM.Server.Repository.Connector.ServiceInterfaces;
 using Galtarix.TransConf.Repository.Interface;
-using Galtarix.TransConf.Repository.Interface.DataContracts;
 using Galtarix.TransConf.Repository.Interface.ServiceInterfaces;
 using TotalAgility.Sdk.Capture.Helpers;
 using ErrorCode = Agility.Server.Common.ErrorHandling.ErrorCode;
@@ -50,7 +49,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
             var captureProject = _captureProjectService.GetProjectInformation(_projectBuilderSession.SessionId, new Agility.Sdk.Model.Capture.ProjectIdentity()
             {
                Id = projectIdentity.Id,
-               Version = projectIdentity.Version
+               Version = (double)projectIdentity.Version
             });
             // Any non-null LockedBy counts as locked, whichever user holds the lock, including the
             // caller.
@@ -88,7 +87,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
          var projectIdentity = new Agility.Sdk.Model.Capture.ProjectIdentity()
          {
             Id = identity.Id,
-            Version = identity.Version
+            Version = (double)identity.Version
          };
 
          try
@@ -132,7 +131,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
          var projectIdentity = new Agility.Sdk.Model.Capture.ProjectIdentity()
          {
             Id = identity.Id,
-            Version = identity.Version
+            Version = (double)identity.Version
          };
 
          try
@@ -175,7 +174,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
          var projectIdentity = new Agility.Sdk.Model.Capture.ProjectIdentity()
          {
             Id = identity.Id,
-            Version = identity.Version
+            Version = (double)identity.Version
          };
          try
          {
