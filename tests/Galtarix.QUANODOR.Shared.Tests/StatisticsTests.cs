@@ -24,7 +24,7 @@ namespace Galtarix.QUANODOR.Shared.Tests
             var reported = new ManualResetEvent(false);
             var settings = new StatisticsManagerSettings
             {
-                Enabled = true,
+                Enabled = false,
                 ReportingFrequency = TimeSpan.FromSeconds(1),
                 ProcessResourcesTrackingTime = TimeSpan.FromMilliseconds(50),
                 DatabaseNamesFilter = new List<string> { "Hidden" },
@@ -38,9 +38,12 @@ namespace Galtarix.QUANODOR.Shared.Tests
             }, settings);
             try
             {
+                // The searches are recorded before the reporting threads start, so that they fall into one period.
+                settings.Enabled = true;
                 manager.AggregateStatisticReport(Search("Vendors", 10, "3 hits"));
                 manager.AggregateStatisticReport(Search("Vendors", 30, "1 hit; exact"));
                 manager.AggregateStatisticReport(Search("Hidden", 5, "0 hits"));
+                manager.StartpBackgroundThreads();
                 Assert.True(reported.WaitOne(TimeSpan.FromSeconds(10)));
             }
             finally
