@@ -33,7 +33,7 @@ namespace Galtarix.Cascade.XDoc
         string PageClassificationResult { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(42)]
-        object PageIndexInSourceFile { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int PageIndexInSourceFile { get; }
 
         [DispId(43)]
         CscXDocRotationTypeEnum Rotation { get; [param: In] set; }
@@ -58,6 +58,12 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(50)]
         int YRes { get; }
+
+        [DispId(52)]
+        int BitsPerPixel { get; }
+
+        [DispId(53)]
+        bool IsImageLoaded { get; }
     }
 
     public partial class CscCDocPageClass
@@ -84,7 +90,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern string PageClassificationResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(42)]
-        public virtual extern object PageIndexInSourceFile { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int PageIndexInSourceFile { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(43)]
         public virtual extern CscXDocRotationTypeEnum Rotation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -109,6 +115,12 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(50)]
         public virtual extern int YRes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(52)]
+        public virtual extern int BitsPerPixel { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(53)]
+        public virtual extern bool IsImageLoaded { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscCDocPages
@@ -347,7 +359,7 @@ namespace Galtarix.Cascade.XDoc
         int Height { get; }
 
         [DispId(3)]
-        object IsBinary { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool IsBinary { get; }
 
         [DispId(4)]
         int SamplesPerPixel { get; }
@@ -3262,6 +3274,10 @@ namespace Galtarix.Cascade.XDoc
         [DispId(25)]
         void RefreshGuid();
 
+        [DispId(43)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocument Clone();
+
         [DispId(26)]
         void ReplacePageSourceFile([In, MarshalAs(UnmanagedType.BStr)] string FullName, [In, MarshalAs(UnmanagedType.BStr)] string Arg2, [In] int PdfPage, [In] int PdfPage2);
 
@@ -3393,6 +3409,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(25), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void RefreshGuid();
+
+        [DispId(43), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocument Clone();
 
         [DispId(26), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void ReplacePageSourceFile([In, MarshalAs(UnmanagedType.BStr)] string FullName, [In, MarshalAs(UnmanagedType.BStr)] string Arg2, [In] int PdfPage, [In] int PdfPage2);

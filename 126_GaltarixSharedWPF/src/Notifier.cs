@@ -47,6 +47,15 @@ namespace Galtarix.Shared.WPF
             NotifyPropertyChanged(GetPropertyName(property));
         }
 
+        /// <summary>
+        /// Notifies a change of the property that the lambda names, such as (Document d) => d.Filename.
+        /// </summary>
+        public void RefreshProperty<T, TP>(Expression<Func<T, TP>> nameExpression)
+        {
+            var body = nameExpression.Body as UnaryExpression;
+            NotifyPropertyChanged(((MemberExpression)(body != null ? body.Operand : nameExpression.Body)).Member.Name);
+        }
+
         protected void NotifyPropertyChanged(string propertyName)
         {
             PropertyChanged?.Invoke(this, new PropertyChangedEventArgs(propertyName));

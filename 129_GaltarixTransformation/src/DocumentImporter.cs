@@ -267,7 +267,7 @@ namespace Galtarix.Transformation
 				//this will normally result in the xdoc filename being something like: 1.xdoc
 				//we will have to deal with the images and other text files now, and we will set the new xdoc file in between, so to be sure,
 				//that different xdoc save calls are not interfering with each other
-				if( imageHandling == ImportOptions.eImageHandling.None || cDoc.ReadOnly )
+				if( imageHandling == ImportOptions.eImageHandling.LeaveAsIs || cDoc.ReadOnly )
 				{
 					//write all the filenames in the xdocument to an aray
 					string[] sourceFileNames = new string[ sourceFiles.Count ];
@@ -701,8 +701,8 @@ namespace Galtarix.Transformation
 			}
 
 			//We need to take an xdocument copy from the source document which is either loaded as a CscXDocument or as hidden memory stream (encrypted)
-			if( sourceDoc.XDocument.IsDocumentLoaded )
-				xDocument = sourceDoc.XDocument.XDocument.Clone();
+			if( sourceDoc.IsDocumentLoaded )
+				xDocument = sourceDoc.XDocument.Clone();
 			else
 			{
 				xDocument = new CscXDocumentClass();

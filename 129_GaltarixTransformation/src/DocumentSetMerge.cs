@@ -3,9 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Collections;
 using Galtarix.Transformation.Interfaces;
-using Galtarix.Transformation.ExceptionHandling;
 using Galtarix.Cascade.ImageClassifier;
-using Galtarix.Cascade.ImageClassifier.Interfaces;
 
 namespace Galtarix.Transformation
 {
@@ -152,7 +150,7 @@ namespace Galtarix.Transformation
                         //filter out subset to merge and all appDocs-subset
                         if (appDocSubSetName != destinationAllDocuments && appDocSubSetName != subSetName)
                         {
-                            appDocSubSet = (DocumentSubSet)docSetSource.GetDocumentSubSet(appDocSubSetName);
+                            appDocSubSet = (DocumentSubSet)docSetDestination.GetDocumentSubSet(appDocSubSetName);
 
                             foreach (Document currentAppDose in appDocSubSet.Documents)
                             {
@@ -174,15 +172,11 @@ namespace Galtarix.Transformation
                         
                     if (appDocument == null)
                     {
-                        docSetSource.Add(docSource, "", false, 0);
-
-                        sourceDocumentSubSet.AddReference(docSource);
+                        destinationDocumentSubSet.AddReference(docSetDestination.Add(docSource, "", false, 0));
                     }
                     else
                     {
-                        docSetSource.Add(docSource, "", false, 0);
-
-                        sourceDocumentSubSet.AddReference(docSource);
+                        destinationDocumentSubSet.AddReference(appDocument);
                     }
                 }
             }

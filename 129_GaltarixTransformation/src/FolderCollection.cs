@@ -43,13 +43,13 @@ using Interfaces;
     /// Returns enumerator for all folders in SubSet collection.
     /// </summary>
     /// <returns></returns>
-    public System.Collections.IEnumerator GetEnumerator()
+    public System.Collections.Generic.IEnumerator<FolderInfo> GetEnumerator()
     {
       return new FolderEnumerator(this);
     }
 
 
-    System.Collections.Generic.IEnumerator<FolderInfo> System.Collections.Generic.IEnumerable<FolderInfo>.GetEnumerator()
+    System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator()
     {
       return new FolderEnumerator(this);
     }

@@ -14,7 +14,7 @@ namespace Galtarix.Transformation
 	{
 		public event EventHandler<EventArgs.ItemMovedEventArgs<IDocument>> DocumentMoved;
 		public event EventHandler<EventArgs.ItemMovedEventArgs<FolderInfo>> FolderMoved;
-		public event EventHandler NewDocumentCollection;
+		public event System.EventHandler NewDocumentCollection;
 		public event DocumentCollection.BeforeDocumentRemovedDelegate DocumentsBeforeDocumentRemoved;
 
 		#region Folder data fields

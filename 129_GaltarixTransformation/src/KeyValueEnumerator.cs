@@ -14,7 +14,7 @@ namespace Galtarix.Transformation
     {
         private Galtarix.Transformation.Interfaces.IKeyValuePairCollection m_KeyValueCollection;
         private int m_CurIndex;
-        private Galtarix.Transformation.Interfaces.IKeyValuePair m_CurDocument;
+        private IKeyValuePair m_CurDocument;
 
         public KeyValueEnumerator(Galtarix.Transformation.Interfaces.IKeyValuePairCollection Collection)
         {
@@ -45,7 +45,7 @@ namespace Galtarix.Transformation
         /// </summary>
         void IDisposable.Dispose() { }
 
-        public Galtarix.Transformation.Interfaces.IKeyValuePair Current
+        public IKeyValuePair Current
         {
             get { return m_CurDocument; }
         }

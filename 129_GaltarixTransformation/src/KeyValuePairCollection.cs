@@ -130,7 +130,7 @@ namespace Galtarix.Transformation
                     }
                     OnPropertyChanged("Item[]");
                 }
-                ((Cascade.XDoc.ICscXDocInfo)ParentDocument).SetModified(true);
+                ParentDocument.SetModified(true);
             }
         }
 
@@ -433,7 +433,7 @@ namespace Galtarix.Transformation
 
                 DecreaseDictionaryIndicesAbove(index);
 
-                ((Cascade.XDoc.ICscXDocInfo)ParentDocument).SetModified(true);
+                ParentDocument.SetModified(true);
                 OnListItemChanged(index);
             }
             else
@@ -465,7 +465,7 @@ namespace Galtarix.Transformation
 
             DecreaseDictionaryIndicesAbove(index);
 
-            ((Cascade.XDoc.ICscXDocInfo)ParentDocument).SetModified(true);
+            ParentDocument.SetModified(true);
             OnListChangedItemDeleted(index);
         }
 

@@ -27,6 +27,11 @@ Public Module ExtensionMethods
     End Function
 
     <System.Runtime.CompilerServices.Extension()> _
+    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.XDoc.ICscCDocPage) As ComReleaser(Of Galtarix.Cascade.XDoc.ICscCDocPage)
+        Return ComReleaser(Of Galtarix.Cascade.XDoc.ICscCDocPage).Wrap(comObject)
+    End Function
+
+    <System.Runtime.CompilerServices.Extension()> _
     Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.XDoc.CscCDocument) As ComReleaser(Of Galtarix.Cascade.XDoc.CscCDocument)
         Return ComReleaser(Of Galtarix.Cascade.XDoc.CscCDocument).Wrap(comObject)
     End Function

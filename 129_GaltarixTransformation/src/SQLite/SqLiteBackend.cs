@@ -11,10 +11,8 @@ namespace Galtarix.Transformation.SQLite
     using Cascade.Extensions;
     using Cascade.Project;
     using Cascade.XDoc;
+    using Galtarix.Shared.Extensions;
     using Interfaces;
-    using Shared.Interops;
-    using StorageAbstraction;
-    using XFolder;
 
     public class SqLiteBackend: BackendShared, IDocumentSetBackend
     {

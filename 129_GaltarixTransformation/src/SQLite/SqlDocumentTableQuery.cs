@@ -5,7 +5,6 @@ using System.Data.SQLite;
 using System.Globalization;
 using System.Linq;
 using System.Text;
-using Galtarix.Transformation.DocRespository;
 
 namespace Galtarix.Transformation.SQLite
 {

@@ -1,4 +1,3 @@
-using Galtarix.Transformation.DocRespository;
 using System.Collections.Generic;
 using System.Data;
 using System.Data.Common;
@@ -108,6 +107,7 @@ namespace Galtarix.Transformation.SQLite
                     updateCommand.Parameters.AddWithValue("@newDocumentSubSetID", docSetID);
                     updateCommand.Parameters.AddWithValue("@oldDocumentSubSetID", oldDocSetID);
                     updateCommand.Parameters.AddWithValue("@DocID", docID);
+                    updateCommand.ExecuteNonQuery();
                     row.AcceptChanges();
                 }
             }

@@ -1,0 +1,15 @@
+using System.Collections.Generic;
+using Galtarix.Transformation.Interfaces;
+
+namespace Galtarix.Transformation
+{
+    /// <summary>
+    /// The pages of a document, in page order.
+    /// </summary>
+    public interface IPageCollection : IEnumerable<IPageInfo>
+    {
+        int Count { get; }
+
+        IPageInfo this[int index] { get; }
+    }
+}
