@@ -65,7 +65,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int IndexOfSourceFile { get { return Get<int>("IndexOfSourceFile"); } }
         public virtual int LongTag { get { return Get<int>("LongTag"); } }
         public virtual string PageClassificationResult { get { return Get<string>("PageClassificationResult"); } }
-        public virtual object PageIndexInSourceFile { get { return Get<object>("PageIndexInSourceFile"); } }
+        public virtual int PageIndexInSourceFile { get { return Get<int>("PageIndexInSourceFile"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum Rotation { get { return Get<global::Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum>("Rotation"); } set { Set("Rotation", value); } }
         public virtual int SourceFileIndex { get { return Get<int>("SourceFileIndex"); } }
         public virtual string SourceFileName { get { return Get<string>("SourceFileName"); } }
@@ -74,6 +74,8 @@ namespace Galtarix.Cascade.Engine
         public virtual int Width { get { return Get<int>("Width"); } }
         public virtual int XRes { get { return Get<int>("XRes"); } }
         public virtual int YRes { get { return Get<int>("YRes"); } }
+        public virtual int BitsPerPixel { get { return Get<int>("BitsPerPixel"); } }
+        public virtual bool IsImageLoaded { get { return Get<bool>("IsImageLoaded"); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscImage GetImage() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.XDoc.ICscImage>("GetImage", args); return result; }
         public virtual void UnloadImage() { var args = new object[] {  }; Call("UnloadImage", args); }
         public virtual void Rotate(global::Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum RType) { var args = new object[] { RType }; Call("Rotate", args); }
@@ -1130,7 +1132,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual int BitsPerSample { get { return Get<int>("BitsPerSample"); } }
         public virtual int Height { get { return Get<int>("Height"); } }
-        public virtual object IsBinary { get { return Get<object>("IsBinary"); } }
+        public virtual bool IsBinary { get { return Get<bool>("IsBinary"); } }
         public virtual int SamplesPerPixel { get { return Get<int>("SamplesPerPixel"); } }
         public virtual int Width { get { return Get<int>("Width"); } }
         public virtual double XResolution { get { return Get<double>("XResolution"); } }
@@ -4207,6 +4209,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Load(string FileName) { var args = new object[] { FileName }; Call("Load", args); }
         public virtual void LoadFromString(string XmlString) { var args = new object[] { XmlString }; Call("LoadFromString", args); }
         public virtual void RefreshGuid() { var args = new object[] {  }; Call("RefreshGuid", args); }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocument Clone() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocument>("Clone", args); return result; }
         public virtual void ReplacePageSourceFile(string FullName, string Arg2, int PdfPage, int PdfPage2) { var args = new object[] { FullName, Arg2, PdfPage, PdfPage2 }; Call("ReplacePageSourceFile", args); }
         public virtual void Save() { var args = new object[] {  }; Call("Save", args); }
         public virtual void SaveAs(string NewFilename) { var args = new object[] { NewFilename }; Call("SaveAs", args); }
