@@ -169,7 +169,8 @@ namespace Galtarix.Cascade.XDoc {
         cscIFTIFFMULTIHC = CscImgFileFormatTIFFFaxG4,
         cscIFJPEG = CscImgFileFormatJPG,
         cscIFNone = CscImgFileFormatUnknown,
-        cscImageFileFormatTIFF = CscImgFileFormatTIFFFaxG4
+        cscImageFileFormatTIFF = CscImgFileFormatTIFFFaxG4,
+        cmpATFFN_TIFF_ANY = CscImgFileFormatTIFFFaxG4
     }
     
     public enum CscCDocSourceFileType {

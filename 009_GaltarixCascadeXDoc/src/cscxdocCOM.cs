@@ -105,7 +105,10 @@ namespace Galtarix.Cascade.XDoc
 		cscStgControlClose = CscStgCtrlTIFFCloseFile,
 		cscSTPMultipage1 = CscStgCtrlTIFFKeepFileOpen,
 		cscSTPMultipage2 = CscStgCtrlTIFFCloseFile,
-		cscStgCtrlFileFormat = CscStgCtrlTIFFColorType
+		cscStgCtrlFileFormat = CscStgCtrlTIFFColorType,
+		// Added to the query below, it changes nothing: the sum asks for the page count.
+		cmpSTGC_OVERWRITE = 0,
+		cmpSTGC_QUERY = CscStgCtrlTIFFGetPageCount
 	}
 
 

@@ -124,6 +124,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(11)]
         object SettingsFileIsAvailable { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(12)]
+        bool ColumnIsSearchField([In] int Index);
     }
 
     public partial class CscAssociativeSearchDatabaseClass
@@ -161,6 +164,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(11)]
         public virtual extern object SettingsFileIsAvailable { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ColumnIsSearchField([In] int Index);
     }
 
     public partial interface ICscClass
@@ -771,6 +777,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(69)]
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(70)]
+        CscSQLDataTable SQLTable { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscDatabaseClass
@@ -795,6 +804,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(69)]
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(70)]
+        public virtual extern CscSQLDataTable SQLTable { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscDatabaseResItem
@@ -973,6 +985,30 @@ namespace Galtarix.Cascade.Project
 
         [DispId(0)]
         public virtual extern CscDictionary this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscDictionary
+    {
+        [DispId(1000)]
+        string DelimiterChars { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1001)]
+        bool HaveReplaceValues { get; }
+
+        [DispId(1002)]
+        string TextFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscDictionaryClass
+    {
+        [DispId(1000)]
+        public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1001)]
+        public virtual extern bool HaveReplaceValues { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1002)]
+        public virtual extern string TextFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscDisambiguationField

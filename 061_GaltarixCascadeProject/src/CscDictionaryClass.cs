@@ -15,7 +15,7 @@ namespace Galtarix.Cascade.Project
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
 	[ComSourceInterfaces("Galtarix.Cascade.Project._ICscDictionaryEvents\0\0")]
-	public class CscDictionaryClass : ICscDictionary, CscDictionary, _ICscDictionaryEvents_Event
+	public partial class CscDictionaryClass : ICscDictionary, CscDictionary, _ICscDictionaryEvents_Event
 	{
 		[DispId(10)]
 		public virtual extern void ImportDictionary();

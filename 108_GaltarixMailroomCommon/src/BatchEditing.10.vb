@@ -42,19 +42,19 @@ Partial Public Class BatchEditing
     ''' </summary>
     Private Sub RaiseEventBeforeDeletePage(ByVal pXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal pageIndex As Integer, ByRef bCancel As Boolean)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeDeletePage",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeDeletePage",
                         String.Format("Returning from RaiseEventBeforeDeletePage as there are no script events"))
             Exit Sub
         End If
         ' bCancel is cleared only after the enabled check. With script events off, the caller's
         ' own value comes back unchanged, so callers must set it before calling.
         bCancel = False
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeDeletePage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeDeletePage",
                     String.Format("START Raise event before delete page"))
         Try
             m_oProject.RaiseEventBeforeDeletePage(pXDocInfo, pageIndex, bCancel)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventBeforeDeletePage",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeDeletePage",
                         String.Format("Error: {0}", ex.Message))
             ' This is set before the rethrow check, so a script error cancels the delete even when
             ' the error is swallowed.
@@ -65,7 +65,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeDeletePage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeDeletePage",
                     String.Format("END   Raise event before delete page"))
     End Sub
 
@@ -75,16 +75,16 @@ Partial Public Class BatchEditing
     ''' </summary>
     Private Sub RaiseEventAfterDeletePage(ByVal pXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal deletedPageIndex As Integer)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterDeletePage",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterDeletePage",
                         String.Format("Returning from RaiseEventAfterDeletePage as there are no script events"))
             Exit Sub
         End If
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterDeletePage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterDeletePage",
                     String.Format("START Raise event after delete page"))
         Try
             m_oProject.RaiseEventAfterDeletePage(pXDocInfo, deletedPageIndex)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventAfterDeletePage",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterDeletePage",
                         String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw ex
@@ -92,7 +92,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterDeletePage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterDeletePage",
                     String.Format("END   Raise event after delete page"))
     End Sub
 
@@ -103,19 +103,19 @@ Partial Public Class BatchEditing
     Private Sub RaiseEventBeforeMovePage(ByVal pTargetDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal targetPageIndex As Integer,
                                          ByVal pSrcDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal srcPageIndex As Integer, ByRef bCancel As Boolean)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeMovePage",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMovePage",
                         String.Format("Returning from RaiseEventBeforeMovePage as there are no script events"))
             Exit Sub
         End If
         ' bCancel is cleared only when events are enabled. With events off, the caller's value is
         ' returned as it was passed in.
         bCancel = False
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeMovePage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMovePage",
                     String.Format("START Raise event before move page"))
         Try
             m_oProject.RaiseEventBeforeMovePage(pTargetDocInfo, targetPageIndex, pSrcDocInfo, srcPageIndex, bCancel)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventBeforeMovePage",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeMovePage",
                         String.Format("Error: {0}", ex.Message))
             ' A script error cancels the move even if the error is swallowed.
             bCancel = True
@@ -125,23 +125,23 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeMovePage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMovePage",
                     String.Format("END   Raise event before move page"))
     End Sub
 
     Private Sub RaiseEventAfterMovePage(ByVal pTargetDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal targetPageIndex As Integer,
                                         ByVal pSrcDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal srcPageIndex As Integer)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterMovePage",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMovePage",
                         String.Format("Returning from RaiseEventAfterMovePage as there are no script events"))
             Exit Sub
         End If
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterMovePage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMovePage",
                     String.Format("START Raise event after move page"))
         Try
             m_oProject.RaiseEventAfterMovePage(pTargetDocInfo, targetPageIndex, pSrcDocInfo, srcPageIndex)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventAfterMovePage",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterMovePage",
                         String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw ex
@@ -149,7 +149,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterMovePage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMovePage",
                     String.Format("END   Raise event after move page"))
     End Sub
 
@@ -160,18 +160,18 @@ Partial Public Class BatchEditing
     Private Sub RaiseEventBeforeCopyPage(ByVal pTargetDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal targetPageIndex As Integer,
                                          ByVal pSrcDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal srcPageIndex As Integer, ByRef bCancel As Boolean)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeCopyPage",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCopyPage",
                         String.Format("Returning from RaiseEventBeforeCopyPage as there are no script events"))
             Exit Sub
         End If
         ' With script events off this line is skipped, so bCancel keeps the caller's value.
         bCancel = False
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeCopyPage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCopyPage",
                     String.Format("START Raise event before copy page"))
         Try
             m_oProject.RaiseEventBeforeCopyPage(pTargetDocInfo, targetPageIndex, pSrcDocInfo, srcPageIndex, bCancel)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventBeforeCopyPage",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeCopyPage",
                         String.Format("Error: {0}", ex.Message))
             ' A failing script cancels the copy, whether or not the error is rethrown.
             bCancel = True
@@ -181,23 +181,23 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeCopyPage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCopyPage",
                     String.Format("END   Raise event before copy page"))
     End Sub
 
     Private Sub RaiseEventAfterCopyPage(ByVal pTargetDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal targetPageIndex As Integer,
                                         ByVal pSrcDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal srcPageIndex As Integer)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterCopyPage",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterCopyPage",
                         String.Format("Returning from RaiseEventAfterCopyPage as there are no script events"))
             Exit Sub
         End If
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterCopyPage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterCopyPage",
                     String.Format("START Raise event after copy page"))
         Try
             m_oProject.RaiseEventAfterCopyPage(pTargetDocInfo, targetPageIndex, pSrcDocInfo, srcPageIndex)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventAfterCopyPage",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterCopyPage",
                         String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw ex
@@ -205,7 +205,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterCopyPage",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterCopyPage",
                     String.Format("END   Raise event after copy page"))
     End Sub
 
@@ -216,19 +216,19 @@ Partial Public Class BatchEditing
     Private Sub RaiseEventBeforeCopyPageToNewDocument(ByVal srcDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal srcPageIndex As Integer,
                                                       ByVal className As String, ByRef bCancel As Boolean)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeCopyPageToNewDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCopyPageToNewDocument",
                         String.Format("Returning from RaiseEventBeforeCopyPageToNewDocument as there are no script events"))
             Exit Sub
         End If
         ' This line is skipped when events are disabled, which leaves the caller's bCancel
         ' untouched.
         bCancel = False
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeCopyPageToNewDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCopyPageToNewDocument",
                     String.Format("START Raise event before copy page to new document"))
         Try
             m_oProject.RaiseEventBeforeCopyPageToNewDocument(srcDocInfo, srcPageIndex, className, bCancel)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventBeforeCopyPageToNewDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeCopyPageToNewDocument",
                         String.Format("Error: {0}", ex.Message))
             ' Any script error cancels the copy to a new document.
             bCancel = True
@@ -238,7 +238,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeCopyPageToNewDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCopyPageToNewDocument",
                     String.Format("END   Raise event before copy page to new document"))
     End Sub
 
@@ -249,14 +249,14 @@ Partial Public Class BatchEditing
     Private Sub RaiseEventAfterCopyPageToNewDocument(ByVal srcDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal srcPageIndex As Integer,
                                                      ByVal newXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterCopyPageToNewDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterCopyPageToNewDocument",
                         String.Format("Returning from RaiseEventAfterCopyPageToNewDocument as there are no script events"))
             Exit Sub
         End If
         Try
             m_oProject.RaiseEventAfterCopyPageToNewDocument(srcDocInfo, srcPageIndex, newXDocInfo)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventAfterCopyPageToNewDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterCopyPageToNewDocument",
                         String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw ex
@@ -272,19 +272,19 @@ Partial Public Class BatchEditing
     ''' </summary>
     Private Sub RaiseEventBeforeDeleteDocument(ByVal pXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByRef bCancel As Boolean)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeDeleteDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeDeleteDocument",
                         String.Format("Returning from RaiseEventBeforeDeleteDocument as there are no script events"))
             Exit Sub
         End If
         ' bCancel is cleared only after the enabled check. With events off, the caller must
         ' already hold the value it wants.
         bCancel = False
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeDeleteDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeDeleteDocument",
                     String.Format("START Raise event before delete document"))
         Try
             m_oProject.RaiseEventBeforeDeleteDocument(pXDocInfo, bCancel)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventBeforeDeleteDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeDeleteDocument",
                         String.Format("Error: {0}", ex.Message))
             ' This is set before the rethrow check, so a swallowed error still cancels the delete.
             bCancel = True
@@ -294,7 +294,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeDeleteDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeDeleteDocument",
                     String.Format("END   Raise event before delete document"))
     End Sub
 
@@ -304,16 +304,16 @@ Partial Public Class BatchEditing
     ''' </summary>
     Private Sub RaiseEventAfterDeleteDocument(ByVal pParentFolder As Galtarix.Cascade.XDoc.CscXFolder, ByVal deletedDocumentIndex As Integer)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterDeleteDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterDeleteDocument",
                         String.Format("Returning from RaiseEventAfterDeleteDocument as there are no script events"))
             Exit Sub
         End If
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterDeleteDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterDeleteDocument",
                     String.Format("START Raise event after delete document"))
         Try
             m_oProject.RaiseEventAfterDeleteDocument(pParentFolder, deletedDocumentIndex)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventAfterDeleteDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterDeleteDocument",
                         String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw ex
@@ -321,7 +321,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterDeleteDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterDeleteDocument",
                     String.Format("END   Raise event after delete document"))
     End Sub
 
@@ -332,18 +332,18 @@ Partial Public Class BatchEditing
     Private Sub RaiseEventBeforeSplitDocument(ByVal pSrcXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal pageIndex As Integer,
                                               ByRef sClassname As String, ByRef bCancel As Boolean)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeSplitDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeSplitDocument",
                         String.Format("Returning from RaiseEventBeforeSplitDocument as there are no script events"))
             Exit Sub
         End If
         ' This line is skipped when events are off, leaving bCancel as the caller passed it.
         bCancel = False
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeSplitDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeSplitDocument",
                     String.Format("START Raise event before split document"))
         Try
             m_oProject.RaiseEventBeforeSplitDocument(pSrcXDocInfo, pageIndex, sClassname, bCancel)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventBeforeSplitDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeSplitDocument",
                         String.Format("Error: {0}", ex.Message))
             ' A script error cancels the split, whether it is swallowed or rethrown.
             bCancel = True
@@ -353,22 +353,22 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeSplitDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeSplitDocument",
                     String.Format("END   Raise event before split document"))
     End Sub
 
     Private Sub RaiseEventAfterSplitDocument(ByVal pFirstXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal pSecondXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterSplitDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterSplitDocument",
                         String.Format("Returning from RaiseEventAfterSplitDocument as there are no script events"))
             Exit Sub
         End If
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterSplitDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterSplitDocument",
                     String.Format("START Raise event after split document"))
         Try
             m_oProject.RaiseEventAfterSplitDocument(pFirstXDocInfo, pSecondXDocInfo)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventAfterSplitDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterSplitDocument",
                         String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw ex
@@ -376,7 +376,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterSplitDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterSplitDocument",
                     String.Format("END   Raise event after split document"))
     End Sub
 
@@ -387,18 +387,18 @@ Partial Public Class BatchEditing
     Private Sub RaiseEventBeforeMoveDocument(ByVal pXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal pTargetFolder As Galtarix.Cascade.XDoc.CscXFolder,
                                              ByVal targetDocIndex As Integer, ByVal pSrcFolder As Galtarix.Cascade.XDoc.CscXFolder, ByVal srcDocIndex As Integer, ByRef bCancel As Boolean)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeMoveDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMoveDocument",
                         String.Format("Returning from RaiseEventBeforeMoveDocument as there are no script events"))
             Exit Sub
         End If
         ' bCancel is cleared only when script events are enabled.
         bCancel = False
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeMoveDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMoveDocument",
                     String.Format("START Raise event before move document"))
         Try
             m_oProject.RaiseEventBeforeMoveDocument(pXDocInfo, pTargetFolder, targetDocIndex, pSrcFolder, srcDocIndex, bCancel)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventBeforeMoveDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeMoveDocument",
                         String.Format("Error: {0}", ex.Message))
             ' A script error cancels the move even when the error is swallowed.
             bCancel = True
@@ -408,23 +408,23 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeMoveDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMoveDocument",
                     String.Format("END   Raise event before move document"))
     End Sub
 
     Private Sub RaiseEventAfterMoveDocument(ByVal pXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal pTargetFolder As Galtarix.Cascade.XDoc.CscXFolder,
                                             ByVal targetDocIndex As Integer, ByVal pSrcFolder As Galtarix.Cascade.XDoc.CscXFolder, ByVal srcDocIndex As Integer)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterMoveDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMoveDocument",
                         String.Format("Returning from RaiseEventAfterMoveDocument as there are no script events"))
             Exit Sub
         End If
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterMoveDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMoveDocument",
                     String.Format("START Raise event after move document"))
         Try
             m_oProject.RaiseEventAfterMoveDocument(pXDocInfo, pTargetFolder, targetDocIndex, pSrcFolder, srcDocIndex)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventAfterMoveDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterMoveDocument",
                         String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw ex
@@ -432,7 +432,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterMoveDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMoveDocument",
                     String.Format("END   Raise event after move document"))
     End Sub
 
@@ -441,18 +441,18 @@ Partial Public Class BatchEditing
     ''' </summary>
     Private Sub RaiseEventBeforeMergeDocument(ByVal pFirstXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal pSecondXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByRef bCancel As Boolean)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeMergeDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMergeDocument",
                         String.Format("Returning from RaiseEventBeforeMergeDocument as there are no script events"))
             Exit Sub
         End If
         ' This line is skipped when events are off, so the caller's bCancel is returned unchanged.
         bCancel = False
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeMergeDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMergeDocument",
                     String.Format("START Raise event before merge document"))
         Try
             m_oProject.RaiseEventBeforeMergeDocument(pFirstXDocInfo, pSecondXDocInfo, bCancel)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventBeforeMergeDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeMergeDocument",
                         String.Format("Error: {0}", ex.Message))
             ' Any script error cancels the merge.
             bCancel = True
@@ -462,7 +462,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeMergeDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMergeDocument",
                     String.Format("END   Raise event before merge document"))
     End Sub
 
@@ -471,16 +471,16 @@ Partial Public Class BatchEditing
     ''' </summary>
     Private Sub RaiseEventAfterMergeDocument(ByVal pMergedDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal mergedPageIndex As Integer)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterMergeDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMergeDocument",
                         String.Format("Returning from RaiseEventAfterMergeDocument as there are no script events"))
             Exit Sub
         End If
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterMergeDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMergeDocument",
                     String.Format("START Raise event after merge document"))
         Try
             m_oProject.RaiseEventAfterMergeDocument(pMergedDocInfo, mergedPageIndex)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventAfterMergeDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterMergeDocument",
                         String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw ex
@@ -488,7 +488,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterMergeDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMergeDocument",
                     String.Format("END   Raise event after merge document"))
     End Sub
 
@@ -498,18 +498,18 @@ Partial Public Class BatchEditing
     ''' </summary>
     Private Sub RaiseEventBeforeAddDocument(ByRef className As String, ByVal totalPageCount As Integer, ByRef bCancel As Boolean)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeAddDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeAddDocument",
                         String.Format("Returning from RaiseEventBeforeAddDocument as there are no script events"))
             Exit Sub
         End If
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeAddDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeAddDocument",
                     String.Format("START Raise event before add document"))
         Try
             ' className is passed ByRef, so a class name the script assigns here comes back to the
             ' caller in place of the one passed in.
             m_oProject.RaiseEventBeforeAddDocument(className, totalPageCount, bCancel)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventBeforeAddDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeAddDocument",
                         String.Format("Error: {0}", ex.Message))
             ' Any script error forces a cancel, whether or not it is rethrown afterwards.
             bCancel = True
@@ -519,22 +519,22 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventBeforeAddDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeAddDocument",
                     String.Format("END   Raise event before add document"))
     End Sub
 
     Private Sub RaiseEventAfterAddDocument(ByVal pXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterAddDocument",
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterAddDocument",
                         String.Format("Returning from RaiseEventAfterAddDocument as there are no script events"))
             Exit Sub
         End If
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterAddDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterAddDocument",
                     String.Format("START Raise event after add document"))
         Try
             m_oProject.RaiseEventAfterAddDocument(pXDocInfo)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorEx, "BatchEditing.RaiseEventAfterAddDocument",
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterAddDocument",
                         String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw ex
@@ -542,7 +542,7 @@ Partial Public Class BatchEditing
                 ' Ignore error. Already logged.
             End If
         End Try
-        InternalLog(LogLevels.Trace, "BatchEditing.RaiseEventAfterAddDocument",
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterAddDocument",
                     String.Format("END   Raise event after add document"))
     End Sub
 

@@ -20,7 +20,7 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeCreateDocument(ByVal pNewXDocInfo As CscXDocInfo, ByVal totalPageCount As Integer, ByRef classname As String, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateDocument", String.Format("Returning from RaiseEventBeforeCreateDocument as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateDocument", String.Format("Returning from RaiseEventBeforeCreateDocument as there are no script events"))
 			Exit Sub
 		End If
 
@@ -28,7 +28,7 @@ Partial Public Class BatchEditing
 		' this one unless the script sets it again.
 		bCancel = False
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateDocument", String.Format("START Raise event before create document"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateDocument", String.Format("START Raise event before create document"))
 
 		Try
 			' classname is passed ByRef, so a script can replace the class the new document
@@ -36,7 +36,7 @@ Partial Public Class BatchEditing
 			' Try and is handled like a script failure.
 			m_oProject.RaiseEventBeforeCreateDocument(pNewXDocInfo, totalPageCount, classname, bCancel)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeCreateDocument", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeCreateDocument", String.Format("Error: {0}", ex.Message))
 			' A failing script cancels the step. The flag is set before the optional rethrow,
 			' so when errors are swallowed the caller still sees the step as cancelled.
 			bCancel = True
@@ -47,7 +47,7 @@ Partial Public Class BatchEditing
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateDocument", String.Format("END   Raise event before create document"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateDocument", String.Format("END   Raise event before create document"))
 
 	End Sub
 
@@ -57,25 +57,25 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeCreateDocumentMovingPage(ByVal pNewXDocInfo As CscXDocInfo, ByVal newPageIndex As Integer, ByVal pSrcXDocInfo As CscXDocInfo, ByVal srcPageIndex As Integer, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateDocumentMovingPage", String.Format("Returning from RaiseEventBeforeCreateDocumentMovingPage as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateDocumentMovingPage", String.Format("Returning from RaiseEventBeforeCreateDocumentMovingPage as there are no script events"))
 			Exit Sub
 		End If
 
 		bCancel = False
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateDocumentMovingPage", String.Format("START Raise event before create document moving page"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateDocumentMovingPage", String.Format("START Raise event before create document moving page"))
 
 		Try
 			m_oProject.RaiseEventBeforeCreateDocumentMovingPage(pNewXDocInfo, newPageIndex, pSrcXDocInfo, srcPageIndex, bCancel)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeCreateDocumentMovingPage", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeCreateDocumentMovingPage", String.Format("Error: {0}", ex.Message))
 			bCancel = True
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateDocumentMovingPage", String.Format("END   Raise event before create document moving page"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateDocumentMovingPage", String.Format("END   Raise event before create document moving page"))
 
 	End Sub
 
@@ -85,22 +85,22 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventAfterCreateDocument(ByVal pNewXDocInfo As CscXDocInfo)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterCreateDocument", String.Format("Returning from RaiseEventAfterCreateDocument as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterCreateDocument", String.Format("Returning from RaiseEventAfterCreateDocument as there are no script events"))
 			Exit Sub
 		End If
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterCreateDocument", String.Format("START Raise event after create document"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterCreateDocument", String.Format("START Raise event after create document"))
 
 		Try
 			m_oProject.RaiseEventAfterCreateDocument(pNewXDocInfo)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventAfterCreateDocument", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterCreateDocument", String.Format("Error: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterCreateDocument", String.Format("END   Raise event after create document"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterCreateDocument", String.Format("END   Raise event after create document"))
 
 	End Sub
 
@@ -110,22 +110,22 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventAfterDeleteFolder(ByVal pParentFolder As CscXFolder, ByVal deletedFolderIndex As Integer)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterDeleteFolder", String.Format("Returning from RaiseEventAfterDeleteFolder as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterDeleteFolder", String.Format("Returning from RaiseEventAfterDeleteFolder as there are no script events"))
 			Exit Sub
 		End If
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterDeleteFolder", String.Format("START Raise event after delete folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterDeleteFolder", String.Format("START Raise event after delete folder"))
 
 		Try
 			m_oProject.RaiseEventAfterDeleteFolder(pParentFolder, deletedFolderIndex)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventAfterDeleteFolder", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterDeleteFolder", String.Format("Error: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterDeleteFolder", String.Format("END   Raise event after delete folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterDeleteFolder", String.Format("END   Raise event after delete folder"))
 
 	End Sub
 
@@ -134,25 +134,25 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeDeleteFolder(ByVal pFolder As CscXFolder, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeDeleteFolder", String.Format("Returning from RaiseEventBeforeDeleteFolder as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeDeleteFolder", String.Format("Returning from RaiseEventBeforeDeleteFolder as there are no script events"))
 			Exit Sub
 		End If
 
 		bCancel = False
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeDeleteFolder", String.Format("START Raise event before delete folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeDeleteFolder", String.Format("START Raise event before delete folder"))
 
 		Try
 			m_oProject.RaiseEventBeforeDeleteFolder(pFolder, bCancel)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeDeleteFolder", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeDeleteFolder", String.Format("Error: {0}", ex.Message))
 			bCancel = True
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeDeleteFolder", String.Format("END   Raise event before delete folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeDeleteFolder", String.Format("END   Raise event before delete folder"))
 
 	End Sub
 
@@ -162,25 +162,25 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeMergeFolder(ByVal pFirstFolder As CscXFolder, ByVal pSecondFolder As CscXFolder, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeMergeFolder", String.Format("Returning from RaiseEventBeforeMergeFolder as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMergeFolder", String.Format("Returning from RaiseEventBeforeMergeFolder as there are no script events"))
 			Exit Sub
 		End If
 
 		bCancel = False
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeMergeFolder", String.Format("START Raise event before merge folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMergeFolder", String.Format("START Raise event before merge folder"))
 
 		Try
 			m_oProject.RaiseEventBeforeMergeFolder(pFirstFolder, pSecondFolder, bCancel)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeMergeFolder", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeMergeFolder", String.Format("Error: {0}", ex.Message))
 			bCancel = True
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeMergeFolder", String.Format("END   Raise event before merge folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMergeFolder", String.Format("END   Raise event before merge folder"))
 
 	End Sub
 
@@ -190,22 +190,22 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventAfterMergeFolder(ByVal pMergedFolder As CscXFolder, ByVal mergedDocumentIndex As Integer)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterMergeFolder", String.Format("Returning from RaiseEventAfterMergeFolder as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMergeFolder", String.Format("Returning from RaiseEventAfterMergeFolder as there are no script events"))
 			Exit Sub
 		End If
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterMergeFolder", String.Format("START Raise event after merge folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMergeFolder", String.Format("START Raise event after merge folder"))
 
 		Try
 			m_oProject.RaiseEventAfterMergeFolder(pMergedFolder, mergedDocumentIndex)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventAfterMergeFolder", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterMergeFolder", String.Format("Error: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterMergeFolder", String.Format("END   Raise event after merge folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMergeFolder", String.Format("END   Raise event after merge folder"))
 
 	End Sub
 
@@ -215,26 +215,26 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeMoveFolder(ByVal pFolder As CscXFolder, ByVal pTargetParentFolder As CscXFolder, ByVal targetFolderIndex As Integer, ByVal pSrcParentFolder As CscXFolder, ByVal srcFolderIndex As Integer, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeMoveFolder", String.Format("Returning from RaiseEventBeforeMoveFolder as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMoveFolder", String.Format("Returning from RaiseEventBeforeMoveFolder as there are no script events"))
 			Exit Sub
 		End If
 
 		bCancel = False
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeMoveFolder", String.Format("START Raise event before move folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMoveFolder", String.Format("START Raise event before move folder"))
 
 		Try
 			m_oProject.RaiseEventBeforeMoveFolder(pFolder, pTargetParentFolder, targetFolderIndex, pSrcParentFolder, srcFolderIndex, bCancel)
 
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeMoveFolder", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeMoveFolder", String.Format("Error: {0}", ex.Message))
 			bCancel = True
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeMoveFolder", String.Format("END   Raise event before move folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeMoveFolder", String.Format("END   Raise event before move folder"))
 
 	End Sub
 
@@ -244,22 +244,22 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventAfterMoveFolder(ByVal pFolder As CscXFolder, ByVal pTargetParentFolder As CscXFolder, ByVal targetFolderIndex As Integer, ByVal pSrcParentFolder As CscXFolder, ByVal srcFolderIndex As Integer)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterMoveFolder", String.Format("Returning from RaiseEventAfterMoveFolder as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMoveFolder", String.Format("Returning from RaiseEventAfterMoveFolder as there are no script events"))
 			Exit Sub
 		End If
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterMoveFolder", String.Format("START Raise event after move folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMoveFolder", String.Format("START Raise event after move folder"))
 
 		Try
 			m_oProject.RaiseEventAfterMoveFolder(pFolder, pTargetParentFolder, targetFolderIndex, pSrcParentFolder, srcFolderIndex)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventAfterMoveFolder", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterMoveFolder", String.Format("Error: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterMoveFolder", String.Format("END   Raise event after move folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterMoveFolder", String.Format("END   Raise event after move folder"))
 
 	End Sub
 
@@ -269,22 +269,22 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventAfterSplitFolder(ByVal pFirstFolder As CscXFolder, ByVal pSecondFolder As CscXFolder)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterSplitFolder", String.Format("Returning from RaiseEventAfterSplitFolder as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterSplitFolder", String.Format("Returning from RaiseEventAfterSplitFolder as there are no script events"))
 			Exit Sub
 		End If
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterSplitFolder", String.Format("START Raise event after split folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterSplitFolder", String.Format("START Raise event after split folder"))
 
 		Try
 			m_oProject.RaiseEventAfterSplitFolder(pFirstFolder, pSecondFolder)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventAfterSplitFolder", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterSplitFolder", String.Format("Error: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterSplitFolder", String.Format("END   Raise event after split folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterSplitFolder", String.Format("END   Raise event after split folder"))
 
 	End Sub
 
@@ -294,25 +294,25 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeSplitFolder(ByVal pSrcFolder As CscXFolder, ByVal documentIndex As Integer, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeSplitFolder", String.Format("Returning from RaiseEventBeforeSplitFolder as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeSplitFolder", String.Format("Returning from RaiseEventBeforeSplitFolder as there are no script events"))
 			Exit Sub
 		End If
 
 		bCancel = False
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeSplitFolder", String.Format("START Raise event before split folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeSplitFolder", String.Format("START Raise event before split folder"))
 
 		Try
 			m_oProject.RaiseEventBeforeSplitFolder(pSrcFolder, documentIndex, bCancel)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeSplitFolder", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeSplitFolder", String.Format("Error: {0}", ex.Message))
 			bCancel = True
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeSplitFolder", String.Format("END   Raise event before split folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeSplitFolder", String.Format("END   Raise event before split folder"))
 
 	End Sub
 
@@ -322,25 +322,25 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeCreateFolder(ByVal pNewFolder As CscXFolder, ByVal totalDocumentCount As Integer, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateFolder", String.Format("Returning from RaiseEventBeforeCreateFolder as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateFolder", String.Format("Returning from RaiseEventBeforeCreateFolder as there are no script events"))
 			Exit Sub
 		End If
 
 		bCancel = False
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateFolder", String.Format("START Raise event before create folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateFolder", String.Format("START Raise event before create folder"))
 
 		Try
 			m_oProject.RaiseEventBeforeCreateFolder(pNewFolder, totalDocumentCount, bCancel)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeCreateFolder", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeCreateFolder", String.Format("Error: {0}", ex.Message))
 			bCancel = True
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateFolder", String.Format("END   Raise event before create folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateFolder", String.Format("END   Raise event before create folder"))
 
 	End Sub
 
@@ -350,22 +350,22 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventAfterCreateFolder(ByVal pNewFolder As CscXFolder)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterCreateFolder", String.Format("Returning from RaiseEventAfterCreateFolder as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterCreateFolder", String.Format("Returning from RaiseEventAfterCreateFolder as there are no script events"))
 			Exit Sub
 		End If
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterCreateFolder", String.Format("START Raise event after create folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterCreateFolder", String.Format("START Raise event after create folder"))
 
 		Try
 			m_oProject.RaiseEventAfterCreateFolder(pNewFolder)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventAfterCreateFolder", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterCreateFolder", String.Format("Error: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterCreateFolder", String.Format("END   Raise event after create folder"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterCreateFolder", String.Format("END   Raise event after create folder"))
 
 	End Sub
 
@@ -375,25 +375,25 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeCreateFolderMovingDocument(ByVal pXDocInfo As CscXDocInfo, ByVal pTargetFolder As CscXFolder, ByVal targetDocIndex As Integer, ByVal pSrcFolder As CscXFolder, ByVal srcDocIndex As Integer, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateFolderMovingDocument", String.Format("Returning from RaiseEventBeforeCreateFolderMovingDocument as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateFolderMovingDocument", String.Format("Returning from RaiseEventBeforeCreateFolderMovingDocument as there are no script events"))
 			Exit Sub
 		End If
 
 		bCancel = False
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateFolderMovingDocument", String.Format("START Raise event before create folder moving document"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateFolderMovingDocument", String.Format("START Raise event before create folder moving document"))
 
 		Try
 			m_oProject.RaiseEventBeforeCreateFolderMovingDocument(pXDocInfo, pTargetFolder, targetDocIndex, pSrcFolder, srcDocIndex, bCancel)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeCreateFolderMovingDocument", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeCreateFolderMovingDocument", String.Format("Error: {0}", ex.Message))
 			bCancel = True
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCreateFolderMovingDocument", String.Format("END   Raise event before create folder moving document"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCreateFolderMovingDocument", String.Format("END   Raise event before create folder moving document"))
 
 	End Sub
 
@@ -403,24 +403,24 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeConfirmClass(ByVal pXDocInfo As CscXDocInfo, ByVal suggestedClassname As String, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeConfirmClass", String.Format("Returning from RaiseEventBeforeConfirmClass as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeConfirmClass", String.Format("Returning from RaiseEventBeforeConfirmClass as there are no script events"))
 			Exit Sub
 		End If
 
 		bCancel = False
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeConfirmClass", String.Format("START Raise event before confirm class"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeConfirmClass", String.Format("START Raise event before confirm class"))
 
 		Try
 			m_oProject.RaiseEventBeforeConfirmClass(pXDocInfo, suggestedClassname, bCancel)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeConfirmClass", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeConfirmClass", String.Format("Error: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeConfirmClass", String.Format("END   Raise event before confirm class"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeConfirmClass", String.Format("END   Raise event before confirm class"))
 
 	End Sub
 
@@ -429,23 +429,23 @@ Partial Public Class BatchEditing
 	''' enabled. With events disabled, the log shows START and the return message but no END.
 	''' </summary>
 	Private Sub RaiseEventAfterConfirmClass(ByVal pXDocInfo As CscXDocInfo)
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterConfirmClass", String.Format("START Raise event after confirm class"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterConfirmClass", String.Format("START Raise event after confirm class"))
 
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterConfirmClass", String.Format("Returning from RaiseEventAfterConfirmClass as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterConfirmClass", String.Format("Returning from RaiseEventAfterConfirmClass as there are no script events"))
 			Exit Sub
 		End If
 
 		Try
 			m_oProject.RaiseEventAfterConfirmClass(pXDocInfo)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventAfterConfirmClass", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterConfirmClass", String.Format("Error: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterConfirmClass", String.Format("END   Raise event after confirm class"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterConfirmClass", String.Format("END   Raise event after confirm class"))
 
 	End Sub
 
@@ -455,21 +455,21 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeChangeClass(ByVal pXDocInfo As CscXDocInfo, ByRef newClassname As String, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeChangeClass", String.Format("Returning from RaiseEventBeforeChangeClass as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeChangeClass", String.Format("Returning from RaiseEventBeforeChangeClass as there are no script events"))
 			Exit Sub
 		End If
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeChangeClass", String.Format("START Raise event before change class"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeChangeClass", String.Format("START Raise event before change class"))
 		Try
 			m_oProject.RaiseEventBeforeChangeClass(pXDocInfo, newClassname, bCancel)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeChangeClass", String.Format("Error Message: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeChangeClass", String.Format("Error Message: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeChangeClass", String.Format("END   Raise event before change class"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeChangeClass", String.Format("END   Raise event before change class"))
 
 	End Sub
 
@@ -479,21 +479,21 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventAfterChangeClass(ByVal pXDocInfo As CscXDocInfo, ByVal oldClassName As String)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterChangeClass", String.Format("Returning from RaiseEventAfterChangeClass as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterChangeClass", String.Format("Returning from RaiseEventAfterChangeClass as there are no script events"))
 			Exit Sub
 		End If
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterChangeClass", String.Format("START Raise event after change class"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterChangeClass", String.Format("START Raise event after change class"))
 		Try
 			m_oProject.RaiseEventAfterChangeClass(pXDocInfo, oldClassName)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventAfterChangeClass", String.Format("Error Message: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterChangeClass", String.Format("Error Message: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventAfterChangeClass", String.Format("END   Raise event after change class"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterChangeClass", String.Format("END   Raise event after change class"))
 
 	End Sub
 
@@ -502,24 +502,24 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Private Sub RaiseEventBeforeCopyDocument(ByVal pSrcXDocInfo As CscXDocInfo, ByRef classname As String, ByRef bCancel As Boolean)
 		If Not m_bScriptEventsEnabled Then
-			InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCopyDocument", String.Format("Returning from RaiseEventBeforeCopyDocument as there are no script events"))
+			InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCopyDocument", String.Format("Returning from RaiseEventBeforeCopyDocument as there are no script events"))
 			Exit Sub
 		End If
 
 		bCancel = False
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCopyDocument", String.Format("START Raise event before copy document"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCopyDocument", String.Format("START Raise event before copy document"))
 
 		Try
 			m_oProject.RaiseEventBeforeCopyDocument(pSrcXDocInfo, classname, bCancel)
 		Catch ex As Exception
-			InternalLog(LogLevels.ErrorEvent, "BatchEditing.RaiseEventBeforeCopyDocument", String.Format("Error Message: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeCopyDocument", String.Format("Error Message: {0}", ex.Message))
 			If m_bThrowScriptErrors Then
 				Throw ex
 			End If
 		End Try
 
-		InternalLog(LogLevels.StartEndEvent, "BatchEditing.RaiseEventBeforeCopyDocument", String.Format("END   Raise event before copy document"))
+		InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeCopyDocument", String.Format("END   Raise event before copy document"))
 
 	End Sub
 

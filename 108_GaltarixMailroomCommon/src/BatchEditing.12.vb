@@ -436,7 +436,7 @@ Partial Public Class BatchEditing
         Catch e As Exception
             ' Script failures are logged at MM_INFORMATION rather than an error level. A listener
             ' filtering on errors alone will not see them.
-            InternalLog(LogLevels.MM_INFORMATION, "BatchEditing.RaiseEventAfterCopyDocument", String.Format("Error Message: {0}", e.Message))
+            InternalLog(LogLevels.Info, "BatchEditing.RaiseEventAfterCopyDocument", String.Format("Error Message: {0}", e.Message))
             ' When this is False, the exception is swallowed after logging and the copy counts as
             ' complete for the caller.
             If (m_bThrowScriptErrors) Then

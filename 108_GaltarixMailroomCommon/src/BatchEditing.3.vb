@@ -21,7 +21,7 @@ Partial Public Class BatchEditing
 ByVal nToGlobalDocumentIndex As Integer, ByVal nToPageIndex As Integer, _
 Optional ByVal bValidate As Boolean = False) As Boolean
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", "START Copy page")
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", "START Copy page")
 
         'make sure we are ready to work
         InternalCheckInitialization()
@@ -31,7 +31,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
             "nToGlobalDocumentIndex={2}, nToPageIndex={3})"
         Dim sCall As String = String.Format(sFunction, nGlobalDocumentIndex, nCopiedPageIndex, _
             nToGlobalDocumentIndex, nToPageIndex)
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", sCall)
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", sCall)
 
         Dim oSrcXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo = m_oRootXFolder.GetDocInfoByGlobalIndex(nGlobalDocumentIndex)
         If oSrcXDocInfo Is Nothing Then
@@ -66,7 +66,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
         End If
 
         If nCopiedPageIndex >= oSrcXDocInfo.PageCount Then
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", "Error: nPageIndex >= oSrcXDocInfo.PageCount")
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", "Error: nPageIndex >= oSrcXDocInfo.PageCount")
 
             Return (False)
         End If
@@ -74,7 +74,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
         Dim bCancel As Boolean = False
 
         'raise event
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", String.Format("Raise event BeforeCopyPage from document: {0} to document {1}", oSrcXDocInfo.FileName, oDstXDocInfo.FileName))
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", String.Format("Raise event BeforeCopyPage from document: {0} to document {1}", oSrcXDocInfo.FileName, oDstXDocInfo.FileName))
         ' The UI event fires first and the project script hook second; either can cancel.
         ' Cancelling happens before permissions are touched, so nothing needs restoring.
         RaiseEvent BeforeCopyPage(oDstXDocInfo, nToPageIndex, oSrcXDocInfo, nCopiedPageIndex, bCancel)
@@ -82,7 +82,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
             Return (False)
         End If
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", "Call project script event: RaiseEventBeforeCopyPage")
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", "Call project script event: RaiseEventBeforeCopyPage")
         RaiseEventBeforeCopyPage(oDstXDocInfo, nToPageIndex, oSrcXDocInfo, nCopiedPageIndex, bCancel)
         If bCancel = True Then
             Return (False)
@@ -91,11 +91,11 @@ Optional ByVal bValidate As Boolean = False) As Boolean
         'raise event
         RaiseEvent ClearClipboard(eBatchOperation.Copy, ObjectType.Page)
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", String.Format("Get folder access permission for: {0}", m_oRootXFolder.FileName))
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", String.Format("Get folder access permission for: {0}", m_oRootXFolder.FileName))
         ' The old permissions are saved before all bits are opened. The Finally block puts them
         ' back on success and on exception alike.
         Dim nFolderAccessOld As UInteger = m_oRootXFolder.GetFolderAccessPermissions()
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", String.Format("Set folder access permission for: {0}", m_oRootXFolder.FileName))
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", String.Format("Set folder access permission for: {0}", m_oRootXFolder.FileName))
         m_oRootXFolder.SetFolderAccessPermissions(UInteger.MaxValue)
         Try
             Dim sSrcXDocInfoFileName = oSrcXDocInfo.FileName
@@ -103,43 +103,43 @@ Optional ByVal bValidate As Boolean = False) As Boolean
             ' The branch is chosen by comparing file names, not indexes. The same document uses
             ' CopyPage and different documents use CopyPageTo.
             If sSrcXDocInfoFileName = sDstXDocInfoFileName Then
-                InternalLog(LogLevels.Information, "BatchEditing.CopyPage", String.Format("START Copy page: {0}", oSrcXDocInfo.FileName))
+                InternalLog(LogLevels.Info, "BatchEditing.CopyPage", String.Format("START Copy page: {0}", oSrcXDocInfo.FileName))
                 m_oScriptBatch.CopyPage(oSrcXDocInfo, nCopiedPageIndex, nToPageIndex)
-                InternalLog(LogLevels.Information, "BatchEditing.CopyPage", String.Format("END   Copy page: {0}", oSrcXDocInfo.FileName))
+                InternalLog(LogLevels.Info, "BatchEditing.CopyPage", String.Format("END   Copy page: {0}", oSrcXDocInfo.FileName))
             Else
 
-                InternalLog(LogLevels.Information, "BatchEditing.CopyPage", String.Format("START Copy page: {0} to {1}", oSrcXDocInfo.FileName, oDstXDocInfo.FileName))
+                InternalLog(LogLevels.Info, "BatchEditing.CopyPage", String.Format("START Copy page: {0} to {1}", oSrcXDocInfo.FileName, oDstXDocInfo.FileName))
                 m_oScriptBatch.CopyPageTo(oSrcXDocInfo, nCopiedPageIndex, oDstXDocInfo, nToPageIndex)
-                InternalLog(LogLevels.Information, "BatchEditing.CopyPage", String.Format("END   Copy page: {0} to {1}", oSrcXDocInfo.FileName, oDstXDocInfo.FileName))
+                InternalLog(LogLevels.Info, "BatchEditing.CopyPage", String.Format("END   Copy page: {0} to {1}", oSrcXDocInfo.FileName, oDstXDocInfo.FileName))
             End If
 
             'validate
             'the callers option to validate
             If bValidate Then
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", "Internal validate document")
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", "Internal validate document")
                 ' Only the target document is validated. The source is left as it is.
                 InternalValidateDocument(m_oProject, oDstXDocInfo.XDocument)
             End If
 
             Try
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", String.Format("Raise event after copy page"))
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", String.Format("Raise event after copy page"))
                 'raise the event
                 RaiseEvent AfterCopyPage(oDstXDocInfo, nToPageIndex, oSrcXDocInfo, nCopiedPageIndex)
             Catch e As Exception
                 'possible state: one page copied, the other not copied by script execution
-                InternalLog(LogLevels.Warnings, "BatchEditing.CopyPage", "Undo the operations")
+                InternalLog(LogLevels.Warning, "BatchEditing.CopyPage", "Undo the operations")
 
-                InternalLog(LogLevels.Warnings, "BatchEditing.CopyPage", "START Delete page")
+                InternalLog(LogLevels.Warning, "BatchEditing.CopyPage", "START Delete page")
                 ' Undoes only the inserted page at nToPageIndex. The rethrow then skips
                 ' SaveXDocument and SaveRootXFolder.
                 m_oScriptBatch.DeletePage(oDstXDocInfo, nToPageIndex)
-                InternalLog(LogLevels.Warnings, "BatchEditing.CopyPage", "END   Delete page")
+                InternalLog(LogLevels.Warning, "BatchEditing.CopyPage", "END   Delete page")
 
                 Throw 'must re-throw to avoid autosaving an inconsistent batch
 
             End Try
 
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", "Call project script event RaiseEventAfterCopyPage")
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", "Call project script event RaiseEventAfterCopyPage")
             ' The script hook runs outside the inner Try. If it fails, the copied page stays in
             ' place, but the outer Catch rethrows and nothing is saved.
             RaiseEventAfterCopyPage(oDstXDocInfo, nToPageIndex, oSrcXDocInfo, nCopiedPageIndex)
@@ -147,42 +147,42 @@ Optional ByVal bValidate As Boolean = False) As Boolean
             'the case when a new first page is added to the document
             If nToPageIndex = 0 Then
                 'the first page of the target document changed - need to rename the XDocument and notify upper layers
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", "Internal rename XDoc")
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", "Internal rename XDoc")
                 InternalRenameXDoc(oDstXDocInfo, eBatchOperation.Copy, eInfo.PageGetsFirst)
 
                 'the name of the xdocument changed so upper layers need to know
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", String.Format("Save XDocument: {0}; PageIndex=0", oDstXDocInfo.FileName))
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", String.Format("Save XDocument: {0}; PageIndex=0", oDstXDocInfo.FileName))
                 RaiseEvent SaveXDocument(oDstXDocInfo)
 
                 ' sDstXDocInfoFileName was read before the rename, so this logs the document's
                 ' previous name.
                 sFunction = "XDocument renamed (first page of target document changed): " & sDstXDocInfoFileName
-                InternalLog(LogLevels.TraceBatchEditing, "BatchView.OnMovePage", sFunction)
+                InternalLog(LogLevels.Debug, "BatchView.OnMovePage", sFunction)
             Else
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", String.Format("Save XDocument: {0}", oDstXDocInfo.FileName))
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", String.Format("Save XDocument: {0}", oDstXDocInfo.FileName))
                 RaiseEvent SaveXDocument(oDstXDocInfo)
             End If
 
             'the batch was successfully modified so if RecoveryLists is enabled, save the batch
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", String.Format("Save root folder: {0}", m_oRootXFolder.FileName))
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", String.Format("Save root folder: {0}", m_oRootXFolder.FileName))
             ' The root folder is saved only after the copy, events, hooks and document save all
             ' succeed.
             RaiseEvent SaveRootXFolder(m_oRootXFolder)
 
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorsOnly, "BatchEditing.CopyPage", String.Format("Error: {0}", ex.Message))
+            InternalLog(LogLevels.Error, "BatchEditing.CopyPage", String.Format("Error: {0}", ex.Message))
 
             Throw
 
         Finally
 
             'restore old folder permissions
-            InternalLog(LogLevels.ErrorsOnly, "BatchEditing.CopyPage", "Set folder access permissions")
+            InternalLog(LogLevels.Error, "BatchEditing.CopyPage", "Set folder access permissions")
             m_oRootXFolder.SetFolderAccessPermissions(nFolderAccessOld)
 
         End Try
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", "END   Copy page")
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", "END   Copy page")
 
         ' Lookup failures, read-only documents, an out-of-range source page and cancellation
         ' return False. Exceptions are rethrown, not turned into False.
@@ -193,7 +193,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
         ByVal toGlobalFolderIndex As Integer, ByVal toDocIndexInFolder As Integer, _
         Optional ByVal validate As Boolean = False) As Boolean
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", "START Copy page to new document")
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", "START Copy page to new document")
 
         'make sure we are ready to work
         InternalCheckInitialization()
@@ -202,7 +202,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
         Dim sFunction As String = "CopyPageToNewDocument(globalDocumentIndex={0}, copiedPageIndex={1}, " & _
             "toGlobalFolderIndex={2}, toDocIndexInFolder={3})"
         Dim sCall As String = String.Format(sFunction, globalDocumentIndex, copiedPageIndex, toGlobalFolderIndex, toDocIndexInFolder)
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPage", sCall)
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPage", sCall)
 
         Dim srcXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo = m_oRootXFolder.GetDocInfoByGlobalIndex(globalDocumentIndex)
         If srcXDocInfo Is Nothing Then
@@ -217,7 +217,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
         End If
 
         If copiedPageIndex >= srcXDocInfo.PageCount Then
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", "Error: copiedPageIndex >= srcXDocInfo.PageCount")
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", "Error: copiedPageIndex >= srcXDocInfo.PageCount")
 
             Return (False)
         End If
@@ -236,25 +236,25 @@ Optional ByVal bValidate As Boolean = False) As Boolean
 
         ' An index equal to DocInfos.Count is allowed and appends the new document at the end.
         If toDocIndexInFolder > targetXFolder.DocInfos.Count Or toDocIndexInFolder < 0 Then
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", "Error: toDocIndexInFolder > targetXFolder.DocInfos.Count Or toDocIndexInFolder < 0")
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", "Error: toDocIndexInFolder > targetXFolder.DocInfos.Count Or toDocIndexInFolder < 0")
 
             Return (False)
         End If
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", "Internal get default class result")
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", "Internal get default class result")
         ' The default class is fetched before the events so it can be passed to the script hook
         ' below.
         Dim defaultClassResult As String = InternalGetDefaultClsResult()
 
         Dim cancel As Boolean = False
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", "Raise event BeforeCopyPageToNewDocument")
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", "Raise event BeforeCopyPageToNewDocument")
         RaiseEvent BeforeCopyPageToNewDocument(srcXDocInfo, copiedPageIndex, targetXFolder, toDocIndexInFolder, cancel)
         If cancel = True Then
             Return (False)
         End If
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", "Call project script event RaiseEventBeforeCopyPageToNewDocument")
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", "Call project script event RaiseEventBeforeCopyPageToNewDocument")
         RaiseEventBeforeCopyPageToNewDocument(srcXDocInfo, copiedPageIndex, defaultClassResult, cancel)
         If cancel = True Then
             Return (False)
@@ -266,14 +266,14 @@ Optional ByVal bValidate As Boolean = False) As Boolean
         m_oRootXFolder.SetFolderAccessPermissions(UInteger.MaxValue)
 
         Try
-            InternalLog(LogLevels.Information, "BatchEditing.CopyPageToNewDocument", String.Format("START Copy page to new document to folder: {0}", targetXFolder.FileName))
+            InternalLog(LogLevels.Info, "BatchEditing.CopyPageToNewDocument", String.Format("START Copy page to new document to folder: {0}", targetXFolder.FileName))
             m_oScriptBatch.CopyPageToNewDocumentTo(srcXDocInfo, copiedPageIndex, targetXFolder, toDocIndexInFolder)
-            InternalLog(LogLevels.Information, "BatchEditing.CopyPageToNewDocument", String.Format("END   Copy page to new document to folder: {0}", targetXFolder.FileName))
+            InternalLog(LogLevels.Info, "BatchEditing.CopyPageToNewDocument", String.Format("END   Copy page to new document to folder: {0}", targetXFolder.FileName))
 
             'get the new copied page-doc
             Dim newXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo = targetXFolder.DocInfos.ItemByIndex(toDocIndexInFolder)
             'mark document as invalid (when script NewDocument or NewDocID does not set the params)
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("Mark document {0} as invalid", newXDocInfo.FileName))
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("Mark document {0} as invalid", newXDocInfo.FileName))
             ' The document is marked invalid unconditionally. Classification or validation below
             ' may set it otherwise.
             newXDocInfo.MarkDocumentAsInvalid("")
@@ -284,7 +284,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
             ' The last three characters of the image path are swapped for "xdc", e.g. "scan01.tif"
             ' gives "scan01.xdc". Only a three-character extension maps cleanly this way.
             sFileName = sFileName.Substring(0, sFileName.Length - 3) & "xdc"
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("Create new XDocument with filename: {0}", sFileName))
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("Create new XDocument with filename: {0}", sFileName))
             'raise the event when this generated
             'this is important to be additionally raised here where the batchid is generated.
             'otherwise the CreatingNewXDocument event would be raised with null reference
@@ -298,64 +298,64 @@ Optional ByVal bValidate As Boolean = False) As Boolean
             'perform the classification operation
             'this function will fill the class_result structure recursively at the doc level
             If Len(defaultClassResult) > 0 Then
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("Calling internal classify document for: {0}", defaultClassResult))
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("Calling internal classify document for: {0}", defaultClassResult))
                 InternalClassifyDocument(defaultClassResult, newXDocInfo, "CopyPageToNewDocument", validate)
             ElseIf validate = True Then
                 'the caller requested the recognition but no class was specified to start recognize file
                 'so just simply validate the document
 
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("START internal Validate document"))
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("START internal Validate document"))
 
                 'perform the validation
                 InternalValidateDocument(m_oProject, xDocument)
 
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("END   Internal Validate document"))
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("END   Internal Validate document"))
             End If
 
             Try
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("Raise event AfterCopyPageToNewDocument for index: {0}", copiedPageIndex))
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("Raise event AfterCopyPageToNewDocument for index: {0}", copiedPageIndex))
 
                 'raise the event
                 RaiseEvent AfterCopyPageToNewDocument(srcXDocInfo, copiedPageIndex, newXDocInfo)
             Catch e As Exception
                 'possible state: one page copied, the other not copied by script execution
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("START Delete document at index: {0}", toDocIndexInFolder))
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("START Delete document at index: {0}", toDocIndexInFolder))
                 ' The rollback removes the whole new document at its insertion index, not just a
                 ' page.
                 m_oScriptBatch.DeleteDocument(targetXFolder, toDocIndexInFolder)
-                InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("END   Delete document at index: {0}", toDocIndexInFolder))
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("END   Delete document at index: {0}", toDocIndexInFolder))
 
                 Throw 'must re-throw to avoid autosaving an inconsistent batch
 
             End Try
 
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("Raise project script event AfterCopyPageToNewDocument for index: {0}", copiedPageIndex))
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("Raise project script event AfterCopyPageToNewDocument for index: {0}", copiedPageIndex))
             RaiseEventAfterCopyPageToNewDocument(srcXDocInfo, copiedPageIndex, newXDocInfo)
 
             'added param: the XDoc filename changed
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("Save XDocument"))
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("Save XDocument"))
             RaiseEvent SaveXDocument(newXDocInfo)
 
             'the batch was successfully modified save the folder
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("Save XRootFolder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("Save XRootFolder"))
             RaiseEvent SaveRootXFolder(m_oRootXFolder)
 
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorsOnly, "BatchEditing.CopyPageToNewDocument", String.Format("Error: {0}", ex.Message))
+            InternalLog(LogLevels.Error, "BatchEditing.CopyPageToNewDocument", String.Format("Error: {0}", ex.Message))
 
             Throw
 
         Finally
 
             'restore old folder permissions
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", String.Format("Save Folder Access Permissions for index: {0}", nFolderAccessOld))
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("Save Folder Access Permissions for index: {0}", nFolderAccessOld))
             ' This runs on every path after the permissions were raised, including a rethrown
             ' failure.
             m_oRootXFolder.SetFolderAccessPermissions(nFolderAccessOld)
 
         End Try
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.CopyPageToNewDocument", "END   Copy page to new document")
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", "END   Copy page to new document")
         Return (True)
     End Function
 
@@ -367,7 +367,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
     Public Function MovePages(ByVal nFromDocIndex As Integer, ByVal nFromPageIndexes As List(Of Integer), _
     ByVal nToDocIndex As Integer, ByVal nToPageIndex As Integer, Optional ByVal bValidate As Boolean = False) As Integer
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.MovePages", String.Format("START Move pages"))
+        InternalLog(LogLevels.Debug, "BatchEditing.MovePages", String.Format("START Move pages"))
         InternalCheckInitialization()
 
         Dim nMovedPageCount As Integer = 0
@@ -392,7 +392,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
         'can be multiple elements
         If nFromDocIndex = nToDocIndex Then
             'INTRA - DOCUMENT
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.MovePages", String.Format("START moving Pages inside the document for PageCount: {0}", nFromPageIndexes.Count))
+            InternalLog(LogLevels.Debug, "BatchEditing.MovePages", String.Format("START moving Pages inside the document for PageCount: {0}", nFromPageIndexes.Count))
             Dim nNewPageToIndex As Integer = 0
             Dim nCheckToPageIndex As Integer = nToPageIndex
             Dim bError As Boolean = False
@@ -434,7 +434,7 @@ Optional ByVal bValidate As Boolean = False) As Boolean
             Next
         Else
             'MULTI - DOCUMENT
-            InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.MovePages", String.Format("START moving Pages to a different document for PageCount: {0}", nFromPageIndexes.Count))
+            InternalLog(LogLevels.Debug, "BatchEditing.MovePages", String.Format("START moving Pages to a different document for PageCount: {0}", nFromPageIndexes.Count))
             Dim bError As Boolean = False
             For nFromPageIndex As Integer = 0 To nFromPageIndexes.Count - 1
                 'perform the batch edit operation
@@ -458,8 +458,8 @@ Optional ByVal bValidate As Boolean = False) As Boolean
             Next
         End If
 
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.MovePages", String.Format("Return moved PageCount: {0}", nMovedPageCount))
-        InternalLog(LogLevels.TraceBatchEditing, "BatchEditing.MovePages", String.Format("END   Move pages"))
+        InternalLog(LogLevels.Debug, "BatchEditing.MovePages", String.Format("Return moved PageCount: {0}", nMovedPageCount))
+        InternalLog(LogLevels.Debug, "BatchEditing.MovePages", String.Format("END   Move pages"))
 
         Return (nMovedPageCount)
     End Function

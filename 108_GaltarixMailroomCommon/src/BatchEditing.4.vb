@@ -15,7 +15,7 @@ Partial Public Class BatchEditing
 	''' </summary>
 	Public Function MovePage(ByVal nFromGlobalDocIndex As Integer, ByVal nFromPageIndex As Integer, ByVal nToGlobalDocIndex As Integer,
 													 ByVal nToPageIndex As Integer, ByRef bMoveCanceled As Boolean, Optional ByVal bValidate As Boolean = False) As Boolean
-		InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", String.Format("START Move Page", New Object() {}))
+		InternalLog(LogLevels.Debug, "BatchEditing.MovePage", String.Format("START Move Page", New Object() {}))
 		InternalCheckInitialization()
 
 		Const FORMAT_TEXT As String = "MovePage(nFromGlobalDocIndex={0}, nFromPageIndex={1}, nToGlobalDocIndex={2}, nToPageIndex={3})"
@@ -29,7 +29,7 @@ Partial Public Class BatchEditing
 
 		'for logging
 		sTraceText = String.Format(FORMAT_TEXT, nFromGlobalDocIndex, nFromPageIndex, nToGlobalDocIndex, nToPageIndex)
-		InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", sTraceText)
+		InternalLog(LogLevels.Debug, "BatchEditing.MovePage", sTraceText)
 
 		bMoveCanceled = False
 
@@ -54,7 +54,7 @@ Partial Public Class BatchEditing
 			' index 1 to index 2) leaves the order unchanged, so nothing is done.
 			If (nFromPageIndex = nToPageIndex) Then
 
-				InternalLog(LogLevels.eTrace, "BatchView.MovePage", "Error: nFromPageIndex = nToPageIndex in the same document. Move canceled.")
+				InternalLog(LogLevels.Debug, "BatchView.MovePage", "Error: nFromPageIndex = nToPageIndex in the same document. Move canceled.")
 				Return False
 			End If
 		Else
@@ -74,7 +74,7 @@ Partial Public Class BatchEditing
 		' Only the source page index is checked here. The target index goes to the move calls
 		' as it is.
 		If (nFromPageIndex >= FromDocInfo.PageCount) Then
-			InternalLog(LogLevels.eTrace, "BatchView.OnMovePage", "Error: nFromPageIndex >= oSrcXDocInfo.PageCount")
+			InternalLog(LogLevels.Debug, "BatchView.OnMovePage", "Error: nFromPageIndex >= oSrcXDocInfo.PageCount")
 			Return False
 		End If
 
@@ -102,7 +102,7 @@ Partial Public Class BatchEditing
 		' the Finally block can restore it, even when a step throws.
 		nOldFolderAccessPermission = m_oRootXFolder.GetFolderAccessPermissions
 
-		InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", String.Format("Set folder access permissions with value: {0}", _
+		InternalLog(LogLevels.Debug, "BatchEditing.MovePage", String.Format("Set folder access permissions with value: {0}", _
 						 &HFFFFFFFFUI))
 
 		m_oRootXFolder.SetFolderAccessPermissions(&HFFFFFFFFUI)
@@ -113,37 +113,37 @@ Partial Public Class BatchEditing
 
 			If nFromGlobalDocIndex = nToGlobalDocIndex Then
 				'It is a move inside the XDocument
-				InternalLog(LogLevels.eInfo, "BatchEditing.MovePage",
+				InternalLog(LogLevels.Info, "BatchEditing.MovePage",
 								 String.Format("START Move page inside the document from index {0} to {1}", nFromPageIndex, _
 												nToPageIndex))
 
 				m_oScriptBatch.MovePage(FromDocInfo, nFromPageIndex, nToPageIndex)
 
-				InternalLog(LogLevels.eInfo, "BatchEditing.MovePage",
+				InternalLog(LogLevels.Info, "BatchEditing.MovePage",
 								 String.Format("END   Move page inside the document from index {0} to {1}", nFromPageIndex, _
 												nToPageIndex))
 			ElseIf FromDocInfo.PageCount > 1 Then
-				InternalLog(LogLevels.eInfo, "BatchEditing.MovePage",
+				InternalLog(LogLevels.Info, "BatchEditing.MovePage",
 														 String.Format("START Move page from index {0} to {1}", nFromPageIndex, _
 												nToPageIndex))
 				m_oScriptBatch.MovePageTo(FromDocInfo, nFromPageIndex, ToDocInfo, nToPageIndex)
-				InternalLog(LogLevels.eInfo, "BatchEditing.MovePage", _
+				InternalLog(LogLevels.Info, "BatchEditing.MovePage", _
 														 String.Format("END   Move page from index {0} to {1}", nFromPageIndex, nToPageIndex))
 			Else
-				InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", _
+				InternalLog(LogLevels.Debug, "BatchEditing.MovePage", _
 										 String.Format("Raise event BeforeRemoveXDocInfo", New Object() {}))
 				RaiseEvent BeforeRemoveXDocInfo(FromDocInfo)
 
 				sMergedDocFileName = FromDocInfo.FileName
 
 				'it is the complete move of one page
-				InternalLog(LogLevels.eInfo, "BatchEditing.MovePage", _
+				InternalLog(LogLevels.Info, "BatchEditing.MovePage", _
 										 String.Format("START Merge documents", New Object() {}))
 				m_oScriptBatch.MergeDocuments(ToDocInfo, FromDocInfo)
-				InternalLog(LogLevels.eInfo, "BatchEditing.MovePage", _
+				InternalLog(LogLevels.Info, "BatchEditing.MovePage", _
 										 String.Format("END   Merge documents", New Object() {}))
 
-				InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", _
+				InternalLog(LogLevels.Debug, "BatchEditing.MovePage", _
 										 String.Format("Delete XDocument: {0}", sMergedDocFileName))
 				RaiseEvent DeleteXDocument(sMergedDocFileName, eBatchOperation.Move, eInfo.PageOutOfDocument)
 
@@ -151,12 +151,12 @@ Partial Public Class BatchEditing
 
 				'now move the page to its new target position
 				If (nToPageIndex < ToDocInfo.PageCount - 1) Then
-					InternalLog(LogLevels.eInfo, "BatchEditing.MovePage", _
+					InternalLog(LogLevels.Info, "BatchEditing.MovePage", _
 											 String.Format("START Move page when page index is different from the last position", New Object() {}))
 
 					m_oScriptBatch.MovePage(ToDocInfo, ToDocInfo.PageCount - 1, nToPageIndex)
 
-					InternalLog(LogLevels.eInfo, "BatchEditing.MovePage", _
+					InternalLog(LogLevels.Info, "BatchEditing.MovePage", _
 											 String.Format("END   Move page when page index is different from the last position", New Object() {}))
 				End If
 			End If
@@ -168,7 +168,7 @@ Partial Public Class BatchEditing
 
 				sTraceText = ("XDocument renamed (first page of source document changed): " _
 							   + sFromDocFileName)
-				InternalLog(LogLevels.eTrace, "BatchView.OnMovePage", sTraceText)
+				InternalLog(LogLevels.Debug, "BatchView.OnMovePage", sTraceText)
 			End If
 
 			' A page placed at index 0 becomes the target's new first page, so the target is
@@ -178,38 +178,38 @@ Partial Public Class BatchEditing
 
 				sTraceText = ("XDocument renamed (first page of target document changed): " _
 							   + sToDocFileName)
-				InternalLog(LogLevels.eTrace, "BatchView.OnMovePage", sTraceText)
+				InternalLog(LogLevels.Debug, "BatchView.OnMovePage", sTraceText)
 			End If
 
 			If bValidate Then
 				If (Not FromDocInfo Is Nothing) Then
-					InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", _
+					InternalLog(LogLevels.Debug, "BatchEditing.MovePage", _
 											 String.Format("START internal validate document", New Object() {}))
 
 					InternalValidateDocument(m_oProject, FromDocInfo.XDocument)
 
-					InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", _
+					InternalLog(LogLevels.Debug, "BatchEditing.MovePage", _
 											 String.Format("END   Internal validate document", New Object() {}))
 				End If
 				' The file names were captured before the move. When they are equal, source
 				' and target are the same document, and it has already been validated above.
 				If (sFromDocFileName <> sToDocFileName) Then
-					InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", _
+					InternalLog(LogLevels.Debug, "BatchEditing.MovePage", _
 											 String.Format("START internal validate document when source and target documents are different", New Object() {}))
 
 					InternalValidateDocument(m_oProject, ToDocInfo.XDocument)
 
-					InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", _
+					InternalLog(LogLevels.Debug, "BatchEditing.MovePage", _
 											 String.Format("END   Internal validate document when source and target documents are different", New Object() {}))
 				End If
 			End If
 
-			InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", _
+			InternalLog(LogLevels.Debug, "BatchEditing.MovePage", _
 									String.Format("Raise event after move page"))
 
 			RaiseEvent AfterMovePage(ToDocInfo, nToPageIndex, FromDocInfo, nFromPageIndex)
 
-			InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", _
+			InternalLog(LogLevels.Debug, "BatchEditing.MovePage", _
 								 String.Format("Calling project script event RaiseEventAfterMovePage"))
 
 			RaiseEventAfterMovePage(ToDocInfo, nToPageIndex, FromDocInfo, nFromPageIndex)
@@ -226,16 +226,16 @@ Partial Public Class BatchEditing
 		Catch ex As Exception
 			' The error is logged and rethrown unchanged. Permissions are restored by the
 			' Finally block.
-			InternalLog(LogLevels.eInfo, "BatchEditing.MovePage", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Info, "BatchEditing.MovePage", String.Format("Error: {0}", ex.Message))
 			Throw
 		Finally
-			InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", String.Format("Set folder access permissions with value: {0}", _
+			InternalLog(LogLevels.Debug, "BatchEditing.MovePage", String.Format("Set folder access permissions with value: {0}", _
 							nOldFolderAccessPermission))
 			'reset the XFolderAccess
 			m_oRootXFolder.SetFolderAccessPermissions(nOldFolderAccessPermission)
 		End Try
 
-		InternalLog(LogLevels.eTrace, "BatchEditing.MovePage", String.Format("END   Move Page", New Object() {}))
+		InternalLog(LogLevels.Debug, "BatchEditing.MovePage", String.Format("END   Move Page", New Object() {}))
 		Return True
 	End Function
 #End Region
@@ -311,7 +311,7 @@ Partial Public Class BatchEditing
 	Public Function ChangeClass(ByVal nGlobalDocumentIndex As Integer, ByVal isClassSuggested As Boolean, ByVal isClassConfident As Boolean, ByRef newClassName As String, _
 	 ByVal oldClassName As String) As Boolean
 
-		InternalLog(LogLevels.eTrace, "BatchEditing.ChangeClass", String.Format("START Change class", New Object() {}))
+		InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", String.Format("START Change class", New Object() {}))
 		InternalCheckInitialization()
 
 		Dim oXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo
@@ -322,13 +322,13 @@ Partial Public Class BatchEditing
 
 		bIsCancelled = False
 
-		InternalLog(LogLevels.eTrace, "BatchEditing.ChangeClass", _
+		InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", _
 			String.Format("Raise event before class changed", New Object() {}))
 		RaiseEvent BeforeClassChanged(oXDocInfo, newClassName, bIsCancelled)
 
 		If (bIsCancelled) Then Exit Function
 
-		InternalLog(LogLevels.eTrace, "BatchEditing.ChangeClass", _
+		InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", _
 										String.Format("Calling project script event RaiseEventBeforeChangeClass", New Object() {}))
 
 		RaiseEventBeforeChangeClass(oXDocInfo, newClassName, bIsCancelled)
@@ -351,37 +351,37 @@ Partial Public Class BatchEditing
 		' folder. They are restored in the Finally block.
 		nOldFolderAccessPermission = oXDocInfo.GetFolderAccessPermissions
 
-		InternalLog(LogLevels.eTrace, "BatchEditing.ChangeClass", _
+		InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", _
 			String.Format("Set folder access permissions", New Object() {}))
 		oXDocInfo.SetFolderAccessPermissions(&HFFFFFFFFUI)
 
 		Try
-			InternalLog(LogLevels.eInfo, "BatchEditing.ChangeClass", _
+			InternalLog(LogLevels.Info, "BatchEditing.ChangeClass", _
 			 String.Format("Change class with the new classname: {0}", newClassName))
 			m_oScriptBatch.ChangeClass2(oXDocInfo, newClassName, isClassSuggested, isClassConfident)
 
-			InternalLog(LogLevels.eTrace, "BatchEditing.ChangeClass", _
+			InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", _
 				String.Format("Calling event AfterClassChanged", New Object() {}))
 			RaiseEvent AfterClassChanged(oXDocInfo, oldClassName)
 
 			RaiseEventAfterChangeClass(oXDocInfo, oldClassName)
 
-			InternalLog(LogLevels.eTrace, "BatchEditing.ChangeClass", _
+			InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", _
 				String.Format("Save the document", New Object() {}))
 			RaiseEvent SaveXDocument(oXDocInfo)
 
-			InternalLog(LogLevels.eTrace, "BatchEditing.ChangeClass", _
+			InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", _
 										 String.Format("Save the root folder", New Object() {}))
 			RaiseEvent SaveRootXFolder(m_oRootXFolder)
 		Catch ex As Exception
-			InternalLog(LogLevels.eError, "BatchEditing.ChangeClass", String.Format("Exception: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.ChangeClass", String.Format("Exception: {0}", ex.Message))
 			Throw
 		Finally
-			InternalLog(LogLevels.eTrace, "BatchEditing.ChangeClass", _
+			InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", _
 				String.Format("Set folder access permissions", New Object() {}))
 			oXDocInfo.SetFolderAccessPermissions(nOldFolderAccessPermission)
 		End Try
-		InternalLog(LogLevels.eTrace, "BatchEditing.ChangeClass", String.Format("END   Change class", New Object() {}))
+		InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", String.Format("END   Change class", New Object() {}))
 
 	End Function
 #End Region
@@ -390,7 +390,7 @@ Partial Public Class BatchEditing
 	'calls project.ConfirmClass for the current document and saves the XDocument
 	'	 event 'BeforeClassConfirmed' is raised before it, event "AfterClassConfirmed" is raised after it
 	Public Function ConfirmClass(ByVal nGlobalDocumentIndex As Integer, ByVal suggestedClassname As String) As Boolean
-		InternalLog(LogLevels.eTrace, "BatchEditing.ConfirmClass", String.Format("START Confirm class of the specified document", New Object() {}))
+		InternalLog(LogLevels.Debug, "BatchEditing.ConfirmClass", String.Format("START Confirm class of the specified document", New Object() {}))
 		InternalCheckInitialization()
 
 		Dim oXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo
@@ -401,7 +401,7 @@ Partial Public Class BatchEditing
 
 		bIsCancelled = False
 
-		InternalLog(LogLevels.eTrace, "BatchEditing.ConfirmClass", String.Format("Calling event Before class confirmed with classname: {0}", suggestedClassname))
+		InternalLog(LogLevels.Debug, "BatchEditing.ConfirmClass", String.Format("Calling event Before class confirmed with classname: {0}", suggestedClassname))
 		RaiseEvent BeforeClassConfirmed(oXDocInfo, suggestedClassname, bIsCancelled)
 
 		' A cancellation by either event handler leaves the document unchanged and unsaved.
@@ -414,34 +414,34 @@ Partial Public Class BatchEditing
 		' Full access is needed only while the class is confirmed and saved. The old value is
 		' restored in the Finally block.
 		nOldFolderAccessPermission = oXDocInfo.GetFolderAccessPermissions
-		InternalLog(LogLevels.eTrace, "BatchEditing.ConfirmClass", String.Format("Set folder access permissions", New Object() {}))
+		InternalLog(LogLevels.Debug, "BatchEditing.ConfirmClass", String.Format("Set folder access permissions", New Object() {}))
 		oXDocInfo.SetFolderAccessPermissions(&HFFFFFFFFUI)
 
 		Try
-			InternalLog(LogLevels.eInfo, "BatchEditing.ConfirmClass", String.Format("START ConfirmClass with classname as: {0}", suggestedClassname))
+			InternalLog(LogLevels.Info, "BatchEditing.ConfirmClass", String.Format("START ConfirmClass with classname as: {0}", suggestedClassname))
 			m_oScriptBatch.ConfirmClass(oXDocInfo, suggestedClassname)
-			InternalLog(LogLevels.eInfo, "BatchEditing.ConfirmClass", String.Format("END   ConfirmClass with classname as: {0}", suggestedClassname))
+			InternalLog(LogLevels.Info, "BatchEditing.ConfirmClass", String.Format("END   ConfirmClass with classname as: {0}", suggestedClassname))
 
-			InternalLog(LogLevels.eTrace, "BatchEditing.ConfirmClass", String.Format("Raising event AfterClassConfirmed", New Object() {}))
+			InternalLog(LogLevels.Debug, "BatchEditing.ConfirmClass", String.Format("Raising event AfterClassConfirmed", New Object() {}))
 			RaiseEvent AfterClassConfirmed(oXDocInfo)
 
-			InternalLog(LogLevels.eTrace, "BatchEditing.ConfirmClass", String.Format("Raising project script event RaiseEventAfterConfirmClass", New Object() {}))
+			InternalLog(LogLevels.Debug, "BatchEditing.ConfirmClass", String.Format("Raising project script event RaiseEventAfterConfirmClass", New Object() {}))
 			RaiseEventAfterConfirmClass(oXDocInfo)
 
-			InternalLog(LogLevels.eTrace, "BatchEditing.ConfirmClass", String.Format("Save the document", New Object() {}))
+			InternalLog(LogLevels.Debug, "BatchEditing.ConfirmClass", String.Format("Save the document", New Object() {}))
 			RaiseEvent SaveXDocument(oXDocInfo)
 
-			InternalLog(LogLevels.eTrace, "BatchEditing.ConfirmClass", String.Format("Save the root folder", New Object() {}))
+			InternalLog(LogLevels.Debug, "BatchEditing.ConfirmClass", String.Format("Save the root folder", New Object() {}))
 			RaiseEvent SaveRootXFolder(m_oRootXFolder)
 		Catch ex As Exception
-			InternalLog(LogLevels.eError, "BatchEditing.ConfirmClass", String.Format("Error: {0}", ex.Message))
+			InternalLog(LogLevels.Error, "BatchEditing.ConfirmClass", String.Format("Error: {0}", ex.Message))
 			Throw
 		Finally
-			InternalLog(LogLevels.eTrace, "BatchEditing.ConfirmClass", String.Format("Set folder access permissions", New Object() {}))
+			InternalLog(LogLevels.Debug, "BatchEditing.ConfirmClass", String.Format("Set folder access permissions", New Object() {}))
 			oXDocInfo.SetFolderAccessPermissions(nOldFolderAccessPermission)
 		End Try
 
-		InternalLog(LogLevels.eTrace, "BatchEditing.ConfirmClass", String.Format("END   Confirm class of the specified document", New Object() {}))
+		InternalLog(LogLevels.Debug, "BatchEditing.ConfirmClass", String.Format("END   Confirm class of the specified document", New Object() {}))
 	End Function
 #End Region
 

@@ -34,7 +34,7 @@ Partial Public Class BatchEditing
                                  Optional ByVal bValidate As Boolean = False) As Boolean
         ' Returns False only when a handler cancels. Errors are logged and rethrown, and the
         ' old permissions are restored first.
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                     String.Format("START Copy document"))
 
         InternalCheckInitialization()
@@ -48,7 +48,7 @@ Partial Public Class BatchEditing
         strClsResult = InternalGetDefaultClsResult()
         bCancel = False
 
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                     String.Format("Raising event before copy document"))
         ' There are two cancel points, screen handlers first and then the project script. A
         ' True bCancel after either returns False before the clipboard, permissions or batch
@@ -58,7 +58,7 @@ Partial Public Class BatchEditing
             Return False
         End If
 
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                     String.Format("Raising project script event RaiseEventBeforeCopyDocument"))
         RaiseEventBeforeCopyDocument(oFromDocInfo, strClsResult, bCancel)
         If bCancel Then
@@ -72,7 +72,7 @@ Partial Public Class BatchEditing
         ' The current mask is kept so the Finally block can put it back. All bits are set for
         ' the copy, even when an exception is rethrown.
         nOldRightsMask = (m_oRootXFolder).GetFolderAccessPermissions
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                     "Set folder access permissions")
         m_oRootXFolder.SetFolderAccessPermissions(UInt32.MaxValue)
 
@@ -94,10 +94,10 @@ Partial Public Class BatchEditing
             ' the root folder.
             If oFromDocInfo.ParentFolder.GlobalIndex = nToGlobalFolderIndex Then
                 oFolder = oFromDocInfo.ParentFolder
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.CopyDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.CopyDocument", _
                             String.Format("START Copy document"))
                 m_oScriptBatch.CopyDocument(oFolder, oFromDocInfo.IndexInFolder, nToIndexInFolder)
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.CopyDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.CopyDocument", _
                             String.Format("END   Copy document"))
                 ' The copy is read back at nToIndexInFolder, so it must land exactly at that
                 ' position.
@@ -108,10 +108,10 @@ Partial Public Class BatchEditing
                 Else
                     oFolder = (m_oRootXFolder).GetFolderByGlobalIndex(nToGlobalFolderIndex)
                 End If
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.CopyDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.CopyDocument", _
                             String.Format("START Copy document to"))
                 m_oScriptBatch.CopyDocumentTo(oFromDocInfo.ParentFolder, oFromDocInfo.IndexInFolder, oFolder, nToIndexInFolder)
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.CopyDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.CopyDocument", _
                             String.Format("END   Copy document to"))
                 oCopyXDocInfo = oFolder.DocInfos.ItemByIndex(nToIndexInFolder)
             End If
@@ -119,7 +119,7 @@ Partial Public Class BatchEditing
             Dim strFileName As String
 
             strFileName = oCopyXDocInfo.XDocument.FileName
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                         String.Format("Creating new document with filename: {0}", strFileName))
             ' Whatever strFileName holds after the handlers run is written back as the copy's
             ' file name.
@@ -129,10 +129,10 @@ Partial Public Class BatchEditing
             ' Validation covers only the copied document, and it runs before AfterCopyDocument
             ' so handlers see the validated copy.
             If bValidate Then
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.CopyDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.CopyDocument", _
                             String.Format("START Internal validate document"))
                 InternalValidateDocument(m_oProject, oCopyXDocInfo.XDocument)
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.CopyDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.CopyDocument", _
                             String.Format("END   Internal validate document"))
             End If
 
@@ -140,42 +140,42 @@ Partial Public Class BatchEditing
             ' folder at nToIndexInFolder and the exception is rethrown. The project script
             ' event and the steps after it are outside this undo.
             Try
-                InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+                InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                             String.Format("Raise event after copy document"))
                 RaiseEvent AfterCopyDocument(oCopyXDocInfo, oFromDocInfo)
             Catch
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.CopyDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.CopyDocument", _
                             String.Format("START Delete document"))
                 m_oScriptBatch.DeleteDocument(oFolder, nToIndexInFolder)
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.CopyDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.CopyDocument", _
                             String.Format("END   Delete document"))
                 Throw
             End Try
 
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                         String.Format("Calling project script event RaiseEventAfterCopyDocument"))
             RaiseEventAfterCopyDocument(oCopyXDocInfo, oFromDocInfo)
             ' The rename runs after both after-copy events and before SaveXDocument, so the
             ' document is saved under its final name.
             InternalRenameXDoc(oCopyXDocInfo, eBatchOperation.Copy, eInfo.Document)
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                         String.Format("Raise event save XDocument"))
             RaiseEvent SaveXDocument(oCopyXDocInfo)
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                         String.Format("Raise event save root folder"))
             ' The root folder is saved only when every step above succeeded.
             RaiseEvent SaveRootXFolder(m_oRootXFolder)
         Catch ex As Exception
-            InternalLog(LogLevels.lvlError, "BatchEditing.CopyDocument", _
+            InternalLog(LogLevels.Error, "BatchEditing.CopyDocument", _
                         String.Format("Error: {0}", ex.Message))
             Throw
         Finally
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                         String.Format("Set folder access permissions"))
             m_oRootXFolder.SetFolderAccessPermissions(nOldRightsMask)
         End Try
 
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.CopyDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.CopyDocument", _
                     String.Format("END   Copy document"))
 
         Return True
@@ -193,7 +193,7 @@ Partial Public Class BatchEditing
                                    Optional ByVal bValidate As Boolean = False) As Boolean
         ' Returns False when no document has that global index or when a handler cancels.
         ' Errors are logged and rethrown after the permissions are restored.
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.DeleteDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.DeleteDocument", _
                     String.Format("START Delete document"))
 
         InternalCheckInitialization()
@@ -216,13 +216,13 @@ Partial Public Class BatchEditing
         nSourceIndex = oDocInfo.IndexInFolder
         oParentFolder = oDocInfo.ParentFolder
 
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.DeleteDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.DeleteDocument", _
                     String.Format("Raise event before delete document"))
         RaiseEvent BeforeDeleteDocument(oDocInfo, bCancel)
         If bCancel Then
             Return False
         End If
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.DeleteDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.DeleteDocument", _
                     String.Format("Calling the project script event RaiseEventBeforeDeleteDocument"))
         RaiseEventBeforeDeleteDocument(oDocInfo, bCancel)
         If bCancel Then
@@ -236,7 +236,7 @@ Partial Public Class BatchEditing
 
         ' The old mask is restored in the Finally block whether or not the delete succeeds.
         nOldRightsMask = m_oRootXFolder.GetFolderAccessPermissions
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.DeleteDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.DeleteDocument", _
                     String.Format("Set folder access permissions"))
         m_oRootXFolder.SetFolderAccessPermissions(UInt32.MaxValue)
         Try
@@ -244,47 +244,47 @@ Partial Public Class BatchEditing
             ' The file name is read before removal and passed to DeleteXDocument after the
             ' document is gone.
             strFileName = oDocInfo.FileName
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.DeleteDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.DeleteDocument", _
                         String.Format("Raise event before remove XDocInfo"))
             ' This event has no cancel flag. It runs after the cancel points, with permissions
             ' already lifted.
             RaiseEvent BeforeRemoveXDocInfo(oDocInfo)
-            InternalLog(LogLevels.lvlInfo, "BatchEditing.DeleteDocument", _
+            InternalLog(LogLevels.Info, "BatchEditing.DeleteDocument", _
                         String.Format("START Delete document"))
             m_oScriptBatch.DeleteDocument(oDocInfo.ParentFolder, oDocInfo.IndexInFolder)
-            InternalLog(LogLevels.lvlInfo, "BatchEditing.DeleteDocument", _
+            InternalLog(LogLevels.Info, "BatchEditing.DeleteDocument", _
                         String.Format("END   Delete document"))
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.DeleteDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.DeleteDocument", _
                         String.Format("Raise event delete XDocument for filename: {0}", strFileName))
             RaiseEvent DeleteXDocument(strFileName, eBatchOperation.Delete, eInfo.Document)
             ' Unlike CopyDocument, validation here covers the whole batch.
             If bValidate Then
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.DeleteDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.DeleteDocument", _
                             String.Format("START Validate batch"))
                 m_oProject.ValidateBatch(m_oRootXFolder)
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.DeleteDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.DeleteDocument", _
                             String.Format("END   Validate batch"))
             End If
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.DeleteDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.DeleteDocument", _
                         String.Format("Raise event after delete document"))
             ' The After events receive the former folder and index, not the deleted document
             ' info.
             RaiseEvent AfterDeleteDocument(oParentFolder, nSourceIndex)
             RaiseEventAfterDeleteDocument(oParentFolder, nSourceIndex)
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.DeleteDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.DeleteDocument", _
                         String.Format("Save the root folder"))
             RaiseEvent SaveRootXFolder(m_oRootXFolder)
         Catch ex As Exception
-            InternalLog(LogLevels.lvlError, "BatchEditing.DeleteDocument", _
+            InternalLog(LogLevels.Error, "BatchEditing.DeleteDocument", _
                         String.Format("Error: {0}", ex.Message))
             Throw
         Finally
-            InternalLog(LogLevels.lvlInfo, "BatchEditing.DeleteDocument", _
+            InternalLog(LogLevels.Info, "BatchEditing.DeleteDocument", _
                         String.Format("Set folder access permissions"))
             m_oRootXFolder.SetFolderAccessPermissions(nOldRightsMask)
         End Try
 
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.DeleteDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.DeleteDocument", _
                     String.Format("END   Delete document"))
         Return True
     End Function
@@ -299,7 +299,7 @@ Partial Public Class BatchEditing
                                               ByVal nToGlobalFolderIndex As Integer, _
                                               ByVal nToDocIndexInFolder As Integer, _
                                               Optional ByVal validate As Boolean = False) As Boolean
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocumentWithoutEvents", _
+        InternalLog(LogLevels.Debug, "BatchEditing.MoveDocumentWithoutEvents", _
                         String.Format("START Move document without script events"))
 
         Dim moveCanceled As Boolean = Nothing
@@ -315,7 +315,7 @@ Partial Public Class BatchEditing
                                   ByVal nToDocIndexInFolder As Integer, _
                                   ByRef moveCanceled As Boolean, _
                                   Optional ByVal validate As Boolean = False) As Boolean
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.MoveDocument", _
                         String.Format("START Move document with script events"))
 
         Return MoveDocument(nGlobalDocIndex, nToGlobalFolderIndex, nToDocIndexInFolder, True, moveCanceled, validate)
@@ -332,7 +332,7 @@ Partial Public Class BatchEditing
                                     ByVal executeScriptEvents As Boolean, _
                                     ByRef moveCanceled As Boolean, _
                                     Optional ByVal validate As Boolean = False) As Boolean
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.MoveDocument", _
                         String.Format("START Move document"))
 
 
@@ -344,7 +344,7 @@ Partial Public Class BatchEditing
         Dim nSourceIndex As Integer
         Dim oSourceFolder, oTargetFolder As Galtarix.Cascade.XDoc.CscXFolder
 
-        InternalLog(LogLevels.lvlDebug, "BatchView.MoveDocument", _
+        InternalLog(LogLevels.Debug, "BatchView.MoveDocument", _
                         String.Format("MoveDocument(nGlobalDocIndex={0}, nGlobalFolderIndex={1}, nToDocIndex={2})", _
                                         nGlobalDocIndex, nToGlobalFolderIndex, nToDocIndexInFolder))
         ' Reset first so an early "position not changed" return is not taken for a cancel.
@@ -363,7 +363,7 @@ Partial Public Class BatchEditing
         ' are raised and nothing is saved.
         If nSourceIndex = nToDocIndexInFolder Then
             If oTargetFolder.GlobalIndex = oSourceFolder.GlobalIndex Then
-                InternalLog(LogLevels.lvlDebug, "BatchView.MoveDocument", _
+                InternalLog(LogLevels.Debug, "BatchView.MoveDocument", _
                                 String.Format("Document position not changed."))
                 Return False
             End If
@@ -373,7 +373,7 @@ Partial Public Class BatchEditing
         ' cannot be cancelled.
         If executeScriptEvents Then
             bCancel = False
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.MoveDocument", _
                         String.Format("Raise event before move document, SourceIndex: {0} , TargetIndex: {1}", _
                                         nSourceIndex, nToDocIndexInFolder))
             RaiseEvent BeforeMoveDocument(oDocInfo, oSourceFolder, nSourceIndex, oTargetFolder, _
@@ -382,7 +382,7 @@ Partial Public Class BatchEditing
                 moveCanceled = True
                 Return False
             End If
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.MoveDocument", _
                         String.Format("Call project script event RaiseEventBeforeMoveDocument"))
             RaiseEventBeforeMoveDocument(oDocInfo, oTargetFolder, nToDocIndexInFolder, _
                                          oSourceFolder, nSourceIndex, bCancel)
@@ -397,7 +397,7 @@ Partial Public Class BatchEditing
 
         ' The old mask is restored in the Finally block, including when the move throws.
         nOldRightsMask = m_oRootXFolder.GetFolderAccessPermissions
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.MoveDocument", _
                     String.Format("Set folder access permissions"))
         m_oRootXFolder.SetFolderAccessPermissions(UInt32.MaxValue)
 
@@ -410,56 +410,56 @@ Partial Public Class BatchEditing
                 If nSourceIndex < nToDocIndexInFolder Then
                     nToDocIndexInFolder = nToDocIndexInFolder - 1
                 End If
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.MoveDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.MoveDocument", _
                             String.Format("START Move document from SourceIndex: {0} to TragetIndex: {1}", nSourceIndex, nToDocIndexInFolder))
                 m_oScriptBatch.MoveDocument(oSourceFolder, nSourceIndex, nToDocIndexInFolder)
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.MoveDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.MoveDocument", _
                             String.Format("END   Move document from SourceIndex: {0} to TragetIndex: {1}", nSourceIndex, nToDocIndexInFolder))
             Else
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.MoveDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.MoveDocument", _
                             String.Format("START Move document from SourceIndex: {0} to TragetIndex: {1}", nSourceIndex, nToDocIndexInFolder))
                 m_oScriptBatch.MoveDocumentTo(oSourceFolder, nSourceIndex, oTargetFolder, nToDocIndexInFolder)
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.MoveDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.MoveDocument", _
                        String.Format("END   Move document from SourceIndex: {0} to TragetIndex: {1}", nSourceIndex, nToDocIndexInFolder))
             End If
 
             ' Validation covers the whole batch and runs before the After events.
             If validate Then
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.MoveDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.MoveDocument", _
                             String.Format("START Validate batch"))
                 m_oProject.ValidateBatch(m_oRootXFolder)
-                InternalLog(LogLevels.lvlInfo, "BatchEditing.MoveDocument", _
+                InternalLog(LogLevels.Info, "BatchEditing.MoveDocument", _
                             String.Format("END   Validate batch"))
             End If
 
             If executeScriptEvents Then
-                InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocument", _
+                InternalLog(LogLevels.Debug, "BatchEditing.MoveDocument", _
                             String.Format("Raise event after move document, SourceIndex: {0}, TargetIndex: {1}", _
                                             nSourceIndex, nToDocIndexInFolder))
                 RaiseEvent AfterMoveDocument(oDocInfo, oTargetFolder, nToDocIndexInFolder, oSourceFolder, nSourceIndex)
-                InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocument", _
+                InternalLog(LogLevels.Debug, "BatchEditing.MoveDocument", _
                             String.Format("Calling project script event RaiseEventAfterMoveDocument"))
                 RaiseEventAfterMoveDocument(oDocInfo, oTargetFolder, nToDocIndexInFolder, oSourceFolder, nSourceIndex)
             End If
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.MoveDocument", _
                        String.Format("Raise event Save root folder "))
 
             ' Raised whether or not script events were executed.
             RaiseEvent SaveRootXFolder(m_oRootXFolder)
-            InternalLog(LogLevels.lvlDebug, "End of BatchView.MoveDocument", _
+            InternalLog(LogLevels.Debug, "End of BatchView.MoveDocument", _
                         String.Format("MoveDocument(nGlobalDocIndex={0}, nToGlobalFolderIndex={1}, nToDocIndex={2})", _
                                         nGlobalDocIndex, nToGlobalFolderIndex, nToDocIndexInFolder))
         Catch ex As Exception
-            InternalLog(LogLevels.lvlError, "BatchEditing.MoveDocument", _
+            InternalLog(LogLevels.Error, "BatchEditing.MoveDocument", _
                         String.Format("Error: {0}", ex.Message))
             Throw
         Finally
-            InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocument", _
+            InternalLog(LogLevels.Debug, "BatchEditing.MoveDocument", _
                         String.Format("Set folder access permissions"))
             m_oRootXFolder.SetFolderAccessPermissions(nOldRightsMask)
         End Try
 
-        InternalLog(LogLevels.lvlDebug, "BatchEditing.MoveDocument", _
+        InternalLog(LogLevels.Debug, "BatchEditing.MoveDocument", _
                     String.Format("END   Move document"))
         Return True
     End Function

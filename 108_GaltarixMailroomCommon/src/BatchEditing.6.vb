@@ -31,7 +31,7 @@ Partial Public Class BatchEditing
 	''' <param name="oNewXDocInfo">The new document</param>
 	''' <param name="bValidate">OPTIONAL: Should the document after add be validate.</param>
 	Public Function AddDocument(ByVal nToGlobalFolderIndex As Integer, ByVal nToDocIndex As Integer, ByVal sFilenames() As String, ByRef oNewXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, Optional ByVal bValidate As Boolean = False) As Boolean
-        InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("START Add document"))
+        InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("START Add document"))
         InternalCheckInitialization()
 
         Dim bCancel As Boolean
@@ -50,19 +50,19 @@ Partial Public Class BatchEditing
         If bIsPdf Then
             Try
                 Dim oPDF As New CscPDFDocument
-                InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("START Loading the pdf with filename: {0}", sFileName))
+                InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("START Loading the pdf with filename: {0}", sFileName))
                 oPDF.Load(sFileName)
-                InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("END   Loading the pdf with filename: {0}", sFileName))
+                InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("END   Loading the pdf with filename: {0}", sFileName))
                 nNumberOfPages = oPDF.GetPageCount
                 oPDF.Unload()
             Catch ex As Exception
-                InternalLog(LogLevels.lgError, "BatchEditing.AddDocument", String.Format("Error: {0}", ex.Message))
+                InternalLog(LogLevels.Error, "BatchEditing.AddDocument", String.Format("Error: {0}", ex.Message))
                 RaiseEvent ExceptionThrownMessage(ex.Message)
                 Return False
             End Try
 
         Else
-            InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("Loading image(s)"))
+            InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("Loading image(s)"))
             For n As Integer = 0 To sFilenames.Length - 1
 
                 If Not SupportedFileExtensions.IsImageExtension(Path.GetExtension(sFilenames(n))) Then
@@ -73,12 +73,12 @@ Partial Public Class BatchEditing
                 Dim oImage As New CscImage
 
                 Try
-                    InternalLog(LogLevels.lgInfo + 1, "BatchEditing.AddDocument", String.Format("START Loading the image with filename: {0}", sFilenames(n)))
+                    InternalLog(LogLevels.Info + 1, "BatchEditing.AddDocument", String.Format("START Loading the image with filename: {0}", sFilenames(n)))
                     oImage.Load(sFilenames(n), 0)
-                    InternalLog(LogLevels.lgInfo + 1, "BatchEditing.AddDocument", String.Format("END   Loading the image with filename: {0}", sFilenames(n)))
+                    InternalLog(LogLevels.Info + 1, "BatchEditing.AddDocument", String.Format("END   Loading the image with filename: {0}", sFilenames(n)))
 
                 Catch ex As Exception
-                    InternalLog(LogLevels.lgInfo + 1, "BatchEditing.AddDocument", String.Format("Error: {0}", ex.Message))
+                    InternalLog(LogLevels.Info + 1, "BatchEditing.AddDocument", String.Format("Error: {0}", ex.Message))
                     RaiseEvent ExceptionThrownMessage(ex.Message)
                     Return False
                 End Try
@@ -112,14 +112,14 @@ Partial Public Class BatchEditing
 		bCancel = False
 		Dim sClsResult As String = InternalGetDefaultClsResult()
 
-        InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("Raise event before add document for pagecount: {0}", nNumberOfPages))
+        InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("Raise event before add document for pagecount: {0}", nNumberOfPages))
 		RaiseEvent BeforeAddDocument(sClsResult, nNumberOfPages, bCancel)
 
 		If bCancel = True Then
 			Return False
 		End If
 
-        InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("Calling project script event RaiseEventBeforeAddDocument"))
+        InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("Calling project script event RaiseEventBeforeAddDocument"))
 		RaiseEventBeforeAddDocument(sClsResult, nNumberOfPages, bCancel)
 
 		If bCancel = True Then
@@ -133,7 +133,7 @@ Partial Public Class BatchEditing
         ' Permissions are opened to all bits for the batch changes below. The saved value is
         ' restored in the Finally on every exit, including rethrown exceptions.
         Dim nFolderPermissionValue As UInteger = m_oRootXFolder.GetFolderAccessPermissions
-        InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("Set folder access permissions"))
+        InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("Set folder access permissions"))
         m_oRootXFolder.SetFolderAccessPermissions(&HFFFFFFFFUI)
 
         Try
@@ -154,73 +154,73 @@ Partial Public Class BatchEditing
                 eSourceFileType = CscXDocSourceFileType.cmpSFT_PDF
             End If
 
-            InternalLog(LogLevels.lgInfo + 1, "BatchEditing.AddDocument", String.Format("START Add document multi"))
+            InternalLog(LogLevels.Info + 1, "BatchEditing.AddDocument", String.Format("START Add document multi"))
             ' The new document is inserted at nToDocIndex in oXFolder, which is why it is read
             ' back from the same index.
             m_oScriptBatch.AddDocumentMulti(oXFolder, sFilenames, eSourceFileType, nToDocIndex)
-            InternalLog(LogLevels.lgInfo + 1, "BatchEditing.AddDocument", String.Format("END   Add document multi"))
+            InternalLog(LogLevels.Info + 1, "BatchEditing.AddDocument", String.Format("END   Add document multi"))
 
             'Get the NewDocInfo
             oNewXDocInfo = oXFolder.DocInfos.ItemByIndex(nToDocIndex)
 
             'Classify the document - to apply doctype onto the defined doc
             If Len(sClsResult) > 0 Then
-                InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("Calling InternalClassifyDocument"))
+                InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("Calling InternalClassifyDocument"))
                 ' Runs before validation and before the After events, so validation and listeners
                 ' see the classified document.
                 InternalClassifyDocument(sClsResult, oNewXDocInfo, "BeforeAddDocument", bValidate)
             End If
 
             'Mark the document as valid 
-            InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("START Mark document as valid"))
+            InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("START Mark document as valid"))
             oNewXDocInfo.MarkDocumentAsInvalid("")
-            InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("END   Mark document as valid"))
+            InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("END   Mark document as valid"))
 
             ' Validation runs before AfterAddDocument, so listeners receive the validated
             ' document.
             If bValidate Then
-                InternalLog(LogLevels.lgInfo + 1, "BatchEditing.AddDocument", String.Format("START Internal validate document"))
+                InternalLog(LogLevels.Info + 1, "BatchEditing.AddDocument", String.Format("START Internal validate document"))
                 InternalValidateDocument(m_oProject, oNewXDocInfo.XDocument)
-                InternalLog(LogLevels.lgInfo + 1, "BatchEditing.AddDocument", String.Format("END   Internal validate document"))
+                InternalLog(LogLevels.Info + 1, "BatchEditing.AddDocument", String.Format("END   Internal validate document"))
             End If
 
             ' If a listener of AfterAddDocument throws, the just-added document is deleted from
             ' its parent folder at the same index. The exception is then rethrown, so the script
             ' hook and both saves are skipped. The outer Catch logs it a second time.
             Try
-                InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("Raise event after add document"))
+                InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("Raise event after add document"))
                 RaiseEvent AfterAddDocument(oNewXDocInfo)
             Catch ex As Exception
-                InternalLog(LogLevels.lgError, "BatchEditing.AddDocument", String.Format("Exception: {0}", ex.Message))
-                InternalLog(LogLevels.lgInfo + 1, "BatchEditing.AddDocument", String.Format("START Delete document with filename: {0}", oNewXDocInfo.FileName))
+                InternalLog(LogLevels.Error, "BatchEditing.AddDocument", String.Format("Exception: {0}", ex.Message))
+                InternalLog(LogLevels.Info + 1, "BatchEditing.AddDocument", String.Format("START Delete document with filename: {0}", oNewXDocInfo.FileName))
                 m_oScriptBatch.DeleteDocument(oNewXDocInfo.ParentFolder, nToDocIndex)
-                InternalLog(LogLevels.lgInfo + 1, "BatchEditing.AddDocument", String.Format("END   Delete document with filename: {0}", oNewXDocInfo.FileName))
+                InternalLog(LogLevels.Info + 1, "BatchEditing.AddDocument", String.Format("END   Delete document with filename: {0}", oNewXDocInfo.FileName))
                 Throw
             End Try
 
-            InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("Calling projecr script event RaiseEventAfterAddDocument"))
+            InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("Calling projecr script event RaiseEventAfterAddDocument"))
             ' Runs only if no listener threw. An exception here does not remove the new document,
             ' but it does skip both saves.
             RaiseEventAfterAddDocument(oNewXDocInfo)
 
             ' Save XDoc
-            InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("Save the document with filename: {0}", oNewXDocInfo.FileName))
+            InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("Save the document with filename: {0}", oNewXDocInfo.FileName))
             ' The document is saved before the root folder that lists it.
             RaiseEvent SaveXDocument(oNewXDocInfo)
 
             ' Save Root XFolder
-            InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("Save the Xroot folder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("Save the Xroot folder"))
             RaiseEvent SaveRootXFolder(m_oRootXFolder)
 
         Catch ex As Exception
-            InternalLog(LogLevels.lgError, "BatchEditing.AddDocument", String.Format("Error: {0}", ex.Message))
+            InternalLog(LogLevels.Error, "BatchEditing.AddDocument", String.Format("Error: {0}", ex.Message))
             Throw
         Finally
-            InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("Set folder access permissions"))
+            InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("Set folder access permissions"))
             m_oRootXFolder.SetFolderAccessPermissions(nFolderPermissionValue)
         End Try
 
-        InternalLog(LogLevels.lgDebug, "BatchEditing.AddDocument", String.Format("END   Add document"))
+        InternalLog(LogLevels.Debug, "BatchEditing.AddDocument", String.Format("END   Add document"))
         Return True
     End Function
 
@@ -232,7 +232,7 @@ Partial Public Class BatchEditing
     ''' <param name="bValidate">OPTIONAL: Should the document after merge be validate.</param>
     ''' <returns>True if merge is successful; False if the user canceled or merge fails.</returns>
     Public Function MergeDocument(ByVal oFirstXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, ByVal oSecondXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo, Optional ByVal bValidate As Boolean = False) As Boolean
-        InternalLog(LogLevels.lgDebug, "BatchEditing.MergeDocument", String.Format("START Merge document"))
+        InternalLog(LogLevels.Debug, "BatchEditing.MergeDocument", String.Format("START Merge document"))
         InternalCheckInitialization()
 
 		' Checked before any event is raised, so listeners are never asked about a merge of a
@@ -248,7 +248,7 @@ Partial Public Class BatchEditing
 		' merged count is.
 		Dim nDocumentPageCount As Integer = oFirstXDocInfo.PageCount
 
-        InternalLog(LogLevels.lgError, "BatchEditing.MergeDocument", String.Format("Raise event before merge document"))
+        InternalLog(LogLevels.Error, "BatchEditing.MergeDocument", String.Format("Raise event before merge document"))
         ' Listener event first, then the project script hook. Either can cancel, and a cancel
         ' returns False before the clipboard, permissions or batch change.
         RaiseEvent BeforeMergeDocument(oFirstXDocInfo, oSecondXDocInfo, bCancel)
@@ -257,7 +257,7 @@ Partial Public Class BatchEditing
             Return False
         End If
 
-        InternalLog(LogLevels.lgError, "BatchEditing.MergeDocument", String.Format("Calling project script event RaiseEventBeforeMergeDocument"))
+        InternalLog(LogLevels.Error, "BatchEditing.MergeDocument", String.Format("Calling project script event RaiseEventBeforeMergeDocument"))
         RaiseEventBeforeMergeDocument(oFirstXDocInfo, oSecondXDocInfo, bCancel)
 
         If bCancel = True Then
@@ -268,7 +268,7 @@ Partial Public Class BatchEditing
         RaiseEvent ClearClipboard(eBatchOperation.Merge, ObjectType.Document)
 
         Dim nFolderPermissionValue As UInteger = m_oRootXFolder.GetFolderAccessPermissions
-        InternalLog(LogLevels.lgDebug, "BatchEditing.MergeDocument", String.Format("Set folder access permissions"))
+        InternalLog(LogLevels.Debug, "BatchEditing.MergeDocument", String.Format("Set folder access permissions"))
         m_oRootXFolder.SetFolderAccessPermissions(&HFFFFFFFFUI)
 
         Try
@@ -282,49 +282,49 @@ Partial Public Class BatchEditing
             ' name after it has been merged.
             Dim sFileName As String = oSecondXDocInfo.FileName
 
-            InternalLog(LogLevels.lgDebug, "BatchEditing.MergeDocument", String.Format("Raise event before remove XDocInfo for the document with filename: {0}", sFileName))
+            InternalLog(LogLevels.Debug, "BatchEditing.MergeDocument", String.Format("Raise event before remove XDocInfo for the document with filename: {0}", sFileName))
             ' Raised while the second document is still intact, before the batch merges it away.
             RaiseEvent BeforeRemoveXDocInfo(oSecondXDocInfo)
 
-            InternalLog(LogLevels.lgInfo + 1, "BatchEditing.MergeDocument", String.Format("START Merge documents"))
+            InternalLog(LogLevels.Info + 1, "BatchEditing.MergeDocument", String.Format("START Merge documents"))
             m_oScriptBatch.MergeDocuments(oFirstXDocInfo, oSecondXDocInfo)
-            InternalLog(LogLevels.lgInfo + 1, "BatchEditing.MergeDocument", String.Format("END   Merge documents"))
+            InternalLog(LogLevels.Info + 1, "BatchEditing.MergeDocument", String.Format("END   Merge documents"))
 
-            InternalLog(LogLevels.lgDebug, "BatchEditing.MergeDocument", String.Format("Raise event delete Xdocument: {0}", sFileName))
+            InternalLog(LogLevels.Debug, "BatchEditing.MergeDocument", String.Format("Raise event delete Xdocument: {0}", sFileName))
             ' Raised after the merge with the second document's saved file name, so handlers work
             ' from the name rather than the merged document.
             RaiseEvent DeleteXDocument(sFileName, eBatchOperation.Merge, eInfo.Document)
 
             ' Validation of the merged document runs before the After events and the saves.
             If bValidate Then
-                InternalLog(LogLevels.lgInfo + 1, "BatchEditing.MergeDocument", String.Format("START Internal validate document"))
+                InternalLog(LogLevels.Info + 1, "BatchEditing.MergeDocument", String.Format("START Internal validate document"))
                 InternalValidateDocument(m_oProject, oFirstXDocInfo.XDocument)
-                InternalLog(LogLevels.lgInfo + 1, "BatchEditing.MergeDocument", String.Format("END   Internal Validate document"))
+                InternalLog(LogLevels.Info + 1, "BatchEditing.MergeDocument", String.Format("END   Internal Validate document"))
             End If
 
-            InternalLog(LogLevels.lgDebug, "BatchEditing.MergeDocument", String.Format("Raise event after merge document"))
+            InternalLog(LogLevels.Debug, "BatchEditing.MergeDocument", String.Format("Raise event after merge document"))
             RaiseEvent AfterMergeDocument(oFirstXDocInfo, nDocumentPageCount)
 
-            InternalLog(LogLevels.lgDebug, "BatchEditing.MergeDocument", String.Format("Calling project script event RaiseEventAfterMergeDocument"))
+            InternalLog(LogLevels.Debug, "BatchEditing.MergeDocument", String.Format("Calling project script event RaiseEventAfterMergeDocument"))
             RaiseEventAfterMergeDocument(oFirstXDocInfo, nDocumentPageCount)
 
-            InternalLog(LogLevels.lgDebug, "BatchEditing.MergeDocument", String.Format("Raise event save XDocument"))
+            InternalLog(LogLevels.Debug, "BatchEditing.MergeDocument", String.Format("Raise event save XDocument"))
             ' Only the first document is saved. The second is handled through DeleteXDocument
             ' above.
             RaiseEvent SaveXDocument(oFirstXDocInfo)
 
-            InternalLog(LogLevels.lgDebug, "BatchEditing.MergeDocument", String.Format("Raise event save root folder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.MergeDocument", String.Format("Raise event save root folder"))
             RaiseEvent SaveRootXFolder(m_oRootXFolder)
 
         Catch ex As Exception
-            InternalLog(LogLevels.lgError, "BatchEditing.MergeDocument", String.Format("Error: {0}", ex.Message))
+            InternalLog(LogLevels.Error, "BatchEditing.MergeDocument", String.Format("Error: {0}", ex.Message))
             Throw
         Finally
-            InternalLog(LogLevels.lgDebug, "BatchEditing.MergeDocument", String.Format("Set folder access permissions"))
+            InternalLog(LogLevels.Debug, "BatchEditing.MergeDocument", String.Format("Set folder access permissions"))
             m_oRootXFolder.SetFolderAccessPermissions(nFolderPermissionValue)
         End Try
 
-        InternalLog(LogLevels.lgDebug, "BatchEditing.MergeDocument", String.Format("END   Merge document"))
+        InternalLog(LogLevels.Debug, "BatchEditing.MergeDocument", String.Format("END   Merge document"))
         Return True
     End Function
 End Class

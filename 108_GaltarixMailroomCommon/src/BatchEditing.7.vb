@@ -29,7 +29,7 @@ Partial Public Class BatchEditing
         ' Returns False without editing when oPages is Nothing or empty, or when the first
         ' page's document is read-only. It also returns False when a listener or the project
         ' script cancels, and then the new document is removed and permissions restored.
-        InternalLog(LogLevels.llDebug, "BatchEditing.CreateDocument", "START Create document")
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateDocument", "START Create document")
 
         InternalCheckInitialization()
 
@@ -43,7 +43,7 @@ Partial Public Class BatchEditing
         ' folder the new document is added to.
         Dim oXDocInfo As CscXDocInfo = m_oRootXFolder.GetDocInfoByGlobalIndex(oPages.Item(0).m_nGlobalDocIndex)
         If oXDocInfo.IsPageStructureReadOnly Then
-            InternalLog(LogLevels.llError, "BatchEditing.CreateDocument", "Error: Readonly document operation is not allowed")
+            InternalLog(LogLevels.Error, "BatchEditing.CreateDocument", "Error: Readonly document operation is not allowed")
             RaiseEvent UserError(My.Resources.clsBatchEditing_lng.Error_ReadOnlyDocumentOperationNotAllowed)
             Return False
         End If
@@ -57,7 +57,7 @@ Partial Public Class BatchEditing
         ' "scan0001.xdc". A name shorter than three characters makes Substring throw
         ' ArgumentOutOfRangeException.
         sFilename = sFilename.Substring(0, (sFilename.Length - 3)) + "xdc"
-        InternalLog(LogLevels.llDebug, "BatchEditing.CreateDocument", $"Raise event Creating new XDocument with filename: {sFilename}")
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateDocument", $"Raise event Creating new XDocument with filename: {sFilename}")
         RaiseEvent CreatingNewXDocument _
        (sFilename)
         oXDoc.FileName = sFilename
@@ -81,7 +81,7 @@ Partial Public Class BatchEditing
         ' Captured before any change so every exit path can restore the caller's permissions.
         Dim lPermissions As UInt32 = m_oRootXFolder.GetFolderAccessPermissions
         Dim bTestCancel As Boolean = False
-        InternalLog(LogLevels.llDebug, "BatchEditing.CreateDocument", "Raise event before create document")
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateDocument", "Raise event before create document")
         RaiseEvent BeforeCreateDocument _
                      (oNewXDocInfo, nPageCount, sClassname, bTestCancel)
         If (bTestCancel = True) Then
@@ -91,9 +91,9 @@ Partial Public Class BatchEditing
             ' before invoking script batch method, remove the document which were added temporarily
             ' to get the document in RaiseEventBeforeCreateDocument.
             ' new document will be added using script batch method which will be saved in batch.xml  
-            InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", $"START Remove document: {oNewXDocInfo.FileName}")
+            InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", $"START Remove document: {oNewXDocInfo.FileName}")
             oXDocInfo.ParentFolder.DocInfos.Remove(oNewXDocInfo.IndexInFolder)
-            InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", $"END   Remove document: {oNewXDocInfo.FileName}")
+            InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", $"END   Remove document: {oNewXDocInfo.FileName}")
             m_oRootXFolder.SetFolderAccessPermissions(lPermissions)
 
             Return False
@@ -108,9 +108,9 @@ Partial Public Class BatchEditing
             ' before invoking script batch method, remove the document which were added temporarily
             ' to get the document in RaiseEventBeforeCreateDocument.
             ' new document will be added using script batch method which will be saved in batch.xml
-            InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", $"START Remove document: {oNewXDocInfo.FileName}")
+            InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", $"START Remove document: {oNewXDocInfo.FileName}")
             oXDocInfo.ParentFolder.DocInfos.Remove(oNewXDocInfo.IndexInFolder)
-            InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", $"END   Remove document: {oNewXDocInfo.FileName}")
+            InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", $"END   Remove document: {oNewXDocInfo.FileName}")
             m_oRootXFolder.SetFolderAccessPermissions(lPermissions)
 
             Return False
@@ -124,20 +124,20 @@ Partial Public Class BatchEditing
             ' before invoking script batch method, remove the document which were added temporarily
             ' to get the document in RaiseEventBeforeCreateDocument.
             ' new document will be added using script batch method which will be saved in batch.xml
-            InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", "START Remove document to add it again through script batch methods")
+            InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", "START Remove document to add it again through script batch methods")
             oXDocInfo.ParentFolder.DocInfos.Remove(oNewXDocInfo.IndexInFolder)
-            InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", "END   Remove document to add it again through script batch methods")
+            InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", "END   Remove document to add it again through script batch methods")
 
-            InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", "START Add document2")
+            InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", "START Add document2")
             m_oScriptBatch.AddDocument2(oXDocInfo.ParentFolder, oNewXDocInfo)
-            InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", "END   Add docuemnt2")
+            InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", "END   Add docuemnt2")
         End If
 
         ' Len of Nothing is 0, so a missing default class name skips classification.
         If Len(sClassname) > 0 Then
-            InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", $"START Internal classify document with classname: {sClassname}")
+            InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", $"START Internal classify document with classname: {sClassname}")
             InternalClassifyDocument(sClassname, oNewXDocInfo, "CreatingDocument", bValidate)
-            InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", $"END   Internal classify document with classname: {sClassname}")
+            InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", $"END   Internal classify document with classname: {sClassname}")
         End If
         ' After the create document event runs (in event handler) we need
         ' to supress all other create document events like the AddNewPage so
@@ -232,13 +232,13 @@ Partial Public Class BatchEditing
                 End If
 
                 ' Move the page as part of the script
-                InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", "START Move PageTo2")
-                m_oScriptBatch.MovePageTo2(oXDocInfo, oPages.Item(nPage).m_nPageIndex, oNewXDocInfo)
+                InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", "START Move PageTo2")
+                m_oScriptBatch.MovePageTo2(oXDocInfo, oPages.Item(nPage).m_nPageIndex, oNewXDocInfo, 0)
                 oXDocInfo.SetModified(True)
-                InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", "END   Move PageTo2")
+                InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", "END   Move PageTo2")
 
                 If bDeleteSourceDocument Then
-                    InternalLog(LogLevels.llDebug, "BatchEditing.CreateDocument", "Raise event delete XDocument")
+                    InternalLog(LogLevels.Debug, "BatchEditing.CreateDocument", "Raise event delete XDocument")
                     RaiseEvent DeleteXDocument(sSourceDocFileName, eBatchOperation.Create, eInfo.DocumentNoMorePages)
                 Else
                     InternalRenameXDoc(oXDocInfo, eBatchOperation.Create, eInfo.Document)
@@ -253,14 +253,14 @@ Partial Public Class BatchEditing
                 For Each xDoc As CscXDocInfo In oEmptyXDocument.Values
                     InternalValidateDocument(m_oProject, xDoc.XDocument)
                 Next
-                InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", "START Internal validate document")
+                InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", "START Internal validate document")
                 InternalValidateDocument(m_oProject, oNewXDocInfo.XDocument)
-                InternalLog(LogLevels.llTrace, "BatchEditing.CreateDocument", "END   Internal validate document")
+                InternalLog(LogLevels.Info, "BatchEditing.CreateDocument", "END   Internal validate document")
             End If
-            InternalLog(LogLevels.llDebug, "BatchEditing.CreateDocument", "Raise event after create document")
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateDocument", "Raise event after create document")
             RaiseEvent AfterCreateDocument _
                    (oNewXDocInfo)
-            InternalLog(LogLevels.llDebug, "BatchEditing.CreateDocument", "Calling project script event RaiseEventAfterCreateDocument")
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateDocument", "Calling project script event RaiseEventAfterCreateDocument")
             ' Neither the listener event nor the script event can cancel here, because the
             ' pages are already moved.
             RaiseEventAfterCreateDocument(oNewXDocInfo)
@@ -310,30 +310,30 @@ Partial Public Class BatchEditing
                 Next
 
                 ' Save the new xdoc
-                InternalLog(LogLevels.llDebug, "BatchEditing.CreateDocument", "Raise event save XDocument")
+                InternalLog(LogLevels.Debug, "BatchEditing.CreateDocument", "Raise event save XDocument")
                 ' The new document is saved after all source documents, and the root folder is
                 ' saved last.
                 RaiseEvent SaveXDocument _
                         (oNewXDocInfo)
 
-                InternalLog(LogLevels.llDebug, "BatchEditing.CreateDocument", "Raise event save root folder")
+                InternalLog(LogLevels.Debug, "BatchEditing.CreateDocument", "Raise event save root folder")
                 RaiseEvent SaveRootXFolder _
                         (m_oRootXFolder)
             End If
 
 
         Catch ex As Exception
-            InternalLog(LogLevels.llError, "BatchEditing.CreateDocument", $"Error: {ex.Message}")
+            InternalLog(LogLevels.Error, "BatchEditing.CreateDocument", $"Error: {ex.Message}")
             Throw
         Finally
-            InternalLog(LogLevels.llDebug, "BatchEditing.CreateDocument", "Set folder access permissions")
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateDocument", "Set folder access permissions")
             ' Runs on success and on a rethrown exception, so the lifted permissions never
             ' outlive the call from here on.
             m_oRootXFolder.SetFolderAccessPermissions(lPermissions)
 
         End Try
 
-        InternalLog(LogLevels.llDebug, "BatchEditing.CreateDocument", "END   Create document")
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateDocument", "END   Create document")
         ' True is returned also when bSave is False and nothing was saved.
         Return True
     End Function
@@ -352,7 +352,7 @@ Partial Public Class BatchEditing
     Public Function DeletePages(ByVal nGlobalDocumentIndex As Integer, ByVal nPageIndexes As List(Of Integer), Optional ByVal bValidate As Boolean = False) As Integer
         ' Returns -1 when the document is missing or read-only. Otherwise it returns the
         ' number of pages deleted before the first failure or cancel, and 0 for an empty list.
-        InternalLog(LogLevels.llDebug, "BatchEditing.DeletePages", "START Delete pages")
+        InternalLog(LogLevels.Debug, "BatchEditing.DeletePages", "START Delete pages")
         InternalCheckInitialization()
 
         Dim nCountDeletedPages As Integer = 0
@@ -364,7 +364,7 @@ Partial Public Class BatchEditing
         End If
 
         If oXDocInfo.IsPageStructureReadOnly Then
-            InternalLog(LogLevels.llError, "BatchEditing.DeletePages", "Error: Read only document operation not allowed")
+            InternalLog(LogLevels.Error, "BatchEditing.DeletePages", "Error: Read only document operation not allowed")
             RaiseEvent UserError(My.Resources.clsBatchEditing_lng.Error_ReadOnlyDocumentOperationNotAllowed)
             Return -1
         End If
@@ -381,8 +381,8 @@ Partial Public Class BatchEditing
             End If
             nCountDeletedPages += 1
         Next
-        InternalLog(LogLevels.llTrace, "BatchEditing.DeletePages", $"Deleted pages count: {nCountDeletedPages}")
-        InternalLog(LogLevels.llDebug, "BatchEditing.DeletePages", "END   Delete pages")
+        InternalLog(LogLevels.Info, "BatchEditing.DeletePages", $"Deleted pages count: {nCountDeletedPages}")
+        InternalLog(LogLevels.Debug, "BatchEditing.DeletePages", "END   Delete pages")
 
         Return nCountDeletedPages
     End Function
@@ -397,7 +397,7 @@ Partial Public Class BatchEditing
 
         ' Page indexes are zero-based; an index at or beyond PageCount returns False before
         ' any event.
-        InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", "START Delete page")
+        InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", "START Delete page")
 
         InternalCheckInitialization()
 
@@ -417,7 +417,7 @@ Partial Public Class BatchEditing
         ' if last page then delete the document
         If oXDocInfo.PageCount = 1 Then
             ' Last page of document, delete the document
-            InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", $"Delete the document with index: {nGlobalDocumentIndex}")
+            InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", $"Delete the document with index: {nGlobalDocumentIndex}")
             Return DeleteDocument(nGlobalDocumentIndex, False)
         End If
 
@@ -426,14 +426,14 @@ Partial Public Class BatchEditing
         End If
 
         bCancel = False
-        InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", $"Raise event before delete page with index: {nPageIndex}")
+        InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", $"Raise event before delete page with index: {nPageIndex}")
         RaiseEvent BeforeDeletePage _
                     (oXDocInfo, nPageIndex, bCancel)
         If bCancel Then
             Return False
         End If
 
-        InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", "Calling project script event RaiseEventBeforeDeletePage")
+        InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", "Calling project script event RaiseEventBeforeDeletePage")
         ' bCancel is shared, so a listener's cancel keeps the script event from running.
         RaiseEventBeforeDeletePage(oXDocInfo, nPageIndex, bCancel)
 
@@ -446,49 +446,49 @@ Partial Public Class BatchEditing
 
         ' Captured just before lifting, and restored in Finally on success and on exception.
         lPermissions = m_oRootXFolder.GetFolderAccessPermissions
-        InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", "Set folder access permissions")
+        InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", "Set folder access permissions")
         m_oRootXFolder.SetFolderAccessPermissions(UInt32.MaxValue)
 
         Try
-            InternalLog(LogLevels.llTrace, "BatchEditing.DeletePage", $"START Delete page with filename: {oXDocInfo.FileName}")
+            InternalLog(LogLevels.Info, "BatchEditing.DeletePage", $"START Delete page with filename: {oXDocInfo.FileName}")
             m_oScriptBatch.DeletePage(oXDocInfo, nPageIndex)
-            InternalLog(LogLevels.llTrace, "BatchEditing.DeletePage", $"END   Delete page with filename: {oXDocInfo.FileName}")
+            InternalLog(LogLevels.Info, "BatchEditing.DeletePage", $"END   Delete page with filename: {oXDocInfo.FileName}")
 
             ' Rename XDoc
-            InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", "Calling internal Rename Xdoc")
+            InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", "Calling internal Rename Xdoc")
             InternalRenameXDoc(oXDocInfo, eBatchOperation.Delete, eInfo.Page)
             If bValidate Then
-                InternalLog(LogLevels.llTrace, "BatchEditing.DeletePage", "START Internal validate document")
+                InternalLog(LogLevels.Info, "BatchEditing.DeletePage", "START Internal validate document")
                 InternalValidateDocument(m_oProject, oXDocInfo.XDocument)
-                InternalLog(LogLevels.llTrace, "BatchEditing.DeletePage", "END   Internal validate document")
+                InternalLog(LogLevels.Info, "BatchEditing.DeletePage", "END   Internal validate document")
             End If
 
-            InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", "Raise event after delete page")
+            InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", "Raise event after delete page")
             RaiseEvent AfterDeletePage _
                      (oXDocInfo, nPageIndex)
-            InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", "Calling project script event RaiseEventAfterDeletePage")
+            InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", "Calling project script event RaiseEventAfterDeletePage")
             RaiseEventAfterDeletePage(oXDocInfo, nPageIndex)
 
             ' According the new design the script will only save with create/delete document
-            InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", "Save the document")
+            InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", "Save the document")
             ' The saves run inside Try, so permissions are still lifted for them.
             RaiseEvent SaveXDocument _
                     (oXDocInfo)
 
-            InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", "Save the root folder")
+            InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", "Save the root folder")
             RaiseEvent SaveRootXFolder _
                     (m_oRootXFolder)
 
         Catch ex As Exception
-            InternalLog(LogLevels.llError, "BatchEditing.DeletePage", $"Error: {ex.Message}")
+            InternalLog(LogLevels.Error, "BatchEditing.DeletePage", $"Error: {ex.Message}")
             Throw
         Finally
-            InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", "Set folder access permissions")
+            InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", "Set folder access permissions")
             m_oRootXFolder.SetFolderAccessPermissions(lPermissions)
 
         End Try
 
-        InternalLog(LogLevels.llDebug, "BatchEditing.DeletePage", "END   Delete page")
+        InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", "END   Delete page")
 
         Return True
     End Function

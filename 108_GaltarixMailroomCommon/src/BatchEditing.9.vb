@@ -13,7 +13,7 @@ Partial Public Class BatchEditing
 
 #Region "Public Functions"
     Public Function SplitFolder(ByVal nGlobalFolderIndex As Integer, ByVal nSplitBeforeDocument As Integer, ByRef nNewFolderGlobalIndex As Integer, Optional ByVal bValidate As Boolean = False) As Boolean
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.SplitFolder", String.Format("START Split folder"))
+        InternalLog(LogLevels.Debug, "BatchEditing.SplitFolder", String.Format("START Split folder"))
 
         Dim oFolder As CscXFolder
         Dim bCancel As Boolean
@@ -34,7 +34,7 @@ Partial Public Class BatchEditing
         End If
         bCancel = False
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.SplitFolder", String.Format("Raise event before split folder"))
+        InternalLog(LogLevels.Debug, "BatchEditing.SplitFolder", String.Format("Raise event before split folder"))
         ' The host event runs before the project script event, and either one can cancel. Only
         ' when neither cancels is the clipboard cleared and the batch changed.
         RaiseEvent BeforeSplitFolder(oFolder, nSplitBeforeDocument, bCancel)
@@ -42,7 +42,7 @@ Partial Public Class BatchEditing
             Return False
         End If
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.SplitFolder", String.Format("Calling project script event BeforeSplitFolder"))
+        InternalLog(LogLevels.Debug, "BatchEditing.SplitFolder", String.Format("Calling project script event BeforeSplitFolder"))
         RaiseEventBeforeSplitFolder(oFolder, nSplitBeforeDocument, bCancel)
         If bCancel Then
             Return False
@@ -53,16 +53,16 @@ Partial Public Class BatchEditing
         ' any permission change, so it has nothing to restore.
         nFolderAccessPermissions = m_oRootXFolder.GetFolderAccessPermissions()
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.SplitFolder", String.Format("Set folder access permissions"))
+        InternalLog(LogLevels.Debug, "BatchEditing.SplitFolder", String.Format("Set folder access permissions"))
         ' Every access bit is set here (Not CUInt(0) is &HFFFFFFFF) so the batch edits below
         ' are allowed. The Finally block puts back the value saved above, even when an edit
         ' throws.
         m_oRootXFolder.SetFolderAccessPermissions(Not CUInt(0))
 
         Try
-            InternalLog(LogLevels.InfoLevel, "BatchEditing.SplitFolder", String.Format("START split folder before document"))
+            InternalLog(LogLevels.Info, "BatchEditing.SplitFolder", String.Format("START split folder before document"))
             m_oScriptBatch.SplitFolderBeforeDocument(oFolder, nSplitBeforeDocument)
-            InternalLog(LogLevels.InfoLevel, "BatchEditing.SplitFolder", String.Format("END   split folder before document"))
+            InternalLog(LogLevels.Info, "BatchEditing.SplitFolder", String.Format("END   split folder before document"))
             ' The folder produced by the split is taken to be the sibling right after the
             ' split folder in its parent.
             oNewFolder = oFolder.ParentFolder.Folders.ItemByIndex(oFolder.IndexInFolder + 1)
@@ -71,36 +71,36 @@ Partial Public Class BatchEditing
             ' Validation runs on the whole batch, not only on the folders touched by this
             ' call.
             If bValidate Then
-                InternalLog(LogLevels.InfoLevel, "BatchEditing.SplitFolder", String.Format("START VAlidate batcg"))
+                InternalLog(LogLevels.Info, "BatchEditing.SplitFolder", String.Format("START VAlidate batcg"))
                 m_oProject.ValidateBatch(m_oRootXFolder)
-                InternalLog(LogLevels.InfoLevel, "BatchEditing.SplitFolder", String.Format("END   Validate batch"))
+                InternalLog(LogLevels.Info, "BatchEditing.SplitFolder", String.Format("END   Validate batch"))
             End If
 
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.SplitFolder", String.Format("Raise event after split folder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.SplitFolder", String.Format("Raise event after split folder"))
             RaiseEvent AfterSplitFolder(oFolder, oNewFolder)
 
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.SplitFolder", String.Format("Calling project script event RaiseEventAfterSplitFolder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.SplitFolder", String.Format("Calling project script event RaiseEventAfterSplitFolder"))
             RaiseEventAfterSplitFolder(oFolder, oNewFolder)
 
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.SplitFolder", String.Format("Save Xroot folder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.SplitFolder", String.Format("Save Xroot folder"))
             ' The batch is saved only after the after events and script events have run. If
             ' any of them throws, the save is skipped.
             RaiseEvent SaveRootXFolder(m_oRootXFolder)
 
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorLevel, "BatchEditing.SplitFolder", String.Format("Error: {0}", ex.Message))
+            InternalLog(LogLevels.Error, "BatchEditing.SplitFolder", String.Format("Error: {0}", ex.Message))
             Throw
         Finally
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.SplitFolder", String.Format("Set folder sccess permissions"))
+            InternalLog(LogLevels.Debug, "BatchEditing.SplitFolder", String.Format("Set folder sccess permissions"))
             m_oRootXFolder.SetFolderAccessPermissions(nFolderAccessPermissions)
         End Try
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.SplitFolder", String.Format("END   Split folder"))
+        InternalLog(LogLevels.Debug, "BatchEditing.SplitFolder", String.Format("END   Split folder"))
         Return True
     End Function
 
     Public Function CreateEmptyFolder(ByVal nGlobalFolderIndex As Integer, Optional ByVal bValidate As Boolean = False) As Boolean
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateEmptyFolder", String.Format("START Create empty folder"))
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateEmptyFolder", String.Format("START Create empty folder"))
 
         Dim oFolder As CscXFolder
         Dim bCancel As Boolean
@@ -112,14 +112,14 @@ Partial Public Class BatchEditing
         oFolder = New CscXFolder()
         bCancel = False
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateEmptyFolder", String.Format("Raise event before create folder"))
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateEmptyFolder", String.Format("Raise event before create folder"))
         ' A new empty folder always reports zero documents to the before events.
         RaiseEvent BeforeCreateFolder(oFolder, 0, bCancel)
         If bCancel Then
             Return False
         End If
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateEmptyFolder", String.Format("Calling project script event RaiseEventBeforeCreateFolder"))
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateEmptyFolder", String.Format("Calling project script event RaiseEventBeforeCreateFolder"))
         RaiseEventBeforeCreateFolder(oFolder, 0, bCancel)
         If bCancel Then
             Return False
@@ -128,7 +128,7 @@ Partial Public Class BatchEditing
 
         nFolderAccessPermissions = m_oRootXFolder.GetFolderAccessPermissions()
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateEmptyFolder", String.Format("Set folder access permissions"))
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateEmptyFolder", String.Format("Set folder access permissions"))
         m_oRootXFolder.SetFolderAccessPermissions(Not CUInt(0))
 
         Try
@@ -140,39 +140,39 @@ Partial Public Class BatchEditing
                 oFolderDest = m_oRootXFolder.GetFolderByGlobalIndex(nGlobalFolderIndex)
             End If
 
-            InternalLog(LogLevels.InfoLevel, "BatchEditing.CreateEmptyFolder", String.Format("START Add folder"))
+            InternalLog(LogLevels.Info, "BatchEditing.CreateEmptyFolder", String.Format("START Add folder"))
             m_oScriptBatch.AddFolder(oFolderDest, oFolder)
-            InternalLog(LogLevels.InfoLevel, "BatchEditing.CreateEmptyFolder", String.Format("END   Add folder"))
+            InternalLog(LogLevels.Info, "BatchEditing.CreateEmptyFolder", String.Format("END   Add folder"))
 
             If bValidate Then
-                InternalLog(LogLevels.InfoLevel, "BatchEditing.CreateEmptyFolder", String.Format("START Validate batch"))
+                InternalLog(LogLevels.Info, "BatchEditing.CreateEmptyFolder", String.Format("START Validate batch"))
                 m_oProject.ValidateBatch(m_oRootXFolder)
-                InternalLog(LogLevels.InfoLevel, "BatchEditing.CreateEmptyFolder", String.Format("END   Validate batch"))
+                InternalLog(LogLevels.Info, "BatchEditing.CreateEmptyFolder", String.Format("END   Validate batch"))
             End If
 
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateEmptyFolder", String.Format("Raise event after craete folder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateEmptyFolder", String.Format("Raise event after craete folder"))
             RaiseEvent AfterCreateFolder(oFolder)
 
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateEmptyFolder", String.Format("Calling project script event RaiseEventAfterCreateFolder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateEmptyFolder", String.Format("Calling project script event RaiseEventAfterCreateFolder"))
             RaiseEventAfterCreateFolder(oFolder)
 
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateEmptyFolder", String.Format("Save XRoot folder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateEmptyFolder", String.Format("Save XRoot folder"))
             RaiseEvent SaveRootXFolder(m_oRootXFolder)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorLevel, "BatchEditing.CreateEmptyFolder", String.Format("Error: {0}", ex.Message))
+            InternalLog(LogLevels.Error, "BatchEditing.CreateEmptyFolder", String.Format("Error: {0}", ex.Message))
             Throw
         Finally
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateEmptyFolder", String.Format("Set folder access permissions"))
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateEmptyFolder", String.Format("Set folder access permissions"))
             m_oRootXFolder.SetFolderAccessPermissions(nFolderAccessPermissions)
         End Try
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateEmptyFolder", String.Format("END   Create empty folder"))
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateEmptyFolder", String.Format("END   Create empty folder"))
         Return True
     End Function
 
     Public Function CreateFolderWithDocuments(ByVal oXDocInfos As IList(Of CscXDocInfo), ByRef nGlobalIndexOfNewFolder As Integer, _
                                               Optional ByVal bValidate As Boolean = False) As Boolean
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("START create folder with documents"))
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateFolderWithDocuments", String.Format("START create folder with documents"))
 
         Dim oFolder As CscXFolder
         Dim bCancel As Boolean
@@ -185,13 +185,13 @@ Partial Public Class BatchEditing
         oFolder = New CscXFolder()
         bCancel = False
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("Raise event before create folder"))
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateFolderWithDocuments", String.Format("Raise event before create folder"))
         RaiseEvent BeforeCreateFolder(oFolder, oXDocInfos.Count, bCancel)
         If bCancel Then
             Return False
         End If
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("Calling project script event RaiseEventBeforeCreateFolder"))
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateFolderWithDocuments", String.Format("Calling project script event RaiseEventBeforeCreateFolder"))
         RaiseEventBeforeCreateFolder(oFolder, oXDocInfos.Count, bCancel)
         If bCancel Then
             Return False
@@ -220,7 +220,7 @@ Partial Public Class BatchEditing
 
         nFolderAccessPermissions = m_oRootXFolder.GetFolderAccessPermissions()
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("Set folder access permissions"))
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateFolderWithDocuments", String.Format("Set folder access permissions"))
         m_oRootXFolder.SetFolderAccessPermissions(Not CUInt(0))
 
         Try
@@ -241,9 +241,9 @@ Partial Public Class BatchEditing
                 oFolderSameParent = oXDocInfos(0).ParentFolder
             End If
 
-            InternalLog(LogLevels.InfoLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("START Add folder"))
+            InternalLog(LogLevels.Info, "BatchEditing.CreateFolderWithDocuments", String.Format("START Add folder"))
             m_oScriptBatch.AddFolder(oFolderSameParent, oFolder)
-            InternalLog(LogLevels.InfoLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("END   Add folder"))
+            InternalLog(LogLevels.Info, "BatchEditing.CreateFolderWithDocuments", String.Format("END   Add folder"))
 
             ' Documents are moved last to first and each is inserted at index 0, so the new
             ' folder ends up in list order. For a list A, B, C: C goes in first, giving C;
@@ -257,28 +257,28 @@ Partial Public Class BatchEditing
             nGlobalIndexOfNewFolder = oFolder.GlobalIndex
 
             If bValidate Then
-                InternalLog(LogLevels.InfoLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("START Validate batch"))
+                InternalLog(LogLevels.Info, "BatchEditing.CreateFolderWithDocuments", String.Format("START Validate batch"))
                 m_oProject.ValidateBatch(m_oRootXFolder)
-                InternalLog(LogLevels.InfoLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("END    Validate batch"))
+                InternalLog(LogLevels.Info, "BatchEditing.CreateFolderWithDocuments", String.Format("END    Validate batch"))
             End If
 
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("Raise event after create folder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateFolderWithDocuments", String.Format("Raise event after create folder"))
             RaiseEvent AfterCreateFolder(oFolder)
 
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("Calling project script event RaiseEventAfterCreateFolder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateFolderWithDocuments", String.Format("Calling project script event RaiseEventAfterCreateFolder"))
             RaiseEventAfterCreateFolder(oFolder)
 
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("Save Xroot folder"))
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateFolderWithDocuments", String.Format("Save Xroot folder"))
             RaiseEvent SaveRootXFolder(m_oRootXFolder)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("Error: {0}", ex.Message))
+            InternalLog(LogLevels.Error, "BatchEditing.CreateFolderWithDocuments", String.Format("Error: {0}", ex.Message))
             Throw
         Finally
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("Set folder with success permissions"))
+            InternalLog(LogLevels.Debug, "BatchEditing.CreateFolderWithDocuments", String.Format("Set folder with success permissions"))
             m_oRootXFolder.SetFolderAccessPermissions(nFolderAccessPermissions)
         End Try
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.CreateFolderWithDocuments", String.Format("END   Create folder with documents"))
+        InternalLog(LogLevels.Debug, "BatchEditing.CreateFolderWithDocuments", String.Format("END   Create folder with documents"))
         Return True
     End Function
 #End Region
@@ -289,13 +289,13 @@ Partial Public Class BatchEditing
         ' The page index must lie in the range 0 to page count minus 1. Outside that range no
         ' rotation happens and False is returned.
         If nPageIndex < oXDocInfo.XDocument.CDoc.Pages.Count() And nPageIndex >= 0 Then
-            InternalLog(LogLevels.InfoLevel, "BatchEditing.InternalRotatePage", String.Format("START Rotate page"))
+            InternalLog(LogLevels.Info, "BatchEditing.InternalRotatePage", String.Format("START Rotate page"))
             m_oScriptBatch.RotatePage(oXDocInfo, eRotationType, nPageIndex)
-            InternalLog(LogLevels.InfoLevel, "BatchEditing.InternalRotatePage", String.Format("END   Rotate page"))
+            InternalLog(LogLevels.Info, "BatchEditing.InternalRotatePage", String.Format("END   Rotate page"))
 
             Return True
         Else
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.InternalRotatePage", String.Format("Returning from InternalRotatePage - No rotation happened"))
+            InternalLog(LogLevels.Debug, "BatchEditing.InternalRotatePage", String.Format("Returning from InternalRotatePage - No rotation happened"))
             Return False
         End If
     End Function
@@ -304,7 +304,7 @@ Partial Public Class BatchEditing
         Dim sNewFilename As String
         Dim sOldFilename As String
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.InternalRenameXDoc", String.Format("START Internal rename Xdoc"))
+        InternalLog(LogLevels.Debug, "BatchEditing.InternalRenameXDoc", String.Format("START Internal rename Xdoc"))
 
         ' Exactly three characters are dropped from the end of the first image filename and
         ' replaced with "xdc". For example, "0001.tif" becomes "0001.xdc".
@@ -314,25 +314,25 @@ Partial Public Class BatchEditing
         ' renamed.
         If oXDocInfo.FileName.ToLower() <> sNewFilename.ToLower() Then
             sOldFilename = oXDocInfo.FileName
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.InternalRenameXDoc", String.Format("Raise event rename Xdoc with filename: {0}", sNewFilename))
+            InternalLog(LogLevels.Debug, "BatchEditing.InternalRenameXDoc", String.Format("Raise event rename Xdoc with filename: {0}", sNewFilename))
             RaiseEvent RenameXDocument(oXDocInfo, sNewFilename)
             ' The old file is deleted and the XDocument filename is updated only when the two
             ' names differ exactly.
             If sNewFilename <> sOldFilename Then
-                InternalLog(LogLevels.VerboseLevel, "BatchEditing.InternalRenameXDoc", String.Format("Raise event delete XDocument with filename: {0}", sOldFilename))
+                InternalLog(LogLevels.Debug, "BatchEditing.InternalRenameXDoc", String.Format("Raise event delete XDocument with filename: {0}", sOldFilename))
                 RaiseEvent DeleteXDocument(sOldFilename, operation, info)
                 oXDocInfo.XDocument.FileName = sNewFilename
             End If
         End If
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.InternalRenameXDoc", String.Format("END   Internal rename Xdoc"))
+        InternalLog(LogLevels.Debug, "BatchEditing.InternalRenameXDoc", String.Format("END   Internal rename Xdoc"))
     End Sub
 
     '------------------------------------------------------------------------------------------------------------
     ' check if the different low level object has been initialized correctly
     '------------------------------------------------------------------------------------------------------------
     Private Sub InternalCheckInitialization()
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.InternalCheckInitialization", String.Format("START internal check initialization"))
+        InternalLog(LogLevels.Debug, "BatchEditing.InternalCheckInitialization", String.Format("START internal check initialization"))
 
         ' Every public operation calls this first. Without a project or a root folder it
         ' throws before any event is raised.
@@ -343,7 +343,7 @@ Partial Public Class BatchEditing
         If m_oRootXFolder Is Nothing Then
             Throw New Exception("Root XFolder object has not been initialized correctly.")
         End If
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.InternalCheckInitialization", String.Format("END   internal check initialization"))
+        InternalLog(LogLevels.Debug, "BatchEditing.InternalCheckInitialization", String.Format("END   internal check initialization"))
     End Sub
 
     Private Sub InternalClassifyDocument(ByVal sClassName As String, _
@@ -354,32 +354,32 @@ Partial Public Class BatchEditing
 
         ' An empty or Nothing class name leaves the document unclassified.
         If Len(sClassName) = 0 Then
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.InternalClassifyDocument", String.Format("Returning from InternalClassifyDocument as no valid class exists"))
+            InternalLog(LogLevels.Debug, "BatchEditing.InternalClassifyDocument", String.Format("Returning from InternalClassifyDocument as no valid class exists"))
             Return
         End If
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.InternalClassifyDocument", String.Format("START Internal classification of document"))
+        InternalLog(LogLevels.Debug, "BatchEditing.InternalClassifyDocument", String.Format("START Internal classification of document"))
 
         Try
             oClass = m_oProject.ClassByName(sClassName)
 
-            InternalLog(LogLevels.InfoLevel, "BatchEditing.InternalClassifyDocument", String.Format("START Initialize XDoc Fields Preserve"))
+            InternalLog(LogLevels.Info, "BatchEditing.InternalClassifyDocument", String.Format("START Initialize XDoc Fields Preserve"))
             ' Fields are initialised for the named class while preserving the XDocument's
             ' existing field values.
             oClass.InitializeXDocFieldsPreserve(oXDocInfo.XDocument)
-            InternalLog(LogLevels.InfoLevel, "BatchEditing.InternalClassifyDocument", String.Format("END   Initialize XDoc Fields Preserve"))
+            InternalLog(LogLevels.Info, "BatchEditing.InternalClassifyDocument", String.Format("END   Initialize XDoc Fields Preserve"))
 
             If executeValidation Then
-                InternalLog(LogLevels.InfoLevel, "BatchEditing.InternalClassifyDocument", String.Format("START Internal validate document"))
+                InternalLog(LogLevels.Info, "BatchEditing.InternalClassifyDocument", String.Format("START Internal validate document"))
                 InternalValidateDocument(m_oProject, oXDocInfo.XDocument)
-                InternalLog(LogLevels.InfoLevel, "BatchEditing.InternalClassifyDocument", String.Format("END   Internal validate document"))
+                InternalLog(LogLevels.Info, "BatchEditing.InternalClassifyDocument", String.Format("END   Internal validate document"))
             End If
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorLevel, "BatchEditing.InternalClassifyDocument", String.Format("Error: {0}", ex.Message))
+            InternalLog(LogLevels.Error, "BatchEditing.InternalClassifyDocument", String.Format("Error: {0}", ex.Message))
             RaiseEvent ExceptionThrownMessage(sCallingEvent & vbCrLf & ex.Message)
         End Try
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.InternalClassifyDocument", String.Format("END   Internal classification of document"))
+        InternalLog(LogLevels.Debug, "BatchEditing.InternalClassifyDocument", String.Format("END   Internal classification of document"))
     End Sub
 
     ''' <summary>
@@ -459,7 +459,7 @@ Partial Public Class BatchEditing
         ' Parent folders are validated bottom up, and only after the document itself is valid
         ' and has a parent folder.
         If bValid AndAlso (oXDocument.ParentFolder IsNot Nothing) Then
-            ValidateFolderBottomUp(oProject, oXDocument.ParentFolder)
+            Galtarix.Cascade.Extensions.CscProjectExtensions.ValidateFolderBottomUp(oProject, oXDocument.ParentFolder)
         End If
     End Sub
 
@@ -467,42 +467,42 @@ Partial Public Class BatchEditing
         ' When script events are off, nothing is called and any cancel flag keeps the value
         ' the caller passed in.
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.RaiseEventAfterAddPage", String.Format("Returning from RaiseEventAfterAddPage as there are no script events"))
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterAddPage", String.Format("Returning from RaiseEventAfterAddPage as there are no script events"))
             Return
         End If
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.RaiseEventAfterAddPage", String.Format("START Raise event after add page"))
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterAddPage", String.Format("START Raise event after add page"))
 
         Try
             m_oProject.RaiseEventAfterAddPage(pXDocInfo, pageIndex)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorLevel, "BatchEditing.RaiseEventAfterAddPage", String.Format("Error: {0}", ex.Message))
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventAfterAddPage", String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw
             End If
         End Try
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.RaiseEventAfterAddPage", String.Format("END   Raise event after add page"))
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventAfterAddPage", String.Format("END   Raise event after add page"))
     End Sub
 
     Private Sub RaiseEventBeforeAddPage(ByVal pXDocInfo As CscXDocInfo, ByRef bCancel As Boolean)
         If Not m_bScriptEventsEnabled Then
-            InternalLog(LogLevels.VerboseLevel, "BatchEditing.RaiseEventBeforeAddPage", String.Format("Returning from RaiseEventBeforeAddPage as there are no script events"))
+            InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeAddPage", String.Format("Returning from RaiseEventBeforeAddPage as there are no script events"))
             Return
         End If
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.RaiseEventBeforeAddPage", String.Format("START Raise event before add page"))
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeAddPage", String.Format("START Raise event before add page"))
 
         Try
             m_oProject.RaiseEventBeforeAddPage(pXDocInfo, bCancel)
         Catch ex As Exception
-            InternalLog(LogLevels.ErrorLevel, "BatchEditing.RaiseEventBeforeAddPage", String.Format("Error: {0}", ex.Message))
+            InternalLog(LogLevels.Error, "BatchEditing.RaiseEventBeforeAddPage", String.Format("Error: {0}", ex.Message))
             If m_bThrowScriptErrors Then
                 Throw ex
             End If
         End Try
 
-        InternalLog(LogLevels.VerboseLevel, "BatchEditing.RaiseEventBeforeAddPage", String.Format("END   Raise event before add page"))
+        InternalLog(LogLevels.Debug, "BatchEditing.RaiseEventBeforeAddPage", String.Format("END   Raise event before add page"))
     End Sub
 
     ''' <summary>

@@ -62,6 +62,25 @@ Partial Public Class BatchEditing
     Private m_oScriptBatch As CscScriptBatch
 
     '/// <summary>
+    '/// Ties this object to the project and the batch's root folder: the edits go through the
+    '/// project's CscScriptBatch, so that the batch's script file records them.
+    '/// </summary>
+    Public Sub Init(ByVal oProject As CscProject, ByVal oRootXFolder As CscXFolder)
+        m_oProject = oProject
+        m_oRootXFolder = oRootXFolder
+        m_oScriptBatch = oProject.ScriptBatch
+    End Sub
+
+    '/// <summary>
+    '/// Releases the project, the root folder and the script batch; Dispose calls it.
+    '/// </summary>
+    Public Sub Deinit()
+        m_oScriptBatch = Nothing
+        m_oRootXFolder = Nothing
+        m_oProject = Nothing
+    End Sub
+
+    '/// <summary>
     '/// Returns the CscScriptBatch that owns this BatchEditing object.
     '/// </summary>
     Public ReadOnly Property ScriptBatch() As CscScriptBatch

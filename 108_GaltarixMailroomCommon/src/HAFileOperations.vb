@@ -555,5 +555,50 @@ Public Class HAFileOperations
 
         Return oImage
     End Function
+
+    ''' <summary>
+    ''' True for all eight TIFF variants: big- and little-endian, JPEG and LZW, each single- or
+    ''' multi-page.
+    ''' </summary>
+    Private Shared Function IsTIF(ByVal eImgFileFormat As CscImageFileFormat) As Boolean
+        Select Case eImgFileFormat
+            Case CscImageFileFormat.CSC_IFF_TIFFBE_MultiPage, _
+                 CscImageFileFormat.CSC_IFF_TIFFBE_Singlepage, _
+                 CscImageFileFormat.CSC_IFF_TIFFLE_MultiPage, _
+                 CscImageFileFormat.CSC_IFF_TIFFLE_Singlepage, _
+                 CscImageFileFormat.CSC_IFF_TIFF_JPEG_MultiPage, _
+                 CscImageFileFormat.CSC_IFF_TIFF_JPEG_Singlepage, _
+                 CscImageFileFormat.CSC_IFF_TIFF_LZW_MultiPage, _
+                 CscImageFileFormat.CSC_IFF_TIFF_LZW_Singlepage
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' Returns the name unchanged if no file has it. Otherwise it returns the first free
+    ''' name_N.ext, with N counting up from 1. Example: with scan.tif and scan_1.tif present,
+    ''' C:\a\scan.tif gives C:\a\scan_2.tif.
+    ''' </summary>
+    Private Shared Function GetUniqueFilename(ByVal fileName As String) As String
+        Dim uniqueFilename As String
+        Dim currentIndex As Integer = 0
+        Dim baseName As String, extention As String
+
+        uniqueFilename = fileName
+        Dim file As New IO.FileInfo(uniqueFilename)
+        Dim directoryName As String = file.DirectoryName
+        extention = file.Extension
+        ' A name without an extension keeps its whole name as the base.
+        baseName = file.Name.Substring(0, file.Name.Length - extention.Length)
+        While file.Exists
+            currentIndex += 1
+            uniqueFilename = directoryName & "\" & baseName & "_" & currentIndex.ToString & extention
+            file = New IO.FileInfo(uniqueFilename)
+        End While
+
+        Return uniqueFilename
+    End Function
 #End Region
 End Class

@@ -2,9 +2,9 @@
 ''' Data holder that ties a page to its document by global document index and file names.
 ''' </summary>
 Public Class PageInfo
-   Public GlobalDocIndex As Integer
-   Public DocFilename As String
-   Public PageIndex As Integer
-   Public PageFilename As String
+   Public m_nGlobalDocIndex As Integer
+   Public m_sDocFilename As String
+   Public m_nPageIndex As Integer
+   Public m_sPageFilename As String
    Public DocPageCount As Integer
 End Class

@@ -116,7 +116,7 @@ Public Class XRootFolderInfo
    ''' keep their values.
    ''' </summary>
    Public Sub Reset()
-      InternalLog(KCLogLevel.DebugLevel9, "XRootFolderInfo.Reset", "Reset the internal tracking flags")
+      InternalLog(KCLogLevel.Debug, "XRootFolderInfo.Reset", "Reset the internal tracking flags")
       Me.m_oModifiedInfo.Reset()
    End Sub
 
@@ -144,7 +144,7 @@ Public Class XRootFolderInfo
    ''' </summary>
    Private Sub oRootXFolder_DocumentAdded(ByVal GlobalFolderIndex As Integer, ByVal DocumentIndex As Integer)
       InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_DocumentAdded",
                           "Setting flags for folder modification")
 
@@ -158,7 +158,7 @@ Public Class XRootFolderInfo
    ''' </summary>
    Private Sub oRootXFolder_DocumentClassChanged(ByVal GlobalDocumentIndex As Integer)
       InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_DocumentClassChanged",
                           "Setting flag for document changed")
       ' The tracker flag is always set. The XValue marker is an extra step that depends on the
@@ -166,7 +166,7 @@ Public Class XRootFolderInfo
       Me.m_oModifiedInfo.SetDocumentClassChanged()
       If Me.m_bMarkDocumentsClassChanged Then
          InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_DocumentClassChanged",
               String.Format("Get document information by global index: {0}", GlobalDocumentIndex))
          ' The global document index selects the document info that receives the class-changed
@@ -181,14 +181,14 @@ Public Class XRootFolderInfo
    ''' </summary>
    Private Sub oRootXFolder_DocumentFieldTextChanged(ByVal GlobalDocumentIndex As Integer, ByVal FieldIndex As Integer)
       InternalLog(
-          KCLogLevel.DebugLevel9,
+          KCLogLevel.Debug,
           "XRootFolderInfo.oRootXFolder_DocumentFieldTextChanged",
           "Set documents fields modified flag")
       ' The tracker flag is always set, whatever the marker option says.
       Me.m_oModifiedInfo.SetDocumentFieldsModified()
       If Me.m_bMarkDocumentsModified Then
          InternalLog(
-             KCLogLevel.DebugLevel9,
+             KCLogLevel.Debug,
              "XRootFolderInfo.oRootXFolder_DocumentFieldTextChanged",
                  String.Format("Get document information by global index: {0}", GlobalDocumentIndex))
          DirectCast(CType(Me.m_oRootXFolder.GetDocInfoByGlobalIndex(GlobalDocumentIndex), CscXDocInfo).XValues,
@@ -201,7 +201,7 @@ Public Class XRootFolderInfo
    ''' </summary>
    Private Sub oRootXFolder_DocumentMoved(ByVal GlobalFolderIndex As Integer, ByVal OldIndex As Integer, ByVal NewIndex As Integer)
       InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_DocumentMoved",
                           "Set batch structure modified flag")
       ' A move only reorders documents, so only the batch structure is flagged.
@@ -213,7 +213,7 @@ Public Class XRootFolderInfo
    ''' </summary>
    Private Sub oRootXFolder_DocumentPageStructureChanged(ByVal DocumentIndex As Integer)
       InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_DocumentPageStructureChanged",
                           "Set document structure modified flag")
       ' A page change touches only the document structure, not the batch structure.
@@ -225,7 +225,7 @@ Public Class XRootFolderInfo
    ''' </summary>
    Private Sub oRootXFolder_DocumentRemoved(ByVal GlobalFolderIndex As Integer, ByVal DocumentIndex As Integer)
       InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_DocumentRemoved",
                           "Set flags for document modification")
       ' Removing a document changes both the document structure and the batch structure.
@@ -238,7 +238,7 @@ Public Class XRootFolderInfo
    ''' </summary>
    Private Sub oRootXFolder_FolderAdded(ByVal GlobalParentFolderIndex As Integer, ByVal GlobalFolderIndex As Integer)
       InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_FolderAdded",
                           "Set batch structure modified flag")
       ' Folder add, move and remove flag only the batch structure.
@@ -250,14 +250,14 @@ Public Class XRootFolderInfo
    ''' </summary>
    Private Sub oRootXFolder_FolderFieldTextChanged(ByVal GlobalFolderIndex As Integer, ByVal FieldIndex As Integer)
       InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_FolderFieldTextChanged",
                           "Set folders modified flag")
       ' The folder tracker flag is always set, whatever the marker option says.
       Me.m_oModifiedInfo.SetFoldersModified()
       If Me.m_bMarkFoldersModified Then
          InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_FolderFieldTextChanged",
                           String.Format("Get document information by global index: {0}", GlobalFolderIndex))
          ' This index is a global folder index, so the marker goes on the folder's XValues under
@@ -276,7 +276,7 @@ Public Class XRootFolderInfo
             ByVal OldIndex As Integer,
             ByVal NewIndex As Integer)
       InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_FolderMoved",
                           "Set batch structure modified flag")
       Me.m_oModifiedInfo.SetBatchStructureModified()
@@ -289,7 +289,7 @@ Public Class XRootFolderInfo
             ByVal GlobalParentFolderIndex As Integer, ByVal FolderIndex As Integer
             )
       InternalLog(
-                          KCLogLevel.DebugLevel9,
+                          KCLogLevel.Debug,
                           "XRootFolderInfo.oRootXFolder_FolderRemoved",
                           "Set batch structure modified flag")
       Me.m_oModifiedInfo.SetBatchStructureModified()
@@ -304,7 +304,7 @@ Public Class XRootFolderInfo
       If Me.m_bTrackXDocumentCreatedEvent Then
          FileName = CreateUniqueFilenameByXFolder(FileName, Me.m_oRootXFolder)
          InternalLog(
-                     KCLogLevel.DebugLevel9,
+                     KCLogLevel.Debug,
                      "XRootFolderInfo.oRootXFolder_XDocumentCreated",
                      String.Format("Created unique file name: {0}", FileName))
       End If

@@ -6,6 +6,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports System.ComponentModel
 Imports System.Windows.Forms
 Imports Galtarix.Shared
+Imports Registry = Galtarix.Transformation.Shared.Registry
 
 ''' <summary>Edit localizations of project elements.</summary>
 Public Class dlgLocalizations

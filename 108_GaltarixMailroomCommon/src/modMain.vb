@@ -117,7 +117,7 @@ Public Module modMain
         Next lIdx
 
         'Then, perform the extraction with this folder.
-        Dim oFolderDef As Cascade.Project.CscFolderDef = oProject.FolderByLevel(oXFolder.Level)
+        Dim oFolderDef As Cascade.Project.CscFolderDef = oProject.get_FolderByLevel(oXFolder.Level)
 
         If oFolderDef Is Nothing Then
             Throw New Exception(InvalidFolderLevel)
@@ -250,11 +250,11 @@ Public Module modMain
         Next lIdx
 
         'Then, perform the verification with this folder.
-        oProject.FolderByLevel(oXFolder.Level).Verify(oXFolder)
+        oProject.get_FolderByLevel(oXFolder.Level).Verify(oXFolder)
     End Sub
 
     Public Sub VerifyFolderBottomUp(oProject As Cascade.Project.CscProject, oXFolder As Cascade.XDoc.CscXFolder)
-        Dim oFolderDef As Cascade.Project.CscFolderDef = oProject.FolderByLevel(oXFolder.Level)
+        Dim oFolderDef As Cascade.Project.CscFolderDef = oProject.get_FolderByLevel(oXFolder.Level)
         ' A folder with no definition for its level returns before the root permissions are
         ' touched.
         If oFolderDef Is Nothing Then Exit Sub

@@ -382,6 +382,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscDatabaseType DatabaseType { get { return Get<global::Galtarix.Cascade.Project.CscDatabaseType>("DatabaseType"); } set { Set("DatabaseType", value); } }
         public virtual int FieldCount { get { return Get<int>("FieldCount"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscSQLDataTable SQLTable { get { return Child<global::Galtarix.Cascade.Project.CscSQLDataTable>("SQLTable", () => new CscSQLDataTableClass()); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual void GetSubstitutionPair(int Index, ref string pSearchText, out string pReplaceText) { pReplaceText = default(string); var args = new object[] { Index, pSearchText, pReplaceText }; Call("GetSubstitutionPair", args); pSearchText = Out<string>(args[1]); pReplaceText = Out<string>(args[2]); }
         public virtual void UpdateSubstitutionPair(int Index, string SearchText, string ReplaceText) { var args = new object[] { Index, SearchText, ReplaceText }; Call("UpdateSubstitutionPair", args); }
@@ -579,6 +580,9 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscDictionaryClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDictionary, global::Galtarix.Cascade.Project.CscDictionary, global::Galtarix.Cascade.Project._ICscDictionaryEvents_Event
     {
+        public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } }
+        public virtual bool HaveReplaceValues { get { return Get<bool>("HaveReplaceValues"); } }
+        public virtual string TextFilename { get { return Get<string>("TextFilename"); } }
         public virtual void ImportDictionary2() { var args = new object[] {  }; Call("ImportDictionary2", args); }
         public virtual global::Galtarix.Cascade.Project.CscDictionary Clone(global::Galtarix.Cascade.Project.CscProject pProject) { var args = new object[] { pProject }; var result = Call<global::Galtarix.Cascade.Project.CscDictionary>("Clone", args); return result; }
         public virtual void Copy(global::Galtarix.Cascade.Project.CscDictionary pOther) { var args = new object[] { pOther }; Call("Copy", args); }

@@ -13,14 +13,14 @@ Public Class FuzzyQueryResults
     Public Function GetQueryResult(ByVal index As Integer) As IQueryResult Implements IQueryResults.GetQueryResult
         ' Builds a new wrapper on each call. An index out of range is handled by the underlying
         ' item collection.
-        Dim result As New FuzzyQueryResult With {.ResultItem = ResultItems(index)}
+        Dim result As New FuzzyQueryResult With {.ResultItem = ResultItems.get_Item(index)}
         Return result
     End Function
 
     Public Function IsValidImmediateSearchHit() As Boolean Implements IQueryResults.IsValidImmediateSearchHit
         ' A valid immediate hit needs exactly one result with a score within 0.0001 of 1. A score
         ' of 0.99995 qualifies, 0.9998 does not.
-        Return (ResultItems.Count = 1) AndAlso (Math.Abs(ResultItems(0).Score - 1) < 0.0001)
+        Return (ResultItems.Count = 1) AndAlso (Math.Abs(ResultItems.get_Item(0).Score - 1) < 0.0001)
     End Function
 
     Public Function GetResultTable(ByVal cscDatabase As CscDatabase, ByVal settings As SettingsDbLookup, ByVal numberOfResults As Integer, ByVal offSet As Integer) As ResultTable Implements IQueryResults.GetResultTable

@@ -1,5 +1,6 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraTextEditor: a text editor on the plain WinForms
-// TextBox (Text, PasswordChar, Enabled are the TextBox's own).
+// TextBox (Text, PasswordChar, Enabled are the TextBox's own). Leaving it raises BeforeExitEditMode;
+// a handler that cancels keeps the focus in the editor.
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -7,6 +8,16 @@ namespace Infragistics.Win.UltraWinEditors
 {
     public class UltraTextEditor : TextBox, ISupportInitialize
     {
+        public event BeforeExitEditModeEventHandler BeforeExitEditMode;
+
+        protected override void OnValidating(CancelEventArgs e)
+        {
+            var exit = new BeforeExitEditModeEventArgs();
+            BeforeExitEditMode?.Invoke(this, exit);
+            e.Cancel = exit.Cancel;
+            base.OnValidating(e);
+        }
+
         void ISupportInitialize.BeginInit()
         {
         }

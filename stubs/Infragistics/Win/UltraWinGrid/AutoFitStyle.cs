@@ -5,6 +5,7 @@ namespace Infragistics.Win.UltraWinGrid
     public enum AutoFitStyle
     {
         None,
-        ResizeAllColumns
+        ResizeAllColumns,
+        ExtendLastColumn
     }
 }

@@ -63,6 +63,11 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        internal int IndexOf(UltraGridColumn column)
+        {
+            return columns.IndexOf(column);
+        }
+
         internal UltraGridColumn Find(string key)
         {
             return columns.Find(column => string.Equals(column.Key, key, StringComparison.OrdinalIgnoreCase));

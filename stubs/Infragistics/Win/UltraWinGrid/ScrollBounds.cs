@@ -5,6 +5,7 @@ namespace Infragistics.Win.UltraWinGrid
     public enum ScrollBounds
     {
         Default,
-        ScrollToFill
+        ScrollToFill,
+        ScrollToLastItem
     }
 }

@@ -6,7 +6,7 @@
 // lists, activation and selection are mirrored into the DataGridView; what the user edits there goes
 // back into the cells (and so into the bound items). Clicking, moving and editing raise the grid's
 // events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
-// BeforeExitEditMode and KeyDown.
+// BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode and KeyDown.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -31,6 +31,7 @@ namespace Infragistics.Win.UltraWinGrid
         private int writingView;
         private bool viewOutdated;
         private bool exitingEditMode;
+        private IBindingList boundList;
 
         public UltraGrid()
         {
@@ -52,6 +53,7 @@ namespace Infragistics.Win.UltraWinGrid
             view.CellClick += ViewCellClick;
             view.SelectionChanged += ViewSelectionChanged;
             view.CellValueChanged += ViewCellValueChanged;
+            view.CellBeginEdit += ViewCellBeginEdit;
             view.EditingControlShowing += ViewEditingControlShowing;
             view.CellEndEdit += ViewCellEndEdit;
             view.CellValidating += ViewCellValidating;
@@ -69,6 +71,8 @@ namespace Infragistics.Win.UltraWinGrid
         public event EventHandler AfterCellActivate;
 
         public event EventHandler AfterRowActivate;
+
+        public event CancelEventHandler BeforeEnterEditMode;
 
         public event BeforeExitEditModeEventHandler BeforeExitEditMode;
 
@@ -103,6 +107,29 @@ namespace Infragistics.Win.UltraWinGrid
             Bind(!ReferenceEquals(laidOutSource, dataSource));
         }
 
+        /// <summary>Holds back showing changes until EndUpdate.</summary>
+        public void BeginUpdate()
+        {
+            suspended++;
+        }
+
+        /// <summary>Reads the rows from the data source again and shows them.</summary>
+        public void EndUpdate()
+        {
+            RefreshRows();
+            viewOutdated = true;
+            Resume();
+        }
+
+        /// <summary>Writes the edited cell's text to the data source.</summary>
+        public void UpdateData()
+        {
+            if (view.IsCurrentCellInEditMode)
+            {
+                view.EndEdit();
+            }
+        }
+
         public bool PerformAction(UltraGridAction action, bool shiftKeyDown, bool ctlKeyDown)
         {
             if (action == UltraGridAction.ExitEditMode)
@@ -131,6 +158,7 @@ namespace Infragistics.Win.UltraWinGrid
                     return;
                 }
 
+                Listen(ListBindingHelper.GetList(BoundSource) as IBindingList);
                 if (newLayout)
                 {
                     LayOutBand();
@@ -138,12 +166,45 @@ namespace Infragistics.Win.UltraWinGrid
                     InitializeLayout?.Invoke(this, new InitializeLayoutEventArgs(DisplayLayout));
                 }
 
-                Rows.Sync(ListOf(dataSource));
+                Rows.Sync(ListOf(BoundSource));
             }
             finally
             {
                 viewOutdated = true;
                 Resume();
+            }
+        }
+
+        /// <summary>The list shown: a data set shows its first table.</summary>
+        private object BoundSource
+        {
+            get
+            {
+                var dataSet = dataSource as System.Data.DataSet;
+                return dataSet != null && dataSet.Tables.Count > 0 ? dataSet.Tables[0] : dataSource;
+            }
+        }
+
+        /// <summary>Rows added to or removed from a bound list that tells of its changes show at once.</summary>
+        private void Listen(IBindingList list)
+        {
+            if (boundList != null)
+            {
+                boundList.ListChanged -= BoundListChanged;
+            }
+
+            boundList = list;
+            if (boundList != null)
+            {
+                boundList.ListChanged += BoundListChanged;
+            }
+        }
+
+        private void BoundListChanged(object sender, ListChangedEventArgs e)
+        {
+            if (e.ListChangedType != ListChangedType.ItemChanged)
+            {
+                RefreshRows();
             }
         }
 
@@ -162,9 +223,9 @@ namespace Infragistics.Win.UltraWinGrid
                 designedColumns = designedBand.Columns.ToList();
             }
 
-            UltraGridBand band = designedBand ?? new UltraGridBand(ListBindingHelper.GetListName(dataSource, null), -1);
+            UltraGridBand band = designedBand ?? new UltraGridBand(ListBindingHelper.GetListName(BoundSource, null), -1);
             band.Columns.Reset(designedColumns ?? new List<UltraGridColumn>());
-            foreach (PropertyDescriptor property in ListBindingHelper.GetListItemProperties(dataSource))
+            foreach (PropertyDescriptor property in ListBindingHelper.GetListItemProperties(BoundSource))
             {
                 UltraGridColumn column = band.Columns.Find(property.Name);
                 if (column == null)
@@ -184,7 +245,7 @@ namespace Infragistics.Win.UltraWinGrid
             suspended++;
             try
             {
-                Rows.Sync(dataSource == null ? (IList)new object[0] : ListOf(dataSource));
+                Rows.Sync(dataSource == null ? (IList)new object[0] : ListOf(BoundSource));
                 if (ActiveRow != null && ActiveRow.Index < 0)
                 {
                     ActiveRow = null;
@@ -395,7 +456,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             viewCell.ToolTipText = cell.ToolTipText ?? string.Empty;
-            viewCell.Style.ForeColor = cell.EffectiveActivation == Activation.Disabled ? SystemColors.GrayText : Color.Empty;
+            viewCell.Style.ForeColor = cell.EffectiveActivation == Activation.Disabled ? SystemColors.GrayText : cell.Appearance.ForeColor;
         }
 
         private static object[] ItemTexts(IValueList valueList)
@@ -577,6 +638,32 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        internal bool IsInEditMode(UltraGridCell cell)
+        {
+            return view.IsCurrentCellInEditMode && ModelCell(view.CurrentCell) == cell;
+        }
+
+        internal void ActivateCell(UltraGridCell cell)
+        {
+            ActivateRow(cell.Row);
+            DataGridViewRow viewRow = ViewRow(cell.Row);
+            DataGridViewColumn viewColumn = ViewColumn(cell.Column);
+            if (viewRow != null && viewColumn != null && suspended == 0)
+            {
+                writingView++;
+                try
+                {
+                    view.CurrentCell = viewRow.Cells[viewColumn.Index];
+                }
+                finally
+                {
+                    writingView--;
+                }
+            }
+
+            SetActive(cell.Row, cell);
+        }
+
         /// <summary>The editor's text while the cell is edited, else Nothing.</summary>
         internal string EditorText(UltraGridCell cell)
         {
@@ -662,6 +749,18 @@ namespace Infragistics.Win.UltraWinGrid
 
             DataGridViewCell viewCell = view.Rows[e.RowIndex].Cells[e.ColumnIndex];
             ModelCell(viewCell)?.SetValueFromText(Convert.ToString(viewCell.Value));
+        }
+
+        private void ViewCellBeginEdit(object sender, DataGridViewCellCancelEventArgs e)
+        {
+            if (writingView > 0)
+            {
+                return;
+            }
+
+            var enter = new CancelEventArgs();
+            BeforeEnterEditMode?.Invoke(this, enter);
+            e.Cancel = enter.Cancel;
         }
 
         private void ViewEditingControlShowing(object sender, DataGridViewEditingControlShowingEventArgs e)

@@ -14,11 +14,45 @@ namespace Infragistics.Win.UltraWinGrid
         private Activation activation;
         private string toolTipText;
         private IValueList valueList;
+        private Appearance appearance;
 
         internal UltraGridCell(UltraGridRow row, UltraGridColumn column)
         {
             Row = row;
             Column = column;
+        }
+
+        /// <summary>The cell's own colours (its fore colour is shown).</summary>
+        public Appearance Appearance
+        {
+            get
+            {
+                if (appearance == null)
+                {
+                    appearance = new Appearance();
+                    appearance.Changed += (sender, e) => Row.Grid.OnCellChanged(this);
+                }
+
+                return appearance;
+            }
+        }
+
+        /// <summary>True while the cell is edited.</summary>
+        public bool IsInEditMode
+        {
+            get { return Row.Grid.IsInEditMode(this); }
+        }
+
+        /// <summary>The cell's text; the cells have no input mask, so every mask mode gives Text.</summary>
+        public string GetText(UltraWinMaskedEdit.MaskMode maskMode)
+        {
+            return Text;
+        }
+
+        /// <summary>Makes this the grid's active cell (and its row the active row).</summary>
+        public void Activate()
+        {
+            Row.Grid.ActivateCell(this);
         }
 
         public UltraGridRow Row { get; }

@@ -30,6 +30,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         public ColumnHeader Header { get; }
 
+        /// <summary>The column's position among its band's columns.</summary>
+        public int Index
+        {
+            get { return Band == null ? -1 : Band.Columns.IndexOf(this); }
+        }
+
         public bool Hidden
         {
             get { return hidden; }

@@ -40,6 +40,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         public ColScrollRegionsCollection ColScrollRegions { get; }
 
+        public int MaxColScrollRegions { get; set; }
+
         public int MaxRowScrollRegions { get; set; }
 
         public UltraGridOverride Override { get; }

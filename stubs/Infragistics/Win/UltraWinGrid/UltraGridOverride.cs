@@ -50,6 +50,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         public Appearance HeaderAppearance { get; set; } = new Appearance();
 
+        public HeaderClickAction HeaderClickAction { get; set; }
+
         public Appearance RowSelectorAppearance { get; set; } = new Appearance();
 
         public SelectType SelectTypeCell { get; set; }

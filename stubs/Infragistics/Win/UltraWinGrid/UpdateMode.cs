@@ -5,6 +5,7 @@ namespace Infragistics.Win.UltraWinGrid
     public enum UpdateMode
     {
         Default,
-        OnRowChangeOrLostFocus
+        OnRowChangeOrLostFocus,
+        OnCellChangeOrLostFocus
     }
 }

@@ -1,0 +1,52 @@
+// Stand-in for the native engine's PDF type library wrapper (Galtarix.Cascade.Image.PDFDocument), which no file
+// of the suite holds: the PDF document (ICscPDFDocument and its coclass interface CscPDFDocument) with only the
+// members that callers use. Creating a CscPDFDocument gives the managed CscPDFDocumentClass, which reads the
+// file with PdfPig.
+namespace Galtarix.Cascade.Image.PDFDocument
+{
+    using System;
+    using System.Runtime.InteropServices;
+    using UglyToad.PdfPig;
+
+    [ComImport, Guid("8FBD4A19-60A5-4659-9345-F1701DEE363A"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public interface ICscPDFDocument
+    {
+        [DispId(1)]
+        int GetPageCount();
+
+        [DispId(2)]
+        void Load([In, MarshalAs(UnmanagedType.BStr)] string FileName);
+
+        [DispId(3)]
+        void Unload();
+    }
+
+    [ComImport, Guid("0B7A6C55-3D1E-4F7A-9C2B-5E8D1F3A6C47"), CoClass(typeof(CscPDFDocumentClass))]
+    public interface CscPDFDocument : ICscPDFDocument
+    {
+    }
+
+    [Guid("6E2EE094-F0DF-47DB-B43C-C12415BADA02")]
+    public class CscPDFDocumentClass : CscPDFDocument
+    {
+        private PdfDocument document;
+
+        /// <summary>Opens the file; a file that is no PDF throws.</summary>
+        public virtual void Load(string FileName)
+        {
+            Unload();
+            document = PdfDocument.Open(FileName);
+        }
+
+        public virtual int GetPageCount()
+        {
+            return (document ?? throw new InvalidOperationException("No PDF document is loaded.")).NumberOfPages;
+        }
+
+        public virtual void Unload()
+        {
+            document?.Dispose();
+            document = null;
+        }
+    }
+}
