@@ -275,10 +275,10 @@ namespace Galtarix.Cascade.XDoc
     public partial interface ICscFieldStatistic
     {
         [DispId(1)]
-        object CorrectConfidentChars { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int CorrectConfidentChars { get; }
 
         [DispId(2)]
-        object CorrectUnconfidentChars { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int CorrectUnconfidentChars { get; }
 
         [DispId(3)]
         string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -287,10 +287,10 @@ namespace Galtarix.Cascade.XDoc
         bool FullKeyMode { get; }
 
         [DispId(5)]
-        object IncorrectConfidentChars { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IncorrectConfidentChars { get; }
 
         [DispId(6)]
-        object IncorrectUnconfidentChars { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IncorrectUnconfidentChars { get; }
 
         [DispId(7)]
         int Keystrokes { get; }
@@ -299,10 +299,10 @@ namespace Galtarix.Cascade.XDoc
     public partial class CscFieldStatisticClass
     {
         [DispId(1)]
-        public virtual extern object CorrectConfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int CorrectConfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object CorrectUnconfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int CorrectUnconfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -311,10 +311,10 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern bool FullKeyMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(5)]
-        public virtual extern object IncorrectConfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IncorrectConfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(6)]
-        public virtual extern object IncorrectUnconfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IncorrectUnconfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(7)]
         public virtual extern int Keystrokes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -531,6 +531,12 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(5)]
         int get_BestClassId([In] int Index);
+
+        [DispId(7)]
+        int get_FinalClassId([In] int Index);
+
+        [DispId(8)]
+        double get_Confidence([In] int ClassId);
     }
 
     public partial interface ICscUsrStatistic
@@ -2796,7 +2802,7 @@ namespace Galtarix.Cascade.XDoc
         int Height([In] int PageIndex);
 
         [DispId(18)]
-        string ID { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        int ID { get; }
 
         [DispId(19)]
         int Left([In] int PageIndex);
@@ -2826,7 +2832,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Height([In] int PageIndex);
 
         [DispId(18)]
-        public virtual extern string ID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern int ID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(19), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern int Left([In] int PageIndex);

@@ -139,7 +139,7 @@ namespace Galtarix.Mailroom.Reporting
 
                 for (var i = 0; i < rootXFolder.GetTotalDocumentCount(); i++)
                 {
-                    var xDocInfo = rootXFolder.DocInfos.ItemByIndex[i];
+                    var xDocInfo = rootXFolder.DocInfos.ItemByIndex(i);
                     // The loaded state is read before XDocument is accessed, so a document that
                     // this loop loads only to read it can be unloaded again, while documents that
                     // were already loaded stay loaded.
@@ -223,7 +223,7 @@ namespace Galtarix.Mailroom.Reporting
 
                 for (var i = 0; i < originalXDocInfo.PageCount; i++)
                 {
-                    var movePageAction = new MovePageAction(GetGUID(originalXDocInfo.PageGUID[i]), xDocID);
+                    var movePageAction = new MovePageAction(GetGUID(originalXDocInfo.PageGUID(i)), xDocID);
                     _edit.ReportAction(movePageAction);
                 }
             }
@@ -249,7 +249,7 @@ namespace Galtarix.Mailroom.Reporting
 
             var movedPages = new List<string>();
             for (int i = 0; i < newDoc.CDoc.Pages.Count; i++)
-                movedPages.Add(GetGUID(newDoc.CDoc.Pages.ItemByIndex[i].GUID));
+                movedPages.Add(GetGUID(newDoc.CDoc.Pages.ItemByIndex(i).GUID));
 
             if (_logger.IsDebugEnabled)
             {
@@ -485,8 +485,8 @@ namespace Galtarix.Mailroom.Reporting
                 }
                 for (var i = 0; i < rootXFolder.Fields.Count; i++)
                 {
-                    string fieldName = rootXFolder.Fields.ItemByIndex[i].Name;
-                    string fieldValue = rootXFolder.Fields.ItemByIndex[i].Text;
+                    string fieldName = rootXFolder.Fields.ItemByIndex(i).Name;
+                    string fieldValue = rootXFolder.Fields.ItemByIndex(i).Text;
 
                     var batchField = Galtarix.Reporting.Integration.Reporting.CreateBatchField(fieldName, fieldValue);
                     batchFields.Add(batchField);
@@ -562,7 +562,7 @@ namespace Galtarix.Mailroom.Reporting
 
                 for (var k = 0; k < doc.ReportingDocument.Pages.Count; k++)
                 {
-                    if (doc.ReportingDocument.Pages[k] == pageGUID)
+                    if (doc.ReportingDocument.Pages[k].Id == pageGUID)
                         return doc;
                 }
             }
@@ -594,7 +594,7 @@ namespace Galtarix.Mailroom.Reporting
             {
                 for (var i = 0; i < xDocInfo.PageCount; i++)
                 {
-                    var pageID = GetGUID(xDocInfo.PageGUID[i]);
+                    var pageID = GetGUID(xDocInfo.PageGUID(i));
                     if (reportDocument != null && reportDocument.IsPageRejected(pageID))
                     {
                         isRejected = true;
@@ -616,7 +616,7 @@ namespace Galtarix.Mailroom.Reporting
             if (reportDocument != null)
             {
                 pageGUID = GetGUID(pageGUID);
-                reportDocument.ReportingDocument.Pages.Remove(pageGUID);
+                reportDocument.ReportingDocument.Pages.Remove(reportDocument.ReportingDocument.Pages.FirstOrDefault(page => page.Id == pageGUID));
                 if (_logger.IsDebugEnabled)
                 {
                     _logger.Debug(@"deletePage: DocId: " + docGUID + @";" + @"PageId: " + pageGUID + @";");
@@ -636,7 +636,7 @@ namespace Galtarix.Mailroom.Reporting
             if (reportDocument != null)
             {
                 pageGUID = GetGUID(pageGUID);
-                reportDocument.ReportingDocument.Pages.Add(pageGUID);
+                reportDocument.ReportingDocument.Pages.Add(new Page(pageGUID));
                 if (_logger.IsDebugEnabled)
                 {
                     _logger.Debug(@"addPage: DocId: " + docGUID + @";" + @"PageId: " + pageGUID + @";");
@@ -813,7 +813,7 @@ namespace Galtarix.Mailroom.Reporting
 
             for (var i = 0; i < xDocInfo.PageCount; i++)
             {
-                var pageID = GetGUID(xDocInfo.PageGUID[i]);
+                var pageID = GetGUID(xDocInfo.PageGUID(i));
                 pages.Add(pageID);
             }
 
@@ -830,13 +830,13 @@ namespace Galtarix.Mailroom.Reporting
         {
             for (var i = 0; i < xFolder.DocInfos.Count; i++)
             {
-                var xDocInfo = xFolder.DocInfos.ItemByIndex[i];
+                var xDocInfo = xFolder.DocInfos.ItemByIndex(i);
 
                 var pages = new List<string>();
 
                 for (var j = 0; j < xDocInfo.PageCount; j++)
                 {
-                    var pageID = GetGUID(xDocInfo.PageGUID[j]);
+                    var pageID = GetGUID(xDocInfo.PageGUID(j));
                     pages.Add(pageID);
                 }
 
@@ -847,7 +847,7 @@ namespace Galtarix.Mailroom.Reporting
 
             for (var i = 0; i < xFolder.Folders.Count; i++)
             {
-                MoveFolderOut(xFolder.Folders.ItemByIndex[i]);
+                MoveFolderOut(xFolder.Folders.ItemByIndex(i));
             }
         }
 
@@ -857,7 +857,7 @@ namespace Galtarix.Mailroom.Reporting
 
             for (var i = 0; i < xDocInfo.PageCount; i++)
             {
-                var pageID = GetGUID(xDocInfo.PageGUID[i]);
+                var pageID = GetGUID(xDocInfo.PageGUID(i));
                 pages.Add(pageID);
             }
 
@@ -874,13 +874,13 @@ namespace Galtarix.Mailroom.Reporting
         {
             for (var i = 0; i < xFolder.DocInfos.Count; i++)
             {
-                var xDocInfo = xFolder.DocInfos.ItemByIndex[i];
+                var xDocInfo = xFolder.DocInfos.ItemByIndex(i);
 
                 var pages = new List<string>();
 
                 for (var j = 0; j < xDocInfo.PageCount; j++)
                 {
-                    var pageID = GetGUID(xDocInfo.PageGUID[j]);
+                    var pageID = GetGUID(xDocInfo.PageGUID(j));
                     pages.Add(pageID);
                 }
 
@@ -891,7 +891,7 @@ namespace Galtarix.Mailroom.Reporting
 
             for (var i = 0; i < xFolder.Folders.Count; i++)
             {
-                MoveFolderIn(xFolder.Folders.ItemByIndex[i]);
+                MoveFolderIn(xFolder.Folders.ItemByIndex(i));
             }
         }
 

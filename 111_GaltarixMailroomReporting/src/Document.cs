@@ -529,7 +529,7 @@ namespace Galtarix.Mailroom.Reporting
         /// </summary>
         internal void UpdateClassification(CscXDocument xDoc, string formType = "", string documentClass = "")
         {
-            ICscResult classificationResult = xDoc.ClassificationResult;
+            Galtarix.Cascade.XDoc.ICscResult classificationResult = xDoc.ClassificationResult;
             if (classificationResult == null)
             {
                 return;
@@ -693,7 +693,7 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < pageGUIDs.Length; i++)
             {
                 pageGUIDs[i] = Batch.GetGUID(pageGUIDs[i]);
-                ReportingDocument.Pages.Remove(pageGUIDs[i]);
+                ReportingDocument.Pages.Remove(ReportingDocument.Pages.FirstOrDefault(page => page.Id == pageGUIDs[i]));
                 for (int j = 0; j < _pages.Count; j++)
                 {
                     if (_pages[j].GUID == pageGUIDs[i])
@@ -719,8 +719,8 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < pageGUIDs.Length; i++)
             {
                 pageGUIDs[i] = Batch.GetGUID(pageGUIDs[i]);
-                ReportingDocument.Pages.Add(pageGUIDs[i]);
                 Page newPage = new Page(pageGUIDs[i]);
+                ReportingDocument.Pages.Add(newPage);
                 _pages.Add(newPage);
                 if (Batch.Logger.IsDebugEnabled)
                 {
@@ -738,7 +738,7 @@ namespace Galtarix.Mailroom.Reporting
             pageGUID = Batch.GetGUID(pageGUID);
             for (int i = 0; i < ReportingDocument.Pages.Count; i++)
             {
-                if (ReportingDocument.Pages[i] == pageGUID)
+                if (ReportingDocument.Pages[i].Id == pageGUID)
                 {
                     return true;
                 }
@@ -757,8 +757,8 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < pageGUIDs.Length; i++)
             {
                 pageGUIDs[i] = Batch.GetGUID(pageGUIDs[i]);
-                ReportingDocument.Pages.Add(pageGUIDs[i]);
                 Page newPage = new Page(pageGUIDs[i]);
+                ReportingDocument.Pages.Add(newPage);
                 _pages.Add(newPage);
             }
         }
@@ -769,8 +769,8 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < xDocInfo.PageCount; i++)
             {
                 string pageGUID = Batch.GetGUID(xDocInfo.get_PageGUID(i));
-                ReportingDocument.Pages.Add(pageGUID);
                 Page newPage = new Page(pageGUID);
+                ReportingDocument.Pages.Add(newPage);
                 _pages.Add(newPage);
             }
         }

@@ -72,7 +72,7 @@ namespace Galtarix.Mailroom.Reporting
                 // raise the event and record ReportedAction. Listeners therefore run only after
                 // the service call has returned.
                 var action = (AcceptSuggestedClassAction)actionItem;
-                _iEdit.AcceptSuggestedClass(action.DocID);
+                _iEdit.AcceptSuggestedClass(action.DocID, null, null);
                 _logger.Info(action.ToString());
                 ReportedAction = "AcceptSuggestedClassAction";
             }
@@ -107,14 +107,14 @@ namespace Galtarix.Mailroom.Reporting
             if (actionItem.GetType() == typeof(ChangeConfidentClassAction))
             {
                 var action = (ChangeConfidentClassAction)actionItem;
-                _iEdit.ChangeConfidentClass(action.DocID);
+                _iEdit.ChangeConfidentClass(action.DocID, null, null, null, null);
                 _logger.Info(action.ToString());
                 ReportedAction = "ChangeConfidentClassAction";
             }
             if (actionItem.GetType() == typeof(ChangeSuggestedClassAction))
             {
                 var action = (ChangeSuggestedClassAction)actionItem;
-                _iEdit.ChangeSuggestedClass(action.DocID);
+                _iEdit.ChangeSuggestedClass(action.DocID, null, null, null, null);
                 _logger.Info(action.ToString());
                 ReportedAction = "ChangeSuggestedClassAction";
             }
@@ -159,7 +159,7 @@ namespace Galtarix.Mailroom.Reporting
             if (actionItem.GetType() == typeof(DeleteDocumentAction))
             {
                 var action = (DeleteDocumentAction)actionItem;
-                _iEdit.DeleteDocument(action.DocID, action.DeletedPages);
+                _iEdit.DeleteDocument(Galtarix.Reporting.Integration.Reporting.CreateDocument(action.DocID), action.DeletedPages, false);
                 _logger.Info(action.ToString());
                 var arg = new DeleteDocumentEventArgs { DocID = action.DocID, DeletedPages = action.DeletedPages.ToArray() };
                 DeleteDocument(this, arg);
@@ -168,7 +168,7 @@ namespace Galtarix.Mailroom.Reporting
             if (actionItem.GetType() == typeof(DeletePageAction))
             {
                 var action = (DeletePageAction)actionItem;
-                _iEdit.DeletePage(action.PageID, action.DocID);
+                _iEdit.DeletePage(action.PageID, action.DocID, -1);
                 _logger.Info(action.ToString());
                 var arg = new DeletePageEventArgs { DocID = action.DocID, PageID = action.PageID };
                 DeletePage(this, arg);
@@ -177,7 +177,7 @@ namespace Galtarix.Mailroom.Reporting
             if (actionItem.GetType() == typeof(MergeDocumentAction))
             {
                 var action = (MergeDocumentAction)actionItem;
-                _iEdit.MergeDocument(action.IDRemoved, action.IDRemaining, action.MovedPages);
+                _iEdit.MergeDocument(Galtarix.Reporting.Integration.Reporting.CreateDocument(action.IDRemoved), action.IDRemaining, action.MovedPages, null);
                 _logger.Info(action.ToString());
                 // IDRemoved is the document merged away and IDRemaining the one that keeps the
                 // moved pages, passed to the service in that order.

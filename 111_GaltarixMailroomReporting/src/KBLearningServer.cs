@@ -27,7 +27,7 @@ namespace Galtarix.Mailroom.Reporting
                 {
                     // Depends only on batchState, so it is the same for every document in the
                     // batch.
-                    bool isCompleted = batchState == BatchState.BatchClosed || batchState == BatchState.BatchCompleted;
+                    bool isCompleted = batchState == BatchState.Ready || batchState == BatchState.Completed;
                     reportDocument.SetCompleted(isCompleted);
                 }
             }

@@ -1,10 +1,15 @@
+using Galtarix.Reporting.Integration;
+
 namespace Galtarix.Mailroom.Reporting
 {
     /// <summary>
-    /// Rejection state of one page, keyed by its GUID.
+    /// Rejection state of one page, keyed by its GUID; as the reporting document's page, its Id is
+    /// the GUID.
     /// </summary>
-    internal class Page
+    internal class Page : IPage
     {
+        private string _originalPageId = "";
+
         internal bool IsRejected { get; private set; }
         internal string RejectionNote { get; private set; }
         internal string GUID { get; private set; }
@@ -27,6 +32,18 @@ namespace Galtarix.Mailroom.Reporting
         internal void Unreject()
         {
             IsRejected = false;
+        }
+
+        string IPage.Id
+        {
+            get { return GUID; }
+            set { GUID = value; }
+        }
+
+        string IPage.OriginalPageId
+        {
+            get { return _originalPageId; }
+            set { _originalPageId = value; }
         }
     }
 }

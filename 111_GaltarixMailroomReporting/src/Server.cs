@@ -14,7 +14,7 @@ namespace Galtarix.Mailroom.Reporting
         /// Tells the batch where reported action items came from; it is also written into the error
         /// log message.
         /// </summary>
-        public enum ItemSource { BatchClose, BatchOpen, RootFolderDoFoldering };
+        public enum ItemSource { Unkown, BatchClose, BatchOpen, RootFolderDoFoldering };
 
         /// <summary>
         /// Each public entry point does nothing when the module is disabled globally or for the
@@ -195,8 +195,8 @@ namespace Galtarix.Mailroom.Reporting
                 List<Document> reportDocuments = Batch.GetDocuments();
                 foreach (Document reportDocument in reportDocuments)
                 {
-                    bool isCompleted = batchState == BatchState.BatchClosed || batchState == BatchState.BatchCompleted ||
-                                       (reportDocument.IsProcessed && (batchState == BatchState.BatchRolledBack || batchState == BatchState.LocallyRolledBack));
+                    bool isCompleted = batchState == BatchState.Ready || batchState == BatchState.Completed ||
+                                       (reportDocument.IsProcessed && (batchState == BatchState.Error || batchState == BatchState.Suspended));
                     reportDocument.SetCompleted(isCompleted);
                 }
             }

@@ -232,6 +232,9 @@ namespace Galtarix.Reporting.Integration
             }
         }
 
+        [DataMember]
+        public string FormType { get; set; }
+
         public string RootFolderId
         {
             get => _doc.RootFolderId;

@@ -153,6 +153,13 @@ namespace Galtarix.Reporting.Integration
         /// Original source document id in case of copy-paste
         /// </summary>
         public string CopiedFromDocId { get { return _fld.CopiedFromDocId; } set { _fld.CopiedFromDocId = value; } }
+        public int ConfidentChars { get { return _confidentChars; } set { _confidentChars = value; } }
+        public int CorrectConfidentChars { get { return _corrConfChars; } set { _corrConfChars = value; } }
+        public int CorrectInconfidentChars { get { return _corrInconfChars; } set { _corrInconfChars = value; } }
+        public int IncorrectConfidentChars { get { return _incorrConfChars; } set { _incorrConfChars = value; } }
+        public int IncorrectInconfidentChars { get { return _incorrInconfChars; } set { _incorrInconfChars = value; } }
+        [DataMember]
+        public bool IsChanged { get; set; }
         /// <summary>
         /// Returns the live record, not a copy; changes made through it are seen by this field.
         /// </summary>

@@ -41,5 +41,9 @@ namespace Galtarix.Reporting.Integration
         /// Null means unknown. False means a person classified the document.
         /// </summary>
         Nullable<bool> IsSystemClassified { get; set; }
+        /// <summary>
+        /// The form type the module gave the document.
+        /// </summary>
+        string FormType { get; set; }
     }
 }

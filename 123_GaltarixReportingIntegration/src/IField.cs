@@ -27,5 +27,18 @@ namespace Galtarix.Reporting.Integration
         /// </summary>
         byte IsSystemExtracted { get; set; }
         string CopiedFromDocId { get; set; }
+        /// <summary>
+        /// The recognition statistics of the field's characters: how many were confident, and how
+        /// many of the confident and inconfident ones turned out correct or incorrect.
+        /// </summary>
+        int ConfidentChars { get; set; }
+        int CorrectConfidentChars { get; set; }
+        int CorrectInconfidentChars { get; set; }
+        int IncorrectConfidentChars { get; set; }
+        int IncorrectInconfidentChars { get; set; }
+        /// <summary>
+        /// Whether the value was changed in the module that reports it.
+        /// </summary>
+        bool IsChanged { get; set; }
     }
 }

@@ -870,12 +870,12 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscFieldStatisticClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscFieldStatistic, global::Galtarix.Cascade.XDoc.CscFieldStatistic
     {
-        public virtual object CorrectConfidentChars { get { return Get<object>("CorrectConfidentChars"); } }
-        public virtual object CorrectUnconfidentChars { get { return Get<object>("CorrectUnconfidentChars"); } }
+        public virtual int CorrectConfidentChars { get { return Get<int>("CorrectConfidentChars"); } }
+        public virtual int CorrectUnconfidentChars { get { return Get<int>("CorrectUnconfidentChars"); } }
         public virtual string FieldName { get { return Get<string>("FieldName"); } }
         public virtual bool FullKeyMode { get { return Get<bool>("FullKeyMode"); } }
-        public virtual object IncorrectConfidentChars { get { return Get<object>("IncorrectConfidentChars"); } }
-        public virtual object IncorrectUnconfidentChars { get { return Get<object>("IncorrectUnconfidentChars"); } }
+        public virtual int IncorrectConfidentChars { get { return Get<int>("IncorrectConfidentChars"); } }
+        public virtual int IncorrectUnconfidentChars { get { return Get<int>("IncorrectUnconfidentChars"); } }
         public virtual int Keystrokes { get { return Get<int>("Keystrokes"); } }
     }
 
@@ -4044,7 +4044,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual global::Galtarix.Cascade.XDoc.CscXDocTableCells Cells { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocTableCells>("Cells", () => new CscXDocTableCellsClass()); } }
         public virtual int EndPage { get { return Get<int>("EndPage"); } }
-        public virtual string ID { get { return Get<string>("ID"); } }
+        public virtual int ID { get { return Get<int>("ID"); } }
         public virtual int StartPage { get { return Get<int>("StartPage"); } }
         public virtual int Height(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Height", args); return result; }
         public virtual int Left(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Left", args); return result; }
@@ -4740,6 +4740,8 @@ namespace Galtarix.Cascade.Engine
         public virtual int Confidence(int SuggestedClass) { var args = new object[] { SuggestedClass }; var result = Call<int>("Confidence", args); return result; }
         public virtual int FinalClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("FinalClassId", args); return result; }
         public virtual int get_BestClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("get_BestClassId", args); return result; }
+        public virtual int get_FinalClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("get_FinalClassId", args); return result; }
+        public virtual double get_Confidence(int ClassId) { var args = new object[] { ClassId }; var result = Call<double>("get_Confidence", args); return result; }
     }
 
     internal static partial class EngineClasses

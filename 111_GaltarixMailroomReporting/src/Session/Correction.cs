@@ -75,9 +75,9 @@ namespace Galtarix.Mailroom.Reporting.Session
                 // Commit or delete counts every document as completed; Ready or Released counts
                 // only documents already marked corrected, and any other state marks all of them
                 // not completed.
-                var isCorrected = batchState == BatchState.BatchStateCorrectionCommited
-                                  || batchState == BatchState.BatchStateDeleted
-                                  || Doc.IsCorrected && (batchState == BatchState.BatchStateReady ||  batchState == BatchState.BatchStateReleased);
+                var isCorrected = batchState == BatchState.Completed
+                                  || batchState == BatchState.Deleted
+                                  || Doc.IsCorrected && (batchState == BatchState.Ready ||  batchState == BatchState.Suspended);
                 Doc.SetCompleted(isCorrected);
             }
         }

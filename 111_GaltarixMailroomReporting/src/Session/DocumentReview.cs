@@ -303,9 +303,9 @@ namespace Galtarix.Mailroom.Reporting.Session
                 // non-empty TransformationClass. Every other state marks the document not
                 // completed.
                 bool isCompleted = (
-                  (batchState == BatchState.Resubmitted) 
-                  || (batchState == BatchState.Aborted) 
-                  || (!string.IsNullOrEmpty(reportDocument.TransformationClass) && ((batchState == BatchState.Completed) || (batchState == BatchState.TransformingWithExceptions))));
+                  (batchState == BatchState.Ready) 
+                  || (batchState == BatchState.Deleted) 
+                  || (!string.IsNullOrEmpty(reportDocument.TransformationClass) && ((batchState == BatchState.Completed) || (batchState == BatchState.Suspended))));
                 document.SetCompleted(isCompleted);
             }
         }

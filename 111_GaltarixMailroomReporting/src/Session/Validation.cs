@@ -107,8 +107,8 @@ namespace Galtarix.Mailroom.Reporting.Session
                 }
                 // On a rollback, a document counts only if the folder marks it Valid. Documents
                 // without a report entry are logged and skipped.
-                bool isCompleted = batchState == BatchState.BatchClosed || batchState == BatchState.BatchCompleted ||
-                                   (docInfo.Valid && (batchState == BatchState.BatchRolledBack || batchState == BatchState.LocallyRolledBack));
+                bool isCompleted = batchState == BatchState.Ready || batchState == BatchState.Completed ||
+                                   (docInfo.Valid && (batchState == BatchState.Error || batchState == BatchState.Suspended));
                 reportDocument.SetCompleted(isCompleted);
             }
         }

@@ -64,8 +64,8 @@ namespace Galtarix.Mailroom.Reporting.Session
                 }
                 // On a rollback, a document counts as completed only if the folder marks it
                 // Verified.
-                bool isCompleted = batchState == BatchState.BatchClosed || batchState == BatchState.BatchCompleted ||
-                                   (docInfo.Verified && (batchState == BatchState.BatchRolledBack || batchState == BatchState.LocallyRolledBack));
+                bool isCompleted = batchState == BatchState.Ready || batchState == BatchState.Completed ||
+                                   (docInfo.Verified && (batchState == BatchState.Error || batchState == BatchState.Suspended));
                 reportDocument.SetCompleted(isCompleted);
             }
         }
