@@ -786,7 +786,7 @@ namespace Galtarix.Mailroom.Reporting
             string log = CreateLogDocID();
             for (int i = 0; i < ReportingDocument.Pages.Count; i++)
             {
-                log += "Page[" + i.ToString(CultureInfo.InvariantCulture) + "]" + ReportingDocument.Pages[i];
+                log += "Page[" + i.ToString(CultureInfo.InvariantCulture) + "]" + ReportingDocument.Pages[i].Id;
             }
             return log;
         }
@@ -881,7 +881,7 @@ namespace Galtarix.Mailroom.Reporting
             string logString = "";
             for (int i = 0; i < ReportingDocument.Pages.Count; i++)
             {
-                logString += "Page" + i + ": " + ReportingDocument.Pages.ElementAt(i) + separator;
+                logString += "Page" + i + ": " + ReportingDocument.Pages.ElementAt(i).Id + separator;
             }
             return logString;
         }
