@@ -2626,6 +2626,12 @@ namespace Galtarix.Cascade.Project
         [DispId(411)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscClass get_ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
+
+        [DispId(412)]
+        int DefaultClassId { get; }
+
+        [DispId(413)]
+        bool RotationOnDisk { get; }
     }
 
     public partial class CscProjectClass
@@ -2795,6 +2801,12 @@ namespace Galtarix.Cascade.Project
         [DispId(411), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscClass get_ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
+
+        [DispId(412)]
+        public virtual extern int DefaultClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(413)]
+        public virtual extern bool RotationOnDisk { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscProjectLicensing

@@ -192,7 +192,7 @@ Partial Public Class BatchEditing
         Try
             ' A lookup that throws is treated like a missing class. Both lead to the True below,
             ' so an unknown extraction class never blocks rotation.
-            oXClass = oProject.ClassByName(sExtractionClass)
+            oXClass = oProject.get_ClassByName(sExtractionClass)
         Catch ex As Exception
             oXClass = Nothing
         End Try

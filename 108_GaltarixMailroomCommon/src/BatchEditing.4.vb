@@ -338,7 +338,7 @@ Partial Public Class BatchEditing
 		' The class name is checked only after both before-events have run. An empty name or
 		' one the project does not know stops the change before anything is modified.
 		' UserError is raised only when m_bThrowScriptErrors is set.
-		If ((Len(newClassName) = 0 Or (m_oProject.ClassByName(newClassName) Is Nothing))) Then
+		If ((Len(newClassName) = 0 Or (m_oProject.get_ClassByName(newClassName) Is Nothing))) Then
 
 			If (Me.m_bThrowScriptErrors) Then
 				RaiseEvent UserError("TODO - put text here")
@@ -358,7 +358,7 @@ Partial Public Class BatchEditing
 		Try
 			InternalLog(LogLevels.Info, "BatchEditing.ChangeClass", _
 			 String.Format("Change class with the new classname: {0}", newClassName))
-			m_oScriptBatch.ChangeClass2(oXDocInfo, newClassName, isClassSuggested, isClassConfident)
+			m_oScriptBatch.ChangeClassDocReview(oXDocInfo, newClassName, isClassSuggested, isClassConfident)
 
 			InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", _
 				String.Format("Calling event AfterClassChanged", New Object() {}))

@@ -361,7 +361,7 @@ Partial Public Class BatchEditing
         InternalLog(LogLevels.Debug, "BatchEditing.InternalClassifyDocument", String.Format("START Internal classification of document"))
 
         Try
-            oClass = m_oProject.ClassByName(sClassName)
+            oClass = m_oProject.get_ClassByName(sClassName)
 
             InternalLog(LogLevels.Info, "BatchEditing.InternalClassifyDocument", String.Format("START Initialize XDoc Fields Preserve"))
             ' Fields are initialised for the named class while preserving the XDocument's
@@ -393,11 +393,11 @@ Partial Public Class BatchEditing
 
         nDefaultClassId = InternalGetDefaultClassId()
         If nDefaultClassId > 0 Then
-            Return m_oProject.ClassByID(nDefaultClassId).Name
+            Return m_oProject.get_ClassByID(nDefaultClassId).Name
         Else
             ' A default class id of 0 or less means no default class is set.
             If m_oProject.DefaultClassId > 0 Then
-                oClass = m_oProject.ClassByID(m_oProject.DefaultClassId)
+                oClass = m_oProject.get_ClassByID(m_oProject.DefaultClassId)
                 If oClass.ShowInKeyingModules Then
                     Return oClass.Name
                 Else
@@ -420,7 +420,7 @@ Partial Public Class BatchEditing
 
         nClassId = 0
         For i = 0 To m_oProject.ClassCount - 1
-            oClass = m_oProject.ClassByIndex(i)
+            oClass = m_oProject.get_ClassByIndex(i)
             If oClass.ShowInKeyingModules Then
                 If nClassId = 0 Then
                     nClassId = oClass.ClassID
@@ -446,7 +446,7 @@ Partial Public Class BatchEditing
         ' If the extraction class cannot be found, whether ClassByName throws or returns
         ' Nothing, validation is skipped without an error.
         Try
-            oClass = oProject.ClassByName(oXDocument.ExtractionClass)
+            oClass = oProject.get_ClassByName(oXDocument.ExtractionClass)
         Catch ex As Exception
             oClass = Nothing
         End Try
