@@ -2632,6 +2632,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(413)]
         bool RotationOnDisk { get; }
+
+        [DispId(414)]
+        int LanguagesCount { get; }
     }
 
     public partial class CscProjectClass
@@ -2807,6 +2810,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(413)]
         public virtual extern bool RotationOnDisk { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(414)]
+        public virtual extern int LanguagesCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscProjectLicensing

@@ -1818,6 +1818,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscValidationMethods ValidationMethods { get { return Child<global::Galtarix.Cascade.Project.CscValidationMethods>("ValidationMethods", () => new CscValidationMethodsClass()); } }
         public virtual int DefaultClassId { get { return Get<int>("DefaultClassId"); } }
         public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } }
+        public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
