@@ -19,6 +19,10 @@ namespace Galtarix.Cascade.Image.PDFDocument
 
         [DispId(3)]
         void Unload();
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscImage GetImageAsThumbnail(int lPageIndex, int MaxThumbnailWidth, int MaxThumbnailHeight);
     }
 
     [ComImport, Guid("0B7A6C55-3D1E-4F7A-9C2B-5E8D1F3A6C47"), CoClass(typeof(CscPDFDocumentClass))]
@@ -47,6 +51,13 @@ namespace Galtarix.Cascade.Image.PDFDocument
         {
             document?.Dispose();
             document = null;
+        }
+
+        /// <summary>Pages are not rendered here (no PDF renderer): asking for one fails.</summary>
+        public virtual ICscImage GetImageAsThumbnail(int lPageIndex, int MaxThumbnailWidth, int MaxThumbnailHeight)
+        {
+            if (document == null) throw new InvalidOperationException("No PDF document is loaded.");
+            throw new NotSupportedException("PDF pages are not rendered: the PDF engine is not here.");
         }
     }
 }
