@@ -10,6 +10,10 @@ namespace Galtarix.Mailroom.Logger
         /// </summary>
         None,
         Start,
-        End
+        End,
+        // The names under which 083 and 085 mark the same steps.
+        MethodStart = Start,
+        MethodEnd = End,
+        UnknownStep = None
     }
 }

@@ -18,6 +18,11 @@ namespace Galtarix.Capture.Backend.Batch
         /// <summary>
         /// Column's text is centered.
         /// </summary>
-        Center
+        Center,
+
+        /// <summary>
+        /// No alignment given (a column that is not one of the list's).
+        /// </summary>
+        NotGiven
     }
 }

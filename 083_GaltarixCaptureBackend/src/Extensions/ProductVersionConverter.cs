@@ -5,7 +5,7 @@ namespace Galtarix.Capture.Backend.Extensions
 {
     internal static class ProductVersionConverter
     {
-        internal static Version ToVersion(string productVersion)
+        internal static Version ToVersion(this string productVersion)
         {
             if (productVersion == null)
                 throw new ArgumentNullException(nameof(productVersion));
