@@ -112,7 +112,7 @@ Namespace Galtarix.Capture.SDK.CustomModule
         Function CanFilterOnBatchField() As Boolean
         ''' <summary>The batches of a process in the given states (None: in any state), by priority.</summary>
         Function BatchCollection(filter As DorvolinDbFilter, processId As Integer, state As DorvolinDbState, refresh As Boolean) As IBatchCollection
-        ''' <summary>The batches ready or suspended in the session's queue that pass its filter, by priority.</summary>
+        ''' <summary>The batches ready, suspended or in error in the session's queue that pass its filter, by priority.</summary>
         Function BatchCollectionFiltered(refresh As Boolean) As IBatchCollection
         ''' <summary>Opens the first ready batch of the session's queue that passes its filter, or gives Nothing.</summary>
         Function NextBatchFilteredGet() As IBatch

@@ -13,10 +13,12 @@ Namespace Galtarix.Capture.SDK.Host
     Friend NotInheritable Class HostBatch
         Implements IBatch, Global.ACDB_10_2_PageCount.Batch
 
+        ''' <summary>HRESULT of a batch that was deleted (088 tells the user so).</summary>
+        Friend Const E_BATCH_DELETED As Integer = &H80040204
         ''' <summary>HRESULT of a batch that another module has open.</summary>
-        Friend Const E_BATCH_IN_USE As Integer = &H80040E01
-        ''' <summary>HRESULT of a batch that is gone or not open here.</summary>
-        Friend Const E_BATCH_NOT_AVAILABLE As Integer = &H80040E02
+        Friend Const E_BATCH_IN_USE As Integer = &H80040205
+        ''' <summary>HRESULT of a batch that is not in the queue, or not open here.</summary>
+        Friend Const E_BATCH_NOT_AVAILABLE As Integer = &H80040206
 
         Friend ReadOnly Id As Integer
         Private _root As DataElement
@@ -265,7 +267,7 @@ Namespace Galtarix.Capture.SDK.Host
             CaptureHost.Locked(
                 Sub()
                     Dim current As DataElement = CaptureHost.LoadBatch(Id)
-                    If current Is Nothing Then Throw New COMException("The batch " & Id & " does not exist.", E_BATCH_NOT_AVAILABLE)
+                    If current Is Nothing Then Throw New COMException("The batch " & Id & " was deleted.", E_BATCH_DELETED)
                     Dim openedBy As String = current.GetAttribute("OpenedBy")
                     If openedBy <> "" AndAlso openedBy <> SessionToken Then Throw New COMException("The batch " & Id & " is open in another module.", E_BATCH_IN_USE)
                     If CInt(Val(current.GetAttribute("ProcessID"))) <> processId Then Throw New COMException("The batch " & Id & " is not in the queue of process " & processId & ".", E_BATCH_NOT_AVAILABLE)

@@ -2,7 +2,8 @@
 ' the batches of its process's queue, the next ready batch, the host's processes, the published batch classes and batch
 ' fields, and the session's batch filter (FilterCriteriaList XML: criteria on batch name, class, status, priority,
 ' error, station, creation time, a batch field, scan station and scan user, each with its operator). BatchAvailable is
-' raised when a batch file of the host changes and a ready batch waits in the session's queue.
+' raised when a batch file of the host changes and a ready batch waits in the session's queue. A user can open a batch
+' of the queue that is ready, suspended or in error; the next batch is a ready one.
 Imports System.IO
 Imports System.Xml.Linq
 Imports Galtarix.Capture.SDK.CustomModule
@@ -195,7 +196,7 @@ Namespace Galtarix.Capture.SDK.Host
         End Function
 
         Private Function BatchCollectionFiltered(refresh As Boolean) As IBatchCollection Implements IRuntimeSession.BatchCollectionFiltered
-            Return Wrap(Of IBatchCollection)(New BatchList(FilteredBatches(DorvolinDbState.ReadyOrSuspended)))
+            Return Wrap(Of IBatchCollection)(New BatchList(FilteredBatches(DorvolinDbState.ReadyOrSuspended Or DorvolinDbState.Error)))
         End Function
 
         Private Function NextBatchFilteredGet() As IBatch Implements IRuntimeSession.NextBatchFilteredGet
