@@ -119,7 +119,7 @@ Namespace Galtarix.Capture.SDK.Host
             Dim number As Integer = 0
             For Each document In ChildrenNamed("Document")
                 number += 1
-                document._attributes(document._attributes.FindIndex(Function(a) a.Key = "OrderNumber")) = New KeyValuePair(Of String, String)("OrderNumber", CStr(number))
+                document.SetAttribute("OrderNumber", CStr(number))
             Next
         End Sub
 
@@ -241,8 +241,11 @@ Namespace Galtarix.Capture.SDK.Host
                 Dim list As DataElement = Child(listName)
                 Dim tableName As String = Nothing
                 If values.TryGetValue("TableName", tableName) AndAlso tableName <> "" Then
-                    Dim rows As List(Of DataElement) = Child("Tables").ChildrenNamed("Table").Find(Function(t) t.GetAttribute("Name") = tableName).Child("TableRows").ChildrenNamed("TableRow")
-                    list = rows(CInt(values("RowNumber")) - 1).Child(listName)
+                    Dim table As DataElement = Child("Tables").ChildrenNamed("Table").Find(Function(t) t.GetAttribute("Name") = tableName)
+                    Dim rows As List(Of DataElement) = If(table Is Nothing, New List(Of DataElement), table.Child("TableRows").ChildrenNamed("TableRow"))
+                    Dim row As Integer = CInt(values("RowNumber"))
+                    If row < 1 OrElse row > rows.Count Then Throw New COMException("The element has no row " & row & " in table " & tableName & ".")
+                    list = rows(row - 1).Child(listName)
                 End If
                 Dim field As DataElement = list.Children.Find(Function(c) c.GetAttribute("Name") = values("Name"))
                 If field Is Nothing Then Throw New COMException("The element has no " & listName & " entry " & values("Name") & ".")

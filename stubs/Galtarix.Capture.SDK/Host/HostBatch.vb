@@ -100,9 +100,10 @@ Namespace Galtarix.Capture.SDK.Host
 
         ''' <summary>A new table row gets the index fields of its table's columns.</summary>
         Friend Sub ElementCreated(element As DataElement)
-            If element.Name <> "TableRow" Then Return
+            If element.Name <> "TableRow" OrElse element.Parent.Parent Is Nothing OrElse element.Parent.Parent.Parent Is Nothing Then Return
             Dim table As DataElement = element.Parent.Parent
             Dim document As DataElement = table.Parent.Parent
+            If document Is Nothing Then Return
             Dim documentClass As DataElement = DocumentClassOf(document.GetAttribute("FormTypeName"))
             If documentClass Is Nothing Then Return
             For Each definition In documentClass.Child("IndexFieldDefinitions").ChildrenNamed("IndexFieldDefinition")

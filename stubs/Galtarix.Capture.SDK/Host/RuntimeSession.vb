@@ -3,7 +3,8 @@
 ' fields, and the session's batch filter (FilterCriteriaList XML: criteria on batch name, class, status, priority,
 ' error, station, creation time, a batch field, scan station and scan user, each with its operator). BatchAvailable is
 ' raised when a batch file of the host changes and a ready batch waits in the session's queue. A user can open a batch
-' of the queue that is ready, suspended or in error; the next batch is a ready one.
+' of the queue that is ready, suspended or in error; the next batch is a ready one. The session's station is the host's
+' StationID (registry), else the machine's name.
 Imports System.IO
 Imports System.Xml.Linq
 Imports Galtarix.Capture.SDK.CustomModule
@@ -26,7 +27,10 @@ Namespace Galtarix.Capture.SDK.Host
         Friend Sub New(processId As Integer, user As String)
             Me.ProcessId = processId
             Me.User = user
-            Station = Environment.MachineName
+            Using key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(Galtarix.SDK.CaptureInfo.CaptureInfo.RegistryKey)
+                Station = If(key Is Nothing, Nothing, CStr(key.GetValue("StationID", Nothing)))
+            End Using
+            If String.IsNullOrEmpty(Station) Then Station = Environment.MachineName
             Directory.CreateDirectory(CaptureHost.BatchesPath)
             _watcher = New FileSystemWatcher(CaptureHost.BatchesPath, "*.xml")
             AddHandler _watcher.Created, AddressOf BatchFileChanged
