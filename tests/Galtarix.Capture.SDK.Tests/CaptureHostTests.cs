@@ -139,6 +139,31 @@ namespace Galtarix.Capture.SDK.Tests
         }
 
         [Fact]
+        public void ACustomStorageStringIsStoredEncodedInTheBatchClassAndTheNotesOfTheModuleAreOffered()
+        {
+            Directory.CreateDirectory(Path.Combine(serverPath, "Config"));
+            File.WriteAllText(Path.Combine(serverPath, "Config", "ACNotes.xml"), @"<AscentCaptureNotes><Modules>
+  <Module Name='All'><Notes><Note Name='Unreadable' /></Notes></Module>
+  <Module Name='LCI.Validation'><Notes><Note Name='Total missing' /></Notes></Module>
+</Modules></AscentCaptureNotes>");
+            CaptureHost.CreateBatch("Invoices", "Notes");
+            IBatch batch = LogIn(Validation).RuntimeSession.NextBatchFilteredGet();
+            using (var setup = new ACSetup(batch))
+            {
+                var batchClass = setup.SetupElement.FindChildElementByName("BatchClasses").FindChildElementsByName("BatchClass")[1];
+                modXML.SetCSSValue((global::DBLiteOpt.ACDataElement)batchClass, modXML.CSSType.cssBatchClass, "TM.Title", "Größe + Ω");
+
+                Assert.Equal("Größe + Ω", setup.GetBatchClassCSSValue("TM.Title"));
+                Assert.Equal("Invoices.fpr", modXML.GetCSSValue((global::DBLiteOpt.ACDataElement)batchClass, modXML.CSSType.cssBatchClass, "TM.ProjectTemp"));
+                string stored = batchClass.FindChildElementByName("BatchClassCustomStorageStrings")
+                    .FindChildElementByAttribute("BatchClassCustomStorageString", "Name", "TM.Title").get_AttributeValue("Value");
+                Assert.DoesNotContain(stored, c => c > 127);
+                Assert.Equal(new[] { "Unreadable", "Total missing" }, setup.ACNotes.GetNotesByModuleId(Validation));
+                Assert.Equal(new[] { "Unreadable" }, setup.ACNotes.GetNotesByModuleId(Verification));
+            }
+        }
+
+        [Fact]
         public void ABatchOpenElsewhereOrDeletedCannotBeOpened()
         {
             CaptureHost.CreateBatch("Invoices", "Busy");
