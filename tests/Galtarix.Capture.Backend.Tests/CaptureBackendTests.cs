@@ -40,28 +40,35 @@ namespace Galtarix.Capture.Backend.Tests
   <Module Name='LCI.Validation'><Notes><Note Name='Total missing' /></Notes></Module>
 </Modules></AscentCaptureNotes>");
 
-            ICaptureBackend backend = CaptureBackend.Default;
+            try
+            {
+                ICaptureBackend backend = CaptureBackend.Default;
 
-            Assert.Equal(Path.Combine(serverPath, "Config"), backend.CaptureInfo.ConfigPath);
-            Assert.Equal(new Version(10, 2), backend.CaptureInfo.ProductVersion);
-            Assert.Equal("Galtarix Capture", backend.CaptureInfo.AppTitle);
-            Assert.False(backend.CaptureInfo.IsBatchPageCountSupported);
-            Assert.Equal(Path.Combine(serverPath, "Bin"), backend.Registry.ExePath);
-            Assert.True(backend.Configuration.ReliableFileSystem);
-            Assert.Equal((30, 250), (backend.Configuration.MaxRetrySeconds, backend.Configuration.MillisecondsBetweenTries));
-            Assert.Equal("Production", backend.Configuration.ActiveConfigurationSet);
-            Assert.False(backend.Configuration.ShareCredentialsForServices);
-            Assert.Equal(new[] { ColumnNames.Queue, ColumnNames.ScanUser }, backend.Configuration.ColumnsHiddenInOpenBatch["LCI.Validation"].ToArray());
-            Assert.Equal(new[] { ColumnNames.ScanUser }, backend.Configuration.ColumnsHiddenInOpenBatch["LCI.Verification"].ToArray());
-            Assert.Equal(new[] { "Unreadable", "Total missing" }, backend.Configuration.RejectionNotes["LCI.Validation"].ToArray());
-            Assert.False(backend.Configuration.RejectionNotes.ContainsKey("All"));
+                Assert.Equal(Path.Combine(serverPath, "Config"), backend.CaptureInfo.ConfigPath);
+                Assert.Equal(new Version(10, 2), backend.CaptureInfo.ProductVersion);
+                Assert.Equal("Galtarix Capture", backend.CaptureInfo.AppTitle);
+                Assert.False(backend.CaptureInfo.IsBatchPageCountSupported);
+                Assert.Equal(Path.Combine(serverPath, "Bin"), backend.Registry.ExePath);
+                Assert.True(backend.Configuration.ReliableFileSystem);
+                Assert.Equal((30, 250), (backend.Configuration.MaxRetrySeconds, backend.Configuration.MillisecondsBetweenTries));
+                Assert.Equal("Production", backend.Configuration.ActiveConfigurationSet);
+                Assert.False(backend.Configuration.ShareCredentialsForServices);
+                Assert.Equal(new[] { ColumnNames.Queue, ColumnNames.ScanUser }, backend.Configuration.ColumnsHiddenInOpenBatch["LCI.Validation"].ToArray());
+                Assert.Equal(new[] { ColumnNames.ScanUser }, backend.Configuration.ColumnsHiddenInOpenBatch["LCI.Verification"].ToArray());
+                Assert.Equal(new[] { "Unreadable", "Total missing" }, backend.Configuration.RejectionNotes["LCI.Validation"].ToArray());
+                Assert.False(backend.Configuration.RejectionNotes.ContainsKey("All"));
 
-            var columns = Columns.DefaultColumns;
-            Columns.RemoveUnsupportedColumns(columns, false);
-            Columns.RemoveHiddenColumns(columns, "LCI.Validation");
-            Assert.DoesNotContain(columns, c => c.ColumnName == ColumnNames.BatchField || c.ColumnName == ColumnNames.PageCount
-                                            || c.ColumnName == ColumnNames.Queue || c.ColumnName == ColumnNames.ScanUser);
-            Assert.Equal(ColumnNames.BatchName, columns[0].ColumnName);
+                var columns = Columns.DefaultColumns;
+                Columns.RemoveUnsupportedColumns(columns, false);
+                Columns.RemoveHiddenColumns(columns, "LCI.Validation");
+                Assert.DoesNotContain(columns, c => c.ColumnName == ColumnNames.BatchField || c.ColumnName == ColumnNames.PageCount
+                                                || c.ColumnName == ColumnNames.Queue || c.ColumnName == ColumnNames.ScanUser);
+                Assert.Equal(ColumnNames.BatchName, columns[0].ColumnName);
+            }
+            finally
+            {
+                Directory.Delete(serverPath, true);
+            }
         }
     }
 }
