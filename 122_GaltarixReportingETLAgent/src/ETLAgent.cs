@@ -17,9 +17,7 @@ using log4net.Repository;
 
 using Galtarix.Reporting.ETLAgent.Config;
 using Galtarix.Reporting.ETLAgent.DataAccess;
-using Galtarix.Reporting.ETLAgent.Exceptions;
 using Galtarix.Reporting.ETLAgent.Logging;
-using Galtarix.Reporting.ETLAgent.Mapping;
 using Galtarix.Reporting.ETLAgent.Services;
 
 namespace Galtarix.Reporting.ETLAgent {

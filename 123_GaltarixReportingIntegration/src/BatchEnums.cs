@@ -31,5 +31,6 @@ namespace Galtarix.Reporting.Integration
 		Delay4Min = 3,
 		Delay15Min = 4,
 		Delay1Hour = 5,
+		Reject = 6,
 	};
 }

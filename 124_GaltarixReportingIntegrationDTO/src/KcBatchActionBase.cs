@@ -1106,6 +1106,19 @@ namespace Galtarix.Reporting.Integration.DTO
         __PerfSumKeyStrokesNum = value;
       }
     }
+    // Staging columns that the ETL agent maps; messages no longer carry them.
+    [XmlIgnore]
+    [ColumnAttributes("status_next_module", false, typeof(string), "string")]
+    public string StatusNextModule { get; set; }
+    [XmlIgnore]
+    [ColumnAttributes("status_next_module_id", false, typeof(string), "string")]
+    public string StatusNextModuleId { get; set; }
+    [XmlIgnore]
+    [ColumnAttributes("ch_sum_ch_form_types_num", false, typeof(int), "int")]
+    public int ChSumChFormTypesNum { get; set; }
+    [XmlIgnore]
+    [ColumnAttributes("perf_sum_session_dur_sec", false, typeof(int), "int")]
+    public int PerfSumSessionDurSec { get; set; }
     [XmlIgnore]
     [ColumnAttributes("status_batch_creation_time", false, typeof(System.DateTime), "DateTime")]
     public System.DateTime StatusBatchCreationTime

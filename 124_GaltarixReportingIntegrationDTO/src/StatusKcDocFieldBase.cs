@@ -438,6 +438,26 @@ namespace Galtarix.Reporting.Integration.DTO
             }
         }
 
+        // Staging columns that the ETL agent maps; messages no longer carry them.
+        [XmlIgnore]
+        [ColumnAttributes("conf_char_num", false, typeof(int), "int")]
+        public int ConfCharNum { get; set; }
+        [XmlIgnore]
+        [ColumnAttributes("tsf_corr_conf_char_num", false, typeof(int), "int")]
+        public int TsfCorrConfCharNum { get; set; }
+        [XmlIgnore]
+        [ColumnAttributes("tsf_corr_inconf_char_num", false, typeof(int), "int")]
+        public int TsfCorrInconfCharNum { get; set; }
+        [XmlIgnore]
+        [ColumnAttributes("tsf_incorr_conf_char_num", false, typeof(int), "int")]
+        public int TsfIncorrConfCharNum { get; set; }
+        [XmlIgnore]
+        [ColumnAttributes("tsf_incorr_inconf_char_num", false, typeof(int), "int")]
+        public int TsfIncorrInconfCharNum { get; set; }
+        [XmlIgnore]
+        [ColumnAttributes("tsf_is_changed", false, typeof(bool), "bool")]
+        public bool TsfIsChanged { get; set; }
+
 
         #endregion
     }

@@ -305,6 +305,10 @@ namespace Galtarix.Reporting.Integration.DTO
         __ClassTsfConfPerc = value;
       }
      }
+    // Staging column that the ETL agent maps; messages no longer carry it.
+    [XmlIgnore]
+    [ColumnAttributes("class_form_type", false, typeof(string), "string")]
+    public string ClassFormType { get; set; }
      [XmlIgnore]
      [DataMember]
      public bool __IsExportedCompletelySpecified;

@@ -5,7 +5,7 @@ using System.Data;
 
 namespace Oracle.DataAccess.Client
 {
-    public class OracleConnection : IDisposable
+    public class OracleConnection : IDbConnection
     {
         public OracleConnection()
         {
@@ -35,6 +35,46 @@ namespace Oracle.DataAccess.Client
         public void Dispose()
         {
             Close();
+        }
+
+        /// <summary>Begins a local transaction; the connection must be open.</summary>
+        public OracleTransaction BeginTransaction(IsolationLevel isolationLevel)
+        {
+            if (State != ConnectionState.Open)
+            {
+                throw NotOpen();
+            }
+            return new OracleTransaction(this, isolationLevel);
+        }
+
+        public int ConnectionTimeout
+        {
+            get { return new OracleConnectionStringBuilder(ConnectionString).ConnectionTimeout; }
+        }
+
+        public string Database
+        {
+            get { return string.Empty; }
+        }
+
+        IDbTransaction IDbConnection.BeginTransaction()
+        {
+            return BeginTransaction(IsolationLevel.ReadCommitted);
+        }
+
+        IDbTransaction IDbConnection.BeginTransaction(IsolationLevel isolationLevel)
+        {
+            return BeginTransaction(isolationLevel);
+        }
+
+        public void ChangeDatabase(string databaseName)
+        {
+            throw new NotSupportedException("Oracle has no databases to change to.");
+        }
+
+        IDbCommand IDbConnection.CreateCommand()
+        {
+            return new OracleCommand(null, this);
         }
 
         public DataTable GetSchema(string collectionName)

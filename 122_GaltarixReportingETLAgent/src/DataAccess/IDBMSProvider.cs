@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 
 using System.Data;
-using Galtarix.Reporting.ETLAgent.ETLDataSet.Req;
 
 namespace Galtarix.Reporting.ETLAgent.DataAccess
 {
@@ -54,25 +53,25 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
         /// <summary>
         /// mappings pairs reader columns with target columns for the copy.
         /// </summary>
-        int ExecuteBulkCopyTask(string tableName, IDataReader data, IDictionary<string, string> mappings);
+        int ExecuteBulkCopyTask(string tableName, IDataReader data, IDictionary<string, string> mappings = null);
 
-        int ExecuteNonQuery(string sql, IDataParameter[] paramList);
+        int ExecuteNonQuery(string sql, params IDataParameter[] paramList);
 
-        int ExecuteSP(string sql, IDataParameter[] paramList);
+        int ExecuteSP(string sql, params IDataParameter[] paramList);
         int ExecuteSP(string sql, IDataParameter[] paramList, int cmdTimoeout);
 
-        int ExecuteScalarInt(string sql, IDataParameter[] paramList);
+        int ExecuteScalarInt(string sql, params IDataParameter[] paramList);
         int ExecuteScalarInt(string sql, IDataParameter param);
         int? ExecuteScalarIntNullable(string sql, IDataParameter param);
 
 
-        string ExecuteScalarString(string sql, IDataParameter[] paramList);
+        string ExecuteScalarString(string sql, params IDataParameter[] paramList);
         string ExecuteScalarString(string sql, IDataParameter param);
 
         /// <summary>
         /// Inserts a single row and returns the generated key of keyColumnName.
         /// </summary>
-        int InsertOneReturnId(string keyColumnName, string sql, IDataParameter[] paramList);
+        int InsertOneReturnId(string keyColumnName, string sql, params IDataParameter[] paramList);
         string GetInsertParameterVarsString(IDataParameter[] paramList);
 
         string FormatParamPlaceHolder(string paramName);

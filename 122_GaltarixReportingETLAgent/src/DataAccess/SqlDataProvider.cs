@@ -331,7 +331,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
             }
         }
 
-        public int ExecuteBulkCopyTask(string tableName, IDataReader data, IDictionary<string, string> mappings)
+        public int ExecuteBulkCopyTask(string tableName, IDataReader data, IDictionary<string, string> mappings = null)
         {
             using (SqlBulkCopy bulkInserter = new SqlBulkCopy(_connection, SqlBulkCopyOptions.Default, _tx))
             {
@@ -365,7 +365,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
             }
         }
 
-        public int ExecuteNonQuery(string sql, IDataParameter[] paramList)
+        public int ExecuteNonQuery(string sql, params IDataParameter[] paramList)
         {
 
             using (SqlCommand cmd = new SqlCommand(sql, _connection, _tx))
@@ -412,12 +412,12 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
             return cmd.BeginExecuteNonQuery(null, cmd);
         }
 
-        public int ExecuteSP(string sql, IDataParameter[] paramList)
+        public int ExecuteSP(string sql, params IDataParameter[] paramList)
         {
             return ExecuteSP(sql, paramList, CMD_TIMEOUT_SECS);
         }
 
-        public int ExecuteScalarInt(string sql, IDataParameter[] paramList)
+        public int ExecuteScalarInt(string sql, params IDataParameter[] paramList)
         {
             using (SqlCommand cmd = new SqlCommand(sql, _connection, _tx))
             {
@@ -465,7 +465,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
             }
         }
 
-        public string ExecuteScalarString(string sql, IDataParameter[] paramList)
+        public string ExecuteScalarString(string sql, params IDataParameter[] paramList)
         {
             // This method and its overload keep the command's default timeout and not
             // CMD_TIMEOUT_SECS. A null result becomes an empty string.
@@ -492,7 +492,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
             }
         }
 
-        public int InsertOneReturnId(string keyColumnName, string sql, IDataParameter[] paramList)
+        public int InsertOneReturnId(string keyColumnName, string sql, params IDataParameter[] paramList)
         {
 
             // SCOPE_IDENTITY() returns a decimal, which is converted to int. If no identity value

@@ -4,7 +4,6 @@ using System.Text;
 using System.Data;
 using Galtarix.Reporting.Integration;
 using Galtarix.Reporting.ETLAgent.DataAccess;
-using Galtarix.Reporting.ETLAgent.Mapping;
 using Galtarix.Reporting.ETLAgent.Config;
 using Galtarix.Reporting.ETLAgent.Logging;
 
@@ -36,7 +35,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess {
 			_config = config;
 			_wsaUrl = wsaUrl;
 
-			_receiver = new Receiver(_wsaUrl, _config.GetConfigurationPath());
+			_receiver = Receiver.CreateWsaReceiver(_wsaUrl, _config.GetConfigurationPath(), _config.GetDatabaseCommandTimeoutSeconds());
 			// Fills the placeholders once, for example "retry in 5 minutes ... max number of
 			// retries 3". The text then stays fixed for the life of the instance.
 			MSG_ERROR_CONFIRM_MESSAGES = string.Format(MSG_ERROR_CONFIRM_MESSAGES, _config.GetConfirmRetryIntervalMinutes(), _config.GetMaxConfirmRetries());
@@ -50,7 +49,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess {
 		/// </summary>
 		public void SetUrl(string url) {
 			_wsaUrl = url;
-			_receiver = new Receiver(_wsaUrl, _config.GetConfigurationPath());
+			_receiver = Receiver.CreateWsaReceiver(_wsaUrl, _config.GetConfigurationPath(), _config.GetDatabaseCommandTimeoutSeconds());
 		}
 
 		/// <summary>
@@ -59,7 +58,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess {
 		/// </summary>
 		public void Receive(out List<object> outData, out List<string> correlData) {
 			try {
-				_receiver.ReceiveBulkData(_config.GetWSABatchSize(), out outData, out correlData);
+				_receiver.ReceiveBulkData(_config.GetWSABatchSize(), out outData, out correlData, out _);
 			} catch (Exception e) {
 				correlData = new List<string>();
 				outData = new List<object>();
@@ -85,7 +84,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess {
 
 		public void Delay(List<string> correlData) {
 			try {
-				if (!_receiver.ConfirmMessages(correlData, ConfirmActions.Delay)) {
+				if (!_receiver.ConfirmMessages(correlData, ConfirmActions.Delay0Min)) {
 					throw new Exception("Could not delay messages");
 				}
 			} catch (Exception er) {
@@ -131,7 +130,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess {
 			try {
 				dataProvider.GetConnection();
 
-				CreateDBRetryList(correlData, dataProvider, (int)ConfirmActions.Delay);
+				CreateDBRetryList(correlData, dataProvider, (int)ConfirmActions.Delay0Min);
 			} catch (Exception er) {
 				_logger.LogError(this.GetType(), "Could not create delay retry list. ", er);
 			} finally {
@@ -189,14 +188,14 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess {
 					}
 
 					// DELAY
-					List<string> delayRetryList = GetRetryQueue((int)ConfirmActions.Delay, dataProvider);
+					List<string> delayRetryList = GetRetryQueue((int)ConfirmActions.Delay0Min, dataProvider);
 					try {
 						if (delayRetryList.Count > 0) {
 							_logger.LogInfo(this.GetType(), "{0} messages found in delay retry queue ...", delayRetryList.Count.ToString());
 
-							IncrementRetryQueue((int)ConfirmActions.Delay, dataProvider);
+							IncrementRetryQueue((int)ConfirmActions.Delay0Min, dataProvider);
 							Delay(delayRetryList);
-							DeleteRetryQueue((int)ConfirmActions.Delay, dataProvider);
+							DeleteRetryQueue((int)ConfirmActions.Delay0Min, dataProvider);
 
 						} else {
 							_logger.LogInfo(this.GetType(), "No messages found in delay retry queue.");

@@ -1,5 +1,4 @@
 using Galtarix.Reporting.ETLAgent.Config;
-using Galtarix.Reporting.ETLAgent.ETLDataSet;
 
 namespace Galtarix.Reporting.ETLAgent.Packgage
 {

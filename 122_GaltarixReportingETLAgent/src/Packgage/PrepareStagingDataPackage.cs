@@ -133,6 +133,11 @@ namespace Galtarix.Reporting.ETLAgent.Packgage
             }
         }
 
+        public string GetLastError()
+        {
+            return null;
+        }
+
         #endregion public implemintation
     }
 }

@@ -6,7 +6,6 @@ using System.Linq;
 
 namespace Galtarix.Reporting.ETLAgent.Services
 {
-	using Galtarix.Reporting.ETLAgent.Configuration;
 
     /// <summary>
     /// Base for a service that runs Run on a single background worker thread.

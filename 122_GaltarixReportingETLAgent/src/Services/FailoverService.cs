@@ -5,7 +5,6 @@ using Galtarix.Reporting.ETLAgent.DataAccess;
 using Galtarix.Reporting.ETLAgent.Config;
 using Galtarix.Reporting.ETLAgent.Logging;
 using Galtarix.Reporting.ETLAgent.Properties;
-using Galtarix.Reporting.ETLAgent.Extensions;
 using Galtarix.Reporting.ETLAgent.DorvolinException;
 using System.Threading;
 using System.Data.SqlClient;

@@ -2,10 +2,8 @@ using System;
 using Galtarix.Reporting.ETLAgent.Logging;
 using Galtarix.Reporting.ETLAgent.Packgage;
 using Galtarix.Reporting.ETLAgent.Config;
-using Galtarix.Reporting.ETLAgent.Registry;
 using Galtarix.Reporting.ETLAgent.DataAccess;
 using Galtarix.Reporting.Integration.DTO.Interfaces;
-using Galtarix.Reporting.Integration.Translator.Interfaces;
 using Galtarix.Reporting.ETLAgent.DorvolinException;
 
 namespace Galtarix.Reporting.ETLAgent.Services
@@ -18,6 +16,7 @@ namespace Galtarix.Reporting.ETLAgent.Services
     class WarehouseETLService : ETLServiceBase
     {
         IConfiguration _config;
+        ILogger _logger;
         DateTime _lastRun = DateTime.MinValue;
 
         public WarehouseETLService(IConfiguration config)

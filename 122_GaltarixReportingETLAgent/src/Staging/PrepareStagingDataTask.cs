@@ -18,6 +18,7 @@ using Galtarix.Reporting.ETLAgent.DorvolinException;
 using Galtarix.Reporting.Integration.DTO;
 using Galtarix.Reporting.Integration.DTO.Interfaces;
 using Galtarix.Reporting.ETLAgent.Services;
+using Semaphore = Galtarix.Reporting.ETLAgent.Services.Semaphore;
 
 namespace Galtarix.Reporting.ETLAgent.Staging
 {

@@ -112,6 +112,14 @@ namespace Galtarix.Reporting.Integration.DTO.Interfaces
 
         int PerfSumKeyStrokesNum { get; set; }
 
+        /// <summary>
+        /// Staging columns that the ETL agent maps; messages no longer carry them.
+        /// </summary>
+        string StatusNextModule { get; set; }
+        string StatusNextModuleId { get; set; }
+        int ChSumChFormTypesNum { get; set; }
+        int PerfSumSessionDurSec { get; set; }
+
         DateTime StatusBatchCreationTime { get; set; }
 
         string StatusBatchCreationUser { get; set; }

@@ -14,6 +14,8 @@ namespace Galtarix.Reporting.Integration.DTO.Interfaces
         string ClassDocClass { get; set; }
         bool ClassTsfIsConfClass { get; set; }
         int ClassTsfConfPerc { get; set; }
+        /// <summary>Staging column that the ETL agent maps; messages no longer carry it.</summary>
+        string ClassFormType { get; set; }
         bool IsExportedCompletely { get; set; }
         bool IsCompleted { get; set; }
         bool IsPartiallyFilled { get; set; }

@@ -23,5 +23,14 @@ namespace Galtarix.Reporting.Integration.DTO.Interfaces
         byte TsfIsOrigValid { get; set; }
         int KeyStrokesNum { get; set; }
         string CopiedFromDocId { get; set; }
+        /// <summary>
+        /// Staging columns that the ETL agent maps; messages no longer carry them.
+        /// </summary>
+        int ConfCharNum { get; set; }
+        int TsfCorrConfCharNum { get; set; }
+        int TsfCorrInconfCharNum { get; set; }
+        int TsfIncorrConfCharNum { get; set; }
+        int TsfIncorrInconfCharNum { get; set; }
+        bool TsfIsChanged { get; set; }
     }
 }

@@ -2,7 +2,6 @@ using System.Data;
 
 using Galtarix.Reporting.ETLAgent.DataAccess;
 using Galtarix.Reporting.ETLAgent.Logging;
-using Galtarix.Reporting.ETLAgent.Mapping;
 
 namespace Galtarix.Reporting.ETLAgent.Staging.DataTables {
 	/// <summary>

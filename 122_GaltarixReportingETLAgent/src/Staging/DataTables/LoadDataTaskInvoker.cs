@@ -49,7 +49,7 @@ namespace Galtarix.Reporting.ETLAgent.Staging.DataTables
         /// Unlike Load, the table is left intact, since the update step reads from the temp table
         /// already filled by Load.
         /// </summary>
-        public int Update(ILoadDataTask task, DataAccess.IDBMSProvider provider, DataTable table, string parentTable)
+        public int Update(ILoadDataTask task, DataAccess.IDBMSProvider provider, DataTable table, string parentTable = null)
         {
             _logger.DebugEntry(GetType(), "Update");
             try

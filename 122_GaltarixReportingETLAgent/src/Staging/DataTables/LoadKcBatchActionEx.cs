@@ -3,7 +3,6 @@ using System.Data;
 
 using Galtarix.Reporting.ETLAgent.DataAccess;
 using Galtarix.Reporting.ETLAgent.Logging;
-using Galtarix.Reporting.ETLAgent.Mapping;
 
 namespace Galtarix.Reporting.ETLAgent.Staging.DataTables {
 	/// <summary>

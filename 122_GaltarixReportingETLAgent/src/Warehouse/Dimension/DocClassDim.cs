@@ -1,6 +1,4 @@
 using Galtarix.Reporting.ETLAgent.DataAccess;
-using Galtarix.RLA.RLALib;
-using Galtarix.Reporting.ETLAgent.Transform;
 using Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base;
 
 namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension

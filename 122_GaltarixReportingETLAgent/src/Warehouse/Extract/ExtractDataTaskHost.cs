@@ -2,8 +2,6 @@ using System;
 using Galtarix.Reporting.ETLAgent.DataAccess;
 using System.Data;
 using Galtarix.Reporting.ETLAgent.Util;
-using Galtarix.Reporting.ETLAgent.Export.Util;
-using Galtarix.Reporting.ETLAgent.Capsys;
 using Galtarix.Reporting.ETLAgent.Warehouse.Load;
 using Galtarix.Reporting.ETLAgent.Logging;
 using System.Runtime;

@@ -8,8 +8,6 @@ using System.Resources;
 using Oracle.DataAccess.Client;
 
 using Galtarix.Reporting.Integration;
-
-using Galtarix.Reporting.ETLAgent.Exceptions;
 using Galtarix.Reporting.ETLAgent.Logging;
 using Galtarix.Reporting.ETLAgent.Config;
 using Galtarix.Reporting.ETLAgent.DataAccess;

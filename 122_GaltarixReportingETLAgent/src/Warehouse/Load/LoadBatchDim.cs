@@ -4,7 +4,6 @@ using System.IO;
 using System.Linq;
 using System.Text;
 using Galtarix.Reporting.ETLAgent.DataAccess;
-using Galtarix.Reporting.ETLAgent.DataAccess.QueryBuilder;
 using Galtarix.Reporting.ETLAgent.DorvolinException;
 using Galtarix.Reporting.ETLAgent.Services;
 

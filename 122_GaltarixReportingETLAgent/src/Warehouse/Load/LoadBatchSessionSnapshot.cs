@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Text;
 using Galtarix.Reporting.ETLAgent.DataAccess;
-using Galtarix.Reporting.ETLAgent.Log;
 using Galtarix.Reporting.ETLAgent.Services;
 using Galtarix.Reporting.ETLAgent.DorvolinException;
 

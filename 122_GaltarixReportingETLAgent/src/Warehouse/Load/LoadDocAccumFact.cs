@@ -5,6 +5,7 @@ using Galtarix.Reporting.ETLAgent.DataAccess;
 using Galtarix.Reporting.ETLAgent.Services;
 using Galtarix.Reporting.ETLAgent.DorvolinException;
 using Galtarix.Reporting.ETLAgent.Warehouse.Fact;
+using Galtarix.Reporting.Common;
 
 namespace Galtarix.Reporting.ETLAgent.Warehouse.Load
 

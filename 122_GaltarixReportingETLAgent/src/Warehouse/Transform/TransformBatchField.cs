@@ -5,7 +5,6 @@ using Galtarix.Reporting.ETLAgent.DataAccess;
 using Galtarix.Reporting.ETLAgent.Logging;
 using Galtarix.Reporting.ETLAgent.Util;
 using Galtarix.Reporting.ETLAgent.Warehouse.Extract;
-using Galtarix.Reporting.ETLAgent.Util.Lookup;
 using Galtarix.Reporting.ETLAgent.Warehouse.Dimension;
 using Galtarix.Reporting.ETLAgent.Warehouse.Transform.Lookup;
 using Galtarix.Reporting.ETLAgent.Warehouse.Fact;

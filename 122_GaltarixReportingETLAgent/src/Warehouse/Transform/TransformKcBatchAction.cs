@@ -112,7 +112,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Transform
 				// zero. Example: start 10:00:00, end 10:02:30 gives 150 seconds.
 				sessionDurationSeconds = 0;
 
-				if (batchAction == Convert.ToInt32(BatchEventTypes.Closed))
+				if (batchAction == Convert.ToInt32(BatchEventTypes.Close))
 				{
 					sessionDurationSeconds = this._dbUtil.GetIntOrDef((sessionEndTime - sessionStartTime).TotalSeconds);
 				}
@@ -141,7 +141,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Transform
 
 				// Only closed sessions produce a snapshot row; open events add only an audit row
 				// and touch the batch row.
-				if (batchAction == Convert.ToInt32(BatchEventTypes.Closed))
+				if (batchAction == Convert.ToInt32(BatchEventTypes.Close))
 				{
 					sessionSnapshot = new BatchSessSnapshotFact();
 					this.ProcessBatchSessionSnapshot(sourceData, sessionSnapshot, tBatchSessionSnapshot, sessionStartDateKey, sessionStartTimeKey, sessionEndDateKey, sessionEndTimeKey, isAttended, moduleKey, stationKey, userKey, nextModuleKey, sessionDurationSeconds);
@@ -380,7 +380,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Transform
 					objAuditFct.ObjectActionKey = _dbUtil.SESSION_OPEN_UNATTENDED_KEY;
 				}
 			}
-			else if (batchAction == Convert.ToInt32(BatchEventTypes.Closed))
+			else if (batchAction == Convert.ToInt32(BatchEventTypes.Close))
 			{
 				objAuditFct.DateKey = sessionEndDateKey;
 				objAuditFct.TimeKey = sessionEndTimeKey;
@@ -443,7 +443,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Transform
 			batchDim.EtlJobKey = this._etlJobKey;
 
 			// can be open or close or direct close if batch is open
-			if (batchAction == Convert.ToInt32(BatchEventTypes.Closed))
+			if (batchAction == Convert.ToInt32(BatchEventTypes.Close))
 			{
 				batchDim.LastProcDateKey = sessionEndDateKey;
 				batchDim.LastProcModKey = modKey;

@@ -232,7 +232,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base
 
         public IDictionary<String, Int32> GetRegistry()
         {
-            return Warehouse.DimensionLookupRegistry.AdminValueDimRegistry;
+            return DimensionLookupRegistry.AdminValueDimRegistry;
         }
         #endregion
     }

@@ -235,7 +235,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base
 
         public IDictionary<String, Int32> GetRegistry()
         {
-            return Warehouse.DimensionLookupRegistry.FieldDimRegistry;
+            return DimensionLookupRegistry.FieldDimRegistry;
         }
         #endregion
     }

@@ -5,10 +5,7 @@ using System.Collections.Generic;
 using System.Data;
 using System.Linq;
 using System.Text;
-using Galtarix.Reporting.Integration.DTO.Impl;
-using SR = Galtarix.Reporting.ETLAgent.Resource.ETLResource;
 using Galtarix.Reporting.ETLAgent.Util;
-using Galtarix.Reporting.ETLAgent.DataAccess.DBAccessor;
 using Galtarix.Reporting.ETLAgent.DorvolinException;
 
 namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base

@@ -289,7 +289,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base
         }
         public IDictionary<String, Int32> GetRegistry()
         {
-            return Warehouse.DimensionLookupRegistry.UserDimRegistry;
+            return DimensionLookupRegistry.UserDimRegistry;
         }
         #endregion
     }

@@ -5,7 +5,6 @@ using System.Linq;
 using System.Text;
 using Galtarix.Reporting.ETLAgent.DataAccess;
 using Galtarix.Reporting.Integration.DTO;
-using Galtarix.Reporting.ETLAgent.Configuration;
 using Galtarix.Reporting.ETLAgent.Logging;
 using Galtarix.Reporting.ETLAgent.Staging.DataTables;
 

@@ -182,6 +182,21 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Fact.Base
 			this.IsKeySpecified = true;
 		}
 		/// <summary>
+		/// A fact row has no name column.
+		/// </summary>
+		public string GetNameColumnValue()
+		{
+			throw new NotImplementedException();
+		}
+		public void SetNameColumnValue(string s)
+		{
+			throw new NotImplementedException();
+		}
+		public string GetNameColumnName()
+		{
+			throw new NotImplementedException();
+		}
+		/// <summary>
 		/// Gets the key column name for table doc_export_fact
 		/// </summary>
 		/// <returns>doc_export_key</returns>

@@ -435,6 +435,24 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Fact.Base
         }
 
         /// <summary>
+        /// A fact row has no name column.
+        /// </summary>
+        public string GetNameColumnValue()
+        {
+            throw new NotImplementedException();
+        }
+
+        public void SetNameColumnValue(string s)
+        {
+            throw new NotImplementedException();
+        }
+
+        public string GetNameColumnName()
+        {
+            throw new NotImplementedException();
+        }
+
+        /// <summary>
         /// Must equal the parameter name used for the key in GetUpdateParameters, because
         /// GetUpdateString uses this name to tell the where parameter from the set columns.
         /// </summary>
