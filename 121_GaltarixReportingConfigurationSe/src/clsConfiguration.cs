@@ -146,14 +146,14 @@ namespace Galtarix.Reporting.Configuration.Server
 			xmlWriter.WriteStartElement("Staging");
 			// ServerType is the first attribute, and Reload reads it by index 0.
 			xmlWriter.WriteAttributeString("ServerType", StagingDB[0].DBServerType.ToString());
-			// Server and Port are written for SQL Server and for Oracle Standard. Oracle TNS
+			// Server and Port are written for SQL Server and for Oracle Basic. Oracle TNS
 			// writes only ConnectionType.
-			if (StagingDB[0].DBServerType == clsDatabase.ServerType.SqlServer)
+			if (StagingDB[0].DBServerType == clsDatabase.ServerType.MSSQL)
 			{
 				xmlWriter.WriteElementString("Server", StagingDB[0].Server);
 				xmlWriter.WriteElementString("Port", StagingDB[0].Port);
 			}
-			else if ((StagingDB[0].DBServerType == clsDatabase.ServerType.Oracle) && (StagingDB[0].OracleConnectionType == clsDatabase.enOracleConnectionType.Standard))
+			else if ((StagingDB[0].DBServerType == clsDatabase.ServerType.Oracle) && (StagingDB[0].OracleConnectionType == clsDatabase.enOracleConnectionType.Basic))
 			{
 				xmlWriter.WriteElementString("ConnectionType", StagingDB[0].OracleConnectionType.ToString());
 				xmlWriter.WriteElementString("Server", StagingDB[0].Server);
@@ -163,7 +163,7 @@ namespace Galtarix.Reporting.Configuration.Server
 			{
 				xmlWriter.WriteElementString("ConnectionType", StagingDB[0].OracleConnectionType.ToString());
 			}
-			if (StagingDB[0].DBServerType == clsDatabase.ServerType.SqlServer)
+			if (StagingDB[0].DBServerType == clsDatabase.ServerType.MSSQL)
 			{
 				// The flag is stored inverted: true means WindowsAuthentication is false, and only
 				// then are credentials written. Oracle always writes credentials.
@@ -184,7 +184,7 @@ namespace Galtarix.Reporting.Configuration.Server
 				xmlWriter.WriteCData(Encryption.EncryptString(StagingDB[0].Password, PASS_PHRASE));
 				xmlWriter.WriteEndElement();
 			}
-			if (StagingDB[0].DBServerType == clsDatabase.ServerType.SqlServer)
+			if (StagingDB[0].DBServerType == clsDatabase.ServerType.MSSQL)
 			{
 				xmlWriter.WriteElementString("Database", StagingDB[0].DatabaseName);
 			}
@@ -199,12 +199,12 @@ namespace Galtarix.Reporting.Configuration.Server
 
 			xmlWriter.WriteStartElement("Warehouse");
 			xmlWriter.WriteAttributeString("ServerType", WarehouseDB[0].DBServerType.ToString());
-			if (WarehouseDB[0].DBServerType == clsDatabase.ServerType.SqlServer)
+			if (WarehouseDB[0].DBServerType == clsDatabase.ServerType.MSSQL)
 			{
 				xmlWriter.WriteElementString("Server", WarehouseDB[0].Server);
 				xmlWriter.WriteElementString("Port", WarehouseDB[0].Port);
 			}
-			else if ((WarehouseDB[0].DBServerType == clsDatabase.ServerType.Oracle) && (WarehouseDB[0].OracleConnectionType == clsDatabase.enOracleConnectionType.Standard))
+			else if ((WarehouseDB[0].DBServerType == clsDatabase.ServerType.Oracle) && (WarehouseDB[0].OracleConnectionType == clsDatabase.enOracleConnectionType.Basic))
 			{
 				xmlWriter.WriteElementString("ConnectionType", WarehouseDB[0].OracleConnectionType.ToString());
 				xmlWriter.WriteElementString("Server", WarehouseDB[0].Server);
@@ -214,7 +214,7 @@ namespace Galtarix.Reporting.Configuration.Server
 			{
 				xmlWriter.WriteElementString("ConnectionType", WarehouseDB[0].OracleConnectionType.ToString());
 			}
-			if (WarehouseDB[0].DBServerType ==  clsDatabase.ServerType.SqlServer)
+			if (WarehouseDB[0].DBServerType ==  clsDatabase.ServerType.MSSQL)
 			{
 				xmlWriter.WriteElementString("UseSQLServerUser", (!(WarehouseDB[0].WindowsAuthentication)).ToString());
 				if (!(WarehouseDB[0].WindowsAuthentication))
@@ -232,7 +232,7 @@ namespace Galtarix.Reporting.Configuration.Server
 				xmlWriter.WriteCData(Encryption.EncryptString(WarehouseDB[0].Password, PASS_PHRASE));
 				xmlWriter.WriteEndElement();
 			}
-			if (WarehouseDB[0].DBServerType == clsDatabase.ServerType.SqlServer)
+			if (WarehouseDB[0].DBServerType == clsDatabase.ServerType.MSSQL)
 			{
 				xmlWriter.WriteElementString("Database", WarehouseDB[0].DatabaseName);
 			}

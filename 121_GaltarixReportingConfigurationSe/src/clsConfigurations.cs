@@ -207,12 +207,12 @@ namespace Galtarix.Reporting.Configuration.Server
                         {
                             if (lInStaging)
                             {
-                                lConfiguration.StagingDB[0].Password = Encryption.DecryptString(reader.ReadElementString(), "");
+                                lConfiguration.StagingDB[0].Password = Encryption.DecryptString(reader.ReadElementString(), clsConfiguration.PASS_PHRASE);
 
                             }
                             else if (lInWarehouse)
                             {
-                                lConfiguration.WarehouseDB[0].Password = Encryption.DecryptString(reader.ReadElementString(), "");
+                                lConfiguration.WarehouseDB[0].Password = Encryption.DecryptString(reader.ReadElementString(), clsConfiguration.PASS_PHRASE);
                             }
                         }
                         if (reader.Name == "Database")

@@ -1,4 +1,3 @@
-using Galtarix.Reporting.Configuration.Configuration.Database;
 using Galtarix.Reporting.Configuration.Server.Properties;
 
 namespace Galtarix.Reporting.Configuration.Server

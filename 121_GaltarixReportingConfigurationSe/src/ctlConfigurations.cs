@@ -7,7 +7,6 @@ using DevExpress.XtraEditors.Controls;
 using DevExpress.XtraEditors.Repository;
 using DevExpress.XtraTreeList;
 using DevExpress.XtraTreeList.Columns;
-using Galtarix.Reporting.Configuration.Configuration;
 using Galtarix.Reporting.Configuration.Server.Properties;
 
 namespace Galtarix.Reporting.Configuration.Server

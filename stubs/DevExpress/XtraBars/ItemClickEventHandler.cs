@@ -1,0 +1,6 @@
+// Stand-in for DevExpress.XtraBars.ItemClickEventHandler.
+
+namespace DevExpress.XtraBars
+{
+    public delegate void ItemClickEventHandler(object sender, ItemClickEventArgs e);
+}

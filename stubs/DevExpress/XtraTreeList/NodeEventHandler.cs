@@ -1,0 +1,6 @@
+// Stand-in for DevExpress.XtraTreeList.NodeEventHandler.
+
+namespace DevExpress.XtraTreeList
+{
+    public delegate void NodeEventHandler(object sender, NodeEventArgs e);
+}

@@ -1,0 +1,6 @@
+// Stand-in for DevExpress.XtraTreeList.VirtualTreeGetCellValueEventHandler.
+
+namespace DevExpress.XtraTreeList
+{
+    public delegate void VirtualTreeGetCellValueEventHandler(object sender, VirtualTreeGetCellValueInfo e);
+}
