@@ -20,12 +20,12 @@ namespace Galtarix.Reporting.ETLAgent.Staging.DataTables
             PropertyInfo[] ppinfo = type.GetProperties();
             foreach (PropertyInfo pinfo in ppinfo)
             {
-                // Generic and array properties get no column; every other property must carry a
-                // ColumnAttributes, or arr[0] throws.
+                // Generic and array properties get no column, and neither do properties without a
+                // ColumnAttributes (the data objects' aliases and XML text forms).
+                Object[] arr = pinfo.GetCustomAttributes(typeof(ColumnAttributes), false);
                 if (pinfo.PropertyType.IsGenericType == false && 
-                    pinfo.PropertyType.IsArray == false) 
+                    pinfo.PropertyType.IsArray == false && arr.Length > 0) 
                 {
-                    Object[] arr = pinfo.GetCustomAttributes(typeof(ColumnAttributes), false);
                     ColumnAttributes cattr = (ColumnAttributes)arr[0];
                     dtbl.Columns.Add(cattr.ColumnName, cattr.DataType);
                 }

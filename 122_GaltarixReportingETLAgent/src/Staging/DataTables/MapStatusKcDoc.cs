@@ -38,6 +38,7 @@ namespace Galtarix.Reporting.ETLAgent.Staging.DataTables
             row["class_tsf_group_value"] = _dataUtil.GetStringOrDef(_o.ClassTsfGroupValue);
             row["class_tsf_class"] = _dataUtil.GetStringOrDef(_o.ClassTsfClass);
             row["class_doc_class"] = _dataUtil.GetStringOrDef(_o.ClassDocClass);
+            row["class_form_type"] = _dataUtil.GetStringOrDef(_o.ClassFormType);
             row["class_tsf_is_conf_class"] = _dataUtil.GetBoolOrDef(_o.ClassTsfIsConfClass);
             row["class_tsf_conf_perc"] = _dataUtil.GetIntOrDef(_o.ClassTsfConfPerc);
             row["is_exported_completely"] = _dataUtil.GetBoolOrDef(_o.IsExportedCompletely);
