@@ -62,9 +62,10 @@ namespace DevExpress.XtraTreeList
                 AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
             };
             grid.SelectionChanged += GridSelectionChanged;
+            grid.CellMouseDown += (sender, e) => { if (e.RowIndex >= 0 && e.RowIndex < rows.Count) ChangeFocus(rows[e.RowIndex]); };
             grid.CellMouseClick += GridCellMouseClick;
             grid.CellDoubleClick += (sender, e) => { if (e.RowIndex >= 0) ToggleExpanded(rows[e.RowIndex]); };
-            grid.KeyDown += (sender, e) => OnKeyDown(e);
+            grid.KeyDown += GridKeyDown;
             grid.MouseDown += (sender, e) => OnMouseDown(e);
             grid.Scroll += (sender, e) => CloseEditor(true);
             grid.DataError += (sender, e) => e.ThrowException = false;
@@ -540,17 +541,53 @@ namespace DevExpress.XtraTreeList
             }
         }
 
+        /// <summary>
+        /// The grid moves its selection by itself too (for example to the first row when the
+        /// form's binding context is created); the focused node keeps its row selected. The user
+        /// moves the focus with the mouse (CellMouseDown) and the keys (GridKeyDown).
+        /// </summary>
         private void GridSelectionChanged(object sender, EventArgs e)
         {
-            if (showingRows || grid.CurrentCell == null)
+            if (showingRows || !IsHandleCreated)
             {
                 return;
             }
-            int index = grid.CurrentCell.RowIndex;
-            if (index >= 0 && index < rows.Count)
+            BeginInvoke(new MethodInvoker(() =>
             {
-                ChangeFocus(rows[index]);
+                int index = rows.IndexOf(focusedNode);
+                if (index >= 0 && index < grid.Rows.Count && (grid.CurrentCell == null || grid.CurrentCell.RowIndex != index))
+                {
+                    FocusRow(focusedNode);
+                }
+            }));
+        }
+
+        /// <summary>
+        /// Raises the tree list's KeyDown; unless a handler took the key, the arrow, page and
+        /// home/end keys move the focus through the visible nodes.
+        /// </summary>
+        private void GridKeyDown(object sender, KeyEventArgs e)
+        {
+            OnKeyDown(e);
+            if (e.Handled || rows.Count == 0)
+            {
+                return;
             }
+            int index = Math.Max(0, rows.IndexOf(focusedNode));
+            int page = Math.Max(1, grid.DisplayedRowCount(false) - 1);
+            switch (e.KeyCode)
+            {
+                case Keys.Up: index--; break;
+                case Keys.Down: index++; break;
+                case Keys.PageUp: index -= page; break;
+                case Keys.PageDown: index += page; break;
+                case Keys.Home: index = 0; break;
+                case Keys.End: index = rows.Count - 1; break;
+                case Keys.F2: ShowEditor(); e.Handled = true; return;
+                default: return;
+            }
+            FocusRow(rows[Math.Max(0, Math.Min(rows.Count - 1, index))]);
+            e.Handled = true;
         }
 
         private void GridCellMouseClick(object sender, DataGridViewCellMouseEventArgs e)
