@@ -15,7 +15,7 @@ namespace Galtarix.QUANODOR.Server
         /// <summary>
         /// Text drives the loop. FieldWeights, DatabaseFieldTargets and QuerySearchStringTypes are
         /// optional parallel lists: when null or empty each word gets weight 0, target 0 and
-        /// STD_NORMAL. When one is non-empty it must be at least as long as Text, or indexing past
+        /// Auto. When one is non-empty it must be at least as long as Text, or indexing past
         /// its end throws.
         /// </summary>
         public static Query SearchQueryToCareQuery(SearchQuery searchQuery)
@@ -38,7 +38,7 @@ namespace Galtarix.QUANODOR.Server
                 int unitWeight = searchQuery.FieldWeights != null && searchQuery.FieldWeights.Count > 0 ? searchQuery.FieldWeights[i] : (int)0;
                 ushort fieldTarget = searchQuery.DatabaseFieldTargets != null && searchQuery.DatabaseFieldTargets.Count > 0 ? (ushort)searchQuery.DatabaseFieldTargets[i] : (ushort)0;
 
-                eStrType eSearchStringStyle = searchQuery.QuerySearchStringTypes != null && searchQuery.QuerySearchStringTypes.Count > 0 ? ConvertStringType(searchQuery.QuerySearchStringTypes[i]) : eStrType.STD_NORMAL;
+                eStrType eSearchStringStyle = searchQuery.QuerySearchStringTypes != null && searchQuery.QuerySearchStringTypes.Count > 0 ? ConvertStringType(searchQuery.QuerySearchStringTypes[i]) : eStrType.Auto;
 
                 // The integer weight is passed as a float. The last argument is always 0 here.
                 result.InsertQueryWord(unit, (float)unitWeight, (eStrType)eSearchStringStyle, fieldTarget, (ushort)0);
@@ -56,36 +56,36 @@ namespace Galtarix.QUANODOR.Server
         {
             switch (querySearchStringType)
             {
-                case SearchStringType.FIRST_GROUPED:
-                    return eStrType.FIRST_GROUPED;
-                case SearchStringType.FIRST_GRPD_W_NODE:
-                    return eStrType.FIRST_GRPD_W_NODE;
-                case SearchStringType.STD_NORMAL:
-                    return eStrType.STD_NORMAL;
-                case SearchStringType.SSTR_FIRST_SELECTED:
-                    return eStrType.SSTR_FIRST_SELECTED;
-                case SearchStringType.SSTR_LAST_SELECTED:
-                    return eStrType.SSTR_LAST_SELECTED;
-                case SearchStringType.SSTR_NAME:
-                    return eStrType.SSTR_NAME;
-                case SearchStringType.SSTR_SET_SKIPPED:
-                    return eStrType.SSTR_SET_SKIPPED;
-                case SearchStringType.SSTR_SET_START:
-                    return eStrType.SSTR_SET_START;
-                case SearchStringType.SSTR_SET_STOP:
-                    return eStrType.SSTR_SET_STOP;
-                case SearchStringType.SSTR_SHIFT_STRING:
-                    return eStrType.SSTR_SHIFT_STRING;
-                case SearchStringType.SSTR_SPLIT_SET_START:
-                    return eStrType.SSTR_SPLIT_SET_START;
-                case SearchStringType.SSTR_UNGROUPED:
-                    return eStrType.SSTR_UNGROUPED;
-                case SearchStringType.SSTR_UNK:
-                    return eStrType.SSTR_UNK;
-                case SearchStringType.STD_NODE_START:
-                    return eStrType.STD_NODE_START;
-                case SearchStringType.STD_NODE_STOP:
-                    return eStrType.STD_NODE_STOP;
+                case SearchStringType.Auto:
+                    return eStrType.Auto;
+                case SearchStringType.Short:
+                    return eStrType.Short;
+                case SearchStringType.IntNum:
+                    return eStrType.IntNum;
+                case SearchStringType.RealNum:
+                    return eStrType.RealNum;
+                case SearchStringType.Date:
+                    return eStrType.Date;
+                case SearchStringType.Phone:
+                    return eStrType.Phone;
+                case SearchStringType.Code:
+                    return eStrType.Code;
+                case SearchStringType.Alfa:
+                    return eStrType.Alfa;
+                case SearchStringType.AlfaNum:
+                    return eStrType.AlfaNum;
+                case SearchStringType.Const:
+                    return eStrType.Const;
+                case SearchStringType.Uri:
+                    return eStrType.Uri;
+                case SearchStringType.XmlBeginTag:
+                    return eStrType.XmlBeginTag;
+                case SearchStringType.XmlEndTag:
+                    return eStrType.XmlEndTag;
+                case SearchStringType.Invalid:
+                    return eStrType.Invalid;
+                case SearchStringType.Default:
+                    return eStrType.Default;
                 default:
                     throw new NotSupportedException("ConvertStringType() with parameter = " + querySearchStringType);
             }
@@ -101,7 +101,7 @@ namespace Galtarix.QUANODOR.Server
             SearchResult result = new SearchResult();
 
             ResItem64 CareResultItem = null;
-            Galtarix.Care2.EdgeItem CareEdgeItem = null;
+            Galtarix.Care2.EdgeItem CareEdgeItem;
 
             //Hent antal resultater
             int resultCount = (int)CareResultStore.GetResultsCount();
@@ -115,11 +115,11 @@ namespace Galtarix.QUANODOR.Server
 
                 Galtarix.QUANODOR.ClientInterface.ResultItem item = new Galtarix.QUANODOR.ClientInterface.ResultItem();
                 item.Score = CareResultItem.GetScore();
-                item.RecordID = CareResultItem.GetRecID();
+                item.RecordId = CareResultItem.GetRecID();
 
                 // Only sMAP_BOTH and sMAP_FIELD_ONLY copy field edges. Any map value not named in
                 // these two checks yields items with only a score and a record id.
-                if (mapType == eSearchMap.sMAP_BOTH || mapType == eSearchMap.sMAP_FIELD_ONLY)
+                if (mapType == eSearchMap.eFullMap || mapType == eSearchMap.eFieldMap)
                 {
                     //Hent field edges
                     for (uint j = 0; j < CareResultItem.GetFieldEdgesCount(); j++)
@@ -127,12 +127,12 @@ namespace Galtarix.QUANODOR.Server
                         CareEdgeItem = CareResultItem.GetFieldEdgeByIndex(j);
 
                         Galtarix.QUANODOR.ClientInterface.EdgeItem edge = new Galtarix.QUANODOR.ClientInterface.EdgeItem();
-                        edge.FieldID = CareEdgeItem.Field;
+                        edge.FieldId = CareEdgeItem.Field;
                         edge.QueryCount = CareEdgeItem.Qrycnt;
                         edge.QueryLength = (short)CareEdgeItem.QueryLen;
                         edge.QueryWeight = CareEdgeItem.QueryWeight;
                         edge.Score = CareEdgeItem.EdgeScore;
-                        edge.SubfieldID = CareEdgeItem.Subfield;
+                        edge.SubfieldId = CareEdgeItem.Subfield;
                         edge.TargetFrequency = CareEdgeItem.TargetFreq;
                         edge.TargetLength = (short)CareEdgeItem.TargetLen;
                         edge.TargetWeight = CareEdgeItem.TargetWeight;
@@ -142,7 +142,7 @@ namespace Galtarix.QUANODOR.Server
                     }
                 }
 
-                if (mapType == eSearchMap.sMAP_BOTH || mapType == eSearchMap.sMAP_WORD_ONLY)
+                if (mapType == eSearchMap.eFullMap || mapType == eSearchMap.eWordMap)
                 {
                     //Hent word edges
                     for (uint j = 0; j < CareResultItem.GetWordEdgesCount(); j++)
@@ -152,12 +152,12 @@ namespace Galtarix.QUANODOR.Server
                         // This uses the same field mapping as the field-edge block above, so a
                         // change to one block should be made to both.
                         Galtarix.QUANODOR.ClientInterface.EdgeItem edge = new Galtarix.QUANODOR.ClientInterface.EdgeItem();
-                        edge.FieldID = CareEdgeItem.Field;
+                        edge.FieldId = CareEdgeItem.Field;
                         edge.QueryCount = CareEdgeItem.Qrycnt;
                         edge.QueryLength = (short)CareEdgeItem.QueryLen;
                         edge.QueryWeight = CareEdgeItem.QueryWeight;
                         edge.Score = CareEdgeItem.EdgeScore;
-                        edge.SubfieldID = CareEdgeItem.Subfield;
+                        edge.SubfieldId = CareEdgeItem.Subfield;
                         edge.TargetFrequency = CareEdgeItem.TargetFreq;
                         edge.TargetLength = (short)CareEdgeItem.TargetLen;
                         edge.TargetWeight = CareEdgeItem.TargetWeight;

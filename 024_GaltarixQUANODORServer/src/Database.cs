@@ -5,12 +5,14 @@ using Galtarix.QUANODOR.ClientInterface;
 using Galtarix.Care2;
 using System.IO;
 using System.Timers;
+using Galtarix.QUANODOR.Server.InterfaceImpl;
 using Galtarix.QUANODOR.Shared;
 using Oracle.DataAccess.Client;
 using System.Data.SqlClient;
 using System.Diagnostics;
 using Galtarix.QUANODOR.Server.RelationalDB;
 using Galtarix.QUANODOR.Global;
+using Galtarix.QUANODOR.Server.Helper;
 using System.Xml;
 using Galtarix.QUANODOR.ConfigInterface;
 using Galtarix.QUANODOR.Shared.FileOperations;
@@ -80,13 +82,13 @@ namespace Galtarix.QUANODOR.Server
 
             m_SettingsReloaded = false;
 
-            DBType = eDatabaseType.eDatabaseTypeLocalDB;
+            DBType = eDatabaseType.TextFile;
             m_RelationalSettings = null;
             m_RelationalManager = null;
 
             // ForceChange is true so this status replaces whatever was there before, even the
             // error state.
-            ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBNotConfigured, true);
+            ChangeDatabaseStatus(eDatabaseConfigurationStatus.Created, true);
         }
 
         internal static XmlWriterSettings DatabaseXmlWriterSettings = new XmlWriterSettings { Encoding = Encoding.UTF8, Indent = true, IndentChars = "  ", OmitXmlDeclaration = true };
@@ -102,7 +104,7 @@ namespace Galtarix.QUANODOR.Server
         {
             if (changeDatabaseStatus)
             {
-                ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBReload, true);
+                ChangeDatabaseStatus(eDatabaseConfigurationStatus.Loading, true);
             }
 
             dbName = string.Empty;
@@ -163,7 +165,7 @@ namespace Galtarix.QUANODOR.Server
 
                 if (changeDatabaseStatus == true)
                 {
-                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBFinishedReadySynchron, true);
+                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.Ready, true);
                 }
 
                 string logMessage = string.Format(ServerLog_lng.LoadDatabaseSuccessfully, DatabaseName);
@@ -176,7 +178,7 @@ namespace Galtarix.QUANODOR.Server
 
                 // ForceChange is false here. If the status was already an error state it stays as
                 // it is; otherwise it becomes eDBErrorLoading.
-                ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBErrorLoading, false);
+                ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
 
                 // The caller gets a QUANODORInternalPurposeException carrying the original exception.
                 // The finally block still releases the mutex.
@@ -200,7 +202,7 @@ namespace Galtarix.QUANODOR.Server
 
             string databaseDirectory = string.Empty;
             bool isActive = false;
-            eDatabaseType databaseType = eDatabaseType.eDatabaseTypeLocalDB;
+            eDatabaseType databaseType = eDatabaseType.TextFile;
             bool passwordEncryptionSuccessfull = false;
 
             // Fields such as the hash, file size, write time, automatic update and relational
@@ -211,7 +213,7 @@ namespace Galtarix.QUANODOR.Server
             // Local text databases count as usable settings right away. Relational ones count only
             // if the stored password was read back as encrypted; ActivateDatabase refuses to run
             // while m_SettingsReloaded is false.
-            if (databaseType == eDatabaseType.eDatabaseTypeLocalDB)
+            if (databaseType == eDatabaseType.TextFile)
             {
                 m_SettingsReloaded = true;
             }
@@ -663,7 +665,7 @@ namespace Galtarix.QUANODOR.Server
                 {
                     // ForceChange is false. A database already in the error state stays there even
                     // after a successful import.
-                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBFinishedReadySynchron, false);
+                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.Ready, false);
                     RaiseEventIfMasterAndDatabaseImportWasSucessful();
                 }
 
@@ -688,7 +690,7 @@ namespace Galtarix.QUANODOR.Server
 
                 if (m_bGoInErrorState || m_DatabaseCurrent == null)
                 {
-                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBErrorLoading, false);
+                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
                 }
 
                 string message = string.Format(ServerLog_lng.ErrorImportDatabase, dbName, Exception.Message);
@@ -722,14 +724,14 @@ namespace Galtarix.QUANODOR.Server
             // The import counters are incremented whether the import succeeded or not.
             switch (dbProperties.ImportType)
             {
-                case eImportType.eImportTypeAutomatic:
+                case eImportType.AutomaticImport:
                     try
                     {
                         QUANODORPerformanceCounter.NumberOfAutomaticImports.Increment();
                     }
                     catch { }
                     break;
-                case eImportType.eImportTypeManual:
+                case eImportType.ManualImport:
                     try
                     {
                         QUANODORPerformanceCounter.NumberOfManualImports.Increment();
@@ -758,7 +760,7 @@ namespace Galtarix.QUANODOR.Server
             string newDbSubDirectory = string.Empty;
             string newdbLocalCopyPath = string.Empty;
 
-            eDatabaseType databaseType = eDatabaseType.eDatabaseTypeLocalDB;
+            eDatabaseType databaseType = eDatabaseType.TextFile;
             RelationalConnectionObject relationalConnectionObject = null;
 
             bool SearchSqlServerJobs = false;
@@ -784,7 +786,7 @@ namespace Galtarix.QUANODOR.Server
                 // Create "DB_Files_XX" Directory
                 newSubdirectoryName = GetNextSubDirectoryName(DatabaseName);
                 databaseRepresentationItem.SubDirectoryName = newSubdirectoryName;
-                ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBImporting, true);
+                ChangeDatabaseStatus(eDatabaseConfigurationStatus.Importing, true);
 
                 newDbSubDirectory = Path.Combine(DatabaseDirectory, newSubdirectoryName);
 
@@ -805,7 +807,7 @@ namespace Galtarix.QUANODOR.Server
 
                 newdbLocalCopyPath = databaseRepresentationItem.GetAbsoluteLocalFilename(DatabaseDirectory);
                 databaseType = DBType;
-                if (databaseType == eDatabaseType.eDatabaseTypeLocalDB)
+                if (databaseType == eDatabaseType.TextFile)
                 {
                     // Switching to a local database drops any relational connection saved earlier.
                     m_RelationalSettings = null; // reset the settings
@@ -825,7 +827,7 @@ namespace Galtarix.QUANODOR.Server
                 m_DatabaseRessourceMutex.ReleaseMutex();
             }
 
-            if (databaseType == eDatabaseType.eDatabaseTypeLocalDB)
+            if (databaseType == eDatabaseType.TextFile)
             {
                 // The source is copied under its own file name into the new revision directory.
                 newdbLocalCopyPath = Path.Combine(newdbLocalCopyPath, Path.GetFileName(databaseProperties.DatabaseSource));
@@ -1370,7 +1372,7 @@ namespace Galtarix.QUANODOR.Server
         /// </summary>
         internal void ImportExportedDatabaseThread(object importExportDatabaseSettings)
         {
-            ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBImporting, true);
+            ChangeDatabaseStatus(eDatabaseConfigurationStatus.Importing, true);
 
             DatabaseImportExportSettings settings = importExportDatabaseSettings as DatabaseImportExportSettings;
 
@@ -1386,7 +1388,7 @@ namespace Galtarix.QUANODOR.Server
             bool loadOnDemand = false;
             TimeSpan loadOnDemandTimer = new TimeSpan();
             string directory = string.Empty;
-            eDatabaseType databaseType = eDatabaseType.eDatabaseTypeLocalDB;
+            eDatabaseType databaseType = eDatabaseType.TextFile;
             string dbHash = string.Empty;
             long fileSize = 0;
             DateTime lastWriteTime = DateTime.Now;
@@ -1462,10 +1464,10 @@ namespace Galtarix.QUANODOR.Server
             {
                 if (m_bGoInErrorState || m_DatabaseCurrent == null)
                 {
-                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBErrorLoading, false);
+                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
                 }
 
-                string logMessage = (SearchAndMatchingServerImpl.GetCurrentServerType() == eServerType.eServerTypeMasterServer) ?
+                string logMessage = (SearchAndMatchingServerImpl.GetCurrentServerType() == eServerType.StandaloneServer) ?
                                         string.Format(ServerMessages_lng.AccessDBTargetFailed, newDbLocalCopyPath) :
                                         string.Format(ServerMessages_lng.AccessDBTargetNodeFailed, GlobalSettings.ServerAddress, newDbLocalCopyPath);
                 ServerLogging.LogError(logMessage, m_Log);
@@ -1476,7 +1478,7 @@ namespace Galtarix.QUANODOR.Server
             {
                 if (m_bGoInErrorState || m_DatabaseCurrent == null)
                 {
-                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBErrorLoading, false);
+                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
                 }
 
                 string message = string.Format(ServerLog_lng.ErrorImportDatabase, DatabaseName, exc.Message);
@@ -1531,7 +1533,7 @@ namespace Galtarix.QUANODOR.Server
                 {
                     if (m_bGoInErrorState || m_DatabaseCurrent == null)
                     {
-                        ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBErrorLoading, false);
+                        ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
                     }
                 }
 
@@ -1592,7 +1594,7 @@ namespace Galtarix.QUANODOR.Server
                 {
                     if (goin || tmpCurrent == null)
                     {
-                        ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBErrorLoading, false);
+                        ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
                     }
                 }
 
@@ -1610,7 +1612,7 @@ namespace Galtarix.QUANODOR.Server
                 someTimer.Stop();
                 string message = string.Format(ServerLog_lng.ImportDatabaseSuccessfull, settings.DatabaseName, someTimer.Elapsed);
                 ServerLogging.LogInfo(message, m_Log);
-                ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBFinishedReadySynchron, false);
+                ChangeDatabaseStatus(eDatabaseConfigurationStatus.Ready, false);
             }
         }
 
@@ -1647,7 +1649,7 @@ namespace Galtarix.QUANODOR.Server
 
                 switch (DBType)
                 {
-                    case eDatabaseType.eDatabaseTypeRelationalDB:
+                    case eDatabaseType.RelationalDBServer:
                         {
                             if (m_RelationalSettings != null)
                             {
@@ -1665,7 +1667,7 @@ namespace Galtarix.QUANODOR.Server
                                     ReMapCurrentDatabaseCalculateUpdatesAndCreateHash(databaseRepresentation, string.Empty);
                                     m_SettingsReloaded = false;
 
-                                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBFinishedReadyAsynchron, true);
+                                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.Ready, true);
                                     success = false;
                                 }
 
@@ -1679,7 +1681,7 @@ namespace Galtarix.QUANODOR.Server
                             }
                             break;
                         }
-                    case eDatabaseType.eDatabaseTypeLocalDB:
+                    case eDatabaseType.TextFile:
                         {
                             if (!databaseRepresentation.UseUploadedFile)
                             {
@@ -1704,7 +1706,7 @@ namespace Galtarix.QUANODOR.Server
                                     // from the backup database / setting and change database status to
                                     // eDBFinishedReadyAsynchron, to achieve this
                                     ReMapCurrentDatabaseCalculateUpdatesAndCreateHash(databaseRepresentation, string.Empty);
-                                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBFinishedReadyAsynchron, true);
+                                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.Ready, true);
 
                                     throw new Exception(string.Format(ServerMessages_lng.AccessDBSourceFailed, databaseRepresentation.SourceFilename));
                                 }
@@ -1773,7 +1775,7 @@ namespace Galtarix.QUANODOR.Server
                 success = false;
                 if (goInErrorState)
                 {
-                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBErrorLoading, false);
+                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
                 }
                 throw;
             }
@@ -1790,7 +1792,7 @@ namespace Galtarix.QUANODOR.Server
             catch (Exception)
             {
                 success = false;
-                ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBErrorLoading, false);
+                ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
                 throw;
             }
         }
@@ -1954,7 +1956,7 @@ namespace Galtarix.QUANODOR.Server
             }
 
             // test if database is active
-            if ((m_DatabaseStatus == eDatabaseConfigurationStatus.eDBDeactivating) ||
+            if ((m_DatabaseStatus == eDatabaseConfigurationStatus.Unloading) ||
                 (!ActiveDatabase))
             {
                 string message = string.Format(ServerMessages_lng.DatabaseDeactivating, DatabaseName);
@@ -2093,7 +2095,7 @@ namespace Galtarix.QUANODOR.Server
                     throw new QUANODORInternalPurposeException(messge);
                 }
 
-                if (m_DatabaseStatus == eDatabaseConfigurationStatus.eDBDeactivating)
+                if (m_DatabaseStatus == eDatabaseConfigurationStatus.Unloading)
                 {
                     string messge = string.Format(ServerMessages_lng.DatabaseDeactivating, DatabaseName);
                     throw new QUANODORInternalPurposeException(messge);
@@ -2569,7 +2571,7 @@ namespace Galtarix.QUANODOR.Server
                 long fileSize = 0;
                 DateTime lastWriteTime = DateTime.Now;
                 DateTime lastImportTime = DateTime.Now;
-                eDatabaseType databaseType = eDatabaseType.eDatabaseTypeLocalDB;
+                eDatabaseType databaseType = eDatabaseType.TextFile;
                 string dbHash = string.Empty;
                 DatabaseRepresentation databaseRepresentation = null;
                 AutomaticUpdate automaticUpdate = null;
@@ -3225,7 +3227,7 @@ namespace Galtarix.QUANODOR.Server
             m_DatabaseRessourceMutex.WaitOne();
             try
             {
-                if (m_DatabaseStatus == eDatabaseConfigurationStatus.eDBErrorLoading)
+                if (m_DatabaseStatus == eDatabaseConfigurationStatus.Error)
                 {
                     throw new QUANODORInternalPurposeException(string.Format(ServerMessages_lng.DatabaseInErrorState, DatabaseName));
                 }
@@ -3252,12 +3254,12 @@ namespace Galtarix.QUANODOR.Server
             m_DatabaseRessourceMutex.WaitOne();
             try
             {
-                if ((m_DatabaseStatus != eDatabaseConfigurationStatus.eDBErrorLoading) || ForceChange)
+                if ((m_DatabaseStatus != eDatabaseConfigurationStatus.Error) || ForceChange)
                 {
                     m_DatabaseStatus = newStatus;
                 }
 
-                if (m_DatabaseStatus == eDatabaseConfigurationStatus.eDBErrorLoading)
+                if (m_DatabaseStatus == eDatabaseConfigurationStatus.Error)
                 {
                     // The handler runs while the resource mutex is held.
                     RaiseEventDatabaseImportFailedAndGoInErrorStateIsEnabled();
@@ -3276,7 +3278,7 @@ namespace Galtarix.QUANODOR.Server
 
         private eDatabaseConfigurationStatus GetDatabaseStatus()
         {
-            eDatabaseConfigurationStatus tmpStatus = eDatabaseConfigurationStatus.eDBNotConfigured;
+            eDatabaseConfigurationStatus tmpStatus = eDatabaseConfigurationStatus.Created;
             ServerLogging.LogGetMutex("DB Ressource Mutex", m_Log, "GetDatabaseStatus()");
             m_DatabaseRessourceMutex.WaitOne();
             try
@@ -3297,7 +3299,7 @@ namespace Galtarix.QUANODOR.Server
 
         internal eDatabaseConfigurationStatus GetStatus()
         {
-            eDatabaseConfigurationStatus tmpStatus = eDatabaseConfigurationStatus.eDBNotConfigured;
+            eDatabaseConfigurationStatus tmpStatus = eDatabaseConfigurationStatus.Created;
             ServerLogging.LogGetMutex("DB Ressource Mutex", m_Log, "GetStatus()");
             m_DatabaseRessourceMutex.WaitOne();
             try
@@ -3318,7 +3320,7 @@ namespace Galtarix.QUANODOR.Server
 
         internal eDatabaseType GetDBType()
         {
-            eDatabaseType tmpStatus = eDatabaseType.eDatabaseTypeLocalDB;
+            eDatabaseType tmpStatus = eDatabaseType.TextFile;
             ServerLogging.LogGetMutex("DB Ressource Mutex", m_Log, "GetDBType()");
             m_DatabaseRessourceMutex.WaitOne();
             try
@@ -3394,7 +3396,7 @@ namespace Galtarix.QUANODOR.Server
                 if (ActiveDatabase == true)
                 {
                     // ForceChange is false, so a database in the error state stays in it.
-                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBDeactivating, false);
+                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.Unloading, false);
                     WaitForFreeAccessToDB();
                     ActiveDatabase = false;
                     if (m_DatabaseCurrent != null)
@@ -3406,7 +3408,7 @@ namespace Galtarix.QUANODOR.Server
                         QUANODORPerformanceCounter.NumberOfActiveDatabases.Decrement();
                     }
                     catch { }
-                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBFinishedReadySynchron, false);
+                    ChangeDatabaseStatus(eDatabaseConfigurationStatus.Ready, false);
                 }
             }
             catch (Exception exc)
@@ -3676,7 +3678,7 @@ namespace Galtarix.QUANODOR.Server
                 {
                     // The error state clears the in-progress flag, so a stuck import does not
                     // block later attempts.
-                    if (m_DatabaseStatus == eDatabaseConfigurationStatus.eDBErrorLoading)
+                    if (m_DatabaseStatus == eDatabaseConfigurationStatus.Error)
                     {
                         m_AutomaticUpdateInProgress = false;
                     }
@@ -3716,7 +3718,7 @@ namespace Galtarix.QUANODOR.Server
                 ServerLogging.LogReleaseMutex("DB Ressource Mutex", m_Log, "CheckAndExecuteAutomaticUpdate() - 2");
                 m_DatabaseRessourceMutex.ReleaseMutex();
 
-                if (DBType == eDatabaseType.eDatabaseTypeLocalDB)
+                if (DBType == eDatabaseType.TextFile)
                 {
                     Utilities.FileHasChanged(properties.DatabaseSource, fileSize, lastWriteTime, out newDataDetected, out updateCheckFailes);
                 }
@@ -3743,7 +3745,7 @@ namespace Galtarix.QUANODOR.Server
                     }
                     catch (Exception exc)
                     {
-                        if (tmpRelationalSettings.Type != eRelationalServerType.eRelationalServerTypeMicrosoftSQL)
+                        if (tmpRelationalSettings.Type != eRelationalServerType.MSSql)
                         { // as long as data could be available, we have to import when some data change could not be detected. Try Import 
                             // For servers other than Microsoft SQL, a failed change check is
                             // treated as a change and triggers an import.
@@ -3757,7 +3759,7 @@ namespace Galtarix.QUANODOR.Server
 
                 if (newDataDetected == true)
                 {
-                    properties.ImportType = eImportType.eImportTypeAutomatic;
+                    properties.ImportType = eImportType.AutomaticImport;
                     ParameterizedThreadStart pts = new ParameterizedThreadStart(ImportThread);
                     Thread importThread = new Thread(pts) { Name = "Automatic Import for DB " + dbname };
                     // The import runs on its own thread. m_AutomaticUpdateInProgress stays set
@@ -3783,7 +3785,7 @@ namespace Galtarix.QUANODOR.Server
                         }
                         else
                         {
-                            if (DBType == eDatabaseType.eDatabaseTypeLocalDB)
+                            if (DBType == eDatabaseType.TextFile)
                             {
                                 ServerLogging.LogWarn(string.Format(ServerLog_lng.AutomaticUpdateFileNotExists, DatabaseName, properties.DatabaseSource), m_Log);
                             }
@@ -3802,7 +3804,7 @@ namespace Galtarix.QUANODOR.Server
                             // that option is on or no revision exists.
                             if (goin || tmpCurrent == null)
                             {
-                                ChangeDatabaseStatus(eDatabaseConfigurationStatus.eDBErrorLoading, false);
+                                ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
                             }
                         }
                     }
@@ -3842,7 +3844,7 @@ namespace Galtarix.QUANODOR.Server
                             // Repeating interval. Example: now 10:17:42 with 2 h 30 min gives
                             // 12:47:00, because the seconds are cut to whole minutes before the
                             // interval is added.
-                            case eAutomaticUpdateType.eAutomaticUpdateToday:
+                            case eAutomaticUpdateType.eHourly:
                                 hour = m_AutomaticUpdate.UpdateAt[0].Hour;
                                 min = m_AutomaticUpdate.UpdateAt[0].Min;
                                 m_NextAutomaticUpdate = new DateTime(
@@ -3855,7 +3857,7 @@ namespace Galtarix.QUANODOR.Server
                                 m_NextAutomaticUpdate = m_NextAutomaticUpdate.AddHours(hour);
                                 m_NextAutomaticUpdate = m_NextAutomaticUpdate.AddMinutes(min);
                                 break;
-                            case eAutomaticUpdateType.eAutomaticUpdateTomorrow:
+                            case eAutomaticUpdateType.eDaily:
                                 // Keeps the hour and minute of the previous date and takes today's
                                 // date plus one day. Example: previous 06:00, now the 3rd gives
                                 // the 4th at 06:00.
@@ -3868,7 +3870,7 @@ namespace Galtarix.QUANODOR.Server
                                     0);
                                 m_NextAutomaticUpdate = m_NextAutomaticUpdate.AddDays(1);
                                 break;
-                            case eAutomaticUpdateType.eAutomaticUpdateSpecialDays:
+                            case eAutomaticUpdateType.eWeekly:
                                 m_NextAutomaticUpdate = GetNextUpdateday();
                                 break;
                             default:
@@ -3884,7 +3886,7 @@ namespace Galtarix.QUANODOR.Server
                             int hour2;
                             switch (m_AutomaticUpdate.UpdateType)
                             {
-                                case eAutomaticUpdateType.eAutomaticUpdateTomorrow:
+                                case eAutomaticUpdateType.eDaily:
                                     nextUpdateDay = m_AutomaticUpdate.UpdateAt[0];
                                     hour2 = nextUpdateDay.Hour;
                                     // First daily date: today at the configured hour, or tomorrow
@@ -3902,7 +3904,7 @@ namespace Galtarix.QUANODOR.Server
                                         nextUpdate = nextUpdate.AddDays(1);
                                     }
                                     break;
-                                case eAutomaticUpdateType.eAutomaticUpdateToday:
+                                case eAutomaticUpdateType.eHourly:
                                     nextUpdateDay = m_AutomaticUpdate.UpdateAt[0];
                                     hour2 = nextUpdateDay.Hour;
                                     int min2 = nextUpdateDay.Min;
@@ -3913,7 +3915,7 @@ namespace Galtarix.QUANODOR.Server
                                     nextUpdate = nextUpdate.AddHours(hour2);
                                     nextUpdate = nextUpdate.AddMinutes(min2);
                                     break;
-                                case eAutomaticUpdateType.eAutomaticUpdateSpecialDays:
+                                case eAutomaticUpdateType.eWeekly:
                                     nextUpdate = GetNextUpdateday();
                                     break;
                             }
@@ -3924,13 +3926,13 @@ namespace Galtarix.QUANODOR.Server
                         {
                             switch (m_AutomaticUpdate.UpdateType)
                             {
-                                case eAutomaticUpdateType.eAutomaticUpdateTomorrow:
+                                case eAutomaticUpdateType.eDaily:
                                     // An active schedule without times is an error in the
                                     // settings. The caught exception is logged and rethrown.
                                     throw new Exception(string.Format(ServerMessages_lng.NoDateForDaysSelected));
-                                case eAutomaticUpdateType.eAutomaticUpdateToday:
+                                case eAutomaticUpdateType.eHourly:
                                     throw new Exception(string.Format(ServerMessages_lng.NoDateForHourSelected));
-                                case eAutomaticUpdateType.eAutomaticUpdateSpecialDays:
+                                case eAutomaticUpdateType.eWeekly:
                                     throw new Exception(string.Format(ServerMessages_lng.NoDateForWeekSelected));
                             }
                         }

@@ -18,6 +18,7 @@ namespace Galtarix.QUANODOR.Server
 
     using ICSharpCode.SharpZipLib.Zip;
     using Galtarix.QUANODOR.Server.Helper;
+    using Galtarix.QUANODOR.Server.InterfaceImpl;
 
     #region Class DatabaseManager
 
@@ -137,8 +138,8 @@ namespace Galtarix.QUANODOR.Server
                         // Only search servers, and master-type servers that currently act as
                         // master, run automatic updates. Otherwise the list stays empty and
                         // nothing is executed.
-                        if (this._server.ServerType == eServerType.Search ||
-                            (this._server.ServerType == eServerType.Master && this._server.IsMaster()))
+                        if (this._server.ServerType == eServerType.StandaloneServer ||
+                            (this._server.ServerType == eServerType.ClusterNode && this._server.IsMaster()))
                         {
                             if (databaseNames != null)
                             {
@@ -342,7 +343,7 @@ namespace Galtarix.QUANODOR.Server
                     else
                     {
                         // The returned flag reflects the status before renaming, not after it.
-                        result = (db.GetStatus() == eDatabaseConfigurationStatus.Active);
+                        result = (db.GetStatus() == eDatabaseConfigurationStatus.Ready);
                         // first rename database's name
                         db.Rename(renameDbName);
                         _databasesMap.Add(renameDbName, db);
@@ -388,7 +389,7 @@ namespace Galtarix.QUANODOR.Server
                 Database db;
                 if (this._databasesMap.TryGetValue(dbName, out db))
                 {
-                    result = (eDatabaseConfigurationStatus)db.GetStatus() == eDatabaseConfigurationStatus.Active;
+                    result = (eDatabaseConfigurationStatus)db.GetStatus() == eDatabaseConfigurationStatus.Ready;
                     // Deletion happens before the map entry is removed. If DeleteDabase throws,
                     // the entry stays in the map and the error is wrapped.
                     db.DeleteDabase(forceDeletion);
@@ -458,7 +459,7 @@ namespace Galtarix.QUANODOR.Server
                 ServerLogging.LogWarn(logTemp, this._log);
                 if (this.OnServerStatusChanged != null)
                 {
-                    this.OnServerStatusChanged(eKSSStatus.eSTARTED);
+                    this.OnServerStatusChanged(eKSSStatus.Ready);
                 }
                 return;
             }
@@ -468,7 +469,7 @@ namespace Galtarix.QUANODOR.Server
             {
                 if (this.OnServerStatusChanged != null)
                 {
-                    this.OnServerStatusChanged(eKSSStatus.eSTARTED);
+                    this.OnServerStatusChanged(eKSSStatus.Ready);
                 }
                 return;
             }
@@ -608,7 +609,7 @@ namespace Galtarix.QUANODOR.Server
             // change serverstatus
             if (this.OnServerStatusChanged != null)
             {
-                this.OnServerStatusChanged(eKSSStatus.eSTARTED);
+                this.OnServerStatusChanged(eKSSStatus.Ready);
             }
         }
 
@@ -640,9 +641,9 @@ namespace Galtarix.QUANODOR.Server
                 // Each GetDB call takes the lock separately. A database deleted after the list was
                 // taken makes this call throw.
                 Database tempDB = GetDB(name);
-                if (tempDB.GetStatus() == eDatabaseConfigurationStatus.ImportRemoteMode ||
-                    tempDB.GetStatus() == eDatabaseConfigurationStatus.Active ||
-                    tempDB.GetStatus() == eDatabaseConfigurationStatus.ImportMode)
+                if (tempDB.GetStatus() == eDatabaseConfigurationStatus.ReviewSettings ||
+                    tempDB.GetStatus() == eDatabaseConfigurationStatus.Ready ||
+                    tempDB.GetStatus() == eDatabaseConfigurationStatus.Importing)
                 {
                     result.Add(tempDB.GetImportSettings());
                 }

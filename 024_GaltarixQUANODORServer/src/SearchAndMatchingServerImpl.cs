@@ -16,7 +16,7 @@ using Galtarix.QUANODOR.Shared.FileOperations;
 using Galtarix.QUANODOR.Server.RelationalDB;
 using Galtarix.QUANODOR.Server.Helper;
 
-namespace Galtarix.QUANODOR.Server
+namespace Galtarix.QUANODOR.Server.InterfaceImpl
 {
     /// <summary>
     /// The server
@@ -135,7 +135,7 @@ namespace Galtarix.QUANODOR.Server
             // values.
             try
             {
-                _serverStatus = eKSSStatus.Starting;
+                _serverStatus = eKSSStatus.OnLoad;
                 _clusterNodeListForMaster = null;
                 // Read first because the value goes into the DatabaseManager initializer below.
                 int automaticUpdateThreadTiming = GetRegistryAutomaticUpdateThreadTiming();
@@ -149,7 +149,7 @@ namespace Galtarix.QUANODOR.Server
                 // Sets the thread culture before the first ServerLog_lng or ServerMessages_lng
                 // text is formatted.
                 SetServerLanguage();
-                _log = new ServerLogging(ServerLogFilename, eServerType.IsStandalone, false);
+                _log = new ServerLogging(ServerLogFilename, eServerType.StandaloneServer, false);
 
                 var versionInfo = new VersionInfo();
                 // The level is raised to All only for the start messages, so they are written
@@ -182,7 +182,7 @@ namespace Galtarix.QUANODOR.Server
 
                 InitTimer();
                 // Default before Load, which replaces it when QUANODOR.xml has a ServerType entry.
-                _serverType = eServerType.IsStandalone;
+                _serverType = eServerType.StandaloneServer;
 
                 string databaseDirectory = Utilities.GetDatabaseDirectory(_log);
                 // The database manager must exist before Load, which takes the location of the
@@ -217,7 +217,7 @@ namespace Galtarix.QUANODOR.Server
 
             // Handlers are attached on the switch to Running for every database listed then;
             // databases created later get them in AddDatabase or ImportDatabasesFromStream.
-            if (newStatus == eKSSStatus.Running)
+            if (newStatus == eKSSStatus.Ready)
             {
                 try
                 {
@@ -245,7 +245,7 @@ namespace Galtarix.QUANODOR.Server
 
             try
             {
-                registryUpdateTime = QuanodorRegistryKeyHandler.AutoUpdateThreadTiming(GlobalSettings.CurrentInstanceName);
+                registryUpdateTime = QuanodorRegistryKeyReader.AutoUpdateThreadTiming(GlobalSettings.CurrentInstanceName);
             }
             catch (Exception e)
             {
@@ -271,7 +271,7 @@ namespace Galtarix.QUANODOR.Server
             // If the registry cannot be read, GlobalSettings.Language keeps its previous value.
             try
             { 
-                GlobalSettings.Language = QuanodorRegistryKeyHandler.ServerLanguage(GlobalSettings.CurrentInstanceName);
+                GlobalSettings.Language = QuanodorRegistryKeyReader.ServerLanguage(GlobalSettings.CurrentInstanceName);
             }
             catch (Exception e)
             { 
@@ -625,7 +625,7 @@ namespace Galtarix.QUANODOR.Server
         {
             // Requires that _clusterNodeInformation is set whenever _serverType is IsCluster;
             // AddNewNode sets both together and PortToStandalone clears both.
-            return _serverType == eServerType.IsCluster && _clusterNodeInformation.IsMaster();
+            return _serverType == eServerType.ClusterNode && _clusterNodeInformation.IsMaster();
         }
 
         /// <summary>
@@ -649,7 +649,7 @@ namespace Galtarix.QUANODOR.Server
                 _databaseManager.Dispose();
                 // The stop message is written with a separate logger set to All, so it appears
                 // whatever level is configured.
-                var tmplog = new ServerLogging(ServerLogFilename, eServerType.IsStandalone, false);
+                var tmplog = new ServerLogging(ServerLogFilename, eServerType.StandaloneServer, false);
                 tmplog.SetLogLevel(log4net.Core.Level.All);
                 String message = String.Format(ServerLog_lng.LogStopTime);
                 ServerLogging.LogInfo(message, tmplog);
@@ -676,11 +676,11 @@ namespace Galtarix.QUANODOR.Server
 
                 switch (_serverType)
                 {
-                    case eServerType.IsStandalone:
+                    case eServerType.StandaloneServer:
                         return ServerRole.StandAlone;
-                    case eServerType.IsCluster:
+                    case eServerType.ClusterNode:
                         return IsMaster() ? ServerRole.ClusterMaster : ServerRole.ClusterSlave;
-                    case eServerType.IsLoadBalancer:
+                    case eServerType.LoadBalancer:
                         return ServerRole.LoadBalancer;
                     default :
                         // An eServerType value without a case here reaches the client as a fault.
@@ -762,12 +762,12 @@ namespace Galtarix.QUANODOR.Server
             {
                 switch (_serverType)
                 {
-                    case eServerType.IsStandalone:
-                        return eInstanceType.IsStandalone;
-                    case eServerType.IsCluster:
-                        return IsMaster() ? eInstanceType.IsMaster : eInstanceType.IsSlave;
-                    case eServerType.IsLoadBalancer:
-                        return eInstanceType.IsLoadBalancer;
+                    case eServerType.StandaloneServer:
+                        return eInstanceType.StandaloneServer;
+                    case eServerType.ClusterNode:
+                        return IsMaster() ? eInstanceType.MasterNode : eInstanceType.SlaveNode;
+                    case eServerType.LoadBalancer:
+                        return eInstanceType.LoadBalancer;
                     default :
                         throw new Exception("invalid server type (load balancer) set in QUANODOR server");
                       
@@ -825,8 +825,8 @@ namespace Galtarix.QUANODOR.Server
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
                 // Here the client receives a typed FaultException<ServerExceptions> marked
-                // eExceptionType.Security for any failure.
-                throw new FaultException<ServerExceptions>(new ServerExceptions(eExceptionType.Security), e.Message);
+                // eExceptionType.expected for any failure.
+                throw new FaultException<ServerExceptions>(new ServerExceptions(eExceptionType.expected), e.Message);
             }
         }
 
@@ -847,7 +847,7 @@ namespace Galtarix.QUANODOR.Server
 
                 switch (connectionObject.Type)
                 {
-                    case eRelationalServerType.MsSql:
+                    case eRelationalServerType.MSSql:
                         return RelationalCommunicationMsSql.TestDatabaseConnection(connectionObject);
                     case eRelationalServerType.Oracle:
                         return RelationalCommunicationOracle.TestDatabaseConnection(connectionObject);
@@ -864,7 +864,7 @@ namespace Galtarix.QUANODOR.Server
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
-                throw new FaultException<ServerExceptions>(new ServerExceptions(eExceptionType.Security), e.Message);
+                throw new FaultException<ServerExceptions>(new ServerExceptions(eExceptionType.expected), e.Message);
             }
         }
 
@@ -1105,7 +1105,7 @@ namespace Galtarix.QUANODOR.Server
 
                 // Changing the activation during a running import is refused; the client receives
                 // the fault text "not allowed".
-                if (db.GetStatus() == eDatabaseConfigurationStatus.DatabaseImportRunning)
+                if (db.GetStatus() == eDatabaseConfigurationStatus.Importing)
                     throw new Exception("not allowed");
 
                 if (isActive) db.ActivateDatabase(); else db.DeactivateDatabase();
@@ -1356,7 +1356,7 @@ namespace Galtarix.QUANODOR.Server
                     var databaseName = databaseProperties.DatabaseName;
 
                     // check whether the source file is present or not - but only for file read databases .... other are controlled when deceting recordStart .....
-                    if (databaseProperties.DatabaseType == eDatabaseType.ReadFromFile && !databaseProperties.UseUploadedFile)
+                    if (databaseProperties.DatabaseType == eDatabaseType.TextFile && !databaseProperties.UseUploadedFile)
                     {
                         // Only file sources given by path are checked here. File.Exists also
                         // returns false when the file cannot be accessed, and GetAttributes
@@ -1384,7 +1384,7 @@ namespace Galtarix.QUANODOR.Server
 
                     // Every import started here is a new import, whatever ImportType the client
                     // sent.
-                    databaseProperties.ImportType = eImportType.NewImport;
+                    databaseProperties.ImportType = eImportType.ManualImport;
 
                     ParameterizedThreadStart importDatabaseThread = new ParameterizedThreadStart(db.ImportThread);
                     System.Threading.Thread thread = new System.Threading.Thread(importDatabaseThread) { Name = "ImportDatabaseThread" };                                                   
@@ -1730,7 +1730,7 @@ namespace Galtarix.QUANODOR.Server
                 _clusterMasterMutex.WaitOne();
                 try
                 {
-                    if (_serverType == eServerType.IsCluster && _clusterNodeInformation != null && _clusterNodeInformation.MasterIdentifier != message.MasterIdentifier)
+                    if (_serverType == eServerType.ClusterNode && _clusterNodeInformation != null && _clusterNodeInformation.MasterIdentifier != message.MasterIdentifier)
                     {
                         // This FaultException is caught by the outer handler, logged as a warning
                         // and thrown again as a new FaultException with the same message.
@@ -1763,7 +1763,7 @@ namespace Galtarix.QUANODOR.Server
                 // Only a cluster node checks whether anything needs an update; a standalone node
                 // always imports. When nothing needs an update the method returns without reading
                 // message.FileStream, and the sender sees success.
-                if (_serverType == eServerType.IsCluster)
+                if (_serverType == eServerType.ClusterNode)
                 {
                     // check the right to continue the import
                     if (!DoesImportDatabaseSettingsContainsDatabasesToUpdate(importDbsSettings)) // at least one db will be updated
@@ -2194,7 +2194,7 @@ namespace Galtarix.QUANODOR.Server
                     result.PiggybackRecords = new List<string>(actualNumberOfPiggyBacked);
                     for (int i = 0; i < actualNumberOfPiggyBacked; i++)
                     {
-                        UInt64 currentID = result.Results[i].RecordID;
+                        UInt64 currentID = result.Results[i].RecordId;
                         result.PiggybackRecords.Add(db.GetLineToRecordId(currentID, revisionNumber));
                         piggybackedRecords++;
                     }
@@ -2284,16 +2284,16 @@ namespace Galtarix.QUANODOR.Server
                 }
                 
                 //Save everything
-                _serverType = eServerType.IsCluster;
+                _serverType = eServerType.ClusterNode;
                 // Type and node data are set together before Save, so IsMaster() and the saved
                 // file agree.
                 _clusterNodeInformation = node;
                 Save();
-                String type = _serverType == eServerType.IsStandalone
-                                  ? eInstanceTypeToString.GetInstanceTypeDescription(eInstanceType.IsStandalone)
+                String type = _serverType == eServerType.StandaloneServer
+                                  ? eInstanceTypeToString.GetInstanceTypeDescription(eInstanceType.StandaloneServer)
                                   : eInstanceTypeToString.GetInstanceTypeDescription(IsMaster()
-                                                                                         ? eInstanceType.IsMaster
-                                                                                         : eInstanceType.IsSlave);
+                                                                                         ? eInstanceType.MasterNode
+                                                                                         : eInstanceType.SlaveNode);
                 String message = String.Format(ServerLog_lng.LogPortingNode, type);
                 ServerLogging.LogInfo(message, _log );
                 
@@ -2408,7 +2408,7 @@ namespace Galtarix.QUANODOR.Server
         /// </summary>
         private void PortToStandalone()
         {
-            _serverType = eServerType.IsStandalone;
+            _serverType = eServerType.StandaloneServer;
             _clusterNodeInformation = null;
             // An empty list rather than null. This method deletes no databases; only the cluster
             // settings are reset and saved.
@@ -3002,7 +3002,7 @@ namespace Galtarix.QUANODOR.Server
 
                                           CreateProxyIfNotExist(ref node, _log);
                                           // must send a masterid , gui will not accept a error of another master ......
-                                          node.ConfigProxy.ForceChangeDatabaseStatus(masterGuid, databaseName, eDatabaseConfigurationStatus.DatabaseImportFailed);
+                                          node.ConfigProxy.ForceChangeDatabaseStatus(masterGuid, databaseName, eDatabaseConfigurationStatus.Error);
                                       }
                                       catch (Exception e)
                                       {
@@ -3064,13 +3064,13 @@ namespace Galtarix.QUANODOR.Server
             if (node.ConfigProxy == null)
             {
                 ServerLogging.LogDebug(node + " - Create configuration proxy.", log);
-                node.ConfigProxy = ConnectionHelper.Connect(node.ServerName, node.InstanceName, node.Port, node.UseSingleSignOn, domain, userName, password, true);
+                node.ConfigProxy = ConfigInterface.ConnectionHelper.Connect(node.ServerName, node.InstanceName, node.Port, node.UseSingleSignOn, domain, userName, password, true);
             }
 
             if (node.StreamingProxy == null)
             {
                 ServerLogging.LogDebug(node + " - Create streaming proxy.", log);
-                node.StreamingProxy = ConnectionHelper.ConnectToStream(node.ServerName, node.InstanceName, node.Port, node.UseSingleSignOn, domain, userName, password);
+                node.StreamingProxy = ConfigInterface.ConnectionHelper.ConnectToStream(node.ServerName, node.InstanceName, node.Port, node.UseSingleSignOn, domain, userName, password);
             }
         }
 
@@ -3145,7 +3145,9 @@ namespace Galtarix.QUANODOR.Server
             {
                 SetCurrentThreadCulture();
                 WindowsRole.CheckPrincipalPermission(GlobalSettings.QuanodorGroupName);
-                _log.GetErrorCounters(out warningCounter, out errorCounter);
+                CounterReport counterReport = _log.GetCounterReport();
+                warningCounter = counterReport.WarningCounter;
+                errorCounter = counterReport.ErrorCounter;
                 return;
             }
             catch (Exception e)
@@ -3165,7 +3167,7 @@ namespace Galtarix.QUANODOR.Server
             {
                 SetCurrentThreadCulture();
                 WindowsRole.CheckPrincipalPermission(GlobalSettings.QuanodorGroupName);
-                _log.ResetErrorCounters();
+                _log.ResetCounterReport();
                 return;
             }
             catch (Exception e)

@@ -1,4 +1,4 @@
-namespace Galtarix.QUANODOR.Server
+namespace Galtarix.QUANODOR.Server.Helper
 {
     using Galtarix.QUANODOR.Global;
     using Galtarix.QUANODOR.Shared;
@@ -315,7 +315,7 @@ namespace Galtarix.QUANODOR.Server
                 {
                     try
                     {
-                        directory = QuanodorRegistryKeyHandler.QuanodorRootDirectoryPath(GlobalSettings.CurrentInstanceName);
+                        directory = QuanodorRegistryKeyReader.QuanodorRootDirectoryPath(GlobalSettings.CurrentInstanceName);
                     }
                     catch (Exception ex)
                     {

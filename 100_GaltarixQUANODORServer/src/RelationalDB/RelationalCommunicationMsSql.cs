@@ -8,6 +8,8 @@ using System.Text;
 using Microsoft.SqlServer.Management.Common;
 using Microsoft.SqlServer.Management.Smo;
 using Galtarix.QUANODOR.Global;
+using Galtarix.QUANODOR.Server.Helper;
+using Galtarix.QUANODOR.Shared;
 
 
 namespace Galtarix.QUANODOR.Server.RelationalDB
@@ -87,7 +89,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
             
             try
             {
-                foreach (Database db in dataServer.Databases)
+                foreach (Microsoft.SqlServer.Management.Smo.Database db in dataServer.Databases)
                 {
                     databases.Add(db.Name);
                 }
@@ -480,6 +482,18 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
         }
 
         /// <summary>
+        /// Opens a connection to the server and database of the connection object; a failure is thrown on.
+        /// </summary>
+        public static bool TestDatabaseConnection(RelationalConnectionObject connectionObject)
+        {
+            using (SqlConnection sqlConn = new SqlConnection(BuildConnectionObject(connectionObject).ConnectionString))
+            {
+                sqlConn.Open();
+            }
+            return true;
+        }
+
+        /// <summary>
         /// Builds the connection object for the Microsoft database
         /// </summary>
         /// <param name="ConnectionObject"></param>
@@ -587,7 +601,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
             sqlConn.ConnectionString = connOpe.ConnectionString;
 
             // This to avoid a SQL Injection attack
-            string ViewOrTable = Utilities.ParseSQLStatement(connOb.ViewOrTable);
+            string ViewOrTable = Utilities.ParseSqlStatement(connOb.ViewOrTable);
             
             try
             {
@@ -648,7 +662,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
         /// <returns>Statement to select all objects from a given object</returns>
         private static string CreateSelectAllStatement(string tableOrViewName, CommandType commandType)
         {
-            string parsedTableOrViewName = Utilities.ParseSQLStatement(tableOrViewName);
+            string parsedTableOrViewName = Utilities.ParseSqlStatement(tableOrViewName);
 
             string statement = string.Empty;
 
@@ -678,7 +692,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
         /// <returns>Statement to select only topNumber lines from a given object</returns>
         private static string CreateSelectTopStatement(string tableOrViewName, CommandType commandType, int topNumber)
         {
-            string parsedTableOrViewName = Utilities.ParseSQLStatement(tableOrViewName);
+            string parsedTableOrViewName = Utilities.ParseSqlStatement(tableOrViewName);
 
             string statement = string.Empty;
 

@@ -9,6 +9,8 @@ using System.Text;
 using Microsoft.SqlServer.Management.Smo.Wmi;
 using System.Data;
 using Galtarix.QUANODOR.Global;
+using Galtarix.QUANODOR.Server.Helper;
+using Galtarix.QUANODOR.Shared;
 
 namespace Galtarix.QUANODOR.Server.RelationalDB
 {
@@ -306,6 +308,25 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
         /// Builds a DSN-based connection string. Uid and Pwd are set only when a username is given;
         /// otherwise the DSN's own settings apply.
         /// </summary>
+        /// <summary>
+        /// Opens a connection to the data source of the connection object; a failure is thrown on.
+        /// </summary>
+        public static bool TestDatabaseConnection(RelationalConnectionObject connectionObject)
+        {
+            using (OdbcConnection odbcConn = new OdbcConnection(new RelationalCommunicationOdbc().CreateConnectionString(connectionObject)))
+            {
+                try
+                {
+                    odbcConn.Open();
+                }
+                catch (OdbcException e)
+                {
+                    HandleODBCExceptions(e, true);
+                }
+            }
+            return true;
+        }
+
         private string CreateConnectionString(RelationalConnectionObject ConnectionObject)
         {
             OdbcConnectionStringBuilder connectionStringBuilder = new OdbcConnectionStringBuilder();
@@ -359,7 +380,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
             {
                 // The table or view name is passed through Utilities.ParseSQLStatement before
                 // being concatenated into the query text.
-                string sql = Utilities.ParseSQLStatement(connectionObject.ViewOrTable);
+                string sql = Utilities.ParseSqlStatement(connectionObject.ViewOrTable);
 
                 string getAllDataOnlySQL = "SELECT * FROM " + sql;
                 OdbcCommand odbcCommand = new OdbcCommand(getAllDataOnlySQL);

@@ -4,10 +4,9 @@ using System.Data;
 using System.Linq;
 using System.Text;
 using Oracle.DataAccess.Client;
-using Oracle.DataAccess.Types;
 using Microsoft.Win32;
-using Galtarix.Care2.RecordSearch;
 using Galtarix.QUANODOR.Global;
+using Galtarix.QUANODOR.Shared;
 using System.IO;
 using Microsoft.SqlServer.Management.Smo.Wmi;
 using System.ServiceProcess;
@@ -577,6 +576,19 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                 exceptionMessage = ex.Message;
             }
             throw new QUANODORInternalPurposeException(exceptionMessage, ex);
+        }
+
+        /// <summary>
+        /// Opens a connection to the server of the connection object; a failure is thrown on.
+        /// </summary>
+        public static bool TestDatabaseConnection(RelationalConnectionObject connectionObject)
+        {
+            string connectionString = new RelationalCommunicationOracle().BuildConnectionString(connectionObject.Servername, connectionObject.Database, connectionObject.Username, connectionObject.Password);
+            using (OracleConnection connect = new OracleConnection(connectionString))
+            {
+                connect.Open();
+            }
+            return true;
         }
 
         /// <summary>

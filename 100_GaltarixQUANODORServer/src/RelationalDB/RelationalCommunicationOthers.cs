@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using Galtarix.QUANODOR.Global;
+using Galtarix.QUANODOR.Shared;
 
 namespace Galtarix.QUANODOR.Server.RelationalDB
 {
@@ -54,6 +55,12 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
         }
 
         public bool DatabaseHasChanged(RelationalConnectionObject connectionObject, DateTime lastChanges)
+        {
+            Exception ex = new NotSupportedException();
+            throw new QUANODORInternalPurposeException(ex.Message, ex);
+        }
+
+        public static bool TestDatabaseConnection(RelationalConnectionObject connectionObject)
         {
             Exception ex = new NotSupportedException();
             throw new QUANODORInternalPurposeException(ex.Message, ex);
