@@ -28,7 +28,7 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
             InstanceContextMode = InstanceContextMode.Single,
             MaxItemsInObjectGraph = Int32.MaxValue
         )]
-    public class SearchAndMatchingServerImpl : IKSMSQuery, IKSMSConfiguration, IDisposable, IKSMSStreaming
+    public class SearchAndMatchingServerImpl : IKSMSQuery, IKSMSConfiguration, IDisposable, IKSMSStreaming, IQuanodorConfiguration, IQuanodorStreaming
     {
         /// <summary>
         /// Version of the server settings file
@@ -128,13 +128,22 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         /// <summary>
         /// Initializes the server: logging, performance counters, configuration and databases
         /// </summary>
-        public SearchAndMatchingServerImpl()
+        public SearchAndMatchingServerImpl(ConfigSettings configSettings)
         {
             // Any failure is written only to the Windows event log with event ID 225, and the
             // instance is still created; fields assigned after the failing step keep their default
             // values.
             try
             {
+                // The instance's settings are the service's global settings from here on.
+                GlobalSettings.CurrentInstanceName = configSettings.InstanceName;
+                GlobalSettings.CurrentDatabaseRootFolder = configSettings.DataRootFolder;
+                GlobalSettings.QuanodorPort = configSettings.Port;
+                GlobalSettings.LogLevel = configSettings.LogLevel;
+                GlobalSettings.Language = configSettings.Language;
+                GlobalSettings.ServiceRunningMode = configSettings.RunningMode == RunningMode.SingleNodeMode ? ServiceMode.Restricted : ServiceMode.Normal;
+                GlobalSettings.QuanodorGroupName = configSettings.QuanodorGroupName;
+                GlobalSettings.QuanodorMaximumResultCountThreshold = configSettings.QuanodorMaximumResultCountThreshold;
                 _serverStatus = eKSSStatus.OnLoad;
                 _clusterNodeListForMaster = null;
                 // Read first because the value goes into the DatabaseManager initializer below.

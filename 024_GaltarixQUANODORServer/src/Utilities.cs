@@ -1,7 +1,9 @@
 namespace Galtarix.QUANODOR.Server.Helper
 {
+    using Galtarix.QUANODOR.ClientInterface;
     using Galtarix.QUANODOR.Global;
     using Galtarix.QUANODOR.Shared;
+    using Galtarix.QUANODOR.Shared.Statistics;
     using System;
 	using System.IO;
 	using System.Security.Cryptography;
@@ -12,7 +14,7 @@ namespace Galtarix.QUANODOR.Server.Helper
     /// <summary>
     /// Utilities  every needed functions 
     /// </summary>
-    internal static class Utilities
+    public static class Utilities
     {
         /// <summary>
         /// Directory name where to store all QUANODOR data
@@ -277,6 +279,54 @@ namespace Galtarix.QUANODOR.Server.Helper
             {
                 throw new QUANODORInternalPurposeException(ex.Message, ex);
             }
+        }
+
+        /// <summary>
+        /// The instance settings from the config file's appSettings; a key that is missing gives the default.
+        /// </summary>
+        public static ConfigSettings CreateConfigSettingsFromConfigFile()
+        {
+            var defaults = new ConfigSettings();
+            var statistics = new StatisticsManagerSettings();
+            return new ConfigSettings
+            {
+                InstanceName = ConfigFile.GetInstanceNameIfExistsOrSetDefault(defaults.InstanceName),
+                DataRootFolder = ConfigFile.GetDataRootFolderIfExistsOrSetDefault(defaults.DataRootFolder),
+                Port = ConfigFile.GetPortIfExistsOrSetDefault(defaults.Port),
+                LogLevel = ConfigFile.GetLogLevelIfExistsOrSetDefault(defaults.LogLevel),
+                Language = ConfigFile.GetLanguageIfExistsOrSetDefault(defaults.Language),
+                RunningMode = ConfigFile.GetRunningModeIfExistsOrSetDefault(defaults.RunningMode),
+                QuanodorGroupName = ConfigFile.GetQuanodorAdministratorsGroupNameIfExistsOrSetDefault(defaults.QuanodorGroupName),
+                LogFilePath = ConfigFile.GetLogFilePathIfExistsOrSetDefault(defaults.LogFilePath),
+                UseSecureSearch = ConfigFile.GetUseSecureSearchIfExistsOrSetDefault(defaults.UseSecureSearch),
+                QuanodorMaximumResultCountThreshold = ConfigFile.GetQuanodorMaximumResultCountThresholdIfExistsOrSetDefault(defaults.QuanodorMaximumResultCountThreshold),
+                ThrottlingBehaviorMaxConcurrentCalls = ConfigFile.GetThrottlingBehaviorMaxConcurrentCallsIfExistsOrSetDefault(defaults.ThrottlingBehaviorMaxConcurrentCalls),
+                ThrottlingBehaviorMaxConcurrentInstances = ConfigFile.GetThrottlingBehaviorMaxConcurrentInstancesIfExistsOrSetDefault(defaults.ThrottlingBehaviorMaxConcurrentInstances),
+                ThrottlingBehaviorMaxConcurrentSessions = ConfigFile.GetThrottlingBehaviorMaxConcurrentSessionsIfExistsOrSetDefault(defaults.ThrottlingBehaviorMaxConcurrentSessions),
+                ClientInterfaceTcpBindingReceiveTimeoutInSecs = TcpBindingConfigFileSettings.GetClientInterfaceTcpBindingReceiveTimeoutInSecsOrSetDefault(defaults.ClientInterfaceTcpBindingReceiveTimeoutInSecs),
+                ClientInterfaceTcpBindingOpenTimeoutInSecs = TcpBindingConfigFileSettings.GetClientInterfaceTcpBindingOpenTimeoutInSecsOrSetDefault(defaults.ClientInterfaceTcpBindingOpenTimeoutInSecs),
+                ClientInterfaceTcpBindingSendTimeoutInSecs = TcpBindingConfigFileSettings.GetClientInterfaceTcpBindingSendTimeoutInSecsOrSetDefault(defaults.ClientInterfaceTcpBindingSendTimeoutInSecs),
+                ClientInterfaceTcpBindingCloseTimeoutInSecs = TcpBindingConfigFileSettings.GetClientInterfaceTcpBindingCloseTimeoutInSecsOrSetDefault(defaults.ClientInterfaceTcpBindingCloseTimeoutInSecs),
+                StatisticsManagerSettings = new StatisticsManagerSettings
+                {
+                    CsvDelimiter = ConfigFile.GetStatisticsManagerCsvDelimiterIfExistsOrSetDefault(statistics.CsvDelimiter),
+                    Enabled = ConfigFile.GetStatisticsManagerEnablementIfExistsOrSetDefault(statistics.Enabled),
+                    Filename = ConfigFile.GetStatisticsManageFilenameIfExistsOrSetDefault(statistics.Filename),
+                    ReportingFrequency = ConfigFile.GetStatisticsManagerReportingFrequencyIfExistsOrSetDefault(statistics.ReportingFrequency),
+                    ProcessResourcesTrackingTime = ConfigFile.GetStatisticsManagerProcessResourcesTrackingTimeIfExistsOrSetDefault(statistics.ProcessResourcesTrackingTime),
+                    DatabaseNamesFilter = ConfigFile.GetStatisticsManagerDatabaseNamesFilterIfExistsOrSetDefault(statistics.DatabaseNamesFilter),
+                    FilterAllDatabasesStatistics = ConfigFile.GetStatisticsManagerFilterAllDatabasesIfExistsOrSetDefault(statistics.FilterAllDatabasesStatistics),
+                    OperationsFiltered = ConfigFile.GetStatisticsManagerOperationsFilteredIfExistsOrSetDefault(statistics.OperationsFiltered),
+                    LimitReportingPeriod = ConfigFile.GetStatisticsManagerLimitReportingPeriodIfExistsOrSetDefault(statistics.LimitReportingPeriod),
+                    LoggingStartTime = ConfigFile.GetStatisticsManagerLoggingStartTimeIfExistsOrSetDefault(statistics.LoggingStartTime),
+                    LoggingEndTime = ConfigFile.GetStatisticsManagerLoggingEndTimeIfExistsOrSetDefault(statistics.LoggingEndTime),
+                    ShowTimingStatistics = ConfigFile.GetStatisticsManagerShowTimingStatisticsIfExistsOrSetDefault(statistics.ShowTimingStatistics),
+                    ShowIoTimingStatistics = ConfigFile.GetStatisticsManagerShowIoTimingStatisticsIfExistsOrSetDefault(statistics.ShowIoTimingStatistics),
+                    ShowSynchTimingStatistics = ConfigFile.GetStatisticsManagerShowSynchTimingStatisticsIfExistsOrSetDefault(statistics.ShowSynchTimingStatistics)
+                },
+                LogAllQueries = ConfigFile.GetLogAllQueriesIfExistsOrSetDefault(defaults.LogAllQueries),
+                LogQueriesIfOverTimeThreshold = ConfigFile.GetLogQueriesIfOverTimeThresholdIfExistsOrSetDefault(defaults.LogQueriesIfOverTimeThreshold)
+            };
         }
 
         /// <summary>

@@ -62,7 +62,7 @@ namespace Galtarix.QUANODOR.Service {
             LogLevel logLevel;
             // An unrecognised log level is ignored without a message, and the setting keeps its
             // default.
-            if (Converter.TryToParseStringToLogLevel(logLevelString, out logLevel)) {
+            if (Shared.Converter.TryToParseStringToLogLevel(logLevelString, out logLevel)) {
               configSettings.LogLevel = logLevel;
             }
 

@@ -83,10 +83,11 @@ namespace Galtarix.QUANODOR.Service {
 
         var timeoutSettings = GetTcpBindingTimeouts(configSettings);
         var tcpBinding = ConfigInterface.ConnectionHelper.CreateTcpBinding(timeoutSettings);
-        var tcpBindingStreaming = ConfigInterface.ConnectionHelper.CreateTcpBindingForStreaming(timeoutSettings);
-        // Only the query endpoint switches to a secure binding; the configuration and streaming
-        // endpoints keep the plain TCP bindings whatever UseSecureSearch says.
-        var tcpBindingForQuery = configSettings.UseSecureSearch ? Galtarix.QUANODOR.ClientInterface.ConnectionHelper.CreateSecureTcpBinding(timeoutSettings) : Galtarix.QUANODOR.ClientInterface.ConnectionHelper.CreateTcpBinding(timeoutSettings);
+        // Mono opens one net.tcp listener per binding object, so the three endpoints share the port only when they
+        // share one binding: the streaming and client endpoints take the configuration endpoint's binding (buffered;
+        // streaming clients use a buffered binding too, UseSecureSearch is not applied).
+        var tcpBindingStreaming = tcpBinding;
+        var tcpBindingForQuery = tcpBinding;
 
         // Endpoint(s) for Configuration Intereface
         var addressEndpointConfigurationString = new Uri(serverAddressString + "Configuration");
@@ -98,7 +99,7 @@ namespace Galtarix.QUANODOR.Service {
 
         // Endpoint(s) for Client Intereface
         var addressEndpointClientString = new Uri(serverAddressString + "Client");
-        _searchAndMatchingServerHost.AddServiceEndpoint(typeof(IQuanodorQuery), tcpBindingForQuery, addressEndpointClientString);
+        _searchAndMatchingServerHost.AddServiceEndpoint(typeof(IKSMSQuery), tcpBindingForQuery, addressEndpointClientString);
 
         // Maximum Number Client Requests
         var throttlingBehavior = ServiceThrottling.CreateServiceThrottlingBehavior(configSettings.ThrottlingBehaviorMaxConcurrentCalls, configSettings.ThrottlingBehaviorMaxConcurrentInstances, configSettings.ThrottlingBehaviorMaxConcurrentSessions);

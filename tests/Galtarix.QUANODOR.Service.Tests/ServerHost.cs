@@ -1,0 +1,76 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Net;
+using System.Net.Sockets;
+using System.Threading;
+using Galtarix.QUANODOR.ClientInterface;
+using Galtarix.QUANODOR.ConfigInterface;
+using Galtarix.QUANODOR.Server;
+using Galtarix.QUANODOR.Service;
+
+namespace Galtarix.QUANODOR.Service.Tests
+{
+    /// <summary>
+    /// A search server started in the test process as the console mode starts it, on a free port, with its data
+    /// in a folder of its own, administered by the test user's group.
+    /// </summary>
+    public sealed class ServerHost : IDisposable
+    {
+        private readonly QuanodorService _service = new QuanodorService();
+
+        static ServerHost()
+        {
+            Shared.WindowsRole.SetAppDomainPrincipalPolicy();
+        }
+
+        public ServerHost()
+        {
+            var listener = new TcpListener(IPAddress.Loopback, 0);
+            listener.Start();
+            Port = ((IPEndPoint)listener.LocalEndpoint).Port;
+            listener.Stop();
+            DataFolder = Path.Combine(Path.GetTempPath(), "quanodor-test-" + Guid.NewGuid().ToString("N"));
+            var settings = new ConfigSettings { SelfHosting = true, Port = Port, DataRootFolder = DataFolder, QuanodorGroupName = CurrentGroup() };
+            if (!_service.CreateServiceHost(settings))
+                throw new InvalidOperationException("The server did not start.");
+            Config = Galtarix.QUANODOR.ConfigInterface.ConnectionHelper.Connect(Environment.MachineName, "", Port, true, "", "", "", false);
+            Query = Galtarix.QUANODOR.ClientInterface.ConnectionHelper.Connect(Environment.MachineName, "", Port);
+        }
+
+        public int Port { get; private set; }
+
+        public string DataFolder { get; private set; }
+
+        public QUANODORConfigProxy Config { get; private set; }
+
+        public QUANODORQueryProxy Query { get; private set; }
+
+        /// <summary>Waits until the database's import has ended and gives its status.</summary>
+        public eDatabaseConfigurationStatus WaitForImport(string databaseName)
+        {
+            for (int i = 0; i < 300; i++)
+            {
+                eDatabaseConfigurationStatus status = Config.GetDatabaseStatus(databaseName);
+                if (status != eDatabaseConfigurationStatus.Importing && status != eDatabaseConfigurationStatus.Created && status != eDatabaseConfigurationStatus.Loading)
+                    return status;
+                Thread.Sleep(100);
+            }
+            throw new TimeoutException("The import of " + databaseName + " did not end.");
+        }
+
+        private static string CurrentGroup()
+        {
+            var id = Process.Start(new ProcessStartInfo("id", "-gn") { RedirectStandardOutput = true, UseShellExecute = false });
+            string group = id.StandardOutput.ReadToEnd().Trim();
+            id.WaitForExit();
+            return group;
+        }
+
+        public void Dispose()
+        {
+            _service.Stop();
+            _service.Dispose();
+        }
+    }
+}
