@@ -182,9 +182,7 @@ namespace Galtarix.QUANODOR.Service {
             break;
 
           case "/statisticslogginglimitreportingperiod":
-            // This sets the same property as /statisticsloggingfilteralldatabases, so whichever of
-            // the two comes later wins.
-            configSettings.StatisticsManagerSettings.FilterAllDatabasesStatistics = bool.Parse(parameter.Value);
+            configSettings.StatisticsManagerSettings.LimitReportingPeriod = bool.Parse(parameter.Value);
             break;
 
           case "/statisticsloggingstarttime":
