@@ -1,6 +1,6 @@
 using System.Data.Odbc;
 using System.Linq;
-using System.Text;
+using Galtarix.QUANODOR.ConfigInterface;
 using Galtarix.QUANODOR.Global;
 using Xunit;
 
@@ -49,7 +49,7 @@ namespace Galtarix.QUANODOR.Service.Tests
                         Database = "GaltarixTest",
                         ViewOrTable = Table,
                         Username = "galtarix",
-                        Password = Encoding.Unicode.GetBytes("galtarix"),
+                        Password = Encrypter.GetEncryptedPasswordBytes("galtarix"),
                         PasswordIsClearText = true
                     }
                 });
