@@ -62,7 +62,7 @@ namespace Galtarix.QUANODOR.Service {
             LogLevel logLevel;
             // An unrecognised log level is ignored without a message, and the setting keeps its
             // default.
-            if (Converter.TryToParseStringToLogLevel(logLevelString, out logLevel)) {
+            if (Shared.Converter.TryToParseStringToLogLevel(logLevelString, out logLevel)) {
               configSettings.LogLevel = logLevel;
             }
 
@@ -182,9 +182,7 @@ namespace Galtarix.QUANODOR.Service {
             break;
 
           case "/statisticslogginglimitreportingperiod":
-            // This sets the same property as /statisticsloggingfilteralldatabases, so whichever of
-            // the two comes later wins.
-            configSettings.StatisticsManagerSettings.FilterAllDatabasesStatistics = bool.Parse(parameter.Value);
+            configSettings.StatisticsManagerSettings.LimitReportingPeriod = bool.Parse(parameter.Value);
             break;
 
           case "/statisticsloggingstarttime":

@@ -10,6 +10,7 @@ namespace Oracle.DataAccess.Client
         Int32,
         Int64,
         NVarchar2,
+        RefCursor,
         Varchar2
     }
 }

@@ -14,6 +14,12 @@ namespace Oracle.DataAccess.Client
             SourceVersion = DataRowVersion.Current;
         }
 
+        public OracleParameter(string parameterName, object value)
+            : this(parameterName, OracleDbType.Varchar2)
+        {
+            Value = value;
+        }
+
         public OracleDbType OracleDbType { get; set; }
         public DbType DbType { get; set; }
         public ParameterDirection Direction { get; set; }

@@ -32,5 +32,10 @@ namespace Oracle.DataAccess.Client
             base.Add(parameter);
             return parameter;
         }
+
+        public OracleParameter Add(string parameterName, OracleDbType dbType)
+        {
+            return Add(new OracleParameter(parameterName, dbType));
+        }
     }
 }
