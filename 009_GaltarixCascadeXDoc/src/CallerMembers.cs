@@ -125,7 +125,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(8)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        ICscCDocPage get_ItemByIndex([In] int Index);
+        CscCDocPage get_ItemByIndex([In] int Index);
     }
 
     public partial class CscCDocPagesClass
@@ -142,7 +142,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern ICscCDocPage get_ItemByIndex([In] int Index);
+        public virtual extern CscCDocPage get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscCDocSourceFile
@@ -628,6 +628,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         CscXDocAnnotation this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocAnnotation get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocAnnotationsClass
@@ -641,6 +645,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocAnnotation this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocAnnotation get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocBarcode
@@ -649,7 +657,7 @@ namespace Galtarix.Cascade.XDoc
         int Height { get; }
 
         [DispId(2)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(3)]
         int Left { get; }
@@ -673,7 +681,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -698,6 +706,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         CscXDocBarcode this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocBarcode get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocBarcodesClass
@@ -707,6 +719,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocBarcode this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocBarcode get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocBlock
@@ -715,7 +731,7 @@ namespace Galtarix.Cascade.XDoc
         int Height { get; }
 
         [DispId(2)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(3)]
         int Left { get; }
@@ -742,7 +758,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -770,6 +786,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         CscXDocBlock this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocBlock get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocBlocksClass
@@ -779,6 +799,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocBlock this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocBlock get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocBox
@@ -787,7 +811,7 @@ namespace Galtarix.Cascade.XDoc
         int Height { get; }
 
         [DispId(2)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(3)]
         int Left { get; }
@@ -811,7 +835,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -836,6 +860,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         CscXDocBox this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocBox get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocBoxesClass
@@ -845,6 +873,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocBox this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocBox get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocChar
@@ -1711,6 +1743,24 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocMention this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
+    public partial interface ICscXDocNamedEntities
+    {
+        [DispId(5)]
+        int Count { get; }
+
+        [DispId(0)]
+        CscXDocNamedEntity this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscXDocNamedEntitiesClass
+    {
+        [DispId(5)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocNamedEntity this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
     public partial interface ICscXDocNamedEntity
     {
         [DispId(1)]
@@ -1727,6 +1777,18 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(2)]
         public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscXDocNlp
+    {
+        [DispId(1)]
+        CscXDocNamedEntities NamedEntities { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscXDocNlpClass
+    {
+        [DispId(1)]
+        public virtual extern CscXDocNamedEntities NamedEntities { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocPage
@@ -1750,7 +1812,7 @@ namespace Galtarix.Cascade.XDoc
         void ImportIndiciusXml([In, MarshalAs(UnmanagedType.BStr)] string XMLFileName, [In, MarshalAs(UnmanagedType.BStr)] string SepChars, [In] bool ClassFound, [In] bool ExtractionFound);
 
         [DispId(39)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(40)]
         bool OCRPerformed { get; }
@@ -1801,7 +1863,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern void ImportIndiciusXml([In, MarshalAs(UnmanagedType.BStr)] string XMLFileName, [In, MarshalAs(UnmanagedType.BStr)] string SepChars, [In] bool ClassFound, [In] bool ExtractionFound);
 
         [DispId(39)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(40)]
         public virtual extern bool OCRPerformed { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -2884,7 +2946,7 @@ namespace Galtarix.Cascade.XDoc
         int Height { get; }
 
         [DispId(2)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(3)]
         int Left { get; }
@@ -2911,7 +2973,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -3065,7 +3127,7 @@ namespace Galtarix.Cascade.XDoc
         int IndexInTextLine { get; }
 
         [DispId(3)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(4)]
         int IndexOnPage { get; }
@@ -3098,7 +3160,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int IndexInTextLine { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(4)]
         public virtual extern int IndexOnPage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -3251,7 +3313,7 @@ namespace Galtarix.Cascade.XDoc
         CscXDocFields Locators { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(22)]
-        object Nlp { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscXDocNlp Nlp { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(23)]
         CscXDocPages Pages { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3383,7 +3445,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocFields Locators { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(22)]
-        public virtual extern object Nlp { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscXDocNlp Nlp { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(23)]
         public virtual extern CscXDocPages Pages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3937,6 +3999,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(9)]
         bool get_ItemExists([In, MarshalAs(UnmanagedType.BStr)] string Arg1);
+
+        [DispId(10)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXValue get_ItemByIndex([In] int Index);
     }
 
     public partial interface CscXDocument : _ICscXDocumentEvents_Event

@@ -128,7 +128,7 @@ namespace Galtarix.Cascade.XDoc {
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscXDocNamedEntitiesClass : ICscXDocNamedEntities, CscXDocNamedEntities {
+	public partial class CscXDocNamedEntitiesClass : ICscXDocNamedEntities, CscXDocNamedEntities {
 		// Void Append(CscXDocNamedEntity)
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(2)]
 		public virtual extern void Append([In, MarshalAs(UnmanagedType.Interface)] CscXDocNamedEntity pXDocNamedEntity);

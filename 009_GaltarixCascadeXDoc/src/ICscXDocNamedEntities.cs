@@ -7,7 +7,7 @@ namespace Galtarix.Cascade.XDoc
     using System.Runtime.InteropServices;
 
     [ComImport, Guid("2F1599D0-D57F-4910-96F3-B17189840A47"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscXDocNamedEntities
+    public partial interface ICscXDocNamedEntities
     {
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall)]
         void Append([In, MarshalAs(UnmanagedType.Interface)] CscXDocNamedEntity pXDocNamedEntity);

@@ -420,6 +420,21 @@ namespace Galtarix.Cascade.XDoc
     {
     }
 
+    [ComImport, Guid("9C8B19DD-7B07-4964-8660-450723DE3BB3"), CoClass(typeof(CscXDocNlpClass))]
+    public partial interface CscXDocNlp : ICscXDocNlp
+    {
+    }
+
+    [ComImport, Guid("C52D8E7F-CEFE-421E-934F-5E60886B6BDA"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface ICscXDocNlp
+    {
+    }
+
+    [ComImport, Guid("971765BC-F748-4087-8D36-34DA89EC23DC"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscXDocNlpClass : ICscXDocNlp, CscXDocNlp
+    {
+    }
+
     [ComImport, Guid("5C92EB30-00F4-3739-946F-48650CBFA6BE"), CoClass(typeof(CscXDocNamedEntityClass))]
     public partial interface CscXDocNamedEntity : ICscXDocNamedEntity
     {

@@ -98,7 +98,7 @@ namespace XDocBrowserControl
             var pagesNode = new XDocNode(string.Format("Pages ({0})", pageCount), _cscXDocument.CDoc.Pages, Highlighting.No) { ScriptString = "Pages" };
             for (int indexPage = 0; indexPage < pageCount; indexPage++)
             {
-                CscCDocPage oPage = _cscXDocument.CDoc.Pages.ItemByIndex[indexPage];
+                CscCDocPage oPage = _cscXDocument.CDoc.Pages.get_ItemByIndex(indexPage);
                 // The page node's ScriptString is "Page" at first and is replaced here with the
                 // indexed form.
                 var CDocPage = GetNodeByCDocPage(oPage, indexPage);
@@ -110,8 +110,8 @@ namespace XDocBrowserControl
             {
                 // FileInfo.Name keeps only the file name part of the path for the label. A null or
                 // invalid path throws at this point.
-                string sourceFileName = new FileInfo(_cscXDocument.CDoc.SourceFiles.ItemByIndex[indexSourceFile].FileName).Name;
-                var sourceFile = new XDocNode("SourceFile " + indexSourceFile + ": " + sourceFileName, _cscXDocument.CDoc.SourceFiles.ItemByIndex[indexSourceFile], Highlighting.No) { ScriptString = "SourceFiles(" + indexSourceFile +")" };
+                string sourceFileName = new FileInfo(_cscXDocument.CDoc.SourceFiles.get_ItemByIndex(indexSourceFile).FileName).Name;
+                var sourceFile = new XDocNode("SourceFile " + indexSourceFile + ": " + sourceFileName, _cscXDocument.CDoc.SourceFiles.get_ItemByIndex(indexSourceFile), Highlighting.No) { ScriptString = "SourceFiles(" + indexSourceFile +")" };
                 sourceFilesNode.Nodes.Add(sourceFile);
             }
             CDocNode.Nodes.Add(pagesNode);
@@ -126,7 +126,7 @@ namespace XDocBrowserControl
             var representationsNode = new XDocNode(string.Format("Representations ({0})", representationCount), _cscXDocument.Representations, Highlighting.No) { ScriptString = "Representations" };
             for (int indexRepresentation = 0; indexRepresentation < representationCount; indexRepresentation++)
             {
-                CscXDocRepresentation oRepresentation = _cscXDocument.Representations.ItemByIndex[indexRepresentation];
+                CscXDocRepresentation oRepresentation = _cscXDocument.Representations.get_ItemByIndex(indexRepresentation);
                 var representation = GetNodeByRepresentation(oRepresentation, indexRepresentation);
                 // The representation is addressed by its name, not its index. If two
                 // representations share a name, their script paths are the same.
@@ -149,7 +149,7 @@ namespace XDocBrowserControl
             }
             for (int indexField = 0; indexField < fieldCount; indexField++)
             {
-                CscXDocField oField = _cscXDocument.Fields.ItemByIndex[indexField];
+                CscXDocField oField = _cscXDocument.Fields.get_ItemByIndex(indexField);
                 var field = GetNodeByField(oField, false);
                 string val = "ItemByName(\"" + oField.Name + "\")";
                 field.ScriptString = val;
@@ -203,7 +203,7 @@ namespace XDocBrowserControl
             var locatorsNode = new XDocNode(string.Format("Locators ({0})", locatorCount), _cscXDocument.Locators, Highlighting.No) { ScriptString = "Locators" };
             for (int indexLocator = 0; indexLocator < locatorCount; indexLocator++)
             {
-                CscXDocField oLocatorField = _cscXDocument.Locators.ItemByIndex[indexLocator];
+                CscXDocField oLocatorField = _cscXDocument.Locators.get_ItemByIndex(indexLocator);
                 var locatorNode = GetNodeByField(oLocatorField, true);
                 string val = "ItemByName(\"" + oLocatorField.Name + "\")";
                 locatorNode.ScriptString = val;
@@ -218,7 +218,7 @@ namespace XDocBrowserControl
             var xValuesNode = new XDocNode(string.Format("XValues ({0})", xValueCount), _cscXDocument.XValues, Highlighting.No) { ScriptString = "XValues" };
             for (int indexXValue = 0; indexXValue < xValueCount; indexXValue++)
             {
-                CscXValue xValue = _cscXDocument.XValues.ItemByIndex[indexXValue];
+                CscXValue xValue = _cscXDocument.XValues.get_ItemByIndex(indexXValue);
                 var xValueNode = new XDocNode(xValue.Key + ": " + xValue.Value, xValue, Highlighting.No)
                                      {
                                          ScriptString = "ItemByName(\"" + xValue.Key + "\")",
@@ -235,7 +235,7 @@ namespace XDocBrowserControl
             var annotationsNode = new XDocNode(string.Format("Annotations ({0})", annotationCount), _cscXDocument.Annotations, Highlighting.No) { ScriptString = "Annotations" };
             for (int indexAnnotation = 0; indexAnnotation < annotationCount; indexAnnotation++)
             {
-                CscXDocAnnotation oAnnotation = _cscXDocument.Annotations.ItemByIndex[indexAnnotation];
+                CscXDocAnnotation oAnnotation = _cscXDocument.Annotations.get_ItemByIndex(indexAnnotation);
                 DummyAnnotation dummy = GetDummy(oAnnotation);
                 // The node wraps a DummyAnnotation copy instead of the COM annotation itself, and
                 // only the copied properties are shown. The highlight covers the whole page given
@@ -296,42 +296,42 @@ namespace XDocBrowserControl
 
             for (int indexPage = 0; indexPage < pageCount; indexPage++)
             {
-                CscXDocPage oPage = representation.Pages.ItemByIndex[indexPage];
+                CscXDocPage oPage = representation.Pages.get_ItemByIndex(indexPage);
                 var page = GetNodeByPage(oPage, indexPage);
                 pagesNode.Nodes.Add(page);
             }
 
             for (int indexTextline = 0; indexTextline < textlineCount; indexTextline++)
             {
-                var oTextline = representation.TextLines.ItemByIndex[indexTextline];
+                var oTextline = representation.TextLines.get_ItemByIndex(indexTextline);
                 var textline = GetNodeByTextLine(oTextline, indexTextline);
                 textlinesNode.Nodes.Add(textline);
             }
 
             for (int indexBlock = 0; indexBlock < blockCount; indexBlock++)
             {
-                var oBlock = representation.Blocks.ItemByIndex[indexBlock];
+                var oBlock = representation.Blocks.get_ItemByIndex(indexBlock);
                 var block = GetNodeByBlock(oBlock, indexBlock);
                 blocksNode.Nodes.Add(block);
             }
 
             for (int indexBox = 0; indexBox < boxCount; indexBox++)
             {
-                var oBox = representation.Boxes.ItemByIndex[indexBox];
+                var oBox = representation.Boxes.get_ItemByIndex(indexBox);
                 var box = GetNodeByBox(oBox, indexBox);
                 boxesNode.Nodes.Add(box);
             }
 
             for (int indexBarcode = 0; indexBarcode < barcodeCount; indexBarcode++)
             {
-                var oBarcode = representation.Barcodes.ItemByIndex[indexBarcode];
+                var oBarcode = representation.Barcodes.get_ItemByIndex(indexBarcode);
                 XDocNode barcode = GetNodeByBarcode(oBarcode, indexBarcode);
                 barcodesNode.Nodes.Add(barcode);
             }
 
             for (int indexWord = 0; indexWord < wordCount; indexWord++)
             {
-                var oWord = representation.Words.ItemByIndex[indexWord];
+                var oWord = representation.Words.get_ItemByIndex(indexWord);
                 var word = GetNodeByWord(oWord, indexWord);
                 wordsNode.Nodes.Add(word);
             }
@@ -370,35 +370,35 @@ namespace XDocBrowserControl
             barcodesNode.AddHighlightingSet(new HighlightInfo(page.IndexOnDocument));
             for (int indexTextline = 0; indexTextline < textlineCount; indexTextline++)
             {
-                var oTextline = page.TextLines.ItemByIndex[indexTextline];
+                var oTextline = page.TextLines.get_ItemByIndex(indexTextline);
                 var textline = GetNodeByTextLine(oTextline, indexTextline);
                 textlinesNode.Nodes.Add(textline);
             }
 
             for (int indexBlock = 0; indexBlock < blockCount; indexBlock++)
             {
-                var oBlock = page.Blocks.ItemByIndex[indexBlock];
+                var oBlock = page.Blocks.get_ItemByIndex(indexBlock);
                 var block = GetNodeByBlock(oBlock, indexBlock);
                 blocksNode.Nodes.Add(block);
             }
 
             for (int indexBox = 0; indexBox < boxCount; indexBox++)
             {
-                var oBox = page.Boxes.ItemByIndex[indexBox];
+                var oBox = page.Boxes.get_ItemByIndex(indexBox);
                 var box = GetNodeByBox(oBox, indexBox);
                 boxesNode.Nodes.Add(box);
             }
 
             for (int indexBarcode = 0; indexBarcode < barcodeCount; indexBarcode++)
             {
-                var oBarcode = page.Barcodes.ItemByIndex[indexBarcode];
+                var oBarcode = page.Barcodes.get_ItemByIndex(indexBarcode);
                 XDocNode barcode = GetNodeByBarcode(oBarcode, indexBarcode);
                 barcodesNode.Nodes.Add(barcode);
             }
 
             for (int indexWord = 0; indexWord < wordCount; indexWord++)
             {
-                var oWord = page.Words.ItemByIndex[indexWord];
+                var oWord = page.Words.get_ItemByIndex(indexWord);
                 var word = GetNodeByWord(oWord, indexWord);
                 wordsNode.Nodes.Add(word);
             }
@@ -421,7 +421,7 @@ namespace XDocBrowserControl
             textlineNode.Nodes.Add(wordsNode);
             for (int indexWord = 0; indexWord < textline.Words.Count; indexWord++)
             {
-                var oWord = textline.Words.ItemByIndex[indexWord];
+                var oWord = textline.Words.get_ItemByIndex(indexWord);
                 var word = GetNodeByWord(oWord, indexWord);
                 wordsNode.Nodes.Add(word);
             }
@@ -438,7 +438,7 @@ namespace XDocBrowserControl
             blockNode.Nodes.Add(wordsNode);
             for (int indexWord = 0; indexWord < oBlock.Words.Count; indexWord++)
             {
-                var oWord = oBlock.Words.ItemByIndex[indexWord];
+                var oWord = oBlock.Words.get_ItemByIndex(indexWord);
                 var word = GetNodeByWord(oWord, indexWord);
                 wordsNode.Nodes.Add(word);
             }
@@ -489,7 +489,7 @@ namespace XDocBrowserControl
             {
                 for (int indexAlternative = 0; indexAlternative < alternativesCount; indexAlternative++)
                 {
-                    CscXDocFieldAlternative oAlternative = field.Alternatives.ItemByIndex[indexAlternative];
+                    CscXDocFieldAlternative oAlternative = field.Alternatives.get_ItemByIndex(indexAlternative);
                     var alternative = GetNodeByAlternative(oAlternative, indexAlternative);
                     alternative.ScriptString = "Alternatives(" + indexAlternative + ")";
                     alternativesNode.Nodes.Add(alternative);
@@ -503,7 +503,7 @@ namespace XDocBrowserControl
                 var subFieldsNode = new XDocNode("SubFields " + subFieldsCount, field.SubFields, Highlighting.No) { ScriptString = "SubFields" };
                 for (int indexSubField = 0; indexSubField < subFieldsCount; indexSubField++)
                 {
-                    CscXDocSubField oSubField = field.SubFields.ItemByIndex[indexSubField];
+                    CscXDocSubField oSubField = field.SubFields.get_ItemByIndex(indexSubField);
 
                     var subField = new XDocNode("SubField (" + indexSubField + "): " + oSubField.Name, oSubField, Highlighting.Rectangle);
                     var subFieldHighLight = new HighlightInfo(oSubField.Left, oSubField.Top, oSubField.Width
@@ -632,7 +632,7 @@ namespace XDocBrowserControl
                 alternativeNode = new XDocNode("Alternative " + index, alternative, Highlighting.No);
                 for (var indexSubField = 0; indexSubField < subFieldCount; indexSubField++)
                 {
-                    CscXDocSubField oSubField = alternative.SubFields.ItemByIndex[indexSubField];
+                    CscXDocSubField oSubField = alternative.SubFields.get_ItemByIndex(indexSubField);
                     var subField = new XDocNode("SubField (" + indexSubField + "): " + oSubField.Name, oSubField, Highlighting.Rectangle);
                     var highlightInfo = new HighlightInfo(oSubField.Left, oSubField.Top, oSubField.Width
                         , oSubField.Height, oSubField.Text, oSubField.PageIndex);
@@ -686,7 +686,7 @@ namespace XDocBrowserControl
 
             for (int indexRow = 0; indexRow < rowCount; indexRow++)
             {
-                CscXDocTableRow oRow = table.Rows.ItemByIndex[indexRow];
+                CscXDocTableRow oRow = table.Rows.get_ItemByIndex(indexRow);
                 var row = GetNodeByTableRow(oRow, indexRow);
                 row.ScriptString = "Rows(" + indexRow + ")";
                 rowsNode.Nodes.Add(row);
@@ -694,7 +694,7 @@ namespace XDocBrowserControl
 
             for (int indexColumn = 0; indexColumn < colCount; indexColumn++)
             {
-                CscXDocTableColumn oColumn = table.Columns.ItemByIndex[indexColumn];
+                CscXDocTableColumn oColumn = table.Columns.get_ItemByIndex(indexColumn);
                 var column = new XDocNode("Column " + indexColumn + ": " + oColumn.Name, oColumn, Highlighting.Rectangle);
                 // Each column gets one highlight region for each page the table spans, so a column
                 // that runs across a page break shows up on every page. This loop uses the table's
@@ -741,7 +741,7 @@ namespace XDocBrowserControl
             var cellsNode = new XDocNode("Cells " + cellsCount, row.Cells, Highlighting.Childs) { ScriptString = "Cells" };
             for (int indexCell = 0; indexCell < cellsCount; indexCell++)
             {
-                CscXDocTableCell oCell = row.Cells.ItemByIndex[indexCell];
+                CscXDocTableCell oCell = row.Cells.get_ItemByIndex(indexCell);
                 var cell = GetNodeByTableCell(oCell);
                 cell.ScriptString = "Cells(" + indexCell + ")";
                 cellsNode.Nodes.Add(cell);
@@ -781,7 +781,7 @@ namespace XDocBrowserControl
             XDocNode wordsNode = new XDocNode("Words (" + wordsCount + ")", mention.Words, Highlighting.Childs) { ScriptString = "Words" };
             for (int indexWord = 0; indexWord < wordsCount; indexWord++)
             {
-                CscXDocWord oWord = mention.Words.ItemByIndex[indexWord];
+                CscXDocWord oWord = mention.Words.get_ItemByIndex(indexWord);
                 var word = GetNodeByWord(oWord, indexWord);
                 wordsNode.Nodes.Add(word);
             }

@@ -95,7 +95,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscCDocPage this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscCDocPage>("Item", new object[] { Index }); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscCDocPage ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.ICscCDocPage>("ItemByIndex", args); return result; }
-        public virtual global::Galtarix.Cascade.XDoc.ICscCDocPage get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.ICscCDocPage>("get_ItemByIndex", args); return result; }
+        public virtual global::Galtarix.Cascade.XDoc.CscCDocPage get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscCDocPage>("get_ItemByIndex", args); return result; }
         public virtual void Append(global::Galtarix.Cascade.XDoc.CscCDocPage pPage) { var args = new object[] { pPage }; Call("Append", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Insert(global::Galtarix.Cascade.XDoc.CscCDocPage pPage, int Index) { var args = new object[] { pPage, Index }; Call("Insert", args); }
@@ -3247,6 +3247,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocAnnotation this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocAnnotation>("Item", new object[] { Index }); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocAnnotation ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocAnnotation>("ItemByIndex", args); return result; }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocAnnotation get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocAnnotation>("get_ItemByIndex", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.XDoc.CscXDocAnnotation pAnnotation) { var args = new object[] { pAnnotation }; Call("Add", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
@@ -3258,7 +3259,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscXDocBarcodeClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocBarcode, global::Galtarix.Cascade.XDoc.CscXDocBarcode
     {
         public virtual int Height { get { return Get<int>("Height"); } }
-        public virtual object IndexOnDocument { get { return Get<object>("IndexOnDocument"); } }
+        public virtual int IndexOnDocument { get { return Get<int>("IndexOnDocument"); } }
         public virtual int Left { get { return Get<int>("Left"); } }
         public virtual int PageIndex { get { return Get<int>("PageIndex"); } }
         public virtual string Text { get { return Get<string>("Text"); } }
@@ -3274,6 +3275,7 @@ namespace Galtarix.Cascade.Engine
         protected override object NewItem() => new CscXDocBarcodeClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocBarcode this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocBarcode>("Item", new object[] { Index }); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocBarcode get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocBarcode>("get_ItemByIndex", args); return result; }
         public virtual void Append(global::Galtarix.Cascade.XDoc.CscXDocBarcode pBarcode) { var args = new object[] { pBarcode }; Call("Append", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Insert(global::Galtarix.Cascade.XDoc.CscXDocBarcode pBarcode, int Index) { var args = new object[] { pBarcode, Index }; Call("Insert", args); }
@@ -3285,7 +3287,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscXDocBlockClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocBlock, global::Galtarix.Cascade.XDoc.CscXDocBlock
     {
         public virtual int Height { get { return Get<int>("Height"); } }
-        public virtual object IndexOnDocument { get { return Get<object>("IndexOnDocument"); } }
+        public virtual int IndexOnDocument { get { return Get<int>("IndexOnDocument"); } }
         public virtual int Left { get { return Get<int>("Left"); } }
         public virtual int PageIndex { get { return Get<int>("PageIndex"); } }
         public virtual string Text { get { return Get<string>("Text"); } }
@@ -3302,6 +3304,7 @@ namespace Galtarix.Cascade.Engine
         protected override object NewItem() => new CscXDocBlockClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocBlock this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocBlock>("Item", new object[] { Index }); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocBlock get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocBlock>("get_ItemByIndex", args); return result; }
         public virtual void Append(global::Galtarix.Cascade.XDoc.CscXDocBlock pBlock) { var args = new object[] { pBlock }; Call("Append", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Insert(global::Galtarix.Cascade.XDoc.CscXDocBlock pBlock, int Index) { var args = new object[] { pBlock, Index }; Call("Insert", args); }
@@ -3313,7 +3316,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscXDocBoxClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocBox, global::Galtarix.Cascade.XDoc.CscXDocBox
     {
         public virtual int Height { get { return Get<int>("Height"); } }
-        public virtual object IndexOnDocument { get { return Get<object>("IndexOnDocument"); } }
+        public virtual int IndexOnDocument { get { return Get<int>("IndexOnDocument"); } }
         public virtual int Left { get { return Get<int>("Left"); } }
         public virtual int LongTag { get { return Get<int>("LongTag"); } }
         public virtual int PageIndex { get { return Get<int>("PageIndex"); } }
@@ -3329,6 +3332,7 @@ namespace Galtarix.Cascade.Engine
         protected override object NewItem() => new CscXDocBoxClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocBox this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocBox>("Item", new object[] { Index }); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocBox get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocBox>("get_ItemByIndex", args); return result; }
         public virtual void Append(global::Galtarix.Cascade.XDoc.CscXDocBox pWord) { var args = new object[] { pWord }; Call("Append", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
@@ -3644,6 +3648,58 @@ namespace Galtarix.Cascade.Engine
         public virtual void ActivateLicense(string CompanyName, string DeveloperName, string ExpirationDate, int CheckSum) { var args = new object[] { CompanyName, DeveloperName, ExpirationDate, CheckSum }; Call("ActivateLicense", args); }
     }
 
+    /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocMentionClass.</summary>
+    internal partial class CscXDocMentionClass : CscXDocMentionClassBase { }
+
+    internal abstract class CscXDocMentionClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocMention, global::Galtarix.Cascade.XDoc.CscXDocMention
+    {
+        public virtual string Text { get { return Get<string>("Text"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocWords Words { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocWords>("Words", () => new CscXDocWordsClass()); } }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocMentionsClass.</summary>
+    internal partial class CscXDocMentionsClass : CscXDocMentionsClassBase { }
+
+    internal abstract class CscXDocMentionsClassBase : EngineCollection, global::Galtarix.Cascade.XDoc.ICscXDocMentions, global::Galtarix.Cascade.XDoc.CscXDocMentions
+    {
+        protected override object NewItem() => new CscXDocMentionClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocMention this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocMention>("Item", new object[] { Index }); } }
+        public virtual void Append(global::Galtarix.Cascade.XDoc.CscXDocMention pXDocMention) { var args = new object[] { pXDocMention }; Call("Append", args); }
+        public virtual void Insert(int Index, global::Galtarix.Cascade.XDoc.CscXDocMention pXDocMention) { var args = new object[] { Index, pXDocMention }; Call("Insert", args); }
+        public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocNamedEntitiesClass.</summary>
+    internal partial class CscXDocNamedEntitiesClass : CscXDocNamedEntitiesClassBase { }
+
+    internal abstract class CscXDocNamedEntitiesClassBase : EngineCollection, global::Galtarix.Cascade.XDoc.ICscXDocNamedEntities, global::Galtarix.Cascade.XDoc.CscXDocNamedEntities
+    {
+        protected override object NewItem() => new CscXDocNamedEntityClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocNamedEntity this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocNamedEntity>("Item", new object[] { Index }); } }
+        public virtual void Append(global::Galtarix.Cascade.XDoc.CscXDocNamedEntity pXDocNamedEntity) { var args = new object[] { pXDocNamedEntity }; Call("Append", args); }
+        public virtual void Insert(int Index, global::Galtarix.Cascade.XDoc.CscXDocNamedEntity pXDocNamedEntity) { var args = new object[] { Index, pXDocNamedEntity }; Call("Insert", args); }
+        public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocNamedEntityClass.</summary>
+    internal partial class CscXDocNamedEntityClass : CscXDocNamedEntityClassBase { }
+
+    internal abstract class CscXDocNamedEntityClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocNamedEntity, global::Galtarix.Cascade.XDoc.CscXDocNamedEntity
+    {
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocMentions Mentions { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocMentions>("Mentions", () => new CscXDocMentionsClass()); } }
+        public virtual string Text { get { return Get<string>("Text"); } }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocNlpClass.</summary>
+    internal partial class CscXDocNlpClass : CscXDocNlpClassBase { }
+
+    internal abstract class CscXDocNlpClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocNlp, global::Galtarix.Cascade.XDoc.CscXDocNlp
+    {
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocNamedEntities NamedEntities { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocNamedEntities>("NamedEntities", () => new CscXDocNamedEntitiesClass()); } }
+    }
+
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscXDocNodeClass.</summary>
     internal partial class CscXDocNodeClass : CscXDocNodeClassBase { }
 
@@ -3666,7 +3722,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.CscXDocBoxes Boxes { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocBoxes>("Boxes", () => new CscXDocBoxesClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscResult ClassificationResult { get { return Child<global::Galtarix.Cascade.XDoc.ICscResult>("ClassificationResult", () => new XDocCscResultClass()); } }
         public virtual string ID { get { return Get<string>("ID"); } }
-        public virtual object IndexOnDocument { get { return Get<object>("IndexOnDocument"); } }
+        public virtual int IndexOnDocument { get { return Get<int>("IndexOnDocument"); } }
         public virtual bool OCRPerformed { get { return Get<bool>("OCRPerformed"); } }
         public virtual object RightToLeft { get { return Get<object>("RightToLeft"); } }
         public virtual string Text { get { return Get<string>("Text"); } }
@@ -4078,7 +4134,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscXDocTextLineClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocTextLine, global::Galtarix.Cascade.XDoc.CscXDocTextLine
     {
         public virtual int Height { get { return Get<int>("Height"); } }
-        public virtual object IndexOnDocument { get { return Get<object>("IndexOnDocument"); } }
+        public virtual int IndexOnDocument { get { return Get<int>("IndexOnDocument"); } }
         public virtual int Left { get { return Get<int>("Left"); } }
         public virtual int PageIndex { get { return Get<int>("PageIndex"); } }
         public virtual string Text { get { return Get<string>("Text"); } }
@@ -4139,7 +4195,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual int Height { get { return Get<int>("Height"); } }
         public virtual int IndexInTextLine { get { return Get<int>("IndexInTextLine"); } }
-        public virtual object IndexOnDocument { get { return Get<object>("IndexOnDocument"); } }
+        public virtual int IndexOnDocument { get { return Get<int>("IndexOnDocument"); } }
         public virtual int IndexOnPage { get { return Get<int>("IndexOnPage"); } }
         public virtual int Left { get { return Get<int>("Left"); } }
         public virtual int LineIndex { get { return Get<int>("LineIndex"); } }
@@ -4183,7 +4239,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int IndexInFolder { get { return Get<int>("IndexInFolder"); } }
         public virtual bool IsProtected { get { return Get<bool>("IsProtected"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocFields Locators { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocFields>("Locators", () => new CscXDocFieldsClass()); } }
-        public virtual object Nlp { get { return Get<object>("Nlp"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocNlp Nlp { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocNlp>("Nlp", () => new CscXDocNlpClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocPages Pages { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocPages>("Pages", () => new CscXDocPagesClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder ParentFolder { get { return Child<global::Galtarix.Cascade.XDoc.CscXFolder>("ParentFolder", () => new CscXFolderClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocRepresentations Representations { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocRepresentations>("Representations", () => new CscXDocRepresentationsClass()); } }
@@ -4369,6 +4425,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ItemExists(string Arg1) { var args = new object[] { Arg1 }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual void Set(string Key, string NewValue) { var args = new object[] { Key, NewValue }; Call("Set", args); }
         public virtual bool get_ItemExists(string Arg1) { var args = new object[] { Arg1 }; var result = Call<bool>("get_ItemExists", args); return result; }
+        public virtual global::Galtarix.Cascade.XDoc.CscXValue get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXValue>("get_ItemByIndex", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Memphis.Forms.MpsFormDefClass.</summary>
@@ -4921,6 +4978,11 @@ namespace Galtarix.Cascade.Engine
             { new Guid("22F2D47E-80D3-3862-8AB0-5AA07A8407CB"), "Galtarix.Cascade.Engine.CscXDocKeywordClass" },
             { new Guid("510CAC30-49D3-469E-9F19-58CC04CA9F00"), "Galtarix.Cascade.Engine.CscXDocKeywordsClass" },
             { new Guid("C70B9A23-EBA9-49BD-BCEA-3BF6F877A618"), "Galtarix.Cascade.Engine.CscXDocLicensingClass" },
+            { new Guid("33947E4D-1F7E-3EF5-876B-9B19B05675C1"), "Galtarix.Cascade.Engine.CscXDocMentionClass" },
+            { new Guid("97DEF1DA-C737-4ACD-A316-98DC1C8FB877"), "Galtarix.Cascade.Engine.CscXDocMentionsClass" },
+            { new Guid("57E2441A-B577-4445-A296-C0FAE01E4587"), "Galtarix.Cascade.Engine.CscXDocNamedEntitiesClass" },
+            { new Guid("C8A26E6D-FEEA-3FAE-8626-501A861840AA"), "Galtarix.Cascade.Engine.CscXDocNamedEntityClass" },
+            { new Guid("971765BC-F748-4087-8D36-34DA89EC23DC"), "Galtarix.Cascade.Engine.CscXDocNlpClass" },
             { new Guid("2CCE46A8-D9DF-3FBF-8D31-E52EABB9B1A6"), "Galtarix.Cascade.Engine.CscXDocNodeClass" },
             { new Guid("65A5D2F8-5FBF-4259-9B26-C86162161245"), "Galtarix.Cascade.Engine.CscXDocPageClass" },
             { new Guid("D51BDE62-8D27-493C-9534-68FBC7DB4209"), "Galtarix.Cascade.Engine.CscXDocPagesClass" },

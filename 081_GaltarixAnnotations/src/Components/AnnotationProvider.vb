@@ -1417,8 +1417,11 @@ Public Class AnnotationProvider
     End Function
 
     Private Sub initControls()
-        m_Baloon.NotifyBalloon1.btnClose2.Content = m_ResMgr.GetString("AnnCancelBtn")
-        m_Baloon.NotifyBalloon1.btnSave.Content = m_ResMgr.GetString("AnnSaveBtn")
+        ' Without WPF (Mono) the balloon has no inner box.
+        If m_Baloon.NotifyBalloon1 IsNot Nothing Then
+            m_Baloon.NotifyBalloon1.btnClose2.Content = m_ResMgr.GetString("AnnCancelBtn")
+            m_Baloon.NotifyBalloon1.btnSave.Content = m_ResMgr.GetString("AnnSaveBtn")
+        End If
         m_Baloon.Visible() = False
         ' The tooltip is created only when the component sits in a container. With the
         ' parameterless constructor Tooltip stays Nothing, and hideTooltip allows for that.

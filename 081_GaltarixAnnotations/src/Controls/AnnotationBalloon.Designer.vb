@@ -13,7 +13,9 @@ Partial Class AnnotationBalloon
     'Wird vom Windows Form-Designer benötigt.
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents ElementHost1 As System.Windows.Forms.Integration.ElementHost
+    ' The WPF host and its NotifyBalloon are held under types that load without WPF (members are
+    ' reached late-bound), so the balloon's shell loads where WPF is missing (Mono); see New.
+    Friend WithEvents ElementHost1 As Object
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
     'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
@@ -41,7 +43,7 @@ Partial Class AnnotationBalloon
         Me.ResumeLayout(False)
 
     End Sub
-    Friend NotifyBalloon1 As Galtarix.Annotations.Controls.WPF.NotifyBalloon
+    Friend NotifyBalloon1 As Object
 
 End Class
 End Namespace

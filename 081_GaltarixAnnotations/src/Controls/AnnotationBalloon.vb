@@ -79,6 +79,32 @@ Public Class AnnotationBalloon
 
 #End Region
 
+#Region "Construction"
+
+    ''' <summary>
+    ''' The inner box is WPF. Where WPF is not installed (Mono), InitializeComponent cannot run: the
+    ''' balloon then has no inner box and cannot be shown, while its owner goes on without it.
+    ''' </summary>
+    Public Sub New()
+        AddHandler Me.Paint, AddressOf BaloonToolTip_Paint
+        Try
+            InitializeComponent()
+            initInnerBox()
+        Catch ex As System.IO.FileNotFoundException
+        End Try
+    End Sub
+
+    Private Sub initInnerBox()
+        Dim box As NotifyBalloon = DirectCast(NotifyBalloon1, NotifyBalloon)
+        AddHandler box.AnnotationClosed, AddressOf NotifyBalloon1_AnnotationClosed
+        AddHandler box.AnnotationSaved, AddressOf NotifyBalloon1_AnnotationSaved
+        AddHandler box.MoveToPrevious, AddressOf MoveToPrevious
+        AddHandler box.MoveToNext, AddressOf MoveToNext
+        AddHandler box.InnerSizeChanged, AddressOf NotifyBalloonSizeChanged
+    End Sub
+
+#End Region
+
 #Region "Events"
 
     Public Event AnnotationSaved As EventHandler(Of EventArgs)

@@ -1,4 +1,8 @@
-// Stand-in for Infragistics.Win.UltraWinToolbars.PopupMenuTool: a tool that opens a menu of tools.
+// Stand-in for Infragistics.Win.UltraWinToolbars.PopupMenuTool: a tool that opens a menu of tools,
+// shown as a plain ContextMenuStrip at the mouse; its items are the manager's tools of the keys it
+// holds, and a click on one raises the manager's ToolClick.
+using System.Drawing;
+using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinToolbars
 {
@@ -10,5 +14,33 @@ namespace Infragistics.Win.UltraWinToolbars
         }
 
         public ToolsCollection Tools { get; }
+
+        private ContextMenuStrip menu;
+
+        public void ShowPopup()
+        {
+            ClosePopup();
+            menu = new ContextMenuStrip();
+            foreach (ToolBase item in Tools)
+            {
+                ToolBase tool = (Manager == null ? null : Manager.RootTool(item.Key)) ?? item;
+                var menuItem = new ToolStripMenuItem(tool.SharedProps.Caption, tool.SharedProps.AppearancesSmall.Appearance.Image as Image)
+                {
+                    Enabled = tool.SharedProps.Enabled,
+                    Visible = tool.SharedProps.Visible
+                };
+                menuItem.Click += (sender, e) => { if (Manager != null) Manager.OnToolClick(tool); };
+                menu.Items.Add(menuItem);
+            }
+            menu.Show(Control.MousePosition);
+        }
+
+        public void ClosePopup()
+        {
+            if (menu == null) return;
+            menu.Close();
+            menu.Dispose();
+            menu = null;
+        }
     }
 }

@@ -1,11 +1,49 @@
 // Stand-in for the shared properties of an Infragistics.Win.UltraWinToolbars tool: caption and
-// tooltip, which every instance of the tool shows unless its InstanceProps say otherwise.
+// tooltip, which every instance of the tool shows unless its InstanceProps say otherwise, whether it
+// is enabled and visible, and its small image. The toolbars that show the tool follow Changed.
+using System;
 
 namespace Infragistics.Win.UltraWinToolbars
 {
     public class SharedProps
     {
-        public string Caption { get; set; } = string.Empty;
+        private string caption = string.Empty;
+        private bool enabled = true;
+        private bool visible = true;
+
+        public SharedProps()
+        {
+            AppearancesSmall = new AppearancesSmall();
+        }
+
+        public string Caption
+        {
+            get { return caption; }
+            set { caption = value; OnChanged(); }
+        }
+
+        public bool Enabled
+        {
+            get { return enabled; }
+            set { enabled = value; OnChanged(); }
+        }
+
+        public bool Visible
+        {
+            get { return visible; }
+            set { visible = value; OnChanged(); }
+        }
+
+        public ToolDisplayStyle DisplayStyle { get; set; }
+
+        public AppearancesSmall AppearancesSmall { get; }
+
+        internal event EventHandler Changed;
+
+        private void OnChanged()
+        {
+            Changed?.Invoke(this, EventArgs.Empty);
+        }
 
         public string ToolTipText { get; set; } = string.Empty;
 

@@ -20,5 +20,8 @@ namespace Infragistics.Win.UltraWinToolbars
         public SharedProps SharedProps { get; }
 
         public InstanceProps InstanceProps { get; }
+
+        /// <summary>The manager that holds the tool among its own tools, or null.</summary>
+        internal UltraToolbarsManager Manager { get; set; }
     }
 }

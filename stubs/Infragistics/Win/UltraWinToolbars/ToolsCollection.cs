@@ -8,6 +8,17 @@ namespace Infragistics.Win.UltraWinToolbars
     public class ToolsCollection : IEnumerable<ToolBase>
     {
         private readonly List<ToolBase> tools = new List<ToolBase>();
+        private readonly UltraToolbarsManager manager;
+
+        public ToolsCollection()
+        {
+        }
+
+        /// <summary>The manager's own tools: each tool added here belongs to that manager.</summary>
+        internal ToolsCollection(UltraToolbarsManager manager)
+        {
+            this.manager = manager;
+        }
 
         public int Count
         {
@@ -19,9 +30,27 @@ namespace Infragistics.Win.UltraWinToolbars
             get { return tools[index]; }
         }
 
+        /// <summary>The tool with the key (also "Tools(key)" in VB).</summary>
+        public ToolBase this[string key]
+        {
+            get { return tools.Find(t => t.Key == key); }
+        }
+
         public void AddRange(ToolBase[] newTools)
         {
-            tools.AddRange(newTools);
+            foreach (ToolBase tool in newTools) Add(tool);
+        }
+
+        public void Add(ToolBase tool)
+        {
+            if (manager != null) tool.Manager = manager;
+            tools.Add(tool);
+        }
+
+        /// <summary>Places the manager's tools of these keys here, in order (a menu's items).</summary>
+        public void AddToolRange(string[] keys)
+        {
+            foreach (string key in keys) tools.Add(new ButtonTool(key));
         }
 
         public IEnumerator<ToolBase> GetEnumerator()

@@ -9,10 +9,20 @@ namespace Infragistics.Win.UltraWinToolbars
         {
             Key = key;
             Tools = new ToolsCollection();
+            Settings = new ToolbarSettings();
         }
 
         public string Key { get; }
 
         public ToolsCollection Tools { get; }
+
+        public int DockedColumn { get; set; }
+
+        public int DockedRow { get; set; }
+
+        public ToolbarSettings Settings { get; }
+
+        /// <summary>The toolbar's caption.</summary>
+        public string Text { get; set; } = string.Empty;
     }
 }

@@ -1,16 +1,18 @@
 // Stand-in for Infragistics.Win.UltraWinToolbars.UltraToolbarsManager: the menus and toolbars of a
 // form: all its tools (Tools) and the toolbars that place them (Toolbars). The captions, tags and
-// tooltips of the tools are kept as set; showing the toolbars on a form (on plain ToolStrips) is
-// added by the parts whose forms carry toolbars.
+// tooltips of the tools are kept as set; the toolbars show on the form in its dock areas
+// (UltraToolbarsDockArea, on plain ToolStrips), popup menus on a ContextMenuStrip, and a click on a
+// tool raises ToolClick with the manager's tool of that key.
 using System.ComponentModel;
+using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinToolbars
 {
-    public class UltraToolbarsManager : Component
+    public class UltraToolbarsManager : Component, ISupportInitialize
     {
         public UltraToolbarsManager()
         {
-            Tools = new ToolsCollection();
+            Tools = new ToolsCollection(this);
             Toolbars = new ToolbarsCollection();
         }
 
@@ -22,5 +24,40 @@ namespace Infragistics.Win.UltraWinToolbars
         public ToolsCollection Tools { get; }
 
         public ToolbarsCollection Toolbars { get; }
+
+        public event ToolClickEventHandler ToolClick;
+
+        /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
+        public ImageList ImageListSmall { get; set; }
+
+        public ToolbarStyle Style { get; set; }
+
+        public int DesignerFlags { get; set; }
+
+        public int ShowFullMenusDelay { get; set; }
+
+        /// <summary>The form or control whose dock areas show the toolbars.</summary>
+        public Control DockWithinContainer { get; set; }
+
+        /// <summary>The manager's own tool of a key (the one whose SharedProps its instances show), or null.</summary>
+        internal ToolBase RootTool(string key)
+        {
+            foreach (ToolBase tool in Tools)
+                if (tool.Key == key) return tool;
+            return null;
+        }
+
+        internal void OnToolClick(ToolBase tool)
+        {
+            ToolClick?.Invoke(this, new ToolClickEventArgs(RootTool(tool.Key) ?? tool));
+        }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
     }
 }
