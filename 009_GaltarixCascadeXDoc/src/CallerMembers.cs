@@ -33,7 +33,7 @@ namespace Galtarix.Cascade.XDoc
         string PageClassificationResult { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(42)]
-        object PageIndexInSourceFile { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int PageIndexInSourceFile { get; }
 
         [DispId(43)]
         CscXDocRotationTypeEnum Rotation { get; [param: In] set; }
@@ -58,6 +58,12 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(50)]
         int YRes { get; }
+
+        [DispId(52)]
+        int BitsPerPixel { get; }
+
+        [DispId(53)]
+        bool IsImageLoaded { get; }
     }
 
     public partial class CscCDocPageClass
@@ -84,7 +90,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern string PageClassificationResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(42)]
-        public virtual extern object PageIndexInSourceFile { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int PageIndexInSourceFile { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(43)]
         public virtual extern CscXDocRotationTypeEnum Rotation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -109,6 +115,12 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(50)]
         public virtual extern int YRes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(52)]
+        public virtual extern int BitsPerPixel { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(53)]
+        public virtual extern bool IsImageLoaded { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscCDocPages
@@ -275,10 +287,10 @@ namespace Galtarix.Cascade.XDoc
     public partial interface ICscFieldStatistic
     {
         [DispId(1)]
-        object CorrectConfidentChars { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int CorrectConfidentChars { get; }
 
         [DispId(2)]
-        object CorrectUnconfidentChars { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int CorrectUnconfidentChars { get; }
 
         [DispId(3)]
         string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -287,10 +299,10 @@ namespace Galtarix.Cascade.XDoc
         bool FullKeyMode { get; }
 
         [DispId(5)]
-        object IncorrectConfidentChars { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IncorrectConfidentChars { get; }
 
         [DispId(6)]
-        object IncorrectUnconfidentChars { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IncorrectUnconfidentChars { get; }
 
         [DispId(7)]
         int Keystrokes { get; }
@@ -299,10 +311,10 @@ namespace Galtarix.Cascade.XDoc
     public partial class CscFieldStatisticClass
     {
         [DispId(1)]
-        public virtual extern object CorrectConfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int CorrectConfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object CorrectUnconfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int CorrectUnconfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -311,10 +323,10 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern bool FullKeyMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(5)]
-        public virtual extern object IncorrectConfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IncorrectConfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(6)]
-        public virtual extern object IncorrectUnconfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IncorrectUnconfidentChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(7)]
         public virtual extern int Keystrokes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -347,7 +359,7 @@ namespace Galtarix.Cascade.XDoc
         int Height { get; }
 
         [DispId(3)]
-        object IsBinary { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool IsBinary { get; }
 
         [DispId(4)]
         int SamplesPerPixel { get; }
@@ -531,6 +543,12 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(5)]
         int get_BestClassId([In] int Index);
+
+        [DispId(7)]
+        int get_FinalClassId([In] int Index);
+
+        [DispId(8)]
+        double get_Confidence([In] int ClassId);
     }
 
     public partial interface ICscUsrStatistic
@@ -2858,7 +2876,7 @@ namespace Galtarix.Cascade.XDoc
         int Height([In] int PageIndex);
 
         [DispId(18)]
-        string ID { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        int ID { get; }
 
         [DispId(19)]
         int Left([In] int PageIndex);
@@ -2888,7 +2906,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Height([In] int PageIndex);
 
         [DispId(18)]
-        public virtual extern string ID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern int ID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(19), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern int Left([In] int PageIndex);
@@ -3324,6 +3342,10 @@ namespace Galtarix.Cascade.XDoc
         [DispId(25)]
         void RefreshGuid();
 
+        [DispId(43)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocument Clone();
+
         [DispId(26)]
         void ReplacePageSourceFile([In, MarshalAs(UnmanagedType.BStr)] string FullName, [In, MarshalAs(UnmanagedType.BStr)] string Arg2, [In] int PdfPage, [In] int PdfPage2);
 
@@ -3455,6 +3477,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(25), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void RefreshGuid();
+
+        [DispId(43), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocument Clone();
 
         [DispId(26), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void ReplacePageSourceFile([In, MarshalAs(UnmanagedType.BStr)] string FullName, [In, MarshalAs(UnmanagedType.BStr)] string Arg2, [In] int PdfPage, [In] int PdfPage2);

@@ -19,7 +19,6 @@ using System.Linq;
 using System.ServiceModel;
 using Galtarix.CEBPM.Server.Repository.Connector.Diagnostics;
 using Agility.Server.Common.ErrorHandling;
-using Galtarix.ReWorks.CaptureDesktop.Utilities;
 
 namespace Galtarix.CEBPM.Server.Repository.Connector.Services
 {
@@ -267,7 +266,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
 						 (null
 						 , projectInfo.Identity.Id
 						 , (decimal)projectInfo.Identity.Version
-						 , projectInfo.Status == AgilityState.PublishedState
+						 , projectInfo.Status == (short)AgilityState.PublishedState
 						 , projectInfo.Name
 						 , projCategory
 						 , projectInfo.LockedBy != null
