@@ -1089,7 +1089,7 @@ namespace Galtarix.Cascade.XDoc
         bool TrainingNeeded { get; [param: In] set; }
 
         [DispId(86)]
-        bool Valid { get; }
+        bool Valid { get; [param: In] set; }
 
         [DispId(87)]
         bool Verified { get; }
@@ -1191,7 +1191,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern bool TrainingNeeded { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(86)]
-        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(87)]
         public virtual extern bool Verified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -3281,7 +3281,7 @@ namespace Galtarix.Cascade.XDoc
         CscXDocSequences DocSequences { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(6)]
-        string ExtractionClass { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string ExtractionClass { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         CscXDocFields Fields { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3387,7 +3387,7 @@ namespace Galtarix.Cascade.XDoc
         CscUsrStatistics UsrStatistics { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(38)]
-        bool Valid { get; }
+        bool Valid { get; [param: In] set; }
 
         [DispId(39)]
         CscXDocWords Words { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3417,7 +3417,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocSequences DocSequences { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(6)]
-        public virtual extern string ExtractionClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string ExtractionClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         public virtual extern CscXDocFields Fields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3523,7 +3523,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscUsrStatistics UsrStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(38)]
-        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(39)]
         public virtual extern CscXDocWords Words { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }

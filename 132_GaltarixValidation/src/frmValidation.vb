@@ -120,7 +120,7 @@ Public Class frmValidation
     End Sub
 
     Private Sub InternalShowHelp()
-        modHelp.ShowHelp(0, nCONTEXTID, System.Reflection.Assembly.GetEntryAssembly(), Main.m_sMsgBoxTitle, Main.m_sPrivateFolder)
+        modHelp.ShowCHMHelp(0, nCONTEXTID, System.Reflection.Assembly.GetEntryAssembly(), Main.m_sMsgBoxTitle, Main.m_sPrivateFolder)
     End Sub
 
     Private Sub frmValidation_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
@@ -212,7 +212,7 @@ Public Class frmValidation
 
 
     Private Sub CtlValidation1_DBLookupHelpCalled(HelpID As Integer) Handles CtlValidation1.DBLookupHelpCalled
-        modHelp.ShowHelp(0, nCONTEXTID_DBLOOKUP, System.Reflection.Assembly.GetEntryAssembly(), Main.m_sMsgBoxTitle, Main.m_sPrivateFolder)
+        modHelp.ShowCHMHelp(0, nCONTEXTID_DBLOOKUP, System.Reflection.Assembly.GetEntryAssembly(), Main.m_sMsgBoxTitle, Main.m_sPrivateFolder)
     End Sub
 
     Public Event NextDocPlease()

@@ -3457,7 +3457,7 @@ namespace Galtarix.Cascade.Engine
         public virtual string Text { get { return Get<string>("Text"); } set { Set("Text", value); } }
         public virtual int Top { get { return Get<int>("Top"); } set { Set("Top", value); } }
         public virtual bool TrainingNeeded { get { return Get<bool>("TrainingNeeded"); } set { Set("TrainingNeeded", value); } }
-        public virtual bool Valid { get { return Get<bool>("Valid"); } }
+        public virtual bool Valid { get { return Get<bool>("Valid"); } set { Set("Valid", value); } }
         public virtual bool Verified { get { return Get<bool>("Verified"); } }
         public virtual int Width { get { return Get<int>("Width"); } set { Set("Width", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocWords Words { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocWords>("Words", () => new CscXDocWordsClass()); } }
@@ -4241,7 +4241,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.ICscResult ClassificationResult { get { return Get<global::Galtarix.Cascade.XDoc.ICscResult>("ClassificationResult"); } set { Set("ClassificationResult", value); } }
         public virtual bool ClassificationUnconfident { get { return Get<bool>("ClassificationUnconfident"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocSequences DocSequences { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocSequences>("DocSequences", () => new CscXDocSequencesClass()); } }
-        public virtual string ExtractionClass { get { return Get<string>("ExtractionClass"); } }
+        public virtual string ExtractionClass { get { return Get<string>("ExtractionClass"); } set { Set("ExtractionClass", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocFields Fields { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocFields>("Fields", () => new CscXDocFieldsClass()); } }
         public virtual string FileName { get { return Get<string>("FileName"); } set { Set("FileName", value); } }
         public virtual string GUID { get { return Get<string>("GUID"); } }
@@ -4258,7 +4258,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int TimeExtraction { get { return Get<int>("TimeExtraction"); } set { Set("TimeExtraction", value); } }
         public virtual int TimeOCR { get { return Get<int>("TimeOCR"); } set { Set("TimeOCR", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscUsrStatistics UsrStatistics { get { return Child<global::Galtarix.Cascade.XDoc.CscUsrStatistics>("UsrStatistics", () => new CscUsrStatisticsClass()); } }
-        public virtual bool Valid { get { return Get<bool>("Valid"); } }
+        public virtual bool Valid { get { return Get<bool>("Valid"); } set { Set("Valid", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocWords Words { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocWords>("Words", () => new CscXDocWordsClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
         public virtual void CopyPages(global::Galtarix.Cascade.XDoc.CscXDocument XDoc, int Index, int Count) { var args = new object[] { XDoc, Index, Count }; Call("CopyPages", args); }

@@ -1,0 +1,10 @@
+// Stand-in for Infragistics.Win.UltraWinStatusBar.KeyStateDisplayStyle: how a key-state panel shows its key's state
+// (OnText: a text only while the key is on).
+
+namespace Infragistics.Win.UltraWinStatusBar
+{
+    public enum KeyStateDisplayStyle
+    {
+        OnText
+    }
+}

@@ -1,0 +1,42 @@
+// Stand-in for Infragistics.Win.UltraWinStatusBar.UltraStatusBar: the status bar along the bottom of a form, which
+// shows its Text and, right of it, its panels (drawn as plain text).
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinStatusBar
+{
+    public class UltraStatusBar : Control
+    {
+        public UltraStatusBar()
+        {
+            Panels = new StatusPanelsCollection(this);
+            Dock = DockStyle.Bottom;
+            Height = 23;
+            SetStyle(ControlStyles.ResizeRedraw, true);
+        }
+
+        public StatusPanelsCollection Panels { get; }
+
+        protected override void OnTextChanged(System.EventArgs e)
+        {
+            base.OnTextChanged(e);
+            Invalidate();
+        }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            var bounds = ClientRectangle;
+            for (int i = Panels.Count - 1; i >= 0; i--)
+            {
+                string text = Panels[i].ShownText;
+                int width = TextRenderer.MeasureText(text, Font).Width + 8;
+                var panel = new Rectangle(bounds.Right - width, bounds.Top, width, bounds.Height);
+                TextRenderer.DrawText(e.Graphics, text, Font, panel, ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.HorizontalCenter);
+                e.Graphics.DrawLine(SystemPens.ControlDark, panel.Left, panel.Top + 2, panel.Left, panel.Bottom - 2);
+                bounds.Width -= width;
+            }
+            TextRenderer.DrawText(e.Graphics, Text, Font, bounds, ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.EndEllipsis);
+        }
+    }
+}

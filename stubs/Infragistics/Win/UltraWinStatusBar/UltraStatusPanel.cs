@@ -1,0 +1,39 @@
+// Stand-in for Infragistics.Win.UltraWinStatusBar.UltraStatusPanel: one panel of a status bar, showing its text or,
+// for a key-state panel, the text of the state of its key.
+using System;
+
+namespace Infragistics.Win.UltraWinStatusBar
+{
+    public class UltraStatusPanel
+    {
+        private string text = string.Empty;
+
+        public UltraStatusPanel()
+        {
+            KeyStateInfo = new KeyStateInfo();
+            KeyStateInfo.Changed += (sender, e) => OnChanged();
+        }
+
+        public PanelStyle Style { get; set; }
+
+        public KeyStateInfo KeyStateInfo { get; }
+
+        public string Text
+        {
+            get { return text; }
+            set { text = value ?? string.Empty; OnChanged(); }
+        }
+
+        internal string ShownText
+        {
+            get { return Style == PanelStyle.KeyState ? KeyStateInfo.ShownText : Text; }
+        }
+
+        internal event EventHandler Changed;
+
+        private void OnChanged()
+        {
+            Changed?.Invoke(this, EventArgs.Empty);
+        }
+    }
+}
