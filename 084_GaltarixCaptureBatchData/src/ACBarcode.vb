@@ -72,3 +72,20 @@ Public Enum EBCBarcodeType          'maps with galtarix.core.Barcode3.Type enum
     EBCBarcodeTypeMaxiCode = 8192
     EBCBarcodeTypeQRCode = 16384
 End Enum
+
+''' <summary>
+''' A barcode that the capture host read on a page: its type, source, orientation, position on the page, size in
+''' pixels and text (made by EBCBarcodeReader.CreateACBarcode from the page's custom storage strings).
+''' </summary>
+Public Class ACBarcode
+    Public Property BarcodeType As ACBarcodeTypes
+    Public Property BarcodeSource As ACBarcodeSource
+    Public Property Orientation As ACBarcodeOrientation
+    Public Property IndexOnPage As Integer
+    Public Property PageIndex As Integer
+    Public Property Text As String
+    Public Property Left As Integer
+    Public Property Top As Integer
+    Public Property Height As Integer
+    Public Property Width As Integer
+End Class

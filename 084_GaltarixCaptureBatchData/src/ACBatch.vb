@@ -262,7 +262,7 @@ Public MustInherit Class ACBatch
     ''' </summary>
     Private Shared Sub InternalRejectAllDocumentsInFolder(ByVal oFolderElement As IACDataElement, ByVal sRejectionNote As String)
 
-        BatchLogger.LogDebug("ACBatch", "InternalRejectAllDocumentsInFolder", "Reject all documents in folder", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InternalRejectAllDocumentsInFolder", "Reject all documents in folder", MethodStartEnd.Start)
 
         ' Reject all documents within the folder
         InternalRejectAllDocuments(oFolderElement.FindChildElementByName("Documents").FindChildElementsByName("Document"), sRejectionNote)
@@ -279,13 +279,13 @@ Public MustInherit Class ACBatch
             Next
         End If
 
-        BatchLogger.LogDebug("ACBatch", "InternalRejectAllDocumentsInFolder", "Reject all documents in folder", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "InternalRejectAllDocumentsInFolder", "Reject all documents in folder", MethodStartEnd.End)
 
     End Sub
 
     Private Shared Sub InternalRejectAllDocuments(ByVal oColDocuments As IACDataElementCollection, ByVal sRejectionNote As String)
 
-        BatchLogger.LogDebug("ACBatch", "InternalRejectAllDocuments", "Reject all documents", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InternalRejectAllDocuments", "Reject all documents", MethodStartEnd.Start)
 
         If oColDocuments IsNot Nothing Then
             For nCount As Integer = 1 To oColDocuments.Count
@@ -301,7 +301,7 @@ Public MustInherit Class ACBatch
             Next
         End If
 
-        BatchLogger.LogDebug("ACBatch", "InternalRejectAllDocuments", "Reject all documents", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InternalRejectAllDocuments", "Reject all documents", MethodStartEnd.Start)
 
     End Sub
 
@@ -311,7 +311,7 @@ Public MustInherit Class ACBatch
     ''' Only the indexed folder list is emptied. The batch-level folder list keeps its entries.
     ''' </summary>
     Public Sub ClearAllFolders()
-        BatchLogger.LogDebug("ACBatch", "ClearAllFolders", "Delete all folders from internal list", MethodStartEnd.Undefined)
+        BatchLogger.LogDebug("ACBatch", "ClearAllFolders", "Delete all folders from internal list", MethodStartEnd.None)
         m_IndexedFolderList.Clear()
         m_IndexedFolderList = New List(Of ACFolder)()
     End Sub
@@ -411,7 +411,7 @@ Public MustInherit Class ACBatch
     ''' </summary>
     Public Sub SaveStatistics(ByVal newBatchState As DorvolinDbState)
 
-        BatchLogger.LogDebug("ACBatch", "SaveStatistics", "Save batch statistics", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "SaveStatistics", "Save batch statistics", MethodStartEnd.Start)
 
         'Save batch statistics as attributes of the batch elemen
         If m_nDocumentsCreated > 0 Then
@@ -441,14 +441,14 @@ Public MustInherit Class ACBatch
             End If
         Next
 
-        BatchLogger.LogDebug("ACBatch", "SaveStatistics", "Save batch statistics", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "SaveStatistics", "Save batch statistics", MethodStartEnd.End)
 
     End Sub
 
     Public Sub RefreshDocumentAttributes()
         ''Loop through all documents in the batch root and refresh the attributes
 
-        BatchLogger.LogDebug("ACBatch", "RefreshDocumentAttributes", "Refreshing the attributes of all documents in the batch root", MethodStartEnd.Undefined)
+        BatchLogger.LogDebug("ACBatch", "RefreshDocumentAttributes", "Refreshing the attributes of all documents in the batch root", MethodStartEnd.None)
 
         ' Only batch-level documents are refreshed, not those in folders.
         For i As Integer = 0 To m_DocumentList.Count - 1
@@ -536,7 +536,7 @@ Public MustInherit Class ACBatch
     ''' a 5-page document at 3 moves pages 4 and 5, and the original keeps pages 1 to 3.
     ''' </summary>
     Public Function SplitDocument(ByVal newDocGUID As String, ByVal nDocIdx As Integer, ByVal nSplitPage As Integer) As ACDocument
-        BatchLogger.LogDebug("ACBatch", "SplitDocument", "Split document at the specified position", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "SplitDocument", "Split document at the specified position", MethodStartEnd.Start)
         BatchLogger.LogDebug("ACBatch", "SplitDocument", String.Format("Guid: {0}; DocIndex: {1};SplitPage: {2}", newDocGUID, nDocIdx, nSplitPage))
 
         Dim oOriginalDoc As ACDocument = m_IndexedDocumentList(nDocIdx - 1)
@@ -585,7 +585,7 @@ Public MustInherit Class ACBatch
             MoveDocument(oNewACDoc, Me.m_DocumentList.IndexOf(oOriginalDoc) + 1 + 1)
         End If
 
-        BatchLogger.LogDebug("ACBatch", "SplitDocument", "Split document at the specified position", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "SplitDocument", "Split document at the specified position", MethodStartEnd.End)
 
         Return oNewACDoc
     End Function
@@ -633,7 +633,7 @@ Public MustInherit Class ACBatch
     ''' </summary>
     Public Function AddDocumentElement(ByVal oDocumentElement As IACDataElement, ByVal oParentFolder As ACFolder, Optional ByVal NewIndex As Integer = -1) As ACDocument
 
-        BatchLogger.LogDebug("ACBatch", "AddDocumentElement", "Add new document element to the batch", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "AddDocumentElement", "Add new document element to the batch", MethodStartEnd.Start)
 
         Dim sACFolder As String = String.Empty
 
@@ -664,7 +664,7 @@ Public MustInherit Class ACBatch
         ' The indexed list always appends, whatever position the document got in its parent.
         ' Indexed order therefore stops matching tree order after inserts.
         m_IndexedDocumentList.Add(oNewACDoc)
-        BatchLogger.LogDebug("ACBatch", "AddDocumentElement", "Add new document element to the batch", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "AddDocumentElement", "Add new document element to the batch", MethodStartEnd.End)
 
         Return oNewACDoc
     End Function
@@ -678,7 +678,7 @@ Public MustInherit Class ACBatch
 
         Dim oDocElement As IACDataElement
 
-        BatchLogger.LogDebug("ACBatch", "CreateDocumentElement", "Create KC data element for the document", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "CreateDocumentElement", "Create KC data element for the document", MethodStartEnd.Start)
 
         ' SupportsReporting is always True, so only an empty or Nothing GUID takes this
         ' branch.
@@ -693,7 +693,7 @@ Public MustInherit Class ACBatch
             End If
 
             IncrementDocumentsCreated()
-            BatchLogger.LogDebug("ACBatch", "CreateDocumentElement", "Create KC data element for the document", MethodStartEnd.EntryPoint)
+            BatchLogger.LogDebug("ACBatch", "CreateDocumentElement", "Create KC data element for the document", MethodStartEnd.Start)
             Return oDocElement
 
         Else
@@ -711,7 +711,7 @@ Public MustInherit Class ACBatch
             End If
 
             IncrementDocumentsCreated()
-            BatchLogger.LogDebug("ACBatch", "CreateDocumentElement", "Create KC data element for the document", MethodStartEnd.Ending)
+            BatchLogger.LogDebug("ACBatch", "CreateDocumentElement", "Create KC data element for the document", MethodStartEnd.End)
 
             Return oDocElement
         End If
@@ -725,7 +725,7 @@ Public MustInherit Class ACBatch
     Public Function AddPage(ByVal pageImage As CscImage, ByVal pageFilename As String, ByVal GUID As String, _
                             Optional ByVal nPos As Integer = -1) As ACPage
 
-        BatchLogger.LogDebug("ACBatch", "AddPage", "Add a page to the specified position", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "AddPage", "Add a page to the specified position", MethodStartEnd.Start)
         BatchLogger.LogDebug("ACBatch", "AddPage", String.Format("PageFilename: {0};GUID: {1};Position: {2}", pageFilename, GUID, nPos))
 
         Dim oParentElement As IACDataElement
@@ -734,22 +734,22 @@ Public MustInherit Class ACBatch
         If (Not SupportsReporting) OrElse (String.IsNullOrEmpty(GUID)) Then
             BatchLogger.LogDebug("ACBatch", "AddPage", "Batch does not support reporting")
 
-            BatchLogger.LogInformation("ACBatch", "AddPage", "Create page element", MethodStartEnd.EntryPoint)
+            BatchLogger.LogInformation("ACBatch", "AddPage", "Create page element", MethodStartEnd.Start)
 
             oParentElement = m_oBatchElement.FindChildElementByName("Pages")
             oPageElement = oParentElement.CreateChildElement("Page")
 
-            BatchLogger.LogInformation("ACBatch", "AddPage", "Create page element", MethodStartEnd.Ending)
+            BatchLogger.LogInformation("ACBatch", "AddPage", "Create page element", MethodStartEnd.End)
         Else
             BatchLogger.LogDebug("ACBatch", "AddPage", "Batch supports reporting")
 
-            BatchLogger.LogInformation("ACBatch", "AddPage", "Create page element", MethodStartEnd.EntryPoint)
+            BatchLogger.LogInformation("ACBatch", "AddPage", "Create page element", MethodStartEnd.Start)
 
             oParentElement = Me.BatchElement.FindChildElementByName("Pages")
             GUID = GuidConverter.FormatForCapture(GUID)
             oPageElement = oParentElement.CreateChildElement2("Page", GUID)
 
-            BatchLogger.LogInformation("ACBatch", "AddPage", "Create page element", MethodStartEnd.Ending)
+            BatchLogger.LogInformation("ACBatch", "AddPage", "Create page element", MethodStartEnd.End)
 
         End If
 
@@ -812,7 +812,7 @@ Public MustInherit Class ACBatch
             nTempPos = nPos - 1
         End If
 
-        BatchLogger.LogDebug("ACBatch", "AddPage", "Add a page to the specified position", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "AddPage", "Add a page to the specified position", MethodStartEnd.End)
 
         Return m_PageList(nTempPos)
     End Function
@@ -1151,7 +1151,7 @@ Public MustInherit Class ACBatch
 #Region "Folders"
 
     Friend Sub AddIndexedACFolder(ByVal oACFolder As ACFolder)
-        BatchLogger.LogDebug("ACBatch", "AddIndexedACFolder", "Add a new folder object to the indexed folder list", MethodStartEnd.Undefined)
+        BatchLogger.LogDebug("ACBatch", "AddIndexedACFolder", "Add a new folder object to the indexed folder list", MethodStartEnd.None)
 
         m_IndexedFolderList.Add(oACFolder)
         ' The internal index is the folder's 0-based slot in the indexed list.
@@ -1398,17 +1398,17 @@ Public MustInherit Class ACBatch
         If (Not SupportsReporting) OrElse (String.IsNullOrEmpty(GUID)) Then
             BatchLogger.LogDebug("ACBatch", "CreateChildFolderElement", "Batch does not support reporting")
 
-            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.EntryPoint)
+            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.Start)
             Dim oFoldersElement As IACDataElement = m_oBatchElement.FindChildElementByName("Folders")
-            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.Ending)
+            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.End)
 
             If oFoldersElement Is Nothing Then
                 BatchLogger.LogDebug("ACBatch", "CreateChildFolderElement", "Folder element is null")
 
-                BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.EntryPoint)
+                BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.Start)
                 m_oBatchElement.CreateChildElement("Folder")
                 oFoldersElement = m_oBatchElement.FindChildElementByName("Folders")
-                BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.Ending)
+                BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.End)
             End If
 
             oFolderElement = oFoldersElement.CreateChildElement("Folder")
@@ -1416,23 +1416,23 @@ Public MustInherit Class ACBatch
         Else
             BatchLogger.LogDebug("ACBatch", "CreateChildFolderElement", "Batch supports reporting")
 
-            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.EntryPoint)
+            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.Start)
             Dim oFoldersElement As IACDataElement = m_oBatchElement.FindChildElementByName("Folders")
-            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.Ending)
+            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.End)
 
             If oFoldersElement Is Nothing Then
                 BatchLogger.LogDebug("ACBatch", "CreateChildFolderElement", "Folder element is null")
 
-                BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.EntryPoint)
+                BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.Start)
                 m_oBatchElement.CreateChildElement("Folder")
                 oFoldersElement = m_oBatchElement.FindChildElementByName("Folders")
-                BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.Ending)
+                BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Get folder element by name", MethodStartEnd.End)
             End If
 
-            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Create child element", MethodStartEnd.EntryPoint)
+            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Create child element", MethodStartEnd.Start)
             GUID = GuidConverter.FormatForCapture(GUID)
             oFolderElement = oFoldersElement.CreateChildElement2("Folder", GUID)
-            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Create child element", MethodStartEnd.Ending)
+            BatchLogger.LogInformation("ACBatch", "CreateChildFolderElement", "Create child element", MethodStartEnd.End)
         End If
 
         Return oFolderElement
@@ -1500,7 +1500,7 @@ Public MustInherit Class ACBatch
     ''' </summary>
     Public Sub MoveDocument(ByVal oACDocument As ACDocument, ByVal nToIndex As Integer)
 
-        BatchLogger.LogDebug("ACBatch", "MoveDocument", "Move document", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "MoveDocument", "Move document", MethodStartEnd.Start)
 
         Dim nDocIndex As Integer
         Dim nAddToIndex As Integer
@@ -1561,7 +1561,7 @@ Public MustInherit Class ACBatch
 
         BatchLogger.LogDebug("ACBatch", "MoveDocument", String.Format("Refresh the document, DocGUID: {0}", oACDocument.DocumentGUID))
 
-        BatchLogger.LogDebug("ACBatch", "MoveDocument", "Move document", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "MoveDocument", "Move document", MethodStartEnd.End)
     End Sub
 
     ''' <summary>
@@ -1591,7 +1591,7 @@ Public MustInherit Class ACBatch
     ''' </summary>
     Public Sub InsertFolder(ByVal oACFolder As ACFolder, ByVal nInsertIndex As Integer)
 
-        BatchLogger.LogDebug("ACBatch", "InsertFolder", "Insert folder at the specified position", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InsertFolder", "Insert folder at the specified position", MethodStartEnd.Start)
 
         BatchLogger.LogInformation("ACBatch", "InsertFolder", "Find child element by name")
 
@@ -1611,7 +1611,7 @@ Public MustInherit Class ACBatch
         ' The folder is told its new 1-based position after list and element order agree.
         oACFolder.RefreshDataElement(nInsertIndex)
 
-        BatchLogger.LogDebug("ACBatch", "InsertFolder", "Insert folder at the specified position", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "InsertFolder", "Insert folder at the specified position", MethodStartEnd.End)
     End Sub
 
     ''' <summary>
@@ -1620,7 +1620,7 @@ Public MustInherit Class ACBatch
     ''' </summary>
     Public Sub MoveFolder(ByVal oACFolder As ACFolder, ByVal oBeforeACFolder As ACFolder)
 
-        BatchLogger.LogDebug("ACBatch", "MoveFolder", "Move folder on batch level before given folder", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "MoveFolder", "Move folder on batch level before given folder", MethodStartEnd.Start)
 
         BatchLogger.LogDebug("ACBatch", "MoveFolder", "Find child element by name")
 
@@ -1649,7 +1649,7 @@ Public MustInherit Class ACBatch
         Dim oACFolderNewIndex As Integer = m_FolderList.IndexOf(oACFolder) + 1
         oACFolder.RefreshDataElement(oACFolderNewIndex)
 
-        BatchLogger.LogDebug("ACBatch", "MoveFolder", "Move folder on batch level before given folder", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "MoveFolder", "Move folder on batch level before given folder", MethodStartEnd.End)
     End Sub
 
     ''' <summary>
@@ -1658,7 +1658,7 @@ Public MustInherit Class ACBatch
     ''' </summary>
     Public Sub MoveFolder(ByVal oACFolder As ACFolder, ByVal nToIndex As Integer)
 
-        BatchLogger.LogDebug("ACBatch", "MoveFolder", "Move folder on batch level to given position", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "MoveFolder", "Move folder on batch level to given position", MethodStartEnd.Start)
 
         If Not oACFolder.IsDeleted Then
 
@@ -1715,7 +1715,7 @@ Public MustInherit Class ACBatch
             Dim oACFolderNewIndex As Integer = m_FolderList.IndexOf(oACFolder) + 1
             oACFolder.RefreshDataElement(oACFolderNewIndex)
 
-            BatchLogger.LogDebug("ACBatch", "MoveFolder", "Move folder on batch level to given position", MethodStartEnd.Ending)
+            BatchLogger.LogDebug("ACBatch", "MoveFolder", "Move folder on batch level to given position", MethodStartEnd.End)
         End If
 
     End Sub
@@ -1726,7 +1726,7 @@ Public MustInherit Class ACBatch
     ''' </summary>
     Public Sub InsertFolder(ByVal oACFolder As ACFolder, ByVal oBeforeACFolder As ACFolder)
 
-        BatchLogger.LogDebug("ACBatch", "InsertFolder", "Insert folder at root level at specified position", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InsertFolder", "Insert folder at root level at specified position", MethodStartEnd.Start)
 
         BatchLogger.LogInformation("ACBatch", "InsertFolder", "Find child folder element by name")
 
@@ -1742,7 +1742,7 @@ Public MustInherit Class ACBatch
         ' RefreshDataElement takes the 1-based position, hence + 1 on the 0-based index.
         oACFolder.RefreshDataElement(nInsertIndex + 1)
 
-        BatchLogger.LogDebug("ACBatch", "InsertFolder", "Insert folder at root level at specified position", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "InsertFolder", "Insert folder at root level at specified position", MethodStartEnd.End)
     End Sub
 
 #End Region
@@ -1752,7 +1752,7 @@ Public MustInherit Class ACBatch
         'Helper function
         'Get collection of all documents in the given batch
         'oFolder may be Nothing
-        BatchLogger.LogDebug("ACBatch", "GetDocuments", "Return collection of all documents in the given batch", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "GetDocuments", "Return collection of all documents in the given batch", MethodStartEnd.Start)
 
         Dim oDocumentElements As IACDataElementCollection
         Dim oElement As IACDataElement
@@ -1763,7 +1763,7 @@ Public MustInherit Class ACBatch
             oElement = oFolder.FindChildElementByName("Documents")
         End If
 
-        BatchLogger.LogDebug("ACBatch", "GetDocuments", "Return collection of all documents in the given batch", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "GetDocuments", "Return collection of all documents in the given batch", MethodStartEnd.End)
         oDocumentElements = oElement.FindChildElementsByName("Document")
         Return oDocumentElements
     End Function
@@ -1776,7 +1776,7 @@ Public MustInherit Class ACBatch
         'Helper function
         'Get collection of all folders in the given batch
         'oFolder may be Nothing
-        BatchLogger.LogDebug("ACBatch", "GetFolders", "Return collection of all folders in the given batch", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "GetFolders", "Return collection of all folders in the given batch", MethodStartEnd.Start)
 
         Dim oFolderElements As IACDataElementCollection
         Dim oElement As IACDataElement
@@ -1795,7 +1795,7 @@ Public MustInherit Class ACBatch
             End Try
         End If
 
-        BatchLogger.LogDebug("ACBatch", "GetFolders", "Return collection of all folders in the given batch", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "GetFolders", "Return collection of all folders in the given batch", MethodStartEnd.End)
         oFolderElements = oElement.FindChildElementsByName("Folder")
 
         Return oFolderElements
@@ -1803,7 +1803,7 @@ Public MustInherit Class ACBatch
     End Function
 
     Private Sub InitializeBatchModules()
-        BatchLogger.LogDebug("ACBatch", "InitializeBatchModules", "Initialize batch modules", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InitializeBatchModules", "Initialize batch modules", MethodStartEnd.Start)
 
         m_oBatchModules = New List(Of ACBatchModule)
 
@@ -1815,12 +1815,12 @@ Public MustInherit Class ACBatch
             m_oBatchModules.Add(New ACBatchModule(oBatchModuleElement))
         Next
 
-        BatchLogger.LogDebug("ACBatch", "InitializeBatchModules", "Initialize batch modules", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "InitializeBatchModules", "Initialize batch modules", MethodStartEnd.End)
 
     End Sub
 
     Private Sub InitializeBatchFields()
-        BatchLogger.LogDebug("ACBatch", "InitializeBatchFields", "Initialize batch fields", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InitializeBatchFields", "Initialize batch fields", MethodStartEnd.Start)
 
         m_BatchFieldList = New DiagnosticSortedList(Of String, ACBatchField)
         Dim oBatchFieldElements As IACDataElementCollection = m_oBatchElement.FindChildElementByName("BatchFields").FindChildElementsByName("BatchField")
@@ -1833,13 +1833,13 @@ Public MustInherit Class ACBatch
             m_BatchFieldList.Add(ofield.Name, ofield)
         Next
 
-        BatchLogger.LogDebug("ACBatch", "InitializeBatchFields", "Initialize batch fields", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "InitializeBatchFields", "Initialize batch fields", MethodStartEnd.End)
 
     End Sub
 
     Private Sub InitializeBatchHistoryEntries()
 
-        BatchLogger.LogDebug("ACBatch", "InitializeBatchHistoryEntries", "Initialize batch history entries", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InitializeBatchHistoryEntries", "Initialize batch history entries", MethodStartEnd.Start)
 
         m_BatchHistoryEntryList = New List(Of ACBatchHistoryEntry)
         Dim oBatchHistoryEntryElements As IACDataElementCollection = m_oBatchElement.FindChildElementByName("BatchHistoryEntries").FindChildElementsByName("BatchHistoryEntry")
@@ -1851,7 +1851,7 @@ Public MustInherit Class ACBatch
             m_BatchHistoryEntryList.Add(objHistoryEntry)
         Next
 
-        BatchLogger.LogDebug("ACBatch", "InitializeBatchHistoryEntries", "Initialize batch history entries", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "InitializeBatchHistoryEntries", "Initialize batch history entries", MethodStartEnd.End)
 
     End Sub
 
@@ -1860,7 +1860,7 @@ Public MustInherit Class ACBatch
     ''' Replaces the loose page list with new ACPage objects numbered from 1 in element order.
     ''' </summary>
     Private Sub InitializePages()
-        BatchLogger.LogDebug("ACBatch", "InitializePages", "Initialize pages", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InitializePages", "Initialize pages", MethodStartEnd.Start)
 
         Dim nPage As Integer
         Dim oPagesElement As IACDataElementCollection = m_oBatchElement.FindChildElementByName("Pages").FindChildElementsByName("Page")
@@ -1876,18 +1876,18 @@ Public MustInherit Class ACBatch
             Next
         End If
 
-        BatchLogger.LogDebug("ACBatch", "InitializePages", "Initialize pages", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "InitializePages", "Initialize pages", MethodStartEnd.End)
     End Sub
 
     Private Sub RefreshLoosePages()
-        BatchLogger.LogDebug("ACBatch", "RefreshLoosePages", "Refresh loose pages", MethodStartEnd.Undefined)
+        BatchLogger.LogDebug("ACBatch", "RefreshLoosePages", "Refresh loose pages", MethodStartEnd.None)
         InitializePages()
     End Sub
 #End Region
 
 #Region "Documents"
     Public Sub RefreshBatchDocuments()
-        BatchLogger.LogDebug("ACBatch", "RefreshBatchDocuments", "Refresh batch documents", MethodStartEnd.Undefined)
+        BatchLogger.LogDebug("ACBatch", "RefreshBatchDocuments", "Refresh batch documents", MethodStartEnd.None)
         InitializeDocuments()
     End Sub
 
@@ -1896,7 +1896,7 @@ Public MustInherit Class ACBatch
     ''' are added later by InitializeFolders.
     ''' </summary>
     Private Sub InitializeDocuments()
-        BatchLogger.LogDebug("ACBatch", "InitializeDocuments", "Initialize documents", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InitializeDocuments", "Initialize documents", MethodStartEnd.Start)
 
         m_DocumentList = New List(Of ACDocument)
         m_IndexedDocumentList = New List(Of ACDocument)
@@ -1925,7 +1925,7 @@ Public MustInherit Class ACBatch
             Next nDocument
         End If
 
-        BatchLogger.LogDebug("ACBatch", "InitializeDocuments", "Initialize documents", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "InitializeDocuments", "Initialize documents", MethodStartEnd.End)
 
     End Sub
 #End Region
@@ -1937,7 +1937,7 @@ Public MustInherit Class ACBatch
     ''' folders only.
     ''' </summary>
     Private Sub InitializeFolders()
-        BatchLogger.LogDebug("ACBatch", "InitializeFolders", "Initialize folders", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "InitializeFolders", "Initialize folders", MethodStartEnd.Start)
 
         ' Reset the collection
         m_FolderList = New List(Of ACFolder)
@@ -1977,7 +1977,7 @@ Public MustInherit Class ACBatch
             Next
         End If
 
-        BatchLogger.LogDebug("ACBatch", "InitializeFolders", "Initialize folders", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "InitializeFolders", "Initialize folders", MethodStartEnd.End)
 
     End Sub
 #End Region
@@ -1990,7 +1990,7 @@ Public MustInherit Class ACBatch
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub Refresh()
-        BatchLogger.LogDebug("ACBatch", "Refresh", "Refresh pages, documents and folders recursively", MethodStartEnd.EntryPoint)
+        BatchLogger.LogDebug("ACBatch", "Refresh", "Refresh pages, documents and folders recursively", MethodStartEnd.Start)
 
         'Refresh content of batch
         InitializePages()
@@ -1999,7 +1999,7 @@ Public MustInherit Class ACBatch
         InitializeDocuments()
         InitializeFolders()
 
-        BatchLogger.LogDebug("ACBatch", "Refresh", "Refresh pages, documents and folders recursively", MethodStartEnd.Ending)
+        BatchLogger.LogDebug("ACBatch", "Refresh", "Refresh pages, documents and folders recursively", MethodStartEnd.End)
 
     End Sub
 #End Region

@@ -125,7 +125,7 @@ Public Class ACBatchManager
 
         _runtimeSession = _login.RuntimeSession
 
-        RaiseEvent Log(My.Resources.clsACBatchManager_lng.Info_BatchNotificationActive, "LoginToRuntimeSession", LogLevels.Information)
+        RaiseEvent Log(My.Resources.clsACBatchManager_lng.Info_BatchNotificationActive, "LoginToRuntimeSession", LogLevels.Info)
 
         ' Copies the validated user and station from the runtime session into the backend
         ' session.

@@ -32,7 +32,7 @@ Public Class ACBatchModule
     m_SiteName = oModuleElement.AttributeValue(ATTRIBVAL_SiteName)
     ' Enabled is the only attribute converted; the others keep the attribute text as read.
     m_Enabled = BoolConverter.Convert(oModuleElement.AttributeValue(ATTRIBVAL_Enabled))
-    BatchLogger.LogDebug("ACBatchModule", "CTOR", $"ModuleElement: {m_oModuleElement};ModuleID: {m_ModuleID};ExceptionalModuleID: {m_ExceptionModuleID};SiteGUID: {m_SiteGUID};SiteName: {m_SiteName};Enabled: {m_Enabled}", MethodStartEnd.Undefined, False)
+    BatchLogger.LogDebug("ACBatchModule", "CTOR", $"ModuleElement: {m_oModuleElement};ModuleID: {m_ModuleID};ExceptionalModuleID: {m_ExceptionModuleID};SiteGUID: {m_SiteGUID};SiteName: {m_SiteName};Enabled: {m_Enabled}", MethodStartEnd.None, False)
     BatchLogger.LogDebug("ACBatchModule", "CTOR", "Initialize KC batch modules", MethodStartEnd.[End], False)
   End Sub
 

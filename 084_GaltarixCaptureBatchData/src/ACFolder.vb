@@ -105,7 +105,7 @@ Public MustInherit Class ACFolder
         Me.InitializeDocuments()
         Me.InitializeFolders()
 
-        BatchLogger.LogDebug("ACFolder", "CTOR", String.Format("Initialize KC Folder FolderGUID: {0};Folder Class name: {1}", m_FolderGUID, m_FolderClassName), MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "CTOR", String.Format("Initialize KC Folder FolderGUID: {0};Folder Class name: {1}", m_FolderGUID, m_FolderClassName), MethodStartEnd.End)
     End Sub
 
 
@@ -174,7 +174,7 @@ Public MustInherit Class ACFolder
                 i -= 1
             End While
         End If
-        BatchLogger.LogDebug("ACFolder", "MergeFolders", "Merging the folders", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "MergeFolders", "Merging the folders", MethodStartEnd.End)
     End Sub
 
 
@@ -260,7 +260,7 @@ Public MustInherit Class ACFolder
         'Force KC to refresh the document jsut moved
         oACDocument.Refresh()
 
-        BatchLogger.LogDebug("ACFolder", "MoveDocument", "Moving document to new specified position in the folder", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "MoveDocument", "Moving document to new specified position in the folder", MethodStartEnd.End)
     End Sub
 
 
@@ -360,7 +360,7 @@ Public MustInherit Class ACFolder
             oDestFolder.RefreshDataElement(nAbsoluteIdx)
         End If
 
-        BatchLogger.LogDebug("ACFolder", "MoveFolder", String.Format("Move folder to index: {0}", nToIndex), MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "MoveFolder", String.Format("Move folder to index: {0}", nToIndex), MethodStartEnd.End)
     End Sub
 
     Public Sub MergeWith(ByVal oACFolder As ACFolder)
@@ -397,7 +397,7 @@ Public MustInherit Class ACFolder
         'Delete this folder - now empty
         oACFolder.Delete()
 
-        BatchLogger.LogDebug("ACFolder", "MergeWith", "Merging the folder with the actual one", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "MergeWith", "Merging the folder with the actual one", MethodStartEnd.End)
 
     End Sub
 
@@ -422,7 +422,7 @@ Public MustInherit Class ACFolder
         End If
         oACFolder.ParentFolder = Me
         oACFolder.RefreshDataElement(nFolderDataElementIdx)
-        BatchLogger.LogDebug("ACFolder", "InsertFolder", String.Format("Inserting folder at index: {0}", nInsertIndex), MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "InsertFolder", String.Format("Inserting folder at index: {0}", nInsertIndex), MethodStartEnd.End)
     End Sub
 
     Public Sub InsertFolder(ByVal oACFolder As ACFolder, ByVal oBeforeACFolder As ACFolder)
@@ -437,7 +437,7 @@ Public MustInherit Class ACFolder
         Me.m_FolderList.Insert(nFolderListIndexInsert, oACFolder)
         oACFolder.ParentFolder = Me
         oACFolder.RefreshDataElement(nFolderListIndexInsert + 1)
-        BatchLogger.LogDebug("ACFolder", "InsertFolder", "Inserting folder", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "InsertFolder", "Inserting folder", MethodStartEnd.End)
     End Sub
 
 
@@ -450,7 +450,7 @@ Public MustInherit Class ACFolder
         If Me.m_FolderList.Contains(oACFolder) Then
             Me.m_FolderList.Remove(oACFolder)
         End If
-        BatchLogger.LogDebug("ACFolder", "RemoveFolderFromList", "Removing folder from list", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "RemoveFolderFromList", "Removing folder from list", MethodStartEnd.End)
     End Sub
 
 
@@ -462,7 +462,7 @@ Public MustInherit Class ACFolder
         Dim oTargetCollection As IACDataElement
         oTargetCollection = Me.m_oFolderElement.FindChildElementByName("Documents")
         oDocNode.MoveToBack(oTargetCollection)
-        BatchLogger.LogDebug("ACFolder", "AddDocument", String.Format("Creating a document on batch level GUID:{0}", newDocGUID), MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "AddDocument", String.Format("Creating a document on batch level GUID:{0}", newDocGUID), MethodStartEnd.End)
         ' The element is placed at the end of this folder's documents before the batch builds
         ' and registers the ACDocument for it.
         Return Me.m_oACBatch.AddDocumentElement(oDocNode, Me, -1)
@@ -489,7 +489,7 @@ Public MustInherit Class ACFolder
         End If
         oACDocument.ParentFolder = Me
         oACDocument.Refresh()
-        BatchLogger.LogDebug("ACFolder", "InsertDocument", String.Format("Insert a document at index: {0}", nInsertIdx), MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "InsertDocument", String.Format("Insert a document at index: {0}", nInsertIdx), MethodStartEnd.End)
     End Sub
 
 
@@ -506,7 +506,7 @@ Public MustInherit Class ACFolder
         Me.m_DocumentList.Insert(nDocListIndex, oACDocument)
         oACDocument.ParentFolder = Me
         oACDocument.Refresh()
-        BatchLogger.LogDebug("ACFolder", "InsertDocument", "Insert a document", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "InsertDocument", "Insert a document", MethodStartEnd.End)
     End Sub
 
 
@@ -815,7 +815,7 @@ Public MustInherit Class ACFolder
         Dim oNewFolderElement As IACDataElement = Me.m_oACBatch.CreateChildFolderElement(GUID)
 
         oTargetCollection = Me.m_oFolderElement.FindChildElementByName(XML_Collection)
-        BatchLogger.LogInformation("ACFolder", "CreateChildFolder", "Create folder element in batch root", MethodStartEnd.Finish)
+        BatchLogger.LogInformation("ACFolder", "CreateChildFolder", "Create folder element in batch root", MethodStartEnd.End)
 
         BatchLogger.LogInformation("ACFolder", "CreateChildFolder", "Move the new folder to last position of current folder", MethodStartEnd.None)
         oNewFolderElement.MoveToBack(oTargetCollection)
@@ -840,7 +840,7 @@ Public MustInherit Class ACFolder
         ' The new element was moved to the end, so its 1-based position equals the new count.
         oChildACFolder.RefreshDataElement(nFolderKCIdx)
 
-        BatchLogger.LogDebug("ACFolder", "CreateChildFolder", String.Format("Create a sub-folder GUID: {0}", GUID), MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "CreateChildFolder", String.Format("Create a sub-folder GUID: {0}", GUID), MethodStartEnd.End)
         Return oChildACFolder
 
     End Function
@@ -865,7 +865,7 @@ Public MustInherit Class ACFolder
             m_oACBatch.RemoveFolderFromList(Me)
         End If
 
-        BatchLogger.LogDebug("ACFolder", "SetDeleted", "Mark this folder as deleted", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "SetDeleted", "Mark this folder as deleted", MethodStartEnd.End)
     End Sub
 
     Public Sub Delete()
@@ -890,7 +890,7 @@ Public MustInherit Class ACFolder
 
         DeleteChildFolders()
 
-        BatchLogger.LogDebug("ACFolder", "Delete", "Delete the corresponding folder", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "Delete", "Delete the corresponding folder", MethodStartEnd.End)
     End Sub
 
     '''
@@ -922,7 +922,7 @@ Public MustInherit Class ACFolder
             ' child data element is deleted separately.
             oFolder.SetDeleted()
         Next
-        BatchLogger.LogDebug("ACFolder", "DeleteChildFolders", "Recursively delete all the folders with documents in it", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "DeleteChildFolders", "Recursively delete all the folders with documents in it", MethodStartEnd.End)
     End Sub
 
     Public ReadOnly Property IsDeleted() As Boolean
@@ -994,7 +994,7 @@ Public MustInherit Class ACFolder
             FindChildElementByName(XML_Collection).
             FindChildElementsByName(XML_Name).Item(nElementIndex)
 
-        BatchLogger.LogDebug("ACFolder", "GetDataElementByIndex", "Get data element by index", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "GetDataElementByIndex", "Get data element by index", MethodStartEnd.End)
         Return oDoc
 
     End Function
@@ -1023,7 +1023,7 @@ Public MustInherit Class ACFolder
         End If
 
 
-        BatchLogger.LogDebug("ACFolder", "InitializeFields", "Initializing fields", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "InitializeFields", "Initializing fields", MethodStartEnd.End)
     End Sub
 
     '''
@@ -1054,7 +1054,7 @@ Public MustInherit Class ACFolder
                 End If
             Next
         End If
-        BatchLogger.LogDebug("ACFolder", "InitializeDocuments", "Initializing documents", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "InitializeDocuments", "Initializing documents", MethodStartEnd.End)
     End Sub
 
     '''
@@ -1065,7 +1065,7 @@ Public MustInherit Class ACFolder
         Dim oDocsCol As IACDataElementCollection = Me.m_oFolderElement.
             FindChildElementByName("Documents").
             FindChildElementsByName("Document")
-        BatchLogger.LogInformation("ACFolder", "GetDocuments", "Get document collection from KC", MethodStartEnd.Finish)
+        BatchLogger.LogInformation("ACFolder", "GetDocuments", "Get document collection from KC", MethodStartEnd.End)
         Return oDocsCol
     End Function
 
@@ -1090,7 +1090,7 @@ Public MustInherit Class ACFolder
                 Me.m_FolderList.Add(oChildACfolder)
             Next
         End If
-        BatchLogger.LogDebug("ACFolder", "InitializeFolders", "Initializing folders", MethodStartEnd.Finish)
+        BatchLogger.LogDebug("ACFolder", "InitializeFolders", "Initializing folders", MethodStartEnd.End)
     End Sub
 
 
@@ -1114,7 +1114,7 @@ Public MustInherit Class ACFolder
         End Try
 
         Dim oFolders As IACDataElementCollection = oFoldersRef.FindChildElementsByName(XML_Name)
-        BatchLogger.LogInformation("ACFolder", "GetFolders", "Get folder collection from KC", MethodStartEnd.Finish)
+        BatchLogger.LogInformation("ACFolder", "GetFolders", "Get folder collection from KC", MethodStartEnd.End)
         Return oFolders
     End Function
 

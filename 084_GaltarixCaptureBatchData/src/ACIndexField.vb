@@ -102,7 +102,7 @@ Public Class ACIndexField
                 m_DataElement.AttributeValue(ATTRIBVAL_AutoIndexed) = BoolConverter.ConvertBack(Value)
                 m_AutoIndexed = Value
             End If
-            BatchLogger.LogDebug(NameOf(ACIndexField), ATTRIBVAL_AutoIndexed, $"Setting AutoIndexing to: {Value}", MethodStartEnd.Middle)
+            BatchLogger.LogDebug(NameOf(ACIndexField), ATTRIBVAL_AutoIndexed, $"Setting AutoIndexing to: {Value}", MethodStartEnd.None)
         End Set
     End Property
 
@@ -119,7 +119,7 @@ Public Class ACIndexField
                 m_DataElement.AttributeValue(ATTRIBVAL_Confidence) = CStr(Value)
                 m_Confidence = Value
             End If
-            BatchLogger.LogDebug(NameOf(ACIndexField), ATTRIBVAL_Confidence, $"Setting Confidence to: {Value}", MethodStartEnd.Middle)
+            BatchLogger.LogDebug(NameOf(ACIndexField), ATTRIBVAL_Confidence, $"Setting Confidence to: {Value}", MethodStartEnd.None)
         End Set
     End Property
 
@@ -149,7 +149,7 @@ Public Class ACIndexField
                 m_ZoneTop = Value
             End If
         End If
-        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(SetZoneTop), $"Setting ZoneTop to: {Value}", MethodStartEnd.Middle)
+        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(SetZoneTop), $"Setting ZoneTop to: {Value}", MethodStartEnd.None)
     End Sub
 
     ''' <summary>
@@ -174,7 +174,7 @@ Public Class ACIndexField
                 m_ZoneLeft = Value
             End If
         End If
-        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(SetZoneLeft), $"Setting ZoneLeft to: {Value}", MethodStartEnd.Middle)
+        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(SetZoneLeft), $"Setting ZoneLeft to: {Value}", MethodStartEnd.None)
     End Sub
 
     ''' <summary>
@@ -199,7 +199,7 @@ Public Class ACIndexField
                 m_ZoneWidth = Value
             End If
         End If
-        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(SetZoneWidth), $"Setting ZoneWidth to: {Value}", MethodStartEnd.Middle)
+        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(SetZoneWidth), $"Setting ZoneWidth to: {Value}", MethodStartEnd.None)
     End Sub
 
     ''' <summary>
@@ -224,7 +224,7 @@ Public Class ACIndexField
                 m_ZoneHeight = Value
             End If
         End If
-        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(SetZoneHeight), $"Setting ZoneHeight to: {Value}", MethodStartEnd.Middle)
+        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(SetZoneHeight), $"Setting ZoneHeight to: {Value}", MethodStartEnd.None)
     End Sub
 
     ''' <summary>
@@ -242,7 +242,7 @@ Public Class ACIndexField
                 m_DataElement.AttributeValue(ATTRIBVAL_PageNumber) = CStr(Value)
                 m_PageNumber = Value
             End If
-            BatchLogger.LogDebug(NameOf(ACIndexField), ATTRIBVAL_PageNumber, $"Setting PageNumber to: {Value}", MethodStartEnd.Middle)
+            BatchLogger.LogDebug(NameOf(ACIndexField), ATTRIBVAL_PageNumber, $"Setting PageNumber to: {Value}", MethodStartEnd.None)
         End Set
     End Property
 
@@ -264,7 +264,7 @@ Public Class ACIndexField
                 m_DataElement.AttributeValue(ATTRIBVAL_Value) = Value
                 m_Value = Value
             End If
-            BatchLogger.LogDebug(NameOf(ACIndexField), "DataElementName", $"Setting DataElementName to: {Value}", MethodStartEnd.Middle)
+            BatchLogger.LogDebug(NameOf(ACIndexField), "DataElementName", $"Setting DataElementName to: {Value}", MethodStartEnd.None)
         End Set
     End Property
 
@@ -292,7 +292,7 @@ Public Class ACIndexField
             If sm_UserChangedSupported Then
                 m_DataElement.AttributeValue(ATTRIBVAL_UserChanged) = BoolConverter.ConvertBack(newValue)
             End If
-            BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(SetUserChanged), $"Setting {NameOf(SetUserChanged)} to: {Value}", MethodStartEnd.Middle)
+            BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(SetUserChanged), $"Setting {NameOf(SetUserChanged)} to: {Value}", MethodStartEnd.None)
         End If
     End Sub
 
@@ -314,7 +314,7 @@ Public Class ACIndexField
                     newValue As String,
                     newValid As Boolean,
                     newUserChanged As Boolean) As IAttributeValueColl
-        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateFieldValueOnlyForBulkUpdate), $"Tablename: {tableName}", MethodStartEnd.Middle)
+        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateFieldValueOnlyForBulkUpdate), $"Tablename: {tableName}", MethodStartEnd.None)
         Dim attributes As AttributeValueColl = New AttributeValueColl()
         Dim newAttributes As IAttributeValueColl
         ' Valid and UserChanged are only sent when the value itself changed. If the value is
@@ -330,7 +330,7 @@ Public Class ACIndexField
             End If
 
             If sm_UserChangedSupported Then
-                BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateFieldValueOnlyForBulkUpdate), "User changed supported", MethodStartEnd.Middle)
+                BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateFieldValueOnlyForBulkUpdate), "User changed supported", MethodStartEnd.None)
                 attributes.Add(CreateBoolAttribute(ATTRIBVAL_UserChanged, newUserChanged))
             End If
 
@@ -365,7 +365,7 @@ Public Class ACIndexField
                 yRes As Integer,
                 newValid As Boolean,
                 newUserChanged As Boolean) As IAttributeValueColl
-        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateFieldForBulkUpdate), $"Table name: {tableName}", MethodStartEnd.Middle)
+        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateFieldForBulkUpdate), $"Table name: {tableName}", MethodStartEnd.None)
         Dim attributes As AttributeValueColl = New AttributeValueColl()
         Dim newAttributes As IAttributeValueColl
         ' Cached fields are updated as each attribute is queued, before the caller writes the
@@ -391,7 +391,7 @@ Public Class ACIndexField
             m_AutoIndexed = newAutoIndexed
         End If
 
-        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateFieldForBulkUpdate), $"Create zone attributes", MethodStartEnd.Middle)
+        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateFieldForBulkUpdate), $"Create zone attributes", MethodStartEnd.None)
         ' Left and width use the horizontal resolution, top and height the vertical one.
         ' Swapping them gives wrong BMU values on images with unequal DPI.
         CreateZoneAttribute(attributes, newZoneLeft, xRes, ATTRIBVAL_ZoneLeft, m_ZoneLeft)
@@ -410,7 +410,7 @@ Public Class ACIndexField
         ' UserChanged is added whenever supported, even when nothing else changed. In that
         ' case the count below is always above zero and a set is always returned.
         If sm_UserChangedSupported Then
-            BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateFieldForBulkUpdate), "User changes supported", MethodStartEnd.Middle)
+            BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateFieldForBulkUpdate), "User changes supported", MethodStartEnd.None)
             attributes.Add(CreateBoolAttribute(ATTRIBVAL_UserChanged, newUserChanged))
         End If
 
@@ -467,7 +467,7 @@ Public Class ACIndexField
     End Function
 
     Private Shared Function CreateAttribute(name As String, value As String) As INameValuePair
-        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateAttribute), $"Attribute name: {name}", MethodStartEnd.Middle)
+        BatchLogger.LogDebug(NameOf(ACIndexField), NameOf(CreateAttribute), $"Attribute name: {name}", MethodStartEnd.None)
         Dim oAttr As INameValuePair
         oAttr = New NameValuePair
         oAttr.Name = name

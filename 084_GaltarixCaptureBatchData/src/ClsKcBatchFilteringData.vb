@@ -37,7 +37,7 @@ Public Class clsKCBatchFilteringData
         Set(ByVal value As Boolean)
             _enabled = value
             ' This logs on every set, including when a deserializer assigns the value.
-            ApplicationLogger.LogDebug("clsKCBatchFilteringData", "FilteringEnabled", String.Format("Filtering enabled ? {0}", _enabled), MethodStartEnd.NoAction)
+            ApplicationLogger.LogDebug("clsKCBatchFilteringData", "FilteringEnabled", String.Format("Filtering enabled ? {0}", _enabled), MethodStartEnd.None)
         End Set
     End Property
 
@@ -47,10 +47,10 @@ Public Class clsKCBatchFilteringData
 #Region "constructors"
 
     Public Sub New()
-        ApplicationLogger.LogDebug("clsKCBatchFilteringData", "CTOR", "Initialize KC", MethodStartEnd.MethodStarts)
+        ApplicationLogger.LogDebug("clsKCBatchFilteringData", "CTOR", "Initialize KC", MethodStartEnd.Start)
         _filterCriteriaList = New List(Of FilterCriteria)
         _enabled = False
-        ApplicationLogger.LogDebug("clsKCBatchFilteringData", "CTOR", "Initialize KC", MethodStartEnd.MethodEnds)
+        ApplicationLogger.LogDebug("clsKCBatchFilteringData", "CTOR", "Initialize KC", MethodStartEnd.End)
     End Sub
 
 #End Region

@@ -36,7 +36,7 @@ Public Class Logger
 
     Public Shared ReadOnly Property LocalLogFilePath As String
         Get
-            Return Galtarix.Capture.Common.ACApplication.LocalPath & "\" & LOGFILEFOLDER
+            Return ACApplication.LocalPath & "\" & LOGFILEFOLDER
         End Get
     End Property
 

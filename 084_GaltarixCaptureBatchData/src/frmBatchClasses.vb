@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Galtarix.Mailroom.Logger
 Imports Galtarix.Mailroom.Common.modMain
 Imports Galtarix.Shared.modHelp
