@@ -374,10 +374,10 @@ Public Class ACBatchMapping
 
         iOneDocClass = m_oBatchClassRuntime.GetACDocClassByIndex(i)
 
-        sACResultFieldName = modXML.GetCSSValue(iOneDocClass.DataElement, modXML.CSSType.ACDocClass, m_sCSSPrefix & "TM.ClassificationResultIndexField")
-        sCSS_DC_TABLEFIELDS = modXML.GetCSSValue(iOneDocClass.DataElement, modXML.CSSType.ACDocClass, m_sCSSPrefix & "TM.ExtractionFields")
-        sCSS_FT_TMCLASS = modXML.GetCSSValue(iOneDocClass.DataElement, modXML.CSSType.ACDocClass, m_sCSSPrefix & "TM.Tables")
-        sDisplayFields = modXML.GetCSSValue(iOneDocClass.DataElement, modXML.CSSType.ACDocClass, m_sCSSPrefix & "TM.DocumentClassDisplayFields")
+        sACResultFieldName = modXML.GetCSSValue(iOneDocClass.DataElement, modXML.CSSType.cssDocumentClass, m_sCSSPrefix & "TM.ClassificationResultIndexField")
+        sCSS_DC_TABLEFIELDS = modXML.GetCSSValue(iOneDocClass.DataElement, modXML.CSSType.cssDocumentClass, m_sCSSPrefix & "TM.ExtractionFields")
+        sCSS_FT_TMCLASS = modXML.GetCSSValue(iOneDocClass.DataElement, modXML.CSSType.cssDocumentClass, m_sCSSPrefix & "TM.Tables")
+        sDisplayFields = modXML.GetCSSValue(iOneDocClass.DataElement, modXML.CSSType.cssDocumentClass, m_sCSSPrefix & "TM.DocumentClassDisplayFields")
 
         oDocClassFieldMapping = New ACDocClassFieldMapping(iOneDocClass)
         m_DocClassFieldMappings.Add(iOneDocClass.Name.ToLower(), oDocClassFieldMapping)
@@ -411,7 +411,7 @@ Public Class ACBatchMapping
         iOneFolder = m_oBatchClassRuntime.GetACFolderClassByIndex(i)
 
         sFolderFields = ""
-        sFolderFields = modXML.GetCSSValue(iOneFolder.DataElement, modXML.CSSType.Batch, m_sCSSPrefix & "TM.FolderFields")
+        sFolderFields = modXML.GetCSSValue(iOneFolder.DataElement, modXML.CSSType.cssFolderClass, m_sCSSPrefix & "TM.FolderFields")
 
         oFolderMapping = New ACFolderMapping(iOneFolder)
 

@@ -66,6 +66,6 @@ End Property
         BatchLogger.LogDebug("ACFolderFieldMapping", "CTOR", "Initialize KC folder field mapping", MethodStartEnd.Start, False)
 m_ACFolderFieldName = sACFolderFieldName
 m_bExistsInAC = bExistsInAC
-        BatchLogger.LogDebug("ACFolderFieldMapping", "CTOR", "Initialize KC folder field mapping", MethodStartEnd.Finish, False)
+        BatchLogger.LogDebug("ACFolderFieldMapping", "CTOR", "Initialize KC folder field mapping", MethodStartEnd.End, False)
     End Sub
 End Class

@@ -68,7 +68,7 @@ Public Class ACResultMapping
             End If
         End If
 
-        BatchLogger.LogDebug("ACResultMapping", "GetDisplayTextTemplate", "Get the template for the display text of the current result mapping", MethodStartEnd.Finish, False)
+        BatchLogger.LogDebug("ACResultMapping", "GetDisplayTextTemplate", "Get the template for the display text of the current result mapping", MethodStartEnd.End, False)
         Return sTemplate
     End Function
 

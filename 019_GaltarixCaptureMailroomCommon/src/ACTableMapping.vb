@@ -31,7 +31,7 @@ Public Class ACTableMapping
                 m_oColInfos.Values.Item(i).ACColName = ""
             End If
         Next i
-        BatchLogger.LogDebug("ACTableMapping", "UnAssignColumn", "Remove the CscColumnName from the column specified by the KC Column name", MethodStartEnd.Finish, False)
+        BatchLogger.LogDebug("ACTableMapping", "UnAssignColumn", "Remove the CscColumnName from the column specified by the KC Column name", MethodStartEnd.End, False)
     End Sub
 
     ''' <summary>
@@ -65,7 +65,7 @@ Public Class ACTableMapping
             oColInfo.ExistsInAC = False
             m_oColInfos.Add(oColInfo.ACColName.ToLower, oColInfo)
         End If
-        BatchLogger.LogDebug("ACTableMapping", "AssignColumn", "Assign the specified global column id to the col info object", MethodStartEnd.Finish, False)
+        BatchLogger.LogDebug("ACTableMapping", "AssignColumn", "Assign the specified global column id to the col info object", MethodStartEnd.End, False)
     End Sub
 
     Public Property TableModelName() As String
@@ -119,7 +119,7 @@ Public Class ACTableMapping
                 End If
             Next j
         Next i
-        BatchLogger.LogDebug("ACTableMapping", "InitTableMappingForRuntime", "Initialize the table mapping object from given CSS", MethodStartEnd.Finish, False)
+        BatchLogger.LogDebug("ACTableMapping", "InitTableMappingForRuntime", "Initialize the table mapping object from given CSS", MethodStartEnd.End, False)
     End Sub
 
     ''' <summary>
@@ -141,7 +141,7 @@ Public Class ACTableMapping
             oColInfo.ExistsInAC = True
             m_oColInfos.Add(oColInfo.ACColName.ToLower, oColInfo)
         Next i
-        BatchLogger.LogDebug("ACTableMapping", "InitColumnsForSetup", "Initialize the columns info collection for setup", MethodStartEnd.Finish, False)
+        BatchLogger.LogDebug("ACTableMapping", "InitColumnsForSetup", "Initialize the columns info collection for setup", MethodStartEnd.End, False)
     End Sub
 
     ''' <summary>
@@ -176,7 +176,7 @@ Public Class ACTableMapping
                 Next j
             Next i
         End If
-        BatchLogger.LogDebug("ACTableMapping", "InitTableMappingForSetup", "Insert the information to the already existing columns", MethodStartEnd.Finish, False)
+        BatchLogger.LogDebug("ACTableMapping", "InitTableMappingForSetup", "Insert the information to the already existing columns", MethodStartEnd.End, False)
     End Sub
 
     ''' <summary>

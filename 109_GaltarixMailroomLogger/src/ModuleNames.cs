@@ -14,6 +14,8 @@ namespace Galtarix.Mailroom.Logger
         Validation,
         Verification,
         Correction,
-        KBLS
+        KBLS,
+        /// <summary>A module of none of these kinds (019's batch logging of an unknown log file prefix).</summary>
+        None
     }
 }

@@ -31,7 +31,7 @@ Public Module BatchLogging
 
       ' Only a validation module with an instance above 0 gets the instance in the name. For
       ' example, prefix "VAL", instance 2 and batch "B17" give "VAL#2_B17", otherwise "VAL_B17".
-      Dim completePrefix = If(moduleName = ModuleNames.ValidationModule And instance > 0,
+      Dim completePrefix = If(moduleName = ModuleNames.Validation And instance > 0,
         $"{prefix}#{instance}_{batchId}",
         $"{prefix}_{batchId}")
       ' The module name is the key. EndBatchLogging passes the same string to DeInit, so both must
@@ -54,16 +54,16 @@ Public Module BatchLogging
       ' Order matters because the first match wins. A prefix containing both "VAL" and "DR" counts
       ' as validation.
       If iOem.LogFilePrefix.Contains("VAL") Then
-         Return ModuleNames.ValidationModule
+         Return ModuleNames.Validation
       End If
       If iOem.LogFilePrefix.Contains("VER") Then
-         Return ModuleNames.VerificationModule
+         Return ModuleNames.Verification
       End If
       If iOem.LogFilePrefix.Contains("COR") Then
-         Return ModuleNames.CorrectionModule
+         Return ModuleNames.Correction
       End If
       If iOem.LogFilePrefix.Contains("DR") Then
-         Return ModuleNames.DRModule
+         Return ModuleNames.DocReview
       End If
       Return ModuleNames.None
    End Function
