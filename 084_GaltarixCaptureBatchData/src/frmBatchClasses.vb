@@ -10,6 +10,15 @@ Public Class frmBatchClasses
     Private m_MsgBoxTitle As String
     Private m_PrivateFolder As String
     Const nContextID As Integer = 4030
+    Private m_help As Galtarix.Transformation.Shared.Help
+
+    ''' <summary>
+    ''' The dialog whose help is the module's web help.
+    ''' </summary>
+    Public Sub New(ByVal srcAvailableClassesList As Generic.List(Of String), ByVal srcSelectedClassesList As Generic.List(Of String), ByVal MsgBoxTitle As String, ByVal help As Galtarix.Transformation.Shared.Help)
+        Me.New(srcAvailableClassesList, srcSelectedClassesList, MsgBoxTitle, String.Empty)
+        m_help = help
+    End Sub
 
     Public Sub New(ByVal srcAvailableClassesList As Generic.List(Of String), ByVal srcSelectedClassesList As Generic.List(Of String), ByVal MsgBoxTitle As String, ByVal PrivateFolder As String, Optional ByVal sModuleName As String = "")
         ApplicationLogger.LogDebug("frmBatchClasses", "CTOR", "Initialize batch class", MethodStartEnd.Start)
@@ -191,6 +200,10 @@ Public Class frmBatchClasses
         ApplicationLogger.LogDebug("frmBatchClasses", "InternalHelp", "Show help", MethodStartEnd.None)
         ' Passes the help context ID, the module name and the help root taken from the
         ' "Transformation" registry path.
+        If m_help IsNot Nothing Then
+            m_help.Show(nContextID)
+            Return
+        End If
         ShowWebHelp(nContextID, m_sModuleName, GetWebHelpRegistryPath("Transformation"), "HelpRootPath", m_MsgBoxTitle)
     End Sub
 

@@ -1,5 +1,5 @@
 Imports Galtarix.Capture.BatchData
-Imports Galtarix.Transformation.Help
+Imports Galtarix.Transformation.Shared
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinGrid
 Imports Infragistics.Win.UltraWinToolbars
@@ -164,7 +164,7 @@ Public Class BatchFilter
     End Sub
 
     Public Function GetCriteriaBatchFieldName() As String
-        ApplicationLogger.LogDebug(THIS_FILE, "GetCriteriaBatchFieldName", "Get selected field name in 'Batch Field' criteria", MethodStartEnd.StartMethod)
+        ApplicationLogger.LogDebug(THIS_FILE, "GetCriteriaBatchFieldName", "Get selected field name in 'Batch Field' criteria", MethodStartEnd.Start)
 
         Dim batchFieldName As String = String.Empty
 
@@ -183,7 +183,7 @@ Public Class BatchFilter
             End If
         End If
 
-        ApplicationLogger.LogDebug(THIS_FILE, "GetCriteriaBatchFieldName", "Get selected field name in 'Batch Field' criteria: " & batchFieldName, MethodStartEnd.EndMethod)
+        ApplicationLogger.LogDebug(THIS_FILE, "GetCriteriaBatchFieldName", "Get selected field name in 'Batch Field' criteria: " & batchFieldName, MethodStartEnd.End)
 
         Return batchFieldName
     End Function
@@ -203,7 +203,7 @@ Public Class BatchFilter
     End Sub
 
     Private Sub grid_AfterCellListCloseUp(sender As Object, e As CellEventArgs) Handles grid.AfterCellListCloseUp
-        ApplicationLogger.LogDebug(THIS_FILE, "grid_AfterCellListCloseUp", "Clear cells for the row when criteria value is changed", MethodStartEnd.StartMethod)
+        ApplicationLogger.LogDebug(THIS_FILE, "grid_AfterCellListCloseUp", "Clear cells for the row when criteria value is changed", MethodStartEnd.Start)
 
         ' _criteriaChanged is set by grid_CellChange or AddFilter. Closing the criteria list
         ' without picking a different name leaves the row's operator and value untouched.
@@ -255,7 +255,7 @@ Public Class BatchFilter
         grid.Rows.Refresh(RefreshRow.ReloadData)
         AdjustToolItems()
 
-        ApplicationLogger.LogDebug(THIS_FILE, "grid_AfterCellListCloseUp", "Clear cells for the row when criteria value is changed", MethodStartEnd.EndMethod)
+        ApplicationLogger.LogDebug(THIS_FILE, "grid_AfterCellListCloseUp", "Clear cells for the row when criteria value is changed", MethodStartEnd.End)
     End Sub
 
     Private Sub grid_CellChange(sender As Object, e As CellEventArgs) Handles grid.CellChange
@@ -326,7 +326,7 @@ Public Class BatchFilter
     End Sub
 
     Private Sub OpenBatchClassesDialog(cell As Infragistics.Win.UltraWinGrid.UltraGridCell, filterItem As FilterCriteria)
-        ApplicationLogger.LogDebug(THIS_FILE, "OpenBatchClassesDialog", String.Format("Open batch classes dialog with filter item: {0}", filterItem.Value), MethodStartEnd.StartMethod)
+        ApplicationLogger.LogDebug(THIS_FILE, "OpenBatchClassesDialog", String.Format("Open batch classes dialog with filter item: {0}", filterItem.Value), MethodStartEnd.Start)
         ' The dialog receives the current selection. Cancel leaves the row unchanged.
         Using dlg As New frmBatchClasses(_batchClasses, filterItem.ValueList, _msgBoxTitle, _help)
             Dim result As DialogResult = dlg.ShowDialog(Me)
@@ -343,11 +343,11 @@ Public Class BatchFilter
                 End If
             End If
         End Using
-        ApplicationLogger.LogDebug(THIS_FILE, "OpenBatchClassesDialog", String.Format("Open batch classes dialog with filter item: {0}", filterItem.Value), MethodStartEnd.EndMethod)
+        ApplicationLogger.LogDebug(THIS_FILE, "OpenBatchClassesDialog", String.Format("Open batch classes dialog with filter item: {0}", filterItem.Value), MethodStartEnd.End)
     End Sub
 
     Private Sub OpenBatchFieldDialog(cell As Infragistics.Win.UltraWinGrid.UltraGridCell, filterItem As FilterCriteria)
-        ApplicationLogger.LogDebug(THIS_FILE, "OpenBatchClassesDialog", String.Format("Open batch field dialog with filter item: {0}", filterItem.Value), MethodStartEnd.StartMethod)
+        ApplicationLogger.LogDebug(THIS_FILE, "OpenBatchClassesDialog", String.Format("Open batch field dialog with filter item: {0}", filterItem.Value), MethodStartEnd.Start)
 
         Me.Cursor = Cursors.WaitCursor
 
@@ -367,7 +367,7 @@ Public Class BatchFilter
                 cell.Value = filterItem.Value
             End If
         End Using
-        ApplicationLogger.LogDebug(THIS_FILE, "OpenBatchClassesDialog", String.Format("Open batch field dialog with filter item: {0}", filterItem.Value), MethodStartEnd.EndMethod)
+        ApplicationLogger.LogDebug(THIS_FILE, "OpenBatchClassesDialog", String.Format("Open batch field dialog with filter item: {0}", filterItem.Value), MethodStartEnd.End)
     End Sub
 
     Private Sub grid_InitializeLayout(sender As Object, e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles grid.InitializeLayout
@@ -508,7 +508,7 @@ Public Class BatchFilter
                     e.Row.Cells(COL_VALUE).ButtonAppearance.Image = My.Resources.Resources.GridButtonIcon.ToBitmap
                     e.Row.Cells(COL_VALUE).Activation = Activation.ActivateOnly
                     e.Row.Cells(COL_BATCH_FIELD).Activation = Activation.Disabled
-                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.List)
+                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.EqualityOperation)
                     e.Row.Cells(COL_VALUE).EditorComponent = Nothing
 
                     ' validate filter values of its ValueList:
@@ -565,7 +565,7 @@ Public Class BatchFilter
 
                     e.Row.Cells(COL_VALUE).Activation = Activation.AllowEdit
                     e.Row.Cells(COL_BATCH_FIELD).Activation = Activation.Disabled
-                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.DateOperations)
+                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.DateOperation)
 
                     e.Row.Cells(COL_VALUE).EditorComponent = Nothing
 
@@ -575,7 +575,7 @@ Public Class BatchFilter
                     e.Row.Cells(COL_VALUE).ButtonAppearance.Image = My.Resources.Resources.GridButtonIcon.ToBitmap
                     e.Row.Cells(COL_VALUE).ValueList = Nothing
                     e.Row.Cells(COL_VALUE).Activation = Activation.AllowEdit
-                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.String)
+                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.StringOperation)
                     e.Row.Cells(COL_VALUE).EditorComponent = textEditor
 
                     ' Invalid when no batch fields are loaded at all, or when a non-empty field
@@ -605,7 +605,7 @@ Public Class BatchFilter
                     e.Row.Cells(COL_VALUE).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Edit
                     e.Row.Cells(COL_VALUE).ValueList = Nothing
                     e.Row.Cells(COL_VALUE).Activation = Activation.AllowEdit
-                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.String)
+                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.StringOperation)
                     e.Row.Cells(COL_VALUE).EditorComponent = textEditor
 
                 Case "Has error"
@@ -613,7 +613,7 @@ Public Class BatchFilter
                     e.Row.Cells(COL_VALUE).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DropDownList
                     e.Row.Cells(COL_VALUE).Activation = Activation.AllowEdit
                     e.Row.Cells(COL_VALUE).ValueList = GetBooleanValueList()
-                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.List)
+                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.EqualityOperation)
                     e.Row.Cells(COL_VALUE).EditorComponent = Nothing
 
                 Case "Priority"
@@ -621,7 +621,7 @@ Public Class BatchFilter
                     e.Row.Cells(COL_VALUE).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DropDownList
                     e.Row.Cells(COL_VALUE).Activation = Activation.AllowEdit
                     e.Row.Cells(COL_VALUE).ValueList = GetPriorityValueList()
-                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.Numeric)
+                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.IntOperation)
                     e.Row.Cells(COL_VALUE).EditorComponent = Nothing
 
                 Case "Scan station ID"
@@ -629,7 +629,7 @@ Public Class BatchFilter
                     e.Row.Cells(COL_VALUE).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Edit
                     e.Row.Cells(COL_VALUE).ValueList = Nothing
                     e.Row.Cells(COL_VALUE).Activation = Activation.AllowEdit
-                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.String)
+                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.StringOperation)
                     e.Row.Cells(COL_VALUE).EditorComponent = textEditor
 
                 Case "Scan user"
@@ -637,7 +637,7 @@ Public Class BatchFilter
                     e.Row.Cells(COL_VALUE).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Edit
                     e.Row.Cells(COL_VALUE).ValueList = Nothing
                     e.Row.Cells(COL_VALUE).Activation = Activation.AllowEdit
-                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.String)
+                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.StringOperation)
                     e.Row.Cells(COL_VALUE).EditorComponent = textEditor
 
                 Case "Station ID"
@@ -645,7 +645,7 @@ Public Class BatchFilter
                     e.Row.Cells(COL_VALUE).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Edit
                     e.Row.Cells(COL_VALUE).ValueList = Nothing
                     e.Row.Cells(COL_VALUE).Activation = Activation.AllowEdit
-                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.String)
+                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.StringOperation)
                     e.Row.Cells(COL_VALUE).EditorComponent = textEditor
 
                 Case "Status"
@@ -653,7 +653,7 @@ Public Class BatchFilter
                     e.Row.Cells(COL_VALUE).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DropDownList
                     e.Row.Cells(COL_VALUE).Activation = Activation.AllowEdit
                     e.Row.Cells(COL_VALUE).ValueList = GetStatusValueList()
-                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.List)
+                    e.Row.Cells(COL_OPERATOR).ValueList = GetOperatorValueList(OperationType.EqualityOperation)
                     e.Row.Cells(COL_VALUE).EditorComponent = Nothing
 
             End Select

@@ -94,7 +94,7 @@ Public Class FrmBatchSelect
 		viewColumns.Clear()
 		For Each dto As ColumnDefinitionDto In columns
 
-			Dim header As ColumnHeader = viewColumns.Add(dto.ColumnName.ToString, dto.DisplayName, dto.Width, dto.Alignment, String.Empty)
+			Dim header As ColumnHeader = viewColumns.Add(dto.ColumnName.ToString, dto.DisplayName, dto.Width, CType(dto.Alignment, HorizontalAlignment), String.Empty)
 			' The data type travels on the header and is copied to every subitem, where the
 			' comparer reads it.
 			header.Tag = dto.ColumnDataType
@@ -500,7 +500,7 @@ Public Class FrmBatchSelect
 			Dim dataType As ColumnDefinitionDto.ListColumnDataType = subItem1.Tag
 			' Perform sort
 			Select Case dataType
-				Case ColumnDefinitionDto.ListColumnDataType.DateTime
+				Case ColumnDefinitionDto.ListColumnDataType.ColumnTypeDate
 					Dim date1 As DateTime
 					Dim date2 As DateTime
 					Dim userDefaultCulture As CultureInfo
@@ -523,10 +523,10 @@ Public Class FrmBatchSelect
 						returnVal = 0
 					End If
 
-				Case ColumnDefinitionDto.ListColumnDataType.Numeric
+				Case ColumnDefinitionDto.ListColumnDataType.ColumnTypeNumber
 					' Text that is not an integer makes Convert.ToInt32 throw.
 					returnVal = CompareNumValues(Convert.ToInt32(subItem1.Text), Convert.ToInt32(subItem2.Text))
-				Case ColumnDefinitionDto.ListColumnDataType.String
+				Case ColumnDefinitionDto.ListColumnDataType.ColumnTypeText
 					returnVal = String.Compare(subItem1.Text, subItem2.Text)
 				Case Else
 					returnVal = 0

@@ -42,7 +42,7 @@ Public Class frmFilter
                    ByVal msgBoxTitle As String, _
                    ByVal canFilterOnBatchField As Boolean)
 
-        ApplicationLogger.LogDebug(THIS_FILE, "CTOR", "Initialize filter", MethodStartEnd.Started)
+        ApplicationLogger.LogDebug(THIS_FILE, "CTOR", "Initialize filter", MethodStartEnd.Start)
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
@@ -58,7 +58,7 @@ Public Class frmFilter
         ' frmFilter_KeyDown even when the filter grid has focus.
         Me.KeyPreview = True
 
-        ApplicationLogger.LogDebug(THIS_FILE, "CTOR", "Initialize filter", MethodStartEnd.Leaving)
+        ApplicationLogger.LogDebug(THIS_FILE, "CTOR", "Initialize filter", MethodStartEnd.End)
 
     End Sub
 

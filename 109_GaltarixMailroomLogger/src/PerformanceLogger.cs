@@ -30,6 +30,18 @@ namespace Galtarix.Mailroom.Logger
             }
         }
 
+        /// <summary>Logs an information message of the timed step (with its class and method).</summary>
+        public void LogInformation(string message)
+        {
+            _logger?.Message(LogLevels.Info, _className, _methodName, message, MethodStartEnd.None);
+        }
+
+        /// <summary>Logs an error of the timed step (with its class and method).</summary>
+        public void LogError(string message)
+        {
+            _logger?.Message(LogLevels.Error, _className, _methodName, message, MethodStartEnd.None);
+        }
+
         public void Dispose()
         {
             if (_logger != null)

@@ -59,6 +59,8 @@ namespace Infragistics.Win
 
         public FontData FontData { get; }
 
+        public TextTrimming TextTrimming { get; set; }
+
         /// <summary>Names the sub-objects whose resources the designer applies; nothing reads it here.</summary>
         public string ForceApplyResources { get; set; }
 

@@ -66,6 +66,12 @@ namespace Infragistics.Win
             return null;
         }
 
+        /// <summary>The first item with that data value, or Nothing.</summary>
+        public ValueListItem FindByDataValue(object dataValue)
+        {
+            return ValueListItems.FirstOrDefault(item => Equals(item.DataValue, dataValue));
+        }
+
         public object GetValue(int index)
         {
             return index >= 0 && index < ValueListItems.Count ? ValueListItems[index].DataValue : null;

@@ -27,6 +27,8 @@ namespace Infragistics.Win.UltraWinGrid
             set { toolTipText = value; column.OnChanged(false); }
         }
 
+        public Appearance Appearance { get; set; } = new Appearance();
+
         public int VisiblePosition
         {
             get { return visiblePosition; }

@@ -6,7 +6,10 @@
 // lists, activation and selection are mirrored into the DataGridView; what the user edits there goes
 // back into the cells (and so into the bound items). Clicking, moving and editing raise the grid's
 // events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
-// BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode and KeyDown.
+// BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode and KeyDown;
+// CellChange as the edited text changes, CellDataError for text the column's type does not take (the
+// cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
+// ClickCellButton for a click on a cell of an EditButton column.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -76,6 +79,14 @@ namespace Infragistics.Win.UltraWinGrid
 
         public event BeforeExitEditModeEventHandler BeforeExitEditMode;
 
+        public event CellEventHandler CellChange;
+
+        public event CellDataErrorEventHandler CellDataError;
+
+        public event CellEventHandler ClickCellButton;
+
+        public event RowEventHandler AfterRowUpdate;
+
         public UltraGridLayout DisplayLayout { get; }
 
         public RowsCollection Rows { get; }
@@ -135,6 +146,11 @@ namespace Infragistics.Win.UltraWinGrid
             if (action == UltraGridAction.ExitEditMode)
             {
                 return exitingEditMode || (view.IsCurrentCellInEditMode && view.EndEdit());
+            }
+
+            if (action == UltraGridAction.EnterEditMode)
+            {
+                return view.CurrentCell != null && view.BeginEdit(true);
             }
 
             return false;
@@ -543,6 +559,11 @@ namespace Infragistics.Win.UltraWinGrid
             return row == null || column == null ? null : row.Cells[column];
         }
 
+        internal void OnCellDataError()
+        {
+            CellDataError?.Invoke(this, new CellDataErrorEventArgs());
+        }
+
         internal void OnCellChanged(UltraGridCell cell)
         {
             OnRowChanged(cell.Row);
@@ -638,6 +659,44 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        /// <summary>Opens (or closes) the drop-down of the cell, which becomes the active cell in edit mode.</summary>
+        internal void DropDown(UltraGridCell cell, bool droppedDown)
+        {
+            ActivateCell(cell);
+            if (droppedDown && !view.IsCurrentCellInEditMode && cell.CanEdit)
+            {
+                view.BeginEdit(true);
+            }
+
+            var editor = view.EditingControl as ComboBox;
+            if (editor != null && IsInEditMode(cell))
+            {
+                editor.DroppedDown = droppedDown;
+            }
+        }
+
+        /// <summary>Selects the text of the edited cell.</summary>
+        internal void SelectEditorText(UltraGridCell cell)
+        {
+            var editor = view.EditingControl as TextBox;
+            if (editor != null && IsInEditMode(cell))
+            {
+                editor.SelectAll();
+            }
+        }
+
+        /// <summary>Takes the row's item out of the bound list, and the row out of the grid.</summary>
+        internal void DeleteRow(UltraGridRow row)
+        {
+            IList list = ListBindingHelper.GetList(BoundSource) as IList;
+            if (list != null && row.ListObject != null && !list.IsReadOnly && !list.IsFixedSize)
+            {
+                list.Remove(row.ListObject);
+            }
+
+            RefreshRows();
+        }
+
         internal bool IsInEditMode(UltraGridCell cell)
         {
             return view.IsCurrentCellInEditMode && ModelCell(view.CurrentCell) == cell;
@@ -720,6 +779,12 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             SetActive(cell.Row, cell);
+            if (cell.Style == ColumnStyle.EditButton || (cell.Style == ColumnStyle.Default && cell.Column.Style == ColumnStyle.EditButton))
+            {
+                ClickCellButton?.Invoke(this, new CellEventArgs(cell));
+                return;
+            }
+
             if (cell.Column.CellClickAction != CellClickAction.RowSelect && cell.CanEdit
                 && view.CurrentCell == viewCell && !view.IsCurrentCellInEditMode)
             {
@@ -769,6 +834,7 @@ namespace Infragistics.Win.UltraWinGrid
             if (hookedEditors.Add(e.Control))
             {
                 e.Control.KeyDown += (control, key) => OnKeyDown(key);
+                e.Control.TextChanged += EditorTextChanged;
                 if (editor != null)
                 {
                     editor.DropDownClosed += EditorDropDownClosed;
@@ -779,6 +845,15 @@ namespace Infragistics.Win.UltraWinGrid
             if (editor != null && editingValueList != null)
             {
                 editingValueList.Editor = editor;
+            }
+        }
+
+        private void EditorTextChanged(object sender, EventArgs e)
+        {
+            UltraGridCell cell = ModelCell(view.CurrentCell);
+            if (cell != null && view.IsCurrentCellInEditMode && writingView == 0)
+            {
+                CellChange?.Invoke(this, new CellEventArgs(cell));
             }
         }
 
@@ -803,6 +878,7 @@ namespace Infragistics.Win.UltraWinGrid
             if (cell != null)
             {
                 OnCellChanged(cell);
+                AfterRowUpdate?.Invoke(this, new RowEventArgs(cell.Row));
             }
         }
 

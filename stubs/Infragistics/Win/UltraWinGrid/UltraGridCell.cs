@@ -105,10 +105,33 @@ namespace Infragistics.Win.UltraWinGrid
             set { toolTipText = value; Row.Grid.OnCellChanged(this); }
         }
 
+        /// <summary>The cell's own list, else its column's.</summary>
         public IValueList ValueList
         {
-            get { return valueList; }
+            get { return valueList ?? Column.ValueList; }
             set { valueList = value; Row.Grid.OnCellChanged(this); }
+        }
+
+        /// <summary>The cell's own editor style; Default takes the column's.</summary>
+        public ColumnStyle Style { get; set; }
+
+        /// <summary>The appearance (image) of the cell's button.</summary>
+        public Appearance ButtonAppearance { get; } = new Appearance();
+
+        /// <summary>The editor component the cell is edited with; the grid edits every cell in its own editor.</summary>
+        public object EditorComponent { get; set; }
+
+        /// <summary>Opens or closes the cell's drop-down list.</summary>
+        public bool DroppedDown
+        {
+            get { var list = ValueList as ValueList; return IsInEditMode && list != null && list.IsDroppedDown; }
+            set { Row.Grid.DropDown(this, value); }
+        }
+
+        /// <summary>Selects the text of the cell while it is edited.</summary>
+        public void SelectAll()
+        {
+            Row.Grid.SelectEditorText(this);
         }
 
         /// <summary>True while this is the grid's active cell.</summary>
@@ -137,10 +160,11 @@ namespace Infragistics.Win.UltraWinGrid
             get
             {
                 object shown = Value;
-                if (valueList != null)
+                IValueList list = ValueList;
+                if (list != null)
                 {
                     int index = -1;
-                    string text = valueList.GetText(shown, ref index);
+                    string text = list.GetText(shown, ref index);
                     if (index >= 0)
                     {
                         return text;
@@ -155,7 +179,7 @@ namespace Infragistics.Win.UltraWinGrid
         internal void SetValueFromText(string text)
         {
             int index = -1;
-            object newValue = valueList != null ? valueList.GetValue(text, ref index) : null;
+            object newValue = ValueList != null ? ValueList.GetValue(text, ref index) : null;
             if (index < 0)
             {
                 Type type = Nullable.GetUnderlyingType(Column.DataType) ?? Column.DataType;
@@ -167,6 +191,7 @@ namespace Infragistics.Win.UltraWinGrid
                 }
                 catch (Exception e) when (e is FormatException || e is InvalidCastException || e is OverflowException)
                 {
+                    Row.Grid.OnCellDataError();
                     Row.Grid.OnCellChanged(this);
                     return;
                 }

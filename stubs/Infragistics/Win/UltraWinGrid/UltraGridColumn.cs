@@ -66,6 +66,15 @@ namespace Infragistics.Win.UltraWinGrid
 
         public CellClickAction CellClickAction { get; set; }
 
+        /// <summary>The list that the column's cells show unless a cell has its own.</summary>
+        public IValueList ValueList
+        {
+            get { return valueList; }
+            set { valueList = value; OnChanged(false); }
+        }
+
+        private IValueList valueList;
+
         public ColumnStyle Style
         {
             get { return style; }

@@ -36,6 +36,10 @@ namespace Infragistics.Win.UltraWinGrid
 
         public DefaultableBoolean AllowDelete { get; set; }
 
+        public Appearance SelectedCellAppearance { get; set; } = new Appearance();
+
+        public DefaultableBoolean WrapHeaderText { get; set; }
+
         public DefaultableBoolean AllowGroupBy { get; set; }
 
         public AllowColMoving AllowColMoving { get; set; }

@@ -40,6 +40,19 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         /// <summary>Raises InitializeRow for this row again and shows what its cells then hold.</summary>
+        /// <summary>Deletes the row and its item from the bound list (without asking).</summary>
+        public void Delete(bool displayPrompt)
+        {
+            Grid.DeleteRow(this);
+        }
+
+        /// <summary>Writes the edited cell of the row to its item.</summary>
+        public bool Update()
+        {
+            Grid.UpdateData();
+            return true;
+        }
+
         public void Refresh(RefreshRow action)
         {
             Grid.FireInitializeRow(this);

@@ -22,6 +22,9 @@ namespace Infragistics.Win.UltraWinToolTip
             container.Add(this);
         }
 
+        /// <summary>The form or user control whose controls get the tips.</summary>
+        public ContainerControl ContainingControl { get; set; }
+
         public void SetUltraToolTip(Control control, UltraToolTipInfo toolTipInfo)
         {
             infos[control] = toolTipInfo;

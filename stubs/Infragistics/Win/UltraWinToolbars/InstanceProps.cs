@@ -6,5 +6,8 @@ namespace Infragistics.Win.UltraWinToolbars
     public class InstanceProps
     {
         public string Caption { get; set; } = string.Empty;
+
+        /// <summary>A separator comes before the tool on its toolbar.</summary>
+        public bool IsFirstInGroup { get; set; }
     }
 }

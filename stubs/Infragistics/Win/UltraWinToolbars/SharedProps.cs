@@ -5,7 +5,28 @@ namespace Infragistics.Win.UltraWinToolbars
 {
     public class SharedProps
     {
-        public string Caption { get; set; } = string.Empty;
+        private string caption = string.Empty;
+
+        private bool enabled = true;
+
+        /// <summary>Raised when the caption or Enabled changes (a toolbar showing the tool shows them).</summary>
+        internal event System.Action Changed;
+
+        public string Caption
+        {
+            get { return caption; }
+            set { caption = value; Changed?.Invoke(); }
+        }
+
+        public bool Enabled
+        {
+            get { return enabled; }
+            set { enabled = value; Changed?.Invoke(); }
+        }
+
+        public AppearancesSmall AppearancesSmall { get; } = new AppearancesSmall();
+
+        public ToolDisplayStyle DisplayStyle { get; set; }
 
         public string ToolTipText { get; set; } = string.Empty;
 

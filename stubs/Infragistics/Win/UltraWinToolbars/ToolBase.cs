@@ -19,6 +19,12 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public SharedProps SharedProps { get; }
 
+        /// <summary>The shared properties as the designer sets them.</summary>
+        public SharedProps SharedPropsInternal
+        {
+            get { return SharedProps; }
+        }
+
         public InstanceProps InstanceProps { get; }
     }
 }

@@ -19,6 +19,26 @@ namespace Infragistics.Win.UltraWinToolbars
             get { return tools[index]; }
         }
 
+        /// <summary>The tool of that key; a key that no tool has throws.</summary>
+        public ToolBase this[string key]
+        {
+            get
+            {
+                ToolBase tool = Find(key);
+                if (tool == null)
+                {
+                    throw new KeyNotFoundException("No tool has the key " + key + ".");
+                }
+
+                return tool;
+            }
+        }
+
+        internal ToolBase Find(string key)
+        {
+            return tools.Find(t => t.Key == key);
+        }
+
         public void AddRange(ToolBase[] newTools)
         {
             tools.AddRange(newTools);

@@ -14,5 +14,19 @@ namespace Infragistics.Win.UltraWinToolbars
         public string Key { get; }
 
         public ToolsCollection Tools { get; }
+
+        /// <summary>The toolbar's own tools, as the designer adds them (the same list as Tools).</summary>
+        public ToolsCollection NonInheritedTools
+        {
+            get { return Tools; }
+        }
+
+        public int DockedColumn { get; set; }
+
+        public DockedPosition DockedPosition { get; set; }
+
+        public int DockedRow { get; set; }
+
+        public ToolbarSettings Settings { get; } = new ToolbarSettings();
     }
 }

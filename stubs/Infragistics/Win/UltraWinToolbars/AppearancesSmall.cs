@@ -1,0 +1,10 @@
+// Stand-in for Infragistics.Win.UltraWinToolbars.AppearancesSmall: the appearance (image) of a tool
+// at small size.
+
+namespace Infragistics.Win.UltraWinToolbars
+{
+    public class AppearancesSmall
+    {
+        public Appearance Appearance { get; set; } = new Appearance();
+    }
+}

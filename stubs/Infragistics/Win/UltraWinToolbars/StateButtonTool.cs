@@ -1,0 +1,14 @@
+// Stand-in for Infragistics.Win.UltraWinToolbars.StateButtonTool: a button tool that stays pressed
+// (Checked) or not; a click toggles it.
+
+namespace Infragistics.Win.UltraWinToolbars
+{
+    public class StateButtonTool : ButtonTool
+    {
+        public StateButtonTool(string key, string optionSetKey) : base(key)
+        {
+        }
+
+        public bool Checked { get; set; }
+    }
+}

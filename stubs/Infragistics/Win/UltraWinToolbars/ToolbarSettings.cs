@@ -1,0 +1,26 @@
+// Stand-in for Infragistics.Win.UltraWinToolbars.ToolbarSettings: what the user may do with a toolbar
+// (customize, dock, float, hide) and how it shows; kept as set.
+
+namespace Infragistics.Win.UltraWinToolbars
+{
+    public class ToolbarSettings
+    {
+        public DefaultableBoolean AllowCustomize { get; set; }
+
+        public DefaultableBoolean AllowDockBottom { get; set; }
+
+        public DefaultableBoolean AllowDockLeft { get; set; }
+
+        public DefaultableBoolean AllowDockRight { get; set; }
+
+        public DefaultableBoolean AllowDockTop { get; set; }
+
+        public DefaultableBoolean AllowFloating { get; set; }
+
+        public DefaultableBoolean AllowHiding { get; set; }
+
+        public DefaultableBoolean FillEntireRow { get; set; }
+
+        public GrabHandleStyle GrabHandleStyle { get; set; }
+    }
+}
