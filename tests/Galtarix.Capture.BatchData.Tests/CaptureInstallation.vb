@@ -34,7 +34,7 @@ Public Class CaptureInstallation
             "<BatchModule ModuleID='LCI.Validation' ExceptionModuleID='LCI.QC'/><BatchModule ModuleID='LCI.Verification'/>" &
             "</BatchModules></BatchClass></BatchClasses><DocumentClasses><DocumentClass Name='Invoice'><IndexFieldDefinitions>" &
             "<IndexFieldDefinition Name='Total' FieldTypeName='Amount'/></IndexFieldDefinitions>" &
-            "<FormTypes><FormType Name='Invoice Form'/></FormTypes></DocumentClass></DocumentClasses><FolderClasses/></AscentCaptureSetup>")
+            "<FormTypes><FormType Name='Invoice Form' FixedPageCount='0' SamplePageCount='1'/></FormTypes></DocumentClass></DocumentClasses><FolderClasses/></AscentCaptureSetup>")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
