@@ -16,6 +16,14 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public ToolsCollection Tools { get; }
 
+        /// <summary>The toolbar's own tools, as the designer adds them (the same list as Tools).</summary>
+        public ToolsCollection NonInheritedTools
+        {
+            get { return Tools; }
+        }
+
+        public DockedPosition DockedPosition { get; set; }
+
         public int DockedColumn { get; set; }
 
         public int DockedRow { get; set; }
