@@ -6,6 +6,8 @@ Imports Infragistics.Win.UltraWinEditors
 Public Class RejectNoteTests
 
     Public Sub New(host As CaptureInstallation)
+        ' The notes used last are kept per user (HKCU, which Mono keeps outside the test run's registry): start empty.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(RegistryRoot, False)
     End Sub
 
     Private Const RegistryRoot As String = "Software\Galtarix\Tests\Validation"
