@@ -150,7 +150,7 @@ namespace Galtarix.Transformation
         }
 
         /// <summary>
-        /// An empty DataSet of a new document set: its globals and its first subset.
+        /// An empty DataSet of a new document set: its root folder, its globals and its first subset.
         /// </summary>
         public static DataSet CreateEmptyDataSet(string initialDocSubSetName)
         {
@@ -158,7 +158,6 @@ namespace Galtarix.Transformation
                 CreateEmptyFolderTable(), CreateEmptySubSetMappingsAndSequenceTable(), CreateEmptySubSetsTable(), CreateEmptyGlobalTable(),
                 CreateEmptykeyValuesMappingsTable());
             dataSet.Tables[Constants.TableName_Folder].Rows.Add(Constants.RootFolderID, Constants.RootFolderParentFolderID, 0L, string.Empty, DBNull.Value);
-            dataSet.Tables[Constants.TableName_Folder].AcceptChanges();
             dataSet.Tables[Constants.TableName_Globals].Rows.Add(Constants.AllDocumentsDocSubSetName, Constants.DefaultSubSetID, false);
             dataSet.Tables[Constants.TableName_SubSets].Rows.Add(Constants.DefaultSubSetID, string.IsNullOrEmpty(initialDocSubSetName) ? Constants.DefaultDocSubSetName : initialDocSubSetName, false);
             return dataSet;

@@ -226,6 +226,20 @@ namespace Galtarix.Cascade.Engine
         }
     }
 
+    internal partial class CscCDocPageClass
+    {
+        /// <summary>The file name of the page's source file: it follows a rename of that file.</summary>
+        public override string SourceFileName
+        {
+            get
+            {
+                var sources = Find<CscCDocumentClass>()?.SourceFiles as CscCDocSourceFilesClass;
+                int index = Get<int>("SourceFileIndex");
+                return sources != null && index < sources.Items.Count ? ((CscCDocSourceFile)sources.Items[index]).FileName : Get<string>("SourceFileName");
+            }
+        }
+    }
+
     internal partial class CscXDocInfoClass
     {
         /// <summary>A document info's document is written to its own file, where it has one.</summary>

@@ -1,0 +1,52 @@
+// Stand-in for the native document engine: a training set on file (Galtarix.Cascade.Project.CscFileDocSetClass) and
+// its document nodes. The set's tree of nodes (folders, and documents with their class and representations) is
+// saved to and loaded from the stand-in's own XML file (EngineFile), not the engine's format; SetPathInfo names the
+// folder that a representation's relative file name lies in. A node gives the representation of a kind by its tag:
+// "XDoc" the XDoc node, "Asci"/"XAsc" the text, "Tiff"/"XTif" the TIFF image.
+using System;
+using System.IO;
+using System.Linq;
+using Galtarix.Cascade.Project;
+
+namespace Galtarix.Cascade.Engine
+{
+    internal partial class CscFileDocSetClass
+    {
+        public override void SetPathInfo(string path, string extension)
+        {
+            Values["Path"] = path;
+            Values["Extension"] = extension;
+        }
+
+        public override void Save(string FileName) => EngineFile.Save(this, FileName);
+
+        public override void Load(string FileName)
+        {
+            string path = Get<string>("Path"), extension = Get<string>("Extension");
+            EngineFile.Load(this, FileName);
+            SetPathInfo(path, extension);
+        }
+    }
+
+    internal partial class CscDocNodeClass
+    {
+        public override CscRepresentation GetRepresentation(string RepTypeName)
+        {
+            string kind = RepTypeName == "XDoc" ? "XDocNode" : RepTypeName == "Asci" || RepTypeName == "XAsc" ? "TextRepresentation" : "TiffRepresentation";
+            var representation = ((EngineCollection)Representations).Items
+                .FirstOrDefault(r => r.GetType().GetInterfaces().Any(i => i.Name.EndsWith(kind, StringComparison.Ordinal)));
+            if (representation == null) throw new ArgumentException("The document has no representation " + RepTypeName, "RepTypeName");
+            var text = representation as CscTextRepresentationClass;
+            object folder = null;
+            Find<CscFileDocSetClass>()?.Values.TryGetValue("Path", out folder);
+            if (text != null && !string.IsNullOrEmpty(folder as string) && !string.IsNullOrEmpty(text.FileName) && !Path.IsPathRooted(text.FileName))
+                text.FileName = Path.Combine((string)folder, text.FileName);
+            return (CscRepresentation)representation;
+        }
+    }
+
+    /// <summary>A text is one of a node's representations (the engine's text representation is one).</summary>
+    internal partial class CscTextRepresentationClass : CscRepresentation
+    {
+    }
+}

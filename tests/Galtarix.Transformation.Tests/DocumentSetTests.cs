@@ -1,0 +1,160 @@
+using System;
+using System.Collections.Generic;
+using System.Drawing;
+using System.Drawing.Imaging;
+using System.IO;
+using Galtarix.Cascade.Project;
+using Galtarix.Cascade.XDoc;
+using Xunit;
+
+namespace Galtarix.Transformation.Tests
+{
+    public class DocumentSetTests : IDisposable
+    {
+        private readonly string folder = Path.Combine(Path.GetTempPath(), "galtarix-docset-" + Guid.NewGuid().ToString("N"));
+
+        public DocumentSetTests()
+        {
+            Directory.CreateDirectory(folder);
+        }
+
+        public void Dispose()
+        {
+            Directory.Delete(folder, true);
+        }
+
+        /// <summary>An XDocument of one page image, saved in the source folder.</summary>
+        private CscXDocument XDoc(string name)
+        {
+            string source = Path.Combine(folder, "originals");
+            Directory.CreateDirectory(source);
+            string image = Path.Combine(source, name + ".tif");
+            using (var page = new Bitmap(100, 60)) page.Save(image, ImageFormat.Tiff);
+            var xDoc = new CscXDocumentClass();
+            xDoc.Import(image, "TIFF");
+            xDoc.SaveAs(Path.Combine(source, name + ".xdc"));
+            return xDoc;
+        }
+
+        private string SetDir(string name)
+        {
+            string dir = Path.Combine(folder, name);
+            Directory.CreateDirectory(dir);
+            return dir;
+        }
+
+        /// <summary>A new set in its own folder whose subset "Training" holds the documents named, of the class.</summary>
+        private DocumentSet TrainingSet(string name, string className, params string[] documents)
+        {
+            var set = new DocumentSet();
+            set.Create(eDocumentSetType.SQLite, SetDir(name), new ImportDocSettings(false, ImportMode.Automatic), "Training", false);
+            foreach (var document in documents)
+                set.GetDocumentSubSet("Training").AddReference(set.Add(XDoc(document), className, true));
+            set.Save();
+            return set;
+        }
+
+        [Fact]
+        public void DocumentSet_CreatedFilledSavedAndLoaded_CountsItsDocuments()
+        {
+            var set = TrainingSet("set", "Invoice", "invoice");
+            set.Add(XDoc("letter"), "Letter", false);
+            set.Save();
+            set.Dispose();
+            string dir = set.BaseDir;
+
+            var loaded = new DocumentSet();
+            loaded.Load(dir, eDocumentSetType.SQLite);
+
+            Assert.Equal(2, RuntimeDocumentSet.GetDocumentCount(dir, eDocumentSetType.SQLite, null));
+            Assert.Equal(1, RuntimeDocumentSet.GetDocumentCount(dir, eDocumentSetType.SQLite, "Training"));
+            Assert.Equal(2, loaded.AllDocumentsSubSet.TotalNumberDocs);
+            Assert.Contains("Training", loaded.GetDocumentSubSetNames());
+            var training = loaded.GetDocumentsForTraining(loaded.AllDocumentsSubSet.Name, null);
+            Assert.Equal(new[] { "Invoice" }, training.Keys);
+        }
+    
+        [Fact]
+        public void DocumentSetMerge_AddsTheSourceDocumentsToTheDestinationSubSet_OnceOnly()
+        {
+            var source = TrainingSet("source", "", "invoice");
+            source.CreateDocumentSubSet("Reviewed").AddReference(source.GetDocumentSubSet("Training").GetDocumentByGlobalIndex(0));
+            source.Save();
+            var destination = TrainingSet("destination", "Letter", "letter");
+
+            new DocumentSetMerge().MergeDocumentsets(source, destination);
+            new DocumentSetMerge().MergeDocumentsets(source, destination);
+
+            string dir = destination.BaseDir;
+            Assert.Equal(2, RuntimeDocumentSet.GetDocumentCount(dir, eDocumentSetType.SQLite, "Training"));
+            Assert.Equal(1, RuntimeDocumentSet.GetDocumentCount(dir, eDocumentSetType.SQLite, "Reviewed"));
+            Assert.Equal(2, RuntimeDocumentSet.GetDocumentCount(dir, eDocumentSetType.SQLite, null));
+            Assert.True(File.Exists(Path.Combine(dir, "invoice.xdc")));
+            Assert.Throws<DocumentSetException>(() => new DocumentSetMerge().MergeDocumentsets(destination, destination));
+        }
+
+        /// <summary>A training set file (Invoices.lst) of text documents of the project's class Invoice, one node per
+        /// file name, saved by the engine; gives the project.</summary>
+        private CscProject TextTrainingSet(string lst, params string[] files)
+        {
+            var project = new CscProjectClass();
+            int classId = project.AddClass("Invoice", "").ClassID;
+            var trainingSet = new CscFileDocSetClass();
+            foreach (var file in files)
+            {
+                var node = new CscDocNodeClass();
+                node.DefClassID = classId;
+                node.Representations.Append((CscRepresentation)(object)new CscTextRepresentationClass { FileName = file });
+                trainingSet.RootDoc.Subnodes.Append(node);
+            }
+            trainingSet.Save(lst);
+            return project;
+        }
+
+        [Fact]
+        public void TrainingSetConverter_TextTrainingSet_BecomesASubSetOfConfirmedDocuments()
+        {
+            string learn = SetDir("learn");
+            File.WriteAllText(Path.Combine(learn, "a.txt"), "Invoice 4711");
+            File.WriteAllText(Path.Combine(learn, "b.txt"), "Invoice 4712");
+            string lst = Path.Combine(learn, "Invoices.lst");
+            var project = TextTrainingSet(lst, "a.txt", "b.txt");
+            var set = TrainingSet("converted", "");
+            bool ignoreAllErrors = false;
+            var classSettings = new Dictionary<string, Tuple<bool, bool>> { { "Invoice", Tuple.Create(false, false) } };
+
+            TrainingSetConverter.ConvertTextTrainingSet(lst, learn, set, project, ref ignoreAllErrors, ref classSettings);
+
+            Assert.Equal(2, RuntimeDocumentSet.GetDocumentCount(set.BaseDir, eDocumentSetType.SQLite, "Invoices"));
+            Assert.Equal(2, set.GetDocumentsForTraining("Invoices", "Invoice")["Invoice"].Count);
+            Assert.Equal(Tuple.Create(true, false), classSettings["Invoice"]);
+        }
+
+        [Fact]
+        public void TrainingSetConverter_MissingFile_IsReportedAndIgnoreAllSkipsTheRest()
+        {
+            string learn = SetDir("learn");
+            File.WriteAllText(Path.Combine(learn, "b.txt"), "Invoice 4712");
+            string lst = Path.Combine(learn, "Invoices.lst");
+            var project = TextTrainingSet(lst, "missing1.txt", "missing2.txt", "b.txt");
+            var set = TrainingSet("converted", "");
+            bool ignoreAllErrors = false;
+            var classSettings = new Dictionary<string, Tuple<bool, bool>> { { "Invoice", Tuple.Create(false, false) } };
+            var reported = new List<string>();
+            TrainingSetConverter.ImportErrorEventHandler onError = e => { reported.Add(Path.GetFileName(e.Filename)); e.Action = FileErrorAction.IgnoreAllFiles; };
+            TrainingSetConverter.ImportError += onError;
+            try
+            {
+                TrainingSetConverter.ConvertTextTrainingSet(lst, learn, set, project, ref ignoreAllErrors, ref classSettings);
+            }
+            finally
+            {
+                TrainingSetConverter.ImportError -= onError;
+            }
+
+            Assert.Equal(new[] { "missing1.txt" }, reported);
+            Assert.True(ignoreAllErrors);
+            Assert.Equal(1, RuntimeDocumentSet.GetDocumentCount(set.BaseDir, eDocumentSetType.SQLite, "Invoices"));
+        }
+    }
+}
