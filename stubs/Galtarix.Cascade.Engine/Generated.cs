@@ -384,6 +384,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscDatabaseType DatabaseType { get { return Get<global::Galtarix.Cascade.Project.CscDatabaseType>("DatabaseType"); } set { Set("DatabaseType", value); } }
         public virtual int FieldCount { get { return Get<int>("FieldCount"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscSQLDataTable SQLTable { get { return Child<global::Galtarix.Cascade.Project.CscSQLDataTable>("SQLTable", () => new CscSQLDataTableClass()); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual void GetSubstitutionPair(int Index, ref string pSearchText, out string pReplaceText) { pReplaceText = default(string); var args = new object[] { Index, pSearchText, pReplaceText }; Call("GetSubstitutionPair", args); pSearchText = Out<string>(args[1]); pReplaceText = Out<string>(args[2]); }
         public virtual void UpdateSubstitutionPair(int Index, string SearchText, string ReplaceText) { var args = new object[] { Index, SearchText, ReplaceText }; Call("UpdateSubstitutionPair", args); }
@@ -581,6 +582,9 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscDictionaryClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDictionary, global::Galtarix.Cascade.Project.CscDictionary, global::Galtarix.Cascade.Project._ICscDictionaryEvents_Event
     {
+        public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } }
+        public virtual bool HaveReplaceValues { get { return Get<bool>("HaveReplaceValues"); } }
+        public virtual string TextFilename { get { return Get<string>("TextFilename"); } }
         public virtual void ImportDictionary2() { var args = new object[] {  }; Call("ImportDictionary2", args); }
         public virtual global::Galtarix.Cascade.Project.CscDictionary Clone(global::Galtarix.Cascade.Project.CscProject pProject) { var args = new object[] { pProject }; var result = Call<global::Galtarix.Cascade.Project.CscDictionary>("Clone", args); return result; }
         public virtual void Copy(global::Galtarix.Cascade.Project.CscDictionary pOther) { var args = new object[] { pOther }; Call("Copy", args); }
@@ -868,12 +872,12 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscFieldStatisticClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscFieldStatistic, global::Galtarix.Cascade.XDoc.CscFieldStatistic
     {
-        public virtual object CorrectConfidentChars { get { return Get<object>("CorrectConfidentChars"); } }
-        public virtual object CorrectUnconfidentChars { get { return Get<object>("CorrectUnconfidentChars"); } }
+        public virtual int CorrectConfidentChars { get { return Get<int>("CorrectConfidentChars"); } }
+        public virtual int CorrectUnconfidentChars { get { return Get<int>("CorrectUnconfidentChars"); } }
         public virtual string FieldName { get { return Get<string>("FieldName"); } }
         public virtual bool FullKeyMode { get { return Get<bool>("FullKeyMode"); } }
-        public virtual object IncorrectConfidentChars { get { return Get<object>("IncorrectConfidentChars"); } }
-        public virtual object IncorrectUnconfidentChars { get { return Get<object>("IncorrectUnconfidentChars"); } }
+        public virtual int IncorrectConfidentChars { get { return Get<int>("IncorrectConfidentChars"); } }
+        public virtual int IncorrectUnconfidentChars { get { return Get<int>("IncorrectUnconfidentChars"); } }
         public virtual int Keystrokes { get { return Get<int>("Keystrokes"); } }
     }
 
@@ -1814,6 +1818,9 @@ namespace Galtarix.Cascade.Engine
         public virtual bool UseGroupValueForReporting { get { return Get<bool>("UseGroupValueForReporting"); } }
         public virtual bool UseIntegratedTDS { get { return Get<bool>("UseIntegratedTDS"); } }
         public virtual global::Galtarix.Cascade.Project.CscValidationMethods ValidationMethods { get { return Child<global::Galtarix.Cascade.Project.CscValidationMethods>("ValidationMethods", () => new CscValidationMethodsClass()); } }
+        public virtual int DefaultClassId { get { return Get<int>("DefaultClassId"); } }
+        public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } }
+        public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
@@ -4042,7 +4049,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual global::Galtarix.Cascade.XDoc.CscXDocTableCells Cells { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocTableCells>("Cells", () => new CscXDocTableCellsClass()); } }
         public virtual int EndPage { get { return Get<int>("EndPage"); } }
-        public virtual string ID { get { return Get<string>("ID"); } }
+        public virtual int ID { get { return Get<int>("ID"); } }
         public virtual int StartPage { get { return Get<int>("StartPage"); } }
         public virtual int Height(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Height", args); return result; }
         public virtual int Left(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Left", args); return result; }
@@ -4739,6 +4746,8 @@ namespace Galtarix.Cascade.Engine
         public virtual int Confidence(int SuggestedClass) { var args = new object[] { SuggestedClass }; var result = Call<int>("Confidence", args); return result; }
         public virtual int FinalClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("FinalClassId", args); return result; }
         public virtual int get_BestClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("get_BestClassId", args); return result; }
+        public virtual int get_FinalClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("get_FinalClassId", args); return result; }
+        public virtual double get_Confidence(int ClassId) { var args = new object[] { ClassId }; var result = Call<double>("get_Confidence", args); return result; }
     }
 
     internal static partial class EngineClasses
