@@ -1819,6 +1819,18 @@ namespace Galtarix.Cascade.Project
         public virtual extern int RoundingMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
+    public partial interface ICscLocatorTrainingInfo
+    {
+        [DispId(12)]
+        bool UsedInTraining { get; }
+    }
+
+    public partial class CscLocatorTrainingInfoClass
+    {
+        [DispId(12)]
+        public virtual extern bool UsedInTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
     public partial interface ICscKnowledgeBaseInfo
     {
         [DispId(19)]
@@ -1853,6 +1865,13 @@ namespace Galtarix.Cascade.Project
 
         [DispId(29)]
         string Owner { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(30)]
+        void StartTraining(CscKnowledgeBaseAlgo KBAlgo);
+
+        [DispId(31)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscLocatorTrainingInfo TrainDocument([MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [MarshalAs(UnmanagedType.Interface)] CscXDocField pTrainingData, CscSpecificTrainingMode trainingMode);
     }
 
     public partial class CscKnowledgeBaseInfoClass
@@ -1889,6 +1908,13 @@ namespace Galtarix.Cascade.Project
 
         [DispId(29)]
         public virtual extern string Owner { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(30), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void StartTraining(CscKnowledgeBaseAlgo KBAlgo);
+
+        [DispId(31), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscLocatorTrainingInfo TrainDocument([MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [MarshalAs(UnmanagedType.Interface)] CscXDocField pTrainingData, CscSpecificTrainingMode trainingMode);
     }
 
     public partial interface ICscLanguagePackage
@@ -2603,7 +2629,7 @@ namespace Galtarix.Cascade.Project
         CscSubTreeClassifiers SubTreeClassifiers { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(404)]
-        object TDSPageClassifiers { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscSubTreeClassifiers TDSPageClassifiers { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(405)]
         CscTableModels TableModels { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2781,7 +2807,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscSubTreeClassifiers SubTreeClassifiers { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(404)]
-        public virtual extern object TDSPageClassifiers { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscSubTreeClassifiers TDSPageClassifiers { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(405)]
         public virtual extern CscTableModels TableModels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }

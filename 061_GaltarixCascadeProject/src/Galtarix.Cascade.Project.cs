@@ -480,7 +480,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
     [System.Reflection.DefaultMemberAttribute("LocatorName")]
-    public class CscLocatorTrainingInfoClass : ICscLocatorTrainingInfo, CscLocatorTrainingInfo {
+    public partial class CscLocatorTrainingInfoClass : ICscLocatorTrainingInfo, CscLocatorTrainingInfo {
         
         /// <summary>
         /// DefaultMember makes LocatorName the member used when this object is called without a

@@ -12,6 +12,18 @@ namespace Galtarix.Mailroom.Logger
         /// <summary>Information</summary>
         Info = 2,
         /// <summary>Debug Information</summary>
-        Debug = 3
+        Debug = 3,
+
+        // The names under which the online learning (110) logs the same levels.
+        ERROR = Error,
+        logERROR = Error,
+        logWARN = Warning,
+        logWARNING = Warning,
+        INFO = Info,
+        logINFO = Info,
+        logINFORM = Info,
+        DEBUG = Debug,
+        logDEBUG = Debug,
+        logLEVEL_VERBOSE = Debug
     }
 }

@@ -164,6 +164,19 @@ namespace Galtarix.Mailroom.NewSamples
             }
         }
         /// <summary>
+        /// The learning choices as plain values, as the new-samples store and the learners take them.
+        /// </summary>
+        public Galtarix.Mailroom.ClientLogic.NewSamples.OnlineLearningInfoDto OnlineLearningInfoDto =>
+            new Galtarix.Mailroom.ClientLogic.NewSamples.OnlineLearningInfoDto
+            {
+                OlClassification = m_OLClassification,
+                OlExtraction = m_OLExtraction,
+                OlSpecific = m_OLSpecific,
+                OlComment = m_sComment,
+                NtUser = NTUser,
+                NtStation = NTStation
+            };
+        /// <summary>
         /// Determines if a file is marked for online update (generic or specific).
         /// </summary>
         /// <returns>True if file marked as online learning.</returns>

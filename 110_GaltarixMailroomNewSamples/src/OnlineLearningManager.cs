@@ -163,7 +163,7 @@ namespace Galtarix.Mailroom.NewSamples
             var processNeptuneResult = _neptunOnlineLearning.ProcessDoc(xDocInfo, _processingResult);
             LogAction(LogLevels.logINFO, "OnlineLearningManager.ProcessDoc", "AfterNeptune");
 
-            var oll = new OnlineLearningInfoFile(xDocInfo.FileName);
+            var oll = new OnlineLearningInfo(xDocInfo.FileName);
             var onlineLearningInfoDto = oll.OnlineLearningInfoDto;
             
             // A document can qualify through separation learning alone, without being marked in

@@ -42,6 +42,8 @@ namespace Galtarix.Transformation
 
         public string BaseDir => Backend?.BaseDir;
 
+        public string StorageFilename => Backend?.Filename;
+
         public bool IsReadOnly => Backend != null && Backend.IsBackendReadOnly;
 
         public ImportOptions ImportOptions
@@ -158,6 +160,17 @@ namespace Galtarix.Transformation
             var subSet = new DocumentSubSet(this, row.Field<long>(Constants.Col_SubSets_ID), row);
             _subSets[subSet.Id] = subSet;
             return subSet;
+        }
+
+        public void RenameDocSubSet(string oldName, string newName)
+        {
+            var subSet = GetDocumentSubSet(oldName) as DocumentSubSet;
+            if (subSet == null)
+            {
+                throw new DocumentSetException(string.Format(DocumentSetException_lng.BadParameters, nameof(oldName)));
+            }
+
+            subSet.Name = newName;
         }
 
         /// <summary>

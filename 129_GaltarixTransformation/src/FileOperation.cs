@@ -12,6 +12,9 @@ namespace Galtarix.Transformation
         Add = Save << 1,
         Sort = Add << 1,
         Parse = Sort << 1,
-        Undefined = Parse << 1
+        Undefined = Parse << 1,
+        Taxonomy_xdcexport = Undefined << 1,
+        Taxonomy_ollsamplesmigration = Taxonomy_xdcexport << 1,
+        Taxonomy_save = Taxonomy_ollsamplesmigration << 1
     }
 }

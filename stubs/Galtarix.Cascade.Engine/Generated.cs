@@ -1157,7 +1157,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.AFC.CscInstructionClassifierClass.</summary>
     internal partial class CscInstructionClassifierClass : CscInstructionClassifierClassBase { }
 
-    internal abstract class CscInstructionClassifierClassBase : EngineObject, global::Galtarix.Cascade.AFC.ICscInstructionClassifier, global::Galtarix.Cascade.Project.ICscView, global::Galtarix.Cascade.AFC.ICscView, global::Galtarix.Cascade.AFC.CscInstructionClassifier
+    internal abstract class CscInstructionClassifierClassBase : EngineObject, global::Galtarix.Cascade.AFC.ICscInstructionClassifier, global::Galtarix.Cascade.AFC.ICscView, global::Galtarix.Cascade.Project.ICscView, global::Galtarix.Cascade.AFC.CscInstructionClassifier
     {
         public virtual global::Galtarix.Cascade.AFC.CscInstructions Instructions { get { return Child<global::Galtarix.Cascade.AFC.CscInstructions>("Instructions", () => new CscInstructionsClass()); } }
         public virtual void Classify(global::Galtarix.Cascade.AFC.ICscDocNode pDocNode) { var args = new object[] { pDocNode }; Call("Classify", args); }
@@ -1301,6 +1301,8 @@ namespace Galtarix.Cascade.Engine
         public virtual string License { get { return Get<string>("License"); } set { Set("License", value); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual string Owner { get { return Get<string>("Owner"); } set { Set("Owner", value); } }
+        public virtual void StartTraining(global::Galtarix.Cascade.Project.CscKnowledgeBaseAlgo KBAlgo) { var args = new object[] { KBAlgo }; Call("StartTraining", args); }
+        public virtual global::Galtarix.Cascade.Project.CscLocatorTrainingInfo TrainDocument(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc, global::Galtarix.Cascade.XDoc.CscXDocField pTrainingData, global::Galtarix.Cascade.Project.CscSpecificTrainingMode trainingMode) { var args = new object[] { pXDoc, pTrainingData, trainingMode }; var result = Call<global::Galtarix.Cascade.Project.CscLocatorTrainingInfo>("TrainDocument", args); return result; }
         public virtual void StartTraining(global::Galtarix.Cascade.Project.ICscExtractionMethod pExtractionMethod, global::Galtarix.Cascade.Project.CscKnowledgeBaseAlgo KBAlgo) { var args = new object[] { pExtractionMethod, KBAlgo }; Call("StartTraining", args); }
         public virtual void TrainDocument(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc, int FieldIndex) { var args = new object[] { pXDoc, FieldIndex }; Call("TrainDocument", args); }
         public virtual void StopTraining() { var args = new object[] {  }; Call("StopTraining", args); }
@@ -1536,6 +1538,17 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.CscLocatorFieldInfo get_ItemByLocatorFieldName(string LocatorFieldName) { var args = new object[] { LocatorFieldName }; var result = Call<global::Galtarix.Cascade.Project.CscLocatorFieldInfo>("get_ItemByLocatorFieldName", args); return result; }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocatorTrainingInfoClass.</summary>
+    internal partial class CscLocatorTrainingInfoClass : CscLocatorTrainingInfoClassBase { }
+
+    internal abstract class CscLocatorTrainingInfoClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscLocatorTrainingInfo, global::Galtarix.Cascade.Project.CscLocatorTrainingInfo
+    {
+        public virtual bool UsedInTraining { get { return Get<bool>("UsedInTraining"); } }
+        public virtual string SaveToString() { var args = new object[] {  }; var result = Call<string>("SaveToString", args); return result; }
+        public virtual void LoadFromString(string xml) { var args = new object[] { xml }; Call("LoadFromString", args); }
+        public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscMainMenuClass.</summary>
@@ -1811,7 +1824,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int ScriptExecutionInstance { get { return Get<int>("ScriptExecutionInstance"); } }
         public virtual global::Galtarix.Cascade.Project.CscScriptVariables ScriptVariables { get { return Child<global::Galtarix.Cascade.Project.CscScriptVariables>("ScriptVariables", () => new CscScriptVariablesClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscSubTreeClassifiers SubTreeClassifiers { get { return Child<global::Galtarix.Cascade.Project.CscSubTreeClassifiers>("SubTreeClassifiers", () => new CscSubTreeClassifiersClass()); } }
-        public virtual object TDSPageClassifiers { get { return Get<object>("TDSPageClassifiers"); } }
+        public virtual global::Galtarix.Cascade.Project.CscSubTreeClassifiers TDSPageClassifiers { get { return Child<global::Galtarix.Cascade.Project.CscSubTreeClassifiers>("TDSPageClassifiers", () => new CscSubTreeClassifiersClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscTableModels TableModels { get { return Child<global::Galtarix.Cascade.Project.CscTableModels>("TableModels", () => new CscTableModelsClass()); } }
         public virtual string UATPath { get { return Get<string>("UATPath"); } }
         public virtual bool UseClsResultAsGroupValueForReporting { get { return Get<bool>("UseClsResultAsGroupValueForReporting"); } }
@@ -4825,6 +4838,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("E59DFD34-0808-47CC-9D59-2799D2FED0F9"), "Galtarix.Cascade.Engine.CscLocatorDefsClass" },
             { new Guid("67FADD5B-D17A-34DE-AAEF-7988A6E69053"), "Galtarix.Cascade.Engine.CscLocatorFieldInfoClass" },
             { new Guid("C0F71AB3-3F15-4B17-AD48-6024A2E9941A"), "Galtarix.Cascade.Engine.CscLocatorFieldInfosClass" },
+            { new Guid("7C8A3F1E-23FA-48BF-8538-330A4BCC4206"), "Galtarix.Cascade.Engine.CscLocatorTrainingInfoClass" },
             { new Guid("4E9E9E04-9884-44F8-ACF9-2B1D40891333"), "Galtarix.Cascade.Engine.CscMainMenuClass" },
             { new Guid("3D4F99DD-A725-39A5-BA10-616E25A65B4D"), "Galtarix.Cascade.Engine.CscMaskedAreaClass" },
             { new Guid("91EF6B21-48B3-4700-97FA-2842D141F2E2"), "Galtarix.Cascade.Engine.CscMaskedAreasClass" },

@@ -5,6 +5,7 @@ using System.Globalization;
 using System.IO;
 using System.Reflection;
 
+using Galtarix.Transformation;
 using Galtarix.Transformation.Shared;
 using Galtarix.Transformation.Interfaces;
 using Galtarix.Cascade.Project;

@@ -10,7 +10,6 @@ using Galtarix.Cascade.XDoc;
 using Galtarix.Mailroom.Logger;
 using Galtarix.Transformation.Product;
 using Galtarix.Transformation.Shared;
-using Galtarix.Transformation.Shared.Localization;
 
 namespace Galtarix.Mailroom.NewSamples.Neptune
 {
@@ -40,6 +39,30 @@ namespace Galtarix.Mailroom.NewSamples.Neptune
             // BaseClasses is 1-based, which is why the loop runs from 1 to Count.
             for (int n = 1; n <= _project.BaseClasses.Count; n++)
                 AddClassToNeptuneProcessingInfos(_project.BaseClasses[n]);
+        }
+
+        /// <summary>
+        /// Moves the learning files that the document left for the unassisted-training locators of its class into
+        /// their learning folders (under the online-learning folder's write lock), as long as one of them still
+        /// takes documents.
+        /// </summary>
+        public ProcessResult ProcessDoc(CscXDocInfo xDocInfo, OnlineLearningProcessingResult processingResult)
+        {
+            var neptuneArchiveFiles = GetNeptuneProcessingInfosByXdocFilename(xDocInfo).Where(x => x.NeptuneProcessingInfo != null).ToList();
+            if (neptuneArchiveFiles.Count == 0)
+            {
+                return ProcessResult.Ignore;
+            }
+
+            if (!ShouldNeptuneBeTrained(neptuneArchiveFiles))
+            {
+                processingResult.LineItemMatchingLocatorDocCountReached = true;
+                return ProcessResult.Ignore;
+            }
+
+            TryToGetOlPathWriteLock();
+            MoveNeptuneDocumentsToUnassistedTrainingPath(neptuneArchiveFiles);
+            return ProcessResult.Ok;
         }
 
         public void DeinitBatch()
@@ -110,7 +133,7 @@ namespace Galtarix.Mailroom.NewSamples.Neptune
             // registered.
             for(int m = 1; m <= oClass.SubClasses.Count; m++)
             {
-                CscClass subClass = oClass.SubClasses.ItemByIndex[m];
+                CscClass subClass = oClass.SubClasses.ItemByIndex(m);
                 AddClassToNeptuneProcessingInfos(subClass);
             }
         }

@@ -261,9 +261,9 @@ namespace Galtarix.Mailroom.NewSamples.NewSamples
             var xDocFields = oXDoc.Fields;
             for (int i = 0; i <= xDocFields.Count - 1; i++)
             {
-                if (xDocFields.ItemByIndex[i].Name == cscProject.OLGroup)
+                if (xDocFields.get_ItemByIndex(i).Name == cscProject.OLGroup)
                 {
-                    return xDocFields.ItemByIndex[i].Text;
+                    return xDocFields.get_ItemByIndex(i).Text;
                 }
             }
 
@@ -406,7 +406,7 @@ namespace Galtarix.Mailroom.NewSamples.NewSamples
         {
             Clear();
             DocSet = new DocumentSet(null);
-            DocSet.Load(olPath, eDocumentSetType.eDocumentSetTypeBackend);
+            DocSet.Load(olPath, eDocumentSetType.SQLite);
         }
 
 
@@ -418,7 +418,7 @@ namespace Galtarix.Mailroom.NewSamples.NewSamples
         /// <returns>number of samples in the SQLite database</returns>
         public int CountAllGenericSamples(string olPath)
         {
-            return RuntimeDocumentSet.GetDocumentCount(olPath, eDocumentSetType.eDocumentSetTypeBackend, SUBSET_GENERICEXTRACTION);
+            return RuntimeDocumentSet.GetDocumentCount(olPath, eDocumentSetType.SQLite, SUBSET_GENERICEXTRACTION);
         }
 
 
@@ -430,7 +430,7 @@ namespace Galtarix.Mailroom.NewSamples.NewSamples
         /// <returns>number of samples in the SQLite database</returns>
         public int CountAllSpecificSamples(string olPath)
         {
-            return RuntimeDocumentSet.GetDocumentCount(olPath, eDocumentSetType.eDocumentSetTypeBackend, SUBSET_SPECIFICEXTRACTION);
+            return RuntimeDocumentSet.GetDocumentCount(olPath, eDocumentSetType.SQLite, SUBSET_SPECIFICEXTRACTION);
         }
 
 
@@ -441,7 +441,7 @@ namespace Galtarix.Mailroom.NewSamples.NewSamples
         /// </summary>
         public int CountAllClassificationSamples(string olPath)
         {
-            return RuntimeDocumentSet.GetDocumentCount(olPath, eDocumentSetType.eDocumentSetTypeBackend, SUBSET_CLASSIFICATION);
+            return RuntimeDocumentSet.GetDocumentCount(olPath, eDocumentSetType.SQLite, SUBSET_CLASSIFICATION);
         }
 
 
@@ -472,7 +472,7 @@ namespace Galtarix.Mailroom.NewSamples.NewSamples
             sGroupValue = sGroupValue.Replace(">", "");
             sGroupValue = sGroupValue.Replace("|", "");
 
-            return Path.Combine(destinationPath, string.IsNullOrEmpty(sGroupValue) ? filename : sGroupValue + FileExtensions.FileExtension.XDocument.Default);
+            return Path.Combine(destinationPath, string.IsNullOrEmpty(sGroupValue) ? filename : sGroupValue + Transformation.Shared.FileExtensions.FileExtension.XDocument.Default);
         }
 
 
@@ -593,7 +593,7 @@ namespace Galtarix.Mailroom.NewSamples.NewSamples
             }
 
             var documentSet = new DocumentSet(null);
-            bool documentSetCreated = documentSet.Create(eDocumentSetType.eDocumentSetTypeBackend, path, new ImportDocSettings(false, ImportMode.eImportModeStandard), subSetNames.First(), false);
+            bool documentSetCreated = documentSet.Create(eDocumentSetType.SQLite, path, new ImportDocSettings(false, ImportMode.Automatic), subSetNames.First(), false);
             if (!documentSetCreated)
             {
                 throw new Exception("Document Set could not be created.");
@@ -617,7 +617,7 @@ namespace Galtarix.Mailroom.NewSamples.NewSamples
             }
 
             var documentSet = new DocumentSet(null);
-            documentSet.Load(path, eDocumentSetType.eDocumentSetTypeBackend);
+            documentSet.Load(path, eDocumentSetType.SQLite);
             return documentSet;
         }
 
@@ -627,23 +627,23 @@ namespace Galtarix.Mailroom.NewSamples.NewSamples
         {
             ImportOptionsForSpecific = new ImportOptions(olPath)
             {
-                ImageHandling = ImportOptions.eImageHandling.eImageHandlingLink,
+                ImageHandling = ImportOptions.eImageHandling.LeaveAsIs,
                 DestinationDirName = SPECIFICEXTRACTION_SAMPLES_DIR,
-                DestinationDirHandling = ImportOptions.eDestinationDir.eDestination_CreateSubdirectory
+                DestinationDirHandling = ImportOptions.eDestinationDir.SpecifiedSubDir
             };
 
             ImportOptionsForClassfication = new ImportOptions(olPath)
             {
-                ImageHandling = ImportOptions.eImageHandling.eImageHandlingLink,
+                ImageHandling = ImportOptions.eImageHandling.LeaveAsIs,
                 DestinationDirName = CLASSIFICATION_SAMPLES_DIR,
-                DestinationDirHandling = ImportOptions.eDestinationDir.eDestination_CreateSubdirectory
+                DestinationDirHandling = ImportOptions.eDestinationDir.SpecifiedSubDir
             };
 
             ImportOptionsForGeneric = new ImportOptions(olPath)
             {
-                ImageHandling = ImportOptions.eImageHandling.eImageHandlingLink,
+                ImageHandling = ImportOptions.eImageHandling.LeaveAsIs,
                 DestinationDirName = GENERICEXTRACTION_SAMPLES_DIR,
-                DestinationDirHandling = ImportOptions.eDestinationDir.eDestination_ReSample
+                DestinationDirHandling = ImportOptions.eDestinationDir.SpecifiedSubDir
             };
         }
 

@@ -14,6 +14,8 @@ namespace Galtarix.Transformation.Interfaces
 
         string BaseDir { get; }
 
+        string StorageFilename { get; }
+
         ImportOptions ImportOptions { get; set; }
 
         IDocumentSubSet AllDocumentsSubSet { get; }
@@ -27,6 +29,8 @@ namespace Galtarix.Transformation.Interfaces
         void Save();
 
         IDocumentSubSet CreateDocumentSubSet(string name);
+
+        void RenameDocSubSet(string oldName, string newName);
 
         IDocument Add(CscXDocument xDoc, string className, bool confirmDocument);
 

@@ -1,4 +1,4 @@
-// Stand-in for Infragistics.Win.FontData: the font settings of an Appearance (name, size, bold),
+// Stand-in for Infragistics.Win.FontData: the font settings of an Appearance (name, size, bold, underline),
 // each left empty to take the control's own font.
 
 namespace Infragistics.Win
@@ -11,5 +11,7 @@ namespace Infragistics.Win
         public string Name { get; set; }
 
         public float SizeInPoints { get; set; }
+
+        public DefaultableBoolean Underline { get; set; }
     }
 }

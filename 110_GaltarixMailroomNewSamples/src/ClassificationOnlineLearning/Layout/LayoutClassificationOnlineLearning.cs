@@ -76,7 +76,7 @@ namespace Galtarix.Mailroom.NewSamples.ClassificationOnlineLearning.Layout
             // classifier persister.
             for (int i = 0; i < xDocInfo.XDocument.CDoc.Pages.Count; i++)
             {
-                var page = xDocInfo.XDocument.CDoc.Pages.ItemByIndex[i];
+                var page = xDocInfo.XDocument.CDoc.Pages.ItemByIndex(i);
                 documentPages.Add(new PageData() { ImageFilePath = page.SourceFileName, IndexInFile = page.PageIndexInSourceFile });
                 // Only the path and index are copied, so each page COM wrapper can be released
                 // right away.
@@ -85,7 +85,7 @@ namespace Galtarix.Mailroom.NewSamples.ClassificationOnlineLearning.Layout
 
             LayoutTrainingInformation layoutTrainingInformation = new LayoutTrainingInformation()
             {
-                ClassId = _project.ClassByName[xDocInfo.ExtractionClass].ClassID,
+                ClassId = _project.get_ClassByName(xDocInfo.ExtractionClass).ClassID,
                 Pages = documentPages
             };
 

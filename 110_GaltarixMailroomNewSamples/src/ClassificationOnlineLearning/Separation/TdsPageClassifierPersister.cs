@@ -29,7 +29,7 @@ namespace Galtarix.Mailroom.NewSamples.ClassificationOnlineLearning.Separation
                 var generationDirectoryPath = project.ClassificationOnlineLearning.GenerationPath;
                 for (int i = 1; i <= allTdsPageClassifiers.Count; i++)
                 {
-                    var tdsPageClassifier = allTdsPageClassifiers.ItemByIndex[i];
+                    var tdsPageClassifier = allTdsPageClassifiers.ItemByIndex(i);
 
                     if (tdsPageClassifier != null)
                     {

@@ -1,4 +1,4 @@
-// Stand-in for Infragistics.Win.UltraWinGrid.CellClickAction: what a click on a cell does: start editing it, or select its row.
+// Stand-in for Infragistics.Win.UltraWinGrid.CellClickAction: what a click on a cell does: start editing it (with its text selected), or select its row.
 
 namespace Infragistics.Win.UltraWinGrid
 {
@@ -6,6 +6,7 @@ namespace Infragistics.Win.UltraWinGrid
     {
         Default,
         Edit,
-        RowSelect
+        RowSelect,
+        EditAndSelectText
     }
 }

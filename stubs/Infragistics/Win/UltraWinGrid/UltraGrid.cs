@@ -6,7 +6,8 @@
 // lists, activation and selection are mirrored into the DataGridView; what the user edits there goes
 // back into the cells (and so into the bound items). Clicking, moving and editing raise the grid's
 // events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
-// BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode and KeyDown.
+// BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode, AfterSelectChange (the
+// user selected other rows) and KeyDown.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -32,6 +33,7 @@ namespace Infragistics.Win.UltraWinGrid
         private bool viewOutdated;
         private bool exitingEditMode;
         private IBindingList boundList;
+        private UltraGridRow activeRow;
 
         public UltraGrid()
         {
@@ -76,13 +78,20 @@ namespace Infragistics.Win.UltraWinGrid
 
         public event BeforeExitEditModeEventHandler BeforeExitEditMode;
 
+        public event AfterSelectChangeEventHandler AfterSelectChange;
+
         public UltraGridLayout DisplayLayout { get; }
 
         public RowsCollection Rows { get; }
 
         public Selected Selected { get; }
 
-        public UltraGridRow ActiveRow { get; private set; }
+        /// <summary>The active row; setting it (null included) activates the row without a cell.</summary>
+        public UltraGridRow ActiveRow
+        {
+            get { return activeRow; }
+            set { SetActive(value, value != null && value == activeRow ? ActiveCell : null); }
+        }
 
         public UltraGridCell ActiveCell { get; private set; }
 
@@ -148,7 +157,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (newLayout || dataSource == null)
                 {
                     Rows.Sync(new object[0]);
-                    ActiveRow = null;
+                    activeRow = null;
                     ActiveCell = null;
                     laidOutSource = null;
                 }
@@ -248,7 +257,7 @@ namespace Infragistics.Win.UltraWinGrid
                 Rows.Sync(dataSource == null ? (IList)new object[0] : ListOf(BoundSource));
                 if (ActiveRow != null && ActiveRow.Index < 0)
                 {
-                    ActiveRow = null;
+                    activeRow = null;
                     ActiveCell = null;
                 }
             }
@@ -625,7 +634,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             bool rowChanged = row != ActiveRow;
             bool cellChanged = cell != ActiveCell;
-            ActiveRow = row;
+            activeRow = row;
             ActiveCell = cell;
             if (rowChanged && row != null)
             {
@@ -738,6 +747,8 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 ((UltraGridRow)viewRow.Tag).IsSelected = viewRow.Selected;
             }
+
+            AfterSelectChange?.Invoke(this, new AfterSelectChangeEventArgs(typeof(UltraGridRow)));
         }
 
         private void ViewCellValueChanged(object sender, DataGridViewCellEventArgs e)

@@ -17,6 +17,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         public string SummaryFooterCaption { get; set; }
 
+        public bool ColHeadersVisible { get; set; } = true;
+
         internal UltraGridLayout Layout { get; set; }
     }
 }

@@ -66,6 +66,13 @@ namespace Infragistics.Win.UltraWinGrid
 
         public CellClickAction CellClickAction { get; set; }
 
+        public Appearance CellAppearance { get; set; } = new Appearance();
+
+        /// <summary>Does nothing: the shown column takes its width from the grid.</summary>
+        public void PerformAutoResize(PerformAutoSizeType autoSizeType)
+        {
+        }
+
         public ColumnStyle Style
         {
             get { return style; }

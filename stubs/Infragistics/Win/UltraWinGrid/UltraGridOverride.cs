@@ -59,5 +59,11 @@ namespace Infragistics.Win.UltraWinGrid
         public SelectType SelectTypeCol { get; set; }
 
         public SelectType SelectTypeRow { get; set; }
+
+        public UIElementBorderStyle BorderStyleCell { get; set; }
+
+        public UIElementBorderStyle BorderStyleRow { get; set; }
+
+        public CellClickAction CellClickAction { get; set; }
     }
 }

@@ -1,0 +1,25 @@
+// Stand-in for Infragistics.Win.UltraWinEditors.UltraCheckEditor: a check box on the plain WinForms CheckBox
+// (Checked, CheckedChanged); BackColorInternal is the back colour the designer sets.
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinEditors
+{
+    public class UltraCheckEditor : CheckBox, ISupportInitialize
+    {
+        public Color BackColorInternal
+        {
+            get { return BackColor; }
+            set { BackColor = value; }
+        }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
+    }
+}
