@@ -595,7 +595,7 @@ Partial Public Class MailroomBatch
                         If Not File.Exists(sFirstImage) Then
                             ' The old online-learning file name derives from the old XDoc name, so
                             ' it must be read before the XDoc is saved under the new name.
-                            Dim sOllInfoFilenameOld As String = OnlineLearningInfoFile.GetOllInfoFilenameFromXDocFilename(oDocInfo.FileName)
+                            Dim sOllInfoFilenameOld As String = Galtarix.Mailroom.NewSamples.OnlineLearningInfo.GetOllInfoFilenameFromXDocFilename(oDocInfo.FileName)
 
                             bDeletedPageRefreshRequired = True
                             HighAvailability.Custom.TrySaveXDocumentToFile(oDocInfo, sFirstImage)
@@ -603,7 +603,7 @@ Partial Public Class MailroomBatch
 
                             ' Delete the online learning info file if the one exists
                             If sOllInfoFilenameOld IsNot String.Empty Then
-                                Dim sOllInfoFilenameNew As String = OnlineLearningInfoFile.GetNewOllInfoFilenameFromXDocFilename(sFirstImage, sOllInfoFilenameOld)
+                                Dim sOllInfoFilenameNew As String = Galtarix.Mailroom.NewSamples.OnlineLearningInfo.GetNewOllInfoFilenameFromXDocFilename(sFirstImage, sOllInfoFilenameOld)
                                 If File.Exists(sOllInfoFilenameNew) Then
                                     HighAvailability.TryFileOperation(Sub() oDocInfo.DeleteOllInfo())
                                 End If

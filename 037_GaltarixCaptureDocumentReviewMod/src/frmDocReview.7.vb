@@ -254,9 +254,9 @@ Partial Public Class frmDocReview
         End If
 
         ' Move the OLL-file too if it exist.
-        filenameOLLInfo = NewSamples.OnlineLearningInfoFile.GetOllInfoFilenameFromXDocFilename(xDocInfo.FileName)
+        filenameOLLInfo = Galtarix.Mailroom.NewSamples.OnlineLearningInfo.GetOllInfoFilenameFromXDocFilename(xDocInfo.FileName)
         If filenameOLLInfo IsNot String.Empty Then
-            newFilenameOLLInfo = NewSamples.OnlineLearningInfoFile.GetNewOllInfoFilenameFromXDocFilename(newFilename, filenameOLLInfo)
+            newFilenameOLLInfo = Galtarix.Mailroom.NewSamples.OnlineLearningInfo.GetNewOllInfoFilenameFromXDocFilename(newFilename, filenameOLLInfo)
             If File.Exists(newFilenameOLLInfo) Then
                 BatchLogging.Log(LogLevels.Trace, "frmDocReview.RenameXDocumentHandler", "START Delete OLL file")
                 ' Delete existing file with target name to avoid an exception due to that the target file already exist.
