@@ -1,6 +1,7 @@
 ''' <summary>
-''' Only COM objects are accepted, so Dispose can always call ReleaseComObject; anything else
-''' throws ArgumentException.
+''' COM objects are released by Dispose. An engine object that reaches the caller as a managed
+''' object (as the engine's stand-in hands its objects back under Mono) is wrapped too and needs no
+''' release; Nothing throws ArgumentException.
 ''' </summary>
 Public Class ComReleaser(Of T)
     Implements IDisposable
@@ -11,7 +12,7 @@ Public Class ComReleaser(Of T)
     End Sub
 
     Public Shared Function Wrap(ByVal obj As T) As ComReleaser(Of T)
-        If System.Runtime.InteropServices.Marshal.IsComObject(obj) Then
+        If obj IsNot Nothing Then
             Return New ComReleaser(Of T)(obj)
         Else
             Throw New ArgumentException()
@@ -26,6 +27,8 @@ Public Class ComReleaser(Of T)
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ' Other references to the same runtime wrapper are affected by this release too.
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(_obj)
+        If System.Runtime.InteropServices.Marshal.IsComObject(_obj) Then
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(_obj)
+        End If
     End Sub
 End Class
