@@ -67,7 +67,7 @@ Public Module Main
         ' The database file is looked for in rootFolder, not in the generation folder. It is
         ' created only when absent, so an existing store is left as is.
         If Not System.IO.File.Exists(System.IO.Path.Combine(rootFolder, Galtarix.Transformation.Constants.BackendSQLiteFilename)) Then
-            Dim DB As New NewSamplesDocSet
+            Dim DB As New NewSamples.NewSamplesDocSet(New Galtarix.Transformation.Shared.TerminateWaitingSignal())
             DB.Create(rootFolder)
         End If
 

@@ -191,7 +191,7 @@ End Class ' DateFilter
 ''' </summary>
 ''' <remarks></remarks>
 <Serializable()> _
-Public Class FilterOption
+Partial Public Class FilterOption
 
 #Region "Constructors"
 

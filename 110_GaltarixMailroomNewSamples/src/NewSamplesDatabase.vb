@@ -29,6 +29,7 @@ Public Class NewSamplesDatabase
     Public Const GALTARIX_NS_DB_GROUPBY As String = "NS_DB_GROUPBY"
     Public Const GALTARIX_NS_DB_GROUPBY_IFIELD As String = "NS_DB_GROUPBY_IFIELD"
     Public Const GALTARIX_NS_DB_GROUPBY_CFIRESULT As String = "NS_DB_GROUPBY_CFIRESULT"
+    Public Const TD_BATCHISVERIFIED As String = "[BatchIsVerified]"
 
 
     ' ============================================================================

@@ -465,7 +465,7 @@ namespace Galtarix.Mailroom.NewSamples
         /// </summary>
         /// <param name="sFilename">The name of the XDC file</param>
         /// <returns></returns>
-        private static string GetOnlineLearnFilenameTmp(string sFilename)
+        internal static string GetOnlineLearnFilenameTmp(string sFilename)
         {
             // Same three-character cut as GetOnlineLearnFilename, with "olt" instead: "a\b.xdc"
             // gives "a\b.olt". The .olt file is the parked form of the .oll file, and the two

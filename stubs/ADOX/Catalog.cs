@@ -3,7 +3,9 @@
 namespace ADOX
 {
     using System;
+    using System.Runtime.InteropServices;
 
+    [ComImport, Guid("3C19B4D4-25D2-4C37-97A5-ED268F21636E"), CoClass(typeof(CatalogClass))]
     public interface Catalog
     {
         object Create(string ConnectString);
