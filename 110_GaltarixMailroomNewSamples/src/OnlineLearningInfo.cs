@@ -164,6 +164,19 @@ namespace Galtarix.Mailroom.NewSamples
             }
         }
         /// <summary>
+        /// The learning choices as plain values, as the new-samples store and the learners take them.
+        /// </summary>
+        public Galtarix.Mailroom.ClientLogic.NewSamples.OnlineLearningInfoDto OnlineLearningInfoDto =>
+            new Galtarix.Mailroom.ClientLogic.NewSamples.OnlineLearningInfoDto
+            {
+                OlClassification = m_OLClassification,
+                OlExtraction = m_OLExtraction,
+                OlSpecific = m_OLSpecific,
+                OlComment = m_sComment,
+                NtUser = NTUser,
+                NtStation = NTStation
+            };
+        /// <summary>
         /// Determines if a file is marked for online update (generic or specific).
         /// </summary>
         /// <returns>True if file marked as online learning.</returns>
@@ -452,7 +465,7 @@ namespace Galtarix.Mailroom.NewSamples
         /// </summary>
         /// <param name="sFilename">The name of the XDC file</param>
         /// <returns></returns>
-        private static string GetOnlineLearnFilenameTmp(string sFilename)
+        internal static string GetOnlineLearnFilenameTmp(string sFilename)
         {
             // Same three-character cut as GetOnlineLearnFilename, with "olt" instead: "a\b.xdc"
             // gives "a\b.olt". The .olt file is the parked form of the .oll file, and the two

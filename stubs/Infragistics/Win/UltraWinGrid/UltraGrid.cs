@@ -9,7 +9,7 @@
 // BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode and KeyDown;
 // CellChange as the edited text changes, CellDataError for text the column's type does not take (the
 // cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
-// ClickCellButton for a click on a cell of an EditButton column.
+// ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -35,6 +35,7 @@ namespace Infragistics.Win.UltraWinGrid
         private bool viewOutdated;
         private bool exitingEditMode;
         private IBindingList boundList;
+        private UltraGridRow activeRow;
 
         public UltraGrid()
         {
@@ -86,6 +87,7 @@ namespace Infragistics.Win.UltraWinGrid
         public event CellEventHandler ClickCellButton;
 
         public event RowEventHandler AfterRowUpdate;
+        public event AfterSelectChangeEventHandler AfterSelectChange;
 
         public UltraGridLayout DisplayLayout { get; }
 
@@ -93,7 +95,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         public Selected Selected { get; }
 
-        public UltraGridRow ActiveRow { get; private set; }
+        /// <summary>The active row; setting it (null included) activates the row without a cell.</summary>
+        public UltraGridRow ActiveRow
+        {
+            get { return activeRow; }
+            set { SetActive(value, value != null && value == activeRow ? ActiveCell : null); }
+        }
 
         public UltraGridCell ActiveCell { get; private set; }
 
@@ -164,7 +171,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (newLayout || dataSource == null)
                 {
                     Rows.Sync(new object[0]);
-                    ActiveRow = null;
+                    activeRow = null;
                     ActiveCell = null;
                     laidOutSource = null;
                 }
@@ -264,7 +271,7 @@ namespace Infragistics.Win.UltraWinGrid
                 Rows.Sync(dataSource == null ? (IList)new object[0] : ListOf(BoundSource));
                 if (ActiveRow != null && ActiveRow.Index < 0)
                 {
-                    ActiveRow = null;
+                    activeRow = null;
                     ActiveCell = null;
                 }
             }
@@ -646,7 +653,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             bool rowChanged = row != ActiveRow;
             bool cellChanged = cell != ActiveCell;
-            ActiveRow = row;
+            activeRow = row;
             ActiveCell = cell;
             if (rowChanged && row != null)
             {
@@ -803,6 +810,8 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 ((UltraGridRow)viewRow.Tag).IsSelected = viewRow.Selected;
             }
+
+            AfterSelectChange?.Invoke(this, new AfterSelectChangeEventArgs(typeof(UltraGridRow)));
         }
 
         private void ViewCellValueChanged(object sender, DataGridViewCellEventArgs e)
