@@ -20,6 +20,10 @@ namespace Galtarix.Server.Scheduler.Interface
     /// </summary>
     FuzzySearch,                // Task: Fuzzy Search
     AutoUpdateDictionaries,     // Task: Onlinelearning vom gefolderten Dokument
-    AutoUpdateLocalDatabases    // Task: Updates für Lookup Tabellen von der Quelle lokal auf die Server ziehen und weiterverteilen
+    AutoUpdateLocalDatabases,   // Task: Updates für Lookup Tabellen von der Quelle lokal auf die Server ziehen und weiterverteilen
+    /// <summary>
+    /// A task that the scheduler's partition queue serves ahead of every queued low-priority task.
+    /// </summary>
+    PUSH
   }
 }

@@ -9,7 +9,7 @@ using Galtarix.Server.Scheduler.BatchProcessing;
 using Galtarix.Server.Scheduler.Interface;
 using Galtarix.Server.Scheduler.Partitions;
 using Galtarix.Server.Scheduler.ResourceHandling;
-using Galtarix.Transformation.Shared.Configuration;
+using Galtarix.Mailroom.Application;
 
 namespace Galtarix.Server.Scheduler
 {
@@ -49,12 +49,12 @@ namespace Galtarix.Server.Scheduler
             ExtractionProcessProxy.ActivationCodesProvider = this;
 
             _logger = SchedulerLogger.GetInstance();
-            _logger.LogScheduler(LogLevel.ProcessManagement, "Scheduler Ctor");
+            _logger.LogScheduler(LogLevel.Info, "Scheduler Ctor");
             try
             {
-                _logger.LogScheduler(LogLevel.ProcessManagement, "Scheduler InitPerformanceCounter Start");
+                _logger.LogScheduler(LogLevel.Info, "Scheduler InitPerformanceCounter Start");
                 SchedulerHelperClass.InitPerformanceCounter();
-                _logger.LogScheduler(LogLevel.ProcessManagement, "Scheduler InitPerformanceCounter End");
+                _logger.LogScheduler(LogLevel.Info, "Scheduler InitPerformanceCounter End");
             }
             catch (Exception exp)
             {
@@ -62,7 +62,7 @@ namespace Galtarix.Server.Scheduler
             }
 
             ServerStartTime = DateTime.Now;
-            _logger.LogScheduler(LogLevel.Startup, string.Format("Start Scheduler (Components Version: {0})", OEM.OEMInfo.ComponentGaltarixVersion));
+            _logger.LogScheduler(LogLevel.All, string.Format("Start Scheduler (Components Version: {0})", OEM.OEMInfo.ComponentGaltarixVersion));
 
             _autoStartBatchProcessingProcesses = Configuration.Instance.RegistryKeyAutoStartBatchProcessing;
             _logger.LogScheduler(LogLevel.Debug, "AutoStartBatchProcessing = " + _autoStartBatchProcessingProcesses);
@@ -203,7 +203,7 @@ namespace Galtarix.Server.Scheduler
         {
             try
             {
-                _logger.LogScheduler(LogLevel.ProcessManagement, "Close - Begin Stop all");
+                _logger.LogScheduler(LogLevel.Info, "Close - Begin Stop all");
                 Console.WriteLine("Finalize...");
 
                 // First stop BatchProcessingProxies
@@ -212,7 +212,7 @@ namespace Galtarix.Server.Scheduler
                 // Second stop ResourceBroker & Partitions
                 _partitionManager.StopAll();
 
-                _logger.LogScheduler(LogLevel.ProcessManagement, "Close - End Stop all");
+                _logger.LogScheduler(LogLevel.Info, "Close - End Stop all");
             }
             catch (Exception exp)
             {
@@ -388,7 +388,7 @@ namespace Galtarix.Server.Scheduler
         {
             try
             {
-                _logger.LogScheduler(LogLevel.ProcessManagement, "Begin CreateSession");
+                _logger.LogScheduler(LogLevel.Info, "Begin CreateSession");
                 if (!_schedulerInitialized)
                 {
                     Initialize();
@@ -406,7 +406,7 @@ namespace Galtarix.Server.Scheduler
                 
                 
                 int sessionId = _partitionManager.CreateSession(projectName, processId);
-                _logger.LogScheduler(LogLevel.ProcessManagement, "End CreateSession: ID = " + sessionId);
+                _logger.LogScheduler(LogLevel.Info, "End CreateSession: ID = " + sessionId);
                 Map(sessionId, clientId);
                 return sessionId;
             }

@@ -69,11 +69,13 @@ namespace Galtarix.Server.SchedulerService
             try
             {
                 // neue ServiceHost Instanz anlegen
-                SchedulerServiceHost = new ServiceHost(typeof(Galtarix.Server.Scheduler.SchedulerImpl));
+                // The single scheduler is created here, as the framework creates it when the host opens;
+                // Mono would create it only at the first call.
+                SchedulerServiceHost = new ServiceHost(new Galtarix.Server.Scheduler.SchedulerImpl());
 
                 // Adress und Port aus der Registry lesen
                 int iPort = 0;
-                iPort = Galtarix.Server.Scheduler.Interface.SchedulerHelperClass.RegistryKeySchedulerPort;
+                iPort = Galtarix.Mailroom.Application.Configuration.Instance.RegistryKeySchedulerPort;
                 if (iPort == -1)
                 {
                     // Wenn weder TCP_port noch TCP_Port_Scheduler in der Registry sind, default 5000

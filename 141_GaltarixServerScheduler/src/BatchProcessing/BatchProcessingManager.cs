@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Threading;
 using Galtarix.Server.Scheduler.Interface;
-using Galtarix.Transformation.Shared.Configuration;
+using Galtarix.Mailroom.Application;
 
 namespace Galtarix.Server.Scheduler.BatchProcessing
 {
@@ -40,7 +40,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
             _logger = SchedulerLogger.GetInstance();
             _activeProxyPool = new Dictionary<int, BatchProcessingProxy>();
             _stoppedProxyPool = new Dictionary<int, BatchProcessingProxy>();
-            _logger.LogBatchProcessingManager(LogLevel.Trace, "Create BatchProcessingManager");
+            _logger.LogBatchProcessingManager(LogLevel.Debug, "Create BatchProcessingManager");
             _targetBatchCount = 0;
             _mutex = new Mutex(false);
         }
@@ -62,7 +62,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
             //comparison if value was changed to be within bounds, logging if so
             if (_targetBatchCount != newValue)
             {
-                _logger.LogBatchProcessingManager(LogLevel.Trace, 
+                _logger.LogBatchProcessingManager(LogLevel.Debug, 
                     string.Format("TargetBPPCount out of limits: {0} -> {1}, Min={2}, Max={3}", newValue, _targetBatchCount, _minBatches, _maxBatches));
             }
 
@@ -73,12 +73,12 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
             // running.
             if (diff > 0)
             {
-                _logger.LogBatchProcessingManager(LogLevel.Trace, string.Format("SetTargetBatchCount: Start {0} additional batch processing processes.", diff));
+                _logger.LogBatchProcessingManager(LogLevel.Debug, string.Format("SetTargetBatchCount: Start {0} additional batch processing processes.", diff));
                 CreateBatchProcessingProxies(diff);
             }
             else if (diff < 0)
             {
-                _logger.LogBatchProcessingManager(LogLevel.Trace, string.Format("SetTargetBatchCount: Stop {0} batch processing processes.", -diff));
+                _logger.LogBatchProcessingManager(LogLevel.Debug, string.Format("SetTargetBatchCount: Stop {0} batch processing processes.", -diff));
                 // proxy will stop then next batch is finished
                 return;
             }
@@ -99,7 +99,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
         /// </summary>
         public void Start()
         {
-            _logger.LogBatchProcessingManager(LogLevel.Trace, "Begin BatchProcessingManager.Start()");
+            _logger.LogBatchProcessingManager(LogLevel.Debug, "Begin BatchProcessingManager.Start()");
 
             //limit values in range [1..Intmax] and also MaxBatches>=MinBatches
             _minBatches = Configuration.Instance.RegistryKeyMinBatches;
@@ -123,14 +123,14 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
             LimitTargetBatchCount();
             if (_targetBatchCount != oldValue)
             {
-                _logger.LogBatchProcessingManager(LogLevel.Trace,
+                _logger.LogBatchProcessingManager(LogLevel.Debug,
                     string.Format("TargetBPPCount out of limits: {0} -> {1}, Min={2}, Max={3}", oldValue, _targetBatchCount, _minBatches, _maxBatches));
             }
             
             //.. and start
             CreateBatchProcessingProxies(_targetBatchCount);  
               
-            _logger.LogBatchProcessingManager(LogLevel.Trace, "End BatchProcessingManager.Start()");
+            _logger.LogBatchProcessingManager(LogLevel.Debug, "End BatchProcessingManager.Start()");
         }
 
         /// <summary>
@@ -141,7 +141,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
         /// </summary>
         public void StopAllBatchProcessingProxies()
         {
-            _logger.LogBatchProcessingManager(LogLevel.Trace, "Begin: StopAll");
+            _logger.LogBatchProcessingManager(LogLevel.Debug, "Begin: StopAll");
 
             _mutex.WaitOne();
 
@@ -172,7 +172,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                  _mutex.ReleaseMutex();
             } while (activeCount > 0);
 
-            _logger.LogBatchProcessingManager(LogLevel.Trace, "End: StopAll");
+            _logger.LogBatchProcessingManager(LogLevel.Debug, "End: StopAll");
         }
 
         private void CreateBatchProcessingProxies(int numberOfNewProxies)
@@ -261,7 +261,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
             BatchProcessingProxy proxy;
             try
             {
-                _logger.LogBatchProcessingManager(LogLevel.Trace, string.Format("Start InternalWaitForBPPTermination: {0}", id));
+                _logger.LogBatchProcessingManager(LogLevel.Debug, string.Format("Start InternalWaitForBPPTermination: {0}", id));
                 _mutex.WaitOne();
                 proxy = _stoppedProxyPool[id];
                 _mutex.ReleaseMutex();
@@ -272,7 +272,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                 _stoppedProxyPool.Remove(id);
                 _mutex.ReleaseMutex();
                 proxy.Dispose();
-                _logger.LogBatchProcessingManager(LogLevel.Trace, string.Format("End InternalWaitForBPPTermination: {0}", id));
+                _logger.LogBatchProcessingManager(LogLevel.Debug, string.Format("End InternalWaitForBPPTermination: {0}", id));
             }
             catch (Exception ex)
             {

@@ -10,7 +10,7 @@ using System.ServiceModel;
 using System.ServiceModel.Channels;
 using System.Threading;
 using Galtarix.Server.Scheduler.Interface;
-using Galtarix.Transformation.Shared.Configuration;
+using Galtarix.Mailroom.Application;
 
 namespace Galtarix.Server.Scheduler.BatchProcessing
 {
@@ -95,7 +95,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
             {
                 // Named Pipes and Events are global kernel objects; make sure that the name is unique
                 var gid = Guid.NewGuid();
-                pipeName = string.Format(CultureInfo.InvariantCulture, PIPE_NAME_TEMPLATE, gid);
+                pipeName = WorkerChannel.Address(string.Format(CultureInfo.InvariantCulture, PIPE_NAME_TEMPLATE, gid));
                 string mutexName = string.Format(CultureInfo.InvariantCulture, MUTEX_NAME_TEMPLATE, gid.ToString("N"));
 
                 _logger.LogBatchProcessingProxy(LogLevel.Info, _id, string.Format("Starting process {0} ...", pipeName));
@@ -110,7 +110,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
 
                     // This waits up to 300 seconds. Whether the child exited early or timed out,
                     // an ApplicationException reaches the outer catch, which kills the process.
-                    if (ehandle.WaitOne(TimeSpan.FromSeconds(300)) == false)
+                    if (WorkerChannel.WaitForReady(ehandle, _process, pipeName, TimeSpan.FromSeconds(300)) == false)
                     {
                         string exceptionMessage = string.Format(CultureInfo.InvariantCulture,
                                                     "Failed to start service hosting process ({0}). The process exited on start (or crashed).",
@@ -149,7 +149,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
 
                 // The 24-hour send timeout lets StartProcessNextBatch and other long calls block
                 // without the channel faulting.
-                var binding = new NetNamedPipeBinding { SendTimeout = new TimeSpan(24, 0, 0) }; // timeout for long running method (StartProcessNextBatch)
+                var binding = WorkerChannel.CreateBinding(new Uri(pipeName)); binding.SendTimeout = new TimeSpan(24, 0, 0); // timeout for long running method (StartProcessNextBatch)
                 _factory = new ChannelFactory<IBatchProcessingProcess>(binding, new EndpointAddress(pipeName));
 
                 _batchProcessingProcess = _factory.CreateChannel();
@@ -271,7 +271,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                 }
                 catch (Exception ex)
                 {
-                    _logger.LogBatchProcessingProxy(LogLevel.Warn, _id, ex.Message);
+                    _logger.LogBatchProcessingProxy(LogLevel.Warning, _id, ex.Message);
                     //process might already have gone down
                 }
                 
@@ -305,7 +305,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                 }
                 catch (Exception ex)
                 {
-                    _logger.LogBatchProcessingProxy(LogLevel.Warn, _id, ex.Message);
+                    _logger.LogBatchProcessingProxy(LogLevel.Warning, _id, ex.Message);
                     //process might already have gone down
                 }
             }
@@ -316,7 +316,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
             _stopBatchProcessingProxy = false;
 
             _proxyThread = new Thread(RunLoop) { Name = "BatchProcessingProxy" };
-            _logger.LogBatchProcessingProxy(LogLevel.Trace, _id, "Start worker Thread");
+            _logger.LogBatchProcessingProxy(LogLevel.Debug, _id, "Start worker Thread");
 
             // Start thread
             _proxyThread.Start(this);
@@ -324,7 +324,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
 
         private void Restart()
         {
-            _logger.LogBatchProcessingProxy(LogLevel.Trace, _id, "Restart");
+            _logger.LogBatchProcessingProxy(LogLevel.Debug, _id, "Restart");
 
             // With false the loop thread is not joined, since this runs on that same thread and
             // joining it would deadlock.
@@ -370,7 +370,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
             bool mustKillBPP = false;
             bool nobatch = false;
 
-            _logger.LogBatchProcessingProxy(LogLevel.Trace, _id, "Start BatchLoop");
+            _logger.LogBatchProcessingProxy(LogLevel.Debug, _id, "Start BatchLoop");
             var waitTimespan = new TimeSpan(0, 0, 10);
 
             // The flag is also set from other threads without locking or volatile, so a change may
@@ -384,7 +384,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
 
                     if (!nobatch)
                     {
-                        _logger.LogBatchProcessingProxy(LogLevel.Trace, _id, "Batch processing started");
+                        _logger.LogBatchProcessingProxy(LogLevel.Debug, _id, "Batch processing started");
                     }
 
                     _batchProcessingProcess.StartProcessNextBatch();
@@ -394,7 +394,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                         // batch is still running.
                         enBatchState = _batchProcessingProcess.WaitForBatchCompletion(waitTimespan); 
 
-                        if (enBatchState == eBatchCompletionState.Running && _forceStoppingBatchProcessingProxy && !cancelSend)
+                        if (enBatchState == eBatchCompletionState.WaitTimedOut && _forceStoppingBatchProcessingProxy && !cancelSend)
                         {
                             // Release task resources of the batch processing process
                             // The current task is released and the next StartProcessNextTask call
@@ -406,18 +406,18 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                         {
                             // MustStopProxy is consulted only between batches, never while one is
                             // running. That way a pool reduction does not cut off an active batch.
-                            if (enBatchState != eBatchCompletionState.Running && _batchProcessingManager.MustStopProxy(_id, false))
+                            if (enBatchState != eBatchCompletionState.WaitTimedOut && _batchProcessingManager.MustStopProxy(_id, false))
                             {
                                 _stopBatchProcessingProxy = true;
                                 mustKillBPP = true;
                                 break;
                             }
 
-                            else if (enBatchState == eBatchCompletionState.NoBatch)
+                            else if (enBatchState == eBatchCompletionState.NoMoreBatches)
                             {
                                 if (!nobatch)
                                 {
-                                    _logger.LogBatchProcessingProxy(LogLevel.Trace, _id, "No more batches");
+                                    _logger.LogBatchProcessingProxy(LogLevel.Debug, _id, "No more batches");
                                 }
                                 nobatch = true;
                                 // An idle worker sleeps 10 seconds and then asks for a new batch
@@ -426,7 +426,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                                 Thread.Sleep(10 * 1000);
                             }
                         
-                            else if (enBatchState == eBatchCompletionState.Finished)
+                            else if (enBatchState == eBatchCompletionState.BatchDone)
                             {
                                 nobatch = false;
                                 //check if we have to keep mailroom process restart counter
@@ -440,11 +440,11 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                                     }
                                 }
 
-                                _logger.LogBatchProcessingProxy(LogLevel.Trace, _id, "Batch processing finished");
+                                _logger.LogBatchProcessingProxy(LogLevel.Debug, _id, "Batch processing finished");
                             }
                         }
                     }
-                    while (enBatchState == eBatchCompletionState.Running);
+                    while (enBatchState == eBatchCompletionState.WaitTimedOut);
 
                     // the batch was proceed, reset the error counter
                     _restartCounter = 0;
@@ -458,7 +458,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                     if (_restartCounter <= _regRetryOnErrorLimit)
                     {
                         // restart
-                        _logger.LogBatchProcessingProxy(LogLevel.Warn, _id, ex.Message);
+                        _logger.LogBatchProcessingProxy(LogLevel.Warning, _id, ex.Message);
 
                         // restart statistics
                         try
@@ -487,7 +487,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                 _batchProcessingManager.MustStopProxy(_id, _process.HasExited);
             }
 
-            _logger.LogBatchProcessingProxy(LogLevel.Trace, _id, "End BatchLoop");
+            _logger.LogBatchProcessingProxy(LogLevel.Debug, _id, "End BatchLoop");
         }
 
         /// <summary>

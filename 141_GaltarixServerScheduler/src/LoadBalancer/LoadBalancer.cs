@@ -5,7 +5,7 @@ using Galtarix.Server.Scheduler.Interface;
 using Galtarix.Server.Scheduler.Partitions;
 using Galtarix.Server.Scheduler.ResourceHandling;
 using Galtarix.Server.Scheduler.BatchProcessing;
-using Galtarix.Transformation.Shared.Configuration;
+using Galtarix.Mailroom.Application;
 using Process = System.Diagnostics.Process;
 using System.Linq;
 using System.Threading;
@@ -181,7 +181,7 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
                     
                 }
 
-				_logger.LogLoadBalancer(LogLevel.Trace, "Start CalculateTargetConfiguration");
+				_logger.LogLoadBalancer(LogLevel.Debug, "Start CalculateTargetConfiguration");
 				// AnalyzeCpuResources must run before SetTargetConfiguration because it fills
 				// TargetCpuCount, RecognitionProcessCounters and KeepTargetConfiguration, which
 				// SetTargetConfiguration reads.
@@ -194,7 +194,7 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
                     int newTargetBPPCount = AnalyzePartitionUtilization(partitionInfo, currentBPPCount, targetBPPCount, currentSessionCount);
 					if (newTargetBPPCount != targetBPPCount)
 					{
-						_logger.LogLoadBalancer(LogLevel.Information, string.Format("TargetBPPCount changed from {0} -> {1}", targetBPPCount.ToString(CultureInfo.InvariantCulture), newTargetBPPCount.ToString(CultureInfo.InvariantCulture)));
+						_logger.LogLoadBalancer(LogLevel.Info, string.Format("TargetBPPCount changed from {0} -> {1}", targetBPPCount.ToString(CultureInfo.InvariantCulture), newTargetBPPCount.ToString(CultureInfo.InvariantCulture)));
 					}
 
 					_batchProcessingManager.SetTargetBatchCount(newTargetBPPCount);
@@ -213,7 +213,7 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 				}
 				catch{}
 					
-				_logger.LogLoadBalancer(LogLevel.Trace, "Stop CalculateTargetConfiguration");
+				_logger.LogLoadBalancer(LogLevel.Debug, "Stop CalculateTargetConfiguration");
 			}
 
 			_calculateMutex.ReleaseMutex();
@@ -238,12 +238,12 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 					// 10 with more than 2 sessions). Partitions with no target cores are ignored.
 					if (conf.PartitionUtilization < 0.8) //various stuff is running but idle...
 					{
-                        _logger.LogLoadBalancer(LogLevel.Trace, string.Format("Found idle situation: Partition {0}, PartitionUtilization {1}, TargetCPUCount {2}", conf.PartitionName, conf.PartitionUtilization.ToString(CultureInfo.InvariantCulture), conf.TargetCpuCount.ToString(CultureInfo.InvariantCulture)));
+                        _logger.LogLoadBalancer(LogLevel.Debug, string.Format("Found idle situation: Partition {0}, PartitionUtilization {1}, TargetCPUCount {2}", conf.PartitionName, conf.PartitionUtilization.ToString(CultureInfo.InvariantCulture), conf.TargetCpuCount.ToString(CultureInfo.InvariantCulture)));
 						foundIdlePartition = true;
 					}
 					else if (conf.PartitionUtilization > 10 && conf.SessionCount > 2) //Partition is at its limit
 					{
-                        _logger.LogLoadBalancer(LogLevel.Trace, string.Format("Found overload situation: Partition {0}, PartitionUtilization {1}, TargetCPUCount {2}", conf.PartitionName, conf.PartitionUtilization.ToString(CultureInfo.InvariantCulture), conf.TargetCpuCount.ToString(CultureInfo.InvariantCulture)));
+                        _logger.LogLoadBalancer(LogLevel.Debug, string.Format("Found overload situation: Partition {0}, PartitionUtilization {1}, TargetCPUCount {2}", conf.PartitionName, conf.PartitionUtilization.ToString(CultureInfo.InvariantCulture), conf.TargetCpuCount.ToString(CultureInfo.InvariantCulture)));
 						utilizationMax = true;
 					}
 				}
@@ -260,7 +260,7 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 					newBppCount = targetBppCount + 1;
 				}
 
-                _logger.LogLoadBalancer(LogLevel.Trace,
+                _logger.LogLoadBalancer(LogLevel.Debug,
                     string.Format("AnalyzePartitionUtilization: NewBPPCount={0} TargetBPPCount={1} CurrentBPPCount={2} CurrentSessionCount={3} HasPendingBatches={4}",
                     newBppCount, targetBppCount, currentBppCount, currentSessionCount, _hasPendingBatches));
 			}
@@ -355,7 +355,7 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 			// (pending sessions) and the configuration is kept, and a positive value is the
 			// extraction process count.
 			int targetEpCount = GetTargetExtractionProcessCount(histItem, partition, info.TargetCpuCount, out info.PartitionUtilization);
-            _logger.LogLoadBalancer(LogLevel.Trace, string.Format("GetTargetExtractionProcessCount(DocCount={0}, CPUCount={1}, oPartition={2}) returned " + targetEpCount, histItem.DocumentCount, info.TargetCpuCount, partition.Id));
+            _logger.LogLoadBalancer(LogLevel.Debug, string.Format("GetTargetExtractionProcessCount(DocCount={0}, CPUCount={1}, oPartition={2}) returned " + targetEpCount, histItem.DocumentCount, info.TargetCpuCount, partition.Id));
 			if (targetEpCount == 0)
 			{
 				info.KeepTargetConfiguration = false;
@@ -368,7 +368,7 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 			{
 				// the pending batches are still waiting
 				info.KeepTargetConfiguration = true;
-				_logger.LogLoadBalancer(LogLevel.Trace, string.Format("Partition {0} with pending sessions, keep configuration" ,partition.Id));
+				_logger.LogLoadBalancer(LogLevel.Debug, string.Format("Partition {0} with pending sessions, keep configuration" ,partition.Id));
 				return;
 			}
 
@@ -378,7 +378,7 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 				// Otherwise the accumulated history decides whether to switch.
 				bool immediateSwitchRequired = info.CurrentCpuCount != info.TargetCpuCount;
 				int finalEpCount = GetFinalEpCount(targetEpCount, partition, immediateSwitchRequired);
-                _logger.LogLoadBalancer(LogLevel.Trace, string.Format("GetFinalEPCount(TargetEPCount={0}, oPartition={1}) returned " + finalEpCount, targetEpCount, partition.Id));
+                _logger.LogLoadBalancer(LogLevel.Debug, string.Format("GetFinalEPCount(TargetEPCount={0}, oPartition={1}) returned " + finalEpCount, targetEpCount, partition.Id));
 				info.RecognitionProcessCounters = CalculateCpuListFromFinalExtractionProcessCount(finalEpCount, info.TargetCpuCount);
 				info.KeepTargetConfiguration = false;
 			}
@@ -695,7 +695,7 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 
 			if (totalEpCount != _resourceManager.TargetExtractionProcessCount)
 			{
-                _logger.LogLoadBalancer(LogLevel.Information, string.Format("TargetExtractionProcessCount changed {0} -> {1}", _resourceManager.TargetExtractionProcessCount.ToString(CultureInfo.InvariantCulture), totalEpCount.ToString(CultureInfo.InvariantCulture)));
+                _logger.LogLoadBalancer(LogLevel.Info, string.Format("TargetExtractionProcessCount changed {0} -> {1}", _resourceManager.TargetExtractionProcessCount.ToString(CultureInfo.InvariantCulture), totalEpCount.ToString(CultureInfo.InvariantCulture)));
 			}
 
 			_resourceManager.TargetExtractionProcessCount = totalEpCount;

@@ -46,7 +46,7 @@ namespace Galtarix.Server.Scheduler.Partitions
             _semaphore = new Semaphore(0, 1);
             _taskList = new List<InternalSchedulerTask>();
             _taskDoneQueue = new Queue<InternalSchedulerTask>();
-            _logger.LogSessionProxy(LogLevel.LL_TRACE, _sessionId, "Create BatchSession: ProcessID " + processId.ToString(CultureInfo.InvariantCulture) + " SessionID " + sessionId.ToString(CultureInfo.InvariantCulture));
+            _logger.LogSessionProxy(LogLevel.Debug, _sessionId, "Create BatchSession: ProcessID " + processId.ToString(CultureInfo.InvariantCulture) + " SessionID " + sessionId.ToString(CultureInfo.InvariantCulture));
             try
             {
                 Process proc = Process.GetProcessById(processId);
@@ -55,7 +55,7 @@ namespace Galtarix.Server.Scheduler.Partitions
             }
             catch (Exception ex)
             {
-                _logger.LogSessionProxy(LogLevel.LL_WARNING, _sessionId, "Could not access EnableRaiseEvents. Administration rights required. Message: " + ex.Message);
+                _logger.LogSessionProxy(LogLevel.Warning, _sessionId, "Could not access EnableRaiseEvents. Administration rights required. Message: " + ex.Message);
                 throw new Exception("Could not run without administration rights");
             }
         }
@@ -65,7 +65,7 @@ namespace Galtarix.Server.Scheduler.Partitions
             _mutex.WaitOne();
             _taskList.Add(oTask);
             _mutex.ReleaseMutex();
-            _logger.LogSessionProxy(LogLevel.LL_TRACE, _sessionId, "Add Task with ID: " + oTask.TaskID.ToString(CultureInfo.InvariantCulture));
+            _logger.LogSessionProxy(LogLevel.Debug, _sessionId, "Add Task with ID: " + oTask.TaskID.ToString(CultureInfo.InvariantCulture));
         }
 
         /// <summary>
@@ -77,7 +77,7 @@ namespace Galtarix.Server.Scheduler.Partitions
             _mutex.WaitOne();
             if (!_taskList.Remove(oTask))
             {
-                _logger.LogSessionProxy(LogLevel.LL_ERROR, _sessionId, "Remove task from task list failed.");
+                _logger.LogSessionProxy(LogLevel.Error, _sessionId, "Remove task from task list failed.");
             }
             oTask.Data = null;
             _taskDoneQueue.Enqueue(oTask);
@@ -89,7 +89,7 @@ namespace Galtarix.Server.Scheduler.Partitions
                 _semaphore.Release(1);
             }
             _mutex.ReleaseMutex();
-            _logger.LogSessionProxy(LogLevel.LL_TRACE, _sessionId, "MarkTaskAsDone - ID: " + oTask.TaskID.ToString(CultureInfo.InvariantCulture));
+            _logger.LogSessionProxy(LogLevel.Debug, _sessionId, "MarkTaskAsDone - ID: " + oTask.TaskID.ToString(CultureInfo.InvariantCulture));
         }
 
         /// <summary>
@@ -133,7 +133,7 @@ namespace Galtarix.Server.Scheduler.Partitions
                     _mutex.ReleaseMutex();
 
                     SchedulerTask oSchedulerTask = new SchedulerTask();
-                    oSchedulerTask.ErrorCode = eReturnCode.COMM_ERROR;
+                    oSchedulerTask.ErrorCode = eReturnCode.TimeoutRetry;
                     InternalSchedulerTask oTask = new InternalSchedulerTask(oSchedulerTask, -1, -1, false, false);
                     return oTask;
                 }
@@ -152,7 +152,7 @@ namespace Galtarix.Server.Scheduler.Partitions
             try
             {
                 _mutex.WaitOne();
-                _logger.LogSessionProxy(LogLevel.LL_TRACE, _sessionId, "CancelSession");
+                _logger.LogSessionProxy(LogLevel.Debug, _sessionId, "CancelSession");
                 foreach (var task in removedTasks)
                 {
                     _taskList.Remove(task);
@@ -160,7 +160,7 @@ namespace Galtarix.Server.Scheduler.Partitions
             }
             catch (Exception ex)
             {
-                _logger.LogSessionProxy(LogLevel.LL_ERROR, _sessionId, ex.Message);
+                _logger.LogSessionProxy(LogLevel.Error, _sessionId, ex.Message);
                 throw;
             }
             finally

@@ -44,7 +44,7 @@ namespace Galtarix.Server.Scheduler.Partitions
     public BatchSessionManager()
     {
       _logger = SchedulerLogger.GetInstance();
-      _logger.LogSessionManager(LogLevel.Trace, "Create BatchSessionManager");
+      _logger.LogSessionManager(LogLevel.Debug, "Create BatchSessionManager");
       _batchSessions = new Dictionary<int, BatchSession>();
       _mutex = new Mutex();
     }
@@ -56,7 +56,7 @@ namespace Galtarix.Server.Scheduler.Partitions
     /// <returns>The session id</returns>
     public int CreateSession(int processId)
     {
-      _logger.LogSessionManager(LogLevel.Trace, "Begin: CreateSession");
+      _logger.LogSessionManager(LogLevel.Debug, "Begin: CreateSession");
       _mutex.WaitOne();
       int sessionId;
       try
@@ -77,7 +77,7 @@ namespace Galtarix.Server.Scheduler.Partitions
       {
         _mutex.ReleaseMutex();
       }
-      _logger.LogSessionManager(LogLevel.Trace, "End: CreateSession");
+      _logger.LogSessionManager(LogLevel.Debug, "End: CreateSession");
       return sessionId;
     }
 
@@ -93,7 +93,7 @@ namespace Galtarix.Server.Scheduler.Partitions
       try
       {
         BatchSession session = InternalGetSessionById(sessionId);
-        _logger.LogSessionManager(LogLevel.Trace, "Begin: Cancel Session with ID: " + sessionId.ToString(CultureInfo.InvariantCulture));
+        _logger.LogSessionManager(LogLevel.Debug, "Begin: Cancel Session with ID: " + sessionId.ToString(CultureInfo.InvariantCulture));
 
         if (session != null)
         {
@@ -123,7 +123,7 @@ namespace Galtarix.Server.Scheduler.Partitions
       _mutex.WaitOne();
       try
       {
-        _logger.LogSessionManager(LogLevel.Trace, "Begin: Close Session with ID: " + sessionId.ToString(CultureInfo.InvariantCulture));
+        _logger.LogSessionManager(LogLevel.Debug, "Begin: Close Session with ID: " + sessionId.ToString(CultureInfo.InvariantCulture));
         BatchSession session = _batchSessions[sessionId];
 
         // The session is removed before Dispose, so if Dispose throws it is already unreachable
@@ -140,7 +140,7 @@ namespace Galtarix.Server.Scheduler.Partitions
       {
         _mutex.ReleaseMutex();
         // The End entry is logged even when closing failed, for example for an unknown id.
-        _logger.LogSessionManager(LogLevel.Trace, "End: Close Session with ID: " + sessionId.ToString(CultureInfo.InvariantCulture));
+        _logger.LogSessionManager(LogLevel.Debug, "End: Close Session with ID: " + sessionId.ToString(CultureInfo.InvariantCulture));
       }
     }
 
@@ -190,11 +190,11 @@ namespace Galtarix.Server.Scheduler.Partitions
       {
         BatchSession session = InternalGetSessionById(sessionId);
      
-        _logger.LogSessionManager(LogLevel.Trace, "Session " + sessionId.ToString(CultureInfo.InvariantCulture) + " WaitForTaskCompleted - Start");
+        _logger.LogSessionManager(LogLevel.Debug, "Session " + sessionId.ToString(CultureInfo.InvariantCulture) + " WaitForTaskCompleted - Start");
         // This blocks without holding the manager mutex, so other sessions can be created, used
         // and closed while it waits.
         InternalSchedulerTask task = session.WaitForTaskCompleted();
-        _logger.LogSessionManager(LogLevel.Trace, "Session " + sessionId.ToString(CultureInfo.InvariantCulture) + " WaitForTaskCompleted - End");
+        _logger.LogSessionManager(LogLevel.Debug, "Session " + sessionId.ToString(CultureInfo.InvariantCulture) + " WaitForTaskCompleted - End");
         return task;
       }
       catch (Exception ex)

@@ -97,7 +97,7 @@ namespace Galtarix.Server.Scheduler.Partitions
 
         public void StopAll()
         {
-            _logger.LogPartition(LogLevel.Finer, _id, "StopAll");
+            _logger.LogPartition(LogLevel.Debug, _id, "StopAll");
 
             bool bAgainWait;
             do
@@ -167,7 +167,7 @@ namespace Galtarix.Server.Scheduler.Partitions
 
         public void CancelSession(int sessionId)
         {
-            _logger.LogPartition(LogLevel.Finer, _id, String.Format("CancelSession: {0}", sessionId));
+            _logger.LogPartition(LogLevel.Debug, _id, String.Format("CancelSession: {0}", sessionId));
 
             // Unknown or already closed sessions are ignored, so repeating a cancel is harmless.
             if (_batchSessionManager.IsValidSessionId(sessionId))
@@ -208,7 +208,7 @@ namespace Galtarix.Server.Scheduler.Partitions
 
         public void PlugIn(ExtractionProcessProxy extractionProcessProxy)
         {
-            _logger.LogPartition(LogLevel.Finer, _id, String.Format("PlugIn: {0}", extractionProcessProxy.Id));
+            _logger.LogPartition(LogLevel.Debug, _id, String.Format("PlugIn: {0}", extractionProcessProxy.Id));
             _extractionProcessProxies.Add(extractionProcessProxy);
 
             // Throughput samples collected under the old process count no longer describe the new
@@ -223,7 +223,7 @@ namespace Galtarix.Server.Scheduler.Partitions
 
         public void PlugOut(ExtractionProcessProxy extractionProcessProxy, bool bWithError)
         {
-            _logger.LogPartition(LogLevel.Finer, _id, String.Format("PlugOut: {0}, WithError={1}", extractionProcessProxy.Id, bWithError));
+            _logger.LogPartition(LogLevel.Debug, _id, String.Format("PlugOut: {0}, WithError={1}", extractionProcessProxy.Id, bWithError));
             extractionProcessProxy.Partition = null;
             _processedInfoCollector.Clear();
             _extractionProcessProxies.Remove(extractionProcessProxy);

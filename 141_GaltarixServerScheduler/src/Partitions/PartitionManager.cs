@@ -99,7 +99,7 @@ namespace Galtarix.Server.Scheduler.Partitions
 
         public void StopAll()
         {
-            _logger.LogPartitionManager(LogLevel.Finer, "StopAll");
+            _logger.LogPartitionManager(LogLevel.Debug, "StopAll");
 
             _resourceManager.StopAll();
 
@@ -214,7 +214,7 @@ namespace Galtarix.Server.Scheduler.Partitions
 
         private void AddPartition(Partition partition)
         {
-            _logger.LogPartitionManager(LogLevel.Finer, string.Format("AddPartition: {0}", partition.Id));
+            _logger.LogPartitionManager(LogLevel.Debug, string.Format("AddPartition: {0}", partition.Id));
             _partitions.Add(partition);
             _resourceManager.OnPartitionAdded(partition);
 
@@ -232,7 +232,7 @@ namespace Galtarix.Server.Scheduler.Partitions
 
         private void RemovePartition(Partition partition)
         {
-            _logger.LogPartitionManager(LogLevel.Finer, string.Format("RemovePartition: {0}", partition.Id));
+            _logger.LogPartitionManager(LogLevel.Debug, string.Format("RemovePartition: {0}", partition.Id));
             // Stops the partition before unregistering it, so its processes are released through
             // PlugOut while it is still known.
             partition.StopAll();
@@ -342,7 +342,7 @@ namespace Galtarix.Server.Scheduler.Partitions
        
         public void CancelSession(int sessionId)
         {
-            _logger.LogPartitionManager(LogLevel.Finer, string.Format("CancelSession: {0}", sessionId));
+            _logger.LogPartitionManager(LogLevel.Debug, string.Format("CancelSession: {0}", sessionId));
 
             Partition part = GetPartitionBySessionId(sessionId, false);
 
@@ -351,7 +351,7 @@ namespace Galtarix.Server.Scheduler.Partitions
 
         public void CloseSession(int sessionId)
         {
-            _logger.LogPartitionManager(LogLevel.Finer, string.Format("CloseSession: {0}", sessionId.ToString(CultureInfo.InvariantCulture)));
+            _logger.LogPartitionManager(LogLevel.Debug, string.Format("CloseSession: {0}", sessionId.ToString(CultureInfo.InvariantCulture)));
 
             // Keeps the mutex, so no lookup sees the session half removed; it is released in
             // finally.

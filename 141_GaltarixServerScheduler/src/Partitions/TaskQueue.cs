@@ -262,13 +262,13 @@ namespace Galtarix.Server.Scheduler.Partitions
         }
 
         /// <summary>
-        /// Rejects UNKNOWN state before the task reaches either queue, so every queued task has a
+        /// Rejects an UndefinedTask before it reaches either queue, so every queued task has a
         /// known state. Add calls this while holding the mutex, and the exception leaves the queue
         /// unchanged.
         /// </summary>
         public static void ValidateTask(InternalSchedulerTask oSchedulerTask)
         {
-            if (oSchedulerTask.TaskState == eTask.UNKNOWN)
+            if (oSchedulerTask.TaskState == eTask.UndefinedTask)
             {
                 throw new Exception("The given key is not in the TaskQueue priority list. Check the TaskState. Given state: " + oSchedulerTask.TaskState);
             }

@@ -2,10 +2,11 @@ using System;
 using System.Diagnostics;
 using System.Globalization;
 using System.ServiceModel;
+using System.ServiceModel.Channels;
 using System.Threading;
 using Galtarix.Server.Scheduler.Interface;
 using Galtarix.Server.Scheduler.Partitions;
-using Galtarix.Transformation.Shared.Configuration;
+using Galtarix.Mailroom.Application;
 
 namespace Galtarix.Server.Scheduler.ResourceHandling
 {
@@ -69,7 +70,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
             _restartCounterLimit = Configuration.Instance.RegistryKeyExtractionProcessRestartCounter;    //number of restarts until process is not recreated
             _retryOnErrorCounterLimit = Configuration.Instance.RegistryKeyExtractionProcessRetryOnError; // if 0, OCR is not retried on an error.
 
-			_logger.LogExtractionProxy(LogLevel.LL_TRACE, _id, "Create ExtractionProcessProxy");
+			_logger.LogExtractionProxy(LogLevel.Debug, _id, "Create ExtractionProcessProxy");
         }
 
         public int Id
@@ -160,10 +161,10 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                 // so a restarted worker never reuses the old names.
                 Guid uniqueId = Guid.NewGuid();
 
-                string pipeName = String.Format(CultureInfo.InvariantCulture, PIPE_NAME_TEMPLATE, uniqueId);
+                string pipeName = WorkerChannel.Address(String.Format(CultureInfo.InvariantCulture, PIPE_NAME_TEMPLATE, uniqueId));
                 string mutexName = String.Format(CultureInfo.InvariantCulture, MUTEX_NAME_TEMPLATE, uniqueId.ToString("N"));
 
-                _logger.LogExtractionProxy(LogLevel.LL_DEBUG, _id, String.Format("Starting process {0} ...", pipeName));
+                _logger.LogExtractionProxy(LogLevel.Debug, _id, String.Format("Starting process {0} ...", pipeName));
 
                 // The event must exist before the child starts, so a signal sent early is not
                 // lost; being manual-reset, it stays set after signalling.
@@ -172,7 +173,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                     _process = CreateProcess(ExtractionProcessPath, pipeName, mutexName);
 
                     // Up to 300 seconds are allowed for the worker to signal that it is ready.
-                    Boolean waitResult = processReadyEvent.WaitOne(TimeSpan.FromSeconds(300)); //wait 5 minutes for new extraction process
+                    Boolean waitResult = WorkerChannel.WaitForReady(processReadyEvent, _process, pipeName, TimeSpan.FromSeconds(300)); //wait 5 minutes for new extraction process
                     if(!waitResult)
                     {
                         var message = string.Format(CultureInfo.InvariantCulture, "Failed to start service hosting process ({0}). The process exited on start (or crashed).", _process.Id);
@@ -195,9 +196,9 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                     }
                 }
 
-                _logger.LogExtractionProxy(LogLevel.LL_DEBUG, _id, string.Format("Start new Process with PID: {0}, Pipename: {1}, ExtractionProcessPath: {2}", _process.Id, pipeName, ExtractionProcessPath));
+                _logger.LogExtractionProxy(LogLevel.Debug, _id, string.Format("Start new Process with PID: {0}, Pipename: {1}, ExtractionProcessPath: {2}", _process.Id, pipeName, ExtractionProcessPath));
 
-				NetNamedPipeBinding nnpb = new NetNamedPipeBinding();
+				Binding nnpb = WorkerChannel.CreateBinding(new Uri(pipeName));
 				// The configured extraction timeout is read as minutes and bounds each call to the
 				// worker.
 				nnpb.SendTimeout = new TimeSpan(0, _extractionTimeout, 0);
@@ -210,7 +211,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
             }
             catch (Exception exception)
             {
-                _logger.LogExtractionProxy(LogLevel.LL_ERROR, _id, exception.Message);
+                _logger.LogExtractionProxy(LogLevel.Error, _id, exception.Message);
                 if (_process != null)
                 {
                     try
@@ -287,12 +288,12 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
         {
             try
             {
-                _logger.LogExtractionProxy(LogLevel.LL_TRACE, _id, "Stop");
+                _logger.LogExtractionProxy(LogLevel.Debug, _id, "Stop");
                 _extractionProcess.QuitProcess();
             }
             catch (Exception exception)
             {
-                _logger.LogExtractionProxy(restart ? LogLevel.LL_WARNING : LogLevel.LL_ERROR, _id, exception.Message);
+                _logger.LogExtractionProxy(restart ? LogLevel.Warning : LogLevel.Error, _id, exception.Message);
             }
             finally
             {
@@ -327,17 +328,17 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                 {
                     if (_process == null)
                     {
-                        _logger.LogExtractionProxy(LogLevel.LL_WARNING, _id, "Stop: trying to stop a deleted process.");
+                        _logger.LogExtractionProxy(LogLevel.Warning, _id, "Stop: trying to stop a deleted process.");
                     }
                     else
                     {
                         if (_process.HasExited)
                         {
-                            _logger.LogExtractionProxy(LogLevel.LL_TRACE, _id, "Stop: Process already exited.");
+                            _logger.LogExtractionProxy(LogLevel.Debug, _id, "Stop: Process already exited.");
                         }
                         else
                         {
-                            _logger.LogExtractionProxy(LogLevel.LL_TRACE, _id, "Stop: Killing process.");
+                            _logger.LogExtractionProxy(LogLevel.Debug, _id, "Stop: Killing process.");
                             _process.Kill();
                         }
                         _process = null;
@@ -345,7 +346,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                 }
                 catch (Exception exception)
                 {
-                    _logger.LogExtractionProxy(LogLevel.LL_ERROR, _id, string.Format("Exception while trying to kill the extraction process: {0}", exception.ToString()));
+                    _logger.LogExtractionProxy(LogLevel.Error, _id, string.Format("Exception while trying to kill the extraction process: {0}", exception.ToString()));
                 }
                 
                 try
@@ -384,7 +385,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                 proxy._inErrorState = true;
 
                 var logger = SchedulerLogger.GetInstance();
-                logger.LogExtractionProxy(LogLevel.LL_ERROR, proxy._id, exception.Message);
+                logger.LogExtractionProxy(LogLevel.Error, proxy._id, exception.Message);
             }
         }
 
@@ -396,7 +397,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
         {
             var extractionProcessInfo = new ExtractionProcessInfo();
 
-            _logger.LogExtractionProxy(LogLevel.LL_TRACE, _id, "InitExtractionProcess. Thread " + System.Threading.Thread.CurrentContext.ContextID.ToString(CultureInfo.InvariantCulture));
+            _logger.LogExtractionProxy(LogLevel.Debug, _id, "InitExtractionProcess. Thread " + System.Threading.Thread.CurrentContext.ContextID.ToString(CultureInfo.InvariantCulture));
 
             InitSchedulerObject initObject = null;
             if (ActivationCodesProvider != null)
@@ -428,7 +429,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
         private void TaskLoop()
         {
             var logger = SchedulerLogger.GetInstance();
-            logger.LogExtractionProxy(LogLevel.LL_TRACE, _id, "Start TaskLoop. Thread " + System.Threading.Thread.CurrentThread.ManagedThreadId.ToString(CultureInfo.InvariantCulture));
+            logger.LogExtractionProxy(LogLevel.Debug, _id, "Start TaskLoop. Thread " + System.Threading.Thread.CurrentThread.ManagedThreadId.ToString(CultureInfo.InvariantCulture));
 
             if (_process == null)
             {
@@ -454,7 +455,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                 if (task != null) // may be null when terminating. 
                 {
                     // Counted from the queued task's state before it is run, not from the result.
-                    if (task.TaskState == eTask.PROCESSED)
+                    if (task.TaskState == eTask.ProcessDocument)
                     {
                         // if a task has been executed, increment the counter.
                         _restartCounter++;
@@ -466,7 +467,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                         // back on success, or the error.
                         SchedulerTask taskCopy = new SchedulerTask(task);
                         result = DoTask(taskCopy, task.EmptyActivationCodes);
-                        if (taskCopy.TaskState == eTask.PROCESSED)
+                        if (taskCopy.TaskState == eTask.ProcessDocument)
                         {
                             if (taskCopy.ServerInstance == 0)
                             {
@@ -478,9 +479,9 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                             }
                             _pageCounter += taskCopy.PageCount;
                         }
-                        if (result.ErrorCode != eReturnCode.OK)
+                        if (result.ErrorCode != eReturnCode.NoError)
                         {
-                            logger.LogExtractionProxy(LogLevel.LL_ERROR, _id, "Error in TaskLoop: Thread " + System.Threading.Thread.CurrentThread.ManagedThreadId.ToString(CultureInfo.InvariantCulture) + "Message: " + result.ErrorMessage);
+                            logger.LogExtractionProxy(LogLevel.Error, _id, "Error in TaskLoop: Thread " + System.Threading.Thread.CurrentThread.ManagedThreadId.ToString(CultureInfo.InvariantCulture) + "Message: " + result.ErrorMessage);
                             task.ErrorCode = result.ErrorCode;
                             task.ErrorMessage = result.ErrorMessage;
                         }
@@ -492,14 +493,14 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                     catch (FaultException faultException)
                     {
                         task.ErrorMessage = faultException.Message;
-                        task.ErrorCode = eReturnCode.FAULT_EXCEPTION;
-                        logger.LogExtractionProxy(LogLevel.LL_ERROR, _id, "FaultException in TaskLoop: Thread " + System.Threading.Thread.CurrentThread.ManagedThreadId.ToString(CultureInfo.InvariantCulture) + "Message: " + task.ErrorMessage);
+                        task.ErrorCode = eReturnCode.TaskError;
+                        logger.LogExtractionProxy(LogLevel.Error, _id, "FaultException in TaskLoop: Thread " + System.Threading.Thread.CurrentThread.ManagedThreadId.ToString(CultureInfo.InvariantCulture) + "Message: " + task.ErrorMessage);
                     }
                     catch (Exception exception)
                     {
                         task.ErrorMessage = exception.Message;
-                        task.ErrorCode = eReturnCode.UNKNOWN_ERROR;
-                        logger.LogExtractionProxy(LogLevel.LL_ERROR, _id, "Exception in TaskLoop: Thread " + System.Threading.Thread.CurrentThread.ManagedThreadId.ToString(CultureInfo.InvariantCulture) + "Message: " + task.ErrorMessage);
+                        task.ErrorCode = eReturnCode.TaskError;
+                        logger.LogExtractionProxy(LogLevel.Error, _id, "Exception in TaskLoop: Thread " + System.Threading.Thread.CurrentThread.ManagedThreadId.ToString(CultureInfo.InvariantCulture) + "Message: " + task.ErrorMessage);
                     }
 
                     DateTime taskFinishTime = DateTime.Now;
@@ -557,12 +558,12 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                     // sends it through InitExtractionProcess.
                     if (_numberOfOcrProcessesChanged)
                     {
-                        _logger.LogExtractionProxy(LogLevel.LL_DEBUG, _id, string.Format("Changing Recognition Processes to {0}", _numberOfOcrProcesses));
+                        _logger.LogExtractionProxy(LogLevel.Debug, _id, string.Format("Changing Recognition Processes to {0}", _numberOfOcrProcesses));
                         _extractionProcess.SetNumberOfOCRProcesses(_numberOfOcrProcesses);
                         _numberOfOcrProcessesChanged = false;
                     }
                     result = _extractionProcess.ProcessTask(task, emptyActivationCodes);
-                    if (result.ErrorCode != eReturnCode.OK)
+                    if (result.ErrorCode != eReturnCode.NoError)
                     {
                         retryCounter++;
                         if ((_retryOnErrorCounterLimit > 0) && (retryCounter <= _retryOnErrorCounterLimit))
@@ -605,7 +606,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
         /// </summary>
         private void Restart()
         {
-            _logger.LogExtractionProxy(LogLevel.LL_TRACE, _id, "Restart");
+            _logger.LogExtractionProxy(LogLevel.Debug, _id, "Restart");
             Stop(true);
             try
             {

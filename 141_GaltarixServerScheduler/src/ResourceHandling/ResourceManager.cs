@@ -7,7 +7,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
     using Galtarix.Server.Scheduler.Interface;
     using Galtarix.Server.Scheduler.LoadBalancer;
     using Galtarix.Server.Scheduler.Partitions;
-    using Galtarix.Transformation.Shared.Configuration;
+    using Galtarix.Mailroom.Application;
 
     /// <summary>
     /// Keeps the pool of extraction process proxies at TargetExtractionProcessCount and lends them
