@@ -8,7 +8,7 @@ namespace Galtarix.Cascade.Project
     /// Named string variables that a script can keep, rename and reload.
     /// </summary>
     [ComImport, Guid("54C68D66-83FF-43D2-AAC3-62441B75A191"), TypeLibType((short) 2), ClassInterface(ClassInterfaceType.None)]
-    public class CscScriptVariablesClass : ICscScriptVariables, CscScriptVariables
+    public partial class CscScriptVariablesClass : ICscScriptVariables, CscScriptVariables
     {
         /// <summary>
         /// Add and Set are separate members, so the server may treat a new key and an existing key

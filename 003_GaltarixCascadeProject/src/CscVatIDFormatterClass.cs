@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
     /// table cells.
     /// </summary>
     [ClassInterface(ClassInterfaceType.None), TypeLibType((short) 2), Guid("355FB8F7-A11F-41AE-889F-6F30ABE7DC2E"), ComImport]
-    public class CscVatIDFormatterClass : ICscVatIDFormatter, CscVatIDFormatter
+    public partial class CscVatIDFormatterClass : ICscVatIDFormatter, CscVatIDFormatter
     {
         /// <summary>
         /// The result only reports success; the formatted text and the error description come back

@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
     /// and late-bound callers depend on the DispIds.
     /// </summary>
     [Guid("9A9F6BA4-CFD5-4B35-9822-E28C347D469B"), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual), ComImport]
-    public interface ICscFieldFormatter
+    public partial interface ICscFieldFormatter
     {
         /// <summary>
         /// InternalCall with Runtime code type means there is no managed body. The runtime stub

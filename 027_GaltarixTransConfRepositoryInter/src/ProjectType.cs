@@ -18,6 +18,8 @@ namespace Galtarix.TransConf.Repository.Interface
         FormsProcessingProject,
         DocumentProject,
         Classification,
-        Extraction
+        Extraction,
+        /// <summary>A project of the repository (the designer's repository mode, 117's TreeCommandShared).</summary>
+        Barracuda
     }
 }

@@ -51,6 +51,9 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscAmountFormatterClass
     {
+        [DispId(1)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void AddCurrency([In, MarshalAs(UnmanagedType.BStr)] string Arg1);
 
@@ -171,6 +174,12 @@ namespace Galtarix.Cascade.Project
 
     public partial interface ICscClass
     {
+        [DispId(1101)]
+        string GUID { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1100)]
+        CscFieldGroups FieldGroups { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(63)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object AllLocatorsBeforeIndex([In] int Index);
@@ -307,6 +316,12 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscClassClass
     {
+        [DispId(1101)]
+        public virtual extern string GUID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1100)]
+        public virtual extern CscFieldGroups FieldGroups { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(63), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object AllLocatorsBeforeIndex([In] int Index);
@@ -635,6 +650,9 @@ namespace Galtarix.Cascade.Project
 
     public partial interface ICscConnections
     {
+        [DispId(0)]
+        CscConnection this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(1)]
         void Add([In, MarshalAs(UnmanagedType.Interface)] CscConnection Conn);
 
@@ -661,6 +679,9 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscConnectionsClass
     {
+        [DispId(0)]
+        public virtual extern CscConnection this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void Add([In, MarshalAs(UnmanagedType.Interface)] CscConnection Conn);
 
@@ -729,6 +750,10 @@ namespace Galtarix.Cascade.Project
 
     public partial interface ICscCountrySettings
     {
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscCountrySetting get_ItemByIndex([In] int Index);
+
         [DispId(6)]
         int Count { get; }
 
@@ -743,6 +768,10 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscCountrySettingsClass
     {
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscCountrySetting get_ItemByIndex([In] int Index);
+
         [DispId(6)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
@@ -989,6 +1018,9 @@ namespace Galtarix.Cascade.Project
 
     public partial interface ICscDictionary
     {
+        [DispId(1003)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
         [DispId(1000)]
         string DelimiterChars { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
@@ -1001,6 +1033,9 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscDictionaryClass
     {
+        [DispId(1003)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
         [DispId(1000)]
         public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
@@ -1114,6 +1149,12 @@ namespace Galtarix.Cascade.Project
 
     public partial interface ICscFieldDef
     {
+        [DispId(1011)]
+        string GUID { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1010)]
+        int Index { get; }
+
         [DispId(1000)]
         int ClassID { get; }
 
@@ -1148,6 +1189,12 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscFieldDefClass
     {
+        [DispId(1011)]
+        public virtual extern string GUID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1010)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
         [DispId(1000)]
         public virtual extern int ClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
@@ -1182,6 +1229,9 @@ namespace Galtarix.Cascade.Project
 
     public partial interface ICscFieldDefs
     {
+        [DispId(17)]
+        void Move([In] int OldIndex, [In] int NewIndex);
+
         [DispId(16)]
         int Count { get; }
 
@@ -1202,6 +1252,9 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscFieldDefsClass
     {
+        [DispId(17), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Move([In] int OldIndex, [In] int NewIndex);
+
         [DispId(16)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
@@ -1707,6 +1760,10 @@ namespace Galtarix.Cascade.Project
 
     public partial interface ICscGlobalColumns
     {
+        [DispId(10)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscGlobalColumn get_ItemByIndex([In] int Index);
+
         [DispId(9)]
         int Count { get; }
 
@@ -1721,6 +1778,10 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscGlobalColumnsClass
     {
+        [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscGlobalColumn get_ItemByIndex([In] int Index);
+
         [DispId(9)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
@@ -2455,12 +2516,18 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscPercentageFormatterClass
     {
+        [DispId(1)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
         [DispId(1000)]
         public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscProject
     {
+        [DispId(1100)]
+        bool SuppressOnCollectionChangedEvents { get; set; }
+
         [DispId(357)]
         bool ADSEnabled { get; }
 
@@ -2639,6 +2706,9 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscProjectClass
     {
+        [DispId(1100)]
+        public virtual extern bool SuppressOnCollectionChangedEvents { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] set; }
+
         [DispId(357)]
         public virtual extern bool ADSEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
@@ -5422,6 +5492,11 @@ namespace Galtarix.Cascade.Project
 
     public partial interface IMpsImageCleanupProfiles
     {
+        [DispId(4)]
+        int Count { get; }
+        [DispId(0)]
+        IMpsImageCleanupProfile this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(1)]
         object Clone { [return: MarshalAs(UnmanagedType.Struct)] get; }
 
@@ -5552,5 +5627,137 @@ namespace Galtarix.Cascade.Project
         [DispId(14), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern IMpsRecogProfile get_ItemByID([In] int ID);
+    }
+
+    public partial interface ICscValidationRule
+    {
+        [DispId(1)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1000)]
+        bool Derived { get; }
+        [DispId(1001)]
+        int Index { get; }
+    }
+
+    public partial class CscValidationRuleClass
+    {
+        [DispId(1)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1000)]
+        public virtual extern bool Derived { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        [DispId(1001)]
+        public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscFieldGroup
+    {
+        [DispId(1)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(2)]
+        string GUID { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        [DispId(3)]
+        bool IsDerived { get; }
+        [DispId(4)]
+        int Count { get; }
+        [DispId(5)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscFieldDef get_Field([In] int Index);
+    }
+
+    public partial class CscFieldGroupClass
+    {
+        [DispId(1)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(2)]
+        public virtual extern string GUID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        [DispId(3)]
+        public virtual extern bool IsDerived { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        [DispId(4)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscFieldDef get_Field([In] int Index);
+    }
+
+    public partial interface ICscFieldGroups
+    {
+        [DispId(1)]
+        int Count { get; }
+        [DispId(0)]
+        CscFieldGroup this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscFieldGroupsClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        [DispId(0)]
+        public virtual extern CscFieldGroup this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscScriptVariable
+    {
+        [DispId(1)]
+        string Key { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscScriptVariableClass
+    {
+        [DispId(1)]
+        public virtual extern string Key { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface IMpsImageCleanupProfile
+    {
+        [DispId(1)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscFieldFormatter
+    {
+        [DispId(1)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscFieldFormatterClass
+    {
+        [DispId(1)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscDateFormatterClass
+    {
+        [DispId(1)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscNumberFormatterClass
+    {
+        [DispId(1)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscScriptFormatterClass
+    {
+        [DispId(1)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscVatIDFormatterClass
+    {
+        [DispId(1)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial interface ICscScriptVariables
+    {
+        [DispId(4)]
+        int Count { get; }
+    }
+
+    public partial class CscScriptVariablesClass
+    {
+        [DispId(4)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 }

@@ -14,7 +14,7 @@ namespace Galtarix.Cascade.Project
 	[Guid("cef2e5c4-798c-4952-acae-1109c270e0a5")]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
-	public class CscDateFormatterClass : ICscDateFormatter, CscDateFormatter
+	public partial class CscDateFormatterClass : ICscDateFormatter, CscDateFormatter
 	{
 		/// <summary>
 		/// Returns false on failure with ErrDescription filled in, rather than throwing.

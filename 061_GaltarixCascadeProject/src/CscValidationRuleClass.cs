@@ -8,7 +8,7 @@ namespace Galtarix.Cascade.Project {
     /// ComSourceInterfaces, so .NET handlers can subscribe to the rule's COM events.
     /// </summary>
     [ComImport(), TypeLibType((TypeLibTypeFlags.FCanCreate)), ComSourceInterfaces("Galtarix.Cascade.Project._ICscValidationRuleEvents\0\0"), ClassInterface(ClassInterfaceType.None), Guid("C17DFD35-D805-44D2-A5DB-322194D63691")]
-    public class CscValidationRuleClass : ICscValidationRule, CscValidationRule, _ICscValidationRuleEvents_Event {
+    public partial class CscValidationRuleClass : ICscValidationRule, CscValidationRule, _ICscValidationRuleEvents_Event {
         // Methods
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void AddValidationMethodName([MarshalAs(UnmanagedType.BStr)] string Name);

@@ -58,7 +58,7 @@ namespace Galtarix.Cascade.Project
 	[Guid("40A4ECA3-6176-411E-80C3-A0F9FA28DB68")]
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CscNumberFormatterClass : ICscNumberFormatter, CscNumberFormatter
+	public partial class CscNumberFormatterClass : ICscNumberFormatter, CscNumberFormatter
 
 	{
 		/// <summary>

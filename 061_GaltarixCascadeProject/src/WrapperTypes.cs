@@ -2271,4 +2271,41 @@ namespace Galtarix.Cascade.Project
     public partial interface IMpsImageCleanupProfiles
     {
     }
+
+    [ComImport, Guid("B6A0AF30-980F-3660-A6D9-83C8EB0C89AE"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface IMpsImageCleanupProfile
+    {
+    }
+
+    // The field groups of a class (ICscClass.FieldGroups), which 117's MergeableItem compares; their members are the
+    // ones callers use.
+    [ComImport, Guid("5099EEFA-45BB-37B0-9674-533375713BCC"), CoClass(typeof(CscFieldGroupClass))]
+    public partial interface CscFieldGroup : ICscFieldGroup
+    {
+    }
+
+    [ComImport, Guid("BECC4B57-04C8-39AF-9C62-02F9712A0920"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface ICscFieldGroup
+    {
+    }
+
+    [ComImport, Guid("25FDC597-74D4-395A-853A-2C60FA5A9E94"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscFieldGroupClass : ICscFieldGroup, CscFieldGroup
+    {
+    }
+
+    [ComImport, Guid("C34B0A6C-B153-3546-B049-829F3CF2128B"), CoClass(typeof(CscFieldGroupsClass))]
+    public partial interface CscFieldGroups : ICscFieldGroups
+    {
+    }
+
+    [ComImport, Guid("2D9C29AC-852B-3FAE-8FE0-CDD02F0862D4"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface ICscFieldGroups
+    {
+    }
+
+    [ComImport, Guid("AE1EBC4B-B0C4-3204-8139-C081EE01D43D"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscFieldGroupsClass : ICscFieldGroups, CscFieldGroups
+    {
+    }
 }

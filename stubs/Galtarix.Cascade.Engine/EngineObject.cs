@@ -49,6 +49,10 @@ namespace Galtarix.Cascade.Engine
             // XCount of a list of values X that AddX keeps
             if (name.EndsWith("Count", StringComparison.Ordinal) && Values.TryGetValue(name.Substring(0, name.Length - 5) + "List", out value))
                 return ((object[])value).Length;
+            // an item's position in the collection that holds it
+            if (name == "Index" && Owner is EngineCollection collection) return collection.IndexOf(this);
+            // every engine object has its own GUID, given when it is first asked for and kept (and saved) after
+            if (name == "GUID") return Values[name] = Guid.NewGuid().ToString("B").ToUpperInvariant();
             return null;
         }
 

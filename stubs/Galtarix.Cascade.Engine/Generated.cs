@@ -164,6 +164,8 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscClassClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscClass, global::Galtarix.Cascade.Project.CscClass
     {
+        public virtual string GUID { get { return Get<string>("GUID"); } }
+        public virtual global::Galtarix.Cascade.Project.CscFieldGroups FieldGroups { get { return Child<global::Galtarix.Cascade.Project.CscFieldGroups>("FieldGroups", () => new CscFieldGroupsClass()); } }
         public virtual int ClassID { get { return Get<int>("ClassID"); } }
         public virtual int CorrespondingFirstPageClassId { get { return Get<int>("CorrespondingFirstPageClassId"); } set { Set("CorrespondingFirstPageClassId", value); } }
         public virtual string DefaultTrainingFolder { get { return Get<string>("DefaultTrainingFolder"); } set { Set("DefaultTrainingFolder", value); } }
@@ -334,6 +336,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscConnectionsClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscConnections, global::Galtarix.Cascade.Project.CscConnections
     {
         protected override object NewItem() => new CscConnectionClass();
+        public virtual global::Galtarix.Cascade.Project.CscConnection this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscConnection>("Item", new object[] { Index }); } }
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual void Add(global::Galtarix.Cascade.Project.CscConnection Conn) { var args = new object[] { Conn }; Call("Add", args); }
         public virtual global::Galtarix.Cascade.Project.CscConnection ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscConnection>("ItemByIndex", args); return result; }
@@ -365,6 +368,7 @@ namespace Galtarix.Cascade.Engine
     {
         protected override object NewItem() => new CscCountrySettingClass();
         public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscCountrySetting get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscCountrySetting>("get_ItemByIndex", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscCountrySetting ItemByGeoID(int GeoID) { var args = new object[] { GeoID }; var result = Call<global::Galtarix.Cascade.Project.CscCountrySetting>("ItemByGeoID", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscCountrySetting ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscCountrySetting>("ItemByIndex", args); return result; }
         public virtual void RemoveByIndex(int Index) { var args = new object[] { Index }; Call("RemoveByIndex", args); }
@@ -499,6 +503,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void RemoveAmbiguousDateFormat(int Index) { var args = new object[] { Index }; Call("RemoveAmbiguousDateFormat", args); }
         public virtual void MoveAmbiguousDateFormat(int OldIndex, int NewIndex) { var args = new object[] { OldIndex, NewIndex }; Call("MoveAmbiguousDateFormat", args); }
         public virtual bool AmbiguousDateFormatUsed(global::Galtarix.Cascade.Project.CscAmbiguousDateFormats Value) { var args = new object[] { Value }; var result = Call<bool>("AmbiguousDateFormatUsed", args); return result; }
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDateValidationClass.</summary>
@@ -582,6 +587,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscDictionaryClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDictionary, global::Galtarix.Cascade.Project.CscDictionary, global::Galtarix.Cascade.Project._ICscDictionaryEvents_Event
     {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } }
         public virtual bool HaveReplaceValues { get { return Get<bool>("HaveReplaceValues"); } }
         public virtual string TextFilename { get { return Get<string>("TextFilename"); } }
@@ -729,6 +735,8 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscFieldDefClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldDef, global::Galtarix.Cascade.Project.CscFieldDef, global::Galtarix.Cascade.Project._ICscFieldEvents_Event
     {
+        public virtual string GUID { get { return Get<string>("GUID"); } }
+        public virtual int Index { get { return Get<int>("Index"); } }
         public virtual int ClassID { get { return Get<int>("ClassID"); } }
         public virtual bool Derived { get { return Get<bool>("Derived"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscExtractionFieldType FieldType { get { return Get<global::Galtarix.Cascade.XDoc.CscExtractionFieldType>("FieldType"); } }
@@ -767,6 +775,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscFieldDef>("Item", new object[] { Index }); } }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef this[string Name] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscFieldDef>("Item", new object[] { Name }); } }
+        public virtual void Move(int OldIndex, int NewIndex) { var args = new object[] { OldIndex, NewIndex }; Call("Move", args); }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscFieldDef>("ItemByIndex", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscFieldDef>("ItemByName", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscFieldDef>("get_ItemByIndex", args); return result; }
@@ -813,6 +822,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscFieldFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.CscFieldFormatter
     {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual bool FormatFieldText(string FieldText, out string FormattedText, out string ErrDescription) { FormattedText = default(string); ErrDescription = default(string); var args = new object[] { FieldText, FormattedText, ErrDescription }; var result = Call<bool>("FormatFieldText", args); FormattedText = Out<string>(args[1]); ErrDescription = Out<string>(args[2]); return result; }
         public virtual bool FormatField(global::Galtarix.Cascade.XDoc.CscXDocField pField) { var args = new object[] { pField }; var result = Call<bool>("FormatField", args); return result; }
         public virtual bool FormatFolderField(global::Galtarix.Cascade.XDoc.CscXFolderField pFolderField) { var args = new object[] { pFolderField }; var result = Call<bool>("FormatFolderField", args); return result; }
@@ -853,6 +863,28 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ItemExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual string get_ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_ItemName", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.ICscFieldFormatter pNewFieldFormatter) { var args = new object[] { pNewFieldFormatter }; Call("Add", args); }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscFieldGroupClass.</summary>
+    internal partial class CscFieldGroupClass : CscFieldGroupClassBase { }
+
+    internal abstract class CscFieldGroupClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldGroup, global::Galtarix.Cascade.Project.CscFieldGroup
+    {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string GUID { get { return Get<string>("GUID"); } }
+        public virtual bool IsDerived { get { return Get<bool>("IsDerived"); } }
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscFieldDef get_Field(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscFieldDef>("get_Field", args); return result; }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscFieldGroupsClass.</summary>
+    internal partial class CscFieldGroupsClass : CscFieldGroupsClassBase { }
+
+    internal abstract class CscFieldGroupsClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscFieldGroups, global::Galtarix.Cascade.Project.CscFieldGroups
+    {
+        protected override object NewItem() => new CscFieldGroupClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscFieldGroup this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscFieldGroup>("Item", new object[] { Index }); } }
     }
 
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.Forms.CscFieldInfo.</summary>
@@ -1095,6 +1127,7 @@ namespace Galtarix.Cascade.Engine
     {
         protected override object NewItem() => new CscGlobalColumnClass();
         public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscGlobalColumn get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscGlobalColumn>("get_ItemByIndex", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscGlobalColumn ItemByID(int ID) { var args = new object[] { ID }; var result = Call<global::Galtarix.Cascade.Project.CscGlobalColumn>("ItemByID", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscGlobalColumn ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscGlobalColumn>("ItemByIndex", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscGlobalColumn get_ItemByID(int ID) { var args = new object[] { ID }; var result = Call<global::Galtarix.Cascade.Project.CscGlobalColumn>("get_ItemByID", args); return result; }
@@ -1737,6 +1770,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscPercentageFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.ICscPercentageFormatter, global::Galtarix.Cascade.Project.CscPercentageFormatter
     {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual bool FormatFieldText(string FieldText, out string FormattedText, out string ErrDescription) { FormattedText = default(string); ErrDescription = default(string); var args = new object[] { FieldText, FormattedText, ErrDescription }; var result = Call<bool>("FormatFieldText", args); FormattedText = Out<string>(args[1]); ErrDescription = Out<string>(args[2]); return result; }
         public virtual bool FormatField(global::Galtarix.Cascade.XDoc.CscXDocField pField) { var args = new object[] { pField }; var result = Call<bool>("FormatField", args); return result; }
         public virtual bool FormatFolderField(global::Galtarix.Cascade.XDoc.CscXFolderField pFolderField) { var args = new object[] { pFolderField }; var result = Call<bool>("FormatFolderField", args); return result; }
@@ -1765,6 +1799,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscProjectClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscProject, global::Galtarix.Cascade.Project.CscProject, global::Galtarix.Cascade.Project._ICscProjectEvents_Event
     {
+        public virtual bool SuppressOnCollectionChangedEvents { get { return Get<bool>("SuppressOnCollectionChangedEvents"); } set { Set("SuppressOnCollectionChangedEvents", value); } }
         public virtual bool ADSEnabled { get { return Get<bool>("ADSEnabled"); } }
         public virtual bool ActivateDocumentSeparation { get { return Get<bool>("ActivateDocumentSeparation"); } }
         public virtual object ActiveConfigurationSet { get { return Get<object>("ActiveConfigurationSet"); } }
@@ -2413,13 +2448,16 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscScriptVariableClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscScriptVariable, global::Galtarix.Cascade.Project.CscScriptVariable
     {
+        public virtual string Key { get { return Get<string>("Key"); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscScriptVariablesClass.</summary>
     internal partial class CscScriptVariablesClass : CscScriptVariablesClassBase { }
 
-    internal abstract class CscScriptVariablesClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscScriptVariables, global::Galtarix.Cascade.Project.CscScriptVariables
+    internal abstract class CscScriptVariablesClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscScriptVariables, global::Galtarix.Cascade.Project.CscScriptVariables
     {
+        protected override object NewItem() => new CscScriptVariableClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
         public virtual void Add(string Key, string Value) { var args = new object[] { Key, Value }; Call("Add", args); }
         public virtual bool get_ItemExists(string Key) { var args = new object[] { Key }; var result = Call<bool>("get_ItemExists", args); return result; }
         public virtual void Delete(string Key) { var args = new object[] { Key }; Call("Delete", args); }
@@ -3005,6 +3043,9 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscValidationRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscValidationRule, global::Galtarix.Cascade.Project.CscValidationRule, global::Galtarix.Cascade.Project._ICscValidationRuleEvents_Event
     {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual bool Derived { get { return Get<bool>("Derived"); } }
+        public virtual int Index { get { return Get<int>("Index"); } }
         public virtual void ResetAllDependentFields() { var args = new object[] {  }; Call("ResetAllDependentFields", args); }
         public virtual void AddValidationMethodName(string Name) { var args = new object[] { Name }; Call("AddValidationMethodName", args); }
         public virtual void RemoveValidationMethod(int Index) { var args = new object[] { Index }; Call("RemoveValidationMethod", args); }
@@ -4461,8 +4502,11 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.IMpsImageCleanupProfiles.</summary>
     internal partial class MpsImageCleanupProfilesClass : MpsImageCleanupProfilesClassBase { }
 
-    internal abstract class MpsImageCleanupProfilesClassBase : EngineObject, global::Galtarix.Cascade.Project.IMpsImageCleanupProfiles
+    internal abstract class MpsImageCleanupProfilesClassBase : EngineCollection, global::Galtarix.Cascade.Project.IMpsImageCleanupProfiles
     {
+        protected override object NewItem() => new ProjectMpsImageCleanupProfileClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.IMpsImageCleanupProfile this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.IMpsImageCleanupProfile>("Item", new object[] { Index }); } }
         public virtual object Clone { get { return Get<object>("Clone"); } }
         public virtual void Copy(object CleanupProfiles) { var args = new object[] { CleanupProfiles }; Call("Copy", args); }
         public virtual int GetNextId(bool Arg1) { var args = new object[] { Arg1 }; var result = Call<int>("GetNextId", args); return result; }
@@ -4735,6 +4779,14 @@ namespace Galtarix.Cascade.Engine
         public virtual event global::Galtarix.Memphis.Forms._IMpsZoneRecognizingEvents_OnGetRecogProfileByGuidEventHandler OnGetRecogProfileByGuid { add { AddHandler("OnGetRecogProfileByGuid", value); } remove { RemoveHandler("OnGetRecogProfileByGuid", value); } }
     }
 
+    /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.IMpsImageCleanupProfile.</summary>
+    internal partial class ProjectMpsImageCleanupProfileClass : ProjectMpsImageCleanupProfileClassBase { }
+
+    internal abstract class ProjectMpsImageCleanupProfileClassBase : EngineObject, global::Galtarix.Cascade.Project.IMpsImageCleanupProfile
+    {
+        public virtual string Name { get { return Get<string>("Name"); } }
+    }
+
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.XDoc.ICscResult.</summary>
     internal partial class XDocCscResultClass : XDocCscResultClassBase { }
 
@@ -4793,6 +4845,8 @@ namespace Galtarix.Cascade.Engine
             { new Guid("9244F7E5-F995-4EFE-B5A3-84403D42F0FF"), "Galtarix.Cascade.Engine.CscFieldDetectionClass" },
             { new Guid("BDDD6F1A-3FDA-3EBE-9262-B4044D506A68"), "Galtarix.Cascade.Engine.CscFieldFormatterClass" },
             { new Guid("0A78EA5D-3A85-4DF4-9920-1EF1066686A8"), "Galtarix.Cascade.Engine.CscFieldFormattersClass" },
+            { new Guid("25FDC597-74D4-395A-853A-2C60FA5A9E94"), "Galtarix.Cascade.Engine.CscFieldGroupClass" },
+            { new Guid("AE1EBC4B-B0C4-3204-8139-C081EE01D43D"), "Galtarix.Cascade.Engine.CscFieldGroupsClass" },
             { new Guid("19E4C977-C203-3A3D-85DE-BCCE8BE13085"), "Galtarix.Cascade.Engine.CscFieldStatisticClass" },
             { new Guid("95876105-F811-4CA5-803C-995E872AD21C"), "Galtarix.Cascade.Engine.CscFieldStatisticsClass" },
             { new Guid("FA3C6CE3-6A25-3574-A959-076DECE691B7"), "Galtarix.Cascade.Engine.CscFileDocSetClass" },

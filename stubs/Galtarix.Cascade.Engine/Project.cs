@@ -186,6 +186,8 @@ namespace Galtarix.Cascade.Engine
             var named = new CscClassClass();
             named.Values["Name"] = name;
             named.Values["ClassID"] = id;
+            // a class gets its GUID when it is made; the project file keeps it
+            named.Values["GUID"] = Guid.NewGuid().ToString("B").ToUpperInvariant();
             return named;
         }
 

@@ -6,7 +6,6 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree {
 	using Galtarix.Cascade.Project;
 	using Galtarix.ProjectBuilder.Core.ViewModels.Project;
 	using Galtarix.Shared.WPF.Classes;
-	using Galtarix.ProjectBuilder.Legacy.Windows;
 	using System;
 	using System.Linq;
 

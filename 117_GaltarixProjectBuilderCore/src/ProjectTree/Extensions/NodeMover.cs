@@ -3,7 +3,6 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree.Extensions
     using System.Linq;
 
     using Galtarix.ProjectBuilder.Core.ViewModels.Project;
-    using Galtarix.ProjectBuilder.Legacy.Windows;
     using Galtarix.Shared.WPF.Classes;
 
     public static class NodeMover

@@ -2,6 +2,7 @@ using Galtarix.Cascade.Image;
 using Galtarix.Cascade.XDoc;
 using Galtarix.ProjectBuilder.Core.ViewModels.FieldEditor;
 using Galtarix.ProjectBuilder.Core.ViewModels.ProjectBuilder;
+using ICscImage = Galtarix.Cascade.Image.ICscImage;
 
 namespace Galtarix.ProjectBuilder.Core.ViewModels.FieldEditor {
 	/// <summary>

@@ -2,6 +2,8 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using Galtarix.Cascade.Project;
+using Galtarix.Cascade.Extensions;
+using Galtarix.ProjectBuilder.Core.ViewModels.TotalAgility.MergeableItems;
 
 namespace Galtarix.ProjectBuilder.Core.ViewModels.TotalAgility
 {

@@ -9,6 +9,7 @@ using Galtarix.ProjectBuilder.Core.General;
 using Galtarix.ProjectBuilder.Core.ViewModels.Base.Messaging;
 using Galtarix.Transformation;
 using Galtarix.Transformation.Interfaces;
+using ICscImage = Galtarix.Cascade.Image.ICscImage;
 
 namespace Galtarix.ProjectBuilder.Core.ViewModels.Documents.Interfaces
 {

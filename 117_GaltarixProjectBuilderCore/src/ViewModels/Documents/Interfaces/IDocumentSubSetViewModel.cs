@@ -157,13 +157,13 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.Documents.Interfaces
         /// table-detection callbacks run per document; leave them null to skip that processing.
         /// </summary>
         IList<Galtarix.Transformation.Interfaces.IDocument> MoveDocuments(IList<Galtarix.Transformation.Interfaces.IDocument> documents, IDocumentSubSetViewModel targetSubsetVm,
-          Action<Galtarix.Transformation.Interfaces.IDocument, PageRecognizer, Memphis.Forms.IMpsParagraphDetectionParams> recognizeAction = null,
+          Action<Galtarix.Transformation.Interfaces.IDocument, PageRecognizer, Memphis.FR.IMpsParagraphDetectionParams> recognizeAction = null,
           Action<Galtarix.Transformation.Interfaces.IDocument, bool> detectTablesAction = null);
         /// <summary>
         /// Works like MoveDocuments but leaves the source documents in place.
         /// </summary>
         List<Galtarix.Transformation.Interfaces.IDocument> CopyDocuments(List<Galtarix.Transformation.Interfaces.IDocument> documents, IDocumentSubSetViewModel targetSubsetVm,
-          Action<Galtarix.Transformation.Interfaces.IDocument, PageRecognizer, Memphis.Forms.IMpsParagraphDetectionParams> recognizeAction = null,
+          Action<Galtarix.Transformation.Interfaces.IDocument, PageRecognizer, Memphis.FR.IMpsParagraphDetectionParams> recognizeAction = null,
           Action<Galtarix.Transformation.Interfaces.IDocument, bool> detectTablesAction = null);
         /// <summary>
         /// Imports files into an optional folder and class; an empty classname means no class.

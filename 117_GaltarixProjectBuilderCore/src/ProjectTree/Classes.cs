@@ -1,0 +1,13 @@
+namespace Galtarix.ProjectBuilder.Core.ProjectTree
+{
+    /// <summary>
+    /// The container node of the Classes of a class or folder.
+    /// </summary>
+    public class Classes : Container
+    {
+        public Classes(string name)
+            : base(name)
+        {
+        }
+    }
+}

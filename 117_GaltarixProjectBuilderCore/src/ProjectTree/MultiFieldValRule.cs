@@ -1,0 +1,12 @@
+namespace Galtarix.ProjectBuilder.Core.ProjectTree
+{
+    using Galtarix.Cascade.Project;
+
+    public class MultiFieldValRule : ValRule
+    {
+        public MultiFieldValRule(CscValidationRule cscValRule)
+            : base(cscValRule)
+        {
+        }
+    }
+}

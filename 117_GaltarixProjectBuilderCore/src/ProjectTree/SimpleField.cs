@@ -1,0 +1,17 @@
+namespace Galtarix.ProjectBuilder.Core.ProjectTree
+{
+    using Galtarix.Cascade.Project;
+
+    public class SimpleField : BaseField
+    {
+        public SimpleField(CscFieldDef cscFieldDef)
+            : base(cscFieldDef)
+        {
+        }
+
+        public SimpleField(CscFolderFieldDef cscFolderFieldDef)
+            : base(cscFolderFieldDef)
+        {
+        }
+    }
+}

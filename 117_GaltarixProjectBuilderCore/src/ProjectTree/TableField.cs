@@ -1,0 +1,17 @@
+namespace Galtarix.ProjectBuilder.Core.ProjectTree
+{
+    using Galtarix.Cascade.Project;
+
+    public class TableField : BaseField
+    {
+        public TableField(CscFieldDef cscFieldDef)
+            : base(cscFieldDef)
+        {
+        }
+
+        public TableField(CscFolderFieldDef cscFolderFieldDef)
+            : base(cscFolderFieldDef)
+        {
+        }
+    }
+}

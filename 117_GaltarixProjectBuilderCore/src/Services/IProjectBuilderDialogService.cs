@@ -1,0 +1,20 @@
+namespace Galtarix.ProjectBuilder.Core.Services
+{
+    using System.Windows;
+
+    /// <summary>
+    /// The designer's dialogs, with its progress dialog for long runs over documents.
+    /// </summary>
+    public interface IProjectBuilderDialogService : IDialogService
+    {
+        void ShowProgressDialog(string title, string message, int maximum, bool canCancel, bool isIndeterminate, int showDelay,
+            int minimumDisplayTime, Window owner = null, string details = "", bool showProgressValue = true,
+            bool allowMinimize = false, bool topMost = false, bool keepOpen = false);
+
+        void UpdateProgressDialog(int value);
+
+        bool ProgressDialogIsCanceled();
+
+        void HideProgressDialog();
+    }
+}

@@ -1,0 +1,13 @@
+namespace Galtarix.ProjectBuilder.Core.ViewModels
+{
+    using Galtarix.Shared.WPF.Services;
+
+    /// <summary>
+    /// State that the designer's view models share.
+    /// </summary>
+    public interface ISharedViewModel : IService
+    {
+        /// <summary>The open project's tree root (its engine project is CurrentProject.CscProject).</summary>
+        Core.ProjectTree.Project CurrentProject { get; }
+    }
+}
