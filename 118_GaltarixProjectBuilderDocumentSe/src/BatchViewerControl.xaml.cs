@@ -36,6 +36,12 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
                 typeof(BatchViewerControl),
                 new FrameworkPropertyMetadata(null, OnActiveDocumentSubSetChanged));
 
+        public IDocumentSubSet ActiveDocumentSubSet
+        {
+            get => (IDocumentSubSet) GetValue(ActiveDocumentSubSetProperty);
+            set => SetValue(ActiveDocumentSubSetProperty, value);
+        }
+
         public static readonly DependencyProperty ActivePageProperty = DependencyProperty.Register(
             nameof(ActivePage), typeof(IPageInfo), typeof(BatchViewerControl),
             new FrameworkPropertyMetadata(null, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault));

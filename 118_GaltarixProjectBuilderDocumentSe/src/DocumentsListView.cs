@@ -305,7 +305,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
                             elementFactory.SetValue(TextBlock.TextAlignmentProperty, TextAlignment.Center);
                             horizontalAlignment = System.Windows.HorizontalAlignment.Center;
                             break;
-                        case ColumnDefinition.ColumnAlignment.Justified:
+                        case ColumnDefinition.ColumnAlignment.Justify:
                             elementFactory.SetValue(TextBlock.TextAlignmentProperty, TextAlignment.Justify);
                             horizontalAlignment = System.Windows.HorizontalAlignment.Stretch;
                             break;
@@ -335,7 +335,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
                         case ColumnDefinition.ColumnAlignment.Center:
                             horizontalAlignment = System.Windows.HorizontalAlignment.Center;
                             break;
-                        case ColumnDefinition.ColumnAlignment.Justified:
+                        case ColumnDefinition.ColumnAlignment.Justify:
                             horizontalAlignment = System.Windows.HorizontalAlignment.Stretch;
                             break;
                         case ColumnDefinition.ColumnAlignment.Left:
@@ -363,11 +363,11 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
                     if (!string.IsNullOrEmpty(item.ToolTipTitle))
                     {
                         // The tooltip description is applied only when a title is also present.
-                        elementFactory.SetValue(Galtarix.Shared.WPF.AttachedProperties.DorvolinToolTip.TitleProperty, item.ToolTipTitle);
+                        elementFactory.SetValue(Galtarix.Transformation.UI.Behavior.ToolTip.TitleProperty, item.ToolTipTitle);
 
                         if (!string.IsNullOrEmpty(item.ToolTipDescription))
                         {
-                            elementFactory.SetValue(Galtarix.Shared.WPF.AttachedProperties.DorvolinToolTip.DescriptionProperty, item.ToolTipDescription);
+                            elementFactory.SetValue(Galtarix.Transformation.UI.Behavior.ToolTip.DescriptionProperty, item.ToolTipDescription);
                         }
                     }
 

@@ -2,7 +2,6 @@ using System;
 using System.Globalization;
 using System.Windows;
 using System.Windows.Data;
-using Galtarix.ProjectBuilder.Core.ViewModels.BatchClasses;
 using Galtarix.ProjectBuilder.Core.ViewModels.Documents;
 
 

@@ -1,4 +1,5 @@
 using System;
+using System.ComponentModel;
 using System.Collections.Generic;
 using System.Data;
 using System.IO;
@@ -108,6 +109,23 @@ namespace Galtarix.Transformation
         public bool Modified => _modified || DocDataRow.RowState != DataRowState.Unchanged;
 
         public IDocumentSet OwnerDocumentSet => _documentSet;
+
+        public bool IsProtectedDocument => BackendShared.GetDataRowValue<bool>(DocDataRow, Constants.Col_Document_Encrypted);
+
+        public void UpdateMetaData(CscXDocument xDocument)
+        {
+            var pageCount = xDocument.CDoc.Pages.Count;
+            var xmlRepresentation = GetXmlRepresentation(xDocument, _documentSet.BaseDir);
+            if (!Equals(DocDataRow[Constants.Col_Document_PageCount], pageCount))
+            {
+                DocDataRow[Constants.Col_Document_PageCount] = pageCount;
+            }
+
+            if (!Equals(DocDataRow[Constants.Col_Document_XmlRepr], xmlRepresentation))
+            {
+                DocDataRow[Constants.Col_Document_XmlRepr] = xmlRepresentation;
+            }
+        }
 
         public void SetModified(bool newVal)
         {
@@ -259,21 +277,11 @@ namespace Galtarix.Transformation
     /// <summary>
     /// The pages of a document, in page order.
     /// </summary>
-    public class PageCollection : IPageCollection
+    public class PageCollection : BindingList<IPageInfo>, IPageCollection
     {
-        private readonly IList<IPageInfo> _pages;
-
         public PageCollection(IList<IPageInfo> pages)
+            : base(pages)
         {
-            _pages = pages;
         }
-
-        public int Count => _pages.Count;
-
-        public IPageInfo this[int index] => _pages[index];
-
-        public IEnumerator<IPageInfo> GetEnumerator() => _pages.GetEnumerator();
-
-        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() => GetEnumerator();
     }
 }

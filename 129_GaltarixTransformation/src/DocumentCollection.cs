@@ -36,6 +36,8 @@ namespace Galtarix.Transformation
 
         public long FolderId { get; }
 
+        public ICollectionView FilteredAndSorted => System.Windows.Data.CollectionViewSource.GetDefaultView(this);
+
         public int Count => _documents.Count;
 
         public bool IsReadOnly => _parentDocumentSubSet?.IsReadOnly ?? false;
@@ -130,6 +132,42 @@ namespace Galtarix.Transformation
         }
 
         void ICollection.CopyTo(Array array, int index) => ((ICollection)_documents).CopyTo(array, index);
+
+        // A binding list of its own documents: changes are reported through ListChanged; it does not
+        // create, sort or search items itself.
+        bool IBindingList.AllowEdit => !IsReadOnly;
+
+        bool IBindingList.AllowNew => false;
+
+        bool IBindingList.AllowRemove => !IsReadOnly;
+
+        bool IBindingList.SupportsChangeNotification => true;
+
+        bool IBindingList.SupportsSearching => false;
+
+        bool IBindingList.SupportsSorting => false;
+
+        bool IBindingList.IsSorted => false;
+
+        PropertyDescriptor IBindingList.SortProperty => null;
+
+        ListSortDirection IBindingList.SortDirection => ListSortDirection.Ascending;
+
+        object IBindingList.AddNew() => throw new NotSupportedException();
+
+        void IBindingList.AddIndex(PropertyDescriptor property)
+        {
+        }
+
+        void IBindingList.ApplySort(PropertyDescriptor property, ListSortDirection direction) => throw new NotSupportedException();
+
+        int IBindingList.Find(PropertyDescriptor property, object key) => throw new NotSupportedException();
+
+        void IBindingList.RemoveIndex(PropertyDescriptor property)
+        {
+        }
+
+        void IBindingList.RemoveSort() => throw new NotSupportedException();
 
         private void OnCollectionChanged(object sender, NotifyCollectionChangedEventArgs e)
         {

@@ -6,10 +6,10 @@ namespace Galtarix.Transformation
     /// <summary>
     /// The pages of a document, in page order.
     /// </summary>
-    public interface IPageCollection : IEnumerable<IPageInfo>
+    public interface IPageCollection : IEnumerable<IPageInfo>, System.ComponentModel.IBindingList
     {
-        int Count { get; }
+        new int Count { get; }
 
-        IPageInfo this[int index] { get; }
+        new IPageInfo this[int index] { get; }
     }
 }

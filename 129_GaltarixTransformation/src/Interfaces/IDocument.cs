@@ -46,6 +46,12 @@ namespace Galtarix.Transformation.Interfaces
 
         IDocumentSet OwnerDocumentSet { get; }
 
+        /// <summary>True where the document's file is encrypted (a document of a protected project).</summary>
+        bool IsProtectedDocument { get; }
+
+        /// <summary>Takes the page count and description that the set keeps of the document from its XDoc again.</summary>
+        void UpdateMetaData(CscXDocument xDocument);
+
         void SetModified(bool newVal);
 
         void UnloadDocument(bool force = false);

@@ -8,7 +8,7 @@ namespace Galtarix.Transformation.Interfaces
     /// The documents of a subset or folder, in order; it reports additions, removals and moves.
     /// As a plain list too, it answers for any tree item.
     /// </summary>
-    public interface IDocumentCollection : IList<IDocument>, System.Collections.IList, IDisposable
+    public interface IDocumentCollection : IList<IDocument>, IBindingList, IDisposable
     {
         new int Count { get; }
 
@@ -20,7 +20,13 @@ namespace Galtarix.Transformation.Interfaces
 
         new void Clear();
 
-        event ListChangedEventHandler ListChanged;
+        new event ListChangedEventHandler ListChanged;
+
+        /// <summary>
+        /// The view of the documents that lists show: the collection's default view, with the
+        /// filter and sorting that the lists set on it.
+        /// </summary>
+        ICollectionView FilteredAndSorted { get; }
 
         event DocumentCollection.BeforeDocumentRemovedDelegate BeforeDocumentRemoved;
 

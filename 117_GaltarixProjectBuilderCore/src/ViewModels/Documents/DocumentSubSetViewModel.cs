@@ -14,5 +14,11 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.Documents
         }
 
         public IDocumentSetViewModel ParentDocumentSetVm { get; }
+
+        /// <summary>The subset of the document set that this view model shows.</summary>
+        public Galtarix.Transformation.Interfaces.IDocumentSubSet DocumentSubSet { get; set; }
+
+        /// <summary>True once the subset's documents are loaded.</summary>
+        public bool IsLoaded { get; set; }
     }
 }
