@@ -137,7 +137,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(8)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        ICscCDocPage get_ItemByIndex([In] int Index);
+        CscCDocPage get_ItemByIndex([In] int Index);
     }
 
     public partial class CscCDocPagesClass
@@ -154,7 +154,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern ICscCDocPage get_ItemByIndex([In] int Index);
+        public virtual extern CscCDocPage get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscCDocSourceFile
@@ -646,6 +646,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         CscXDocAnnotation this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocAnnotation get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocAnnotationsClass
@@ -659,6 +663,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocAnnotation this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocAnnotation get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocBarcode
@@ -667,7 +675,7 @@ namespace Galtarix.Cascade.XDoc
         int Height { get; }
 
         [DispId(2)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(3)]
         int Left { get; }
@@ -691,7 +699,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -716,6 +724,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         CscXDocBarcode this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocBarcode get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocBarcodesClass
@@ -725,6 +737,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocBarcode this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocBarcode get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocBlock
@@ -733,7 +749,7 @@ namespace Galtarix.Cascade.XDoc
         int Height { get; }
 
         [DispId(2)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(3)]
         int Left { get; }
@@ -760,7 +776,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -788,6 +804,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         CscXDocBlock this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(6)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocBlock get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocBlocksClass
@@ -797,6 +817,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocBlock this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocBlock get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocBox
@@ -805,7 +829,7 @@ namespace Galtarix.Cascade.XDoc
         int Height { get; }
 
         [DispId(2)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(3)]
         int Left { get; }
@@ -829,7 +853,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -854,6 +878,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         CscXDocBox this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocBox get_ItemByIndex([In] int Index);
     }
 
     public partial class CscXDocBoxesClass
@@ -863,6 +891,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         public virtual extern CscXDocBox this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocBox get_ItemByIndex([In] int Index);
     }
 
     public partial interface ICscXDocChar
@@ -1057,7 +1089,7 @@ namespace Galtarix.Cascade.XDoc
         bool TrainingNeeded { get; [param: In] set; }
 
         [DispId(86)]
-        bool Valid { get; }
+        bool Valid { get; [param: In] set; }
 
         [DispId(87)]
         bool Verified { get; }
@@ -1159,7 +1191,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern bool TrainingNeeded { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(86)]
-        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(87)]
         public virtual extern bool Verified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -1729,6 +1761,24 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocMention this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
+    public partial interface ICscXDocNamedEntities
+    {
+        [DispId(5)]
+        int Count { get; }
+
+        [DispId(0)]
+        CscXDocNamedEntity this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscXDocNamedEntitiesClass
+    {
+        [DispId(5)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocNamedEntity this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
     public partial interface ICscXDocNamedEntity
     {
         [DispId(1)]
@@ -1745,6 +1795,18 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(2)]
         public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscXDocNlp
+    {
+        [DispId(1)]
+        CscXDocNamedEntities NamedEntities { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscXDocNlpClass
+    {
+        [DispId(1)]
+        public virtual extern CscXDocNamedEntities NamedEntities { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocPage
@@ -1768,7 +1830,7 @@ namespace Galtarix.Cascade.XDoc
         void ImportIndiciusXml([In, MarshalAs(UnmanagedType.BStr)] string XMLFileName, [In, MarshalAs(UnmanagedType.BStr)] string SepChars, [In] bool ClassFound, [In] bool ExtractionFound);
 
         [DispId(39)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(40)]
         bool OCRPerformed { get; }
@@ -1819,7 +1881,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern void ImportIndiciusXml([In, MarshalAs(UnmanagedType.BStr)] string XMLFileName, [In, MarshalAs(UnmanagedType.BStr)] string SepChars, [In] bool ClassFound, [In] bool ExtractionFound);
 
         [DispId(39)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(40)]
         public virtual extern bool OCRPerformed { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -2902,7 +2964,7 @@ namespace Galtarix.Cascade.XDoc
         int Height { get; }
 
         [DispId(2)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(3)]
         int Left { get; }
@@ -2929,7 +2991,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
         public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -3083,7 +3145,7 @@ namespace Galtarix.Cascade.XDoc
         int IndexInTextLine { get; }
 
         [DispId(3)]
-        object IndexOnDocument { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int IndexOnDocument { get; }
 
         [DispId(4)]
         int IndexOnPage { get; }
@@ -3116,7 +3178,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int IndexInTextLine { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(3)]
-        public virtual extern object IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int IndexOnDocument { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(4)]
         public virtual extern int IndexOnPage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -3219,7 +3281,7 @@ namespace Galtarix.Cascade.XDoc
         CscXDocSequences DocSequences { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(6)]
-        string ExtractionClass { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string ExtractionClass { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         CscXDocFields Fields { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3269,7 +3331,7 @@ namespace Galtarix.Cascade.XDoc
         CscXDocFields Locators { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(22)]
-        object Nlp { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscXDocNlp Nlp { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(23)]
         CscXDocPages Pages { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3325,7 +3387,7 @@ namespace Galtarix.Cascade.XDoc
         CscUsrStatistics UsrStatistics { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(38)]
-        bool Valid { get; }
+        bool Valid { get; [param: In] set; }
 
         [DispId(39)]
         CscXDocWords Words { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3355,7 +3417,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocSequences DocSequences { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(6)]
-        public virtual extern string ExtractionClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string ExtractionClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         public virtual extern CscXDocFields Fields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3405,7 +3467,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocFields Locators { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(22)]
-        public virtual extern object Nlp { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscXDocNlp Nlp { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(23)]
         public virtual extern CscXDocPages Pages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3461,7 +3523,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscUsrStatistics UsrStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(38)]
-        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(39)]
         public virtual extern CscXDocWords Words { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3963,6 +4025,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(9)]
         bool get_ItemExists([In, MarshalAs(UnmanagedType.BStr)] string Arg1);
+
+        [DispId(10)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXValue get_ItemByIndex([In] int Index);
     }
 
     public partial interface CscXDocument : _ICscXDocumentEvents_Event

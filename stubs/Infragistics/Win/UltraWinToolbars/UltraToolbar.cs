@@ -9,10 +9,28 @@ namespace Infragistics.Win.UltraWinToolbars
         {
             Key = key;
             Tools = new ToolsCollection();
+            Settings = new ToolbarSettings();
         }
 
         public string Key { get; }
 
         public ToolsCollection Tools { get; }
+
+        /// <summary>The toolbar's own tools, as the designer adds them (the same list as Tools).</summary>
+        public ToolsCollection NonInheritedTools
+        {
+            get { return Tools; }
+        }
+
+        public DockedPosition DockedPosition { get; set; }
+
+        public int DockedColumn { get; set; }
+
+        public int DockedRow { get; set; }
+
+        public ToolbarSettings Settings { get; }
+
+        /// <summary>The toolbar's caption.</summary>
+        public string Text { get; set; } = string.Empty;
     }
 }
