@@ -181,7 +181,7 @@ namespace Galtarix.Capture.SDK.Tests
         [Fact]
         public void TheHostsLicenceServerAnswersAModulesLicenceCheckUnlicensed()
         {
-            ILicenseProvider licensing = new OEMInfo().InitDocumentReviewResources(AppDomain.CurrentDomain.BaseDirectory, true).CreateLicenseProvider();
+            ILicenseProvider licensing = new OEMInfo().InitDocumentReviewResources(Path.GetDirectoryName(typeof(CaptureHostTests).Assembly.Location), true).CreateLicenseProvider();
 
             Assert.Null(licensing.GetLicenseData(out string reason));
             Assert.NotEmpty(reason);
