@@ -288,4 +288,12 @@ namespace Galtarix.Cascade.Project
         // Further names that callers use.
         CscAssociativeSearchDatabaseImportFromConnection = CscImportTypeOdbc
     }
+
+    /// <summary>
+    /// The script execution instance that a project runs in (its ScriptExecutionInstance): the first step is 1.
+    /// </summary>
+    public enum ScriptExecutionInstance
+    {
+        Step1 = 1
+    }
 }

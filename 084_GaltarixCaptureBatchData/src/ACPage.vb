@@ -343,6 +343,13 @@ Public MustInherit Class ACPage
         BatchLogger.LogDebug("ACPage", "Delete", "Deleting Page element", MethodStartEnd.End)
     End Sub
 
+    ''' <summary>
+    ''' Lets go of the page element (the host's COM object); the page is not used afterwards.
+    ''' </summary>
+    Public Sub Dispose()
+        m_oPageElement = Nothing
+    End Sub
+
 #Region "Barcode support"
 
     Public Property ACBarcodes() As List(Of ACBarcode)

@@ -24,6 +24,10 @@ namespace Galtarix.Mailroom.Logger
         logINFORM = Info,
         DEBUG = Debug,
         logDEBUG = Debug,
-        logLEVEL_VERBOSE = Debug
+        logLEVEL_VERBOSE = Debug,
+        // The names under which the capture modules (031, 088) log the same levels.
+        logFatalError = Error,
+        logINFO_DETAILED = Debug,
+        MR_LOG_DIAGNOSTIC_INFO = Debug
     }
 }
