@@ -3621,6 +3621,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(25)]
         CscXFolder ParentFolder { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        [DispId(36)]
+        void ResetDocumentSessionStatistics([In] CscXDocModuleStatistic Module);
+
         [DispId(26)]
         void Save();
 
@@ -3731,6 +3734,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(25)]
         public virtual extern CscXFolder ParentFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(36), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ResetDocumentSessionStatistics([In] CscXDocModuleStatistic Module);
 
         [DispId(26), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void Save();

@@ -672,6 +672,17 @@ Public Class ACBatchMapping
 
   End Sub
 
+  ''' <summary>
+  ''' The capture version that the batch class was published with (as SetCaptureVersion wrote it): 7.0 to 7.4 give
+  ''' AC70, 7.5 and later AC75, 8 KC8, 9 KC9, 10 and later KC10; None where it is not written.
+  ''' </summary>
+  Public Function GetPublishCaptureVersion() As AscentInfo.AvailableCaptureVersion
+    Dim published As Version = Nothing
+    If Not Version.TryParse(InternalGetCSS(CSS_BC_CAPTUREVERSION), published) OrElse published.Major < 7 Then Return AscentInfo.AvailableCaptureVersion.None
+    If published.Major = 7 Then Return If(published.Minor < 5, AscentInfo.AvailableCaptureVersion.AC70, AscentInfo.AvailableCaptureVersion.AC75)
+    Return CType(Math.Min(published.Major - 6, AscentInfo.AvailableCaptureVersion.KC10), AscentInfo.AvailableCaptureVersion)
+  End Function
+
   Public Property CSS_BC_DISPLAYFIELDS() As String
     Get
 

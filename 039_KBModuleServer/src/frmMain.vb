@@ -3,6 +3,9 @@ Imports Galtarix.Capture.KBModule
 Imports System.Threading
 Imports Galtarix.Mailroom.Common
 Imports Galtarix.Shared
+Imports Galtarix.Mailroom.Logger
+Imports Galtarix.Capture.Mailroom.Common.Classes
+Imports Galtarix.Transformation.Shared.CommandLine
 
 Partial Public Class frmMain
     Private m_bActivated As Boolean = False
@@ -108,7 +111,7 @@ Partial Public Class frmMain
         Dim bResult As Boolean
         Dim objException As Exception = Nothing
 
-        Dim objCmdLine As clsCmdLine = Nothing
+        Dim objCmdLine As CommonCommandLineOptions = Nothing
         Dim sPass As String = ""
         Dim sUser As String = ""
         Dim bNoBoost As Boolean = False
@@ -118,27 +121,28 @@ Partial Public Class frmMain
 
         Try
             m_KBModule = New OnlineLearningServer(m_IOEM, "")
+            m_IOEM = m_KBModule.OEM
         Catch ex As Exception
             Log("Error: " + ex.Message)
             MsgBox("Error: " + ex.Message, MsgBoxStyle.OkOnly, m_MsgBoxTitle)
             End
         End Try
 
-        objCmdLine = New clsCmdLine
+        objCmdLine = New CommandLineParser(New CommandLineParserSettings() With {.AllowHyphenParameter = True}).ParseArguments(Of CommonCommandLineOptions)(Environment.GetCommandLineArgs())
 
-        If objCmdLine.IsOption("B") Then
-            m_lBatchId = CInt(objCmdLine.GetOptionParameter("B"))
+        If objCmdLine.BatchId > 0 Then
+            m_lBatchId = objCmdLine.BatchId
         End If
 
-        If objCmdLine.IsOption("U") Then
-            sUser = objCmdLine.GetOptionParameter("U")
+        If Not String.IsNullOrEmpty(objCmdLine.Username) Then
+            sUser = objCmdLine.Username
         End If
 
-        If objCmdLine.IsOption("P") Then
-            sPass = objCmdLine.GetOptionParameter("P")
+        If Not String.IsNullOrEmpty(objCmdLine.Password) Then
+            sPass = objCmdLine.Password
         End If
 
-        If objCmdLine.IsOption("NoBoost") Then
+        If objCmdLine.NoBoost Then
             bNoBoost = True
         End If
 
@@ -219,17 +223,17 @@ Partial Public Class frmMain
     ''' Errors and warnings update their counters. Every message, of any type, is then added to the
     ''' log list.
     ''' </summary>
-    Private Sub m_KBModule_Log(ByVal eType As Galtarix.Mailroom.Common.modMain.eLogType, ByVal S As String) Handles m_KBModule.LogEvent
+    Private Sub m_KBModule_Log(ByVal eType As LogLevels, ByVal S As String) Handles m_KBModule.LogEvent
         Select Case eType
-            Case Galtarix.Mailroom.Common.modMain.eLogType.LOG_ERROR
+            Case LogLevels.Error
                 m_NumberOfErrors = m_NumberOfErrors + 1
                 ActionDetailedDescription()
 
-            Case Galtarix.Mailroom.Common.modMain.eLogType.LOG_WARNING
+            Case LogLevels.Warning
                 m_NumberOfWarnings = m_NumberOfWarnings + 1
                 ActionDetailedDescription()
 
-            Case Galtarix.Mailroom.Common.modMain.eLogType.LOG_INFO
+            Case LogLevels.Info
                 'Continue to LOG
         End Select
 

@@ -21,7 +21,10 @@ Public Class KBModuleService
     ''' once, in Main.
     ''' </summary>
     Private Shared WithEvents m_KBModule As OnlineLearningServer
-    Const SECKEY = "YOUR_ENCRYPTION_KEY"
+    ''' <summary>
+    ''' The 3DES key and IV (base64, "key|IV", as modEncryption.CreateKey gives them) that PasswordAC is encrypted with.
+    ''' </summary>
+    Const SECKEY = "D3laxsZEs0nFbUdugfrDwfJIotNzCy42|8JOybHCcaEo="
 
 
     Private components As System.ComponentModel.IContainer
@@ -171,7 +174,7 @@ Public Class KBModuleService
         Try
             Dim regkey1, regkey2 As RegistryKey
 
-            regkey1 = Registry.LocalMachine
+            regkey1 = Microsoft.Win32.Registry.LocalMachine
             regkey2 = regkey1.OpenSubKey("SOFTWARE\Galtarix\Transformation\4.0\Server")
             ' A missing key leaves the caller's values untouched.
             If Not regkey2 Is Nothing Then

@@ -12,7 +12,7 @@ Friend Class dlgPolling
         InitializeComponent()
     End Sub
 
-    Public Function Start(ByRef Interval As Integer, ByVal OEM As Galtarix.OEM.IOEM_Server, ByVal Folder As String, ByVal bEnable As Boolean) As Integer
+    Public Function Start(ByRef Interval As Integer, ByVal OEM As Galtarix.OEM.IOEM_Base, ByVal Folder As String, ByVal bEnable As Boolean) As Integer
         ' Throws if Interval falls outside the control's range of 0 to 86400, so callers must pass
         ' a value already in range.
         Me.nudIntervall.Value = Interval

@@ -943,7 +943,7 @@ Public MustInherit Class ACBatch
         End Get
     End Property
 
-    Friend ReadOnly Property CustomPublishedDataFolder(ByVal moduleId As String) As String
+    Public ReadOnly Property CustomPublishedDataFolder(ByVal moduleId As String) As String
         Get
             Return m_oACDBBatch.CustomPublishedDataFolder(moduleId)
         End Get

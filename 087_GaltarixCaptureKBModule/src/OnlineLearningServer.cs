@@ -1,4 +1,5 @@
 using ACDB;
+using Galtarix.Capture.SDK.CustomModule;
 using Galtarix.Cascade.Image;
 using Galtarix.Cascade.Project;
 using Galtarix.Cascade.XDoc;
@@ -8,17 +9,20 @@ using Galtarix.Capture.Mailroom.BatchData;
 using Galtarix.Capture.Mailroom.Common.Logging;
 using Galtarix.Mailroom.Common;
 using Galtarix.Mailroom.NewSamples;
+using Galtarix.Mailroom.NewSamples.NewSamples;
+using Galtarix.Mailroom.Logger;
 using Galtarix.Shared;
 using System;
 using System.Diagnostics;
 using System.IO;
 using System.Reflection;
-using Galtarix.Capture.Mailroom.Common.Global;
+using static Galtarix.Capture.Mailroom.Common.Global;
 using Galtarix.Mailroom.Reporting.Session;
 using Galtarix.Reporting.Integration;
 using Galtarix.Licensing;
 using Galtarix.OEM;
 using Galtarix.Capture.BatchDef;
+using Galtarix.Capture.Backend;
 
 namespace Galtarix.Capture.KBModule
 {
@@ -28,10 +32,10 @@ namespace Galtarix.Capture.KBModule
         public static bool StopBackgroundThreads = false;
         public static FileFunctions.clsSignal TerminateWaitingSignal = new FileFunctions.clsSignal();
 
-        public delegate void LogEventEventHandler(modMain.eLogType type, string info);
+        public delegate void LogEventEventHandler(LogLevels type, string info);
         public delegate void BatchOpenEventHandler(string batchName, string batchClass);
         public delegate void BatchClosedEventHandler(bool bTerminate, string strDescription);
-        public delegate void DetailedDescriptionEventHandler(modMain.eLogType errType, string strFunction, string strDescription);
+        public delegate void DetailedDescriptionEventHandler(LogLevels errType, string strFunction, string strDescription);
         public delegate void NumberOfDocumentsEventHandler(int numberOfDocuments, int docId);
         public delegate void BatchAvailableEventHandler();
 
@@ -52,7 +56,7 @@ namespace Galtarix.Capture.KBModule
         /// Setting the property moves the BatchAvailable subscription to the new manager. Setting
         /// null detaches it, which Dispose relies on.
         /// </summary>
-        IBatchManager BatMan { get { return _batMan; } set { if (_batMan != null) { _batMan.BatchAvailable -= OBatManBatchAvailable; } _batMan = value;  if (_batMan != null) { _batMan.BatchAvailable += OBatManBatchAvailable; } } }
+        IBatchManager BatMan { get { return _batMan; } set { if (_batMan != null) { _batMan.BatchAvailable -= OBatManBatchAvailable; _batMan.BeforeBatchClose -= BeforeBatchClose; } _batMan = value;  if (_batMan != null) { _batMan.BatchAvailable += OBatManBatchAvailable; _batMan.BeforeBatchClose += BeforeBatchClose; } } }
 
         private Galtarix.Capture.BatchData.Interfaces.IBatchManager _batMan;
 
@@ -77,7 +81,7 @@ namespace Galtarix.Capture.KBModule
         /// Each assignment unhooks the logging handlers from the previous batch and hooks them to
         /// the new one, so only the current batch logs through this server.
         /// </summary>
-        MailroomBatch Batch { get { return _withEventsFieldMoBatch; } set { if (_withEventsFieldMoBatch != null){ _withEventsFieldMoBatch.Log -= mailroomBatch_Log; _withEventsFieldMoBatch.LogDebug -= mailroomBatch_LogDebug; } _withEventsFieldMoBatch = value;  if (_withEventsFieldMoBatch != null){ _withEventsFieldMoBatch.Log += mailroomBatch_Log; _withEventsFieldMoBatch.LogDebug += mailroomBatch_LogDebug; } } }
+        MailroomBatch Batch { get { return _withEventsFieldMoBatch; } set { if (_withEventsFieldMoBatch != null){ _withEventsFieldMoBatch.Log -= mailroomBatch_Log; } _withEventsFieldMoBatch = value;  if (_withEventsFieldMoBatch != null){ _withEventsFieldMoBatch.Log += mailroomBatch_Log; } } }
 
         private void OBatManBatchAvailable()
         {
@@ -109,6 +113,9 @@ namespace Galtarix.Capture.KBModule
 
             _captureAppTitle = AscentInfo.AppTitleWithoutVersion;
 
+            // Created before the OEM is loaded: InitOem logs a refused licence through it.
+            _serverLogger = new ServerLogger();
+
             if (oem == null)
             {
                 if (!InitOem())
@@ -123,15 +130,13 @@ namespace Galtarix.Capture.KBModule
                 InitComponent_Licensing();
             }
 
-            _serverLogger = new ServerLogger(oem, "DEBUGKBMODULE");
-
             _serverLogger.BatchManagerErrorLog += _serverLogger_BatchManagerErrorLog;
             _serverLogger.DetailedDescription += _serverLogger_DetailedDescription;
             _serverLogger.LogEvent += _serverLogger_LogEvent;
 
             _onlineLearningManager = new OnlineLearningManager(TerminateWaitingSignal);
+            _onlineLearningManager.NewSamplesManager = new NewSamplesManager(TerminateWaitingSignal);
             _onlineLearningManager.Log += OnlineLearningManagerLog;
-            _onlineLearningManager.LogDebug += OnlineLearningManagerLogDebug;
             _onlineLearningManager.SaveXFolderEvent += OnlineLearningManagerSaveXFolder;
         }
 
@@ -145,7 +150,6 @@ namespace Galtarix.Capture.KBModule
             BatMan = null;
 
             _onlineLearningManager.Log -= OnlineLearningManagerLog;
-            _onlineLearningManager.LogDebug -= OnlineLearningManagerLogDebug;
             _onlineLearningManager.SaveXFolderEvent -= OnlineLearningManagerSaveXFolder;
             _onlineLearningManager.Dispose();
 
@@ -160,10 +164,10 @@ namespace Galtarix.Capture.KBModule
             int line = 0;
             bool eventSent = false;
 
-            BatMan.WriteErrorLog(ref errorType, ref strFunction, ref line, ref exception, ref eventSent);
+            BatMan.WriteErrorLog(ref errorType, ref errorType, ref errorType, ref strFunction, ref line, ref exception, ref eventSent);
         }
 
-        private void _serverLogger_DetailedDescription(modMain.eLogType logType, string strFunction, string strDescription)
+        private void _serverLogger_DetailedDescription(LogLevels logType, string strFunction, string strDescription)
         {
             if (DetailedDescription != null)
             {
@@ -171,7 +175,7 @@ namespace Galtarix.Capture.KBModule
             }
         }
 
-        private void _serverLogger_LogEvent(modMain.eLogType type, string info)
+        private void _serverLogger_LogEvent(LogLevels type, string info)
         {
             if (LogEvent != null)
             {
@@ -191,21 +195,16 @@ namespace Galtarix.Capture.KBModule
         private readonly ServerLogger _serverLogger;
         private Galtarix.Cascade.Project.CscProject _currentProject;
 
-        private void mailroomBatch_Log(ErrorTypes eType, string strFunction, string strError)
+        private void mailroomBatch_Log(LogLevels eType, string strFunction, string strError, bool bShowOnUi)
         {
-            _serverLogger.Log(eType, strFunction, strError);
-        }
-
-        private void mailroomBatch_LogDebug(ErrorTypes eType, string strFunction, string strError)
-        {
-            _serverLogger.LogDebug(eType, strFunction, strError);
+            _serverLogger.Log(eType, nameof(OnlineLearningServer), strFunction, strError, MethodStartEnd.None, bShowOnUi);
         }
 
         private bool InitOem()
         {
             string sSourceFolder = Assembly.GetExecutingAssembly().Location;
-            // The folder part of the assembly path, without the trailing backslash.
-            sSourceFolder = sSourceFolder.Substring(0, sSourceFolder.LastIndexOf('\\'));
+            // The folder part of the assembly path, without the trailing separator.
+            sSourceFolder = Path.GetDirectoryName(sSourceFolder);
 
             var configFile = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile;
             if (!string.IsNullOrEmpty(configFile))
@@ -251,7 +250,7 @@ namespace Galtarix.Capture.KBModule
             {
                 if (!string.IsNullOrEmpty(strErrorText))
                 {
-                    _serverLogger.Log(modMain.eLogType.LOG_ERROR, "InitOEM", strErrorText);
+                    _serverLogger.Log(LogLevels.Error, nameof(OnlineLearningServer), "InitOEM", strErrorText, MethodStartEnd.None, true);
                 }
 
                 return false;
@@ -286,54 +285,54 @@ namespace Galtarix.Capture.KBModule
             {
                 dllFileName = Path.GetFileName(Assembly.GetEntryAssembly().Location);
               
-                acBatchManager = new ACBatchManager("LCI.KBModule", dllFileName, ((IOEM_Base)OEM).GaltarixVersion, "", "Server");
+                acBatchManager = new ACBatchManager("LCI.KBModule", dllFileName, ((IOEM_Base)OEM).GaltarixVersion);
                 acBatchManager.ByPassBoost = bNoBoost;
                 BatMan = acBatchManager;
                 BatMan.LoginToRuntimeSession(bShowDialog, userName, password, true);
-                _serverLogger.Log(modMain.eLogType.INFO, "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Log_VersionInfo, OEM.MsgBoxTitle, OEM.GaltarixVersion));
-                _serverLogger.Log(modMain.eLogType.INFO, "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_LoginToAscentSuccessful, _captureAppTitle));
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Log_VersionInfo, OEM.MsgBoxTitle, OEM.GaltarixVersion), MethodStartEnd.None, true);
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_LoginToAscentSuccessful, _captureAppTitle), MethodStartEnd.None, true);
 
-                if (BatMan.ACConfig.ReliableFileSystem)
+                if (CaptureBackend.Default.Configuration.ReliableFileSystem)
                 {
-                    HAFileOperations.InitializeHAParameters(true, BatMan.ACConfig.MaxRetrySeconds,
-                                                          BatMan.ACConfig.MilliSecondsBetweenTries);
+                    HAFileOperations.InitializeHAParameters(true, CaptureBackend.Default.Configuration.MaxRetrySeconds,
+                                                          CaptureBackend.Default.Configuration.MillisecondsBetweenTries);
 
-                    _serverLogger.Log(modMain.eLogType.INFO, "Login", Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_RunningWithReliableFileSystem);
-                    _serverLogger.Log(modMain.eLogType.INFO, "Login", string.Format("MaxRetrySeconds: {0}", BatMan.ACConfig.MaxRetrySeconds));
-                    _serverLogger.Log(modMain.eLogType.INFO, "Login", string.Format("MilliSecondsBetweenTries: {0}", BatMan.ACConfig.MilliSecondsBetweenTries));
+                    _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "Login", Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_RunningWithReliableFileSystem, MethodStartEnd.None, true);
+                    _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "Login", string.Format("MaxRetrySeconds: {0}", CaptureBackend.Default.Configuration.MaxRetrySeconds), MethodStartEnd.None, true);
+                    _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "Login", string.Format("MilliSecondsBetweenTries: {0}", CaptureBackend.Default.Configuration.MillisecondsBetweenTries), MethodStartEnd.None, true);
                 }
             }
             catch (Exception exc)
             {
                 if (!renewDebugLogFile)
                 {
-                    _serverLogger.Log(modMain.eLogType.LOG_ERROR, "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Log_VersionInfo, OEM.MsgBoxTitle, OEM.GaltarixVersion));
-                    _serverLogger.Log(modMain.eLogType.LOG_ERROR, "Login", exc.Message);
+                    _serverLogger.Log(LogLevels.Error, nameof(OnlineLearningServer), "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Log_VersionInfo, OEM.MsgBoxTitle, OEM.GaltarixVersion), MethodStartEnd.None, true);
+                    _serverLogger.Log(LogLevels.Error, nameof(OnlineLearningServer), "Login", exc.Message, MethodStartEnd.None, true);
                 }
                 errorException = exc;
                 return false;
             }
 
-            var reportingSessionInfo = Reporting.CreateSessionInfo();
+            var reportingSessionInfo = Galtarix.Reporting.Integration.Reporting.CreateSessionInfo();
             reportingSessionInfo.AppId = "";
-            reportingSessionInfo.ModuleName = MailroomBatch.eModuleType.ET_LCI_KBMODULE_SERVER.ToString();
+            reportingSessionInfo.ModuleName = MailroomBatch.eModuleType.KBModule.ToString();
             reportingSessionInfo.ModuleId = "LCI.KBModule";
             // SiteID is only converted when set. A non-numeric value makes Convert.ToInt32 throw.
-            if (!String.IsNullOrEmpty(BatMan.BatchManagerInfo.SiteID))
+            if (!String.IsNullOrEmpty(CaptureBackend.Default.CaptureInfo.SiteId))
             {
-                reportingSessionInfo.SiteId = Convert.ToInt32(BatMan.BatchManagerInfo.SiteID);
+                reportingSessionInfo.SiteId = Convert.ToInt32(CaptureBackend.Default.CaptureInfo.SiteId);
             }
-            reportingSessionInfo.SiteName = BatMan.BatchManagerInfo.SiteName;
-            reportingSessionInfo.Station = BatMan.BatchManagerInfo.StationID;
-            reportingSessionInfo.UserId = BatMan.BatchManagerInfo.UserID;
-            reportingSessionInfo.UserName = BatMan.BatchManagerInfo.UserName;
+            reportingSessionInfo.SiteName = CaptureBackend.Default.CaptureInfo.SiteName;
+            reportingSessionInfo.Station = CaptureBackend.Default.Session.StationId;
+            reportingSessionInfo.UserId = CaptureBackend.Default.Session.UserId;
+            reportingSessionInfo.UserName = CaptureBackend.Default.Session.UserName;
 
             // The argument disables reporting when the caller turned it off or the batch manager
             // does not support it.
             ReportingSession = new KBLearningServer(!reportingEnabled || !BatMan.SupportsReporting);
             ReportingSession.Start(reportingSessionInfo);
 
-            _serverLogger.LogDebug(modMain.eLogType.INFO, "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_KCSupportsReporting, BatMan.SupportsReporting));
+            _serverLogger.Log(LogLevels.Debug, nameof(OnlineLearningServer), "Login", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_KCSupportsReporting, BatMan.SupportsReporting));
 
             return true;
         }
@@ -344,7 +343,7 @@ namespace Galtarix.Capture.KBModule
             {
                 BatMan.Dispose();
                 BatMan = null;
-                _serverLogger.Log(modMain.eLogType.INFO, "Logout", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_LogoutFromAscentSuccessful, _captureAppTitle));
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "Logout", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_LogoutFromAscentSuccessful, _captureAppTitle), MethodStartEnd.None, true);
             }
             catch (Exception)
             {
@@ -376,8 +375,8 @@ namespace Galtarix.Capture.KBModule
                 while (!Terminate)
                 {
                     var open = processMonitoring
-                        ? BatMan.BatchOpen(batchId, Galtarix.Capture.BatchData.Interfaces.IBatchManager.bmProcessMode.normalMode)
-                        : BatMan.BatchOpenNext(Galtarix.Capture.BatchData.Interfaces.IBatchManager.bmProcessMode.normalMode);
+                        ? BatMan.BatchOpenById(batchId)
+                        : BatMan.BatchOpenNext();
 
                     if (!open)
                     {
@@ -387,7 +386,7 @@ namespace Galtarix.Capture.KBModule
                         if (!_noActiveBatchMessageDisplayed | bDisplayNoActivateBatchMsg)
                         {
                             _noActiveBatchMessageDisplayed = true;
-                            _serverLogger.Log(modMain.eLogType.INFO, "ProcessBatch", Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.NoActiveBatch);
+                            _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "ProcessBatch", Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.NoActiveBatch, MethodStartEnd.None, true);
                         }
 
                         GC.Collect();
@@ -420,8 +419,8 @@ namespace Galtarix.Capture.KBModule
             }
             catch (Exception exc)
             {
-                _serverLogger.Log(modMain.eLogType.LOG_ERROR, "ProcessBatch", exc.Message);
-                _serverLogger.Log(modMain.eLogType.LOG_ERROR, "ProcessBatch", exc.StackTrace);
+                _serverLogger.Log(LogLevels.Error, nameof(OnlineLearningServer), "ProcessBatch", exc.Message, MethodStartEnd.None, true);
+                _serverLogger.Log(LogLevels.Error, nameof(OnlineLearningServer), "ProcessBatch", exc.StackTrace, MethodStartEnd.None, true);
 
                 // A batch may still be open when the failure happened. It is closed with the error
                 // state so it does not stay locked by this module.
@@ -434,14 +433,14 @@ namespace Galtarix.Capture.KBModule
             }
         }
 
-        private bool PrepareBatch(ACDB.Batch acdbBatch, bool terminateOnBatchClose, out bool partialBatchRelease)
+        private bool PrepareBatch(IBatch acdbBatch, bool terminateOnBatchClose, out bool partialBatchRelease)
         {
             string batchName = BatMan.ActiveBatch.Name;
             string batchClassName = BatMan.ActiveBatch.BatchClassName;
 
-            _serverLogger.Log(modMain.eLogType.INFO, "PrepareBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchOpened, batchName, batchClassName));
+            _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "PrepareBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchOpened, batchName, batchClassName), MethodStartEnd.None, true);
 
-            Batch = new MailroomBatch(BatMan.BatchManagerInfo, acdbBatch, OEM, MailroomBatch.eModuleType.ET_LCI_KBMODULE_SERVER, false, ReportingSession);
+            Batch = new MailroomBatch(null, acdbBatch, MailroomBatch.eModuleType.KBModule, false, ReportingSession);
             // This value is read before anything can fail, so ProcessBatch's error path closes the
             // batch with the same partial-release setting.
             partialBatchRelease = Batch.PartialBatchReleaseResolved;
@@ -450,8 +449,8 @@ namespace Galtarix.Capture.KBModule
 
             if (!Batch.CheckForSupportedEDocuments(ref batchErrorText))
             {
-                _serverLogger.Log(modMain.eLogType.LOG_ERROR, "InternalProcessActiveBatch", batchErrorText);
-                _serverLogger.Log(modMain.eLogType.INFO, "InternalProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchRejected, batchName));
+                _serverLogger.Log(LogLevels.Error, nameof(OnlineLearningServer), "InternalProcessActiveBatch", batchErrorText, MethodStartEnd.None, true);
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "InternalProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchRejected, batchName), MethodStartEnd.None, true);
 
                 MailroomBatch.RejectBatchErrorCase(BatMan, Batch.PartialBatchReleaseResolved, batchErrorText);
                 // In monitoring mode, a rejected batch also ends the caller's processing.
@@ -478,8 +477,8 @@ namespace Galtarix.Capture.KBModule
         {
             _serverLogger.CreateDailyLogfileName(OEM.LogFilePrefix);
 
-            _serverLogger.LogDebug(modMain.eLogType.INFO, "ProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_SuppressReporting, Batch.BatchMapping.CSS_SuppressReporting.ToString()));
-            _serverLogger.LogDebug(modMain.eLogType.INFO, "ProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_UseReportingForBatch, Batch.UseReportingForBatch.ToString()));
+            _serverLogger.Log(LogLevels.Debug, nameof(OnlineLearningServer), "ProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_SuppressReporting, Batch.BatchMapping.CSS_SuppressReporting.ToString()));
+            _serverLogger.Log(LogLevels.Debug, nameof(OnlineLearningServer), "ProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.Info_UseReportingForBatch, Batch.UseReportingForBatch.ToString()));
             
             // Reporting is switched per batch. Either the batch mapping's suppression or the
             // batch's own setting turns it off for this batch only.
@@ -505,7 +504,7 @@ namespace Galtarix.Capture.KBModule
 
             // Session statistics are reset so the reporting figures for this batch do not carry
             // over counts from earlier processing.
-            Batch.XRootFolder.ResetDocumentSessionStatistics(CscXDocModuleStatistic.CSCXDOCMODULESTATS_ALL);
+            Batch.XRootFolder.ResetDocumentSessionStatistics(CscXDocModuleStatistic.CscXDocServerKBLearning);
 
             var batchInfo = Batch.CreateBatchInfo();
 
@@ -516,7 +515,7 @@ namespace Galtarix.Capture.KBModule
 
             if (!_currentProject.OLEnabled)
             {
-                _serverLogger.Log(modMain.eLogType.INFO, "ProcessActiveBatch", Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.OnlineLearningNotEnabled);
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "ProcessActiveBatch", Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.OnlineLearningNotEnabled, MethodStartEnd.None, true);
             }
             else
             {
@@ -528,20 +527,20 @@ namespace Galtarix.Capture.KBModule
             // completed mark.
             if (Terminate)
             {
-                ReportingSession.CloseBatch(Batch.XRootFolder, BatchState.BS_NORMAL_CONTINUOUS_WITH_ERROR);
+                ReportingSession.CloseBatch(Batch.XRootFolder, BatchState.Suspended);
                 BatMan.BatchClose(Batch.PartialBatchReleaseResolved, DorvolinDbState.DORVOLIN_DB_SUSPENDED, 0, "");
 
-                _serverLogger.Log(modMain.eLogType.INFO, "ProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchSuspended, batchName, batchClassName));
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "ProcessActiveBatch", string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchSuspended, batchName, batchClassName), MethodStartEnd.None, true);
             }
             else
             {
                 // The reporting state depends on whether this module is the last one in the
                 // batch's workflow for this batch manager instance.
-                ReportingSession.CloseBatch(Batch.XRootFolder, Batch.get_IsLastModule(BatMan.UniqueID) ? BatchState.BS_LAST_NORMAL_BATCH_CONTINUE_OPERATION : BatchState.BS_NORMAL_BATCH_CONTINUE_OPERATION);
+                ReportingSession.CloseBatch(Batch.XRootFolder, Batch[BatMan.UniqueID] ? BatchState.Completed : BatchState.Ready);
                 BatMan.BatchClose(Batch.PartialBatchReleaseResolved, DorvolinDbState.DORVOLIN_DB_UPDATED, 0, "");
 
                 var strText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosed, batchName, batchClassName);
-                _serverLogger.Log(modMain.eLogType.INFO, "ProcessActiveBatch", strText);
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "ProcessActiveBatch", strText, MethodStartEnd.None, true);
             }
 
             if (BatchClosed != null)
@@ -624,43 +623,43 @@ namespace Galtarix.Capture.KBModule
             if (result.ClassificationDocCountReached)
             {
                 var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.MaxDocCountReachedForClassification, OEM.ProductNameProjectBuilder);
-                _serverLogger.Log(modMain.eLogType.WARNING, "DoOnlineLearning", logText);
+                _serverLogger.Log(LogLevels.Warning, nameof(OnlineLearningServer), "DoOnlineLearning", logText, MethodStartEnd.None, true);
             }
 
             if (result.ExtrationDocCountReached)
             {
                 var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.MaxDocCountReachedForExtraction, OEM.ProductNameProjectBuilder);
-                _serverLogger.Log(modMain.eLogType.WARNING, "DoOnlineLearning", logText);
+                _serverLogger.Log(LogLevels.Warning, nameof(OnlineLearningServer), "DoOnlineLearning", logText, MethodStartEnd.None, true);
             }
 
             if (result.LineItemMatchingLocatorDocCountReached)
             {
                 var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.MaxDocCountReachedForLIMLoc);
-                _serverLogger.Log(modMain.eLogType.WARNING, "DoOnlineLearning", logText);
+                _serverLogger.Log(LogLevels.Warning, nameof(OnlineLearningServer), "DoOnlineLearning", logText, MethodStartEnd.None, true);
             }
 
             if (result.GenericCount > 0)
             {
                 var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.XDocsCopiedGeneric, result.GenericCount);
-                _serverLogger.Log(modMain.eLogType.INFO, "DoOnlineLearning", logText);
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "DoOnlineLearning", logText, MethodStartEnd.None, true);
             }
 
             if (result.SpecificExtractionCount > 0)
             {
                 var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.XDocsCopiedSpecific, result.SpecificExtractionCount);
-                _serverLogger.Log(modMain.eLogType.INFO, "DoOnlineLearning", logText);
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "DoOnlineLearning", logText, MethodStartEnd.None, true);
             }
 
             if (result.ClassificationCount > 0)
             {
                 var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.XDocsCopiedClassification, result.ClassificationCount);
-                _serverLogger.Log(modMain.eLogType.INFO, "DoOnlineLearning", logText);
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "DoOnlineLearning", logText, MethodStartEnd.None, true);
             }
 
             if (result.DocsNotNeeded > 0)
             {
                 var logText = string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.XDocsSkipped, result.DocsNotNeeded);
-                _serverLogger.Log(modMain.eLogType.INFO, "DoOnlineLearning", logText);
+                _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), "DoOnlineLearning", logText, MethodStartEnd.None, true);
             }
         }
 
@@ -668,9 +667,9 @@ namespace Galtarix.Capture.KBModule
         {
             string customDataFolder = Batch.get_CustomPublishedDataFolder("LCI.Mailroom");
             
-            // Outside the Capture10 publish version, the custom published folder is used only when
+            // Outside the capture 10 publish version, the custom published folder is used only when
             // it exists. An empty string lets get_ProjectPath fall back to its default location.
-            if (Batch.BatchMapping.GetPublishCaptureVersion() != AscentInfo.AvailableCaptureVersion.Capture10 && !Directory.Exists(customDataFolder))
+            if (Batch.BatchMapping.GetPublishCaptureVersion() != AscentInfo.AvailableCaptureVersion.KC10 && !Directory.Exists(customDataFolder))
             {
                 customDataFolder = "";
             }
@@ -703,16 +702,16 @@ namespace Galtarix.Capture.KBModule
                 if (_currentProject.ClassificationOnlineLearning.IsUseDynamicClassifiersInServerActive())
                 {
                     _currentProject.LoadClassifiers(CscClassifierLoadLocation.CSCLOADCLASSIFIERLOCATION_PRODUCTION);
-                    _serverLogger.LogDebug(modMain.eLogType.INFO, System.Reflection.MethodBase.GetCurrentMethod().Name, "Classifiers loaded to support dynamic classifiers in server.");
+                    _serverLogger.Log(LogLevels.Debug, nameof(OnlineLearningServer), System.Reflection.MethodBase.GetCurrentMethod().Name, "Classifiers loaded to support dynamic classifiers in server.");
                 }
 
                 // Write a log, if the selected config set in the batch can not be found in the project
                 _currentProjectPath = sProjectPath;
                 bool bIsErrorMessage = false;
-                var logMessage = Galtarix.Mailroom.Common.ConfigurationSetHelper.GetConfigSetLogMessage(activeConfigurationSet, _currentProject.ActiveConfigurationSet, ref bIsErrorMessage);
+                var logMessage = Galtarix.Mailroom.Common.ConfigurationSetHelper.GetConfigSetLogMessage(activeConfigurationSet, (string)_currentProject.ActiveConfigurationSet, ref bIsErrorMessage);
                 if (logMessage != null)
                 {
-                    _serverLogger.Log(bIsErrorMessage ? modMain.eLogType.WARNING : modMain.eLogType.INFO, System.Reflection.MethodBase.GetCurrentMethod().Name, logMessage);
+                    _serverLogger.Log(bIsErrorMessage ? LogLevels.Warning : LogLevels.Info, nameof(OnlineLearningServer), System.Reflection.MethodBase.GetCurrentMethod().Name, logMessage, MethodStartEnd.None, true);
                 }
             }
 
@@ -722,13 +721,13 @@ namespace Galtarix.Capture.KBModule
 
         private void CloseBatchWithError(string sError, bool partialBatchRelease)
         {
-            _serverLogger.Log(modMain.eLogType.INFO, System.Reflection.MethodBase.GetCurrentMethod().Name, Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosedWithError + " " + BatMan.ActiveBatch.Name);
+            _serverLogger.Log(LogLevels.Info, nameof(OnlineLearningServer), System.Reflection.MethodBase.GetCurrentMethod().Name, Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosedWithError + " " + BatMan.ActiveBatch.Name, MethodStartEnd.None, true);
 
             // Reporting is closed only when the root folder was initialized, because an error can
             // happen before InitializeRootFolder runs.
             if ((Batch != null) && (Batch.XRootFolder != null))
             {
-                ReportingSession.CloseBatch(Batch.XRootFolder, BatchState.BS_ERROR);
+                ReportingSession.CloseBatch(Batch.XRootFolder, BatchState.Error);
             }
 
             // The batch is closed with the error state and the message, using the partial-release
@@ -785,14 +784,9 @@ namespace Galtarix.Capture.KBModule
             clsProjectLicensing.Disconnect();
         }
 
-        private void OnlineLearningManagerLog(modMain.eLogType logType, string functionName, string strError)
+        private void OnlineLearningManagerLog(LogLevels logType, string functionName, string strError)
         {
-            _serverLogger.Log(logType, functionName, strError);
-        }
-
-        private void OnlineLearningManagerLogDebug(modMain.eLogType logType, string functionName, string strError)
-        {
-            _serverLogger.LogDebug(logType, functionName, strError);
+            _serverLogger.Log(logType, nameof(OnlineLearningServer), functionName, strError, MethodStartEnd.None, true);
         }
 
         private void OnlineLearningManagerSaveXFolder()
@@ -822,7 +816,7 @@ namespace Galtarix.Capture.KBModule
         {
             // The context, SQL statement and error text are combined into one log entry.
             var sMessage = "Context: " + e.Database.Context + "; SQLStatement: " + e.Database.SqlStatement + "; ErrorText: " + e.Database.ErrorText;
-            _serverLogger.Log(modMain.eLogType.LOG_ERROR, "m_oReportingSession_ForwardDatabaseError", sMessage);
+            _serverLogger.Log(LogLevels.Error, nameof(OnlineLearningServer), "m_oReportingSession_ForwardDatabaseError", sMessage, MethodStartEnd.None, true);
         }
 
         private void BeforeBatchClose(DorvolinDbState newBatchState)
@@ -830,7 +824,7 @@ namespace Galtarix.Capture.KBModule
             if (Batch != null)
             {
                 // Statistics are only updated when a batch is loaded.
-                Batch.UpdateStatistics(newBatchState);
+                Batch.SaveStatistics(newBatchState);
             }
         }
     }

@@ -4502,6 +4502,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void InitFromDirectoryMixedFiles(string Path, bool LoadTif, bool LoadTxt, bool LoadPDF, bool ReadRecursive, bool ReadRecursiveAsFolders) { var args = new object[] { Path, LoadTif, LoadTxt, LoadPDF, ReadRecursive, ReadRecursiveAsFolders }; Call("InitFromDirectoryMixedFiles", args); }
         public virtual void Load(string FileName) { var args = new object[] { FileName }; Call("Load", args); }
         public virtual void MoveDocumentIntoFolder(global::Galtarix.Cascade.XDoc.CscXDocInfo XDocInfo, int Index) { var args = new object[] { XDocInfo, Index }; Call("MoveDocumentIntoFolder", args); }
+        public virtual void ResetDocumentSessionStatistics(global::Galtarix.Cascade.XDoc.CscXDocModuleStatistic Module) { var args = new object[] { Module }; Call("ResetDocumentSessionStatistics", args); }
         public virtual void Save() { var args = new object[] {  }; Call("Save", args); }
         public virtual void SetFolderAccessPermission(global::Galtarix.Cascade.XDoc.CscXFolderAccessPermissions eNewVal) { var args = new object[] { eNewVal }; Call("SetFolderAccessPermission", args); }
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }

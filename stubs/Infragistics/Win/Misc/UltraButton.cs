@@ -16,6 +16,13 @@ namespace Infragistics.Win.Misc
             Appearance = new Appearance();
         }
 
+        /// <summary>The button's own background colour.</summary>
+        public Color BackColorInternal
+        {
+            get { return BackColor; }
+            set { BackColor = value; }
+        }
+
         public Appearance Appearance
         {
             get { return appearance; }

@@ -24,6 +24,12 @@ namespace Infragistics.Win.UltraWinStatusBar
             get { return panels[index]; }
         }
 
+        /// <summary>The panel of that Key (null where there is none).</summary>
+        public UltraStatusPanel this[string key]
+        {
+            get { return panels.Find(panel => panel.Key == key); }
+        }
+
         public void AddRange(UltraStatusPanel[] newPanels)
         {
             foreach (UltraStatusPanel panel in newPanels)

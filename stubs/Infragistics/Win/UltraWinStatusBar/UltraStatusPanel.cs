@@ -16,6 +16,12 @@ namespace Infragistics.Win.UltraWinStatusBar
 
         public PanelStyle Style { get; set; }
 
+        /// <summary>The name under which the status bar's Panels find the panel.</summary>
+        public string Key { get; set; } = string.Empty;
+
+        /// <summary>How the panel takes its width; all panels share the bar here.</summary>
+        public PanelSizingMode SizingMode { get; set; }
+
         public KeyStateInfo KeyStateInfo { get; }
 
         public string Text

@@ -6,6 +6,7 @@ namespace Infragistics.Win.UltraWinToolbars
     {
         Default,
         None,
+        Hidden,
         Single,
         Double,
         Standard,

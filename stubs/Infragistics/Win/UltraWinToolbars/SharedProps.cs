@@ -50,5 +50,8 @@ namespace Infragistics.Win.UltraWinToolbars
         public string ToolTipTitle { get; set; } = string.Empty;
 
         public string ToolTipTextFormatted { get; set; } = string.Empty;
+
+        /// <summary>The tool's shortcut key, as menus show it.</summary>
+        public System.Windows.Forms.Shortcut Shortcut { get; set; }
     }
 }

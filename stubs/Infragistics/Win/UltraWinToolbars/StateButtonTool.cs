@@ -10,5 +10,8 @@ namespace Infragistics.Win.UltraWinToolbars
         }
 
         public bool Checked { get; set; }
+
+        /// <summary>How a menu shows the pressed state (a check mark here).</summary>
+        public StateButtonMenuDisplayStyle MenuDisplayStyle { get; set; }
     }
 }

@@ -32,5 +32,8 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>The toolbar's caption.</summary>
         public string Text { get; set; } = string.Empty;
+
+        /// <summary>True for the form's menu bar.</summary>
+        public bool IsMainMenuBar { get; set; }
     }
 }

@@ -1,7 +1,8 @@
 // Stand-in for Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea: the strip along one side of a form where
 // the toolbars of its manager dock. The top area shows each toolbar of the manager as a plain ToolStrip: an item
 // per tool instance, with the caption, image, enabled and visible state of the manager's tool of that key, kept up
-// to date as those change; a click raises the manager's ToolClick. The other areas stay empty.
+// to date as those change; a click raises the manager's ToolClick, or opens the menu of a popup menu tool. The other
+// areas stay empty.
 using System;
 using System.Drawing;
 using System.Windows.Forms;
@@ -59,7 +60,8 @@ namespace Infragistics.Win.UltraWinToolbars
                     Show(item, instance, tool);
                     tool.SharedProps.Changed -= ToolChanged;
                     tool.SharedProps.Changed += ToolChanged;
-                    item.Click += (sender, e) => manager.OnToolClick(tool);
+                    // A menu of the bar opens its tools; any other tool raises ToolClick.
+                    item.Click += (sender, e) => { if (tool is PopupMenuTool popup) popup.ShowPopup(); else manager.OnToolClick(tool); };
                     strip.Items.Add(item);
                 }
             }

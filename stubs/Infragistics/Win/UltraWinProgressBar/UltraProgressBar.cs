@@ -1,0 +1,34 @@
+// Stand-in for Infragistics.Win.UltraWinProgressBar.UltraProgressBar: the plain WinForms ProgressBar, with its Text
+// (for example "3 / 10") drawn over the bar.
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinProgressBar
+{
+    public class UltraProgressBar : ProgressBar
+    {
+        private const int WM_PAINT = 0x000F;
+
+        public override string Text
+        {
+            get { return base.Text; }
+            set
+            {
+                base.Text = value;
+                Invalidate();
+            }
+        }
+
+        protected override void WndProc(ref Message m)
+        {
+            base.WndProc(ref m);
+            if (m.Msg == WM_PAINT && !string.IsNullOrEmpty(Text))
+            {
+                using (Graphics graphics = CreateGraphics())
+                {
+                    TextRenderer.DrawText(graphics, Text, Font, ClientRectangle, ForeColor, TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter);
+                }
+            }
+        }
+    }
+}
