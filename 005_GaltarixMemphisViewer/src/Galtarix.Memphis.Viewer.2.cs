@@ -78,6 +78,11 @@ namespace Galtarix.Memphis.Viewer {
     Mps_BS_Dashed = 1,
     
     Mps_BS_Dotted = 2,
+    
+    // The names the locator regions use: a solid border, or none.
+    MPS_BORDERTYPE_SOLID = Mps_BS_Solid,
+    
+    MPS_BORDERTYPE_NONE = 3,
   }
   
   [System.Runtime.InteropServices.ComImport()]

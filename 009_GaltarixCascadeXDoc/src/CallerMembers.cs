@@ -2684,10 +2684,16 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(12)]
         int get_Left([In] int PageIndex);
+
+        [DispId(13)]
+        int StartPage { get; }
     }
 
     public partial class CscXDocTableColumnClass
     {
+        [DispId(13)]
+        public virtual extern int StartPage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
         [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern int Height([In] int PageIndex);
 

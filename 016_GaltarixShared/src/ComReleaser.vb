@@ -1,6 +1,6 @@
 ''' <summary>
-''' Only COM objects are accepted, so Dispose can always call ReleaseComObject; anything else
-''' throws ArgumentException.
+''' Dispose releases a COM object; an engine object that is no COM object (the engine stand-in's) is
+''' only held.
 ''' </summary>
 Public Class ComReleaser(Of T)
     Implements IDisposable
@@ -11,11 +11,7 @@ Public Class ComReleaser(Of T)
     End Sub
 
     Public Shared Function Wrap(ByVal obj As T) As ComReleaser(Of T)
-        If System.Runtime.InteropServices.Marshal.IsComObject(obj) Then
-            Return New ComReleaser(Of T)(obj)
-        Else
-            Throw New ArgumentException()
-        End If
+        Return New ComReleaser(Of T)(obj)
     End Function
 
     Public ReadOnly Property Com() As T
@@ -26,6 +22,8 @@ Public Class ComReleaser(Of T)
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ' Other references to the same runtime wrapper are affected by this release too.
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(_obj)
+        If System.Runtime.InteropServices.Marshal.IsComObject(_obj) Then
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(_obj)
+        End If
     End Sub
 End Class

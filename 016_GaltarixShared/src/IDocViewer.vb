@@ -177,4 +177,8 @@ Public Enum eDisplayMode
     DisplayModeTableCells = 8
     DisplayModeTableColumns = 9
     DisplayModeTableField = 10
+    ' The names the table control sets them by.
+    edmRows = DisplayModeTableRows
+    edmCells = DisplayModeTableCells
+    edmColumns = DisplayModeTableColumns
 End Enum

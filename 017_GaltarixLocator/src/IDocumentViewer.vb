@@ -18,6 +18,14 @@ Public Interface IDocumentViewer
 		None = 0
 		SubFieldName = 1
 		Confidence = 2
+		' The names under which the locator dialogs and hosts ask for the same ways.
+		eNoZoneInformation = None
+		eInputAndLocated = None
+		Enable = None
+		DOC_VIEWER_DATE = None
+		All = None
+		zoneNoneShowSuggestedLabels = None
+		zoneNormalShowSynonyms = SubFieldName
 	End Enum
 
 	''' <summary>
@@ -143,6 +151,39 @@ Public Enum eHighlightMode
 	hmKeyWords = 11
 	hmLocatorTable = 12
 	hmTableAsSimple = 13
+	' Modes of the project builder's document editor that no locator dialog sets.
+	GUIObserver = 14
+	eFieldAndLineTooltipOnly = 15
+	' The names under which the locator dialogs and hosts ask for the same modes.
+	None = hmNothing
+	hmNone = hmNothing
+	hlmNone = hmNothing
+	eHM_Disable = hmNothing
+	eModeNoHighlighting = hmNothing
+	hmAll = hmFields
+	HIGHLIGHT_FIELD_VAL = hmFields
+	Locator = hmLocator
+	HIGHLIGHT_FIELD = hmLocator
+	HighlightWord = hmLocator
+	alternativeLocator = hmLocator
+	ehlMarkAllAlternatives = hmLocator
+	ehlSingleAlternative = hmLocator
+	ehmShowAllFields = hmLocator
+	eHighlightCurrentField = hmLocator
+	SplittedField = hmLocator
+	eTable = hmTable
+	eRow = hmRow
+	eColumn = hmColumn
+	eCell = hmCell
+	RowCell = hmCell
+	eRows = hmRows
+	Rows = hmRows
+	Cells = hmCells
+	ColumnCell = hmColumn
+	eColumns = hmColumns
+	Columns = hmColumns
+	CurTableRowCell = hmLocatorTable
+	TableAsSimple = hmTableAsSimple
 End Enum
 
 ''' <summary>
@@ -152,4 +193,11 @@ Public Enum eLocatorHighlightMode
 	lhmNotDefined = 0
 	lhmAlternativeSubFields = 1
 	lhmSubFieldAlternatives = 2
+	' The names under which the locator dialogs and hosts ask for the same modes.
+	eLocatorHighlightOff = lhmNotDefined
+	Rectangle = lhmNotDefined
+	PrimaryBox = lhmNotDefined
+	Icon = lhmAlternativeSubFields
+	Subfields = lhmSubFieldAlternatives
+	AllAlternatives = lhmSubFieldAlternatives
 End Enum

@@ -17,6 +17,20 @@ Public Interface ILocatorDialog
         [Local] = 0
         Dependent = 1
         All = 2
+        ' The names under which the locator dialogs ask for the same modes.
+        TEST_MODE_NONE = [Local]
+        TEST_MODE_DEPENDENTS = Dependent
+        TEST_MODE_ALL = All
+        ' Set when a dialog gets a new document or its settings change: the test bar goes back to Local.
+        savedThresholds = [Local]
+        activeTraining = [Local]
+        EmbeddedLocatorAndFilter = [Local]
+        etemResultsView = [Local]
+        TestUsingXDoc = [Local]
+        testTestCurrentDocument = [Local]
+        tmTestSelf = [Local]
+        ExecuteLocatorSilently = [Local]
+        eTEM_TestLayout = [Local]
     End Enum
 
     ''' <summary>
@@ -36,6 +50,16 @@ Public Interface ILocatorDialog
     Event ShowFormatter(formatterName As String)
 
     ''' <summary>
+    ''' This event gets raised when a subfield has been renamed.
+    ''' </summary>
+    Event SubfieldsChanged(oldSubfieldName As String, newSubfieldName As String)
+
+    ''' <summary>
+    ''' This event gets raised when a subfield has been deleted.
+    ''' </summary>
+    Event SubfieldDeleted(subfieldName As String)
+
+    ''' <summary>
     ''' This event is raised when the Locator Dialog is modified.
     ''' </summary>
     Event Modified()
@@ -48,10 +72,11 @@ Public Interface ILocatorDialog
     ''' </summary>
     ''' <param name="cscProject">Current CascadeProject.</param>
     ''' <param name="cscClass">Current CascadeClass.</param>
+    ''' <param name="regionNames">Names of the regions.</param>
     ''' <param name="cscLocatorDef">Current CascadeLocator.</param>
     ''' <param name="documentViewer">Current DocumentViewer.</param>
     ''' <param name="extTrainingSet">Current TrainingSet.</param>
-    Sub Start(cscProject As CscProject, cscClass As CscClass, cscLocatorDef As CscLocatorDef, documentViewer As IDocumentViewer, extTrainingSet As IDocumentSetReadOnly)
+    Sub Start(cscProject As CscProject, cscClass As CscClass, regionNames As List(Of String), cscLocatorDef As CscLocatorDef, documentViewer As IDocumentViewer, extTrainingSet As IDocumentSetReadOnly)
 
     ''' <summary>
     ''' Sets the XDoc and displays the locator values.

@@ -11,36 +11,36 @@ Public Interface IViewerObserver
     ''' <summary>
     ''' Informs the observer that the page has been changed.
     ''' </summary>
-    Sub ViewerPageChanged(CurrentPage As [Integer], PageCount As [Integer])
+    Sub ViewerPageChanged(CurrentPage As Integer, PageCount As Integer)
 
     ''' <summary>
     ''' Informs the observer that a zone has been added.
     ''' </summary>
     ''' <param name="ZoneIndex">The zone index.</param>
-    Sub ViewerZoneAdded(ZoneIndex As [Integer])
+    Sub ViewerZoneAdded(ZoneIndex As Integer)
 
     ''' <summary>
     ''' Informs the observer that a zone has been moved.
     ''' </summary>
     ''' <param name="ZoneIndex">The zone index.</param>
-    Sub ViewerZoneMoved(ZoneIndex As [Integer])
+    Sub ViewerZoneMoved(ZoneIndex As Integer)
 
     ''' <summary>
     ''' Informs the observer that a zone has been resized.
     ''' </summary>
     ''' <param name="ZoneIndex">The zone index.</param>
-    Sub ViewerZoneResized(ZoneIndex As [Integer])
+    Sub ViewerZoneResized(ZoneIndex As Integer)
 
     ''' <summary>
     ''' Informs the observer that a zone has been deleted.
     ''' </summary>
     ''' <param name="ZoneIndex">The zone index.</param>
-    Sub ViewerZoneDeleted(ZoneIndex As [Integer])
+    Sub ViewerZoneDeleted(ZoneIndex As Integer)
 
     ''' <summary>
     ''' Informs the observer that a zone has been selected.
     ''' </summary>
     ''' <param name="ZoneIndex">The zone index.</param>
     ''' <param name="bSelected">The boolean to show the selected object.</param>
-    Sub ViewerZoneSelected(ZoneIndex As [Integer], bSelected As [Boolean])
+    Sub ViewerZoneSelected(ZoneIndex As Integer, bSelected As [Boolean])
 End Interface

@@ -680,15 +680,15 @@ Public Class ctlKnowledgeBase
         m_bSkipCheckEvents = False
     End Sub
 
-    Private Sub btnDisplayLicense_Click(sender As Object, e As EventArgs) Handles btnDisplayLicense.Click
+    Private Sub btnDisplayLicense_Click(sender As Object, e As System.EventArgs) Handles btnDisplayLicense.Click
         OnDisplayLicenseInfo()
     End Sub
 
-    Private Sub btnInsertLicense_Click(sender As Object, e As EventArgs) Handles btnInsertLicense.Click
+    Private Sub btnInsertLicense_Click(sender As Object, e As System.EventArgs) Handles btnInsertLicense.Click
         OnInsertKBLicense()
     End Sub
 
-    Private Sub btnGenerateLicense_Click(sender As Object, e As EventArgs) Handles btnGenerateLicense.Click
+    Private Sub btnGenerateLicense_Click(sender As Object, e As System.EventArgs) Handles btnGenerateLicense.Click
         OnCreateKBLicense()
     End Sub
 

@@ -48,8 +48,8 @@ Public Class dlgLocScript
     Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
     Public Event Modified() Implements ILocatorDialog.Modified
     Public Event SubfieldsChanged(ByVal OldName As String, ByVal NewName As String) Implements ILocatorDialog.SubfieldsChanged
-    Public Event SubfieldDeleted() Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter() Implements Galtarix.Locator.ILocatorDialog.ShowFormatter
+    Public Event SubfieldDeleted(ByVal SubfieldName As String) Implements ILocatorDialog.SubfieldDeleted
+    Public Event ShowFormatter(ByVal FormatterName As String) Implements Galtarix.Locator.ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal helpContextId As Integer) Implements ILocatorDialog.ShowHelp
 
     ''' <summary>

@@ -159,7 +159,7 @@ Public Module modFiles
         For Each d In di.GetDirectories()
             RootClass1 = d.Name
             On Error Resume Next
-            DefinedClass1 = Project.ClassByName(RootClass1)
+            DefinedClass1 = Project.get_ClassByName(RootClass1)
             If DefinedClass1 Is Nothing Then
                 Project.AddClass(RootClass1, RootClass)
                 Count = Count + 1

@@ -172,8 +172,8 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscClass
     {
         [DispId(63)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        object AllLocatorsBeforeIndex([In] int Index);
+        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+        string[] AllLocatorsBeforeIndex([In] int Index);
 
         [DispId(64)]
         int ClassID { get; }
@@ -185,8 +185,8 @@ namespace Galtarix.Cascade.Project
         string DefaultTrainingFolder { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(67)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        object DependentLocators([In, MarshalAs(UnmanagedType.Interface)] CscLocatorDef CscLocatorDef);
+        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+        string[] DependentLocators([In, MarshalAs(UnmanagedType.Interface)] CscLocatorDef CscLocatorDef);
 
         [DispId(68)]
         CscDocSeparationType DocSeparationType { get; [param: In] set; }
@@ -308,8 +308,8 @@ namespace Galtarix.Cascade.Project
     public partial class CscClassClass
     {
         [DispId(63), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        public virtual extern object AllLocatorsBeforeIndex([In] int Index);
+        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+        public virtual extern string[] AllLocatorsBeforeIndex([In] int Index);
 
         [DispId(64)]
         public virtual extern int ClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -321,8 +321,8 @@ namespace Galtarix.Cascade.Project
         public virtual extern string DefaultTrainingFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(67), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        public virtual extern object DependentLocators([In, MarshalAs(UnmanagedType.Interface)] CscLocatorDef CscLocatorDef);
+        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+        public virtual extern string[] DependentLocators([In, MarshalAs(UnmanagedType.Interface)] CscLocatorDef CscLocatorDef);
 
         [DispId(68)]
         public virtual extern CscDocSeparationType DocSeparationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -1853,6 +1853,13 @@ namespace Galtarix.Cascade.Project
 
         [DispId(29)]
         string Owner { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        /// <summary>Starts training with the extraction method set in ExtractionMethod.</summary>
+        [DispId(30)]
+        void StartTraining(CscKnowledgeBaseAlgo KBAlgo);
+
+        [DispId(31)]
+        void TrainDocument([MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [MarshalAs(UnmanagedType.Interface)] CscXDocField pTrainingData);
     }
 
     public partial class CscKnowledgeBaseInfoClass
@@ -1889,6 +1896,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(29)]
         public virtual extern string Owner { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(30), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void StartTraining(CscKnowledgeBaseAlgo KBAlgo);
+
+        [DispId(31), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void TrainDocument([MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [MarshalAs(UnmanagedType.Interface)] CscXDocField pTrainingData);
     }
 
     public partial interface ICscLanguagePackage
@@ -2050,16 +2063,15 @@ namespace Galtarix.Cascade.Project
         [DispId(1006)]
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
+        [DispId(1010)]
+        CscLocatorRegions LocatorRegions { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(1007)]
-        int SubFieldCount { get; }
+        int SubFieldCount { get; [param: In] set; }
 
-        [DispId(1008)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string SubFieldName([In] int Index);
-
-        [DispId(1009)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string get_SubFieldName([In] int Index);
+        /// <summary>The COM property SubFieldName(Index), as an indexer under its own name.</summary>
+        [DispId(1008), IndexerName("SubFieldName")]
+        string this[[In] int Index] { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial class CscLocatorDefClass
@@ -2085,16 +2097,14 @@ namespace Galtarix.Cascade.Project
         [DispId(1006)]
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
+        [DispId(1010)]
+        public virtual extern CscLocatorRegions LocatorRegions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(1007)]
-        public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(1008), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        public virtual extern string SubFieldName([In] int Index);
-
-        [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        public virtual extern string get_SubFieldName([In] int Index);
+        [DispId(1008), IndexerName("SubFieldName")]
+        public virtual extern string this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial interface ICscLocatorDefs
@@ -2170,49 +2180,50 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscLocatorRegion
     {
         [DispId(1)]
-        int Height { get; [param: In] set; }
+        double Height { get; [param: In] set; }
 
         [DispId(2)]
-        int Left { get; [param: In] set; }
+        double Left { get; [param: In] set; }
 
         [DispId(3)]
-        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(4)]
-        int Pages { get; }
+        int Pages { get; [param: In] set; }
 
         [DispId(5)]
-        int Top { get; [param: In] set; }
+        double Top { get; [param: In] set; }
 
-        [DispId(6)]
-        CscLocatorRegionUnitPercent UnitPercent([In] CscLocatorRegionUnitPercent LocatorRegionUnitPercent);
+        /// <summary>The COM property UnitPercent(unit): whether that coordinate is in percent rather than millimetres.</summary>
+        [DispId(6), IndexerName("UnitPercent")]
+        bool this[[In] CscLocatorRegionUnitPercent LocatorRegionUnitPercent] { get; [param: In] set; }
 
         [DispId(7)]
-        int Width { get; [param: In] set; }
+        double Width { get; [param: In] set; }
     }
 
     public partial class CscLocatorRegionClass
     {
         [DispId(1)]
-        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern double Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(2)]
-        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern double Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(3)]
-        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(4)]
-        public virtual extern int Pages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int Pages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(5)]
-        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern double Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        public virtual extern CscLocatorRegionUnitPercent UnitPercent([In] CscLocatorRegionUnitPercent LocatorRegionUnitPercent);
+        [DispId(6), IndexerName("UnitPercent")]
+        public virtual extern bool this[[In] CscLocatorRegionUnitPercent LocatorRegionUnitPercent] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(7)]
-        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern double Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscLocatorRegions
@@ -2461,6 +2472,15 @@ namespace Galtarix.Cascade.Project
 
     public partial interface ICscProject
     {
+        [DispId(1100)]
+        bool HasWritePassword { get; }
+
+        [DispId(1101)]
+        bool WritePasswordEntered { get; }
+
+        [DispId(1102)]
+        bool ReadOnly { get; [param: In] set; }
+
         [DispId(357)]
         bool ADSEnabled { get; }
 
@@ -2639,6 +2659,15 @@ namespace Galtarix.Cascade.Project
 
     public partial class CscProjectClass
     {
+        [DispId(1100)]
+        public virtual extern bool HasWritePassword { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1101)]
+        public virtual extern bool WritePasswordEntered { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1102)]
+        public virtual extern bool ReadOnly { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
         [DispId(357)]
         public virtual extern bool ADSEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 

@@ -225,7 +225,7 @@ namespace Galtarix.Cascade.Extensions
 
             for (int i = 0; i < locatorDef.SubFieldCount; i++)
             {
-                string subFieldName = locatorDef.get_SubFieldName(i);
+                string subFieldName = locatorDef[i];
                 AddFieldDefToClass(cscClass, locatorDef.Name, subFieldName);
             }
         }

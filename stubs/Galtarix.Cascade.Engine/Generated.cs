@@ -51,6 +51,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void LocalMatchZone2(global::Galtarix.Cascade.Image.ICscImage pImage, global::Galtarix.Cascade.Forms.CscMatchResult pGlobalMatch, ref int pLeft, ref int pTop, ref int pRight, ref int pBottom) { var args = new object[] { pImage, pGlobalMatch, pLeft, pTop, pRight, pBottom }; Call("LocalMatchZone2", args); pLeft = Out<int>(args[2]); pTop = Out<int>(args[3]); pRight = Out<int>(args[4]); pBottom = Out<int>(args[5]); }
         public virtual void LocalMatchZone3(global::Galtarix.Cascade.Image.ICscImage pImage, global::Galtarix.Cascade.Forms.CscMatchResult pGlobalMatch, ref int pLeft, ref int pTop, ref int pRight, ref int pBottom, int MaxDeltaX, int MaxDeltaY) { var args = new object[] { pImage, pGlobalMatch, pLeft, pTop, pRight, pBottom, MaxDeltaX, MaxDeltaY }; Call("LocalMatchZone3", args); pLeft = Out<int>(args[2]); pTop = Out<int>(args[3]); pRight = Out<int>(args[4]); pBottom = Out<int>(args[5]); }
         public virtual global::Galtarix.Cascade.Forms.CscMatchResult MatchAuto(global::Galtarix.Cascade.Image.ICscImage pImage, global::Galtarix.Cascade.XDoc.ICscXDocument pXDoc, int PageIndex, int PageIndex2, double MinConfImage, double MinConfLines, double MinConfOCR) { var args = new object[] { pImage, pXDoc, PageIndex, PageIndex2, MinConfImage, MinConfLines, MinConfOCR }; var result = Call<global::Galtarix.Cascade.Forms.CscMatchResult>("MatchAuto", args); return result; }
+        public global::Galtarix.Cascade.Image.ICscImage TemplateImage(int Index) => get_TemplateImage(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscCDocPageClass.</summary>
@@ -203,8 +204,8 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ValidClassificationResult { get { return Get<bool>("ValidClassificationResult"); } set { Set("ValidClassificationResult", value); } }
         public virtual global::Galtarix.Cascade.Project.CscValidationRules ValidationRules { get { return Child<global::Galtarix.Cascade.Project.CscValidationRules>("ValidationRules", () => new CscValidationRulesClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscVerificationForm VerificationForm { get { return Child<global::Galtarix.Cascade.Project.CscVerificationForm>("VerificationForm", () => new CscVerificationFormClass()); } }
-        public virtual object AllLocatorsBeforeIndex(int Index) { var args = new object[] { Index }; var result = Call<object>("AllLocatorsBeforeIndex", args); return result; }
-        public virtual object DependentLocators(global::Galtarix.Cascade.Project.CscLocatorDef CscLocatorDef) { var args = new object[] { CscLocatorDef }; var result = Call<object>("DependentLocators", args); return result; }
+        public virtual string[] AllLocatorsBeforeIndex(int Index) { var args = new object[] { Index }; var result = Call<string[]>("AllLocatorsBeforeIndex", args); return result; }
+        public virtual string[] DependentLocators(global::Galtarix.Cascade.Project.CscLocatorDef CscLocatorDef) { var args = new object[] { CscLocatorDef }; var result = Call<string[]>("DependentLocators", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscValidationForm LocalValidationForm(object InstanceID) { var args = new object[] { InstanceID }; var result = Call<global::Galtarix.Cascade.Project.CscValidationForm>("LocalValidationForm", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscValidationForm ValidationForm(object InstanceID) { var args = new object[] { InstanceID }; var result = Call<global::Galtarix.Cascade.Project.CscValidationForm>("ValidationForm", args); return result; }
         public virtual string[] get_TrainableLocatorNameInfos(string LocatorName, string SubFieldName, bool HasTableOutput) { var args = new object[] { LocatorName, SubFieldName, HasTableOutput }; var result = Call<string[]>("get_TrainableLocatorNameInfos", args); return result; }
@@ -236,6 +237,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void CreateVerificationForm() { var args = new object[] {  }; Call("CreateVerificationForm", args); }
         public virtual string ExportValidationForm(int InstanceID) { var args = new object[] { InstanceID }; var result = Call<string>("ExportValidationForm", args); return result; }
         public virtual void ImportValidationForm(int InstanceID, string newVal) { var args = new object[] { InstanceID, newVal }; Call("ImportValidationForm", args); }
+        public string[] TrainableLocatorNameInfos(string LocatorName, string SubFieldName, bool HasTableOutput) => get_TrainableLocatorNameInfos(LocatorName, SubFieldName, HasTableOutput);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscClassFolderRuleClass.</summary>
@@ -268,6 +270,11 @@ namespace Galtarix.Cascade.Engine
         public virtual int get_ItemID(int Index) { var args = new object[] { Index }; var result = Call<int>("get_ItemID", args); return result; }
         public virtual bool ItemNameExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemNameExists", args); return result; }
         public virtual bool ItemIDExists(int ID) { var args = new object[] { ID }; var result = Call<bool>("ItemIDExists", args); return result; }
+        public global::Galtarix.Cascade.Project.CscClass ItemByName(string ClassName) => get_ItemByName(ClassName);
+        public global::Galtarix.Cascade.Project.CscClass ItemByID(int ID) => get_ItemByID(ID);
+        public string ItemName(int Index) => get_ItemName(Index);
+        public int ItemIndex(string Name) => get_ItemIndex(Name);
+        public int ItemID(int Index) => get_ItemID(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscClassificationOnlineLearningClass.</summary>
@@ -424,6 +431,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ADBSProbeForHost(int nHostIndex) { var args = new object[] { nHostIndex }; var result = Call<bool>("ADBSProbeForHost", args); return result; }
         public virtual bool ADBSMoveHost(int nHostIndex, int nNewIndex) { var args = new object[] { nHostIndex, nNewIndex }; var result = Call<bool>("ADBSMoveHost", args); return result; }
         public virtual void ADBSResetHosts() { var args = new object[] {  }; Call("ADBSResetHosts", args); }
+        public global::Galtarix.Cascade.Project.CscDatabaseFieldType FieldType(int Index) => get_FieldType(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDatabaseResItemClass.</summary>
@@ -446,6 +454,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscDatabaseResItem get_Item(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscDatabaseResItem>("get_Item", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.CscDatabaseResItem pNewItem) { var args = new object[] { pNewItem }; Call("Add", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
+        public global::Galtarix.Cascade.Project.CscDatabaseResItem Item(int Index) => get_Item(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDatabasesClass.</summary>
@@ -467,6 +476,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ItemExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual string get_ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_ItemName", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.CscDatabase pNewDatabase) { var args = new object[] { pNewDatabase }; Call("Add", args); }
+        public string ItemName(int Index) => get_ItemName(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDateFormatterClass.</summary>
@@ -575,6 +585,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ItemExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual string get_ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_ItemName", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.CscDictionary pNewDict) { var args = new object[] { pNewDict }; Call("Add", args); }
+        public string ItemName(int Index) => get_ItemName(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDictionaryClass.</summary>
@@ -722,6 +733,11 @@ namespace Galtarix.Cascade.Engine
         public virtual void Refresh() { var args = new object[] {  }; Call("Refresh", args); }
         public virtual bool get_CanLocate(int Index) { var args = new object[] { Index }; var result = Call<bool>("get_CanLocate", args); return result; }
         public virtual bool get_CanExtract(int Index) { var args = new object[] { Index }; var result = Call<bool>("get_CanExtract", args); return result; }
+        public string DisplayName(int Index) => get_DisplayName(Index);
+        public string Description(int Index) => get_Description(Index);
+        public int ItemIndex(string Name) => get_ItemIndex(Name);
+        public bool CanLocate(int Index) => get_CanLocate(Index);
+        public bool CanExtract(int Index) => get_CanExtract(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscFieldDefClass.</summary>
@@ -756,6 +772,10 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscFieldDef Clone(string Name, string FieldName) { var args = new object[] { Name, FieldName }; var result = Call<global::Galtarix.Cascade.Project.CscFieldDef>("Clone", args); return result; }
         public virtual void Copy(global::Galtarix.Cascade.Project.CscFieldDef pOther) { var args = new object[] { pOther }; Call("Copy", args); }
         public virtual bool Equals(global::Galtarix.Cascade.Project.CscFieldDef pOther) { var args = new object[] { pOther }; var result = Call<bool>("Equals", args); return result; }
+        public object ItemByName(string Name) => get_ItemByName(Name);
+        public bool ColumnConfirm(string ColName) => get_ColumnConfirm(ColName);
+        public bool ColumnAlwaysValid(string ColName) => get_ColumnAlwaysValid(ColName);
+        public bool ColumnRereadProfileIdExists(string ColName) => get_ColumnRereadProfileIdExists(ColName);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscFieldDefsClass.</summary>
@@ -782,6 +802,8 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ItemExistsRec(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExistsRec", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef AddByName(string Name, global::Galtarix.Cascade.XDoc.CscExtractionFieldType FieldType, object GroupName) { var args = new object[] { Name, FieldType, GroupName }; var result = Call<global::Galtarix.Cascade.Project.CscFieldDef>("AddByName", args); return result; }
         public virtual void Insert(int Index, global::Galtarix.Cascade.Project.CscFieldDef pNewField, global::Galtarix.Cascade.XDoc.CscExtractionFieldType FieldType) { var args = new object[] { Index, pNewField, FieldType }; Call("Insert", args); }
+        public string ItemName(int Index) => get_ItemName(Index);
+        public int ItemIndex(string Name) => get_ItemIndex(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Forms.CscFieldDetectionClass.</summary>
@@ -806,6 +828,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Forms.CscDebugInfo GetDebugInfo() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Forms.CscDebugInfo>("GetDebugInfo", args); return result; }
         public virtual void SetPattern(global::Galtarix.Cascade.Image.ICscImage pImage, int Left, int Top, int Width, int Height) { var args = new object[] { pImage, Left, Top, Width, Height }; Call("SetPattern", args); }
         public virtual void DetectPatterns(global::Galtarix.Cascade.Image.ICscImage pImage, int Left, int Top, int Width, int Height) { var args = new object[] { pImage, Left, Top, Width, Height }; Call("DetectPatterns", args); }
+        public string SampleOCRResult(int Index) => get_SampleOCRResult(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscFieldFormatterClass.</summary>
@@ -853,6 +876,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ItemExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual string get_ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_ItemName", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.ICscFieldFormatter pNewFieldFormatter) { var args = new object[] { pNewFieldFormatter }; Call("Add", args); }
+        public string ItemName(int Index) => get_ItemName(Index);
     }
 
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.Forms.CscFieldInfo.</summary>
@@ -911,6 +935,8 @@ namespace Galtarix.Cascade.Engine
         public virtual bool GetUserChanged(string FieldName) { var args = new object[] { FieldName }; var result = Call<bool>("GetUserChanged", args); return result; }
         public virtual void SetCellUserChanged(global::Galtarix.Cascade.XDoc.CscXDocTableCell XDocTableCell, bool newVal) { var args = new object[] { XDocTableCell, newVal }; Call("SetCellUserChanged", args); }
         public virtual bool GetCellUserChanged(global::Galtarix.Cascade.XDoc.CscXDocTableCell XDocTableCell) { var args = new object[] { XDocTableCell }; var result = Call<bool>("GetCellUserChanged", args); return result; }
+        public global::Galtarix.Cascade.XDoc.CscFieldStatistic ItemByName(string FieldName) => get_ItemByName(FieldName);
+        public global::Galtarix.Cascade.XDoc.CscFieldStatistic ItemByIndex(int Index) => get_ItemByIndex(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscFileDocSetClass.</summary>
@@ -1008,6 +1034,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Rename(string OldName, string NewName) { var args = new object[] { OldName, NewName }; Call("Rename", args); }
         public virtual bool ItemExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual bool ItemExistsRec(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExistsRec", args); return result; }
+        public global::Galtarix.Cascade.Project.CscFolderFieldDef ItemByIndex(int Index) => get_ItemByIndex(Index);
     }
 
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.ICscFolderStructureRule.</summary>
@@ -1104,6 +1131,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int get_ItemID(int Index) { var args = new object[] { Index }; var result = Call<int>("get_ItemID", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscGlobalColumn Create() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.CscGlobalColumn>("Create", args); return result; }
         public virtual void CopyFrom(global::Galtarix.Cascade.Project.CscProject pProject) { var args = new object[] { pProject }; Call("CopyFrom", args); }
+        public int ItemID(int Index) => get_ItemID(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscHeaderWordsClass.</summary>
@@ -1301,6 +1329,8 @@ namespace Galtarix.Cascade.Engine
         public virtual string License { get { return Get<string>("License"); } set { Set("License", value); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual string Owner { get { return Get<string>("Owner"); } set { Set("Owner", value); } }
+        public virtual void StartTraining(global::Galtarix.Cascade.Project.CscKnowledgeBaseAlgo KBAlgo) { var args = new object[] { KBAlgo }; Call("StartTraining", args); }
+        public virtual void TrainDocument(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc, global::Galtarix.Cascade.XDoc.CscXDocField pTrainingData) { var args = new object[] { pXDoc, pTrainingData }; Call("TrainDocument", args); }
         public virtual void StartTraining(global::Galtarix.Cascade.Project.ICscExtractionMethod pExtractionMethod, global::Galtarix.Cascade.Project.CscKnowledgeBaseAlgo KBAlgo) { var args = new object[] { pExtractionMethod, KBAlgo }; Call("StartTraining", args); }
         public virtual void TrainDocument(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc, int FieldIndex) { var args = new object[] { pXDoc, FieldIndex }; Call("TrainDocument", args); }
         public virtual void StopTraining() { var args = new object[] {  }; Call("StopTraining", args); }
@@ -1354,6 +1384,9 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ItemExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual string get_ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_ItemName", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.CscLanguagePackage pNewDict) { var args = new object[] { pNewDict }; Call("Add", args); }
+        public global::Galtarix.Cascade.Project.CscLanguagePackage ItemByIndex(int Index) => get_ItemByIndex(Index);
+        public global::Galtarix.Cascade.Project.CscLanguagePackage ItemByName(string Name) => get_ItemByName(Name);
+        public string ItemName(int Index) => get_ItemName(Index);
     }
 
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.Forms.CscLineInfo.</summary>
@@ -1418,6 +1451,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ItemExists(string LangID) { var args = new object[] { LangID }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.CscLocalizableName pNewLocalizableName) { var args = new object[] { pNewLocalizableName }; Call("Add", args); }
         public virtual global::Galtarix.Cascade.Project.CscLocalizableName get_ItemByLangID(string LangID) { var args = new object[] { LangID }; var result = Call<global::Galtarix.Cascade.Project.CscLocalizableName>("get_ItemByLangID", args); return result; }
+        public global::Galtarix.Cascade.Project.CscLocalizableName ItemByLangID(string LangID) => get_ItemByLangID(LangID);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocalizationsClass.</summary>
@@ -1471,9 +1505,10 @@ namespace Galtarix.Cascade.Engine
         public virtual int Index { get { return Get<int>("Index"); } }
         public virtual global::Galtarix.Cascade.Project.ICscExtractionMethod LocatorMethod { get { return Child<global::Galtarix.Cascade.Project.ICscExtractionMethod>("LocatorMethod", () => new CscExtractionMethodClass()); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
-        public virtual int SubFieldCount { get { return Get<int>("SubFieldCount"); } }
-        public virtual string SubFieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("SubFieldName", args); return result; }
-        public virtual string get_SubFieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_SubFieldName", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscLocatorRegions LocatorRegions { get { return Child<global::Galtarix.Cascade.Project.CscLocatorRegions>("LocatorRegions", () => new CscLocatorRegionsClass()); } }
+        public virtual int SubFieldCount { get { return Get<int>("SubFieldCount"); } set { Set("SubFieldCount", value); } }
+        [System.Runtime.CompilerServices.IndexerName("SubFieldName")]
+        public virtual string this[int Index] { get { return GetIndexed<string>("SubFieldName", new object[] { Index }); } set { SetIndexed("SubFieldName", new object[] { Index }, value); } }
         public virtual void AssignLocatorMethod(global::Galtarix.Cascade.Project.ICscExtractionMethod pLocatorMethod, object force) { var args = new object[] { pLocatorMethod, force }; Call("AssignLocatorMethod", args); }
         public virtual void RemoveLocatorMethod(object force) { var args = new object[] { force }; Call("RemoveLocatorMethod", args); }
         public virtual void ImportLocatorMethod(string FileName, string ImportPath, object force) { var args = new object[] { FileName, ImportPath, force }; Call("ImportLocatorMethod", args); }
@@ -1492,6 +1527,8 @@ namespace Galtarix.Cascade.Engine
         public virtual void ExportLocatorMethod(string FileName, string ExportPath) { var args = new object[] { FileName, ExportPath }; Call("ExportLocatorMethod", args); }
         public virtual void ImportLocatorMethod(string FileName, string ImportPath) { var args = new object[] { FileName, ImportPath }; Call("ImportLocatorMethod", args); }
         public virtual event global::Galtarix.Cascade.Project._ICscLocatorDefEvents_OnPropertyChangedEventHandler OnPropertyChanged { add { AddHandler("OnPropertyChanged", value); } remove { RemoveHandler("OnPropertyChanged", value); } }
+        public int SubFieldNameIndex(string SubFieldName) => get_SubFieldNameIndex(SubFieldName);
+        public bool SubFieldNameExists(string FieldName) => get_SubFieldNameExists(FieldName);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocatorDefsClass.</summary>
@@ -1518,6 +1555,8 @@ namespace Galtarix.Cascade.Engine
         public virtual int get_ItemIndex(string Name) { var args = new object[] { Name }; var result = Call<int>("get_ItemIndex", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.CscLocatorDef pNewLocator) { var args = new object[] { pNewLocator }; Call("Add", args); }
         public virtual void Move(int OldIndex, int NewIndex) { var args = new object[] { OldIndex, NewIndex }; Call("Move", args); }
+        public string ItemName(int Index) => get_ItemName(Index);
+        public int ItemIndex(string Name) => get_ItemIndex(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocatorFieldInfoClass.</summary>
@@ -1536,6 +1575,38 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.CscLocatorFieldInfo get_ItemByLocatorFieldName(string LocatorFieldName) { var args = new object[] { LocatorFieldName }; var result = Call<global::Galtarix.Cascade.Project.CscLocatorFieldInfo>("get_ItemByLocatorFieldName", args); return result; }
+        public global::Galtarix.Cascade.Project.CscLocatorFieldInfo ItemByLocatorFieldName(string LocatorFieldName) => get_ItemByLocatorFieldName(LocatorFieldName);
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocatorRegionClass.</summary>
+    internal partial class CscLocatorRegionClass : CscLocatorRegionClassBase { }
+
+    internal abstract class CscLocatorRegionClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscLocatorRegion, global::Galtarix.Cascade.Project.CscLocatorRegion
+    {
+        public virtual double Height { get { return Get<double>("Height"); } set { Set("Height", value); } }
+        public virtual double Left { get { return Get<double>("Left"); } set { Set("Left", value); } }
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual int Pages { get { return Get<int>("Pages"); } set { Set("Pages", value); } }
+        public virtual double Top { get { return Get<double>("Top"); } set { Set("Top", value); } }
+        [System.Runtime.CompilerServices.IndexerName("UnitPercent")]
+        public virtual bool this[global::Galtarix.Cascade.Project.CscLocatorRegionUnitPercent LocatorRegionUnitPercent] { get { return GetIndexed<bool>("UnitPercent", new object[] { LocatorRegionUnitPercent }); } set { SetIndexed("UnitPercent", new object[] { LocatorRegionUnitPercent }, value); } }
+        public virtual double Width { get { return Get<double>("Width"); } set { Set("Width", value); } }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocatorRegionsClass.</summary>
+    internal partial class CscLocatorRegionsClass : CscLocatorRegionsClassBase { }
+
+    internal abstract class CscLocatorRegionsClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscLocatorRegions, global::Galtarix.Cascade.Project.CscLocatorRegions
+    {
+        public virtual int ActivePages { get { return Get<int>("ActivePages"); } set { Set("ActivePages", value); } }
+        public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
+        public virtual void SetBackgroundAccessibility(global::Galtarix.Cascade.Project.CscLocatorRegionBackgroundType Type) { var args = new object[] { Type }; Call("SetBackgroundAccessibility", args); }
+        public virtual global::Galtarix.Cascade.Project.CscLocatorRegionBackgroundType GetBackgroundAccessibility() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.CscLocatorRegionBackgroundType>("GetBackgroundAccessibility", args); return result; }
+        public virtual int AddRegion(string Name, double Left, double Top, double Width, double Height, int Units, int Pages) { var args = new object[] { Name, Left, Top, Width, Height, Units, Pages }; var result = Call<int>("AddRegion", args); return result; }
+        public virtual int GetRegionCount() { var args = new object[] {  }; var result = Call<int>("GetRegionCount", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscLocatorRegion GetRegion(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscLocatorRegion>("GetRegion", args); return result; }
+        public virtual void GetRegion2(int Index, out string pName, out double pLeft, out double pTop, out double pWidth, out double pHeight, out int pUnits, out int pPages) { pName = default(string); pLeft = default(double); pTop = default(double); pWidth = default(double); pHeight = default(double); pUnits = default(int); pPages = default(int); var args = new object[] { Index, pName, pLeft, pTop, pWidth, pHeight, pUnits, pPages }; Call("GetRegion2", args); pName = Out<string>(args[1]); pLeft = Out<double>(args[2]); pTop = Out<double>(args[3]); pWidth = Out<double>(args[4]); pHeight = Out<double>(args[5]); pUnits = Out<int>(args[6]); pPages = Out<int>(args[7]); }
+        public virtual void RemoveRegion(int Index) { var args = new object[] { Index }; Call("RemoveRegion", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscMainMenuClass.</summary>
@@ -1636,6 +1707,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Move(int From, int To) { var args = new object[] { From, To }; Call("Move", args); }
         public virtual bool ItemIDExists(int ID) { var args = new object[] { ID }; var result = Call<bool>("ItemIDExists", args); return result; }
         public virtual void SwapGCID(int OldGCID, int NewGCID) { var args = new object[] { OldGCID, NewGCID }; Call("SwapGCID", args); }
+        public global::Galtarix.Cascade.Project.CscModelColumn ItemByGuid(string GUID) => get_ItemByGuid(GUID);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscMultiFieldScriptValidationClass.</summary>
@@ -1765,6 +1837,9 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscProjectClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscProject, global::Galtarix.Cascade.Project.CscProject, global::Galtarix.Cascade.Project._ICscProjectEvents_Event
     {
+        public virtual bool HasWritePassword { get { return Get<bool>("HasWritePassword"); } }
+        public virtual bool WritePasswordEntered { get { return Get<bool>("WritePasswordEntered"); } }
+        public virtual bool ReadOnly { get { return Get<bool>("ReadOnly"); } set { Set("ReadOnly", value); } }
         public virtual bool ADSEnabled { get { return Get<bool>("ADSEnabled"); } }
         public virtual bool ActivateDocumentSeparation { get { return Get<bool>("ActivateDocumentSeparation"); } }
         public virtual object ActiveConfigurationSet { get { return Get<object>("ActiveConfigurationSet"); } }
@@ -2047,6 +2122,18 @@ namespace Galtarix.Cascade.Engine
         public virtual event global::Galtarix.Cascade.Project._ICscProjectEvents_DictionaryAutoUpdatedEventHandler DictionaryAutoUpdated { add { AddHandler("DictionaryAutoUpdated", value); } remove { RemoveHandler("DictionaryAutoUpdated", value); } }
         public virtual event global::Galtarix.Cascade.Project._ICscProjectEvents_DatabaseAutoUpdatedEventHandler DatabaseAutoUpdated { add { AddHandler("DatabaseAutoUpdated", value); } remove { RemoveHandler("DatabaseAutoUpdated", value); } }
         public virtual event global::Galtarix.Cascade.Project._ICscProjectEvents_ShowInKeyingModulesChangedEventHandler ShowInKeyingModulesChanged { add { AddHandler("ShowInKeyingModulesChanged", value); } remove { RemoveHandler("ShowInKeyingModulesChanged", value); } }
+        public global::Galtarix.Cascade.Project.CscClass ClassByName(string ExtractionClass) => get_ClassByName(ExtractionClass);
+        public string ServiceEndpoints(string Name) => get_ServiceEndpoints(Name);
+        public global::Galtarix.Cascade.Project.CscClass ClassByID(int ClassID) => get_ClassByID(ClassID);
+        public string ViewLearnsetPath(int Index) => get_ViewLearnsetPath(Index);
+        public string ViewLearnsetSharedView(int Index) => get_ViewLearnsetSharedView(Index);
+        public global::Galtarix.Cascade.Project.CscViewLearnsetManagement ViewLearnsetManagement(int Index) => get_ViewLearnsetManagement(Index);
+        public string ViewFDSXmlPath(int Index) => get_ViewFDSXmlPath(Index);
+        public global::Galtarix.Cascade.Project.CscClass ClassByIndex(int Index) => get_ClassByIndex(Index);
+        public global::Galtarix.Cascade.Project.CscFolderDef FolderByName(string FolderName) => get_FolderByName(FolderName);
+        public global::Galtarix.Cascade.Project.CscFolderDef FolderByLevel(int Level) => get_FolderByLevel(Level);
+        public string UATBaseName(int ClassID, int LocatorIndex) => get_UATBaseName(ClassID, LocatorIndex);
+        public bool LanguageExists(string LanguageID) => get_LanguageExists(LanguageID);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscProjectLicensingClass.</summary>
@@ -2159,6 +2246,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Remove(string RepTypeName) { var args = new object[] { RepTypeName }; Call("Remove", args); }
         public virtual global::Galtarix.Cascade.Project.CscRepresentation get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscRepresentation>("get_ItemByIndex", args); return result; }
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
+        public global::Galtarix.Cascade.Project.CscRepresentation ItemByIndex(int Index) => get_ItemByIndex(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscResultClass.</summary>
@@ -2179,6 +2267,11 @@ namespace Galtarix.Cascade.Engine
         public virtual float GetPageLevelConfidence(int ClassID, global::Galtarix.Cascade.Project.CscResultType PageType) { var args = new object[] { ClassID, PageType }; var result = Call<float>("GetPageLevelConfidence", args); return result; }
         public virtual void SetPageLevelConfidence(int ClassID, global::Galtarix.Cascade.Project.CscResultType PageType, float Confidence) { var args = new object[] { ClassID, PageType, Confidence }; Call("SetPageLevelConfidence", args); }
         public virtual void InitializeAsPageResult() { var args = new object[] {  }; Call("InitializeAsPageResult", args); }
+        public float BestConfidence(int Index) => get_BestConfidence(Index);
+        public int BestClassId(int Index) => get_BestClassId(Index);
+        public global::Galtarix.Cascade.Project.CscResultType ResultType(int ClassID) => get_ResultType(ClassID);
+        public int FinalClassId(int Index) => get_FinalClassId(Index);
+        public global::Galtarix.Cascade.Project.CscResultType BestResultType(int Index) => get_BestResultType(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscResultMatrixExceptionClass.</summary>
@@ -2429,6 +2522,9 @@ namespace Galtarix.Cascade.Engine
         public virtual void Set(string Key, string Value) { var args = new object[] { Key, Value }; Call("Set", args); }
         public virtual void Rename(int Index, string NewName) { var args = new object[] { Index, NewName }; Call("Rename", args); }
         public virtual void Reload() { var args = new object[] {  }; Call("Reload", args); }
+        public bool ItemExists(string Key) => get_ItemExists(Key);
+        public global::Galtarix.Cascade.Project.CscScriptVariable ItemByName(string Key) => get_ItemByName(Key);
+        public global::Galtarix.Cascade.Project.CscScriptVariable ItemByIndex(int Index) => get_ItemByIndex(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscSingleFieldScriptValidationClass.</summary>
@@ -2569,6 +2665,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Add(global::Galtarix.Cascade.Project.CscSubMenu pSubMenu) { var args = new object[] { pSubMenu }; Call("Add", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
+        public global::Galtarix.Cascade.Project.CscSubMenu ItemByKey(string Key) => get_ItemByKey(Key);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscSubTreeClassifiersClass.</summary>
@@ -2583,6 +2680,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void DeleteSubtreeClassifierByClassId(int ClassID) { var args = new object[] { ClassID }; Call("DeleteSubtreeClassifierByClassId", args); }
         public virtual void CreateSubtreeClassifier(int ClassID) { var args = new object[] { ClassID }; Call("CreateSubtreeClassifier", args); }
         public virtual void DeleteSubtreeClassifierByIndex(int Index) { var args = new object[] { Index }; Call("DeleteSubtreeClassifierByIndex", args); }
+        public global::Galtarix.Cascade.Project.ICscView ItemByClassId(int ID) => get_ItemByClassId(ID);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscTableModelClass.</summary>
@@ -2617,6 +2715,9 @@ namespace Galtarix.Cascade.Engine
         public virtual string get_ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_ItemName", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.CscTableModel pNewTableModel) { var args = new object[] { pNewTableModel }; Call("Add", args); }
         public virtual void Move(int From, int To) { var args = new object[] { From, To }; Call("Move", args); }
+        public global::Galtarix.Cascade.Project.CscTableModel ItemByGuid(string GUID) => get_ItemByGuid(GUID);
+        public global::Galtarix.Cascade.Project.CscTableModel ItemByIndex(int Index) => get_ItemByIndex(Index);
+        public string ItemName(int Index) => get_ItemName(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscTextReaderClass.</summary>
@@ -2762,6 +2863,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual global::Galtarix.Cascade.Project.CscValidationButton get_ItemByTabIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscValidationButton>("get_ItemByTabIndex", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscValidationButton get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscValidationButton>("get_ItemByName", args); return result; }
+        public global::Galtarix.Cascade.Project.CscValidationButton ItemByName(string Name) => get_ItemByName(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscValidationComboSettingsClass.</summary>
@@ -2839,6 +2941,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual global::Galtarix.Cascade.Project.CscValidationFieldLabel get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscValidationFieldLabel>("get_ItemByName", args); return result; }
         public virtual bool get_Exists(string Name) { var args = new object[] { Name }; var result = Call<bool>("get_Exists", args); return result; }
+        public global::Galtarix.Cascade.Project.CscValidationFieldLabel ItemByName(string Name) => get_ItemByName(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscValidationFieldsClass.</summary>
@@ -2963,6 +3066,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Add(global::Galtarix.Cascade.Project.CscValidationLabel pNewLabel) { var args = new object[] { pNewLabel }; Call("Add", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual global::Galtarix.Cascade.Project.CscValidationLabel get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscValidationLabel>("get_ItemByName", args); return result; }
+        public global::Galtarix.Cascade.Project.CscValidationLabel ItemByName(string Name) => get_ItemByName(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscValidationMethodClass.</summary>
@@ -2998,6 +3102,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ItemExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual string get_ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_ItemName", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.ICscValidationMethod pNewValidationMethod) { var args = new object[] { pNewValidationMethod }; Call("Add", args); }
+        public string ItemName(int Index) => get_ItemName(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscValidationRuleClass.</summary>
@@ -3023,6 +3128,9 @@ namespace Galtarix.Cascade.Engine
         public virtual bool UsesTableColumn(string ColumnName) { var args = new object[] { ColumnName }; var result = Call<bool>("UsesTableColumn", args); return result; }
         public virtual bool get_IsTableColumn(int Index) { var args = new object[] { Index }; var result = Call<bool>("get_IsTableColumn", args); return result; }
         public virtual void set_IsTableColumn(int Index, bool pVal) { var args = new object[] { Index, pVal }; Call("set_IsTableColumn", args); }
+        public string DependentFieldName(int Index) => get_DependentFieldName(Index);
+        public bool IsTableSumField(int Index) => get_IsTableSumField(Index);
+        public bool IsTableColumn(int Index) => get_IsTableColumn(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscValidationRulesClass.</summary>
@@ -3045,6 +3153,9 @@ namespace Galtarix.Cascade.Engine
         public virtual string get_ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_ItemName", args); return result; }
         public virtual int get_ItemIndex(string Name) { var args = new object[] { Name }; var result = Call<int>("get_ItemIndex", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.CscValidationRule pNewValRule) { var args = new object[] { pNewValRule }; Call("Add", args); }
+        public global::Galtarix.Cascade.Project.CscValidationRule ItemByIndex(int Index) => get_ItemByIndex(Index);
+        public string ItemName(int Index) => get_ItemName(Index);
+        public int ItemIndex(string Name) => get_ItemIndex(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscValidationTabClass.</summary>
@@ -3128,6 +3239,8 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscValidationTable get_ItemByTabIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscValidationTable>("get_ItemByTabIndex", args); return result; }
         public virtual bool get_Exists(string Name) { var args = new object[] { Name }; var result = Call<bool>("get_Exists", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscValidationTable get_ItemByFieldName(string FieldName) { var args = new object[] { FieldName }; var result = Call<global::Galtarix.Cascade.Project.CscValidationTable>("get_ItemByFieldName", args); return result; }
+        public bool Exists(string Name) => get_Exists(Name);
+        public global::Galtarix.Cascade.Project.CscValidationTable ItemByFieldName(string FieldName) => get_ItemByFieldName(FieldName);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscValidationTabsClass.</summary>
@@ -3171,6 +3284,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Add(global::Galtarix.Cascade.Project.CscValidationViewer pNewViewer) { var args = new object[] { pNewViewer }; Call("Add", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual bool get_Exists(string Name) { var args = new object[] { Name }; var result = Call<bool>("get_Exists", args); return result; }
+        public bool Exists(string Name) => get_Exists(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscVerificationFieldClass.</summary>
@@ -3200,6 +3314,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Add(global::Galtarix.Cascade.Project.CscVerificationField pNewField) { var args = new object[] { pNewField }; Call("Add", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual bool get_Exists(string Name) { var args = new object[] { Name }; var result = Call<bool>("get_Exists", args); return result; }
+        public bool Exists(string Name) => get_Exists(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscVerificationFormClass.</summary>
@@ -3288,6 +3403,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Append(global::Galtarix.Cascade.XDoc.CscXDocBarcode pBarcode) { var args = new object[] { pBarcode }; Call("Append", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Insert(global::Galtarix.Cascade.XDoc.CscXDocBarcode pBarcode, int Index) { var args = new object[] { pBarcode, Index }; Call("Insert", args); }
+        public global::Galtarix.Cascade.XDoc.CscXDocBarcode ItemByIndex(int Index) => get_ItemByIndex(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocBlockClass.</summary>
@@ -3317,6 +3433,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Append(global::Galtarix.Cascade.XDoc.CscXDocBlock pBlock) { var args = new object[] { pBlock }; Call("Append", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Insert(global::Galtarix.Cascade.XDoc.CscXDocBlock pBlock, int Index) { var args = new object[] { pBlock, Index }; Call("Insert", args); }
+        public global::Galtarix.Cascade.XDoc.CscXDocBlock ItemByIndex(int Index) => get_ItemByIndex(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocBoxClass.</summary>
@@ -3346,6 +3463,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
         public virtual void Insert(global::Galtarix.Cascade.XDoc.CscXDocBox pBox, int Index) { var args = new object[] { pBox, Index }; Call("Insert", args); }
+        public global::Galtarix.Cascade.XDoc.CscXDocBox ItemByIndex(int Index) => get_ItemByIndex(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocCharClass.</summary>
@@ -3525,6 +3643,9 @@ namespace Galtarix.Cascade.Engine
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
         public virtual void Move(int OldIndex, int NewIndex) { var args = new object[] { OldIndex, NewIndex }; Call("Move", args); }
         public virtual void ReloadFromXmlString(string xml) { var args = new object[] { xml }; Call("ReloadFromXmlString", args); }
+        public global::Galtarix.Cascade.XDoc.CscXDocField ItemByIndex(int Index) => get_ItemByIndex(Index);
+        public global::Galtarix.Cascade.XDoc.CscXDocField ItemByName(string Name) => get_ItemByName(Name);
+        public bool Exists(string Name) => get_Exists(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocInfoClass.</summary>
@@ -3604,6 +3725,15 @@ namespace Galtarix.Cascade.Engine
         public virtual int get_YResolution(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("get_YResolution", args); return result; }
         public virtual int get_ImageWidth(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("get_ImageWidth", args); return result; }
         public virtual int get_ImageHeight(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("get_ImageHeight", args); return result; }
+        public string CorrectionField(int Index) => get_CorrectionField(Index);
+        public global::Galtarix.Cascade.XDoc.CscXDocRotationTypeEnum ImageRotation(int PageIndex) => get_ImageRotation(PageIndex);
+        public int ImageFileIndex(int PageIndex) => get_ImageFileIndex(PageIndex);
+        public bool OriginalSplit(int PageIndex) => get_OriginalSplit(PageIndex);
+        public int CorrectionFieldPageIndex(int Index) => get_CorrectionFieldPageIndex(Index);
+        public int XResolution(int PageIndex) => get_XResolution(PageIndex);
+        public int YResolution(int PageIndex) => get_YResolution(PageIndex);
+        public int ImageWidth(int PageIndex) => get_ImageWidth(PageIndex);
+        public int ImageHeight(int PageIndex) => get_ImageHeight(PageIndex);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocInfosClass.</summary>
@@ -3843,6 +3973,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocRepresentation get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocRepresentation>("get_ItemByName", args); return result; }
         public virtual void CreateFromPDF(string SeparationCharacters) { var args = new object[] { SeparationCharacters }; Call("CreateFromPDF", args); }
+        public global::Galtarix.Cascade.XDoc.CscXDocRepresentation ItemByName(string Name) => get_ItemByName(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocSequenceClass.</summary>
@@ -3985,6 +4116,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual bool ItemExists(int GCID) { var args = new object[] { GCID }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocTableCellTemplate get_ItemByGCID(int GCID) { var args = new object[] { GCID }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocTableCellTemplate>("get_ItemByGCID", args); return result; }
+        public global::Galtarix.Cascade.XDoc.CscXDocTableCellTemplate ItemByGCID(int GCID) => get_ItemByGCID(GCID);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocTableCellsClass.</summary>
@@ -4027,6 +4159,10 @@ namespace Galtarix.Cascade.Engine
         public virtual int GetEndOfTableTextLineIndex(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("GetEndOfTableTextLineIndex", args); return result; }
         public virtual int GetStartOfTableTextLineIndex(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("GetStartOfTableTextLineIndex", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocTableHeaderCell CreateHeaderCell() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocTableHeaderCell>("CreateHeaderCell", args); return result; }
+        public int Left(int PageIndex) => get_Left(PageIndex);
+        public int Top(int PageIndex) => get_Top(PageIndex);
+        public int Width(int PageIndex) => get_Width(PageIndex);
+        public int Height(int PageIndex) => get_Height(PageIndex);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocTableColumnClass.</summary>
@@ -4036,6 +4172,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual string Name { get { return Get<string>("Name"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInvoiceColumns Type { get { return Get<global::Galtarix.Cascade.XDoc.CscXDocInvoiceColumns>("Type"); } }
+        public virtual int StartPage { get { return Get<int>("StartPage"); } }
         public virtual int Height(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Height", args); return result; }
         public virtual int Left(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Left", args); return result; }
         public virtual int Top(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Top", args); return result; }
@@ -4058,6 +4195,8 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.CscXDocTableColumn get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocTableColumn>("get_ItemByIndex", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocTableColumn get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocTableColumn>("get_ItemByName", args); return result; }
         public virtual bool get_ItemExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("get_ItemExists", args); return result; }
+        public global::Galtarix.Cascade.XDoc.CscXDocTableColumn ItemByName(string Name) => get_ItemByName(Name);
+        public bool ItemExists(string Name) => get_ItemExists(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocTableHeaderCellClass.</summary>
@@ -4067,6 +4206,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual void AddWord(global::Galtarix.Cascade.XDoc.CscXDocWord pWord) { var args = new object[] { pWord }; Call("AddWord", args); }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocReadOnlyWords get_PageWords(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocReadOnlyWords>("get_PageWords", args); return result; }
+        public global::Galtarix.Cascade.XDoc.CscXDocReadOnlyWords PageWords(int PageIndex) => get_PageWords(PageIndex);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocTableLineItemTemplateClass.</summary>
@@ -4117,6 +4257,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int get_Height(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("get_Height", args); return result; }
         public virtual string get_Text(string Delimiter) { var args = new object[] { Delimiter }; var result = Call<string>("get_Text", args); return result; }
         public virtual void CopyProps(global::Galtarix.Cascade.XDoc.CscXDocTableRow pAntoherRow) { var args = new object[] { pAntoherRow }; Call("CopyProps", args); }
+        public string Text(string Delimiter) => get_Text(Delimiter);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocTableRowsClass.</summary>
@@ -4195,6 +4336,8 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.ICscXDocValidationItem get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.XDoc.ICscXDocValidationItem>("get_ItemByName", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.XDoc.ICscXDocValidationItem pNewItem, string Name) { var args = new object[] { pNewItem, Name }; Call("Add", args); }
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
+        public global::Galtarix.Cascade.XDoc.ICscXDocValidationItem ItemByIndex(int Index) => get_ItemByIndex(Index);
+        public global::Galtarix.Cascade.XDoc.ICscXDocValidationItem ItemByName(string Name) => get_ItemByName(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocWordClass.</summary>
@@ -4602,6 +4745,9 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Memphis.FR.IMpsPageRecogProfile CreatePageRecogProfileByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Memphis.FR.IMpsPageRecogProfile>("CreatePageRecogProfileByIndex", args); return result; }
         public virtual global::Galtarix.Memphis.FR.IMpsPageRecogProfile CreatePageRecogProfileByClassname(string ClassName) { var args = new object[] { ClassName }; var result = Call<global::Galtarix.Memphis.FR.IMpsPageRecogProfile>("CreatePageRecogProfileByClassname", args); return result; }
         public virtual void InitPageRecogProfileList() { var args = new object[] {  }; Call("InitPageRecogProfileList", args); }
+        public string Displayname(int Index) => get_Displayname(Index);
+        public string Description(int Index) => get_Description(Index);
+        public int ItemIndex(string ClassName) => get_ItemIndex(ClassName);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Memphis.FR.MpsPageRecognizerFRClass.</summary>
@@ -4759,6 +4905,10 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Memphis.FR.IMpsZoneRecogProfile CreateZoneRecogProfileByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Memphis.FR.IMpsZoneRecogProfile>("CreateZoneRecogProfileByIndex", args); return result; }
         public virtual global::Galtarix.Memphis.FR.IMpsZoneRecogProfile CreateZoneRecogProfileByClassname(string ClassName) { var args = new object[] { ClassName }; var result = Call<global::Galtarix.Memphis.FR.IMpsZoneRecogProfile>("CreateZoneRecogProfileByClassname", args); return result; }
         public virtual void InitZoneRecogProfileList() { var args = new object[] {  }; Call("InitZoneRecogProfileList", args); }
+        public string Displayname(int Index) => get_Displayname(Index);
+        public string Description(int Index) => get_Description(Index);
+        public global::Galtarix.Memphis.FR.MpsRecogSubtype Subtype(int Index) => get_Subtype(Index);
+        public int ItemIndex(string ClassName) => get_ItemIndex(ClassName);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Memphis.FR.MpsZoneRecognizerFRClass.</summary>
@@ -4882,6 +5032,8 @@ namespace Galtarix.Cascade.Engine
             { new Guid("E59DFD34-0808-47CC-9D59-2799D2FED0F9"), "Galtarix.Cascade.Engine.CscLocatorDefsClass" },
             { new Guid("67FADD5B-D17A-34DE-AAEF-7988A6E69053"), "Galtarix.Cascade.Engine.CscLocatorFieldInfoClass" },
             { new Guid("C0F71AB3-3F15-4B17-AD48-6024A2E9941A"), "Galtarix.Cascade.Engine.CscLocatorFieldInfosClass" },
+            { new Guid("AB2BB8CA-469E-3FCA-BBE3-C20B82B776F7"), "Galtarix.Cascade.Engine.CscLocatorRegionClass" },
+            { new Guid("1FC2C7BA-AF99-44EE-9BE0-0A164308B02C"), "Galtarix.Cascade.Engine.CscLocatorRegionsClass" },
             { new Guid("4E9E9E04-9884-44F8-ACF9-2B1D40891333"), "Galtarix.Cascade.Engine.CscMainMenuClass" },
             { new Guid("3D4F99DD-A725-39A5-BA10-616E25A65B4D"), "Galtarix.Cascade.Engine.CscMaskedAreaClass" },
             { new Guid("91EF6B21-48B3-4700-97FA-2842D141F2E2"), "Galtarix.Cascade.Engine.CscMaskedAreasClass" },

@@ -352,7 +352,7 @@ namespace Galtarix.Memphis.Viewer
                 var r = ToClient(zone.Left, zone.Top, zone.Width, zone.Height);
                 if (!zone.Transparent)
                     using (var fill = new SolidBrush(Color.FromArgb(96, FromOle(zone.BackgroundColor)))) g.FillRectangle(fill, r);
-                if (zone.BorderVisible)
+                if (zone.BorderVisible && zone.BorderStyle != MpsBorderStyle.MPS_BORDERTYPE_NONE)
                     using (var pen = new Pen(FromOle(zone.BorderColor), Math.Max(1, zone.BorderWidth)))
                     {
                         pen.DashStyle = zone.BorderStyle == MpsBorderStyle.Mps_BS_Dashed ? DashStyle.Dash

@@ -57,6 +57,16 @@ Public Module ExtensionMethods
     End Function
 
     <System.Runtime.CompilerServices.Extension()> _
+    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.Project.CscLocatorRegions) As ComReleaser(Of Galtarix.Cascade.Project.CscLocatorRegions)
+        Return ComReleaser(Of Galtarix.Cascade.Project.CscLocatorRegions).Wrap(comObject)
+    End Function
+
+    <System.Runtime.CompilerServices.Extension()> _
+    Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.Image.CscImage) As ComReleaser(Of Galtarix.Cascade.Image.CscImage)
+        Return ComReleaser(Of Galtarix.Cascade.Image.CscImage).Wrap(comObject)
+    End Function
+
+    <System.Runtime.CompilerServices.Extension()> _
     Public Function WrapComObject(ByVal comObject As Galtarix.Cascade.XDoc.ICscXDocInfos) As ComReleaser(Of Galtarix.Cascade.XDoc.ICscXDocInfos)
         Return ComReleaser(Of Galtarix.Cascade.XDoc.ICscXDocInfos).Wrap(comObject)
     End Function

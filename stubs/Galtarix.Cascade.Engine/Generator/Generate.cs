@@ -240,6 +240,7 @@ static class Generate
             }
             foreach (var m in iface.GetMethods().Where(m => !IsAccessor(m))) EmitMethod(sb, iface, m, emitted);
         }
+        EmitPropertyNames(sb, plan.Interfaces, emitted);
         sb.AppendLine("    }");
         sb.AppendLine();
     }
@@ -304,6 +305,23 @@ static class Generate
             sb.AppendLine("        public virtual " + r + " " + Id(m.Name) + "(" + Params(ps) + ") { " + body + "}");
         }
         else sb.AppendLine("        " + r + " " + Name(iface) + "." + Id(m.Name) + "(" + Params(ps) + ") { " + body + "}");
+    }
+
+    // A Visual Basic caller reads an indexed property of the engine, get_X(index) in the wrapper, as X(index); where
+    // the call is late-bound it looks for a member X on the object. Each get_X method therefore also answers as X,
+    // unless the object has a member of that name.
+    static void EmitPropertyNames(StringBuilder sb, List<Type> interfaces, Dictionary<string, Type> emitted)
+    {
+        var names = new HashSet<string>(interfaces.SelectMany(i => i.GetMembers()).Select(m => m.Name));
+        foreach (var key in emitted.Keys.Where(k => k.StartsWith("get_", StringComparison.Ordinal)).ToList())
+        {
+            string name = key.Substring(4, key.IndexOf('(') - 4);
+            if (name.Length == 0 || names.Contains(name) || key.Contains("ref ") || key.Contains("out ")) continue;
+            var m = interfaces.SelectMany(i => i.GetMethods()).First(x => x.Name == "get_" + name && !IsAccessor(x));
+            names.Add(name);
+            var ps = m.GetParameters();
+            sb.AppendLine("        public " + Name(m.ReturnType) + " " + Id(name) + "(" + Params(ps) + ") => get_" + name + "(" + string.Join(", ", ps.Select(x => Id(x.Name))) + ");");
+        }
     }
 
     static string Params(ParameterInfo[] ps) => string.Join(", ", ps.Select(x =>

@@ -20,6 +20,16 @@ namespace Infragistics.Win
             FontData = new FontData();
         }
 
+        public Color BorderColor { get; set; } = Color.Empty;
+
+        public Color BorderColor2 { get; set; } = Color.Empty;
+
+        public Color BorderColor3DBase { get; set; } = Color.Empty;
+
+        public HAlign ImageHAlign { get; set; }
+
+        public VAlign ImageVAlign { get; set; }
+
         public Color BackColor
         {
             get { return backColor; }

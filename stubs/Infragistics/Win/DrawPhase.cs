@@ -6,6 +6,7 @@ namespace Infragistics.Win
     public enum DrawPhase
     {
         None = 0,
-        AfterDrawElement = 1
+        AfterDrawElement = 1,
+        BeforeDrawBackColor = 2
     }
 }

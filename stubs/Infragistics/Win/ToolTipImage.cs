@@ -6,6 +6,7 @@ namespace Infragistics.Win
     {
         Default,
         None,
-        Error
+        Error,
+        Info
     }
 }

@@ -6,6 +6,7 @@ namespace Infragistics.Win
     public enum UIElementButtonState
     {
         None = 0,
-        HotTracked = 1
+        HotTracked = 1,
+        MouseOver = 2
     }
 }

@@ -37,6 +37,8 @@ namespace Infragistics.Win
         /// <summary>Names the sub-objects whose resources the designer applies; nothing reads it here.</summary>
         public string ForceApplyResources { get; set; }
 
+        public Appearance Appearance { get; set; } = new Appearance();
+
         internal ValueList Owner { get; set; }
 
         public override string ToString()

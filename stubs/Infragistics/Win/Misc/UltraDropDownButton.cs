@@ -19,6 +19,51 @@ namespace Infragistics.Win.Misc
 
         public SplitButtonDisplayStyle Style { get; set; }
 
+        /// <summary>Shown when the drop-down part is clicked (the button part raises Click).</summary>
+        public IPopupItem PopupItem { get; set; }
+
+        /// <summary>Its Image is an image, or the index or key of one in ImageList.</summary>
+        public Appearance Appearance
+        {
+            get { return appearance; }
+            set
+            {
+                if (appearance != null)
+                {
+                    appearance.Changed -= AppearanceChanged;
+                }
+
+                appearance = value ?? new Appearance();
+                appearance.Changed += AppearanceChanged;
+                AppearanceChanged(appearance, System.EventArgs.Empty);
+            }
+        }
+
+        private Appearance appearance = new Appearance();
+
+        private void AppearanceChanged(object sender, System.EventArgs e)
+        {
+            object image = appearance.Image;
+            Image = image as Image
+                ?? (image is int && ImageList != null && (int)image >= 0 && (int)image < ImageList.Images.Count ? ImageList.Images[(int)image] : null)
+                ?? (image is string && ImageList != null && ImageList.Images.ContainsKey((string)image) ? ImageList.Images[(string)image] : null);
+            TextImageRelation = Image != null ? TextImageRelation.ImageBeforeText : TextImageRelation.Overlay;
+        }
+
+        protected override void OnClick(System.EventArgs e)
+        {
+            int partWidth = System.Math.Min(DropDownPartWidth, Width / 2);
+            if (PopupItem != null && PointToClient(MousePosition).X >= Width - partWidth && MouseButtons == MouseButtons.None)
+            {
+                IsDroppedDown = true;
+                PopupItem.ShowPopup();
+                IsDroppedDown = false;
+                return;
+            }
+
+            base.OnClick(e);
+        }
+
         /// <summary>True while the drop-down is shown.</summary>
         public bool IsDroppedDown { get; protected set; }
 

@@ -9,6 +9,8 @@ namespace Infragistics.Win.Misc
     {
         public GroupBoxViewStyle ViewStyle { get; set; }
 
+        public bool SupportThemes { get; set; }
+
         void ISupportInitialize.BeginInit()
         {
         }

@@ -80,6 +80,36 @@ namespace Infragistics.Win.UltraWinEditors
 
         public UIElementBorderStyle BorderStyle { get; set; }
 
+        public Appearance ItemAppearance { get; set; } = new Appearance();
+
+        public int TextIndentation { get; set; }
+
+        public int ItemSpacingHorizontal { get; set; }
+
+        public DefaultableBoolean UseFlatMode { get; set; }
+
+        /// <summary>The index of the checked item, -1 when none is; setting it checks that item.</summary>
+        public int CheckedIndex
+        {
+            get
+            {
+                object value = Value;
+                for (int i = 0; i < Items.Count; i++)
+                {
+                    if (value != null && Equals(Items[i].DataValue, value))
+                    {
+                        return i;
+                    }
+                }
+
+                return -1;
+            }
+            set
+            {
+                Value = value >= 0 && value < Items.Count ? Items[value].DataValue : null;
+            }
+        }
+
         public event EventHandler ValueChanged;
 
         protected virtual void OnValueChanged(EventArgs e)

@@ -10,6 +10,8 @@ namespace Infragistics.Win.UltraWinEditors
     {
         public event BeforeExitEditModeEventHandler BeforeExitEditMode;
 
+        public Appearance Appearance { get; set; } = new Appearance();
+
         protected override void OnValidating(CancelEventArgs e)
         {
             var exit = new BeforeExitEditModeEventArgs();

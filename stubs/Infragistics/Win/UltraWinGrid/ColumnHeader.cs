@@ -15,6 +15,13 @@ namespace Infragistics.Win.UltraWinGrid
             this.column = column;
         }
 
+        public UltraGridColumn Column
+        {
+            get { return column; }
+        }
+
+        public Appearance Appearance { get; set; } = new Appearance();
+
         public string Caption
         {
             get { return caption ?? column.Key; }

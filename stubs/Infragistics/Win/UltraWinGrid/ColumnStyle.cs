@@ -5,6 +5,7 @@ namespace Infragistics.Win.UltraWinGrid
     public enum ColumnStyle
     {
         Default,
-        DropDownList
+        DropDownList,
+        DropDown
     }
 }

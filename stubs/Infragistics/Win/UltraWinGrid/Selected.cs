@@ -7,8 +7,14 @@ namespace Infragistics.Win.UltraWinGrid
         internal Selected(UltraGrid grid)
         {
             Rows = new SelectedRowsCollection(grid);
+            Columns = new SelectedColsCollection();
+            Cells = new SelectedCellsCollection();
         }
 
         public SelectedRowsCollection Rows { get; }
+
+        public SelectedColsCollection Columns { get; }
+
+        public SelectedCellsCollection Cells { get; }
     }
 }

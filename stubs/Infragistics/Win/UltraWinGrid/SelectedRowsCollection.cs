@@ -25,6 +25,11 @@ namespace Infragistics.Win.UltraWinGrid
             get { return this.ElementAt(index); }
         }
 
+        /// <summary>The rows are kept in row order already.</summary>
+        public void Sort()
+        {
+        }
+
         public void Clear()
         {
             grid.SelectRow(null, false);

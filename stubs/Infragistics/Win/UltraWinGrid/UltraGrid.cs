@@ -58,6 +58,7 @@ namespace Infragistics.Win.UltraWinGrid
             view.CellEndEdit += ViewCellEndEdit;
             view.CellValidating += ViewCellValidating;
             view.KeyDown += (sender, e) => OnKeyDown(e);
+            view.KeyPress += (sender, e) => OnKeyPress(e);
             view.DataError += (sender, e) => e.ThrowException = false;
             Controls.Add(view);
         }
@@ -75,6 +76,14 @@ namespace Infragistics.Win.UltraWinGrid
         public event CancelEventHandler BeforeEnterEditMode;
 
         public event BeforeExitEditModeEventHandler BeforeExitEditMode;
+
+        public event EventHandler AfterExitEditMode;
+
+        public event CellEventHandler AfterCellUpdate;
+
+        public event CancelableCellEventHandler BeforeCellActivate;
+
+        public event AfterSelectChangeEventHandler AfterSelectChange;
 
         public UltraGridLayout DisplayLayout { get; }
 
@@ -97,7 +106,10 @@ namespace Infragistics.Win.UltraWinGrid
             set
             {
                 dataSource = value;
-                Bind(true);
+                if (!initializing)
+                {
+                    Bind(true);
+                }
             }
         }
 
@@ -138,6 +150,38 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             return false;
+        }
+
+        /// <summary>Adds an item to the end of the bound list (committed at once) and returns its row.</summary>
+        internal UltraGridRow AddNewRow()
+        {
+            var list = (IBindingList)ListBindingHelper.GetList(BoundSource);
+            object item = list.AddNew();
+            (item as IEditableObject)?.EndEdit();
+            RefreshRows();
+            return Rows[Rows.Count - 1];
+        }
+
+        /// <summary>Removes the row's item from the bound list.</summary>
+        internal bool DeleteRow(UltraGridRow row)
+        {
+            var rowView = row.ListObject as System.Data.DataRowView;
+            if (rowView != null)
+            {
+                rowView.Delete();
+            }
+            else
+            {
+                ((IList)ListBindingHelper.GetList(BoundSource)).Remove(row.ListObject);
+            }
+
+            RefreshRows();
+            return true;
+        }
+
+        internal void OnCellUpdated(UltraGridCell cell)
+        {
+            AfterCellUpdate?.Invoke(this, new CellEventArgs(cell));
         }
 
         private void Bind(bool newLayout)
@@ -595,6 +639,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             ShowSelection();
+            AfterSelectChange?.Invoke(this, new AfterSelectChangeEventArgs(typeof(UltraGridRow)));
         }
 
         internal void ActivateRow(UltraGridRow row)
@@ -643,8 +688,21 @@ namespace Infragistics.Win.UltraWinGrid
             return view.IsCurrentCellInEditMode && ModelCell(view.CurrentCell) == cell;
         }
 
+        /// <summary>Raises BeforeCellActivate; True when a handler cancelled the activation.</summary>
+        private bool RaiseBeforeCellActivate(UltraGridCell cell)
+        {
+            var e = new CancelableCellEventArgs(cell);
+            BeforeCellActivate?.Invoke(this, e);
+            return e.Cancel;
+        }
+
         internal void ActivateCell(UltraGridCell cell)
         {
+            if (cell != ActiveCell && RaiseBeforeCellActivate(cell))
+            {
+                return;
+            }
+
             ActivateRow(cell.Row);
             DataGridViewRow viewRow = ViewRow(cell.Row);
             DataGridViewColumn viewColumn = ViewColumn(cell.Column);
@@ -701,6 +759,11 @@ namespace Infragistics.Win.UltraWinGrid
             if (writingView == 0)
             {
                 UltraGridCell cell = ModelCell(view.CurrentCell);
+                if (cell != null && cell != ActiveCell && RaiseBeforeCellActivate(cell))
+                {
+                    return;
+                }
+
                 SetActive(cell?.Row, cell);
             }
         }
@@ -738,6 +801,8 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 ((UltraGridRow)viewRow.Tag).IsSelected = viewRow.Selected;
             }
+
+            AfterSelectChange?.Invoke(this, new AfterSelectChangeEventArgs(typeof(UltraGridRow)));
         }
 
         private void ViewCellValueChanged(object sender, DataGridViewCellEventArgs e)
@@ -804,6 +869,8 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 OnCellChanged(cell);
             }
+
+            AfterExitEditMode?.Invoke(this, EventArgs.Empty);
         }
 
         private void ViewCellValidating(object sender, DataGridViewCellValidatingEventArgs e)
@@ -814,12 +881,22 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        /// <summary>Between BeginInit and EndInit a data source is kept and bound at EndInit, once the designer has laid out the bands.</summary>
+        private bool initializing;
+
         void ISupportInitialize.BeginInit()
         {
+            initializing = true;
         }
 
         void ISupportInitialize.EndInit()
         {
+            initializing = false;
+            if (dataSource != null)
+            {
+                Bind(true);
+            }
+
             RefreshView();
         }
     }

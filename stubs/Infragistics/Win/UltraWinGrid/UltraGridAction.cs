@@ -4,6 +4,7 @@ namespace Infragistics.Win.UltraWinGrid
 {
     public enum UltraGridAction
     {
-        ExitEditMode
+        ExitEditMode,
+        NextCellByTab
     }
 }

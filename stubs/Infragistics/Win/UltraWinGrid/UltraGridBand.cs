@@ -18,5 +18,11 @@ namespace Infragistics.Win.UltraWinGrid
         public string SummaryFooterCaption { get; set; }
 
         internal UltraGridLayout Layout { get; set; }
+
+        /// <summary>Adds an item to the end of the bound list and returns its row.</summary>
+        public UltraGridRow AddNew()
+        {
+            return Layout.Grid.AddNewRow();
+        }
     }
 }

@@ -83,6 +83,7 @@ namespace Infragistics.Win.UltraWinGrid
                 }
 
                 Row.Grid.OnCellChanged(this);
+                Row.Grid.OnCellUpdated(this);
             }
         }
 
@@ -107,7 +108,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         public IValueList ValueList
         {
-            get { return valueList; }
+            get { return valueList ?? Column.ValueList; }
             set { valueList = value; Row.Grid.OnCellChanged(this); }
         }
 
@@ -137,10 +138,10 @@ namespace Infragistics.Win.UltraWinGrid
             get
             {
                 object shown = Value;
-                if (valueList != null)
+                if (ValueList != null)
                 {
                     int index = -1;
-                    string text = valueList.GetText(shown, ref index);
+                    string text = ValueList.GetText(shown, ref index);
                     if (index >= 0)
                     {
                         return text;
@@ -155,7 +156,7 @@ namespace Infragistics.Win.UltraWinGrid
         internal void SetValueFromText(string text)
         {
             int index = -1;
-            object newValue = valueList != null ? valueList.GetValue(text, ref index) : null;
+            object newValue = ValueList != null ? ValueList.GetValue(text, ref index) : null;
             if (index < 0)
             {
                 Type type = Nullable.GetUnderlyingType(Column.DataType) ?? Column.DataType;

@@ -30,6 +30,9 @@ namespace Infragistics.Win.UltraWinGrid
 
         public ColumnHeader Header { get; }
 
+        /// <summary>The value list of the column's cells that have none of their own.</summary>
+        public IValueList ValueList { get; set; }
+
         /// <summary>The column's position among its band's columns.</summary>
         public int Index
         {

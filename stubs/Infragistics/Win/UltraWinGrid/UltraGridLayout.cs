@@ -19,6 +19,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         internal UltraGrid Grid { get; }
 
+        public UIElementBorderStyle BorderStyle { get; set; }
+
         public Appearance Appearance
         {
             get { return appearance; }

@@ -36,6 +36,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         public DefaultableBoolean AllowDelete { get; set; }
 
+        public DefaultableBoolean AllowRowFiltering { get; set; }
+
         public DefaultableBoolean AllowGroupBy { get; set; }
 
         public AllowColMoving AllowColMoving { get; set; }

@@ -39,6 +39,17 @@ namespace Infragistics.Win.UltraWinGrid
             Grid.ActivateRow(this);
         }
 
+        /// <summary>Removes the row's item from the bound list.</summary>
+        public bool Delete()
+        {
+            return Grid.DeleteRow(this);
+        }
+
+        public bool Delete(bool displayPrompt)
+        {
+            return Grid.DeleteRow(this);
+        }
+
         /// <summary>Raises InitializeRow for this row again and shows what its cells then hold.</summary>
         public void Refresh(RefreshRow action)
         {

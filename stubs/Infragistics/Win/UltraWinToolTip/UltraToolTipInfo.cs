@@ -12,6 +12,13 @@ namespace Infragistics.Win.UltraWinToolTip
             Appearance = new Appearance();
         }
 
+        public UltraToolTipInfo(string toolTipText, ToolTipImage toolTipImage, string toolTipTitle, DefaultableBoolean enabled) : this()
+        {
+            ToolTipText = toolTipText;
+            ToolTipImage = toolTipImage;
+            ToolTipTitle = toolTipTitle;
+        }
+
         public Appearance Appearance { get; }
 
         public string ToolTipTitle { get; set; }

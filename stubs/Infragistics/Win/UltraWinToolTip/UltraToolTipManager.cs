@@ -22,6 +22,8 @@ namespace Infragistics.Win.UltraWinToolTip
             container.Add(this);
         }
 
+        public Control ContainingControl { get; set; }
+
         public void SetUltraToolTip(Control control, UltraToolTipInfo toolTipInfo)
         {
             infos[control] = toolTipInfo;

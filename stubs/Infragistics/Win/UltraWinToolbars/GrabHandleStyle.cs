@@ -9,6 +9,7 @@ namespace Infragistics.Win.UltraWinToolbars
         Single,
         Double,
         Standard,
-        Office2007
+        Office2007,
+        Hidden
     }
 }

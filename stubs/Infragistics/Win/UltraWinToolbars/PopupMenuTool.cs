@@ -6,7 +6,7 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinToolbars
 {
-    public class PopupMenuTool : ToolBase
+    public class PopupMenuTool : ToolBase, IPopupItem
     {
         public PopupMenuTool(string key) : base(key)
         {

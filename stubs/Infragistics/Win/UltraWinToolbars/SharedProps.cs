@@ -5,7 +5,7 @@ using System;
 
 namespace Infragistics.Win.UltraWinToolbars
 {
-    public class SharedProps
+    public class SharedProps : ToolPropsBase
     {
         private string caption = string.Empty;
         private bool enabled = true;
@@ -14,9 +14,12 @@ namespace Infragistics.Win.UltraWinToolbars
         public SharedProps()
         {
             AppearancesSmall = new AppearancesSmall();
+            AppearancesLarge = new AppearancesLarge();
         }
 
-        public string Caption
+        public AppearancesLarge AppearancesLarge { get; }
+
+        public override string Caption
         {
             get { return caption; }
             set { caption = value; OnChanged(); }

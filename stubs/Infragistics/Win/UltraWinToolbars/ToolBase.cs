@@ -21,6 +21,14 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public InstanceProps InstanceProps { get; }
 
+        /// <summary>The properties the designer sets on the tool that the manager holds: its SharedProps.</summary>
+        public SharedProps SharedPropsInternal
+        {
+            get { return SharedProps; }
+        }
+
+        public string ForceApplyResources { get; set; }
+
         /// <summary>The manager that holds the tool among its own tools, or null.</summary>
         internal UltraToolbarsManager Manager { get; set; }
     }

@@ -3,13 +3,10 @@ using System;
 
 namespace Infragistics.Win.UltraWinToolbars
 {
-    public class ToolClickEventArgs : EventArgs
+    public class ToolClickEventArgs : ToolEventArgs
     {
-        public ToolClickEventArgs(ToolBase tool)
+        public ToolClickEventArgs(ToolBase tool) : base(tool)
         {
-            Tool = tool;
         }
-
-        public ToolBase Tool { get; }
     }
 }

@@ -22,5 +22,11 @@ namespace Infragistics.Win.UltraWinToolbars
         public DefaultableBoolean FillEntireRow { get; set; }
 
         public GrabHandleStyle GrabHandleStyle { get; set; }
+
+        public UIElementBorderStyle BorderStyleDocked { get; set; }
+
+        public ToolDisplayStyle ToolDisplayStyle { get; set; }
+
+        public int ToolSpacing { get; set; }
     }
 }

@@ -16,6 +16,15 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public ToolsCollection Tools { get; }
 
+        /// <summary>The tools the designer places on the toolbar: its Tools.</summary>
+        public ToolsCollection NonInheritedTools
+        {
+            get { return Tools; }
+        }
+
+        /// <summary>The side of the form whose dock area shows the toolbar.</summary>
+        public DockedPosition DockedPosition { get; set; } = DockedPosition.Top;
+
         public int DockedColumn { get; set; }
 
         public int DockedRow { get; set; }

@@ -1,7 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea: the strip along one side of a form where
-// the toolbars of its manager dock. The top area shows each toolbar of the manager as a plain ToolStrip: an item
-// per tool instance, with the caption, image, enabled and visible state of the manager's tool of that key, kept up
-// to date as those change; a click raises the manager's ToolClick. The other areas stay empty.
+// the toolbars of its manager dock. Each area shows the toolbars docked at its side as a plain ToolStrip (laid out
+// top-down on the left and right): an item per tool instance, with the caption, image, enabled and visible state of
+// the manager's tool of that key, kept up to date as those change; a click raises the manager's ToolClick.
 using System;
 using System.Drawing;
 using System.Windows.Forms;
@@ -36,21 +36,26 @@ namespace Infragistics.Win.UltraWinToolbars
             get { return manager; }
             set
             {
+                if (manager != null) manager.Initialized -= ManagerInitialized;
                 manager = value;
+                if (manager != null) manager.Initialized += ManagerInitialized;
                 ShowToolbars();
             }
+        }
+
+        private void ManagerInitialized(object sender, EventArgs e)
+        {
+            ShowToolbars();
         }
 
         private void ShowToolbars()
         {
             strip.Items.Clear();
-            if (manager == null || dockedPosition != DockedPosition.Top || manager.Toolbars.Count == 0)
+            bool vertical = dockedPosition == DockedPosition.Left || dockedPosition == DockedPosition.Right;
+            strip.LayoutStyle = vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : ToolStripLayoutStyle.HorizontalStackWithOverflow;
+            foreach (UltraToolbar toolbar in manager == null ? new ToolbarsCollection() : manager.Toolbars)
             {
-                if (dockedPosition == DockedPosition.Top) Height = 0;
-                return;
-            }
-            foreach (UltraToolbar toolbar in manager.Toolbars)
-            {
+                if (toolbar.DockedPosition != dockedPosition) continue;
                 foreach (ToolBase instance in toolbar.Tools)
                 {
                     ToolBase tool = manager.RootTool(instance.Key) ?? instance;
@@ -59,11 +64,12 @@ namespace Infragistics.Win.UltraWinToolbars
                     Show(item, instance, tool);
                     tool.SharedProps.Changed -= ToolChanged;
                     tool.SharedProps.Changed += ToolChanged;
-                    item.Click += (sender, e) => manager.OnToolClick(tool);
+                    item.Click += (sender, e) => { manager.OnToolClick(tool); Show(item, instance, tool); };
                     strip.Items.Add(item);
                 }
             }
-            Height = strip.PreferredSize.Height;
+            if (vertical) Width = strip.Items.Count == 0 ? 0 : strip.PreferredSize.Width;
+            else Height = strip.Items.Count == 0 ? 0 : strip.PreferredSize.Height;
         }
 
         private static void Show(ToolStripButton item, ToolBase instance, ToolBase tool)
@@ -74,6 +80,7 @@ namespace Infragistics.Win.UltraWinToolbars
             item.Enabled = tool.SharedProps.Enabled;
             item.Visible = tool.SharedProps.Visible;
             item.ToolTipText = tool.SharedProps.ToolTipText;
+            item.Checked = (tool as StateButtonTool)?.Checked ?? false;
         }
 
         private void ToolChanged(object sender, EventArgs e)

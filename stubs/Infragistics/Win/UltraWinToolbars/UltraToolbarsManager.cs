@@ -36,6 +36,8 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public int ShowFullMenusDelay { get; set; }
 
+        public bool UseLargeImagesOnToolbar { get; set; }
+
         /// <summary>The form or control whose dock areas show the toolbars.</summary>
         public Control DockWithinContainer { get; set; }
 
@@ -49,6 +51,12 @@ namespace Infragistics.Win.UltraWinToolbars
 
         internal void OnToolClick(ToolBase tool)
         {
+            var stateButton = (RootTool(tool.Key) ?? tool) as StateButtonTool;
+            if (stateButton != null)
+            {
+                stateButton.Checked = !stateButton.Checked;
+            }
+
             ToolClick?.Invoke(this, new ToolClickEventArgs(RootTool(tool.Key) ?? tool));
         }
 
@@ -56,8 +64,12 @@ namespace Infragistics.Win.UltraWinToolbars
         {
         }
 
+        /// <summary>Raised when the designer has placed the tools and toolbars, so that the dock areas show them.</summary>
+        internal event System.EventHandler Initialized;
+
         void ISupportInitialize.EndInit()
         {
+            Initialized?.Invoke(this, System.EventArgs.Empty);
         }
     }
 }

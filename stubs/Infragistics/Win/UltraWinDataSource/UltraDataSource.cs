@@ -1,0 +1,41 @@
+// Stand-in for Infragistics.Win.UltraWinDataSource.UltraDataSource: an in-memory data source for a grid.
+// Bound to a grid, it hands over its band's rows as a list (a DataTable's view) with a column per
+// column of the band; rows added through the grid land in it.
+using System.Collections;
+using System.ComponentModel;
+
+namespace Infragistics.Win.UltraWinDataSource
+{
+    public class UltraDataSource : Component, IListSource, ISupportInitialize
+    {
+        public UltraDataSource()
+        {
+            Band = new UltraDataBand();
+        }
+
+        public UltraDataSource(IContainer container) : this()
+        {
+            container.Add(this);
+        }
+
+        public UltraDataBand Band { get; }
+
+        bool IListSource.ContainsListCollection
+        {
+            get { return false; }
+        }
+
+        IList IListSource.GetList()
+        {
+            return ((IListSource)Band.Table).GetList();
+        }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
+    }
+}

@@ -1,0 +1,30 @@
+// Stand-in for Infragistics.Win.UltraWinEditors.UltraCheckEditor: a check box on the plain WinForms
+// CheckBox (Checked, CheckState and CheckedChanged are the CheckBox's).
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinEditors
+{
+    public class UltraCheckEditor : CheckBox, ISupportInitialize
+    {
+        public UltraCheckEditor()
+        {
+            SetStyle(ControlStyles.SupportsTransparentBackColor, true);
+        }
+
+        public Color BackColorInternal
+        {
+            get { return BackColor; }
+            set { BackColor = value; }
+        }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
+    }
+}

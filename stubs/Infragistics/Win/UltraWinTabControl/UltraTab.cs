@@ -1,0 +1,62 @@
+// Stand-in for Infragistics.Win.UltraWinTabControl.UltraTab: one tab of a tab control, known by its Key,
+// with the caption it shows and the page it selects. A hidden tab shows no caption.
+namespace Infragistics.Win.UltraWinTabControl
+{
+    public class UltraTab
+    {
+        private string text = string.Empty;
+        private bool visible = true;
+        private bool enabled = true;
+        private UltraTabPageControl tabPage;
+
+        public string Key { get; set; }
+
+        public string ForceApplyResources { get; set; }
+
+        public object Tag { get; set; }
+
+        /// <summary>The tab control that holds the tab, or null.</summary>
+        public UltraTabControl TabControl { get; internal set; }
+
+        public int Index
+        {
+            get { return TabControl == null ? -1 : TabControl.Tabs.IndexOf(this); }
+        }
+
+        public string Text
+        {
+            get { return text; }
+            set { text = value ?? string.Empty; TabControl?.ShowTabs(); }
+        }
+
+        public bool Visible
+        {
+            get { return visible; }
+            set { visible = value; TabControl?.ShowTabs(); }
+        }
+
+        public bool Enabled
+        {
+            get { return enabled; }
+            set { enabled = value; TabControl?.ShowTabs(); }
+        }
+
+        public bool Selected
+        {
+            get { return TabControl != null && TabControl.SelectedTab == this; }
+        }
+
+        public UltraTabPageControl TabPage
+        {
+            get { return tabPage; }
+            set
+            {
+                tabPage = value;
+                if (tabPage != null)
+                {
+                    tabPage.Tab = this;
+                }
+            }
+        }
+    }
+}

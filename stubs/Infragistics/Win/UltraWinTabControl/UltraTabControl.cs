@@ -1,0 +1,138 @@
+// Stand-in for Infragistics.Win.UltraWinTabControl.UltraTabControl: tabs shown as a row of plain WinForms
+// buttons along the top, one per visible tab, above a page area where the selected tab's page fills the
+// rest; the other pages are hidden. Clicking a tab's button, or setting SelectedTab, selects it and raises
+// SelectedTabChanged. The first visible tab is selected when none is (or the selected one is hidden or
+// removed).
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinTabControl
+{
+    public class UltraTabControl : Control, ISupportInitialize
+    {
+        private readonly FlowLayoutPanel header = new FlowLayoutPanel { Dock = DockStyle.Top, Height = 26, WrapContents = false };
+        private UltraTab selectedTab;
+
+        public UltraTabControl()
+        {
+            Tabs = new UltraTabsCollection(this);
+            Controls.Add(header);
+        }
+
+        public event SelectedTabChangedEventHandler SelectedTabChanged;
+
+        public UltraTabsCollection Tabs { get; }
+
+        public UltraTabSharedControlsPage SharedControlsPage { get; set; }
+
+        public DefaultableBoolean ShowTabListButton { get; set; }
+
+        public UltraWinTabs.TabOrientation TabOrientation { get; set; }
+
+        public ViewStyle ViewStyle { get; set; }
+
+        public Color BackColorInternal
+        {
+            get { return BackColor; }
+            set { BackColor = value; }
+        }
+
+        public UltraTab SelectedTab
+        {
+            get { return selectedTab; }
+            set
+            {
+                if (ReferenceEquals(value, selectedTab))
+                {
+                    return;
+                }
+
+                UltraTab previous = selectedTab;
+                selectedTab = value;
+                ShowTabs();
+                SelectedTabChanged?.Invoke(this, new SelectedTabChangedEventArgs(selectedTab, previous));
+            }
+        }
+
+        internal void PageAdded(UltraTab tab)
+        {
+            if (tab.TabPage != null)
+            {
+                tab.TabPage.Dock = DockStyle.Fill;
+                if (!Controls.Contains(tab.TabPage))
+                {
+                    Controls.Add(tab.TabPage);
+                }
+            }
+        }
+
+        internal void PageRemoved(UltraTab tab)
+        {
+            if (tab.TabPage != null)
+            {
+                tab.TabPage.Visible = false;
+            }
+
+            if (tab == selectedTab)
+            {
+                selectedTab = null;
+            }
+        }
+
+        /// <summary>Shows a button per visible tab and the selected tab's page.</summary>
+        internal void ShowTabs()
+        {
+            if (selectedTab != null && !selectedTab.Visible)
+            {
+                selectedTab = null;
+            }
+
+            if (selectedTab == null)
+            {
+                foreach (UltraTab tab in Tabs)
+                {
+                    if (tab.Visible)
+                    {
+                        SelectedTab = tab;
+                        return;
+                    }
+                }
+            }
+
+            header.Controls.Clear();
+            foreach (UltraTab tab in Tabs)
+            {
+                if (tab.TabPage != null)
+                {
+                    tab.TabPage.Visible = tab == selectedTab;
+                    if (tab == selectedTab)
+                    {
+                        tab.TabPage.BringToFront();
+                    }
+                }
+
+                if (!tab.Visible)
+                {
+                    continue;
+                }
+
+                UltraTab shown = tab;
+                var button = new Button { Text = tab.Text, AutoSize = true, Enabled = tab.Enabled, FlatStyle = FlatStyle.Flat };
+                button.FlatAppearance.BorderSize = tab == selectedTab ? 2 : 0;
+                button.Click += (sender, e) => SelectedTab = shown;
+                header.Controls.Add(button);
+            }
+
+            header.SendToBack();
+        }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
+    }
+}

@@ -1,0 +1,19 @@
+// Stand-in for Infragistics.Win.UltraWinToolbars.StateButtonTool: a button that stays pressed or not
+// (Checked); a click toggles it before the manager raises ToolClick.
+
+namespace Infragistics.Win.UltraWinToolbars
+{
+    public class StateButtonTool : ToolBase
+    {
+        public StateButtonTool(string key) : base(key)
+        {
+        }
+
+        /// <summary>optionSetKey names the group of state buttons of which one is checked; the tools here form no groups.</summary>
+        public StateButtonTool(string key, string optionSetKey) : base(key)
+        {
+        }
+
+        public bool Checked { get; set; }
+    }
+}
