@@ -12,7 +12,7 @@ namespace Galtarix.Memphis.TreeGrid
     using System.Runtime.InteropServices;
     using System.Windows.Forms;
 
-    public class AxMpsTreeGrid : Control
+    public class AxMpsTreeGrid : Control, System.ComponentModel.ISupportInitialize
     {
         private const int Indent = 16;
 
@@ -115,6 +115,15 @@ namespace Galtarix.Memphis.TreeGrid
 
         /// <summary>The designer's saved ActiveX state; it is kept and has no effect here.</summary>
         public AxHost.State OcxState { get; set; }
+
+        /// <summary>The designer brackets its settings with BeginInit and EndInit, as for the ActiveX wrapper.</summary>
+        void System.ComponentModel.ISupportInitialize.BeginInit()
+        {
+        }
+
+        void System.ComponentModel.ISupportInitialize.EndInit()
+        {
+        }
         public ContainerControl ContainingControl { get; set; }
 
         public TreeGridCells<string> CellText { get; }
@@ -301,6 +310,8 @@ namespace Galtarix.Memphis.TreeGrid
 
         private void SetSelected(int index, bool value)
         {
+            // A row that is not there (the first row of an empty grid) is not selected; the control ignores it.
+            if (index < 0 || index >= rows.Count) return;
             if (value && MultiSelect == 0)
                 foreach (var row in rows) row.Selected = false;
             rows[index].Selected = value;

@@ -26,6 +26,13 @@ namespace Infragistics.Win
             get { return items[index]; }
         }
 
+        /// <summary>Adds the item itself (not an item whose value is the item).</summary>
+        public int Add(ValueListItem item)
+        {
+            AddRange(new[] { item });
+            return items.Count - 1;
+        }
+
         public ValueListItem Add(object dataValue)
         {
             return Add(dataValue, null);
