@@ -8,6 +8,11 @@ namespace Infragistics.Win.UltraWinEditors
 {
     public class UltraCheckEditor : CheckBox, ISupportInitialize
     {
+        public UltraCheckEditor()
+        {
+            SetStyle(ControlStyles.SupportsTransparentBackColor, true);
+        }
+
         public Color BackColorInternal
         {
             get { return BackColor; }

@@ -1,4 +1,5 @@
-// Stand-in for Infragistics.Win.UltraWinGrid.AfterSelectChangeEventArgs: the kind of grid item (rows) whose selection changed.
+// Stand-in for Infragistics.Win.UltraWinGrid.AfterSelectChangeEventArgs: the kind of grid item (row,
+// column header or cell) whose selection changed.
 using System;
 
 namespace Infragistics.Win.UltraWinGrid

@@ -10,6 +10,7 @@ namespace Infragistics.Win.UltraWinGrid
         Edit,
         EditButton,
         Date,
-        DateTime
+        DateTime,
+        DropDown
     }
 }

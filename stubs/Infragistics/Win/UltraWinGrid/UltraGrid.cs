@@ -62,6 +62,7 @@ namespace Infragistics.Win.UltraWinGrid
             view.CellEndEdit += ViewCellEndEdit;
             view.CellValidating += ViewCellValidating;
             view.KeyDown += (sender, e) => OnKeyDown(e);
+            view.KeyPress += (sender, e) => OnKeyPress(e);
             view.DataError += (sender, e) => e.ThrowException = false;
             Controls.Add(view);
         }
@@ -87,6 +88,13 @@ namespace Infragistics.Win.UltraWinGrid
         public event CellEventHandler ClickCellButton;
 
         public event RowEventHandler AfterRowUpdate;
+
+        public event EventHandler AfterExitEditMode;
+
+        public event CellEventHandler AfterCellUpdate;
+
+        public event CancelableCellEventHandler BeforeCellActivate;
+
         public event AfterSelectChangeEventHandler AfterSelectChange;
 
         public UltraGridLayout DisplayLayout { get; }
@@ -115,7 +123,10 @@ namespace Infragistics.Win.UltraWinGrid
             set
             {
                 dataSource = value;
-                Bind(true);
+                if (!initializing)
+                {
+                    Bind(true);
+                }
             }
         }
 
@@ -161,6 +172,38 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             return false;
+        }
+
+        /// <summary>Adds an item to the end of the bound list (committed at once) and returns its row.</summary>
+        internal UltraGridRow AddNewRow()
+        {
+            var list = (IBindingList)ListBindingHelper.GetList(BoundSource);
+            object item = list.AddNew();
+            (item as IEditableObject)?.EndEdit();
+            RefreshRows();
+            return Rows[Rows.Count - 1];
+        }
+
+        /// <summary>Removes the row's item from the bound list.</summary>
+        internal bool DeleteRow(UltraGridRow row)
+        {
+            var rowView = row.ListObject as System.Data.DataRowView;
+            if (rowView != null)
+            {
+                rowView.Delete();
+            }
+            else
+            {
+                ((IList)ListBindingHelper.GetList(BoundSource)).Remove(row.ListObject);
+            }
+
+            RefreshRows();
+            return true;
+        }
+
+        internal void OnCellUpdated(UltraGridCell cell)
+        {
+            AfterCellUpdate?.Invoke(this, new CellEventArgs(cell));
         }
 
         private void Bind(bool newLayout)
@@ -623,6 +666,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             ShowSelection();
+            AfterSelectChange?.Invoke(this, new AfterSelectChangeEventArgs(typeof(UltraGridRow)));
         }
 
         internal void ActivateRow(UltraGridRow row)
@@ -693,24 +737,26 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         /// <summary>Takes the row's item out of the bound list, and the row out of the grid.</summary>
-        internal void DeleteRow(UltraGridRow row)
-        {
-            IList list = ListBindingHelper.GetList(BoundSource) as IList;
-            if (list != null && row.ListObject != null && !list.IsReadOnly && !list.IsFixedSize)
-            {
-                list.Remove(row.ListObject);
-            }
-
-            RefreshRows();
-        }
-
         internal bool IsInEditMode(UltraGridCell cell)
         {
             return view.IsCurrentCellInEditMode && ModelCell(view.CurrentCell) == cell;
         }
 
+        /// <summary>Raises BeforeCellActivate; True when a handler cancelled the activation.</summary>
+        private bool RaiseBeforeCellActivate(UltraGridCell cell)
+        {
+            var e = new CancelableCellEventArgs(cell);
+            BeforeCellActivate?.Invoke(this, e);
+            return e.Cancel;
+        }
+
         internal void ActivateCell(UltraGridCell cell)
         {
+            if (cell != ActiveCell && RaiseBeforeCellActivate(cell))
+            {
+                return;
+            }
+
             ActivateRow(cell.Row);
             DataGridViewRow viewRow = ViewRow(cell.Row);
             DataGridViewColumn viewColumn = ViewColumn(cell.Column);
@@ -767,6 +813,11 @@ namespace Infragistics.Win.UltraWinGrid
             if (writingView == 0)
             {
                 UltraGridCell cell = ModelCell(view.CurrentCell);
+                if (cell != null && cell != ActiveCell && RaiseBeforeCellActivate(cell))
+                {
+                    return;
+                }
+
                 SetActive(cell?.Row, cell);
             }
         }
@@ -889,6 +940,8 @@ namespace Infragistics.Win.UltraWinGrid
                 OnCellChanged(cell);
                 AfterRowUpdate?.Invoke(this, new RowEventArgs(cell.Row));
             }
+
+            AfterExitEditMode?.Invoke(this, EventArgs.Empty);
         }
 
         private void ViewCellValidating(object sender, DataGridViewCellValidatingEventArgs e)
@@ -899,12 +952,22 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        /// <summary>Between BeginInit and EndInit a data source is kept and bound at EndInit, once the designer has laid out the bands.</summary>
+        private bool initializing;
+
         void ISupportInitialize.BeginInit()
         {
+            initializing = true;
         }
 
         void ISupportInitialize.EndInit()
         {
+            initializing = false;
+            if (dataSource != null)
+            {
+                Bind(true);
+            }
+
             RefreshView();
         }
     }

@@ -39,11 +39,15 @@ namespace Infragistics.Win.UltraWinGrid
             Grid.ActivateRow(this);
         }
 
-        /// <summary>Raises InitializeRow for this row again and shows what its cells then hold.</summary>
-        /// <summary>Deletes the row and its item from the bound list (without asking).</summary>
-        public void Delete(bool displayPrompt)
+        /// <summary>Removes the row's item from the bound list.</summary>
+        public bool Delete()
         {
-            Grid.DeleteRow(this);
+            return Grid.DeleteRow(this);
+        }
+
+        public bool Delete(bool displayPrompt)
+        {
+            return Grid.DeleteRow(this);
         }
 
         /// <summary>Writes the edited cell of the row to its item.</summary>
@@ -53,6 +57,7 @@ namespace Infragistics.Win.UltraWinGrid
             return true;
         }
 
+        /// <summary>Raises InitializeRow for this row again and shows what its cells then hold.</summary>
         public void Refresh(RefreshRow action)
         {
             Grid.FireInitializeRow(this);

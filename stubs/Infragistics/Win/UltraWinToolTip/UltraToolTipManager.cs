@@ -22,8 +22,7 @@ namespace Infragistics.Win.UltraWinToolTip
             container.Add(this);
         }
 
-        /// <summary>The form or user control whose controls get the tips.</summary>
-        public ContainerControl ContainingControl { get; set; }
+        public Control ContainingControl { get; set; }
 
         public void SetUltraToolTip(Control control, UltraToolTipInfo toolTipInfo)
         {

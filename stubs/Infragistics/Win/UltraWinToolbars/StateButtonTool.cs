@@ -1,10 +1,15 @@
-// Stand-in for Infragistics.Win.UltraWinToolbars.StateButtonTool: a button tool that stays pressed
-// (Checked) or not; a click toggles it.
+// Stand-in for Infragistics.Win.UltraWinToolbars.StateButtonTool: a button that stays pressed or not
+// (Checked); a click toggles it before the manager raises ToolClick.
 
 namespace Infragistics.Win.UltraWinToolbars
 {
-    public class StateButtonTool : ButtonTool
+    public class StateButtonTool : ToolBase
     {
+        public StateButtonTool(string key) : base(key)
+        {
+        }
+
+        /// <summary>optionSetKey names the group of state buttons of which one is checked; the tools here form no groups.</summary>
         public StateButtonTool(string key, string optionSetKey) : base(key)
         {
         }
