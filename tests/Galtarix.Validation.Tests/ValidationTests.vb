@@ -44,6 +44,9 @@ Public Class ValidationTests
         Using frm As New frmValidation()
             frm.SetProject(_project)
             frm.ValidateDoc(_invoice, doc)
+            ' Shown as the program shows it: Load reads the Insert key (not toggled here: insert mode).
+            frm.Show()
+            Assert.True(Find(Of ctlValidation)(frm, "CtlValidation1").InsertMode)
             Dim number As TextBox = Find(Of TextBox)(frm, "InvoiceNumber")
             Assert.Equal("4711", number.Text)
 
