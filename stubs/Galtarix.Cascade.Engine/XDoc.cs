@@ -1,9 +1,10 @@
 // Stand-in for the native document engine: the document (Galtarix.Cascade.XDoc.CscXDocumentClass), its source files
 // and pages, its fields, and the folder (CscXFolderClass) with its document infos and sub-folders. A document made
 // from image files has one page per page of each image (read with System.Drawing; a PDF's pages are counted from its
-// page objects); fields keep their values and raise the document's change events; documents and folders are saved to
-// and loaded from the stand-in's own XML file (EngineFile), a folder's documents each in its own file. OCR, locating
-// and extraction are the engine's work: pages get no text and fields no value that was not set.
+// page objects), and a page gives its image; fields keep their values and raise the document's change events;
+// documents and folders are saved to and loaded from the stand-in's own XML file (EngineFile), a folder's documents
+// each in its own file. OCR, locating and extraction are the engine's work: pages get no text and fields no value
+// that was not set.
 using System;
 using System.Drawing;
 using System.Drawing.Imaging;
@@ -224,6 +225,35 @@ namespace Galtarix.Cascade.Engine
             page.Values["GUID"] = Guid.NewGuid().ToString("B").ToUpperInvariant();
             return page;
         }
+    }
+
+    internal partial class CscCDocPageClass
+    {
+        private ICscImage image;
+
+        /// <summary>The page's image, read on first use from its page of its source file (a multi-page TIFF's frame)
+        /// into the engine's image object (Galtarix.Cascade.Image's CscImageClass, which callers also take as
+        /// CscImage). A page that is no image (of a PDF or a text) has none here: there is no renderer.</summary>
+        public override ICscImage GetImage()
+        {
+            if (image == null && !string.IsNullOrEmpty(SourceFileName))
+            {
+                var loaded = new Galtarix.Cascade.Image.CscImageClass();
+                try
+                {
+                    loaded.Load(SourceFileName, PageIndexInSourceFile);
+                    image = loaded;
+                }
+                catch (Exception e) when (e is OutOfMemoryException || e is ArgumentException || e is ExternalException)
+                {
+                }
+            }
+            return image;
+        }
+
+        public override bool IsImageLoaded => image != null;
+
+        public override void UnloadImage() => image = null;
     }
 
     internal partial class CscXDocInfoClass

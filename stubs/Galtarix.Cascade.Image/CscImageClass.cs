@@ -1,5 +1,7 @@
 // Stand-in for the native engine's image coclass (Galtarix.Cascade.Image.CscImageClass): a plain managed
-// image over System.Drawing, so that code creating a CscImage runs under Mono. Only what callers use.
+// image over System.Drawing, so that code creating a CscImage runs under Mono. As the engine's image object, it is
+// also the document model's ICscImage, which a page's GetImage gives (the engine stand-in's pages hand out one).
+// Only what callers use.
 namespace Galtarix.Cascade.Image
 {
     using System;
@@ -9,7 +11,7 @@ namespace Galtarix.Cascade.Image
     using System.Runtime.InteropServices;
     using Galtarix.Cascade.XDoc;
 
-    public class CscImageClass : CscImage, ICscImageBitmap
+    public class CscImageClass : CscImage, ICscImageBitmap, Galtarix.Cascade.XDoc.ICscImage
     {
         private Bitmap bitmap;
         private string fileName = string.Empty;

@@ -296,21 +296,25 @@ namespace Galtarix.Memphis.Viewer
         {
             pageBitmap?.Dispose();
             pageBitmap = null;
-            string file = (document as ICscImage)?.Filename;
-            if (!string.IsNullOrEmpty(file) && System.IO.File.Exists(file))
+            var image = document as ICscImage;
+            if (image != null)
             {
+                // An image is one page: its own pixels (a page's image, or one changed in memory) are shown, taken
+                // as a GDI bitmap of it and handed back. An image without pixels is shown as nothing.
                 try
                 {
-                    using (var source = Image.FromFile(file))
+                    IntPtr handle = image.GetHbitmap();
+                    try
                     {
-                        if (displayPage > 0 && displayPage < source.GetFrameCount(System.Drawing.Imaging.FrameDimension.Page))
-                            source.SelectActiveFrame(System.Drawing.Imaging.FrameDimension.Page, displayPage);
-                        pageBitmap = new Bitmap(source);
+                        pageBitmap = Image.FromHbitmap(handle);
+                    }
+                    finally
+                    {
+                        image.DeleteHbitmap(handle);
                     }
                 }
-                catch (Exception ex) when (ex is OutOfMemoryException || ex is ArgumentException || ex is System.Runtime.InteropServices.ExternalException)
+                catch (InvalidOperationException)
                 {
-                    // A file that GDI+ cannot read is shown as a blank page of the image's size.
                 }
             }
             Redraw();

@@ -80,6 +80,28 @@ namespace Galtarix.Cascade.Engine.Tests
         }
 
         [Fact]
+        public void Page_GivesItsFrameOfAMultiPageTiff_AsTheEngineImage_AndATextPageNone()
+        {
+            // A Group 4 TIFF of two pages, 120x80 and 60x40 (libgdiplus reads multi-page TIFFs but cannot write them).
+            string tiff = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TwoPages.tif");
+            string text = Path.Combine(folder, "notes.txt");
+            File.WriteAllText(text, "no image");
+            var document = new CscXDocumentClass();
+            document.CDoc.SourceFiles.AppendFile(tiff, "TIFF");
+            document.CDoc.SourceFiles.AppendFile(text, "TEXT");
+            var page = document.CDoc.Pages.ItemByIndex(1);
+
+            var image = (Galtarix.Cascade.Image.CscImage)page.GetImage();
+
+            Assert.Equal(new[] { 60, 40 }, new[] { image.Width, image.Height });
+            Assert.Equal(tiff, image.Filename);
+            Assert.True(page.IsImageLoaded);
+            page.UnloadImage();
+            Assert.False(page.IsImageLoaded);
+            Assert.Null(document.CDoc.Pages.ItemByIndex(2).GetImage());
+        }
+
+        [Fact]
         public void XFolder_WithTwoDocuments_IsSavedAndLoaded()
         {
             var xFolder = new CscXFolderClass();
