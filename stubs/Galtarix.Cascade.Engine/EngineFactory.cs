@@ -26,6 +26,12 @@ namespace Galtarix.Cascade.Engine
             object standIn = Create(new Guid(clsid));
             if (standIn == null) return IntPtr.Zero;
             IntPtr unknown = Marshal.GetIUnknownForObject(standIn);
+            // Mono registers an object for finalization when it makes its COM interface (CCW), and frees that
+            // interface when it finalizes the object. When an application domain unloads, Mono finalizes every
+            // object of it, in no set order: the program's wrapper (held in a static, for example) could then
+            // release the interface after it was freed, which crashed the process. Without that finalization the
+            // interface stays valid until the wrapper lets it go (its small native record is not reclaimed).
+            GC.SuppressFinalize(standIn);
             Guid interfaceId = new Guid(iid);
             IntPtr result;
             int hr = Marshal.QueryInterface(unknown, ref interfaceId, out result);

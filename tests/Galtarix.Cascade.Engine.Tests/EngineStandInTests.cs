@@ -125,6 +125,18 @@ namespace Galtarix.Cascade.Engine.Tests
             Assert.Equal(loaded.FileName, loaded.DocInfos[0].XDocument.ParentFolder.FileName);
         }
 
+        /// <summary>Held until the test domain unloads, as a program's static holds an engine object.</summary>
+        private static CscProject keptProject;
+
+        /// <summary>The test host must exit cleanly after it: the created object's wrapper is released when the
+        /// domain unloads, after Mono has let go of everything else in it.</summary>
+        [Fact]
+        public void AProjectKeptInAStatic_StaysUsableUntilTheDomainUnloads()
+        {
+            keptProject = new CscProjectClass();
+            Assert.Equal("Invoice", keptProject.AddClass("Invoice", "").Name);
+        }
+
         [Fact]
         public void Licensing_ActivationIsRefused()
         {

@@ -71,8 +71,6 @@ Public Class LookupDialogTests
                 Find(Of Button)(dlg, "btnCancel").PerformClick()
             End Sub)
 
-        ' An engine object that a static still holds when the test host unloads crashes the stand-in's release.
-        DBLookupSQL.Database = Nothing
         Assert.Null(none)
         Assert.Equal({"Vendor search"}, messages.ToArray())
         Assert.Empty(records)
