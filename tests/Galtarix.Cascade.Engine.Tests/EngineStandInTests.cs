@@ -83,7 +83,7 @@ namespace Galtarix.Cascade.Engine.Tests
         public void Page_GivesItsFrameOfAMultiPageTiff_AsTheEngineImage_AndATextPageNone()
         {
             // A Group 4 TIFF of two pages, 120x80 and 60x40 (libgdiplus reads multi-page TIFFs but cannot write them).
-            string tiff = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TwoPages.tif");
+            string tiff = Path.Combine(Path.GetDirectoryName(typeof(EngineStandInTests).Assembly.Location), "TwoPages.tif");
             string text = Path.Combine(folder, "notes.txt");
             File.WriteAllText(text, "no image");
             var document = new CscXDocumentClass();
