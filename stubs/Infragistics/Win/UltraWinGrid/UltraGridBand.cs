@@ -20,5 +20,11 @@ namespace Infragistics.Win.UltraWinGrid
         public bool ColHeadersVisible { get; set; } = true;
 
         internal UltraGridLayout Layout { get; set; }
+
+        /// <summary>Adds an item to the end of the bound list and returns its row.</summary>
+        public UltraGridRow AddNew()
+        {
+            return Layout.Grid.AddNewRow();
+        }
     }
 }

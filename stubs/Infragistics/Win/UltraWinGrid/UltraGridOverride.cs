@@ -40,6 +40,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         public DefaultableBoolean WrapHeaderText { get; set; }
 
+        public DefaultableBoolean AllowRowFiltering { get; set; }
+
         public DefaultableBoolean AllowGroupBy { get; set; }
 
         public AllowColMoving AllowColMoving { get; set; }

@@ -6,10 +6,10 @@ namespace Infragistics.Win.UltraWinToolbars
     {
         Default,
         None,
-        Hidden,
         Single,
         Double,
         Standard,
-        Office2007
+        Office2007,
+        Hidden
     }
 }

@@ -22,7 +22,8 @@ namespace Infragistics.Win.UltraWinToolbars
             get { return Tools; }
         }
 
-        public DockedPosition DockedPosition { get; set; }
+        /// <summary>The side of the form whose dock area shows the toolbar.</summary>
+        public DockedPosition DockedPosition { get; set; } = DockedPosition.Top;
 
         public int DockedColumn { get; set; }
 
