@@ -1,0 +1,92 @@
+Imports Galtarix.Capture.BatchData
+Imports Galtarix.Capture.KBModule
+Imports Galtarix.Mailroom.NewSamples.NewSamples
+Imports Galtarix.Transformation.Shared
+
+<Collection("Capture host")>
+Public Class OnlineLearningServerTests
+
+    Private ReadOnly _host As LearningInstallation
+    Private ReadOnly _events As New List(Of String)
+
+    Public Sub New(host As LearningInstallation)
+        _host = host
+    End Sub
+
+    ''' <summary>
+    ''' The server as its host starts it: with the product's OEM object handed in (the host has checked the licence),
+    ''' logged in to the capture host as the knowledge-base learning module, reporting off; its events recorded.
+    ''' </summary>
+    Private Function LoggedInServer() As OnlineLearningServer
+        Dim server As New OnlineLearningServer(New Galtarix.OEM.Product.KBModuleServer(), "")
+        Dim failure As Exception = Nothing
+        Assert.True(server.Login(failure, False, "", "", False), If(failure Is Nothing, "", failure.ToString()))
+        AddHandler server.BatchOpen, Sub(name, batchClass) _events.Add("open " & name & " " & batchClass)
+        AddHandler server.NumberOfDocuments, Sub(count, done) _events.Add(done & "/" & count)
+        AddHandler server.BatchClosed, Sub(terminate, text) _events.Add("closed, stop " & terminate)
+        Return server
+    End Function
+
+    Private Sub ProcessQueuedBatches()
+        Dim server As OnlineLearningServer = LoggedInServer()
+        Try
+            server.ProcessBatch(0)
+        Finally
+            server.Logout()
+            server.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Function OpensInModule(moduleId As String, batchId As Integer) As Boolean
+        Using manager As New ACBatchManager(moduleId, "Tests", "1.0")
+            manager.LoginToRuntimeSession(False, "", "")
+            Return manager.BatchOpenById(batchId)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub CorrectedDocumentsOfAQueuedBatchAreLearnedAndTheBatchGoesOnToExport()
+        Dim batchId As Integer = _host.QueueCorrectedBatch("Invoices", "Monday")
+
+        ProcessQueuedBatches()
+
+        Assert.Equal({"open Monday Invoices", "0/2", "1/2", "2/2", "closed, stop False"}, _events)
+        Assert.Equal(2, New NewSamplesDocSet(New TerminateWaitingSignal()).CountAllGenericSamples(_host.OnlineLearningPath))
+        Assert.True(OpensInModule("LCI.Export", batchId))
+    End Sub
+
+    <Fact>
+    Public Sub BatchWhoseProjectIsNotPublishedGoesToQualityControl()
+        Dim batchId As Integer = _host.QueueCorrectedBatch("Orders", "Tuesday")
+
+        ProcessQueuedBatches()
+
+        Assert.Equal({"open Tuesday Orders", "closed, stop False"}, _events)
+        Assert.True(OpensInModule("LCI.QC", batchId))
+    End Sub
+
+    <Fact>
+    Public Sub StopDuringLearningSuspendsTheBatchAfterTheCurrentDocument()
+        Dim batchId As Integer = _host.QueueCorrectedBatch("Invoices", "Wednesday")
+        Dim server As OnlineLearningServer = LoggedInServer()
+        AddHandler server.NumberOfDocuments, Sub(count, done) If done = 1 Then OnlineLearningServer.StopBatch()
+        Try
+            server.ProcessBatch(0)
+        Finally
+            OnlineLearningServer.Terminate = False
+            server.Logout()
+            server.Dispose()
+        End Try
+
+        Assert.Equal({"open Wednesday Invoices", "0/2", "1/2", "closed, stop True"}, _events)
+        ' Suspended in the learning module's queue, where the module opens it by ID.
+        Assert.True(OpensInModule("LCI.KBModule", batchId))
+    End Sub
+
+    <Fact>
+    Public Sub WithoutAnOemTheServerLoadsTheLicenceAndStopsWhereThereIsNone()
+        Dim failure = Assert.Throws(Of Exception)(Function() New OnlineLearningServer())
+        Assert.Equal("OEM initialization failed!", failure.Message)
+    End Sub
+
+End Class
