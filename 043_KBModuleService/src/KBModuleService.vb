@@ -24,7 +24,7 @@ Public Class KBModuleService
     ''' <summary>
     ''' The 3DES key and IV (base64, "key|IV", as modEncryption.CreateKey gives them) that PasswordAC is encrypted with.
     ''' </summary>
-    Const SECKEY = "D3laxsZEs0nFbUdugfrDwfJIotNzCy42|8JOybHCcaEo="
+    Const SECKEY = "YOUR_ENCRYPTION_KEY"
 
 
     Private components As System.ComponentModel.IContainer
