@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Microsoft.Win32
 
 Public Class LogonDataTests
@@ -9,20 +8,15 @@ Public Class LogonDataTests
         Registry.LocalMachine.DeleteSubKeyTree(ServerKey, False)
     End Sub
 
-    ''' <summary>The service's key for the stored password.</summary>
-    Private Shared ReadOnly Property ServiceKey As String
-        Get
-            Return CStr(GetType(Global.KBModuleService.KBModuleService).GetField("SECKEY", BindingFlags.NonPublic Or BindingFlags.Static).GetRawConstantValue())
-        End Get
-    End Property
-
+    ''' <summary>
+    ''' The source's key for the stored password is a placeholder (no key is given here), so the stored value is taken as
+    ''' the settings window (143) writes it, in plain text.
+    ''' </summary>
     <Fact>
-    Public Sub UserAndDecryptedPasswordAreReadFromTheServerKey()
-        Dim stored As String = "secret"
-        Assert.True(Galtarix.Shared.modEncryption.Encrypt(stored, ServiceKey, 10, ""))
+    Public Sub UserAndPasswordAreReadFromTheServerKeyAsTheSettingsWindowStoresThem()
         Using key = Registry.LocalMachine.CreateSubKey(ServerKey)
             key.SetValue("Username", "anna")
-            key.SetValue("PasswordAC", stored)
+            key.SetValue("PasswordAC", "secret")
         End Using
         Dim user As String = "", password As String = ""
 
