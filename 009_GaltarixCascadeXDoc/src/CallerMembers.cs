@@ -575,6 +575,18 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int TimeSpan { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
+    public partial interface ICscUsrStatistics
+    {
+        [DispId(1)]
+        int Count { get; }
+    }
+
+    public partial class CscUsrStatisticsClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
     public partial interface ICscXDocAnchorZones
     {
         [DispId(6)]

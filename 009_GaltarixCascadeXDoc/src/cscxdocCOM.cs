@@ -135,7 +135,7 @@ namespace Galtarix.Cascade.XDoc
 	[Guid("7F219314-8864-4EDB-A936-9F8DB5B4CC81")]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
-	public class CscUsrStatisticsClass : CscUsrStatistics, ICscUsrStatistics
+	public partial class CscUsrStatisticsClass : CscUsrStatistics, ICscUsrStatistics
 	{
 		//
 		// Summary:

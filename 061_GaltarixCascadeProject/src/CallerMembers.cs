@@ -2596,7 +2596,7 @@ namespace Galtarix.Cascade.Project
         CscContentTrainingType ContentTrainingType { get; }
 
         [DispId(368)]
-        object CorrectionSettings { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscCorrectionSettings CorrectionSettings { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(369)]
         CscCountrySettings CountrySettings { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2786,7 +2786,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscContentTrainingType ContentTrainingType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(368)]
-        public virtual extern object CorrectionSettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscCorrectionSettings CorrectionSettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(369)]
         public virtual extern CscCountrySettings CountrySettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }

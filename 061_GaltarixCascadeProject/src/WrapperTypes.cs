@@ -109,6 +109,26 @@ namespace Galtarix.Cascade.Project
     {
     }
 
+    [ComImport, Guid("0C80148D-8730-3B0D-AC26-C6068FCA189E"), CoClass(typeof(CscCorrectionSettingsClass))]
+    public partial interface CscCorrectionSettings : ICscCorrectionSettings
+    {
+    }
+
+    /// <summary>The project's correction settings (the loader reads the order in which fields are loaded).</summary>
+    [ComImport, Guid("A9988C39-7377-3F81-A80B-F19183896EB9"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface ICscCorrectionSettings
+    {
+        [DispId(1)]
+        CscCorrectionLoadOrder LoadingOrder { get; [param: In] set; }
+    }
+
+    [ComImport, Guid("20A509DA-06D7-3EED-8C6D-D3DADC47CB7D"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscCorrectionSettingsClass : ICscCorrectionSettings, CscCorrectionSettings
+    {
+        [DispId(1)]
+        public virtual extern CscCorrectionLoadOrder LoadingOrder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
     [ComImport, Guid("9266875A-2E72-48F7-97E6-A7A59A045C46"), CoClass(typeof(CscCountrySettingsClass))]
     public partial interface CscCountrySettings : ICscCountrySettings
     {

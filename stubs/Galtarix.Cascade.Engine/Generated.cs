@@ -353,6 +353,14 @@ namespace Galtarix.Cascade.Engine
         public virtual void Rename(string OldName, string NewName) { var args = new object[] { OldName, NewName }; Call("Rename", args); }
     }
 
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscCorrectionSettingsClass.</summary>
+    internal partial class CscCorrectionSettingsClass : CscCorrectionSettingsClassBase { }
+
+    internal abstract class CscCorrectionSettingsClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscCorrectionSettings, global::Galtarix.Cascade.Project.CscCorrectionSettings
+    {
+        public virtual global::Galtarix.Cascade.Project.CscCorrectionLoadOrder LoadingOrder { get { return Get<global::Galtarix.Cascade.Project.CscCorrectionLoadOrder>("LoadingOrder"); } set { Set("LoadingOrder", value); } }
+    }
+
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscCountrySettingClass.</summary>
     internal partial class CscCountrySettingClass : CscCountrySettingClassBase { }
 
@@ -1898,7 +1906,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscConnections Connections { get { return Child<global::Galtarix.Cascade.Project.CscConnections>("Connections", () => new CscConnectionsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscContentClassificationType ContentClassificationType { get { return Get<global::Galtarix.Cascade.Project.CscContentClassificationType>("ContentClassificationType"); } }
         public virtual global::Galtarix.Cascade.Project.CscContentTrainingType ContentTrainingType { get { return Get<global::Galtarix.Cascade.Project.CscContentTrainingType>("ContentTrainingType"); } }
-        public virtual object CorrectionSettings { get { return Get<object>("CorrectionSettings"); } }
+        public virtual global::Galtarix.Cascade.Project.CscCorrectionSettings CorrectionSettings { get { return Child<global::Galtarix.Cascade.Project.CscCorrectionSettings>("CorrectionSettings", () => new CscCorrectionSettingsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscCountrySettings CountrySettings { get { return Child<global::Galtarix.Cascade.Project.CscCountrySettings>("CountrySettings", () => new CscCountrySettingsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscDatabases Databases { get { return Child<global::Galtarix.Cascade.Project.CscDatabases>("Databases", () => new CscDatabasesClass()); } }
         public virtual string DefaultAmountFormatter { get { return Get<string>("DefaultAmountFormatter"); } }
@@ -2840,8 +2848,10 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscUsrStatisticsClass.</summary>
     internal partial class CscUsrStatisticsClass : CscUsrStatisticsClassBase { }
 
-    internal abstract class CscUsrStatisticsClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscUsrStatistics, global::Galtarix.Cascade.XDoc.CscUsrStatistics
+    internal abstract class CscUsrStatisticsClassBase : EngineCollection, global::Galtarix.Cascade.XDoc.ICscUsrStatistics, global::Galtarix.Cascade.XDoc.CscUsrStatistics
     {
+        protected override object NewItem() => new CscUsrStatisticClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscUsrStatistic Item(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscUsrStatistic>("Item", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.XDoc.CscUsrStatistic pVal) { var args = new object[] { pVal }; Call("Add", args); }
         public virtual void Update(int Index, global::Galtarix.Cascade.XDoc.CscUsrStatistic pVal) { var args = new object[] { Index, pVal }; Call("Update", args); }
@@ -5040,6 +5050,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("2B6D2D9D-EC97-3107-812B-6A07A41568ED"), "Galtarix.Cascade.Engine.CscCollectionClass" },
             { new Guid("6CF3213A-0E35-4584-98D0-8C6699B71D89"), "Galtarix.Cascade.Engine.CscConnectionClass" },
             { new Guid("54E31635-8040-3FE0-B4B1-A68656609976"), "Galtarix.Cascade.Engine.CscConnectionsClass" },
+            { new Guid("20A509DA-06D7-3EED-8C6D-D3DADC47CB7D"), "Galtarix.Cascade.Engine.CscCorrectionSettingsClass" },
             { new Guid("0ADA6A32-9D71-4E04-8B59-4C284A6B193D"), "Galtarix.Cascade.Engine.CscCountrySettingClass" },
             { new Guid("9266875A-2E72-48F7-97E6-A7A59A045C46"), "Galtarix.Cascade.Engine.CscCountrySettingsClass" },
             { new Guid("4A8914B5-F505-41D2-B9CE-12CAD4755E21"), "Galtarix.Cascade.Engine.CscDatabaseClass" },

@@ -4,7 +4,7 @@
 // page objects), and a page gives its image; fields keep their values and raise the document's change events;
 // documents and folders are saved to and loaded from the stand-in's own XML file (EngineFile), a folder's documents
 // each in its own file. OCR, locating and extraction are the engine's work: pages get no text and fields no value
-// that was not set.
+// that was not set. A document info's fields to correct are its document's fields that hold a rejected character.
 using System;
 using System.Drawing;
 using System.Drawing.Imaging;
@@ -292,6 +292,18 @@ namespace Galtarix.Cascade.Engine
         }
 
         public override CscXDocument CscXDocument => XDocument;
+
+        /// <summary>The names of the fields to correct: the document's fields that hold a rejected character.</summary>
+        private string[] CorrectionFields()
+        {
+            var fields = XDocument.Fields;
+            return Enumerable.Range(0, fields.Count).Select(i => fields[i])
+                .Where(f => Enumerable.Range(0, f.Chars.Count).Any(j => f.Chars[j].IsRejected)).Select(f => f.Name).ToArray();
+        }
+
+        public override int CorrectionFieldsCount => CorrectionFields().Length;
+
+        public override string get_CorrectionField(int Index) => CorrectionFields()[Index];
 
         public override bool IsDocumentLoaded => Values.ContainsKey("XDocument") && Values["XDocument"] != null;
 

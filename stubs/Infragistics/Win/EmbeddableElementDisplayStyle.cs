@@ -5,6 +5,7 @@ namespace Infragistics.Win
     public enum EmbeddableElementDisplayStyle
     {
         Default,
-        OfficeXP
+        OfficeXP,
+        VisualStudio2005
     }
 }

@@ -1,6 +1,8 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraTextEditor: a text editor on the plain WinForms
 // TextBox (Text, PasswordChar, Enabled are the TextBox's own). Leaving it raises BeforeExitEditMode;
-// a handler that cancels keeps the focus in the editor.
+// a handler that cancels keeps the focus in the editor. Value is the text (set from any value), and
+// ValueChanged is raised when the text changes.
+using System;
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -11,6 +13,20 @@ namespace Infragistics.Win.UltraWinEditors
         public event BeforeExitEditModeEventHandler BeforeExitEditMode;
 
         public Appearance Appearance { get; set; } = new Appearance();
+
+        public event EventHandler ValueChanged;
+
+        public object Value
+        {
+            get { return Text; }
+            set { Text = Convert.ToString(value); }
+        }
+
+        protected override void OnTextChanged(EventArgs e)
+        {
+            base.OnTextChanged(e);
+            ValueChanged?.Invoke(this, EventArgs.Empty);
+        }
 
         protected override void OnValidating(CancelEventArgs e)
         {

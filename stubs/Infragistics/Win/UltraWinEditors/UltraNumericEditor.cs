@@ -1,0 +1,42 @@
+// Stand-in for Infragistics.Win.UltraWinEditors.UltraNumericEditor: a number editor on the plain WinForms
+// NumericUpDown (whole numbers between MinValue and MaxValue; Value, ValueChanged). The input mask, prompt
+// character and spin-button style are kept as set.
+using System;
+using System.ComponentModel;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinEditors
+{
+    public class UltraNumericEditor : NumericUpDown
+    {
+        public UltraNumericEditor()
+        {
+            Maximum = int.MaxValue;
+            Minimum = int.MinValue;
+        }
+
+        public object MaxValue
+        {
+            get { return Maximum; }
+            set { Maximum = Convert.ToDecimal(value); }
+        }
+
+        public object MinValue
+        {
+            get { return Minimum; }
+            set { Minimum = Convert.ToDecimal(value); }
+        }
+
+        public new object Value
+        {
+            get { return base.Value; }
+            set { base.Value = Math.Max(Minimum, Math.Min(Maximum, Convert.ToDecimal(value))); }
+        }
+
+        public string MaskInput { get; set; }
+
+        public char PromptChar { get; set; }
+
+        public ButtonDisplayStyle SpinButtonDisplayStyle { get; set; }
+    }
+}
