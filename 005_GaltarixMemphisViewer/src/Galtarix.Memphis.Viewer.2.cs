@@ -238,6 +238,8 @@ namespace Galtarix.Memphis.Viewer {
     MpsAppearanceFlat = 0,
     
     MpsAppearance3D = 1,
+    // Further names that callers use.
+    mpsFlat = MpsAppearanceFlat,
   }
   
   public enum MpsViewBorderStyle {
@@ -245,6 +247,9 @@ namespace Galtarix.Memphis.Viewer {
     MpsNoBorder = 0,
     
     MpsBorderFixedSingle = 1,
+    // Further names that callers use.
+    mpsNoBorder = MpsNoBorder,
+    mpsBorderStyleNone = MpsNoBorder,
   }
   
   /// <summary>

@@ -24,7 +24,10 @@ namespace Galtarix.Memphis.Viewer
         MPSBestFit,
         MPSFitToWidth,
         MPSFitToHeight,
-        MPSCustomZoom
+        MPSCustomZoom,
+        // Further names that callers use.
+        MPS_ZOOM_FIT_VIEW = MPSBestFit,
+        MPS_ZOOM_FIXED = MPSCustomZoom
     }
 
     /// <summary>

@@ -276,12 +276,18 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(6)]
         int Count { get; }
+
+        [DispId(0)]
+        string this[[In] int Index] { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial class CscDocumentReviewRuleFailuresClass
     {
         [DispId(6)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern string this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscFieldStatistic
@@ -1485,7 +1491,7 @@ namespace Galtarix.Cascade.XDoc
         CscXDocInfoInitMode InitMode { get; }
 
         [DispId(84)]
-        object IsClassificationUnconfident { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool IsClassificationUnconfident { get; }
 
         [DispId(85)]
         bool IsDocumentLoaded { get; }
@@ -1599,7 +1605,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocInfoInitMode InitMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(84)]
-        public virtual extern object IsClassificationUnconfident { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern bool IsClassificationUnconfident { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(85)]
         public virtual extern bool IsDocumentLoaded { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -3374,7 +3380,7 @@ namespace Galtarix.Cascade.XDoc
         void Save();
 
         [DispId(29)]
-        void SaveAs([In, MarshalAs(UnmanagedType.BStr)] string NewFilename);
+        void SaveAs([In, MarshalAs(UnmanagedType.BStr)] string NewFilename, [In] bool Arg2 = false);
 
         [DispId(30)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -3510,7 +3516,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern void Save();
 
         [DispId(29), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        public virtual extern void SaveAs([In, MarshalAs(UnmanagedType.BStr)] string NewFilename);
+        public virtual extern void SaveAs([In, MarshalAs(UnmanagedType.BStr)] string NewFilename, [In] bool Arg2 = false);
 
         [DispId(30), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4153,5 +4159,48 @@ namespace Galtarix.Cascade.XDoc
         [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 
         public virtual extern event _ICscXDocumentEvents_DocumentValidateExecutedEventHandler DocumentValidateExecuted;
+    }
+}
+
+namespace Galtarix.Cascade.XDoc
+{
+    using System.Runtime.CompilerServices;
+    using System.Runtime.InteropServices;
+
+    // The forced-valid state of document review on a document and on a folder, as the review sets it.
+    public partial interface ICscXDocument
+    {
+        [DispId(44)]
+        string DocumentReviewForceValidReason { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(45)]
+        void SetDocumentReviewForceValid([In] bool ForceValid);
+    }
+
+    public partial class CscXDocumentClass
+    {
+        [DispId(44)]
+        public virtual extern string DocumentReviewForceValidReason { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(45), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void SetDocumentReviewForceValid([In] bool ForceValid);
+    }
+
+    public partial interface ICscXFolder
+    {
+        [DispId(41)]
+        string DocumentReviewForceValidReason { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(42)]
+        void SetDocumentReviewForceValid([In] bool ForceValid);
+    }
+
+    public partial class CscXFolderClass
+    {
+        [DispId(41)]
+        public virtual extern string DocumentReviewForceValidReason { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(42), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void SetDocumentReviewForceValid([In] bool ForceValid);
     }
 }

@@ -170,7 +170,13 @@ namespace Galtarix.Cascade.XDoc {
         cscIFJPEG = CscImgFileFormatJPG,
         cscIFNone = CscImgFileFormatUnknown,
         cscImageFileFormatTIFF = CscImgFileFormatTIFFFaxG4,
-        cmpATFFN_TIFF_ANY = CscImgFileFormatTIFFFaxG4
+        cmpATFFN_TIFF_ANY = CscImgFileFormatTIFFFaxG4,
+        // The TIFF formats that document review tells apart, each on a TIFF format of its own.
+        eCscImageFileFormatTIFF_1D = CscImgFileFormatTIFFFaxG3,
+        eCscImageFileFormatTIFF_2D = CscImgFileFormatTIFFRLE,
+        eCscImageFileFormatTIFF_GIV = CscImgFileFormatTIFFPACKBITS,
+        eCscImageFileFormatTIFF_JPEG_411 = CscImgFileFormatTIFFJPG,
+        eCscImageFileFormatTIFF_JPEG_422 = CscImgFileFormatTIFFOJPG
     }
     
     public enum CscCDocSourceFileType {
@@ -229,7 +235,8 @@ namespace Galtarix.Cascade.XDoc {
         eTable = CscFieldTypeTable,
         CscExtractionFT_Table = CscFieldTypeTable,
         CscExtractionFT_Field = CscFieldTypeSimpleField,
-        CscExtractionFT_Document = eDocumentField
+        CscExtractionFT_Document = eDocumentField,
+        CscExtractionFT_Word = 9
     }
     
     public enum CscExtractionSubFieldType {

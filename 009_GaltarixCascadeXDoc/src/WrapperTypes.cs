@@ -955,6 +955,22 @@ namespace Galtarix.Cascade.XDoc
         void ReplaceSourceFile([In, MarshalAs(UnmanagedType.BStr)] string path, [In, MarshalAs(UnmanagedType.BStr)] string FileType, [In] int PageIndex, [In] int PageOffsetInMulitTIFF);
     }
 
+    /// <summary>The settings of the conversion of colour images to black and white (the project's ColorConversion).</summary>
+    [ComImport, Guid("D8FDFA04-9586-309B-BE81-513DEDFA1FC3"), CoClass(typeof(CscColorConversionClass))]
+    public partial interface CscColorConversion : ICscColorConversion
+    {
+    }
+
+    [ComImport, Guid("029898F1-2A95-33C4-9D56-706E16FDAB30"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscColorConversionClass : ICscColorConversion, CscColorConversion
+    {
+        [DispId(1)]
+        public virtual extern int ContrastSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(2)]
+        public virtual extern int NoiseSensitivity { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
     [ComImport, Guid("6B23EF26-7175-31E1-8D0D-F79293DD3DDD"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     public partial interface ICscColorConversion
     {

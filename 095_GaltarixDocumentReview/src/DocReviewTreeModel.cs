@@ -7,6 +7,7 @@ using System.Windows.Controls;
 using Galtarix.Cascade.Extensions;
 using Galtarix.Cascade.Project;
 using Galtarix.Cascade.XDoc;
+using Galtarix.DocumentReview.Classes;
 using Galtarix.DocumentReview.Interfaces;
 using Galtarix.DocumentReview.Properties;
 using CscXFolder = Galtarix.Cascade.XDoc.CscXFolder;

@@ -1,3 +1,4 @@
+using System.ComponentModel;
 using Galtarix.DocumentReview.Classes;
 
 namespace Galtarix.DocumentReview
@@ -8,4 +9,10 @@ namespace Galtarix.DocumentReview
     /// <param name="sender">sender.</param>
     /// <param name="e">event args.</param>
     public delegate void DocumentClassChangedInternalEventHandler(object sender, DocumentClassChangedInternalEventArgs e);
+
+    /// <summary>The class that the operator chose for a document in the tree; a handler may cancel the change.</summary>
+    public class DocumentClassChangedInternalEventArgs : CancelEventArgs
+    {
+        public string NewClassName { get; set; }
+    }
 }

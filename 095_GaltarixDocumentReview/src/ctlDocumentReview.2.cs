@@ -520,7 +520,7 @@ namespace Galtarix.DocumentReview
                     return null;
 
                 // Same order as for page-to-new-document: insert, validate rules, refresh.
-                var destNode = _treeModel.InsertDocument(result.NewXDocInfo);
+                var destNode = _treeModel.InsertDocument(destination, result.NewXDocInfo);
                 _treeModel.ValidateRules();
                 _treeModel.RefreshDoc(result.NewXDocInfo, destNode);
 

@@ -32,7 +32,7 @@ namespace Galtarix.DocumentReview
 		#region Custom Events
 
 		//Event Delegate Section
-		public delegate void SuppressRotateWarningChangedEventHandler(object sender, SuppressRotateWarningChangedEventArgs e);
+		public delegate void SuppressRotateWarningChangedEventHandler(bool suppressRotateWarning);
 
 		//Event Section
 		public event SuppressRotateWarningChangedEventHandler SuppressRotateWarningChanged;
@@ -474,7 +474,7 @@ namespace Galtarix.DocumentReview
 				// Pending annotation edits are pulled into the XDocument and saved before the page
 				// changes, so they are written against the unrotated page.
 				annotationProvider1.HideAnnotation();
-				annotationProvider1.SyncViewerToXDoc();
+				annotationProvider1.SyncViewerToXDoc(false);
 
 				// Make sure there aren't unsaved changes in the annotation component
 				HighAvailability.TryFileOperation(() => xDocInfo.XDocument.Save());
@@ -508,7 +508,7 @@ namespace Galtarix.DocumentReview
 				var bitonalImg =
 					(CscImage)xDoc.CDoc.Pages[pageIndex].GetBitonalImage(_treeModel.Project
 						.ColorConversion as CscColorConversion);
-				annotationProvider1.SyncXDocToViewer(xDoc, pageIndex, false, bitonalImg);
+				annotationProvider1.SyncXDocToViewer(xDoc, pageIndex, false, (Galtarix.Cascade.XDoc.ICscImage)bitonalImg);
 			}
 
 			return img;

@@ -520,12 +520,12 @@ namespace Galtarix.DocumentReview
 						if ( _showColorImage )
 						{
 							_docViewer.ShowPageImage( xdocInfo.XDocument, pageIndex );
-							annotationProvider1.SyncXDocToViewer( xdocInfo.XDocument, pageIndex, syncImage: false );
+							annotationProvider1.SyncXDocToViewer( xdocInfo.XDocument, pageIndex, false );
 						}
 						else
 						{
 							var image = _docViewer.ShowBitonalPageImage( xdocInfo.XDocument, pageIndex, _treeModel.Project.ColorConversion as ICscColorConversion );
-							annotationProvider1.SyncXDocToViewer( xdocInfo.XDocument, pageIndex, syncImage: false, bitonalImageSource: image );
+							annotationProvider1.SyncXDocToViewer( xdocInfo.XDocument, pageIndex, false, image );
 						}
 					}
 					else
@@ -540,7 +540,7 @@ namespace Galtarix.DocumentReview
 						var fileName = selectedNode.FileNames[ pageIndex ];
 						if ( fileName != oldFileName || _showColorImageChanged )
 						{
-							var cscImage = (CscImage)xdocInfo.XDocument.CDoc.Pages.ItemByIndex[ pageIndex ].GetImage();
+							var cscImage = (CscImage)xdocInfo.XDocument.CDoc.Pages.ItemByIndex(pageIndex).GetImage();
 
 							// If page contains a color image and user has checked Show color images,
 							// display the page as color image.
@@ -551,13 +551,13 @@ namespace Galtarix.DocumentReview
 							if ( _showColorImage || cscImage.IsBinary )
 							{
 								_docViewer.ShowPageImage( xdocInfo.XDocument, pageIndex );
-								annotationProvider1.SyncXDocToViewer( xdocInfo.XDocument, pageIndex, syncImage: false );
+								annotationProvider1.SyncXDocToViewer( xdocInfo.XDocument, pageIndex, false );
 							}
 							else
 							{
 								var image = _docViewer.ShowBitonalPageImage( xdocInfo.XDocument, pageIndex,
 									_treeModel.Project.ColorConversion as ICscColorConversion );
-								annotationProvider1.SyncXDocToViewer( xdocInfo.XDocument, pageIndex, syncImage: false, bitonalImageSource: image );
+								annotationProvider1.SyncXDocToViewer( xdocInfo.XDocument, pageIndex, false, image );
 							}
 						}
 					}
@@ -807,7 +807,7 @@ namespace Galtarix.DocumentReview
 
 		private void SetTreeSelectionType()
 		{
-			var modifierFlags = Keyboard.Modifiers;
+			var modifierFlags = System.Windows.Input.Keyboard.Modifiers;
 			var isInShiftSelectionMode = (modifierFlags & System.Windows.Input.ModifierKeys.Shift) != 0;
 			var isInCtrlSelectionMode = (modifierFlags & System.Windows.Input.ModifierKeys.Control) != 0;
 

@@ -786,7 +786,7 @@ namespace Galtarix.DocumentReview
 
             // Viewer annotations are written into the XDoc before it is saved, so the save
             // includes the latest edits.
-            annotationProvider1.SyncViewerToXDoc();
+            annotationProvider1.SyncViewerToXDoc(false);
             HighAvailability.TryFileOperation(() => selectedDocNode.XDocInfo.XDocument.Save());
 
         }

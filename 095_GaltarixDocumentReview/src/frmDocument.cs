@@ -4,8 +4,6 @@ namespace Galtarix.DocumentReview
     using System.Windows.Forms;
     using Galtarix.Memphis.Viewer;
 
-    public delegate void ViewerClosedDelegate(object sender, EventArgs e);
-
     public class frmDocument : System.Windows.Forms.Form
     {
         private System.ComponentModel.IContainer components = null;

@@ -309,10 +309,10 @@ namespace Galtarix.Cascade.Engine
         public virtual void Remove(string FieldName) { var args = new object[] { FieldName }; Call("Remove", args); }
     }
 
-    /// <summary>Stands in for engine objects behind Galtarix.Cascade.XDoc.ICscColorConversion.</summary>
+    /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscColorConversionClass.</summary>
     internal partial class CscColorConversionClass : CscColorConversionClassBase { }
 
-    internal abstract class CscColorConversionClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscColorConversion
+    internal abstract class CscColorConversionClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscColorConversion, global::Galtarix.Cascade.XDoc.CscColorConversion
     {
         public virtual int ContrastSensitivity { get { return Get<int>("ContrastSensitivity"); } set { Set("ContrastSensitivity", value); } }
         public virtual int NoiseSensitivity { get { return Get<int>("NoiseSensitivity"); } set { Set("NoiseSensitivity", value); } }
@@ -702,6 +702,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscDocumentReviewRuleFailuresClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscDocumentReviewRuleFailures, global::Galtarix.Cascade.XDoc.CscDocumentReviewRuleFailures
     {
         public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual string this[int Index] { get { return GetIndexed<string>("Item", new object[] { Index }); } }
         public virtual void Add(string Description, bool ConfirmAllowed) { var args = new object[] { Description, ConfirmAllowed }; Call("Add", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
@@ -3732,7 +3733,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int GlobalIndex { get { return Get<int>("GlobalIndex"); } }
         public virtual int IndexInFolder { get { return Get<int>("IndexInFolder"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInfoInitMode InitMode { get { return Get<global::Galtarix.Cascade.XDoc.CscXDocInfoInitMode>("InitMode"); } }
-        public virtual object IsClassificationUnconfident { get { return Get<object>("IsClassificationUnconfident"); } }
+        public virtual bool IsClassificationUnconfident { get { return Get<bool>("IsClassificationUnconfident"); } }
         public virtual bool IsDocumentLoaded { get { return Get<bool>("IsDocumentLoaded"); } }
         public virtual bool IsPageStructureReadOnly { get { return Get<bool>("IsPageStructureReadOnly"); } }
         public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
@@ -4467,6 +4468,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool Valid { get { return Get<bool>("Valid"); } set { Set("Valid", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocWords Words { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocWords>("Words", () => new CscXDocWordsClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
+        public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual void CopyPages(global::Galtarix.Cascade.XDoc.CscXDocument XDoc, int Index, int Count) { var args = new object[] { XDoc, Index, Count }; Call("CopyPages", args); }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual int GetLicensePayedCount(int VolumeData) { var args = new object[] { VolumeData }; var result = Call<int>("GetLicensePayedCount", args); return result; }
@@ -4481,10 +4483,11 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.CscXDocument Clone() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocument>("Clone", args); return result; }
         public virtual void ReplacePageSourceFile(string FullName, string Arg2, int PdfPage, int PdfPage2) { var args = new object[] { FullName, Arg2, PdfPage, PdfPage2 }; Call("ReplacePageSourceFile", args); }
         public virtual void Save() { var args = new object[] {  }; Call("Save", args); }
-        public virtual void SaveAs(string NewFilename) { var args = new object[] { NewFilename }; Call("SaveAs", args); }
+        public virtual void SaveAs(string NewFilename, bool Arg2) { var args = new object[] { NewFilename, Arg2 }; Call("SaveAs", args); }
         public virtual string SaveToString() { var args = new object[] {  }; var result = Call<string>("SaveToString", args); return result; }
         public virtual void SetFolderAccessPermission(global::Galtarix.Cascade.XDoc.CscXFolderAccessPermissions eNewVal) { var args = new object[] { eNewVal }; Call("SetFolderAccessPermission", args); }
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
+        public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_FieldTextChangedEventHandler FieldTextChanged { add { AddHandler("FieldTextChanged", value); } remove { RemoveHandler("FieldTextChanged", value); } }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_FieldStateChangedEventHandler FieldStateChanged { add { AddHandler("FieldStateChanged", value); } remove { RemoveHandler("FieldStateChanged", value); } }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_TableCellTextChangedEventHandler TableCellTextChanged { add { AddHandler("TableCellTextChanged", value); } remove { RemoveHandler("TableCellTextChanged", value); } }
@@ -4537,6 +4540,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool Valid { get { return Get<bool>("Valid"); } }
         public virtual bool Verified { get { return Get<bool>("Verified"); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
+        public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInfo GetDocInfoByGlobalIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocInfo>("GetDocInfoByGlobalIndex", args); return result; }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder GetFolderByGlobalIndex(int GlobalFolderIndex) { var args = new object[] { GlobalFolderIndex }; var result = Call<global::Galtarix.Cascade.XDoc.CscXFolder>("GetFolderByGlobalIndex", args); return result; }
@@ -4552,6 +4556,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermission(global::Galtarix.Cascade.XDoc.CscXFolderAccessPermissions eNewVal) { var args = new object[] { eNewVal }; Call("SetFolderAccessPermission", args); }
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
+        public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>
@@ -5048,6 +5053,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("2AD918B5-CF80-46B8-B009-C94F07FE7D76"), "Galtarix.Cascade.Engine.CscClassesClass" },
             { new Guid("4AC74720-73A2-4D5A-BA92-A5EE6500E850"), "Galtarix.Cascade.Engine.CscClassificationOnlineLearningClass" },
             { new Guid("2B6D2D9D-EC97-3107-812B-6A07A41568ED"), "Galtarix.Cascade.Engine.CscCollectionClass" },
+            { new Guid("029898F1-2A95-33C4-9D56-706E16FDAB30"), "Galtarix.Cascade.Engine.CscColorConversionClass" },
             { new Guid("6CF3213A-0E35-4584-98D0-8C6699B71D89"), "Galtarix.Cascade.Engine.CscConnectionClass" },
             { new Guid("54E31635-8040-3FE0-B4B1-A68656609976"), "Galtarix.Cascade.Engine.CscConnectionsClass" },
             { new Guid("20A509DA-06D7-3EED-8C6D-D3DADC47CB7D"), "Galtarix.Cascade.Engine.CscCorrectionSettingsClass" },

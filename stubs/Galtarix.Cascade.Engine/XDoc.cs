@@ -38,7 +38,7 @@ namespace Galtarix.Cascade.Engine
             Handler<_ICscXDocumentEvents_DocumentSavedEventHandler>("DocumentSaved")?.Invoke();
         }
 
-        public override void SaveAs(string NewFilename)
+        public override void SaveAs(string NewFilename, bool Arg2)
         {
             Values["FileName"] = NewFilename;
             Save();
@@ -392,7 +392,7 @@ namespace Galtarix.Cascade.Engine
         public override int IndexInFolder => (Owner as CscXFoldersClass)?.Items.IndexOf(this) ?? -1;
 
         /// <summary>The documents of the folder and its sub-folders, in order.</summary>
-        private System.Collections.Generic.IEnumerable<CscXDocInfoClass> AllDocuments() =>
+        internal System.Collections.Generic.IEnumerable<CscXDocInfoClass> AllDocuments() =>
             ((CscXDocInfosClass)DocInfos).Items.Cast<CscXDocInfoClass>()
                 .Concat(((CscXFoldersClass)Folders).Items.Cast<CscXFolderClass>().SelectMany(f => f.AllDocuments()));
 

@@ -1,7 +1,7 @@
 // Stand-in for AxMpsViewer, the ActiveX wrapper of the native document viewer control (MpsViewerClass), which no
 // file holds: a plain WinForms control, since an AxHost cannot open under Mono. It shows the page of the document
 // image it is given, its selection zones and annotation icons, and raises the viewer's events on the user's mouse
-// and key actions. Event coordinates are client pixels; zones, annotations, GetZoneAt and GetAnnotationAt use
+// and key actions; it shows a page of a document (ShowPageImage). Event coordinates are client pixels; zones, annotations, GetZoneAt and GetAnnotationAt use
 // document pixels, and Client2Doc/Doc2Client convert between the two. Only what callers use.
 namespace Galtarix.Memphis.Viewer
 {
@@ -285,6 +285,26 @@ namespace Galtarix.Memphis.Viewer
         }
 
         /// <summary>Removes the document, its zones and its annotations.</summary>
+        /// <summary>Shows a page of a document: the image of its source file at the page's place in it.</summary>
+        public void ShowPageImage(Galtarix.Cascade.XDoc.CscXDocument xdoc, int pageIndex)
+        {
+            var page = xdoc.CDoc.Pages.ItemByIndex(pageIndex);
+            document = page.GetImage();
+            displayPage = page.PageIndexInSourceFile;
+            LoadPage();
+        }
+
+        /// <summary>Shows a page of a document in black and white where the document gives it so (else as it is), and gives the image shown.</summary>
+        public Galtarix.Cascade.XDoc.ICscImage ShowBitonalPageImage(Galtarix.Cascade.XDoc.CscXDocument xdoc, int pageIndex, Galtarix.Cascade.XDoc.ICscColorConversion conversion)
+        {
+            var page = xdoc.CDoc.Pages.ItemByIndex(pageIndex);
+            var image = page.GetBitonalImage(conversion) ?? page.GetImage();
+            document = image;
+            displayPage = page.PageIndexInSourceFile;
+            LoadPage();
+            return image;
+        }
+
         public void Clear()
         {
             zones.Clear();

@@ -67,7 +67,7 @@ namespace Galtarix.DocumentReview.Classes
             // Key format is "fileHash/pageIndexInSource/annotationHash". Two pages match only if
             // the source file bytes, the page position and the annotations on that page are all
             // equal.
-            string h = ComputeHMACSHA1Hash(node.CDoc.Pages.ItemByIndex[index]) + "/" + node.CDoc.Pages.ItemByIndex[index].PageIndexInSourceFile + "/" + s;
+            string h = ComputeHMACSHA1Hash(node.CDoc.Pages[index]) + "/" + node.CDoc.Pages[index].PageIndexInSourceFile + "/" + s;
 
             return h;
         }
@@ -146,7 +146,7 @@ namespace Galtarix.DocumentReview.Classes
 
             for (int i = 0; i < node.Annotations.Count; i++)
             {
-                var a = node.Annotations.ItemByIndex[i];
+                var a = node.Annotations.ItemByIndex(i);
                 if (a.PageIndex == pageIndex)
                 {
                     // Annotations are joined with no separators. Only annotations on the requested
@@ -193,7 +193,7 @@ namespace Galtarix.DocumentReview.Classes
                 return;
 
             string pageID = null;
-            var docID = folder.DocInfos.ItemByIndex[docIndex].GetDocumentId();
+            var docID = folder.DocInfos.ItemByIndex(docIndex).GetDocumentId();
 
 
             // Because pageID is null here, a match happens only for a document-level copy.
@@ -209,8 +209,8 @@ namespace Galtarix.DocumentReview.Classes
         {
             if (ContainsData() == false)
                 return;
-            var docID = folder.DocInfos.ItemByIndex[docIndex].GetDocumentId();
-            var pageID = folder.DocInfos.ItemByIndex[docIndex].XDocument.ComputePageHMACSHA1Hash(pageIndex);
+            var docID = folder.DocInfos.ItemByIndex(docIndex).GetDocumentId();
+            var pageID = folder.DocInfos.ItemByIndex(docIndex).XDocument.ComputePageHMACSHA1Hash(pageIndex);
 
 
             if (DocumentID == docID && PageID == pageID)
