@@ -50,7 +50,51 @@ namespace Galtarix.DocumentReview.Classes
             _list.SelectionMode = System.Windows.Controls.SelectionMode.Extended;
             _list.SelectionChanged += List_SelectionChanged;
             _list.PreviewKeyDown += List_PreviewKeyDown;
+            _list.ContextMenu = CommandMenu();
             Content = _list;
+        }
+
+        /// <summary>The tree's context menu: the commands on the selected documents and pages.</summary>
+        private ContextMenu CommandMenu()
+        {
+            var menu = new ContextMenu();
+            Func<string, Action, MenuItem> item = (label, raise) =>
+            {
+                var menuItem = new MenuItem { Header = label };
+                menuItem.Click += (s, e) => raise();
+                menu.Items.Add(menuItem);
+                return menuItem;
+            };
+            var resources = Properties.Resources.ResourceManager;
+            item(resources.GetString("ChangeDocumentClassMenuItemLabel"), () => ContextMenuChangeClassSelected?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("ConfirmDocumentClassMenuItemLabel"), () => DocumentClassConfirmed?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("SplitBeforeCurrentPage"), () => SplitBeforeCurrentPage?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("MergeToPrevious"), () => MergeToPrevious?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("MergeSelected"), () => MergeSelected?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("DeleteDocumentMenuItemLabel"), () => DeleteDocument?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("DeletePageMenuItemLabel"), () => DeletePage?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("RejectMenuItemLabel"), () => RejectDocument?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("UnRejectMenuItemLabel"), () => UnRejectDocument?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("ForceMenuItemLabel"), () => (_selectedItem is DocReviewBatchNode ? ForceFolder : ForceDocument)?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("UnForceMenuItemLabel"), () => (_selectedItem is DocReviewBatchNode ? UnForceFolder : UnForceDocument)?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("CopyDocument"), () => CopyDocument?.Invoke(this, Clipboard()));
+            item(resources.GetString("CopyPage"), () => CopyPage?.Invoke(this, Clipboard()));
+            item(resources.GetString("CopyPageToNewDocument"), () => CopyPageToNewDocument?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("Paste"), () => Paste?.Invoke(this, Clipboard()));
+            item(resources.GetString("MovePageToBeginMenuItem"), () => MovePageToBegin?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("MovePageLeftMenuItem"), () => MovePageLeft?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("MovePageRightMenuItem"), () => MovePageRight?.Invoke(this, EventArgs.Empty));
+            item(resources.GetString("MovePageToEndMenuItem"), () => MovePageToEnd?.Invoke(this, EventArgs.Empty));
+            menu.Opened += (s, e) => ContextMenuOpen = true;
+            menu.Closed += (s, e) => ContextMenuOpen = false;
+            return menu;
+        }
+
+        /// <summary>The selected document and page, as the clipboard commands name them.</summary>
+        private ClipboardArgs Clipboard()
+        {
+            var document = _selectedItem as DocReviewNode;
+            return new ClipboardArgs(document == null ? -1 : document.GlobalIndex, document == null ? string.Empty : document.SelectedPageIndex.ToString());
         }
 
         #region events
