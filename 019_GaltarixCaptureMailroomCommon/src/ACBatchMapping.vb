@@ -494,7 +494,7 @@ Public Class ACBatchMapping
     ' Levels run from 0 to GetMaxFolderLevel inclusive. Each level needs an entry in the assigned
     ' folder list, or AssignedACFolderClass throws.
     For level As Integer = 0 To maxLevel
-      Dim currentFolderDef As CscFolderDef = oProject.FolderByLevel(level)
+      Dim currentFolderDef As CscFolderDef = oProject.get_FolderByLevel(level)
       Dim folderClassName = Me.AssignedACFolderClass(level)
       Dim folderMapping = GetFolderMappingByFolderClassName(folderClassName)
       Dim displayText As String
@@ -526,7 +526,7 @@ Public Class ACBatchMapping
 
     For classIndex As Integer = 0 To oProject.ClassCount - 1
 
-      Dim currentClass As CscClass = oProject.ClassByIndex(classIndex)
+      Dim currentClass As CscClass = oProject.get_ClassByIndex(classIndex)
       Dim currentResultMapping As ACResultMapping = GetResultMappingByExtractionClass(currentClass.Name)
       Dim displayText As String
 

@@ -48,8 +48,9 @@ Partial Public Class MailroomBatch
         m_oReportingSession = reportingSession
         m_bIsModuleServer = moduleType = eModuleType.Server1 OrElse moduleType = eModuleType.Server2 OrElse moduleType = eModuleType.KBModule
         m_oACBatchMapping = New ACBatchMapping(ACBatchSetup)
-        m_bPartialBatchRelease = PartialBatchRelease(BatchElement.AttributeValue(ATTRIBVAL_ModuleID))
         InitBatchStructure(m_oACBatchMapping.CSS_ExposeUniqueID)
+        ' The batch's modules are read with its structure.
+        m_bPartialBatchRelease = PartialBatchRelease(BatchElement.AttributeValue(ATTRIBVAL_ModuleID))
     End Sub
 
     ''' <summary>

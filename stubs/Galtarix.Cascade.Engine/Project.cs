@@ -41,6 +41,10 @@ namespace Galtarix.Cascade.Engine
 
         public override CscClass get_ClassByIndex(int Index) => AllClasses().ElementAt(Index);
 
+        /// <summary>The project's root folder definition (level 0) is made on first use.</summary>
+        public override CscFolderDef get_FolderByLevel(int Level) =>
+            Level == 0 ? Child<CscFolderDef>("RootFolder", () => new CscFolderDefClass()) : base.get_FolderByLevel(Level);
+
         public override CscClass AddClass(string ClassName, string ParentClassName)
         {
             if (string.IsNullOrEmpty(ClassName)) throw new ArgumentException("A class needs a name", "ClassName");
