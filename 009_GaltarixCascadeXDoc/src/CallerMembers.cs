@@ -3641,6 +3641,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(32)]
         ICscXValues XValues { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(36)]
+        void ResetDocumentSessionStatistics([In] CscXDocModuleStatistic Module);
     }
 
     public partial class CscXFolderClass
@@ -3752,6 +3755,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(32)]
         public virtual extern ICscXValues XValues { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(36)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ResetDocumentSessionStatistics([In] CscXDocModuleStatistic Module);
     }
 
     public partial interface ICscXFolderField

@@ -2661,6 +2661,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(414)]
         int LanguagesCount { get; }
+
+        [DispId(415)]
+        bool FolderingEnabled { get; }
     }
 
     public partial class CscProjectClass
@@ -2839,6 +2842,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(414)]
         public virtual extern int LanguagesCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(415)]
+        public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscProjectLicensing

@@ -820,7 +820,7 @@ namespace Galtarix.Capture.Modules
 
       InternalLog(LogLevels.logINFO_DETAILED, "BatchManagement.InitBatch", "Before creating MailroomBatch");
 
-      _mailroomBatch = new MailroomBatch(_licenseProvider, _batchManager.ActiveBatch, MailroomBatch.eModuleType.Validate,
+      _mailroomBatch = new MailroomBatch(_licenseProvider, _batchManager.ActiveBatch, MailroomBatch.eModuleType.Validation,
           false, _reportingSession);
 
       InternalLog(LogLevels.logINFO_DETAILED, "BatchManagement.InitBatch", "After creating MailroomBatch");

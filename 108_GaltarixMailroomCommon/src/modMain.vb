@@ -221,6 +221,94 @@ Public Module modMain
             message = String.Format(m_oResMgr.GetString("Info_InteractiveClosingCanceled"), what)
         End If
     End Sub
+
+    ''' <summary>
+    ''' Raises the project script's batch open event with full access to the root folder, and tells in
+    ''' modifiedInfo what the script changed (see RaiseEventBatch).
+    ''' </summary>
+    Public Sub RaiseEventBatchOpen(ByVal project As CscProject, ByVal rootFolder As Cascade.XDoc.CscXFolder, ByRef modifiedInfo As ModifiedInfo,
+                                   ByVal bMarkDocumentsModified As Boolean, ByVal bMarkFoldersModified As Boolean)
+        RaiseEventBatch(rootFolder, modifiedInfo, bMarkDocumentsModified, bMarkFoldersModified, Sub() project.RaiseEventBatchOpen(rootFolder))
+    End Sub
+
+    ''' <summary>
+    ''' Raises the project script's batch close event (in the given close mode) like RaiseEventBatchOpen.
+    ''' </summary>
+    Public Sub RaiseEventBatchClose(ByVal project As CscProject, ByVal rootFolder As Cascade.XDoc.CscXFolder, ByRef modifiedInfo As ModifiedInfo,
+                                    ByVal bMarkDocumentsModified As Boolean, ByVal bMarkFoldersModified As Boolean, ByVal closeMode As CscBatchCloseMode)
+        RaiseEventBatch(rootFolder, modifiedInfo, bMarkDocumentsModified, bMarkFoldersModified, Sub() project.RaiseEventBatchClose(rootFolder, closeMode))
+    End Sub
+
+    ''' <summary>
+    ''' Runs a script event on the batch and compares the batch before and after: documents added, removed, moved
+    ''' or with other pages change the structure; another class changes the class; a document or folder left
+    ''' modified has changed fields. Changed documents and folders are marked (XValue KTM.FieldsChanged,
+    ''' KTM.ClassChanged) where asked, so that their data is written back to the host's batch.
+    ''' </summary>
+    Private Sub RaiseEventBatch(ByVal rootFolder As Cascade.XDoc.CscXFolder, ByRef modifiedInfo As ModifiedInfo,
+                                ByVal bMarkDocumentsModified As Boolean, ByVal bMarkFoldersModified As Boolean, ByVal raiseScriptEvent As Action)
+        If rootFolder Is Nothing Then Throw New ArgumentNullException("rootFolder")
+        If modifiedInfo Is Nothing Then modifiedInfo = New ModifiedInfo()
+        Dim classesBefore As Dictionary(Of String, String) = DocumentClasses(rootFolder)
+        Dim structureBefore As String = BatchStructure(rootFolder)
+        Dim accessPermissions As UInt32 = rootFolder.GetFolderAccessPermissions()
+        rootFolder.SetFolderAccessPermissions(CUInt(Cascade.XDoc.CscXFolderAccessPermissions.CscXFolderAccessAllowAll))
+        Try
+            raiseScriptEvent()
+        Finally
+            rootFolder.SetFolderAccessPermissions(accessPermissions)
+        End Try
+
+        If BatchStructure(rootFolder) <> structureBefore Then
+            modifiedInfo.SetBatchStructureModified()
+            modifiedInfo.SetDocumentStructureModified()
+        End If
+        For Each entry In DocumentClasses(rootFolder)
+            Dim docInfo As Cascade.XDoc.CscXDocInfo = rootFolder.GetDocInfoByGlobalIndex(CInt(entry.Key.Split("|"c)(0)))
+            If classesBefore.ContainsKey(entry.Key) AndAlso classesBefore(entry.Key) <> entry.Value Then
+                modifiedInfo.SetDocumentClassChanged()
+                If bMarkDocumentsModified Then docInfo.XValues.Set("KTM.ClassChanged", "1")
+            End If
+            If docInfo.IsDocumentLoaded AndAlso docInfo.Modified Then
+                modifiedInfo.SetDocumentFieldsModified()
+                If bMarkDocumentsModified Then docInfo.XValues.Set("KTM.FieldsChanged", "1")
+            End If
+        Next
+        For i As Integer = 0 To rootFolder.GetTotalFolderCount() - 1
+            Dim folder As Cascade.XDoc.CscXFolder = rootFolder.GetFolderByGlobalIndex(i)
+            If folder.Modified Then
+                modifiedInfo.SetFoldersModified()
+                If bMarkFoldersModified Then folder.XValues.Set("KTM.FieldsChanged", "1")
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Each document's extraction class, keyed by its global index and GUID.
+    ''' </summary>
+    Private Function DocumentClasses(ByVal rootFolder As Cascade.XDoc.CscXFolder) As Dictionary(Of String, String)
+        Dim classes As New Dictionary(Of String, String)
+        For i As Integer = 0 To rootFolder.GetTotalDocumentCount() - 1
+            Dim docInfo As Cascade.XDoc.CscXDocInfo = rootFolder.GetDocInfoByGlobalIndex(i)
+            classes(i & "|" & docInfo.GUID) = docInfo.ExtractionClass
+        Next
+        Return classes
+    End Function
+
+    ''' <summary>
+    ''' The folders and documents in order, each document with its GUID and page count.
+    ''' </summary>
+    Private Function BatchStructure(ByVal rootFolder As Cascade.XDoc.CscXFolder) As String
+        Dim parts As New List(Of String)
+        For i As Integer = 0 To rootFolder.GetTotalFolderCount() - 1
+            parts.Add("F" & rootFolder.GetFolderByGlobalIndex(i).GUID)
+        Next
+        For i As Integer = 0 To rootFolder.GetTotalDocumentCount() - 1
+            Dim docInfo As Cascade.XDoc.CscXDocInfo = rootFolder.GetDocInfoByGlobalIndex(i)
+            parts.Add(docInfo.GUID & ":" & docInfo.PageCount)
+        Next
+        Return String.Join("|", parts)
+    End Function
 #End Region
 
 #Region "Shared Verify Functions"

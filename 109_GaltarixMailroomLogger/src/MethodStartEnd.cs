@@ -14,6 +14,10 @@ namespace Galtarix.Mailroom.Logger
         // The names under which 083 and 085 mark the same steps.
         MethodStart = Start,
         MethodEnd = End,
-        UnknownStep = None
+        UnknownStep = None,
+        // The names under which 088 marks them.
+        NONE = None,
+        START = Start,
+        END = End
     }
 }

@@ -14,7 +14,9 @@ namespace Galtarix.Mailroom.Reporting
         /// Tells the batch where reported action items came from; it is also written into the error
         /// log message.
         /// </summary>
-        public enum ItemSource { Unkown, BatchClose, BatchOpen, RootFolderDoFoldering };
+        public enum ItemSource { Unkown, BatchClose, BatchOpen, RootFolderDoFoldering,
+            // The name under which the modules (088) report the batch as a whole when they close it: its final values go.
+            Batch = Unkown };
 
         /// <summary>
         /// Each public entry point does nothing when the module is disabled globally or for the

@@ -20,6 +20,11 @@ namespace Galtarix.Reporting.Integration
 		Completed =			64,
 		Reserved =			128,
 		Deleted =			256,
+		// The names under which the modules (088) close a batch: passed on, suspended, rejected.
+		DS_CLOSED =			Ready,
+		DS_SUSPENDED =		Suspended,
+		DS_REJECTED =		Error,
+		DS_ERROR =			Error,
 	}
 	
 	//--------------------------------------------------

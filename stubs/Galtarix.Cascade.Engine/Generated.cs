@@ -1834,6 +1834,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int DefaultClassId { get { return Get<int>("DefaultClassId"); } }
         public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } }
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
+        public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
@@ -4359,6 +4360,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermission(global::Galtarix.Cascade.XDoc.CscXFolderAccessPermissions eNewVal) { var args = new object[] { eNewVal }; Call("SetFolderAccessPermission", args); }
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
+        public virtual void ResetDocumentSessionStatistics(global::Galtarix.Cascade.XDoc.CscXDocModuleStatistic Module) { var args = new object[] { Module }; Call("ResetDocumentSessionStatistics", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>
