@@ -2736,6 +2736,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(414)]
         int LanguagesCount { get; }
+
+        [DispId(415)]
+        bool FolderingEnabled { get; }
     }
 
     public partial class CscProjectClass
@@ -2926,6 +2929,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(414)]
         public virtual extern int LanguagesCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(415)]
+        public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscProjectLicensing
