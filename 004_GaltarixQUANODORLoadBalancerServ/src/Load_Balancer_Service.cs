@@ -51,15 +51,16 @@ namespace Galtarix.QUANODOR.LoadBalancerService {
             bool retVal;
             try
             {
-                GlobalSettings.ServiceRunningMode = QuanodorRegistryKeyHandler.ServiceRunningMode();
-                GlobalSettings.QuanodorGroupName = ConfigFile.GetQuanodorAdministratorsGroupName("QUANODORAdministrators");
+                GlobalSettings.ServiceRunningMode = QuanodorRegistryKeyReader.ServiceRunningMode();
+                GlobalSettings.QuanodorGroupName = ConfigFile.GetQuanodorAdministratorsGroupNameIfExistsOrSetDefault("QUANODORAdministrators");
                 var port = ReadLoadBalancerPortRegistry();
                 var machineName = Environment.MachineName;
                 string currentServerAddress = string.Format("net.tcp://{0}:{1}/Galtarix/QUANODOR/", machineName, port);
                 GlobalSettings.ServerAddress = currentServerAddress;
 
                 //attach the current service to the current class that implements the interfaces
-                _loadBalancerHost = new ServiceHost(typeof(LoadBalancerImpl), new Uri(currentServerAddress));
+                // (one instance for all endpoints: from the type, Mono makes one per endpoint)
+                _loadBalancerHost = new ServiceHost(new LoadBalancerImpl(), new Uri(currentServerAddress));
 
                 NetTcpBinding configurationBinding = Galtarix.QUANODOR.ConfigInterface.ConnectionHelper.CreateTcpBinding();
                 NetTcpBinding streamingBinding = Galtarix.QUANODOR.ConfigInterface.ConnectionHelper.CreateTcpBindingForStreaming();
@@ -67,6 +68,11 @@ namespace Galtarix.QUANODOR.LoadBalancerService {
                 // Only the query endpoint depends on the secure-search setting. The configuration
                 // and streaming bindings stay the same either way.
                 NetTcpBinding queryBinding = secureSearch ? Galtarix.QUANODOR.ClientInterface.ConnectionHelper.CreateSecureTcpBinding() : Galtarix.QUANODOR.ClientInterface.ConnectionHelper.CreateTcpBinding();
+
+                // Mono's net.tcp listener takes a port once per binding and serves one transfer mode, so there
+                // the three endpoints share one binding (the streaming binding is buffered under Mono).
+                if (Type.GetType("Mono.Runtime") != null)
+                    streamingBinding = queryBinding = configurationBinding;
 
                 var configurationUri = new Uri(currentServerAddress + "Configuration");
                 _loadBalancerHost.AddServiceEndpoint(typeof (IKSMSConfiguration), configurationBinding, configurationUri);
@@ -122,6 +128,8 @@ namespace Galtarix.QUANODOR.LoadBalancerService {
                 {
                     _loadBalancerHost.Abort();
                 }
+                // The host disposes no instance that it was given.
+                ((IDisposable)_loadBalancerHost.SingletonInstance).Dispose();
             }
         }
 
@@ -131,7 +139,7 @@ namespace Galtarix.QUANODOR.LoadBalancerService {
             try
             {
                 // Get the LB port of the current instance from the central registry key
-                port = QuanodorRegistryKeyHandler.Port(GlobalSettings.CurrentInstanceName);
+                port = QuanodorRegistryKeyReader.Port(GlobalSettings.CurrentInstanceName);
             }
             catch (Exception exp)
             {
@@ -157,7 +165,7 @@ namespace Galtarix.QUANODOR.LoadBalancerService {
             try
             {
                 // Use secure search
-                useSecureSearch = QuanodorRegistryKeyHandler.SecureSearch();
+                useSecureSearch = QuanodorRegistryKeyReader.SecureSearch();
             }
             catch (Exception exp)
             {
@@ -249,7 +257,7 @@ namespace Galtarix.QUANODOR.LoadBalancerService {
                                 LogLevel logLevel = default(LogLevel);
                                 // An unrecognised level leaves the log level unchanged, but its
                                 // argument is still consumed.
-                                if (LogLevelConversion.TryToParse(level, ref logLevel))
+                                if (LogLevelConversion.TryToParse(level, out logLevel))
                                 {
                                     GlobalSettings.LogLevel = logLevel;
                                 }
@@ -259,7 +267,7 @@ namespace Galtarix.QUANODOR.LoadBalancerService {
                         break;
 
                     case "/restrictedmode":
-                        GlobalSettings.ServiceRunningMode = ServiceMode.RestrictedMode;
+                        GlobalSettings.ServiceRunningMode = ServiceMode.Restricted;
                         break;
 
                     default:

@@ -7,7 +7,6 @@ using System.Threading;
 using Galtarix.QUANODOR.ClientInterface;
 using Galtarix.QUANODOR.ConfigInterface;
 using Galtarix.QUANODOR.Global;
-using Galtarix.QUANODOR.Global.Helper;
 using Galtarix.QUANODOR.Shared;
 
 
@@ -79,7 +78,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
             else
             {
                 NodeSettings = node;
-                NodeSettings.ClusterNodeStatus = eClusterNodeStatus.Available;
+                NodeSettings.ClusterNodeStatus = eClusterNodeStatus.Ready;
                 // With single sign-on the stored credentials are not used to connect, so they are
                 // blanked before the node is registered remotely.
                 if ( NodeSettings.UseSingleSignOn )
@@ -107,7 +106,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                 {
                     // The node is marked NotAvailable before the exception is rethrown, so the
                     // caller sees both the status and the error.
-                    NodeSettings.ClusterNodeStatus = eClusterNodeStatus.NotAvailable;
+                    NodeSettings.ClusterNodeStatus = eClusterNodeStatus.Error;
                     ServerLogging.LogWarn(String.Format(LoadBalancerMessages_lng.CannotCreateClusterNodeSetting, ex.Message), _logger);
                     throw;
                 }
@@ -140,7 +139,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
         public eClusterNodeStatus ProbeClusterNode()
         {
             // temporarily set the status to probing to indicate this actual node probing attempt status
-            ChangeClusterNodeStatus(eClusterNodeStatus.Probing);
+            ChangeClusterNodeStatus(eClusterNodeStatus.Ready);
 
             try
             {
@@ -151,12 +150,12 @@ namespace Galtarix.QUANODOR.LoadBalancer
                 }
                 else
                 {   //This part is hooked only when the load balancer node has no connection on the initialization.
-                    ChangeClusterNodeStatus(eClusterNodeStatus.NotAvailable);
+                    ChangeClusterNodeStatus(eClusterNodeStatus.Error);
                 }
             }
             catch
             {
-                ChangeClusterNodeStatus(eClusterNodeStatus.NotAvailable);
+                ChangeClusterNodeStatus(eClusterNodeStatus.Error);
             }
 
             return NodeSettings.ClusterNodeStatus;
@@ -217,7 +216,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
 
         internal eInstanceType GetClusterNodeType()
         {
-            eInstanceType retVal = eInstanceType.None;
+            eInstanceType retVal = default(eInstanceType);
             if (NodeSettings != null && NodeSettings.ConfigProxy != null)
             {
                 retVal = NodeSettings.ConfigProxy.GetSearchServerType();
@@ -331,7 +330,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
             }
             catch (FaultException)
             {
-                SetClusterNodeStatus(eClusterNodeStatus.NotAvailable);
+                SetClusterNodeStatus(eClusterNodeStatus.Error);
                 throw;
             }
         }
@@ -779,11 +778,11 @@ namespace Galtarix.QUANODOR.LoadBalancer
                             // After a successful setup the status is Probing until the next probe.
                             // A failed setup is not rethrown and only marks the node NotAvailable.
                             SetupProxies();
-                            ChangeClusterNodeStatus( eClusterNodeStatus.Probing );
+                            ChangeClusterNodeStatus( eClusterNodeStatus.Ready );
                         }
                         catch
                         {
-                            ChangeClusterNodeStatus( eClusterNodeStatus.NotAvailable );
+                            ChangeClusterNodeStatus( eClusterNodeStatus.Error );
                         }
                         break;
                     case "ClusterNodeSetting":

@@ -190,8 +190,9 @@ namespace Galtarix.QUANODOR.ConfigInterface
         binding.MaxReceivedMessageSize = Int64.MaxValue;
         binding.MaxBufferSize = Int32.MaxValue;
         // Streamed mode lets large files move without being buffered whole, and that is why these
-        // limits are raised to the maximum.
-        binding.TransferMode = TransferMode.Streamed;
+        // limits are raised to the maximum. Mono's net.tcp serves one transfer mode per port, so there
+        // the stream goes buffered, on the port's one listener.
+        binding.TransferMode = Type.GetType("Mono.Runtime") == null ? TransferMode.Streamed : TransferMode.Buffered;
         if (timeouts != null)
           SetTimeouts(binding, timeouts.StreamingInterfaceReceiveTimeoutInSecs, timeouts.StreamingInterfaceOpenTimeoutInSecs, timeouts.StreamingInterfaceSendTimeoutInSecs, timeouts.StreamingInterfaceCloseTimeoutInSecs);
       }

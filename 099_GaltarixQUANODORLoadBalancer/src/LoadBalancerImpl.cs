@@ -1,6 +1,7 @@
 using Galtarix.QUANODOR.ClientInterface;
 using Galtarix.QUANODOR.ConfigInterface;
 using Galtarix.QUANODOR.Global;
+using Galtarix.QUANODOR.Shared;
 using log4net.Core;
 using System;
 using System.Collections.Generic;
@@ -76,8 +77,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
       private void SetLoadbalancerLanguage()
       {
          // Initialize language
-         RegistryKeyReader registryReader = new RegistryKeyReader(GlobalSettings.CurrentInstanceName);
-         GlobalSettings.Language = registryReader.RegistryKeyServerLanguage();
+         GlobalSettings.Language = QuanodorRegistryKeyReader.ServerLanguage(GlobalSettings.CurrentInstanceName);
          try
          {
             SetCurrentThreadCulture();
@@ -103,7 +103,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
          m_LbImplResourceMutex.WaitOne();
          try
          {
-            activeNodes = m_ClusterNodes.FindAll(node => node.GetClusterNodeStatus() == eClusterNodeStatus.ClusterNodeStandby);
+            activeNodes = m_ClusterNodes.FindAll(node => node.GetClusterNodeStatus() == eClusterNodeStatus.Locked);
          }
          finally
          {
@@ -118,7 +118,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
             usableNodes = m_ClusterNodes.FindAll(node =>
                {
                   return (node.GetRevisionToDatabase(databaseName) >= revisionNumber) &&
-                    (node.GetClusterNodeStatus() == eClusterNodeStatus.ClusterNodeStatusActive);
+                    (node.GetClusterNodeStatus() == eClusterNodeStatus.Ready);
                });
          }
          finally
@@ -174,7 +174,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
       {  
          if((m_MasterNode                            != null)                                       &&
             (m_MasterNode.NodeSettings               != null)                                       &&
-            (m_MasterNode.GetClusterNodeStatus()     != eClusterNodeStatus.ClusterNodeCommunication))
+            (m_MasterNode.GetClusterNodeStatus()     != eClusterNodeStatus.Error))
          {
             try
             {
@@ -202,7 +202,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
          m_LbImplResourceMutex.WaitOne();
          try
          {
-            usableNodes = m_ClusterNodes.FindAll(node => node.GetClusterNodeStatus() == eClusterNodeStatus.ClusterNodeStatusActive);
+            usableNodes = m_ClusterNodes.FindAll(node => node.GetClusterNodeStatus() == eClusterNodeStatus.Ready);
          }
          finally
          {
@@ -234,7 +234,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
 
          try
          {
-            if (currentNode.GetClusterNodeStatus() == eClusterNodeStatus.ClusterNodeCommunication)
+            if (currentNode.GetClusterNodeStatus() == eClusterNodeStatus.Error)
             {
                currentNode.SetupProxies();
                // ensure that the state of many clustered nodes is transfered to a no-master node even if it is empty
@@ -245,7 +245,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
          catch
          {
             // set the node temporarly to error to avoid big timeouts
-            currentNode.ChangeClusterNodeStatus(eClusterNodeStatus.ClusterNodeCommunication);
+            currentNode.ChangeClusterNodeStatus(eClusterNodeStatus.Error);
          }
       }
 
@@ -316,9 +316,9 @@ namespace Galtarix.QUANODOR.LoadBalancer
                   eClusterNodeStatus currentNodeStatus = node.GetClusterNodeStatus();
                   try
                   {
-                     if (currentNodeStatus != eClusterNodeStatus.ClusterNodeCommunication)
+                     if (currentNodeStatus != eClusterNodeStatus.Error)
                      {
-                        eInstanceType clusterType = eInstanceType.Standalone;
+                        eInstanceType clusterType = eInstanceType.StandaloneServer;
 
                         // get the serverType, if this fails set up the channels for the node and try this again
                         try
@@ -332,17 +332,17 @@ namespace Galtarix.QUANODOR.LoadBalancer
                         }
 
                         // remove all standalone nodes in state no master from cluster
-                        if (clusterType == eInstanceType.Standalone)
+                        if (clusterType == eInstanceType.StandaloneServer)
                         {
                            nodesToRemove.Add(node);
                            ServerLogging.LogWarn(string.Format(LoadBalancerMessages_lng.RemovedTypeChangedNode, node.NodeSettings.ServerName), currentLoadBalancer._logger);
                         }
-                        else if ((clusterType & (eInstanceType.Master | eInstanceType.ClusterNode)) > 0)
+                        else if ((clusterType & (eInstanceType.MasterNode | eInstanceType.SlaveNode)) > 0)
                         {
                            if (!CheckClusteNodeProxiesState(node))
                            {
                               // when there is no connection to the node set the node state to communication
-                              node.ChangeClusterNodeStatus(eClusterNodeStatus.ClusterNodeCommunication);
+                              node.ChangeClusterNodeStatus(eClusterNodeStatus.Error);
                            }
                            else
                            {
@@ -350,29 +350,29 @@ namespace Galtarix.QUANODOR.LoadBalancer
                               eKSSStatus kssStatus = node.NodeSettings.ConfigProxy.GetSearchServerStatus();
                               switch (kssStatus)
                               {
-                                 case eKSSStatus.Communication:
+                                 case eKSSStatus.OnLoad:
                                     // set the nodes to error, the search server on the node is not started (Startup State)
                                     // we set the status to communication that the node get probed again in the next ping pass
-                                    node.ChangeClusterNodeStatus(eClusterNodeStatus.ClusterNodeCommunication);
+                                    node.ChangeClusterNodeStatus(eClusterNodeStatus.Error);
                                     break;
-                                 case eKSSStatus.Running:
+                                 case eKSSStatus.Ready:
                                     // set the node to active
-                                    node.ChangeClusterNodeStatus(eClusterNodeStatus.ClusterNodeStatusActive);
+                                    node.ChangeClusterNodeStatus(eClusterNodeStatus.Ready);
                                     node.UpdateRevisionNumbers();
 
                                     // set master node to the first node identified as master
                                     ServerLogging.LogGetMutex("LB impl Mutex", currentLoadBalancer._logger, "ThreadNodeMaintenance() - 2");
                                     currentLoadBalancer.m_LbImplResourceMutex.WaitOne();
-                                    if (currentLoadBalancer.m_MasterNode == null && clusterType == eInstanceType.Master)
+                                    if (currentLoadBalancer.m_MasterNode == null && clusterType == eInstanceType.MasterNode)
                                     {
                                        currentLoadBalancer.m_MasterNode = node;
                                     }
                                     ServerLogging.LogReleaseMutex("LB impl Mutex", currentLoadBalancer._logger, "ThreadNodeMaintenance() - 2");
                                     currentLoadBalancer.m_LbImplResourceMutex.ReleaseMutex();
                                     break;
-                                 case eKSSStatus.Managed:
+                                 case eKSSStatus.OnError:
                                     // set the nodes to management because we do not want inforce other write commands to the nodes
-                                    node.ChangeClusterNodeStatus(eClusterNodeStatus.ClusterNodeStandby);
+                                    node.ChangeClusterNodeStatus(eClusterNodeStatus.Locked);
                                     break;
                               }
                            }
@@ -382,10 +382,10 @@ namespace Galtarix.QUANODOR.LoadBalancer
                   catch (Exception)
                   {
                      // set the node temporarly to error to avoid big timeouts
-                     node.ChangeClusterNodeStatus(eClusterNodeStatus.ClusterNodeCommunication);
+                     node.ChangeClusterNodeStatus(eClusterNodeStatus.Error);
                   }
 
-                  if (currentNodeStatus == eClusterNodeStatus.ClusterNodeCommunication)
+                  if (currentNodeStatus == eClusterNodeStatus.Error)
                   {
                      nodesToProbe.Add(node);
                   }
@@ -447,7 +447,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                                  {
                                     ServerLogging.LogWarn(string.Format(LoadBalancerMessages_lng.RogueMasterRecovered, node.NodeSettings.ServerName), currentLoadBalancer._logger);
                                     // set the rogue node to error to avoid propagation of wrong master configuration
-                                    node.ChangeClusterNodeStatus(eClusterNodeStatus.ClusterNodeCommunication);
+                                    node.ChangeClusterNodeStatus(eClusterNodeStatus.Error);
                                  }
                               }
                            }
@@ -489,7 +489,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                      // check if any node is outdated
                      currentLoadBalancer.m_ClusterNodes.ForEach(node =>
                         {
-                           if (node.GetClusterNodeStatus() == eClusterNodeStatus.ClusterNodeStatusActive)
+                           if (node.GetClusterNodeStatus() == eClusterNodeStatus.Ready)
                            {
                               foreach (KeyValuePair<string, int> revisions in currentLoadBalancer.m_DatabaseRevisionNumber)
                               {
@@ -497,14 +497,14 @@ namespace Galtarix.QUANODOR.LoadBalancer
                                  if ((revisionDatabase > 3) && (revisionDatabase <= (revisions.Value - 2)))
                                  {
                                     ServerLogging.LogError(LoadBalancerMessages_lng.OutdatedNode, currentLoadBalancer._logger);
-                                    node.ChangeClusterNodeStatus(eClusterNodeStatus.ClusterNodeCommunication);
+                                    node.ChangeClusterNodeStatus(eClusterNodeStatus.Error);
                                  }
                               }
                            }
                         });
                   }
                   ServerLogging.LogDebug("Number of nodes: " + currentLoadBalancer.m_ClusterNodes.Count, currentLoadBalancer._logger);
-                  if (currentLoadBalancer.m_ClusterNodes.FindAll(node => node.GetClusterNodeStatus() != eClusterNodeStatus.ClusterNodeStatusActive).Count > 0)
+                  if (currentLoadBalancer.m_ClusterNodes.FindAll(node => node.GetClusterNodeStatus() != eClusterNodeStatus.Ready).Count > 0)
                      foreach (ClusterNodeSettings node in currentLoadBalancer.m_ClusterNodes)
                      {
                         ServerLogging.LogDebug(node+" state = "+node.GetClusterNodeStatus(), currentLoadBalancer._logger);                        
@@ -578,7 +578,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                      if (m_MasterNode == null)
                      {
                         // check if node is really alive and working
-                        if (node.GetClusterNodeStatus() == eClusterNodeStatus.ClusterNodeStatusActive)
+                        if (node.GetClusterNodeStatus() == eClusterNodeStatus.Ready)
                         {
                            m_MasterNode = node;
                            ShareAllClusterNodesWithMaster();
@@ -591,7 +591,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                         {
                            ServerLogging.LogWarn(string.Format(LoadBalancerMessages_lng.RogueMasterRecovered, node.NodeSettings.ServerName), _logger);
                            // set the rogue node to error to avoid propagation of wrong master configuration
-                           node.ChangeClusterNodeStatus(eClusterNodeStatus.ClusterNodeCommunication);
+                           node.ChangeClusterNodeStatus(eClusterNodeStatus.Error);
                         }
                      }
                   }
@@ -660,7 +660,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                   }
                   existingNode = new ClusterNodeSettings(_logger, node);
                   eClusterNodeStatus currentState = existingNode.ProbeClusterNode();
-                  if (existingNode != null && currentState != eClusterNodeStatus.ClusterNodeCommunication)
+                  if (existingNode != null && currentState != eClusterNodeStatus.Error)
                   {
                      ServerLogging.LogGetMutex("LB impl Mutex", _logger, "AddNewNode() - 2");
                      m_LbImplResourceMutex.WaitOne(); //do not change!, lock before Add
@@ -700,12 +700,12 @@ namespace Galtarix.QUANODOR.LoadBalancer
          }
          catch (EndpointNotFoundException e)
          {
-            ServerExceptions se = new ServerExceptions(eExceptionType.Shutdown, eExceptionClass.Endpoint_not_found);
+            ServerExceptions se = new ServerExceptions(eExceptionType.fatal, eExceptionClass.EndpointNotFoundException);
             throw new FaultException<ServerExceptions>(se, e.Message);
          }
          catch (System.ServiceModel.Security.SecurityAccessDeniedException e)
          {
-            ServerExceptions se = new ServerExceptions(eExceptionType.Shutdown, eExceptionClass.Denied);
+            ServerExceptions se = new ServerExceptions(eExceptionType.fatal, eExceptionClass.SecurityAccessDeniedException);
             throw new FaultException<ServerExceptions>(se, e.Message);
          }
          catch (Exception e)
@@ -748,7 +748,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
          {
             m_ClusterNodes.ForEach(node =>
             {
-               if (node.GetClusterNodeStatus() == eClusterNodeStatus.ClusterNodeStatusActive)
+               if (node.GetClusterNodeStatus() == eClusterNodeStatus.Ready)
                {
                   nodes.Add(node.NodeSettings);
                }
@@ -1036,7 +1036,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
          m_LbImplResourceMutex.WaitOne();
          try
          {
-            if (m_MasterNode != null && m_MasterNode.NodeSettings != null && m_MasterNode.NodeSettings.ConfigProxy != null && m_MasterNode.NodeSettings.StreamingProxy != null && m_MasterNode.QueryProxy != null && m_MasterNode.GetClusterNodeStatus() == eClusterNodeStatus.ClusterNodeStatusActive)
+            if (m_MasterNode != null && m_MasterNode.NodeSettings != null && m_MasterNode.NodeSettings.ConfigProxy != null && m_MasterNode.NodeSettings.StreamingProxy != null && m_MasterNode.QueryProxy != null && m_MasterNode.GetClusterNodeStatus() == eClusterNodeStatus.Ready)
             {
                retVal = true;
             }
@@ -1116,7 +1116,9 @@ namespace Galtarix.QUANODOR.LoadBalancer
             m_LbImplResourceMutex.WaitOne();
             try
             {
-               _logger.GetErrorCounters(out warningCounter, out errorCounter);
+               CounterReport counterReport = _logger.GetCounterReport();
+               warningCounter = counterReport.WarningCounter;
+               errorCounter = counterReport.ErrorCounter;
                sumWarning += warningCounter;
                sumError += errorCounter;
                m_ClusterNodes.ForEach(node =>
@@ -1154,6 +1156,51 @@ namespace Galtarix.QUANODOR.LoadBalancer
             WindowsRole.CheckPrincipalPermission(GlobalSettings.QuanodorGroupName);
             IsMasterAlive();
             return m_MasterNode.NodeSettings.ConfigProxy.GetFirstLines(databaseName, numberOfLines, databaseProperties);
+         }
+         catch (Exception e)
+         {
+            throw new FaultException(e.Message);
+         }
+      }
+
+      List<List<string>> IKSMSConfiguration.GetOriginalFirstLines(string databaseName, int count, DatabaseProperties databaseProperties)
+      {
+         try
+         {
+            SetCurrentThreadCulture();
+            WindowsRole.CheckPrincipalPermission(GlobalSettings.QuanodorGroupName);
+            IsMasterAlive();
+            return m_MasterNode.NodeSettings.ConfigProxy.GetOriginalFirstLines(databaseName, count, databaseProperties);
+         }
+         catch (Exception e)
+         {
+            throw new FaultException(e.Message);
+         }
+      }
+
+      bool IKSMSConfiguration.AreDriversInstalled(RelationalConnectionObject connectionObject)
+      {
+         try
+         {
+            SetCurrentThreadCulture();
+            WindowsRole.CheckPrincipalPermission(GlobalSettings.QuanodorGroupName);
+            IsMasterAlive();
+            return m_MasterNode.NodeSettings.ConfigProxy.AreDriversInstalled(connectionObject);
+         }
+         catch (Exception e)
+         {
+            throw new FaultException(e.Message);
+         }
+      }
+
+      bool IKSMSConfiguration.TestDatabaseConnection(RelationalConnectionObject connectionObject)
+      {
+         try
+         {
+            SetCurrentThreadCulture();
+            WindowsRole.CheckPrincipalPermission(GlobalSettings.QuanodorGroupName);
+            IsMasterAlive();
+            return m_MasterNode.NodeSettings.ConfigProxy.TestDatabaseConnection(connectionObject);
          }
          catch (Exception e)
          {
@@ -1337,6 +1384,11 @@ namespace Galtarix.QUANODOR.LoadBalancer
          return eInstanceType.LoadBalancer;
       }
 
+      Version IKSMSConfiguration.GetServerConfigurationInterfaceVersion()
+      {
+         return ConfigurationInterfaceVersion.Value;
+      }
+
       List<string> IKSMSConfiguration.GetTablesAndViewsAndStoredProcedureFromRelationalDatabase(RelationalConnectionObject connectionObject)
       {
          try
@@ -1471,7 +1523,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
             m_LbImplResourceMutex.WaitOne();
             try
             {
-               _logger.ResetErrorCounters();
+               _logger.ResetCounterReport();
                m_ClusterNodes.ForEach(node =>
                   {
                      try
@@ -1550,7 +1602,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                {
                   // we have to clear all nodes in state cluster node that are not active from cluster 
                   // the nodes can be added automatically when they are tried to ping                  
-                  List<ClusterNodeSettings> usedNodes = m_ClusterNodes.FindAll(usedNode => usedNode.GetClusterNodeStatus() == eClusterNodeStatus.ClusterNodeCommunication);
+                  List<ClusterNodeSettings> usedNodes = m_ClusterNodes.FindAll(usedNode => usedNode.GetClusterNodeStatus() == eClusterNodeStatus.Error);
                   usedNodes.ForEach(deleteNode => DeleteGivenNode(deleteNode.NodeSettings.NodeIdentifier));
 
                   newMasterNode.NodeSettings.MasterIdentifier = newMasterGuid;
@@ -1598,6 +1650,11 @@ namespace Galtarix.QUANODOR.LoadBalancer
          {
             throw new FaultException(e.Message);
          }
+      }
+
+      bool IKSMSStreaming.Ping()
+      {
+         return true;
       }
 
       void IKSMSStreaming.ImportDatabasesFromStream(FileImportDatabaseMessage message)
@@ -1766,7 +1823,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
 
                try
                {
-                  return bestNode.GetLineToRecordID(databaseName, recordID, revisionNumber);
+                  return bestNode.GetLineToRecordId(databaseName, recordID, revisionNumber);
                }
                catch (Exception ex)
                {
@@ -1846,7 +1903,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
 
                try
                {
-                  return bestNode.GetSplitLineToRecordID(databaseName, recordID, revisionNumber);
+                  return bestNode.GetSplitLineToRecordId(databaseName, recordID, revisionNumber);
                }
                catch (Exception ex)
                {
@@ -1880,6 +1937,16 @@ namespace Galtarix.QUANODOR.LoadBalancer
       bool IKSMSQuery.Ping()
       {
          return true;
+      }
+
+      Version IKSMSQuery.GetServerClientInterfaceVersion()
+      {
+         return ClientInterfaceVersion.Value;
+      }
+
+      eServerType IKSMSQuery.GetServerType()
+      {
+         return eServerType.LoadBalancer;
       }
       
       SearchResult IKSMSQuery.Search(string databaseName, SearchQuery Query)
@@ -2070,7 +2137,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
 
       private void SetNodeToError(ClusterNodeSettings bestNode, Exception ex, string functionName)
       {
-         bestNode.ChangeClusterNodeStatus(eClusterNodeStatus.ClusterNodeCommunication);
+         bestNode.ChangeClusterNodeStatus(eClusterNodeStatus.Error);
          string message = string.Empty;
          if (_logger.GetLogLevel() == Level.Debug)
          {
@@ -2104,7 +2171,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
             ServerLogging logger = new ServerLogging(m_ServerLogfile, eServerType.LoadBalancer,false);
             // there is no other possibility to identify if kss should be stop in debug mode
             logger.SetLogLevel(Level.All);
-            string logMessageStop = string.Format(LoadBalancerMessages_lng.LogStopTime, new object[0]);
+            string logMessageStop = string.Format(LoadBalancerMessages_lng.LogStopTime, Assembly.GetExecutingAssembly().GetName().Version);
             ServerLogging.LogInfo(logMessageStop, logger);
          }
          catch
@@ -2211,7 +2278,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                         ClusterNodeSettings currentNode = new ClusterNodeSettings(_logger, null);
                         currentNode.Load(ref reader);
                         m_ClusterNodes.Add(currentNode);
-                        if (currentNode.GetClusterNodeStatus() != eClusterNodeStatus.ClusterNodeCommunication)
+                        if (currentNode.GetClusterNodeStatus() != eClusterNodeStatus.Error)
                         {
                            if (currentNode.NodeSettings.IsMaster())
                            {
@@ -2255,6 +2322,12 @@ namespace Galtarix.QUANODOR.LoadBalancer
             string programData;
             string galtarixFolder = string.Empty;
             string loadBalancerFolder = string.Empty;
+
+            // the folder given at the start (/b) replaces the default one
+            if (!string.IsNullOrEmpty(GlobalSettings.LoadBalancerFolder))
+            {
+               return GlobalSettings.LoadBalancerFolder;
+            }
 
             programData = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData);
             galtarixFolder = Path.Combine(programData, "Galtarix");

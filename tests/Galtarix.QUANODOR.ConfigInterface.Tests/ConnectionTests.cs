@@ -55,7 +55,8 @@ namespace Galtarix.QUANODOR.ConfigInterface.Tests
 
       Assert.Equal(new[] { 5.0, 6 }, new[] { config.OpenTimeout.TotalSeconds, config.CloseTimeout.TotalSeconds });
       Assert.Equal(new[] { 7.0, 8 }, new[] { streaming.ReceiveTimeout.TotalSeconds, streaming.SendTimeout.TotalSeconds });
-      Assert.Equal(TransferMode.Streamed, streaming.TransferMode);
+      // Mono, where the tests run, serves one transfer mode per port: there the stream goes buffered
+      Assert.Equal(TransferMode.Buffered, streaming.TransferMode);
       Assert.Equal(TimeSpan.FromHours(24), ConnectionHelper.CreateTcpBinding().ReceiveTimeout);
     }
 
@@ -96,7 +97,7 @@ namespace Galtarix.QUANODOR.ConfigInterface.Tests
     public void StreamingProxyReceivesTheExportStream()
     {
       int port;
-      ServiceHost host = Host(typeof(ITestStreamingServer), new NetTcpBinding(SecurityMode.None) { TransferMode = TransferMode.Streamed }, "Streaming", out port);
+      ServiceHost host = Host(typeof(ITestStreamingServer), new NetTcpBinding(SecurityMode.None), "Streaming", out port);
       try
       {
         QUANODORStreamingProxy streaming = ConnectionHelper.ConnectToStream("localhost", "", port, true, "", "", "");
