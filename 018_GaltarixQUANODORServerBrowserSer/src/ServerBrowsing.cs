@@ -40,7 +40,7 @@ namespace Galtarix.QUANODOR.ServerBrowserService
 
             // Each pair is a server name and its port; the whole list is handed to the listener.
             List<System.Collections.Generic.KeyValuePair<string, int>> serverPorts
-                  = GlobalSettings.Ports;
+                  = QuanodorRegistryKeyReader.RegistryKeyPorts();
 
             foreach (KeyValuePair<string, int> kvp in serverPorts)
             {
@@ -56,6 +56,7 @@ namespace Galtarix.QUANODOR.ServerBrowserService
         /// </summary>
         public static void Stop()
         {
+            m_BroadcastListener.Stop();
         }
     }
 }
