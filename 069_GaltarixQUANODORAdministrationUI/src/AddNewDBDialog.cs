@@ -14,7 +14,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         /// <summary>
         /// Default database type applied when the GUI information is reset.
         /// </summary>
-        internal static eDatabaseType DefaultTypeValue = eDatabaseType.E_DBTYPE_FILE;
+        internal static eDatabaseType DefaultTypeValue = eDatabaseType.TextFile;
 
         /// <summary>
         /// Gets database name.
@@ -75,9 +75,9 @@ namespace Galtarix.QUANODOR.AdministrationUI
             }
 
             if (radioButton_Textfile.Checked)
-                DatabaseType = eDatabaseType.E_DBTYPE_FILE;
+                DatabaseType = eDatabaseType.TextFile;
             else if (radioButton_RelationalDBServer.Checked)
-                DatabaseType = eDatabaseType.E_DBTYPE_RELATIONAL_DB;
+                DatabaseType = eDatabaseType.RelationalDBServer;
             else
             {
                 MessageBox.Show(MainAdministrationDialog_lng.ValidDatabaseType, MainAdministrationDialog_lng.QUANODOR_Administration,

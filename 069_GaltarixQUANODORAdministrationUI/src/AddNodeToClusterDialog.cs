@@ -138,8 +138,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         {
             try
             {
-                Galtarix.QUANODOR.Global.ServerDiscoveryDialog dlg = new Galtarix.QUANODOR.Global.ServerDiscoveryDialog(cmbServerName.Text,
-                                                                                                          Galtarix.QUANODOR.Global.eInstanceType.Instance_WithSingleSignOn);
+                Galtarix.QUANODOR.Global.ServerDiscoveryDialog dlg = new Galtarix.QUANODOR.Global.ServerDiscoveryDialog(cmbServerName.Text);
                 // Only a confirmed selection replaces the server name and port. Cancelling keeps
                 // what was typed.
                 if (dlg.ShowDialog() == DialogResult.OK)
@@ -319,7 +318,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                 else
                     serverNames = serverNames + "|" + so.Encode();
             }
-            Galtarix.QUANODOR.Shared.QuanodorRegistryKeyHandler.SetRecentServers(serverNames);
+            Galtarix.QUANODOR.Shared.QuanodorRegistryKeyHandler.SetRecentServersNode(serverNames);
         }
 
         private void StoreRecentServerConnection(string ServerName, string instanceName, int ServerPort)

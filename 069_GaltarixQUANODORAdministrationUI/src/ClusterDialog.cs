@@ -101,7 +101,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 				item = BuildStrNode(nodes[i]);
 				// Only NODE_UNREACHABLE gets the error icon; every other status shows the plain
 				// link icon.
-				if (nodes[i].ClusterNodeStatus == eClusterNodeStatus.NODE_UNREACHABLE)
+				if (nodes[i].ClusterNodeStatus == eClusterNodeStatus.Error)
 				{
 					// IndexOfKey returns -1 for an unknown key, which shows no state image. These
 					// keys must match the names set in InitializeComponent.
@@ -140,7 +140,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 			{
 				if (node.IsMaster())
 				{
-					if (node.ClusterNodeStatus == eClusterNodeStatus.NODE_RUN)
+					if (node.ClusterNodeStatus == eClusterNodeStatus.Ready)
 					{
 						return eMasterState.ready;
 					}
@@ -223,19 +223,19 @@ namespace Galtarix.QUANODOR.AdministrationUI
 				string strMsg = string.Empty;
 				// Only network faults get a specific message, and any other network class leaves
 				// it empty. Non-network faults show the server's own message.
-				if (srvEx.Detail.m_ExceptionType == eExceptionType.NETWORK_EXCEPTION)
+				if (srvEx.Detail.m_ExceptionType == eExceptionType.fatal)
 				{
 					switch (srvEx.Detail.m_ExceptionClass)
 					{
-						case eExceptionClass.ENDPOINTNOTFOUND_EXCEPTION:
+						case eExceptionClass.EndpointNotFoundException:
 							// Names the server this dialog is connected to, not the node being
 							// added.
 							strMsg = String.Format(MainAdministrationDialog_lng.ErrorAddNodeEndpointNotFoundException, m_Credentials.ServerName, m_Credentials.ServerPort);
 							break;
-						case eExceptionClass.ACCESSIVOLATION_EXCEPTION:
+						case eExceptionClass.SecurityAccessDeniedException:
 							strMsg = MainAdministrationDialog_lng.ErrorAddNodeAccessDenied;
 							break;
-						case eExceptionClass.GENERAL_EXCEPTION:
+						case eExceptionClass.Unknown:
 							strMsg = srvEx.Message;
 							break;
 					}
@@ -267,7 +267,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 					List<ClusterNode> nodes = m_Proxy.GetClusterNodes();
 					List<ClusterNode> nodesTmp = nodes.FindAll(delegate(ClusterNode usedNode)
 					{
-						return usedNode.ClusterNodeStatus == eClusterNodeStatus.NODE_UNREACHABLE;
+						return usedNode.ClusterNodeStatus == eClusterNodeStatus.Error;
 					});
 
 

@@ -11,5 +11,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         /// </summary>
         public const string HKLM_REG_KEY_LANGUAGES = @"SOFTWARE\Galtarix\SearchMatchingServer\5.5\Languages";
         public const string HKCU_REG_KEY_SEARCHANDMATCHINGSERVER = @"SOFTWARE\Galtarix\SearchMatchingServer\5.5";
+        public const char SPACE = ' ';
+        public const char TAB = '\t';
     }
 }

@@ -219,7 +219,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 				if (e.NewValue == CheckState.Checked)
 				{
 					//if this database is XML DB with uploaded data files than export only possible with all DB content
-					if (currentDbProperties != null && currentDbProperties.DatabaseType == eDatabaseType.XML && currentDbProperties.UseUploadedFile)
+					if (currentDbProperties != null && currentDbProperties.DatabaseType == eDatabaseType.TextFile && currentDbProperties.UseUploadedFile)
 					{
 						label_icon.Visible = true;
 						label_WarningImportRestricption.Visible = true;
@@ -257,7 +257,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 					}
 
 					//if this database is XML DB with uploaded data files and there are not other checked databases with this properties than re-enables the OnlySettings mode 
-					if (currentDbProperties != null && currentDbProperties.DatabaseType == eDatabaseType.XML && currentDbProperties.UseUploadedFile && !CheckIfCheckedItemsContainsUploadedDB(currentDbName))
+					if (currentDbProperties != null && currentDbProperties.DatabaseType == eDatabaseType.TextFile && currentDbProperties.UseUploadedFile && !CheckIfCheckedItemsContainsUploadedDB(currentDbName))
 					{
 						label_icon.Visible = false;
 						label_WarningImportRestricption.Visible = false;
@@ -302,7 +302,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 				throw new Exception(error);
 			}
 
-			eDatabaseConfigurationStatus status = eDatabaseConfigurationStatus.CREATING;
+			eDatabaseConfigurationStatus status = eDatabaseConfigurationStatus.Created;
 			DatabaseProperties prop = null;
 
 			// Adds existing databases to list
@@ -311,7 +311,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 				status = m_ConfigProxy.GetDatabaseStatus(database);
 				// Only databases in OK or LOCKED status are offered. Others are left out of the
 				// list.
-				if (status == eDatabaseConfigurationStatus.OK || status == eDatabaseConfigurationStatus.LOCKED)
+				if (status == eDatabaseConfigurationStatus.Ready || status == eDatabaseConfigurationStatus.ReviewSettings)
 				{
 					prop = m_ConfigProxy.GetDatabaseProperties(database);
 					// The properties must be listed before SetItemChecked. That call raises
@@ -360,7 +360,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 				if(string.IsNullOrEmpty(IgnoreThisDBName) || currentDBName != IgnoreThisDBName)
 				{
 					DatabaseProperties dbProperties = GetDatabaseProperties(currentDBName);
-					if (dbProperties != null && dbProperties.DatabaseType == eDatabaseType.XML && dbProperties.UseUploadedFile)
+					if (dbProperties != null && dbProperties.DatabaseType == eDatabaseType.TextFile && dbProperties.UseUploadedFile)
 					{
 						isUploadedDBFound = true;
 						break;

@@ -14,6 +14,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
     using Galtarix.QUANODOR.ConfigInterface;
     using Galtarix.QUANODOR.ClientInterface;
     using Galtarix.QUANODOR.Global;
+    using ConnectionHelper = Galtarix.QUANODOR.ConfigInterface.ConnectionHelper;
 
     #endregion
 
@@ -215,7 +216,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         private void button_ImportSettings_Click(object sender, EventArgs e)
         {
             QUANODORConfigProxy quanodorConfig = null;
-            eDatabaseType databaseType = eDatabaseType.Text;
+            eDatabaseType databaseType = eDatabaseType.TextFile;
             string databaseName = string.Empty;
             try
             {
@@ -239,7 +240,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 // The type decides which settings dialog opens. Every type other than Text gets
@@ -250,7 +251,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                 this.progressBar_Import.Value = 0;
                 this.textBox_ProgressRecords.Text = string.Empty;
 
-                if (databaseType == eDatabaseType.Text)
+                if (databaseType == eDatabaseType.TextFile)
                 {
                     // start a new import if this database contains not already some settings
                     ImportSettingsTextFileForm importSettings = new ImportSettingsTextFileForm(this.m_LoginCredentials, databaseName);
@@ -475,7 +476,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 quanodorConfig.CancelImport(databaseToCancelImport);
@@ -504,7 +505,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         internal void AddDatabase()
         {
             string databaseName = string.Empty;
-            eDatabaseType databaseType = eDatabaseType.Text;
+            eDatabaseType databaseType = eDatabaseType.TextFile;
 
             try
             {
@@ -568,7 +569,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 DialogResult result = DialogResult.Cancel;
@@ -692,7 +693,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 bool activeDatabase = false;
@@ -792,7 +793,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 bool wantActivateIt = false;
@@ -975,7 +976,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         /// </summary>
         internal void UpdateGUI()
         {
-            eInstanceType serverType = eInstanceType.Standalone;
+            eInstanceType serverType = eInstanceType.StandaloneServer;
             bool adminAllowedToChangeSettings = true;
 
             // Without credentials nothing can be loaded. InitializeMembers and the general catch
@@ -1013,7 +1014,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                            this.m_LoginCredentials.Domain,
                                                            this.m_LoginCredentials.Username,
                                                            this.m_LoginCredentials.GetPassword(),
-                                                           silent: true
+                                                           pingWithCredentials: true
                                                         );
 
                     serverType = quanodorConfig.GetSearchServerType();
@@ -1023,7 +1024,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                     //  Thus, if "serverType == Cluster" , we have to get the list of nodes
                     //  if we are the master => normal behaviour
                     //  else we are a slave => lock the GUI
-                    if (serverType == eInstanceType.ClusterLoadBalancer)
+                    if (serverType == eInstanceType.LoadBalancer)
                     {
                         // On a load-balanced cluster, changes are allowed only when some returned
                         // node reports itself as master, that is NodeIdentifier equal to
@@ -1184,7 +1185,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             long lNumberOfRecords = 0;
             bool DBIsActive = false;
             bool DBIsActive_Description = false;
-            eDatabaseType databaseType = eDatabaseType.Text;
+            eDatabaseType databaseType = eDatabaseType.TextFile;
             string DBConnectionString = string.Empty;
             bool uploadedDB = false;
 
@@ -1269,7 +1270,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
             //  update GUI
             //================================================================
-            if (databaseType == eDatabaseType.Text)
+            if (databaseType == eDatabaseType.TextFile)
             {
                 if (uploadedDB)
                 {
@@ -1282,7 +1283,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
                 this.textBox_DBSource.Text = databaseSource;
             }
-            else if (databaseType == eDatabaseType.RelationalDatabase)
+            else if (databaseType == eDatabaseType.RelationalDBServer)
             {
                 this.textBox_DatabaseType.Text = MainAdministrationDialog_lng.RelationalDatabase;
                 this.textBox_DBSource.Text = DBConnectionString;
@@ -1335,8 +1336,8 @@ namespace Galtarix.QUANODOR.AdministrationUI
         /// </summary>
         private bool IsStandaloneOrLoadBalancer(eInstanceType serverType)
         {
-            return (serverType == eInstanceType.Standalone ||
-                    serverType == eInstanceType.ClusterLoadBalancer);
+            return (serverType == eInstanceType.StandaloneServer ||
+                    serverType == eInstanceType.LoadBalancer);
         }
 
         /// <summary>
@@ -1509,7 +1510,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             // if DB's status is Ready or in Error or if DB's status is Not Defined, we can rename it.
             if (DB_Status == eDatabaseConfigurationStatus.Ready ||
                 DB_Status == eDatabaseConfigurationStatus.Error ||
-                DB_Status == eDatabaseConfigurationStatus.NotDefined)
+                DB_Status == eDatabaseConfigurationStatus.Created)
             {
                 this.button_Rename.Enabled = true;
             }
@@ -1594,10 +1595,10 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
                     switch (ListDBsTypeToDisplay[i])
                     {
-                        case eDatabaseType.RelationalDatabase:
+                        case eDatabaseType.RelationalDBServer:
                             item.ImageIndex = this.imageListDBType.Images.IndexOfKey("database.png");
                             break;
-                        case eDatabaseType.Text:
+                        case eDatabaseType.TextFile:
                             item.ImageIndex = this.imageListDBType.Images.IndexOfKey("text.png");
                             break;
                         default:
@@ -1653,7 +1654,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         private void UpdateStatus(string DatabaseName)
         {
             QUANODORConfigProxy quanodorConfig = null;
-            eDatabaseConfigurationStatus status = eDatabaseConfigurationStatus.NotDefined;
+            eDatabaseConfigurationStatus status = eDatabaseConfigurationStatus.Created;
             try
             {
                 quanodorConfig = ConnectionHelper.Connect(this.m_LoginCredentials.ServerName,
@@ -1663,7 +1664,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 status = quanodorConfig.GetDatabaseStatus(DatabaseName);
@@ -1706,7 +1707,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 // No catch here. If the server refuses the add, the exception reaches AddDatabase,
@@ -1767,7 +1768,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             eDatabaseConfigurationStatus newEnum = Status;
             switch (newEnum)
             {
-                case eDatabaseConfigurationStatus.NotDefined:
+                case eDatabaseConfigurationStatus.Created:
                     textStatus = MainAdministrationDialog_lng.StateDBCreate;
                     break;
                 case eDatabaseConfigurationStatus.Error:
@@ -1821,7 +1822,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 listDBs = quanodorConfig.GetAvailableDatabases();
@@ -1849,7 +1850,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                     {
                         ListDBsStateToDisplay.Add(Galtarix.QUANODOR.AdministrationUI.Utilities.eDBStateForIcon.Error);
                     }
-                    else if (currentDBStatus == eDatabaseConfigurationStatus.NotDefined)
+                    else if (currentDBStatus == eDatabaseConfigurationStatus.Created)
                     {
                         ListDBsStateToDisplay.Add(Galtarix.QUANODOR.AdministrationUI.Utilities.eDBStateForIcon.Deactivated);
                     }
@@ -2003,7 +2004,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             // The worker opens its own proxy for the whole poll, and the finally block closes it
             // on every path.
             QUANODORConfigProxy quanodorConfig = null;
-            eDatabaseConfigurationStatus status = eDatabaseConfigurationStatus.NotDefined;
+            eDatabaseConfigurationStatus status = eDatabaseConfigurationStatus.Created;
 
             try
             {
@@ -2014,7 +2015,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 // be sure that databases's status is set to 'importing'
@@ -2053,7 +2054,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                     // unchanged polls of 50 ms. Time spent in the server calls is not counted, so
                     // the real wait is longer.
                     if (status == eDatabaseConfigurationStatus.Ready ||
-                        status == eDatabaseConfigurationStatus.NotDefined ||
+                        status == eDatabaseConfigurationStatus.Created ||
                         TimeWithEqualNumber > 60000)   //  timeout
                     {
                         break;
@@ -2176,7 +2177,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 quanodorConfig.GetErrorCounters(out warnings, out errors);
@@ -2251,7 +2252,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                        this.m_LoginCredentials.Domain,
                                                        this.m_LoginCredentials.Username,
                                                        this.m_LoginCredentials.GetPassword(),
-                                                       silent: true
+                                                       pingWithCredentials: true
                                                     );
 
                 quanodorConfig.ResetErrorCounters();

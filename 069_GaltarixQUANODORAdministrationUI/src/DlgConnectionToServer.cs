@@ -11,7 +11,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
     public partial class DlgConnectionToServer : Form
     {
         private LoginCredentials _credentials = null;
-        private eInstanceType _serverType = eInstanceType.Undefined;
+        private eInstanceType _serverType = default(eInstanceType);
         /// <summary>
         /// These three flags keep the last selection state reported by the control, so a refresh
         /// can rebuild the menus without a new selection event.
@@ -29,7 +29,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             // When using authentication on local user machine, login users are referenced from WindowsIdentity.GetCurrent().Name
             System.AppDomain.CurrentDomain.SetPrincipalPolicy(System.Security.Principal.PrincipalPolicy.WindowsPrincipal);
             LoginCredentials loginCredentials = new LoginCredentials();
-            eInstanceType serverType = eInstanceType.Undefined;
+            eInstanceType serverType = default(eInstanceType);
             int numberNodesIfLoadBalancer = 0;
             bool bIsOKPress = false;
 
@@ -119,9 +119,9 @@ namespace Galtarix.QUANODOR.AdministrationUI
             // Database commands are disabled when the type is Undefined, when the server is a
             // standby node, or when it is a load balancer with no nodes. Any other type enables
             // them.
-            if ((serverType == eInstanceType.Undefined)
-                ||(serverType == eInstanceType.StandbyNode)
-                ||((serverType == eInstanceType.LoadbalancerNode) && (numberNodesIfLoadBalancer <= 0)))
+            if ((serverType == default(eInstanceType))
+                ||(serverType == eInstanceType.SlaveNode)
+                ||((serverType == eInstanceType.LoadBalancer) && (numberNodesIfLoadBalancer <= 0)))
             {
                 addToolStripMenuItem.Enabled = false;
                 activateToolStripMenuItem.Enabled = false;
@@ -347,13 +347,13 @@ namespace Galtarix.QUANODOR.AdministrationUI
             out eInstanceType serverType, out int numberNodesIfLoadBalancer)
         {
             // This default is immediately replaced by the type the server reports.
-            serverType = eInstanceType.StandAlone;
+            serverType = eInstanceType.StandaloneServer;
             numberNodesIfLoadBalancer = 0;
             serverType = proxy.GetSearchServerType();
             // GetClusterNodes is queried twice, once for the null test and once for the count. The
             // node count stays 0 for every other type and for a null list, which keeps the edit
             // commands disabled.
-            if ((serverType == eInstanceType.LoadbalancerNode) && (proxy.GetClusterNodes() != null))
+            if ((serverType == eInstanceType.LoadBalancer) && (proxy.GetClusterNodes() != null))
             {
                 string typeString = eInstanceTypeToString.GetInstanceTypeDescription(serverType);
                 AddServerNameAndTypeToTheTitlebar(loginCredentials.ServerName, typeString);
@@ -372,7 +372,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                               pathFolder,
                                               path,
                                               MainAdministrationDialog_lng.SelectLanguage,
-                                              String.Empty);
+                                              false);
             // The dialog is disposed once DisplayLanguageDialog has returned.
             selLanguage.Dispose();
         }
@@ -380,7 +380,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         private void removeServerFromClusterToolStripMenuItem_Click(object sender, EventArgs e)
         {
             QUANODORConfigProxy proxy = null;
-            eInstanceType serverType = eInstanceType.StandAlone;
+            eInstanceType serverType = eInstanceType.StandaloneServer;
             int numberNodesIfLoadBalancer = 0;
 
             Cursor = Cursors.WaitCursor;
@@ -392,7 +392,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
                 // The node is only converted after confirmation, and only when the server reports
                 // Undefined or StandbyNode. For any other type nothing is changed on the server.
-                if ((serverType == eInstanceType.Undefined) || ( serverType == eInstanceType.StandbyNode ))
+                if ((serverType == default(eInstanceType)) || ( serverType == eInstanceType.SlaveNode ))
                 {
                     DialogResult result = MessageBox.Show(MainAdministrationDialog_lng.AskConfirmationRemoveNodeFromCluster, 
                         MainAdministrationDialog_lng.QUANODOR_Administration, MessageBoxButtons.YesNo, MessageBoxIcon.Question);
@@ -404,7 +404,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                         AddServerNameAndTypeToTheTitlebar(_credentials.ServerName, typeString);
                     }
                     // These fields are set whether or not the user confirmed.
-                    _serverType = eInstanceType.StandAlone;
+                    _serverType = eInstanceType.StandaloneServer;
                     _numberNodesIfLoadBalancer = 0;
                 }
             }
@@ -483,7 +483,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
        private void UpdateMainGUI(LoginCredentials logCredentials)
         {
-            eInstanceType serverType = eInstanceType.Undefined;
+            eInstanceType serverType = default(eInstanceType);
             int numberNodesIfLoadBalancer = 0;
 
 
@@ -526,7 +526,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                 editToolStripMenuItem.Enabled = true;
                 switch (serverType)
                 {
-                    case eInstanceType.LoadbalancerNode:
+                    case eInstanceType.LoadBalancer:
                         clusterToolStripMenuItem.Enabled = true;
                         clusternodeManagementToolStripMenuItem.Enabled = true;
                         removeServerFromClusterToolStripMenuItem.Enabled = false;
@@ -540,20 +540,20 @@ namespace Galtarix.QUANODOR.AdministrationUI
                             editToolStripMenuItem.Enabled = false;
                         }
                     break;
-                    case eInstanceType.StandAlone:
+                    case eInstanceType.StandaloneServer:
                         clusterToolStripMenuItem.Enabled = false;
                         clusternodeManagementToolStripMenuItem.Enabled = false;
                         removeServerFromClusterToolStripMenuItem.Enabled = false;
                         break;
-                    case eInstanceType.StandbyNode:
-                    case eInstanceType.Undefined:
+                    case eInstanceType.SlaveNode:
+                    case default(eInstanceType):
                         editToolStripMenuItem.Enabled = false;
                         clusterToolStripMenuItem.Enabled = true;
                         removeServerFromClusterToolStripMenuItem.Enabled = true;
                         clusternodeManagementToolStripMenuItem.Enabled = false;
                         break;
                     // edit button in unchanged in this case.
-                    case eInstanceType.Unknown:
+                    case eInstanceType.MasterNode:
                     break;
                 }
 
@@ -580,7 +580,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         {
             ConnectServerDialog connectDialog = new ConnectServerDialog(oLoginCredentials, false);
             DialogResult dialogResult = connectDialog.ShowDialogIfRequired();
-            serverType = eInstanceType.Undefined;
+            serverType = default(eInstanceType);
             bool bIsOKPress = false;
             // The object passed in is cleaned whatever the dialog result. On OK the reference is
             // replaced by a copy of the dialog's credentials, so only a cancelled or failed call
@@ -614,7 +614,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             AddServerNameAndTypeToTheTitlebar("", "");
             UpdateGUI(loginCredentials);
             _credentials = null;
-            _serverType = eInstanceType.Undefined;
+            _serverType = default(eInstanceType);
             _bDataseSelected = false;
             _MultiSelectedDatabase = false;
             _numberNodesIfLoadBalancer = 0;
@@ -629,7 +629,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         private void DoConnection()
         {
             LoginCredentials loginCredentials = null;
-            eInstanceType serverType = eInstanceType.Undefined;
+            eInstanceType serverType = default(eInstanceType);
             int numberNodesIfLoadBalancer = 0;
             bool bIsOKPress = false;
 

@@ -341,7 +341,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
 				if (radioButton_Daily.Checked)
 				{
-					autoUpdate.UpdateType = eAutomaticUpdateType.kDaily;
+					autoUpdate.UpdateType = eAutomaticUpdateType.eDaily;
 					// Parsed with the current culture, matching how FillTimingList formatted the
 					// entries; only the hour is kept.
 					DateTime timeSelected = DateTime.Parse(comboBox_HourlyDaily.SelectedItem.ToString());
@@ -350,7 +350,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 				}
 				else if (radioButton_Hourly.Checked)
 				{
-					autoUpdate.UpdateType = eAutomaticUpdateType.kHourly;
+					autoUpdate.UpdateType = eAutomaticUpdateType.eHourly;
 					
 					// Unlike the unload delay, an invalid hourly interval does not stop the save;
 					// it is stored as 1:00.
@@ -365,7 +365,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 				}
 				else if (radioButton_Weekly.Checked)
 				{
-					autoUpdate.UpdateType = eAutomaticUpdateType.kWeekly;
+					autoUpdate.UpdateType = eAutomaticUpdateType.eWeekly;
 					// One entry per checked day; with no day checked UpdateAt stays empty.
 					if (checkBox_Monday.Checked)
 					{
@@ -723,9 +723,9 @@ namespace Galtarix.QUANODOR.AdministrationUI
 			if (null != m_ServerConfiguration)
 			{
 				DatabaseProperties dbProps = null;
-				eDatabaseConfigurationStatus iRetVal = eDatabaseConfigurationStatus.kDBNotConfigured;
+				eDatabaseConfigurationStatus iRetVal = eDatabaseConfigurationStatus.Created;
 				iRetVal = m_ServerConfiguration.GetDatabaseStatus(m_DatabaseName);
-				if (iRetVal == eDatabaseConfigurationStatus.kDBConfigured)
+				if (iRetVal == eDatabaseConfigurationStatus.Ready)
 				{
 					dbProps = m_ServerConfiguration.GetDatabaseProperties(m_DatabaseName);
 
@@ -752,7 +752,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 					{
 						checkBox_UseAutoUpdate.Checked = dbProps.AutomaticUpdate.UseAutomaticUpdate;
 
-						if (autoUpdate.UpdateType == eAutomaticUpdateType.kHourly)
+						if (autoUpdate.UpdateType == eAutomaticUpdateType.eHourly)
 						{
 							if (autoUpdate.UpdateAt.Count > 0)
 							{
@@ -765,7 +765,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 							}
 							radioButton_Hourly.Checked = true;
 						}
-						else if (autoUpdate.UpdateType == eAutomaticUpdateType.kDaily)
+						else if (autoUpdate.UpdateType == eAutomaticUpdateType.eDaily)
 						{
 							if (autoUpdate.UpdateAt.Count > 0)
 							{
@@ -778,7 +778,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 							}
 							radioButton_Daily.Checked = true;
 						}
-						else if (autoUpdate.UpdateType == eAutomaticUpdateType.kWeekly)
+						else if (autoUpdate.UpdateType == eAutomaticUpdateType.eWeekly)
 						{
 							foreach (DayAndHour day in autoUpdate.UpdateAt)
 							{
@@ -868,10 +868,10 @@ namespace Galtarix.QUANODOR.AdministrationUI
 					}
 
 					//if relationalsettings then add the storedprocedures
-					if (dbProps.DatabaseType == eDatabaseType.kRelationalDatabase && null != dbProps.RelationalDatabaseSettings)
+					if (dbProps.DatabaseType == eDatabaseType.RelationalDBServer && null != dbProps.RelationalDatabaseSettings)
 					{
-						if (dbProps.RelationalDatabaseSettings.Type == eRelationalServerType.eMSSQL ||
-							dbProps.RelationalDatabaseSettings.Type == eRelationalServerType.eSQLAnywhere)
+						if (dbProps.RelationalDatabaseSettings.Type == eRelationalServerType.MSSql ||
+							dbProps.RelationalDatabaseSettings.Type == eRelationalServerType.Others)
 						{
 							m_AbleToUseStoredProcedure = true;
 

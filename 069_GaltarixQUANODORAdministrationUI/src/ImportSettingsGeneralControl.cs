@@ -7,7 +7,6 @@ using System.Windows.Forms;
 
 using Galtarix.QUANODOR.ConfigInterface;
 using Galtarix.QUANODOR.Global;
-using Galtarix.QUANODOR.Shared.QueryXtractionUtilities;
 
 namespace Galtarix.QUANODOR.AdministrationUI
 {
@@ -77,7 +76,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             InitializeComponent();
 
             // Will be initialize later.
-            InitializeMembers(new LoginCredentials(), String.Empty, null, eDatabaseType.Textfile);
+            InitializeMembers(new LoginCredentials(), String.Empty, null, eDatabaseType.TextFile);
         }
 
         /// <summary>
@@ -99,11 +98,11 @@ namespace Galtarix.QUANODOR.AdministrationUI
             _useUploadFile = false;
 
             // Disable control for SQL type.
-            if (databaseType == eDatabaseType.SQL)
+            if (databaseType == eDatabaseType.RelationalDBServer)
             {
                 DisableControlsForSql();
             }
-            SetColumnsRenamingAuthorization(databaseType == eDatabaseType.Textfile);
+            SetColumnsRenamingAuthorization(databaseType == eDatabaseType.TextFile);
         }
 
         /// <summary>
@@ -124,7 +123,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         /// </summary>
         public void SqlSourceChanged(DatabaseProperties connectionObject, List<List<string>> tablePreview)
         {
-            _sourceType = eDatabaseType.SQL;
+            _sourceType = eDatabaseType.RelationalDBServer;
             _sourceFile = connectionObject.DatabaseSource;
             _useUploadFile = false;
             _sourceFileIsReady = true;
@@ -137,7 +136,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         /// </summary>
         public void ReloadDatabaseSettingsAtStart(DatabaseProperties connectionObject, List<List<string>> tablePreview)
         {
-            _sourceType = eDatabaseType.SQL;
+            _sourceType = eDatabaseType.RelationalDBServer;
             _sourceFile = connectionObject.DatabaseSource;
             _sourceFileIsReady = true;
             _useUploadFile = false;
@@ -157,7 +156,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             if ((_serverConfiguration != null) && (databaseProperties != null))
             {
                 // 'First line is caption' is useful only for the text file database type.
-                if (_sourceType == eDatabaseType.Textfile)
+                if (_sourceType == eDatabaseType.TextFile)
                 {
                     _useUploadFile = databaseProperties.UseUploadedFile;
                     checkBox_FirstLineIsCaption.Checked = databaseProperties.FirstLineContainsCaption;
@@ -1130,7 +1129,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
         private void UpdateGUI(DatabaseProperties databaseProperties, List<List<string>> previewTable, bool sourceAsChanged, bool reuseColumnsName)
         {
             // Disable controls for SQL type
-            if (_sourceType == eDatabaseType.SQL)
+            if (_sourceType == eDatabaseType.RelationalDBServer)
             {
                 DisableControlsForSql();
             }
@@ -1258,12 +1257,12 @@ namespace Galtarix.QUANODOR.AdministrationUI
             // Launch the load sql or text
             switch (_sourceType)
             {
-                case eDatabaseType.SQL:
+                case eDatabaseType.RelationalDBServer:
                     {
                         GetFieldListBeforeImportForRelationalDatabase(databaseProperties, previewTable);
                         break;
                     }
-                case eDatabaseType.Textfile:
+                case eDatabaseType.TextFile:
                     {
                         GetFieldListBeforeImportForTextfile(sourceAsChanged, reuseColumnsName);
                         break;

@@ -5,6 +5,7 @@ using System.Windows.Forms;
 using Galtarix.QUANODOR.ClientInterface;
 using Galtarix.QUANODOR.ConfigInterface;
 using Galtarix.QUANODOR.Global;
+using ConnectionHelper = Galtarix.QUANODOR.ConfigInterface.ConnectionHelper;
 
 namespace Galtarix.QUANODOR.AdministrationUI
 {
@@ -66,7 +67,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             // Must run before the control is initialised, because it creates the credential copy
             // and the proxy passed to it.
             InitializeMembers(oLoginCredentials, DatabaseName);
-            ctlImportSettings_General1.InitializeMembers(m_LoginCredentials, m_DatabaseName, m_ConfigProxy, eDatabaseType.DatabaseType_Text);
+            ctlImportSettings_General1.InitializeMembers(m_LoginCredentials, m_DatabaseName, m_ConfigProxy, eDatabaseType.TextFile);
 
             ReloadDBSettingsAtStart();
         }
@@ -651,11 +652,11 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
                 // Properties are loaded only for these three states; otherwise null is passed to
                 // the control.
-                eDatabaseConfigurationStatus status = eDatabaseConfigurationStatus.DatabaseConfigurationStatus_UnknownDatabase;
+                eDatabaseConfigurationStatus status = eDatabaseConfigurationStatus.Created;
                 status = m_ConfigProxy.GetDatabaseStatus(m_DatabaseName);
-                if (status == eDatabaseConfigurationStatus.DatabaseConfigurationStatus_BeingCreated ||
-                    status == eDatabaseConfigurationStatus.DatabaseConfigurationStatus_Enabled ||
-                    status == eDatabaseConfigurationStatus.DatabaseConfigurationStatus_BeingImported)
+                if (status == eDatabaseConfigurationStatus.Created ||
+                    status == eDatabaseConfigurationStatus.Ready ||
+                    status == eDatabaseConfigurationStatus.Importing)
                 {                    
                     // Get Db Properties
                     properties = m_ConfigProxy.GetDatabaseProperties(m_DatabaseName);

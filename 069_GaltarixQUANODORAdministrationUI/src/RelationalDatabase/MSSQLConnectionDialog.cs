@@ -299,7 +299,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
         /// </summary>
         private void GetAvailableServersInNetwork()
         {
-            var sqlServers = _configProxy.GetRelationalDatabaseServersInNetwork(eRelationalServerType.MSSQL);
+            var sqlServers = _configProxy.GetRelationalDatabaseServersInNetwork(eRelationalServerType.MSSql);
 
             if (sqlServers != null && sqlServers.Count > 0)
             {
@@ -373,7 +373,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
             if (!string.IsNullOrEmpty(servername))
             {
                 obj.Servername = servername;
-                obj.Type = eRelationalServerType.MSSQL;
+                obj.Type = eRelationalServerType.MSSql;
 
                 if (rb_UseWindowsAuthentication.Checked)
                 {
@@ -506,7 +506,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
                 var relationalConnectionObject = CreateConnectionObject();
 
                 // check version of server configuration interface
-                if (_configProxy.IsServerConfigurationInterfaceIsGreaterThan(new Version(1, 1)))
+                if (_configProxy.IsServerConfigurationInterfaceIsGreaterThan(new System.Version(1, 1)))
                 {
                     if (_configProxy.TestDatabaseConnection(relationalConnectionObject) == false)
                     {

@@ -100,7 +100,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
         {
             try
             {
-                const uint topicId = 7130;
+                const int topicId = 7130;
                 HelpAccessor.ShowWebHelp(topicId, Text);
             }
             catch (Exception ex)
@@ -119,7 +119,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
                 if (!string.IsNullOrEmpty(servername))
                 {
                     newConnObject.Servername = servername;
-                    newConnObject.Type = eRelationalServerType.QuanodorOracle;
+                    newConnObject.Type = eRelationalServerType.Oracle;
                     if (string.IsNullOrEmpty(txt_Username.Text) || string.IsNullOrEmpty(txt_Password.Text))
                     {
                         // Both user name and password are required; the caller shows this message
@@ -189,7 +189,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
                 // Servers whose configuration interface is newer than 1.1 offer a direct test;
                 // older ones are probed by listing tables, where only an exception counts as
                 // failure.
-                if (_configProxy.IsServerConfigurationInterfaceIsGreaterThan(new Version(1, 1)))
+                if (_configProxy.IsServerConfigurationInterfaceIsGreaterThan(new System.Version(1, 1)))
                 {
                     if (!_configProxy.TestDatabaseConnection(connectionObject))
                     {

@@ -64,7 +64,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
             _loginCredentials = null;
             _server = null;
             _availableServersHistory = null;
-            _historyType = eRelationalServerType.INVALID;
+            _historyType = default(eRelationalServerType);
             _relationalConnectionObject = null;
             _databaseName = String.Empty;
             Preview = null;
@@ -94,7 +94,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
             _databaseName = databaseName;
             _loginCredentials= credentials;
             _relationalConnectionObject = null;
-            _historyType = eRelationalServerType.INVALID;
+            _historyType = default(eRelationalServerType);
             _server = server;
             EnableTableOrViewSelection();
             AdaptTheGroupBoxLabelToDatabaseType();
@@ -155,14 +155,14 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
             // Initialize destination type
             switch (type)
             {
-                case eRelationalServerType.MSSQL:
+                case eRelationalServerType.MSSql:
                     listChanged = PerformMsSqlConnection();
                     break;
                 // The ODBC radio button maps to the MSACCESS type.
-                case eRelationalServerType.MSACCESS:
+                case eRelationalServerType.ODBC:
                     listChanged = PerformOdbcConnection();
                     break;
-                case eRelationalServerType.ORACLE:
+                case eRelationalServerType.Oracle:
                     listChanged = PerformOracleConnection();
                     break;
                 default:
@@ -192,7 +192,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
                 connectionDialog = new MSSQLConnectionDialog(_loginCredentials);
 
                 // Server history is only reused when it came from an earlier SQL Server dialog.
-                if (_historyType == eRelationalServerType.MSSQL || _historyType == eRelationalServerType.INVALID)
+                if (_historyType == eRelationalServerType.MSSql || _historyType == default(eRelationalServerType))
                 {
                     connectionDialog.SetAvailableServerHistory(_availableServersHistory, _relationalConnectionObject);
                 }
@@ -208,7 +208,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
             connectionDialog.ShowDialog();
             // History is kept even when the dialog is cancelled.
             _availableServersHistory = connectionDialog.AvailableSqlServers;
-            _historyType = eRelationalServerType.MSSQL;
+            _historyType = eRelationalServerType.MSSql;
 
             // On cancel, the previous connection and combo contents stay as they were, and false
             // is returned.
@@ -359,13 +359,13 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
             {
                 switch (type)
                 {
-                    case eRelationalServerType.MSSQL:
+                    case eRelationalServerType.MSSql:
                         ShowErrorMessage(MainAdministrationDialog_lng.FailedFoundMsSqlDrivers);
                         break;
-                    case eRelationalServerType.MSACCESS:
+                    case eRelationalServerType.ODBC:
                         ShowErrorMessage(MainAdministrationDialog_lng.FailedFoundOdbcDrivers);
                         break;
-                    case eRelationalServerType.ORACLE:
+                    case eRelationalServerType.Oracle:
                         ShowErrorMessage(MainAdministrationDialog_lng.FailedFoundOracleDrivers);
                         break;
                     default:
@@ -635,13 +635,13 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
             {
                 switch (connectionObject.Type)
                 {
-                    case eRelationalServerType.MSSQL:
+                    case eRelationalServerType.MSSql:
                         rb_MSSQL.Checked = true;
                         break;
-                    case eRelationalServerType.MSACCESS:
+                    case eRelationalServerType.ODBC:
                         rb_ODBC.Checked = true;
                         break;
-                    case eRelationalServerType.ORACLE:
+                    case eRelationalServerType.Oracle:
                         rb_Oracle.Checked = true;
                         break;
                 }
@@ -689,19 +689,19 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
         /// </summary>
         private eRelationalServerType GetSelectedRelationalServerType()
         {
-            eRelationalServerType type = eRelationalServerType.INVALID;
+            eRelationalServerType type = default(eRelationalServerType);
 
             if (rb_MSSQL.Checked)
             {
-                type = eRelationalServerType.MSSQL;
+                type = eRelationalServerType.MSSql;
             }
             else if (rb_ODBC.Checked)
             {
-                type = eRelationalServerType.MSACCESS;
+                type = eRelationalServerType.ODBC;
             }
             else if (rb_Oracle.Checked)
             {
-                type = eRelationalServerType.ORACLE;
+                type = eRelationalServerType.Oracle;
             }
             else
             {
