@@ -73,7 +73,10 @@ namespace Galtarix.QUANODOR.AdministrationUI
                 MessageBox.Show(string.Format(MainAdministrationDialog_lng.ServerPortNotValid, textBox_ServerPort.Text), MainAdministrationDialog_lng.QUANODOR_Administration, MessageBoxButtons.OK, MessageBoxIcon.Error);
                 return false;
             }
-            var credentials = new LoginCredentials(comboBox_ServerName.Text, string.Empty, port, checkBox_SingleSignOn.Checked, textBox_Domain.Text, textBox_Username.Text, textBox_Password.Text);
+            // with single sign-on, the user who runs the administration
+            var credentials = checkBox_SingleSignOn.Checked
+                ? new LoginCredentials(comboBox_ServerName.Text, string.Empty, port, true, Environment.UserDomainName, Environment.UserName, string.Empty)
+                : new LoginCredentials(comboBox_ServerName.Text, string.Empty, port, false, textBox_Domain.Text, textBox_Username.Text, textBox_Password.Text);
             QUANODORConfigProxy proxy = null;
             Cursor = Cursors.WaitCursor;
             try

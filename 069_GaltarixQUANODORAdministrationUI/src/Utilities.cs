@@ -52,16 +52,17 @@ namespace Galtarix.QUANODOR.AdministrationUI
                 return;
             }
             var columns = new List<int>();
-            int columnCount = captions != null ? captions.Count : records[0].Count;
+            bool captioned = captions != null && captions.Count > 0;
+            int columnCount = captioned ? captions.Count : records[0].Count;
             for (int i = 0; i < columnCount; i++)
             {
                 if (columnMask == null || i >= columnMask.Count || columnMask[i])
                 {
                     columns.Add(i);
-                    grid.Columns.Add("Column" + i, captions != null ? captions[i] : MainAdministrationDialog_lng.Field + i);
+                    grid.Columns.Add("Column" + i, captioned ? captions[i] : MainAdministrationDialog_lng.Field + i);
                 }
             }
-            for (int row = firstLineContainsCaption ? 1 : 0; row < records.Count; row++)
+            for (int row = firstLineContainsCaption ? 1 : 0; row < records.Count && columns.Count > 0; row++)
             {
                 List<string> record = records[row];
                 grid.Rows.Add(columns.Select(i => (object)(i < record.Count ? record[i] : string.Empty)).ToArray());
