@@ -269,5 +269,16 @@ namespace Galtarix.QUANODOR.Shared
             string subKeyPath = SubKeyPath(false, instanceName);
             return RegistryKeyReader.GetAndParseIntegerRegistryValue(subKeyPath, "ThrottlingMaxConcurrentSessions");
         }
+
+        /// <summary>
+        /// Global value read from the versioned root: how long, in ms, a client waits for the
+        /// pings of its hosts together. A missing value means 1000 ms.
+        /// </summary>
+        public static int PingTimeOut()
+        {
+            var key = Registry.LocalMachine.OpenSubKey(SubKeyPath(true, ""));
+            object value = (key != null) ? key.GetValue("PingTimeOut") : null;
+            return (value != null) ? int.Parse(value.ToString()) : 1000;
+        }
     }
 }

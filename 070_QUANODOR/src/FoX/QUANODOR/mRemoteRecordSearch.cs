@@ -1,8 +1,8 @@
 using System;
 using System.Collections.Generic;
 using System.ServiceModel;
-using ImRemoteRecordSearchFoX = Galtarix.gv;
-using ClientCache = Galtarix.gw;
+using ImRemoteRecordSearchFoX = Galtarix.ImRemoteRecordSearchFoX;
+using ClientCache = Galtarix.ClientCache;
 
 namespace FoX.QUANODOR
 {
@@ -60,6 +60,19 @@ namespace FoX.QUANODOR
         /// Requested size of the cache.
         /// </summary>
         private int m_nCacheSize;
+
+        /// <summary>
+        /// A client without hosts yet, whose cache keeps up to nCacheSize record lines and whose
+        /// searches ask the server for nPiggyBackRecords lines with the results.
+        /// </summary>
+        public mRemoteRecordSearch(int nCacheSize, int nPiggyBackRecords)
+        {
+            m_nDatabaseRevisionNumber = -1;
+            m_nCacheSize = nCacheSize;
+            m_nPiggyBackRecords = nPiggyBackRecords;
+            m_pHosts = new Hosts();
+            m_oCache = new ClientCache(this, nCacheSize);
+        }
 
         /// <summary>
         /// Maps the script execution mode onto the host role used to pick hosts. Several script
@@ -247,7 +260,7 @@ namespace FoX.QUANODOR
                         for (int i = pResult.PiggybackRecords.Count - 1; i >= 0; --i)
                         {
                             m_oCache.Insert(pHost.GetContext(sDatabaseName),
-                                            pResult.Results[i].RecordID,
+                                            pResult.Results[i].RecordId,
                                             pResult.PiggybackRecords[i]);
                         }
                         // Results beyond the piggyback count have no line yet. With 10 results and
@@ -259,7 +272,7 @@ namespace FoX.QUANODOR
                         {
                             for (int i = pResult.PiggybackRecords.Count; i < pResult.Results.Count; ++i)
                             {
-                                vnPartSplitRecords.Add(pResult.Results[i].RecordID);
+                                vnPartSplitRecords.Add(pResult.Results[i].RecordId);
                             }
                         }
                         // The prefetch has to be fully stopped before its keys are replaced, and
@@ -797,7 +810,7 @@ namespace FoX.QUANODOR
             {
                 if (m_pHosts.GetHostCount() == 0)
                 {
-                    m_pHosts.AddHost(string.Empty, nPort, eDBExecutionMode.eNone, string.Empty);
+                    m_pHosts.AddHost(string.Empty, nPort, eDBExecutionMode.eNone, string.Empty, null);
                 }
                 else
                 {
@@ -825,7 +838,7 @@ namespace FoX.QUANODOR
             // resets it.
             if (m_pHosts.GetHostCount() == 0)
             {
-                m_pHosts.AddHost(string.Empty, nPort, eDBExecutionMode.eNone, string.Empty);
+                m_pHosts.AddHost(string.Empty, nPort, eDBExecutionMode.eNone, string.Empty, null);
             }
             else
             {
@@ -864,7 +877,7 @@ namespace FoX.QUANODOR
             {
                 if (m_pHosts.GetHostCount() == 0)
                 {
-                    m_pHosts.AddHost(sHostname, 0, eDBExecutionMode.eNone, string.Empty);
+                    m_pHosts.AddHost(sHostname, 0, eDBExecutionMode.eNone, string.Empty, null);
                 }
                 else
                 {
@@ -897,7 +910,7 @@ namespace FoX.QUANODOR
         public int AddHost(string sHostname, int nPort, eDBExecutionMode eMode, string sInstance)
         {
             //Add
-            m_pHosts.AddHost(sHostname, nPort, eMode, sInstance);
+            m_pHosts.AddHost(sHostname, nPort, eMode, sInstance, null);
             // Cached lines are dropped when a host is added, and all proxies are reset so the host
             // list is used afresh on the next call.
             m_oCache.Clear();
@@ -1019,13 +1032,13 @@ namespace FoX.QUANODOR
             }
             if (pException != null)
             {
-                // Only a plain Exception is examined for the QUANODOR_eExceptionType tag. Tag value 3
-                // maps to no server connection; any other tag, or no tag at all, is rethrown.
+                // Only a plain Exception is examined for the QUANODOR_eExceptionType tag. The tag fatal
+                // is no server connection; any other tag, or no tag at all, is rethrown.
                 if (pException.GetType() == typeof (Exception))
                 {
                     if (pException.Data.Contains("QUANODOR_eExceptionType"))
                     {
-                        if ((int) pException.Data["QUANODOR_eExceptionType"] != 3)
+                        if ((int) pException.Data["QUANODOR_eExceptionType"] != (int) Galtarix.QUANODOR.Global.eExceptionType.fatal)
                             throw pException;
                         return eProbeResult.ePROBE_NO_SERVERCONNECTION;
                     }

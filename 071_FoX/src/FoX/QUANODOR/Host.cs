@@ -42,7 +42,7 @@ namespace FoX.QUANODOR
 			}
             m_pCachedProxy = ConnectionHelper.Connect(m_sHostname, m_sInstanceName, nPort, mCredentials);
             var CurrentDateTime = DateTime.Now;
-            Debug.WriteLine(String.Format("{0} - {1} - Created proxy", CurrentDateTime, Module1.GetCurrentThreadId()));
+            Debug.WriteLine(String.Format("{0} - {1} - Created proxy", CurrentDateTime, AppDomain.GetCurrentThreadId()));
             var ServerInterfaceVersion = ((IKSMSQuery)m_pCachedProxy).GetServerClientInterfaceVersion();
             // Requires the same major interface version as the client and at least server version
             // 1.2; otherwise the created proxy stays cached but the caller gets an exception.

@@ -3,6 +3,8 @@ using Galtarix;
 using Microsoft.VisualC;
 using Galtarix.QUANODOR;
 using Galtarix.QUANODOR.ClientInterface;
+using Galtarix.QUANODOR.Global;
+using Galtarix.QUANODOR.Shared;
 using System.Collections.Generic;
 using System.Diagnostics;
 using System.Runtime.ExceptionServices;
@@ -75,7 +77,7 @@ namespace FoX.QUANODOR
         public Hosts()
         {
             m_plHosts = new List<Host>();
-            m_PingTimeOut = QuanodorRegistryReader.PingTimeOut();
+            m_PingTimeOut = QuanodorRegistryKeyReader.PingTimeOut();
         }//constructor
 
         private void Cleanup()
@@ -177,7 +179,7 @@ namespace FoX.QUANODOR
                     Exception pEx = new Exception("TODO: No QUANODOR available that is configured for that mode, or none exists or is unreachable");
                     if (!pEx.Data.Contains("QUANODOR_eExceptionType"))
                     {
-                        pEx.Data.Add("QUANODOR_eExceptionType", (object)eExceptionType.NoHostConnection);
+                        pEx.Data.Add("QUANODOR_eExceptionType", (object)eExceptionType.fatal);
                     }
                     throw pEx;
                 }
@@ -268,7 +270,7 @@ namespace FoX.QUANODOR
             {
                 if (rfEx.Data.Contains("QUANODOR_eExceptionType") == false)
                 {
-                    rfEx.Data.Add("QUANODOR_eExceptionType", eExceptionType.FaultException);
+                    rfEx.Data.Add("QUANODOR_eExceptionType", eExceptionType.expected);
                 }
                 return false;
             }
@@ -279,7 +281,7 @@ namespace FoX.QUANODOR
             rfEx = pEx;
             if (!pEx.Data.Contains("QUANODOR_eExceptionType"))
             {
-                rfEx.Data.Add("QUANODOR_eExceptionType", eExceptionType.NoHostConnection);
+                rfEx.Data.Add("QUANODOR_eExceptionType", eExceptionType.fatal);
             }
 
             return false;

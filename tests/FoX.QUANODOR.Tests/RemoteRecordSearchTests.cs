@@ -1,0 +1,144 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using System.ServiceModel;
+using System.Threading;
+using Galtarix.QUANODOR.ClientInterface;
+using Xunit;
+
+namespace FoX.QUANODOR.Tests
+{
+  // The part of the query contract that a search server below serves to the client.
+  [ServiceContract(Name = "IKSMSQuery")]
+  public interface IServerQuery
+  {
+    [OperationContract] Version GetServerClientInterfaceVersion();
+    [OperationContract] bool Ping();
+    [OperationContract] List<string> GetAvailableDatabases();
+    [OperationContract] SearchResult Search(string DatabaseName, Galtarix.QUANODOR.SearchQuery Query);
+    [OperationContract] List<string> GetLinesToRecordIDs(string DatabaseName, List<ulong> RecordIDs, int RevisionNumber);
+    [OperationContract] string GetLineToRecordID(string DatabaseName, ulong RecordID, int RevisionNumber);
+  }
+
+  [ServiceBehavior(InstanceContextMode = InstanceContextMode.Single, ConcurrencyMode = ConcurrencyMode.Multiple)]
+  public class Server : IServerQuery
+  {
+    private readonly string _name;
+    private readonly int _pingMs;
+    public readonly List<ulong> LinesAsked = new List<ulong>();
+
+    public Server(string name, int pingMs) { _name = name; _pingMs = pingMs; }
+
+    public Version GetServerClientInterfaceVersion() { return ClientInterfaceVersion.Value; }
+    public bool Ping() { Thread.Sleep(_pingMs); return true; }
+    public List<string> GetAvailableDatabases() { return new List<string> { "Vendors" }; }
+
+    // three hits, the first piggybacked
+    public SearchResult Search(string DatabaseName, Galtarix.QUANODOR.SearchQuery Query)
+    {
+      var result = new SearchResult { ProcessedBy = _name, RevisionNumber = 1, PiggybackRecords = new List<string> { _name + " line 1" } };
+      foreach (ulong id in new ulong[] { 1, 2, 3 })
+        result.Results.Add(new ResultItem { RecordId = id });
+      return result;
+    }
+
+    public List<string> GetLinesToRecordIDs(string DatabaseName, List<ulong> RecordIDs, int RevisionNumber)
+    {
+      lock (LinesAsked)
+        LinesAsked.AddRange(RecordIDs);
+      return RecordIDs.Select(id => _name + " line " + id).ToList();
+    }
+
+    public string GetLineToRecordID(string DatabaseName, ulong RecordID, int RevisionNumber)
+    {
+      return GetLinesToRecordIDs(DatabaseName, new List<ulong> { RecordID }, RevisionNumber)[0];
+    }
+
+    public static ServiceHost Start(Server server, out int port)
+    {
+      var listener = new TcpListener(IPAddress.Loopback, 0);
+      listener.Start();
+      port = ((IPEndPoint)listener.LocalEndpoint).Port;
+      listener.Stop();
+      var host = new ServiceHost(server, new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
+      host.AddServiceEndpoint(typeof(IServerQuery), new NetTcpBinding(SecurityMode.None), "Client");
+      host.Open();
+      return host;
+    }
+  }
+
+  public class RemoteRecordSearchTests
+  {
+    public RemoteRecordSearchTests()
+    {
+      // time enough for the first pings, which also connect
+      using (var key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"SOFTWARE\Galtarix\SearchMatchingServer\5.5"))
+        key.SetValue("PingTimeOut", "10000");
+    }
+
+    [Fact]
+    public void SearchGoesToTheFastestHostAndFailsOverToTheNext()
+    {
+      int slowPort, fastPort;
+      ServiceHost slow = Server.Start(new Server("slow", 300), out slowPort);
+      ServiceHost fast = Server.Start(new Server("fast", 0), out fastPort);
+      try
+      {
+        using (var search = new mRemoteRecordSearch(100, 1))
+        {
+          search.SetScriptExecutionMode(eScriptExecutionMode.Primary);
+          search.AddHost("localhost", slowPort, eDBExecutionMode.ePrimary, "Default");
+          search.AddHost("localhost", fastPort, eDBExecutionMode.eBoth, "Default");
+
+          Assert.Equal("fast", search.SearchForRecord("Vendors", new Galtarix.QUANODOR.SearchQuery()).ProcessedBy);
+          fast.Abort();
+          Assert.Equal("slow", search.SearchForRecord("Vendors", new Galtarix.QUANODOR.SearchQuery()).ProcessedBy);
+        }
+      }
+      finally
+      {
+        slow.Abort();
+        fast.Abort();
+      }
+    }
+
+    [Fact]
+    public void RecordLinesComeWithTheResultsOrFromTheServer()
+    {
+      int port;
+      var server = new Server("fast", 0);
+      ServiceHost host = Server.Start(server, out port);
+      try
+      {
+        using (var search = new mRemoteRecordSearch(100, 1))
+        {
+          search.SetScriptExecutionMode(eScriptExecutionMode.Primary);
+          search.AddHost("localhost", port, eDBExecutionMode.ePrimary, "Default");
+
+          search.SearchForRecord("Vendors", new Galtarix.QUANODOR.SearchQuery());
+
+          Assert.Equal(new[] { "fast line 1", "fast line 2", "fast line 3" }, new ulong[] { 1, 2, 3 }.Select(id => search.GetRecordData("Vendors", id)));
+          Assert.DoesNotContain(1UL, server.LinesAsked);
+        }
+      }
+      finally
+      {
+        host.Abort();
+      }
+    }
+
+    [Fact]
+    public void ProbeWithoutAnyAnsweringHostReportsNoServerConnection()
+    {
+      using (var search = new mRemoteRecordSearch(100, 1))
+      {
+        search.SetScriptExecutionMode(eScriptExecutionMode.Primary);
+        search.AddHost("localhost", 1, eDBExecutionMode.ePrimary, "Default");
+
+        Assert.Equal(eProbeResult.ePROBE_NO_SERVERCONNECTION, search.ProbeForDatabase("Vendors"));
+      }
+    }
+  }
+}
