@@ -16,6 +16,9 @@ using System.Globalization;
 
 namespace Galtarix.QUANODOR.LoadBalancer
 {
+    // System's Version, not the Galtarix.Version namespace of 034's version texts.
+    using Version = System.Version;
+
    [ServiceBehavior(IncludeExceptionDetailInFaults = false, ConcurrencyMode = ConcurrencyMode.Multiple, InstanceContextMode = InstanceContextMode.Single, MaxItemsInObjectGraph = int.MaxValue)]
    public class LoadBalancerImpl : IKSMSConfiguration, IKSMSStreaming, IKSMSQuery, IDisposable
    {
