@@ -179,7 +179,11 @@ namespace Galtarix.Memphis.FR
 	{
 		MpsFRFastMode,
 		MpsFRBalancedMode,
-		MpsFRFullMode
+		MpsFRFullMode,
+		// The image modes that the FineReader profile page (115) sets and reads.
+		MpsFRRecognitionModeColor,
+		MpsFRRecognitionModeBitonal,
+		MpsFRRecognitionModeGrayscale
 	}
 
 	public enum MpsFRRotationType

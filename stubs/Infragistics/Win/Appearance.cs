@@ -61,6 +61,9 @@ namespace Infragistics.Win
 
         public TextTrimming TextTrimming { get; set; }
 
+        /// <summary>Kept as set; the control's own Cursor is what WinForms shows.</summary>
+        public System.Windows.Forms.Cursor Cursor { get; set; }
+
         /// <summary>Names the sub-objects whose resources the designer applies; nothing reads it here.</summary>
         public string ForceApplyResources { get; set; }
 

@@ -5,6 +5,7 @@ namespace Infragistics.Win
     public enum UIElementBorderStyle
     {
         Default,
-        None
+        None,
+        Solid
     }
 }

@@ -6,6 +6,7 @@ namespace Infragistics.Win.Misc
     {
         Default,
         Office2003,
-        Office2007
+        Office2007,
+        ExplorerBar
     }
 }

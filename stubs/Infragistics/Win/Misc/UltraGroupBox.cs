@@ -1,6 +1,7 @@
 // Stand-in for Infragistics.Win.Misc.UltraGroupBox: a captioned frame around other controls, on the
 // plain WinForms GroupBox; the view style is kept but all styles draw as the GroupBox does.
 using System.ComponentModel;
+using System.Drawing;
 using System.Windows.Forms;
 
 namespace Infragistics.Win.Misc
@@ -8,6 +9,12 @@ namespace Infragistics.Win.Misc
     public class UltraGroupBox : GroupBox, ISupportInitialize
     {
         public GroupBoxViewStyle ViewStyle { get; set; }
+
+        public Color BackColorInternal
+        {
+            get { return BackColor; }
+            set { BackColor = value; }
+        }
 
         void ISupportInitialize.BeginInit()
         {

@@ -66,6 +66,27 @@ namespace Infragistics.Win.UltraWinEditors
             }
         }
 
+        /// <summary>The position of the checked item, -1 when none is; setting it checks that item.</summary>
+        public int CheckedIndex
+        {
+            get
+            {
+                for (int i = 0; i < Controls.Count; i++)
+                {
+                    if (((RadioButton)Controls[i]).Checked)
+                    {
+                        return i;
+                    }
+                }
+
+                return -1;
+            }
+            set { Value = value >= 0 && value < Items.Count ? Items[value].DataValue : null; }
+        }
+
+        /// <summary>Kept as set; the buttons draw their text at their own indent.</summary>
+        public int TextIndentation { get; set; }
+
         public int ItemSpacingVertical
         {
             get { return itemSpacingVertical; }

@@ -1,6 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraTextEditor: a text editor on the plain WinForms
 // TextBox (Text, PasswordChar, Enabled are the TextBox's own). Leaving it raises BeforeExitEditMode;
-// a handler that cancels keeps the focus in the editor.
+// a handler that cancels keeps the focus in the editor. ValueChanged follows the text.
+using System;
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -9,6 +10,17 @@ namespace Infragistics.Win.UltraWinEditors
     public class UltraTextEditor : TextBox, ISupportInitialize
     {
         public event BeforeExitEditModeEventHandler BeforeExitEditMode;
+
+        public event EventHandler ValueChanged;
+
+        /// <summary>Kept as set; the designers set the same colours on the editor itself.</summary>
+        public Appearance Appearance { get; set; }
+
+        protected override void OnTextChanged(EventArgs e)
+        {
+            base.OnTextChanged(e);
+            ValueChanged?.Invoke(this, EventArgs.Empty);
+        }
 
         protected override void OnValidating(CancelEventArgs e)
         {
