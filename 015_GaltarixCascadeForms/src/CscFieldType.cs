@@ -11,6 +11,8 @@ namespace Galtarix.Cascade.Forms
         CscFieldTypeOpenComb,
         CscFieldTypeCharBoxes,
         CscFieldTypeUnderline,
-        CscFieldTypePattern
+        CscFieldTypePattern,
+        // An OMR field, as the zone wizard's field detection (107) reads it.
+        CSC_FIELD_TYPE_OMRFIELD
     }
 }

@@ -4,6 +4,7 @@ namespace Galtarix.Locator.ZoneWizard
   using System.Windows.Input;
 
   using Galtarix.Locator.ZoneWizard.Interactions;
+  using RelayCommand = Galtarix.Shared.WPF.Interactivity.RelayCommand;
 
   /// <summary>
   /// Factory class which turns an <see cref="IInteraction"/> into a corresponding <see cref="ICommand"/>.

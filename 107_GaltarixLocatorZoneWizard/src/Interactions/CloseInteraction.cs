@@ -1,3 +1,5 @@
+using Galtarix.Locator.ZoneWizard.DataSource;
+
 namespace Galtarix.Locator.ZoneWizard.Interactions
 {
     public class CloseInteraction : IInteraction
