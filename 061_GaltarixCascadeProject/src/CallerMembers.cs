@@ -181,8 +181,8 @@ namespace Galtarix.Cascade.Project
         CscFieldGroups FieldGroups { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(63)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        object AllLocatorsBeforeIndex([In] int Index);
+        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+        string[] AllLocatorsBeforeIndex([In] int Index);
 
         [DispId(64)]
         int ClassID { get; }
@@ -194,8 +194,8 @@ namespace Galtarix.Cascade.Project
         string DefaultTrainingFolder { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(67)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        object DependentLocators([In, MarshalAs(UnmanagedType.Interface)] CscLocatorDef CscLocatorDef);
+        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+        string[] DependentLocators([In, MarshalAs(UnmanagedType.Interface)] CscLocatorDef CscLocatorDef);
 
         [DispId(68)]
         CscDocSeparationType DocSeparationType { get; [param: In] set; }
@@ -323,8 +323,8 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscFieldGroups FieldGroups { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(63), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        public virtual extern object AllLocatorsBeforeIndex([In] int Index);
+        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+        public virtual extern string[] AllLocatorsBeforeIndex([In] int Index);
 
         [DispId(64)]
         public virtual extern int ClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -336,8 +336,8 @@ namespace Galtarix.Cascade.Project
         public virtual extern string DefaultTrainingFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(67), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        public virtual extern object DependentLocators([In, MarshalAs(UnmanagedType.Interface)] CscLocatorDef CscLocatorDef);
+        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+        public virtual extern string[] DependentLocators([In, MarshalAs(UnmanagedType.Interface)] CscLocatorDef CscLocatorDef);
 
         [DispId(68)]
         public virtual extern CscDocSeparationType DocSeparationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -1927,12 +1927,13 @@ namespace Galtarix.Cascade.Project
         [DispId(29)]
         string Owner { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
+        /// <summary>Starts training with the extraction method set in ExtractionMethod.</summary>
         [DispId(30)]
         void StartTraining(CscKnowledgeBaseAlgo KBAlgo);
 
         [DispId(31)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        CscLocatorTrainingInfo TrainDocument([MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [MarshalAs(UnmanagedType.Interface)] CscXDocField pTrainingData, CscSpecificTrainingMode trainingMode);
+        CscLocatorTrainingInfo TrainDocument([MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [MarshalAs(UnmanagedType.Interface)] CscXDocField pTrainingData, CscSpecificTrainingMode trainingMode = 0);
     }
 
     public partial class CscKnowledgeBaseInfoClass
@@ -1975,7 +1976,7 @@ namespace Galtarix.Cascade.Project
 
         [DispId(31), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern CscLocatorTrainingInfo TrainDocument([MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [MarshalAs(UnmanagedType.Interface)] CscXDocField pTrainingData, CscSpecificTrainingMode trainingMode);
+        public virtual extern CscLocatorTrainingInfo TrainDocument([MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [MarshalAs(UnmanagedType.Interface)] CscXDocField pTrainingData, CscSpecificTrainingMode trainingMode = 0);
     }
 
     public partial interface ICscLanguagePackage
@@ -2137,16 +2138,15 @@ namespace Galtarix.Cascade.Project
         [DispId(1006)]
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
+        [DispId(1010)]
+        CscLocatorRegions LocatorRegions { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(1007)]
-        int SubFieldCount { get; }
+        int SubFieldCount { get; [param: In] set; }
 
-        [DispId(1008)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string SubFieldName([In] int Index);
-
-        [DispId(1009)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string get_SubFieldName([In] int Index);
+        /// <summary>The COM property SubFieldName(Index), as an indexer under its own name.</summary>
+        [DispId(1008), IndexerName("SubFieldName")]
+        string this[[In] int Index] { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial class CscLocatorDefClass
@@ -2172,16 +2172,14 @@ namespace Galtarix.Cascade.Project
         [DispId(1006)]
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
+        [DispId(1010)]
+        public virtual extern CscLocatorRegions LocatorRegions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
         [DispId(1007)]
-        public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(1008), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        public virtual extern string SubFieldName([In] int Index);
-
-        [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        public virtual extern string get_SubFieldName([In] int Index);
+        [DispId(1008), IndexerName("SubFieldName")]
+        public virtual extern string this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial interface ICscLocatorDefs
@@ -2257,49 +2255,50 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscLocatorRegion
     {
         [DispId(1)]
-        int Height { get; [param: In] set; }
+        double Height { get; [param: In] set; }
 
         [DispId(2)]
-        int Left { get; [param: In] set; }
+        double Left { get; [param: In] set; }
 
         [DispId(3)]
-        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(4)]
-        int Pages { get; }
+        int Pages { get; [param: In] set; }
 
         [DispId(5)]
-        int Top { get; [param: In] set; }
+        double Top { get; [param: In] set; }
 
-        [DispId(6)]
-        CscLocatorRegionUnitPercent UnitPercent([In] CscLocatorRegionUnitPercent LocatorRegionUnitPercent);
+        /// <summary>The COM property UnitPercent(unit): whether that coordinate is in percent rather than millimetres.</summary>
+        [DispId(6), IndexerName("UnitPercent")]
+        bool this[[In] CscLocatorRegionUnitPercent LocatorRegionUnitPercent] { get; [param: In] set; }
 
         [DispId(7)]
-        int Width { get; [param: In] set; }
+        double Width { get; [param: In] set; }
     }
 
     public partial class CscLocatorRegionClass
     {
         [DispId(1)]
-        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern double Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(2)]
-        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern double Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(3)]
-        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(4)]
-        public virtual extern int Pages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int Pages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(5)]
-        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern double Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        public virtual extern CscLocatorRegionUnitPercent UnitPercent([In] CscLocatorRegionUnitPercent LocatorRegionUnitPercent);
+        [DispId(6), IndexerName("UnitPercent")]
+        public virtual extern bool this[[In] CscLocatorRegionUnitPercent LocatorRegionUnitPercent] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(7)]
-        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern double Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscLocatorRegions
@@ -2554,6 +2553,15 @@ namespace Galtarix.Cascade.Project
         [DispId(1100)]
         bool SuppressOnCollectionChangedEvents { get; set; }
 
+        [DispId(1103)]
+        bool HasWritePassword { get; }
+
+        [DispId(1101)]
+        bool WritePasswordEntered { get; }
+
+        [DispId(1102)]
+        bool ReadOnly { get; [param: In] set; }
+
         [DispId(357)]
         bool ADSEnabled { get; }
 
@@ -2734,6 +2742,15 @@ namespace Galtarix.Cascade.Project
     {
         [DispId(1100)]
         public virtual extern bool SuppressOnCollectionChangedEvents { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] set; }
+
+        [DispId(1103)]
+        public virtual extern bool HasWritePassword { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1101)]
+        public virtual extern bool WritePasswordEntered { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1102)]
+        public virtual extern bool ReadOnly { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(357)]
         public virtual extern bool ADSEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }

@@ -206,8 +206,8 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ValidClassificationResult { get { return Get<bool>("ValidClassificationResult"); } set { Set("ValidClassificationResult", value); } }
         public virtual global::Galtarix.Cascade.Project.CscValidationRules ValidationRules { get { return Child<global::Galtarix.Cascade.Project.CscValidationRules>("ValidationRules", () => new CscValidationRulesClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscVerificationForm VerificationForm { get { return Child<global::Galtarix.Cascade.Project.CscVerificationForm>("VerificationForm", () => new CscVerificationFormClass()); } }
-        public virtual object AllLocatorsBeforeIndex(int Index) { var args = new object[] { Index }; var result = Call<object>("AllLocatorsBeforeIndex", args); return result; }
-        public virtual object DependentLocators(global::Galtarix.Cascade.Project.CscLocatorDef CscLocatorDef) { var args = new object[] { CscLocatorDef }; var result = Call<object>("DependentLocators", args); return result; }
+        public virtual string[] AllLocatorsBeforeIndex(int Index) { var args = new object[] { Index }; var result = Call<string[]>("AllLocatorsBeforeIndex", args); return result; }
+        public virtual string[] DependentLocators(global::Galtarix.Cascade.Project.CscLocatorDef CscLocatorDef) { var args = new object[] { CscLocatorDef }; var result = Call<string[]>("DependentLocators", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscValidationForm LocalValidationForm(object InstanceID) { var args = new object[] { InstanceID }; var result = Call<global::Galtarix.Cascade.Project.CscValidationForm>("LocalValidationForm", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscValidationForm ValidationForm(object InstanceID) { var args = new object[] { InstanceID }; var result = Call<global::Galtarix.Cascade.Project.CscValidationForm>("ValidationForm", args); return result; }
         public virtual string[] get_TrainableLocatorNameInfos(string LocatorName, string SubFieldName, bool HasTableOutput) { var args = new object[] { LocatorName, SubFieldName, HasTableOutput }; var result = Call<string[]>("get_TrainableLocatorNameInfos", args); return result; }
@@ -1539,9 +1539,10 @@ namespace Galtarix.Cascade.Engine
         public virtual int Index { get { return Get<int>("Index"); } }
         public virtual global::Galtarix.Cascade.Project.ICscExtractionMethod LocatorMethod { get { return Child<global::Galtarix.Cascade.Project.ICscExtractionMethod>("LocatorMethod", () => new CscExtractionMethodClass()); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
-        public virtual int SubFieldCount { get { return Get<int>("SubFieldCount"); } }
-        public virtual string SubFieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("SubFieldName", args); return result; }
-        public virtual string get_SubFieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_SubFieldName", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscLocatorRegions LocatorRegions { get { return Child<global::Galtarix.Cascade.Project.CscLocatorRegions>("LocatorRegions", () => new CscLocatorRegionsClass()); } }
+        public virtual int SubFieldCount { get { return Get<int>("SubFieldCount"); } set { Set("SubFieldCount", value); } }
+        [System.Runtime.CompilerServices.IndexerName("SubFieldName")]
+        public virtual string this[int Index] { get { return GetIndexed<string>("SubFieldName", new object[] { Index }); } set { SetIndexed("SubFieldName", new object[] { Index }, value); } }
         public virtual void AssignLocatorMethod(global::Galtarix.Cascade.Project.ICscExtractionMethod pLocatorMethod, object force) { var args = new object[] { pLocatorMethod, force }; Call("AssignLocatorMethod", args); }
         public virtual void RemoveLocatorMethod(object force) { var args = new object[] { force }; Call("RemoveLocatorMethod", args); }
         public virtual void ImportLocatorMethod(string FileName, string ImportPath, object force) { var args = new object[] { FileName, ImportPath, force }; Call("ImportLocatorMethod", args); }
@@ -1609,6 +1610,37 @@ namespace Galtarix.Cascade.Engine
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.CscLocatorFieldInfo get_ItemByLocatorFieldName(string LocatorFieldName) { var args = new object[] { LocatorFieldName }; var result = Call<global::Galtarix.Cascade.Project.CscLocatorFieldInfo>("get_ItemByLocatorFieldName", args); return result; }
         public global::Galtarix.Cascade.Project.CscLocatorFieldInfo ItemByLocatorFieldName(string LocatorFieldName) => get_ItemByLocatorFieldName(LocatorFieldName);
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocatorRegionClass.</summary>
+    internal partial class CscLocatorRegionClass : CscLocatorRegionClassBase { }
+
+    internal abstract class CscLocatorRegionClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscLocatorRegion, global::Galtarix.Cascade.Project.CscLocatorRegion
+    {
+        public virtual double Height { get { return Get<double>("Height"); } set { Set("Height", value); } }
+        public virtual double Left { get { return Get<double>("Left"); } set { Set("Left", value); } }
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual int Pages { get { return Get<int>("Pages"); } set { Set("Pages", value); } }
+        public virtual double Top { get { return Get<double>("Top"); } set { Set("Top", value); } }
+        [System.Runtime.CompilerServices.IndexerName("UnitPercent")]
+        public virtual bool this[global::Galtarix.Cascade.Project.CscLocatorRegionUnitPercent LocatorRegionUnitPercent] { get { return GetIndexed<bool>("UnitPercent", new object[] { LocatorRegionUnitPercent }); } set { SetIndexed("UnitPercent", new object[] { LocatorRegionUnitPercent }, value); } }
+        public virtual double Width { get { return Get<double>("Width"); } set { Set("Width", value); } }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocatorRegionsClass.</summary>
+    internal partial class CscLocatorRegionsClass : CscLocatorRegionsClassBase { }
+
+    internal abstract class CscLocatorRegionsClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscLocatorRegions, global::Galtarix.Cascade.Project.CscLocatorRegions
+    {
+        public virtual int ActivePages { get { return Get<int>("ActivePages"); } set { Set("ActivePages", value); } }
+        public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
+        public virtual void SetBackgroundAccessibility(global::Galtarix.Cascade.Project.CscLocatorRegionBackgroundType Type) { var args = new object[] { Type }; Call("SetBackgroundAccessibility", args); }
+        public virtual global::Galtarix.Cascade.Project.CscLocatorRegionBackgroundType GetBackgroundAccessibility() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.CscLocatorRegionBackgroundType>("GetBackgroundAccessibility", args); return result; }
+        public virtual int AddRegion(string Name, double Left, double Top, double Width, double Height, int Units, int Pages) { var args = new object[] { Name, Left, Top, Width, Height, Units, Pages }; var result = Call<int>("AddRegion", args); return result; }
+        public virtual int GetRegionCount() { var args = new object[] {  }; var result = Call<int>("GetRegionCount", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscLocatorRegion GetRegion(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscLocatorRegion>("GetRegion", args); return result; }
+        public virtual void GetRegion2(int Index, out string pName, out double pLeft, out double pTop, out double pWidth, out double pHeight, out int pUnits, out int pPages) { pName = default(string); pLeft = default(double); pTop = default(double); pWidth = default(double); pHeight = default(double); pUnits = default(int); pPages = default(int); var args = new object[] { Index, pName, pLeft, pTop, pWidth, pHeight, pUnits, pPages }; Call("GetRegion2", args); pName = Out<string>(args[1]); pLeft = Out<double>(args[2]); pTop = Out<double>(args[3]); pWidth = Out<double>(args[4]); pHeight = Out<double>(args[5]); pUnits = Out<int>(args[6]); pPages = Out<int>(args[7]); }
+        public virtual void RemoveRegion(int Index) { var args = new object[] { Index }; Call("RemoveRegion", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocatorTrainingInfoClass.</summary>
@@ -1852,6 +1884,9 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscProjectClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscProject, global::Galtarix.Cascade.Project.CscProject, global::Galtarix.Cascade.Project._ICscProjectEvents_Event
     {
         public virtual bool SuppressOnCollectionChangedEvents { get { return Get<bool>("SuppressOnCollectionChangedEvents"); } set { Set("SuppressOnCollectionChangedEvents", value); } }
+        public virtual bool HasWritePassword { get { return Get<bool>("HasWritePassword"); } }
+        public virtual bool WritePasswordEntered { get { return Get<bool>("WritePasswordEntered"); } }
+        public virtual bool ReadOnly { get { return Get<bool>("ReadOnly"); } set { Set("ReadOnly", value); } }
         public virtual bool ADSEnabled { get { return Get<bool>("ADSEnabled"); } }
         public virtual bool ActivateDocumentSeparation { get { return Get<bool>("ActivateDocumentSeparation"); } }
         public virtual object ActiveConfigurationSet { get { return Get<object>("ActiveConfigurationSet"); } }
@@ -4190,6 +4225,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual string Name { get { return Get<string>("Name"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInvoiceColumns Type { get { return Get<global::Galtarix.Cascade.XDoc.CscXDocInvoiceColumns>("Type"); } }
+        public virtual int StartPage { get { return Get<int>("StartPage"); } }
         public virtual int Height(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Height", args); return result; }
         public virtual int Left(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Left", args); return result; }
         public virtual int Top(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Top", args); return result; }
@@ -5062,6 +5098,8 @@ namespace Galtarix.Cascade.Engine
             { new Guid("E59DFD34-0808-47CC-9D59-2799D2FED0F9"), "Galtarix.Cascade.Engine.CscLocatorDefsClass" },
             { new Guid("67FADD5B-D17A-34DE-AAEF-7988A6E69053"), "Galtarix.Cascade.Engine.CscLocatorFieldInfoClass" },
             { new Guid("C0F71AB3-3F15-4B17-AD48-6024A2E9941A"), "Galtarix.Cascade.Engine.CscLocatorFieldInfosClass" },
+            { new Guid("AB2BB8CA-469E-3FCA-BBE3-C20B82B776F7"), "Galtarix.Cascade.Engine.CscLocatorRegionClass" },
+            { new Guid("1FC2C7BA-AF99-44EE-9BE0-0A164308B02C"), "Galtarix.Cascade.Engine.CscLocatorRegionsClass" },
             { new Guid("7C8A3F1E-23FA-48BF-8538-330A4BCC4206"), "Galtarix.Cascade.Engine.CscLocatorTrainingInfoClass" },
             { new Guid("4E9E9E04-9884-44F8-ACF9-2B1D40891333"), "Galtarix.Cascade.Engine.CscMainMenuClass" },
             { new Guid("3D4F99DD-A725-39A5-BA10-616E25A65B4D"), "Galtarix.Cascade.Engine.CscMaskedAreaClass" },

@@ -10,6 +10,8 @@ namespace Infragistics.Win.Misc
     {
         public GroupBoxViewStyle ViewStyle { get; set; }
 
+        public bool SupportThemes { get; set; }
+
         public Color BackColorInternal
         {
             get { return BackColor; }

@@ -66,27 +66,6 @@ namespace Infragistics.Win.UltraWinEditors
             }
         }
 
-        /// <summary>The position of the checked item, -1 when none is; setting it checks that item.</summary>
-        public int CheckedIndex
-        {
-            get
-            {
-                for (int i = 0; i < Controls.Count; i++)
-                {
-                    if (((RadioButton)Controls[i]).Checked)
-                    {
-                        return i;
-                    }
-                }
-
-                return -1;
-            }
-            set { Value = value >= 0 && value < Items.Count ? Items[value].DataValue : null; }
-        }
-
-        /// <summary>Kept as set; the buttons draw their text at their own indent.</summary>
-        public int TextIndentation { get; set; }
-
         public int ItemSpacingVertical
         {
             get { return itemSpacingVertical; }
@@ -100,6 +79,36 @@ namespace Infragistics.Win.UltraWinEditors
         }
 
         public UIElementBorderStyle BorderStyle { get; set; }
+
+        public Appearance ItemAppearance { get; set; } = new Appearance();
+
+        public int TextIndentation { get; set; }
+
+        public int ItemSpacingHorizontal { get; set; }
+
+        public DefaultableBoolean UseFlatMode { get; set; }
+
+        /// <summary>The index of the checked item, -1 when none is; setting it checks that item.</summary>
+        public int CheckedIndex
+        {
+            get
+            {
+                object value = Value;
+                for (int i = 0; i < Items.Count; i++)
+                {
+                    if (value != null && Equals(Items[i].DataValue, value))
+                    {
+                        return i;
+                    }
+                }
+
+                return -1;
+            }
+            set
+            {
+                Value = value >= 0 && value < Items.Count ? Items[value].DataValue : null;
+            }
+        }
 
         public event EventHandler ValueChanged;
 

@@ -13,8 +13,7 @@ namespace Infragistics.Win.UltraWinEditors
 
         public event EventHandler ValueChanged;
 
-        /// <summary>Kept as set; the designers set the same colours on the editor itself.</summary>
-        public Appearance Appearance { get; set; }
+        public Appearance Appearance { get; set; } = new Appearance();
 
         protected override void OnTextChanged(EventArgs e)
         {

@@ -83,6 +83,7 @@ namespace Infragistics.Win.UltraWinGrid
                 }
 
                 Row.Grid.OnCellChanged(this);
+                Row.Grid.OnCellUpdated(this);
             }
         }
 

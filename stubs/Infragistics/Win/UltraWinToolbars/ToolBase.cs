@@ -27,6 +27,8 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public InstanceProps InstanceProps { get; }
 
+        public string ForceApplyResources { get; set; }
+
         /// <summary>The manager that holds the tool among its own tools, or null.</summary>
         internal UltraToolbarsManager Manager { get; set; }
     }
