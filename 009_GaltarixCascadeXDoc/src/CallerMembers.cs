@@ -2898,6 +2898,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(21)]
         int get_Left([In] int PageIndex);
+
+        [DispId(22)]
+        int Tag { get; }
     }
 
     public partial class CscXDocTableRowClass
@@ -2928,6 +2931,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(21), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern int get_Left([In] int PageIndex);
+
+        [DispId(22)]
+        public virtual extern int Tag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscXDocTableRows

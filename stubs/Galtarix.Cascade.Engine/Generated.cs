@@ -4300,6 +4300,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int EndPage { get { return Get<int>("EndPage"); } }
         public virtual int ID { get { return Get<int>("ID"); } }
         public virtual int StartPage { get { return Get<int>("StartPage"); } }
+        public virtual int Tag { get { return Get<int>("Tag"); } }
         public virtual int Height(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Height", args); return result; }
         public virtual int Left(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Left", args); return result; }
         public virtual int Top(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Top", args); return result; }

@@ -11,6 +11,15 @@ namespace Galtarix.Locator.Barcode.ViewModels
 {
     public class BarcodeLocatorViewModel : AbstractLocatorDialogViewModel
     {
+        public BarcodeLocatorViewModel(CscProject cscProject, CscClass cscClass, CscLocatorDef cscLocator, IDocumentViewer viewer, Action<int> showHelpAction = null, Action modifiedAction = null)
+            : base(cscProject, cscClass, cscLocator, viewer, showHelpAction, modifiedAction)
+        {
+            LocatorMethod = (ICscBarcodeLocator)cscLocator.LocatorMethod;
+            Tabs.Insert(0, new GeneralTabViewModel(LocatorMethod, modifiedAction));
+            Tabs.Insert(1, new SettingsTabViewModel(LocatorMethod, modifiedAction, Validate));
+            SelectedTab = Tabs[0];
+        }
+
         public ICscBarcodeLocator LocatorMethod { get; set; }
 
         /// <summary>
