@@ -114,7 +114,7 @@ Partial Class dlgLocBarcode
         Me.tabBarcodeLocator = New Infragistics.Win.UltraWinTabControl.UltraTabControl()
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage()
         Me._toolTipManager = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager(Me.components)
-        Me.TestButtons1 = New Galtarix.Locator.Barcode.TestButtons()
+        Me.TestButtons1 = New Galtarix.Locator.TestButtons()
         Me.imgWarning = New Infragistics.Win.UltraWinEditors.UltraPictureBox()
         Me.UltraTabPageControl5.SuspendLayout()
         CType(Me.grpLength, System.ComponentModel.ISupportInitialize).BeginInit()

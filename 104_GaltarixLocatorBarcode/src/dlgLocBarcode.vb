@@ -64,9 +64,9 @@ Public Class dlgLocBarcode
     Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
     Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
     Public Event Modified() Implements ILocatorDialog.Modified
-    Public Event SubfieldsChanged(ByVal oXDocField As CscXDocField) Implements ILocatorDialog.SubfieldsChanged
-    Public Event SubfieldDeleted(ByVal sFormatID As String, ByVal sSubField As String) Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+    Public Event SubfieldsChanged(ByVal oldSubfieldName As String, ByVal newSubfieldName As String) Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldDeleted(ByVal subfieldName As String) Implements ILocatorDialog.SubfieldDeleted
+    Public Event ShowFormatter(ByVal formatterName As String) Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal nContextID As Integer) Implements ILocatorDialog.ShowHelp
 
     Public Sub New()
@@ -211,7 +211,7 @@ Public Class dlgLocBarcode
         Me.Show()
     End Sub
 
-    Protected Overrides Sub OnClosed(ByVal e As EventArgs)
+    Protected Overrides Sub OnClosed(ByVal e As System.EventArgs)
         ' explicitly dispose CtlLocatorRegions1, CtlLocatorTest1 as these has been 
         ' reported to be a cause for a lot of GDI+ exceptions
         CtlLocatorRegions1.Dispose()
@@ -400,7 +400,7 @@ Public Class dlgLocBarcode
             ' Reset before the error dialog so the dialog does not appear under the wait cursor.
             ' Finally resets it for the success path.
             Cursor = Cursors.Default
-            dlgErrorMessage.ShowErrorEx(ex, Me, modMain.AppTitle, "")
+            dlgErrorMessage.ShowErrorEx(ex, Me, Galtarix.Shared.modMain.AppTitle, "")
         Finally
             Cursor = Cursors.Default
         End Try
@@ -855,7 +855,7 @@ Public Class dlgLocBarcode
         Me.optVotingOption.Appearance.BackColorDisabled2 = Color.Transparent
     End Sub
 
-    Private Sub optVotingOption_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles optVotingOption.ValueChanged
+    Private Sub optVotingOption_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optVotingOption.ValueChanged
         If Not Me.m_OnInit Then
             ' Compares the items' DataValue strings. Any other value changes nothing but still
             ' raises Modified.

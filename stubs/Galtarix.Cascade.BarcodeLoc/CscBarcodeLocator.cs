@@ -6,6 +6,7 @@ namespace Galtarix.Cascade.BarcodeLoc
 {
     using System;
     using System.Collections.Generic;
+    using System.Drawing;
     using System.Linq;
     using System.Runtime.InteropServices;
     using Galtarix.Cascade.Project;
@@ -133,6 +134,9 @@ namespace Galtarix.Cascade.BarcodeLoc
         public virtual string[] AutoDetectBarcodeTypes { get; set; } = new string[0];
 
         public virtual string get_BarcodeTypeName(string BarcodeTypeId) => BarcodeTypeId;
+
+        /// <summary>The locator type's icon, which its dialog shows: the system's application icon here.</summary>
+        public override nint this[bool Valid] => SystemIcons.Application.Handle;
 
         public virtual void EnableBarcodeType(string BarcodeTypeId, bool Enable)
         {

@@ -71,6 +71,11 @@ namespace Infragistics.Win
 
         public TextTrimming TextTrimming { get; set; }
 
+        /// <summary>Kept as set: the back colours of a disabled control.</summary>
+        public Color BackColorDisabled { get; set; } = Color.Empty;
+
+        public Color BackColorDisabled2 { get; set; } = Color.Empty;
+
         /// <summary>Kept as set; the control's own Cursor is what WinForms shows.</summary>
         public System.Windows.Forms.Cursor Cursor { get; set; }
 

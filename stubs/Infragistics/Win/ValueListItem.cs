@@ -7,6 +7,7 @@ namespace Infragistics.Win
     {
         private object dataValue;
         private string displayText;
+        private System.Windows.Forms.CheckState checkState;
 
         public ValueListItem()
         {
@@ -36,6 +37,13 @@ namespace Infragistics.Win
 
         /// <summary>Names the sub-objects whose resources the designer applies; nothing reads it here.</summary>
         public string ForceApplyResources { get; set; }
+
+        /// <summary>Whether an option set shows the item checked when no value is chosen yet.</summary>
+        public System.Windows.Forms.CheckState CheckState
+        {
+            get { return checkState; }
+            set { checkState = value; Owner?.OnItemChanged(); }
+        }
 
         public Appearance Appearance { get; set; } = new Appearance();
 

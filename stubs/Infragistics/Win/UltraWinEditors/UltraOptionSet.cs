@@ -82,6 +82,9 @@ namespace Infragistics.Win.UltraWinEditors
 
         public Appearance ItemAppearance { get; set; } = new Appearance();
 
+        /// <summary>Kept as set; the buttons draw with the option set's own colours.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
+
         public int TextIndentation { get; set; }
 
         public int ItemSpacingHorizontal { get; set; }
@@ -129,7 +132,7 @@ namespace Infragistics.Win.UltraWinEditors
                     Tag = item,
                     AutoSize = true,
                     BackColor = Color.Transparent,
-                    Checked = value != null && Equals(item.DataValue, value)
+                    Checked = value != null ? Equals(item.DataValue, value) : item.CheckState == CheckState.Checked
                 };
                 button.CheckedChanged += ButtonCheckedChanged;
                 Controls.Add(button);

@@ -44,6 +44,13 @@ namespace Infragistics.Win.UltraWinTabControl
         public bool Selected
         {
             get { return TabControl != null && TabControl.SelectedTab == this; }
+            set
+            {
+                if (value && TabControl != null)
+                {
+                    TabControl.SelectedTab = this;
+                }
+            }
         }
 
         public UltraTabPageControl TabPage

@@ -24,6 +24,12 @@ namespace Infragistics.Win.UltraWinToolTip
 
         public Control ContainingControl { get; set; }
 
+        public ToolTipDisplayStyle DisplayStyle
+        {
+            get { return toolTip.IsBalloon ? ToolTipDisplayStyle.BalloonTip : ToolTipDisplayStyle.Default; }
+            set { toolTip.IsBalloon = value == ToolTipDisplayStyle.BalloonTip; }
+        }
+
         public void SetUltraToolTip(Control control, UltraToolTipInfo toolTipInfo)
         {
             infos[control] = toolTipInfo;

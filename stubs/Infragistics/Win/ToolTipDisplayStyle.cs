@@ -1,0 +1,10 @@
+// Stand-in for Infragistics.Win.ToolTipDisplayStyle: how a tooltip manager draws its tips (BalloonTip: as balloons).
+
+namespace Infragistics.Win
+{
+    public enum ToolTipDisplayStyle
+    {
+        Default,
+        BalloonTip
+    }
+}
