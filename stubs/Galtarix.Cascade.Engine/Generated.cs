@@ -309,10 +309,10 @@ namespace Galtarix.Cascade.Engine
         public virtual void Remove(string FieldName) { var args = new object[] { FieldName }; Call("Remove", args); }
     }
 
-    /// <summary>Stands in for engine objects behind Galtarix.Cascade.XDoc.ICscColorConversion.</summary>
+    /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscColorConversionClass.</summary>
     internal partial class CscColorConversionClass : CscColorConversionClassBase { }
 
-    internal abstract class CscColorConversionClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscColorConversion
+    internal abstract class CscColorConversionClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscColorConversion, global::Galtarix.Cascade.XDoc.CscColorConversion
     {
         public virtual int ContrastSensitivity { get { return Get<int>("ContrastSensitivity"); } set { Set("ContrastSensitivity", value); } }
         public virtual int NoiseSensitivity { get { return Get<int>("NoiseSensitivity"); } set { Set("NoiseSensitivity", value); } }
@@ -351,6 +351,14 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ItemExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExists", args); return result; }
         public virtual void RemoveByName(string Name) { var args = new object[] { Name }; Call("RemoveByName", args); }
         public virtual void Rename(string OldName, string NewName) { var args = new object[] { OldName, NewName }; Call("Rename", args); }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscCorrectionSettingsClass.</summary>
+    internal partial class CscCorrectionSettingsClass : CscCorrectionSettingsClassBase { }
+
+    internal abstract class CscCorrectionSettingsClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscCorrectionSettings, global::Galtarix.Cascade.Project.CscCorrectionSettings
+    {
+        public virtual global::Galtarix.Cascade.Project.CscCorrectionLoadOrder LoadingOrder { get { return Get<global::Galtarix.Cascade.Project.CscCorrectionLoadOrder>("LoadingOrder"); } set { Set("LoadingOrder", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscCountrySettingClass.</summary>
@@ -694,6 +702,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscDocumentReviewRuleFailuresClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscDocumentReviewRuleFailures, global::Galtarix.Cascade.XDoc.CscDocumentReviewRuleFailures
     {
         public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual string this[int Index] { get { return GetIndexed<string>("Item", new object[] { Index }); } }
         public virtual void Add(string Description, bool ConfirmAllowed) { var args = new object[] { Description, ConfirmAllowed }; Call("Add", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
@@ -1898,7 +1907,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscConnections Connections { get { return Child<global::Galtarix.Cascade.Project.CscConnections>("Connections", () => new CscConnectionsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscContentClassificationType ContentClassificationType { get { return Get<global::Galtarix.Cascade.Project.CscContentClassificationType>("ContentClassificationType"); } }
         public virtual global::Galtarix.Cascade.Project.CscContentTrainingType ContentTrainingType { get { return Get<global::Galtarix.Cascade.Project.CscContentTrainingType>("ContentTrainingType"); } }
-        public virtual object CorrectionSettings { get { return Get<object>("CorrectionSettings"); } }
+        public virtual global::Galtarix.Cascade.Project.CscCorrectionSettings CorrectionSettings { get { return Child<global::Galtarix.Cascade.Project.CscCorrectionSettings>("CorrectionSettings", () => new CscCorrectionSettingsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscCountrySettings CountrySettings { get { return Child<global::Galtarix.Cascade.Project.CscCountrySettings>("CountrySettings", () => new CscCountrySettingsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscDatabases Databases { get { return Child<global::Galtarix.Cascade.Project.CscDatabases>("Databases", () => new CscDatabasesClass()); } }
         public virtual string DefaultAmountFormatter { get { return Get<string>("DefaultAmountFormatter"); } }
@@ -1943,6 +1952,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int DefaultClassId { get { return Get<int>("DefaultClassId"); } }
         public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } }
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
+        public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
@@ -2840,8 +2850,10 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscUsrStatisticsClass.</summary>
     internal partial class CscUsrStatisticsClass : CscUsrStatisticsClassBase { }
 
-    internal abstract class CscUsrStatisticsClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscUsrStatistics, global::Galtarix.Cascade.XDoc.CscUsrStatistics
+    internal abstract class CscUsrStatisticsClassBase : EngineCollection, global::Galtarix.Cascade.XDoc.ICscUsrStatistics, global::Galtarix.Cascade.XDoc.CscUsrStatistics
     {
+        protected override object NewItem() => new CscUsrStatisticClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscUsrStatistic Item(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscUsrStatistic>("Item", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.XDoc.CscUsrStatistic pVal) { var args = new object[] { pVal }; Call("Add", args); }
         public virtual void Update(int Index, global::Galtarix.Cascade.XDoc.CscUsrStatistic pVal) { var args = new object[] { Index, pVal }; Call("Update", args); }
@@ -3722,7 +3734,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int GlobalIndex { get { return Get<int>("GlobalIndex"); } }
         public virtual int IndexInFolder { get { return Get<int>("IndexInFolder"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInfoInitMode InitMode { get { return Get<global::Galtarix.Cascade.XDoc.CscXDocInfoInitMode>("InitMode"); } }
-        public virtual object IsClassificationUnconfident { get { return Get<object>("IsClassificationUnconfident"); } }
+        public virtual bool IsClassificationUnconfident { get { return Get<bool>("IsClassificationUnconfident"); } }
         public virtual bool IsDocumentLoaded { get { return Get<bool>("IsDocumentLoaded"); } }
         public virtual bool IsPageStructureReadOnly { get { return Get<bool>("IsPageStructureReadOnly"); } }
         public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
@@ -4458,6 +4470,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool Valid { get { return Get<bool>("Valid"); } set { Set("Valid", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocWords Words { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocWords>("Words", () => new CscXDocWordsClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
+        public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual void CopyPages(global::Galtarix.Cascade.XDoc.CscXDocument XDoc, int Index, int Count) { var args = new object[] { XDoc, Index, Count }; Call("CopyPages", args); }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual int GetLicensePayedCount(int VolumeData) { var args = new object[] { VolumeData }; var result = Call<int>("GetLicensePayedCount", args); return result; }
@@ -4472,10 +4485,11 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.CscXDocument Clone() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocument>("Clone", args); return result; }
         public virtual void ReplacePageSourceFile(string FullName, string Arg2, int PdfPage, int PdfPage2) { var args = new object[] { FullName, Arg2, PdfPage, PdfPage2 }; Call("ReplacePageSourceFile", args); }
         public virtual void Save() { var args = new object[] {  }; Call("Save", args); }
-        public virtual void SaveAs(string NewFilename) { var args = new object[] { NewFilename }; Call("SaveAs", args); }
+        public virtual void SaveAs(string NewFilename, bool Arg2) { var args = new object[] { NewFilename, Arg2 }; Call("SaveAs", args); }
         public virtual string SaveToString() { var args = new object[] {  }; var result = Call<string>("SaveToString", args); return result; }
         public virtual void SetFolderAccessPermission(global::Galtarix.Cascade.XDoc.CscXFolderAccessPermissions eNewVal) { var args = new object[] { eNewVal }; Call("SetFolderAccessPermission", args); }
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
+        public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_FieldTextChangedEventHandler FieldTextChanged { add { AddHandler("FieldTextChanged", value); } remove { RemoveHandler("FieldTextChanged", value); } }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_FieldStateChangedEventHandler FieldStateChanged { add { AddHandler("FieldStateChanged", value); } remove { RemoveHandler("FieldStateChanged", value); } }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_TableCellTextChangedEventHandler TableCellTextChanged { add { AddHandler("TableCellTextChanged", value); } remove { RemoveHandler("TableCellTextChanged", value); } }
@@ -4528,6 +4542,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool Valid { get { return Get<bool>("Valid"); } }
         public virtual bool Verified { get { return Get<bool>("Verified"); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
+        public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInfo GetDocInfoByGlobalIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocInfo>("GetDocInfoByGlobalIndex", args); return result; }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder GetFolderByGlobalIndex(int GlobalFolderIndex) { var args = new object[] { GlobalFolderIndex }; var result = Call<global::Galtarix.Cascade.XDoc.CscXFolder>("GetFolderByGlobalIndex", args); return result; }
@@ -4539,10 +4554,12 @@ namespace Galtarix.Cascade.Engine
         public virtual void InitFromDirectoryMixedFiles(string Path, bool LoadTif, bool LoadTxt, bool LoadPDF, bool ReadRecursive, bool ReadRecursiveAsFolders) { var args = new object[] { Path, LoadTif, LoadTxt, LoadPDF, ReadRecursive, ReadRecursiveAsFolders }; Call("InitFromDirectoryMixedFiles", args); }
         public virtual void Load(string FileName) { var args = new object[] { FileName }; Call("Load", args); }
         public virtual void MoveDocumentIntoFolder(global::Galtarix.Cascade.XDoc.CscXDocInfo XDocInfo, int Index) { var args = new object[] { XDocInfo, Index }; Call("MoveDocumentIntoFolder", args); }
+        public virtual void ResetDocumentSessionStatistics(global::Galtarix.Cascade.XDoc.CscXDocModuleStatistic Module) { var args = new object[] { Module }; Call("ResetDocumentSessionStatistics", args); }
         public virtual void Save() { var args = new object[] {  }; Call("Save", args); }
         public virtual void SetFolderAccessPermission(global::Galtarix.Cascade.XDoc.CscXFolderAccessPermissions eNewVal) { var args = new object[] { eNewVal }; Call("SetFolderAccessPermission", args); }
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
+        public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>
@@ -5039,8 +5056,10 @@ namespace Galtarix.Cascade.Engine
             { new Guid("2AD918B5-CF80-46B8-B009-C94F07FE7D76"), "Galtarix.Cascade.Engine.CscClassesClass" },
             { new Guid("4AC74720-73A2-4D5A-BA92-A5EE6500E850"), "Galtarix.Cascade.Engine.CscClassificationOnlineLearningClass" },
             { new Guid("2B6D2D9D-EC97-3107-812B-6A07A41568ED"), "Galtarix.Cascade.Engine.CscCollectionClass" },
+            { new Guid("029898F1-2A95-33C4-9D56-706E16FDAB30"), "Galtarix.Cascade.Engine.CscColorConversionClass" },
             { new Guid("6CF3213A-0E35-4584-98D0-8C6699B71D89"), "Galtarix.Cascade.Engine.CscConnectionClass" },
             { new Guid("54E31635-8040-3FE0-B4B1-A68656609976"), "Galtarix.Cascade.Engine.CscConnectionsClass" },
+            { new Guid("20A509DA-06D7-3EED-8C6D-D3DADC47CB7D"), "Galtarix.Cascade.Engine.CscCorrectionSettingsClass" },
             { new Guid("0ADA6A32-9D71-4E04-8B59-4C284A6B193D"), "Galtarix.Cascade.Engine.CscCountrySettingClass" },
             { new Guid("9266875A-2E72-48F7-97E6-A7A59A045C46"), "Galtarix.Cascade.Engine.CscCountrySettingsClass" },
             { new Guid("4A8914B5-F505-41D2-B9CE-12CAD4755E21"), "Galtarix.Cascade.Engine.CscDatabaseClass" },

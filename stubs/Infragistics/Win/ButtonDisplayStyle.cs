@@ -5,6 +5,8 @@ namespace Infragistics.Win
     public enum ButtonDisplayStyle
     {
         Default,
-        Always
+        Always,
+        Never,
+        OnMouseEnter
     }
 }

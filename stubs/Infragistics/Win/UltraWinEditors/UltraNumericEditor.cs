@@ -1,6 +1,6 @@
-// Stand-in for Infragistics.Win.UltraWinEditors.UltraNumericEditor: a whole-number editor with spin buttons on the
-// plain WinForms NumericUpDown. Value, MinValue and MaxValue are numbers given as objects; ValueChanged is the
-// NumericUpDown's. The input mask, prompt character and button display style are kept as set.
+// Stand-in for Infragistics.Win.UltraWinEditors.UltraNumericEditor: a number editor on the plain WinForms
+// NumericUpDown (whole numbers between MinValue and MaxValue; Value, ValueChanged). The input mask, prompt
+// character and spin-button style are kept as set.
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -9,22 +9,28 @@ namespace Infragistics.Win.UltraWinEditors
 {
     public class UltraNumericEditor : NumericUpDown, ISupportInitialize
     {
-        public new object Value
+        public UltraNumericEditor()
         {
-            get { return Convert.ToInt32(base.Value); }
-            set { base.Value = Math.Max(Minimum, Math.Min(Maximum, Convert.ToDecimal(value))); }
-        }
-
-        public object MinValue
-        {
-            get { return Convert.ToInt32(Minimum); }
-            set { Minimum = Convert.ToDecimal(value); }
+            Maximum = int.MaxValue;
+            Minimum = int.MinValue;
         }
 
         public object MaxValue
         {
-            get { return Convert.ToInt32(Maximum); }
+            get { return Maximum; }
             set { Maximum = Convert.ToDecimal(value); }
+        }
+
+        public object MinValue
+        {
+            get { return Minimum; }
+            set { Minimum = Convert.ToDecimal(value); }
+        }
+
+        public new object Value
+        {
+            get { return base.Value; }
+            set { base.Value = Math.Max(Minimum, Math.Min(Maximum, Convert.ToDecimal(value))); }
         }
 
         public string MaskInput { get; set; }
