@@ -7,7 +7,7 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinEditors
 {
-    public class UltraNumericEditor : NumericUpDown
+    public class UltraNumericEditor : NumericUpDown, ISupportInitialize
     {
         public UltraNumericEditor()
         {
@@ -38,5 +38,13 @@ namespace Infragistics.Win.UltraWinEditors
         public char PromptChar { get; set; }
 
         public ButtonDisplayStyle SpinButtonDisplayStyle { get; set; }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
     }
 }
