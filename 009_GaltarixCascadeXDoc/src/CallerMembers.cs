@@ -1209,7 +1209,7 @@ namespace Galtarix.Cascade.XDoc
         string BarcodeSource { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(2)]
-        int Confidence { get; [param: In] set; }
+        double Confidence { get; [param: In] set; }
 
         [DispId(3)]
         int Height { get; [param: In] set; }
@@ -1258,7 +1258,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern string BarcodeSource { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(2)]
-        public virtual extern int Confidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern double Confidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(3)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }

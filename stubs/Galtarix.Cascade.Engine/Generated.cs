@@ -3510,7 +3510,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscXDocFieldAlternativeClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocFieldAlternative, global::Galtarix.Cascade.XDoc.CscXDocFieldAlternative
     {
         public virtual string BarcodeSource { get { return Get<string>("BarcodeSource"); } }
-        public virtual int Confidence { get { return Get<int>("Confidence"); } set { Set("Confidence", value); } }
+        public virtual double Confidence { get { return Get<double>("Confidence"); } set { Set("Confidence", value); } }
         public virtual int Height { get { return Get<int>("Height"); } set { Set("Height", value); } }
         public virtual int KBDocumentIndex { get { return Get<int>("KBDocumentIndex"); } }
         public virtual string KBName { get { return Get<string>("KBName"); } }

@@ -32,6 +32,37 @@ namespace Infragistics.Win.Misc
             }
         }
 
+        /// <summary>
+        /// The form's DialogResult is set once the Click handlers have run, as the form's own loop would see it: under
+        /// Mono a modal form would otherwise close while a handler still shows a message box, before the handler can
+        /// cancel the closing.
+        /// </summary>
+        protected override void OnClick(EventArgs e)
+        {
+            DialogResult result = DialogResult;
+            if (result == DialogResult.None)
+            {
+                base.OnClick(e);
+                return;
+            }
+
+            DialogResult = DialogResult.None;
+            try
+            {
+                base.OnClick(e);
+            }
+            finally
+            {
+                DialogResult = result;
+            }
+
+            Form form = FindForm();
+            if (form != null)
+            {
+                form.DialogResult = result;
+            }
+        }
+
         private void AppearanceChanged(object sender, EventArgs e)
         {
             Image = appearance.Image as Image;

@@ -1,0 +1,42 @@
+Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
+Imports Galtarix.Memphis.TreeGrid
+Imports Moq
+
+Public Class ResultViewTests
+
+    Private Shared Function Alternative(confidence As Double, page As Integer, text As String) As CscXDocFieldAlternative
+        Dim found As New Mock(Of CscXDocFieldAlternative)() With {.DefaultValue = DefaultValue.Mock}
+        found.SetupGet(Function(a) a.Confidence).Returns(confidence)
+        found.SetupGet(Function(a) a.PageIndex).Returns(page)
+        found.SetupGet(Function(a) a.Text).Returns(text)
+        found.SetupGet(Function(a) a.KBDocumentIndex).Returns(-1)
+        Return found.Object
+    End Function
+
+    <Fact>
+    Public Sub DisplayAlternatives_ListsEachAlternative_AndHighlightsTheFirstInTheViewer()
+        Dim alternatives As New Mock(Of CscXDocFieldAlternatives)()
+        alternatives.SetupGet(Function(a) a.Count).Returns(2)
+        alternatives.Setup(Function(a) a.ItemByIndex(0)).Returns(Alternative(0.9, 0, "4711"))
+        alternatives.Setup(Function(a) a.ItemByIndex(1)).Returns(Alternative(0.455, 1, "0815"))
+        Dim field As New Mock(Of CscXDocField)()
+        field.SetupGet(Function(f) f.Alternatives).Returns(alternatives.Object)
+        field.SetupGet(Function(f) f.Index).Returns(4)
+        Dim viewer As New Mock(Of IDocumentViewer)()
+        viewer.SetupAllProperties()
+
+        Using view As New ctlLocatorTest()
+            view.DisplayAlternatives(viewer.Object, New Mock(Of CscLocatorDef)().Object, field.Object)
+            Dim tree = DirectCast(view.Controls.Find("Tree_Alternatives", True)(0), AxMpsTreeGrid)
+
+            Assert.Equal(2, tree.ListCount)
+            Assert.Equal({"90.00 %", "1", "4711"}, {tree.CellText(0, 0), tree.CellText(0, 1), tree.CellText(0, 2)})
+            Assert.Equal({"45.50 %", "2", "0815"}, {tree.CellText(1, 0), tree.CellText(1, 1), tree.CellText(1, 2)})
+        End Using
+        Assert.Equal(eHighlightMode.hmLocator, viewer.Object.HighlightMode)
+        Assert.Equal(4, viewer.Object.CurrentLocatorIndex)
+        Assert.Equal(0, viewer.Object.CurrentAlternativeIndex)
+    End Sub
+
+End Class
