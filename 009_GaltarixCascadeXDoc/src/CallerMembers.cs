@@ -1089,7 +1089,7 @@ namespace Galtarix.Cascade.XDoc
         bool TrainingNeeded { get; [param: In] set; }
 
         [DispId(86)]
-        bool Valid { get; }
+        bool Valid { get; [param: In] set; }
 
         [DispId(87)]
         bool Verified { get; }
@@ -1191,7 +1191,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern bool TrainingNeeded { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(86)]
-        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(87)]
         public virtual extern bool Verified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -3287,7 +3287,7 @@ namespace Galtarix.Cascade.XDoc
         CscXDocSequences DocSequences { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(6)]
-        string ExtractionClass { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string ExtractionClass { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         CscXDocFields Fields { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3393,7 +3393,7 @@ namespace Galtarix.Cascade.XDoc
         CscUsrStatistics UsrStatistics { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(38)]
-        bool Valid { get; }
+        bool Valid { get; [param: In] set; }
 
         [DispId(39)]
         CscXDocWords Words { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3423,7 +3423,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocSequences DocSequences { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(6)]
-        public virtual extern string ExtractionClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string ExtractionClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         public virtual extern CscXDocFields Fields { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3529,7 +3529,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscUsrStatistics UsrStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(38)]
-        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool Valid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(39)]
         public virtual extern CscXDocWords Words { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3626,6 +3626,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(25)]
         CscXFolder ParentFolder { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(36)]
+        void ResetDocumentSessionStatistics([In] CscXDocModuleStatistic Module);
 
         [DispId(26)]
         void Save();
@@ -3737,6 +3740,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(25)]
         public virtual extern CscXFolder ParentFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(36), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ResetDocumentSessionStatistics([In] CscXDocModuleStatistic Module);
 
         [DispId(26), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void Save();

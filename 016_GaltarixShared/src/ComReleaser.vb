@@ -1,6 +1,7 @@
 ''' <summary>
-''' Dispose releases a COM object; an engine object that is no COM object (the engine stand-in's) is
-''' only held.
+''' COM objects are released by Dispose. An engine object that reaches the caller as a managed
+''' object (as the engine's stand-in hands its objects back under Mono) is wrapped too and needs no
+''' release; Nothing throws ArgumentException.
 ''' </summary>
 Public Class ComReleaser(Of T)
     Implements IDisposable
@@ -11,7 +12,11 @@ Public Class ComReleaser(Of T)
     End Sub
 
     Public Shared Function Wrap(ByVal obj As T) As ComReleaser(Of T)
-        Return New ComReleaser(Of T)(obj)
+        If obj IsNot Nothing Then
+            Return New ComReleaser(Of T)(obj)
+        Else
+            Throw New ArgumentException()
+        End If
     End Function
 
     Public ReadOnly Property Com() As T

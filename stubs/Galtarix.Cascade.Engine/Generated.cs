@@ -165,6 +165,8 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscClassClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscClass, global::Galtarix.Cascade.Project.CscClass
     {
+        public virtual string GUID { get { return Get<string>("GUID"); } }
+        public virtual global::Galtarix.Cascade.Project.CscFieldGroups FieldGroups { get { return Child<global::Galtarix.Cascade.Project.CscFieldGroups>("FieldGroups", () => new CscFieldGroupsClass()); } }
         public virtual int ClassID { get { return Get<int>("ClassID"); } }
         public virtual int CorrespondingFirstPageClassId { get { return Get<int>("CorrespondingFirstPageClassId"); } set { Set("CorrespondingFirstPageClassId", value); } }
         public virtual string DefaultTrainingFolder { get { return Get<string>("DefaultTrainingFolder"); } set { Set("DefaultTrainingFolder", value); } }
@@ -341,6 +343,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscConnectionsClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscConnections, global::Galtarix.Cascade.Project.CscConnections
     {
         protected override object NewItem() => new CscConnectionClass();
+        public virtual global::Galtarix.Cascade.Project.CscConnection this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscConnection>("Item", new object[] { Index }); } }
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual void Add(global::Galtarix.Cascade.Project.CscConnection Conn) { var args = new object[] { Conn }; Call("Add", args); }
         public virtual global::Galtarix.Cascade.Project.CscConnection ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscConnection>("ItemByIndex", args); return result; }
@@ -372,6 +375,7 @@ namespace Galtarix.Cascade.Engine
     {
         protected override object NewItem() => new CscCountrySettingClass();
         public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscCountrySetting get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscCountrySetting>("get_ItemByIndex", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscCountrySetting ItemByGeoID(int GeoID) { var args = new object[] { GeoID }; var result = Call<global::Galtarix.Cascade.Project.CscCountrySetting>("ItemByGeoID", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscCountrySetting ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscCountrySetting>("ItemByIndex", args); return result; }
         public virtual void RemoveByIndex(int Index) { var args = new object[] { Index }; Call("RemoveByIndex", args); }
@@ -509,6 +513,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void RemoveAmbiguousDateFormat(int Index) { var args = new object[] { Index }; Call("RemoveAmbiguousDateFormat", args); }
         public virtual void MoveAmbiguousDateFormat(int OldIndex, int NewIndex) { var args = new object[] { OldIndex, NewIndex }; Call("MoveAmbiguousDateFormat", args); }
         public virtual bool AmbiguousDateFormatUsed(global::Galtarix.Cascade.Project.CscAmbiguousDateFormats Value) { var args = new object[] { Value }; var result = Call<bool>("AmbiguousDateFormatUsed", args); return result; }
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDateValidationClass.</summary>
@@ -593,6 +598,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscDictionaryClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDictionary, global::Galtarix.Cascade.Project.CscDictionary, global::Galtarix.Cascade.Project._ICscDictionaryEvents_Event
     {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } }
         public virtual bool HaveReplaceValues { get { return Get<bool>("HaveReplaceValues"); } }
         public virtual string TextFilename { get { return Get<string>("TextFilename"); } }
@@ -745,6 +751,8 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscFieldDefClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldDef, global::Galtarix.Cascade.Project.CscFieldDef, global::Galtarix.Cascade.Project._ICscFieldEvents_Event
     {
+        public virtual string GUID { get { return Get<string>("GUID"); } }
+        public virtual int Index { get { return Get<int>("Index"); } }
         public virtual int ClassID { get { return Get<int>("ClassID"); } }
         public virtual bool Derived { get { return Get<bool>("Derived"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscExtractionFieldType FieldType { get { return Get<global::Galtarix.Cascade.XDoc.CscExtractionFieldType>("FieldType"); } }
@@ -787,6 +795,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscFieldDef>("Item", new object[] { Index }); } }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef this[string Name] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscFieldDef>("Item", new object[] { Name }); } }
+        public virtual void Move(int OldIndex, int NewIndex) { var args = new object[] { OldIndex, NewIndex }; Call("Move", args); }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscFieldDef>("ItemByIndex", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscFieldDef>("ItemByName", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscFieldDef get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscFieldDef>("get_ItemByIndex", args); return result; }
@@ -836,6 +845,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscFieldFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.CscFieldFormatter
     {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual bool FormatFieldText(string FieldText, out string FormattedText, out string ErrDescription) { FormattedText = default(string); ErrDescription = default(string); var args = new object[] { FieldText, FormattedText, ErrDescription }; var result = Call<bool>("FormatFieldText", args); FormattedText = Out<string>(args[1]); ErrDescription = Out<string>(args[2]); return result; }
         public virtual bool FormatField(global::Galtarix.Cascade.XDoc.CscXDocField pField) { var args = new object[] { pField }; var result = Call<bool>("FormatField", args); return result; }
         public virtual bool FormatFolderField(global::Galtarix.Cascade.XDoc.CscXFolderField pFolderField) { var args = new object[] { pFolderField }; var result = Call<bool>("FormatFolderField", args); return result; }
@@ -877,6 +887,29 @@ namespace Galtarix.Cascade.Engine
         public virtual string get_ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_ItemName", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.ICscFieldFormatter pNewFieldFormatter) { var args = new object[] { pNewFieldFormatter }; Call("Add", args); }
         public string ItemName(int Index) => get_ItemName(Index);
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscFieldGroupClass.</summary>
+    internal partial class CscFieldGroupClass : CscFieldGroupClassBase { }
+
+    internal abstract class CscFieldGroupClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldGroup, global::Galtarix.Cascade.Project.CscFieldGroup
+    {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string GUID { get { return Get<string>("GUID"); } }
+        public virtual bool IsDerived { get { return Get<bool>("IsDerived"); } }
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscFieldDef get_Field(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscFieldDef>("get_Field", args); return result; }
+        public global::Galtarix.Cascade.Project.CscFieldDef Field(int Index) => get_Field(Index);
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscFieldGroupsClass.</summary>
+    internal partial class CscFieldGroupsClass : CscFieldGroupsClassBase { }
+
+    internal abstract class CscFieldGroupsClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscFieldGroups, global::Galtarix.Cascade.Project.CscFieldGroups
+    {
+        protected override object NewItem() => new CscFieldGroupClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscFieldGroup this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscFieldGroup>("Item", new object[] { Index }); } }
     }
 
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.Forms.CscFieldInfo.</summary>
@@ -1122,6 +1155,7 @@ namespace Galtarix.Cascade.Engine
     {
         protected override object NewItem() => new CscGlobalColumnClass();
         public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscGlobalColumn get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscGlobalColumn>("get_ItemByIndex", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscGlobalColumn ItemByID(int ID) { var args = new object[] { ID }; var result = Call<global::Galtarix.Cascade.Project.CscGlobalColumn>("ItemByID", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscGlobalColumn ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscGlobalColumn>("ItemByIndex", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscGlobalColumn get_ItemByID(int ID) { var args = new object[] { ID }; var result = Call<global::Galtarix.Cascade.Project.CscGlobalColumn>("get_ItemByID", args); return result; }
@@ -1185,7 +1219,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.AFC.CscInstructionClassifierClass.</summary>
     internal partial class CscInstructionClassifierClass : CscInstructionClassifierClassBase { }
 
-    internal abstract class CscInstructionClassifierClassBase : EngineObject, global::Galtarix.Cascade.AFC.ICscInstructionClassifier, global::Galtarix.Cascade.Project.ICscView, global::Galtarix.Cascade.AFC.ICscView, global::Galtarix.Cascade.AFC.CscInstructionClassifier
+    internal abstract class CscInstructionClassifierClassBase : EngineObject, global::Galtarix.Cascade.AFC.ICscInstructionClassifier, global::Galtarix.Cascade.AFC.ICscView, global::Galtarix.Cascade.Project.ICscView, global::Galtarix.Cascade.AFC.CscInstructionClassifier
     {
         public virtual global::Galtarix.Cascade.AFC.CscInstructions Instructions { get { return Child<global::Galtarix.Cascade.AFC.CscInstructions>("Instructions", () => new CscInstructionsClass()); } }
         public virtual void Classify(global::Galtarix.Cascade.AFC.ICscDocNode pDocNode) { var args = new object[] { pDocNode }; Call("Classify", args); }
@@ -1330,7 +1364,7 @@ namespace Galtarix.Cascade.Engine
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual string Owner { get { return Get<string>("Owner"); } set { Set("Owner", value); } }
         public virtual void StartTraining(global::Galtarix.Cascade.Project.CscKnowledgeBaseAlgo KBAlgo) { var args = new object[] { KBAlgo }; Call("StartTraining", args); }
-        public virtual void TrainDocument(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc, global::Galtarix.Cascade.XDoc.CscXDocField pTrainingData) { var args = new object[] { pXDoc, pTrainingData }; Call("TrainDocument", args); }
+        public virtual global::Galtarix.Cascade.Project.CscLocatorTrainingInfo TrainDocument(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc, global::Galtarix.Cascade.XDoc.CscXDocField pTrainingData, global::Galtarix.Cascade.Project.CscSpecificTrainingMode trainingMode) { var args = new object[] { pXDoc, pTrainingData, trainingMode }; var result = Call<global::Galtarix.Cascade.Project.CscLocatorTrainingInfo>("TrainDocument", args); return result; }
         public virtual void StartTraining(global::Galtarix.Cascade.Project.ICscExtractionMethod pExtractionMethod, global::Galtarix.Cascade.Project.CscKnowledgeBaseAlgo KBAlgo) { var args = new object[] { pExtractionMethod, KBAlgo }; Call("StartTraining", args); }
         public virtual void TrainDocument(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc, int FieldIndex) { var args = new object[] { pXDoc, FieldIndex }; Call("TrainDocument", args); }
         public virtual void StopTraining() { var args = new object[] {  }; Call("StopTraining", args); }
@@ -1609,6 +1643,17 @@ namespace Galtarix.Cascade.Engine
         public virtual void RemoveRegion(int Index) { var args = new object[] { Index }; Call("RemoveRegion", args); }
     }
 
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocatorTrainingInfoClass.</summary>
+    internal partial class CscLocatorTrainingInfoClass : CscLocatorTrainingInfoClassBase { }
+
+    internal abstract class CscLocatorTrainingInfoClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscLocatorTrainingInfo, global::Galtarix.Cascade.Project.CscLocatorTrainingInfo
+    {
+        public virtual bool UsedInTraining { get { return Get<bool>("UsedInTraining"); } }
+        public virtual string SaveToString() { var args = new object[] {  }; var result = Call<string>("SaveToString", args); return result; }
+        public virtual void LoadFromString(string xml) { var args = new object[] { xml }; Call("LoadFromString", args); }
+        public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
+    }
+
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscMainMenuClass.</summary>
     internal partial class CscMainMenuClass : CscMainMenuClassBase { }
 
@@ -1809,6 +1854,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscPercentageFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.ICscPercentageFormatter, global::Galtarix.Cascade.Project.CscPercentageFormatter
     {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual bool FormatFieldText(string FieldText, out string FormattedText, out string ErrDescription) { FormattedText = default(string); ErrDescription = default(string); var args = new object[] { FieldText, FormattedText, ErrDescription }; var result = Call<bool>("FormatFieldText", args); FormattedText = Out<string>(args[1]); ErrDescription = Out<string>(args[2]); return result; }
         public virtual bool FormatField(global::Galtarix.Cascade.XDoc.CscXDocField pField) { var args = new object[] { pField }; var result = Call<bool>("FormatField", args); return result; }
         public virtual bool FormatFolderField(global::Galtarix.Cascade.XDoc.CscXFolderField pFolderField) { var args = new object[] { pFolderField }; var result = Call<bool>("FormatFolderField", args); return result; }
@@ -1837,6 +1883,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscProjectClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscProject, global::Galtarix.Cascade.Project.CscProject, global::Galtarix.Cascade.Project._ICscProjectEvents_Event
     {
+        public virtual bool SuppressOnCollectionChangedEvents { get { return Get<bool>("SuppressOnCollectionChangedEvents"); } set { Set("SuppressOnCollectionChangedEvents", value); } }
         public virtual bool HasWritePassword { get { return Get<bool>("HasWritePassword"); } }
         public virtual bool WritePasswordEntered { get { return Get<bool>("WritePasswordEntered"); } }
         public virtual bool ReadOnly { get { return Get<bool>("ReadOnly"); } set { Set("ReadOnly", value); } }
@@ -1886,7 +1933,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int ScriptExecutionInstance { get { return Get<int>("ScriptExecutionInstance"); } }
         public virtual global::Galtarix.Cascade.Project.CscScriptVariables ScriptVariables { get { return Child<global::Galtarix.Cascade.Project.CscScriptVariables>("ScriptVariables", () => new CscScriptVariablesClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscSubTreeClassifiers SubTreeClassifiers { get { return Child<global::Galtarix.Cascade.Project.CscSubTreeClassifiers>("SubTreeClassifiers", () => new CscSubTreeClassifiersClass()); } }
-        public virtual object TDSPageClassifiers { get { return Get<object>("TDSPageClassifiers"); } }
+        public virtual global::Galtarix.Cascade.Project.CscSubTreeClassifiers TDSPageClassifiers { get { return Child<global::Galtarix.Cascade.Project.CscSubTreeClassifiers>("TDSPageClassifiers", () => new CscSubTreeClassifiersClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscTableModels TableModels { get { return Child<global::Galtarix.Cascade.Project.CscTableModels>("TableModels", () => new CscTableModelsClass()); } }
         public virtual string UATPath { get { return Get<string>("UATPath"); } }
         public virtual bool UseClsResultAsGroupValueForReporting { get { return Get<bool>("UseClsResultAsGroupValueForReporting"); } }
@@ -2506,13 +2553,16 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscScriptVariableClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscScriptVariable, global::Galtarix.Cascade.Project.CscScriptVariable
     {
+        public virtual string Key { get { return Get<string>("Key"); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscScriptVariablesClass.</summary>
     internal partial class CscScriptVariablesClass : CscScriptVariablesClassBase { }
 
-    internal abstract class CscScriptVariablesClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscScriptVariables, global::Galtarix.Cascade.Project.CscScriptVariables
+    internal abstract class CscScriptVariablesClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscScriptVariables, global::Galtarix.Cascade.Project.CscScriptVariables
     {
+        protected override object NewItem() => new CscScriptVariableClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
         public virtual void Add(string Key, string Value) { var args = new object[] { Key, Value }; Call("Add", args); }
         public virtual bool get_ItemExists(string Key) { var args = new object[] { Key }; var result = Call<bool>("get_ItemExists", args); return result; }
         public virtual void Delete(string Key) { var args = new object[] { Key }; Call("Delete", args); }
@@ -3110,6 +3160,9 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscValidationRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscValidationRule, global::Galtarix.Cascade.Project.CscValidationRule, global::Galtarix.Cascade.Project._ICscValidationRuleEvents_Event
     {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual bool Derived { get { return Get<bool>("Derived"); } }
+        public virtual int Index { get { return Get<int>("Index"); } }
         public virtual void ResetAllDependentFields() { var args = new object[] {  }; Call("ResetAllDependentFields", args); }
         public virtual void AddValidationMethodName(string Name) { var args = new object[] { Name }; Call("AddValidationMethodName", args); }
         public virtual void RemoveValidationMethod(int Index) { var args = new object[] { Index }; Call("RemoveValidationMethod", args); }
@@ -3575,7 +3628,7 @@ namespace Galtarix.Cascade.Engine
         public virtual string Text { get { return Get<string>("Text"); } set { Set("Text", value); } }
         public virtual int Top { get { return Get<int>("Top"); } set { Set("Top", value); } }
         public virtual bool TrainingNeeded { get { return Get<bool>("TrainingNeeded"); } set { Set("TrainingNeeded", value); } }
-        public virtual bool Valid { get { return Get<bool>("Valid"); } }
+        public virtual bool Valid { get { return Get<bool>("Valid"); } set { Set("Valid", value); } }
         public virtual bool Verified { get { return Get<bool>("Verified"); } }
         public virtual int Width { get { return Get<int>("Width"); } set { Set("Width", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocWords Words { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocWords>("Words", () => new CscXDocWordsClass()); } }
@@ -4384,7 +4437,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.ICscResult ClassificationResult { get { return Get<global::Galtarix.Cascade.XDoc.ICscResult>("ClassificationResult"); } set { Set("ClassificationResult", value); } }
         public virtual bool ClassificationUnconfident { get { return Get<bool>("ClassificationUnconfident"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocSequences DocSequences { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocSequences>("DocSequences", () => new CscXDocSequencesClass()); } }
-        public virtual string ExtractionClass { get { return Get<string>("ExtractionClass"); } }
+        public virtual string ExtractionClass { get { return Get<string>("ExtractionClass"); } set { Set("ExtractionClass", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocFields Fields { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocFields>("Fields", () => new CscXDocFieldsClass()); } }
         public virtual string FileName { get { return Get<string>("FileName"); } set { Set("FileName", value); } }
         public virtual string GUID { get { return Get<string>("GUID"); } }
@@ -4401,7 +4454,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int TimeExtraction { get { return Get<int>("TimeExtraction"); } set { Set("TimeExtraction", value); } }
         public virtual int TimeOCR { get { return Get<int>("TimeOCR"); } set { Set("TimeOCR", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscUsrStatistics UsrStatistics { get { return Child<global::Galtarix.Cascade.XDoc.CscUsrStatistics>("UsrStatistics", () => new CscUsrStatisticsClass()); } }
-        public virtual bool Valid { get { return Get<bool>("Valid"); } }
+        public virtual bool Valid { get { return Get<bool>("Valid"); } set { Set("Valid", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocWords Words { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocWords>("Words", () => new CscXDocWordsClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
         public virtual void CopyPages(global::Galtarix.Cascade.XDoc.CscXDocument XDoc, int Index, int Count) { var args = new object[] { XDoc, Index, Count }; Call("CopyPages", args); }
@@ -4485,6 +4538,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void InitFromDirectoryMixedFiles(string Path, bool LoadTif, bool LoadTxt, bool LoadPDF, bool ReadRecursive, bool ReadRecursiveAsFolders) { var args = new object[] { Path, LoadTif, LoadTxt, LoadPDF, ReadRecursive, ReadRecursiveAsFolders }; Call("InitFromDirectoryMixedFiles", args); }
         public virtual void Load(string FileName) { var args = new object[] { FileName }; Call("Load", args); }
         public virtual void MoveDocumentIntoFolder(global::Galtarix.Cascade.XDoc.CscXDocInfo XDocInfo, int Index) { var args = new object[] { XDocInfo, Index }; Call("MoveDocumentIntoFolder", args); }
+        public virtual void ResetDocumentSessionStatistics(global::Galtarix.Cascade.XDoc.CscXDocModuleStatistic Module) { var args = new object[] { Module }; Call("ResetDocumentSessionStatistics", args); }
         public virtual void Save() { var args = new object[] {  }; Call("Save", args); }
         public virtual void SetFolderAccessPermission(global::Galtarix.Cascade.XDoc.CscXFolderAccessPermissions eNewVal) { var args = new object[] { eNewVal }; Call("SetFolderAccessPermission", args); }
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
@@ -4661,8 +4715,11 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.IMpsImageCleanupProfiles.</summary>
     internal partial class MpsImageCleanupProfilesClass : MpsImageCleanupProfilesClassBase { }
 
-    internal abstract class MpsImageCleanupProfilesClassBase : EngineObject, global::Galtarix.Cascade.Project.IMpsImageCleanupProfiles
+    internal abstract class MpsImageCleanupProfilesClassBase : EngineCollection, global::Galtarix.Cascade.Project.IMpsImageCleanupProfiles
     {
+        protected override object NewItem() => new ProjectMpsImageCleanupProfileClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.IMpsImageCleanupProfile this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.IMpsImageCleanupProfile>("Item", new object[] { Index }); } }
         public virtual object Clone { get { return Get<object>("Clone"); } }
         public virtual void Copy(object CleanupProfiles) { var args = new object[] { CleanupProfiles }; Call("Copy", args); }
         public virtual int GetNextId(bool Arg1) { var args = new object[] { Arg1 }; var result = Call<int>("GetNextId", args); return result; }
@@ -4942,6 +4999,14 @@ namespace Galtarix.Cascade.Engine
         public virtual event global::Galtarix.Memphis.Forms._IMpsZoneRecognizingEvents_OnGetRecogProfileByGuidEventHandler OnGetRecogProfileByGuid { add { AddHandler("OnGetRecogProfileByGuid", value); } remove { RemoveHandler("OnGetRecogProfileByGuid", value); } }
     }
 
+    /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.IMpsImageCleanupProfile.</summary>
+    internal partial class ProjectMpsImageCleanupProfileClass : ProjectMpsImageCleanupProfileClassBase { }
+
+    internal abstract class ProjectMpsImageCleanupProfileClassBase : EngineObject, global::Galtarix.Cascade.Project.IMpsImageCleanupProfile
+    {
+        public virtual string Name { get { return Get<string>("Name"); } }
+    }
+
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.XDoc.ICscResult.</summary>
     internal partial class XDocCscResultClass : XDocCscResultClassBase { }
 
@@ -5000,6 +5065,8 @@ namespace Galtarix.Cascade.Engine
             { new Guid("9244F7E5-F995-4EFE-B5A3-84403D42F0FF"), "Galtarix.Cascade.Engine.CscFieldDetectionClass" },
             { new Guid("BDDD6F1A-3FDA-3EBE-9262-B4044D506A68"), "Galtarix.Cascade.Engine.CscFieldFormatterClass" },
             { new Guid("0A78EA5D-3A85-4DF4-9920-1EF1066686A8"), "Galtarix.Cascade.Engine.CscFieldFormattersClass" },
+            { new Guid("25FDC597-74D4-395A-853A-2C60FA5A9E94"), "Galtarix.Cascade.Engine.CscFieldGroupClass" },
+            { new Guid("AE1EBC4B-B0C4-3204-8139-C081EE01D43D"), "Galtarix.Cascade.Engine.CscFieldGroupsClass" },
             { new Guid("19E4C977-C203-3A3D-85DE-BCCE8BE13085"), "Galtarix.Cascade.Engine.CscFieldStatisticClass" },
             { new Guid("95876105-F811-4CA5-803C-995E872AD21C"), "Galtarix.Cascade.Engine.CscFieldStatisticsClass" },
             { new Guid("FA3C6CE3-6A25-3574-A959-076DECE691B7"), "Galtarix.Cascade.Engine.CscFileDocSetClass" },
@@ -5034,6 +5101,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("C0F71AB3-3F15-4B17-AD48-6024A2E9941A"), "Galtarix.Cascade.Engine.CscLocatorFieldInfosClass" },
             { new Guid("AB2BB8CA-469E-3FCA-BBE3-C20B82B776F7"), "Galtarix.Cascade.Engine.CscLocatorRegionClass" },
             { new Guid("1FC2C7BA-AF99-44EE-9BE0-0A164308B02C"), "Galtarix.Cascade.Engine.CscLocatorRegionsClass" },
+            { new Guid("7C8A3F1E-23FA-48BF-8538-330A4BCC4206"), "Galtarix.Cascade.Engine.CscLocatorTrainingInfoClass" },
             { new Guid("4E9E9E04-9884-44F8-ACF9-2B1D40891333"), "Galtarix.Cascade.Engine.CscMainMenuClass" },
             { new Guid("3D4F99DD-A725-39A5-BA10-616E25A65B4D"), "Galtarix.Cascade.Engine.CscMaskedAreaClass" },
             { new Guid("91EF6B21-48B3-4700-97FA-2842D141F2E2"), "Galtarix.Cascade.Engine.CscMaskedAreasClass" },

@@ -41,6 +41,10 @@ namespace Galtarix.Cascade.Engine
 
         public override CscClass get_ClassByIndex(int Index) => AllClasses().ElementAt(Index);
 
+        /// <summary>The project's root folder definition (level 0) is made on first use.</summary>
+        public override CscFolderDef get_FolderByLevel(int Level) =>
+            Level == 0 ? Child<CscFolderDef>("RootFolder", () => new CscFolderDefClass()) : base.get_FolderByLevel(Level);
+
         public override CscClass AddClass(string ClassName, string ParentClassName)
         {
             if (string.IsNullOrEmpty(ClassName)) throw new ArgumentException("A class needs a name", "ClassName");
@@ -186,6 +190,8 @@ namespace Galtarix.Cascade.Engine
             var named = new CscClassClass();
             named.Values["Name"] = name;
             named.Values["ClassID"] = id;
+            // a class gets its GUID when it is made; the project file keeps it
+            named.Values["GUID"] = Guid.NewGuid().ToString("B").ToUpperInvariant();
             return named;
         }
 

@@ -1,5 +1,5 @@
-// Stand-in for Infragistics.Win.UltraWinEditors.UltraCheckEditor: a check box on the plain WinForms
-// CheckBox (Checked, CheckState and CheckedChanged are the CheckBox's).
+// Stand-in for Infragistics.Win.UltraWinEditors.UltraCheckEditor: a check box on the plain WinForms CheckBox
+// (Checked, CheckedChanged); BackColorInternal is the back colour the designer sets.
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;

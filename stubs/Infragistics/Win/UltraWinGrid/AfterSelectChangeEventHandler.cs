@@ -1,4 +1,4 @@
-// Stand-in for Infragistics.Win.UltraWinGrid.AfterSelectChangeEventHandler.
+// Stand-in for Infragistics.Win.UltraWinGrid.AfterSelectChangeEventHandler: handles the grid's AfterSelectChange event.
 
 namespace Infragistics.Win.UltraWinGrid
 {

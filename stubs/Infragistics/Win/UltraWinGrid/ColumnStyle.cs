@@ -1,4 +1,5 @@
-// Stand-in for Infragistics.Win.UltraWinGrid.ColumnStyle: the editor of a column's cells; DropDownList picks a value from the cell's value list.
+// Stand-in for Infragistics.Win.UltraWinGrid.ColumnStyle: the editor of a column's cells; DropDownList picks a value from the cell's value list; EditButton
+// shows a button whose click raises the grid's ClickCellButton; Edit, Date and DateTime take typed text.
 
 namespace Infragistics.Win.UltraWinGrid
 {
@@ -6,6 +7,10 @@ namespace Infragistics.Win.UltraWinGrid
     {
         Default,
         DropDownList,
+        Edit,
+        EditButton,
+        Date,
+        DateTime,
         DropDown
     }
 }

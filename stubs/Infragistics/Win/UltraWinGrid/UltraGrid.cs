@@ -6,7 +6,10 @@
 // lists, activation and selection are mirrored into the DataGridView; what the user edits there goes
 // back into the cells (and so into the bound items). Clicking, moving and editing raise the grid's
 // events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
-// BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode and KeyDown.
+// BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode and KeyDown;
+// CellChange as the edited text changes, CellDataError for text the column's type does not take (the
+// cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
+// ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -32,6 +35,7 @@ namespace Infragistics.Win.UltraWinGrid
         private bool viewOutdated;
         private bool exitingEditMode;
         private IBindingList boundList;
+        private UltraGridRow activeRow;
 
         public UltraGrid()
         {
@@ -77,6 +81,14 @@ namespace Infragistics.Win.UltraWinGrid
 
         public event BeforeExitEditModeEventHandler BeforeExitEditMode;
 
+        public event CellEventHandler CellChange;
+
+        public event CellDataErrorEventHandler CellDataError;
+
+        public event CellEventHandler ClickCellButton;
+
+        public event RowEventHandler AfterRowUpdate;
+
         public event EventHandler AfterExitEditMode;
 
         public event CellEventHandler AfterCellUpdate;
@@ -91,7 +103,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         public Selected Selected { get; }
 
-        public UltraGridRow ActiveRow { get; private set; }
+        /// <summary>The active row; setting it (null included) activates the row without a cell.</summary>
+        public UltraGridRow ActiveRow
+        {
+            get { return activeRow; }
+            set { SetActive(value, value != null && value == activeRow ? ActiveCell : null); }
+        }
 
         public UltraGridCell ActiveCell { get; private set; }
 
@@ -149,6 +166,11 @@ namespace Infragistics.Win.UltraWinGrid
                 return exitingEditMode || (view.IsCurrentCellInEditMode && view.EndEdit());
             }
 
+            if (action == UltraGridAction.EnterEditMode)
+            {
+                return view.CurrentCell != null && view.BeginEdit(true);
+            }
+
             return false;
         }
 
@@ -192,7 +214,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (newLayout || dataSource == null)
                 {
                     Rows.Sync(new object[0]);
-                    ActiveRow = null;
+                    activeRow = null;
                     ActiveCell = null;
                     laidOutSource = null;
                 }
@@ -292,7 +314,7 @@ namespace Infragistics.Win.UltraWinGrid
                 Rows.Sync(dataSource == null ? (IList)new object[0] : ListOf(BoundSource));
                 if (ActiveRow != null && ActiveRow.Index < 0)
                 {
-                    ActiveRow = null;
+                    activeRow = null;
                     ActiveCell = null;
                 }
             }
@@ -587,6 +609,11 @@ namespace Infragistics.Win.UltraWinGrid
             return row == null || column == null ? null : row.Cells[column];
         }
 
+        internal void OnCellDataError()
+        {
+            CellDataError?.Invoke(this, new CellDataErrorEventArgs());
+        }
+
         internal void OnCellChanged(UltraGridCell cell)
         {
             OnRowChanged(cell.Row);
@@ -670,7 +697,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             bool rowChanged = row != ActiveRow;
             bool cellChanged = cell != ActiveCell;
-            ActiveRow = row;
+            activeRow = row;
             ActiveCell = cell;
             if (rowChanged && row != null)
             {
@@ -683,6 +710,33 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        /// <summary>Opens (or closes) the drop-down of the cell, which becomes the active cell in edit mode.</summary>
+        internal void DropDown(UltraGridCell cell, bool droppedDown)
+        {
+            ActivateCell(cell);
+            if (droppedDown && !view.IsCurrentCellInEditMode && cell.CanEdit)
+            {
+                view.BeginEdit(true);
+            }
+
+            var editor = view.EditingControl as ComboBox;
+            if (editor != null && IsInEditMode(cell))
+            {
+                editor.DroppedDown = droppedDown;
+            }
+        }
+
+        /// <summary>Selects the text of the edited cell.</summary>
+        internal void SelectEditorText(UltraGridCell cell)
+        {
+            var editor = view.EditingControl as TextBox;
+            if (editor != null && IsInEditMode(cell))
+            {
+                editor.SelectAll();
+            }
+        }
+
+        /// <summary>Takes the row's item out of the bound list, and the row out of the grid.</summary>
         internal bool IsInEditMode(UltraGridCell cell)
         {
             return view.IsCurrentCellInEditMode && ModelCell(view.CurrentCell) == cell;
@@ -783,6 +837,12 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             SetActive(cell.Row, cell);
+            if (cell.Style == ColumnStyle.EditButton || (cell.Style == ColumnStyle.Default && cell.Column.Style == ColumnStyle.EditButton))
+            {
+                ClickCellButton?.Invoke(this, new CellEventArgs(cell));
+                return;
+            }
+
             if (cell.Column.CellClickAction != CellClickAction.RowSelect && cell.CanEdit
                 && view.CurrentCell == viewCell && !view.IsCurrentCellInEditMode)
             {
@@ -834,6 +894,7 @@ namespace Infragistics.Win.UltraWinGrid
             if (hookedEditors.Add(e.Control))
             {
                 e.Control.KeyDown += (control, key) => OnKeyDown(key);
+                e.Control.TextChanged += EditorTextChanged;
                 if (editor != null)
                 {
                     editor.DropDownClosed += EditorDropDownClosed;
@@ -844,6 +905,15 @@ namespace Infragistics.Win.UltraWinGrid
             if (editor != null && editingValueList != null)
             {
                 editingValueList.Editor = editor;
+            }
+        }
+
+        private void EditorTextChanged(object sender, EventArgs e)
+        {
+            UltraGridCell cell = ModelCell(view.CurrentCell);
+            if (cell != null && view.IsCurrentCellInEditMode && writingView == 0)
+            {
+                CellChange?.Invoke(this, new CellEventArgs(cell));
             }
         }
 
@@ -868,6 +938,7 @@ namespace Infragistics.Win.UltraWinGrid
             if (cell != null)
             {
                 OnCellChanged(cell);
+                AfterRowUpdate?.Invoke(this, new RowEventArgs(cell.Row));
             }
 
             AfterExitEditMode?.Invoke(this, EventArgs.Empty);

@@ -17,6 +17,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         public string SummaryFooterCaption { get; set; }
 
+        public bool ColHeadersVisible { get; set; } = true;
+
         internal UltraGridLayout Layout { get; set; }
 
         /// <summary>Adds an item to the end of the bound list and returns its row.</summary>

@@ -30,9 +30,6 @@ namespace Infragistics.Win.UltraWinGrid
 
         public ColumnHeader Header { get; }
 
-        /// <summary>The value list of the column's cells that have none of their own.</summary>
-        public IValueList ValueList { get; set; }
-
         /// <summary>The column's position among its band's columns.</summary>
         public int Index
         {
@@ -68,6 +65,22 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         public CellClickAction CellClickAction { get; set; }
+
+        /// <summary>The list that the column's cells show unless a cell has its own.</summary>
+        public IValueList ValueList
+        {
+            get { return valueList; }
+            set { valueList = value; OnChanged(false); }
+        }
+
+        private IValueList valueList;
+
+        public Appearance CellAppearance { get; set; } = new Appearance();
+
+        /// <summary>Does nothing: the shown column takes its width from the grid.</summary>
+        public void PerformAutoResize(PerformAutoSizeType autoSizeType)
+        {
+        }
 
         public ColumnStyle Style
         {

@@ -36,6 +36,10 @@ namespace Infragistics.Win.UltraWinGrid
 
         public DefaultableBoolean AllowDelete { get; set; }
 
+        public Appearance SelectedCellAppearance { get; set; } = new Appearance();
+
+        public DefaultableBoolean WrapHeaderText { get; set; }
+
         public DefaultableBoolean AllowRowFiltering { get; set; }
 
         public DefaultableBoolean AllowGroupBy { get; set; }
@@ -61,5 +65,11 @@ namespace Infragistics.Win.UltraWinGrid
         public SelectType SelectTypeCol { get; set; }
 
         public SelectType SelectTypeRow { get; set; }
+
+        public UIElementBorderStyle BorderStyleCell { get; set; }
+
+        public UIElementBorderStyle BorderStyleRow { get; set; }
+
+        public CellClickAction CellClickAction { get; set; }
     }
 }

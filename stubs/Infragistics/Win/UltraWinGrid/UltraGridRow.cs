@@ -50,6 +50,13 @@ namespace Infragistics.Win.UltraWinGrid
             return Grid.DeleteRow(this);
         }
 
+        /// <summary>Writes the edited cell of the row to its item.</summary>
+        public bool Update()
+        {
+            Grid.UpdateData();
+            return true;
+        }
+
         /// <summary>Raises InitializeRow for this row again and shows what its cells then hold.</summary>
         public void Refresh(RefreshRow action)
         {

@@ -19,13 +19,13 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public SharedProps SharedProps { get; }
 
-        public InstanceProps InstanceProps { get; }
-
-        /// <summary>The properties the designer sets on the tool that the manager holds: its SharedProps.</summary>
+        /// <summary>The shared properties as the designer sets them.</summary>
         public SharedProps SharedPropsInternal
         {
             get { return SharedProps; }
         }
+
+        public InstanceProps InstanceProps { get; }
 
         public string ForceApplyResources { get; set; }
 

@@ -16,7 +16,7 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public ToolsCollection Tools { get; }
 
-        /// <summary>The tools the designer places on the toolbar: its Tools.</summary>
+        /// <summary>The toolbar's own tools, as the designer adds them (the same list as Tools).</summary>
         public ToolsCollection NonInheritedTools
         {
             get { return Tools; }
@@ -33,5 +33,8 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>The toolbar's caption.</summary>
         public string Text { get; set; } = string.Empty;
+
+        /// <summary>True for the form's menu bar.</summary>
+        public bool IsMainMenuBar { get; set; }
     }
 }

@@ -1,7 +1,8 @@
 // Stand-in for Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea: the strip along one side of a form where
 // the toolbars of its manager dock. Each area shows the toolbars docked at its side as a plain ToolStrip (laid out
 // top-down on the left and right): an item per tool instance, with the caption, image, enabled and visible state of
-// the manager's tool of that key, kept up to date as those change; a click raises the manager's ToolClick.
+// the manager's tool of that key, kept up to date as those change; a click raises the manager's ToolClick, or opens
+// the menu of a popup menu tool.
 using System;
 using System.Drawing;
 using System.Windows.Forms;
@@ -64,7 +65,8 @@ namespace Infragistics.Win.UltraWinToolbars
                     Show(item, instance, tool);
                     tool.SharedProps.Changed -= ToolChanged;
                     tool.SharedProps.Changed += ToolChanged;
-                    item.Click += (sender, e) => { manager.OnToolClick(tool); Show(item, instance, tool); };
+                    // A menu of the bar opens its tools; any other tool raises ToolClick.
+                    item.Click += (sender, e) => { if (tool is PopupMenuTool popup) popup.ShowPopup(); else { manager.OnToolClick(tool); Show(item, instance, tool); } };
                     strip.Items.Add(item);
                 }
             }
