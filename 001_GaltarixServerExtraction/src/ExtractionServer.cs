@@ -25,6 +25,8 @@ using CscXDocument = Galtarix.Cascade.XDoc.CscXDocument;
 using CscXFolder = Galtarix.Cascade.XDoc.CscXFolder;
 using ProjectXDocument = Galtarix.Cascade.XDoc.CscXDocument;
 using ProjectXFolder = Galtarix.Cascade.XDoc.CscXFolder;
+using IMpsRecogProfile = Galtarix.Memphis.FR.IMpsRecogProfile;
+using modMain = Galtarix.Mailroom.Common.modMain;
 
 namespace Galtarix.Server.Extraction
 {
@@ -100,7 +102,11 @@ namespace Galtarix.Server.Extraction
         private MpsPageRecognizing PageRecognizing
         {
             get { return _withEventsField_mPageRecognizing; }
-            set { _withEventsField_mPageRecognizing = value; }
+            set
+            {
+                WireRecognizer(_withEventsField_mPageRecognizing, value);
+                _withEventsField_mPageRecognizing = value;
+            }
         }
 
         private CscXFolder RootFolder
@@ -264,7 +270,7 @@ namespace Galtarix.Server.Extraction
 
                 try
                 {
-                    _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("ProcessFolderDocument Loading xfolder: {0}", schedulerTask.XFolderPath));
+                    _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("ProcessFolderDocument Loading xfolder: {0}", schedulerTask.XFolderPath));
                     objRootFolder = HAFileOperations.HA_LoadRootXFolder(schedulerTask.XFolderPath);
                 }
                 catch (Exception ex)
@@ -283,7 +289,7 @@ namespace Galtarix.Server.Extraction
 
                 try
                 {
-                    _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("ProcessFolderDocument Loading xDoc: {0}", objInfo.FileName));
+                    _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("ProcessFolderDocument Loading xDoc: {0}", objInfo.FileName));
                     objXDoc = HAFileOperations.HA_LoadXDocFromXDocInfo(objInfo);
                 }
                 catch (Exception ex)
@@ -309,11 +315,11 @@ namespace Galtarix.Server.Extraction
             #region MARSHALL-parter
             // The COM objects are released after the lock is let go, and only when processing did
             // not throw.
-            Marshal.ReleaseComObject(objXDoc);
+            ReleaseComObject(objXDoc);
             objXDoc = null;
-            Marshal.ReleaseComObject(objInfo);
+            ReleaseComObject(objInfo);
             objInfo = null;
-            Marshal.ReleaseComObject(objRootFolder);
+            ReleaseComObject(objRootFolder);
             objRootFolder = null;
             #endregion MARSHALL-parter
         }
@@ -333,8 +339,8 @@ namespace Galtarix.Server.Extraction
                 _projectLoader.LoadProject(_metrics, schedulerTask, schedulerTask.TrackActionItems);
                 try
                 {
-                    _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("BatchClose/Restructure process started for folder: {0}", schedulerTask.XFolderPath));
-                    _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("Loading root folder: {0}", schedulerTask.XFolderPath));
+                    _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("BatchClose/Restructure process started for folder: {0}", schedulerTask.XFolderPath));
+                    _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("Loading root folder: {0}", schedulerTask.XFolderPath));
                     RootFolder = HAFileOperations.HA_LoadRootXFolder(schedulerTask.XFolderPath);
                 }
                 catch (Exception ex)
@@ -359,20 +365,20 @@ namespace Galtarix.Server.Extraction
                     CscBatchCloseMode batchCloseMode = default(CscBatchCloseMode);
                     switch (schedulerTask.BatchModeState)
                     {
-                        case eBatchCloseMode.BatchValidate:
-                            batchCloseMode = CscBatchCloseMode.CscBatchCloseModeValidate;
+                        case eBatchCloseMode.BatchCloseFinal:
+                            batchCloseMode = CscBatchCloseMode.CscBatchCloseFinal;
                             break;
-                        case eBatchCloseMode.BatchReExtract:
-                            batchCloseMode = CscBatchCloseMode.CscBatchCloseModeReExtract;
+                        case eBatchCloseMode.BatchCloseSuspend:
+                            batchCloseMode = CscBatchCloseMode.CscBatchCloseSuspend;
                             break;
-                        case eBatchCloseMode.BatchModified:
-                            batchCloseMode = CscBatchCloseMode.CscBatchCloseModeModified;
+                        case eBatchCloseMode.BatchCloseError:
+                            batchCloseMode = CscBatchCloseMode.CscBatchCloseError;
                             break;
-                        case eBatchCloseMode.BatchInvalid:
-                            batchCloseMode = CscBatchCloseMode.CscBatchCloseModeInvalid;
+                        case eBatchCloseMode.BatchCloseChild:
+                            batchCloseMode = CscBatchCloseMode.CscBatchCloseChild;
                             break;
-                        case eBatchCloseMode.BatchClosed:
-                            batchCloseMode = CscBatchCloseMode.CscBatchCloseModeClosed;
+                        case eBatchCloseMode.BatchCloseParent:
+                            batchCloseMode = CscBatchCloseMode.CscBatchCloseParent;
                             break;
                     }
 
@@ -390,7 +396,7 @@ namespace Galtarix.Server.Extraction
                         batchCloseMode == CscBatchCloseMode.CscBatchCloseModeClosed ||
                         batchCloseMode == CscBatchCloseMode.CscBatchCloseModeValidate)
                     {
-                        _projectLoader.Project.RootFolder.ValidateRules((ProjectXFolder)RootFolder);
+                        _projectLoader.Project.get_FolderByLevel(0).ValidateRules((ProjectXFolder)RootFolder);
                     }
                     // Raise event that batch has been closed even if there are no changes to the batch. Always touch the batch
                     _projectLoader.Project.RaiseEventBatchClose((ProjectXFolder)RootFolder, batchCloseMode);
@@ -441,8 +447,8 @@ namespace Galtarix.Server.Extraction
 
                 try
                 {
-                    _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("BatchOpen process started for folder: {0}", schedulerTask.XFolderPath));
-                    _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("Loading root folder: {0}", schedulerTask.XFolderPath));
+                    _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("BatchOpen process started for folder: {0}", schedulerTask.XFolderPath));
+                    _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("Loading root folder: {0}", schedulerTask.XFolderPath));
                     RootFolder = HAFileOperations.HA_LoadRootXFolder(schedulerTask.XFolderPath);
                 }
 
@@ -564,7 +570,7 @@ namespace Galtarix.Server.Extraction
             {
                 message = "InternalProcessFolder[InternalLoadXFolder](sFilename:" + folderFilename + ")";
 
-                _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("Loading root folder: {0}", folderFilename));
+                _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("Loading root folder: {0}", folderFilename));
                 RootFolder = HAFileOperations.HA_LoadRootXFolder(folderFilename);
 
                 message = "InternalProcessFolder[CheckFireBatchInitialize](sFilename:" + folderFilename + ")";
@@ -579,7 +585,7 @@ namespace Galtarix.Server.Extraction
                     this._projectLoader.Project.PerformAutoFoldering((ProjectXFolder)this.RootFolder);
 
                     message = "InternalProcessFolder[InternalExtractFolder](sFilename:" + folderFilename + ")";
-                    modMain.ExtractFolder(this._projectLoader.Project, this.RootFolder);
+                    modMain.ExtractAllFoldersBottomUp(this._projectLoader.Project, this.RootFolder);
 
                     modifiedInfo = folderInfo.ModifiedInfo;
                     {
@@ -594,7 +600,7 @@ namespace Galtarix.Server.Extraction
                     modMain.ValidateBatch(this._projectLoader.Project, this.RootFolder); // #171
                     modifiedInfo = folderInfo.ModifiedInfo;
                 }
-                this._logger.LogExtractionProcess(LogLevel.Verbose, this._processId, "Saving xfolder and xdocs...");
+                this._logger.LogExtractionProcess(LogLevel.Debug, this._processId, "Saving xfolder and xdocs...");
                 modMain.SaveBatch(this.RootFolder, true, true, ref message);
             }
             catch (Exception ex)
@@ -658,10 +664,10 @@ namespace Galtarix.Server.Extraction
                         var result = onlineLearningManager.ProcessDoc(loadedTrainingFolder.DocInfos.get_ItemByIndex(i));
                         switch (result)
                         {
-                            case ProcessResult.DocImageAndClassificationOk:
+                            case ProcessResult.Ok:
                                 okCnt++;
                                 break;
-                            case ProcessResult.DocIgnored:
+                            case ProcessResult.Ignore:
                                 ignoredCnt++;
                                 break;
                         }
@@ -700,7 +706,7 @@ namespace Galtarix.Server.Extraction
                 CscXFolder oRootFolder;
                 try
                 {
-                    _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("GeneratePdf Loading root folder: {0}", schedulerTask.XFolderPath));
+                    _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("GeneratePdf Loading root folder: {0}", schedulerTask.XFolderPath));
                     oRootFolder = HAFileOperations.HA_LoadRootXFolder(schedulerTask.XFolderPath);
                 }
                 catch (Exception ex)
@@ -721,7 +727,7 @@ namespace Galtarix.Server.Extraction
                 CscXDocument oXDoc;
                 try
                 {
-                    _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("GeneratePdf Loading xDoc: {0}", oInfo.FileName));
+                    _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("GeneratePdf Loading xDoc: {0}", oInfo.FileName));
                     oXDoc = HAFileOperations.HA_LoadXDocFromXDocInfo(oInfo);
                 }
                 catch (Exception ex)
@@ -766,7 +772,7 @@ namespace Galtarix.Server.Extraction
 
                 try
                 {
-                    _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("SeparateDocument Loading xfolder: {0}", schedulerTask.XFolderPath));
+                    _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("SeparateDocument Loading xfolder: {0}", schedulerTask.XFolderPath));
                     oRootFolder = HAFileOperations.HA_LoadRootXFolder(schedulerTask.XFolderPath);
                 }
                 catch (Exception ex)
@@ -784,7 +790,7 @@ namespace Galtarix.Server.Extraction
 
                 try
                 {
-                    _logger.LogExtractionProcess(LogLevel.Detailed, _processId, string.Format("SeparateDocument Loading xdoc: {0}", oInfo.FileName));
+                    _logger.LogExtractionProcess(LogLevel.Info, _processId, string.Format("SeparateDocument Loading xdoc: {0}", oInfo.FileName));
                     oXDoc = HAFileOperations.HA_LoadXDocFromXDocInfo(oInfo);
                 }
                 catch (Exception ex)
@@ -890,7 +896,7 @@ namespace Galtarix.Server.Extraction
                 catch (Exception ex)
                 {
                     Trace.TraceWarning("PdfGenerator error: {0}", (object)ex.ToString());
-                    this._logger.LogExtractionProcess(Galtarix.Server.Scheduler.Interface.LogLevel.Minimal, this._processId, "PdfGenerator error: {0}" + ex.Message);
+                    this._logger.LogExtractionProcess(Galtarix.Server.Scheduler.Interface.LogLevel.Error, this._processId, "PdfGenerator error: {0}" + ex.Message);
                 }
                 documentMetrics.TimeInPdfGeneration = stopwatch.Elapsed;
             }
@@ -903,7 +909,7 @@ namespace Galtarix.Server.Extraction
                 catch (Exception ex)
                 {
                     Trace.TraceWarning("PdfGenerator error: {0}", (object)ex.ToString());
-                    this._logger.LogExtractionProcess(Galtarix.Server.Scheduler.Interface.LogLevel.Minimal, this._processId, "PdfGenerator error: {0}" + ex.Message);
+                    this._logger.LogExtractionProcess(Galtarix.Server.Scheduler.Interface.LogLevel.Error, this._processId, "PdfGenerator error: {0}" + ex.Message);
                 }
             }
         }
@@ -1331,7 +1337,7 @@ namespace Galtarix.Server.Extraction
             {
                 return;
             }
-            if (_projectLoader.Project.RecogProfiles.ItemExistsById(id) == false)
+            if ((bool)_projectLoader.Project.RecogProfiles.ItemExistsById(id) == false)
             {
                 return;
             }
@@ -1345,7 +1351,7 @@ namespace Galtarix.Server.Extraction
         /// </summary>
         private void pageRecognizing_OnRotate(int index, MpsRotationType rotation, ref bool bRotated, ref bool bCancel)
         {
-            if (rotation == MpsRotationType.MpsRotationTypeNone)
+            if (rotation == MpsRotationType.MpsRTNoRotation)
             {
                 return;
             }
@@ -1358,22 +1364,22 @@ namespace Galtarix.Server.Extraction
 
             switch (rotation)
             {
-                case MpsRotationType.MpsRotationTypeRight90:
+                case MpsRotationType.MpsRTClockwise:
                     bRotate = true;
                     recognizedXDocRotation = CscXDocRotationTypeEnum.CscXDocRotationDegrees270;
                     requestedXDocRotation = CscXDocRotationTypeEnum.CscXDocRotationDegrees90;
                     break;
-                case MpsRotationType.MpsRotationTypeLeft90:
+                case MpsRotationType.MpsRTCounterclockwise:
                     bRotate = true;
                     recognizedXDocRotation = CscXDocRotationTypeEnum.CscXDocRotationDegrees90;
                     requestedXDocRotation = CscXDocRotationTypeEnum.CscXDocRotationDegrees270;
                     break;
-                case MpsRotationType.MpsRotationTypeRight180:
+                case MpsRotationType.MpsRTUpsidedown:
                     bRotate = true;
                     recognizedXDocRotation = CscXDocRotationTypeEnum.CscXDocRotationDegrees180;
                     requestedXDocRotation = CscXDocRotationTypeEnum.CscXDocRotationDegrees180;
                     break;
-                case MpsRotationType.MpsRotationTypeNone:
+                case MpsRotationType.MpsRTNoRotation:
                     break;
                 default:
                     break;
@@ -1384,7 +1390,7 @@ namespace Galtarix.Server.Extraction
                 _xDoc.CDoc.Pages.get_ItemByIndex(index).Rotate(recognizedXDocRotation);
             }
 
-            _projectLoader.Project.RaiseEventRotateXDocPage(CscAutoRotation.CscAutoRotationIter, (ProjectXDocument)_xDoc, index, rotation, out bCancel, out bDocPageRotated);
+            _projectLoader.Project.RaiseEventRotateXDocPage(CscAutoRotation.CscAutoRotationIter, (ProjectXDocument)_xDoc, index, recognizedXDocRotation, out bCancel, out bDocPageRotated);
 
             if (bCancel)
             {

@@ -120,23 +120,23 @@ namespace Galtarix.Server.ExtractionProcess
 				ModifiedInfo modifiedInfo;
 				switch (schedulerTask.TaskState)
 				{
-				case eTask.UpdateDictionaries:
+				case eTask.AutoUpdateDictionaries:
 					Console.WriteLine("ProcessTask: AutoUpdateDictionaries");
 					_server.AutoUpdateDictionaries(schedulerTask);
 					_logger.LogExtractionProcess(LogLevel.Debug, _processId, string.Format("Calling AutoUpdateDictionaries with {0}, {1}", schedulerTask.ProjectPath, onlineLearningPath));
 					break;
-				case eTask.UpdateLocalDatabases:
+				case eTask.AutoUpdateLocalDatabases:
 					Console.WriteLine("ProcessTask: AutoUpdateLocalDatabases");
 					_server.AutoUpdateLocalDatabases(schedulerTask);
 					_logger.LogExtractionProcess(LogLevel.Debug, _processId, string.Format("Calling AutoUpdateLocalDatabases with {0}, {1}", schedulerTask.ProjectPath, onlineLearningPath));
 					break;
-				case eTask.OpenBatch:
+				case eTask.OpenBatchProcess:
 					Console.WriteLine("ProcessTask: OpenBatchProcess");
 					_logger.LogExtractionProcess(LogLevel.Debug, _processId, string.Format("Calling OpenBatchProcess with {0}, {1} ... {2}", schedulerTask.ProjectPath, schedulerTask.XFolderPath, onlineLearningPath));
 					modifiedInfo = _server.FireBatchOpen(schedulerTask, out actionItemList);
 					InternalInitializeSchedulerTaskFromModifiedInfo(schedulerTask, modifiedInfo);
 					break;
-				case eTask.CreateFolderData:
+				case eTask.DoFoldering:
 					Console.WriteLine("ProcessTask: DoFoldering");
 					_logger.LogExtractionProcess(LogLevel.Debug, _processId, string.Format("Calling DoFoldering with {0}, {1} ... {2}", schedulerTask.ProjectPath, schedulerTask.XFolderPath, onlineLearningPath));
 					modifiedInfo = _server.ProcessFolder(schedulerTask, out actionItemList);
@@ -148,7 +148,7 @@ namespace Galtarix.Server.ExtractionProcess
 					_server.SeparateDocument(schedulerTask);
 					SaveSnapShot("Separate_", Path.GetDirectoryName(schedulerTask.XFolderPath));
 					break;
-				case eTask.ProcessFolderData:
+				case eTask.ProcessDocument:
 					Console.WriteLine("ProcessTask: ProcessDocument");
 					_logger.LogExtractionProcess(LogLevel.Debug, _processId, string.Format("Calling ProcessFolderDocument with {0}, {1}, {2}, {3}, {4}, {5} ... {6}", schedulerTask.ProjectPath, schedulerTask.XFolderPath, schedulerTask.GlobalDocumentID, schedulerTask.Classify, schedulerTask.Extraction, schedulerTask.Validate, onlineLearningPath));
 					SaveSnapShot("Before_ProcessDocument_", Path.GetDirectoryName(schedulerTask.XFolderPath));
@@ -174,13 +174,13 @@ namespace Galtarix.Server.ExtractionProcess
 					_server.OnlineLearning(schedulerTask);
 					SaveSnapShot("Updated_OLLPath_", onlineLearningPath);
 					break;
-				case eTask.PDFGeneration:
+				case eTask.PdfGeneration:
 					Console.WriteLine("ProcessTask: PdfGeneration");
 					_logger.LogExtractionProcess(LogLevel.Debug, _processId, string.Format("Calling PdfGeneration with {0}, {1}, {2}, {3}", schedulerTask.ProjectPath, schedulerTask.XFolderPath, schedulerTask.GlobalDocumentID, schedulerTask.Data));
 					_server.GeneratePdf(schedulerTask);
 					SaveSnapShot("PdfGeneration_", Path.GetDirectoryName(schedulerTask.XFolderPath));
 					break;
-				case eTask.FuzzyDBSearch:
+				case eTask.FuzzySearch:
 					Console.WriteLine("ProcessTask: FuzzySearch");
 					// Logging reads DbData[0], so a null or empty DbData fails here and the task
 					// is marked as failed.
@@ -188,7 +188,7 @@ namespace Galtarix.Server.ExtractionProcess
 					List<string[]> dbData = _server.FuzzySearch(schedulerTask);
 					schedulerTask.DbData = dbData;
 					break;
-				case eTask.CloseBatch:
+				case eTask.CloseBatchProcess:
 					Console.WriteLine("ProcessTask: CloseBatchProcess");
 					_logger.LogExtractionProcess(LogLevel.Debug, _processId, string.Format("Calling CloseBatchProcess with {0}, {1} ... {2}", schedulerTask.ProjectPath, schedulerTask.XFolderPath, onlineLearningPath));
 					modifiedInfo = _server.FireBatchClose(schedulerTask, out actionItemList);
@@ -208,7 +208,7 @@ namespace Galtarix.Server.ExtractionProcess
 					_logger.LogExtractionProcess(LogLevel.Error, _processId, string.Format("(next) inner exception:\n{0}", innerException.Message));
 					innerException = innerException.InnerException;
 				}
-				schedulerTask.ErrorCode = eReturnCode.Failed;
+				schedulerTask.ErrorCode = eReturnCode.TaskError;
 				schedulerTask.ErrorMessage = ex.Message;
 				// This is a text match on the message. Any error mentioning SQL drops all pooled
 				// connections so that later tasks open fresh ones.
@@ -271,7 +271,7 @@ namespace Galtarix.Server.ExtractionProcess
 		{
 			try
 			{
-				_logger.LogExtractionProcess(LogLevel.Trace, _processId, "Set number of OCR: " + numOfOcRs.ToString(CultureInfo.InvariantCulture));
+				_logger.LogExtractionProcess(LogLevel.Debug, _processId, "Set number of OCR: " + numOfOcRs.ToString(CultureInfo.InvariantCulture));
 				_server.SetMaximumRecognitionProcesses(numOfOcRs);
 			}
 			catch (Exception ex)

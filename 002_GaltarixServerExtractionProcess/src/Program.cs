@@ -29,10 +29,8 @@ namespace Galtarix.Server.ExtractionProcess
 				// args[0] must be the pipe URI. If it is missing, the exception is logged and the
 				// process exits.
 				Uri baseAddress = new Uri(args[0]);
-				NetNamedPipeBinding binding = new NetNamedPipeBinding
-				{
-					ReceiveTimeout = TimeSpan.MaxValue
-				};
+				System.ServiceModel.Channels.Binding binding = WorkerChannel.CreateBinding(baseAddress);
+				binding.ReceiveTimeout = TimeSpan.MaxValue;
 				serviceHost.AddServiceEndpoint(typeof(IExtractionProcess), binding, baseAddress);
 				serviceHost.Open();
 				// The optional second argument names an event that the starter waits on. It is set

@@ -2661,6 +2661,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(414)]
         int LanguagesCount { get; }
+
+        [DispId(415)]
+        bool ValidateAfterBatchRestructuring { get; [param: In] set; }
+
+        [DispId(416)]
+        CscXDocRadanHelper XDocRadanHelper { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscProjectClass
@@ -2839,6 +2845,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(414)]
         public virtual extern int LanguagesCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(415)]
+        public virtual extern bool ValidateAfterBatchRestructuring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(416)]
+        public virtual extern CscXDocRadanHelper XDocRadanHelper { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscProjectLicensing

@@ -2271,4 +2271,46 @@ namespace Galtarix.Cascade.Project
     public partial interface IMpsImageCleanupProfiles
     {
     }
+
+    // The project's PDF helper and the PDF document it makes of a document (callers: the extraction server's PDF
+    // generation).
+    [ComImport, Guid("999C7908-C951-CBB0-DFDC-B7A7F17DC486"), CoClass(typeof(CscXDocRadanHelperClass))]
+    public partial interface CscXDocRadanHelper : ICscXDocRadanHelper
+    {
+    }
+
+    [ComImport, Guid("66F9F495-589B-C2B8-4DCB-5FC90BC37D86"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface ICscXDocRadanHelper
+    {
+        [DispId(1)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscPdfXDoc CreatePdfXDocForDemostration([In, MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc);
+    }
+
+    [ComImport, Guid("B0B816F6-05BF-F1BD-BE42-A0C1F898FEF9"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscXDocRadanHelperClass : ICscXDocRadanHelper, CscXDocRadanHelper
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscPdfXDoc CreatePdfXDocForDemostration([In, MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc);
+    }
+
+    [ComImport, Guid("25FDE9AF-33D6-0E32-350F-6B07C470E74A"), CoClass(typeof(CscPdfXDocClass))]
+    public partial interface CscPdfXDoc : ICscPdfXDoc
+    {
+    }
+
+    [ComImport, Guid("9BA4F89C-FB65-BB5C-4708-434C77FDF465"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface ICscPdfXDoc
+    {
+        [DispId(1)]
+        void SaveDebugStreamToFile([In, MarshalAs(UnmanagedType.BStr)] string FileName);
+    }
+
+    [ComImport, Guid("094C52D0-D84F-0ABC-00D7-919DECDB4530"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscPdfXDocClass : ICscPdfXDoc, CscPdfXDoc
+    {
+        [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void SaveDebugStreamToFile([In, MarshalAs(UnmanagedType.BStr)] string FileName);
+    }
 }

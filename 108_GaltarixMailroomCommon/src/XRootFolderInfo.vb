@@ -120,6 +120,28 @@ Public Class XRootFolderInfo
       Me.m_oModifiedInfo.Reset()
    End Sub
 
+   ''' <summary>
+   ''' Starts tracking the modifications of a root folder, with the options for the markers written on changed
+   ''' documents and folders and for unique names of created XDocuments.
+   ''' </summary>
+   Public Sub Initialize(ByVal oRootXFolder As CscXFolder, ByVal bMarkDocumentsClassChanged As Boolean,
+                         ByVal bMarkDocumentsModified As Boolean, ByVal bMarkFoldersModified As Boolean,
+                         ByVal bTrackXDocumentCreatedEvent As Boolean)
+      Me.m_oRootXFolder = oRootXFolder
+      Me.m_bMarkDocumentsClassChanged = bMarkDocumentsClassChanged
+      Me.m_bMarkDocumentsModified = bMarkDocumentsModified
+      Me.m_bMarkFoldersModified = bMarkFoldersModified
+      Me.m_bTrackXDocumentCreatedEvent = bTrackXDocumentCreatedEvent
+      Reset()
+   End Sub
+
+   ''' <summary>
+   ''' Stops tracking; the collected flags stay readable.
+   ''' </summary>
+   Public Sub Clear()
+      Me.m_oRootXFolder = Nothing
+   End Sub
+
    Public ReadOnly Property ModifiedInfo As ModifiedInfo
       Get
          ' A new instance built from the current flag values. Later events or Reset do not change

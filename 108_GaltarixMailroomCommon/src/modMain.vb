@@ -225,6 +225,13 @@ Public Module modMain
 
 #Region "Shared Verify Functions"
 
+    ''' <summary>
+    ''' Validates the batch through the project with folder access denied while the rules run.
+    ''' </summary>
+    Public Sub ValidateBatch(oProject As Cascade.Project.CscProject, oRootFolder As Cascade.XDoc.CscXFolder)
+        oRootFolder.ExecuteWithFolderAccessDenied(Sub() oProject.ValidateBatch(oRootFolder))
+    End Sub
+
     Public Sub VerifyBatch(oProject As Cascade.Project.CscProject, oRootFolder As Cascade.XDoc.CscXFolder)
         ' Same save, deny and restore pattern as the event wrappers, but single-document mode is
         ' left as it is.

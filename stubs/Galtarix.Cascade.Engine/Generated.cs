@@ -1745,6 +1745,14 @@ namespace Galtarix.Cascade.Engine
         public virtual double VerticalSpacingSensitivity { get { return Get<double>("VerticalSpacingSensitivity"); } set { Set("VerticalSpacingSensitivity", value); } }
     }
 
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscPdfXDocClass.</summary>
+    internal partial class CscPdfXDocClass : CscPdfXDocClassBase { }
+
+    internal abstract class CscPdfXDocClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscPdfXDoc, global::Galtarix.Cascade.Project.CscPdfXDoc
+    {
+        public virtual void SaveDebugStreamToFile(string FileName) { var args = new object[] { FileName }; Call("SaveDebugStreamToFile", args); }
+    }
+
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscPercentageFormatterClass.</summary>
     internal partial class CscPercentageFormatterClass : CscPercentageFormatterClassBase { }
 
@@ -1834,6 +1842,8 @@ namespace Galtarix.Cascade.Engine
         public virtual int DefaultClassId { get { return Get<int>("DefaultClassId"); } }
         public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } }
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
+        public virtual bool ValidateAfterBatchRestructuring { get { return Get<bool>("ValidateAfterBatchRestructuring"); } set { Set("ValidateAfterBatchRestructuring", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscXDocRadanHelper XDocRadanHelper { get { return Child<global::Galtarix.Cascade.Project.CscXDocRadanHelper>("XDocRadanHelper", () => new CscXDocRadanHelperClass()); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
@@ -3812,6 +3822,14 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.CscXDocPropertyChange this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocPropertyChange>("Item", new object[] { Index }); } }
     }
 
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscXDocRadanHelperClass.</summary>
+    internal partial class CscXDocRadanHelperClass : CscXDocRadanHelperClassBase { }
+
+    internal abstract class CscXDocRadanHelperClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscXDocRadanHelper, global::Galtarix.Cascade.Project.CscXDocRadanHelper
+    {
+        public virtual global::Galtarix.Cascade.Project.CscPdfXDoc CreatePdfXDocForDemostration(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc) { var args = new object[] { pXDoc }; var result = Call<global::Galtarix.Cascade.Project.CscPdfXDoc>("CreatePdfXDocForDemostration", args); return result; }
+    }
+
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocReadOnlyWordsClass.</summary>
     internal partial class CscXDocReadOnlyWordsClass : CscXDocReadOnlyWordsClassBase { }
 
@@ -4910,6 +4928,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("339D8EAC-D34D-11E0-B521-89104924019B"), "Galtarix.Cascade.Engine.CscOLProblemCommentsClass" },
             { new Guid("0F7F8142-8388-439B-BCBB-C81EDC3D39FA"), "Galtarix.Cascade.Engine.CscOMRProcessingClass" },
             { new Guid("85EE391C-A1CF-3546-A787-F5F087733539"), "Galtarix.Cascade.Engine.CscParagraphDetectionParamsClass" },
+            { new Guid("094C52D0-D84F-0ABC-00D7-919DECDB4530"), "Galtarix.Cascade.Engine.CscPdfXDocClass" },
             { new Guid("E6A7CD34-5995-42AD-8AA1-83DA0DAF9479"), "Galtarix.Cascade.Engine.CscPercentageFormatterClass" },
             { new Guid("1050A40F-98D2-41D3-9AA3-4FD598D460FA"), "Galtarix.Cascade.Engine.CscProjectClass" },
             { new Guid("54EC96B2-0B68-492C-8B7B-40CE46F68EA8"), "Galtarix.Cascade.Engine.CscProjectLicensingClass" },
@@ -5015,6 +5034,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("268C904A-3D83-4FCC-92CC-073A416BEDFC"), "Galtarix.Cascade.Engine.CscXDocParagraphsClass" },
             { new Guid("CFAB12E3-9336-3E47-B791-5CAFE1AB1054"), "Galtarix.Cascade.Engine.CscXDocPropertyChangeClass" },
             { new Guid("5FFB6A06-676C-379E-9D95-64CB5DC356FF"), "Galtarix.Cascade.Engine.CscXDocPropertyChangesClass" },
+            { new Guid("B0B816F6-05BF-F1BD-BE42-A0C1F898FEF9"), "Galtarix.Cascade.Engine.CscXDocRadanHelperClass" },
             { new Guid("43673B42-737A-30B7-B055-C49E90030CFD"), "Galtarix.Cascade.Engine.CscXDocReadOnlyWordsClass" },
             { new Guid("97FBA294-16DB-43FE-90DC-C0A899BAEED8"), "Galtarix.Cascade.Engine.CscXDocRepresentationClass" },
             { new Guid("05998965-7BD9-41D6-BBCF-EB0516D2D2A5"), "Galtarix.Cascade.Engine.CscXDocRepresentationsClass" },
