@@ -64,5 +64,8 @@ Partial Public Class MailroomBatch
     ''' <param name="bBatchError">Whether the batch is in error or not.</param>
     ''' <param name="sErrorMessage">Error message.</param>
     Public Delegate Sub DelegateRaiseEventBatchCloseEventHandler(ByVal oMailroomBatch As MailroomBatch, ByVal CloseMode As CscBatchCloseMode, ByRef oModifiedInfo As ModifiedInfo, ByRef bBatchError As Boolean, ByRef sErrorMessage As String)
+
+    ''' <summary>Asks the host of the batch (the server mailroom) to run a batch close of this batch.</summary>
+    Public Event DelegateRaiseEventBatchClose As DelegateRaiseEventBatchCloseEventHandler
 End Class
 End Namespace
