@@ -2730,9 +2730,12 @@ namespace Galtarix.Cascade.Project
         int LanguagesCount { get; }
 
         [DispId(415)]
-        bool ValidateAfterBatchRestructuring { get; [param: In] set; }
+        bool FolderingEnabled { get; }
 
         [DispId(416)]
+        bool ValidateAfterBatchRestructuring { get; [param: In] set; }
+
+        [DispId(417)]
         CscXDocRadanHelper XDocRadanHelper { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
@@ -2917,9 +2920,12 @@ namespace Galtarix.Cascade.Project
         public virtual extern int LanguagesCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(415)]
-        public virtual extern bool ValidateAfterBatchRestructuring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(416)]
+        public virtual extern bool ValidateAfterBatchRestructuring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(417)]
         public virtual extern CscXDocRadanHelper XDocRadanHelper { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 

@@ -1918,6 +1918,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
         public virtual bool ValidateAfterBatchRestructuring { get { return Get<bool>("ValidateAfterBatchRestructuring"); } set { Set("ValidateAfterBatchRestructuring", value); } }
         public virtual global::Galtarix.Cascade.Project.CscXDocRadanHelper XDocRadanHelper { get { return Child<global::Galtarix.Cascade.Project.CscXDocRadanHelper>("XDocRadanHelper", () => new CscXDocRadanHelperClass()); } }
+        public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
@@ -4524,6 +4525,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermission(global::Galtarix.Cascade.XDoc.CscXFolderAccessPermissions eNewVal) { var args = new object[] { eNewVal }; Call("SetFolderAccessPermission", args); }
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
+        public virtual void ResetDocumentSessionStatistics(global::Galtarix.Cascade.XDoc.CscXDocModuleStatistic Module) { var args = new object[] { Module }; Call("ResetDocumentSessionStatistics", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>
