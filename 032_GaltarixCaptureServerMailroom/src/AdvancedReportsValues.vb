@@ -3,6 +3,7 @@ Imports Galtarix.Capture.Backend
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Mailroom.Logger
+Imports ICscResult = Galtarix.Cascade.XDoc.ICscResult
 
 Module AdvancedReportsValues
 
@@ -50,7 +51,7 @@ Module AdvancedReportsValues
         Dim classificationIsConfident As Boolean = Not xdocument.ClassificationUnconfident
         reportAction("Galtarix.Transformation.Reports.ClassificationIsConfident", BoolConverter.ConvertBack(classificationIsConfident), useUTF7Enconding)
 
-        ApplicationLogger.LogDebug("AdvancedReportsValues", "UpdateClassificationValuesForAnalytics", "Updating Classification values for analytics", MethodStartEnd.Finish)
+        ApplicationLogger.LogDebug("AdvancedReportsValues", "UpdateClassificationValuesForAnalytics", "Updating Classification values for analytics", MethodStartEnd.End)
     End Sub
 
 

@@ -53,3 +53,10 @@ Friend Enum ServiceState
     Failure = 0
     Success = 1
 End Enum
+
+''' <summary>
+''' The service that produced a result; the server passes every document's result on as an extraction result.
+''' </summary>
+Friend Enum eService
+    eSERVICE_EXTRACTION = 0
+End Enum

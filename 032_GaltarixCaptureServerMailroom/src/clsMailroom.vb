@@ -6,6 +6,7 @@ Imports System.Runtime.InteropServices
 Imports System.ServiceModel
 Imports System.Threading
 Imports Galtarix.Capture.BatchData
+Imports Galtarix.Capture.BatchDef
 Imports Galtarix.Capture.BatchData.Interfaces
 Imports Galtarix.Capture.Mailroom.BatchData
 Imports Galtarix.Capture.Mailroom.BatchData.ActionItem
@@ -248,8 +249,8 @@ Public Class clsMailroom
     ''' </summary>
     Private Sub InitOem()
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InitOem", "Initialize OEM information", MethodStartEnd.MethodStart, False)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InitOem", "Get the path from the current assembly", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InitOem", "Initialize OEM information", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InitOem", "Get the path from the current assembly", MethodStartEnd.None, False)
 
         Dim sGeneralPath As String = Assembly.GetExecutingAssembly.Location
         Dim sSpecificPath As String = sGeneralPath.Substring(0, sGeneralPath.LastIndexOf("\"c))
@@ -269,7 +270,7 @@ Public Class clsMailroom
             sOemFolder = sSpecificPath
         End If
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InitOem", String.Format("Load OEM and license information for server from defined private folder: {0}", sOemFolder), MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InitOem", String.Format("Load OEM and license information for server from defined private folder: {0}", sOemFolder), MethodStartEnd.None, False)
         Try
             m_IOEM = oOemInfo.InitServerResources(sOemFolder)
         Catch ex As Exception
@@ -283,7 +284,7 @@ Public Class clsMailroom
         End If
 
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InitOem", "Check if license allows Server", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InitOem", "Check if license allows Server", MethodStartEnd.None, False)
 
         ' License data come from a new KcLicenseProvider, not from the provider passed to the
         ' constructor.
@@ -291,7 +292,7 @@ Public Class clsMailroom
 
         Dim errorBoxMessage As String = String.Empty
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InitOem", "Getting License Information", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InitOem", "Getting License Information", MethodStartEnd.None, False)
 
         Dim m_licenseData As LicenseData50 = DirectCast(licProvider, ILicenseProvider).GetLicenseData(errorBoxMessage)
 
@@ -302,13 +303,13 @@ Public Class clsMailroom
             Return
         End If
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InitOem", "License verification is successful", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InitOem", "License verification is successful", MethodStartEnd.None, False)
 
         m_IOEM.License.SetLicense(m_licenseData)
 
         ' The end marker is logged only when component licensing succeeds.
         If InitComponentLicensing() Then
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InitOem", "Initialize OEM information", MethodStartEnd.MethodEnd, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InitOem", "Initialize OEM information", MethodStartEnd.MethodEnd, False)
         End If
 
     End Sub
@@ -318,7 +319,7 @@ Public Class clsMailroom
     ''' Starts a windows service if it is not already started.
     ''' </summary>
     Private Function StartServiceByName(ByVal sServiceName As String, ByRef sServiceDisplayName As String) As Boolean
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartServiceByName", "Service Initialization", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartServiceByName", "Service Initialization", MethodStartEnd.MethodStart, False)
         Dim oConsoleLoaderSC As New ServiceProcess.ServiceController ' start the console loader 
         Dim bLoadRunning As Boolean = False
         Dim bServiceStartCalled As Boolean = False
@@ -380,12 +381,12 @@ Public Class clsMailroom
 
         End With
         m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "StartServiceByName", String.Format(My.Resources.clsMailroom_lng.Info_ServiceStarted, sServiceDisplayName), MethodStartEnd.None, True)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartServiceByName", "Service Initialization", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartServiceByName", "Service Initialization", MethodStartEnd.MethodEnd, False)
         Return True
     End Function
 
     Private Sub StartSchedulerServices()
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartSchedulerServices", "SchedulerServices", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartSchedulerServices", "SchedulerServices", MethodStartEnd.MethodStart, False)
 
         Dim sServiceDisplayName As String = ""
         Dim sServiceName As String
@@ -412,7 +413,7 @@ Public Class clsMailroom
                 Throw New Exception("StartServices: " & String.Format(My.Resources.clsMailroom_lng.Error_StartingServiceFailed, sServiceDisplayName) & String.Format(" ({0})", My.Resources.clsMailroom_lng.Error_StartingService_AdditionalInfo))
             End If
         End If
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartSchedulerServices", "SchedulerServices", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartSchedulerServices", "SchedulerServices", MethodStartEnd.MethodEnd, False)
 
     End Sub
 
@@ -422,15 +423,15 @@ Public Class clsMailroom
     Private Sub UninitializeSchedulerService()
 
         Try
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "UninitializeSchedulerService", "Uninitialize SchedulerService ", MethodStartEnd.MethodStart, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "UninitializeSchedulerService", "Uninitialize SchedulerService ", MethodStartEnd.MethodStart, False)
 
             'Session null will be checked multiple times
             If Not m_SchedulerService Is Nothing Then
                 'Session Id less than zero means session is closed.
                 If m_SchedulerService.SessionID >= 0 Then
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "UninitializeSchedulerService", "SchedulerService Close Session", MethodStartEnd.MethodStart, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "UninitializeSchedulerService", "SchedulerService Close Session", MethodStartEnd.MethodStart, False)
                     m_SchedulerService.CloseSession()
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "UninitializeSchedulerService", "SchedulerService Close Session", MethodStartEnd.MethodEnd, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "UninitializeSchedulerService", "SchedulerService Close Session", MethodStartEnd.MethodEnd, False)
                 End If
                 ' Deinitialize runs whether or not a session was open.
                 m_SchedulerService.Deinitialize()
@@ -439,7 +440,7 @@ Public Class clsMailroom
             ' If a step above throws, the catch leaves m_SchedulerService and this flag
             ' unchanged.
             m_bServiceObjectsInitialized = False
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "UninitializeSchedulerService", "Uninitialize SchedulerService", MethodStartEnd.MethodEnd, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "UninitializeSchedulerService", "Uninitialize SchedulerService", MethodStartEnd.MethodEnd, False)
         Catch ex As Exception
             m_ServerLogger.Log(LogLevels.Error, "clsMailroom", "UninitializeSchedulerService", String.Format("Exception while trying to UninitializeSchedulerService: {0}", ex.ToString), MethodStartEnd.None, False)
         End Try
@@ -447,13 +448,13 @@ Public Class clsMailroom
 
     Private Sub UninitializeProject()
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "UninitializeProject", "Clean up project object", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "UninitializeProject", "Clean up project object", MethodStartEnd.MethodStart, False)
         'Free memory
         If Not m_oProject Is Nothing Then
             ' m_oProject itself is kept, so InternalLoadProject can reuse the object.
             m_oProject.Clear()
         End If
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "UninitializeProject", "Clean up project object", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "UninitializeProject", "Clean up project object", MethodStartEnd.MethodEnd, False)
     End Sub
 
     Private Function IsServiceRunning(ByVal sServiceName As String) As Boolean
@@ -474,7 +475,7 @@ Public Class clsMailroom
         m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "SuspendBatch", My.Resources.clsMailroom_lng.Batch_Suspended & " " & m_oBatch.Name, MethodStartEnd.None, True)
         ' Reporting records the batch as Suspended.
         m_oActiveReportingSession.CloseBatch(m_oBatch.XRootFolder, BatchState.Suspended)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "SuspendBatch", "ActiveReportingSession.CloseBatch: Suspended", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "SuspendBatch", "ActiveReportingSession.CloseBatch: Suspended", MethodStartEnd.None, False)
         RaiseEvent BatchClosed(m_Terminate, My.Resources.clsMailroom_lng.Batch_Suspended)
     End Sub
 
@@ -487,10 +488,10 @@ Public Class clsMailroom
         ' in reporting, otherwise as Ready.
         If Not bRejected Then
             m_oActiveReportingSession.CloseBatch(m_oBatch.XRootFolder, BatchState.Ready)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "CloseBatch", "ActiveReportingSession.CloseBatch: Ready", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "CloseBatch", "ActiveReportingSession.CloseBatch: Ready", MethodStartEnd.None, False)
         Else
             m_oActiveReportingSession.CloseBatch(m_oBatch.XRootFolder, BatchState.Completed)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "CloseBatch", "ActiveReportingSession.CloseBatch: Completed", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "CloseBatch", "ActiveReportingSession.CloseBatch: Completed", MethodStartEnd.None, False)
         End If
         RaiseEvent BatchClosed(m_Terminate, My.Resources.clsMailroom_lng.Batch_Closed)
     End Sub
@@ -523,7 +524,7 @@ Public Class clsMailroom
         oMailroomBatch.RejectBatch(oBatchManager, oModifiedInfo, sErrMsg)
         m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "", My.Resources.clsMailroom_lng.Batch_Rejected & " " & oMailroomBatch.Name, MethodStartEnd.None, True)
         m_oActiveReportingSession.CloseBatch(oMailroomBatch.XRootFolder, BatchState.Error)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "CloseBatch", "ActiveReportingSession.CloseBatch: Error", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "CloseBatch", "ActiveReportingSession.CloseBatch: Error", MethodStartEnd.None, False)
         RaiseEvent BatchClosed(m_Terminate, My.Resources.clsMailroom_lng.Batch_Rejected)
     End Sub
 
@@ -534,7 +535,7 @@ Public Class clsMailroom
     Public Function Login(ByRef exception As [Exception], ByVal bShowDialog As Boolean, ByVal UserName As String, ByVal Password As String, ByVal reportingEnabled As Boolean, Optional ByVal bNoBoost As Boolean = False) As Boolean
 
         ' UserName must not be Nothing; its Length is read here and again at the end.
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Login", If(UserName.Length = 0, "Login to Server", String.Format("User {0} is logging in", UserName)), MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Login", If(UserName.Length = 0, "Login to Server", String.Format("User {0} is logging in", UserName)), MethodStartEnd.MethodStart, False)
 
         Dim bBatMan1Created As Boolean = False
         Try
@@ -542,20 +543,20 @@ Public Class clsMailroom
                 ' ActiveServerInstance is set before each login so the logger tags its
                 ' messages with the right instance.
                 ActiveServerInstance = 0
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Login", "Login to Galtarix Capture for Server instance 1", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Login", "Login to Galtarix Capture for Server instance 1", MethodStartEnd.None, False)
                 ' Module IDs must match those set by StartReportingSession for the same
                 ' instance.
                 m_oBatMan1 = LoginInstance(bBatMan1Created, bShowDialog, UserName, Password, "LCI.Mailroom", bNoBoost)
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Login", String.Format("Initialize and start reporting session, reportingEnabled: {0}", If(reportingEnabled, "Yes", "No")), MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Login", String.Format("Initialize and start reporting session, reportingEnabled: {0}", If(reportingEnabled, "Yes", "No")), MethodStartEnd.None, False)
                 ' StartReportingSession reads m_oBatMan1.SupportsReporting, so it must run
                 ' after this login.
                 m_oReportingSession1 = StartReportingSession(0, reportingEnabled)
             End If
             If m_eBatchMode = eBatchMode.Server2 Or m_eBatchMode = eBatchMode.Both Then
                 ActiveServerInstance = 1
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Login", "Login to Galtarix Capture for Server instance 2", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Login", "Login to Galtarix Capture for Server instance 2", MethodStartEnd.None, False)
                 m_oBatMan2 = LoginInstance(bBatMan1Created, bShowDialog, UserName, Password, "LCI.MailroomInst2", bNoBoost)
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Login", String.Format("Initialize and start reporting session, reportingEnabled: {0}", If(reportingEnabled, "Yes", "No")), MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Login", String.Format("Initialize and start reporting session, reportingEnabled: {0}", If(reportingEnabled, "Yes", "No")), MethodStartEnd.None, False)
                 m_oReportingSession2 = StartReportingSession(1, reportingEnabled)
             End If
         Catch ex As [Exception]
@@ -568,15 +569,15 @@ Public Class clsMailroom
             ' Sessions that already started are enabled and stopped, in the same order as
             ' Logout, before False is returned.
             If Not (m_oReportingSession1 Is Nothing) Then
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Login", "Enabling Reporting Session for Server instance 1", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Login", "Enabling Reporting Session for Server instance 1", MethodStartEnd.None, False)
                 m_oReportingSession1.Enable()
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Login", "Stopping Reporting Session for Server instance 1", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Login", "Stopping Reporting Session for Server instance 1", MethodStartEnd.None, False)
                 m_oReportingSession1.Stop()
             End If
             If Not (m_oReportingSession2 Is Nothing) Then
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Login", "Enabling Reporting Session for Server instance 2", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Login", "Enabling Reporting Session for Server instance 2", MethodStartEnd.None, False)
                 m_oReportingSession2.Enable()
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Login", "Stopping Reporting Session for Server instance 2", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Login", "Stopping Reporting Session for Server instance 2", MethodStartEnd.None, False)
                 m_oReportingSession2.Stop()
             End If
 
@@ -595,7 +596,7 @@ Public Class clsMailroom
                 SetActiveBatchManagerInstance(1)
         End Select
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Login", If(UserName.Length = 0, "Login to Server", String.Format("User {0} is logging in", UserName)), MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Login", If(UserName.Length = 0, "Login to Server", String.Format("User {0} is logging in", UserName)), MethodStartEnd.MethodEnd, False)
         Return True
     End Function
 
@@ -607,7 +608,7 @@ Public Class clsMailroom
     ''' <returns>Reference to a new reporting session object</returns>
     Private Function StartReportingSession(ByVal Instance As Integer, ByVal reportingEnabled As Boolean) As Session.Server
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartReportingSession", String.Format("Initialize the reporting session for server instance: {0}", Instance + 1), MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartReportingSession", String.Format("Initialize the reporting session for server instance: {0}", Instance + 1), MethodStartEnd.MethodStart, False)
 
         Dim sessionInfo As ISessionInfo = Galtarix.Reporting.Integration.Reporting.CreateSessionInfo()
         sessionInfo.AppId = ""
@@ -615,36 +616,36 @@ Public Class clsMailroom
         Dim captionInfo As ICaptureInfo = CaptureBackend.Default.CaptureInfo
         Dim captureSession As ICaptureSession = CaptureBackend.Default.Session
         If Instance = 0 Then
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartReportingSession", String.Format("Creating reporting session object for Server Instance: {0}", Instance + 1), MethodStartEnd.MethodStart, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartReportingSession", String.Format("Creating reporting session object for Server Instance: {0}", Instance + 1), MethodStartEnd.MethodStart, False)
             ' The argument is True when reporting is off or the batch manager lacks reporting
             ' support. The session is still created and started.
             oReportingSession = New Session.Server(Not reportingEnabled OrElse Not m_oBatMan1.SupportsReporting)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartReportingSession", String.Format("Creating reporting session object for Server Instance: {0}", Instance + 1), MethodStartEnd.MethodEnd, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartReportingSession", String.Format("Creating reporting session object for Server Instance: {0}", Instance + 1), MethodStartEnd.MethodEnd, False)
             ' The module ID and name differ per instance and must match LoginInstance.
             sessionInfo.ModuleId = "LCI.Mailroom"
-            sessionInfo.ModuleName = MailroomBatch.eModuleType.eModMailroomServer.ToString()
+            sessionInfo.ModuleName = MailroomBatch.eModuleType.Server1.ToString()
             sessionInfo.SiteId = CInt(captionInfo.SiteId)
             sessionInfo.SiteName = captionInfo.SiteName
             sessionInfo.Station = captureSession.StationId
             sessionInfo.UserId = captureSession.UserId
             sessionInfo.UserName = captureSession.UserName
         Else
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartReportingSession", String.Format("Creating reporting session object for Server Instance: {0}", Instance + 1), MethodStartEnd.MethodStart, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartReportingSession", String.Format("Creating reporting session object for Server Instance: {0}", Instance + 1), MethodStartEnd.MethodStart, False)
             oReportingSession = New Session.Server(Not reportingEnabled OrElse Not m_oBatMan2.SupportsReporting)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartReportingSession", String.Format("Creating reporting session object for Server Instance: {0}", Instance + 1), MethodStartEnd.MethodEnd, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartReportingSession", String.Format("Creating reporting session object for Server Instance: {0}", Instance + 1), MethodStartEnd.MethodEnd, False)
             sessionInfo.ModuleId = "LCI.MailroomInst2"
-            sessionInfo.ModuleName = MailroomBatch.eModuleType.eModMailroomServer_I2.ToString()
+            sessionInfo.ModuleName = MailroomBatch.eModuleType.Server2.ToString()
             sessionInfo.SiteId = CInt(captionInfo.SiteId)
             sessionInfo.SiteName = captionInfo.SiteName
             sessionInfo.Station = captureSession.StationId
             sessionInfo.UserId = captureSession.UserId
             sessionInfo.UserName = captureSession.UserName
         End If
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartReportingSession", String.Format("sessionInfo.ModuleId {0};sessionInfo.SiteName: {1};sessionInfo.StationID: {2};sessionInfo.UserId: {3};sessionInfo.UserName: {4}", sessionInfo.ModuleId, sessionInfo.SiteName, sessionInfo.Station, sessionInfo.UserId, sessionInfo.UserName), MethodStartEnd.None, False)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartReportingSession", "Starting Reporting session", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartReportingSession", String.Format("sessionInfo.ModuleId {0};sessionInfo.SiteName: {1};sessionInfo.StationID: {2};sessionInfo.UserId: {3};sessionInfo.UserName: {4}", sessionInfo.ModuleId, sessionInfo.SiteName, sessionInfo.Station, sessionInfo.UserId, sessionInfo.UserName), MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartReportingSession", "Starting Reporting session", MethodStartEnd.None, False)
         oReportingSession.Start(sessionInfo)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartReportingSession", "Reporting session started", MethodStartEnd.None, False)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "StartReportingSession", String.Format("Initialize the reporting session for server instance: {0}", Instance + 1), MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartReportingSession", "Reporting session started", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "StartReportingSession", String.Format("Initialize the reporting session for server instance: {0}", Instance + 1), MethodStartEnd.MethodEnd, False)
         Return oReportingSession
     End Function
 
@@ -664,14 +665,14 @@ Public Class clsMailroom
         If CInt(m_eBatchMode) <> 0 Or (m_eBatchMode = eBatchMode.Both And moduleId = "LCI.Mailroom") Then
             m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "LoginInstance", String.Format("{0} (Product Version: {1} - Components Version: {2})", Me.OEM.MsgBoxTitle, Me.OEM.ProductGaltarixVersion, Me.OEM.ComponentGaltarixVersion), MethodStartEnd.None, True)
             m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "LoginInstance", String.Format(My.Resources.clsMailroom_lng.Info_LoginToAscentSuccessful, m_sCaptureAppTitle), MethodStartEnd.None, True)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "LoginInstance", String.Format(My.Resources.clsMailroom_lng.Info_KCSupportsReporting, oBatchManager.SupportsReporting.ToString()), MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "LoginInstance", String.Format(My.Resources.clsMailroom_lng.Info_KCSupportsReporting, oBatchManager.SupportsReporting.ToString()), MethodStartEnd.None, False)
         End If
         Return oBatchManager
     End Function
 
     Public Sub Logout()
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Logout", "Logging out from session", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Logout", "Logging out from session", MethodStartEnd.MethodStart, False)
 
         ' Each release has its own Try, so one failure does not stop the rest of the logout.
         Try
@@ -684,9 +685,9 @@ Public Class clsMailroom
 
         Try
             If Not (m_oReportingSession1 Is Nothing) Then
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Logout", "Enabling Reporting Session for Server instance 1", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Logout", "Enabling Reporting Session for Server instance 1", MethodStartEnd.None, False)
                 m_oReportingSession1.Enable()
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Logout", "Stopping Reporting Session for Server instance 1", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Logout", "Stopping Reporting Session for Server instance 1", MethodStartEnd.None, False)
                 m_oReportingSession1.Stop()
                 m_oReportingSession1 = Nothing
             End If
@@ -704,9 +705,9 @@ Public Class clsMailroom
 
         Try
             If Not (m_oReportingSession2 Is Nothing) Then
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Logout", "Enabling Reporting Session for Server instance 2", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Logout", "Enabling Reporting Session for Server instance 2", MethodStartEnd.None, False)
                 m_oReportingSession2.Enable()
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Logout", "Stopping Reporting Session for Server instance 2", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Logout", "Stopping Reporting Session for Server instance 2", MethodStartEnd.None, False)
                 m_oReportingSession2.Stop()
                 m_oReportingSession2 = Nothing
             End If
@@ -723,13 +724,13 @@ Public Class clsMailroom
         End Try
         m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "Logout", My.Resources.clsMailroom_lng.Info_Logout, MethodStartEnd.None, True)
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "Logout", "Logging out from session", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "Logout", "Logging out from session", MethodStartEnd.MethodEnd, False)
 
     End Sub
 
     Private Sub SetActiveBatchManagerInstance(ByVal lActiveBatManInstance As Integer)
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "SetActiveBatchManagerInstance", "Set active batch manager instance", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "SetActiveBatchManagerInstance", "Set active batch manager instance", MethodStartEnd.None, False)
         ' ActiveServerInstance is set first, so the logger's instance stays in step even when
         ' the check below throws.
         Me.ActiveServerInstance = lActiveBatManInstance
@@ -790,7 +791,7 @@ Public Class clsMailroom
     ''' </summary>
     Public Function ProcessBatch(ByVal batchID As Integer, ByVal bDisplayNoActivateBatchMsg As Boolean, ByVal bProcessSingleBatchOnly As Boolean, ByVal bInteractiveMode As Boolean) As Boolean
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", String.Format("Processing batch ID: {0}", batchID.ToString()), MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", String.Format("Processing batch ID: {0}", batchID.ToString()), MethodStartEnd.MethodStart, False)
         Dim iCount As Integer = 0
         Dim bHasActiveBatch As Boolean
         ' Stored for the InteractiveMode property for the whole run.
@@ -800,7 +801,7 @@ Public Class clsMailroom
             ' A scheduler connection left from an earlier call is torn down, so
             ' InternalInitializeServices builds a fresh one for this run.
             If m_bServiceObjectsInitialized Then
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", "Uninitializing Scheduler Service: Service Objects Initialized ", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", "Uninitializing Scheduler Service: Service Objects Initialized ", MethodStartEnd.None, False)
                 UninitializeSchedulerService()
             End If
 
@@ -826,7 +827,7 @@ Public Class clsMailroom
                     ' first pass asks instance 2. In Server1 or Server2 mode the call changes
                     ' nothing.
                     SwitchActiveBatchManagerInstance()
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", "Open Next batch", MethodStartEnd.None, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", "Open Next batch", MethodStartEnd.None, False)
                     If batchID > 0 Then
                         ' A given batch ID is opened only on the instance just switched to;
                         ' the other instance is not tried.
@@ -846,9 +847,9 @@ Public Class clsMailroom
                         If iCount > 0 OrElse bDisplayNoActivateBatchMsg Then
                             m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "ProcessBatch", My.Resources.clsMailroom_lng.No_active_Batch, MethodStartEnd.None, True)
                         End If
-                        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", "Uninitializing Scheduler Service: bBatchOpened = false", MethodStartEnd.None, False)
+                        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", "Uninitializing Scheduler Service: bBatchOpened = false", MethodStartEnd.None, False)
                         UninitializeSchedulerService()
-                        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", "Uninitializing Project: bBatchOpened = false", MethodStartEnd.None, False)
+                        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", "Uninitializing Project: bBatchOpened = false", MethodStartEnd.None, False)
                         UninitializeProject()
                         ' Forces collection and pending finalizers once the project and
                         ' scheduler objects have been released.
@@ -870,9 +871,9 @@ Public Class clsMailroom
                         iCount += 1
                     Else
                         If m_bPageLicenseExceeded Then
-                            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", "Uninitializing Scheduler Service: PageLicenseExceeded", MethodStartEnd.None, False)
+                            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", "Uninitializing Scheduler Service: PageLicenseExceeded", MethodStartEnd.None, False)
                             UninitializeSchedulerService()
-                            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", "Uninitializing Project: PageLicenseExceeded", MethodStartEnd.None, False)
+                            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", "Uninitializing Project: PageLicenseExceeded", MethodStartEnd.None, False)
                             UninitializeProject()
                             Return False
                         End If
@@ -881,7 +882,7 @@ Public Class clsMailroom
                     ' Single-batch runs stop after one batch and return True, whatever the
                     ' batch outcome.
                     If batchID > 0 OrElse bProcessSingleBatchOnly Then
-                        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", "Uninitializing Scheduler Service: ProcessSingleBatchOnly", MethodStartEnd.None, False)
+                        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", "Uninitializing Scheduler Service: ProcessSingleBatchOnly", MethodStartEnd.None, False)
                         UninitializeSchedulerService()
                         Return True
                     End If
@@ -918,9 +919,9 @@ Public Class clsMailroom
 
                 ' Both branches end here. The scheduler and project are released and the
                 ' method returns False, so any further batches wait for the next call.
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", "Uninitializing Scheduler Service due to exception", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", "Uninitializing Scheduler Service due to exception", MethodStartEnd.None, False)
                 UninitializeSchedulerService()
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", "Uninitializing Project due to exception", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", "Uninitializing Project due to exception", MethodStartEnd.None, False)
                 UninitializeProject()
                 Return False
             End Try
@@ -930,7 +931,7 @@ Public Class clsMailroom
             ' inside the loop.
             UninitializeSchedulerService()
             UninitializeProject()
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessBatch", String.Format("Processing batch ID: {0}", batchID.ToString()), MethodStartEnd.MethodEnd, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessBatch", String.Format("Processing batch ID: {0}", batchID.ToString()), MethodStartEnd.MethodEnd, False)
 
         Catch ex As Exception
             'This section handles exceptions at project level.
@@ -947,11 +948,11 @@ Public Class clsMailroom
     ''' <returns>False if the batch should not be processed otherwise True</returns>
     Private Function InternalProcessActiveBatch(ByVal oACDBBatch As Capture.SDK.CustomModule.IBatch) As Boolean
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Internal process active batch", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Internal process active batch", MethodStartEnd.MethodStart, False)
 
         ' A batch object left from an earlier pass is disposed before the new one is built.
         If m_oBatch IsNot Nothing Then
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
             m_oBatch.Dispose()
             m_oBatch = Nothing
         End If
@@ -961,18 +962,18 @@ Public Class clsMailroom
         ' The module type and reporting session follow the active instance; the other
         ' instance's session is never used for this batch.
         If ActiveServerInstance = 0 Then
-            m_oBatch = New MailroomBatch(m_licenseProvider, oACDBBatch, m_IOEM, MailroomBatch.eModuleType.eModMailroomServer, False, m_oReportingSession1)
+            m_oBatch = New MailroomBatch(m_licenseProvider, oACDBBatch, m_IOEM, MailroomBatch.eModuleType.Server1, False, m_oReportingSession1)
         End If
 
         If ActiveServerInstance = 1 Then
-            m_oBatch = New MailroomBatch(m_licenseProvider, oACDBBatch, m_IOEM, MailroomBatch.eModuleType.eModMailroomServer_I2, False, m_oReportingSession2)
+            m_oBatch = New MailroomBatch(m_licenseProvider, oACDBBatch, m_IOEM, MailroomBatch.eModuleType.Server2, False, m_oReportingSession2)
         End If
 
         Dim sMsg As String = ""
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Checking for supported eDocuments", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Checking for supported eDocuments", MethodStartEnd.None, False)
         If Not m_oBatch.CheckForSupportedEDocuments(sMsg) Then
             RejectBatchWithError("InternalProcessActiveBatch - CheckForSupportedEDocuments", sMsg)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
             m_oBatch.Dispose()
             m_oBatch = Nothing
             Return False
@@ -983,12 +984,12 @@ Public Class clsMailroom
 
         Dim bOK As Boolean
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Initialize HA parameters", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Initialize HA parameters", MethodStartEnd.MethodStart, False)
         Dim oConfig = CaptureBackend.Default.Configuration
         ' HighAvailability must be set up before the project load and the root folder saves
         ' below, which all go through TryFileOperation.
         HighAvailability.Initialize(oConfig.ReliableFileSystem, oConfig.MaxRetrySeconds, oConfig.MillisecondsBetweenTries)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Initialize HA parameters", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Initialize HA parameters", MethodStartEnd.MethodEnd, False)
 
         ' Load the batch specific objects
         m_mapTotalVolumePages.Clear()
@@ -998,7 +999,7 @@ Public Class clsMailroom
 
 
         If bOK Then
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", String.Format(My.Resources.clsMailroom_lng.Info_CheckLicensing, m_IOEM.ProductName), MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", String.Format(My.Resources.clsMailroom_lng.Info_CheckLicensing, m_IOEM.ProductName), MethodStartEnd.None, False)
             'Check for Volume Licensing
             If Not m_licenseProvider.IsEvaluationMode() Then
                 ' UseVolumeLicense with 0 pages reads the current remaining count without
@@ -1017,7 +1018,7 @@ Public Class clsMailroom
                 Next
             End If
         Else
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Batch was already closed, disposing batch object", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Batch was already closed, disposing batch object", MethodStartEnd.None, False)
             m_oBatch.Dispose()
             m_oBatch = Nothing
             Return False
@@ -1044,12 +1045,12 @@ Public Class clsMailroom
         '
         '********************************************************************************************************************************
         Dim sErrorMessage As String = ""
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Initializing Rootfolder", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Initializing Rootfolder", MethodStartEnd.None, False)
         bOK = m_oBatch.InitializeRootFolder(sErrorMessage)
 
         If Not bOK Then
             RejectBatchWithError("InternalProcessActiveBatch - InitializeRootFolder", sErrorMessage)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
             m_oBatch.Dispose()
             m_oBatch = Nothing
             Return False
@@ -1062,10 +1063,10 @@ Public Class clsMailroom
         '********************************************************************************************************************************
         Dim strRejectErrorText As String = ""
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Checking for supported eDocuments (PDF and non-PDF)", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Checking for supported eDocuments (PDF and non-PDF)", MethodStartEnd.None, False)
         If Not m_oBatch.Check_eDocuments(strRejectErrorText) Then
             RejectBatchWithError("InternalProcessActiveBatch", strRejectErrorText)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
             m_oBatch.Dispose()
             m_oBatch = Nothing
             Return False
@@ -1084,7 +1085,7 @@ Public Class clsMailroom
                 m_ServerLogger.Log(LogLevels.Info, "clsMailroom", My.Resources.clsMailroom_lng.Batch_Closed & " " & m_oBatch.Name, sErrorMessage, MethodStartEnd.None, True)
             End If
             m_oActiveBatMan.BatchClose(m_oBatch.PartialBatchReleaseResolved, DorvolinDbState.DorvolinDbBatchReady, 0, "")
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
             m_oBatch.Dispose()
             m_oBatch = Nothing
             Return True
@@ -1099,11 +1100,11 @@ Public Class clsMailroom
         End If
 
         'Committing batch root folder after document statistics
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodStart, False)
 
         ' Saved before reporting opens and before the scheduler reads the root folder file.
         HighAvailability.TryFileOperation(Sub() m_oBatch.XRootFolder.Save())
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodEnd, False)
 
         '********************************************************************************************************************************
         '
@@ -1126,7 +1127,7 @@ Public Class clsMailroom
         ' InternalInitializeServices before CreateSession below.
         InternalInitializeServices()
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Uninitializing Project", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Uninitializing Project", MethodStartEnd.None, False)
 
         m_SchedulerService.CreateSession(m_ProjPath)
 
@@ -1148,19 +1149,19 @@ Public Class clsMailroom
         If Not bHasBatchError Then
             ' Reload root folder and take over changed batch information (Batch Properties, Indexing).
             ' do not reload what was changed in scripting - we let the server fix it up where possible.
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Reload root folder from batch", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Reload root folder from batch", MethodStartEnd.None, False)
             ' True means batch data changed on the scheduler side. The batch is refreshed and
             ' its root folder re-initialized before processing continues.
             If m_oBatch.ReloadRootFolder(oModifiedInfo, True, False) Then
                 RaiseEvent Test_AfterBatchOpen(m_oBatch)
                 m_oBatch.Refresh()
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Initializing RootFolder", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Initializing RootFolder", MethodStartEnd.None, False)
                 bOK = m_oBatch.InitializeRootFolder(sErrorMessage)
                 If Not bOK Then
                     ' RejectBatch closes reporting with Error here, since reporting was opened
                     ' above.
                     RejectBatch(m_oActiveBatMan, Nothing, "InternalProcessActiveBatch: RaiseEventBatchOpened", sErrorMessage)
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
                     m_oBatch.Dispose()
                     m_oBatch = Nothing
                     Return False
@@ -1182,12 +1183,12 @@ Public Class clsMailroom
                 ' steps, but the root folder is still re-initialized first.
                 bPartialBatchReleaseReject = InternalPerformDocumentSeparation()
                 m_oBatch.Refresh()
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Initializing Rootfolder after Document Separation", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Initializing Rootfolder after Document Separation", MethodStartEnd.None, False)
                 bOK = m_oBatch.InitializeRootFolder(sErrorMessage, True)
                 If Not bOK Then
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Rejecting the batch", MethodStartEnd.None, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Rejecting the batch", MethodStartEnd.None, False)
                     RejectBatch(m_oActiveBatMan, Nothing, "InternalProcessActiveBatch: PerformDocumentSeparation", sErrorMessage)
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Disposing Batch object", MethodStartEnd.None, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Disposing Batch object", MethodStartEnd.None, False)
                     m_oBatch.Dispose()
                     m_oBatch = Nothing
                     Return False
@@ -1208,9 +1209,9 @@ Public Class clsMailroom
                 If Not m_oBatch.FirstServerDoesExtraction And ActiveServerInstance = 0 Then
 
                     'Committing batch root after extraction step (Server instance 1, no extraction is made)
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodStart, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodStart, False)
                     HighAvailability.TryFileOperation(Sub() m_oBatch.XRootFolder.Save())
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodEnd, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodEnd, False)
 
                 ElseIf m_oBatch.CascadeProject.FolderingEnabled Then
                     ' Foldering extracts when instance 0 does the extraction, or when instance
@@ -1232,13 +1233,13 @@ Public Class clsMailroom
                     m_oBatch.CascadeProject.FolderByLevel(0).Verify(m_oBatch.XRootFolder)
 
                     'Committing batch root xfolder if foldering not enabled
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodStart, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodStart, False)
                     HighAvailability.TryFileOperation(Sub() m_oBatch.XRootFolder.Save())
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodEnd, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodEnd, False)
                 End If
             End If
 
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Evaluation of licenses", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Evaluation of licenses", MethodStartEnd.None, False)
             ' Do Licensing for ANY instance
             If Not m_licenseProvider.IsEvaluationMode() AndAlso Not m_oBatch.CanApplyKtmForFormsLicense() Then
                 ' Volume charging is skipped entirely in evaluation mode and when
@@ -1346,7 +1347,7 @@ Public Class clsMailroom
 
         ' Close the Batch (Reporting, License etc. meanwhile in Batch Manager
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Close batch", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Close batch", MethodStartEnd.None, False)
         Dim bHasCloseErrors As Boolean = False
         If Not bHasBatchError Then
 
@@ -1367,11 +1368,11 @@ Public Class clsMailroom
                 If m_oBatch.ReloadRootFolder(closeModifiedInfo, False, False) Then
                     RaiseEvent Test_AfterBatchClose(m_oBatch, closeMode)
                     m_oBatch.Refresh()
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Initializing Rootfolder", MethodStartEnd.None, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Initializing Rootfolder", MethodStartEnd.None, False)
                     bOK = m_oBatch.InitializeRootFolder(sErrorMessage)
                     If Not bOK Then
                         RejectBatch(m_oActiveBatMan, Nothing, "InternalProcessActiveBatch: RaiseEventBatchClosed", sErrorMessage)
-                        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
+                        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
                         m_oBatch.Dispose()
                         m_oBatch = Nothing
                         Return False
@@ -1406,10 +1407,10 @@ Public Class clsMailroom
         ' Paths that reach here close the scheduler session. Early returns above leave it to
         ' InternalInitializeServices or UninitializeSchedulerService.
         m_SchedulerService.CloseSession()
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Disposing batch object", MethodStartEnd.None, False)
         m_oBatch.Dispose()
         m_oBatch = Nothing
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalProcessActiveBatch", "Internal process active batch", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "Internal process active batch", MethodStartEnd.MethodEnd, False)
 
         ' True even when the batch was rejected or suspended here, so ProcessBatch counts it
         ' as processed.
@@ -1427,9 +1428,9 @@ Public Class clsMailroom
 
             m_oActiveReportingSession.Disable()
         End If
-        m_ServerLogger.Log(LogLevels.Trace, "InternalProcessActiveBatch", "OpenBatchInReporting", "CSS_SuppressReporting = " & m_oBatch.BatchMapping.CSS_SuppressReporting.ToString,
+        m_ServerLogger.Log(LogLevels.Debug, "InternalProcessActiveBatch", "OpenBatchInReporting", "CSS_SuppressReporting = " & m_oBatch.BatchMapping.CSS_SuppressReporting.ToString,
                   MethodStartEnd.None, False)
-        m_ServerLogger.Log(LogLevels.Trace, "InternalProcessActiveBatch", "OpenBatchInReporting", "UseReportingForBatch = " & m_oBatch.UseReportingForBatch.ToString, MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "InternalProcessActiveBatch", "OpenBatchInReporting", "UseReportingForBatch = " & m_oBatch.UseReportingForBatch.ToString, MethodStartEnd.None, False)
 
         m_oActiveReportingSession.OpenBatch(m_oProject, m_oBatch.XRootFolder, batchInfo)
         ' Only instance 0 registers documents in reporting, 1-based over the indexed
@@ -1439,8 +1440,8 @@ Public Class clsMailroom
             'Set counter for docfix
             For iCount As Integer = 1 To m_oBatch.TotalACDocumentCount
                 Dim oMailDoc As MailroomDocument = m_oBatch.GetIndexedACDocument(iCount)
-                Dim bForLoosePg = BoolConverter.Convert(oMailDoc.GetCssValue("TM.DocForLoosePages", m_oBatch.UseUTF7Encoding))
-                oMailDoc.SetCssValue("TM.DocForLoosePages", "0", m_oBatch.UseUTF7Encoding)
+                Dim bForLoosePg = BoolConverter.Convert(oMailDoc.GetCssValue("TM.DocForLoosePages", modXML.GetUseUTF7Encoding()))
+                oMailDoc.SetCssValue("TM.DocForLoosePages", "0", modXML.GetUseUTF7Encoding())
                 m_oActiveReportingSession.CreateDocument(oMailDoc.XDocInfo, bForLoosePg)
             Next iCount
             m_oActiveReportingSession.FinalizeCreateBatch()
@@ -1668,7 +1669,7 @@ Public Class clsMailroom
     ''' Connects to the started scheduler
     ''' </summary>
     Private Sub InternalInitializeServices()
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalInitializeServices", "Initializing Services", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalInitializeServices", "Initializing Services", MethodStartEnd.MethodStart, False)
         ' Get a session and connect to scheduler service if not already doing so
 
         Dim bAutostart As Boolean = True
@@ -1685,7 +1686,7 @@ Public Class clsMailroom
         ' UninitializeSchedulerService clears it.
         If m_SchedulerService Is Nothing Then
             m_SchedulerService = New ConsumeSchedulerService
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalInitializeServices", "Initializing connection to scheduler.", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalInitializeServices", "Initializing connection to scheduler.", MethodStartEnd.None, False)
             Dim oInitSchedulerObject As New InitSchedulerObject
             oInitSchedulerObject.KnowledgeBaseLicString = m_IOEM.License.HardwareKey
             Dim oConfig = CaptureBackend.Default.Configuration
@@ -1700,14 +1701,14 @@ Public Class clsMailroom
             oInitSchedulerObject.ProjectCode = CodeOEM & "<PROJECT_CODE>"
             oInitSchedulerObject.RecognizerCode = CodeOEM & "<RECOGNIZER_CODE>"
             m_SchedulerService.Initialize(oInitSchedulerObject)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalInitializeServices", "Scheduler service initialized", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalInitializeServices", "Scheduler service initialized", MethodStartEnd.None, False)
             m_bServiceObjectsInitialized = True
         ElseIf m_SchedulerService.SessionID >= 0 Then
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalInitializeServices", "Closing scheduler session", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalInitializeServices", "Closing scheduler session", MethodStartEnd.None, False)
             m_SchedulerService.CloseSession()
         End If
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalInitializeServices", "Initializing Services", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalInitializeServices", "Initializing Services", MethodStartEnd.MethodEnd, False)
 
     End Sub
 
@@ -1718,7 +1719,7 @@ Public Class clsMailroom
     ''' </summary>
     Private Function InternalLoadProject() As Boolean
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalLoadProject", "Loading project", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalLoadProject", "Loading project", MethodStartEnd.MethodStart, False)
         Dim sLicenseErrorMsg As String = ""
         Dim bProjectReloaded As Boolean = True
         Dim logMsg As String
@@ -1736,13 +1737,13 @@ Public Class clsMailroom
         ' The comparison ignores case, so a path that differs only in case reuses the loaded
         ' project.
         If m_ProjPath.ToLower = m_oProject.FileName.ToLower Then
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalLoadProject", "Project is already loaded", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalLoadProject", "Project is already loaded", MethodStartEnd.None, False)
             m_oBatch.InitProject(m_oProject)
 
             bProjectReloaded = False
         Else
             ' Load Project
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalLoadProject", "Project must be loaded", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalLoadProject", "Project must be loaded", MethodStartEnd.None, False)
             m_oProject.Clear()
             m_oProject.LoadOptions = CscLoadOptions.eLoadAll Or
                                      CscLoadOptions.eLoadLocatorData Or
@@ -1760,11 +1761,11 @@ Public Class clsMailroom
 
 
             Try
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalLoadProject", "HA load project", MethodStartEnd.MethodStart, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalLoadProject", "HA load project", MethodStartEnd.MethodStart, False)
                 ' The load is retried through HighAvailability; a final failure rejects the
                 ' batch.
                 HighAvailability.TryFileOperation(Sub() m_oProject.LoadConfiguration(m_ProjPath, configurations))
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalLoadProject", "HA load project", MethodStartEnd.MethodEnd, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalLoadProject", "HA load project", MethodStartEnd.MethodEnd, False)
 
             Catch ex As Exception
                 m_ServerLogger.Log(LogLevels.Error, "clsMailroom", "InternalLoadProject", ex.Message & " path: " & m_ProjPath, MethodStartEnd.None, True)
@@ -1792,11 +1793,11 @@ Public Class clsMailroom
             RejectBatchWithError("InternalLoadProject", My.Resources.clsMailroom_lng.Error_Loading_Project & ": " & sLicenseErrorMsg)
             Return False
         End If
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalLoadProject", My.Resources.clsMailroom_lng.LicensesOK, MethodStartEnd.None, False)
-        m_oBatch.ActivateWebClient(MailroomBatch.WebClientType.eWebClientReview, m_oBatch.CascadeProject.WebBasedDocumentReviewEnabled)
-        m_oBatch.ActivateWebClient(MailroomBatch.WebClientType.eWebClientCorrection, m_oBatch.CascadeProject.WebBasedCorrectionEnabled)
-        m_oBatch.ActivateWebClient(MailroomBatch.WebClientType.eWebClientValidation, m_oBatch.CascadeProject.WebBasedValidationEnabled)
-        m_oBatch.ActivateWebClient(MailroomBatch.WebClientType.eWebClientVerification, m_oBatch.CascadeProject.WebBasedVerificationEnabled)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalLoadProject", My.Resources.clsMailroom_lng.LicensesOK, MethodStartEnd.None, False)
+        m_oBatch.ActivateWebClient(MailroomBatch.WebClientType.WebDocumentReview, m_oBatch.CascadeProject.WebBasedDocumentReviewEnabled)
+        m_oBatch.ActivateWebClient(MailroomBatch.WebClientType.WebCorrection, m_oBatch.CascadeProject.WebBasedCorrectionEnabled)
+        m_oBatch.ActivateWebClient(MailroomBatch.WebClientType.WebValidation, m_oBatch.CascadeProject.WebBasedValidationEnabled)
+        m_oBatch.ActivateWebClient(MailroomBatch.WebClientType.WebVerification, m_oBatch.CascadeProject.WebBasedVerificationEnabled)
         RaiseEvent BatchOpen(m_oBatch.Name, m_oBatch.BatchClassName, m_oBatch.CascadeProject.Description)
 
         m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "InternalLoadProject", String.Format(My.Resources.clsMailroom_lng.Batch_Opened, m_oBatch.Name), MethodStartEnd.None, True)
@@ -1814,7 +1815,7 @@ Public Class clsMailroom
             m_ServerLogger.Log(LogLevels.Warning, "clsMailroom", "InternalLoadProject", My.Resources.clsMailroom_lng.Warning_PartialBatchRelease, MethodStartEnd.None, True)
         End If
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalLoadProject", "Loading project", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalLoadProject", "Loading project", MethodStartEnd.MethodEnd, False)
         Return True
     End Function
     ''' <summary>
@@ -1823,7 +1824,7 @@ Public Class clsMailroom
     ''' <returns>Boolean result True for the error otherwise False</returns>
     ''' <remarks></remarks>
     Private Function InternalPerformDocumentSeparation() As Boolean
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentSeparation", "Perform document seperation", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentSeparation", "Perform document seperation", MethodStartEnd.MethodStart, False)
         Dim iDoc As Integer
         Dim bPartialBatchRejectError As Boolean = False
 
@@ -1842,7 +1843,7 @@ Public Class clsMailroom
 
                     Dim strActiveConfigurationSet As String = CaptureBackend.Default.Configuration.ActiveConfigurationSet
 
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentSeparation", "Initializing Scheduler task for Document Seperation", MethodStartEnd.None, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentSeparation", "Initializing Scheduler task for Document Seperation", MethodStartEnd.None, False)
                     oTask.InitForSeparateDocument(m_CurrentFolderFilename, _
                                                   m_ProjPath, _
                                                   strActiveConfigurationSet, _
@@ -1851,9 +1852,9 @@ Public Class clsMailroom
                                                   oMailDoc.XDocInfo.PageCount, _
                                                   Nothing)
 
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentSeparation", "Document Seperation - Process Task", MethodStartEnd.MethodStart, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentSeparation", "Document Seperation - Process Task", MethodStartEnd.MethodStart, False)
                     m_SchedulerService.ProcessTask(oTask)
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentSeparation", "Document Seperation - Process Task", MethodStartEnd.MethodEnd, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentSeparation", "Document Seperation - Process Task", MethodStartEnd.MethodEnd, False)
 
                     m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "InternalPerformDocumentSeparation", String.Format(My.Resources.clsMailroom_lng.StartSeparation, oMailDoc.XDocInfo.GlobalIndex + 1, oMailDoc.XDocInfo.PageCount), MethodStartEnd.None, True)
                 End If
@@ -1873,7 +1874,7 @@ Public Class clsMailroom
 
                     ' An error or skip on any document marks a partial-release reject. The
                     ' remaining results and SeparateDocuments still run.
-                    If oResultTask.ErrorCode = eReturnCode.ERROR_CODE Or oResultTask.ErrorCode = eReturnCode.ERROR_SKIP_DOC Then
+                    If oResultTask.ErrorCode = eReturnCode.TaskError Or oResultTask.ErrorCode = eReturnCode.SchedulerError Then
 
                         m_ServerLogger.Log(LogLevels.Error, "clsMailroom", String.Format(My.Resources.clsMailroom_lng.DocSeparationError, oResultTask.GlobalDocumentID.ToString), oResultTask.ErrorMessage, MethodStartEnd.None, True)
                         bPartialBatchRejectError = True
@@ -1885,12 +1886,12 @@ Public Class clsMailroom
             Loop While Not oResultTask Is Nothing
             m_SchedulerService.StopAsyncWaitThread()
 
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentSeparation", "Update all done separation to Ascent batch structure", MethodStartEnd.MethodStart, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentSeparation", "Update all done separation to Ascent batch structure", MethodStartEnd.MethodStart, False)
             ' SeparateDocuments returns pages per volume for the separated documents; only
             ' this batch's volumes are added. Example: 3 pages for 209 added to an existing 5
             ' gives 8.
             Dim mapTotalVolumePagesForSeparatedDocs As Dictionary(Of Integer, Integer) = m_oBatch.SeparateDocuments(m_oActiveReportingSession)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentSeparation", "Update all done separation to Ascent batch structure", MethodStartEnd.MethodEnd, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentSeparation", "Update all done separation to Ascent batch structure", MethodStartEnd.MethodEnd, False)
 
             For Each volume In m_oBatch.KCVolumeIDs()
                 If mapTotalVolumePagesForSeparatedDocs.ContainsKey(volume) Then
@@ -1903,7 +1904,7 @@ Public Class clsMailroom
             Next
 
         End If
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentSeparation", "Perform document seperation", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentSeparation", "Perform document seperation", MethodStartEnd.MethodEnd, False)
         Return bPartialBatchRejectError
 
     End Function
@@ -1914,14 +1915,14 @@ Public Class clsMailroom
     ''' <remarks></remarks>
     ''' <returns>Boolean result True for the error otherwise False</returns>
     Private Function InternalPerformDocumentProcessing() As Boolean
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentProcessing", "Processing documents", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentProcessing", "Processing documents", MethodStartEnd.MethodStart, False)
         ' Do Document Processing Per Document in Sequence
         Dim iDoc As Integer
         Dim iCountStartProcessing As Integer
         Dim bPartialBatchReleaseError As Boolean = False
 
         If Not m_oBatch.DocsToProcess Is Nothing Then
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentProcessing", String.Format("Number of documents being processed: {0} ", m_oBatch.DocsToProcess.Count.ToString), MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentProcessing", String.Format("Number of documents being processed: {0} ", m_oBatch.DocsToProcess.Count.ToString), MethodStartEnd.None, False)
         End If
 
         iCountStartProcessing = 0
@@ -1945,7 +1946,7 @@ Public Class clsMailroom
 
                 Dim strActiveConfigurationSet As String = CaptureBackend.Default.Configuration.ActiveConfigurationSet
 
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentProcessing", "Initializing scheduler task to process documents", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentProcessing", "Initializing scheduler task to process documents", MethodStartEnd.None, False)
                 task.InitForProcessDocument(m_CurrentFolderFilename,
                                              m_ProjPath,
                                              strActiveConfigurationSet,
@@ -1957,9 +1958,9 @@ Public Class clsMailroom
                                              oMailroomDocument.XDocInfo.PageCount,
                                              Nothing)
 
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentProcessing", "SchedulerService's Process task", MethodStartEnd.MethodStart, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentProcessing", "SchedulerService's Process task", MethodStartEnd.MethodStart, False)
                 m_SchedulerService.ProcessTask(task)
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentProcessing", "SchedulerService's Process task", MethodStartEnd.MethodEnd, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentProcessing", "SchedulerService's Process task", MethodStartEnd.MethodEnd, False)
 
                 iCountStartProcessing = iCountStartProcessing + 1
 
@@ -2001,7 +2002,7 @@ Public Class clsMailroom
                     oResultClass.ServiceID = eService.eSERVICE_EXTRACTION
                     oResultClass.DocumentIndex = oResultTask.GlobalDocumentID
 
-                    If oResultTask.ErrorCode = eReturnCode.ERROR_CODE Or oResultTask.ErrorCode = eReturnCode.ERROR_SKIP_DOC Then
+                    If oResultTask.ErrorCode = eReturnCode.TaskError Or oResultTask.ErrorCode = eReturnCode.SchedulerError Then
                         oResultClass.ErrorMessage = oResultTask.ErrorMessage
                         oResultClass.State = ServiceState.Failure
                         If Not bPartialBatchReleaseError Then bPartialBatchReleaseError = True
@@ -2024,7 +2025,7 @@ Public Class clsMailroom
         ' Close XFolder
         HighAvailability.TryFileOperation(Sub() m_oBatch.XRootFolder.Save())
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformDocumentProcessing", "Processing documents", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformDocumentProcessing", "Processing documents", MethodStartEnd.MethodEnd, False)
         Return bPartialBatchReleaseError
     End Function
 
@@ -2035,7 +2036,7 @@ Public Class clsMailroom
     ''' <remarks></remarks>
     ''' <returns>Boolean result True for the error otherwise False</returns>
     Private Function InternalPerformFolderProcessing(bDoFolderExtraction As Boolean) As Boolean
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformFolderProcessing", "Processing folders ", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformFolderProcessing", "Processing folders ", MethodStartEnd.MethodStart, False)
         Dim bBatchError As Boolean
         Dim oModifiedInfoInFoldering As ModifiedInfo = Nothing
 
@@ -2050,10 +2051,10 @@ Public Class clsMailroom
                 RaiseEvent Test_AfterDoFoldering(m_oBatch)
                 m_oBatch.Refresh()
                 Dim sMsg As String = String.Empty
-                m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformFolderProcessing", "Initializing Rootfolder", MethodStartEnd.None, False)
+                m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformFolderProcessing", "Initializing Rootfolder", MethodStartEnd.None, False)
                 If Not m_oBatch.InitializeRootFolder(sMsg) Then
                     RejectBatchWithError("InternalPerformFolderProcessing", sMsg)
-                    m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformFolderProcessing", "Disposing batch object", MethodStartEnd.None, False)
+                    m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformFolderProcessing", "Disposing batch object", MethodStartEnd.None, False)
                     m_oBatch.Dispose()
                     m_oBatch = Nothing
                     Return False
@@ -2063,7 +2064,7 @@ Public Class clsMailroom
             End If
         End If
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "InternalPerformFolderProcessing", "Processing folders ", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalPerformFolderProcessing", "Processing folders ", MethodStartEnd.MethodEnd, False)
         ' True means the foldering task reported an error.
         Return bBatchError
     End Function
@@ -2115,7 +2116,7 @@ Public Class clsMailroom
         Dim task As SchedulerTask = New SchedulerTask()
         Dim strActiveConfigurationSet As String = CaptureBackend.Default.Configuration.ActiveConfigurationSet
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "RaiseEventProcessFolder", "Initializing scheduler task to process folders", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "RaiseEventProcessFolder", "Initializing scheduler task to process folders", MethodStartEnd.None, False)
         task.InitForDoFoldering(m_CurrentFolderFilename, _
                                 m_ProjPath, _
                                 strActiveConfigurationSet, _
@@ -2128,9 +2129,9 @@ Public Class clsMailroom
         Dim fInfo As New IO.FileInfo(m_oBatch.XRootFolder.FileName)
         task.TrackingFilename = fInfo.DirectoryName & "\\tracking.dat"
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "RaiseEventProcessFolder", "Processing scheduler task", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "RaiseEventProcessFolder", "Processing scheduler task", MethodStartEnd.MethodStart, False)
         m_SchedulerService.ProcessTask(task)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "RaiseEventProcessFolder", "Processing scheduler task", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "RaiseEventProcessFolder", "Processing scheduler task", MethodStartEnd.MethodEnd, False)
 
         ' Wait for completion
         m_SchedulerService.StartAsyncWaitThread(True)
@@ -2142,7 +2143,7 @@ Public Class clsMailroom
             End While
 
 
-            If oSchedulerService.ErrorCode = eReturnCode.ERROR_CODE Or oSchedulerService.ErrorCode = eReturnCode.ERROR_SKIP_DOC Then
+            If oSchedulerService.ErrorCode = eReturnCode.TaskError Or oSchedulerService.ErrorCode = eReturnCode.SchedulerError Then
                 bBatchError = True
                 m_ServerLogger.Log(LogLevels.Error, "clsMailroom", "RaiseEventProcessFolder", oSchedulerService.ErrorMessage, MethodStartEnd.None, True)
             End If
@@ -2168,7 +2169,7 @@ Public Class clsMailroom
             tracker.Load(task.TrackingFilename)
             If Not tracker.List Is Nothing AndAlso tracker.List.Count > 0 Then
                 ' Foldering action items are reported under the foldering source.
-                m_oActiveReportingSession.ReportActionItems(tracker.List, oSchedulerService.DocumentFieldsModified, oSchedulerService.DocumentsClassChanged, Session.ItemSource.ActionItemSourceFoldering, False)
+                m_oActiveReportingSession.ReportActionItems(tracker.List, oSchedulerService.DocumentFieldsModified, oSchedulerService.DocumentsClassChanged, Session.ItemSource.RootFolderDoFoldering, False)
 
             End If
             IO.File.Delete(task.TrackingFilename)
@@ -2211,7 +2212,7 @@ Public Class clsMailroom
 
         Dim strActiveConfigurationSet As String = CaptureBackend.Default.Configuration.ActiveConfigurationSet
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "RaiseEventBatchOpened", "Initialize scheduler task for BatchOpen", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "RaiseEventBatchOpened", "Initialize scheduler task for BatchOpen", MethodStartEnd.None, False)
         task.InitForOpenBatch(m_CurrentFolderFilename, m_ProjPath, strActiveConfigurationSet, ActiveServerInstance, Nothing)
 
         'Reporting also disabled when suppress batch statistics export = true in batch description mapping
@@ -2220,9 +2221,9 @@ Public Class clsMailroom
         task.TrackingFilename = IO.Path.Combine(fInfo.DirectoryName, "tracking.dat")
 
         ' Process the task
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "RaiseEventBatchOpened", "Processing scheduler task for Batch Open", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "RaiseEventBatchOpened", "Processing scheduler task for Batch Open", MethodStartEnd.MethodStart, False)
         m_SchedulerService.ProcessTask(task)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "RaiseEventBatchOpened", "Processing scheduler task for Batch Open", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "RaiseEventBatchOpened", "Processing scheduler task for Batch Open", MethodStartEnd.MethodEnd, False)
 
         ' Wait for completion
         m_SchedulerService.StartAsyncWaitThread(True)
@@ -2234,7 +2235,7 @@ Public Class clsMailroom
         m_SchedulerService.StopAsyncWaitThread()
         Dim bBatchError As Boolean = False
         ' ERROR_SKIP_DOC counts as a batch error here, the same as ERROR_CODE.
-        If oSchedulerService.ErrorCode = eReturnCode.ERROR_SKIP_DOC Or oSchedulerService.ErrorCode = eReturnCode.ERROR_CODE Then
+        If oSchedulerService.ErrorCode = eReturnCode.SchedulerError Or oSchedulerService.ErrorCode = eReturnCode.TaskError Then
             bBatchError = True
             sErrorMessage = oSchedulerService.ErrorMessage
             m_ServerLogger.Log(LogLevels.Error, "clsMailroom", "RaiseEventBatchOpened", oSchedulerService.ErrorMessage, MethodStartEnd.None, True)
@@ -2254,7 +2255,7 @@ Public Class clsMailroom
 
             tracker.Load(task.TrackingFilename)
             If Not tracker.List Is Nothing AndAlso tracker.List.Count > 0 Then
-                m_oActiveReportingSession.ReportActionItems(tracker.List, oSchedulerService.DocumentFieldsModified, oSchedulerService.DocumentsClassChanged, Session.ItemSource.ActionItemSourceMailroom, False)
+                m_oActiveReportingSession.ReportActionItems(tracker.List, oSchedulerService.DocumentFieldsModified, oSchedulerService.DocumentsClassChanged, Session.ItemSource.BatchOpen, False)
             End If
             IO.File.Delete(task.TrackingFilename)
         End If
@@ -2274,28 +2275,28 @@ Public Class clsMailroom
         ' sMeth only labels the error log entry.
         Select Case closeMode
             Case CscBatchCloseMode.eBatchCloseError
-                eCloseMode = eBatchCloseMode.eBatchCloseError
+                eCloseMode = eBatchCloseMode.BatchCloseError
                 sMeth = "CloseModeError"
 
             Case CscBatchCloseMode.eBatchCloseFinal
-                eCloseMode = eBatchCloseMode.eBatchCloseRegular
+                eCloseMode = eBatchCloseMode.BatchCloseFinal
                 sMeth = "CloseModeFinal"
 
             Case CscBatchCloseMode.eBatchCloseSuspended
-                eCloseMode = eBatchCloseMode.eBatchCloseSuspended
+                eCloseMode = eBatchCloseMode.BatchCloseSuspend
                 sMeth = "CloseModeSuspend"
 
             Case CscBatchCloseMode.eBatchCloseAsChild
-                eCloseMode = eBatchCloseMode.eBatchCloseAsChild
+                eCloseMode = eBatchCloseMode.BatchCloseChild
                 sMeth = "CloseModeChild"
 
             Case CscBatchCloseMode.eBatchCloseAsParent
-                eCloseMode = eBatchCloseMode.eBatchCloseAsParent
+                eCloseMode = eBatchCloseMode.BatchCloseParent
                 sMeth = "CloseModeParent"
         End Select
 
         Dim strActiveConfigurationSet As String = CaptureBackend.Default.Configuration.ActiveConfigurationSet
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "RaiseEventBatchClosed", "Initialize scheduler task for Batch Close", MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "RaiseEventBatchClosed", "Initialize scheduler task for Batch Close", MethodStartEnd.None, False)
         Dim oTask As New SchedulerTask
         oTask.InitForCloseBatch(sFolderFileName, m_ProjPath, strActiveConfigurationSet, ActiveServerInstance, eCloseMode, Nothing)
 
@@ -2304,9 +2305,9 @@ Public Class clsMailroom
         Dim fInfo As New IO.FileInfo(m_oBatch.XRootFolder.FileName)
 
         oTask.TrackingFilename = fInfo.DirectoryName & "\\tracking.dat"
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "RaiseEventBatchClosed", "Processing scheduler task for Batch Close", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "RaiseEventBatchClosed", "Processing scheduler task for Batch Close", MethodStartEnd.MethodStart, False)
         m_SchedulerService.ProcessTask(oTask)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "RaiseEventBatchClosed", "Processing scheduler task for Batch Close", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "RaiseEventBatchClosed", "Processing scheduler task for Batch Close", MethodStartEnd.MethodEnd, False)
         m_SchedulerService.StartAsyncWaitThread(True)
 
         Dim oSchedulerService As SchedulerTask
@@ -2317,7 +2318,7 @@ Public Class clsMailroom
 
         m_SchedulerService.StopAsyncWaitThread()
         Dim bBatchError As Boolean = False
-        If oSchedulerService.ErrorCode = eReturnCode.ERROR_SKIP_DOC Or oSchedulerService.ErrorCode = eReturnCode.ERROR_CODE Then
+        If oSchedulerService.ErrorCode = eReturnCode.SchedulerError Or oSchedulerService.ErrorCode = eReturnCode.TaskError Then
             bBatchError = True
             sErrorMessage = oSchedulerService.ErrorMessage
             m_ServerLogger.Log(LogLevels.Error, "clsMailroom", "RaiseEventBatchClosed (" & sMeth & ")", sErrorMessage, MethodStartEnd.None, True)
@@ -2337,7 +2338,7 @@ Public Class clsMailroom
             If Not tracker.List Is Nothing AndAlso tracker.List.Count > 0 Then
                 ' The last argument marks action items from a close as belonging to a child
                 ' batch.
-                m_oActiveReportingSession.ReportActionItems(tracker.List, oSchedulerService.DocumentFieldsModified, oSchedulerService.DocumentsClassChanged, Session.ItemSource.ActionItemSourceMailroom, eCloseMode = eBatchCloseMode.eBatchCloseAsChild)
+                m_oActiveReportingSession.ReportActionItems(tracker.List, oSchedulerService.DocumentFieldsModified, oSchedulerService.DocumentsClassChanged, Session.ItemSource.BatchClose, eCloseMode = eBatchCloseMode.BatchCloseChild)
             End If
             IO.File.Delete(oTask.TrackingFilename)
         End If
@@ -2363,7 +2364,7 @@ Public Class clsMailroom
         Dim iServiceID As Integer
 
         ' Check for result state
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessResults", "Processing Results", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessResults", "Processing Results", MethodStartEnd.MethodStart, False)
         ' DocumentIndex is the global index into the root folder; log messages show it
         ' 1-based.
         iDocIndex = DocResult.DocumentIndex
@@ -2377,18 +2378,18 @@ Public Class clsMailroom
 
         Dim sGuidValue As String = CType(m_oBatch.XRootFolder.GetDocInfoByGlobalIndex(iDocIndex), Galtarix.Cascade.XDoc.CscXDocInfo).XValues.Item("__DOCGUID")
 
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessResults", String.Format("Getting xDoc with GUID: {0} from the batch", sGuidValue), MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessResults", String.Format("Getting xDoc with GUID: {0} from the batch", sGuidValue), MethodStartEnd.None, False)
 
         ' The document is found by the __DOCGUID value of that root folder entry, not by its
         ' position.
         oMailDoc = m_oBatch.GetMailroomDocByGUID(sGuidValue)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessResults", "oMailDoc.GUID: " & sGuidValue, MethodStartEnd.None, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessResults", "oMailDoc.GUID: " & sGuidValue, MethodStartEnd.None, False)
 
         Dim strMsg As String = ""
         ' (Re-)Load the document from the batch xml
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessResults", "Load the XDocument from the valid XDocInfo object", MethodStartEnd.MethodStart, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessResults", "Load the XDocument from the valid XDocInfo object", MethodStartEnd.MethodStart, False)
         Dim bLoaded As Boolean = oMailDoc.LoadXDocFromXDocInfo(strMsg)
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessResults", "Load the XDocument from the valid XDocInfo object", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessResults", "Load the XDocument from the valid XDocInfo object", MethodStartEnd.MethodEnd, False)
         ' If the XDocument cannot be loaded, the method returns here. This document's pages
         ' are then not charged and no ExtractionFinished event is raised.
         If Not bLoaded Then
@@ -2420,7 +2421,7 @@ Public Class clsMailroom
 
 
                 'JIRA 348. [Review][Analytics] The "Class review" values need to reflect the analytics.
-                AdvancedReportsValues.UpdateClassificationValuesForAnalytics(oMailDoc.XDocInfo.XDocument, AddressOf oMailDoc.SetCssValue, AddressOf GetProjectClassById, m_oBatch.UseUTF7Encoding)
+                AdvancedReportsValues.UpdateClassificationValuesForAnalytics(oMailDoc.XDocInfo.XDocument, AddressOf oMailDoc.SetCssValue, AddressOf GetProjectClassById, modXML.GetUseUTF7Encoding())
             Else
                 ' A failed document is rejected on its own; the batch outcome follows the
                 ' caller's partial-release flag.
@@ -2445,10 +2446,10 @@ Public Class clsMailroom
 
             oMailDoc.IsValid = oXDoc.Valid
 
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessResults", "m_oActiveReportingSession.Process", MethodStartEnd.None, False)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessResults", "Process document for reporting", MethodStartEnd.MethodStart, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessResults", "m_oActiveReportingSession.Process", MethodStartEnd.None, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessResults", "Process document for reporting", MethodStartEnd.MethodStart, False)
             m_oActiveReportingSession.Process(oXDoc, oMailDoc.doClassification, oMailDoc.doExtraction, oMailDoc.FormTypeName, oMailDoc.DocumentClassName)
-            m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessResults", "Process document for reporting", MethodStartEnd.MethodEnd, False)
+            m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessResults", "Process document for reporting", MethodStartEnd.MethodEnd, False)
 
         Catch ex As Exception
             m_ServerLogger.Log(LogLevels.Error, "clsMailroom", "ProcessResults", ex.Message, MethodStartEnd.None, True)
@@ -2499,7 +2500,7 @@ Public Class clsMailroom
         ' Forces release of the dropped XDocument after each result.
         GC.Collect()
         GC.WaitForPendingFinalizers()
-        m_ServerLogger.Log(LogLevels.Trace, "clsMailroom", "ProcessResults", "Processing Results", MethodStartEnd.MethodEnd, False)
+        m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessResults", "Processing Results", MethodStartEnd.MethodEnd, False)
     End Sub
     ''' <summary>
     ''' Adds this document's newly paid pages per volume to m_mapTotalVolumePages. The volumes

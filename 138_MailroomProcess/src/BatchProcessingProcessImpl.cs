@@ -6,6 +6,7 @@ using System.Runtime.InteropServices;
 using System.ServiceModel;
 using Microsoft.Win32;
 using Galtarix.Capture.Server.Mailroom;
+using Galtarix.Mailroom.Licensing;
 using Galtarix.OEM;
 using Galtarix.Server.Scheduler.Interface;
 using Galtarix.Shared;
@@ -76,7 +77,7 @@ namespace MailroomProcess
             m_BatchFinshedEvent = new AutoResetEvent(false);
             // Manual-reset, so once the thread has ended every later wait returns at once.
             m_STAThreadTerminated = new ManualResetEvent(false);
-            m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "MailroomProcess started");
+            m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "MailroomProcess started");
         }
 
         /// <summary>
@@ -103,7 +104,7 @@ namespace MailroomProcess
         {
             try
             {
-                m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "Start InitializeProcess");
+                m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "Start InitializeProcess");
 
                 // store batch mode    
                 m_BatchMode = Info.BatchMode;
@@ -118,11 +119,11 @@ namespace MailroomProcess
                 // The handler runs on a thread-pool thread when the scheduler process ends.
                 m_SchedulerProcess.Exited += new EventHandler(SchedulerImpl_Exited);
                 
-                m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "End InitializeProcess");
+                m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "End InitializeProcess");
             }
             catch (Exception e)
             {
-                m_Logger.LogMailroomProcess(LogLevel.llError, m_ProcessId, e.Message);
+                m_Logger.LogMailroomProcess(LogLevel.Error, m_ProcessId, e.Message);
                 throw new FaultException(e.Message);
             }
         }
@@ -134,7 +135,7 @@ namespace MailroomProcess
         {
             try
             {
-                m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "StartProcessNextBatch");
+                m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "StartProcessNextBatch");
                 Console.WriteLine("StartProcessNextBatch");
 
                 // The login retry loop and the batch loop both stop as soon as this is true.
@@ -151,7 +152,7 @@ namespace MailroomProcess
             }
             catch (Exception e)
             {
-                m_Logger.LogMailroomProcess(LogLevel.llError, m_ProcessId, e.Message);
+                m_Logger.LogMailroomProcess(LogLevel.Error, m_ProcessId, e.Message);
                 throw new FaultException(e.Message);
             }
         }
@@ -166,7 +167,7 @@ namespace MailroomProcess
         {
             try
             {
-                m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "CancelActiveBatch");
+                m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "CancelActiveBatch");
                 Console.WriteLine("CancelActiveBatch");
 
                 // invoke CancelBatch:
@@ -174,7 +175,7 @@ namespace MailroomProcess
             }
             catch (Exception e)
             {
-                m_Logger.LogMailroomProcess(LogLevel.llError, m_ProcessId, e.Message);
+                m_Logger.LogMailroomProcess(LogLevel.Error, m_ProcessId, e.Message);
                 throw new FaultException(e.Message);
             }
         }
@@ -186,8 +187,8 @@ namespace MailroomProcess
         public eBatchCompletionState WaitForBatchCompletion(TimeSpan WaitTimout)
         {
             // Overwritten on every path that returns normally.
-            eBatchCompletionState nBatchStatus = eBatchCompletionState.bcsCanceled;
-            m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "Start WaitForBatchCompletion");
+            eBatchCompletionState nBatchStatus = eBatchCompletionState.NoMoreBatches;
+            m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "Start WaitForBatchCompletion");
             Console.WriteLine("WaitForBatchCompletion");
 
             try
@@ -200,26 +201,26 @@ namespace MailroomProcess
                 {
                     // A timeout does not stop the batch. The scheduler calls again at its next
                     // interval.
-                    nBatchStatus = eBatchCompletionState.bcsTimeout;
+                    nBatchStatus = eBatchCompletionState.WaitTimedOut;
                 }
                 else
                 {
                     if (m_bBatchProcessed)
                     {
-                        nBatchStatus = eBatchCompletionState.bcsProcessed;
+                        nBatchStatus = eBatchCompletionState.BatchDone;
                     }
                     else
                     {
-                        nBatchStatus = eBatchCompletionState.bcsCanceled;
+                        nBatchStatus = eBatchCompletionState.NoMoreBatches;
                     }
                 }
             }
             catch (Exception e)
             {
-                m_Logger.LogMailroomProcess(LogLevel.llError, m_ProcessId, e.Message);
+                m_Logger.LogMailroomProcess(LogLevel.Error, m_ProcessId, e.Message);
                 throw new FaultException(e.Message);
             }
-            m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "End WaitForBatchCompletion");
+            m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "End WaitForBatchCompletion");
             return nBatchStatus;
         }
 
@@ -242,11 +243,11 @@ namespace MailroomProcess
             }
             catch (Exception e)
             {
-                m_Logger.LogMailroomProcess(LogLevel.llError, m_ProcessId, e.Message);
+                m_Logger.LogMailroomProcess(LogLevel.Error, m_ProcessId, e.Message);
                 throw new FaultException(e.Message);
             }
 
-            m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "Terminating... ");
+            m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "Terminating... ");
 
             // Signal the main thread to terminate
             Program.ServiceQuitSignal.Set();
@@ -259,7 +260,7 @@ namespace MailroomProcess
         /// </summary>
         private void StartSTAThread()
         {
-            m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "StartSTAThread");
+            m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "StartSTAThread");
             Console.WriteLine("StartSTAThread");
             // Only the first call creates the thread. Later calls reuse it and only signal
             // m_StartBatchEvent.
@@ -281,7 +282,7 @@ namespace MailroomProcess
         /// </summary>
         private void StopSTAThread()
         {
-            m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "Start StopSTAThread");
+            m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "Start StopSTAThread");
             Console.WriteLine("Start StopSTAThread");
             try
             {
@@ -297,10 +298,10 @@ namespace MailroomProcess
             }
             catch (Exception e)
             {
-                m_Logger.LogMailroomProcess(LogLevel.llError, m_ProcessId, e.Message);
+                m_Logger.LogMailroomProcess(LogLevel.Error, m_ProcessId, e.Message);
                 Console.WriteLine(e.Message);
             }
-            m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "End StopSTAThread");
+            m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "End StopSTAThread");
             Console.WriteLine("End StopSTAThread");
         }
 
@@ -341,7 +342,7 @@ namespace MailroomProcess
                     // create mailroom instance:    
                     // compare with Program.cs from the Capture-S/DK-CSharpMailroom sample    
 
-                    m_MailroomServer = new clsMailroom(m_BatchMode, null, "");
+                    m_MailroomServer = new clsMailroom(new KcLicenseProvider(), (clsMailroom.eBatchMode)m_BatchMode, null, "");
                     
                     // retry login until it returns true
                     while (!m_MailroomServer.Login(ref errRet, false, Username, Password, Properties.Settings.Default.ReportingEnabled, false))
@@ -359,14 +360,14 @@ namespace MailroomProcess
                 }
                 catch (Exception e)
                 {
-                    m_Logger.LogMailroomProcess(LogLevel.llError, m_ProcessId, e.Message);
+                    m_Logger.LogMailroomProcess(LogLevel.Error, m_ProcessId, e.Message);
                     throw new FaultException(e.Message);
                 }
             }
 
             Console.WriteLine("KC Login finished.");
 
-            m_Logger.LogMailroomProcess(LogLevel.llNotice, m_ProcessId, "Login to Galtarix Capture successful");
+            m_Logger.LogMailroomProcess(LogLevel.Info, m_ProcessId, "Login to Galtarix Capture successful");
 
             // now do: loop forever, wait for signal to process...
             while (!m_bExit)
@@ -383,14 +384,14 @@ namespace MailroomProcess
                 }
 
                 // start Galtarix Capture Server batch mode - batch restart enabled
-                m_Logger.LogMailroomProcess(LogLevel.llNotice, m_ProcessId, "STAThread: Start ProcessBatch");
+                m_Logger.LogMailroomProcess(LogLevel.Info, m_ProcessId, "STAThread: Start ProcessBatch");
                 Console.WriteLine("STAThread: Start ProcessBatch");
 
                 // Must be written before m_BatchFinshedEvent is set, since WaitForBatchCompletion
                 // reads it as soon as its wait succeeds.
                 m_bBatchProcessed = m_MailroomServer.ProcessBatch(0, false, true, false);
 
-                m_Logger.LogMailroomProcess(LogLevel.llNotice, m_ProcessId, "STAThread: Finished ProcessBatch");
+                m_Logger.LogMailroomProcess(LogLevel.Info, m_ProcessId, "STAThread: Finished ProcessBatch");
                 Console.WriteLine("STAThread: Finished ProcessBatch");
 
                 // signal that batch has committed...
@@ -426,7 +427,7 @@ namespace MailroomProcess
             {   
                 RegistryKey key;
                 string pass = "";
-                key = Registry.LocalMachine;
+                key = Microsoft.Win32.Registry.LocalMachine;
                 string registryPath = "SOFTWARE\\Galtarix\\Transformation\\4.0\\Server";
                 key = key.OpenSubKey(registryPath);
 
@@ -443,7 +444,7 @@ namespace MailroomProcess
             catch (Exception e)
             {
                 // Errors are only logged, and the credentials stay as they were.
-                SchedulerLogger.GetInstance().LogMailroomProcess(LogLevel.llError, Process.GetCurrentProcess().Id, e.Message);
+                SchedulerLogger.GetInstance().LogMailroomProcess(LogLevel.Error, Process.GetCurrentProcess().Id, e.Message);
             }
         }
 		#endregion
@@ -452,7 +453,7 @@ namespace MailroomProcess
         private void SchedulerImpl_Exited(object sender, EventArgs e)
         {
             // using QuitProcess() stops STA thread and signals ServiceQuitSignal.
-            m_Logger.LogMailroomProcess(LogLevel.llTrace, m_ProcessId, "Event Scheduler Exited");
+            m_Logger.LogMailroomProcess(LogLevel.Debug, m_ProcessId, "Event Scheduler Exited");
             // Scheduler exit is handled the same way as an explicit quit request.
             QuitProcess();
         }

@@ -29,7 +29,7 @@ namespace MailroomProcess
                 // args[0] is the pipe address and args[1] the ready event name. A missing argument
                 // throws, is logged below, and the process exits.
                 Uri addressNP = new Uri(args[0]);
-                NetNamedPipeBinding NP4Binding = new NetNamedPipeBinding();
+                System.ServiceModel.Channels.Binding NP4Binding = WorkerChannel.CreateBinding(addressNP);
                 // The session is closed if no message arrives within 24 hours.
                 NP4Binding.ReceiveTimeout = new TimeSpan(24, 0, 0);  
                 // Timeout for pending messages!
@@ -48,11 +48,11 @@ namespace MailroomProcess
                 }
                 catch (WaitHandleCannotBeOpenedException we)
                 {
-                    logger.LogExtractionProcess(LogLevel.llWarning, pid, String.Format("Mailroom process is called with global mutex name \"{0}\", but mutex is not created.\n{1}", args[1], we));
+                    logger.LogExtractionProcess(LogLevel.Warning, pid, String.Format("Mailroom process is called with global mutex name \"{0}\", but mutex is not created.\n{1}", args[1], we));
                 }
                 catch (UnauthorizedAccessException ue)
                 {
-                    logger.LogExtractionProcess(LogLevel.llError, pid, String.Format("Incorrect access rights to global mutex with the name \"{0}\".\n{1}", args[1], ue));
+                    logger.LogExtractionProcess(LogLevel.Error, pid, String.Format("Incorrect access rights to global mutex with the name \"{0}\".\n{1}", args[1], ue));
                     ServiceQuitSignal.Set();
                 }
 
@@ -63,10 +63,10 @@ namespace MailroomProcess
             catch (Exception e)
             {
                 Console.WriteLine(e.Message);
-                logger.LogMailroomProcess(LogLevel.llError, pid, "Error in Main: " + e.Message);
+                logger.LogMailroomProcess(LogLevel.Error, pid, "Error in Main: " + e.Message);
                 for (Exception ex = e.InnerException; ex != null; ex = ex.InnerException)
                 {
-                    logger.LogMailroomProcess(LogLevel.llError, pid, String.Format("(next) inner exception:\n{0}", ex.Message));
+                    logger.LogMailroomProcess(LogLevel.Error, pid, String.Format("(next) inner exception:\n{0}", ex.Message));
                 }
             }
             finally
