@@ -249,6 +249,8 @@ Partial Public Class MailroomBatch
     ''' folder where there is none.
     ''' </summary>
     Public Function InitializeRootFolder(ByRef ErrorMessage As String) As Boolean
+        ' A server lists the documents it processes first (see MailroomBatch.Server.vb).
+        If m_bIsModuleServer AndAlso m_oDocsToProcess Is Nothing Then Return InitializeRootFolder(ErrorMessage, False)
         m_bXFolderReInitialized = False
         Dim sFolderFile As String = Path.Combine(BatchImagePath, "Folder.xfd")
         Try

@@ -19,13 +19,10 @@ Partial Public Class MailroomBatch
     Private m_ProjPath As String
     Private ReadOnly m_oWebClients As New Dictionary(Of WebClientType, Boolean)
 
-    ''' <summary>The OEM of the server is the product whose licence the batch's project is checked against.</summary>
-    Private m_IOEM As Galtarix.OEM.IOEM_Server
-
+    ''' <summary>The batch as the server opens it, with the server's OEM, whose licence the server itself checked.</summary>
     Public Sub New(ByVal licenseProvider As ILicenseProvider, ByVal batch As Capture.SDK.CustomModule.IBatch, ByVal oem As Galtarix.OEM.IOEM_Server,
                    ByVal moduleType As eModuleType, ByVal isWeb As Boolean, ByVal reportingSession As ReportingModule)
         Me.New(licenseProvider, batch, moduleType, isWeb, reportingSession)
-        m_IOEM = oem
     End Sub
 
     ''' <summary>
@@ -162,10 +159,19 @@ Partial Public Class MailroomBatch
         Return m_ProjPath
     End Function
 
-    ''' <summary>The server's licence must not have expired.</summary>
+    ''' <summary>
+    ''' The licence must not have expired: the licence client gives its expiry day (none: it does not expire); a client
+    ''' that cannot tell refuses.
+    ''' </summary>
     Public Function CheckIfLicenseExpired(ByRef sErrorMessage As String) As Boolean
-        If m_IOEM IsNot Nothing AndAlso m_IOEM.License.IsExpired(False) Then
-            sErrorMessage = m_IOEM.License.GetLicenseError(Galtarix.OEM.LicenseError.Project)
+        Dim sExpiration As String = Nothing
+        Dim dtExpiration As Date
+        If Not m_licenseProvider.GetLicenseExpiration(sExpiration) Then
+            sErrorMessage = "The expiry of the licence cannot be read from the licence server."
+            Return False
+        End If
+        If Not String.IsNullOrEmpty(sExpiration) AndAlso (Not Date.TryParse(sExpiration, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtExpiration) OrElse dtExpiration.Date < Date.Today) Then
+            sErrorMessage = String.Format("The licence expired on {0}.", sExpiration)
             Return False
         End If
         Return True

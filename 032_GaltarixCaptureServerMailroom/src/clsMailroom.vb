@@ -1229,8 +1229,8 @@ Public Class clsMailroom
                     End If
                 Else
                     ' No Foldering for this project: clear the "marked for update" flags:
-                    m_oBatch.CascadeProject.FolderByLevel(0).ValidateAll(m_oBatch.XRootFolder)
-                    m_oBatch.CascadeProject.FolderByLevel(0).Verify(m_oBatch.XRootFolder)
+                    m_oBatch.CascadeProject.get_FolderByLevel(0).ValidateAll(m_oBatch.XRootFolder)
+                    m_oBatch.CascadeProject.get_FolderByLevel(0).Verify(m_oBatch.XRootFolder)
 
                     'Committing batch root xfolder if foldering not enabled
                     m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InternalProcessActiveBatch", "HA SaveRootXFolder", MethodStartEnd.MethodStart, False)
@@ -2571,7 +2571,7 @@ Public Class clsMailroom
     ''' <param name="classId">Class Id for which the project class to be returned</param>
     ''' <returns>Cascade project class for passed class Id on success; nothing otherwise</returns>
     Private Function GetProjectClassById(classId As Integer) As ICscClass
-        Return m_oBatch.CascadeProject.ClassByID(classId)
+        Return m_oBatch.CascadeProject.get_ClassByID(classId)
     End Function
 
     ''' <summary>

@@ -2737,6 +2737,21 @@ namespace Galtarix.Cascade.Project
 
         [DispId(417)]
         CscXDocRadanHelper XDocRadanHelper { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(418)]
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(419)]
+        bool WebBasedDocumentReviewEnabled { get; }
+
+        [DispId(420)]
+        bool WebBasedCorrectionEnabled { get; }
+
+        [DispId(421)]
+        bool WebBasedValidationEnabled { get; }
+
+        [DispId(422)]
+        bool WebBasedVerificationEnabled { get; }
     }
 
     public partial class CscProjectClass
@@ -2927,6 +2942,21 @@ namespace Galtarix.Cascade.Project
 
         [DispId(417)]
         public virtual extern CscXDocRadanHelper XDocRadanHelper { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(418)]
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(419)]
+        public virtual extern bool WebBasedDocumentReviewEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(420)]
+        public virtual extern bool WebBasedCorrectionEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(421)]
+        public virtual extern bool WebBasedValidationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(422)]
+        public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscProjectLicensing

@@ -1918,6 +1918,11 @@ namespace Galtarix.Cascade.Engine
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
         public virtual bool ValidateAfterBatchRestructuring { get { return Get<bool>("ValidateAfterBatchRestructuring"); } set { Set("ValidateAfterBatchRestructuring", value); } }
         public virtual global::Galtarix.Cascade.Project.CscXDocRadanHelper XDocRadanHelper { get { return Child<global::Galtarix.Cascade.Project.CscXDocRadanHelper>("XDocRadanHelper", () => new CscXDocRadanHelperClass()); } }
+        public virtual string Description { get { return Get<string>("Description"); } }
+        public virtual bool WebBasedDocumentReviewEnabled { get { return Get<bool>("WebBasedDocumentReviewEnabled"); } }
+        public virtual bool WebBasedCorrectionEnabled { get { return Get<bool>("WebBasedCorrectionEnabled"); } }
+        public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } }
+        public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } }
         public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
