@@ -1960,6 +1960,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int DefaultClassId { get { return Get<int>("DefaultClassId"); } }
         public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } }
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
+        public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
         public virtual bool ValidateAfterBatchRestructuring { get { return Get<bool>("ValidateAfterBatchRestructuring"); } set { Set("ValidateAfterBatchRestructuring", value); } }
         public virtual global::Galtarix.Cascade.Project.CscXDocRadanHelper XDocRadanHelper { get { return Child<global::Galtarix.Cascade.Project.CscXDocRadanHelper>("XDocRadanHelper", () => new CscXDocRadanHelperClass()); } }
         public virtual string Description { get { return Get<string>("Description"); } }
@@ -1967,7 +1968,6 @@ namespace Galtarix.Cascade.Engine
         public virtual bool WebBasedCorrectionEnabled { get { return Get<bool>("WebBasedCorrectionEnabled"); } }
         public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } }
         public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } }
-        public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
