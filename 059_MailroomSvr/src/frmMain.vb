@@ -1,4 +1,6 @@
 Imports kfsBatchMode = Galtarix.Server.Scheduler.Interface.BatchMode
+Imports Galtarix.Mailroom.Logger
+Imports Galtarix.Transformation.Shared.CommandLine
 
 Public Class frmMain
     Inherits System.Windows.Forms.Form
@@ -44,7 +46,7 @@ Public Class frmMain
         Friend m_eActionInfoType As ActionInfoType
         Friend m_bRunning As Boolean
         Friend m_nDocID As Integer
-        Friend m_eErrType As Galtarix.Mailroom.Common.modMain.eLogType
+        Friend m_eErrType As LogLevels
         Friend m_sFunction As String
         Friend m_sDescription As String
         Friend m_sFilename As String
@@ -221,7 +223,7 @@ Public Class frmMain
             UpdateBatchProgress()
         Catch ex As Exception
             Tree_Fields.BulkUpdate = False
-            Log(Galtarix.Mailroom.Common.modMain.eLogType.leERROR, "DisplayBatchInformation", ex.Message)
+            Log(LogLevels.Error, "DisplayBatchInformation", ex.Message)
         End Try
     End Sub
 
@@ -543,7 +545,7 @@ Public Class frmMain
                     Else
                         System.Windows.Forms.MessageBox.Show(My.Resources.frmMain_lng.MsgError_PollingIntervalOutOfRange, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
-                    Log(Galtarix.Mailroom.Common.modMain.eLogType.leINFO, "Polling_ToolClick", String.Format(My.Resources.frmMain_lng.LogInfo_PollingIntervalChangedTo, m_nInterval.ToString))
+                    Log(LogLevels.Info, "Polling_ToolClick", String.Format(My.Resources.frmMain_lng.LogInfo_PollingIntervalChangedTo, m_nInterval.ToString))
                 End If
 
             Case "About..."
@@ -556,7 +558,7 @@ Public Class frmMain
     ''' m_ErrorNumber numbers every entry, not only errors, padded to 8 digits, e.g. 12 gives
     ''' "00000012". The three tags are padded to the same 9 characters so the columns line up.
     ''' </summary>
-    Private Sub Log(ByVal eType As Galtarix.Mailroom.Common.modMain.eLogType, ByVal strFunction As String, Optional ByVal strError As String = "")
+    Private Sub Log(ByVal eType As LogLevels, ByVal strFunction As String, Optional ByVal strError As String = "")
         Dim msg As String = ""
         Dim retVal As String
         Dim tempTime As String
@@ -565,7 +567,7 @@ Public Class frmMain
         m_ErrorNumber += 1
         tempTime = Format(Now, "T")
         Select Case eType
-            Case Galtarix.Mailroom.Common.modMain.eLogType.leERROR
+            Case LogLevels.Error
                 msg = "[Error]  "
                 If Len(strError) = 0 Then
                     ' With no text given, the entry is built from the VB Err object and Erl.
@@ -575,9 +577,9 @@ Public Class frmMain
                         strError = String.Format(My.Resources.frmMain_lng.ErrorPrefix_ErrorInFunction, strFunction) & " " & strError
                     End If
                 End If
-            Case Galtarix.Mailroom.Common.modMain.eLogType.leWARNING
+            Case LogLevels.Warning
                 msg = "[Warning]"
-            Case Galtarix.Mailroom.Common.modMain.eLogType.leINFO
+            Case LogLevels.Info
                 msg = "[Info]   "
         End Select
 
@@ -621,9 +623,9 @@ Public Class frmMain
     ''' </summary>
     Private Sub ActionDetailedDescription(ByVal oActionInfo As ActionInfo)
         Log(oActionInfo.m_eErrType, oActionInfo.m_sFunction, oActionInfo.m_sDescription)
-        If oActionInfo.m_eErrType = Galtarix.Mailroom.Common.modMain.eLogType.leERROR Then
+        If oActionInfo.m_eErrType = LogLevels.Error Then
             m_NumberOfErrors += 1
-        ElseIf oActionInfo.m_eErrType = Galtarix.Mailroom.Common.modMain.eLogType.leWARNING Then
+        ElseIf oActionInfo.m_eErrType = LogLevels.Warning Then
             m_NumberOfWarnings += 1
         End If
         lblNumberOfWarnings.Text = m_NumberOfWarnings.ToString
@@ -696,7 +698,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub m_objMailroom_DetailedDescription(ByVal logType As Galtarix.Mailroom.Common.modMain.eLogType, ByVal strFunction As String, ByVal strDescription As String) Handles m_objMailroom.DetailedDescription
+    Private Sub m_objMailroom_DetailedDescription(ByVal logType As LogLevels, ByVal strFunction As String, ByVal strDescription As String) Handles m_objMailroom.DetailedDescription
         Dim oActionInfo As New ActionInfo
         oActionInfo.m_eActionInfoType = ActionInfoType.DetailedDescription
         oActionInfo.m_eErrType = logType
@@ -754,51 +756,51 @@ Public Class frmMain
         If m_bActivated Then Exit Sub
 
         Dim ex As Exception = Nothing
-        Dim clsCmd As New clsCmdLine
+        Dim clsCmd As clsCmdLine = New CommandLineParser(New CommandLineParserSettings() With {.AllowHyphenParameter = True}).ParseArguments(Of clsCmdLine)(Environment.GetCommandLineArgs())
         Dim errorCode As Long
         Dim user As String = ""
         Dim password As String = ""
-        Dim batchMode As kfsBatchMode = kfsBatchMode.FTS_BATCHMODE_NONE
+        Dim batchMode As kfsBatchMode = kfsBatchMode.Both
         bNoBoost = False
         'called from service?
         m_lBatchId = -1   '-1 if not started for a certain batch
 
-        If clsCmd.IsOption("B") Then
-            m_lBatchId = CInt(clsCmd.GetOptionParameter("B"))
+        If clsCmd.BatchId > 0 Then
+            m_lBatchId = clsCmd.BatchId
         End If
 
-        If clsCmd.IsOption("U") Then
-            user = clsCmd.GetOptionParameter("U")
+        If Not String.IsNullOrEmpty(clsCmd.Username) Then
+            user = clsCmd.Username
         End If
 
-        If clsCmd.IsOption("P") Then
-            password = clsCmd.GetOptionParameter("P")
+        If Not String.IsNullOrEmpty(clsCmd.Password) Then
+            password = clsCmd.Password
         End If
 
-        If clsCmd.IsOption("I") Then
-            errorCode = CInt(clsCmd.GetOptionParameter("I"))
+        If clsCmd.Instance <> 0 Then
+            errorCode = clsCmd.Instance
 
             ' Only 1 and 2 select a batch mode and append the batch manager number to the title;
             ' any other value keeps FTS_BATCHMODE_NONE.
             Select Case errorCode
                 Case 1
-                    batchMode = kfsBatchMode.FTS_BATCHMODE_A
+                    batchMode = kfsBatchMode.Server1
                     Me.Text = m_IOEM.MsgBoxTitle & String.Format(My.Resources.frmMain_lng.SwitchActiveBatchManager, 1)
                 Case 2
-                    batchMode = kfsBatchMode.FTS_BATCHMODE_B
+                    batchMode = kfsBatchMode.Server2
                     Me.Text = m_IOEM.MsgBoxTitle & String.Format(My.Resources.frmMain_lng.SwitchActiveBatchManager, 2)
                 Case Else
-                    batchMode = kfsBatchMode.FTS_BATCHMODE_NONE
+                    batchMode = kfsBatchMode.Both
             End Select
         End If
 
-        If clsCmd.IsOption("NoBoost") Then
+        If clsCmd.NoBoost Then
             bNoBoost = True
         End If
 
-        m_objMailroom = New Galtarix.Capture.Server.Mailroom.clsMailroom(batchMode, Nothing, "")
+        m_objMailroom = New Galtarix.Capture.Server.Mailroom.clsMailroom(New Galtarix.Mailroom.Licensing.KcLicenseProvider(), batchMode, Nothing, "")
 
-        Log(Galtarix.Mailroom.Common.modMain.eLogType.leINFO, "frmMain_Activated", String.Format(My.Resources.frmMain_lng.LogInfo_LoginToAscent, m_objMailroom.CaptureAppTitle))
+        Log(LogLevels.Info, "frmMain_Activated", String.Format(My.Resources.frmMain_lng.LogInfo_LoginToAscent, m_objMailroom.CaptureAppTitle))
 
         m_bActivated = True
 

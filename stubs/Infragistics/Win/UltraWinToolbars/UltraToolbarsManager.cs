@@ -27,6 +27,12 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public event ToolClickEventHandler ToolClick;
 
+        /// <summary>
+        /// Raised before the toolbars' customize dialog would show; the stand-in has no such dialog (its toolbars are
+        /// not customized), so it is never raised.
+        /// </summary>
+        public event BeforeDisplayCustomizeDialogEventHandler BeforeDisplayCustomizeDialog;
+
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
 
@@ -40,6 +46,9 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>The form or control whose dock areas show the toolbars.</summary>
         public Control DockWithinContainer { get; set; }
+
+        /// <summary>The designer's base type of DockWithinContainer (kept as set).</summary>
+        public System.Type DockWithinContainerBaseType { get; set; }
 
         /// <summary>The manager's own tool of a key (the one whose SharedProps its instances show), or null.</summary>
         internal ToolBase RootTool(string key)
