@@ -253,7 +253,7 @@ Public Class clsMailroom
         m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "InitOem", "Get the path from the current assembly", MethodStartEnd.None, False)
 
         Dim sGeneralPath As String = Assembly.GetExecutingAssembly.Location
-        Dim sSpecificPath As String = sGeneralPath.Substring(0, sGeneralPath.LastIndexOf("\"c))
+        Dim sSpecificPath As String = Path.GetDirectoryName(sGeneralPath)
         Dim sConfigFile As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
 
         If Not sConfigFile Is Nothing AndAlso sConfigFile.Length > 0 Then
