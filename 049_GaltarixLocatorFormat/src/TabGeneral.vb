@@ -165,7 +165,7 @@ Public Class TabGeneral
     End Sub
 
     Private Sub btnOcrSubstitution_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOcrSubstitution.Click
-        Galtarix.Locator.Format.modInfo.pApplicationWindow.ShowRecogProfilesDialog()
+        Galtarix.Locator.modInfo.pApplicationWindow.ShowRecogProfilesDialog()
     End Sub
 
     Private Sub chkUseOcrSubstitution_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUseOcrSubstitution.CheckedChanged

@@ -939,14 +939,14 @@ Public Class ctlLocEvalDef
     ''' <summary>
     ''' SetViewer must have been called first, because _viewer is used here without a Nothing check.
     ''' </summary>
-    Public Sub Activate() Implements IViewerObserver.Activate
+    Public Sub Activate()
 
         'Register the dialog as viewer observer
         _viewer.SetViewerObserver(Me, True)
 
     End Sub
 
-    Public Sub Deactivate() Implements IViewerObserver.Deactivate
+    Public Sub Deactivate()
 
         'Deregister the properties dialog as viewer observer
         If Not _viewer Is Nothing Then

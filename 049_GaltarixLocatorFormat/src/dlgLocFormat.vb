@@ -53,9 +53,9 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
   Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
   Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
   Public Event Modified() Implements ILocatorDialog.Modified
-  Public Event SubfieldsChanged() Implements ILocatorDialog.SubfieldsChanged
+  Public Event SubfieldsChanged(ByVal oldSubfieldName As String, ByVal newSubfieldName As String) Implements ILocatorDialog.SubfieldsChanged
   Public Event SubfieldDeleted(ByVal locatorName As String) Implements ILocatorDialog.SubfieldDeleted
-  Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+  Public Event ShowFormatter(ByVal formatterName As String) Implements ILocatorDialog.ShowFormatter
   Public Event ShowHelp(ByVal helpTopic As Integer) Implements ILocatorDialog.ShowHelp
 #End Region
 
@@ -82,7 +82,7 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
     CtlLocatorTest1.Clear(oLocDef)
     _locatorDef = oLocDef
       Me.TestBar.Init(_locatorDef.Name)
-    Me.Text = PropertyDlgCaption(_locatorDef.LocatorMethod.DisplayName, _locatorDef.Name)
+    Me.Text = LocatorExt.PropertyDlgCaption(_locatorDef.LocatorMethod.DisplayName, _locatorDef.Name)
     Me.Icon = System.Drawing.Icon.FromHandle(_locatorDef.LocatorMethod.DisplayIcon(True))
     _cscClass = oClass
 

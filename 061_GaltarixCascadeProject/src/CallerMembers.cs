@@ -2141,6 +2141,10 @@ namespace Galtarix.Cascade.Project
         [DispId(1010)]
         CscLocatorRegions LocatorRegions { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        /// <summary>The locator whose results this locator evaluates; empty where it works on the document.</summary>
+        [DispId(1012)]
+        string SourceLocator { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
         [DispId(1007)]
         int SubFieldCount { get; [param: In] set; }
 
@@ -2174,6 +2178,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1010)]
         public virtual extern CscLocatorRegions LocatorRegions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1012)]
+        public virtual extern string SourceLocator { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1007)]
         public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }

@@ -1540,6 +1540,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.ICscExtractionMethod LocatorMethod { get { return Child<global::Galtarix.Cascade.Project.ICscExtractionMethod>("LocatorMethod", () => new CscExtractionMethodClass()); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual global::Galtarix.Cascade.Project.CscLocatorRegions LocatorRegions { get { return Child<global::Galtarix.Cascade.Project.CscLocatorRegions>("LocatorRegions", () => new CscLocatorRegionsClass()); } }
+        public virtual string SourceLocator { get { return Get<string>("SourceLocator"); } set { Set("SourceLocator", value); } }
         public virtual int SubFieldCount { get { return Get<int>("SubFieldCount"); } set { Set("SubFieldCount", value); } }
         [System.Runtime.CompilerServices.IndexerName("SubFieldName")]
         public virtual string this[int Index] { get { return GetIndexed<string>("SubFieldName", new object[] { Index }); } set { SetIndexed("SubFieldName", new object[] { Index }, value); } }

@@ -54,6 +54,7 @@ namespace Galtarix.Cascade.Engine
             Values.Remove("CDoc");
             Values.Remove("Pages");
             Values.Remove("Fields");
+            Values.Remove("Words");
             CDoc.SourceFiles.AppendFile(FileName, SourceFileType);
         }
 

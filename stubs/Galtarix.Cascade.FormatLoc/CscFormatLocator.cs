@@ -1,8 +1,9 @@
 // Stand-in for the native engine's format locator type library wrapper (Galtarix.Cascade.FormatLoc), which no
 // file of the suite holds: the format (regular expression) locator, its format definitions and keywords, with
 // only the members that callers use. Definitions and keywords are kept as set; a plain definition is a .NET
-// regular expression, which ValidateFormatDefinition and TestString check and run. Locating on a document is
-// the native engine's work.
+// regular expression, which ValidateFormatDefinition checks and TestString runs on a text; the locator takes as its
+// values the words of a document that an enabled definition matches whole. What the native engine adds to that
+// (simple, Levenshtein and trigram matching, keyword evaluation) is not done: such a definition matches its text.
 namespace Galtarix.Cascade.FormatLoc
 {
     using System;
@@ -85,20 +86,32 @@ namespace Galtarix.Cascade.FormatLoc
             }
         }
 
-        /// <summary>The matches of the enabled definitions in the text, one a line.</summary>
+        /// <summary>The indices of the enabled definitions that match the text, separated by ";".</summary>
         public virtual string TestString(string Text)
         {
-            var matches = new List<string>();
-            for (int i = 0; i < FormatDefinitions.Count; i++)
+            return string.Join(";", Enumerable.Range(0, FormatDefinitions.Count).Where(i => Matcher(i) != null && Matcher(i).IsMatch(Text)));
+        }
+
+        /// <summary>The words of the document that an enabled definition matches whole.</summary>
+        public override IEnumerable<XDoc.CscXDocWord> Locate(XDoc.CscXDocument document)
+        {
+            var matchers = Enumerable.Range(0, FormatDefinitions.Count).Select(Matcher).Where(m => m != null).Select(m => new Regex("^(?:" + m + ")$", m.Options)).ToList();
+            var words = document.Words;
+            for (int i = 0; i < words.Count; i++)
             {
-                var definition = FormatDefinitions[i];
-                if (!definition.Enabled || ValidateFormatDefinition(i) != CscSyntaxValidationErrors.Valid) continue;
-                var pattern = definition.FormatType == CscFormatDefinitionType.Plain ? definition.FormatExpression : Regex.Escape(definition.FormatExpression);
-                if (definition.WholeWord) pattern = @"\b" + pattern + @"\b";
-                var options = definition.IgnoreCase ? RegexOptions.IgnoreCase : RegexOptions.None;
-                matches.AddRange(Regex.Matches(Text, pattern, options).Cast<Match>().Select(m => m.Value));
+                var word = words.ItemByIndex(i);
+                if (matchers.Any(m => m.IsMatch(word.Text))) yield return word;
             }
-            return string.Join(Environment.NewLine, matches);
+        }
+
+        /// <summary>The expression of an enabled, valid definition; null for another.</summary>
+        private Regex Matcher(int index)
+        {
+            var definition = FormatDefinitions[index];
+            if (!definition.Enabled || ValidateFormatDefinition(index) != CscSyntaxValidationErrors.Valid) return null;
+            var pattern = definition.FormatType == CscFormatDefinitionType.Plain ? definition.FormatExpression : Regex.Escape(definition.FormatExpression);
+            if (definition.WholeWord) pattern = @"\b" + pattern + @"\b";
+            return new Regex(pattern, definition.IgnoreCase ? RegexOptions.IgnoreCase : RegexOptions.None);
         }
     }
 

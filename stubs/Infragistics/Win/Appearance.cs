@@ -22,6 +22,14 @@ namespace Infragistics.Win
 
         public Color BorderColor { get; set; } = Color.Empty;
 
+        public Color BackColorDisabled { get; set; } = Color.Empty;
+
+        /// <summary>Back to no back colour of its own.</summary>
+        public void ResetBackColor()
+        {
+            BackColor = Color.Empty;
+        }
+
         public Color BorderColor2 { get; set; } = Color.Empty;
 
         public Color BorderColor3DBase { get; set; } = Color.Empty;

@@ -22,6 +22,9 @@ namespace Infragistics.Win
 
         public ValueListItemsCollection ValueListItems { get; }
 
+        /// <summary>Kept as set; the items show their text.</summary>
+        public ValueListDisplayStyle DisplayStyle { get; set; }
+
         public ValueListSortStyle SortStyle
         {
             get { return sortStyle; }

@@ -16,6 +16,12 @@ namespace Infragistics.Win.Misc
             Appearance = new Appearance();
         }
 
+        public Color BackColorInternal
+        {
+            get { return BackColor; }
+            set { BackColor = value; }
+        }
+
         public Appearance Appearance
         {
             get { return appearance; }

@@ -1,5 +1,6 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraCheckEditor: a check box on the plain WinForms CheckBox
-// (Checked, CheckedChanged); BackColorInternal is the back colour the designer sets.
+// (Checked, CheckedChanged); BackColorInternal is the back colour the designer sets, Style draws it as a check box or a
+// toggle button.
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
@@ -11,6 +12,16 @@ namespace Infragistics.Win.UltraWinEditors
         public UltraCheckEditor()
         {
             SetStyle(ControlStyles.SupportsTransparentBackColor, true);
+        }
+
+        /// <summary>The colours and image the check box is drawn with (Appearance of the CheckBox is its style).</summary>
+        public new Appearance Appearance { get; set; } = new Appearance();
+
+        /// <summary>Button draws the check box as a toggle button.</summary>
+        public EditCheckStyle Style
+        {
+            get { return base.Appearance == System.Windows.Forms.Appearance.Button ? EditCheckStyle.Button : EditCheckStyle.CheckBox; }
+            set { base.Appearance = value == EditCheckStyle.Button ? System.Windows.Forms.Appearance.Button : System.Windows.Forms.Appearance.Normal; }
         }
 
         public Color BackColorInternal

@@ -1,7 +1,8 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraComboEditor: a drop-down editor on the plain
 // WinForms ComboBox whose entries are the items of its ValueList (a data value each, shown by its
 // text). The ComboBox's own list mirrors the ValueList in its order; SelectedItem is the ValueListItem
-// chosen, and ValueChanged is raised when the choice or the typed text changes.
+// chosen, and ValueChanged is raised when the choice or the typed text changes, SelectionChanged when
+// the choice does.
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -12,13 +13,30 @@ namespace Infragistics.Win.UltraWinEditors
     {
         private bool mirroring;
 
+        private ValueList valueList;
+
         public UltraComboEditor()
         {
             ValueList = new ValueList();
-            ValueList.Changed += (sender, e) => MirrorItems();
         }
 
-        public ValueList ValueList { get; }
+        /// <summary>The entries; a list set here replaces them.</summary>
+        public ValueList ValueList
+        {
+            get { return valueList; }
+            set
+            {
+                if (valueList != null) valueList.Changed -= ValueListChanged;
+                valueList = value ?? new ValueList();
+                valueList.Changed += ValueListChanged;
+                MirrorItems();
+            }
+        }
+
+        private void ValueListChanged(object sender, EventArgs e)
+        {
+            MirrorItems();
+        }
 
         public new ValueListItemsCollection Items
         {
@@ -48,7 +66,15 @@ namespace Infragistics.Win.UltraWinEditors
 
         public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
 
+        /// <summary>Removes all entries (and so the choice).</summary>
+        public void Clear()
+        {
+            ValueList.ValueListItems.Clear();
+        }
+
         public event EventHandler ValueChanged;
+
+        public event EventHandler SelectionChanged;
 
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
@@ -56,6 +82,7 @@ namespace Infragistics.Win.UltraWinEditors
             if (!mirroring)
             {
                 ValueChanged?.Invoke(this, EventArgs.Empty);
+                SelectionChanged?.Invoke(this, EventArgs.Empty);
             }
         }
 

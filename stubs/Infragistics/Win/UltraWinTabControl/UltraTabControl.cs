@@ -1,7 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinTabControl.UltraTabControl: tabs shown as a row of plain WinForms
 // buttons along the top, one per visible tab, above a page area where the selected tab's page fills the
 // rest; the other pages are hidden. Clicking a tab's button, or setting SelectedTab, selects it and raises
-// SelectedTabChanged. The first visible tab is selected when none is (or the selected one is hidden or
+// SelectedTabChanged, unless a handler of SelectedTabChanging cancels. The first visible tab is selected when none is (or the selected one is hidden or
 // removed).
 using System.ComponentModel;
 using System.Drawing;
@@ -21,6 +21,13 @@ namespace Infragistics.Win.UltraWinTabControl
         }
 
         public event SelectedTabChangedEventHandler SelectedTabChanged;
+
+        public event SelectedTabChangingEventHandler SelectedTabChanging;
+
+        public NavigationStyle NavigationStyle { get; set; }
+
+        /// <summary>The images of the tabs; kept as set.</summary>
+        public ImageList ImageList { get; set; }
 
         public UltraTabsCollection Tabs { get; }
 
@@ -46,6 +53,13 @@ namespace Infragistics.Win.UltraWinTabControl
                 if (ReferenceEquals(value, selectedTab))
                 {
                     return;
+                }
+
+                if (value != null && SelectedTabChanging != null)
+                {
+                    var changing = new SelectedTabChangingEventArgs(value);
+                    SelectedTabChanging(this, changing);
+                    if (changing.Cancel) return;
                 }
 
                 UltraTab previous = selectedTab;

@@ -24,6 +24,37 @@ namespace Infragistics.Win.UltraWinToolTip
 
         public Control ContainingControl { get; set; }
 
+        public int AutoPopDelay
+        {
+            get { return toolTip.AutoPopDelay; }
+            set { toolTip.AutoPopDelay = value; }
+        }
+
+        public int InitialDelay
+        {
+            get { return toolTip.InitialDelay; }
+            set { toolTip.InitialDelay = value; }
+        }
+
+        /// <summary>Kept as set; the tips are drawn as the plain ToolTip draws them.</summary>
+        public ToolTipDisplayStyle DisplayStyle { get; set; }
+
+        public Appearance ToolTipTitleAppearance { get; set; } = new Appearance();
+
+        /// <summary>Shows a control's tip at once, at a point of the screen.</summary>
+        public void ShowToolTip(Control control, bool autoHide, System.Drawing.Point location)
+        {
+            UltraToolTipInfo info;
+            if (!infos.TryGetValue(control, out info) || info == null) return;
+            toolTip.ToolTipTitle = info.ToolTipTitle ?? string.Empty;
+            toolTip.Show(info.ShownText, control, control.PointToClient(location));
+        }
+
+        public void HideToolTip()
+        {
+            foreach (Control control in infos.Keys) toolTip.Hide(control);
+        }
+
         public void SetUltraToolTip(Control control, UltraToolTipInfo toolTipInfo)
         {
             infos[control] = toolTipInfo;

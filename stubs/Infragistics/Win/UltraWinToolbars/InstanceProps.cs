@@ -7,6 +7,9 @@ namespace Infragistics.Win.UltraWinToolbars
     {
         public string Caption { get; set; } = string.Empty;
 
+        /// <summary>The image this instance shows; kept as set.</summary>
+        public AppearancesSmall AppearancesSmall { get; } = new AppearancesSmall();
+
         /// <summary>A separator goes before this instance on its toolbar.</summary>
         public bool IsFirstInGroup { get; set; }
     }

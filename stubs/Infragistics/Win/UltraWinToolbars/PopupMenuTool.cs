@@ -1,6 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinToolbars.PopupMenuTool: a tool that opens a menu of tools,
 // shown as a plain ContextMenuStrip at the mouse; its items are the manager's tools of the keys it
-// holds, and a click on one raises the manager's ToolClick.
+// holds (a popup menu among them opens as a sub-menu), and a click on one raises the manager's ToolClick.
+// The manager's BeforeToolDropdown is raised first, so that a handler can fill the menu.
 using System.Drawing;
 using System.Windows.Forms;
 
@@ -15,24 +16,57 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public ToolsCollection Tools { get; }
 
+        /// <summary>How the menu shows its tools; kept as set.</summary>
+        public ToolbarSettings Settings { get; } = new ToolbarSettings();
+
+        public DropDownArrowStyle DropDownArrowStyle { get; set; }
+
         private ContextMenuStrip menu;
 
         public void ShowPopup()
         {
+            ShowPopup(Control.MousePosition);
+        }
+
+        internal void ShowPopup(Point location)
+        {
             ClosePopup();
+            Manager?.OnBeforeToolDropdown(this);
             menu = new ContextMenuStrip();
-            foreach (ToolBase item in Tools)
+            AddItems(menu.Items, this);
+            menu.Show(location);
+        }
+
+        /// <summary>Fills a drop-down with the menu's items, as it drops down.</summary>
+        internal void FillMenu(ToolStripItemCollection items)
+        {
+            Manager?.OnBeforeToolDropdown(this);
+            items.Clear();
+            AddItems(items, this);
+        }
+
+        private void AddItems(ToolStripItemCollection items, PopupMenuTool popup)
+        {
+            foreach (ToolBase item in popup.Tools)
             {
                 ToolBase tool = (Manager == null ? null : Manager.RootTool(item.Key)) ?? item;
+                if (item.InstanceProps.IsFirstInGroup && items.Count > 0) items.Add(new ToolStripSeparator());
                 var menuItem = new ToolStripMenuItem(tool.SharedProps.Caption, tool.SharedProps.AppearancesSmall.Appearance.Image as Image)
                 {
                     Enabled = tool.SharedProps.Enabled,
                     Visible = tool.SharedProps.Visible
                 };
-                menuItem.Click += (sender, e) => { if (Manager != null) Manager.OnToolClick(tool); };
-                menu.Items.Add(menuItem);
+                var subMenu = tool as PopupMenuTool;
+                if (subMenu != null && subMenu != popup)
+                {
+                    AddItems(menuItem.DropDownItems, subMenu);
+                }
+                else
+                {
+                    menuItem.Click += (sender, e) => { if (Manager != null) Manager.OnToolClick(tool); };
+                }
+                items.Add(menuItem);
             }
-            menu.Show(Control.MousePosition);
         }
 
         public void ClosePopup()

@@ -53,6 +53,22 @@ namespace Infragistics.Win.UltraWinToolbars
             foreach (string key in keys) tools.Add(new ButtonTool(key));
         }
 
+        /// <summary>Places the manager's tool of this key here.</summary>
+        public void AddTool(string key)
+        {
+            tools.Add(new ButtonTool(key));
+        }
+
+        public bool Exists(string key)
+        {
+            return tools.Exists(t => t.Key == key);
+        }
+
+        public void Clear()
+        {
+            tools.Clear();
+        }
+
         public IEnumerator<ToolBase> GetEnumerator()
         {
             return tools.GetEnumerator();

@@ -1,7 +1,8 @@
 // Stand-in for Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea: the strip along one side of a form where
 // the toolbars of its manager dock. Each area shows the toolbars docked at its side as a plain ToolStrip (laid out
 // top-down on the left and right): an item per tool instance, with the caption, image, enabled and visible state of
-// the manager's tool of that key, kept up to date as those change; a click raises the manager's ToolClick.
+// the manager's tool of that key, kept up to date as those change; a click raises the manager's ToolClick. A popup
+// menu tool shows as a split button: its button raises ToolClick, its arrow drops down its menu.
 using System;
 using System.Drawing;
 using System.Windows.Forms;
@@ -55,16 +56,27 @@ namespace Infragistics.Win.UltraWinToolbars
             strip.LayoutStyle = vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : ToolStripLayoutStyle.HorizontalStackWithOverflow;
             foreach (UltraToolbar toolbar in manager == null ? new ToolbarsCollection() : manager.Toolbars)
             {
-                if (toolbar.DockedPosition != dockedPosition) continue;
+                if (toolbar.DockedPosition != dockedPosition || !toolbar.Visible) continue;
                 foreach (ToolBase instance in toolbar.Tools)
                 {
                     ToolBase tool = manager.RootTool(instance.Key) ?? instance;
                     if (instance.InstanceProps.IsFirstInGroup && strip.Items.Count > 0) strip.Items.Add(new ToolStripSeparator());
-                    var item = new ToolStripButton { Tag = instance };
+                    var popup = tool as PopupMenuTool;
+                    ToolStripItem item = popup == null ? (ToolStripItem)new ToolStripButton { Tag = instance } : new ToolStripSplitButton { Tag = instance };
                     Show(item, instance, tool);
                     tool.SharedProps.Changed -= ToolChanged;
                     tool.SharedProps.Changed += ToolChanged;
-                    item.Click += (sender, e) => { manager.OnToolClick(tool); Show(item, instance, tool); };
+                    if (popup == null)
+                    {
+                        item.Click += (sender, e) => { manager.OnToolClick(tool); Show(item, instance, tool); };
+                    }
+                    else
+                    {
+                        var split = (ToolStripSplitButton)item;
+                        split.DropDownItems.Add(new ToolStripSeparator());
+                        split.ButtonClick += (sender, e) => { manager.OnToolClick(tool); Show(item, instance, tool); };
+                        split.DropDownOpening += (sender, e) => popup.FillMenu(split.DropDownItems);
+                    }
                     strip.Items.Add(item);
                 }
             }
@@ -72,7 +84,7 @@ namespace Infragistics.Win.UltraWinToolbars
             else Height = strip.Items.Count == 0 ? 0 : strip.PreferredSize.Height;
         }
 
-        private static void Show(ToolStripButton item, ToolBase instance, ToolBase tool)
+        private static void Show(ToolStripItem item, ToolBase instance, ToolBase tool)
         {
             item.Text = string.IsNullOrEmpty(instance.InstanceProps.Caption) ? tool.SharedProps.Caption : instance.InstanceProps.Caption;
             item.Image = tool.SharedProps.AppearancesSmall.Appearance.Image as Image;
@@ -80,7 +92,8 @@ namespace Infragistics.Win.UltraWinToolbars
             item.Enabled = tool.SharedProps.Enabled;
             item.Visible = tool.SharedProps.Visible;
             item.ToolTipText = tool.SharedProps.ToolTipText;
-            item.Checked = (tool as StateButtonTool)?.Checked ?? false;
+            var button = item as ToolStripButton;
+            if (button != null) button.Checked = (tool as StateButtonTool)?.Checked ?? false;
         }
 
         private void ToolChanged(object sender, EventArgs e)
@@ -90,7 +103,7 @@ namespace Infragistics.Win.UltraWinToolbars
                 var instance = item.Tag as ToolBase;
                 if (instance == null) continue;
                 ToolBase tool = manager.RootTool(instance.Key) ?? instance;
-                if (tool.SharedProps == sender) Show((ToolStripButton)item, instance, tool);
+                if (tool.SharedProps == sender) Show(item, instance, tool);
             }
         }
     }

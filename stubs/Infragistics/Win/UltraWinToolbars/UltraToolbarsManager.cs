@@ -2,7 +2,8 @@
 // form: all its tools (Tools) and the toolbars that place them (Toolbars). The captions, tags and
 // tooltips of the tools are kept as set; the toolbars show on the form in its dock areas
 // (UltraToolbarsDockArea, on plain ToolStrips), popup menus on a ContextMenuStrip, and a click on a
-// tool raises ToolClick with the manager's tool of that key.
+// tool raises ToolClick with the manager's tool of that key. A popup menu raises BeforeToolDropdown
+// before it drops down.
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -26,6 +27,10 @@ namespace Infragistics.Win.UltraWinToolbars
         public ToolbarsCollection Toolbars { get; }
 
         public event ToolClickEventHandler ToolClick;
+
+        public event BeforeToolDropdownEventHandler BeforeToolDropdown;
+
+        public OptionSetsCollection OptionSets { get; } = new OptionSetsCollection();
 
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
@@ -58,6 +63,18 @@ namespace Infragistics.Win.UltraWinToolbars
             }
 
             ToolClick?.Invoke(this, new ToolClickEventArgs(RootTool(tool.Key) ?? tool));
+        }
+
+        /// <summary>Drops down the menu of the popup menu tool of a key at a point of the screen.</summary>
+        public void ShowPopup(string key, System.Drawing.Point location, Control owner)
+        {
+            var popup = RootTool(key) as PopupMenuTool;
+            popup?.ShowPopup(location);
+        }
+
+        internal void OnBeforeToolDropdown(ToolBase tool)
+        {
+            BeforeToolDropdown?.Invoke(this, new BeforeToolDropdownEventArgs(RootTool(tool.Key) ?? tool));
         }
 
         void ISupportInitialize.BeginInit()

@@ -1,0 +1,14 @@
+// Stand-in for Infragistics.Win.ToolTipDisplayStyle: how a tooltip is drawn.
+
+namespace Infragistics.Win
+{
+    public enum ToolTipDisplayStyle
+    {
+        Default,
+        Standard,
+        BalloonTip,
+        Office2003,
+        Office2007,
+        Borderless
+    }
+}
