@@ -494,7 +494,7 @@ Public Class ACBatchMapping
     ' Levels run from 0 to GetMaxFolderLevel inclusive. Each level needs an entry in the assigned
     ' folder list, or AssignedACFolderClass throws.
     For level As Integer = 0 To maxLevel
-      Dim currentFolderDef As CscFolderDef = oProject.FolderByLevel(level)
+      Dim currentFolderDef As CscFolderDef = oProject.get_FolderByLevel(level)
       Dim folderClassName = Me.AssignedACFolderClass(level)
       Dim folderMapping = GetFolderMappingByFolderClassName(folderClassName)
       Dim displayText As String
@@ -526,7 +526,7 @@ Public Class ACBatchMapping
 
     For classIndex As Integer = 0 To oProject.ClassCount - 1
 
-      Dim currentClass As CscClass = oProject.ClassByIndex(classIndex)
+      Dim currentClass As CscClass = oProject.get_ClassByIndex(classIndex)
       Dim currentResultMapping As ACResultMapping = GetResultMappingByExtractionClass(currentClass.Name)
       Dim displayText As String
 
@@ -671,6 +671,17 @@ Public Class ACBatchMapping
     End If
 
   End Sub
+
+  ''' <summary>
+  ''' The capture version that the batch class was published with (as SetCaptureVersion wrote it): 7.0 to 7.4 give
+  ''' AC70, 7.5 and later AC75, 8 KC8, 9 KC9, 10 and later KC10; None where it is not written.
+  ''' </summary>
+  Public Function GetPublishCaptureVersion() As AscentInfo.AvailableCaptureVersion
+    Dim published As Version = Nothing
+    If Not Version.TryParse(InternalGetCSS(CSS_BC_CAPTUREVERSION), published) OrElse published.Major < 7 Then Return AscentInfo.AvailableCaptureVersion.None
+    If published.Major = 7 Then Return If(published.Minor < 5, AscentInfo.AvailableCaptureVersion.AC70, AscentInfo.AvailableCaptureVersion.AC75)
+    Return CType(Math.Min(published.Major - 6, AscentInfo.AvailableCaptureVersion.KC10), AscentInfo.AvailableCaptureVersion)
+  End Function
 
   Public Property CSS_BC_DISPLAYFIELDS() As String
     Get

@@ -2603,7 +2603,7 @@ namespace Galtarix.Cascade.Project
         CscContentTrainingType ContentTrainingType { get; }
 
         [DispId(368)]
-        object CorrectionSettings { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscCorrectionSettings CorrectionSettings { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(369)]
         CscCountrySettings CountrySettings { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2743,6 +2743,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(414)]
         int LanguagesCount { get; }
+
+        [DispId(415)]
+        bool FolderingEnabled { get; }
     }
 
     public partial class CscProjectClass
@@ -2793,7 +2796,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscContentTrainingType ContentTrainingType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(368)]
-        public virtual extern object CorrectionSettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscCorrectionSettings CorrectionSettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(369)]
         public virtual extern CscCountrySettings CountrySettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2933,6 +2936,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(414)]
         public virtual extern int LanguagesCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(415)]
+        public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscProjectLicensing

@@ -16,6 +16,7 @@ namespace Infragistics.Win.Misc
             Appearance = new Appearance();
         }
 
+        /// <summary>The button's own background colour.</summary>
         public Color BackColorInternal
         {
             get { return BackColor; }

@@ -37,14 +37,6 @@ namespace Infragistics.Win.UltraWinToolbars
             menu.Show(location);
         }
 
-        /// <summary>Fills a drop-down with the menu's items, as it drops down.</summary>
-        internal void FillMenu(ToolStripItemCollection items)
-        {
-            Manager?.OnBeforeToolDropdown(this);
-            items.Clear();
-            AddItems(items, this);
-        }
-
         private void AddItems(ToolStripItemCollection items, PopupMenuTool popup)
         {
             foreach (ToolBase item in popup.Tools)
