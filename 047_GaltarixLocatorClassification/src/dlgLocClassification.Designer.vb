@@ -13,11 +13,11 @@ Partial Class dlgLocClassification
 
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents CtlLocatorRegions1 As Galtarix.Locator.Classification.ctlLocatorRegions
+    Friend WithEvents CtlLocatorRegions1 As Galtarix.Locator.ctlLocatorRegions
     Friend WithEvents txtFilename As Infragistics.Win.UltraWinEditors.UltraTextEditor
     Friend WithEvents btnBrowse As Infragistics.Win.Misc.UltraButton
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents CtlLocatorTest1 As Galtarix.Locator.Classification.ctlLocatorTest
+    Friend WithEvents CtlLocatorTest1 As Galtarix.Locator.ctlLocatorTest
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents GroupBox1 As Infragistics.Win.Misc.UltraGroupBox
     Friend WithEvents chkAutoUpdate As Infragistics.Win.UltraWinEditors.UltraCheckEditor
@@ -34,7 +34,7 @@ Partial Class dlgLocClassification
     Friend WithEvents nudMinConfidence As Infragistics.Win.UltraWinEditors.UltraNumericEditor
     Friend WithEvents optResultMode As Infragistics.Win.UltraWinEditors.UltraOptionSet
     Friend WithEvents optClassificationMode As Infragistics.Win.UltraWinEditors.UltraOptionSet
-    Friend WithEvents TestButtons1 As Galtarix.Locator.Classification.TestButtons
+    Friend WithEvents TestButtons1 As Galtarix.Locator.TestButtons
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents gbConfidence As Infragistics.Win.Misc.UltraGroupBox
     Friend WithEvents gbResultMode As Infragistics.Win.Misc.UltraGroupBox
@@ -72,13 +72,13 @@ Partial Class dlgLocClassification
         Me.btnBrowse = New Infragistics.Win.Misc.UltraButton
         Me.txtFilename = New Infragistics.Win.UltraWinEditors.UltraTextEditor
         Me.UltraTabPageControl2 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-        Me.CtlLocatorRegions1 = New Galtarix.Locator.Classification.ctlLocatorRegions
+        Me.CtlLocatorRegions1 = New Galtarix.Locator.ctlLocatorRegions
         Me.UltraTabPageControl3 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-        Me.CtlLocatorTest1 = New Galtarix.Locator.Classification.ctlLocatorTest
+        Me.CtlLocatorTest1 = New Galtarix.Locator.ctlLocatorTest
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.tabClassificationLocator = New Infragistics.Win.UltraWinTabControl.UltraTabControl
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
-        Me.TestButtons1 = New Galtarix.Locator.Classification.TestButtons
+        Me.TestButtons1 = New Galtarix.Locator.TestButtons
         Me.UltraToolTipManager = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager(Me.components)
         Me.UltraTabPageControl1.SuspendLayout()
         CType(Me.gbConfidence, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -36,9 +36,9 @@ Public Class dlgLocClassification
     Public Event DialogLostFocus() Implements Galtarix.Locator.ILocatorDialog.DialogLostFocus
     Public Event DialogGotFocus() Implements Galtarix.Locator.ILocatorDialog.DialogGotFocus
     Public Event Modified() Implements Galtarix.Locator.ILocatorDialog.Modified
-    Public Event SubfieldsChanged() Implements Galtarix.Locator.ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldsChanged(ByVal sOldName As String, ByVal sNewName As String) Implements Galtarix.Locator.ILocatorDialog.SubfieldsChanged
     Public Event SubfieldDeleted(ByVal sDelSubfield As String) Implements Galtarix.Locator.ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter() Implements Galtarix.Locator.ILocatorDialog.ShowFormatter
+    Public Event ShowFormatter(ByVal sFormatterName As String) Implements Galtarix.Locator.ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal nHelpContextID As Integer) Implements Locator.ILocatorDialog.ShowHelp
 
 #End Region

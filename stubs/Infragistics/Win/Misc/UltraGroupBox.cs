@@ -1,6 +1,7 @@
 // Stand-in for Infragistics.Win.Misc.UltraGroupBox: a captioned frame around other controls, on the
 // plain WinForms GroupBox; the view style is kept but all styles draw as the GroupBox does.
 using System.ComponentModel;
+using System.Drawing;
 using System.Windows.Forms;
 
 namespace Infragistics.Win.Misc
@@ -10,6 +11,12 @@ namespace Infragistics.Win.Misc
         public GroupBoxViewStyle ViewStyle { get; set; }
 
         public bool SupportThemes { get; set; }
+
+        public Color BackColorInternal
+        {
+            get { return BackColor; }
+            set { BackColor = value; }
+        }
 
         void ISupportInitialize.BeginInit()
         {

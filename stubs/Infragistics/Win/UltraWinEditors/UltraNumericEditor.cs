@@ -1,6 +1,6 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraNumericEditor: a number editor on the plain WinForms
 // NumericUpDown (whole numbers between MinValue and MaxValue; Value, ValueChanged). The input mask, prompt
-// character and spin-button style are kept as set.
+// character and spin-button style are kept as set. The text shows a new value before ValueChanged is raised.
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -31,6 +31,12 @@ namespace Infragistics.Win.UltraWinEditors
         {
             get { return base.Value; }
             set { base.Value = Math.Max(Minimum, Math.Min(Maximum, Convert.ToDecimal(value))); }
+        }
+
+        protected override void OnValueChanged(EventArgs e)
+        {
+            UpdateEditText();
+            base.OnValueChanged(e);
         }
 
         public string MaskInput { get; set; }
