@@ -47,7 +47,7 @@ Public Class dlgVendorLoc
     ''' Each tab first writes its values into the locator; only then is the locator method assigned
     ''' back to the definition. Test and closing both depend on this running first.
     ''' </summary>
-    Public Sub SaveChanges()
+    Public Sub SaveChanges() Implements ILocatorDialog.SaveChanges
         CtlGeneral1.SaveData()
         CtlBanking1.SaveData()
         CtlPODatabase1.SaveData()
@@ -115,7 +115,7 @@ Public Class dlgVendorLoc
         SetViewer(oDocView)
 
         ' Set the caption and icon.
-        Me.Text = PropertyDlgCaption(oLocDef.LocatorMethod.DisplayName, oLocDef.Name)
+        Me.Text = LocatorExt.PropertyDlgCaption(oLocDef.LocatorMethod.DisplayName, oLocDef.Name)
         Me.Icon = System.Drawing.Icon.FromHandle(oLocDef.LocatorMethod.DisplayIcon(True))
 
         'Restore visual settings from registry
@@ -238,11 +238,11 @@ Public Class dlgVendorLoc
 
     Public Event Modified() Implements ILocatorDialog.Modified
 
-    Public Event SubfieldsChanged() Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldsChanged(ByVal OldName As String, ByVal NewName As String) Implements ILocatorDialog.SubfieldsChanged
 
-    Public Event SubfieldDeleted() Implements ILocatorDialog.SubfieldDeleted
+    Public Event SubfieldDeleted(ByVal SubfieldName As String) Implements ILocatorDialog.SubfieldDeleted
 
-    Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+    Public Event ShowFormatter(ByVal FormatterName As String) Implements ILocatorDialog.ShowFormatter
 
     Public Event ShowHelp(ByVal WhatHelpId As Integer) Implements ILocatorDialog.ShowHelp
 
@@ -295,7 +295,7 @@ Public Class dlgVendorLoc
 
 #Region "Language"
 
-    Private Sub dlgVendorLoc_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub dlgVendorLoc_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         ' These captions replace the tab texts applied from the designer resources.
         Me.tabVendor.Tabs(TAB_GENERAL).Text() = My.Resources.dlgVendorLoc_lng.TabGeneral
         Me.tabVendor.Tabs(TAB_PODATABASE).Text() = My.Resources.dlgVendorLoc_lng.TabPO

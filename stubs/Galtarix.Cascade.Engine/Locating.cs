@@ -1,5 +1,5 @@
 // Stand-in for the native document engine: locating with a locator definition. A definition keeps the locator method
-// assigned to it. A class locates with its definition at an index: the document gets the definition's locator field
+// assigned to it, and its field type is the one that method requires. A class locates with its definition at an index: the document gets the definition's locator field
 // (made where it has none), and the field's alternatives are the values that the locator finds, where its method is
 // one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
 // the word's text, place and page. What the native engine's own locators compute is not computed: those find nothing.
@@ -20,6 +20,9 @@ namespace Galtarix.Cascade.Engine
         public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod, object force) => Set("LocatorMethod", pLocatorMethod);
 
         public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod) => Set("LocatorMethod", pLocatorMethod);
+
+        public override CscExtractionFieldType FieldType =>
+            Values.ContainsKey("FieldType") || !Values.ContainsKey("LocatorMethod") ? base.FieldType : (CscExtractionFieldType)(int)LocatorMethod.RequiredFieldType;
     }
 
     internal partial class CscClassClass

@@ -21,6 +21,16 @@ Friend Module DialogHost
         Return locator
     End Function
 
+    ''' <summary>Another locator of the class, before the ones added after it.</summary>
+    Friend Function AddLocator(ByVal invoice As CscClass, ByVal name As String, ByVal method As ICscExtractionMethod) As CscLocatorDef
+        Dim added As New CscLocatorDefClass()
+        added.Name = name
+        invoice.Locators.Add(added)
+        Dim locator As CscLocatorDef = invoice.Locators.ItemByName(name)
+        locator.AssignLocatorMethod(method)
+        Return locator
+    End Function
+
     ''' <summary>The host window and the registry key of its settings, as the designer hands them to the dialogs (modInfo).</summary>
     Friend Function Host() As Mock(Of IApplicationWindow)
         Dim window As New Mock(Of IApplicationWindow)()

@@ -9,6 +9,7 @@ namespace Infragistics.Win
         BalloonTip,
         Office2003,
         Office2007,
-        Borderless
+        Borderless,
+        WindowsVista
     }
 }

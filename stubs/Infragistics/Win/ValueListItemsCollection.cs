@@ -56,6 +56,12 @@ namespace Infragistics.Win
             ValueList.OnItemChanged();
         }
 
+        public void Remove(ValueListItem item)
+        {
+            items.Remove(item);
+            ValueList.OnItemChanged();
+        }
+
         public void Clear()
         {
             foreach (ValueListItem item in items)

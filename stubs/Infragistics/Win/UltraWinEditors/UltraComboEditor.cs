@@ -66,6 +66,32 @@ namespace Infragistics.Win.UltraWinEditors
 
         public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
 
+        /// <summary>Whether the text is the text of one of the entries.</summary>
+        public bool IsItemInList
+        {
+            get
+            {
+                foreach (ValueListItem item in ValueList.ValueListItems)
+                {
+                    if (item.DisplayText == Text) return true;
+                }
+
+                return false;
+            }
+        }
+
+        /// <summary>Kept as set; the text that is typed stays as typed.</summary>
+        public bool LimitToList { get; set; }
+
+        public int DropDownListWidth
+        {
+            get { return DropDownWidth; }
+            set { if (value > 0) DropDownWidth = value; }
+        }
+
+        /// <summary>Kept as set.</summary>
+        public DefaultableBoolean ShowOverflowIndicator { get; set; }
+
         /// <summary>Removes all entries (and so the choice).</summary>
         public void Clear()
         {

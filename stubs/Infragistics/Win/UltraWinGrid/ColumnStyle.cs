@@ -11,6 +11,7 @@ namespace Infragistics.Win.UltraWinGrid
         EditButton,
         Date,
         DateTime,
-        DropDown
+        DropDown,
+        DropDownValidate
     }
 }

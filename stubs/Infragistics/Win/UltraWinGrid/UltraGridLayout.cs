@@ -46,6 +46,9 @@ namespace Infragistics.Win.UltraWinGrid
 
         public int MaxRowScrollRegions { get; set; }
 
+        /// <summary>How the grid shows the room below its last row; kept as set.</summary>
+        public EmptyRowSettings EmptyRowSettings { get; } = new EmptyRowSettings();
+
         public UltraGridOverride Override { get; }
 
         public ScrollBounds ScrollBounds { get; set; }

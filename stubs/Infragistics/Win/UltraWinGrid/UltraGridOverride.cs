@@ -71,5 +71,11 @@ namespace Infragistics.Win.UltraWinGrid
         public UIElementBorderStyle BorderStyleRow { get; set; }
 
         public CellClickAction CellClickAction { get; set; }
+
+        public AllowColSizing AllowColSizing { get; set; }
+
+        public RowSizing RowSizing { get; set; }
+
+        public RowSizingArea RowSizingArea { get; set; }
     }
 }

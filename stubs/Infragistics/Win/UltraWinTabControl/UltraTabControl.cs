@@ -26,6 +26,9 @@ namespace Infragistics.Win.UltraWinTabControl
 
         public NavigationStyle NavigationStyle { get; set; }
 
+        /// <summary>The room around a tab's page; kept as set.</summary>
+        public Margins TabPageMargins { get; } = new Margins();
+
         /// <summary>The images of the tabs; kept as set.</summary>
         public ImageList ImageList { get; set; }
 

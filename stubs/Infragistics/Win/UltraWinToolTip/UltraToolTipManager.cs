@@ -24,6 +24,13 @@ namespace Infragistics.Win.UltraWinToolTip
 
         public Control ContainingControl { get; set; }
 
+        /// <summary>A disabled manager shows no tips.</summary>
+        public bool Enabled
+        {
+            get { return toolTip.Active; }
+            set { toolTip.Active = value; }
+        }
+
         public int AutoPopDelay
         {
             get { return toolTip.AutoPopDelay; }
