@@ -809,6 +809,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(70)]
         CscSQLDataTable SQLTable { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        /// <summary>The version of the search engine that the database was built for.</summary>
+        [DispId(71)]
+        CscCareVersion CareVersion { get; }
     }
 
     public partial class CscDatabaseClass
@@ -836,6 +840,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(70)]
         public virtual extern CscSQLDataTable SQLTable { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(71)]
+        public virtual extern CscCareVersion CareVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscDatabaseResItem

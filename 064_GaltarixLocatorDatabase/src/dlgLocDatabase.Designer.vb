@@ -16,8 +16,8 @@ Partial Class dlgLocDatabase
 
     Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
     Friend WithEvents CtlDBLocatorProp1 As Galtarix.Locator.Database.ctlDBLocatorProp
-    Friend WithEvents CtlLocatorRegions1 As Galtarix.Locator.Database.ctlLocatorRegions
-    Friend WithEvents CtlLocatorTest1 As Galtarix.Locator.Database.ctlLocatorTest
+    Friend WithEvents CtlLocatorRegions1 As Galtarix.Locator.ctlLocatorRegions
+    Friend WithEvents CtlLocatorTest1 As Galtarix.Locator.ctlLocatorTest
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents CtlDBLocFieldProp1 As Galtarix.Locator.Database.ctlDBLocFieldProp
     Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
@@ -47,14 +47,14 @@ Partial Class dlgLocDatabase
         Me.UltraTabPageControl5 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.CtlDBLocSubsets = New Galtarix.Locator.Database.ctlDBLocSubsets()
         Me.UltraTabPageControl3 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
-        Me.CtlLocatorRegions1 = New Galtarix.Locator.Database.ctlLocatorRegions()
+        Me.CtlLocatorRegions1 = New Galtarix.Locator.ctlLocatorRegions()
         Me.UltraTabPageControl4 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
-        Me.CtlLocatorTest1 = New Galtarix.Locator.Database.ctlLocatorTest()
+        Me.CtlLocatorTest1 = New Galtarix.Locator.ctlLocatorTest()
         Me.ErrorProvider1 = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.tabDatabaseLocator = New Infragistics.Win.UltraWinTabControl.UltraTabControl()
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage()
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
-        Me.TestButtons1 = New Galtarix.Locator.Database.TestButtons()
+        Me.TestButtons1 = New Galtarix.Locator.TestButtons()
         Me.UltraTabPageControl1.SuspendLayout()
         Me.UltraTabPageControl2.SuspendLayout()
         Me.UltraTabPageControl5.SuspendLayout()

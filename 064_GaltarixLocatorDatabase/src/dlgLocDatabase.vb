@@ -31,9 +31,9 @@ Public Class dlgLocDatabase
     Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
     Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
     Public Event Modified() Implements ILocatorDialog.Modified
-    Public Event SubfieldsChanged() Implements ILocatorDialog.SubfieldsChanged
-    Public Event SubfieldDeleted(ByVal szLocatorName As String, ByVal cscFieldDef As CscFieldDef) Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter(ByVal lHandle As Integer, ByVal lMode As Integer, ByVal bEnableEdit As Boolean) Implements ILocatorDialog.ShowFormatter
+    Public Event SubfieldsChanged(ByVal oldSubfieldName As String, ByVal newSubfieldName As String) Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldDeleted(ByVal szLocatorName As String) Implements ILocatorDialog.SubfieldDeleted
+    Public Event ShowFormatter(ByVal formatterName As String) Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal lContextID As Integer) Implements ILocatorDialog.ShowHelp
 
 #End Region
@@ -95,8 +95,8 @@ Public Class dlgLocDatabase
         Me.Icon = System.Drawing.Icon.FromHandle(cscLocatorDef.LocatorMethod.DisplayIcon(True))
         ' The current designer size is the default, so the first opening keeps it. FormClosing
         ' writes the values back.
-        Dim newHeight = CType(Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString()), Integer)
-        Dim newWidth = CType(Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString()), Integer)
+        Dim newHeight = CType(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString()), Integer)
+        Dim newWidth = CType(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString()), Integer)
         If Me.Height <> newHeight Then
             Me.Height = newHeight
         End If
@@ -225,7 +225,7 @@ Public Class dlgLocDatabase
     ''' <summary>
     ''' The child controls are disposed explicitly before the base close handling.
     ''' </summary>
-    Protected Overrides Sub OnClosed(ByVal e As EventArgs)
+    Protected Overrides Sub OnClosed(ByVal e As System.EventArgs)
         CtlDBLocFieldProp1.Dispose()
         CtlDBLocSubsets.Dispose()
         CtlDBLocatorProp1.Dispose()
@@ -270,13 +270,13 @@ Public Class dlgLocDatabase
 
 #Region "Event Handlers: Form"
 
-    Private Sub dlgLocDatabase_Deactivate(ByVal sender As Object, ByVal e As EventArgs) _
+    Private Sub dlgLocDatabase_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles Me.Deactivate
 
         RaiseEvent DialogLostFocus()
     End Sub
 
-    Private Sub dlgLocDatabase_Activated(ByVal sender As Object, ByVal e As EventArgs) _
+    Private Sub dlgLocDatabase_Activated(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles Me.Activated
 
         RaiseEvent DialogGotFocus()
@@ -426,8 +426,8 @@ Public Class dlgLocDatabase
     End Sub
 
     Private Sub dlgLocDatabase_FormClosing(ByVal sender As System.Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString())
-        Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString())
+        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString())
+        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString())
     End Sub
 
     ''' <summary>

@@ -404,6 +404,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int FieldCount { get { return Get<int>("FieldCount"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual global::Galtarix.Cascade.Project.CscSQLDataTable SQLTable { get { return Child<global::Galtarix.Cascade.Project.CscSQLDataTable>("SQLTable", () => new CscSQLDataTableClass()); } }
+        public virtual global::Galtarix.Cascade.Project.CscCareVersion CareVersion { get { return Get<global::Galtarix.Cascade.Project.CscCareVersion>("CareVersion"); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual void GetSubstitutionPair(int Index, ref string pSearchText, out string pReplaceText) { pReplaceText = default(string); var args = new object[] { Index, pSearchText, pReplaceText }; Call("GetSubstitutionPair", args); pSearchText = Out<string>(args[1]); pReplaceText = Out<string>(args[2]); }
         public virtual void UpdateSubstitutionPair(int Index, string SearchText, string ReplaceText) { var args = new object[] { Index, SearchText, ReplaceText }; Call("UpdateSubstitutionPair", args); }

@@ -1,6 +1,6 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraNumericEditor: a number editor on the plain WinForms
 // NumericUpDown (whole numbers between MinValue and MaxValue; Value, ValueChanged). The input mask, prompt
-// character and spin-button style are kept as set. The text shows a new value before ValueChanged is raised.
+// character and spin-button style are kept as set; a Double or Decimal editor shows two decimal places. The text shows a new value before ValueChanged is raised.
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -38,6 +38,14 @@ namespace Infragistics.Win.UltraWinEditors
             UpdateEditText();
             base.OnValueChanged(e);
         }
+
+        public NumericType NumericType
+        {
+            get { return numericType; }
+            set { numericType = value; DecimalPlaces = value == NumericType.Double || value == NumericType.Decimal ? 2 : 0; }
+        }
+
+        private NumericType numericType;
 
         public string MaskInput { get; set; }
 

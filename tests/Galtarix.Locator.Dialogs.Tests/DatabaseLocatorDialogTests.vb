@@ -1,0 +1,55 @@
+Imports Galtarix.Cascade.DBLoc
+Imports Galtarix.Cascade.Project
+Imports Galtarix.Locator.Database
+
+Public Class DatabaseLocatorDialogTests
+
+    ''' <summary>A project (read from a file of the engine stand-in) with a database "Vendors" and a database locator.</summary>
+    Private Shared Function Started(ByRef locator As CscLocatorDef) As dlgLocDatabase
+        Dim project As CscProject = New CscProjectClass()
+        project.LoadFromString("<GaltarixEngineStandIn><object type=""CscProjectClass"" id=""1""><value name=""Databases"" type=""CscDatabasesClass"" id=""2"">" &
+                               "<item type=""CscDatabaseClass"" id=""3""><value name=""Name"" type=""String"">Vendors</value></item></value></object></GaltarixEngineStandIn>")
+        Dim invoice As CscClass = project.AddClass("Invoice", "")
+        locator = AddLocator(invoice, "VendorRecord", New CscDatabaseLocatorClass())
+        Host()
+        Dim dialog As New dlgLocDatabase()
+        dialog.Start(project, invoice, New List(Of String)(), locator, Viewer().Object, Nothing)
+        Return dialog
+    End Function
+
+    <Fact>
+    Public Sub Start_KeepsTheChosenDatabaseAndTheConfidenceWhenSaved_AConfidenceOutOfRangeIsRefused()
+        Dim locator As CscLocatorDef = Nothing
+        Using dialog = Started(locator)
+            Dim databases = Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "comboboxDatabaseForLocator")
+            Assert.Equal({"<none>", "Vendors"}, databases.Items.Cast(Of Infragistics.Win.ValueListItem)().Select(Function(i) i.DisplayText).ToArray())
+            databases.SelectedIndex = 1
+            Dim kept = DirectCast(locator.LocatorMethod, CscDatabaseLocator)
+            Assert.Equal("Vendors", kept.DatabaseName)
+
+            Dim confidence = Find(Of Infragistics.Win.UltraWinEditors.UltraTextEditor)(dialog, "txtMinConf")
+            Dim errors = DirectCast(Find(Of Control)(dialog, "CtlDBLocatorProp1").GetType().GetField("_ErrorProvider1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Find(Of Control)(dialog, "CtlDBLocatorProp1")), ErrorProvider)
+            confidence.Text = "150"
+            Assert.Equal("Enter a confidence between 0 and 100.", errors.GetError(confidence))
+            confidence.Text = "75"
+            Assert.Equal("", errors.GetError(confidence))
+            Assert.Equal(0.0, kept.MinConfidence)
+            dialog.SaveChanges()
+            Assert.Equal(0.75, kept.MinConfidence, 6)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Test_LocatesAndShowsTheResults()
+        Dim locator As CscLocatorDef = Nothing
+        Using dialog = Started(locator)
+            Dim document = TextDocument("Galtarix Supplies Ltd")
+            dialog.SetDocNode(NodeOf(document), False)
+            Find(Of Button)(dialog, "_testButton").PerformClick()
+            ' Searching the database is the native engine's work: the locator's result is there, empty.
+            Assert.True(document.Locators.Exists("VendorRecord"))
+            Assert.Equal(0, Find(Of Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)(dialog, "Tree_Alternatives").ListCount)
+        End Using
+    End Sub
+
+End Class
