@@ -139,8 +139,8 @@ Public Class dlgLocAddress
         Me.Icon = Drawing.Icon.FromHandle(oLocDef.LocatorMethod.DisplayIcon(True))
 
         ' The current size is the default, so with no saved value the designer size is kept.
-        iHeigth = CInt(Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString))
-        iWidth = CInt(Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString))
+        iHeigth = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString))
+        iWidth = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString))
 
         ' set Height
         If (Me.Height <> iHeigth) Then
@@ -206,8 +206,8 @@ Public Class dlgLocAddress
     ''' Stores the size that Start reads back the next time the dialog opens.
     ''' </summary>
     Private Sub dlgLocAddress_FormClosing (sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Call Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString)
-        Call Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString)
+        Call Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString)
+        Call Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString)
     End Sub
 
     Private Sub dlgLocAddress_KeyDown (sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown

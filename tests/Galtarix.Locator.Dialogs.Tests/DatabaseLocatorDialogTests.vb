@@ -6,9 +6,7 @@ Public Class DatabaseLocatorDialogTests
 
     ''' <summary>A project (read from a file of the engine stand-in) with a database "Vendors" and a database locator.</summary>
     Private Shared Function Started(ByRef locator As CscLocatorDef) As dlgLocDatabase
-        Dim project As CscProject = New CscProjectClass()
-        project.LoadFromString("<GaltarixEngineStandIn><object type=""CscProjectClass"" id=""1""><value name=""Databases"" type=""CscDatabasesClass"" id=""2"">" &
-                               "<item type=""CscDatabaseClass"" id=""3""><value name=""Name"" type=""String"">Vendors</value></item></value></object></GaltarixEngineStandIn>")
+        Dim project As CscProject = ProjectWithDatabase("Vendors")
         Dim invoice As CscClass = project.AddClass("Invoice", "")
         locator = AddLocator(invoice, "VendorRecord", New CscDatabaseLocatorClass())
         Host()

@@ -21,6 +21,14 @@ Friend Module DialogHost
         Return locator
     End Function
 
+    ''' <summary>A project read from a file of the engine stand-in that holds one database of this name.</summary>
+    Friend Function ProjectWithDatabase(ByVal name As String) As CscProject
+        Dim project As CscProject = New CscProjectClass()
+        project.LoadFromString("<GaltarixEngineStandIn><object type=""CscProjectClass"" id=""1""><value name=""Databases"" type=""CscDatabasesClass"" id=""2"">" &
+                               "<item type=""CscDatabaseClass"" id=""3""><value name=""Name"" type=""String"">" & name & "</value></item></value></object></GaltarixEngineStandIn>")
+        Return project
+    End Function
+
     ''' <summary>Another locator of the class, before the ones added after it.</summary>
     Friend Function AddLocator(ByVal invoice As CscClass, ByVal name As String, ByVal method As ICscExtractionMethod) As CscLocatorDef
         Dim added As New CscLocatorDefClass()

@@ -43,6 +43,9 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public bool UseLargeImagesOnToolbar { get; set; }
 
+        /// <summary>The type of the form or control that holds the dock areas; kept as set.</summary>
+        public System.Type DockWithinContainerBaseType { get; set; }
+
         /// <summary>The form or control whose dock areas show the toolbars.</summary>
         public Control DockWithinContainer { get; set; }
 
