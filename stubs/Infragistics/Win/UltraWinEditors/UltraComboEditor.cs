@@ -13,13 +13,30 @@ namespace Infragistics.Win.UltraWinEditors
     {
         private bool mirroring;
 
+        private ValueList valueList;
+
         public UltraComboEditor()
         {
             ValueList = new ValueList();
-            ValueList.Changed += (sender, e) => MirrorItems();
         }
 
-        public ValueList ValueList { get; }
+        /// <summary>The entries; a list set here replaces them.</summary>
+        public ValueList ValueList
+        {
+            get { return valueList; }
+            set
+            {
+                if (valueList != null) valueList.Changed -= ValueListChanged;
+                valueList = value ?? new ValueList();
+                valueList.Changed += ValueListChanged;
+                MirrorItems();
+            }
+        }
+
+        private void ValueListChanged(object sender, EventArgs e)
+        {
+            MirrorItems();
+        }
 
         public new ValueListItemsCollection Items
         {
@@ -48,6 +65,32 @@ namespace Infragistics.Win.UltraWinEditors
         public new AutoCompleteMode AutoCompleteMode { get; set; }
 
         public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
+
+        /// <summary>Whether the text is the text of one of the entries.</summary>
+        public bool IsItemInList
+        {
+            get
+            {
+                foreach (ValueListItem item in ValueList.ValueListItems)
+                {
+                    if (item.DisplayText == Text) return true;
+                }
+
+                return false;
+            }
+        }
+
+        /// <summary>Kept as set; the text that is typed stays as typed.</summary>
+        public bool LimitToList { get; set; }
+
+        public int DropDownListWidth
+        {
+            get { return DropDownWidth; }
+            set { if (value > 0) DropDownWidth = value; }
+        }
+
+        /// <summary>Kept as set.</summary>
+        public DefaultableBoolean ShowOverflowIndicator { get; set; }
 
         /// <summary>Removes all entries (and so the choice).</summary>
         public void Clear()

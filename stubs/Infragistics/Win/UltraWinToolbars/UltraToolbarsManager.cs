@@ -2,7 +2,8 @@
 // form: all its tools (Tools) and the toolbars that place them (Toolbars). The captions, tags and
 // tooltips of the tools are kept as set; the toolbars show on the form in its dock areas
 // (UltraToolbarsDockArea, on plain ToolStrips), popup menus on a ContextMenuStrip, and a click on a
-// tool raises ToolClick with the manager's tool of that key.
+// tool raises ToolClick with the manager's tool of that key. A popup menu raises BeforeToolDropdown
+// before it drops down.
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -32,6 +33,9 @@ namespace Infragistics.Win.UltraWinToolbars
         /// not customized), so it is never raised.
         /// </summary>
         public event BeforeDisplayCustomizeDialogEventHandler BeforeDisplayCustomizeDialog;
+        public event BeforeToolDropdownEventHandler BeforeToolDropdown;
+
+        public OptionSetsCollection OptionSets { get; } = new OptionSetsCollection();
 
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
@@ -44,11 +48,11 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public bool UseLargeImagesOnToolbar { get; set; }
 
+        /// <summary>The type of the form or control that holds the dock areas; kept as set.</summary>
+        public System.Type DockWithinContainerBaseType { get; set; }
+
         /// <summary>The form or control whose dock areas show the toolbars.</summary>
         public Control DockWithinContainer { get; set; }
-
-        /// <summary>The designer's base type of DockWithinContainer (kept as set).</summary>
-        public System.Type DockWithinContainerBaseType { get; set; }
 
         /// <summary>The manager's own tool of a key (the one whose SharedProps its instances show), or null.</summary>
         internal ToolBase RootTool(string key)
@@ -67,6 +71,18 @@ namespace Infragistics.Win.UltraWinToolbars
             }
 
             ToolClick?.Invoke(this, new ToolClickEventArgs(RootTool(tool.Key) ?? tool));
+        }
+
+        /// <summary>Drops down the menu of the popup menu tool of a key at a point of the screen.</summary>
+        public void ShowPopup(string key, System.Drawing.Point location, Control owner)
+        {
+            var popup = RootTool(key) as PopupMenuTool;
+            popup?.ShowPopup(location);
+        }
+
+        internal void OnBeforeToolDropdown(ToolBase tool)
+        {
+            BeforeToolDropdown?.Invoke(this, new BeforeToolDropdownEventArgs(RootTool(tool.Key) ?? tool));
         }
 
         void ISupportInitialize.BeginInit()
