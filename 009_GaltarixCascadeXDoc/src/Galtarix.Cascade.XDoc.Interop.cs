@@ -236,7 +236,8 @@ namespace Galtarix.Cascade.XDoc {
         CscExtractionFT_Table = CscFieldTypeTable,
         CscExtractionFT_Field = CscFieldTypeSimpleField,
         CscExtractionFT_Document = eDocumentField,
-        CscExtractionFT_Word = 9
+        CscExtractionFT_Word = 9,
+        CscExtractionFieldTypeAll = 10
     }
     
     public enum CscExtractionSubFieldType {

@@ -130,6 +130,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         bool ColumnIsSearchField([In] int Index);
+
+        [DispId(40)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
     }
 
     public partial class CscAssociativeSearchDatabaseClass
@@ -170,6 +174,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool ColumnIsSearchField([In] int Index);
+
+        [DispId(40), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
     }
 
     public partial interface ICscClass
@@ -809,6 +817,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(70)]
         CscSQLDataTable SQLTable { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(71)]
+        string FieldName([In] int Index);
+
+        [DispId(72)]
+        CscAssociativeSearchDatabase AssociativeSearch { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscDatabaseClass
@@ -836,6 +850,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(70)]
         public virtual extern CscSQLDataTable SQLTable { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(72)]
+        public virtual extern CscAssociativeSearchDatabase AssociativeSearch { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscDatabaseResItem
@@ -1565,10 +1585,10 @@ namespace Galtarix.Cascade.Project
         void CreateDefaultLayout();
 
         [DispId(5)]
-        object DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(6)]
-        object DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -1613,10 +1633,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern void CreateDefaultLayout();
 
         [DispId(5)]
-        public virtual extern object DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(6)]
-        public virtual extern object DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -2147,6 +2167,9 @@ namespace Galtarix.Cascade.Project
         /// <summary>The COM property SubFieldName(Index), as an indexer under its own name.</summary>
         [DispId(1008), IndexerName("SubFieldName")]
         string this[[In] int Index] { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(200)]
+        CscLocatorDef Self { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscLocatorDefClass
@@ -2180,6 +2203,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1008), IndexerName("SubFieldName")]
         public virtual extern string this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(200)]
+        public virtual extern CscLocatorDef Self { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscLocatorDefs
@@ -2739,6 +2765,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(415)]
         bool FolderingEnabled { get; }
+
+        [DispId(400)]
+        string ActiveLanguage { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial class CscProjectClass
@@ -2932,6 +2961,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(415)]
         public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(400)]
+        public virtual extern string ActiveLanguage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial interface ICscProjectLicensing
@@ -3527,7 +3559,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscTableModel
     {
         [DispId(1000)]
-        ICscModelColumns ModelColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
+        CscModelColumns ModelColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(1001)]
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3536,7 +3568,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscTableModelClass
     {
         [DispId(1000)]
-        public virtual extern ICscModelColumns ModelColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        public virtual extern CscModelColumns ModelColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(1001)]
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3775,7 +3807,7 @@ namespace Galtarix.Cascade.Project
         bool ShowResultsByStep { get; [param: In] set; }
 
         [DispId(75)]
-        int TabIndex { get; }
+        int TabIndex { get; [param: In] set; }
 
         [DispId(76)]
         string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3883,7 +3915,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool ShowResultsByStep { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(75)]
-        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(76)]
         public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3995,7 +4027,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscValidationField
     {
         [DispId(17)]
-        int Anchoring { get; }
+        int Anchoring { get; [param: In] set; }
 
         [DispId(18)]
         int BottomGap { get; [param: In] set; }
@@ -4046,7 +4078,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscValidationFieldClass
     {
         [DispId(17)]
-        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(18)]
         public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4235,7 +4267,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscValidationForm
     {
         [DispId(1)]
-        int ActiveTabIndex { get; }
+        int ActiveTabIndex { get; [param: In] set; }
 
         [DispId(2)]
         bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -4253,10 +4285,10 @@ namespace Galtarix.Cascade.Project
         void CreateDefaultLayout2();
 
         [DispId(7)]
-        object DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(8)]
-        object DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(9)]
         bool DetailedFieldStatus { get; [param: In] set; }
@@ -4280,7 +4312,7 @@ namespace Galtarix.Cascade.Project
         string SelectionPaneCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(16)]
-        object SelectionPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscLocalizations SelectionPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(17)]
         int SelectionPaneDocking { get; [param: In] set; }
@@ -4289,7 +4321,7 @@ namespace Galtarix.Cascade.Project
         bool SelectionPaneVisible { get; [param: In] set; }
 
         [DispId(19)]
-        object SeparatorStyle { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        CscFolderFieldsValidationSeparatorStyle SeparatorStyle { get; [param: In] set; }
 
         [DispId(20)]
         bool ShowTabHeaderFieldDetails { get; [param: In] set; }
@@ -4316,7 +4348,7 @@ namespace Galtarix.Cascade.Project
         string ViewerPaneCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(28)]
-        object ViewerPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscLocalizations ViewerPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(29)]
         int ViewerPaneDocking { get; [param: In] set; }
@@ -4328,7 +4360,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscValidationFormClass
     {
         [DispId(1)]
-        public virtual extern int ActiveTabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int ActiveTabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -4346,10 +4378,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern void CreateDefaultLayout2();
 
         [DispId(7)]
-        public virtual extern object DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(8)]
-        public virtual extern object DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(9)]
         public virtual extern bool DetailedFieldStatus { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4373,7 +4405,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string SelectionPaneCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(16)]
-        public virtual extern object SelectionPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscLocalizations SelectionPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(17)]
         public virtual extern int SelectionPaneDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4382,7 +4414,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool SelectionPaneVisible { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(19)]
-        public virtual extern object SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern CscFolderFieldsValidationSeparatorStyle SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(20)]
         public virtual extern bool ShowTabHeaderFieldDetails { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4409,7 +4441,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string ViewerPaneCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(28)]
-        public virtual extern object ViewerPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscLocalizations ViewerPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(29)]
         public virtual extern int ViewerPaneDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4476,6 +4508,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(19)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations TextLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationGroupClass
@@ -4536,6 +4571,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(19)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations TextLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationGroups
@@ -4615,6 +4653,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations TextLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationLabelClass
@@ -4654,6 +4695,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations TextLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationLabels
@@ -4988,7 +5032,7 @@ namespace Galtarix.Cascade.Project
         int RightGap { get; [param: In] set; }
 
         [DispId(10)]
-        int TabIndex { get; }
+        int TabIndex { get; [param: In] set; }
 
         [DispId(11)]
         string TableModelName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -5007,6 +5051,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(16)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations CaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationTableClass
@@ -5039,7 +5086,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(10)]
-        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(11)]
         public virtual extern string TableModelName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -5058,6 +5105,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(16)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations CaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationTableColumn
@@ -5226,6 +5276,9 @@ namespace Galtarix.Cascade.Project
         [DispId(6)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscValidationViewer ItemByIndex([In] int Index);
+
+        [DispId(40)]
+        bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial class CscValidationViewersClass
@@ -5236,6 +5289,10 @@ namespace Galtarix.Cascade.Project
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscValidationViewer ItemByIndex([In] int Index);
+
+        [DispId(40)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial interface ICscVerificationField

@@ -37,6 +37,14 @@ Partial Public Class DesignerPanel
         cmTab = 3
     End Enum
 
+    ''' <summary>
+    ''' The inner panel of a group surrounds the group's items; its items snap to the designer's
+    ''' default grid until the group passes on the designer's own grid size.
+    ''' </summary>
+    Public Enum enumGroupType
+        SURROUNDS = 8
+    End Enum
+
 #End Region
 
 #Region " Events "

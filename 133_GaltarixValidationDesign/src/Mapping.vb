@@ -216,7 +216,7 @@ Public Class Mapping
             For i = 0 To _button.GetValidationButton().MappingCount() - 1
                 Dim oMapping = New DbLookup.Mapping
                 Dim sDest As String = String.Empty
-                _button.GetValidationButton().GetMapping(i, oMapping.Source, sDest, oMapping.QueryField)
+                _button.GetValidationButton().GetMapping(i, oMapping.Source, sDest, oMapping.EnabledForImmediateSearch)
                 oMapping.Destination.Init(sDest)
                 ' Add throws on a duplicate destination. The loop then stops, and only the
                 ' mappings read before it stay in the list.
@@ -238,7 +238,7 @@ Public Class Mapping
         ' button too. Mappings are re-added in destination key order.
         _button.GetValidationButton().ClearMappings()
         For Each oMapping In Mappings
-            _button.GetValidationButton().AddMapping(oMapping.Value.Source, oMapping.Key, oMapping.Value.QueryField)
+            _button.GetValidationButton().AddMapping(oMapping.Value.Source, oMapping.Key, oMapping.Value.EnabledForImmediateSearch)
         Next
         _button.GetValidationButton().ImmediateSearch = ExecuteImmediateSearch
         _button.GetValidationButton().InitialColumnForSearchAllColumns = InitialColumnForSearchAllColumns

@@ -10,6 +10,16 @@ Public Class MaskedArea
     Private m_Location As Drawing.Point
 
     ''' <summary>
+    ''' Takes the place, size and page of a masked area of the form.
+    ''' </summary>
+    Public Sub Init(ByVal cscMaskedArea As CscMaskedArea)
+        m_Location = New Drawing.Point(cscMaskedArea.Left, cscMaskedArea.Top)
+        m_Size = New Drawing.Size(cscMaskedArea.Width, cscMaskedArea.Height)
+        m_PageIndex = cscMaskedArea.PageIndex
+        SetResourceManager(My.Resources.clsMaskingSettings_lng.ResourceManager)
+    End Sub
+
+    ''' <summary>
     ''' Gets or sets the location.
     ''' </summary>
     ''' <value>The location.</value>

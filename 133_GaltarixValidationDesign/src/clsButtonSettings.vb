@@ -53,6 +53,38 @@ Public Class clsButtonSettings
         End Set
     End Property
 
+    ''' <summary>
+    ''' A database lookup button: its type name (the DB lookup type) makes InitDBLookupSettings
+    ''' build its lookup settings for the form's class and project.
+    ''' </summary>
+    Public Sub Init(ByVal oButton As ValButton, ByVal type As String, ByVal cscValidationForm As CscValidationForm, ByVal cscFolderValidationPanel As CscFolderValidationPanel, ByVal cscProject As CscProject, ByVal cscClass As CscClass, ByVal bMultiSelection As Boolean)
+        _cscProject = cscProject
+        _cscClass = cscClass
+        Init(oButton, cscValidationForm, cscFolderValidationPanel, bMultiSelection)
+        _type = type
+        InitDBLookupSettings()
+    End Sub
+
+    ''' <summary>
+    ''' Takes the button, the form or folder panel that holds it (the other one is Nothing) and the
+    ''' button's current values. A name belongs to one button, so with several items selected the
+    ''' grid leaves it out.
+    ''' </summary>
+    Public Sub Init(ByVal oButton As ValButton, ByVal cscValidationForm As CscValidationForm, ByVal cscFolderValidationPanel As CscFolderValidationPanel, ByVal bMultiSelection As Boolean)
+        _validationButton = oButton
+        _cscValidationForm = cscValidationForm
+        _cscFolderValidationPanel = cscFolderValidationPanel
+        _location = oButton.Location
+        _size = oButton.Size
+        Dim validationButton As ICscValidationButton = CType(oButton.GetValidationButton(), ICscValidationButton)
+        _anchorStyle = CType(validationButton.Anchoring, AnchorStyles)
+        _cscLocalizationsText = validationButton.TextLocalizations
+        _localizedShortcut = _buttonShortCuts.GetLocalizedShortCutString(validationButton.Shortcut)
+        PropertyCommands.ItemByName("Name").Visible = Not bMultiSelection
+        PropertyCommands.ItemByName("DBLookupSettings").Visible = False
+        SetResourceManager(My.Resources.clsButtonSettings_lng.ResourceManager)
+    End Sub
+
     ' Dynamically initialize the DBLookupSettings structure based on button type
     ' Only initialize for DBLookup buttons
 

@@ -52,6 +52,18 @@ Partial Public Class clsFieldLabelSettings
     End Property
 
     ''' <summary>
+    ''' Takes the label's place, font and anchoring, which both Init overloads share.
+    ''' </summary>
+    Private Sub InternalInitFromValidationFieldLabel(ByVal oDFF As ValFieldLabel)
+        m_oFieldLabel = oDFF
+        m_Location = oDFF.Location
+        m_Size = oDFF.Size
+        m_Font = oDFF.UltraLabel1.Font
+        m_Anchoring = CType(oDFF.GetValidationFieldLabel().Anchoring, System.Windows.Forms.AnchorStyles)
+        SetResourceManager(My.Resources.clsFieldLabelSettings_lng.ResourceManager)
+    End Sub
+
+    ''' <summary>
     ''' Transaltions was modified and we gotta update the label.
     ''' </summary>
     Friend Sub TranslationsModified(ByVal sFieldName As String)

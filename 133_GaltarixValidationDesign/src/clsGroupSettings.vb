@@ -27,6 +27,35 @@ Public Class clsGroupSettings
             Return _cscLocalizationsText
         End Get
     End Property
+
+    ''' <summary>
+    ''' Takes the group, the form or folder panel that holds it (the other one is Nothing) and the
+    ''' group's current values. A name belongs to one group, so with several items selected the
+    ''' grid leaves it out; Behaviour is locked while the group cannot collapse.
+    ''' </summary>
+    Public Sub Init(ByVal oGroup As ValGroup, ByVal cscValidationForm As CscValidationForm, ByVal cscFolderValidationPanel As CscFolderValidationPanel, ByVal bMultiSelection As Boolean)
+        _validationGroup = oGroup
+        _cscValidationForm = cscValidationForm
+        _cscFolderValidationPanel = cscFolderValidationPanel
+        _location = oGroup.Location
+        _size = oGroup.Size
+        Dim validationGroup As CscValidationGroup = oGroup.GetValidationGroup()
+        _anchorStyle = CType(validationGroup.Anchoring, System.Windows.Forms.AnchorStyles)
+        _cscLocalizationsText = validationGroup.TextLocalizations
+        Select Case validationGroup.Behaviour
+            Case CscGroupBehaviour.kCscGroupAlwaysClosed
+                _behaviour = My.Resources.clsGroupBehaviour_lng.AlwaysClosed
+            Case CscGroupBehaviour.kCscGroupOpenWhenFilled
+                _behaviour = My.Resources.clsGroupBehaviour_lng.OpenWhenFilled
+            Case CscGroupBehaviour.kCscGroupOpenWhenInvalid
+                _behaviour = My.Resources.clsGroupBehaviour_lng.OpenWhenInvalid
+            Case Else
+                _behaviour = My.Resources.clsGroupBehaviour_lng.AlwaysOpen
+        End Select
+        PropertyCommands.ItemByName("Name").Visible = Not bMultiSelection
+        PropertyCommands.ItemByName("Behaviour").RReadOnly = Not validationGroup.AllowCollapse
+        SetResourceManager(My.Resources.clsGroupBehaviour_lng.ResourceManager)
+    End Sub
    
     ' ********************************************************************************************************************************
     ' subroutine Anchoring

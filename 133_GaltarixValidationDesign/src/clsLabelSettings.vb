@@ -28,6 +28,24 @@ Public Class clsLabelSettings
         End Get
     End Property
 
+    ''' <summary>
+    ''' Takes the label, the form or folder panel that holds it (the other one is Nothing) and the
+    ''' label's current values. A name belongs to one label, so with several items selected the
+    ''' grid leaves it out.
+    ''' </summary>
+    Public Sub Init(ByVal oLabel As ValLabel, ByVal cscValidationForm As CscValidationForm, ByVal cscFolderValidationPanel As CscFolderValidationPanel, ByVal bMultiSelection As Boolean)
+        _validationLabel = oLabel
+        _cscValidationForm = cscValidationForm
+        _cscFolderValidationPanel = cscFolderValidationPanel
+        _location = oLabel.Location
+        _size = oLabel.Size
+        _font = oLabel.UltraLabel1.Font
+        _anchorStyle = CType(oLabel.GetValidationLabel().Anchoring, System.Windows.Forms.AnchorStyles)
+        _cscLocalizationsText = oLabel.GetValidationLabel().TextLocalizations
+        PropertyCommands.ItemByName("Name").Visible = Not bMultiSelection
+        SetResourceManager(My.Resources.clsLabelSettings_lng.ResourceManager)
+    End Sub
+
     ' ********************************************************************************************************************************
     ' subroutine Anchoring
     '

@@ -65,6 +65,19 @@ Public Class clsMiniViewerSettings
 
     End Sub
 
+    ''' <summary>
+    ''' Takes the viewer's field name, place and anchoring from the stored viewer and its designer
+    ''' control.
+    ''' </summary>
+    Public Sub InitFromValidationViewer(ByVal cscValidationViewer As CscValidationViewer, ByVal oViewer As ValViewer)
+        _validationViewer = oViewer
+        _fieldName = cscValidationViewer.FieldName
+        _location = oViewer.Location
+        _size = oViewer.Size
+        _anchorStyle = CType(cscValidationViewer.Anchoring, AnchorStyles)
+        SetResourceManager(My.Resources.clsMiniViewerSettings_lng.ResourceManager)
+    End Sub
+
 
     ''' <summary>
     ''' Gets or sets the anchoring.

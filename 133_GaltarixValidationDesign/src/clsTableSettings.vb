@@ -32,6 +32,23 @@ Public Class clsTableSettings
     End Get
   End Property
 
+  ''' <summary>
+  ''' Takes the table's place, anchoring and caption translations and builds its column settings
+  ''' from its table model. SetDesigner must run first, so the columns know the designer.
+  ''' </summary>
+  Public Sub Init(ByVal oGrid As ValGrid, ByVal cscProject As CscProject)
+    _validationGrid = oGrid
+    _cscValidationTable = oGrid.GetValidationTable()
+    _cscProject = cscProject
+    _location = oGrid.Location
+    _size = oGrid.Size
+    _anchorStyle = CType(_cscValidationTable.Anchoring, System.Windows.Forms.AnchorStyles)
+    _autoFit = _cscValidationTable.AutoFittingColumns
+    _cscLocalizationsForCaption = _cscValidationTable.CaptionLocalizations
+    InitColumnCollection()
+    SetResourceManager(My.Resources.clsTableSettings_lng.ResourceManager)
+  End Sub
+
 #Region "Properties"
   ''' <summary>
   ''' Read-only in the grid. Setting this only updates the cached value and never touches the

@@ -274,6 +274,181 @@ Partial Public Class ctlFormDesigner
     End Sub
 #End Region
 
+#Region "System messages"
+
+    ''' <summary>
+    ''' SetClass only stores the class; the designer builds its menus, tabs and panes for it when it
+    ''' is first shown, and counts changes as modifications from then on.
+    ''' </summary>
+    Private Sub ctlFormDesigner_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        RefreshLabelColors()
+        UltraDockManager1.SplitterBarAppearance.BackColor = SPLITTER_BACK_COLOR
+        Localize()
+        If _mustInit Then
+            _mustInit = False
+            InitToolbar()
+            InitValidationForm(1)
+            InitPanes()
+            DisplayMainSettings()
+            _modifiedAllowed = True
+        End If
+    End Sub
+
+    Private Sub ctlFormDesigner_SystemColorsChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SystemColorsChanged
+        UltraDockManager1.SplitterBarAppearance.BackColor = SPLITTER_BACK_COLOR
+    End Sub
+
+    ''' <summary>
+    ''' _fieldPanelSelected is False while the focus is in the property grid or the viewer, so Del
+    ''' there does not delete the selected items.
+    ''' </summary>
+    Private Sub Props_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Props.Enter, Props.GotFocus, DocViewer.Enter, DocViewer.GotFocus
+        _fieldPanelSelected = False
+    End Sub
+
+    Private Sub Props_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Props.Leave, Props.LostFocus, DocViewer.Leave, DocViewer.LostFocus
+        _fieldPanelSelected = True
+    End Sub
+
+    Private Sub UltraToolbarsManager1_BeforeShortcutKeyProcessed(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.BeforeShortcutKeyProcessedEventArgs) Handles UltraToolbarsManager1.BeforeShortcutKeyProcessed
+        ' Del is the shortcut of Delete; it is cancelled unless the design panel has the focus.
+        If e.Tool.Key = "Delete" AndAlso _fieldPanelSelected = False Then
+            e.Cancel = True
+        End If
+    End Sub
+
+#End Region
+
+#Region "Panel Fields Events"
+
+    Private Sub PanelFields_AllowZone(ByVal bAllow As Boolean)
+        AllowZone(bAllow)
+    End Sub
+
+    Private Sub PanelFields_FieldAdded(ByVal buttonName As String)
+        CheckButton(buttonName, True)
+    End Sub
+
+    Private Sub PanelFields_FieldDeleted(ByVal buttonName As String)
+        CheckButton(buttonName, False)
+    End Sub
+
+    Private Sub PanelFields_FieldLabelAdded(ByVal buttonName As String)
+        CheckButton(buttonName, True)
+    End Sub
+
+    Private Sub PanelFields_FieldLabelDeleted(ByVal buttonName As String)
+        CheckButton(buttonName, False)
+    End Sub
+
+    Private Sub PanelFields_ViewerAdded(ByVal buttonName As String)
+        CheckButton(buttonName, True)
+    End Sub
+
+    Private Sub PanelFields_ViewerDeleted(ByVal buttonName As String)
+        CheckButton(buttonName, False)
+    End Sub
+
+    Private Sub PanelFields_Modified()
+        RaiseEvent Modified()
+    End Sub
+
+    Private Sub PanelFields_ActiveLanguageChanged(ByVal sNewActiveLanguageID As String)
+        RaiseEvent ActiveLanguageChanged(sNewActiveLanguageID)
+    End Sub
+
+    ''' <summary>
+    ''' The selected items of a group are moved onto the tab at destIndex and shown there.
+    ''' </summary>
+    Private Sub PanelFields_MoveStuffFromGroupTo(ByVal oSourceDesignerPanel As DesignerPanel, ByVal destIndex As Integer)
+        Dim targetPanel As DesignerPanel = GetDesignerPanel(destIndex)
+        oSourceDesignerPanel.MoveSelectedItemsTo(targetPanel, True)
+        oSourceDesignerPanel.DeleteSelectedItems()
+        _evalSelectedIndexChangedEvent = False
+        UltraTabControl1.SelectedTab = UltraTabControl1.Tabs(destIndex)
+        _cscClass.ValidationForm(_instanceId).ActiveTabIndex = destIndex
+        _evalSelectedIndexChangedEvent = True
+    End Sub
+
+    ''' <summary>
+    ''' Keeps _selectedItems in step with the items' selection (matched by GUID) and shows their
+    ''' properties.
+    ''' </summary>
+    Private Sub PanelFields_ValItemSelectedPropertyChanged(ByVal oValItem As ValItem)
+        If oValItem Is Nothing Then Exit Sub
+        Dim listed As ValItem = _selectedItems.Find(Function(item) item.GUID = oValItem.GUID)
+        If oValItem.GetSelected() Then
+            If listed Is Nothing Then _selectedItems.Add(oValItem)
+        ElseIf listed IsNot Nothing Then
+            _selectedItems.Remove(listed)
+        End If
+        DisplayProperties()
+    End Sub
+
+    ''' <summary>
+    ''' Removes the field (or table) of that name from every tab of the form.
+    ''' </summary>
+    Private Sub RemoveField(ByVal fieldName As String)
+        For i As Integer = 0 To UltraTabControl1.Tabs.Count - 1
+            GetDesignerPanel(i).RemoveField(fieldName)
+        Next
+    End Sub
+
+    Private Sub RemoveFieldLabel(ByVal fieldName As String)
+        For i As Integer = 0 To UltraTabControl1.Tabs.Count - 1
+            GetDesignerPanel(i).RemoveFieldLabel(fieldName)
+        Next
+    End Sub
+
+    Private Sub RemoveViewer(ByVal fieldName As String)
+        For i As Integer = 0 To UltraTabControl1.Tabs.Count - 1
+            GetDesignerPanel(i).RemoveViewer(fieldName)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Whether a tab of the form, or a group on it, holds a field of that name.
+    ''' </summary>
+    Private Function FieldExists(ByVal fieldName As String) As Boolean
+        Return FormHolds(fieldName, Function(tab) tab.ValidationFields.Exists(fieldName), Function(group) group.ValidationFields.Exists(fieldName))
+    End Function
+
+    Private Function FieldLabelExists(ByVal fieldName As String) As Boolean
+        Return FormHolds(fieldName, Function(tab) tab.ValidationFieldLabels.Exists(fieldName), Function(group) group.ValidationFieldLabels.Exists(fieldName))
+    End Function
+
+    Private Function FieldViewerExists(ByVal fieldName As String) As Boolean
+        Return FormHolds(fieldName, Function(tab) tab.ValidationViewers.Exists(fieldName), Function(group) group.ValidationViewers.Exists(fieldName))
+    End Function
+
+    Private Function FormHolds(ByVal fieldName As String, ByVal onTab As Func(Of CscValidationTab, Boolean), ByVal inGroup As Func(Of CscValidationGroup, Boolean)) As Boolean
+        Dim tabs As CscValidationTabs = _cscClass.ValidationForm(_instanceId).ValidationTabs
+        For i As Integer = 0 To tabs.Count - 1
+            Dim tab As CscValidationTab = tabs.ItemByIndex(i)
+            If onTab(tab) Then Return True
+            For g As Integer = 0 To tab.ValidationGroups.Count - 1
+                If inGroup(tab.ValidationGroups.ItemByIndex(g)) Then Return True
+            Next
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' The viewer shows a selected field's default area, the masked areas while the form's main
+    ''' settings (with its masking) are in the property grid, else nothing.
+    ''' </summary>
+    Private Function GetViewerMode() As ViewerMode
+        Dim panel As DesignerPanel = GetActiveDesignerPanel()
+        If panel IsNot Nothing AndAlso panel.GetTheOneSelectedValField() IsNot Nothing Then
+            Return ViewerMode.DefaultArea
+        ElseIf TypeOf Props.SelectedObject Is clsMainSettings Then
+            Return ViewerMode.Redaction
+        End If
+        Return ViewerMode.None
+    End Function
+
+#End Region
+
 #Region "Unselect Current Field For Non-Current Tab Selection"
     Private Sub DocViewer_ZoneSelectionChanged(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneSelectionChangedEvent) Handles DocViewer.ZoneSelectionChanged
         ' Both guards stop zone changes made by code, flagged by _viewerUpdate or by a True

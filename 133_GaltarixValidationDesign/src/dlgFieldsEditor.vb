@@ -104,7 +104,7 @@ Public Class dlgFieldsEditor
     Dim row As UltraWinDataSource.UltraDataRow
     Dim source As String
     Dim initialColumnForSearchAllColumns As Boolean
-    Dim currentMapping As Mapping
+    Dim currentMapping As Galtarix.Mailroom.Common.DbLookup.Mapping
 
     For Each row In Me.udsMapping.Rows
       destination = row.GetCellValue(COL_DESTINATION_FIELD).ToString()
@@ -116,9 +116,9 @@ Public Class dlgFieldsEditor
       ' Rows with no source are not written to Mappings, so an empty source means the field is
       ' unmapped.
       If (Not (source = String.Empty)) Then
-        currentMapping = New Mapping
+        currentMapping = New Galtarix.Mailroom.Common.DbLookup.Mapping
         currentMapping.Source = source
-        currentMapping.QueryField = addToDictionary
+        currentMapping.EnabledForImmediateSearch = addToDictionary
         currentMapping.Destination.Init(destination)
 
         MappingObject.Mappings.Add(destination, currentMapping)
@@ -188,7 +188,7 @@ Public Class dlgFieldsEditor
           ' with an empty source, confirming the dialog removes that mapping.
           If Array.IndexOf(MappingObject.Sources, MappingObject.Mappings(fld).Source) <> -1 Then
             rowData(COL_SOURCE) = MappingObject.Mappings(fld).Source
-            rowData(COL_IMMEDIATE_SEARCH) = MappingObject.Mappings(fld).QueryField
+            rowData(COL_IMMEDIATE_SEARCH) = MappingObject.Mappings(fld).EnabledForImmediateSearch
             'BUG#3437 - Only one field can be used for validation search. 
             If Not initialColumnForSearchAllColumnsSet AndAlso fld = MappingObject.InitialColumnForSearchAllColumns Then
               initialColumnForSearchAllColumnsSet = True

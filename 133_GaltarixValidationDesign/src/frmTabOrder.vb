@@ -54,8 +54,8 @@ Public Class frmTabOrder
         Text = String.Format(My.Resources.frmTabOrder_lng.DefineSequence, oValTab.Text)
         ' The current size is passed as the default, so the size from the form's resources is kept
         ' until a size has been saved on close.
-        origHeight = CInt(Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Height", Me.Height.ToString))
-		origWidth = CInt(Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Width", Me.Width.ToString))
+        origHeight = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Height", Me.Height.ToString))
+		origWidth = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Width", Me.Width.ToString))
 		
 		If Me.Height <> origHeight Then
 			Me.Height = origHeight
@@ -82,8 +82,8 @@ Public Class frmTabOrder
         Dim origHeight As Integer
         Dim origWidth As Integer
 
-        origHeight = CInt(Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Height", Me.Height.ToString))
-        origWidth = CInt(Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Width", Me.Width.ToString))
+        origHeight = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Height", Me.Height.ToString))
+        origWidth = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Width", Me.Width.ToString))
 
         If Me.Height <> origHeight Then
             Me.Height = origHeight
@@ -643,8 +643,8 @@ Public Class frmTabOrder
 	Private Sub frmTabOrder_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
 		' The size is saved under the same keys that Start reads back.
-		Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Height", Me.Height.ToString)
-		Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Width", Me.Width.ToString)
+		Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Height", Me.Height.ToString)
+		Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_NAME & ".Width", Me.Width.ToString)
 
 	End Sub
 
@@ -659,7 +659,7 @@ Public Class frmTabOrder
 
 		Const COMPONENT_KEY_PATH As String = "ProjectBuilder"
 
-		Call modHelp.ShowWebHelp(CONTEXTID, COMPONENT_KEY_PATH, GetWebHelpRegistryPath(_oem.RegSection), "HelpRootPath", m_sMsgBoxTitle)
+		Call Galtarix.Shared.modHelp.ShowWebHelp(CONTEXTID, COMPONENT_KEY_PATH, GetWebHelpRegistryPath(_oem.RegSection), "HelpRootPath", m_sMsgBoxTitle)
 
 	End Sub
 

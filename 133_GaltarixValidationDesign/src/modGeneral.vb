@@ -340,6 +340,21 @@ Friend Module modGeneral
 
 #End Region ' Other Items
 
+#Region " Units "
+
+    ''' <summary>
+    ''' Pixels at a resolution (dpi) in millimetres, rounded: 100 pixels at 300 dpi give 8.
+    ''' </summary>
+    Public Function PixToMm(ByVal pixel As Integer, ByVal resolution As Integer) As Integer
+        Return CInt(pixel / resolution * 25.4)
+    End Function
+
+    Public Function MmToPix(ByVal mm As Integer, ByVal resolution As Integer) As Integer
+        Return CInt(mm / 25.4 * resolution)
+    End Function
+
+#End Region
+
 #Region " Rectangle Functionality "
 
     ''' <summary>

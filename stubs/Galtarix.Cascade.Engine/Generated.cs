@@ -26,6 +26,26 @@ namespace Galtarix.Cascade.Engine
         public virtual bool FormatFieldText(string FieldText, out string FormattedText, out string ErrDescription) { FormattedText = default(string); ErrDescription = default(string); var args = new object[] { FieldText, FormattedText, ErrDescription }; var result = Call<bool>("FormatFieldText", args); FormattedText = Out<string>(args[1]); ErrDescription = Out<string>(args[2]); return result; }
     }
 
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscAssociativeSearchDatabaseClass.</summary>
+    internal partial class CscAssociativeSearchDatabaseClass : CscAssociativeSearchDatabaseClassBase { }
+
+    internal abstract class CscAssociativeSearchDatabaseClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscAssociativeSearchDatabase, global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase
+    {
+        public virtual string AssetFilename { get { return Get<string>("AssetFilename"); } }
+        public virtual object AutomaticUpdate { get { return Get<object>("AutomaticUpdate"); } set { Set("AutomaticUpdate", value); } }
+        public virtual int ColumnCount { get { return Get<int>("ColumnCount"); } }
+        public virtual bool FirstLineContainsCaptions { get { return Get<bool>("FirstLineContainsCaptions"); } set { Set("FirstLineContainsCaptions", value); } }
+        public virtual string IdColumnName { get { return Get<string>("IdColumnName"); } set { Set("IdColumnName", value); } }
+        public virtual string ImportFilename { get { return Get<string>("ImportFilename"); } set { Set("ImportFilename", value); } }
+        public virtual bool ImportFromAsset { get { return Get<bool>("ImportFromAsset"); } }
+        public virtual global::Galtarix.Cascade.Project.CscAssociativeSearchDatabaseImportType ImportType { get { return Get<global::Galtarix.Cascade.Project.CscAssociativeSearchDatabaseImportType>("ImportType"); } }
+        public virtual object SettingsFileIsAvailable { get { return Get<object>("SettingsFileIsAvailable"); } }
+        public virtual string ColumnName(int Index) { var args = new object[] { Index }; var result = Call<string>("ColumnName", args); return result; }
+        public virtual void ImportColumnNames() { var args = new object[] {  }; Call("ImportColumnNames", args); }
+        public virtual bool ColumnIsSearchField(int Index) { var args = new object[] { Index }; var result = Call<bool>("ColumnIsSearchField", args); return result; }
+        public virtual object SearchText(string Text, int MaxResults) { var args = new object[] { Text, MaxResults }; var result = Call<object>("SearchText", args); return result; }
+    }
+
     /// <summary>Stands in for the engine class Galtarix.Cascade.Forms.CscAutoRegistrationClass.</summary>
     internal partial class CscAutoRegistrationClass : CscAutoRegistrationClassBase { }
 
@@ -404,7 +424,9 @@ namespace Galtarix.Cascade.Engine
         public virtual int FieldCount { get { return Get<int>("FieldCount"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual global::Galtarix.Cascade.Project.CscSQLDataTable SQLTable { get { return Child<global::Galtarix.Cascade.Project.CscSQLDataTable>("SQLTable", () => new CscSQLDataTableClass()); } }
+        public virtual global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase AssociativeSearch { get { return Child<global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase>("AssociativeSearch", () => new CscAssociativeSearchDatabaseClass()); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
+        public virtual string FieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("FieldName", args); return result; }
         public virtual void GetSubstitutionPair(int Index, ref string pSearchText, out string pReplaceText) { pReplaceText = default(string); var args = new object[] { Index, pSearchText, pReplaceText }; Call("GetSubstitutionPair", args); pSearchText = Out<string>(args[1]); pReplaceText = Out<string>(args[2]); }
         public virtual void UpdateSubstitutionPair(int Index, string SearchText, string ReplaceText) { var args = new object[] { Index, SearchText, ReplaceText }; Call("UpdateSubstitutionPair", args); }
         public virtual void RemoveSubstitutionPair(int Index) { var args = new object[] { Index }; Call("RemoveSubstitutionPair", args); }
@@ -1112,8 +1134,8 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual string BackColor { get { return Get<string>("BackColor"); } set { Set("BackColor", value); } }
         public virtual string Backcolor2 { get { return Get<string>("Backcolor2"); } set { Set("Backcolor2", value); } }
-        public virtual object DefaultFieldFontDesc { get { return Get<object>("DefaultFieldFontDesc"); } }
-        public virtual object DefaultLabelFontDesc { get { return Get<object>("DefaultLabelFontDesc"); } }
+        public virtual string DefaultFieldFontDesc { get { return Get<string>("DefaultFieldFontDesc"); } set { Set("DefaultFieldFontDesc", value); } }
+        public virtual string DefaultLabelFontDesc { get { return Get<string>("DefaultLabelFontDesc"); } set { Set("DefaultLabelFontDesc", value); } }
         public virtual bool SupportForceValid { get { return Get<bool>("SupportForceValid"); } set { Set("SupportForceValid", value); } }
         public virtual bool UseGradient { get { return Get<bool>("UseGradient"); } set { Set("UseGradient", value); } }
         public virtual global::Galtarix.Cascade.Project.CscValidationButtons ValidationButtons { get { return Child<global::Galtarix.Cascade.Project.CscValidationButtons>("ValidationButtons", () => new CscValidationButtonsClass()); } }
@@ -1552,6 +1574,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int SubFieldCount { get { return Get<int>("SubFieldCount"); } set { Set("SubFieldCount", value); } }
         [System.Runtime.CompilerServices.IndexerName("SubFieldName")]
         public virtual string this[int Index] { get { return GetIndexed<string>("SubFieldName", new object[] { Index }); } set { SetIndexed("SubFieldName", new object[] { Index }, value); } }
+        public virtual global::Galtarix.Cascade.Project.CscLocatorDef Self { get { return Child<global::Galtarix.Cascade.Project.CscLocatorDef>("Self", () => new CscLocatorDefClass()); } }
         public virtual void AssignLocatorMethod(global::Galtarix.Cascade.Project.ICscExtractionMethod pLocatorMethod, object force) { var args = new object[] { pLocatorMethod, force }; Call("AssignLocatorMethod", args); }
         public virtual void RemoveLocatorMethod(object force) { var args = new object[] { force }; Call("RemoveLocatorMethod", args); }
         public virtual void ImportLocatorMethod(string FileName, string ImportPath, object force) { var args = new object[] { FileName, ImportPath, force }; Call("ImportLocatorMethod", args); }
@@ -1953,6 +1976,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } }
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
         public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
+        public virtual string ActiveLanguage { get { return Get<string>("ActiveLanguage"); } set { Set("ActiveLanguage", value); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
@@ -2748,7 +2772,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscTableModelClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscTableModel, global::Galtarix.Cascade.Project.CscTableModel
     {
-        public virtual global::Galtarix.Cascade.Project.ICscModelColumns ModelColumns { get { return Child<global::Galtarix.Cascade.Project.ICscModelColumns>("ModelColumns", () => new CscModelColumnsClass()); } }
+        public virtual global::Galtarix.Cascade.Project.CscModelColumns ModelColumns { get { return Child<global::Galtarix.Cascade.Project.CscModelColumns>("ModelColumns", () => new CscModelColumnsClass()); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual global::Galtarix.Cascade.Project.CscTableModel Clone() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.CscTableModel>("Clone", args); return result; }
         public virtual void Copy(global::Galtarix.Cascade.Project.CscTableModel pOther) { var args = new object[] { pOther }; Call("Copy", args); }
@@ -2892,7 +2916,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscValidationButtonSearchMode SearchMode { get { return Get<global::Galtarix.Cascade.Project.CscValidationButtonSearchMode>("SearchMode"); } set { Set("SearchMode", value); } }
         public virtual string Shortcut { get { return Get<string>("Shortcut"); } set { Set("Shortcut", value); } }
         public virtual bool ShowResultsByStep { get { return Get<bool>("ShowResultsByStep"); } set { Set("ShowResultsByStep", value); } }
-        public virtual int TabIndex { get { return Get<int>("TabIndex"); } }
+        public virtual int TabIndex { get { return Get<int>("TabIndex"); } set { Set("TabIndex", value); } }
         public virtual string Text { get { return Get<string>("Text"); } set { Set("Text", value); } }
         public virtual global::Galtarix.Cascade.Project.CscLocalizations TextLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("TextLocalizations", () => new CscLocalizationsClass()); } }
         public virtual int Top { get { return Get<int>("Top"); } set { Set("Top", value); } }
@@ -2951,7 +2975,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscValidationFieldClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscValidationField, global::Galtarix.Cascade.Project.CscValidationField
     {
-        public virtual int Anchoring { get { return Get<int>("Anchoring"); } }
+        public virtual int Anchoring { get { return Get<int>("Anchoring"); } set { Set("Anchoring", value); } }
         public virtual int BottomGap { get { return Get<int>("BottomGap"); } set { Set("BottomGap", value); } }
         public virtual object DefaultAreaHeight { get { return Get<object>("DefaultAreaHeight"); } }
         public virtual object DefaultAreaLeft { get { return Get<object>("DefaultAreaLeft"); } }
@@ -3027,18 +3051,18 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscValidationFormClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscValidationForm, global::Galtarix.Cascade.Project.CscValidationForm
     {
-        public virtual int ActiveTabIndex { get { return Get<int>("ActiveTabIndex"); } }
-        public virtual object DefaultFieldFontDesc { get { return Get<object>("DefaultFieldFontDesc"); } }
-        public virtual object DefaultLabelFontDesc { get { return Get<object>("DefaultLabelFontDesc"); } }
+        public virtual int ActiveTabIndex { get { return Get<int>("ActiveTabIndex"); } set { Set("ActiveTabIndex", value); } }
+        public virtual string DefaultFieldFontDesc { get { return Get<string>("DefaultFieldFontDesc"); } set { Set("DefaultFieldFontDesc", value); } }
+        public virtual string DefaultLabelFontDesc { get { return Get<string>("DefaultLabelFontDesc"); } set { Set("DefaultLabelFontDesc", value); } }
         public virtual bool DetailedFieldStatus { get { return Get<bool>("DetailedFieldStatus"); } set { Set("DetailedFieldStatus", value); } }
         public virtual bool Initialized { get { return Get<bool>("Initialized"); } }
         public virtual global::Galtarix.Cascade.Project.CscMaskingSettings MaskingSettings { get { return Child<global::Galtarix.Cascade.Project.CscMaskingSettings>("MaskingSettings", () => new CscMaskingSettingsClass()); } }
         public virtual object OwnerClassId { get { return Get<object>("OwnerClassId"); } }
         public virtual string SelectionPaneCaption { get { return Get<string>("SelectionPaneCaption"); } set { Set("SelectionPaneCaption", value); } }
-        public virtual object SelectionPaneCaptionLocalizations { get { return Get<object>("SelectionPaneCaptionLocalizations"); } }
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations SelectionPaneCaptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("SelectionPaneCaptionLocalizations", () => new CscLocalizationsClass()); } }
         public virtual int SelectionPaneDocking { get { return Get<int>("SelectionPaneDocking"); } set { Set("SelectionPaneDocking", value); } }
         public virtual bool SelectionPaneVisible { get { return Get<bool>("SelectionPaneVisible"); } set { Set("SelectionPaneVisible", value); } }
-        public virtual object SeparatorStyle { get { return Get<object>("SeparatorStyle"); } set { Set("SeparatorStyle", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscFolderFieldsValidationSeparatorStyle SeparatorStyle { get { return Get<global::Galtarix.Cascade.Project.CscFolderFieldsValidationSeparatorStyle>("SeparatorStyle"); } set { Set("SeparatorStyle", value); } }
         public virtual bool ShowTabHeaderFieldDetails { get { return Get<bool>("ShowTabHeaderFieldDetails"); } set { Set("ShowTabHeaderFieldDetails", value); } }
         public virtual bool ShowToolTip { get { return Get<bool>("ShowToolTip"); } set { Set("ShowToolTip", value); } }
         public virtual bool SupportCharacterExactEditing { get { return Get<bool>("SupportCharacterExactEditing"); } set { Set("SupportCharacterExactEditing", value); } }
@@ -3047,7 +3071,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscValidationTabs ValidationTabs { get { return Child<global::Galtarix.Cascade.Project.CscValidationTabs>("ValidationTabs", () => new CscValidationTabsClass()); } }
         public virtual bool ViewerPaneAllowUserDocking { get { return Get<bool>("ViewerPaneAllowUserDocking"); } set { Set("ViewerPaneAllowUserDocking", value); } }
         public virtual string ViewerPaneCaption { get { return Get<string>("ViewerPaneCaption"); } set { Set("ViewerPaneCaption", value); } }
-        public virtual object ViewerPaneCaptionLocalizations { get { return Get<object>("ViewerPaneCaptionLocalizations"); } }
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations ViewerPaneCaptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("ViewerPaneCaptionLocalizations", () => new CscLocalizationsClass()); } }
         public virtual int ViewerPaneDocking { get { return Get<int>("ViewerPaneDocking"); } set { Set("ViewerPaneDocking", value); } }
         public virtual bool ViewerPaneVisible { get { return Get<bool>("ViewerPaneVisible"); } set { Set("ViewerPaneVisible", value); } }
         public virtual bool ButtonNameExists(string NewValue) { var args = new object[] { NewValue }; var result = Call<bool>("ButtonNameExists", args); return result; }
@@ -3083,6 +3107,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscValidationLabels ValidationLabels { get { return Child<global::Galtarix.Cascade.Project.CscValidationLabels>("ValidationLabels", () => new CscValidationLabelsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscValidationViewers ValidationViewers { get { return Child<global::Galtarix.Cascade.Project.CscValidationViewers>("ValidationViewers", () => new CscValidationViewersClass()); } }
         public virtual int Width { get { return Get<int>("Width"); } set { Set("Width", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations TextLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("TextLocalizations", () => new CscLocalizationsClass()); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscValidationGroupsClass.</summary>
@@ -3115,6 +3140,7 @@ namespace Galtarix.Cascade.Engine
         public virtual string Text { get { return Get<string>("Text"); } set { Set("Text", value); } }
         public virtual int Top { get { return Get<int>("Top"); } set { Set("Top", value); } }
         public virtual int Width { get { return Get<int>("Width"); } set { Set("Width", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations TextLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("TextLocalizations", () => new CscLocalizationsClass()); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscValidationLabelsClass.</summary>
@@ -3258,13 +3284,14 @@ namespace Galtarix.Cascade.Engine
         public virtual int Index { get { return Get<int>("Index"); } }
         public virtual int Left { get { return Get<int>("Left"); } set { Set("Left", value); } }
         public virtual int RightGap { get { return Get<int>("RightGap"); } set { Set("RightGap", value); } }
-        public virtual int TabIndex { get { return Get<int>("TabIndex"); } }
+        public virtual int TabIndex { get { return Get<int>("TabIndex"); } set { Set("TabIndex", value); } }
         public virtual string TableModelName { get { return Get<string>("TableModelName"); } set { Set("TableModelName", value); } }
         public virtual bool TableSizeInitialized { get { return Get<bool>("TableSizeInitialized"); } set { Set("TableSizeInitialized", value); } }
         public virtual bool ToolbarVisible { get { return Get<bool>("ToolbarVisible"); } set { Set("ToolbarVisible", value); } }
         public virtual int Top { get { return Get<int>("Top"); } set { Set("Top", value); } }
         public virtual global::Galtarix.Cascade.Project.CscValidationTableColumns ValidationTableColumns { get { return Child<global::Galtarix.Cascade.Project.CscValidationTableColumns>("ValidationTableColumns", () => new CscValidationTableColumnsClass()); } }
         public virtual int Width { get { return Get<int>("Width"); } set { Set("Width", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations CaptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("CaptionLocalizations", () => new CscLocalizationsClass()); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscValidationTableColumnClass.</summary>
@@ -3346,10 +3373,10 @@ namespace Galtarix.Cascade.Engine
         protected override object NewItem() => new CscValidationViewerClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.CscValidationViewer ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscValidationViewer>("ItemByIndex", args); return result; }
+        public virtual bool Exists(string Name) { var args = new object[] { Name }; var result = Call<bool>("Exists", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.CscValidationViewer pNewViewer) { var args = new object[] { pNewViewer }; Call("Add", args); }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual bool get_Exists(string Name) { var args = new object[] { Name }; var result = Call<bool>("get_Exists", args); return result; }
-        public bool Exists(string Name) => get_Exists(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscVerificationFieldClass.</summary>
@@ -5045,6 +5072,7 @@ namespace Galtarix.Cascade.Engine
         internal static readonly System.Collections.Generic.Dictionary<Guid, string> ByClsid = new System.Collections.Generic.Dictionary<Guid, string>
         {
             { new Guid("1CD8738F-2F1C-3579-89D2-5C7A2E9A417B"), "Galtarix.Cascade.Engine.CscAmountFormatterClass" },
+            { new Guid("A553D43C-53FB-3BEC-ACC3-F0602A5207F9"), "Galtarix.Cascade.Engine.CscAssociativeSearchDatabaseClass" },
             { new Guid("99A413C2-D1CB-3174-AB41-0F6E43DE4805"), "Galtarix.Cascade.Engine.CscAutoRegistrationClass" },
             { new Guid("B84BAFA9-73E6-47D8-BFA5-BADC8F520243"), "Galtarix.Cascade.Engine.CscCDocPageClass" },
             { new Guid("0994730B-1143-4C59-82D0-E5065A880247"), "Galtarix.Cascade.Engine.CscCDocPagesClass" },

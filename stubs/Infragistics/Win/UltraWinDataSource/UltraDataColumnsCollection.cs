@@ -39,6 +39,8 @@ namespace Infragistics.Win.UltraWinDataSource
             {
                 columns.Add(column);
                 table.Columns.Add(column.Key, column.DataType);
+                column.Table = table;
+                if (column.DefaultValue != null) column.DefaultValue = column.DefaultValue;
             }
         }
 

@@ -20,6 +20,12 @@ namespace Infragistics.Win.UltraWinDataSource
 
         public UltraDataBand Band { get; }
 
+        /// <summary>The rows of the root band (the rows of its table).</summary>
+        public UltraDataRowsCollection Rows
+        {
+            get { return new UltraDataRowsCollection(Band.Table); }
+        }
+
         bool IListSource.ContainsListCollection
         {
             get { return false; }

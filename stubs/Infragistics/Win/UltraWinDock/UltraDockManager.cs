@@ -25,8 +25,22 @@ namespace Infragistics.Win.UltraWinDock
 
         public DockableControlPane PaneFromControl(Control control)
         {
-            return DockAreas.SelectMany(area => area.Panes).FirstOrDefault(pane => pane.Control == control);
+            return DockAreas.SelectMany(area => area.Panes).OfType<DockableControlPane>().FirstOrDefault(pane => pane.Control == control);
         }
+
+        public DockablePaneSettings DefaultPaneSettings { get; } = new DockablePaneSettings();
+
+        public bool ShowDisabledButtons { get; set; }
+
+        public int SplitterBarWidth { get; set; }
+
+        public Appearance SplitterBarAppearance { get; set; } = new Appearance();
+
+        public Appearance UnpinnedTabAreaAppearance { get; set; } = new Appearance();
+
+        public UltraWinTabs.TabStyle UnpinnedTabStyle { get; set; }
+
+        public bool UseDefaultContextMenus { get; set; }
 
         void ISupportInitialize.BeginInit()
         {

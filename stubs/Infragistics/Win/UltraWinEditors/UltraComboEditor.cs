@@ -49,6 +49,17 @@ namespace Infragistics.Win.UltraWinEditors
 
         public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
 
+        /// <summary>Only the listed items may be chosen (the list here is a drop-down list).</summary>
+        public bool LimitToList { get; set; }
+
+        public int DropDownListWidth
+        {
+            get { return DropDownWidth; }
+            set { if (value > 0) DropDownWidth = value; }
+        }
+
+        public ButtonDisplayStyle DropDownButtonDisplayStyle { get; set; }
+
         /// <summary>Removes all entries (and so the choice).</summary>
         public void Clear()
         {

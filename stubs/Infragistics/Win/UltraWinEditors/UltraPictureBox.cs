@@ -16,5 +16,7 @@ namespace Infragistics.Win.UltraWinEditors
         public Color BorderShadowColor { get; set; }
 
         public Color ImageTransparentColor { get; set; }
+
+        public ScaleImage ScaleImage { get; set; }
     }
 }

@@ -14,6 +14,9 @@ namespace Infragistics.Win.UltraWinEditors
 
         public Appearance Appearance { get; set; } = new Appearance();
 
+        /// <summary>The editor buttons at the right, kept as added (the text box shows none).</summary>
+        public System.Collections.ArrayList ButtonsRight { get; } = new System.Collections.ArrayList();
+
         public event EventHandler ValueChanged;
 
         public object Value

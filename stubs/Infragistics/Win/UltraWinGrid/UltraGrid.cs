@@ -97,6 +97,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         public event AfterSelectChangeEventHandler AfterSelectChange;
 
+        public event DoubleClickRowEventHandler DoubleClickRow;
+
+        public event BeforeSortChangeEventHandler BeforeSortChange;
+
+        public event CancelableCellEventHandler BeforeCellListDropDown;
+
         public UltraGridLayout DisplayLayout { get; }
 
         public RowsCollection Rows { get; }

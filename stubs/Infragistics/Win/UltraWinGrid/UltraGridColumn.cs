@@ -22,6 +22,25 @@ namespace Infragistics.Win.UltraWinGrid
             Header = new ColumnHeader(this);
         }
 
+        /// <summary>A designer's unbound column: key, band index, value list, sort position and order, hidden.</summary>
+        public UltraGridColumn(string key, int index, object valueList, int sortPosition, SortIndicator sortIndicator, bool hidden) : this(key)
+        {
+            this.hidden = hidden;
+        }
+
+        /// <summary>The layout of the grid that shows the column.</summary>
+        public UltraGridLayout Layout
+        {
+            get { return Band?.Layout; }
+        }
+
+        /// <summary>The editor the column's cells are edited with, kept as set (a drop-down column lists its value list).</summary>
+        public object EditorComponent { get; set; }
+
+        public Appearance CellButtonAppearance { get; set; } = new Appearance();
+
+        public bool TabStop { get; set; } = true;
+
         public string Key
         {
             get { return key; }

@@ -53,5 +53,7 @@ namespace Infragistics.Win.UltraWinGrid
         public ScrollStyle ScrollStyle { get; set; }
 
         public ViewStyle ViewStyle { get; set; }
+
+        public GroupByBox GroupByBox { get; } = new GroupByBox();
     }
 }

@@ -71,5 +71,13 @@ namespace Infragistics.Win.UltraWinGrid
         public UIElementBorderStyle BorderStyleRow { get; set; }
 
         public CellClickAction CellClickAction { get; set; }
+
+        public RowSizing RowSizing { get; set; }
+
+        public AllowAddNew AllowAddNew { get; set; }
+
+        public AllowColSizing AllowColSizing { get; set; }
+
+        public int RowSelectorWidth { get; set; }
     }
 }

@@ -6,6 +6,9 @@ namespace Infragistics.Win.UltraWinGrid
     {
         Default,
         OnRowChangeOrLostFocus,
-        OnCellChangeOrLostFocus
+        OnCellChangeOrLostFocus,
+        OnCellChange,
+        OnRowChange,
+        OnUpdate
     }
 }

@@ -22,6 +22,10 @@ namespace Infragistics.Win.UltraWinTabControl
 
         public event SelectedTabChangedEventHandler SelectedTabChanged;
 
+        public event UIElementEventHandler MouseEnterElement;
+
+        public event UIElementEventHandler MouseLeaveElement;
+
         public UltraTabsCollection Tabs { get; }
 
         public UltraTabSharedControlsPage SharedControlsPage { get; set; }
@@ -29,6 +33,16 @@ namespace Infragistics.Win.UltraWinTabControl
         public DefaultableBoolean ShowTabListButton { get; set; }
 
         public UltraWinTabs.TabOrientation TabOrientation { get; set; }
+
+        /// <summary>Kept as set: the tab buttons here show their text horizontally.</summary>
+        public UltraWinTabs.TextOrientation TextOrientation { get; set; }
+
+        /// <summary>The selected tab (a tab control's active tab is its selected one).</summary>
+        public UltraTab ActiveTab
+        {
+            get { return SelectedTab; }
+            set { SelectedTab = value; }
+        }
 
         public ViewStyle ViewStyle { get; set; }
 
@@ -121,6 +135,10 @@ namespace Infragistics.Win.UltraWinTabControl
                 var button = new Button { Text = tab.Text, AutoSize = true, Enabled = tab.Enabled, FlatStyle = FlatStyle.Flat };
                 button.FlatAppearance.BorderSize = tab == selectedTab ? 2 : 0;
                 button.Click += (sender, e) => SelectedTab = shown;
+                // The pointer over a tab's header is over its tab item element; a click there is the tab control's.
+                button.MouseEnter += (sender, e) => MouseEnterElement?.Invoke(this, new UIElementEventArgs(new UltraWinTabs.TabItemUIElement(shown)));
+                button.MouseLeave += (sender, e) => MouseLeaveElement?.Invoke(this, new UIElementEventArgs(new UltraWinTabs.TabItemUIElement(shown)));
+                button.MouseUp += (sender, e) => OnMouseClick(e);
                 header.Controls.Add(button);
             }
 

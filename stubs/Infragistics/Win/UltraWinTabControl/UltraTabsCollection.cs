@@ -59,6 +59,21 @@ namespace Infragistics.Win.UltraWinTabControl
             owner.ShowTabs();
         }
 
+        /// <summary>A new tab with its page at the index.</summary>
+        public UltraTab Insert(int index)
+        {
+            var tab = new UltraTab { Key = string.Empty, TabPage = new UltraTabPageControl(), TabControl = owner };
+            tabs.Insert(index, tab);
+            owner.PageAdded(tab);
+            owner.ShowTabs();
+            return tab;
+        }
+
+        public void Clear()
+        {
+            while (tabs.Count > 0) RemoveAt(tabs.Count - 1);
+        }
+
         public void RemoveAt(int index)
         {
             UltraTab tab = tabs[index];

@@ -10,6 +10,7 @@ namespace Infragistics.Win.UltraWinToolbars
         Double,
         Standard,
         Office2007,
-        Hidden
+        Hidden,
+        Edge
     }
 }

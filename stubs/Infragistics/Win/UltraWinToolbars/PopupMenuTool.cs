@@ -13,6 +13,9 @@ namespace Infragistics.Win.UltraWinToolbars
             Tools = new ToolsCollection();
         }
 
+        /// <summary>Kept as set: how the menu shows its tools.</summary>
+        public ToolbarSettings Settings { get; } = new ToolbarSettings();
+
         public ToolsCollection Tools { get; }
 
         private ContextMenuStrip menu;

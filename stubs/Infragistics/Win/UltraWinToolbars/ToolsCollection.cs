@@ -53,6 +53,34 @@ namespace Infragistics.Win.UltraWinToolbars
             foreach (string key in keys) tools.Add(new ButtonTool(key));
         }
 
+        /// <summary>Places the manager's tool of the key here (a menu's item).</summary>
+        public ToolBase AddTool(string key)
+        {
+            return InsertTool(tools.Count, key);
+        }
+
+        public ToolBase InsertTool(int index, string key)
+        {
+            var tool = new ButtonTool(key);
+            tools.Insert(index, tool);
+            return tool;
+        }
+
+        public bool Exists(string key)
+        {
+            return this[key] != null;
+        }
+
+        public void RemoveAt(int index)
+        {
+            tools.RemoveAt(index);
+        }
+
+        public void Clear()
+        {
+            tools.Clear();
+        }
+
         public IEnumerator<ToolBase> GetEnumerator()
         {
             return tools.GetEnumerator();

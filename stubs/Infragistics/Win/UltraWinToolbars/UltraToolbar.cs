@@ -36,5 +36,10 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>True for the form's menu bar.</summary>
         public bool IsMainMenuBar { get; set; }
+
+        /// <summary>Kept as set: where and how large the toolbar is when it floats.</summary>
+        public System.Drawing.Point FloatingLocation { get; set; }
+
+        public System.Drawing.Size FloatingSize { get; set; }
     }
 }

@@ -1,0 +1,10 @@
+// Stand-in for Infragistics.Win.UltraWinGrid.GroupByBox: the area above a grid where columns are dragged to group
+// rows; none is shown here, Hidden is kept as set.
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public class GroupByBox
+    {
+        public bool Hidden { get; set; }
+    }
+}
