@@ -1205,6 +1205,9 @@ namespace Galtarix.Cascade.Project
         [DispId(1009)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1100)]
+        CscLocalizations DisplayNameLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscFieldDefClass
@@ -1245,6 +1248,9 @@ namespace Galtarix.Cascade.Project
         [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1100)]
+        public virtual extern CscLocalizations DisplayNameLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscFieldDefs
@@ -2768,6 +2774,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(400)]
         string ActiveLanguage { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(401)]
+        int ValidationInstances { get; [param: In] set; }
+
+        [DispId(402)]
+        CscClass ClassByID([In] int ClassID);
     }
 
     public partial class CscProjectClass
@@ -2964,6 +2976,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(400)]
         public virtual extern string ActiveLanguage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(401)]
+        public virtual extern int ValidationInstances { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(402), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern CscClass ClassByID([In] int ClassID);
     }
 
     public partial interface ICscProjectLicensing

@@ -480,6 +480,37 @@ Partial Public Class DesignerPanel
     End Sub
 
     ''' <summary>
+    ''' While the left button is held on the empty canvas, a frame follows the mouse from the start
+    ''' point (both in screen coordinates). It is drawn reversibly, so drawing the last frame again
+    ''' erases it.
+    ''' </summary>
+    Private Sub DesignerPanel_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+        If Not m_bMouseDown Then Exit Sub
+        If Not m_Rect.IsEmpty Then ControlPaint.DrawReversibleFrame(m_Rect, Color.Black, FrameStyle.Dashed)
+        Dim p As Point = Me.PointToScreen(New Point(e.X, e.Y))
+        m_Rect = SwapCoords(New Rectangle(m_StartPoint.X, m_StartPoint.Y, p.X - m_StartPoint.X, p.Y - m_StartPoint.Y))
+        ControlPaint.DrawReversibleFrame(m_Rect, Color.Black, FrameStyle.Dashed)
+    End Sub
+
+    ''' <summary>
+    ''' Releases the cursor and selects the items that the frame touches; with Ctrl held they are
+    ''' added to the selection, else they replace it.
+    ''' </summary>
+    Private Sub DesignerPanel_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+        If Not m_bMouseDown Then Exit Sub
+        m_bMouseDown = False
+        System.Windows.Forms.Cursor.Clip = Rectangle.Empty
+        If m_Rect.IsEmpty Then Exit Sub
+        ControlPaint.DrawReversibleFrame(m_Rect, Color.Black, FrameStyle.Dashed)
+        Dim area As Rectangle = Me.RectangleToClient(m_Rect)
+        m_Rect = Rectangle.Empty
+        If Not Galtarix.Shared.Keyboard.CtrlKeyPressed() Then ClearSelection()
+        For Each c As System.Windows.Forms.Control In Me.Controls
+            If IsItem(c) AndAlso c.Bounds.IntersectsWith(area) Then CType(c, ValItem).SetSelected(TriState.True, True)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Searches direct child groups only. It returns Nothing when no group has that Index, and
     ''' SelectGroupFieldTabLabel relies on that to stop probing.
     ''' </summary>

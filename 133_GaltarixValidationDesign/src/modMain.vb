@@ -17,8 +17,9 @@ Public Module modMain
     ''' Called from host application to pass in subclassed OEM-specific version of this interface
     ''' </summary>
     ''' <param name="oem">A class implementing IOEM_ProjectBuilder</param>
+    ''' <param name="sPrivateFolder">The host's private folder, which the host passes as it does to the validation library</param>
     ''' <remarks></remarks>
-    Public Sub Init(ByVal oem As IOEM_ProjectBuilder)
+    Public Sub Init(ByVal oem As IOEM_ProjectBuilder, Optional ByVal sPrivateFolder As String = "")
         _oem = oem
     End Sub
 

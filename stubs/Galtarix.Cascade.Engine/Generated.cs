@@ -793,6 +793,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ShowInTrainingDialog { get { return Get<bool>("ShowInTrainingDialog"); } }
         public virtual string TableModelName { get { return Get<string>("TableModelName"); } set { Set("TableModelName", value); } }
         public virtual bool UseForStatistics { get { return Get<bool>("UseForStatistics"); } }
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations DisplayNameLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DisplayNameLocalizations", () => new CscLocalizationsClass()); } }
         public virtual object get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<object>("get_ItemByName", args); return result; }
         public virtual string GetColumnFormatting(string ColName) { var args = new object[] { ColName }; var result = Call<string>("GetColumnFormatting", args); return result; }
         public virtual void AddColumnFormatting(string ColName, string FormatorName) { var args = new object[] { ColName, FormatorName }; Call("AddColumnFormatting", args); }
@@ -1977,8 +1978,10 @@ namespace Galtarix.Cascade.Engine
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
         public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
         public virtual string ActiveLanguage { get { return Get<string>("ActiveLanguage"); } set { Set("ActiveLanguage", value); } }
+        public virtual int ValidationInstances { get { return Get<int>("ValidationInstances"); } set { Set("ValidationInstances", value); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscClass ClassByID(int ClassID) { var args = new object[] { ClassID }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByID", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
         public virtual void RecogProfilesRemoveItemById(int ID, bool bRemove, bool bReplace) { var args = new object[] { ID, bRemove, bReplace }; Call("RecogProfilesRemoveItemById", args); }
         public virtual string GetDocSetPathBenchmarksByIndex(int Index) { var args = new object[] { Index }; var result = Call<string>("GetDocSetPathBenchmarksByIndex", args); return result; }
@@ -2205,7 +2208,6 @@ namespace Galtarix.Cascade.Engine
         public virtual event global::Galtarix.Cascade.Project._ICscProjectEvents_ShowInKeyingModulesChangedEventHandler ShowInKeyingModulesChanged { add { AddHandler("ShowInKeyingModulesChanged", value); } remove { RemoveHandler("ShowInKeyingModulesChanged", value); } }
         public global::Galtarix.Cascade.Project.CscClass ClassByName(string ExtractionClass) => get_ClassByName(ExtractionClass);
         public string ServiceEndpoints(string Name) => get_ServiceEndpoints(Name);
-        public global::Galtarix.Cascade.Project.CscClass ClassByID(int ClassID) => get_ClassByID(ClassID);
         public string ViewLearnsetPath(int Index) => get_ViewLearnsetPath(Index);
         public string ViewLearnsetSharedView(int Index) => get_ViewLearnsetSharedView(Index);
         public global::Galtarix.Cascade.Project.CscViewLearnsetManagement ViewLearnsetManagement(int Index) => get_ViewLearnsetManagement(Index);

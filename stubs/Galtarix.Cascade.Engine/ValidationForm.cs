@@ -1,0 +1,157 @@
+// Stand-in for the native document engine: a class's validation forms, one per validation instance, as the
+// validation designer and the validation module use them. A class without a form of its own shows its parent
+// class's; creating one gives the class its own (empty, not yet initialized) form; deleting it gives a new
+// one. New items take the form's default fonts, the forms' 8.25 pt font unless set. A default layout places each field of the class under the one before it on one tab, with its field
+// label (layout 1 beside it, layout 2 above it); a table field gets a table. Fields, field labels and viewers
+// of a form are found by their field name. The fields, buttons, tables and groups of a tab, group or folder
+// panel share one tab order: an item added with none comes last, and ItemByTabIndex(i) is the i-th item of its
+// collection in that order.
+using System;
+using System.Linq;
+using Galtarix.Cascade.Project;
+using Galtarix.Cascade.XDoc;
+
+namespace Galtarix.Cascade.Engine
+{
+    internal partial class CscProjectClass
+    {
+        /// <summary>The class with the ID (a validation form names its class by ID).</summary>
+        public override CscClass ClassByID(int ClassID) => get_ClassByID(ClassID);
+    }
+
+    internal partial class CscClassClass
+    {
+        private static string FormKey(object instanceId) => "ValidationForm(" + System.Convert.ToInt32(Unwrap(instanceId) ?? 0) + ")";
+
+        /// <summary>The class's own form of the instance, made (empty) on first use.</summary>
+        public override CscValidationForm LocalValidationForm(object InstanceID) =>
+            Child<CscValidationForm>(FormKey(InstanceID), () => new CscValidationFormClass { Values = { ["OwnerClassId"] = ClassID } });
+
+        public override CscValidationForm get_LocalValidationForm(object InstanceID) => LocalValidationForm(InstanceID);
+
+        /// <summary>The form that the class shows: its own when it has one, else its parent class's.</summary>
+        public override CscValidationForm ValidationForm(object InstanceID)
+        {
+            if (!Values.ContainsKey(FormKey(InstanceID)) && ParentClass is CscClassClass parent && parent.Owner is CscClassClass)
+                return parent.ValidationForm(InstanceID);
+            return LocalValidationForm(InstanceID);
+        }
+
+        public override void CreateValidationForm(object InstanceID) => LocalValidationForm(InstanceID);
+
+        /// <summary>Replaces the class's own form by a new one; an initialized one gets one empty tab.</summary>
+        public override void DeleteValidationForm(bool Initialized, object InstanceID)
+        {
+            Values.Remove(FormKey(InstanceID));
+            if (!Initialized) return;
+            var form = (CscValidationFormClass)LocalValidationForm(InstanceID);
+            form.ValidationTabs.Add(new CscValidationTabClass());
+            form.Values["Initialized"] = true;
+        }
+    }
+
+    internal partial class CscValidationFormClass
+    {
+        /// <summary>The font that new items take unless one is set: the default font of the forms (8.25 pt).</summary>
+        internal const string DefaultFontDesc = "Microsoft Sans Serif;825;0;0;0";
+
+        public override string DefaultFieldFontDesc { get => Values.ContainsKey("DefaultFieldFontDesc") ? base.DefaultFieldFontDesc : DefaultFontDesc; set => base.DefaultFieldFontDesc = value; }
+
+        public override string DefaultLabelFontDesc { get => Values.ContainsKey("DefaultLabelFontDesc") ? base.DefaultLabelFontDesc : DefaultFontDesc; set => base.DefaultLabelFontDesc = value; }
+
+        public override void CreateDefaultLayout() => DefaultLayout(false);
+
+        public override void CreateDefaultLayout2() => DefaultLayout(true);
+
+        private void DefaultLayout(bool labelsAbove)
+        {
+            var tabs = (EngineCollection)ValidationTabs;
+            tabs.Items.Clear();
+            var tab = new CscValidationTabClass();
+            ValidationTabs.Add(tab);
+            var owner = Owner as CscClassClass;
+            int top = 8;
+            foreach (CscFieldDef field in owner == null ? Enumerable.Empty<CscFieldDef>() : ((EngineCollection)owner.Fields).Items.Cast<CscFieldDef>())
+            {
+                if (field.FieldType == CscExtractionFieldType.CscFieldTypeTable)
+                {
+                    tab.ValidationTables.Add(new CscValidationTableClass { FieldName = field.Name, Left = 8, Top = top, Width = 480, Height = 150 });
+                    top += 158;
+                    continue;
+                }
+                var label = new CscValidationFieldLabelClass { FieldName = field.Name, Left = 8, Top = top, Width = 120, Height = 21, FontDesc = DefaultLabelFontDesc };
+                label.Values["Text"] = field.Name;
+                tab.ValidationFieldLabels.Add(label);
+                if (labelsAbove) top += 21;
+                tab.ValidationFields.Add(new CscValidationFieldClass { FieldName = field.Name, Left = labelsAbove ? 8 : 136, Top = top, Width = 200, Height = 21, FontDesc = DefaultFieldFontDesc });
+                top += 29;
+            }
+            Values["Initialized"] = true;
+        }
+    }
+
+    internal partial class CscFolderValidationPanelClass
+    {
+        public override string DefaultFieldFontDesc { get => Values.ContainsKey("DefaultFieldFontDesc") ? base.DefaultFieldFontDesc : CscValidationFormClass.DefaultFontDesc; set => base.DefaultFieldFontDesc = value; }
+
+        public override string DefaultLabelFontDesc { get => Values.ContainsKey("DefaultLabelFontDesc") ? base.DefaultLabelFontDesc : CscValidationFormClass.DefaultFontDesc; set => base.DefaultLabelFontDesc = value; }
+    }
+
+    internal partial class CscValidationFieldsClass
+    {
+        public override bool Exists(string Name) => Items.OfType<CscValidationField>().Any(f => string.Equals(f.FieldName, Name, StringComparison.OrdinalIgnoreCase));
+    }
+
+    internal partial class CscValidationFieldLabelsClass
+    {
+        public override bool Exists(string Name) => Items.OfType<CscValidationFieldLabel>().Any(f => string.Equals(f.FieldName, Name, StringComparison.OrdinalIgnoreCase));
+    }
+
+    internal partial class CscValidationViewersClass
+    {
+        public override bool Exists(string Name) => Items.OfType<CscValidationViewer>().Any(f => string.Equals(f.FieldName, Name, StringComparison.OrdinalIgnoreCase));
+    }
+
+    /// <summary>The tab order of the items of a tab, group or folder panel.</summary>
+    internal static class TabOrder
+    {
+        private static int TabIndexOf(object item) => item is EngineObject o && o.Values.TryGetValue("TabIndex", out var v) ? System.Convert.ToInt32(v) : 0;
+
+        /// <summary>Does what ItemByTabIndex and Add of a collection of tab-ordered items do; false for other members.</summary>
+        internal static bool Call(EngineCollection items, string name, object[] args, out object result)
+        {
+            result = null;
+            if ((name == "ItemByTabIndex" || name == "get_ItemByTabIndex") && args.Length == 1)
+            {
+                result = items.Items.OrderBy(TabIndexOf).ElementAt(System.Convert.ToInt32(EngineObject.Unwrap(args[0])));
+                return true;
+            }
+            if (name == "Add" && args.Length == 1 && EngineObject.Unwrap(args[0]) is EngineObject item && TabIndexOf(item) == 0 && items.Owner != null)
+            {
+                var siblings = items.Owner.Values.Values.OfType<EngineCollection>().SelectMany(c => c.Items);
+                item.Values["TabIndex"] = 1 + siblings.Select(TabIndexOf).DefaultIfEmpty(0).Max();
+            }
+            return false;
+        }
+    }
+
+    internal partial class CscValidationFieldsClass
+    {
+        protected override object Call(string name, object[] args) => TabOrder.Call(this, name, args, out var result) ? result : base.Call(name, args);
+    }
+
+    internal partial class CscValidationButtonsClass
+    {
+        protected override object Call(string name, object[] args) => TabOrder.Call(this, name, args, out var result) ? result : base.Call(name, args);
+    }
+
+    internal partial class CscValidationTablesClass
+    {
+        protected override object Call(string name, object[] args) => TabOrder.Call(this, name, args, out var result) ? result : base.Call(name, args);
+    }
+
+    internal partial class CscValidationGroupsClass
+    {
+        protected override object Call(string name, object[] args) => TabOrder.Call(this, name, args, out var result) ? result : base.Call(name, args);
+    }
+}
