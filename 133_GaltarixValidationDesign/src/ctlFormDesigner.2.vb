@@ -284,7 +284,7 @@ Partial Public Class ctlFormDesigner
     ''' </summary>
     Public Shared Sub ExpandType(ByVal type As Type, ByVal propertyGrid As PropertyGrid)
         Dim piGridView As System.Reflection.FieldInfo = propertyGrid.GetType().GetField("gridView", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim gridView As Object = piGridView.GetValue(propertyGrid)
+        Dim gridView As Object = piGridView?.GetValue(propertyGrid)
         ExpandType(type, gridView)
     End Sub
 

@@ -11,6 +11,8 @@ Public Class DesignerTests
 
     Public Sub New()
         ' As the project builder starts the designer: its OEM resources (from the test's folder).
+        Galtarix.Locator.modInfo.REG_ROOT = "Software\Galtarix\Transformation\4.0"
+        Galtarix.Locator.modInfo.REG_SEC_SETTINGS = "Settings"
         modMain.Init(New OEMInfo().InitProjectBuilderResources(IO.Path.GetDirectoryName(GetType(DesignerTests).Assembly.Location)), "")
         _invoice = _project.AddClass("Invoice", "")
         _invoice.Fields.AddByName("InvoiceNumber", CscExtractionFieldType.CscFieldTypeSimpleField, Nothing)
@@ -18,7 +20,7 @@ Public Class DesignerTests
     End Sub
 
     ''' <summary>Runs the modal designer as the program does and acts on it once it shows.</summary>
-    Private Shared Sub WhenShown(ByVal run As Action, ByVal act As Action(Of Form))
+    Private Shared Sub WhenShown(ByVal run As Action, ByVal act As Action(Of Form), Optional ByVal close As Boolean = True)
         Dim done As Boolean = False
         Dim failure As Exception = Nothing
         Dim onError As Threading.ThreadExceptionEventHandler = Sub(sender, e) failure = If(failure, e.Exception)
@@ -30,7 +32,7 @@ Public Class DesignerTests
                 Try
                     act(shown)
                 Finally
-                    shown.Close()
+                    If close Then shown.Close()
                 End Try
             End Sub
         AddHandler Application.Idle, onIdle
@@ -49,26 +51,104 @@ Public Class DesignerTests
         Return New frmValidationDesign With {.RegRoot = "SOFTWARE\Galtarix\Transformation\4.0", .RegSection = "Settings"}
     End Function
 
+    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return DirectCast(parent.Controls.Find(name, True)(0), T)
+    End Function
+
     Private Shared Function FindAll(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {DirectCast(c, T)}, FindAll(Of T)(c)))
     End Function
 
+    ''' <summary>The user acts on a control with the mouse (left button, client coordinates).</summary>
+    Private Shared Sub Mouse(ByVal target As Control, ByVal action As String, ByVal x As Integer, ByVal y As Integer)
+        GetType(Control).GetMethod("OnMouse" & action, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub AFieldAndAButtonDroppedOnTheCanvas_AreSavedToTheClassForm_AndAFrameSelectsBoth()
+        ' An empty form of one tab, as Clear leaves it.
+        _invoice.DeleteValidationForm(True, 0)
+        Dim selected As Integer = 0
+        Dim modified As Boolean = False
+        WhenShown(Sub() modified = Designer().ShowValDesign(_project, _invoice, Nothing, 0),
+                  Sub(f)
+                      Dim canvas As DesignerPanel = FindAll(Of DesignerPanel)(f).Single()
+                      Assert.True(canvas.CreateField("Amount", CscExtractionFieldType.CscFieldTypeSimpleField))
+                      canvas.CreateButton()
+                      ' A frame drawn over the canvas from its corner selects both, and the grid shows them.
+                      Mouse(canvas, "Down", 1, 1)
+                      Mouse(canvas, "Move", canvas.Width - 2, canvas.Height - 2)
+                      Mouse(canvas, "Up", canvas.Width - 2, canvas.Height - 2)
+                      selected = FindAll(Of PropertyGrid)(f).Single().SelectedObjects.Length
+                  End Sub)
+
+        Assert.True(modified)
+        Assert.Equal(2, selected)
+        Dim tab As CscValidationTab = _invoice.ValidationForm(0).ValidationTabs.ItemByIndex(0)
+        Assert.Equal("Amount", tab.ValidationFields.ItemByIndex(0).FieldName)
+        Assert.Equal(1, tab.ValidationButtons.Count)
+        ' The project keeps the form in its file.
+        Dim reloaded As New CscProjectClass()
+        reloaded.LoadFromString(_project.SaveToString())
+        Dim savedTab As CscValidationTab = reloaded.get_ClassByName("Invoice").ValidationForm(0).ValidationTabs.ItemByIndex(0)
+        Assert.True(savedTab.ValidationFields.Exists("Amount"))
+        Assert.Equal(tab.ValidationButtons.ItemByIndex(0).Name, savedTab.ValidationButtons.ItemByIndex(0).Name)
+    End Sub
+
+    <Fact>
+    Public Sub TheTabOrder_MovesTheLastFieldUp()
+        _invoice.CreateValidationForm(0)
+        _invoice.LocalValidationForm(0).CreateDefaultLayout()
+        Dim tab As CscValidationTab = _invoice.ValidationForm(0).ValidationTabs.ItemByIndex(0)
+        Dim amount As CscValidationField = tab.ValidationFields.ItemByIndex(1)
+        Assert.Equal({1, 2}, {tab.ValidationFields.ItemByIndex(0).TabIndex, amount.TabIndex})
+
+        Dim result As DialogResult
+        Using dlg As New frmTabOrder()
+            WhenShown(Sub() result = dlg.Start(Nothing, tab),
+                      Sub(f)
+                          ' The last item is selected when the dialog opens; Up moves it before the other.
+                          Find(Of Infragistics.Win.Misc.UltraButton)(f, "btnUp").PerformClick()
+                          Find(Of Infragistics.Win.Misc.UltraButton)(f, "btnOK").PerformClick()
+                      End Sub, close:=False)
+        End Using
+
+        Assert.Equal(DialogResult.OK, result)
+        Assert.Equal({2, 1}, {tab.ValidationFields.ItemByIndex(0).TabIndex, amount.TabIndex})
+        Assert.Equal("Amount", tab.ValidationFields.ItemByTabIndex(0).FieldName)
+    End Sub
+
+    <Fact>
+    Public Sub TheScriptWizard_WritesTheSkeletonOfAnEventForTheSelectedFields()
+        _invoice.CreateValidationForm(0)
+        _invoice.LocalValidationForm(0).CreateDefaultLayout()
+        Dim code As String = Nothing
+        WhenShown(Sub() dlgValidationScriptWizard.DisplayScriptWizardDialog(Nothing, _invoice, 0),
+                  Sub(f)
+                      Dim events As Infragistics.Win.UltraWinEditors.UltraComboEditor = Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "uceEventType")
+                      events.Text = "AfterFieldChanged"
+                      GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(events, {EventArgs.Empty})
+                      Dim items As ListBox = Find(Of ListBox)(f, "lbEventItems")
+                      items.ClearSelected()
+                      items.SetSelected(items.Items.IndexOf("Amount"), True)
+                      code = Find(Of RichTextBox)(f, "txtScriptCode").Text
+                  End Sub)
+
+        Assert.Equal("Private Sub ValidationForm_AfterFieldChanged(ByVal pXDoc As CASCADELib.CscXDocument, ByVal pField As CASCADELib.CscXDocField)" & vbLf &
+                     vbTab & "select case pField.Name" & vbLf &
+                     vbTab & vbTab & "case ""Amount""" & vbLf &
+                     vbTab & vbTab & vbTab & "' handle field here" & vbLf &
+                     vbTab & "End select" & vbLf &
+                     "End Sub", code.Replace(vbCr, ""))
+    End Sub
+
     <Fact>
     Public Sub TheDesigner_OpensOnTheClassDefaultLayout()
-        Dim tabs As Integer = -1
+        Dim fields As String() = Nothing
         WhenShown(Sub() Call Designer().ShowValDesign(_project, _invoice, Nothing, 0),
-                  Sub(f)
-                      Dim screenshot As String = Environment.GetEnvironmentVariable("GALTARIX_SCREENSHOT")
-                      If screenshot IsNot Nothing Then
-                          For i As Integer = 1 To 20
-                              Application.DoEvents()
-                              Threading.Thread.Sleep(50)
-                          Next
-                          Diagnostics.Process.Start("import", "-window root " & screenshot).WaitForExit()
-                      End If
-                      tabs = FindAll(Of DesignerPanel)(f).Count()
-                  End Sub)
-        Assert.Equal(1, tabs)
+                  Sub(f) fields = FindAll(Of DesignerPanel)(f).Single().Controls.OfType(Of ValField)().OrderBy(Function(v) v.Top).Select(Function(v) v.GetValidationField().FieldName).ToArray())
+        Assert.Equal({"InvoiceNumber", "Amount"}, fields)
+        Assert.True(_invoice.LocalValidationForm(0).Initialized)
     End Sub
 
 End Class
