@@ -3,7 +3,8 @@
 // class's; creating one gives the class its own (empty, not yet initialized) form; deleting it gives a new
 // one. New items take the form's default fonts, the forms' 8.25 pt font unless set. A default layout places each field of the class under the one before it on one tab, with its field
 // label (layout 1 beside it, layout 2 above it); a table field gets a table. Fields, field labels and viewers
-// of a form are found by their field name. The fields, buttons, tables and groups of a tab, group or folder
+// of a form are found by their field name. A folder has a validation panel of its own once one is created, whose
+// default layout places the folder's fields in the same way; its background is white unless set. The fields, buttons, tables and groups of a tab, group or folder
 // panel share one tab order: an item added with none comes last, and ItemByTabIndex(i) is the i-th item of its
 // collection in that order.
 using System;
@@ -90,8 +91,38 @@ namespace Galtarix.Cascade.Engine
         }
     }
 
+    internal partial class CscFolderDefClass
+    {
+        /// <summary>The folder's own validation panel, or null until one is created.</summary>
+        public override object LocalFolderValidationPanel => Values.TryGetValue("FolderValidationPanel", out var panel) ? panel : null;
+
+        public override void CreateFolderValidationPanel() => FolderValidationPanel.ToString();
+
+        public override void DeleteFolderValidationPanel() => Values.Remove("FolderValidationPanel");
+    }
+
     internal partial class CscFolderValidationPanelClass
     {
+        /// <summary>The panel's background colours ("R;G;B"), white unless set.</summary>
+        public override string BackColor { get => Values.ContainsKey("BackColor") ? base.BackColor : "255;255;255"; set => base.BackColor = value; }
+
+        public override string Backcolor2 { get => Values.ContainsKey("Backcolor2") ? base.Backcolor2 : "255;255;255"; set => base.Backcolor2 = value; }
+
+        /// <summary>Each folder field under the one before it, with its field label beside it.</summary>
+        public override void CreateDefaultLayout()
+        {
+            var folder = Owner as CscFolderDefClass;
+            int top = 8;
+            foreach (CscFolderFieldDef field in folder == null ? Enumerable.Empty<CscFolderFieldDef>() : ((EngineCollection)folder.FolderFields).Items.Cast<CscFolderFieldDef>())
+            {
+                var label = new CscValidationFieldLabelClass { FieldName = field.Name, Left = 8, Top = top, Width = 120, Height = 21, FontDesc = DefaultLabelFontDesc };
+                label.Values["Text"] = field.Name;
+                ValidationFieldLabels.Add(label);
+                ValidationFields.Add(new CscValidationFieldClass { FieldName = field.Name, Left = 136, Top = top, Width = 200, Height = 21, FontDesc = DefaultFieldFontDesc });
+                top += 29;
+            }
+        }
+
         public override string DefaultFieldFontDesc { get => Values.ContainsKey("DefaultFieldFontDesc") ? base.DefaultFieldFontDesc : CscValidationFormClass.DefaultFontDesc; set => base.DefaultFieldFontDesc = value; }
 
         public override string DefaultLabelFontDesc { get => Values.ContainsKey("DefaultLabelFontDesc") ? base.DefaultLabelFontDesc : CscValidationFormClass.DefaultFontDesc; set => base.DefaultLabelFontDesc = value; }

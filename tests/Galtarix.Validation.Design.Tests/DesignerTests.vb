@@ -151,4 +151,17 @@ Public Class DesignerTests
         Assert.True(_invoice.LocalValidationForm(0).Initialized)
     End Sub
 
+    <Fact>
+    Public Sub TheFolderDesigner_OpensOnTheFolderDefaultLayout()
+        Dim folder As CscFolderDef = _project.get_FolderByLevel(0)
+        Dim customer As New CscFolderFieldDefClass()
+        customer.Name = "Customer"
+        folder.FolderFields.Add(customer)
+        Dim fields As String() = Nothing
+        WhenShown(Sub() Call New frmFolderValidationDesign().Start(_project, folder),
+                  Sub(f) fields = FindAll(Of ValField)(f).Select(Function(v) v.GetValidationField().FieldName).ToArray())
+        Assert.Equal({"Customer"}, fields)
+        Assert.NotNull(folder.LocalFolderValidationPanel)
+    End Sub
+
 End Class

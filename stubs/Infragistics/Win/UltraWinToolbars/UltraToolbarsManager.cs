@@ -2,7 +2,8 @@
 // form: all its tools (Tools) and the toolbars that place them (Toolbars). The captions, tags and
 // tooltips of the tools are kept as set; the toolbars show on the form in its dock areas
 // (UltraToolbarsDockArea, on plain ToolStrips), popup menus on a ContextMenuStrip, and a click on a
-// tool raises ToolClick with the manager's tool of that key.
+// tool raises ToolClick with the manager's tool of that key; so does a tool's shortcut key pressed on the form of
+// DockWithinContainer, after BeforeShortcutKeyProcessed (a handler may cancel).
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -44,8 +45,63 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public bool UseLargeImagesOnToolbar { get; set; }
 
-        /// <summary>The form or control whose dock areas show the toolbars.</summary>
-        public Control DockWithinContainer { get; set; }
+        /// <summary>The form or control whose dock areas show the toolbars. Shortcut keys pressed anywhere on its form
+        /// click the manager's tool of that shortcut, unless a BeforeShortcutKeyProcessed handler cancels.</summary>
+        public Control DockWithinContainer
+        {
+            get { return dockWithinContainer; }
+            set
+            {
+                if (dockWithinContainer == null && value != null) Application.AddMessageFilter(shortcuts ?? (shortcuts = new ShortcutFilter(this)));
+                dockWithinContainer = value;
+            }
+        }
+
+        private Control dockWithinContainer;
+        private ShortcutFilter shortcuts;
+
+        /// <summary>The tool of a shortcut key, after BeforeShortcutKeyProcessed; true when it was clicked.</summary>
+        internal bool ProcessShortcut(Keys keyData)
+        {
+            foreach (ToolBase tool in Tools)
+            {
+                if (tool.SharedProps.Shortcut == Shortcut.None || (Keys)(int)tool.SharedProps.Shortcut != keyData || !tool.SharedProps.Enabled) continue;
+                var e = new BeforeShortcutKeyProcessedEventArgs(tool);
+                BeforeShortcutKeyProcessed?.Invoke(this, e);
+                if (e.Cancel) return false;
+                OnToolClick(tool);
+                return true;
+            }
+            return false;
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (shortcuts != null) Application.RemoveMessageFilter(shortcuts);
+            shortcuts = null;
+            base.Dispose(disposing);
+        }
+
+        /// <summary>Sees the keys pressed in the windows of the container's form before they reach them.</summary>
+        private sealed class ShortcutFilter : IMessageFilter
+        {
+            private const int WM_KEYDOWN = 0x100, WM_SYSKEYDOWN = 0x104;
+            private readonly UltraToolbarsManager manager;
+
+            internal ShortcutFilter(UltraToolbarsManager manager)
+            {
+                this.manager = manager;
+            }
+
+            public bool PreFilterMessage(ref Message m)
+            {
+                if (m.Msg != WM_KEYDOWN && m.Msg != WM_SYSKEYDOWN || manager.dockWithinContainer == null) return false;
+                Control target = Control.FromChildHandle(m.HWnd);
+                Control scope = manager.dockWithinContainer.FindForm() ?? manager.dockWithinContainer;
+                if (target == null || !(target == scope || scope.Contains(target))) return false;
+                return manager.ProcessShortcut((Keys)(int)m.WParam | Control.ModifierKeys);
+            }
+        }
 
         /// <summary>Kept as set: the type of the container the toolbars dock within.</summary>
         public System.Type DockWithinContainerBaseType { get; set; }
