@@ -818,6 +818,10 @@ namespace Galtarix.Cascade.Project
         [DispId(70)]
         CscSQLDataTable SQLTable { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        /// <summary>The version of the search engine that the database was built for.</summary>
+        [DispId(71)]
+        CscCareVersion CareVersion { get; }
+
         [DispId(71)]
         string FieldName([In] int Index);
 
@@ -850,6 +854,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(70)]
         public virtual extern CscSQLDataTable SQLTable { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(71)]
+        public virtual extern CscCareVersion CareVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern string FieldName([In] int Index);
@@ -2167,6 +2174,10 @@ namespace Galtarix.Cascade.Project
         [DispId(1010)]
         CscLocatorRegions LocatorRegions { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        /// <summary>The locator whose results this locator evaluates; empty where it works on the document.</summary>
+        [DispId(1012)]
+        string SourceLocator { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
         [DispId(1007)]
         int SubFieldCount { get; [param: In] set; }
 
@@ -2203,6 +2214,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1010)]
         public virtual extern CscLocatorRegions LocatorRegions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1012)]
+        public virtual extern string SourceLocator { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1007)]
         public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -2772,6 +2786,27 @@ namespace Galtarix.Cascade.Project
         [DispId(415)]
         bool FolderingEnabled { get; }
 
+        [DispId(416)]
+        bool ValidateAfterBatchRestructuring { get; [param: In] set; }
+
+        [DispId(417)]
+        CscXDocRadanHelper XDocRadanHelper { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(418)]
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(419)]
+        bool WebBasedDocumentReviewEnabled { get; }
+
+        [DispId(420)]
+        bool WebBasedCorrectionEnabled { get; }
+
+        [DispId(421)]
+        bool WebBasedValidationEnabled { get; }
+
+        [DispId(422)]
+        bool WebBasedVerificationEnabled { get; }
+
         [DispId(400)]
         string ActiveLanguage { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
@@ -2973,6 +3008,27 @@ namespace Galtarix.Cascade.Project
 
         [DispId(415)]
         public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(416)]
+        public virtual extern bool ValidateAfterBatchRestructuring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(417)]
+        public virtual extern CscXDocRadanHelper XDocRadanHelper { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(418)]
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(419)]
+        public virtual extern bool WebBasedDocumentReviewEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(420)]
+        public virtual extern bool WebBasedCorrectionEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(421)]
+        public virtual extern bool WebBasedValidationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(422)]
+        public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(400)]
         public virtual extern string ActiveLanguage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }

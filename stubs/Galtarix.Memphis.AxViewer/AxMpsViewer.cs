@@ -77,7 +77,7 @@ namespace Galtarix.Memphis.Viewer
         /// <summary>The designer's saved ActiveX state; it is kept and has no effect here.</summary>
         public AxHost.State OcxState { get; set; }
 
-        /// <summary>The designer's initialization brackets (an ActiveX control loads its state between them).</summary>
+        /// <summary>The designer brackets its settings with BeginInit and EndInit, as for the ActiveX wrapper.</summary>
         void System.ComponentModel.ISupportInitialize.BeginInit()
         {
         }
@@ -85,6 +85,7 @@ namespace Galtarix.Memphis.Viewer
         void System.ComponentModel.ISupportInitialize.EndInit()
         {
         }
+
         public ContainerControl ContainingControl { get; set; }
 
         public MpsSelectionZones Zones => zones;

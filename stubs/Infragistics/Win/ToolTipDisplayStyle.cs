@@ -5,6 +5,11 @@ namespace Infragistics.Win
     public enum ToolTipDisplayStyle
     {
         Default,
-        BalloonTip
+        Standard,
+        BalloonTip,
+        Office2003,
+        Office2007,
+        Borderless,
+        WindowsVista
     }
 }

@@ -79,5 +79,7 @@ namespace Infragistics.Win.UltraWinGrid
         public AllowColSizing AllowColSizing { get; set; }
 
         public int RowSelectorWidth { get; set; }
+
+        public RowSizingArea RowSizingArea { get; set; }
     }
 }

@@ -7,8 +7,6 @@ namespace Infragistics.Win.UltraWinGrid
         Default,
         OnRowChangeOrLostFocus,
         OnCellChangeOrLostFocus,
-        OnCellChange,
-        OnRowChange,
-        OnUpdate
+        OnCellChange
     }
 }

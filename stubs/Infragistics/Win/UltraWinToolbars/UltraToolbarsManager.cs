@@ -4,6 +4,7 @@
 // (UltraToolbarsDockArea, on plain ToolStrips), popup menus on a ContextMenuStrip, and a click on a
 // tool raises ToolClick with the manager's tool of that key; so does a tool's shortcut key pressed on the form of
 // DockWithinContainer, after BeforeShortcutKeyProcessed (a handler may cancel).
+// A popup menu raises BeforeToolDropdown before it drops down.
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -28,7 +29,14 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public event ToolClickEventHandler ToolClick;
 
+        /// <summary>
+        /// Raised before the toolbars' customize dialog would show; the stand-in has no such dialog (its toolbars are
+        /// not customized), so it is never raised.
+        /// </summary>
         public event BeforeDisplayCustomizeDialogEventHandler BeforeDisplayCustomizeDialog;
+        public event BeforeToolDropdownEventHandler BeforeToolDropdown;
+
+        public OptionSetsCollection OptionSets { get; } = new OptionSetsCollection();
 
         public event BeforeToolbarListDropdownEventHandler BeforeToolbarListDropdown;
 
@@ -44,6 +52,9 @@ namespace Infragistics.Win.UltraWinToolbars
         public int ShowFullMenusDelay { get; set; }
 
         public bool UseLargeImagesOnToolbar { get; set; }
+
+        /// <summary>The type of the form or control that holds the dock areas; kept as set.</summary>
+        public System.Type DockWithinContainerBaseType { get; set; }
 
         /// <summary>The form or control whose dock areas show the toolbars. Shortcut keys pressed anywhere on its form
         /// click the manager's tool of that shortcut, unless a BeforeShortcutKeyProcessed handler cancels.</summary>
@@ -103,8 +114,6 @@ namespace Infragistics.Win.UltraWinToolbars
             }
         }
 
-        /// <summary>Kept as set: the type of the container the toolbars dock within.</summary>
-        public System.Type DockWithinContainerBaseType { get; set; }
 
         /// <summary>The settings that every toolbar takes unless it sets its own; kept as set.</summary>
         public ToolbarSettings ToolbarSettings { get; } = new ToolbarSettings();
@@ -114,9 +123,6 @@ namespace Infragistics.Win.UltraWinToolbars
         public RuntimeCustomizationOptions RuntimeCustomizationOptions { get; set; }
 
         public bool LockToolbars { get; set; }
-
-        /// <summary>The groups of state buttons of which one at most is checked.</summary>
-        public System.Collections.Generic.List<OptionSet> OptionSets { get; } = new System.Collections.Generic.List<OptionSet>();
 
         /// <summary>Shows the popup menu tool of the key at the mouse.</summary>
         public void ShowPopup(string key)
@@ -141,6 +147,18 @@ namespace Infragistics.Win.UltraWinToolbars
             }
 
             ToolClick?.Invoke(this, new ToolClickEventArgs(RootTool(tool.Key) ?? tool));
+        }
+
+        /// <summary>Drops down the menu of the popup menu tool of a key at a point of the screen.</summary>
+        public void ShowPopup(string key, System.Drawing.Point location, Control owner)
+        {
+            var popup = RootTool(key) as PopupMenuTool;
+            popup?.ShowPopup(location);
+        }
+
+        internal void OnBeforeToolDropdown(ToolBase tool)
+        {
+            BeforeToolDropdown?.Invoke(this, new BeforeToolDropdownEventArgs(RootTool(tool.Key) ?? tool));
         }
 
         void ISupportInitialize.BeginInit()
