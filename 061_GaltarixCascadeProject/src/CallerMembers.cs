@@ -130,6 +130,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         bool ColumnIsSearchField([In] int Index);
+
+        [DispId(40)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
     }
 
     public partial class CscAssociativeSearchDatabaseClass
@@ -170,6 +174,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool ColumnIsSearchField([In] int Index);
+
+        [DispId(40), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
     }
 
     public partial interface ICscClass
@@ -813,6 +821,12 @@ namespace Galtarix.Cascade.Project
         /// <summary>The version of the search engine that the database was built for.</summary>
         [DispId(71)]
         CscCareVersion CareVersion { get; }
+
+        [DispId(71)]
+        string FieldName([In] int Index);
+
+        [DispId(72)]
+        CscAssociativeSearchDatabase AssociativeSearch { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscDatabaseClass
@@ -843,6 +857,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(71)]
         public virtual extern CscCareVersion CareVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(72)]
+        public virtual extern CscAssociativeSearchDatabase AssociativeSearch { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscDatabaseResItem
@@ -1192,6 +1212,9 @@ namespace Galtarix.Cascade.Project
         [DispId(1009)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1100)]
+        CscLocalizations DisplayNameLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscFieldDefClass
@@ -1232,6 +1255,9 @@ namespace Galtarix.Cascade.Project
         [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1100)]
+        public virtual extern CscLocalizations DisplayNameLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscFieldDefs
@@ -1572,10 +1598,10 @@ namespace Galtarix.Cascade.Project
         void CreateDefaultLayout();
 
         [DispId(5)]
-        object DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(6)]
-        object DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -1620,10 +1646,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern void CreateDefaultLayout();
 
         [DispId(5)]
-        public virtual extern object DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(6)]
-        public virtual extern object DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -2158,6 +2184,9 @@ namespace Galtarix.Cascade.Project
         /// <summary>The COM property SubFieldName(Index), as an indexer under its own name.</summary>
         [DispId(1008), IndexerName("SubFieldName")]
         string this[[In] int Index] { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(200)]
+        CscLocatorDef Self { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscLocatorDefClass
@@ -2194,6 +2223,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1008), IndexerName("SubFieldName")]
         public virtual extern string this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(200)]
+        public virtual extern CscLocatorDef Self { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscLocatorDefs
@@ -2774,6 +2806,15 @@ namespace Galtarix.Cascade.Project
 
         [DispId(422)]
         bool WebBasedVerificationEnabled { get; }
+
+        [DispId(400)]
+        string ActiveLanguage { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(401)]
+        int ValidationInstances { get; [param: In] set; }
+
+        [DispId(402)]
+        CscClass ClassByID([In] int ClassID);
     }
 
     public partial class CscProjectClass
@@ -2988,6 +3029,15 @@ namespace Galtarix.Cascade.Project
 
         [DispId(422)]
         public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(400)]
+        public virtual extern string ActiveLanguage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(401)]
+        public virtual extern int ValidationInstances { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(402), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern CscClass ClassByID([In] int ClassID);
     }
 
     public partial interface ICscProjectLicensing
@@ -3583,7 +3633,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscTableModel
     {
         [DispId(1000)]
-        ICscModelColumns ModelColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
+        CscModelColumns ModelColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(1001)]
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3592,7 +3642,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscTableModelClass
     {
         [DispId(1000)]
-        public virtual extern ICscModelColumns ModelColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        public virtual extern CscModelColumns ModelColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(1001)]
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3831,7 +3881,7 @@ namespace Galtarix.Cascade.Project
         bool ShowResultsByStep { get; [param: In] set; }
 
         [DispId(75)]
-        int TabIndex { get; }
+        int TabIndex { get; [param: In] set; }
 
         [DispId(76)]
         string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3939,7 +3989,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool ShowResultsByStep { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(75)]
-        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(76)]
         public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -4051,7 +4101,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscValidationField
     {
         [DispId(17)]
-        int Anchoring { get; }
+        int Anchoring { get; [param: In] set; }
 
         [DispId(18)]
         int BottomGap { get; [param: In] set; }
@@ -4102,7 +4152,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscValidationFieldClass
     {
         [DispId(17)]
-        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(18)]
         public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4291,7 +4341,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscValidationForm
     {
         [DispId(1)]
-        int ActiveTabIndex { get; }
+        int ActiveTabIndex { get; [param: In] set; }
 
         [DispId(2)]
         bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -4309,10 +4359,10 @@ namespace Galtarix.Cascade.Project
         void CreateDefaultLayout2();
 
         [DispId(7)]
-        object DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(8)]
-        object DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(9)]
         bool DetailedFieldStatus { get; [param: In] set; }
@@ -4336,7 +4386,7 @@ namespace Galtarix.Cascade.Project
         string SelectionPaneCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(16)]
-        object SelectionPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscLocalizations SelectionPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(17)]
         int SelectionPaneDocking { get; [param: In] set; }
@@ -4345,7 +4395,7 @@ namespace Galtarix.Cascade.Project
         bool SelectionPaneVisible { get; [param: In] set; }
 
         [DispId(19)]
-        object SeparatorStyle { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        CscFolderFieldsValidationSeparatorStyle SeparatorStyle { get; [param: In] set; }
 
         [DispId(20)]
         bool ShowTabHeaderFieldDetails { get; [param: In] set; }
@@ -4372,7 +4422,7 @@ namespace Galtarix.Cascade.Project
         string ViewerPaneCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(28)]
-        object ViewerPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscLocalizations ViewerPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(29)]
         int ViewerPaneDocking { get; [param: In] set; }
@@ -4384,7 +4434,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscValidationFormClass
     {
         [DispId(1)]
-        public virtual extern int ActiveTabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int ActiveTabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -4402,10 +4452,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern void CreateDefaultLayout2();
 
         [DispId(7)]
-        public virtual extern object DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(8)]
-        public virtual extern object DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(9)]
         public virtual extern bool DetailedFieldStatus { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4429,7 +4479,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string SelectionPaneCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(16)]
-        public virtual extern object SelectionPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscLocalizations SelectionPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(17)]
         public virtual extern int SelectionPaneDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4438,7 +4488,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool SelectionPaneVisible { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(19)]
-        public virtual extern object SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern CscFolderFieldsValidationSeparatorStyle SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(20)]
         public virtual extern bool ShowTabHeaderFieldDetails { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4465,7 +4515,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string ViewerPaneCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(28)]
-        public virtual extern object ViewerPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscLocalizations ViewerPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(29)]
         public virtual extern int ViewerPaneDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4532,6 +4582,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(19)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations TextLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationGroupClass
@@ -4592,6 +4645,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(19)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations TextLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationGroups
@@ -4671,6 +4727,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations TextLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationLabelClass
@@ -4710,6 +4769,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations TextLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationLabels
@@ -5044,7 +5106,7 @@ namespace Galtarix.Cascade.Project
         int RightGap { get; [param: In] set; }
 
         [DispId(10)]
-        int TabIndex { get; }
+        int TabIndex { get; [param: In] set; }
 
         [DispId(11)]
         string TableModelName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -5063,6 +5125,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(16)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations CaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationTableClass
@@ -5095,7 +5160,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(10)]
-        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(11)]
         public virtual extern string TableModelName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -5114,6 +5179,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(16)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations CaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationTableColumn
@@ -5282,6 +5350,9 @@ namespace Galtarix.Cascade.Project
         [DispId(6)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscValidationViewer ItemByIndex([In] int Index);
+
+        [DispId(40)]
+        bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial class CscValidationViewersClass
@@ -5292,6 +5363,10 @@ namespace Galtarix.Cascade.Project
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscValidationViewer ItemByIndex([In] int Index);
+
+        [DispId(40)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial interface ICscVerificationField

@@ -89,6 +89,8 @@ namespace Infragistics.Win.UltraWinEditors
             set { if (value > 0) DropDownWidth = value; }
         }
 
+        public ButtonDisplayStyle DropDownButtonDisplayStyle { get; set; }
+
         /// <summary>Kept as set.</summary>
         public DefaultableBoolean ShowOverflowIndicator { get; set; }
 

@@ -72,9 +72,13 @@ namespace Infragistics.Win.UltraWinGrid
 
         public CellClickAction CellClickAction { get; set; }
 
+        public RowSizing RowSizing { get; set; }
+
+        public AllowAddNew AllowAddNew { get; set; }
+
         public AllowColSizing AllowColSizing { get; set; }
 
-        public RowSizing RowSizing { get; set; }
+        public int RowSelectorWidth { get; set; }
 
         public RowSizingArea RowSizingArea { get; set; }
     }

@@ -2,8 +2,9 @@
 // form: all its tools (Tools) and the toolbars that place them (Toolbars). The captions, tags and
 // tooltips of the tools are kept as set; the toolbars show on the form in its dock areas
 // (UltraToolbarsDockArea, on plain ToolStrips), popup menus on a ContextMenuStrip, and a click on a
-// tool raises ToolClick with the manager's tool of that key. A popup menu raises BeforeToolDropdown
-// before it drops down.
+// tool raises ToolClick with the manager's tool of that key; so does a tool's shortcut key pressed on the form of
+// DockWithinContainer, after BeforeShortcutKeyProcessed (a handler may cancel).
+// A popup menu raises BeforeToolDropdown before it drops down.
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -37,6 +38,10 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public OptionSetsCollection OptionSets { get; } = new OptionSetsCollection();
 
+        public event BeforeToolbarListDropdownEventHandler BeforeToolbarListDropdown;
+
+        public event BeforeShortcutKeyProcessedEventHandler BeforeShortcutKeyProcessed;
+
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
 
@@ -51,8 +56,79 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>The type of the form or control that holds the dock areas; kept as set.</summary>
         public System.Type DockWithinContainerBaseType { get; set; }
 
-        /// <summary>The form or control whose dock areas show the toolbars.</summary>
-        public Control DockWithinContainer { get; set; }
+        /// <summary>The form or control whose dock areas show the toolbars. Shortcut keys pressed anywhere on its form
+        /// click the manager's tool of that shortcut, unless a BeforeShortcutKeyProcessed handler cancels.</summary>
+        public Control DockWithinContainer
+        {
+            get { return dockWithinContainer; }
+            set
+            {
+                if (dockWithinContainer == null && value != null) Application.AddMessageFilter(shortcuts ?? (shortcuts = new ShortcutFilter(this)));
+                dockWithinContainer = value;
+            }
+        }
+
+        private Control dockWithinContainer;
+        private ShortcutFilter shortcuts;
+
+        /// <summary>The tool of a shortcut key, after BeforeShortcutKeyProcessed; true when it was clicked.</summary>
+        internal bool ProcessShortcut(Keys keyData)
+        {
+            foreach (ToolBase tool in Tools)
+            {
+                if (tool.SharedProps.Shortcut == Shortcut.None || (Keys)(int)tool.SharedProps.Shortcut != keyData || !tool.SharedProps.Enabled) continue;
+                var e = new BeforeShortcutKeyProcessedEventArgs(tool);
+                BeforeShortcutKeyProcessed?.Invoke(this, e);
+                if (e.Cancel) return false;
+                OnToolClick(tool);
+                return true;
+            }
+            return false;
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (shortcuts != null) Application.RemoveMessageFilter(shortcuts);
+            shortcuts = null;
+            base.Dispose(disposing);
+        }
+
+        /// <summary>Sees the keys pressed in the windows of the container's form before they reach them.</summary>
+        private sealed class ShortcutFilter : IMessageFilter
+        {
+            private const int WM_KEYDOWN = 0x100, WM_SYSKEYDOWN = 0x104;
+            private readonly UltraToolbarsManager manager;
+
+            internal ShortcutFilter(UltraToolbarsManager manager)
+            {
+                this.manager = manager;
+            }
+
+            public bool PreFilterMessage(ref Message m)
+            {
+                if (m.Msg != WM_KEYDOWN && m.Msg != WM_SYSKEYDOWN || manager.dockWithinContainer == null) return false;
+                Control target = Control.FromChildHandle(m.HWnd);
+                Control scope = manager.dockWithinContainer.FindForm() ?? manager.dockWithinContainer;
+                if (target == null || !(target == scope || scope.Contains(target))) return false;
+                return manager.ProcessShortcut((Keys)(int)m.WParam | Control.ModifierKeys);
+            }
+        }
+
+
+        /// <summary>The settings that every toolbar takes unless it sets its own; kept as set.</summary>
+        public ToolbarSettings ToolbarSettings { get; } = new ToolbarSettings();
+
+        public bool ShowQuickCustomizeButton { get; set; }
+
+        public RuntimeCustomizationOptions RuntimeCustomizationOptions { get; set; }
+
+        public bool LockToolbars { get; set; }
+
+        /// <summary>Shows the popup menu tool of the key at the mouse.</summary>
+        public void ShowPopup(string key)
+        {
+            (RootTool(key) as PopupMenuTool)?.ShowPopup();
+        }
 
         /// <summary>The manager's own tool of a key (the one whose SharedProps its instances show), or null.</summary>
         internal ToolBase RootTool(string key)
