@@ -122,6 +122,11 @@ namespace Galtarix.Memphis.Viewer {
     MpsMousePointerAutomatic = 0,
     
     MpsMousePointerHourglass = 1,
+    
+    // Further names that the zone locator uses.
+    MpsMousePointerModeStdArrow = MpsMousePointerAutomatic,
+    
+    MpsMousePointerModeAppStarting = MpsMousePointerHourglass,
   }
   
   [System.Runtime.InteropServices.ComImport()]
@@ -210,6 +215,11 @@ namespace Galtarix.Memphis.Viewer {
     Mps_TT_Move = 3,
     
     Mps_TT_InvertSelection = 4,
+    
+    // Further names that the zone locator uses: a rubber band that selects, and one that inverts the selection.
+    MpsSelectRubber = 5,
+    
+    MpsSelectInvertRubber = Mps_TT_InvertSelection,
   }
   
   /// <summary>

@@ -12,7 +12,12 @@ namespace Galtarix.Memphis.Viewer
     {
         MpsZoneTypeUndefined,
         MpsZoneTypeZone,
-        MpsZoneTypeAnchorZone
+        MpsZoneTypeAnchorZone,
+        // Further names that the zone locator uses.
+        MPS_FORMS_DEFINED_ZONE = MpsZoneTypeZone,
+        MPS_FORMS_ANCHOR_ZONE = MpsZoneTypeAnchorZone,
+        MpsZoneTypeSelection = MpsZoneTypeZone,
+        MpsZoneTypeAnchor = MpsZoneTypeAnchorZone
     }
 
     /// <summary>
@@ -27,7 +32,11 @@ namespace Galtarix.Memphis.Viewer
         MPSCustomZoom,
         // Further names that callers use.
         MPS_ZOOM_FIT_VIEW = MPSBestFit,
-        MPS_ZOOM_FIXED = MPSCustomZoom
+        MPS_ZOOM_FIXED = MPSCustomZoom,
+        ZOOM_MODE_ZOOM_TO_FIT = MPSBestFit,
+        MpsDocFitToWindow = MPSBestFit,
+        MpsZoomCurrent = MPSCustomZoom,
+        MpsZoomPageWidth = MPSFitToWidth
     }
 
     /// <summary>

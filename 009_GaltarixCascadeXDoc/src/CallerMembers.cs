@@ -425,7 +425,7 @@ namespace Galtarix.Cascade.XDoc
         string LocatorName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
-        int Threshold { get; }
+        int Threshold { get; [param: In] set; }
     }
 
     public partial class CscLocatorAlternativesFinderClass
@@ -437,7 +437,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern string LocatorName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
-        public virtual extern int Threshold { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int Threshold { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscMasterCell

@@ -375,4 +375,12 @@ namespace Galtarix.Cascade.Forms
     public partial interface CscBlobFinder : ICscBlobFinder
     {
     }
+
+    // The registration algorithms that an automatic registration combines (ICscAutoRegistration.SetModes).
+    [Flags]
+    public enum cscAutoRegistrationAlgorithm
+    {
+        camAutoFormsAlgorithm = 1,
+        camOCRAlgorithm = 2
+    }
 }

@@ -168,6 +168,7 @@ Public Enum eHighlightMode
 	alternativeLocator = hmLocator
 	ehlMarkAllAlternatives = hmLocator
 	ehlSingleAlternative = hmLocator
+	kHighlightAlternative = hmLocator
 	ehmShowAllFields = hmLocator
 	eHighlightCurrentField = hmLocator
 	SplittedField = hmLocator

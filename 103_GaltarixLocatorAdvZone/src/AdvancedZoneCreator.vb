@@ -50,7 +50,7 @@ Public Class AdvancedZoneCreator
 	''' Returns a value indicating if any zones were created.
 	''' </summary>
 	''' <value><c>True</c> if at least one new zone was added.</value>
-	Public ReadOnly Property ZonesCreated() As Boolean Implements Galtarix.Locator.ZoneWizard.Interfaces.IZoneCreator.ZonesCreated
+	Public ReadOnly Property ZonesCreated() As Boolean
 		Get
 			Return _zonesCreated
 		End Get
@@ -81,7 +81,7 @@ Public Class AdvancedZoneCreator
 	''' </summary>
 	''' <param name="zone">The zone (in pixels). It must have had its <c>Label</c> 
 	''' property set.</param>
-	Public Sub AddNewZone(zone As Zone)
+	Public Sub AddNewZone(zone As Zone) Implements Galtarix.Locator.ZoneWizard.Interfaces.IZoneCreator.AddNewZone
 		' The zone gets its ID before UpdateMapping runs because mappings are keyed by zone ID.
 		' The zone itself is appended only after the mapping exists.
 		Dim advancedZone As CscAdvZoneLocZone = New CscAdvZoneLocZoneClass()
@@ -104,9 +104,9 @@ Public Class AdvancedZoneCreator
 		' assigned.
 		Dim recogProfileId As Integer = -1
 		Select Case zone.ZoneType
-			Case ZoneType.kText
+			Case ZoneType.Text
 				recogProfileId = _defaultRecogProfileIdText
-			Case ZoneType.kOmr
+			Case ZoneType.Omr
 				recogProfileId = _defaultRecogProfileIdOmr
 		End Select
 		advancedZone.RecogProfileId = recogProfileId

@@ -372,7 +372,7 @@ Public Class ctlAnchorGeneral
                Dim tmp As New MpsImageCleanupProfileClass
                profile = tmp
                profile.Name = _localCleanupProfileName
-               profile.ID = _imageCleanupProfilesWrapper.ImageCleanupProfiles.GetNextId()
+               profile.ID = _imageCleanupProfilesWrapper.ImageCleanupProfiles.GetNextId(True)
                ' The profile is not shown in user interface.
                _imageCleanupProfilesWrapper.ImageCleanupProfiles.Append(profile)
                _anchorZoneProxy.CleanupProfileId = profile.ID
@@ -433,7 +433,7 @@ Public Class ctlAnchorGeneral
 			If _anchorZoneProxy.CleanupProfileId <> -1 Then
 				profileId = _anchorZoneProxy.CleanupProfileId
 			End If
-        Dim profile As IMpsImageCleanupProfile = _imageCleanupProfilesWrapper.ImageCleanupProfiles.ItemById(profileId)
+        Dim profile As Memphis.Forms.IMpsImageCleanupProfile = _imageCleanupProfilesWrapper.ImageCleanupProfiles.ItemById(profileId)
 			' The dialog edits profile.IPP in place. This snapshot is written back when the dialog
 			' is not confirmed with OK.
 			Dim profileXmlBkp As String = profile.DataXML

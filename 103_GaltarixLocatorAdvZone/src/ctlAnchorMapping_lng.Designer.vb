@@ -3,6 +3,7 @@ Option Explicit On
 '''<summary>
 '''  A strongly-typed resource class, for looking up localized strings, etc.
 '''</summary>
+Namespace My.Resources
 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"), _
  Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
 Friend Class ctlAnchorMapping_lng
@@ -350,3 +351,4 @@ Friend Class ctlAnchorMapping_lng
     End Property
 
 End Class
+End Namespace

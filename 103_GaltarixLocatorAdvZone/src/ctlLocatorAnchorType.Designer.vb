@@ -25,7 +25,7 @@ Partial Class ctlLocatorAnchorType
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ctlLocatorAnchorType))
         Me.grpBLOBAnchorImage = New Infragistics.Win.Misc.UltraGroupBox()
-        Me._runLocatorButton = New Galtarix.Locator.AdvZone.TestLocatorButton()
+        Me._runLocatorButton = New Galtarix.Locator.TestLocatorButton()
         Me._runOcrButton = New System.Windows.Forms.Button()
         Me.errorIconLabel = New System.Windows.Forms.Label()
         Me.errorTextLabel = New System.Windows.Forms.Label()
@@ -152,5 +152,5 @@ Partial Class ctlLocatorAnchorType
     Friend WithEvents ImageList As System.Windows.Forms.ImageList
     Friend WithEvents ToolTipManager As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
     Friend WithEvents _runOcrButton As System.Windows.Forms.Button
-    Friend WithEvents _runLocatorButton As Galtarix.Locator.AdvZone.TestLocatorButton
+    Friend WithEvents _runLocatorButton As Galtarix.Locator.TestLocatorButton
 End Class

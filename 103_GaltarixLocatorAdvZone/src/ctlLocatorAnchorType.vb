@@ -172,7 +172,7 @@ Public Class ctlLocatorAnchorType
                 ' The selected locator always runs last.
                 _class.Locate(_referenceDocument, clocatorDefinition.Index)
             Catch ex As Exception
-                MessageBox.Show(ex.Message, modMain.AppTitle)
+                MessageBox.Show(ex.Message, Galtarix.Shared.modMain.AppTitle)
             End Try
 
             ' The document is saved and relocated even if a locator threw.

@@ -58,7 +58,7 @@ Public Class ctlTest
 
 		If Not m_Viewer Is Nothing AndAlso Not m_Field Is Nothing Then
 
-			m_Viewer.HighlightMode = Galtarix.Memphis.Viewer.eHighlightMode.kHighlightAlternative
+			m_Viewer.HighlightMode = Galtarix.Locator.eHighlightMode.kHighlightAlternative
 			m_Viewer.CurrentLocatorIndex = m_Field.Index
 			m_Viewer.CurrentAlternativeIndex = AltIndex
 			m_Viewer.CurrentAlternativeSubFieldIndex = SubFieldIndex

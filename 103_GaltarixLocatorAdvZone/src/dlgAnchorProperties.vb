@@ -275,7 +275,7 @@ Public Class dlgAnchorProperties
         If ImageCleanupProfile IsNot Nothing Then
             ' The cleaned-up image replaces the raw crop. Without a profile, the raw crop is
             ' shown.
-            tmpImage = CType(CType(CType(ImageCleanupProfile, IMpsImageCleanupProfile).IPP, IMpsImagePreprocessing).Preprocess(CType(tmpImage, Galtarix.Cascade.Image.ICscImage)), CscImage)
+            tmpImage = CType(CType(CType(ImageCleanupProfile, Memphis.Forms.IMpsImageCleanupProfile).IPP, IMpsImagePreprocessing).Preprocess(CType(tmpImage, Galtarix.Cascade.Image.ICscImage)), CscImage)
         End If
         Viewer.Document = tmpImage
         ' The viewer shows the crop, while Tag keeps the whole bitonal page.

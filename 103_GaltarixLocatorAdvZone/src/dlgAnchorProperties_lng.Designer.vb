@@ -1,3 +1,4 @@
+Namespace My.Resources
 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"), _
  Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
 Friend Class dlgAnchorProperties_lng
@@ -122,3 +123,4 @@ Friend Class dlgAnchorProperties_lng
         End Get
     End Property
 End Class
+End Namespace

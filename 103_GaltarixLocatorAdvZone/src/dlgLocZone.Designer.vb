@@ -42,7 +42,7 @@ Partial Class dlgLocZone
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
         Me.tabLocZone = New Infragistics.Win.UltraWinTabControl.UltraTabControl
         Me.UltraTabPageControl6 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-        Me._testBar = New Galtarix.Locator.AdvZone.TestButtons
+        Me._testBar = New Galtarix.Locator.TestButtons
         Me.UltraTabPageControl1.SuspendLayout()
         Me.UltraTabPageControl4.SuspendLayout()
         Me.UltraTabPageControl9.SuspendLayout()
@@ -228,5 +228,5 @@ Partial Class dlgLocZone
     Friend WithEvents CtlAnchors As Galtarix.Locator.AdvZone.ctlAnchors
     Friend WithEvents UltraTabPageControl9 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents CtlRegistration As Galtarix.Locator.AdvZone.ctlRegistration
-    Friend WithEvents _testBar As Galtarix.Locator.AdvZone.TestButtons
+    Friend WithEvents _testBar As Galtarix.Locator.TestButtons
 End Class

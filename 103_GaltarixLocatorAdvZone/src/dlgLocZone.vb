@@ -166,7 +166,7 @@ Partial Public Class dlgLocZone
         _zoneLoc = CType(_locatorDef.LocatorMethod, CscAdvZoneLocator)
         _advZones = _zoneLoc.Zones
 
-        Me.Text = PropertyDlgCaption(locDef.LocatorMethod.DisplayName, locDef.Name)
+        Me.Text = LocatorExt.PropertyDlgCaption(locDef.LocatorMethod.DisplayName, locDef.Name)
         Icon = Icon.FromHandle(locDef.LocatorMethod.DisplayIcon(True))
 
         Dim vSize As Int32
@@ -884,7 +884,7 @@ Partial Public Class dlgLocZone
             End If
             ' Only non-group zones with a row-recognition table profile on one of the given pages
             ' can join a group zone.
-            If recogProfile.Type = MpsRecogType.mpsTypeTableRecog AndAlso recogProfile.Subtype = MpsRecogSubtype.mpsSubtypeRowRecog Then
+            If recogProfile.Type = Galtarix.Memphis.FR.MpsRecogType.mpsTypeTableRecog AndAlso recogProfile.Subtype = Galtarix.Memphis.FR.MpsRecogSubtype.mpsSubtypeRowRecog Then
                 If Not _advZones.IsGroupZoneByIndex(i) AndAlso IsZoneinPages(i, pages) Then
                     zoneIdList.Add(i)
                 End If

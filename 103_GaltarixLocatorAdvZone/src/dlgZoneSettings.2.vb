@@ -300,11 +300,11 @@ Partial Public Class dlgZoneSettings
     Private Function GetRecProfileType(ByRef advZone As CscAdvZoneLocZone) As RecTypeOfZone
 
         ' Only the standard text and OMR subtypes are handled. Any other subtype throws.
-        Dim recogSubType As MpsRecogSubtype = _recognitionProfilesWrapper.GetRecogProfile(advZone.RecogProfileId).Subtype
+        Dim recogSubType As Galtarix.Memphis.FR.MpsRecogSubtype = _recognitionProfilesWrapper.GetRecogProfile(advZone.RecogProfileId).Subtype
 
-        If recogSubType = MpsRecogSubtype.mpsSubTypeTextStandard Then
+        If recogSubType = Galtarix.Memphis.FR.MpsRecogSubtype.mpsSubTypeTextStandard Then
             Return RecTypeOfZone.TextZone
-        ElseIf recogSubType = MpsRecogSubtype.mpsSubTypeOMR Then
+        ElseIf recogSubType = Galtarix.Memphis.FR.MpsRecogSubtype.mpsSubTypeOMR Then
             ' The member test comes before the group test, so a zone that passes both returns
             ' OMRGroupMember.
             If AdvancedZoneConverter.IsMemberZone(advZone) Then Return RecTypeOfZone.OMRGroupMember

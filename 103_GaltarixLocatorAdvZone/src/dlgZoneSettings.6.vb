@@ -10,6 +10,7 @@ Imports Galtarix.Cascade.Image
 Imports WPF = System.Windows
 Imports System.Windows.Interop
 Imports Galtarix.Locator.ZoneWizard
+Imports Galtarix.Locator.AdvZone.My.Resources.dlgZoneSettings_lng
 Imports Galtarix.Memphis.Viewer
 Imports Galtarix.Locator.Viewer
 Imports System.IO
@@ -287,7 +288,7 @@ Partial Public Class dlgZoneSettings
         If Me.Viewer.Document IsNot Nothing Then
             Return Me.Viewer.DocProps.XRes
         ElseIf m_Image IsNot Nothing Then
-            Return CType(m_Image, ICscImage).XResolution
+            Return CType(m_Image, Galtarix.Cascade.Image.ICscImage).XResolution
         End If
         Return 0
     End Function

@@ -349,12 +349,12 @@ Partial Public Class frmZoneView
     ''' Show and Hide raise ShowOrHideCalled after the form changes state, so listeners see the
     ''' new visibility.
     ''' </summary>
-    Public Overloads Sub Show() Implements IViewerControl.Show
+    Public Overloads Sub Show()
         MyBase.Show()
         RaiseEvent ShowOrHideCalled(True)
     End Sub
 
-    Public Overloads Sub Hide() Implements IViewerControl.Hide
+    Public Overloads Sub Hide()
         MyBase.Hide()
         RaiseEvent ShowOrHideCalled(False)
     End Sub

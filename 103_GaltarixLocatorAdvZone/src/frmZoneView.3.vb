@@ -182,8 +182,8 @@ Partial Public Class frmZoneView
             viewerZone.BorderColor = ZoneBorderColorOmrGroup
             Exit Sub
         End If
-        Dim rp As CscRecogProfile = m_dlgLocZone.GetRecogProfile(advZone.RecogProfileId)
-        If rp.Subtype = MpsRecogSubtype.MPS_RECOG_SUBTYPE_TEXT Then
+        Dim rp As Galtarix.Memphis.FR.IMpsRecogProfile = m_dlgLocZone.GetRecogProfile(advZone.RecogProfileId)
+        If rp.Subtype = Galtarix.Memphis.FR.MpsRecogSubtype.MPS_RECOG_SUBTYPE_TEXT Then
             viewerZone.BackgroundColor = ZoneBackColorText
             viewerZone.BorderColor = ZoneBorderColorText
         Else

@@ -123,7 +123,7 @@ Partial Public Class frmZoneView
 
     Public Function AskForDeleteAnchorZone(cscAnchorZone As CscAdvZoneLocAnchorZone) As Boolean
         If MessageBox.Show(String.Format(My.Resources.frmZoneView_lng.DeleteAnchorSingle, cscAnchorZone.Name),
-                           modMain.AppTitle, MessageBoxButtons.OKCancel) = DialogResult.Cancel Then
+                           Galtarix.Shared.modMain.AppTitle, MessageBoxButtons.OKCancel) = DialogResult.Cancel Then
             Return False
         Else
             Return True
@@ -183,7 +183,7 @@ Partial Public Class frmZoneView
         ' changes even when the user cancels.
         If m_Viewer.Zones.SelectedZonesCount > 1 Then
             result = MessageBox.Show(controller.GetDeletionMessage(anchorZones, advZones),
-                                     modMain.AppTitle, MessageBoxButtons.YesNoCancel,
+                                     Galtarix.Shared.modMain.AppTitle, MessageBoxButtons.YesNoCancel,
                                      MessageBoxIcon.Question)
 
 
@@ -209,7 +209,7 @@ Partial Public Class frmZoneView
             DeleteAnchorZone(anchorZone)
         Next
 
-        m_dlgLocZone.UpdateZones(bReorder:=False, bUpdateViewer:=True)
+        m_dlgLocZone.UpdateZones(False, True)
 
         m_dlgLocZone.ModifiedFromViewer()
 
@@ -265,7 +265,7 @@ Partial Public Class frmZoneView
                 End If
 
                 m_dlgLocZone.UpdateGroupZoneMembersForPages(pagenumbers)
-                m_dlgLocZone.UpdateZones(bReorder:=False, bUpdateViewer:=True)
+                m_dlgLocZone.UpdateZones(False, True)
                 ' The selection is restored by ID after UpdateZones has refreshed the viewer.
                 SelectViewerZonesByForeignId(selectionIds, MpsZoneType.mpsZoneTypeSelection)
                 m_dlgLocZone.ModifiedFromViewer()
@@ -468,7 +468,7 @@ Partial Public Class frmZoneView
                 m_ZoneLoc.TestRegistration(XDoc, False)
                 _registeredZonesXDocument = XDoc
             Catch e As Exception
-                MessageBox.Show(e.Message, modMain.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(e.Message, Galtarix.Shared.modMain.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
             End Try
         Else
@@ -481,7 +481,7 @@ Partial Public Class frmZoneView
     ''' Registration runs before the image is reset, so zones shown afterwards use the registered
     ''' positions.
     ''' </summary>
-    Public Sub RefreshCurrentPage(Optional SkipRegistration As Boolean = False) Implements IViewerControl.RefreshCurrentPage
+    Public Sub RefreshCurrentPage(Optional SkipRegistration As Boolean = False)
         If Not SkipRegistration Then
             OnDoRegistration()
         End If

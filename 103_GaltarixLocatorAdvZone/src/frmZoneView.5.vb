@@ -360,7 +360,7 @@ Partial Public Class frmZoneView
         ' saved on mouse-down to the current point. Min and Abs make it valid in any drag
         ' direction: start (100, 80) and current (40, 120) give left 40, top 80, width 60,
         ' height 40.
-        If _cursorMode = avCursorMode.SelectOnlyMode Then
+        If _cursorMode = CursorMode.Selection Then
             ' Преобразуем координаты в координаты всей страницы
             Dim x As Integer = e.x
             Dim y As Integer = e.y
@@ -396,7 +396,7 @@ Partial Public Class frmZoneView
         ' While m_UpdateViewerZones is set, added viewer zones are not turned into project
         ' zones.
         If Not m_UpdateViewerZones Then
-            If _cursorMode = avCursorMode.SelectOnlyMode Then
+            If _cursorMode = CursorMode.Selection Then
                 ' Если в режиме только выделения, зоны нельзя добавлять
                 e.bCancel = True
                 m_SelectionStartX = 0
@@ -629,7 +629,7 @@ Partial Public Class frmZoneView
         ' The band origin is stored in page coordinates because MouseMove compares it with
         ' page coordinates.
         If e.button = 1 Then
-            If _cursorMode = avCursorMode.SelectOnlyMode Then
+            If _cursorMode = CursorMode.Selection Then
                 If (Not e.vbShiftPressed) Then
                     m_Viewer.Client2Doc(e.x, e.y)
                     m_SelectionStartX = e.x
@@ -694,7 +694,7 @@ Partial Public Class frmZoneView
     ''' Leaves the view with no page and no file name, and with all document and page navigation
     ''' disabled.
     ''' </summary>
-    Public Sub Clear()
+    Public Sub Clear() Implements IViewerControl.Clear
         m_Viewer.Clear()
         Dim empty As String = ""
         DisplayFilename(empty)
@@ -714,7 +714,7 @@ Partial Public Class frmZoneView
     ''' The flag is kept separately for sample and test modes. Only the current mode's slot and
     ''' the toolbar are changed.
     ''' </summary>
-    Public Sub EnablePrevDoc(ByVal Enable As Boolean)
+    Public Sub EnablePrevDoc(ByVal Enable As Boolean) Implements IViewerControl.EnablePrevDoc
         If m_IsSample Then
             m_SampleEnablePrevDoc = Enable
         Else
@@ -723,7 +723,7 @@ Partial Public Class frmZoneView
         UltraToolbarsManager1.Tools.Item("PrevDoc").SharedProps.Enabled = Enable
     End Sub
 
-    Public Sub EnableNextDoc(ByVal Enable As Boolean)
+    Public Sub EnableNextDoc(ByVal Enable As Boolean) Implements IViewerControl.EnableNextDoc
         If m_IsSample Then
             m_SampleEnableNextDoc = Enable
         Else
@@ -749,7 +749,7 @@ Partial Public Class frmZoneView
     ''' Same Ctrl+C/Ctrl+V handling as frmZoneView_KeyDown, for keys forwarded from another
     ''' control. Delete is not handled here.
     ''' </summary>
-    Public Sub ForwardKeyDown(sender As Object, e As KeyEventArgs)
+    Public Sub ForwardKeyDown(sender As Object, e As KeyEventArgs) Implements IViewerControl.ForwardKeyDown
         If Keyboard.CtrlKeyPressed() Then
             If e.KeyCode = Keys.C Then
                 e.Handled = OnCopyZones()
@@ -761,7 +761,7 @@ Partial Public Class frmZoneView
         End If
     End Sub
 
-    Public Function GetCurrentFilename() As String
+    Public Function GetCurrentFilename() As String Implements IViewerControl.GetCurrentFilename
         Return m_CurrentFilename
     End Function
 

@@ -109,7 +109,7 @@ Partial Public Class frmZoneView
 
    End Sub
 
-   Public Sub DisplayInBW(ByVal value As Cascade.XDoc.ICscColorConversion)
+   Public Sub DisplayInBW(ByVal value As Cascade.XDoc.ICscColorConversion) Implements IViewerControl.DisplayInBW
       ' There is nothing to convert without a document or a valid page index.
       If m_CurrentXDoc Is Nothing Or m_CurrentDisplayPage < 0 Then
          Return

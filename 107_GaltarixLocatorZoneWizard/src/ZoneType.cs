@@ -16,6 +16,13 @@ namespace Galtarix.Locator.ZoneWizard
         /// <summary>
         /// OMR group parent zone type.
         /// </summary>
-        OmrGroup = 2
+        OmrGroup = 2,
+        /// <summary>
+        /// A zone of no particular type (named without a type prefix).
+        /// </summary>
+        Custom = 3,
+        // Further names that the zone locator uses.
+        IcrZone = Text,
+        OmrZone = Omr
     }
 }

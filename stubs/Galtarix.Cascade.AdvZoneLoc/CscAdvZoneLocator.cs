@@ -36,6 +36,12 @@ namespace Galtarix.Cascade.AdvZoneLoc
         cscRegAnchors = 8
     }
 
+    /// <summary>The registration modes under the name the background removal reads (regNone: no registration).</summary>
+    public enum RegMode
+    {
+        regNone = CscRegMode.cscRegNone
+    }
+
     public enum CscRegModes
     {
         REGModeNONE = 0
@@ -190,6 +196,9 @@ namespace Galtarix.Cascade.AdvZoneLoc
         public virtual double RegLocalImageMaxDistVer { get; set; }
         public virtual double RegLocalImageMaxErrors { get; set; }
         public override int GetInputLocatorCount(int SubFieldIndex) => 0;
+
+        /// <summary>The locator type's icon, which its dialog shows: the system's application icon here.</summary>
+        public override nint this[bool Valid] => System.Drawing.SystemIcons.Application.Handle;
 
         /// <summary>Marks the anchor zone invalid; false when there is no anchor zone of that id.</summary>
         public virtual bool InvalidateAnchorZone(int AnchorZoneId)

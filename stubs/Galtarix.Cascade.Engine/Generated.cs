@@ -1531,7 +1531,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual int AlternativeCount { get { return Get<int>("AlternativeCount"); } }
         public virtual string LocatorName { get { return Get<string>("LocatorName"); } set { Set("LocatorName", value); } }
-        public virtual int Threshold { get { return Get<int>("Threshold"); } }
+        public virtual int Threshold { get { return Get<int>("Threshold"); } set { Set("Threshold", value); } }
         public virtual void Locate(int Left, int Top, int Width, int Height, int PageIndex, global::Galtarix.Cascade.XDoc.CscXDocument document) { var args = new object[] { Left, Top, Width, Height, PageIndex, document }; Call("Locate", args); }
         public virtual global::Galtarix.Cascade.XDoc.CscLocatorAlternative GetAlternative(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscLocatorAlternative>("GetAlternative", args); return result; }
     }
@@ -4682,7 +4682,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual string FileName { get { return Get<string>("FileName"); } set { Set("FileName", value); } }
         public virtual global::Galtarix.Memphis.Forms.IMpsFormPreprocessing Preprocessing { get { return Child<global::Galtarix.Memphis.Forms.IMpsFormPreprocessing>("Preprocessing", () => new MpsFormPreprocessingClass()); } }
-        public virtual global::Galtarix.Memphis.Forms.MpsFormRegistration Registration { get { return Child<global::Galtarix.Memphis.Forms.MpsFormRegistration>("Registration", () => new MpsFormRegistrationClass()); } }
+        public virtual global::Galtarix.Memphis.Forms.MpsFormRegistration Registration { get { return Get<global::Galtarix.Memphis.Forms.MpsFormRegistration>("Registration"); } set { Set("Registration", value); } }
         public virtual void Save() { var args = new object[] {  }; Call("Save", args); }
         public virtual void Load(string FileName) { var args = new object[] { FileName }; Call("Load", args); }
     }

@@ -1,7 +1,8 @@
 // Stand-in for the native document engine: the project (Galtarix.Cascade.Project.CscProjectClass) with its class
 // tree, and the classes and class collections. A project holds a root class whose sub-classes are the base classes;
 // classes are found by name, ID and index, added, renamed, moved and deleted; the project is saved to and loaded from
-// the stand-in's own XML file (EngineFile), with a read password where one is set. The RaiseEvent... calls fire the
+// the stand-in's own XML file (EngineFile), with a read password where one is set; a class's sample documents are
+// the Sample<n>.xdc files of its folder under Samples beside the project file. The RaiseEvent... calls fire the
 // matching event of the project's script batch. Classification, training and the script engine are the engine's
 // work: such calls give no result.
 using System;
@@ -111,6 +112,34 @@ namespace Galtarix.Cascade.Engine
             EngineFile.Load(this, FileName);
             Values["FileName"] = FileName;
             CheckReadPassword();
+        }
+
+        /// <summary>
+        /// A class's sample documents are the files Sample0.xdc, Sample1.xdc, ... in Samples\(class path) beside the
+        /// project file, named as the locator dialogs name them (path separator "\"; MONO_IOMAP finds them).
+        /// </summary>
+        private string SampleFile(string className, int index)
+        {
+            string classPath = string.Empty;
+            for (var cls = get_ClassByName(className); cls != null && cls != RootClass; cls = cls.ParentClass)
+                classPath = "\\" + cls.Name + classPath;
+            return System.IO.Path.GetDirectoryName(FileName ?? string.Empty) + "\\Samples" + classPath + "\\Sample" + index + ".xdc";
+        }
+
+        public override int GetSampleDocCount(string ClassName)
+        {
+            int count = 0;
+            while (!string.IsNullOrEmpty(FileName) && System.IO.File.Exists(SampleFile(ClassName, count))) count++;
+            return count;
+        }
+
+        /// <summary>The sample document of the index, loaded from its file; null where there is none.</summary>
+        public override Galtarix.Cascade.XDoc.CscXDocument GetSampleDoc(string ClassName, int DocIndex)
+        {
+            if (DocIndex < 0 || DocIndex >= GetSampleDocCount(ClassName)) return null;
+            var document = new CscXDocumentClass();
+            document.Load(SampleFile(ClassName, DocIndex));
+            return document;
         }
 
         public override string SaveToString() => EngineFile.SaveToString(this);

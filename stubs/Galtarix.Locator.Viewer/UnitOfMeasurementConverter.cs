@@ -5,21 +5,28 @@ using System;
 namespace Galtarix.Locator.Viewer
 {
     /// <summary>
-    /// Converts between millimetres and pixels at a resolution in dots per inch (25.4 mm to the inch).
+    /// Converts between millimetres and pixels at a resolution in dots per inch (25.4 mm to the inch); also as
+    /// extension methods of the values (zone.Left.ToPixel(xRes)).
     /// </summary>
     public static class UnitOfMeasurementConverter
     {
         private const double MillimetersPerInch = 25.4;
 
         /// <summary>The nearest whole pixel: 25.4 mm at 300 dpi is 300 pixels.</summary>
-        public static int ToPixel(double millimeters, double dpi)
+        public static int ToPixel(this double millimeters, double dpi)
         {
             return Convert.ToInt32(millimeters * dpi / MillimetersPerInch);
         }
 
-        public static double ToMillimeter(double pixels, double dpi)
+        public static double ToMillimeter(this double pixels, double dpi)
         {
             return pixels * MillimetersPerInch / dpi;
+        }
+
+        /// <summary>A whole number of pixels in millimetres (viewer zones are in whole pixels).</summary>
+        public static double ToMillimeter(this int pixels, double dpi)
+        {
+            return ToMillimeter((double)pixels, dpi);
         }
     }
 }

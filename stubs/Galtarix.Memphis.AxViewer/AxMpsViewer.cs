@@ -12,7 +12,7 @@ namespace Galtarix.Memphis.Viewer
     using Galtarix.Cascade.Image;
     using Galtarix.Memphis.AxViewer;
 
-    public class AxMpsViewer : Control
+    public class AxMpsViewer : Control, System.ComponentModel.ISupportInitialize
     {
         private const int AnnotationIconSize = 16;
         private const int HandleSize = 6;
@@ -726,6 +726,15 @@ namespace Galtarix.Memphis.Viewer
                 toolTip.Dispose();
             }
             base.Dispose(disposing);
+        }
+
+        /// <summary>The designer's BeginInit/EndInit around its settings (an ActiveX host takes them): nothing to do here.</summary>
+        void System.ComponentModel.ISupportInitialize.BeginInit()
+        {
+        }
+
+        void System.ComponentModel.ISupportInitialize.EndInit()
+        {
         }
     }
 }

@@ -9,7 +9,7 @@ Imports Galtarix.Shared
 Namespace Converter
 Public Class XDocumentToZoneWizardDocumentConverter
     Public Shared Function ToZoneWizardDocument(cscProject As CscProject, xDoc As CscXDocument, sampleDocumentIndex As Integer,
-                                                getBitonalImageFunc As Func(Of Integer, Integer, ICscImage)) _
+                                                getBitonalImageFunc As Func(Of Integer, Integer, Galtarix.Cascade.Image.ICscImage)) _
     As IZoneWizardDocument
 
         Dim document As ICscXDocument = xDoc

@@ -53,7 +53,7 @@ Namespace Globals
             Return name.Substring(String.Format(LOCAL_PROFILE_FORMAT_GUID, guid).Length)
         End Function
 
-        Public ReadOnly Property ImageCleanupProfiles As Memphis.Forms.IMpsImageCleanupProfiles
+        Public ReadOnly Property ImageCleanupProfiles As Memphis.Forms.MpsImageCleanupProfiles
             Get
                 Return _mpsImageCleanupProfiles
             End Get

@@ -98,7 +98,7 @@ Namespace Globals
         Public Function GetZoneRecognitionProfile(zoneRecogProfileId As Integer) As Memphis.FR.IMpsZoneRecogProfile
             For i As Integer = 0 To _mpsRecognitionProfiles.Count - 1 Step 1
                 Dim currentRecogProfile As Cascade.Project.IMpsRecogProfile = _mpsRecognitionProfiles.Item(i)
-                If currentRecogProfile.Type = Cascade.Project.MpsRecogType.mpsRecogTypeZone AndAlso currentRecogProfile.ID = zoneRecogProfileId Then
+                If currentRecogProfile.Type = Memphis.FR.MpsRecogType.mpsRecogTypeZone AndAlso currentRecogProfile.ID = zoneRecogProfileId Then
                     Return currentRecogProfile
                 End If
             Next

@@ -1,3 +1,4 @@
+Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Locator.AdvZone.Interfaces
@@ -39,6 +40,25 @@ Partial Public Class PageRecognizer
     Private Sub PageRecognizing_OnGetRecogProfileByID(profileId As Integer,
                                                       ByRef ppProfile As IMpsRecogProfile)
         ppProfile = _recognitionProfiles.GetRecogProfileById(profileId)
+    End Sub
+#End Region
+
+#Region "Performing OCR"
+    ''' <summary>
+    ''' Recognizes the pages marked for OCR (pageIndex -1: all pages) with the project's default page profile and
+    ''' saves the document with its new text representation.
+    ''' </summary>
+    Private Sub PerformOcr(xDoc As CscXDocument, pageIndex As Integer)
+        Dim pageRecognizing As MpsPageRecognizing = New MpsPageRecognizing()
+        AddHandler pageRecognizing.OnGetRecogProfileByID, AddressOf PageRecognizing_OnGetRecogProfileByID
+        Try
+            pageRecognizing.Init()
+            pageRecognizing.Recognize(xDoc, _recognitionProfiles.GetDefaultPageProfile(), pageIndex)
+            pageRecognizing.Deinit()
+        Finally
+            RemoveHandler pageRecognizing.OnGetRecogProfileByID, AddressOf PageRecognizing_OnGetRecogProfileByID
+        End Try
+        xDoc.SaveEncrypted(AddressOf OnXDocument_SaveProtectedXDoc)
     End Sub
 #End Region
 

@@ -24,8 +24,8 @@ Namespace Zones
         Const LAST_PAGE As Integer = -1
         Private ReadOnly _zoneLocator As CscAdvZoneLocator = Nothing
 
-        Public Sub New(mpsRecogProfiles As IMpsRecogProfiles,
-                       mpsImageCleanupProfiles As IMpsImageCleanupProfiles, cscAdvZoneLocator As CscAdvZoneLocator)
+        Public Sub New(mpsRecogProfiles As Cascade.Project.IMpsRecogProfiles,
+                       mpsImageCleanupProfiles As Cascade.Project.IMpsImageCleanupProfiles, cscAdvZoneLocator As CscAdvZoneLocator)
             _recognitionProfilesWrapper = New RecognitionProfilesWrapper(mpsRecogProfiles)
             _imageCleanupProfilesWrapper = New ImageCleanupProfilesWrapper(mpsImageCleanupProfiles)
             _zoneLocator = cscAdvZoneLocator
@@ -69,7 +69,7 @@ Namespace Zones
                     Dim zoneTemplate As ZoneTemplate = Nothing
                     zoneTemplate.CopiedZone = copiedZone
                     zoneTemplate.ChildZones = New List(Of CscAdvZoneLocZone)
-                    zoneTemplate.IsText = _recognitionProfilesWrapper.GetRecogProfile(copiedZone.RecogProfileId).Subtype = MpsRecogSubtype.mpsRecogSubtypeText
+                    zoneTemplate.IsText = _recognitionProfilesWrapper.GetRecogProfile(copiedZone.RecogProfileId).Subtype = Galtarix.Memphis.FR.MpsRecogSubtype.mpsRecogSubtypeText
                     ' selectedZoneIds must not repeat an id, because Dictionary.Add throws on a
                     ' duplicate key.
                     _zoneTemplates.Add(copiedZone.Id, zoneTemplate)

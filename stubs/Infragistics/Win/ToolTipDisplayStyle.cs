@@ -5,6 +5,7 @@ namespace Infragistics.Win
     public enum ToolTipDisplayStyle
     {
         Default,
-        BalloonTip
+        BalloonTip,
+        Office2007
     }
 }

@@ -6,6 +6,8 @@ namespace Infragistics.Win
     {
         Default,
         Raw,
-        Formatted
+        Formatted,
+        Small,
+        Indented
     }
 }

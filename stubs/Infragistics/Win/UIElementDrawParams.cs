@@ -21,5 +21,11 @@ namespace Infragistics.Win
         public Graphics Graphics { get; }
 
         public Rectangle InvalidRect { get; }
+
+        /// <summary>The look of a check box glyph in the Office 2007 style (an object the editors keep).</summary>
+        public static readonly object Office2007CheckBoxGlyphInfo = new object();
+
+        /// <summary>The look of a radio button glyph in the Office 2007 style.</summary>
+        public static readonly object Office2007RadioButtonGlyphInfo = new object();
     }
 }

@@ -20,6 +20,14 @@ namespace Infragistics.Win
             ValueListItems = new ValueListItemsCollection(this);
         }
 
+        /// <summary>A value list with a key (kept as set).</summary>
+        public ValueList(int key) : this()
+        {
+            Key = key;
+        }
+
+        public int Key { get; }
+
         public ValueListItemsCollection ValueListItems { get; }
 
         public ValueListSortStyle SortStyle

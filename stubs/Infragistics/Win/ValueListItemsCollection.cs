@@ -88,5 +88,19 @@ namespace Infragistics.Win
             items.Clear();
             items.AddRange(sorted);
         }
+
+        /// <summary>The position of an entry in the list, -1 for none.</summary>
+        public int IndexOf(ValueListItem item)
+        {
+            for (int i = 0; i < Count; i++)
+            {
+                if (ReferenceEquals(this[i], item))
+                {
+                    return i;
+                }
+            }
+
+            return -1;
+        }
     }
 }

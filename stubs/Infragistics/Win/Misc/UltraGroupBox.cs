@@ -25,5 +25,11 @@ namespace Infragistics.Win.Misc
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>Kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
+
+        /// <summary>Kept as set.</summary>
+        public Appearance ContentAreaAppearance { get; set; } = new Appearance();
     }
 }

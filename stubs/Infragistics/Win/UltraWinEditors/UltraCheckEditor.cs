@@ -26,5 +26,14 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>The editor's appearance (kept as set), in place of the check box's own.</summary>
+        public new Appearance Appearance { get; set; } = new Appearance();
+
+        /// <summary>Kept as set: the look of the check glyph.</summary>
+        public object GlyphInfo { get; set; }
+
+        /// <summary>Kept as set: drawn as a check box either way.</summary>
+        public EditCheckStyle Style { get; set; }
     }
 }

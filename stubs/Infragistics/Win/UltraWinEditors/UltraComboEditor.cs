@@ -120,5 +120,33 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>The data value of the chosen entry; set, it chooses the first entry of that data value (none when there is none).</summary>
+        public object Value
+        {
+            get { return SelectedItem?.DataValue; }
+            set
+            {
+                foreach (ValueListItem item in ValueList.ValueListItems)
+                {
+                    if (Equals(item.DataValue, value))
+                    {
+                        SelectedItem = item;
+                        return;
+                    }
+                }
+
+                SelectedIndex = -1;
+            }
+        }
+
+        /// <summary>Kept as set: whether the editor may be left without a value.</summary>
+        public bool Nullable { get; set; } = true;
+
+        /// <summary>Kept as set: the width of the drop-down list (-1: the editor's width).</summary>
+        public int DropDownListWidth { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public bool ShowOverflowIndicator { get; set; }
     }
 }

@@ -46,5 +46,17 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>Double and decimal editors show two decimal places, integer editors none.</summary>
+        public NumericType NumericType
+        {
+            get { return numericType; }
+            set { numericType = value; DecimalPlaces = value == NumericType.Integer ? 0 : 2; }
+        }
+
+        private NumericType numericType;
+
+        /// <summary>Kept as set: whether the editor may be left without a value.</summary>
+        public bool Nullable { get; set; }
     }
 }

@@ -166,5 +166,8 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>Kept as set: the look of the option glyphs.</summary>
+        public object GlyphInfo { get; set; }
     }
 }

@@ -134,5 +134,15 @@ namespace Infragistics.Win.UltraWinTabControl
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>The margins around the tab pages (kept as set).</summary>
+        public Margins TabPageMargins { get; } = new Margins();
+
+        /// <summary>The tab that has the focus: the selected one here.</summary>
+        public UltraTab ActiveTab
+        {
+            get { return SelectedTab; }
+            set { SelectedTab = value; }
+        }
     }
 }

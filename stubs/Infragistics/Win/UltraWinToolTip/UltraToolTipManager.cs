@@ -55,5 +55,11 @@ namespace Infragistics.Win.UltraWinToolTip
 
             base.Dispose(disposing);
         }
+
+        /// <summary>Kept as set: how the tool tip texts are read (formatted or plain).</summary>
+        public ToolTipTextStyle ToolTipTextStyle { get; set; }
+
+        /// <summary>Kept as set: how long (ms) a tool tip stays.</summary>
+        public int AutoPopDelay { get; set; }
     }
 }

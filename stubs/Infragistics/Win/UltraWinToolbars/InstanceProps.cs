@@ -9,5 +9,8 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>A separator goes before this instance on its toolbar.</summary>
         public bool IsFirstInGroup { get; set; }
+
+        /// <summary>Kept as set: the width of this instance (combo box tools).</summary>
+        public int Width { get; set; }
     }
 }

@@ -18,5 +18,14 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>How a menu shows the pressed state (a check mark here).</summary>
         public StateButtonMenuDisplayStyle MenuDisplayStyle { get; set; }
+
+        /// <summary>The option set the button belongs to (a click checks it and unchecks the others of the set).</summary>
+        public string OptionSetKey { get; set; }
+
+        /// <summary>Sets the state without raising the manager's events.</summary>
+        public void InitializeChecked(bool isChecked)
+        {
+            Checked = isChecked;
+        }
     }
 }

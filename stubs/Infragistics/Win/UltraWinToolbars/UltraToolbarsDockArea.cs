@@ -61,17 +61,53 @@ namespace Infragistics.Win.UltraWinToolbars
                 {
                     ToolBase tool = manager.RootTool(instance.Key) ?? instance;
                     if (instance.InstanceProps.IsFirstInGroup && strip.Items.Count > 0) strip.Items.Add(new ToolStripSeparator());
+                    if (tool is ComboBoxTool comboTool)
+                    {
+                        strip.Items.Add(ComboBoxItem(comboTool));
+                        continue;
+                    }
+
                     var item = new ToolStripButton { Tag = instance };
                     Show(item, instance, tool);
                     tool.SharedProps.Changed -= ToolChanged;
                     tool.SharedProps.Changed += ToolChanged;
                     // A menu of the bar opens its tools; any other tool raises ToolClick.
-                    item.Click += (sender, e) => { if (tool is PopupMenuTool popup) popup.ShowPopup(); else { manager.OnToolClick(tool); Show(item, instance, tool); } };
+                    item.Click += (sender, e) => { if (tool is PopupMenuTool popup) popup.ShowPopup(); else { manager.OnToolClick(tool); ShowStates(); } };
                     strip.Items.Add(item);
                 }
             }
             if (vertical) Width = strip.Items.Count == 0 ? 0 : strip.PreferredSize.Width;
             else Height = strip.Items.Count == 0 ? 0 : strip.PreferredSize.Height;
+        }
+
+        /// <summary>A combo box of the tool's entries; choosing one sets the tool's SelectedIndex.</summary>
+        private static ToolStripComboBox ComboBoxItem(ComboBoxTool tool)
+        {
+            var combo = new ToolStripComboBox { DropDownStyle = ComboBoxStyle.DropDownList, ToolTipText = tool.SharedProps.ToolTipText };
+            bool filling = false;
+            System.Action fill = () =>
+            {
+                filling = true;
+                combo.Items.Clear();
+                foreach (ValueListItem entry in tool.ValueList.ValueListItems) combo.Items.Add(entry.DisplayText);
+                combo.SelectedIndex = tool.SelectedIndex < combo.Items.Count ? tool.SelectedIndex : -1;
+                filling = false;
+            };
+            fill();
+            tool.ValueList.Changed += (sender, e) => fill();
+            tool.SelectedIndexSet += fill;
+            combo.SelectedIndexChanged += (sender, e) => { if (!filling) tool.SelectedIndex = combo.SelectedIndex; };
+            return combo;
+        }
+
+        /// <summary>Shows the checked state of every button again (a click in an option set changes the others).</summary>
+        private void ShowStates()
+        {
+            foreach (ToolStripItem item in strip.Items)
+            {
+                var instance = item.Tag as ToolBase;
+                if (instance != null && item is ToolStripButton button) Show(button, instance, manager.RootTool(instance.Key) ?? instance);
+            }
         }
 
         private static void Show(ToolStripButton item, ToolBase instance, ToolBase tool)

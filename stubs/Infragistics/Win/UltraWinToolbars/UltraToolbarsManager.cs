@@ -27,6 +27,9 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public event ToolClickEventHandler ToolClick;
 
+        /// <summary>Raised when a click has changed the value of a tool (a state button's Checked).</summary>
+        public event ToolEventHandler ToolValueChanged;
+
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
 
@@ -54,7 +57,19 @@ namespace Infragistics.Win.UltraWinToolbars
             var stateButton = (RootTool(tool.Key) ?? tool) as StateButtonTool;
             if (stateButton != null)
             {
-                stateButton.Checked = !stateButton.Checked;
+                OptionSet optionSet = stateButton.OptionSetKey == null ? null : OptionSets[stateButton.OptionSetKey];
+                if (optionSet != null)
+                {
+                    foreach (ToolBase other in Tools)
+                        if (other != stateButton && other is StateButtonTool sibling && sibling.OptionSetKey == stateButton.OptionSetKey) sibling.Checked = false;
+                    stateButton.Checked = !stateButton.Checked || !optionSet.AllowAllUp;
+                }
+                else
+                {
+                    stateButton.Checked = !stateButton.Checked;
+                }
+
+                ToolValueChanged?.Invoke(this, new ToolEventArgs(stateButton));
             }
 
             ToolClick?.Invoke(this, new ToolClickEventArgs(RootTool(tool.Key) ?? tool));
@@ -70,6 +85,22 @@ namespace Infragistics.Win.UltraWinToolbars
         void ISupportInitialize.EndInit()
         {
             Initialized?.Invoke(this, System.EventArgs.Empty);
+        }
+
+        public OptionSetsCollection OptionSets { get; } = new OptionSetsCollection();
+
+        /// <summary>Kept as set: the type of container the manager docks in.</summary>
+        public System.Type DockWithinContainerBaseType { get; set; }
+
+        /// <summary>Shows the popup menu tool of the key at a screen point.</summary>
+        public void ShowPopup(string key, System.Drawing.Point location)
+        {
+            (RootTool(key) as PopupMenuTool)?.ShowPopup();
+        }
+
+        internal void OnToolValueChanged(ToolBase tool)
+        {
+            ToolValueChanged?.Invoke(this, new ToolEventArgs(tool));
         }
     }
 }

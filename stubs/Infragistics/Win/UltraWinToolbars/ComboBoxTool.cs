@@ -1,0 +1,36 @@
+// Stand-in for Infragistics.Win.UltraWinToolbars.ComboBoxTool: a tool that offers the entries of its ValueList; the
+// chosen entry is SelectedIndex (Value its data value). Choosing an entry raises the manager's ToolValueChanged.
+namespace Infragistics.Win.UltraWinToolbars
+{
+    public class ComboBoxTool : ToolBase
+    {
+        private int selectedIndex = -1;
+
+        public ComboBoxTool(string key) : base(key)
+        {
+        }
+
+        public ValueList ValueList { get; set; } = new ValueList();
+
+        public int SelectedIndex
+        {
+            get { return selectedIndex; }
+            set
+            {
+                int index = value >= 0 && value < ValueList.ValueListItems.Count ? value : -1;
+                if (index == selectedIndex) return;
+                selectedIndex = index;
+                SelectedIndexSet?.Invoke();
+                Manager?.OnToolValueChanged(this);
+            }
+        }
+
+        /// <summary>Raised when the chosen entry changes, so that the toolbar shows it.</summary>
+        internal event System.Action SelectedIndexSet;
+
+        public object Value
+        {
+            get { return selectedIndex < 0 ? null : ValueList.ValueListItems[selectedIndex].DataValue; }
+        }
+    }
+}
