@@ -809,6 +809,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(70)]
         CscSQLDataTable SQLTable { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        /// <summary>The version of the search engine that the database was built for.</summary>
+        [DispId(71)]
+        CscCareVersion CareVersion { get; }
     }
 
     public partial class CscDatabaseClass
@@ -836,6 +840,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(70)]
         public virtual extern CscSQLDataTable SQLTable { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(71)]
+        public virtual extern CscCareVersion CareVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscDatabaseResItem
@@ -2141,6 +2148,10 @@ namespace Galtarix.Cascade.Project
         [DispId(1010)]
         CscLocatorRegions LocatorRegions { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        /// <summary>The locator whose results this locator evaluates; empty where it works on the document.</summary>
+        [DispId(1012)]
+        string SourceLocator { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
         [DispId(1007)]
         int SubFieldCount { get; [param: In] set; }
 
@@ -2174,6 +2185,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1010)]
         public virtual extern CscLocatorRegions LocatorRegions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1012)]
+        public virtual extern string SourceLocator { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1007)]
         public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }

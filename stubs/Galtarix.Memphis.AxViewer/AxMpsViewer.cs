@@ -76,6 +76,16 @@ namespace Galtarix.Memphis.Viewer
 
         /// <summary>The designer's saved ActiveX state; it is kept and has no effect here.</summary>
         public AxHost.State OcxState { get; set; }
+
+        /// <summary>The designer brackets its settings with BeginInit and EndInit, as for the ActiveX wrapper.</summary>
+        void System.ComponentModel.ISupportInitialize.BeginInit()
+        {
+        }
+
+        void System.ComponentModel.ISupportInitialize.EndInit()
+        {
+        }
+
         public ContainerControl ContainingControl { get; set; }
 
         public MpsSelectionZones Zones => zones;
@@ -726,15 +736,6 @@ namespace Galtarix.Memphis.Viewer
                 toolTip.Dispose();
             }
             base.Dispose(disposing);
-        }
-
-        /// <summary>The designer's BeginInit/EndInit around its settings (an ActiveX host takes them): nothing to do here.</summary>
-        void System.ComponentModel.ISupportInitialize.BeginInit()
-        {
-        }
-
-        void System.ComponentModel.ISupportInitialize.EndInit()
-        {
         }
     }
 }

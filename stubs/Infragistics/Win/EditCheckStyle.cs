@@ -1,4 +1,5 @@
-// Stand-in for Infragistics.Win.EditCheckStyle: how a check editor shows its state.
+// Stand-in for Infragistics.Win.EditCheckStyle: how a check editor is drawn.
+
 namespace Infragistics.Win
 {
     public enum EditCheckStyle

@@ -5,7 +5,11 @@ namespace Infragistics.Win
     public enum ToolTipDisplayStyle
     {
         Default,
+        Standard,
         BalloonTip,
-        Office2007
+        Office2003,
+        Office2007,
+        Borderless,
+        WindowsVista
     }
 }

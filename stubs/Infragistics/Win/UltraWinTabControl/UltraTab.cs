@@ -41,6 +41,7 @@ namespace Infragistics.Win.UltraWinTabControl
             set { enabled = value; TabControl?.ShowTabs(); }
         }
 
+        /// <summary>Setting it selects the tab in its tab control.</summary>
         public bool Selected
         {
             get { return TabControl != null && TabControl.SelectedTab == this; }

@@ -1,5 +1,6 @@
-// Stand-in for Infragistics.Win.UltraWinToolbars.OptionSet: a group of state buttons of which one is checked; with
-// AllowAllUp false, clicking the checked one keeps it checked.
+// Stand-in for Infragistics.Win.UltraWinToolbars.OptionSet: a named group of state buttons of which one is
+// checked; kept as set.
+
 namespace Infragistics.Win.UltraWinToolbars
 {
     public class OptionSet

@@ -5,11 +5,19 @@ namespace Infragistics.Win.UltraWinToolbars
 {
     public class OptionSetsCollection
     {
-        private readonly List<OptionSet> sets = new List<OptionSet>();
+        private readonly List<OptionSet> optionSets = new List<OptionSet>();
 
-        public void Add(OptionSet optionSet) => sets.Add(optionSet);
+        public int Count
+        {
+            get { return optionSets.Count; }
+        }
+
+        public void Add(OptionSet optionSet)
+        {
+            optionSets.Add(optionSet);
+        }
 
         /// <summary>The set of the key, or null.</summary>
-        public OptionSet this[string key] => sets.Find(s => s.Key == key);
+        public OptionSet this[string key] => optionSets.Find(s => s.Key == key);
     }
 }
