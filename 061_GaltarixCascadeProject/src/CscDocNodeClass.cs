@@ -1,5 +1,6 @@
 using System;
 using System.Runtime;
+using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using System.Runtime.InteropServices.ComTypes;
 using System.Security;
@@ -15,10 +16,10 @@ namespace Galtarix.Cascade.Project
 		/// <summary>
 		/// Looks up a representation and a result by type name string.
 		/// </summary>
-		[DispId(4)]
+		[DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		[return: MarshalAs(UnmanagedType.Interface)]
 		public virtual extern CscRepresentation GetRepresentation([MarshalAs(UnmanagedType.BStr)] string RepTypeName);
-		[DispId(5)]
+		[DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		[return: MarshalAs(UnmanagedType.Interface)]
 		public virtual extern CscResult GetResult([MarshalAs(UnmanagedType.BStr)] string ResultTypeName);
 	}

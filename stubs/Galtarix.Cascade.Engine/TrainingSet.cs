@@ -49,4 +49,9 @@ namespace Galtarix.Cascade.Engine
     internal partial class CscTextRepresentationClass : CscRepresentation
     {
     }
+
+    /// <summary>An XDoc node is one of a node's representations too.</summary>
+    internal partial class CscXDocNodeClass : CscRepresentation
+    {
+    }
 }

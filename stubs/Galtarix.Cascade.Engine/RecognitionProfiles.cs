@@ -1,0 +1,96 @@
+// Stand-in for the native document engine (see EngineObject.cs): the project's recognition and image cleanup profile
+// collections are one engine object each, which both the project's and the Memphis forms type libraries describe: the
+// Memphis interfaces work on the same items (found by id and name, appended, removed, renamed, default profile ids
+// kept as set). A FineReader zone profile is an OCR zone profile, and it is also one of the project's recognition
+// profiles.
+using System.Linq;
+using MemphisForms = Galtarix.Memphis.Forms;
+using MemphisFR = Galtarix.Memphis.FR;
+using CascadeProject = Galtarix.Cascade.Project;
+
+namespace Galtarix.Cascade.Engine
+{
+    internal partial class MpsRecogProfilesClass : MemphisForms.MpsRecogProfiles
+    {
+        void MemphisForms.IMpsRecogProfiles.Save(int Stream) { }
+        void MemphisForms.IMpsRecogProfiles.Load(int Stream) { }
+        void MemphisForms.IMpsRecogProfiles.Clear() => Call("Clear", new object[0]);
+        bool MemphisForms.IMpsRecogProfiles.ItemExistsById(int ID) => Call<bool>("ItemExistsByID", new object[] { ID });
+        bool MemphisForms.IMpsRecogProfiles.ItemExistsByName(string Name) => Call<bool>("ItemExistsByName", new object[] { Name });
+        MemphisFR.IMpsRecogProfile MemphisForms.IMpsRecogProfiles.get_ItemById(int ID) => Call<MemphisFR.IMpsRecogProfile>("ItemByID", new object[] { ID });
+        MemphisFR.IMpsRecogProfile MemphisForms.IMpsRecogProfiles.get_ItemByName(string Name) => Call<MemphisFR.IMpsRecogProfile>("ItemByName", new object[] { Name });
+        void MemphisForms.IMpsRecogProfiles.Append(MemphisFR.IMpsRecogProfile Item) => Call("Append", new object[] { Item });
+        void MemphisForms.IMpsRecogProfiles.Remove(int Index) => Call("Remove", new object[] { Index });
+        void MemphisForms.IMpsRecogProfiles.RemoveById(int ID) => Items.Remove(Item("ItemByID", ID));
+        void MemphisForms.IMpsRecogProfiles.RemoveByName(string Name) => Items.Remove(Item("ItemByName", Name));
+        void MemphisForms.IMpsRecogProfiles.Rename(int Index, string Name) => ((MemphisFR.IMpsRecogProfile)Items[Index]).Name = Name;
+        void MemphisForms.IMpsRecogProfiles.GetUniqueName(ref string pName) => pName = UniqueName(pName);
+        int MemphisForms.IMpsRecogProfiles.Count => Items.Count;
+        MemphisFR.IMpsRecogProfile MemphisForms.IMpsRecogProfiles.this[int Index] => (MemphisFR.IMpsRecogProfile)Items[Index];
+        int MemphisForms.IMpsRecogProfiles.DefaultProfileIdPr { get => Get<int>("DefaultProfileIdPr"); set => Set("DefaultProfileIdPr", value); }
+        int MemphisForms.IMpsRecogProfiles.DefaultProfileIdZrOcr { get => Get<int>("DefaultProfileIdZrOcr"); set => Set("DefaultProfileIdZrOcr", value); }
+        int MemphisForms.IMpsRecogProfiles.DefaultProfileIdZrOmr { get => Get<int>("DefaultProfileIdZrOmr"); set => Set("DefaultProfileIdZrOmr", value); }
+        bool MemphisForms.IMpsRecogProfiles.ItemExistsByGuid(string GUID) => Call<bool>("ItemExistsByGUID", new object[] { GUID });
+        MemphisFR.IMpsRecogProfile MemphisForms.IMpsRecogProfiles.get_ItemByGuid(string GUID) => Call<MemphisFR.IMpsRecogProfile>("ItemByGUID", new object[] { GUID });
+        void MemphisForms.IMpsRecogProfiles.SetNextId(int NewVal) => Set("NextId", NewVal);
+        string MemphisForms.IMpsRecogProfiles.GetFallBackGuid(int ID) => Get<string>("FallBackGuid" + ID);
+        void MemphisForms.IMpsRecogProfiles.SetFallBackGuid(int ID, string pProfieGuid) => Set("FallBackGuid" + ID, pProfieGuid);
+        MemphisForms.MpsRecogProfiles MemphisForms.IMpsRecogProfiles.Clone() => Call<MemphisForms.MpsRecogProfiles>("Clone", new object[0]);
+        void MemphisForms.IMpsRecogProfiles.Copy(MemphisForms.MpsRecogProfiles pOther) => Call("Copy", new object[] { pOther });
+        void MemphisForms.IMpsRecogProfiles.Export(string FileName, int ProfileId) => Call("Export", new object[] { FileName, ProfileId });
+        int MemphisForms.IMpsRecogProfiles.Import(string FileName) => Call<int>("Import", new object[] { FileName });
+
+        /// <summary>The name, or the name with the lowest number appended that no item has.</summary>
+        private string UniqueName(string name)
+        {
+            string unique = name;
+            for (int i = 2; Item("ItemByName", unique) != null; i++) unique = name + " " + i;
+            return unique;
+        }
+    }
+
+    internal partial class MpsImageCleanupProfilesClass : MemphisForms.MpsImageCleanupProfiles
+    {
+        void MemphisForms.IMpsImageCleanupProfiles.Save(int Stream) { }
+        void MemphisForms.IMpsImageCleanupProfiles.Load(int Stream) { }
+        void MemphisForms.IMpsImageCleanupProfiles.Clear() => Call("Clear", new object[0]);
+        bool MemphisForms.IMpsImageCleanupProfiles.ItemExistsById(int ID) => Call<bool>("ItemExistsByID", new object[] { ID });
+        bool MemphisForms.IMpsImageCleanupProfiles.ItemExistsByName(string Name) => Call<bool>("ItemExistsByName", new object[] { Name });
+        MemphisForms.MpsImageCleanupProfile MemphisForms.IMpsImageCleanupProfiles.get_ItemById(int ID) => Call<MemphisForms.MpsImageCleanupProfile>("ItemByID", new object[] { ID });
+        MemphisForms.MpsImageCleanupProfile MemphisForms.IMpsImageCleanupProfiles.get_ItemByName(string Name) => Call<MemphisForms.MpsImageCleanupProfile>("ItemByName", new object[] { Name });
+        void MemphisForms.IMpsImageCleanupProfiles.Append(MemphisForms.MpsImageCleanupProfile Item) => Call("Append", new object[] { Item });
+        void MemphisForms.IMpsImageCleanupProfiles.Remove(int Index) => Call("Remove", new object[] { Index });
+        void MemphisForms.IMpsImageCleanupProfiles.RemoveById(int ID) => Items.Remove(Item("ItemByID", ID));
+        void MemphisForms.IMpsImageCleanupProfiles.RemoveByName(string Name) => Items.Remove(Item("ItemByName", Name));
+        void MemphisForms.IMpsImageCleanupProfiles.Rename(int Index, string Name) => ((MemphisForms.MpsImageCleanupProfile)Items[Index]).Name = Name;
+        void MemphisForms.IMpsImageCleanupProfiles.GetUniqueName(ref string pName)
+        {
+            string unique = pName;
+            for (int i = 2; Item("ItemByName", unique) != null; i++) unique = pName + " " + i;
+            pName = unique;
+        }
+        void MemphisForms.IMpsImageCleanupProfiles.SetNextId(int NewVal) => Set("NextId", NewVal);
+        MemphisForms.MpsImageCleanupProfiles MemphisForms.IMpsImageCleanupProfiles.Clone() => Call<MemphisForms.MpsImageCleanupProfiles>("Clone", new object[0]);
+        void MemphisForms.IMpsImageCleanupProfiles.Copy(MemphisForms.MpsImageCleanupProfiles pOther) => Call("Copy", new object[] { pOther });
+        void MemphisForms.IMpsImageCleanupProfiles.Export(string FileName, int ProfileId) => Call("Export", new object[] { FileName, ProfileId });
+        int MemphisForms.IMpsImageCleanupProfiles.Import(string FileName) => Call<int>("Import", new object[] { FileName });
+        int MemphisForms.IMpsImageCleanupProfiles.Count => Items.Count;
+        MemphisForms.MpsImageCleanupProfile MemphisForms.IMpsImageCleanupProfiles.this[int Index] => (MemphisForms.MpsImageCleanupProfile)Items[Index];
+
+        /// <summary>The next free id; Arg1 is kept as the engine's flag.</summary>
+        public override int GetNextId(bool Arg1) => Items.OfType<MemphisForms.IMpsImageCleanupProfile>().Select(p => p.ID + 1).DefaultIfEmpty(0).Max();
+    }
+
+    internal partial class MpsZoneRecogProfileFRClass : CascadeProject.IMpsRecogProfile
+    {
+        /// <summary>A FineReader zone profile reads text: a zone profile of the OCR subtype.</summary>
+        public override MemphisFR.MpsRecogType Type => MemphisFR.MpsRecogType.MpsRecogTypeZone;
+
+        public override MemphisFR.MpsRecogSubtype Subtype => MemphisFR.MpsRecogSubtype.MpsRecogSubtypeOcr;
+
+        object CascadeProject.IMpsRecogProfile.Displayname => Displayname;
+        int CascadeProject.IMpsRecogProfile.FeatureLicenseId => Get<int>("FeatureLicenseId");
+        object CascadeProject.IMpsRecogProfile.Subtype => Subtype;
+        object CascadeProject.IMpsRecogProfile.Type => Type;
+    }
+}

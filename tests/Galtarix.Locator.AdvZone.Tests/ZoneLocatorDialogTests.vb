@@ -1,0 +1,171 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Reflection
+Imports Galtarix.Cascade.AdvZoneLoc
+Imports Galtarix.Cascade.Project
+Imports Galtarix.Locator
+Imports Galtarix.Locator.AdvZone
+Imports Galtarix.Memphis.Viewer
+Imports Moq
+
+Public Class ZoneLocatorDialogTests
+
+    ''' <summary>
+    ''' Runs the action and tries the next step on each idle turn of the message loop until it is taken; a step that
+    ''' opens a modal window is still running while the next one acts on that window.
+    ''' </summary>
+    Private Shared Sub Run(action As Action, ParamArray steps As Func(Of Boolean)())
+        Dim nextStep As Integer = 0
+        Dim onIdle As EventHandler = Sub(sender, e)
+                                         Dim current As Integer = nextStep
+                                         If current >= steps.Length Then Return
+                                         nextStep = current + 1
+                                         If Not steps(current)() Then nextStep = current
+                                     End Sub
+        AddHandler Application.Idle, onIdle
+        Try
+            action()
+        Finally
+            RemoveHandler Application.Idle, onIdle
+        End Try
+    End Sub
+
+    Private Shared Function Shown(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+    End Function
+
+    ''' <summary>A project of the engine stand-in with a class "Form" whose reference sample is a 96 dpi page.</summary>
+    Private Shared Function NewProject(ByRef formClass As CscClass) As CscProject
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "AdvZone-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(folder, "Samples", "Form"))
+        ' The engine's own project object, as the engine hands it on (the dialog reaches some of its members late bound,
+        ' which Mono does not do on a COM wrapper).
+        Dim project = DirectCast(Galtarix.Cascade.Engine.EngineFactory.Create(GetType(CscProjectClass).GUID), CscProject)
+        project.Save(Path.Combine(folder, "Project.fpr"))
+        formClass = project.AddClass("Form", "")
+        ' The project's default zone OCR and OMR profiles.
+        Dim profiles = DirectCast(project.RecogProfiles, Galtarix.Memphis.Forms.MpsRecogProfiles)
+        For Each name As String In {"Zone OCR", "Zone OMR"}
+            Dim profile As New Galtarix.Memphis.FR.MpsZoneRecogProfileFRClass()
+            profile.ID = profiles.Count + 1
+            profile.Name = name
+            profiles.Append(profile)
+        Next
+        profiles.DefaultProfileIdZrOcr = 1
+        profiles.DefaultProfileIdZrOmr = 2
+        Dim page As String = Path.Combine(folder, "page.png")
+        Using image As New Bitmap(850, 1100)
+            image.Save(page, Imaging.ImageFormat.Png)
+        End Using
+        Dim sample As New Galtarix.Cascade.XDoc.CscXDocumentClass()
+        sample.Import(page, "PNG")
+        sample.SaveAs(Path.Combine(folder, "Samples", "Form", "Sample0.xdc"), False)
+        Return project
+    End Function
+
+    ''' <summary>The locator definition "Zones" of the class with an advanced zone locator of the class.</summary>
+    Private Shared Function AddZoneLocator(formClass As CscClass) As CscAdvZoneLocator
+        Dim zoneLocator As New CscAdvZoneLocatorClass()
+        ' The engine gives a class's locator its class id.
+        zoneLocator.ClassId = formClass.ClassID
+        Dim definition As New CscLocatorDefClass()
+        definition.Name = "Zones"
+        definition.AssignLocatorMethod(zoneLocator, Type.Missing)
+        formClass.Locators.Add(definition)
+        Return zoneLocator
+    End Function
+
+    Private Shared Sub StartHost(ByRef viewer As Mock(Of IDocumentViewer))
+        modInfo.REG_ROOT = "SOFTWARE\Galtarix\Transformation\4.0"
+        modInfo.REG_SEC_SETTINGS = "Settings"
+        modInfo.pApplicationWindow = New Mock(Of IApplicationWindow)().Object
+        viewer = New Mock(Of IDocumentViewer)()
+        Dim properties = viewer.As(Of IDocumentViewerProperties)()
+        properties.Setup(Function(p) p.GetWindowVisible()).Returns(True)
+        properties.Setup(Function(p) p.GetWindowWidth()).Returns(900)
+        properties.Setup(Function(p) p.GetWindowHeight()).Returns(700)
+    End Sub
+
+    Private Shared Sub Mouse(viewer As AxMpsViewer, name As String, x As Integer, y As Integer)
+        GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(viewer, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub AZoneDrawnOnTheZoneViewer_IsKeptInTheLocator()
+        Dim formClass As CscClass = Nothing
+        Dim project As CscProject = NewProject(formClass)
+        Dim zoneLocator As CscAdvZoneLocator = AddZoneLocator(formClass)
+        Dim viewer As Mock(Of IDocumentViewer) = Nothing
+        StartHost(viewer)
+        Dim modified As Integer = 0
+
+        Using dialog As New dlgLocZone()
+            AddHandler dialog.Modified, Sub() modified += 1
+            dialog.Start(project, formClass, New List(Of String)(), formClass.Locators.ItemByName("Zones"), viewer.Object, Nothing)
+            Dim zoneViewer As frmZoneView = Shown(Of frmZoneView)()
+            Assert.NotNull(zoneViewer)
+            Dim addText = zoneViewer.Controls.OfType(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of ToolStrip)()).SelectMany(Function(s) s.Items.OfType(Of ToolStripButton)()).First(Function(b) DirectCast(b.Tag, Infragistics.Win.UltraWinToolbars.ToolBase).Key = "AddTextZone")
+            addText.PerformClick()
+
+            Run(Sub()
+                    Mouse(zoneViewer.Viewer, "OnMouseDown", 100, 100)
+                    Mouse(zoneViewer.Viewer, "OnMouseMove", 300, 160)
+                    Mouse(zoneViewer.Viewer, "OnMouseUp", 300, 160)
+                End Sub,
+                Function()
+                    Dim settings = Shown(Of dlgZoneSettings)()
+                    If settings Is Nothing Then Return False
+                    settings.Close()
+                    Return True
+                End Function)
+            dialog.SaveChanges()
+            dialog.Close()
+        End Using
+
+        Assert.Equal(1, zoneLocator.Zones.Count)
+        Assert.Equal("TextZone_1", zoneLocator.Zones(0).Name)
+        Assert.True(modified > 0)
+    End Sub
+
+    <Fact>
+    Public Sub RenamingAZoneToAnEmptyName_IsRefusedAndTheNameKept()
+        Dim formClass As CscClass = Nothing
+        Dim project As CscProject = NewProject(formClass)
+        Dim zoneLocator As CscAdvZoneLocator = AddZoneLocator(formClass)
+        Dim total As New CscAdvZoneLocZoneClass()
+        total.Id = 0
+        total.Name = "Total"
+        total.RecogProfileId = RecogProfilesConst.RECOG_PROFILE_ID_USE_ZRVR_OCR
+        zoneLocator.Zones.Append(total)
+        Dim viewer As Mock(Of IDocumentViewer) = Nothing
+        StartHost(viewer)
+        Dim refusal As String = Nothing
+
+        Using dialog As New dlgLocZone()
+            dialog.Start(project, formClass, New List(Of String)(), formClass.Locators.ItemByName("Zones"), viewer.Object, Nothing)
+            Dim tabs = DirectCast(dialog.Controls.Find("tabLocZone", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl)
+            tabs.SelectedTab = tabs.Tabs(3)
+            Dim zones As Control = dialog.Controls.Find("CtlZones", True)(0)
+            Dim grid = DirectCast(zones.Controls.Find("TreeGrid", True)(0), Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)
+            grid.ListIndex = 0
+            DirectCast(zones.Controls.Find("btnRename", True)(0), Infragistics.Win.Misc.UltraButton).PerformClick()
+            Assert.Equal(1, grid.ListCount)
+            grid.Controls.OfType(Of TextBox)().Single().Text = ""
+
+            Run(Sub() grid.EndEdit(True),
+                Function()
+                    Dim message = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso TypeOf f IsNot dlgLocZone AndAlso TypeOf f IsNot frmZoneView)
+                    If message Is Nothing Then Return False
+                    ' Mono's message box draws its text, which it keeps in a field of its own.
+                    refusal = CStr(message.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(message))
+                    message.Close()
+                    Return True
+                End Function)
+            dialog.Close()
+        End Using
+
+        Assert.Contains("The zone name must not be empty.", refusal)
+        Assert.Equal("Total", zoneLocator.Zones(0).Name)
+    End Sub
+
+End Class
