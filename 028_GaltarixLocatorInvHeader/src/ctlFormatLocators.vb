@@ -9,7 +9,7 @@ Imports Infragistics.Win
 ''' the handlers use m_oInvHeaderLoc and m_oProject without checking them.
 ''' </summary>
 Public Class ctlFormatLocators
-    Private m_oResMgr As Resources.ResourceManager = New Resources.ResourceManager("Galtarix.Locator.InvHeader.ctlFormatLocators_lng", GetType(ctlFormatLocators).Module.Assembly)
+    Private m_oResMgr As System.Resources.ResourceManager = New System.Resources.ResourceManager("Galtarix.Locator.InvHeader.ctlFormatLocators_lng", GetType(ctlFormatLocators).Module.Assembly)
     Private m_oProject As Galtarix.Cascade.Project.CscProject
     Private m_oLocatorDef As Galtarix.Cascade.Project.CscLocatorDef
     Private m_oInvHeaderLoc As Galtarix.Cascade.InvHeaderLoc.CscInvHeaderLocator

@@ -5,7 +5,7 @@
 ''' </summary>
 Public Class ctlKeywords
 
-    Private m_oResMgr As New System.Resources.ResourceManager("Galtarix.Locator.InvHeader.dlgLocInvHeader_lng", GetType(dlgLocInvHeader).Module.Assembly)
+    Private m_oResMgr As New System.Resources.ResourceManager("Galtarix.Locator.InvHeader.dlgLocInvHeader_lng", GetType(ctlKeywords).Module.Assembly)
     Private m_oProj As Cascade.Project.CscProject
     Private m_oDocNode As Cascade.Project.CscDocNode
     Private m_AppTitle As String

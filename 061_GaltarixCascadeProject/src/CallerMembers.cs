@@ -2621,6 +2621,9 @@ namespace Galtarix.Cascade.Project
         [DispId(371)]
         string DefaultAmountFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
+        [DispId(1371)]
+        string DefaultDateFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
         [DispId(372)]
         CscDictionaries Dictionaries { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
@@ -2834,6 +2837,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(371)]
         public virtual extern string DefaultAmountFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1371)]
+        public virtual extern string DefaultDateFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(372)]
         public virtual extern CscDictionaries Dictionaries { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }

@@ -1921,6 +1921,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscCountrySettings CountrySettings { get { return Child<global::Galtarix.Cascade.Project.CscCountrySettings>("CountrySettings", () => new CscCountrySettingsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscDatabases Databases { get { return Child<global::Galtarix.Cascade.Project.CscDatabases>("Databases", () => new CscDatabasesClass()); } }
         public virtual string DefaultAmountFormatter { get { return Get<string>("DefaultAmountFormatter"); } }
+        public virtual string DefaultDateFormatter { get { return Get<string>("DefaultDateFormatter"); } }
         public virtual global::Galtarix.Cascade.Project.CscDictionaries Dictionaries { get { return Child<global::Galtarix.Cascade.Project.CscDictionaries>("Dictionaries", () => new CscDictionariesClass()); } }
         public virtual object DocSetPathClassificationTraining { get { return Get<object>("DocSetPathClassificationTraining"); } }
         public virtual bool DocumentReviewAllowForce { get { return Get<bool>("DocumentReviewAllowForce"); } }

@@ -21,6 +21,12 @@ namespace Infragistics.Win
 
         public Rectangle Rect { get; }
 
+        /// <summary>The parts made inside this one.</summary>
+        public List<UIElement> ChildElements
+        {
+            get { return childElements; }
+        }
+
         /// <summary>The first part below this one (depth first) of the given type, or Nothing.</summary>
         public UIElement GetDescendant(Type type)
         {

@@ -169,5 +169,8 @@ namespace Infragistics.Win.UltraWinEditors
 
         /// <summary>Kept as set: the look of the option glyphs.</summary>
         public object GlyphInfo { get; set; }
+
+        /// <summary>Kept as set: where the first option starts.</summary>
+        public System.Drawing.Point ItemOrigin { get; set; }
     }
 }

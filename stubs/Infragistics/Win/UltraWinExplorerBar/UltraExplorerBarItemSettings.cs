@@ -1,0 +1,13 @@
+// Stand-in for Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItemSettings: the look of a group's items; kept
+// as set.
+namespace Infragistics.Win.UltraWinExplorerBar
+{
+    public class UltraExplorerBarItemSettings
+    {
+        public DefaultableBoolean UseDefaultImage { get; set; }
+
+        public ExplorerBarAppearances AppearancesLarge { get; } = new ExplorerBarAppearances();
+
+        public ExplorerBarAppearances AppearancesSmall { get; } = new ExplorerBarAppearances();
+    }
+}
