@@ -36,7 +36,11 @@ namespace Galtarix.Memphis.Viewer
         ZOOM_MODE_ZOOM_TO_FIT = MPSBestFit,
         MpsDocFitToWindow = MPSBestFit,
         MpsZoomCurrent = MPSCustomZoom,
-        MpsZoomPageWidth = MPSFitToWidth
+        MpsZoomPageWidth = MPSFitToWidth,
+        MpsWidth = MPSFitToWidth,
+        mpsZoomWidth = MPSFitToWidth,
+        MpsFullHeight = MPSFitToHeight,
+        mpsZoomHeight = MPSFitToHeight
     }
 
     /// <summary>

@@ -130,6 +130,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         bool ColumnIsSearchField([In] int Index);
+
+        [DispId(40)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
     }
 
     public partial class CscAssociativeSearchDatabaseClass
@@ -170,6 +174,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool ColumnIsSearchField([In] int Index);
+
+        [DispId(40), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
     }
 
     public partial interface ICscClass
@@ -813,6 +821,12 @@ namespace Galtarix.Cascade.Project
         /// <summary>The version of the search engine that the database was built for.</summary>
         [DispId(71)]
         CscCareVersion CareVersion { get; }
+
+        [DispId(71)]
+        string FieldName([In] int Index);
+
+        [DispId(72)]
+        CscAssociativeSearchDatabase AssociativeSearch { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscDatabaseClass
@@ -843,6 +857,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(71)]
         public virtual extern CscCareVersion CareVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(72)]
+        public virtual extern CscAssociativeSearchDatabase AssociativeSearch { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscDatabaseResItem
@@ -1192,6 +1212,9 @@ namespace Galtarix.Cascade.Project
         [DispId(1009)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1100)]
+        CscLocalizations DisplayNameLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscFieldDefClass
@@ -1232,6 +1255,9 @@ namespace Galtarix.Cascade.Project
         [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1100)]
+        public virtual extern CscLocalizations DisplayNameLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscFieldDefs
@@ -1572,10 +1598,10 @@ namespace Galtarix.Cascade.Project
         void CreateDefaultLayout();
 
         [DispId(5)]
-        object DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(6)]
-        object DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -1620,10 +1646,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern void CreateDefaultLayout();
 
         [DispId(5)]
-        public virtual extern object DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(6)]
-        public virtual extern object DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -2158,6 +2184,9 @@ namespace Galtarix.Cascade.Project
         /// <summary>The COM property SubFieldName(Index), as an indexer under its own name.</summary>
         [DispId(1008), IndexerName("SubFieldName")]
         string this[[In] int Index] { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(200)]
+        CscLocatorDef Self { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscLocatorDefClass
@@ -2194,6 +2223,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1008), IndexerName("SubFieldName")]
         public virtual extern string this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(200)]
+        public virtual extern CscLocatorDef Self { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscLocatorDefs
@@ -2777,6 +2809,15 @@ namespace Galtarix.Cascade.Project
 
         [DispId(422)]
         bool WebBasedVerificationEnabled { get; }
+
+        [DispId(400)]
+        string ActiveLanguage { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(401)]
+        int ValidationInstances { get; [param: In] set; }
+
+        [DispId(402)]
+        CscClass ClassByID([In] int ClassID);
     }
 
     public partial class CscProjectClass
@@ -2994,6 +3035,15 @@ namespace Galtarix.Cascade.Project
 
         [DispId(422)]
         public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(400)]
+        public virtual extern string ActiveLanguage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(401)]
+        public virtual extern int ValidationInstances { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(402), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern CscClass ClassByID([In] int ClassID);
     }
 
     public partial interface ICscProjectLicensing
@@ -3589,7 +3639,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscTableModel
     {
         [DispId(1000)]
-        ICscModelColumns ModelColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
+        CscModelColumns ModelColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(1001)]
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3598,7 +3648,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscTableModelClass
     {
         [DispId(1000)]
-        public virtual extern ICscModelColumns ModelColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        public virtual extern CscModelColumns ModelColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(1001)]
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3837,7 +3887,7 @@ namespace Galtarix.Cascade.Project
         bool ShowResultsByStep { get; [param: In] set; }
 
         [DispId(75)]
-        int TabIndex { get; }
+        int TabIndex { get; [param: In] set; }
 
         [DispId(76)]
         string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3945,7 +3995,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool ShowResultsByStep { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(75)]
-        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(76)]
         public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -4057,7 +4107,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscValidationField
     {
         [DispId(17)]
-        int Anchoring { get; }
+        int Anchoring { get; [param: In] set; }
 
         [DispId(18)]
         int BottomGap { get; [param: In] set; }
@@ -4108,7 +4158,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscValidationFieldClass
     {
         [DispId(17)]
-        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(18)]
         public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4297,7 +4347,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscValidationForm
     {
         [DispId(1)]
-        int ActiveTabIndex { get; }
+        int ActiveTabIndex { get; [param: In] set; }
 
         [DispId(2)]
         bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -4315,10 +4365,10 @@ namespace Galtarix.Cascade.Project
         void CreateDefaultLayout2();
 
         [DispId(7)]
-        object DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(8)]
-        object DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(9)]
         bool DetailedFieldStatus { get; [param: In] set; }
@@ -4342,7 +4392,7 @@ namespace Galtarix.Cascade.Project
         string SelectionPaneCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(16)]
-        object SelectionPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscLocalizations SelectionPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(17)]
         int SelectionPaneDocking { get; [param: In] set; }
@@ -4351,7 +4401,7 @@ namespace Galtarix.Cascade.Project
         bool SelectionPaneVisible { get; [param: In] set; }
 
         [DispId(19)]
-        object SeparatorStyle { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        CscFolderFieldsValidationSeparatorStyle SeparatorStyle { get; [param: In] set; }
 
         [DispId(20)]
         bool ShowTabHeaderFieldDetails { get; [param: In] set; }
@@ -4378,7 +4428,7 @@ namespace Galtarix.Cascade.Project
         string ViewerPaneCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(28)]
-        object ViewerPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscLocalizations ViewerPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(29)]
         int ViewerPaneDocking { get; [param: In] set; }
@@ -4390,7 +4440,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscValidationFormClass
     {
         [DispId(1)]
-        public virtual extern int ActiveTabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int ActiveTabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -4408,10 +4458,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern void CreateDefaultLayout2();
 
         [DispId(7)]
-        public virtual extern object DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(8)]
-        public virtual extern object DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(9)]
         public virtual extern bool DetailedFieldStatus { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4435,7 +4485,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string SelectionPaneCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(16)]
-        public virtual extern object SelectionPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscLocalizations SelectionPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(17)]
         public virtual extern int SelectionPaneDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4444,7 +4494,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool SelectionPaneVisible { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(19)]
-        public virtual extern object SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern CscFolderFieldsValidationSeparatorStyle SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(20)]
         public virtual extern bool ShowTabHeaderFieldDetails { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4471,7 +4521,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string ViewerPaneCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(28)]
-        public virtual extern object ViewerPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscLocalizations ViewerPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(29)]
         public virtual extern int ViewerPaneDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4538,6 +4588,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(19)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations TextLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationGroupClass
@@ -4598,6 +4651,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(19)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations TextLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationGroups
@@ -4677,6 +4733,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations TextLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationLabelClass
@@ -4716,6 +4775,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations TextLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationLabels
@@ -5050,7 +5112,7 @@ namespace Galtarix.Cascade.Project
         int RightGap { get; [param: In] set; }
 
         [DispId(10)]
-        int TabIndex { get; }
+        int TabIndex { get; [param: In] set; }
 
         [DispId(11)]
         string TableModelName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -5069,6 +5131,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(16)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations CaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationTableClass
@@ -5101,7 +5166,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(10)]
-        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(11)]
         public virtual extern string TableModelName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -5120,6 +5185,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(16)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations CaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationTableColumn
@@ -5288,6 +5356,9 @@ namespace Galtarix.Cascade.Project
         [DispId(6)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscValidationViewer ItemByIndex([In] int Index);
+
+        [DispId(40)]
+        bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial class CscValidationViewersClass
@@ -5298,6 +5369,10 @@ namespace Galtarix.Cascade.Project
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscValidationViewer ItemByIndex([In] int Index);
+
+        [DispId(40)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial interface ICscVerificationField
