@@ -37,5 +37,8 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>Kept as set: the look of the check glyph.</summary>
+        public object GlyphInfo { get; set; }
     }
 }

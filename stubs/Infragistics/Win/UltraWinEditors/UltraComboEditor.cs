@@ -165,5 +165,27 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>The data value of the chosen entry; set, it chooses the first entry of that data value (none when there is none).</summary>
+        public object Value
+        {
+            get { return SelectedItem?.DataValue; }
+            set
+            {
+                foreach (ValueListItem item in ValueList.ValueListItems)
+                {
+                    if (Equals(item.DataValue, value))
+                    {
+                        SelectedItem = item;
+                        return;
+                    }
+                }
+
+                SelectedIndex = -1;
+            }
+        }
+
+        /// <summary>Kept as set: whether the editor may be left without a value.</summary>
+        public bool Nullable { get; set; } = true;
     }
 }

@@ -60,5 +60,8 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>Kept as set: whether the editor may be left without a value.</summary>
+        public bool Nullable { get; set; }
     }
 }

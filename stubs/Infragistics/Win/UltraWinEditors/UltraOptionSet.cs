@@ -166,5 +166,11 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>Kept as set: the look of the option glyphs.</summary>
+        public object GlyphInfo { get; set; }
+
+        /// <summary>Kept as set: where the first option starts.</summary>
+        public System.Drawing.Point ItemOrigin { get; set; }
     }
 }

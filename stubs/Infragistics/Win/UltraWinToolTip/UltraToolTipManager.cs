@@ -90,5 +90,8 @@ namespace Infragistics.Win.UltraWinToolTip
 
             base.Dispose(disposing);
         }
+
+        /// <summary>Kept as set: how the tool tip texts are read (formatted or plain).</summary>
+        public ToolTipTextStyle ToolTipTextStyle { get; set; }
     }
 }

@@ -16,5 +16,8 @@ namespace Infragistics.Win.UltraWinToolbars
         {
             optionSets.Add(optionSet);
         }
+
+        /// <summary>The set of the key, or null.</summary>
+        public OptionSet this[string key] => optionSets.Find(s => s.Key == key);
     }
 }

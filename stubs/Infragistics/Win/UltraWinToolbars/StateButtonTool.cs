@@ -38,5 +38,11 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>How a menu shows the pressed state (a check mark here).</summary>
         public StateButtonMenuDisplayStyle MenuDisplayStyle { get; set; }
+
+        /// <summary>Sets the state without raising the manager's events.</summary>
+        public void InitializeChecked(bool isChecked)
+        {
+            Checked = isChecked;
+        }
     }
 }

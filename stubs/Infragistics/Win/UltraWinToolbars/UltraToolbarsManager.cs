@@ -29,6 +29,9 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public event ToolClickEventHandler ToolClick;
 
+        /// <summary>Raised when a click has changed the value of a tool (a state button's Checked).</summary>
+        public event ToolEventHandler ToolValueChanged;
+
         /// <summary>
         /// Raised before the toolbars' customize dialog would show; the stand-in has no such dialog (its toolbars are
         /// not customized), so it is never raised.
@@ -143,7 +146,19 @@ namespace Infragistics.Win.UltraWinToolbars
             var stateButton = (RootTool(tool.Key) ?? tool) as StateButtonTool;
             if (stateButton != null)
             {
-                stateButton.Checked = !stateButton.Checked;
+                OptionSet optionSet = stateButton.OptionSetKey == null ? null : OptionSets[stateButton.OptionSetKey];
+                if (optionSet != null)
+                {
+                    foreach (ToolBase other in Tools)
+                        if (other != stateButton && other is StateButtonTool sibling && sibling.OptionSetKey == stateButton.OptionSetKey) sibling.Checked = false;
+                    stateButton.Checked = !stateButton.Checked || !optionSet.AllowAllUp;
+                }
+                else
+                {
+                    stateButton.Checked = !stateButton.Checked;
+                }
+
+                ToolValueChanged?.Invoke(this, new ToolEventArgs(stateButton));
             }
 
             ToolClick?.Invoke(this, new ToolClickEventArgs(RootTool(tool.Key) ?? tool));
@@ -171,6 +186,17 @@ namespace Infragistics.Win.UltraWinToolbars
         void ISupportInitialize.EndInit()
         {
             Initialized?.Invoke(this, System.EventArgs.Empty);
+        }
+
+        /// <summary>Drops down the menu of the popup menu tool of a key at a point of the screen.</summary>
+        public void ShowPopup(string key, System.Drawing.Point location)
+        {
+            ShowPopup(key, location, null);
+        }
+
+        internal void OnToolValueChanged(ToolBase tool)
+        {
+            ToolValueChanged?.Invoke(this, new ToolEventArgs(tool));
         }
     }
 }
