@@ -47,9 +47,9 @@ Public Class dlgLocInvoiceAmounts
    Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
    Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
    Public Event Modified() Implements ILocatorDialog.Modified
-   Public Event SubfieldsChanged() Implements ILocatorDialog.SubfieldsChanged
+   Public Event SubfieldsChanged(ByVal OldName As String, ByVal NewName As String) Implements ILocatorDialog.SubfieldsChanged
    Public Event SubfieldDeleted(ByVal sSubfield As String) Implements ILocatorDialog.SubfieldDeleted
-   Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+   Public Event ShowFormatter(ByVal FormatterName As String) Implements ILocatorDialog.ShowFormatter
    Public Event ShowHelp(ByVal nContextID As Integer) Implements ILocatorDialog.ShowHelp
 
    Public Sub New()
@@ -64,7 +64,7 @@ Public Class dlgLocInvoiceAmounts
     ''' Runs before each test and on close, so the locator definition reflects the edits in these
     ''' tabs.
     ''' </summary>
-    Public Sub SaveChanges()
+    Public Sub SaveChanges() Implements ILocatorDialog.SaveChanges
       CtlAmountsGeneral1.Save()
       CtlInvoiceType.Save()
       CtlAmountValidation1.Save()
@@ -106,7 +106,7 @@ Public Class dlgLocInvoiceAmounts
       m_oClass = oClass
       TestButtons1.SetSupportInputLocator(False)
       TestButtons1.Init(oLocDef.Name)
-      Text = PropertyDlgCaption(oLocDef.LocatorMethod.DisplayName, oLocDef.Name)
+      Text = LocatorExt.PropertyDlgCaption(oLocDef.LocatorMethod.DisplayName, oLocDef.Name)
       Icon = System.Drawing.Icon.FromHandle(oLocDef.LocatorMethod.DisplayIcon(True))
 
       ' Set initial dimensions using registry.
@@ -139,7 +139,7 @@ Public Class dlgLocInvoiceAmounts
       Me.CtlAmountTest1.Init(oProj, oLocDef, s)
       Me.CtlInvoiceType.Init(m_oAmountLoc)
       Me.CtlAmountValidation1.Init(oProj, oLocDef)
-      Me.CtlKnowledgeBase1.Init(m_oProject, m_oClass, m_oLocatorDef, s, extTrainingSet)
+      Me.CtlKnowledgeBase1.Init(m_oProject, m_oClass, m_oLocatorDef, extTrainingSet)
 
       ' Shown only after every tab control has been initialized.
       MyBase.Show()
@@ -212,7 +212,7 @@ Public Class dlgLocInvoiceAmounts
             ' Reset before the error dialog so it is not shown with a wait cursor; Finally resets
             ' it again.
             Me.Cursor = Cursors.Default
-            dlgErrorMessage.ShowErrorEx(ex, Me, modMain.AppTitle, "")
+            dlgErrorMessage.ShowErrorEx(ex, Me, Galtarix.Shared.modMain.AppTitle, "")
          Finally
             Me.Cursor = Cursors.Default
          End Try

@@ -554,7 +554,7 @@ Public Class ctlGeneralGroupLocGeneral
     ''' CellChange already writes each accepted name into Value. This branch therefore only acts
     ''' when Value and Text still differ, for instance after a rename failed while typing.
     ''' </summary>
-    Private Sub SubFieldGrid_BeforeExitEditMode(ByVal sender As Object, ByVal e As BeforeExitEditModeEventArgs) Handles ugSubFieldGrid.BeforeExitEditMode
+    Private Sub SubFieldGrid_BeforeExitEditMode(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.BeforeExitEditModeEventArgs) Handles ugSubFieldGrid.BeforeExitEditMode
         ''Bug #67960
         If e.CancellingEditOperation Then
             ugSubFieldGrid.PerformAction(CType(44, UltraGridAction))

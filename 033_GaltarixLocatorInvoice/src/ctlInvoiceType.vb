@@ -180,7 +180,7 @@ Public Class ctlInvoiceType
 
     Private Sub RefreshColor()
 
-        Galtarix.Locator.Invoice.modColorLabel.RefreshUltraWinGrid(GridKeywords)
+        Galtarix.Locator.modColorLabel.RefreshUltraWinGrid(GridKeywords)
     End Sub
 
 #End Region

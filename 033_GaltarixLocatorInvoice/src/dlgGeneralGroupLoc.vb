@@ -128,7 +128,7 @@ Public Class dlgGeneralGroupLoc
         TestButtons1.Init(_locatorDef.Name)
 
         ' Setup dialog caption
-        Me.Text = PropertyDlgCaption(oLocDef.LocatorMethod.DisplayName, oLocDef.Name)
+        Me.Text = LocatorExt.PropertyDlgCaption(oLocDef.LocatorMethod.DisplayName, oLocDef.Name)
 
         ' Setup dialog icon
         Me.Icon = Icon.FromHandle(oLocDef.LocatorMethod.DisplayIcon(True))
@@ -177,7 +177,7 @@ Public Class dlgGeneralGroupLoc
 
         CtlGeneralGroupLocGeneral2.Init(_project, _class, _locatorDef, s)
 
-        CtlKnowledgeBase1.Init(_project, _class, _locatorDef, s, extTrainingSet)
+        CtlKnowledgeBase1.Init(_project, _class, _locatorDef, extTrainingSet)
 
         ' Options control
         CtlGGLAdvanced2.Init(_project, _locatorDef, s)
@@ -344,7 +344,7 @@ Public Class dlgGeneralGroupLoc
     Public Event Modified() Implements ILocatorDialog.Modified
     Public Event SubfieldsChanged(ByVal OldName As String, ByVal NewName As String) Implements ILocatorDialog.SubfieldsChanged
     Public Event SubfieldDeleted(ByVal subFieldName As String) Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+    Public Event ShowFormatter(ByVal FormatterName As String) Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal HelpIndex As Integer) Implements ILocatorDialog.ShowHelp
 
     ' Help file context IDs

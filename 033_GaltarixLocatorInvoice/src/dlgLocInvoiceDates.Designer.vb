@@ -10,7 +10,7 @@ Partial Class dlgLocInvoiceDates
     End Sub
 
     Private components As System.ComponentModel.IContainer
-    Friend WithEvents CtlLocatorTest1 As Galtarix.Locator.Invoice.ctlLocatorTest
+    Friend WithEvents CtlLocatorTest1 As Galtarix.Locator.ctlLocatorTest
     Friend WithEvents CtlInvoiceDateGeneral1 As Galtarix.Locator.Invoice.ctlInvoiceDateGeneral
     Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
     Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
@@ -35,11 +35,11 @@ Partial Class dlgLocInvoiceDates
         Me.UltraTabPageControl3 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.CtlDatesTest1 = New Galtarix.Locator.Invoice.ctlInvoiceAdvanced()
         Me.UltraTabPageControl5 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
-        Me.CtlKnowledgeBase1 = New Galtarix.Locator.Invoice.ctlKnowledgeBase()
+        Me.CtlKnowledgeBase1 = New Galtarix.Locator.ctlKnowledgeBase()
         Me.UltraTabPageControl4 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
-        Me.CtlLocatorRegions1 = New Galtarix.Locator.Invoice.ctlLocatorRegions()
+        Me.CtlLocatorRegions1 = New Galtarix.Locator.ctlLocatorRegions()
         Me.UltraTabPageControl2 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
-        Me.CtlLocatorTest1 = New Galtarix.Locator.Invoice.ctlLocatorTest()
+        Me.CtlLocatorTest1 = New Galtarix.Locator.ctlLocatorTest()
         Me.tabLocInvoiceDates = New Infragistics.Win.UltraWinTabControl.UltraTabControl()
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage()
         Me.TestButtons1 = New Galtarix.Locator.TestButtons()
@@ -181,7 +181,7 @@ Partial Class dlgLocInvoiceDates
 
     End Sub
     Friend WithEvents UltraTabPageControl4 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents CtlLocatorRegions1 As Galtarix.Locator.Invoice.ctlLocatorRegions
+    Friend WithEvents CtlLocatorRegions1 As Galtarix.Locator.ctlLocatorRegions
     Friend WithEvents UltraTabPageControl5 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents CtlKnowledgeBase1 As Galtarix.Locator.Invoice.ctlKnowledgeBase
+    Friend WithEvents CtlKnowledgeBase1 As Galtarix.Locator.ctlKnowledgeBase
 End Class

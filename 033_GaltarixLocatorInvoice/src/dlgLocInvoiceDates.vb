@@ -49,9 +49,9 @@ Public Class dlgLocInvoiceDates
     Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
     Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
     Public Event Modified() Implements ILocatorDialog.Modified
-    Public Event SubfieldsChanged() Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldsChanged(ByVal OldName As String, ByVal NewName As String) Implements ILocatorDialog.SubfieldsChanged
     Public Event SubfieldDeleted(ByVal Name As String) Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter(ByVal oSender As Object, ByVal e As FormatterEventArgs) Implements ILocatorDialog.ShowFormatter
+    Public Event ShowFormatter(ByVal FormatterName As String) Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal nContextId As Integer) Implements ILocatorDialog.ShowHelp
 
     Public Sub SaveChanges() Implements ILocatorDialog.SaveChanges
@@ -95,7 +95,7 @@ Public Class dlgLocInvoiceDates
         ' TestButtons control contains a Help button
         Me.TestButtons1.Init(m_oLocatorDef.Name)
         ' Set the caption shown on the dialog
-        Me.Text = LocatorExt.get_PropertyDlgCaption(oLocDef.LocatorMethod.DisplayName, oLocDef.Name)
+        Me.Text = LocatorExt.PropertyDlgCaption(oLocDef.LocatorMethod.DisplayName, oLocDef.Name)
         Me.Icon = Icon.FromHandle(oLocDef.LocatorMethod.DisplayIcon(True))
         ' The current size is the default, so the first open keeps the designer size. CInt throws
         ' if the stored value is not numeric.
@@ -127,7 +127,7 @@ Public Class dlgLocInvoiceDates
 
         CtlInvoiceDateGeneral1.Init(m_oProject, m_oLocatorDef, s)
         CtlDatesTest1.Init(m_oProject, m_oLocatorDef, s)
-        CtlKnowledgeBase1.Init(m_oProject, m_oClass, m_oLocatorDef, s, extTrainingSet)
+        CtlKnowledgeBase1.Init(m_oProject, m_oClass, m_oLocatorDef, extTrainingSet)
 
         CtlLocatorTest1.Clear(oLocDef)
         ' This overrides the True set in the designer, so only the chosen result is highlighted.

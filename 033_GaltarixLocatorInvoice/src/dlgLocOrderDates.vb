@@ -53,9 +53,9 @@ Public Class dlgLocOrderDates
     Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
     Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
     Public Event Modified() Implements ILocatorDialog.Modified
-    Public Event SubfieldsChanged() Implements ILocatorDialog.SubfieldsChanged
-    Public Event SubfieldDeleted(ByVal nDeletedSubfieldID As Integer) Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+    Public Event SubfieldsChanged(ByVal OldName As String, ByVal NewName As String) Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldDeleted(ByVal SubfieldName As String) Implements ILocatorDialog.SubfieldDeleted
+    Public Event ShowFormatter(ByVal FormatterName As String) Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal nHelpContext As Integer) Implements ILocatorDialog.ShowHelp
 
 
@@ -132,7 +132,7 @@ Public Class dlgLocOrderDates
         CtlOrderAdvanced1.Init(m_oProject, m_oLocatorDef, s)
 
         ' Initialize the Knowledge Base
-        CtlKnowledgeBase1.Init(m_oProject, m_oClass, m_oLocatorDef, s, extTrainingSet)
+        CtlKnowledgeBase1.Init(m_oProject, m_oClass, m_oLocatorDef, extTrainingSet)
 
         'Clear the control
         CtlLocatorTest1.Clear(oLocDef)

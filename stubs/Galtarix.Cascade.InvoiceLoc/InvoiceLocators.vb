@@ -1,8 +1,8 @@
 ' Stand-in for the native engine's invoice locator type library wrapper (Galtarix.Cascade.InvoiceLoc), which no
 ' file of the suite holds: the amount, invoice date and order group locators and the trainable group locator,
 ' with only the members that callers use. Their settings and sub-fields are kept as set; locating and training
-' are the native engine's work. Knowledge base licences cannot be activated here: AddLicenseSerialNumber always
-' refuses.
+' are the native engine's work. Their knowledge bases are the trainable locators' (stubs/Galtarix.Cascade.TableLoc),
+' whose licences cannot be activated here.
 
 Public Enum CscIGLTrainingType
     csIGLStandardTraining = 0
@@ -14,28 +14,17 @@ End Enum
 ''' <summary>The members that the invoice locators share: confidences, training and knowledge bases.</summary>
 <ComImport, Guid("1BEF4FA5-96C8-355F-82F7-9466049A22A3"), TypeLibType(TypeLibTypeFlags.FDual Or TypeLibTypeFlags.FDispatchable)>
 Public Interface ICscInvoiceExtraction
-    Inherits ICscExtractionMethod
+    Inherits ICscTrainableExtractionMethod
     Property MinConfidence As Double
     Property SearchConfidence As Double
     Property EvalConfidence As Double
     Property TrainingType As CscIGLTrainingType
     Property WeakKeywordDictionary As String
-    ReadOnly Property UsedKnowledgeBaseCount As Integer
-    ReadOnly Property UsedKnowledgeBaseName(Index As Integer) As String
-    Sub RemoveKnowledgeBase(Name As String)
-    ReadOnly Property LicenseSNCount As Integer
-    ReadOnly Property LicenseKB(Index As Integer) As String
-    ReadOnly Property LicenseSerialNumber(Index As Integer) As String
-    Sub AddLicenseSerialNumber(KBName As String, SerialNumber As String, CheckSum As Integer)
-    Sub RemoveLicenseSerialNumber(Index As Integer)
 End Interface
 
 Public MustInherit Class InvoiceExtraction
-    Inherits ExtractionMethod
+    Inherits TrainableExtractionMethod
     Implements ICscInvoiceExtraction
-
-    Private ReadOnly _knowledgeBases As New List(Of String)
-    Private ReadOnly _licenses As New List(Of KeyValuePair(Of String, String))
 
     Protected Sub New(name As String)
         MyBase.New(name)
@@ -46,53 +35,6 @@ Public MustInherit Class InvoiceExtraction
     Public Overridable Property EvalConfidence As Double Implements ICscInvoiceExtraction.EvalConfidence
     Public Overridable Property TrainingType As CscIGLTrainingType Implements ICscInvoiceExtraction.TrainingType
     Public Overridable Property WeakKeywordDictionary As String = String.Empty Implements ICscInvoiceExtraction.WeakKeywordDictionary
-
-    Public Overrides Function SupportTraining(SubFieldIndex As Integer) As Boolean
-        Return True
-    End Function
-
-    Public Overridable ReadOnly Property UsedKnowledgeBaseCount As Integer Implements ICscInvoiceExtraction.UsedKnowledgeBaseCount
-        Get
-            Return _knowledgeBases.Count
-        End Get
-    End Property
-
-    Public Overridable ReadOnly Property UsedKnowledgeBaseName(Index As Integer) As String Implements ICscInvoiceExtraction.UsedKnowledgeBaseName
-        Get
-            Return _knowledgeBases(Index)
-        End Get
-    End Property
-
-    Public Overridable Sub RemoveKnowledgeBase(Name As String) Implements ICscInvoiceExtraction.RemoveKnowledgeBase
-        _knowledgeBases.RemoveAll(Function(kb) String.Equals(kb, Name, StringComparison.OrdinalIgnoreCase))
-    End Sub
-
-    Public Overridable ReadOnly Property LicenseSNCount As Integer Implements ICscInvoiceExtraction.LicenseSNCount
-        Get
-            Return _licenses.Count
-        End Get
-    End Property
-
-    Public Overridable ReadOnly Property LicenseKB(Index As Integer) As String Implements ICscInvoiceExtraction.LicenseKB
-        Get
-            Return _licenses(Index).Key
-        End Get
-    End Property
-
-    Public Overridable ReadOnly Property LicenseSerialNumber(Index As Integer) As String Implements ICscInvoiceExtraction.LicenseSerialNumber
-        Get
-            Return _licenses(Index).Value
-        End Get
-    End Property
-
-    ''' <summary>A knowledge base licence cannot be activated here: always refused.</summary>
-    Public Overridable Sub AddLicenseSerialNumber(KBName As String, SerialNumber As String, CheckSum As Integer) Implements ICscInvoiceExtraction.AddLicenseSerialNumber
-        Throw New UnauthorizedAccessException("The knowledge base licence cannot be activated: no licence server is available.")
-    End Sub
-
-    Public Overridable Sub RemoveLicenseSerialNumber(Index As Integer) Implements ICscInvoiceExtraction.RemoveLicenseSerialNumber
-        _licenses.RemoveAt(Index)
-    End Sub
 End Class
 
 <ComImport, Guid("C900FD7F-AC51-36C9-90FB-934DF87A6255"), TypeLibType(TypeLibTypeFlags.FDual Or TypeLibTypeFlags.FDispatchable)>

@@ -13,5 +13,11 @@ namespace Infragistics.Win
         public float SizeInPoints { get; set; }
 
         public DefaultableBoolean Underline { get; set; }
+
+        public string ItalicAsString { get; set; } = "Default";
+
+        public string StrikeoutAsString { get; set; } = "Default";
+
+        public string UnderlineAsString { get; set; } = "Default";
     }
 }

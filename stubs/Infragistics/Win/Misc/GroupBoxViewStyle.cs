@@ -9,6 +9,7 @@ namespace Infragistics.Win.Misc
         Office2007,
         Office,
         XP,
-        WindowsVista
+        WindowsVista,
+        StandardAlternate
     }
 }

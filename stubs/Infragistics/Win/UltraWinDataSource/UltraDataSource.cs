@@ -20,6 +20,12 @@ namespace Infragistics.Win.UltraWinDataSource
 
         public UltraDataBand Band { get; }
 
+        /// <summary>The root band's rows.</summary>
+        public UltraDataRowsCollection Rows
+        {
+            get { return new UltraDataRowsCollection(Band.Table); }
+        }
+
         bool IListSource.ContainsListCollection
         {
             get { return false; }

@@ -48,6 +48,10 @@ namespace Infragistics.Win.UltraWinEditors
 
         public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
 
+        public int DropDownListWidth { get; set; }
+
+        public bool ShowOverflowIndicator { get; set; }
+
         public event EventHandler ValueChanged;
 
         protected override void OnSelectedIndexChanged(EventArgs e)

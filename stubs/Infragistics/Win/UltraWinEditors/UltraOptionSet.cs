@@ -82,6 +82,8 @@ namespace Infragistics.Win.UltraWinEditors
 
         public Appearance ItemAppearance { get; set; } = new Appearance();
 
+        public Appearance Appearance { get; set; } = new Appearance();
+
         public int TextIndentation { get; set; }
 
         public int ItemSpacingHorizontal { get; set; }

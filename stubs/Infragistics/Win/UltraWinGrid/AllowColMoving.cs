@@ -5,6 +5,7 @@ namespace Infragistics.Win.UltraWinGrid
     public enum AllowColMoving
     {
         Default,
-        NotAllowed
+        NotAllowed,
+        WithinBand
     }
 }

@@ -5,6 +5,7 @@ namespace Infragistics.Win.UltraWinGrid
     public enum AllowColSwapping
     {
         Default,
-        NotAllowed
+        NotAllowed,
+        WithinBand
     }
 }

@@ -10,6 +10,7 @@
 // CellChange as the edited text changes, CellDataError for text the column's type does not take (the
 // cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
 // ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows.
+// Deleting a row raises BeforeRowsDeleted (a cancel keeps it) and AfterRowsDeleted.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -97,7 +98,16 @@ namespace Infragistics.Win.UltraWinGrid
 
         public event AfterSelectChangeEventHandler AfterSelectChange;
 
+        public event BeforeRowsDeletedEventHandler BeforeRowsDeleted;
+
+        public event EventHandler AfterRowsDeleted;
+
         public UltraGridLayout DisplayLayout { get; }
+
+        internal bool MultiSelectRows
+        {
+            set { view.MultiSelect = value; }
+        }
 
         public RowsCollection Rows { get; }
 
@@ -159,6 +169,11 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        public bool PerformAction(UltraGridAction action)
+        {
+            return PerformAction(action, false, false);
+        }
+
         public bool PerformAction(UltraGridAction action, bool shiftKeyDown, bool ctlKeyDown)
         {
             if (action == UltraGridAction.ExitEditMode)
@@ -187,6 +202,13 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Removes the row's item from the bound list.</summary>
         internal bool DeleteRow(UltraGridRow row)
         {
+            var before = new BeforeRowsDeletedEventArgs(new[] { row }, true);
+            BeforeRowsDeleted?.Invoke(this, before);
+            if (before.Cancel)
+            {
+                return false;
+            }
+
             var rowView = row.ListObject as System.Data.DataRowView;
             if (rowView != null)
             {
@@ -198,6 +220,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             RefreshRows();
+            AfterRowsDeleted?.Invoke(this, EventArgs.Empty);
             return true;
         }
 

@@ -19,6 +19,10 @@ namespace Infragistics.Win.UltraWinGrid
 
         public bool ColHeadersVisible { get; set; } = true;
 
+        public string AddButtonCaption { get; set; }
+
+        public string AddButtonToolTipText { get; set; }
+
         internal UltraGridLayout Layout { get; set; }
 
         /// <summary>Adds an item to the end of the bound list and returns its row.</summary>

@@ -75,6 +75,25 @@ namespace Infragistics.Win.UltraWinGrid
 
         private IValueList valueList;
 
+        /// <summary>The editor the cells are edited with: a combo editor gives them its list of values.</summary>
+        public object EditorComponent
+        {
+            get { return editorComponent; }
+            set
+            {
+                editorComponent = value;
+                var combo = value as UltraWinEditors.UltraComboEditor;
+                if (combo != null) ValueList = combo.ValueList;
+            }
+        }
+
+        private object editorComponent;
+
+        /// <summary>The largest and smallest value the cells take; kept as set.</summary>
+        public object MaxValue { get; set; }
+
+        public object MinValue { get; set; }
+
         public Appearance CellAppearance { get; set; } = new Appearance();
 
         /// <summary>Does nothing: the shown column takes its width from the grid.</summary>

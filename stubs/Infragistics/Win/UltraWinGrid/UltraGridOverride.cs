@@ -64,12 +64,31 @@ namespace Infragistics.Win.UltraWinGrid
 
         public SelectType SelectTypeCol { get; set; }
 
-        public SelectType SelectTypeRow { get; set; }
+        /// <summary>Extended lets the user select several rows.</summary>
+        public SelectType SelectTypeRow
+        {
+            get { return selectTypeRow; }
+            set { selectTypeRow = value; layout.Grid.MultiSelectRows = value == SelectType.Extended; }
+        }
+
+        private SelectType selectTypeRow;
 
         public UIElementBorderStyle BorderStyleCell { get; set; }
 
         public UIElementBorderStyle BorderStyleRow { get; set; }
 
         public CellClickAction CellClickAction { get; set; }
+
+        public string FilterRowPrompt { get; set; }
+
+        public string GroupByRowDescriptionMask { get; set; }
+
+        public string NullText { get; set; }
+
+        public string TemplateAddRowPrompt { get; set; }
+
+        public RowSizing RowSizing { get; set; }
+
+        public FixedRowIndicator FixedRowIndicator { get; set; }
     }
 }

@@ -6,6 +6,7 @@ namespace Infragistics.Win.UltraWinGrid
     {
         Default,
         OnRowChangeOrLostFocus,
-        OnCellChangeOrLostFocus
+        OnCellChangeOrLostFocus,
+        OnUpdate
     }
 }

@@ -41,9 +41,11 @@ namespace Infragistics.Win.UltraWinTabControl
             set { enabled = value; TabControl?.ShowTabs(); }
         }
 
+        /// <summary>Setting it selects the tab in its tab control.</summary>
         public bool Selected
         {
             get { return TabControl != null && TabControl.SelectedTab == this; }
+            set { if (value && TabControl != null) TabControl.SelectedTab = this; }
         }
 
         public UltraTabPageControl TabPage

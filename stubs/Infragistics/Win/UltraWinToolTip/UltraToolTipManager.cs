@@ -24,6 +24,13 @@ namespace Infragistics.Win.UltraWinToolTip
 
         public Control ContainingControl { get; set; }
 
+        /// <summary>Whether the tips pop up.</summary>
+        public bool Enabled
+        {
+            get { return toolTip.Active; }
+            set { toolTip.Active = value; }
+        }
+
         public void SetUltraToolTip(Control control, UltraToolTipInfo toolTipInfo)
         {
             infos[control] = toolTipInfo;

@@ -1,0 +1,90 @@
+// Stand-in for the native document engine: locating with a locator definition. A definition keeps the locator method
+// assigned to it. A class locates with its definition at an index: the document gets the definition's locator field
+// (made where it has none), and the field's alternatives are the values that the locator finds, where its method is
+// one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
+// the word's text, place and page. What the native engine's own locators compute is not computed: those find nothing.
+// A document made from a text file has the words of that text (one page; a word per run of non-blanks, placed by its
+// line and column).
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Text.RegularExpressions;
+using Galtarix.Cascade.Project;
+using Galtarix.Cascade.XDoc;
+
+namespace Galtarix.Cascade.Engine
+{
+    internal partial class CscLocatorDefClass
+    {
+        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod, object force) => Set("LocatorMethod", pLocatorMethod);
+
+        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod) => Set("LocatorMethod", pLocatorMethod);
+    }
+
+    internal partial class CscClassClass
+    {
+        public override void Locate(CscXDocument pXDoc, int LocatorIndex)
+        {
+            var definition = Locators.ItemByIndex(LocatorIndex);
+            var document = (CscXDocument)Unwrap(pXDoc);
+            var fields = (CscXDocFieldsClass)document.Locators;
+            var field = (CscXDocField)fields.Item("ItemByName", definition.Name) ?? fields.Create(definition.Name);
+            var alternatives = (CscXDocFieldAlternativesClass)field.Alternatives;
+            alternatives.Items.Clear();
+            var method = Unwrap(definition.LocatorMethod) as Galtarix.Cascade.StandIn.ExtractionMethod;
+            if (method == null) return;
+            foreach (var word in method.Locate(document))
+            {
+                var alternative = new CscXDocFieldAlternativeClass();
+                alternative.Values["Text"] = word.Text;
+                alternative.Values["Confidence"] = 1;
+                foreach (var key in new[] { "Left", "Top", "Width", "Height", "PageIndex" }) alternative.Values[key] = ((EngineObject)Unwrap(word)).Values[key];
+                alternatives.AddItem(alternative, -1);
+            }
+        }
+
+        /// <summary>The names of the class's locators before the one at an index.</summary>
+        public override string[] AllLocatorsBeforeIndex(int Index) =>
+            Enumerable.Range(0, Math.Min(Index, Locators.Count)).Select(i => Locators.ItemByIndex(i).Name).ToArray();
+    }
+
+    internal partial class CscXDocumentClass
+    {
+        public override CscXDocWords Words => Child<CscXDocWords>("Words", TextWords);
+
+        /// <summary>The words of the document's text source files.</summary>
+        private object TextWords()
+        {
+            var words = new CscXDocWordsClass();
+            int line = 0;
+            foreach (CscCDocSourceFileClass source in ((CscCDocSourceFilesClass)CDoc.SourceFiles).Items)
+            {
+                bool text = string.Equals(source.FileType, "TEXT", StringComparison.OrdinalIgnoreCase) || source.FileName.EndsWith(".txt", StringComparison.OrdinalIgnoreCase);
+                if (!text) continue;
+                string content = File.Exists(source.FileName) ? File.ReadAllText(source.FileName) : source.FileName;
+                foreach (string textLine in content.Split(new[] { "\r\n", "\n" }, StringSplitOptions.None))
+                {
+                    int inLine = 0;
+                    foreach (Match run in Regex.Matches(textLine, @"\S+"))
+                    {
+                        var word = new CscXDocWordClass();
+                        word.Values["Text"] = run.Value;
+                        word.Values["PageIndex"] = 0;
+                        word.Values["LineIndex"] = line;
+                        word.Values["IndexInTextLine"] = inLine++;
+                        word.Values["IndexOnDocument"] = words.Items.Count;
+                        word.Values["IndexOnPage"] = words.Items.Count;
+                        word.Values["Left"] = run.Index * 10;
+                        word.Values["Top"] = line * 20;
+                        word.Values["Width"] = run.Length * 10;
+                        word.Values["Height"] = 16;
+                        words.AddItem(word, -1);
+                    }
+                    line++;
+                }
+            }
+            return words;
+        }
+    }
+}
