@@ -2141,6 +2141,10 @@ namespace Galtarix.Cascade.Project
         [DispId(1010)]
         CscLocatorRegions LocatorRegions { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        /// <summary>The locator whose results this locator evaluates; empty where it works on the document.</summary>
+        [DispId(1012)]
+        string SourceLocator { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
         [DispId(1007)]
         int SubFieldCount { get; [param: In] set; }
 
@@ -2174,6 +2178,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1010)]
         public virtual extern CscLocatorRegions LocatorRegions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1012)]
+        public virtual extern string SourceLocator { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1007)]
         public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -2596,7 +2603,7 @@ namespace Galtarix.Cascade.Project
         CscContentTrainingType ContentTrainingType { get; }
 
         [DispId(368)]
-        object CorrectionSettings { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscCorrectionSettings CorrectionSettings { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(369)]
         CscCountrySettings CountrySettings { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2736,6 +2743,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(414)]
         int LanguagesCount { get; }
+
+        [DispId(415)]
+        bool FolderingEnabled { get; }
     }
 
     public partial class CscProjectClass
@@ -2786,7 +2796,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscContentTrainingType ContentTrainingType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(368)]
-        public virtual extern object CorrectionSettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscCorrectionSettings CorrectionSettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(369)]
         public virtual extern CscCountrySettings CountrySettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2926,6 +2936,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(414)]
         public virtual extern int LanguagesCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(415)]
+        public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscProjectLicensing

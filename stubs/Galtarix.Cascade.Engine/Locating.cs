@@ -47,6 +47,13 @@ namespace Galtarix.Cascade.Engine
         /// <summary>The names of the class's locators before the one at an index.</summary>
         public override string[] AllLocatorsBeforeIndex(int Index) =>
             Enumerable.Range(0, Math.Min(Index, Locators.Count)).Select(i => Locators.ItemByIndex(i).Name).ToArray();
+
+        /// <summary>The locator whose results the definition evaluates, where it names one of the class.</summary>
+        public override string[] DependentLocators(CscLocatorDef CscLocatorDef)
+        {
+            string source = CscLocatorDef.SourceLocator;
+            return Enumerable.Range(0, Locators.Count).Select(i => Locators.ItemByIndex(i).Name).Where(n => !string.IsNullOrEmpty(source) && n == source).ToArray();
+        }
     }
 
     internal partial class CscXDocumentClass
