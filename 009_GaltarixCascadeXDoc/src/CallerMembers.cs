@@ -1365,6 +1365,24 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern object InfoText { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
     }
 
+    public partial interface ICscXDocFieldStateLogs
+    {
+        [DispId(1)]
+        int Count { get; }
+
+        [DispId(0)]
+        CscXDocFieldStateLog this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscXDocFieldStateLogsClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocFieldStateLog this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
     public partial interface ICscXDocFieldTrackedProperties
     {
         [DispId(1)]

@@ -2141,6 +2141,10 @@ namespace Galtarix.Cascade.Project
         [DispId(1010)]
         CscLocatorRegions LocatorRegions { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        /// <summary>Whether locating with the definition keeps, per sub-field, the log of how its result was reached.</summary>
+        [DispId(1011)]
+        bool StateLogging { get; [param: In] set; }
+
         /// <summary>The locator whose results this locator evaluates; empty where it works on the document.</summary>
         [DispId(1012)]
         string SourceLocator { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -2178,6 +2182,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1010)]
         public virtual extern CscLocatorRegions LocatorRegions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1011)]
+        public virtual extern bool StateLogging { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1012)]
         public virtual extern string SourceLocator { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }

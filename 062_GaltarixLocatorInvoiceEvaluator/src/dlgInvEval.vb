@@ -2,7 +2,7 @@ Imports System.Runtime.InteropServices
 Imports Galtarix.Cascade.InvoiceEvaluator
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.ImageClassifier
-Imports Galtarix.Transformation
+Imports Transformation = Galtarix.Transformation
 Imports Galtarix.Transformation.Shared
 Imports Galtarix.Shared
 Imports Galtarix.Cascade.XDoc
@@ -114,8 +114,8 @@ Public Class dlgInvEval
 
             ' Sizes are stored as strings. The current size is the default, so a missing value
             ' keeps the designer size.
-            Dim nHeight As Int32 = CInt(Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString))
-            Dim nWidth As Int32 = CInt(Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString))
+            Dim nHeight As Int32 = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString))
+            Dim nWidth As Int32 = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString))
 
             If Me.Height <> nHeight Then
                 Me.Height = nHeight
@@ -823,8 +823,8 @@ Public Class dlgInvEval
         SaveChanges()
 
         ' Read back by Start the next time the dialog opens.
-        Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString)
-        Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString)
+        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString)
+        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString)
     End Sub
 
     Private Sub dlgInvEval_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown

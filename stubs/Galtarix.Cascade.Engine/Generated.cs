@@ -1549,6 +1549,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.ICscExtractionMethod LocatorMethod { get { return Child<global::Galtarix.Cascade.Project.ICscExtractionMethod>("LocatorMethod", () => new CscExtractionMethodClass()); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual global::Galtarix.Cascade.Project.CscLocatorRegions LocatorRegions { get { return Child<global::Galtarix.Cascade.Project.CscLocatorRegions>("LocatorRegions", () => new CscLocatorRegionsClass()); } }
+        public virtual bool StateLogging { get { return Get<bool>("StateLogging"); } set { Set("StateLogging", value); } }
         public virtual string SourceLocator { get { return Get<string>("SourceLocator"); } set { Set("SourceLocator", value); } }
         public virtual int SubFieldCount { get { return Get<int>("SubFieldCount"); } set { Set("SubFieldCount", value); } }
         [System.Runtime.CompilerServices.IndexerName("SubFieldName")]
@@ -3676,8 +3677,11 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocFieldStateLogsClass.</summary>
     internal partial class CscXDocFieldStateLogsClass : CscXDocFieldStateLogsClassBase { }
 
-    internal abstract class CscXDocFieldStateLogsClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocFieldStateLogs, global::Galtarix.Cascade.XDoc.CscXDocFieldStateLogs
+    internal abstract class CscXDocFieldStateLogsClassBase : EngineCollection, global::Galtarix.Cascade.XDoc.ICscXDocFieldStateLogs, global::Galtarix.Cascade.XDoc.CscXDocFieldStateLogs
     {
+        protected override object NewItem() => new CscXDocFieldStateLogClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocFieldStateLog this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocFieldStateLog>("Item", new object[] { Index }); } }
         public virtual void Add(global::Galtarix.Cascade.XDoc.CscXDocFieldStateLog pNewInfo) { var args = new object[] { pNewInfo }; Call("Add", args); }
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
     }

@@ -250,10 +250,10 @@ Public Interface ICscInvoiceEvaluator
     Inherits ICscExtractionMethod
     ReadOnly Property SubFields As CscInvEvalSubFields
     ReadOnly Property PredefinedSubFieldsCount As Integer
-    Function PredefinedSubFieldsItemByIndex(Index As Integer) As CscInvEvalSubField
+    Function PredefinedSubFieldsItemByIndex(Index As Integer) As String
     ReadOnly Property CustomSubFieldsCount As Integer
-    Function CustomSubFieldsItemByIndex(Index As Integer) As CscInvEvalSubField
-    Sub CustomSubFieldsAppend(SubField As CscInvEvalSubField)
+    Function CustomSubFieldsItemByIndex(Index As Integer) As String
+    Sub CustomSubFieldsAppend(SubFieldName As String)
     Sub CustomSubFieldsRemoveByIndex(Index As Integer)
 End Interface
 
@@ -262,14 +262,14 @@ Public Interface CscInvoiceEvaluator
     Inherits ICscInvoiceEvaluator
 End Interface
 
-''' <summary>Evaluates the input locators of each sub-field step by step. Its sub-fields are the predefined
-''' ones, which it starts without here, and the custom ones that callers add.</summary>
+''' <summary>Evaluates the input locators of each sub-field step by step. The names its sub-fields are chosen from
+''' are the predefined ones, which it starts without here, and the custom ones that callers add.</summary>
 Public Class CscInvoiceEvaluatorClass
     Inherits ExtractionMethod
     Implements CscInvoiceEvaluator
 
-    Private ReadOnly _predefined As New List(Of CscInvEvalSubField)
-    Private ReadOnly _custom As New List(Of CscInvEvalSubField)
+    Private ReadOnly _predefined As New List(Of String)
+    Private ReadOnly _custom As New List(Of String)
 
     Public Sub New()
         MyBase.New("CscInvoiceEvaluator")
@@ -298,7 +298,7 @@ Public Class CscInvoiceEvaluatorClass
         End Get
     End Property
 
-    Public Overridable Function PredefinedSubFieldsItemByIndex(Index As Integer) As CscInvEvalSubField Implements ICscInvoiceEvaluator.PredefinedSubFieldsItemByIndex
+    Public Overridable Function PredefinedSubFieldsItemByIndex(Index As Integer) As String Implements ICscInvoiceEvaluator.PredefinedSubFieldsItemByIndex
         Return _predefined(Index)
     End Function
 
@@ -308,12 +308,12 @@ Public Class CscInvoiceEvaluatorClass
         End Get
     End Property
 
-    Public Overridable Function CustomSubFieldsItemByIndex(Index As Integer) As CscInvEvalSubField Implements ICscInvoiceEvaluator.CustomSubFieldsItemByIndex
+    Public Overridable Function CustomSubFieldsItemByIndex(Index As Integer) As String Implements ICscInvoiceEvaluator.CustomSubFieldsItemByIndex
         Return _custom(Index)
     End Function
 
-    Public Overridable Sub CustomSubFieldsAppend(SubField As CscInvEvalSubField) Implements ICscInvoiceEvaluator.CustomSubFieldsAppend
-        _custom.Add(SubField)
+    Public Overridable Sub CustomSubFieldsAppend(SubFieldName As String) Implements ICscInvoiceEvaluator.CustomSubFieldsAppend
+        _custom.Add(SubFieldName)
     End Sub
 
     Public Overridable Sub CustomSubFieldsRemoveByIndex(Index As Integer) Implements ICscInvoiceEvaluator.CustomSubFieldsRemoveByIndex

@@ -31,6 +31,7 @@ Friend Module DialogHost
         pApplicationWindow = window.Object
         REG_ROOT = "Software\Galtarix\Project Builder"
         REG_SEC_SETTINGS = "Settings"
+        HKLM_REG_KEY_LANGUAGES = REG_ROOT & "\Languages"
         Return window
     End Function
 
@@ -44,11 +45,7 @@ Friend Module DialogHost
     ''' <summary>A document node whose XDoc representation is a new document.</summary>
     Friend Function DocumentNode(ByRef document As Galtarix.Cascade.XDoc.CscXDocument) As CscDocNode
         document = New Galtarix.Cascade.XDoc.CscXDocument()
-        Dim representation As New Mock(Of CscXDocNode)()
-        representation.SetupGet(Function(r) r.XDoc).Returns(document)
-        Dim node As New Mock(Of CscDocNode)()
-        node.Setup(Function(n) n.GetRepresentation("XDoc")).Returns(representation.As(Of CscRepresentation)().Object)
-        Return node.Object
+        Return NodeOf(document)
     End Function
 
     Friend Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
@@ -68,7 +65,14 @@ Friend Module DialogHost
     ''' <summary>Clicks the dialog's Test button (the plain one, or the one that asks for the input locators' mode).</summary>
     Friend Sub ClickTest(ByVal dialog As Control)
         Dim plain = Find(Of Button)(dialog, "_testButton")
-        If plain.Enabled Then plain.PerformClick() Else Find(Of Button)(dialog, "_testDropDownButton").PerformClick()
+        If plain.Enabled Then
+            plain.PerformClick()
+        Else
+            ' The button part of the drop-down button (its arrow part drops down the test modes).
+            Dim dropDown = Find(Of Button)(dialog, "_testDropDownButton")
+            Cursor.Position = dropDown.PointToScreen(New Drawing.Point(4, 4))
+            dropDown.PerformClick()
+        End If
     End Sub
 
     ''' <summary>The rows of the result view of the Test tab: each row's cell texts.</summary>
@@ -85,8 +89,28 @@ Friend Module DialogHost
         Return rows
     End Function
 
-    ''' <summary>Runs an action and answers each message box that it shows with OK; gives their texts.</summary>
-    Friend Function MessagesOf(ByVal action As Action) As List(Of String)
+    ''' <summary>A document made from a text file of these lines.</summary>
+    Friend Function TextDocument(ParamArray ByVal lines As String()) As Galtarix.Cascade.XDoc.CscXDocument
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "i17b-" & Guid.NewGuid().ToString("N") & ".txt")
+        IO.File.WriteAllLines(file, lines)
+        Dim document As New Galtarix.Cascade.XDoc.CscXDocument()
+        document.Import(file, "TEXT")
+        Return document
+    End Function
+
+    ''' <summary>A document node whose XDoc representation is the document.</summary>
+    Friend Function NodeOf(ByVal document As Galtarix.Cascade.XDoc.CscXDocument) As CscDocNode
+        Dim representation As New Mock(Of CscXDocNode)()
+        representation.SetupGet(Function(r) r.XDoc).Returns(document)
+        Dim node As New Mock(Of CscDocNode)()
+        node.Setup(Function(n) n.GetRepresentation("XDoc")).Returns(representation.As(Of CscRepresentation)().Object)
+        Return node.Object
+    End Function
+
+    ''' <summary>Runs an action and answers each message box or input box that it shows in turn: a DialogResult
+    ''' closes it so, a text is typed into the input box, which is then closed with OK (OK where no answer is left).
+    ''' Gives the texts that the message boxes showed.</summary>
+    Friend Function Answering(ByVal action As Action, ParamArray ByVal answers As Object()) As List(Of String)
         Dim texts As New List(Of String)
         Dim handled As New List(Of Form)
         Dim onIdle As EventHandler =
@@ -94,9 +118,14 @@ Friend Module DialogHost
                 Dim shown As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not handled.Contains(f))
                 If shown Is Nothing Then Return
                 handled.Add(shown)
+                Dim answer As Object = If(handled.Count <= answers.Length, answers(handled.Count - 1), DialogResult.OK)
                 Dim text = shown.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                texts.Add(If(text Is Nothing, shown.Text, CStr(text.GetValue(shown))))
-                shown.DialogResult = DialogResult.OK
+                If text IsNot Nothing Then texts.Add(CStr(text.GetValue(shown)))
+                If TypeOf answer Is String Then
+                    shown.Controls.OfType(Of TextBox)().Single().Text = CStr(answer)
+                    answer = DialogResult.OK
+                End If
+                shown.DialogResult = DirectCast(answer, DialogResult)
             End Sub
         AddHandler Application.Idle, onIdle
         Try

@@ -57,7 +57,7 @@ Public Class GeneralGroupDialogTests
             view.Rows(0).Selected = True
             view.Rows(1).Selected = True
             Dim general = Find(Of ctlGeneralGroupLocGeneral)(dialog, "CtlGeneralGroupLocGeneral2")
-            Dim shown = MessagesOf(Sub() Find(Of Button)(general, "btnDelete").PerformClick())
+            Dim shown = Answering(Sub() Find(Of Button)(general, "btnDelete").PerformClick())
             Assert.Equal({"At least one subfield must remain: all subfields cannot be deleted."}, shown.ToArray())
         End Using
         Assert.Equal(2, DirectCast(locator.LocatorMethod, CscGeneralGroupLocator).SubFieldCount)

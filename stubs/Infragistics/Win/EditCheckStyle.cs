@@ -6,6 +6,7 @@ namespace Infragistics.Win
     {
         Default,
         CheckBox,
-        Button
+        Button,
+        Check
     }
 }

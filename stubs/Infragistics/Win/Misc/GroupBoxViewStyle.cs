@@ -10,6 +10,7 @@ namespace Infragistics.Win.Misc
         Office,
         XP,
         WindowsVista,
-        StandardAlternate
+        StandardAlternate,
+        Standard
     }
 }

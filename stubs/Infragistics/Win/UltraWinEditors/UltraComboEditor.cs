@@ -43,6 +43,25 @@ namespace Infragistics.Win.UltraWinEditors
             get { return ValueList.ValueListItems; }
         }
 
+        /// <summary>The data value of the chosen entry; setting it chooses the entry of that value.</summary>
+        public object Value
+        {
+            get { return SelectedItem == null ? null : SelectedItem.DataValue; }
+            set
+            {
+                foreach (ValueListItem item in Items)
+                {
+                    if (Equals(item.DataValue, value))
+                    {
+                        SelectedItem = item;
+                        return;
+                    }
+                }
+
+                SelectedIndex = -1;
+            }
+        }
+
         public new ValueListItem SelectedItem
         {
             get { return base.SelectedItem as ValueListItem; }

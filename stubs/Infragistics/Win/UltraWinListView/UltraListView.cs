@@ -1,6 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinListView.UltraListView: a list of items on the plain WinForms
 // ListView (list view, one column). Items are found by index or by Key; SelectedItems selects them;
 // ActiveItem is the focused item. Each item shows its Appearance image, else ItemSettings.DefaultImage.
+// A change of the selected items raises ItemSelectionChanged, a double click on an item ItemDoubleClick.
 using System;
 using System.ComponentModel;
 using System.Drawing;
@@ -15,7 +16,7 @@ namespace Infragistics.Win.UltraWinListView
 
         public UltraListView()
         {
-            View = View.List;
+            base.View = System.Windows.Forms.View.List;
             SmallImageList = new ImageList { ColorDepth = ColorDepth.Depth32Bit };
             Items = new UltraListViewItemsCollection(this);
             SelectedItems = new UltraListViewSelectedItemsCollection(this);
@@ -31,6 +32,37 @@ namespace Infragistics.Win.UltraWinListView
         public UltraListViewItemSettings ItemSettings { get; }
 
         public UltraListViewMainColumn MainColumn { get; }
+
+        public UltraListViewListSettings ViewSettingsList { get; } = new UltraListViewListSettings();
+
+        /// <summary>List shows the items as a list, Details with their sub-items in columns.</summary>
+        public new UltraListViewStyle View
+        {
+            get { return base.View == System.Windows.Forms.View.Details ? UltraListViewStyle.Details : UltraListViewStyle.List; }
+            set { base.View = value == UltraListViewStyle.Details ? System.Windows.Forms.View.Details : System.Windows.Forms.View.List; }
+        }
+
+        /// <summary>Raised when the selected items change.</summary>
+        public new event ItemSelectionChangedEventHandler ItemSelectionChanged;
+
+        /// <summary>Raised when an item is double-clicked.</summary>
+        public event ItemDoubleClickEventHandler ItemDoubleClick;
+
+        protected override void OnSelectedIndexChanged(EventArgs e)
+        {
+            base.OnSelectedIndexChanged(e);
+            ItemSelectionChanged?.Invoke(this, new ItemSelectionChangedEventArgs(SelectedItems));
+        }
+
+        protected override void OnMouseDoubleClick(MouseEventArgs e)
+        {
+            base.OnMouseDoubleClick(e);
+            var item = GetItemAt(e.X, e.Y) as UltraListViewItem;
+            if (item != null)
+            {
+                ItemDoubleClick?.Invoke(this, new ItemDoubleClickEventArgs(item));
+            }
+        }
 
         /// <summary>The focused item, which keyboard moves start from (else the item last activated).</summary>
         public UltraListViewItem ActiveItem

@@ -31,9 +31,10 @@ namespace Infragistics.Win.UltraWinListView
             set { Name = value; }
         }
 
+        /// <summary>The item's own colours and image, made on first use.</summary>
         public Appearance Appearance
         {
-            get { return appearance; }
+            get { return appearance ?? (appearance = new Appearance()); }
             set
             {
                 appearance = value;

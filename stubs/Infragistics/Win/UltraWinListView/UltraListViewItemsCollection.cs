@@ -38,6 +38,11 @@ namespace Infragistics.Win.UltraWinListView
             }
         }
 
+        public bool Exists(string key)
+        {
+            return listView.BaseItems.ContainsKey(key);
+        }
+
         public UltraListViewItem Add(string key, object value)
         {
             var item = new UltraListViewItem(value, null, null) { Key = key };

@@ -1,13 +1,15 @@
 // Stand-in for Infragistics.Win.UltraWinListView.UltraListViewSelectedItemsCollection: the selected
-// items of an UltraListView, in list order; adding an item selects it, Clear unselects all.
+// items of an UltraListView, in list order; adding an item selects it (clearing the others first if asked), Clear
+// unselects all.
 using System;
+using System.Collections;
 using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinListView
 {
-    public class UltraListViewSelectedItemsCollection
+    public class UltraListViewSelectedItemsCollection : IEnumerable<UltraListViewItem>
     {
         private readonly UltraListView listView;
 
@@ -26,6 +28,22 @@ namespace Infragistics.Win.UltraWinListView
             get { return Selected().ElementAt(index); }
         }
 
+        /// <summary>The first selected item, in list order.</summary>
+        public UltraListViewItem First
+        {
+            get { return Selected().FirstOrDefault(); }
+        }
+
+        public IEnumerator<UltraListViewItem> GetEnumerator()
+        {
+            return Selected().ToList().GetEnumerator();
+        }
+
+        IEnumerator IEnumerable.GetEnumerator()
+        {
+            return GetEnumerator();
+        }
+
         private IEnumerable<UltraListViewItem> Selected()
         {
             return listView.Items.Where(item => item.Selected);
@@ -39,6 +57,16 @@ namespace Infragistics.Win.UltraWinListView
             }
 
             item.Selected = true;
+        }
+
+        public void Add(UltraListViewItem item, bool clearExistingSelection)
+        {
+            if (clearExistingSelection)
+            {
+                Clear();
+            }
+
+            Add(item);
         }
 
         public void Clear()

@@ -13,6 +13,9 @@ namespace Infragistics.Win.UltraWinTabControl
 
         public string ForceApplyResources { get; set; }
 
+        /// <summary>The colours the tab is drawn with; kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
+
         public object Tag { get; set; }
 
         /// <summary>The tab control that holds the tab, or null.</summary>

@@ -37,6 +37,26 @@ namespace Infragistics.Win.UltraWinTabControl
 
         public UltraWinTabs.TabOrientation TabOrientation { get; set; }
 
+        // How the tabs are laid out, sized and scrolled: kept as set, the tabs stay one row of buttons.
+        public bool AllowTabClosing { get; set; }
+
+        public int MaxVisibleTabRows { get; set; }
+
+        public UIElementButtonStyle ScrollButtonStyle { get; set; }
+
+        public UltraWinTabs.ScrollButtonTypes ScrollButtonTypes { get; set; }
+
+        public UltraWinTabs.TabLayoutStyle TabLayoutStyle { get; set; }
+
+        public Size TabSize { get; set; }
+
+        public UltraWinTabs.TextOrientation TextOrientation { get; set; }
+
+        /// <summary>Scrolls the row of tabs: all of them are shown, so there is nothing to scroll.</summary>
+        public void Scroll(UltraWinTabs.ScrollType scrollType)
+        {
+        }
+
         public ViewStyle ViewStyle { get; set; }
 
         public Color BackColorInternal
@@ -44,6 +64,9 @@ namespace Infragistics.Win.UltraWinTabControl
             get { return BackColor; }
             set { BackColor = value; }
         }
+
+        /// <summary>Raised with SelectedTabChanged: the selected tab is also the active one.</summary>
+        public event ActiveTabChangedEventHandler ActiveTabChanged;
 
         public UltraTab SelectedTab
         {
@@ -66,6 +89,7 @@ namespace Infragistics.Win.UltraWinTabControl
                 selectedTab = value;
                 ShowTabs();
                 SelectedTabChanged?.Invoke(this, new SelectedTabChangedEventArgs(selectedTab, previous));
+                if (selectedTab != null) ActiveTabChanged?.Invoke(this, new ActiveTabChangedEventArgs(selectedTab, previous));
             }
         }
 

@@ -40,6 +40,19 @@ namespace Infragistics.Win.UltraWinTabControl
             return this[key] != null;
         }
 
+        public UltraTab Add(string key)
+        {
+            return Add(key, key);
+        }
+
+        public void Clear()
+        {
+            while (tabs.Count > 0)
+            {
+                RemoveAt(tabs.Count - 1);
+            }
+        }
+
         public UltraTab Add(string key, string text)
         {
             var tab = new UltraTab { Key = key, Text = text, TabPage = new UltraTabPageControl() };
