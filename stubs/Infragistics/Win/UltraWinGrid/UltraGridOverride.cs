@@ -87,8 +87,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         public string TemplateAddRowPrompt { get; set; }
 
+        public FixedRowIndicator FixedRowIndicator { get; set; }
+
+        public AllowColSizing AllowColSizing { get; set; }
+
         public RowSizing RowSizing { get; set; }
 
-        public FixedRowIndicator FixedRowIndicator { get; set; }
+        public RowSizingArea RowSizingArea { get; set; }
     }
 }

@@ -7,6 +7,7 @@ namespace Infragistics.Win.UltraWinGrid
         Default,
         OnRowChangeOrLostFocus,
         OnCellChangeOrLostFocus,
-        OnUpdate
+        OnUpdate,
+        OnCellChange
     }
 }

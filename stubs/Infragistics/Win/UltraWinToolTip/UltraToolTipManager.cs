@@ -24,6 +24,13 @@ namespace Infragistics.Win.UltraWinToolTip
 
         public Control ContainingControl { get; set; }
 
+        /// <summary>A disabled manager shows no tips.</summary>
+        public bool Enabled
+        {
+            get { return toolTip.Active; }
+            set { toolTip.Active = value; }
+        }
+
         public int AutoPopDelay
         {
             get { return toolTip.AutoPopDelay; }
@@ -53,13 +60,6 @@ namespace Infragistics.Win.UltraWinToolTip
         public void HideToolTip()
         {
             foreach (Control control in infos.Keys) toolTip.Hide(control);
-        }
-
-        /// <summary>Whether the tips pop up.</summary>
-        public bool Enabled
-        {
-            get { return toolTip.Active; }
-            set { toolTip.Active = value; }
         }
 
         public void SetUltraToolTip(Control control, UltraToolTipInfo toolTipInfo)
