@@ -47,7 +47,7 @@ Partial Class dlgLineItemMatchingLoc
         Me.UltraTabPageControl8 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
         Me.CtlDisambiguate1 = New Galtarix.Locator.LineItemMatching.ctlDisambiguate
         Me.UltraTabPageControl2 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-        Me.CtlTable1 = New Galtarix.Locator.LineItemMatching.ctlTable
+        Me.CtlTable1 = New Galtarix.Locator.ctlTable
         Me.UltraTabPageControl1 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
         Me.btnMoveDown = New System.Windows.Forms.Button
         Me.btnMoveUp = New System.Windows.Forms.Button
@@ -59,7 +59,7 @@ Partial Class dlgLineItemMatchingLoc
         Me.tabLocator = New Infragistics.Win.UltraWinTabControl.UltraTabControl
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
         Me.UltraToolTipManager1 = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager(Me.components)
-        Me.TestButtons1 = New Galtarix.Locator.LineItemMatching.TestButtons
+        Me.TestButtons1 = New Galtarix.Locator.TestButtons
         Me.CtlGeneral1Panel = New System.Windows.Forms.Panel
         Me.UltraTabPageControl3.SuspendLayout()
         Me.UltraTabPageControl7.SuspendLayout()
@@ -358,8 +358,8 @@ Partial Class dlgLineItemMatchingLoc
     Friend WithEvents btnMoveDown As System.Windows.Forms.Button
     Friend WithEvents btnMoveUp As System.Windows.Forms.Button
     Friend WithEvents UltraToolTipManager1 As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
-    Friend WithEvents TestButtons1 As Galtarix.Locator.LineItemMatching.TestButtons
-    Friend WithEvents CtlTable1 As Galtarix.Locator.LineItemMatching.ctlTable
+    Friend WithEvents TestButtons1 As Galtarix.Locator.TestButtons
+    Friend WithEvents CtlTable1 As Galtarix.Locator.ctlTable
     Friend WithEvents UltraTabPageControl6 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents gbxGeneral As Infragistics.Win.Misc.UltraGroupBox
     Friend WithEvents chkUseModelFile As Infragistics.Win.UltraWinEditors.UltraCheckEditor

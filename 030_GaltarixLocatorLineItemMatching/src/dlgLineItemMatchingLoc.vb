@@ -2,7 +2,7 @@ Imports System.Runtime.InteropServices
 Imports Galtarix.Cascade.LineItemMatchingLocator
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.XDoc
-Imports Galtarix.Transformation
+Imports Transformation = Galtarix.Transformation
 Imports Galtarix.Shared
 Imports Galtarix.Transformation.Shared.Registry
 
@@ -48,9 +48,9 @@ Public Class dlgLineItemMatchingLoc
 
     Public Event Modified() Implements ILocatorDialog.Modified
 
-    Public Event SubfieldsChanged(ByVal oField As Cascade.XDoc.CscXDocField) Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldsChanged(ByVal OldName As String, ByVal NewName As String) Implements ILocatorDialog.SubfieldsChanged
 
-    Public Event SubfieldDeleted(ByVal oField As Cascade.XDoc.CscXDocField) Implements ILocatorDialog.SubfieldDeleted
+    Public Event SubfieldDeleted(ByVal SubfieldName As String) Implements ILocatorDialog.SubfieldDeleted
 
     Public Event ShowFormatter(ByVal sFormatterName As String) Implements ILocatorDialog.ShowFormatter
 
@@ -79,7 +79,7 @@ Public Class dlgLineItemMatchingLoc
     ''' <param name="oDocView">Current document set view control</param>
     ''' -----------------------------------------------------------------------------
     Public Sub Start(ByVal oProj As CscProject, ByVal oClass As CscClass, ByVal s As List(Of String), ByVal oLocDef As CscLocatorDef, _
-    ByVal oDocView As IDocumentViewer, ByVal extTrainingSet As Transformation.IDocumentSetReadOnly)
+    ByVal oDocView As IDocumentViewer, ByVal extTrainingSet As Transformation.IDocumentSetReadOnly) Implements ILocatorDialog.Start
         Try
 
             m_bDuringLoad = True
@@ -159,14 +159,14 @@ Public Class dlgLineItemMatchingLoc
     ''' <remarks>
     ''' </remarks>
     ''' -----------------------------------------------------------------------------
-    Public Sub SaveChanges()
+    Public Sub SaveChanges() Implements ILocatorDialog.SaveChanges
         m_oLocatorDef.AssignLocatorMethod(m_oLIMLoc)
     End Sub
 
     ''' <summary>
     ''' Each call discards the previous document, so a test always uses the node given last.
     ''' </summary>
-    Public Sub SetDocNode(ByVal oDocNode As CscDocNode, ByVal bTextEditable As Boolean)
+    Public Sub SetDocNode(ByVal oDocNode As CscDocNode, ByVal bTextEditable As Boolean) Implements ILocatorDialog.SetDocNode
         m_oXDoc = Nothing
         m_oDocNode = oDocNode
 

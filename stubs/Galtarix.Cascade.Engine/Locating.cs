@@ -4,7 +4,8 @@
 // one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
 // the word's text, place and page. What the native engine's own locators compute is not computed: those find nothing.
 // A document made from a text file has the words of that text (one page; a word per run of non-blanks, placed by its
-// line and column).
+// line and column). A table locator's field holds its table in one alternative (empty: locating tables is the native
+// engine's work).
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -45,6 +46,9 @@ namespace Galtarix.Cascade.Engine
                 foreach (var key in new[] { "Left", "Top", "Width", "Height", "PageIndex" }) alternative.Values[key] = ((EngineObject)Unwrap(word)).Values[key];
                 alternatives.AddItem(alternative, -1);
             }
+            // A table locator's field holds its table in one alternative, an empty one where nothing is found.
+            if (alternatives.Items.Count == 0 && method.RequiredFieldType == CscExtractionFieldType.CscFieldTypeTable)
+                alternatives.AddItem(new CscXDocFieldAlternativeClass(), -1);
         }
 
         /// <summary>The names of the class's locators before the one at an index.</summary>

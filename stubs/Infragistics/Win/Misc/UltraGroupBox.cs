@@ -12,6 +12,9 @@ namespace Infragistics.Win.Misc
 
         public bool SupportThemes { get; set; }
 
+        /// <summary>The colours the frame is drawn with; kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
+
         public Color BackColorInternal
         {
             get { return BackColor; }

@@ -117,6 +117,13 @@ namespace Infragistics.Win.UltraWinEditors
             ValueList.ValueListItems.Clear();
         }
 
+        /// <summary>A read-only editor keeps its choice: the user cannot open or change it.</summary>
+        public bool ReadOnly
+        {
+            get { return !Enabled; }
+            set { Enabled = !value; }
+        }
+
         public event EventHandler ValueChanged;
 
         public event EventHandler SelectionChanged;

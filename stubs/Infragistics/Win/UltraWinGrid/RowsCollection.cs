@@ -26,6 +26,19 @@ namespace Infragistics.Win.UltraWinGrid
             get { return rows[index]; }
         }
 
+        /// <summary>Moves a row to another place in the grid (its item stays where it is in the list).</summary>
+        public void Move(UltraGridRow row, int index)
+        {
+            rows.Remove(row);
+            rows.Insert(index, row);
+            for (int i = 0; i < rows.Count; i++)
+            {
+                rows[i].Index = i;
+            }
+
+            grid.RefreshView();
+        }
+
         public void Refresh(RefreshRow action)
         {
             grid.RefreshRows();

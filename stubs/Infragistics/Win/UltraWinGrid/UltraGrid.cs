@@ -104,6 +104,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         public UltraGridLayout DisplayLayout { get; }
 
+        /// <summary>Whether a row meets the filters of its band.</summary>
+        internal bool PassesFilters(UltraGridRow row)
+        {
+            return DisplayLayout.Bands.Count == 0 || DisplayLayout.Bands[0].ColumnFilters.Pass(row);
+        }
+
         internal bool MultiSelectRows
         {
             set { view.MultiSelect = value; }
@@ -421,7 +427,7 @@ namespace Infragistics.Win.UltraWinGrid
                     return;
                 }
 
-                foreach (UltraGridRow row in Rows)
+                foreach (UltraGridRow row in Rows.Where(r => r.VisibleIndex >= 0))
                 {
                     view.Rows[view.Rows.Add()].Tag = row;
                     ShowRow(row);

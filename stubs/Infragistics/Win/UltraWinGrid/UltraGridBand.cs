@@ -25,6 +25,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         internal UltraGridLayout Layout { get; set; }
 
+        /// <summary>The band's filters: rows whose cells do not meet them are not shown.</summary>
+        public ColumnFiltersCollection ColumnFilters { get; } = new ColumnFiltersCollection();
+
+        /// <summary>The band's own settings; kept as set, the grid's override applies.</summary>
+        public UltraGridOverride Override { get; } = new UltraGridOverride(null);
+
         /// <summary>Adds an item to the end of the bound list and returns its row.</summary>
         public UltraGridRow AddNew()
         {

@@ -19,19 +19,19 @@ namespace Infragistics.Win.UltraWinGrid
         public DefaultableBoolean AllowUpdate
         {
             get { return allowUpdate; }
-            set { allowUpdate = value; layout.Grid.RefreshView(); }
+            set { allowUpdate = value; layout?.Grid.RefreshView(); }
         }
 
         public DefaultableBoolean RowSelectors
         {
             get { return rowSelectors; }
-            set { rowSelectors = value; layout.Grid.RefreshView(); }
+            set { rowSelectors = value; layout?.Grid.RefreshView(); }
         }
 
         public Appearance SelectedRowAppearance
         {
             get { return selectedRowAppearance; }
-            set { selectedRowAppearance = value ?? new Appearance(); layout.Grid.RefreshView(); }
+            set { selectedRowAppearance = value ?? new Appearance(); layout?.Grid.RefreshView(); }
         }
 
         public DefaultableBoolean AllowDelete { get; set; }
@@ -68,7 +68,7 @@ namespace Infragistics.Win.UltraWinGrid
         public SelectType SelectTypeRow
         {
             get { return selectTypeRow; }
-            set { selectTypeRow = value; layout.Grid.MultiSelectRows = value == SelectType.Extended; }
+            set { selectTypeRow = value; if (layout != null) layout.Grid.MultiSelectRows = value == SelectType.Extended; }
         }
 
         private SelectType selectTypeRow;
@@ -88,6 +88,8 @@ namespace Infragistics.Win.UltraWinGrid
         public string TemplateAddRowPrompt { get; set; }
 
         public FixedRowIndicator FixedRowIndicator { get; set; }
+
+        public RowSelectorNumberStyle RowSelectorNumberStyle { get; set; }
 
         public AllowColSizing AllowColSizing { get; set; }
 

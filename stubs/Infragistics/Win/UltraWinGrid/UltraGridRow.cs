@@ -19,6 +19,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         public int Index { get; internal set; } = -1;
 
+        /// <summary>The row's place among the rows shown; -1 where the band's filters hide it.</summary>
+        public int VisibleIndex
+        {
+            get { return Grid.PassesFilters(this) ? System.Linq.Enumerable.Count(Grid.Rows, r => r.Index < Index && Grid.PassesFilters(r)) : -1; }
+        }
+
         public CellsCollection Cells { get; }
 
         public Activation Activation

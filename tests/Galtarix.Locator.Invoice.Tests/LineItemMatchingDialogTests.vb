@@ -1,0 +1,76 @@
+Imports Galtarix.Cascade.FormatLoc
+Imports Galtarix.Cascade.LineItemMatchingLocator
+Imports Galtarix.Cascade.Project
+Imports Galtarix.Locator
+Imports Galtarix.Locator.LineItemMatching
+
+Public Class LineItemMatchingDialogTests
+
+    ''' <summary>A class with a format locator "PONumber" (six digits) and, after it, the line item matching locator
+    ''' "LineItems" that takes its order number from PONumber.</summary>
+    Private Shared Function Started(ByVal method As CscLineItemMatchingLocatorClass) As dlgLineItemMatchingLoc
+        Dim project As CscProject = Nothing
+        Dim invoice As CscClass = Nothing
+        Dim number As New CscFormatLocatorClass()
+        number.FormatDefinitions.Add("\d{6}")
+        LocatorOf("PONumber", number, project, invoice)
+        Dim added As New CscLocatorDefClass()
+        added.Name = "LineItems"
+        invoice.Locators.Add(added)
+        invoice.Locators.ItemByName("LineItems").AssignLocatorMethod(method)
+        Host()
+        Dim dialog As New dlgLineItemMatchingLoc()
+        dialog.Start(project, invoice, New List(Of String) From {"PONumber"}, invoice.Locators.ItemByName("LineItems"), Viewer(), Nothing)
+        Return dialog
+    End Function
+
+    <Fact>
+    Public Sub Start_ShowsTheSettings_ChangedOnesAreKeptInTheLocator()
+        Dim method As New CscLineItemMatchingLocatorClass() With {.MinConfidence = 0.5, .CacheSize = 500}
+        Using dialog = Started(method)
+            Assert.True(dialog.Visible)
+            Assert.Equal(50D, Find(Of NumericUpDown)(dialog, "nudMinConf").Value)
+            Find(Of NumericUpDown)(dialog, "nudMinConf").Value = 80D
+            Find(Of CheckBox)(dialog, "chkUseUnassistedTraining").Checked = True
+            Find(Of NumericUpDown)(dialog, "nudCacheSize").Value = 2000D
+            dialog.Close()
+        End Using
+        Assert.Equal(0.8, method.MinConfidence, 6)
+        Assert.True(method.UseUnassistedTraining)
+        Assert.Equal(2000, method.CacheSize)
+    End Sub
+
+    <Fact>
+    Public Sub Test_OnADocumentWithoutText_IsRefused_WithItsTextRunsTheOrderNumberLocatorFirst()
+        Dim method As New CscLineItemMatchingLocatorClass() With {.PONumberLocatorName = "PONumber"}
+        Using dialog = Started(method)
+            ' A document of the class, as its extraction left it: a field per locator, the order number not found yet.
+            Dim document = TextDocument("Order 450012 of 2024")
+            document.Locators.Create("PONumber")
+            dialog.SetDocNode(NodeOf(document), False)
+            Find(Of TestButtons)(dialog, "TestButtons1").SetTestExecutionMode(ILocatorDialog.eTestExecutionMode.Dependent)
+            Dim refused = Answering(Sub() ClickTest(dialog))
+            Assert.Equal({"The document has no text: recognize it first."}, refused.ToArray())
+            Assert.Equal(0, document.Locators.ItemByName("PONumber").Alternatives.Count)
+
+            ' The document's text, as the recognition gives it.
+            document.Representations.Create("OCR")
+            Find(Of TestButtons)(dialog, "TestButtons1").SetTestExecutionMode(ILocatorDialog.eTestExecutionMode.Dependent)
+            ClickTest(dialog)
+            Assert.Equal("450012", document.Locators.ItemByName("PONumber").Alternatives.ItemByIndex(0).Text)
+            Assert.True(document.Locators.Exists("LineItems"))
+            Assert.Equal("TAB_TEST", Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(dialog, "tabLocator").SelectedTab.Key)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnOrderDatabaseThatTheProjectHasNot_IsMarkedWithTheTabsMessage()
+        Dim method As New CscLineItemMatchingLocatorClass() With {.DatabaseName = "Orders"}
+        Using dialog = Started(method)
+            Dim database = Find(Of ctlDatabase)(dialog, "CtlDatabase1")
+            Dim choice = Find(Of Control)(database, "cmbDatabase")
+            Assert.Equal("The project holds no database of this name.", Part(Of ErrorProvider)(database, "ErrorProvider1").GetError(choice))
+        End Using
+    End Sub
+
+End Class
