@@ -43,6 +43,25 @@ namespace Infragistics.Win.UltraWinEditors
             get { return ValueList.ValueListItems; }
         }
 
+        /// <summary>The data value of the chosen entry; setting it chooses the entry of that value.</summary>
+        public object Value
+        {
+            get { return SelectedItem == null ? null : SelectedItem.DataValue; }
+            set
+            {
+                foreach (ValueListItem item in Items)
+                {
+                    if (Equals(item.DataValue, value))
+                    {
+                        SelectedItem = item;
+                        return;
+                    }
+                }
+
+                SelectedIndex = -1;
+            }
+        }
+
         public new ValueListItem SelectedItem
         {
             get { return base.SelectedItem as ValueListItem; }
@@ -98,6 +117,13 @@ namespace Infragistics.Win.UltraWinEditors
         public void Clear()
         {
             ValueList.ValueListItems.Clear();
+        }
+
+        /// <summary>A read-only editor keeps its choice: the user cannot open or change it.</summary>
+        public bool ReadOnly
+        {
+            get { return !Enabled; }
+            set { Enabled = !value; }
         }
 
         public event EventHandler ValueChanged;
@@ -164,25 +190,6 @@ namespace Infragistics.Win.UltraWinEditors
 
         void ISupportInitialize.EndInit()
         {
-        }
-
-        /// <summary>The data value of the chosen entry; set, it chooses the first entry of that data value (none when there is none).</summary>
-        public object Value
-        {
-            get { return SelectedItem?.DataValue; }
-            set
-            {
-                foreach (ValueListItem item in ValueList.ValueListItems)
-                {
-                    if (Equals(item.DataValue, value))
-                    {
-                        SelectedItem = item;
-                        return;
-                    }
-                }
-
-                SelectedIndex = -1;
-            }
         }
 
         /// <summary>Kept as set: whether the editor may be left without a value.</summary>

@@ -10,6 +10,7 @@
 // CellChange as the edited text changes, CellDataError for text the column's type does not take (the
 // cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
 // ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows.
+// Deleting a row raises BeforeRowsDeleted (a cancel keeps it) and AfterRowsDeleted.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -103,7 +104,22 @@ namespace Infragistics.Win.UltraWinGrid
 
         public event CancelableCellEventHandler BeforeCellListDropDown;
 
+        public event BeforeRowsDeletedEventHandler BeforeRowsDeleted;
+
+        public event EventHandler AfterRowsDeleted;
+
         public UltraGridLayout DisplayLayout { get; }
+
+        /// <summary>Whether a row meets the filters of its band.</summary>
+        internal bool PassesFilters(UltraGridRow row)
+        {
+            return DisplayLayout.Bands.Count == 0 || DisplayLayout.Bands[0].ColumnFilters.Pass(row);
+        }
+
+        internal bool MultiSelectRows
+        {
+            set { view.MultiSelect = value; }
+        }
 
         public RowsCollection Rows { get; }
 
@@ -165,6 +181,11 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        public bool PerformAction(UltraGridAction action)
+        {
+            return PerformAction(action, false, false);
+        }
+
         public bool PerformAction(UltraGridAction action, bool shiftKeyDown, bool ctlKeyDown)
         {
             if (action == UltraGridAction.ExitEditMode)
@@ -193,6 +214,13 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Removes the row's item from the bound list.</summary>
         internal bool DeleteRow(UltraGridRow row)
         {
+            var before = new BeforeRowsDeletedEventArgs(new[] { row }, true);
+            BeforeRowsDeleted?.Invoke(this, before);
+            if (before.Cancel)
+            {
+                return false;
+            }
+
             var rowView = row.ListObject as System.Data.DataRowView;
             if (rowView != null)
             {
@@ -204,6 +232,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             RefreshRows();
+            AfterRowsDeleted?.Invoke(this, EventArgs.Empty);
             return true;
         }
 
@@ -404,7 +433,7 @@ namespace Infragistics.Win.UltraWinGrid
                     return;
                 }
 
-                foreach (UltraGridRow row in Rows)
+                foreach (UltraGridRow row in Rows.Where(r => r.VisibleIndex >= 0))
                 {
                     view.Rows[view.Rows.Add()].Tag = row;
                     ShowRow(row);
