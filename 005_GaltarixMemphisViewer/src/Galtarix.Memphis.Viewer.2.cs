@@ -249,6 +249,7 @@ namespace Galtarix.Memphis.Viewer {
     MpsBorderFixedSingle = 1,
     // Further names that callers use.
     mpsNoBorder = MpsNoBorder,
+    MpsNone = MpsNoBorder,
     mpsBorderStyleNone = MpsNoBorder,
   }
   

@@ -27,7 +27,14 @@ namespace Galtarix.Memphis.Viewer
         MPSCustomZoom,
         // Further names that callers use.
         MPS_ZOOM_FIT_VIEW = MPSBestFit,
-        MPS_ZOOM_FIXED = MPSCustomZoom
+        MPS_ZOOM_FIXED = MPSCustomZoom,
+        MpsWidth = MPSFitToWidth,
+        mpsZoomWidth = MPSFitToWidth,
+        MpsFullHeight = MPSFitToHeight,
+        mpsZoomHeight = MPSFitToHeight,
+        mpsZoomModeFitPage = MPSBestFit,
+        linActualSize = MPSBestFit,
+        ZoomModeNone = MPSCustomZoom
     }
 
     /// <summary>

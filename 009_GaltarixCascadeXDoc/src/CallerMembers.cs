@@ -567,6 +567,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(9)]
         int TimeSpan { get; }
+
+        [DispId(10)]
+        ICscXFolderFieldStatistics XFolderFieldStatistics { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscUsrStatisticClass
@@ -579,6 +582,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(9)]
         public virtual extern int TimeSpan { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(10)]
+        public virtual extern ICscXFolderFieldStatistics XFolderFieldStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscUsrStatistics
@@ -3118,7 +3124,7 @@ namespace Galtarix.Cascade.XDoc
         int Index { get; }
 
         [DispId(4)]
-        object IsCell { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool IsCell { get; }
 
         [DispId(5)]
         int Left { get; [param: In] set; }
@@ -3127,7 +3133,7 @@ namespace Galtarix.Cascade.XDoc
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(7)]
-        object OwnerType { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscValidationItemOwnerType OwnerType { get; }
 
         [DispId(8)]
         int PageIndex { get; [param: In] set; }
@@ -3959,6 +3965,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         ICscXFolderFieldStatistic this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(2)]
+        void SetUserChanged([In, MarshalAs(UnmanagedType.BStr)] string FieldName, [In] bool newVal);
     }
 
     public partial interface ICscXFolderFields
@@ -3975,7 +3984,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(3)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        ICscXFolderField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+        CscXFolderField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(0)]
         CscXFolderField this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -4187,6 +4196,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(45)]
         void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(46)]
+        bool Verified { get; }
     }
 
     public partial class CscXDocumentClass
@@ -4196,6 +4208,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(45), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(46)]
+        public virtual extern bool Verified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscXFolder
@@ -4205,6 +4220,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(42)]
         void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(43)]
+        string ErrorDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial class CscXFolderClass
@@ -4214,5 +4232,8 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(42), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(43)]
+        public virtual extern string ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 }

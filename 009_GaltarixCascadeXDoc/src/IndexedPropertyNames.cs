@@ -12,5 +12,7 @@ namespace Galtarix.Cascade.XDoc
         public static bool Exists(this CscXDocFields fields, string Name) => fields.get_Exists(Name);
 
         public static CscXDocField ItemByName(this CscXDocFields fields, string Name) => fields.get_ItemByName(Name);
+
+        public static CscXDocField ItemByIndex(this CscXDocFields fields, int Index) => fields.get_ItemByIndex(Index);
     }
 }

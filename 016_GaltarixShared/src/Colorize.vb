@@ -20,4 +20,9 @@ Public Class Colorize
         End With
     End Sub
 
+    ''' <summary>Two colours are equal when their alpha, red, green and blue are (whatever their names).</summary>
+    Public Shared Function ColorsAreEqual(ByVal color1 As Color, ByVal color2 As Color) As Boolean
+        Return color1.ToArgb() = color2.ToArgb()
+    End Function
+
 End Class

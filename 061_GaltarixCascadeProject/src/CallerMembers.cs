@@ -1185,6 +1185,12 @@ namespace Galtarix.Cascade.Project
         [DispId(1009)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1012)]
+        bool ForceCapital { get; [param: In] set; }
+
+        [DispId(1013)]
+        CscVerificationMode VerificationMode { get; [param: In] set; }
     }
 
     public partial class CscFieldDefClass
@@ -1225,6 +1231,12 @@ namespace Galtarix.Cascade.Project
         [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1012)]
+        public virtual extern bool ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1013)]
+        public virtual extern CscVerificationMode VerificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscFieldDefs
@@ -1436,7 +1448,7 @@ namespace Galtarix.Cascade.Project
         string FieldFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
-        object ForceCapital { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        bool ForceCapital { get; [param: In] set; }
 
         [DispId(8)]
         string GroupName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -1478,7 +1490,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string FieldFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
-        public virtual extern object ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern bool ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(8)]
         public virtual extern string GroupName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -1666,7 +1678,7 @@ namespace Galtarix.Cascade.Project
         CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(6)]
-        object Labels { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscVerificationLabels Labels { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(7)]
         void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
@@ -1704,7 +1716,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(6)]
-        public virtual extern object Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscVerificationLabels Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
@@ -5289,7 +5301,7 @@ namespace Galtarix.Cascade.Project
         string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
-        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string FontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(4)]
         int Height { get; }
@@ -5319,7 +5331,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
-        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(4)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -5360,6 +5372,26 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscVerificationField ItemByIndex([In] int Index);
     }
 
+    public partial interface ICscVerificationLabels
+    {
+        [DispId(1)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscVerificationLabel ItemByIndex([In] int Index);
+    }
+
+    public partial class CscVerificationLabelsClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscVerificationLabel ItemByIndex([In] int Index);
+    }
+
     public partial interface ICscVerificationForm
     {
         [DispId(1)]
@@ -5374,7 +5406,7 @@ namespace Galtarix.Cascade.Project
         CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(4)]
-        object Labels { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscVerificationLabels Labels { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(5)]
         void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
@@ -5409,7 +5441,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(4)]
-        public virtual extern object Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscVerificationLabels Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
@@ -5436,7 +5468,7 @@ namespace Galtarix.Cascade.Project
         int Anchoring { get; }
 
         [DispId(2)]
-        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string FontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
         int Height { get; }
@@ -5463,7 +5495,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }

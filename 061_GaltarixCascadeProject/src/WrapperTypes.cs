@@ -1414,6 +1414,21 @@ namespace Galtarix.Cascade.Project
     {
     }
 
+    [ComImport, Guid("5C0E2A61-8F3B-4D57-9A1E-2B7C64D0E913"), CoClass(typeof(CscVerificationLabelsClass))]
+    public partial interface CscVerificationLabels : ICscVerificationLabels
+    {
+    }
+
+    [ComImport, Guid("8A41D6F2-3C95-4E0B-B7D8-61F29E0C4A75"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface ICscVerificationLabels
+    {
+    }
+
+    [ComImport, Guid("E2B7935C-06D4-4F81-A3C6-9D5E18B27F40"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscVerificationLabelsClass : ICscVerificationLabels, CscVerificationLabels
+    {
+    }
+
     [ComImport, Guid("F3DDE693-72B3-35A7-BF67-59F2642BBC97"), CoClass(typeof(CscXDocNodeClass))]
     public partial interface CscXDocNode : ICscXDocNode
     {

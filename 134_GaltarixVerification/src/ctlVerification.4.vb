@@ -97,6 +97,20 @@ Partial Public Class ctlVerification
         End If
     End Sub
 
+    ''' <summary>Shows the current page of a PDF source as the document gives it (its colours as they are).</summary>
+    Private Sub SetPDFDocument()
+        m_DocViewer.ShowPageImage(m_oXDoc, m_CurrentPage)
+    End Sub
+
+    ''' <summary>Shows the current page's image, in colour or, without ShowColorImage, in black and white.</summary>
+    Private Sub SetImgDocument()
+        If m_bShowColorImage Then
+            m_DocViewer.ShowPageImage(m_oXDoc, m_CurrentPage)
+        Else
+            m_DocViewer.ShowBitonalPageImage(m_oXDoc, m_CurrentPage, Nothing)
+        End If
+    End Sub
+
     ''' <summary>
     ''' Shows nothing and raises no PageChanged when there is no document, no pages, or the current
     ''' page is out of range.

@@ -771,6 +771,8 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ShowInTrainingDialog { get { return Get<bool>("ShowInTrainingDialog"); } }
         public virtual string TableModelName { get { return Get<string>("TableModelName"); } set { Set("TableModelName", value); } }
         public virtual bool UseForStatistics { get { return Get<bool>("UseForStatistics"); } }
+        public virtual bool ForceCapital { get { return Get<bool>("ForceCapital"); } set { Set("ForceCapital", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscVerificationMode VerificationMode { get { return Get<global::Galtarix.Cascade.Project.CscVerificationMode>("VerificationMode"); } set { Set("VerificationMode", value); } }
         public virtual object get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<object>("get_ItemByName", args); return result; }
         public virtual string GetColumnFormatting(string ColName) { var args = new object[] { ColName }; var result = Call<string>("GetColumnFormatting", args); return result; }
         public virtual void AddColumnFormatting(string ColName, string FormatorName) { var args = new object[] { ColName, FormatorName }; Call("AddColumnFormatting", args); }
@@ -1049,7 +1051,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscLocalizations DisplayNameLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DisplayNameLocalizations", () => new CscLocalizationsClass()); } }
         public virtual object Displayname { get { return Get<object>("Displayname"); } set { Set("Displayname", value); } }
         public virtual string FieldFormatter { get { return Get<string>("FieldFormatter"); } set { Set("FieldFormatter", value); } }
-        public virtual object ForceCapital { get { return Get<object>("ForceCapital"); } set { Set("ForceCapital", value); } }
+        public virtual bool ForceCapital { get { return Get<bool>("ForceCapital"); } set { Set("ForceCapital", value); } }
         public virtual string GroupName { get { return Get<string>("GroupName"); } set { Set("GroupName", value); } }
         public virtual int Index { get { return Get<int>("Index"); } }
         public virtual object MustConfirmField { get { return Get<object>("MustConfirmField"); } set { Set("MustConfirmField", value); } }
@@ -1135,7 +1137,7 @@ namespace Galtarix.Cascade.Engine
         public virtual string BackColor { get { return Get<string>("BackColor"); } }
         public virtual string Backcolor2 { get { return Get<string>("Backcolor2"); } }
         public virtual global::Galtarix.Cascade.Project.CscVerificationFields Fields { get { return Child<global::Galtarix.Cascade.Project.CscVerificationFields>("Fields", () => new CscVerificationFieldsClass()); } }
-        public virtual object Labels { get { return Get<object>("Labels"); } }
+        public virtual global::Galtarix.Cascade.Project.CscVerificationLabels Labels { get { return Child<global::Galtarix.Cascade.Project.CscVerificationLabels>("Labels", () => new CscVerificationLabelsClass()); } }
         public virtual bool UseGradient { get { return Get<bool>("UseGradient"); } }
         public virtual global::Galtarix.Cascade.Project.CscVerificationField GetField(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscVerificationField>("GetField", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscVerificationLabel GetLabel(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscVerificationLabel>("GetLabel", args); return result; }
@@ -2859,6 +2861,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.CscFieldStatistics FieldStatistics { get { return Child<global::Galtarix.Cascade.XDoc.CscFieldStatistics>("FieldStatistics", () => new CscFieldStatisticsClass()); } }
         public virtual int Keystrokes { get { return Get<int>("Keystrokes"); } set { Set("Keystrokes", value); } }
         public virtual int TimeSpan { get { return Get<int>("TimeSpan"); } }
+        public virtual global::Galtarix.Cascade.XDoc.ICscXFolderFieldStatistics XFolderFieldStatistics { get { return Child<global::Galtarix.Cascade.XDoc.ICscXFolderFieldStatistics>("XFolderFieldStatistics", () => new CscXFolderFieldStatisticsClass()); } }
         public virtual void Reset(global::Galtarix.Cascade.XDoc.CscXDocModuleStatistic newVal) { var args = new object[] { newVal }; Call("Reset", args); }
     }
 
@@ -3374,7 +3377,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual int Anchoring { get { return Get<int>("Anchoring"); } }
         public virtual string FieldName { get { return Get<string>("FieldName"); } }
-        public virtual object FontDesc { get { return Get<object>("FontDesc"); } }
+        public virtual string FontDesc { get { return Get<string>("FontDesc"); } }
         public virtual int Height { get { return Get<int>("Height"); } }
         public virtual int Left { get { return Get<int>("Left"); } }
         public virtual bool ReadOnly { get { return Get<bool>("ReadOnly"); } }
@@ -3403,7 +3406,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscVerificationFormClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscVerificationForm, global::Galtarix.Cascade.Project.CscVerificationForm
     {
         public virtual global::Galtarix.Cascade.Project.CscVerificationFields Fields { get { return Child<global::Galtarix.Cascade.Project.CscVerificationFields>("Fields", () => new CscVerificationFieldsClass()); } }
-        public virtual object Labels { get { return Get<object>("Labels"); } }
+        public virtual global::Galtarix.Cascade.Project.CscVerificationLabels Labels { get { return Child<global::Galtarix.Cascade.Project.CscVerificationLabels>("Labels", () => new CscVerificationLabelsClass()); } }
         public virtual object SeparatorStyle { get { return Get<object>("SeparatorStyle"); } }
         public virtual global::Galtarix.Cascade.Project.CscVerificationField GetField(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscVerificationField>("GetField", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscVerificationLabel GetLabel(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscVerificationLabel>("GetLabel", args); return result; }
@@ -3420,13 +3423,23 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscVerificationLabelClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscVerificationLabel, global::Galtarix.Cascade.Project.CscVerificationLabel
     {
         public virtual int Anchoring { get { return Get<int>("Anchoring"); } }
-        public virtual object FontDesc { get { return Get<object>("FontDesc"); } }
+        public virtual string FontDesc { get { return Get<string>("FontDesc"); } }
         public virtual int Height { get { return Get<int>("Height"); } }
         public virtual int Left { get { return Get<int>("Left"); } }
         public virtual string Name { get { return Get<string>("Name"); } }
         public virtual string Text { get { return Get<string>("Text"); } }
         public virtual int Top { get { return Get<int>("Top"); } }
         public virtual int Width { get { return Get<int>("Width"); } }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscVerificationLabelsClass.</summary>
+    internal partial class CscVerificationLabelsClass : CscVerificationLabelsClassBase { }
+
+    internal abstract class CscVerificationLabelsClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscVerificationLabels, global::Galtarix.Cascade.Project.CscVerificationLabels
+    {
+        protected override object NewItem() => new CscVerificationLabelClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscVerificationLabel ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscVerificationLabel>("ItemByIndex", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocAnnotationClass.</summary>
@@ -4494,6 +4507,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.CscXDocWords Words { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocWords>("Words", () => new CscXDocWordsClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
         public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
+        public virtual bool Verified { get { return Get<bool>("Verified"); } }
         public virtual void CopyPages(global::Galtarix.Cascade.XDoc.CscXDocument XDoc, int Index, int Count) { var args = new object[] { XDoc, Index, Count }; Call("CopyPages", args); }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual int GetLicensePayedCount(int VolumeData) { var args = new object[] { VolumeData }; var result = Call<int>("GetLicensePayedCount", args); return result; }
@@ -4566,6 +4580,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool Verified { get { return Get<bool>("Verified"); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
         public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
+        public virtual string ErrorDescription { get { return Get<string>("ErrorDescription"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInfo GetDocInfoByGlobalIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocInfo>("GetDocInfoByGlobalIndex", args); return result; }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder GetFolderByGlobalIndex(int GlobalFolderIndex) { var args = new object[] { GlobalFolderIndex }; var result = Call<global::Galtarix.Cascade.XDoc.CscXFolder>("GetFolderByGlobalIndex", args); return result; }
@@ -4618,6 +4633,24 @@ namespace Galtarix.Cascade.Engine
         public virtual int Width { get { return Get<int>("Width"); } set { Set("Width", value); } }
     }
 
+    /// <summary>Stands in for engine objects behind Galtarix.Cascade.XDoc.ICscXFolderFieldStatistic.</summary>
+    internal partial class CscXFolderFieldStatisticClass : CscXFolderFieldStatisticClassBase { }
+
+    internal abstract class CscXFolderFieldStatisticClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXFolderFieldStatistic
+    {
+    }
+
+    /// <summary>Stands in for engine objects behind Galtarix.Cascade.XDoc.ICscXFolderFieldStatistics.</summary>
+    internal partial class CscXFolderFieldStatisticsClass : CscXFolderFieldStatisticsClassBase { }
+
+    internal abstract class CscXFolderFieldStatisticsClassBase : EngineCollection, global::Galtarix.Cascade.XDoc.ICscXFolderFieldStatistics
+    {
+        protected override object NewItem() => new CscXFolderFieldStatisticClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.XDoc.ICscXFolderFieldStatistic this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.ICscXFolderFieldStatistic>("Item", new object[] { Index }); } }
+        public virtual void SetUserChanged(string FieldName, bool newVal) { var args = new object[] { FieldName, newVal }; Call("SetUserChanged", args); }
+    }
+
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.XDoc.ICscXFolderFields.</summary>
     internal partial class CscXFolderFieldsClass : CscXFolderFieldsClassBase { }
 
@@ -4628,7 +4661,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.CscXFolderField this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXFolderField>("Item", new object[] { Index }); } }
         public virtual bool Exists(string Name) { var args = new object[] { Name }; var result = Call<bool>("Exists", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolderField ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXFolderField>("ItemByIndex", args); return result; }
-        public virtual global::Galtarix.Cascade.XDoc.ICscXFolderField ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.XDoc.ICscXFolderField>("ItemByName", args); return result; }
+        public virtual global::Galtarix.Cascade.XDoc.CscXFolderField ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.XDoc.CscXFolderField>("ItemByName", args); return result; }
         public virtual bool get_Exists(string Name) { var args = new object[] { Name }; var result = Call<bool>("get_Exists", args); return result; }
     }
 
@@ -5230,6 +5263,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("D786C603-15B3-4621-A783-4E8A09512FFB"), "Galtarix.Cascade.Engine.CscVerificationFieldsClass" },
             { new Guid("6ED0B1F0-E124-352A-8BC4-DBF9058DF968"), "Galtarix.Cascade.Engine.CscVerificationFormClass" },
             { new Guid("02FF1401-74D4-3ACC-955E-6449A56C4256"), "Galtarix.Cascade.Engine.CscVerificationLabelClass" },
+            { new Guid("E2B7935C-06D4-4F81-A3C6-9D5E18B27F40"), "Galtarix.Cascade.Engine.CscVerificationLabelsClass" },
             { new Guid("9621FFEA-285C-3720-8EF1-8E9276BD503A"), "Galtarix.Cascade.Engine.CscXDocAnnotationClass" },
             { new Guid("924DDCCC-DFED-4001-9DC1-C1D29234B013"), "Galtarix.Cascade.Engine.CscXDocAnnotationsClass" },
             { new Guid("3A7D2BB0-08E6-36BD-A43E-9C02691A0A2A"), "Galtarix.Cascade.Engine.CscXDocBarcodeClass" },

@@ -6,6 +6,7 @@ namespace Infragistics.Win
     {
         Default,
         Opaque,
-        Transparent
+        Transparent,
+        UseAlphaLevel
     }
 }

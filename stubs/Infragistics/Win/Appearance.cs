@@ -6,7 +6,7 @@ using System.Drawing;
 
 namespace Infragistics.Win
 {
-    public class Appearance
+    public class Appearance : Infragistics.Shared.SubObjectBase
     {
         private Color backColor = Color.Empty;
         private Color backColor2 = Color.Empty;
@@ -25,6 +25,16 @@ namespace Infragistics.Win
         public Color BorderColor2 { get; set; } = Color.Empty;
 
         public Color BorderColor3DBase { get; set; } = Color.Empty;
+
+        /// <summary>Kept as set: the fore colour of a disabled control.</summary>
+        public Color ForeColorDisabled { get; set; } = Color.Empty;
+
+        public Alpha ForegroundAlpha { get; set; }
+
+        public void ResetBorderColor()
+        {
+            BorderColor = Color.Empty;
+        }
 
         public HAlign ImageHAlign { get; set; }
 

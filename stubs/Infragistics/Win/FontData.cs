@@ -13,5 +13,11 @@ namespace Infragistics.Win
         public float SizeInPoints { get; set; }
 
         public DefaultableBoolean Underline { get; set; }
+
+        public DefaultableBoolean Bold
+        {
+            get { return BoldAsString == "True" ? DefaultableBoolean.True : BoldAsString == "False" ? DefaultableBoolean.False : DefaultableBoolean.Default; }
+            set { BoldAsString = value.ToString(); }
+        }
     }
 }

@@ -1,10 +1,15 @@
-// Stand-in for Infragistics.Win.ToolTipDisplayStyle: how a tooltip manager draws its tips (BalloonTip: as balloons).
+// Stand-in for Infragistics.Win.ToolTipDisplayStyle: how a tooltip is drawn.
 
 namespace Infragistics.Win
 {
     public enum ToolTipDisplayStyle
     {
         Default,
-        BalloonTip
+        Standard,
+        BalloonTip,
+        Office2003,
+        Office2007,
+        Borderless,
+        WindowsVista
     }
 }

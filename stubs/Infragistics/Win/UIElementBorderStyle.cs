@@ -7,6 +7,7 @@ namespace Infragistics.Win
         Default,
         None,
         Raised,
-        Solid
+        Solid,
+        Dotted
     }
 }

@@ -38,6 +38,29 @@ namespace Infragistics.Win.Misc
             set { BackColor = value; }
         }
 
+        /// <summary>The outer border: a solid or dotted one draws the label's single border line.</summary>
+        public UIElementBorderStyle BorderStyleOuter
+        {
+            get { return borderStyleOuter; }
+            set
+            {
+                borderStyleOuter = value;
+                BorderStyle = value == UIElementBorderStyle.Solid || value == UIElementBorderStyle.Dotted ? BorderStyle.FixedSingle : BorderStyle.None;
+            }
+        }
+
+        private UIElementBorderStyle borderStyleOuter;
+
+        /// <summary>Kept as set: the inner border.</summary>
+        public UIElementBorderStyle BorderStyleInner { get; set; }
+
+        /// <summary>The space around the text, the same on both sides (width) and above and below (height).</summary>
+        public new Size Padding
+        {
+            get { return new Size(base.Padding.Left, base.Padding.Top); }
+            set { base.Padding = new Padding(value.Width, value.Height, value.Width, value.Height); }
+        }
+
         private void AppearanceChanged(object sender, EventArgs e)
         {
             if (!appearance.ForeColor.IsEmpty)

@@ -1,31 +1,64 @@
 // Stand-in for Infragistics.Win.UltraWinDock.DockableControlPane: a pane that shows one control in a dockable
-// window; Close hides the window, Show brings it back.
+// window; Close (or Closed) hides the window, Show brings it back; Dock docks the window's docking area at a side.
 using System;
+using System.Drawing;
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinDock
 {
-    public class DockableControlPane
+    public class DockableControlPane : DockablePaneBase
     {
         public DockableControlPane(Guid id, Guid floatingParentId, Control control)
         {
             Control = control;
         }
 
-        public Control Control { get; private set; }
+        /// <summary>A designer's pane: its id, floating parent, index there, docked parent and index there.</summary>
+        public DockableControlPane(Guid id, Guid floatingParentId, int floatingIndex, Guid dockedParentId, int dockedIndex)
+        {
+        }
 
-        public bool Closed { get; private set; }
+        public Control Control { get; set; }
+
+        public bool Closed
+        {
+            get { return closed; }
+            set
+            {
+                closed = value;
+                Window.Visible = !value;
+            }
+        }
+
+        private bool closed;
+
+        public Size FlyoutSize { get; set; }
+
+        public Rectangle OriginalControlBounds { get; set; }
 
         public void Close()
         {
             Closed = true;
-            Window.Visible = false;
         }
 
         public void Show()
         {
             Closed = false;
-            Window.Visible = true;
+        }
+
+        public override void Dock(DockedSide side)
+        {
+            Control area = Control;
+            while (area != null && !(area is WindowDockingArea)) area = area.Parent;
+            if (area == null) return;
+            area.Dock = side == DockedSide.Left ? DockStyle.Left : side == DockedSide.Right ? DockStyle.Right : side == DockedSide.Top ? DockStyle.Top : DockStyle.Bottom;
+            if (DockAreaPane != null) DockAreaPane.DockedLocation = (DockedLocation)((int)side + 1);
+            (area as WindowDockingArea)?.Owner?.OnAfterDockChange(this);
+        }
+
+        public override bool IsVisible
+        {
+            get { return !Closed; }
         }
 
         /// <summary>The dockable window that holds the control (the control itself when it stands alone).</summary>

@@ -87,6 +87,9 @@ namespace Infragistics.Win.UltraWinEditors
 
         public int TextIndentation { get; set; }
 
+        /// <summary>Kept as set: where the first item stands.</summary>
+        public Point ItemOrigin { get; set; }
+
         public int ItemSpacingHorizontal { get; set; }
 
         public DefaultableBoolean UseFlatMode { get; set; }

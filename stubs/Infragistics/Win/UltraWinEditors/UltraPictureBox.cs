@@ -16,5 +16,10 @@ namespace Infragistics.Win.UltraWinEditors
         public Color BorderShadowColor { get; set; }
 
         public Color ImageTransparentColor { get; set; }
+
+        public ScaleImage ScaleImage { get; set; }
+
+        /// <summary>Kept as set: the picture's appearance (the picture box draws its image as it is).</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
     }
 }

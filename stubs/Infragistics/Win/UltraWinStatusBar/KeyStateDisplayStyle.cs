@@ -5,6 +5,7 @@ namespace Infragistics.Win.UltraWinStatusBar
 {
     public enum KeyStateDisplayStyle
     {
-        OnText
+        OnText,
+        Text
     }
 }

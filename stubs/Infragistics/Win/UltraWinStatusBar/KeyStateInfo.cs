@@ -36,7 +36,7 @@ namespace Infragistics.Win.UltraWinStatusBar
                 bool on;
                 try
                 {
-                    on = Control.IsKeyLocked(Keys.Insert);
+                    on = Control.IsKeyLocked(Key == KeyState.CapsLock ? Keys.CapsLock : Key == KeyState.NumLock ? Keys.NumLock : Keys.Insert);
                 }
                 catch (NotSupportedException)
                 {

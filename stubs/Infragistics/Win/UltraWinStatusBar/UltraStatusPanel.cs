@@ -24,6 +24,9 @@ namespace Infragistics.Win.UltraWinStatusBar
 
         public KeyStateInfo KeyStateInfo { get; }
 
+        /// <summary>Kept as set: the panel's width (the bar here sizes its panels to their texts).</summary>
+        public int Width { get; set; }
+
         public string Text
         {
             get { return text; }

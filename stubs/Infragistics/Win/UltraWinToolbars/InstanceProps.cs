@@ -9,5 +9,8 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>A separator goes before this instance on its toolbar.</summary>
         public bool IsFirstInGroup { get; set; }
+
+        /// <summary>The image this instance shows in place of the shared one, kept as set.</summary>
+        public AppearancesSmall AppearancesSmall { get; } = new AppearancesSmall();
     }
 }

@@ -13,11 +13,20 @@ namespace Infragistics.Win.UltraWinToolbars
             Tools = new ToolsCollection();
         }
 
+        /// <summary>Kept as set: how the menu shows its tools.</summary>
+        public ToolbarSettings Settings { get; } = new ToolbarSettings();
+
         public ToolsCollection Tools { get; }
 
         private ContextMenuStrip menu;
 
         public void ShowPopup()
+        {
+            ShowPopup(Control.MousePosition);
+        }
+
+        /// <summary>Shows the menu at a point of the screen.</summary>
+        public void ShowPopup(Point location)
         {
             ClosePopup();
             menu = new ContextMenuStrip();
@@ -32,7 +41,7 @@ namespace Infragistics.Win.UltraWinToolbars
                 menuItem.Click += (sender, e) => { if (Manager != null) Manager.OnToolClick(tool); };
                 menu.Items.Add(menuItem);
             }
-            menu.Show(Control.MousePosition);
+            menu.Show(location);
         }
 
         public void ClosePopup()

@@ -56,5 +56,8 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>The tool's shortcut key, as menus show it.</summary>
         public System.Windows.Forms.Shortcut Shortcut { get; set; }
+
+        /// <summary>Kept as set: the category the customize dialog lists the tool under.</summary>
+        public string Category { get; set; } = string.Empty;
     }
 }

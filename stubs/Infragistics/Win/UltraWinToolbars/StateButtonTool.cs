@@ -9,12 +9,32 @@ namespace Infragistics.Win.UltraWinToolbars
         {
         }
 
-        /// <summary>optionSetKey names the group of state buttons of which one is checked; the tools here form no groups.</summary>
+        /// <summary>optionSetKey names the group of state buttons of which one is checked.</summary>
         public StateButtonTool(string key, string optionSetKey) : base(key)
         {
+            OptionSetKey = optionSetKey;
         }
 
-        public bool Checked { get; set; }
+        /// <summary>Checking a button of an option set unchecks the set's other buttons of its manager.</summary>
+        public bool Checked
+        {
+            get { return isChecked; }
+            set
+            {
+                isChecked = value;
+                if (!value || string.IsNullOrEmpty(OptionSetKey) || Manager == null) return;
+                foreach (ToolBase tool in Manager.Tools)
+                {
+                    var other = tool as StateButtonTool;
+                    if (other != null && other != this && other.OptionSetKey == OptionSetKey) other.isChecked = false;
+                }
+            }
+        }
+
+        private bool isChecked;
+
+        /// <summary>The key of the option set the button belongs to, or null.</summary>
+        public string OptionSetKey { get; set; }
 
         /// <summary>How a menu shows the pressed state (a check mark here).</summary>
         public StateButtonMenuDisplayStyle MenuDisplayStyle { get; set; }

@@ -4,7 +4,7 @@
 
 namespace Infragistics.Win.UltraWinToolbars
 {
-    public abstract class ToolBase
+    public abstract class ToolBase : Infragistics.Shared.SubObjectBase
     {
         protected ToolBase(string key)
         {
@@ -26,8 +26,6 @@ namespace Infragistics.Win.UltraWinToolbars
         }
 
         public InstanceProps InstanceProps { get; }
-
-        public string ForceApplyResources { get; set; }
 
         /// <summary>The manager that holds the tool among its own tools, or null.</summary>
         internal UltraToolbarsManager Manager { get; set; }

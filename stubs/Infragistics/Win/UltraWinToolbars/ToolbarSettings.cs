@@ -28,5 +28,7 @@ namespace Infragistics.Win.UltraWinToolbars
         public ToolDisplayStyle ToolDisplayStyle { get; set; }
 
         public int ToolSpacing { get; set; }
+
+        public ToolOrientation ToolOrientation { get; set; }
     }
 }

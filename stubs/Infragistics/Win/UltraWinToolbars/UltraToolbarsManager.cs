@@ -27,6 +27,15 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public event ToolClickEventHandler ToolClick;
 
+        public event BeforeDisplayCustomizeDialogEventHandler BeforeDisplayCustomizeDialog;
+
+        public event BeforeToolbarListDropdownEventHandler BeforeToolbarListDropdown;
+
+        public event BeforeShortcutKeyProcessedEventHandler BeforeShortcutKeyProcessed;
+
+        /// <summary>Raised before a popup menu tool drops down.</summary>
+        public event BeforeToolDropdownEventHandler BeforeToolDropdown;
+
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
 
@@ -40,6 +49,42 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>The form or control whose dock areas show the toolbars.</summary>
         public Control DockWithinContainer { get; set; }
+
+        /// <summary>Kept as set: the type of the container the toolbars dock within.</summary>
+        public System.Type DockWithinContainerBaseType { get; set; }
+
+        /// <summary>The settings that every toolbar takes unless it sets its own; kept as set.</summary>
+        public ToolbarSettings ToolbarSettings { get; } = new ToolbarSettings();
+
+        public bool ShowQuickCustomizeButton { get; set; }
+
+        public RuntimeCustomizationOptions RuntimeCustomizationOptions { get; set; }
+
+        public bool LockToolbars { get; set; }
+
+        /// <summary>The groups of state buttons of which one at most is checked.</summary>
+        public System.Collections.Generic.List<OptionSet> OptionSets { get; } = new System.Collections.Generic.List<OptionSet>();
+
+        /// <summary>Shows the popup menu tool of the key at the mouse.</summary>
+        public void ShowPopup(string key)
+        {
+            (RootTool(key) as PopupMenuTool)?.ShowPopup();
+        }
+
+        /// <summary>Shows the popup menu tool of the key at a point of the screen.</summary>
+        public void ShowPopup(string key, System.Drawing.Point location)
+        {
+            var popup = RootTool(key) as PopupMenuTool;
+            if (popup == null) return;
+            BeforeToolDropdown?.Invoke(this, new BeforeToolDropdownEventArgs(popup));
+            popup.ShowPopup(location);
+        }
+
+        /// <summary>Shows the popup menu tool of the key at the mouse, over a control of another window.</summary>
+        public void ShowPopup(string key, Control owner)
+        {
+            ShowPopup(key, Control.MousePosition);
+        }
 
         /// <summary>The manager's own tool of a key (the one whose SharedProps its instances show), or null.</summary>
         internal ToolBase RootTool(string key)

@@ -1,0 +1,433 @@
+' Stand-in for the maker's Galtarix.Validation.BatchView: the batch tree of a module (batch, folders, documents, pages)
+' on a plain TreeView. Selecting a node loads its document (the host is asked first whether the document it leaves may
+' be unloaded), and raises the navigation events with the global folder and document index and the page index.
+Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.XDoc
+
+''' <summary>How the tree lists the batch; kept as set (the tree here is always a list of folders and documents).</summary>
+Public Enum ViewMode
+    modeListView
+End Enum
+
+Public Class BatchView
+    Inherits UserControl
+
+    ''' <summary>Which state the tree marks: a document's validity or its verification.</summary>
+    Public Enum Mode
+        modValidation
+        modVerification
+    End Enum
+
+    Public Enum GotoOptions
+        gotoFirst
+        gotoPrevious
+        gotoNext
+        gotoLast
+    End Enum
+
+    Public Event SelectionChanged()
+    Public Event LoadDocument(ByVal oXDocInfo As CscXDocInfo)
+    Public Event QueryUnloadXDocument(ByRef bCanceled As Boolean, ByVal oXDocInfo As CscXDocInfo)
+    Public Event SaveXDocument(ByVal oXDocInfo As CscXDocInfo)
+    Public Event SaveChangesToXDocument(ByVal oXDocInfo As CscXDocInfo, ByRef bActionCanceled As Boolean)
+    Public Event SaveRootXFolder(ByVal oRootXFolder As CscXFolder)
+    Public Event FolderNavigation(ByVal nFolderIndex As Integer, ByVal nFolderCount As Integer)
+    Public Event DocumentNavigation(ByVal nDocumentIndex As Integer, ByVal nDocumentCount As Integer)
+    Public Event PageNavigation(ByVal nPageIndex As Integer, ByVal nPageCount As Integer)
+    Public Event ShowContextMenuXBatch()
+    Public Event ShowContextMenuXBatchWithPos(ByVal x As Integer, ByVal y As Integer)
+    Public Event ShowContextMenuXFolder()
+    Public Event ShowContextMenuXFolderWithPos(ByVal x As Integer, ByVal y As Integer)
+    Public Event ShowContextMenuXDocument()
+    Public Event ShowContextMenuXDocumentWithPos(ByVal x As Integer, ByVal y As Integer)
+    Public Event ShowContextMenuXPage()
+    Public Event ShowContextMenuXPageWithPos(ByVal x As Integer, ByVal y As Integer)
+    Public Event XDocInfoVerifiedStateChanged(ByVal oXDocInfo As CscXDocInfo)
+    Public Event XFolderVerifiedStateChanged(ByVal oXFolder As CscXFolder)
+
+    Private ReadOnly m_Tree As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False, .Name = "Tree"}
+    Private m_sMsgBoxTitle As String = String.Empty
+    Private m_oXRootFolder As CscXFolder
+    Private m_oProject As CscProject
+    ''' <summary>The loaded document, and the verified (or valid) state it had when it was loaded.</summary>
+    Private m_oXDocInfo As CscXDocInfo
+    Private m_bLoadedState As Boolean
+    Private m_nPageIndex As Integer = -1
+    Private m_bSelecting As Boolean
+
+    Public Sub New()
+        Controls.Add(m_Tree)
+        AddHandler m_Tree.AfterSelect, Sub(sender, e) OnNodeSelected(e.Node)
+        AddHandler m_Tree.NodeMouseClick, AddressOf Tree_NodeMouseClick
+    End Sub
+
+#Region "Settings kept as set"
+    Public Property AllowAdd As Boolean
+    Public Property AllowBatchEditing As Boolean
+    Public Property AllowCopyDocument As Boolean
+    Public Property AllowCopyPage As Boolean
+    Public Property AllowDelete As Boolean
+    Public Property AllowDrag As Boolean
+    Public Property AllowMoveDocument As Boolean
+    Public Property AllowMoveFolder As Boolean
+    Public Property AllowMovePage As Boolean
+    Public Property AllowMultiSelect As Boolean
+    Public Property AllowRenameFolder As Boolean
+    Public Property AllowSorting As Boolean
+    Public Property ColumnCount As Integer
+    Public Property DisplayColumnHeaders As Boolean
+    Public Property DisplayRowNumbers As Boolean
+    Public Property DisplayScriptErrorMessages As Boolean
+    Public Property HeaderText As String
+    Public Property MaxRetrySeconds As Integer
+    Public Property MilliSecondsBetweenTries As Integer
+    Public Property RotateImagesOnDisk As Boolean
+    Public Property ScriptEventsEnabled As Boolean
+    Public Property SelectFirstDocumentOnFolderChange As Boolean
+    Public Property SupportHighAvailability As Boolean
+    Public Property SupportMultiPageTif As Boolean
+    Public Property ViewMode As ViewMode
+    Public Property RunInDesigner As Boolean
+#End Region
+
+    ''' <summary>The tree shows the batch itself as its top node.</summary>
+    Public Property DisplayBatchNode As Boolean = True
+    ''' <summary>Documents show their pages.</summary>
+    Public Property DisplayPages As Boolean = True
+    ''' <summary>A selected document selects its first page.</summary>
+    Public Property SelectFirstPageOnDocumentChange As Boolean
+    Public Property StateMode As Mode = Mode.modValidation
+
+    Public Sub Init(ByVal sMsgBoxTitle As String)
+        m_sMsgBoxTitle = sMsgBoxTitle
+    End Sub
+
+    ''' <summary>Shows the batch of the root folder; nothing is selected yet.</summary>
+    Public Sub InitBatch(ByVal oXRootFolder As CscXFolder, ByVal oProject As CscProject)
+        m_oXRootFolder = oXRootFolder
+        m_oProject = oProject
+        m_oXDocInfo = Nothing
+        m_nPageIndex = -1
+        m_Tree.BeginUpdate()
+        m_Tree.Nodes.Clear()
+        If DisplayBatchNode Then
+            Dim batchNode As TreeNode = m_Tree.Nodes.Add(oXRootFolder.Displayname)
+            batchNode.Tag = oXRootFolder
+            AddFolderContent(batchNode.Nodes, oXRootFolder)
+        Else
+            AddFolderContent(m_Tree.Nodes, oXRootFolder)
+        End If
+        m_Tree.ExpandAll()
+        m_Tree.EndUpdate()
+        RaiseNavigation()
+    End Sub
+
+    Private Sub AddFolderContent(ByVal nodes As TreeNodeCollection, ByVal oXFolder As CscXFolder)
+        For i As Integer = 0 To oXFolder.Folders.Count - 1
+            Dim oSubFolder As CscXFolder = oXFolder.Folders.ItemByIndex(i)
+            Dim folderNode As TreeNode = nodes.Add(If(String.IsNullOrEmpty(oSubFolder.Displayname), "Folder " & (oSubFolder.GlobalIndex + 1), oSubFolder.Displayname))
+            folderNode.Tag = oSubFolder
+            MarkState(folderNode)
+            AddFolderContent(folderNode.Nodes, oSubFolder)
+        Next
+        For i As Integer = 0 To oXFolder.DocInfos.Count - 1
+            Dim oXDocInfo As CscXDocInfo = oXFolder.DocInfos.ItemByIndex(i)
+            Dim docNode As TreeNode = nodes.Add("Document " & (oXDocInfo.GlobalIndex + 1))
+            docNode.Tag = oXDocInfo
+            MarkState(docNode)
+            If DisplayPages Then
+                For nPage As Integer = 0 To oXDocInfo.PageCount - 1
+                    docNode.Nodes.Add("Page " & (nPage + 1)).Tag = nPage
+                Next
+            End If
+        Next
+    End Sub
+
+    ''' <summary>A document or folder that is not verified (in validation mode: not valid) is shown in red.</summary>
+    Private Sub MarkState(ByVal node As TreeNode)
+        node.ForeColor = If(StateOf(node.Tag), m_Tree.ForeColor, Color.Red)
+    End Sub
+
+    Private Function StateOf(ByVal item As Object) As Boolean
+        If TypeOf item Is CscXDocInfo Then
+            Dim oXDocInfo As CscXDocInfo = DirectCast(item, CscXDocInfo)
+            Return If(StateMode = Mode.modVerification, oXDocInfo.Verified, oXDocInfo.Valid)
+        ElseIf TypeOf item Is CscXFolder Then
+            Dim oXFolder As CscXFolder = DirectCast(item, CscXFolder)
+            Return If(StateMode = Mode.modVerification, oXFolder.Verified, oXFolder.Valid)
+        End If
+        Return True
+    End Function
+
+    Public Function XRootFolder() As CscXFolder
+        Return m_oXRootFolder
+    End Function
+
+    ''' <summary>The loaded document, Nothing while a folder or the batch is selected.</summary>
+    Public ReadOnly Property XDocInfo() As CscXDocInfo
+        Get
+            Return m_oXDocInfo
+        End Get
+    End Property
+
+    ''' <summary>The selected page of the loaded document, -1 while the document itself is selected.</summary>
+    Public ReadOnly Property PageIndex() As Integer
+        Get
+            Return m_nPageIndex
+        End Get
+    End Property
+
+    ''' <summary>The selected folder, or the folder of the selected document or page.</summary>
+    Public Function XFolder() As CscXFolder
+        Dim node As TreeNode = m_Tree.SelectedNode
+        While node IsNot Nothing AndAlso Not TypeOf node.Tag Is CscXFolder
+            node = node.Parent
+        End While
+        If node Is Nothing Then
+            If m_oXDocInfo IsNot Nothing Then Return m_oXDocInfo.ParentFolder
+            Return m_oXRootFolder
+        End If
+        Return DirectCast(node.Tag, CscXFolder)
+    End Function
+
+    Public ReadOnly Property IsBatchSelected() As Boolean
+        Get
+            Return m_Tree.SelectedNode IsNot Nothing AndAlso m_Tree.SelectedNode.Tag Is m_oXRootFolder
+        End Get
+    End Property
+
+    Public ReadOnly Property IsFolderSelected() As Boolean
+        Get
+            Return m_Tree.SelectedNode IsNot Nothing AndAlso TypeOf m_Tree.SelectedNode.Tag Is CscXFolder AndAlso Not IsBatchSelected
+        End Get
+    End Property
+
+    Public ReadOnly Property IsDocumentSelected() As Boolean
+        Get
+            Return m_Tree.SelectedNode IsNot Nothing AndAlso TypeOf m_Tree.SelectedNode.Tag Is CscXDocInfo
+        End Get
+    End Property
+
+    Public ReadOnly Property IsPageSelected() As Boolean
+        Get
+            Return m_Tree.SelectedNode IsNot Nothing AndAlso TypeOf m_Tree.SelectedNode.Tag Is Integer
+        End Get
+    End Property
+
+    ''' <summary>The selected folder (one at most is selected: the tree has no multi-select).</summary>
+    Public Function GetSelectedFolder(ByVal nIndex As Integer) As CscXFolder
+        If nIndex <> 0 OrElse Not (IsFolderSelected Or IsBatchSelected) Then Return Nothing
+        Return DirectCast(m_Tree.SelectedNode.Tag, CscXFolder)
+    End Function
+
+    Public Function GetSelectedDocument(ByVal nIndex As Integer) As CscXDocInfo
+        If nIndex <> 0 Then Return Nothing
+        Return m_oXDocInfo
+    End Function
+
+    ''' <summary>What is selected: its kind, its global index (a page: its document's) and the page index.</summary>
+    Public Sub GetSelectedObject(ByRef eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType, ByRef nGlobalIndex As Integer, ByRef nPageIndex As Integer)
+        nPageIndex = -1
+        nGlobalIndex = -1
+        If IsBatchSelected Then
+            eObjectType = Galtarix.Mailroom.Common.BatchEditing.ObjectType.Batch
+        ElseIf IsFolderSelected Then
+            eObjectType = Galtarix.Mailroom.Common.BatchEditing.ObjectType.Folder
+            nGlobalIndex = XFolder().GlobalIndex
+        ElseIf IsDocumentSelected Or IsPageSelected Then
+            eObjectType = If(IsPageSelected, Galtarix.Mailroom.Common.BatchEditing.ObjectType.Page, Galtarix.Mailroom.Common.BatchEditing.ObjectType.Document)
+            nGlobalIndex = m_oXDocInfo.GlobalIndex
+            nPageIndex = m_nPageIndex
+        Else
+            eObjectType = Galtarix.Mailroom.Common.BatchEditing.ObjectType.None
+        End If
+    End Sub
+
+#Region "Navigation"
+    Public Sub GotoDocument(ByVal eOption As GotoOptions)
+        Dim nCount As Integer = m_oXRootFolder.GetTotalDocumentCount()
+        If nCount = 0 Then Exit Sub
+        Dim nCurrent As Integer = If(m_oXDocInfo Is Nothing, -1, m_oXDocInfo.GlobalIndex)
+        GotoDocument(NextIndex(eOption, nCurrent, nCount))
+    End Sub
+
+    ''' <summary>Selects the document of a global index (with its first page where the tree selects one).</summary>
+    Public Sub GotoDocument(ByVal nGlobalIndex As Integer)
+        Dim node As TreeNode = FindNode(m_Tree.Nodes, Function(n) TypeOf n.Tag Is CscXDocInfo AndAlso DirectCast(n.Tag, CscXDocInfo).GlobalIndex = nGlobalIndex)
+        If node Is Nothing Then Exit Sub
+        If SelectFirstPageOnDocumentChange AndAlso node.Nodes.Count > 0 Then node = node.Nodes(0)
+        m_Tree.SelectedNode = node
+    End Sub
+
+    Public Sub GotoPage(ByVal eOption As GotoOptions)
+        If m_oXDocInfo Is Nothing Then Exit Sub
+        GotoPage(NextIndex(eOption, m_nPageIndex, m_oXDocInfo.PageCount))
+    End Sub
+
+    ''' <summary>Selects a page of the loaded document.</summary>
+    Public Sub GotoPage(ByVal nPageIndex As Integer)
+        If m_oXDocInfo Is Nothing OrElse nPageIndex < 0 OrElse nPageIndex >= m_oXDocInfo.PageCount Then Exit Sub
+        Dim docNode As TreeNode = FindNode(m_Tree.Nodes, Function(n) n.Tag Is m_oXDocInfo)
+        If docNode IsNot Nothing AndAlso docNode.Nodes.Count > nPageIndex Then
+            m_Tree.SelectedNode = docNode.Nodes(nPageIndex)
+        ElseIf nPageIndex <> m_nPageIndex Then
+            m_nPageIndex = nPageIndex
+            RaiseNavigation()
+        End If
+    End Sub
+
+    Public Sub GotoFolder(ByVal eOption As GotoOptions)
+        Dim nCount As Integer = m_oXRootFolder.GetTotalFolderCount()
+        If nCount = 0 Then Exit Sub
+        Dim nCurrent As Integer = If(IsFolderSelected OrElse m_oXDocInfo IsNot Nothing, CurrentFolderIndex(), -1)
+        GotoFolder(NextIndex(eOption, nCurrent, nCount))
+    End Sub
+
+    ''' <summary>Selects the folder of a global index.</summary>
+    Public Sub GotoFolder(ByVal nGlobalIndex As Integer)
+        Dim node As TreeNode = FindNode(m_Tree.Nodes, Function(n) TypeOf n.Tag Is CscXFolder AndAlso n.Tag IsNot m_oXRootFolder AndAlso DirectCast(n.Tag, CscXFolder).GlobalIndex = nGlobalIndex)
+        If node IsNot Nothing Then m_Tree.SelectedNode = node
+    End Sub
+
+    ''' <summary>Goes on to the next document after the loaded one (then from the first) that is not verified.</summary>
+    Public Sub GotoNextNotVerified()
+        Dim nCount As Integer = m_oXRootFolder.GetTotalDocumentCount()
+        Dim nCurrent As Integer = If(m_oXDocInfo Is Nothing, -1, m_oXDocInfo.GlobalIndex)
+        For i As Integer = 1 To nCount
+            Dim nIndex As Integer = (nCurrent + i) Mod nCount
+            If nIndex = nCurrent Then Exit For
+            If Not StateOf(m_oXRootFolder.GetDocInfoByGlobalIndex(nIndex)) Then
+                GotoDocument(nIndex)
+                Exit Sub
+            End If
+        Next
+        RefreshLoadedState()
+    End Sub
+
+    Private Shared Function NextIndex(ByVal eOption As GotoOptions, ByVal nCurrent As Integer, ByVal nCount As Integer) As Integer
+        Select Case eOption
+            Case GotoOptions.gotoFirst
+                Return 0
+            Case GotoOptions.gotoPrevious
+                Return Math.Max(0, nCurrent - 1)
+            Case GotoOptions.gotoNext
+                Return Math.Min(nCount - 1, nCurrent + 1)
+            Case Else
+                Return nCount - 1
+        End Select
+    End Function
+
+    Private Function CurrentFolderIndex() As Integer
+        Dim oXFolder As CscXFolder = XFolder()
+        If oXFolder Is Nothing OrElse oXFolder Is m_oXRootFolder OrElse oXFolder.IsRootFolder Then Return -1
+        Return oXFolder.GlobalIndex
+    End Function
+
+    Private Shared Function FindNode(ByVal nodes As TreeNodeCollection, ByVal match As Func(Of TreeNode, Boolean)) As TreeNode
+        For Each node As TreeNode In nodes
+            If match(node) Then Return node
+            Dim found As TreeNode = FindNode(node.Nodes, match)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+#End Region
+
+    Private Sub OnNodeSelected(ByVal node As TreeNode)
+        If m_bSelecting Then Exit Sub
+        m_bSelecting = True
+        Try
+            Dim oNewDocInfo As CscXDocInfo = Nothing
+            Dim nNewPage As Integer = -1
+            If TypeOf node.Tag Is CscXDocInfo Then
+                oNewDocInfo = DirectCast(node.Tag, CscXDocInfo)
+            ElseIf TypeOf node.Tag Is Integer Then
+                oNewDocInfo = DirectCast(node.Parent.Tag, CscXDocInfo)
+                nNewPage = DirectCast(node.Tag, Integer)
+            End If
+
+            If oNewDocInfo IsNot m_oXDocInfo Then
+                LeaveDocument()
+                m_oXDocInfo = oNewDocInfo
+                m_nPageIndex = nNewPage
+                If m_oXDocInfo IsNot Nothing Then m_bLoadedState = StateOf(m_oXDocInfo)
+                RaiseEvent LoadDocument(m_oXDocInfo)
+            Else
+                m_nPageIndex = nNewPage
+            End If
+            RaiseNavigation()
+            RaiseEvent SelectionChanged()
+        Finally
+            m_bSelecting = False
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The loaded document is left: its changed state is shown, a modified one is handed to the host to save, and
+    ''' unless the host keeps it (QueryUnloadXDocument) it is unloaded.
+    ''' </summary>
+    Private Sub LeaveDocument()
+        If m_oXDocInfo Is Nothing Then Exit Sub
+        RefreshLoadedState()
+        If m_oXDocInfo.Modified Then RaiseEvent SaveXDocument(m_oXDocInfo)
+        Dim bCanceled As Boolean = False
+        RaiseEvent QueryUnloadXDocument(bCanceled, m_oXDocInfo)
+        If Not bCanceled AndAlso m_oXDocInfo.IsDocumentLoaded Then m_oXDocInfo.UnloadDocument()
+    End Sub
+
+    ''' <summary>Where the loaded document's state changed since it was loaded, its node and its folder's show it.</summary>
+    Private Sub RefreshLoadedState()
+        If m_oXDocInfo Is Nothing Then Exit Sub
+        Dim bState As Boolean = StateOf(m_oXDocInfo)
+        If bState = m_bLoadedState Then Exit Sub
+        m_bLoadedState = bState
+        Dim docNode As TreeNode = FindNode(m_Tree.Nodes, Function(n) n.Tag Is m_oXDocInfo)
+        If docNode IsNot Nothing Then MarkState(docNode)
+        RaiseEvent XDocInfoVerifiedStateChanged(m_oXDocInfo)
+        Dim folderNode As TreeNode = If(docNode Is Nothing, Nothing, docNode.Parent)
+        If folderNode IsNot Nothing AndAlso TypeOf folderNode.Tag Is CscXFolder Then
+            MarkState(folderNode)
+            RaiseEvent XFolderVerifiedStateChanged(DirectCast(folderNode.Tag, CscXFolder))
+        End If
+    End Sub
+
+    ''' <summary>Tells the host where the selection stands: folder, document (global index) and page, each of its count.</summary>
+    Private Sub RaiseNavigation()
+        If m_oXRootFolder Is Nothing Then Exit Sub
+        Dim nFolder As Integer = If(IsFolderSelected OrElse m_oXDocInfo IsNot Nothing, CurrentFolderIndex(), -1)
+        RaiseEvent FolderNavigation(nFolder, m_oXRootFolder.GetTotalFolderCount())
+        RaiseEvent DocumentNavigation(If(m_oXDocInfo Is Nothing, -1, m_oXDocInfo.GlobalIndex), m_oXRootFolder.GetTotalDocumentCount())
+        RaiseEvent PageNavigation(m_nPageIndex, If(m_oXDocInfo Is Nothing, 0, m_oXDocInfo.PageCount))
+    End Sub
+
+    ''' <summary>A right click selects the node and asks the host for the context menu of its kind.</summary>
+    Private Sub Tree_NodeMouseClick(ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs)
+        If e.Button <> MouseButtons.Right Then Exit Sub
+        m_Tree.SelectedNode = e.Node
+        Dim p As Point = PointToClient(m_Tree.PointToScreen(e.Location))
+        If IsBatchSelected Then
+            RaiseEvent ShowContextMenuXBatchWithPos(p.X, p.Y)
+        ElseIf IsFolderSelected Then
+            RaiseEvent ShowContextMenuXFolderWithPos(p.X, p.Y)
+        ElseIf IsDocumentSelected Then
+            RaiseEvent ShowContextMenuXDocumentWithPos(p.X, p.Y)
+        Else
+            RaiseEvent ShowContextMenuXPageWithPos(p.X, p.Y)
+        End If
+    End Sub
+
+    ''' <summary>The host closes: the loaded document is left as on any change of selection and the tree emptied.</summary>
+    Public Sub DeInit()
+        LeaveDocument()
+        m_oXDocInfo = Nothing
+        m_nPageIndex = -1
+        m_Tree.Nodes.Clear()
+    End Sub
+
+    ''' <summary>Lets the batch go.</summary>
+    Public Sub ClearBatchObject()
+        m_oXRootFolder = Nothing
+        m_oProject = Nothing
+    End Sub
+
+End Class

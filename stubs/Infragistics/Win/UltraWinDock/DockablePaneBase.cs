@@ -1,0 +1,32 @@
+// Stand-in for Infragistics.Win.UltraWinDock.DockablePaneBase: a pane of a dock area, with its caption (Text),
+// settings and size, kept as set; DockAreaPane is the dock area that holds it; it shows unless closed and stays docked.
+using System.Drawing;
+
+namespace Infragistics.Win.UltraWinDock
+{
+    public abstract class DockablePaneBase
+    {
+        public string Text { get; set; } = string.Empty;
+
+        public DockablePaneSettings Settings { get; } = new DockablePaneSettings();
+
+        public Size Size { get; set; }
+
+        public DockAreaPane DockAreaPane { get; internal set; }
+
+        /// <summary>Docks the pane at a side of its host control.</summary>
+        public abstract void Dock(DockedSide side);
+
+        /// <summary>Whether the pane shows (it is not closed).</summary>
+        public virtual bool IsVisible
+        {
+            get { return true; }
+        }
+
+        /// <summary>Panes here stay docked in their docking area (they do not float).</summary>
+        public DockedState DockedState
+        {
+            get { return DockedState.Docked; }
+        }
+    }
+}
