@@ -15,6 +15,7 @@ Imports System.Runtime.InteropServices
 <Assembly: AssemblyTrademark("")> 
 
 <Assembly: CLSCompliant(True)> 
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Galtarix.Verification.Tests")>
 
 'The following GUID is for the ID of the typelib if this project is exposed to COM
 <Assembly: Guid("80aafdfe-b746-4b43-9526-642643c88edf")> 

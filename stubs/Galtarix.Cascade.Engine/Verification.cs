@@ -50,6 +50,42 @@ namespace Galtarix.Cascade.Engine
 
     internal partial class CscClassClass
     {
+        /// <summary>
+        /// The class's verification form, which no form designer laid out here: for each field of the class that
+        /// verification shows (all but those not shown), a label with its name and the field's box beside it, one
+        /// under another. CreateVerificationForm makes it again from the fields as they are.
+        /// </summary>
+        public override Galtarix.Cascade.Project.CscVerificationForm VerificationForm =>
+            Child<Galtarix.Cascade.Project.CscVerificationForm>("VerificationForm", NewVerificationForm);
+
+        public override void CreateVerificationForm()
+        {
+            Values.Remove("VerificationForm");
+        }
+
+        private object NewVerificationForm()
+        {
+            const string font = "Microsoft Sans Serif;825;0;0;0;0";
+            var form = new CscVerificationFormClass();
+            var labels = (CscVerificationLabelsClass)form.Labels;
+            var boxes = (CscVerificationFieldsClass)form.Fields;
+            int top = 10;
+            foreach (var def in ((CscFieldDefsClass)Fields).Items.OfType<CscFieldDefClass>())
+            {
+                if (def.VerificationMode == Galtarix.Cascade.Project.CscVerificationMode.CscNotShown) continue;
+                var label = new CscVerificationLabelClass();
+                foreach (var value in new (string, object)[] { ("Name", def.Name), ("Text", def.Name), ("Left", 10), ("Top", top + 3), ("Width", 110), ("Height", 20), ("Anchoring", 5), ("FontDesc", font) })
+                    label.Values[value.Item1] = value.Item2;
+                labels.AddItem(label, -1);
+                var box = new CscVerificationFieldClass();
+                foreach (var value in new (string, object)[] { ("FieldName", def.Name), ("Left", 125), ("Top", top), ("Width", 220), ("Height", 21), ("Anchoring", 5), ("FontDesc", font), ("VerificationMode", def.VerificationMode) })
+                    box.Values[value.Item1] = value.Item2;
+                boxes.AddItem(box, -1);
+                top += 30;
+            }
+            return form;
+        }
+
         public override void FieldVerified(CscXDocument pXDoc, int FieldIndex)
         {
             var field = As<CscXDocFieldClass>(As<CscXDocumentClass>(pXDoc).Fields.get_ItemByIndex(FieldIndex));
