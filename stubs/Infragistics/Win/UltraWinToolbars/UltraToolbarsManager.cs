@@ -27,6 +27,10 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public event ToolClickEventHandler ToolClick;
 
+        /// <summary>
+        /// Raised before the toolbars' customize dialog would show; the stand-in has no such dialog (its toolbars are
+        /// not customized), so it is never raised.
+        /// </summary>
         public event BeforeDisplayCustomizeDialogEventHandler BeforeDisplayCustomizeDialog;
 
         public event BeforeToolbarListDropdownEventHandler BeforeToolbarListDropdown;
@@ -50,7 +54,7 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>The form or control whose dock areas show the toolbars.</summary>
         public Control DockWithinContainer { get; set; }
 
-        /// <summary>Kept as set: the type of the container the toolbars dock within.</summary>
+        /// <summary>The designer's base type of DockWithinContainer (kept as set).</summary>
         public System.Type DockWithinContainerBaseType { get; set; }
 
         /// <summary>The settings that every toolbar takes unless it sets its own; kept as set.</summary>
