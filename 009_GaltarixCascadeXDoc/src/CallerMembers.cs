@@ -4199,6 +4199,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(46)]
         bool Verified { get; }
+
+        [DispId(47)]
+        string ErrorDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial class CscXDocumentClass
@@ -4211,6 +4214,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(46)]
         public virtual extern bool Verified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(47)]
+        public virtual extern string ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscXFolder

@@ -2772,6 +2772,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(422)]
         bool WebBasedVerificationEnabled { get; }
+
+        [DispId(1104)]
+        CscScriptExecutionMode ScriptExecutionMode { get; }
+
+        [DispId(1105)]
+        bool AllowScriptDebugging { get; [param: In] set; }
     }
 
     public partial class CscProjectClass
@@ -2986,6 +2992,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(422)]
         public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1104)]
+        public virtual extern CscScriptExecutionMode ScriptExecutionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1105)]
+        public virtual extern bool AllowScriptDebugging { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscProjectLicensing
@@ -5424,7 +5436,7 @@ namespace Galtarix.Cascade.Project
         void ScriptFireFieldGotFocus([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
 
         [DispId(10)]
-        object SeparatorStyle { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscFolderFieldsValidationSeparatorStyle SeparatorStyle { get; }
     }
 
     public partial class CscVerificationFormClass
@@ -5459,7 +5471,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern void ScriptFireFieldGotFocus([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
 
         [DispId(10)]
-        public virtual extern object SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscFolderFieldsValidationSeparatorStyle SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscVerificationLabel

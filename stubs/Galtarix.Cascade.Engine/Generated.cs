@@ -1970,6 +1970,8 @@ namespace Galtarix.Cascade.Engine
         public virtual bool WebBasedCorrectionEnabled { get { return Get<bool>("WebBasedCorrectionEnabled"); } }
         public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } }
         public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } }
+        public virtual global::Galtarix.Cascade.Project.CscScriptExecutionMode ScriptExecutionMode { get { return Get<global::Galtarix.Cascade.Project.CscScriptExecutionMode>("ScriptExecutionMode"); } }
+        public virtual bool AllowScriptDebugging { get { return Get<bool>("AllowScriptDebugging"); } set { Set("AllowScriptDebugging", value); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
@@ -3407,7 +3409,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual global::Galtarix.Cascade.Project.CscVerificationFields Fields { get { return Child<global::Galtarix.Cascade.Project.CscVerificationFields>("Fields", () => new CscVerificationFieldsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscVerificationLabels Labels { get { return Child<global::Galtarix.Cascade.Project.CscVerificationLabels>("Labels", () => new CscVerificationLabelsClass()); } }
-        public virtual object SeparatorStyle { get { return Get<object>("SeparatorStyle"); } }
+        public virtual global::Galtarix.Cascade.Project.CscFolderFieldsValidationSeparatorStyle SeparatorStyle { get { return Get<global::Galtarix.Cascade.Project.CscFolderFieldsValidationSeparatorStyle>("SeparatorStyle"); } }
         public virtual global::Galtarix.Cascade.Project.CscVerificationField GetField(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscVerificationField>("GetField", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscVerificationLabel GetLabel(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscVerificationLabel>("GetLabel", args); return result; }
         public virtual void ScriptFireAfterFieldChanged(global::Galtarix.Cascade.XDoc.CscXDocument XDocument, global::Galtarix.Cascade.XDoc.CscXDocField XDocField) { var args = new object[] { XDocument, XDocField }; Call("ScriptFireAfterFieldChanged", args); }
@@ -4508,6 +4510,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
         public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual bool Verified { get { return Get<bool>("Verified"); } }
+        public virtual string ErrorDescription { get { return Get<string>("ErrorDescription"); } }
         public virtual void CopyPages(global::Galtarix.Cascade.XDoc.CscXDocument XDoc, int Index, int Count) { var args = new object[] { XDoc, Index, Count }; Call("CopyPages", args); }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual int GetLicensePayedCount(int VolumeData) { var args = new object[] { VolumeData }; var result = Call<int>("GetLicensePayedCount", args); return result; }

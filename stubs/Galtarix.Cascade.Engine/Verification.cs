@@ -1,6 +1,7 @@
 // Stand-in for the engine's verification: a document's fields and a folder's fields are the verification items that
 // the verification form shows (ICscXDocVerificationItem); a class (a folder definition) marks the field it is told is
-// verified (FieldVerified), and a document is verified when all its fields are.
+// verified (FieldVerified), and a document is verified when all its fields are; a document fits a project whose class
+// it has.
 using System.Linq;
 using Galtarix.Cascade.XDoc;
 
@@ -90,6 +91,16 @@ namespace Galtarix.Cascade.Engine
         {
             var field = As<CscXDocFieldClass>(As<CscXDocumentClass>(pXDoc).Fields.get_ItemByIndex(FieldIndex));
             field.Values["Verified"] = true;
+        }
+    }
+
+    internal partial class CscProjectClass
+    {
+        /// <summary>A document fits the project when it has no class yet or a class of the project.</summary>
+        public override bool IsDocumentValidForThisProject(CscXDocument pXDoc, bool bClearInvalidData)
+        {
+            string extractionClass = pXDoc.ExtractionClass;
+            return string.IsNullOrEmpty(extractionClass) || get_ClassByName(extractionClass) != null;
         }
     }
 
