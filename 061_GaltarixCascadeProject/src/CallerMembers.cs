@@ -130,6 +130,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         bool ColumnIsSearchField([In] int Index);
+
+        [DispId(40)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
     }
 
     public partial class CscAssociativeSearchDatabaseClass
@@ -170,6 +174,10 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool ColumnIsSearchField([In] int Index);
+
+        [DispId(40), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
     }
 
     public partial interface ICscClass
@@ -809,6 +817,16 @@ namespace Galtarix.Cascade.Project
 
         [DispId(70)]
         CscSQLDataTable SQLTable { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        /// <summary>The version of the search engine that the database was built for.</summary>
+        [DispId(71)]
+        CscCareVersion CareVersion { get; }
+
+        [DispId(71)]
+        string FieldName([In] int Index);
+
+        [DispId(72)]
+        CscAssociativeSearchDatabase AssociativeSearch { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscDatabaseClass
@@ -836,6 +854,15 @@ namespace Galtarix.Cascade.Project
 
         [DispId(70)]
         public virtual extern CscSQLDataTable SQLTable { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(71)]
+        public virtual extern CscCareVersion CareVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(72)]
+        public virtual extern CscAssociativeSearchDatabase AssociativeSearch { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscDatabaseResItem
@@ -1191,6 +1218,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1013)]
         CscVerificationMode VerificationMode { get; [param: In] set; }
+
+        [DispId(1100)]
+        CscLocalizations DisplayNameLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscFieldDefClass
@@ -1237,6 +1267,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1013)]
         public virtual extern CscVerificationMode VerificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1100)]
+        public virtual extern CscLocalizations DisplayNameLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscFieldDefs
@@ -1577,10 +1610,10 @@ namespace Galtarix.Cascade.Project
         void CreateDefaultLayout();
 
         [DispId(5)]
-        object DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(6)]
-        object DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
         bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -1625,10 +1658,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern void CreateDefaultLayout();
 
         [DispId(5)]
-        public virtual extern object DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(6)]
-        public virtual extern object DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool GroupNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -2153,12 +2186,19 @@ namespace Galtarix.Cascade.Project
         [DispId(1010)]
         CscLocatorRegions LocatorRegions { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        /// <summary>The locator whose results this locator evaluates; empty where it works on the document.</summary>
+        [DispId(1012)]
+        string SourceLocator { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
         [DispId(1007)]
         int SubFieldCount { get; [param: In] set; }
 
         /// <summary>The COM property SubFieldName(Index), as an indexer under its own name.</summary>
         [DispId(1008), IndexerName("SubFieldName")]
         string this[[In] int Index] { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(200)]
+        CscLocatorDef Self { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscLocatorDefClass
@@ -2187,11 +2227,17 @@ namespace Galtarix.Cascade.Project
         [DispId(1010)]
         public virtual extern CscLocatorRegions LocatorRegions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        [DispId(1012)]
+        public virtual extern string SourceLocator { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
         [DispId(1007)]
         public virtual extern int SubFieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1008), IndexerName("SubFieldName")]
         public virtual extern string this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(200)]
+        public virtual extern CscLocatorDef Self { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscLocatorDefs
@@ -2619,6 +2665,9 @@ namespace Galtarix.Cascade.Project
         [DispId(371)]
         string DefaultAmountFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
+        [DispId(1371)]
+        string DefaultDateFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
         [DispId(372)]
         CscDictionaries Dictionaries { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
@@ -2778,6 +2827,15 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1105)]
         bool AllowScriptDebugging { get; [param: In] set; }
+
+        [DispId(400)]
+        string ActiveLanguage { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(401)]
+        int ValidationInstances { get; [param: In] set; }
+
+        [DispId(402)]
+        CscClass ClassByID([In] int ClassID);
     }
 
     public partial class CscProjectClass
@@ -2838,6 +2896,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(371)]
         public virtual extern string DefaultAmountFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1371)]
+        public virtual extern string DefaultDateFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(372)]
         public virtual extern CscDictionaries Dictionaries { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2998,6 +3059,15 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1105)]
         public virtual extern bool AllowScriptDebugging { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(400)]
+        public virtual extern string ActiveLanguage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(401)]
+        public virtual extern int ValidationInstances { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(402), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern CscClass ClassByID([In] int ClassID);
     }
 
     public partial interface ICscProjectLicensing
@@ -3593,7 +3663,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscTableModel
     {
         [DispId(1000)]
-        ICscModelColumns ModelColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
+        CscModelColumns ModelColumns { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(1001)]
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3602,7 +3672,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscTableModelClass
     {
         [DispId(1000)]
-        public virtual extern ICscModelColumns ModelColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        public virtual extern CscModelColumns ModelColumns { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(1001)]
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3841,7 +3911,7 @@ namespace Galtarix.Cascade.Project
         bool ShowResultsByStep { get; [param: In] set; }
 
         [DispId(75)]
-        int TabIndex { get; }
+        int TabIndex { get; [param: In] set; }
 
         [DispId(76)]
         string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3949,7 +4019,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool ShowResultsByStep { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(75)]
-        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(76)]
         public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -4061,7 +4131,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscValidationField
     {
         [DispId(17)]
-        int Anchoring { get; }
+        int Anchoring { get; [param: In] set; }
 
         [DispId(18)]
         int BottomGap { get; [param: In] set; }
@@ -4112,7 +4182,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscValidationFieldClass
     {
         [DispId(17)]
-        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(18)]
         public virtual extern int BottomGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4301,7 +4371,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscValidationForm
     {
         [DispId(1)]
-        int ActiveTabIndex { get; }
+        int ActiveTabIndex { get; [param: In] set; }
 
         [DispId(2)]
         bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -4319,10 +4389,10 @@ namespace Galtarix.Cascade.Project
         void CreateDefaultLayout2();
 
         [DispId(7)]
-        object DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultFieldFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(8)]
-        object DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string DefaultLabelFontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(9)]
         bool DetailedFieldStatus { get; [param: In] set; }
@@ -4346,7 +4416,7 @@ namespace Galtarix.Cascade.Project
         string SelectionPaneCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(16)]
-        object SelectionPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscLocalizations SelectionPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(17)]
         int SelectionPaneDocking { get; [param: In] set; }
@@ -4355,7 +4425,7 @@ namespace Galtarix.Cascade.Project
         bool SelectionPaneVisible { get; [param: In] set; }
 
         [DispId(19)]
-        object SeparatorStyle { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        CscFolderFieldsValidationSeparatorStyle SeparatorStyle { get; [param: In] set; }
 
         [DispId(20)]
         bool ShowTabHeaderFieldDetails { get; [param: In] set; }
@@ -4382,7 +4452,7 @@ namespace Galtarix.Cascade.Project
         string ViewerPaneCaption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(28)]
-        object ViewerPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscLocalizations ViewerPaneCaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(29)]
         int ViewerPaneDocking { get; [param: In] set; }
@@ -4394,7 +4464,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscValidationFormClass
     {
         [DispId(1)]
-        public virtual extern int ActiveTabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int ActiveTabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool ButtonNameExists([In, MarshalAs(UnmanagedType.BStr)] string NewValue);
@@ -4412,10 +4482,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern void CreateDefaultLayout2();
 
         [DispId(7)]
-        public virtual extern object DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultFieldFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(8)]
-        public virtual extern object DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string DefaultLabelFontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(9)]
         public virtual extern bool DetailedFieldStatus { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4439,7 +4509,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string SelectionPaneCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(16)]
-        public virtual extern object SelectionPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscLocalizations SelectionPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(17)]
         public virtual extern int SelectionPaneDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4448,7 +4518,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool SelectionPaneVisible { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(19)]
-        public virtual extern object SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern CscFolderFieldsValidationSeparatorStyle SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(20)]
         public virtual extern bool ShowTabHeaderFieldDetails { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4475,7 +4545,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string ViewerPaneCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(28)]
-        public virtual extern object ViewerPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscLocalizations ViewerPaneCaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(29)]
         public virtual extern int ViewerPaneDocking { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4542,6 +4612,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(19)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations TextLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationGroupClass
@@ -4602,6 +4675,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(19)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations TextLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationGroups
@@ -4681,6 +4757,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations TextLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationLabelClass
@@ -4720,6 +4799,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(12)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations TextLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationLabels
@@ -5054,7 +5136,7 @@ namespace Galtarix.Cascade.Project
         int RightGap { get; [param: In] set; }
 
         [DispId(10)]
-        int TabIndex { get; }
+        int TabIndex { get; [param: In] set; }
 
         [DispId(11)]
         string TableModelName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -5073,6 +5155,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(16)]
         int Width { get; [param: In] set; }
+
+        [DispId(40)]
+        CscLocalizations CaptionLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscValidationTableClass
@@ -5105,7 +5190,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern int RightGap { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(10)]
-        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int TabIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(11)]
         public virtual extern string TableModelName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -5124,6 +5209,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(16)]
         public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(40)]
+        public virtual extern CscLocalizations CaptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscValidationTableColumn
@@ -5292,6 +5380,9 @@ namespace Galtarix.Cascade.Project
         [DispId(6)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscValidationViewer ItemByIndex([In] int Index);
+
+        [DispId(40)]
+        bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial class CscValidationViewersClass
@@ -5302,6 +5393,10 @@ namespace Galtarix.Cascade.Project
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscValidationViewer ItemByIndex([In] int Index);
+
+        [DispId(40)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial interface ICscVerificationField

@@ -22,6 +22,14 @@ namespace Infragistics.Win
 
         public Color BorderColor { get; set; } = Color.Empty;
 
+        public Color BackColorDisabled { get; set; } = Color.Empty;
+
+        /// <summary>Back to no back colour of its own.</summary>
+        public void ResetBackColor()
+        {
+            BackColor = Color.Empty;
+        }
+
         public Color BorderColor2 { get; set; } = Color.Empty;
 
         public Color BorderColor3DBase { get; set; } = Color.Empty;
@@ -81,9 +89,7 @@ namespace Infragistics.Win
 
         public TextTrimming TextTrimming { get; set; }
 
-        /// <summary>Kept as set: the back colours of a disabled control.</summary>
-        public Color BackColorDisabled { get; set; } = Color.Empty;
-
+        /// <summary>Kept as set: the second back colour of a disabled control.</summary>
         public Color BackColorDisabled2 { get; set; } = Color.Empty;
 
         /// <summary>Kept as set; the control's own Cursor is what WinForms shows.</summary>

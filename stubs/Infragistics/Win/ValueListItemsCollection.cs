@@ -56,6 +56,12 @@ namespace Infragistics.Win
             ValueList.OnItemChanged();
         }
 
+        public void Remove(ValueListItem item)
+        {
+            items.Remove(item);
+            ValueList.OnItemChanged();
+        }
+
         public void Clear()
         {
             foreach (ValueListItem item in items)
@@ -87,6 +93,20 @@ namespace Infragistics.Win
             List<ValueListItem> sorted = order.ToList();
             items.Clear();
             items.AddRange(sorted);
+        }
+
+        /// <summary>The position of an entry in the list, -1 for none.</summary>
+        public int IndexOf(ValueListItem item)
+        {
+            for (int i = 0; i < Count; i++)
+            {
+                if (ReferenceEquals(this[i], item))
+                {
+                    return i;
+                }
+            }
+
+            return -1;
         }
     }
 }

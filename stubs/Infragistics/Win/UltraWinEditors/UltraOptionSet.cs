@@ -87,9 +87,6 @@ namespace Infragistics.Win.UltraWinEditors
 
         public int TextIndentation { get; set; }
 
-        /// <summary>Kept as set: where the first item stands.</summary>
-        public Point ItemOrigin { get; set; }
-
         public int ItemSpacingHorizontal { get; set; }
 
         public DefaultableBoolean UseFlatMode { get; set; }
@@ -169,5 +166,11 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>Kept as set: the look of the option glyphs.</summary>
+        public object GlyphInfo { get; set; }
+
+        /// <summary>Kept as set: where the first option starts.</summary>
+        public System.Drawing.Point ItemOrigin { get; set; }
     }
 }

@@ -46,6 +46,9 @@ namespace Infragistics.Win.UltraWinGrid
 
         public int MaxRowScrollRegions { get; set; }
 
+        /// <summary>How the grid shows the room below its last row; kept as set.</summary>
+        public EmptyRowSettings EmptyRowSettings { get; } = new EmptyRowSettings();
+
         public UltraGridOverride Override { get; }
 
         public ScrollBounds ScrollBounds { get; set; }
@@ -53,5 +56,7 @@ namespace Infragistics.Win.UltraWinGrid
         public ScrollStyle ScrollStyle { get; set; }
 
         public ViewStyle ViewStyle { get; set; }
+
+        public GroupByBox GroupByBox { get; } = new GroupByBox();
     }
 }

@@ -1,7 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinTabControl.UltraTabControl: tabs shown as a row of plain WinForms
 // buttons along the top, one per visible tab, above a page area where the selected tab's page fills the
 // rest; the other pages are hidden. Clicking a tab's button, or setting SelectedTab, selects it and raises
-// SelectedTabChanged. The first visible tab is selected when none is (or the selected one is hidden or
+// SelectedTabChanged, unless a handler of SelectedTabChanging cancels. The first visible tab is selected when none is (or the selected one is hidden or
 // removed).
 using System.ComponentModel;
 using System.Drawing;
@@ -22,6 +22,20 @@ namespace Infragistics.Win.UltraWinTabControl
 
         public event SelectedTabChangedEventHandler SelectedTabChanged;
 
+        public event UIElementEventHandler MouseEnterElement;
+
+        public event UIElementEventHandler MouseLeaveElement;
+
+        public event SelectedTabChangingEventHandler SelectedTabChanging;
+
+        public NavigationStyle NavigationStyle { get; set; }
+
+        /// <summary>The room around a tab's page; kept as set.</summary>
+        public Margins TabPageMargins { get; } = new Margins();
+
+        /// <summary>The images of the tabs; kept as set.</summary>
+        public ImageList ImageList { get; set; }
+
         public UltraTabsCollection Tabs { get; }
 
         public UltraTabSharedControlsPage SharedControlsPage { get; set; }
@@ -29,6 +43,16 @@ namespace Infragistics.Win.UltraWinTabControl
         public DefaultableBoolean ShowTabListButton { get; set; }
 
         public UltraWinTabs.TabOrientation TabOrientation { get; set; }
+
+        /// <summary>Kept as set: the tab buttons here show their text horizontally.</summary>
+        public UltraWinTabs.TextOrientation TextOrientation { get; set; }
+
+        /// <summary>The selected tab (a tab control's active tab is its selected one).</summary>
+        public UltraTab ActiveTab
+        {
+            get { return SelectedTab; }
+            set { SelectedTab = value; }
+        }
 
         public ViewStyle ViewStyle { get; set; }
 
@@ -46,6 +70,13 @@ namespace Infragistics.Win.UltraWinTabControl
                 if (ReferenceEquals(value, selectedTab))
                 {
                     return;
+                }
+
+                if (value != null && SelectedTabChanging != null)
+                {
+                    var changing = new SelectedTabChangingEventArgs(value);
+                    SelectedTabChanging(this, changing);
+                    if (changing.Cancel) return;
                 }
 
                 UltraTab previous = selectedTab;
@@ -121,6 +152,10 @@ namespace Infragistics.Win.UltraWinTabControl
                 var button = new Button { Text = tab.Text, AutoSize = true, Enabled = tab.Enabled, FlatStyle = FlatStyle.Flat };
                 button.FlatAppearance.BorderSize = tab == selectedTab ? 2 : 0;
                 button.Click += (sender, e) => SelectedTab = shown;
+                // The pointer over a tab's header is over its tab item element; a click there is the tab control's.
+                button.MouseEnter += (sender, e) => MouseEnterElement?.Invoke(this, new UIElementEventArgs(new UltraWinTabs.TabItemUIElement(shown)));
+                button.MouseLeave += (sender, e) => MouseLeaveElement?.Invoke(this, new UIElementEventArgs(new UltraWinTabs.TabItemUIElement(shown)));
+                button.MouseUp += (sender, e) => OnMouseClick(e);
                 header.Controls.Add(button);
             }
 

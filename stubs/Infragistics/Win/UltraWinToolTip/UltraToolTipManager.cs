@@ -30,6 +30,41 @@ namespace Infragistics.Win.UltraWinToolTip
             set { toolTip.IsBalloon = value == ToolTipDisplayStyle.BalloonTip; }
         }
 
+        /// <summary>A disabled manager shows no tips.</summary>
+        public bool Enabled
+        {
+            get { return toolTip.Active; }
+            set { toolTip.Active = value; }
+        }
+
+        public int AutoPopDelay
+        {
+            get { return toolTip.AutoPopDelay; }
+            set { toolTip.AutoPopDelay = value; }
+        }
+
+        public int InitialDelay
+        {
+            get { return toolTip.InitialDelay; }
+            set { toolTip.InitialDelay = value; }
+        }
+
+        public Appearance ToolTipTitleAppearance { get; set; } = new Appearance();
+
+        /// <summary>Shows a control's tip at once, at a point of the screen.</summary>
+        public void ShowToolTip(Control control, bool autoHide, System.Drawing.Point location)
+        {
+            UltraToolTipInfo info;
+            if (!infos.TryGetValue(control, out info) || info == null) return;
+            toolTip.ToolTipTitle = info.ToolTipTitle ?? string.Empty;
+            toolTip.Show(info.ShownText, control, control.PointToClient(location));
+        }
+
+        public void HideToolTip()
+        {
+            foreach (Control control in infos.Keys) toolTip.Hide(control);
+        }
+
         public void SetUltraToolTip(Control control, UltraToolTipInfo toolTipInfo)
         {
             infos[control] = toolTipInfo;
@@ -55,5 +90,8 @@ namespace Infragistics.Win.UltraWinToolTip
 
             base.Dispose(disposing);
         }
+
+        /// <summary>Kept as set: how the tool tip texts are read (formatted or plain).</summary>
+        public ToolTipTextStyle ToolTipTextStyle { get; set; }
     }
 }

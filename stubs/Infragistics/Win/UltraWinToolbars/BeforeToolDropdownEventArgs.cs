@@ -1,17 +1,13 @@
-// Stand-in for Infragistics.Win.UltraWinToolbars.BeforeToolDropdownEventArgs: raised before a popup menu tool drops
-// down; a handler may cancel.
-using System.ComponentModel;
+// Stand-in for Infragistics.Win.UltraWinToolbars.BeforeToolDropdownEventArgs: the tool whose menu is about to drop down.
+using System;
 
 namespace Infragistics.Win.UltraWinToolbars
 {
-    public class BeforeToolDropdownEventArgs : CancelEventArgs
+    public class BeforeToolDropdownEventArgs : ToolEventArgs
     {
-        public BeforeToolDropdownEventArgs(ToolBase tool)
+        public BeforeToolDropdownEventArgs(ToolBase tool) : base(tool)
         {
-            Tool = tool;
         }
-
-        public ToolBase Tool { get; private set; }
     }
 
     public delegate void BeforeToolDropdownEventHandler(object sender, BeforeToolDropdownEventArgs e);

@@ -31,10 +31,18 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public ToolbarSettings Settings { get; }
 
+        /// <summary>A hidden toolbar is not shown in its dock area.</summary>
+        public bool Visible { get; set; } = true;
+
         /// <summary>The toolbar's caption.</summary>
         public string Text { get; set; } = string.Empty;
 
         /// <summary>True for the form's menu bar.</summary>
         public bool IsMainMenuBar { get; set; }
+
+        /// <summary>Kept as set: where and how large the toolbar is when it floats.</summary>
+        public System.Drawing.Point FloatingLocation { get; set; }
+
+        public System.Drawing.Size FloatingSize { get; set; }
     }
 }
