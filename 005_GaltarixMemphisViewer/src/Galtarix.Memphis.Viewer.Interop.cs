@@ -40,7 +40,10 @@ namespace Galtarix.Memphis.Viewer
         MpsWidth = MPSFitToWidth,
         mpsZoomWidth = MPSFitToWidth,
         MpsFullHeight = MPSFitToHeight,
-        mpsZoomHeight = MPSFitToHeight
+        mpsZoomHeight = MPSFitToHeight,
+        mpsZoomModeFitPage = MPSBestFit,
+        linActualSize = MPSBestFit,
+        ZoomModeNone = MPSCustomZoom
     }
 
     /// <summary>

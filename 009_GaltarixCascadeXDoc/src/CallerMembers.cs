@@ -567,6 +567,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(9)]
         int TimeSpan { get; }
+
+        [DispId(10)]
+        ICscXFolderFieldStatistics XFolderFieldStatistics { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscUsrStatisticClass
@@ -579,6 +582,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(9)]
         public virtual extern int TimeSpan { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(10)]
+        public virtual extern ICscXFolderFieldStatistics XFolderFieldStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscUsrStatistics
@@ -3136,7 +3142,7 @@ namespace Galtarix.Cascade.XDoc
         int Index { get; }
 
         [DispId(4)]
-        object IsCell { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool IsCell { get; }
 
         [DispId(5)]
         int Left { get; [param: In] set; }
@@ -3145,7 +3151,7 @@ namespace Galtarix.Cascade.XDoc
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(7)]
-        object OwnerType { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscValidationItemOwnerType OwnerType { get; }
 
         [DispId(8)]
         int PageIndex { get; [param: In] set; }
@@ -3977,6 +3983,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         ICscXFolderFieldStatistic this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(2)]
+        void SetUserChanged([In, MarshalAs(UnmanagedType.BStr)] string FieldName, [In] bool newVal);
     }
 
     public partial interface ICscXFolderFields
@@ -3993,7 +4002,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(3)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        ICscXFolderField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+        CscXFolderField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(0)]
         CscXFolderField this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -4205,6 +4214,12 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(45)]
         void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(46)]
+        bool Verified { get; }
+
+        [DispId(47)]
+        string ErrorDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial class CscXDocumentClass
@@ -4214,6 +4229,12 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(45), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(46)]
+        public virtual extern bool Verified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(47)]
+        public virtual extern string ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscXFolder
@@ -4223,6 +4244,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(42)]
         void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(43)]
+        string ErrorDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial class CscXFolderClass
@@ -4232,5 +4256,8 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(42), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(43)]
+        public virtual extern string ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 }

@@ -1213,6 +1213,12 @@ namespace Galtarix.Cascade.Project
         [return: MarshalAs(UnmanagedType.Struct)]
         object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
+        [DispId(1012)]
+        bool ForceCapital { get; [param: In] set; }
+
+        [DispId(1013)]
+        CscVerificationMode VerificationMode { get; [param: In] set; }
+
         [DispId(1100)]
         CscLocalizations DisplayNameLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
@@ -1255,6 +1261,12 @@ namespace Galtarix.Cascade.Project
         [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1012)]
+        public virtual extern bool ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1013)]
+        public virtual extern CscVerificationMode VerificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1100)]
         public virtual extern CscLocalizations DisplayNameLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1469,7 +1481,7 @@ namespace Galtarix.Cascade.Project
         string FieldFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
-        object ForceCapital { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        bool ForceCapital { get; [param: In] set; }
 
         [DispId(8)]
         string GroupName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -1511,7 +1523,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string FieldFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
-        public virtual extern object ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern bool ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(8)]
         public virtual extern string GroupName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -1699,7 +1711,7 @@ namespace Galtarix.Cascade.Project
         CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(6)]
-        object Labels { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscVerificationLabels Labels { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(7)]
         void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
@@ -1737,7 +1749,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(6)]
-        public virtual extern object Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscVerificationLabels Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
@@ -2817,6 +2829,12 @@ namespace Galtarix.Cascade.Project
         [DispId(422)]
         bool WebBasedVerificationEnabled { get; }
 
+        [DispId(1104)]
+        CscScriptExecutionMode ScriptExecutionMode { get; }
+
+        [DispId(1105)]
+        bool AllowScriptDebugging { get; [param: In] set; }
+
         [DispId(400)]
         string ActiveLanguage { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
@@ -3042,6 +3060,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(422)]
         public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1104)]
+        public virtual extern CscScriptExecutionMode ScriptExecutionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1105)]
+        public virtual extern bool AllowScriptDebugging { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(400)]
         public virtual extern string ActiveLanguage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -5391,7 +5415,7 @@ namespace Galtarix.Cascade.Project
         string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
-        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string FontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(4)]
         int Height { get; }
@@ -5421,7 +5445,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
-        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(4)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -5462,6 +5486,26 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscVerificationField ItemByIndex([In] int Index);
     }
 
+    public partial interface ICscVerificationLabels
+    {
+        [DispId(1)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscVerificationLabel ItemByIndex([In] int Index);
+    }
+
+    public partial class CscVerificationLabelsClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscVerificationLabel ItemByIndex([In] int Index);
+    }
+
     public partial interface ICscVerificationForm
     {
         [DispId(1)]
@@ -5476,7 +5520,7 @@ namespace Galtarix.Cascade.Project
         CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(4)]
-        object Labels { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscVerificationLabels Labels { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(5)]
         void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
@@ -5494,7 +5538,7 @@ namespace Galtarix.Cascade.Project
         void ScriptFireFieldGotFocus([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
 
         [DispId(10)]
-        object SeparatorStyle { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscFolderFieldsValidationSeparatorStyle SeparatorStyle { get; }
     }
 
     public partial class CscVerificationFormClass
@@ -5511,7 +5555,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(4)]
-        public virtual extern object Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscVerificationLabels Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
@@ -5529,7 +5573,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern void ScriptFireFieldGotFocus([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
 
         [DispId(10)]
-        public virtual extern object SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscFolderFieldsValidationSeparatorStyle SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscVerificationLabel
@@ -5538,7 +5582,7 @@ namespace Galtarix.Cascade.Project
         int Anchoring { get; }
 
         [DispId(2)]
-        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string FontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
         int Height { get; }
@@ -5565,7 +5609,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }

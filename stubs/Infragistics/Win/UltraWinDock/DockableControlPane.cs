@@ -53,6 +53,12 @@ namespace Infragistics.Win.UltraWinDock
             if (area == null) return;
             area.Dock = side == DockedSide.Left ? DockStyle.Left : side == DockedSide.Right ? DockStyle.Right : side == DockedSide.Top ? DockStyle.Top : DockStyle.Bottom;
             if (DockAreaPane != null) DockAreaPane.DockedLocation = (DockedLocation)((int)side + 1);
+            (area as WindowDockingArea)?.Owner?.OnAfterDockChange(this);
+        }
+
+        public override bool IsVisible
+        {
+            get { return !Closed; }
         }
 
         /// <summary>The dockable window that holds the control (the control itself when it stands alone).</summary>

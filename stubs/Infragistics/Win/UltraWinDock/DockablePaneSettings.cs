@@ -30,5 +30,7 @@ namespace Infragistics.Win.UltraWinDock
         public DefaultableBoolean AllowResize { get; set; }
 
         public PaneDoubleClickAction DoubleClickAction { get; set; }
+
+        public DefaultableBoolean ShowCaption { get; set; }
     }
 }

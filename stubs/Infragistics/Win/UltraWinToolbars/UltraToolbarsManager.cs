@@ -189,6 +189,12 @@ namespace Infragistics.Win.UltraWinToolbars
         }
 
         /// <summary>Drops down the menu of the popup menu tool of a key at a point of the screen.</summary>
+        /// <summary>Drops down the menu of the popup menu tool of a key at the mouse, over a control of another window.</summary>
+        public void ShowPopup(string key, Control owner)
+        {
+            ShowPopup(key, Control.MousePosition, owner);
+        }
+
         public void ShowPopup(string key, System.Drawing.Point location)
         {
             ShowPopup(key, location, null);

@@ -1,0 +1,114 @@
+// Stand-in for the engine's verification: a document's fields and a folder's fields are the verification items that
+// the verification form shows (ICscXDocVerificationItem); a class (a folder definition) marks the field it is told is
+// verified (FieldVerified), and a document is verified when all its fields are; a document fits a project whose class
+// it has.
+using System.Linq;
+using Galtarix.Cascade.XDoc;
+
+namespace Galtarix.Cascade.Engine
+{
+    internal partial class CscXDocFieldClass : ICscXDocVerificationItem
+    {
+        CscValidationItemOwnerType ICscXDocVerificationItem.OwnerType => CscValidationItemOwnerType.CscValidationItemOwnerTypeXDoc;
+
+        bool ICscXDocVerificationItem.IsCell => false;
+
+        string ICscXDocVerificationItem.ErrorDescription => Get<string>("ErrorDescription") ?? string.Empty;
+
+        /// <summary>The text as validation left it: the field's text until verification confirms a keyed one.</summary>
+        string ICscXDocVerificationItem.ValidatedText => Values.ContainsKey("ValidatedText") ? Get<string>("ValidatedText") : Text;
+
+        bool ICscXDocVerificationItem.Verified
+        {
+            get { return Verified; }
+            set { Set("Verified", value); }
+        }
+    }
+
+    internal partial class CscXFolderFieldClass : ICscXDocVerificationItem
+    {
+        CscValidationItemOwnerType ICscXDocVerificationItem.OwnerType => CscValidationItemOwnerType.CscValidationItemOwnerTypeXFolder;
+
+        bool ICscXDocVerificationItem.IsCell => false;
+
+        int ICscXDocVerificationItem.Index => Get<int>("Index");
+
+        string ICscXDocVerificationItem.ValidatedText => Values.ContainsKey("ValidatedText") ? Get<string>("ValidatedText") : Text;
+    }
+
+    internal partial class CscXDocumentClass
+    {
+        /// <summary>Verified when every field of the document is (a document without fields: as set).</summary>
+        public override bool Verified
+        {
+            get
+            {
+                var fields = ((CscXDocFieldsClass)Fields).Items.Cast<CscXDocFieldClass>().ToList();
+                return fields.Count == 0 ? base.Verified : fields.All(item => item.Verified);
+            }
+        }
+    }
+
+    internal partial class CscClassClass
+    {
+        /// <summary>
+        /// The class's verification form, which no form designer laid out here: for each field of the class that
+        /// verification shows (all but those not shown), a label with its name and the field's box beside it, one
+        /// under another. CreateVerificationForm makes it again from the fields as they are.
+        /// </summary>
+        public override Galtarix.Cascade.Project.CscVerificationForm VerificationForm =>
+            Child<Galtarix.Cascade.Project.CscVerificationForm>("VerificationForm", NewVerificationForm);
+
+        public override void CreateVerificationForm()
+        {
+            Values.Remove("VerificationForm");
+        }
+
+        private object NewVerificationForm()
+        {
+            const string font = "Microsoft Sans Serif;825;0;0;0;0";
+            var form = new CscVerificationFormClass();
+            var labels = (CscVerificationLabelsClass)form.Labels;
+            var boxes = (CscVerificationFieldsClass)form.Fields;
+            int top = 10;
+            foreach (var def in ((CscFieldDefsClass)Fields).Items.OfType<CscFieldDefClass>())
+            {
+                if (def.VerificationMode == Galtarix.Cascade.Project.CscVerificationMode.CscNotShown) continue;
+                var label = new CscVerificationLabelClass();
+                foreach (var value in new (string, object)[] { ("Name", def.Name), ("Text", def.Name), ("Left", 10), ("Top", top + 3), ("Width", 110), ("Height", 20), ("Anchoring", 5), ("FontDesc", font) })
+                    label.Values[value.Item1] = value.Item2;
+                labels.AddItem(label, -1);
+                var box = new CscVerificationFieldClass();
+                foreach (var value in new (string, object)[] { ("FieldName", def.Name), ("Left", 125), ("Top", top), ("Width", 220), ("Height", 21), ("Anchoring", 5), ("FontDesc", font), ("VerificationMode", def.VerificationMode) })
+                    box.Values[value.Item1] = value.Item2;
+                boxes.AddItem(box, -1);
+                top += 30;
+            }
+            return form;
+        }
+
+        public override void FieldVerified(CscXDocument pXDoc, int FieldIndex)
+        {
+            var field = As<CscXDocFieldClass>(As<CscXDocumentClass>(pXDoc).Fields.get_ItemByIndex(FieldIndex));
+            field.Values["Verified"] = true;
+        }
+    }
+
+    internal partial class CscProjectClass
+    {
+        /// <summary>A document fits the project when it has no class yet or a class of the project.</summary>
+        public override bool IsDocumentValidForThisProject(CscXDocument pXDoc, bool bClearInvalidData)
+        {
+            string extractionClass = pXDoc.ExtractionClass;
+            return string.IsNullOrEmpty(extractionClass) || get_ClassByName(extractionClass) != null;
+        }
+    }
+
+    internal partial class CscFolderDefClass
+    {
+        public override void FieldVerified(CscXFolder pXFolder, int FieldIndex)
+        {
+            As<CscXFolderFieldClass>(As<CscXFolderClass>(pXFolder).Fields.ItemByIndex(FieldIndex)).Verified = true;
+        }
+    }
+}
