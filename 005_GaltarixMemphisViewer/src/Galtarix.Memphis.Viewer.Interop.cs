@@ -27,7 +27,8 @@ namespace Galtarix.Memphis.Viewer
         MPSCustomZoom,
         // Further names that callers use.
         MPS_ZOOM_FIT_VIEW = MPSBestFit,
-        MPS_ZOOM_FIXED = MPSCustomZoom
+        MPS_ZOOM_FIXED = MPSCustomZoom,
+        mpsZoomNone = MPSCustomZoom
     }
 
     /// <summary>

@@ -181,4 +181,8 @@ Public Enum eDisplayMode
     edmRows = DisplayModeTableRows
     edmCells = DisplayModeTableCells
     edmColumns = DisplayModeTableColumns
+    ' The names the table locator's training sets them by: the document, the master item, the table found.
+    DM_OCR = DisplayModeTraining
+    DM_MASTERITEM = DisplayModeMasterItem
+    DM_BOUNDING_BOXES = DisplayModeTableTestResults
 End Enum

@@ -2244,12 +2244,18 @@ namespace Galtarix.Cascade.Project
     {
         [DispId(3)]
         int Count { get; }
+
+        [DispId(0)]
+        CscLocatorFieldInfo this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscLocatorFieldInfosClass
     {
         [DispId(3)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscLocatorFieldInfo this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscLocatorRegion

@@ -15,7 +15,7 @@ Partial Class dlgLocTable
     Private components As System.ComponentModel.IContainer
     Friend WithEvents CtlAdvanced1 As Galtarix.Locator.Table.ctlAdvanced
     Friend WithEvents CtlSettings1 As Galtarix.Locator.Table.ctlSettings
-    Friend WithEvents CtlTable1 As Galtarix.Locator.Table.ctlTable
+    Friend WithEvents CtlTable1 As Galtarix.Locator.ctlTable
     Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
     Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents UltraTabPageControl3 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
@@ -55,7 +55,7 @@ Partial Class dlgLocTable
     Friend WithEvents btn2 As Infragistics.Win.Misc.UltraButton
     Friend WithEvents UltraTabPageControl2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents UltraTabPageControl6 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents CtlKnowledgeBase1 As Galtarix.Locator.Table.ctlKnowledgeBase
+    Friend WithEvents CtlKnowledgeBase1 As Galtarix.Locator.ctlKnowledgeBase
     Friend WithEvents TestButtons As TestButtons
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -101,15 +101,15 @@ Partial Class dlgLocTable
         Me.UltraTabPageControl2 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
         Me.CtlAdvanced1 = New Galtarix.Locator.Table.ctlAdvanced
         Me.UltraTabPageControl6 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-        Me.CtlKnowledgeBase1 = New Galtarix.Locator.Table.ctlKnowledgeBase
+        Me.CtlKnowledgeBase1 = New Galtarix.Locator.ctlKnowledgeBase
         Me.UltraTabPageControl3 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-        Me.CtlTable1 = New Galtarix.Locator.Table.ctlTable
+        Me.CtlTable1 = New Galtarix.Locator.ctlTable
         Me.tabLocTable = New Infragistics.Win.UltraWinTabControl.UltraTabControl
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
         Me.dlgLocTable_Fill_Panel = New System.Windows.Forms.Panel
         Me.PanelDebug = New System.Windows.Forms.Panel
         Me.RichTextBox1 = New System.Windows.Forms.RichTextBox
-        Me.TestButtons = New Galtarix.Locator.Table.TestButtons
+        Me.TestButtons = New Galtarix.Locator.TestButtons
         Me._dlgLocTable_Toolbars_Dock_Area_Left = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
         Me.UltraToolbarsManager1 = New Infragistics.Win.UltraWinToolbars.UltraToolbarsManager(Me.components)
         Me._dlgLocTable_Toolbars_Dock_Area_Right = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea

@@ -20,7 +20,7 @@ Partial Public Class dlgLocTable
     Private m_oClass As CscClass
     Private m_oProj As CscProject
     Private m_oDocNode As CscDocNode
-    Private m_oViewer As Galtarix.Shared.IDocumentViewer
+    Private m_oViewer As Galtarix.Locator.IDocumentViewer
     Private WithEvents m_oDocViewer As Galtarix.Shared.IDocViewer
     Private WithEvents m_TableViewer As frmTableView
     Private m_ViewerProps As IDocumentViewerProperties
@@ -63,14 +63,16 @@ Partial Public Class dlgLocTable
     Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
     Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
     Public Event Modified() Implements ILocatorDialog.Modified
-    Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+    Public Event ShowFormatter(ByVal formatterName As String) Implements ILocatorDialog.ShowFormatter
+    Public Event SubfieldsChanged(ByVal oldSubfieldName As String, ByVal newSubfieldName As String) Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldDeleted(ByVal subfieldName As String) Implements ILocatorDialog.SubfieldDeleted
     Public Event ShowHelp(ByVal topicId As Integer) Implements ILocatorDialog.ShowHelp
 
     Public Sub SaveChanges() Implements ILocatorDialog.SaveChanges
         ' Changes will be saved in the Cells and MasterItem tabs
     End Sub
 
-    Public ReadOnly Property IsDebug() As Boolean Implements ILocatorDialog.IsDebug
+    Public ReadOnly Property IsDebug() As Boolean
         Get
             Return m_bDebug
         End Get
@@ -84,7 +86,7 @@ Partial Public Class dlgLocTable
     ''' m_oXDoc is cleared first, so a node without an XDoc representation leaves no stale document
     ''' for Test or DoHighlight.
     ''' </summary>
-    Public Sub SetDocNode(ByVal oDocNode As CscDocNode, ByVal IsDesign As Boolean, ByVal bTextEditable As Boolean) Implements ILocatorDialog.SetDocNode
+    Public Sub SetDocNode(ByVal oDocNode As CscDocNode, ByVal IsDesign As Boolean, ByVal bTextEditable As Boolean)
 
         m_oXDoc = Nothing
         m_oDocNode = oDocNode
@@ -185,8 +187,9 @@ Partial Public Class dlgLocTable
     ''' </summary>
     Public Sub Start(ByVal cscProject As Galtarix.Cascade.Project.CscProject,
                      ByVal cscClass As Galtarix.Cascade.Project.CscClass,
+                     ByVal regionNames As List(Of String),
                      ByVal cscLocatorDef As Galtarix.Cascade.Project.CscLocatorDef,
-                     ByVal documentViewer As Galtarix.Shared.IDocumentViewer,
+                     ByVal documentViewer As Galtarix.Locator.IDocumentViewer,
                      ByVal extTrainingSet As Galtarix.Transformation.IDocumentSetReadOnly) Implements Galtarix.Locator.ILocatorDialog.Start
 
         m_bDuringLoad = True
@@ -315,7 +318,7 @@ Partial Public Class dlgLocTable
     ''' Trains the first trainable table locator of the class, which need not be oLocDef. If there
     ''' is none, the dialog is never shown.
     ''' </summary>
-    Public Sub StartTraining(ByVal oTableModel As CscTableModel, ByVal cscClass As Galtarix.Cascade.Project.CscClass, ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oProj As CscProject, ByVal oMasterItem As CscXDocTableLineItemTemplate, ByVal oLocDef As CscLocatorDef, ByVal DlgX As Integer, ByVal DlgY As Integer, ByVal oParent As System.Windows.Forms.Form, ByVal oDocViewer As Galtarix.Shared.IDocViewer) Implements ILocatorDialog.StartTraining
+    Public Sub StartTraining(ByVal oTableModel As CscTableModel, ByVal cscClass As Galtarix.Cascade.Project.CscClass, ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oProj As CscProject, ByVal oMasterItem As CscXDocTableLineItemTemplate, ByVal oLocDef As CscLocatorDef, ByVal DlgX As Integer, ByVal DlgY As Integer, ByVal oParent As System.Windows.Forms.Form, ByVal oDocViewer As Galtarix.Shared.IDocViewer)
 
         m_bDuringLoad = True
         m_oMasterItem = oMasterItem
@@ -384,7 +387,7 @@ Partial Public Class dlgLocTable
         If m_bTraining Then
             Return m_oXDoc
         Else
-            Return m_oProj.GetSampleDoc2(m_oClass.Name, ICscDocNodeX.eFileType.cscXdocFile, "Table_")
+            Return m_oProj.GetSampleDoc2(m_oClass.Name, 0, "Table_")
         End If
     End Function
 
@@ -534,7 +537,7 @@ Partial Public Class dlgLocTable
                 CtlTable1.SetShowExtractionInfo(True)
                 CtlTable1.SetTableDefSettingsAutomatic(m_oTableLoc.TableDefSettings.Mode <> CscTableMode.eManual)
                 CtlTable1.SetTableModelName(m_oTableLoc.TableDefSettings.TableModelName)
-                CtlTable1.Display(CType(m_TableViewer, Galtarix.Shared.IDocumentViewer), m_oXDoc.Locators.ItemByName(m_oLocatorDef.Name), m_oProj)
+                CtlTable1.Display(CType(m_TableViewer, Galtarix.Locator.IDocumentViewer), m_oXDoc.Locators.ItemByName(m_oLocatorDef.Name), m_oProj)
             Else
                 RichTextBox1.Text = ""
             End If
@@ -706,7 +709,7 @@ Partial Public Class dlgLocTable
         End If
     End Sub
 
-    Private Sub dlgLocTable_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub dlgLocTable_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         ' The designer places PanelColors inside the Settings tab page. Reparenting puts it beside
         ' PanelDebug so SwitchDebugMode can lay them out side by side.
         PanelColors.Parent = PanelDebug.Parent
@@ -870,31 +873,31 @@ Partial Public Class dlgLocTable
     ''' <summary>
     ''' The debug buttons 1 to 5 run Test with the algorithm of the same number.
     ''' </summary>
-    Private Sub btn1_Click(sender As Object, e As EventArgs) Handles btn1.Click
+    Private Sub btn1_Click(sender As Object, e As System.EventArgs) Handles btn1.Click
         If Test(1, TestButtons.GetTestExecutionMode()) Then
             tabLocTable.SelectedTab = tabLocTable.Tabs.Item("Test Results")
         End If
     End Sub
 
-    Private Sub btn2_Click(sender As Object, e As EventArgs) Handles btn2.Click
+    Private Sub btn2_Click(sender As Object, e As System.EventArgs) Handles btn2.Click
         If Test(2, TestButtons.GetTestExecutionMode()) Then
             tabLocTable.SelectedTab = tabLocTable.Tabs.Item("Test Results")
         End If
     End Sub
 
-    Private Sub btn3_Click(sender As Object, e As EventArgs) Handles btn3.Click
+    Private Sub btn3_Click(sender As Object, e As System.EventArgs) Handles btn3.Click
         If Test(3, TestButtons.GetTestExecutionMode()) Then
             tabLocTable.SelectedTab = tabLocTable.Tabs.Item("Test Results")
         End If
     End Sub
 
-    Private Sub btn4_Click(sender As Object, e As EventArgs) Handles btn4.Click
+    Private Sub btn4_Click(sender As Object, e As System.EventArgs) Handles btn4.Click
         If Test(4, TestButtons.GetTestExecutionMode()) Then
             tabLocTable.SelectedTab = tabLocTable.Tabs.Item("Test Results")
         End If
     End Sub
 
-    Private Sub btn5_Click(sender As Object, e As EventArgs) Handles btn5.Click
+    Private Sub btn5_Click(sender As Object, e As System.EventArgs) Handles btn5.Click
         If Test(5, TestButtons.GetTestExecutionMode()) Then
             tabLocTable.SelectedTab = tabLocTable.Tabs.Item("Test Results")
         End If

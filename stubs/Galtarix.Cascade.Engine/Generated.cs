@@ -1614,9 +1614,11 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscLocatorFieldInfosClass.</summary>
     internal partial class CscLocatorFieldInfosClass : CscLocatorFieldInfosClassBase { }
 
-    internal abstract class CscLocatorFieldInfosClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscLocatorFieldInfos, global::Galtarix.Cascade.Project.CscLocatorFieldInfos
+    internal abstract class CscLocatorFieldInfosClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscLocatorFieldInfos, global::Galtarix.Cascade.Project.CscLocatorFieldInfos
     {
+        protected override object NewItem() => new CscLocatorFieldInfoClass();
         public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscLocatorFieldInfo this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscLocatorFieldInfo>("Item", new object[] { Index }); } }
         public virtual global::Galtarix.Cascade.Project.CscLocatorFieldInfo get_ItemByLocatorFieldName(string LocatorFieldName) { var args = new object[] { LocatorFieldName }; var result = Call<global::Galtarix.Cascade.Project.CscLocatorFieldInfo>("get_ItemByLocatorFieldName", args); return result; }
         public global::Galtarix.Cascade.Project.CscLocatorFieldInfo ItemByLocatorFieldName(string LocatorFieldName) => get_ItemByLocatorFieldName(LocatorFieldName);
     }
@@ -1960,6 +1962,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int DefaultClassId { get { return Get<int>("DefaultClassId"); } }
         public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } }
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
+        public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
         public virtual bool ValidateAfterBatchRestructuring { get { return Get<bool>("ValidateAfterBatchRestructuring"); } set { Set("ValidateAfterBatchRestructuring", value); } }
         public virtual global::Galtarix.Cascade.Project.CscXDocRadanHelper XDocRadanHelper { get { return Child<global::Galtarix.Cascade.Project.CscXDocRadanHelper>("XDocRadanHelper", () => new CscXDocRadanHelperClass()); } }
         public virtual string Description { get { return Get<string>("Description"); } }
@@ -1967,7 +1970,6 @@ namespace Galtarix.Cascade.Engine
         public virtual bool WebBasedCorrectionEnabled { get { return Get<bool>("WebBasedCorrectionEnabled"); } }
         public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } }
         public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } }
-        public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }

@@ -1,5 +1,6 @@
 // Stand-in for the native engine's table locator type library wrapper (Galtarix.Cascade.TableLoc), which no
-// file of the suite holds: the table locator and its settings, with only the members that callers use. The
+// file of the suite holds: the table locator (a trainable locator with knowledge bases) and its settings, with only
+// the members that callers use. The
 // settings are kept as set; locating a table is the native engine's work, so TestLocate finds no table.
 namespace Galtarix.Cascade.TableLoc
 {
@@ -18,7 +19,7 @@ namespace Galtarix.Cascade.TableLoc
     }
 
     [ComImport, Guid("C2B9E157-4100-320E-827D-C42825B7C254"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscTableLocator : ICscExtractionMethod
+    public interface ICscTableLocator : ICscTrainableExtractionMethod
     {
         CscTableDefSettings TableDefSettings { get; }
         bool EnableTraining { get; set; }
@@ -37,7 +38,7 @@ namespace Galtarix.Cascade.TableLoc
     {
     }
 
-    public class CscTableLocatorClass : ExtractionMethod, CscTableLocator
+    public class CscTableLocatorClass : TrainableExtractionMethod, CscTableLocator
     {
         public CscTableLocatorClass() : base("CscTableLocator")
         {

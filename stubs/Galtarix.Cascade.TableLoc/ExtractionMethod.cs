@@ -1,10 +1,14 @@
 // Stand-in for the part of the native engine's locators that every locator type library shares: the
 // extraction method interface (Galtarix.Cascade.Project.ICscExtractionMethod) that a locator definition
 // holds. Built here, once: every locator stand-in (TableLoc, FormatLoc, AdvZoneLoc, StandardEvaluator, InvoiceLoc,
-// DBLoc, InvoiceEvaluator) derives from it and only says what differs from these plain answers.
+// DBLoc, InvoiceEvaluator) derives from it and only says what differs from these plain answers. Locate gives the
+// words of a document that the locator finds; the engine stand-in makes its results from them (the plain answer is
+// none: locating is the native engine's work).
 namespace Galtarix.Cascade.StandIn
 {
     using System;
+    using System.Collections.Generic;
+    using System.Linq;
     using Galtarix.Cascade.Project;
     using Galtarix.Cascade.XDoc;
 
@@ -27,7 +31,8 @@ namespace Galtarix.Cascade.StandIn
         public virtual bool CanEvaluate => false;
         public virtual string ConfigDll => string.Empty;
         public virtual string ConfigClass => string.Empty;
-        public virtual nint this[bool Valid] => IntPtr.Zero;
+        /// <summary>The handle of the icon that the locator's dialog shows: the system's application icon.</summary>
+        public virtual nint this[bool Valid] => System.Drawing.SystemIcons.Application.Handle;
         public virtual string TableModelName { get; set; } = string.Empty;
         public virtual bool IsDeprecated => false;
 
@@ -47,5 +52,8 @@ namespace Galtarix.Cascade.StandIn
         public virtual bool SupportCharacterInfo() => false;
         public virtual string GetSubTypeName() => string.Empty;
         public virtual bool SupportRules(int SubFieldIndex) => false;
+
+        /// <summary>The words of the document that the locator takes as its values, best first.</summary>
+        public virtual IEnumerable<CscXDocWord> Locate(CscXDocument document) => Enumerable.Empty<CscXDocWord>();
     }
 }

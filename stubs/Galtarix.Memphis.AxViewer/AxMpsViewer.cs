@@ -12,7 +12,7 @@ namespace Galtarix.Memphis.Viewer
     using Galtarix.Cascade.Image;
     using Galtarix.Memphis.AxViewer;
 
-    public class AxMpsViewer : Control
+    public class AxMpsViewer : Control, System.ComponentModel.ISupportInitialize
     {
         private const int AnnotationIconSize = 16;
         private const int HandleSize = 6;
@@ -76,6 +76,15 @@ namespace Galtarix.Memphis.Viewer
 
         /// <summary>The designer's saved ActiveX state; it is kept and has no effect here.</summary>
         public AxHost.State OcxState { get; set; }
+
+        /// <summary>The designer's initialization brackets (as an ActiveX host has them); nothing is deferred.</summary>
+        void System.ComponentModel.ISupportInitialize.BeginInit()
+        {
+        }
+
+        void System.ComponentModel.ISupportInitialize.EndInit()
+        {
+        }
         public ContainerControl ContainingControl { get; set; }
 
         public MpsSelectionZones Zones => zones;

@@ -12,6 +12,9 @@ namespace Infragistics.Win.Misc
 
         public bool SupportThemes { get; set; }
 
+        /// <summary>Kept as set; every border style draws as the GroupBox's frame.</summary>
+        public GroupBoxBorderStyle BorderStyle { get; set; }
+
         public Color BackColorInternal
         {
             get { return BackColor; }

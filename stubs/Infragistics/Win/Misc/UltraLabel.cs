@@ -31,6 +31,9 @@ namespace Infragistics.Win.Misc
             }
         }
 
+        /// <summary>The border drawn inside the label (kept as set).</summary>
+        public UIElementBorderStyle BorderStyleInner { get; set; }
+
         /// <summary>The label's own background colour (the Appearance's, when it sets one, is drawn over it).</summary>
         public Color BackColorInternal
         {

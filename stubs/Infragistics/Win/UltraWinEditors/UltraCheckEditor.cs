@@ -19,6 +19,12 @@ namespace Infragistics.Win.UltraWinEditors
             set { BackColor = value; }
         }
 
+        /// <summary>Kept as set; the check box draws as the platform's.</summary>
+        public DefaultableBoolean UseFlatMode { get; set; }
+
+        /// <summary>Kept as set; the check box draws as the platform's.</summary>
+        public DefaultableBoolean UseOsThemes { get; set; }
+
         void ISupportInitialize.BeginInit()
         {
         }

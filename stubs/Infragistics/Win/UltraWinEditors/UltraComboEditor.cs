@@ -32,6 +32,24 @@ namespace Infragistics.Win.UltraWinEditors
             set { base.SelectedItem = value; }
         }
 
+        /// <summary>The data value of the chosen entry; setting it chooses the entry with that value.</summary>
+        public object Value
+        {
+            get { return SelectedItem?.DataValue; }
+            set
+            {
+                foreach (ValueListItem item in Items)
+                {
+                    if (Equals(item.DataValue, value))
+                    {
+                        SelectedItem = item;
+                        return;
+                    }
+                }
+                SelectedIndex = -1;
+            }
+        }
+
         public ValueListSortStyle SortStyle
         {
             get { return ValueList.SortStyle; }

@@ -31,6 +31,9 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public ToolbarSettings Settings { get; }
 
+        /// <summary>A hidden toolbar is not shown in its dock area.</summary>
+        public bool Visible { get; set; } = true;
+
         /// <summary>The toolbar's caption.</summary>
         public string Text { get; set; } = string.Empty;
 

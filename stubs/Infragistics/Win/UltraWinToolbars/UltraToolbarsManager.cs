@@ -41,6 +41,9 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>The form or control whose dock areas show the toolbars.</summary>
         public Control DockWithinContainer { get; set; }
 
+        /// <summary>The base type of the container (kept as set).</summary>
+        public System.Type DockWithinContainerBaseType { get; set; }
+
         /// <summary>The manager's own tool of a key (the one whose SharedProps its instances show), or null.</summary>
         internal ToolBase RootTool(string key)
         {
