@@ -28,7 +28,11 @@ namespace Galtarix.Memphis.Viewer
         // Further names that callers use.
         MPS_ZOOM_FIT_VIEW = MPSBestFit,
         MPS_ZOOM_FIXED = MPSCustomZoom,
-        mpsZoomNone = MPSCustomZoom
+        mpsZoomNone = MPSCustomZoom,
+        MpsWidth = MPSFitToWidth,
+        mpsZoomWidth = MPSFitToWidth,
+        MpsFullHeight = MPSFitToHeight,
+        mpsZoomHeight = MPSFitToHeight
     }
 
     /// <summary>

@@ -77,7 +77,7 @@ namespace Galtarix.Memphis.Viewer
         /// <summary>The designer's saved ActiveX state; it is kept and has no effect here.</summary>
         public AxHost.State OcxState { get; set; }
 
-        /// <summary>The designer's initialization brackets (as an ActiveX host has them); nothing is deferred.</summary>
+        /// <summary>The designer's initialization brackets (an ActiveX control loads its state between them).</summary>
         void System.ComponentModel.ISupportInitialize.BeginInit()
         {
         }
