@@ -184,5 +184,48 @@ Public Enum eDisplayMode
     ' The names the table locator's training sets them by: the document, the master item, the table found.
     DM_OCR = DisplayModeTraining
     DM_MASTERITEM = DisplayModeMasterItem
-    DM_BOUNDING_BOXES = DisplayModeTableTestResults
+    DM_BOUNDING_BOXES = DisplayModeTableRows
+    ' The document editor's modes (120 ctlDocEditor, dlgEditDocument): field editing, the OCR results and keywords
+    ' of the fields, extraction results, the table's master item (drawn in training) and its rows, cells and columns.
+    EditFields = 11
+    InvoiceFields = 12
+    XDocFields = 13
+    ExtractionFields = 14
+    ExtractionTableRows = 15
+    ExtractionFieldLineItems = 16
+    Images = 17
+    RawKeywords = 18
+    SelectSingleLine = 19
+    Regions = 20
+    Zone = 21
+    ScrollOnly = 22
+    DefineSearch = 23
+    ImageProcessing = 24
+    ZoneProcessing = 25
+    Processing = 26
+    LogFileView = 27
+    FitPage = DisplayModeNothing
+    XDocTableHeaders = DisplayModeMasterItem
+    TrainingTableRows = DisplayModeTableRows
+    TrainingTableCells = DisplayModeTableCells
+    TrainingTableColumns = DisplayModeTableColumns
+    Fields = InvoiceFields
+    Table = ExtractionTableRows
+    TableTraining = Images
+    DISPLAY_EXTRACTION_RESULTS = ExtractionFields
+    ' The names of the editor's toolbar (dlgEditDocument) and of its viewer events.
+    eDMNone = EditFields
+    eDMOCRResults = InvoiceFields
+    eDMKeyWords = XDocFields
+    eDMImage = Images
+    eDMTableLabels = XDocTableHeaders
+    eDMRawKeywords = RawKeywords
+    eDMSelectSingleLine = SelectSingleLine
+    modeSrch = DisplayModeMasterItem
+    modeScr = ScrollOnly
+    modeDefineSearch = DefineSearch
+    modeImageProcessing = ImageProcessing
+    modeZoneProcessing = ZoneProcessing
+    modeProcessing = Processing
+    modeLogFileView = LogFileView
 End Enum

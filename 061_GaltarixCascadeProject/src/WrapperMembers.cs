@@ -413,6 +413,24 @@ namespace Galtarix.Cascade.Project
         public virtual extern event _ICscProjectLicensingEvents_BackToPrimaryServerEventHandler BackToPrimaryServer;
     }
 
+    public partial class CscDatabaseClass
+    {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern event _ICscDatabaseEvents_OnCopyImportFileEventHandler OnCopyImportFile;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern event _ICscDatabaseEvents_OnImportDatabaseEventHandler OnImportDatabase;
+    }
+
+    public partial class CscDictionaryClass
+    {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern event _ICscDictionaryEvents_OnCopyImportFileEventHandler OnCopyImportFile;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern event _ICscDictionaryEvents_OnImportDictionaryEventHandler OnImportDictionary;
+    }
+
     public partial class CscMultiFieldScriptValidationClass
     {
         [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]

@@ -2093,7 +2093,15 @@ namespace Galtarix.Cascade.Project
     [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("ABE606EA-DD3B-38C9-91C6-C0EFBAFB842C")]
     public partial interface _ICscDatabaseEvents_Event
     {
+        event _ICscDatabaseEvents_OnCopyImportFileEventHandler OnCopyImportFile;
+        event _ICscDatabaseEvents_OnImportDatabaseEventHandler OnImportDatabase;
     }
+
+    [ComVisible(false)]
+    public delegate void _ICscDatabaseEvents_OnCopyImportFileEventHandler(string strFullPath);
+
+    [ComVisible(false)]
+    public delegate void _ICscDatabaseEvents_OnImportDatabaseEventHandler(int LineIndex, ref bool Cancel);
 
     [ComImport, Guid("52C640C4-53D8-3235-9B1F-CF0FCCAB2E51"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable)]
     public partial interface _ICscDictionaryEvents
@@ -2105,6 +2113,8 @@ namespace Galtarix.Cascade.Project
     [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("3049A669-4509-3779-B163-3047D1559550")]
     public partial interface _ICscDictionaryEvents_Event
     {
+        event _ICscDictionaryEvents_OnCopyImportFileEventHandler OnCopyImportFile;
+        event _ICscDictionaryEvents_OnImportDictionaryEventHandler OnImportDictionary;
     }
 
     [ComVisible(false)]

@@ -1,7 +1,6 @@
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.Image
 Imports Galtarix.Cascade.Extensions
-Imports Galtarix.Cascade.Collection
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.DocumentExtraction
 Imports Galtarix.Cascade.InvoiceLoc

@@ -7,24 +7,21 @@ Imports System
 '''<summary>
 '''  Eine stark typisierte Ressourcenklasse zum Suchen von lokalisierten Zeichenfolgen usw.
 '''</summary>
+Namespace My.Resources
+
 <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "16.0.0.0"),  _
  System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-Friend Class Resources
+Friend Module Resources
     
-    Private Shared resourceMan As Global.System.Resources.ResourceManager
+    Private resourceMan As Global.System.Resources.ResourceManager
     
-    Private Shared resourceCulture As Global.System.Globalization.CultureInfo
-    
-    <Global.System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")>  _
-    Friend Sub New()
-        MyBase.New
-    End Sub
+    Private resourceCulture As Global.System.Globalization.CultureInfo
     
     '''<summary>
     '''  Gibt die zwischengespeicherte ResourceManager-Instanz zurück, die von dieser Klasse verwendet wird.
     '''</summary>
     <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-    Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+    Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
         Get
             If Object.ReferenceEquals(resourceMan, Nothing) Then
                 Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Galtarix.ProjectExtension.Resources", GetType(Resources).Assembly)
@@ -39,7 +36,7 @@ Friend Class Resources
     '''  Ressourcenzuordnungen, die diese stark typisierte Ressourcenklasse verwenden.
     '''</summary>
     <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-    Friend Shared Property Culture() As Global.System.Globalization.CultureInfo
+    Friend Property Culture() As Global.System.Globalization.CultureInfo
         Get
             Return resourceCulture
         End Get
@@ -51,7 +48,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property AddonImport() As System.Drawing.Bitmap
+    Friend ReadOnly Property AddonImport() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("AddonImport", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -61,7 +58,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property DetailsOff() As System.Drawing.Bitmap
+    Friend ReadOnly Property DetailsOff() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("DetailsOff", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -71,7 +68,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property DetailsOn() As System.Drawing.Bitmap
+    Friend ReadOnly Property DetailsOn() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("DetailsOn", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -81,7 +78,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property DictionaryImport() As System.Drawing.Bitmap
+    Friend ReadOnly Property DictionaryImport() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("DictionaryImport", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -91,7 +88,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Down_16_256() As System.Drawing.Bitmap
+    Friend ReadOnly Property Down_16_256() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Down_16_256", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -101,7 +98,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property FieldDef_Table_16_256() As System.Drawing.Bitmap
+    Friend ReadOnly Property FieldDef_Table_16_256() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("FieldDef_Table_16_256", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -111,7 +108,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property FieldDef16_256() As System.Drawing.Bitmap
+    Friend ReadOnly Property FieldDef16_256() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("FieldDef16_256", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -121,7 +118,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property FolderDirectoryOpen_256_16() As System.Drawing.Bitmap
+    Friend ReadOnly Property FolderDirectoryOpen_256_16() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("FolderDirectoryOpen_256_16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -131,7 +128,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Globe16() As System.Drawing.Bitmap
+    Friend ReadOnly Property Globe16() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Globe16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -141,7 +138,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Help_16_256() As System.Drawing.Bitmap
+    Friend ReadOnly Property Help_16_256() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Help_16_256", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -151,7 +148,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Icon, ähnelt (Symbol).
     '''</summary>
-    Friend Shared ReadOnly Property LightBulb_16_256() As System.Drawing.Icon
+    Friend ReadOnly Property LightBulb_16_256() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("LightBulb_16_256", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -161,7 +158,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Localization() As System.Drawing.Bitmap
+    Friend ReadOnly Property Localization() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Localization", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -171,7 +168,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Properties_16_256() As System.Drawing.Bitmap
+    Friend ReadOnly Property Properties_16_256() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Properties_16_256", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -181,7 +178,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Refresh() As System.Drawing.Bitmap
+    Friend ReadOnly Property Refresh() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Refresh", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -191,7 +188,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property SearchDatabase_16_256() As System.Drawing.Bitmap
+    Friend ReadOnly Property SearchDatabase_16_256() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("SearchDatabase_16_256", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -201,7 +198,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ShowKeyWords() As System.Drawing.Bitmap
+    Friend ReadOnly Property ShowKeyWords() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ShowKeyWords", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -211,7 +208,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Icon, ähnelt (Symbol).
     '''</summary>
-    Friend Shared ReadOnly Property Tax1() As System.Drawing.Icon
+    Friend ReadOnly Property Tax1() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("Tax1", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -221,7 +218,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Icon, ähnelt (Symbol).
     '''</summary>
-    Friend Shared ReadOnly Property Tax2ico() As System.Drawing.Icon
+    Friend ReadOnly Property Tax2ico() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("Tax2ico", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -231,7 +228,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Test() As System.Drawing.Bitmap
+    Friend ReadOnly Property Test() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Test", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -241,7 +238,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TestSucceeded() As System.Drawing.Bitmap
+    Friend ReadOnly Property TestSucceeded() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TestSucceeded", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -251,7 +248,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Unknown() As System.Drawing.Bitmap
+    Friend ReadOnly Property Unknown() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Unknown", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -261,7 +258,7 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Up_16_256() As System.Drawing.Bitmap
+    Friend ReadOnly Property Up_16_256() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Up_16_256", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -271,10 +268,12 @@ Friend Class Resources
     '''<summary>
     '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Wiz() As System.Drawing.Bitmap
+    Friend ReadOnly Property Wiz() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Wiz", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
-End Class
+End Module
+
+End Namespace

@@ -7,7 +7,7 @@ Public Class clsFieldArray
     Inherits CollectionBase
 
     Private WithEvents HostForm As ctlFieldGroup
-    Private m_Fields As Galtarix.Cascade.Collection.CscCollection
+    Private m_Fields As Galtarix.Cascade.Project.CscCollection
     Private m_Enabled As Boolean = True
     Private m_InitialTop As Integer
     Private m_Height As Integer
@@ -371,7 +371,7 @@ Public Class clsFieldArray
     ''' The flags must be stored before CreateFieldControls, since CreateFieldControl reads
     ''' m_OnlyTrainableFields, m_ShowExtractionFields and m_ShowXDocFields for each new control.
     ''' </summary>
-    Public Sub DisplayFields(ByVal oFields As Galtarix.Cascade.Collection.CscCollection, ByVal oClass As Galtarix.Cascade.Project.CscClass, ByVal bOnlyTrainableFields As Boolean, ByVal bShowExtractionFields As Boolean, ByVal bShowXDocFields As Boolean, ByVal oParent As Windows.Forms.Form)
+    Public Sub DisplayFields(ByVal oFields As Galtarix.Cascade.Project.CscCollection, ByVal oClass As Galtarix.Cascade.Project.CscClass, ByVal bOnlyTrainableFields As Boolean, ByVal bShowExtractionFields As Boolean, ByVal bShowXDocFields As Boolean, ByVal oParent As Windows.Forms.Form)
         m_ShowExtractionFields = bShowExtractionFields
         m_ShowXDocFields = bShowXDocFields
         m_OnlyTrainableFields = bOnlyTrainableFields
@@ -522,7 +522,7 @@ Public Class clsFieldArray
         Next nIdx
     End Sub
 
-    Private Sub CreateFieldControls(ByVal oFields As Galtarix.Cascade.Collection.CscCollection, ByVal oClass As Galtarix.Cascade.Project.CscClass, ByVal oParent As Form)
+    Private Sub CreateFieldControls(ByVal oFields As Galtarix.Cascade.Project.CscCollection, ByVal oClass As Galtarix.Cascade.Project.CscClass, ByVal oParent As Form)
         Dim oField As Field
         Dim nIdx As Integer
         m_Fields = oFields

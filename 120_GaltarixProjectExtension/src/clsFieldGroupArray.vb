@@ -1,4 +1,3 @@
-Imports Galtarix.Cascade.Collection
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.Project
 

@@ -1,8 +1,8 @@
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Memphis.TreeGrid
 Imports Galtarix.OEM
-Imports Galtarix.ProjectBuilder.RelationalDatabase
-Imports Galtarix.ProjectBuilder.RelationalDatabase.Forms
+Imports Galtarix.Database
+Imports Galtarix.Database.Forms
 Imports Galtarix.Shared
 Imports Galtarix.Shared.WPF
 Imports Galtarix.Transformation.Shared.IO
@@ -47,7 +47,7 @@ Public Class ctlDatabaseOptions
         _projectIsReadOnly = project.ReadOnly
         _projectType = projectType
         If _projectIsReadOnly Then
-            lblWriteProtection.Text = My.Resources.ctlDatabaseOptions_lng.WriteProtected
+            lblWriteProtection.Text = ctlDatabaseOptions_lng.WriteProtected
             MpsDBList.Enabled = False
             buttonAddDatabase.Enabled = False
             btnImport.Enabled = False
@@ -91,18 +91,18 @@ Public Class ctlDatabaseOptions
     Private Sub InitControlsFromProject()
         MpsDBList.Columns = 3
         MpsDBList.OpenEnded = True
-        MpsDBList.ColumnText(0) = My.Resources.ctlDatabaseOptions_lng.Database_Name
-        MpsDBList.ColumnText(1) = My.Resources.ctlDatabaseOptions_lng.Data_source
+        MpsDBList.ColumnText(0) = ctlDatabaseOptions_lng.Database_Name
+        MpsDBList.ColumnText(1) = ctlDatabaseOptions_lng.Data_source
         MpsDBList.ColumnWidth(1) = 300
-        MpsDBList.ColumnText(2) = My.Resources.ctlDatabaseOptions_lng.Database_Type
+        MpsDBList.ColumnText(2) = ctlDatabaseOptions_lng.Database_Type
         MpsDBList.RowHeaderAppearance = RowHeaderAppearanceConstants.mpsNoRowHeader
 
         MpsConnections.Clear()
         MpsConnections.Columns = 2
         MpsConnections.OpenEnded = True
-        MpsConnections.ColumnText(0) = My.Resources.ctlDatabaseOptions_lng.ConnectionNameColumn
+        MpsConnections.ColumnText(0) = ctlDatabaseOptions_lng.ConnectionNameColumn
         MpsConnections.ColumnWidth(0) = 300
-        MpsConnections.ColumnText(1) = My.Resources.ctlDatabaseOptions_lng.ConnectionTypeColumn
+        MpsConnections.ColumnText(1) = ctlDatabaseOptions_lng.ConnectionTypeColumn
         MpsConnections.RowHeaderAppearance = RowHeaderAppearanceConstants.mpsNoRowHeader
 
         RefreshDbList()
@@ -226,7 +226,7 @@ Public Class ctlDatabaseOptions
         Dim newName As String = e.newString
         If oldName <> newName Then
             If Not NameChecker.IsValidFilename(newName) Then
-                MessageBox.Show(My.Resources.ctlDatabaseOptions_lng.This_is_not_a_valid_name, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(ctlDatabaseOptions_lng.This_is_not_a_valid_name, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 e.cancel = True
                 Return
             End If
@@ -243,7 +243,7 @@ Public Class ctlDatabaseOptions
 
                 If Not isAssociativeSearchWithSameOriginalDatabaseName AndAlso _cscProject.Databases.ItemExists(newName) Then
                     e.cancel = True
-                    MessageBox.Show(String.Format(My.Resources.ctlDatabaseOptions_lng.DBExists, oldName, newName), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show(String.Format(ctlDatabaseOptions_lng.DBExists, oldName, newName), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Else
                     _cscProject.Databases.Rename(oldName, newName)
                     ' Keeps the row key in step with the project, because every later lookup goes
@@ -257,7 +257,7 @@ Public Class ctlDatabaseOptions
                         If Exists(New Uri(database.ImportFilename), database.Credentials) Then
                             Import(database)
                         Else
-                            MessageBox.Show(String.Format(My.Resources.ctlDatabaseOptions_lng.DBImportFileNotFoundDuringRename, database.Name), MsgBoxTitle)
+                            MessageBox.Show(String.Format(ctlDatabaseOptions_lng.DBImportFileNotFoundDuringRename, database.Name), MsgBoxTitle)
                         End If
                     End If
 
@@ -314,9 +314,9 @@ Public Class ctlDatabaseOptions
             Marshal.ReleaseComObject(database)
             Dim question As String
             If containsFiles Then
-                question = String.Format(My.Resources.ctlDatabaseOptions_lng.DeleteDatabaseWithLocalFiles, dbName)
+                question = String.Format(ctlDatabaseOptions_lng.DeleteDatabaseWithLocalFiles, dbName)
             Else
-                question = String.Format(My.Resources.ctlDatabaseOptions_lng.DelDatabase, dbName)
+                question = String.Format(ctlDatabaseOptions_lng.DelDatabase, dbName)
             End If
             If MessageBox.Show(question, MsgBoxTitle, MessageBoxButtons.YesNo) = DialogResult.Yes Then
                 Try
@@ -345,7 +345,7 @@ Public Class ctlDatabaseOptions
     ''' </summary>
     Private Sub buttonAddDatabase_Click(sender As Object, e As EventArgs) Handles buttonAddDatabase.Click
         Dim database As New CscDatabase
-        database.Name = GetUniqueDatabaseName(My.Resources.ctlDatabaseOptions_lng.DefaultDBName)
+        database.Name = GetUniqueDatabaseName(ctlDatabaseOptions_lng.DefaultDBName)
         Dim inputDlg As New dlgDatabaseSelect
         inputDlg.DBName = database.Name
         Dim nameRes As Boolean = inputDlg.InputBox(Me)
@@ -355,17 +355,17 @@ Public Class ctlDatabaseOptions
         inputDlg.Dispose()
         If nameRes Then
             If dbName Is Nothing OrElse dbName.Length = 0 Then
-                MessageBox.Show(My.Resources.ctlDatabaseOptions_lng.This_is_not_a_valid_name, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(ctlDatabaseOptions_lng.This_is_not_a_valid_name, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If
             If Not NameChecker.IsValidFilename(dbName) Then
-                MessageBox.Show(My.Resources.ctlDatabaseOptions_lng.This_is_not_a_valid_name, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(ctlDatabaseOptions_lng.This_is_not_a_valid_name, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If
             ' GetUniqueDatabaseName returns its input unchanged only when no database has that
             ' name, so this also rejects names that are already taken.
             If GetUniqueDatabaseName(dbName) <> dbName Then
-                MessageBox.Show(String.Format(My.Resources.ctlDatabaseOptions_lng.The_name_is_invalid, dbName), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(String.Format(ctlDatabaseOptions_lng.The_name_is_invalid, dbName), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If
             database.Name = dbName
@@ -460,7 +460,7 @@ Public Class ctlDatabaseOptions
     Private Sub UpdateDatabaseRow(ByVal rowIndex As Integer, ByVal database As CscDatabase)
         If database.DatabaseType = CscDatabaseType.CscLocalFUZZY Then
             MpsDBList.CellText(rowIndex, 1) = database.ImportFilename
-            MpsDBList.CellText(rowIndex, 2) = My.Resources.ctlDatabaseOptions_lng.CscLocalFUZZYType
+            MpsDBList.CellText(rowIndex, 2) = ctlDatabaseOptions_lng.CscLocalFUZZYType
             Try
                 If Exists(New Uri(database.ImportFilename), database.Credentials) Then
                     SetStateImage(CscInitializationState.CscInitOK, rowIndex, MpsDBList)
@@ -473,14 +473,14 @@ Public Class ctlDatabaseOptions
 
         ElseIf database.DatabaseType = CscDatabaseType.CscSQL Then
             MpsDBList.CellText(rowIndex, 1) = database.Connection.Name
-            MpsDBList.CellText(rowIndex, 2) = My.Resources.ctlDatabaseOptions_lng.CscSQLType
+            MpsDBList.CellText(rowIndex, 2) = ctlDatabaseOptions_lng.CscSQLType
             SetStateImage(database.State, rowIndex, MpsDBList)
         ElseIf database.DatabaseType = CscDatabaseType.CscREMOTEFUZZY Then
 
             ' Shows only the first host, for example "srv" with port 4000 and database "vendors"
             ' gives "srv:4000/vendors". No state icon is set for this type.
             MpsDBList.CellText(rowIndex, 1) = database.GetADBSHostname(0) & ":" & database.GetADBSDatabasePort(0).ToString() & "/" & database.ADBSDatabaseName
-            MpsDBList.CellText(rowIndex, 2) = My.Resources.ctlDatabaseOptions_lng.CscRemoteFUZZYType
+            MpsDBList.CellText(rowIndex, 2) = ctlDatabaseOptions_lng.CscRemoteFUZZYType
         ElseIf database.DatabaseType = CscDatabaseType.CscAssociativeSearch Then
             Dim associativeSearchDatabase As CscAssociativeSearchDatabase = database.AssociativeSearch
             If associativeSearchDatabase.ImportType = CscAssociativeSearchDatabaseImportType.CscAssociativeSearchDatabaseImportFromConnection Then
@@ -495,7 +495,7 @@ Public Class ctlDatabaseOptions
             Else
                 SetStateImage(CscInitializationState.CscInitOK, rowIndex, MpsDBList)
             End If
-            MpsDBList.CellText(rowIndex, 2) = My.Resources.ctlDatabaseOptions_lng.CscAssociativeSearchType
+            MpsDBList.CellText(rowIndex, 2) = ctlDatabaseOptions_lng.CscAssociativeSearchType
         End If
     End Sub
 
@@ -619,9 +619,9 @@ Public Class ctlDatabaseOptions
                         ' invalid records use the "first N" text with 35 and 20, followed by 20
                         ' errors, while 12 invalid records use the "all" text.
                         If oDatabase.InvalidRecordCount > 20 Then
-                            message = String.Format(My.Resources.ctlDatabaseOptions_lng.InvalidRecordsFirstN, oDatabase.InvalidRecordCount.ToString, oDatabase.FieldCount, 20) & oDatabase.GetImportErrors(20)
+                            message = String.Format(ctlDatabaseOptions_lng.InvalidRecordsFirstN, oDatabase.InvalidRecordCount.ToString, oDatabase.FieldCount, 20) & oDatabase.GetImportErrors(20)
                         Else
-                            message = String.Format(My.Resources.ctlDatabaseOptions_lng.InvalidRecordsAll, oDatabase.InvalidRecordCount.ToString, oDatabase.FieldCount) & oDatabase.GetImportErrors(20)
+                            message = String.Format(ctlDatabaseOptions_lng.InvalidRecordsAll, oDatabase.InvalidRecordCount.ToString, oDatabase.FieldCount) & oDatabase.GetImportErrors(20)
                         End If
                         MessageBox.Show(message, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End If
@@ -636,7 +636,7 @@ Public Class ctlDatabaseOptions
                 End Try
                 Return True
             Else
-                MessageBox.Show(String.Format(My.Resources.ctlDatabaseOptions_lng.DBImportFileNotFound, oDatabase.Name), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(String.Format(ctlDatabaseOptions_lng.DBImportFileNotFound, oDatabase.Name), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return False
             End If
         ElseIf oDatabase.DatabaseType = CscDatabaseType.CscAssociativeSearch Then
@@ -654,14 +654,14 @@ Public Class ctlDatabaseOptions
                 End If
             End If
             If Not File.Exists(associativeSearchDatabase.ImportFilename) Then
-                MessageBox.Show(String.Format(My.Resources.ctlDatabaseOptions_lng.DBImportFileNotFound, oDatabase.Name), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(String.Format(ctlDatabaseOptions_lng.DBImportFileNotFound, oDatabase.Name), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return False
             Else
                 Try
                     'Just to assert that there are no errors
                     oDatabase.AssociativeSearch.GeneratePool()
                 Catch ex As Exception
-                    MessageBox.Show(String.Format(My.Resources.ctlDatabaseOptions_lng.ASEDatabaseCreateFileError, oDatabase.Name, ex.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    MessageBox.Show(String.Format(ctlDatabaseOptions_lng.ASEDatabaseCreateFileError, oDatabase.Name, ex.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Return False
                 End Try
                 Return True
@@ -678,7 +678,7 @@ Public Class ctlDatabaseOptions
         Try
             If MpsDBList.ListIndex >= 0 Then
                 Dim dbName As String = MpsDBList.ItemDataString(MpsDBList.ListIndex)
-                If MessageBox.Show(String.Format(My.Resources.ctlDatabaseOptions_lng.DBImport, dbName), MsgBoxTitle, MessageBoxButtons.YesNoCancel) = DialogResult.Yes Then
+                If MessageBox.Show(String.Format(ctlDatabaseOptions_lng.DBImport, dbName), MsgBoxTitle, MessageBoxButtons.YesNoCancel) = DialogResult.Yes Then
                     Dim database As CscDatabase = _cscProject.Databases.ItemByName(dbName)
                     Import(database)
                     UpdateDatabaseRow(MpsDBList.ListIndex, database)
@@ -759,10 +759,10 @@ Public Class ctlDatabaseOptions
     ''' Only the Oracle close is guarded, and a failure there is ignored.
     ''' </summary>
     Public Sub CloseConnections()
-        Galtarix.ProjectBuilder.RelationalDatabase.MSsql.CloseConnection()
-        Galtarix.ProjectBuilder.RelationalDatabase.ODBC.CloseConnection()
+        Galtarix.Database.MSsql.CloseConnection()
+        Galtarix.Database.ODBC.CloseConnection()
         Try
-            Galtarix.ProjectBuilder.RelationalDatabase.Oracle.CloseConnection()
+            Galtarix.Database.Oracle.CloseConnection()
         Catch ex As Exception
 
         End Try
@@ -780,7 +780,7 @@ Public Class ctlDatabaseOptions
                             ' that uses it.
                             RefreshConnection(database.Connection.Name)
                         Case CscDatabaseType.CscREMOTEFUZZY
-                            If MessageBox.Show(My.Resources.ctlDatabaseOptions_lng.RefreshRemoteFuzzyDatabase, MsgBoxTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
+                            If MessageBox.Show(ctlDatabaseOptions_lng.RefreshRemoteFuzzyDatabase, MsgBoxTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
                                 ' Hosts are reset before probing. The fallback cache is rebuilt,
                                 ' and changes are reported, only after a successful probe.
                                 database.ADBSResetHosts()
@@ -789,7 +789,7 @@ Public Class ctlDatabaseOptions
                                     RaiseEvent SettingsChanged()
                                     RaiseEvent SettingsChangedIrreversible()
                                 Else
-                                    MessageBox.Show(My.Resources.ctlDatabaseOptions_lng.CannotRefreshDB, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                    MessageBox.Show(ctlDatabaseOptions_lng.CannotRefreshDB, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 End If
                             End If
                     End Select
@@ -880,7 +880,7 @@ Public Class ctlDatabaseOptions
                             ' DialogResult.None (0). That value is not OK, so the function returns
                             ' False and leaves the connection unchanged.
                             If Not Oracle.CheckOracleProviderComponent(sqlError) Then
-                                MessageBox.Show(String.Format(My.Resources.dlgDatabaseSettingsSql_lng.OracleProviderIsNotInstalled, sqlError.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                MessageBox.Show(String.Format(My.Resources.dlgDatabaseSqlSettings_lng.OracleProviderIsNotInstalled, sqlError.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Else
                                 Dim conndlg As New Forms.dlgOracleDBConn(.ConnectionString1, AddressOf HelpCalled)
                                 conndlg.MsgBoxTitle = MsgBoxTitle
@@ -889,7 +889,7 @@ Public Class ctlDatabaseOptions
                                 conndlg.Dispose()
                             End If
                         Catch exn As Exception
-                            MessageBox.Show(String.Format(My.Resources.dlgDatabaseSettingsSql_lng.OracleProviderIsNotInstalled, exn.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            MessageBox.Show(String.Format(My.Resources.dlgDatabaseSqlSettings_lng.OracleProviderIsNotInstalled, exn.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
                 End Select
                 If dlg = DialogResult.OK Then
@@ -943,11 +943,11 @@ Public Class ctlDatabaseOptions
     Private Function CscConnectionTypeToString(ByVal connType As DBSQLCN) As String
         Select Case connType
             Case DBSQLCN.CscMSSQL
-                Return My.Resources.ctlDatabaseOptions_lng.ConnTypeSQL
+                Return ctlDatabaseOptions_lng.ConnTypeSQL
             Case DBSQLCN.CscODBC
-                Return My.Resources.ctlDatabaseOptions_lng.ConnTypeODBC
+                Return ctlDatabaseOptions_lng.ConnTypeODBC
             Case DBSQLCN.CscOracle
-                Return My.Resources.ctlDatabaseOptions_lng.ConnTypeOracle
+                Return ctlDatabaseOptions_lng.ConnTypeOracle
             Case Else
                 Return String.Empty
         End Select
@@ -956,7 +956,7 @@ Public Class ctlDatabaseOptions
     Private Sub btnRemoveConn_Click(sender As Object, e As EventArgs) Handles btnRemoveConn.Click
         If MpsConnections.ListIndex >= 0 Then
             Dim connName As String = MpsConnections.ItemDataString(MpsConnections.ListIndex)
-            If MessageBox.Show(String.Format(My.Resources.ctlDatabaseOptions_lng.DelConnection, connName), MsgBoxTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            If MessageBox.Show(String.Format(ctlDatabaseOptions_lng.DelConnection, connName), MsgBoxTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 Try
                     ' Returns before the grid changes, so the grid and the project stay in step.
                     _cscProject.Connections.RemoveByName(connName)
@@ -996,14 +996,14 @@ Public Class ctlDatabaseOptions
 
         If oldName <> newName Then
             If Not NameChecker.IsValidFilename(newName) Then
-                MessageBox.Show(My.Resources.ctlDatabaseOptions_lng.This_is_not_a_valid_name, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(ctlDatabaseOptions_lng.This_is_not_a_valid_name, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 e.cancel = True
                 Return
             End If
             Try
                 If _cscProject.Connections.ItemExists(newName) Then
                     e.cancel = True
-                    MessageBox.Show(String.Format(My.Resources.ctlDatabaseOptions_lng.DBExists, oldName), MsgBoxTitle)
+                    MessageBox.Show(String.Format(ctlDatabaseOptions_lng.DBExists, oldName), MsgBoxTitle)
                 Else
                     _cscProject.Connections.Rename(oldName, newName)
                     MpsConnections.ItemDataString(e.index) = newName

@@ -11,7 +11,6 @@ Imports Galtarix.Memphis.Viewer
 Imports Galtarix.Cascade
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.Project
-Imports Galtarix.Cascade.Collection
 Imports Galtarix.TransConf.Repository.Interface
 Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Transformation.Product.Component
@@ -24,55 +23,23 @@ Partial Public Class ctlDocEditor
   Implements IDocumentViewer
   Implements IDocumentViewerProperties
 
-  Friend WithEvents Panel_Left As System.Windows.Forms.Panel
-  Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
-  Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-  Friend WithEvents lblHeader As Label
-  Friend WithEvents MpsViewer1 As Galtarix.Memphis.Viewer.AxMpsViewer
-  Friend WithEvents CtlFieldGroups1 As ctlFieldGroups
-  Friend WithEvents btnShowXDocFields As UltraCheckEditor
 
 #Region "private members"
-  Private m_oXDoc As Galtarix.Cascade.XDoc.CscXDocument
-  Private m_oXDocFields As XDocFields
-  Private m_oExtrFields As XDocFields
-  Private m_CurrentPage As Integer
 
   '***** tooltip stuff *************
-  Private m_InternalField As Galtarix.Cascade.XDoc.CscXDocField
-  Private m_CurrentTooltipField As String
-  Private m_CurrentTooltipWord As String
 
 
 #End Region
 
 #Region "events"
 
-  Public Event FieldChanged As FieldChangedEventHandler
-  Public Event DisplayFieldProperties As DisplayFieldPropertiesEventHandler
-  Public Event DisplayLocatorProperties As DisplayLocatorPropertiesEventHandler
 
-  Public Event OnSetWindowVisible As OnSetWindowVisibleEventHandler  'Has to be set in container!
-  Public Event OnGetWindowVisible As OnGetWindowVisibleEventHandler  'Has to be set in container!
-  Public Event OnSetWindowWidth As OnSetWindowWidthEventHandler  'Has to be set in container!
-  Public Event OnGetWindowWidth As OnGetWindowWidthEventHandler 'Has to be set in container!
-  Public Event OnSetWindowHeight As OnSetWindowHeightEventHandler  'Has to be set in container!
-  Public Event OnGetWindowHeight As OnGetWindowHeightEventHandler 'Has to be set in container!
-  Public Event OnSetWindowLeft As OnSetWindowLeftEventHandler  'Has to be set in container!
-  Public Event OnGetWindowLeft As OnGetWindowLeftEventHandler 'Has to be set in container!
-  Public Event OnSetWindowTop As OnSetWindowTopEventHandler  'Has to be set in container!
-  Public Event OnGetWindowTop As OnGetWindowTopEventHandler 'Has to be set in container!
-  Public Event OnSetXDocField As OnSetXDocFieldEventHandler
-  Public Event DpiChanged As DpiChangedEventHandler
-  Public Event HighlightModeChanged As HighlightModeChangedEventHandler
 
 #End Region
 
 #Region "public properties"
 
-  Private m_bFieldGroupsInitialized As Boolean
-  Private m_FieldsVisible As Boolean
-  Public Property FieldsVisible() As Boolean Implements IDocumentViewerProperties.FieldsVisible
+  Public Property FieldsVisible() As Boolean
     Get
       Return m_FieldsVisible
     End Get
@@ -104,11 +71,11 @@ Partial Public Class ctlDocEditor
   End Property
 
   'functions used from locator user control for Treeviews
-  Public Sub SetHeaderLabel(ByVal sText As String) Implements IDocViewer.SetHeaderLabel
+  Public Sub SetHeaderLabel(ByVal sText As String)
     lblHeader.Text = sText
   End Sub
 
-  Public Sub Clear() Implements IDocViewer.Clear
+  Public Sub Clear()
     ' Page images are unloaded while the document is still referenced. GC.Collect then frees the
     ' released objects right away.
     If m_oXDoc IsNot Nothing Then m_oXDoc.CDoc.UnloadImages()
@@ -128,8 +95,7 @@ Partial Public Class ctlDocEditor
 
 #Region "not implemented"
 
-  Private m_ViewerPanToField As Boolean
-  <System.ComponentModel.Browsable(False)> Public Property ViewerPanToField() As Boolean Implements IDocumentViewer.ViewerPanToField
+  <System.ComponentModel.Browsable(False)> Public Property ViewerPanToField() As Boolean
     Get
       Return m_ViewerPanToField
     End Get
@@ -138,8 +104,7 @@ Partial Public Class ctlDocEditor
     End Set
   End Property
 
-  Private m_ViewerSelectField As Boolean
-  <System.ComponentModel.Browsable(False)> Public Property ViewerSelectField() As Boolean Implements IDocumentViewer.ViewerSelectField
+  <System.ComponentModel.Browsable(False)> Public Property ViewerSelectField() As Boolean
     Get
       Return m_ViewerSelectField
     End Get
@@ -148,7 +113,7 @@ Partial Public Class ctlDocEditor
     End Set
   End Property
 
-  <System.ComponentModel.Browsable(False)> Public Property WidthFieldTree() As Integer Implements IDocumentViewer.WidthFieldTree
+  <System.ComponentModel.Browsable(False)> Public Property WidthFieldTree() As Integer
     Get
       Return Panel_Left.Width
     End Get
@@ -158,12 +123,8 @@ Partial Public Class ctlDocEditor
   End Property
 #End Region
 
-  Private m_FieldsWidth As Integer
-  Private m_DisplayMode As eDisplayMode
-  Private m_PrevDisplayMode As eDisplayMode
 
-  Private m_MsgBoxTitle As String
-  <System.ComponentModel.Browsable(False)> Public Property MsgBoxTitle() As String Implements IDocumentViewer.MsgBoxTitle
+  <System.ComponentModel.Browsable(False)> Public Property MsgBoxTitle() As String
     Get
       Return m_MsgBoxTitle
     End Get
@@ -172,7 +133,6 @@ Partial Public Class ctlDocEditor
     End Set
   End Property
 
-  Private m_ShowExtractionFields As Boolean
   Public Sub ShowExtractionResults(ByVal bVal As Boolean)
     ' Kept so that DisplayResults can choose which result set to show.
     m_ShowExtractionFields = bVal
@@ -211,7 +171,6 @@ Partial Public Class ctlDocEditor
 
 #Region "public initialization function"
 
-  Private m_ShowXDocFields As Boolean
   Public Sub InitializeDocEditor(ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oProj As CscProject, ByVal oClass As CscClass, _
                                   ByVal bShowExtractionFields As Boolean, ByVal bShowXDocFields As Boolean, ByVal oParent As Form)
 

@@ -59,7 +59,7 @@ Partial Public Class ctlDocEditor
         m_bIgnoreViewerEvents = False
     End Sub
 
-    Public Sub RefreshPage() Implements IDocumentViewer.RefreshPage
+    Public Sub RefreshPage()
         ' Unlike DisplayPage, this always reloads the image.
         DisplayXDocPage(PageIndex, True)
         m_bIgnoreViewerEvents = True
@@ -107,7 +107,7 @@ Partial Public Class ctlDocEditor
         m_bIgnoreViewerEvents = False
     End Sub
 
-    Public Sub RefreshHighlighting() Implements IDocumentViewer.RefreshHighlighting
+    Public Sub RefreshHighlighting()
         If m_DisplayMode <> eDisplayMode.EditFields Then
             MpsViewer1.Zones.Clear()
             HighlightWords()
@@ -119,20 +119,20 @@ Partial Public Class ctlDocEditor
 #Region "Properties"
 
     <Browsable(False)>
-    Public ReadOnly Property PageIndex As Integer Implements IDocumentViewer.PageIndex
+    Public ReadOnly Property PageIndex As Integer
         Get
             Return m_CurrentPage
         End Get
     End Property
 
     <Browsable(False)>
-    Public ReadOnly Property XDocument As CscXDocument Implements IDocumentViewer.XDocument
+    Public ReadOnly Property XDocument As CscXDocument
         Get
             Return m_oXDoc
         End Get
     End Property
 
-    Public Property DisplayMode As eDisplayMode Implements IDocumentViewer.DisplayMode, IDocumentViewerProperties.DisplayMode
+    Public Property DisplayMode As eDisplayMode Implements IDocViewer.DisplayMode
         Get
             Return m_DisplayMode
         End Get

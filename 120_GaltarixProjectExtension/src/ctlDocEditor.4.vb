@@ -3,7 +3,6 @@ Option Explicit On
 Imports System.Drawing
 Imports Infragistics.Win.UltraWinListView
 
-Imports Galtarix.Cascade.Collection
 Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Cascade.Image
 Imports Galtarix.Cascade.InvoiceLoc

@@ -59,6 +59,10 @@ Public Class ctlDocumentSeparation
         m_bDuringLoad = False
     End Sub
 
+    Public Function AreChangesIrreversible() As Boolean Implements IProjectSettingsTabViewModel.AreChangesIrreversible
+        Return False
+    End Function
+
     Public Sub Save() Implements IProjectSettingsTabViewModel.Save
         SaveChangesBackToProject()
     End Sub

@@ -3,7 +3,7 @@ Imports Infragistics.Win
 Imports Galtarix.Memphis.TreeGrid
 Imports Galtarix.Cascade
 Imports Galtarix.Cascade.Project
-Imports Galtarix.ProjectBuilder.RelationalDatabase
+Imports Galtarix.Database
 Imports Galtarix.Shared
 Imports Galtarix.Shared.WPF.Dialogs
 Imports Galtarix.Shared.WPF.Services

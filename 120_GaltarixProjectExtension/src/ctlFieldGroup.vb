@@ -1,4 +1,3 @@
-Imports Galtarix.Cascade.Collection
 Imports Galtarix.Cascade.Project
 
 Public Class ctlFieldGroup : Inherits System.Windows.Forms.UserControl

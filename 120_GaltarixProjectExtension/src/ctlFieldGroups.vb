@@ -3,7 +3,6 @@ Imports Galtarix.Cascade.Image
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.Extensions
-Imports Galtarix.Cascade.Collection
 Imports Galtarix.Transformation.Product.Extensions
 Imports Galtarix.Transformation.Product.UIPlugins.FieldPanel.Interfaces
 
@@ -38,20 +37,20 @@ Public Class ctlFieldGroups
     ''' Because this is WithEvents, assigning it in DisplayFields moves the handlers to the new
     ''' FieldGroups, so the previous collection no longer updates this panel.
     ''' </summary>
-    Private WithEvents m_oProjectFieldGroups As Galtarix.Cascade.Project.FieldGroups
+    Private WithEvents m_oProjectFieldGroups As Galtarix.ProjectExtension.FieldGroups
     ''' <summary>
     ''' The field whose context menu was opened last; the ToolClick handler reads it and it stays
     ''' set after the menu closes.
     ''' </summary>
-    Private m_PopupField As Galtarix.Cascade.Project.Field
+    Private m_PopupField As Galtarix.ProjectExtension.Field
 
     Public Event FieldEnter(ByVal sFieldName As String)
     Public Event ExtractionFieldEnter(ByVal sFieldName As String)
     Public Event FieldLeave(ByVal sFieldName As String, ByVal sFieldValue As String)
     Public Event FieldSuppressTrainingChanged(ByVal sFieldName As String, ByVal bSuppress As Boolean)
     Public Event ExtractionFieldLeave(ByVal sFieldName As String)
-    Public Event DisplayFieldProperties(ByVal oField As Galtarix.Cascade.Project.Field)
-    Public Event DisplayLocatorProperties(ByVal oField As Galtarix.Cascade.Project.Field)
+    Public Event DisplayFieldProperties(ByVal oField As Galtarix.ProjectExtension.Field)
+    Public Event DisplayLocatorProperties(ByVal oField As Galtarix.ProjectExtension.Field)
 
 #Region " Public Methods "
 
@@ -61,13 +60,13 @@ Public Class ctlFieldGroups
 
     End Sub
 
-    Public Sub InsertField(ByVal sGroupName As String, ByVal oField As Galtarix.Cascade.Project.Field, ByVal oParent As System.Windows.Forms.Form)
+    Public Sub InsertField(ByVal sGroupName As String, ByVal oField As Galtarix.ProjectExtension.Field, ByVal oParent As System.Windows.Forms.Form)
 
         m_oFieldGroups.InsertField(sGroupName, oField, oParent)
 
     End Sub
 
-    Public Sub InsertFieldGroup(ByVal oFieldGroup As Galtarix.Cascade.Project.FieldGroup, ByVal oParent As System.Windows.Forms.Form)
+    Public Sub InsertFieldGroup(ByVal oFieldGroup As Galtarix.ProjectExtension.FieldGroup, ByVal oParent As System.Windows.Forms.Form)
 
         m_oFieldGroups.InsertFieldGroup(oFieldGroup, oParent)
 
@@ -157,7 +156,7 @@ Public Class ctlFieldGroups
         End Set
     End Property
 
-    Public Sub DisplayFields(ByVal oFieldGroups As Galtarix.Cascade.Project.FieldGroups, ByVal oXDoc As CscXDocument, _
+    Public Sub DisplayFields(ByVal oFieldGroups As Galtarix.ProjectExtension.FieldGroups, ByVal oXDoc As CscXDocument, _
                              ByVal oProj As Galtarix.Cascade.Project.CscProject, ByVal oClass As Galtarix.Cascade.Project.CscClass, ByVal bShowExtractionFields As Boolean, ByVal bShowXDocFields As Boolean, _
                              ByVal oParent As System.Windows.Forms.Form)
 
@@ -186,7 +185,7 @@ Public Class ctlFieldGroups
 
     End Sub
 
-    Public Sub DisplayXDocFieldValues(ByVal oXDocFields As Galtarix.Cascade.XDoc.XDocFields)
+    Public Sub DisplayXDocFieldValues(ByVal oXDocFields As Galtarix.ProjectExtension.XDocFields)
 
         If m_oFieldGroups IsNot Nothing Then
             ' Same flag as in DisplayFields, set only for the time the values are loaded.
@@ -197,7 +196,7 @@ Public Class ctlFieldGroups
 
     End Sub
 
-    Public Sub DisplayExtractionFieldValues(ByVal ExtractionFields As Galtarix.Cascade.XDoc.XDocFields)
+    Public Sub DisplayExtractionFieldValues(ByVal ExtractionFields As Galtarix.ProjectExtension.XDocFields)
 
         If m_oFieldGroups IsNot Nothing Then
             m_bOnInit = True
@@ -321,7 +320,7 @@ Public Class ctlFieldGroups
 
     End Sub
 
-    Public Sub OnDisplayContextMenu(ByVal nX As Integer, ByVal nY As Integer, ByVal oField As Galtarix.Cascade.Project.Field)
+    Public Sub OnDisplayContextMenu(ByVal nX As Integer, ByVal nY As Integer, ByVal oField As Galtarix.ProjectExtension.Field)
 
         ' Must be set before ShowPopup, because the ToolClick handler reads it to decide which
         ' field the properties belong to.
@@ -374,7 +373,7 @@ Public Class ctlFieldGroups
 
     End Sub
 
-    Private Sub m_oProjectFieldGroups_FieldGroupInserted(ByVal oFieldGroup As Galtarix.Cascade.Project.FieldGroup) Handles m_oProjectFieldGroups.FieldGroupInserted
+    Private Sub m_oProjectFieldGroups_FieldGroupInserted(ByVal oFieldGroup As Galtarix.ProjectExtension.FieldGroup) Handles m_oProjectFieldGroups.FieldGroupInserted
 
         ' The project event carries no form, so Nothing is passed as the parent.
         InsertFieldGroup(oFieldGroup, Nothing)
@@ -393,7 +392,7 @@ Public Class ctlFieldGroups
 
     End Sub
 
-    Private Sub m_oProjectFieldGroups_FieldInserted(ByVal sGroupName As String, ByVal oField As Galtarix.Cascade.Project.Field) Handles m_oProjectFieldGroups.FieldInserted
+    Private Sub m_oProjectFieldGroups_FieldInserted(ByVal sGroupName As String, ByVal oField As Galtarix.ProjectExtension.Field) Handles m_oProjectFieldGroups.FieldInserted
 
         InsertField(sGroupName, oField, Nothing)
 

@@ -116,7 +116,7 @@ Partial Public Class ctlImageCleanupProfiles
         UpdateButtonStates()
     End Sub
 
-    Private Function ProfileList_Add(Profile As IMpsImageCleanupProfile) As Integer
+    Private Function ProfileList_Add(Profile As Galtarix.Cascade.Project.IMpsImageCleanupProfile) As Integer
 
         ' Add the item
         Dim i As Integer = ProfileList.AddItem(Profile.Name)
@@ -143,7 +143,7 @@ Partial Public Class ctlImageCleanupProfiles
         Dim Count As Integer = m_CleanupProfiles.Count - 1
         Dim i As Integer
 
-        Dim profile As IMpsImageCleanupProfile
+        Dim profile As Galtarix.Cascade.Project.IMpsImageCleanupProfile
         For i = 0 To Count
             profile = m_CleanupProfiles.Item(i)
             If Not profile.Name.StartsWith(LOCAL_PROFILE_PREFIX) Then
@@ -205,7 +205,7 @@ Partial Public Class ctlImageCleanupProfiles
             Handles btnAdd.Click
 
         'Add a new profile
-        Dim CleanupProfile As IMpsImageCleanupProfile = Nothing
+        Dim CleanupProfile As Galtarix.Cascade.Project.IMpsImageCleanupProfile = Nothing
         ' The profile is appended before DoProperties runs, because DoProperties looks it up by
         ' ID.
         CleanupProfile = New MpsImageCleanupProfileClass
@@ -277,11 +277,11 @@ Partial Public Class ctlImageCleanupProfiles
 
             Dim profileId As Integer = ProfileList.ItemData(index)
 
-            Dim existingProfile As IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(profileId)
+            Dim existingProfile As Galtarix.Cascade.Project.IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(profileId)
             ' For example, the copy prefix plus "Default". GetUniqueName is applied to it below.
             profileName = ctlImageCleanupProfiles_lng.CopyOf & existingProfile.Name
 
-            Dim newProfile As IMpsImageCleanupProfile = New MpsImageCleanupProfileClass
+            Dim newProfile As Galtarix.Cascade.Project.IMpsImageCleanupProfile = New MpsImageCleanupProfileClass
 
             ' The copy gets its own ID and GUID after DataXML is taken from the source, so it is a
             ' separate profile.
@@ -401,7 +401,7 @@ Partial Public Class ctlImageCleanupProfiles
             e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_AfterEditEvent) _
             Handles ProfileList.AfterEdit
         Dim profileId As Integer = ProfileList.ItemData(e.index)
-        Dim profile As IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(profileId)
+        Dim profile As Galtarix.Cascade.Project.IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(profileId)
 
         Dim oldName As String = profile.Name
         ' A name that is unchanged after trimming returns without cancelling the edit and without
@@ -440,7 +440,7 @@ Partial Public Class ctlImageCleanupProfiles
     End Sub
 
     Private Function DoProperties(Id As Integer, AlwaysUpdate As Boolean) As DialogResult
-        Dim profile As IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(Id)
+        Dim profile As Galtarix.Cascade.Project.IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(Id)
         ' This snapshot is restored below whenever the dialog does not return OK, so a cancelled
         ' edit leaves the profile's data as it was.
         Dim dataXML As String = profile.DataXML

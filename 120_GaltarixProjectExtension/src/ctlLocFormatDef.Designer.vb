@@ -229,7 +229,7 @@ Partial Class ctlLocFormatDef
         '
         'btnLocalizations
         '
-        Appearance12.Image = Galtarix.ProjectExtension.Resources.Localization
+        Appearance12.Image = Galtarix.ProjectExtension.My.Resources.Resources.Localization
         resources.ApplyResources(Appearance12.FontData, "Appearance12.FontData")
         resources.ApplyResources(Appearance12, "Appearance12")
         Appearance12.ForceApplyResources = "FontData|"

@@ -677,7 +677,7 @@ Public Class ctlLocFormatDef
                 ' entries.
                 btMenu.Tools("@@@" & m_oProj.Dictionaries.Item(i).Name).InstanceProps.IsFirstInGroup = True
             End If
-            btMenu.Tools("@@@" & m_oProj.Dictionaries.Item(i).Name).InstanceProps.AppearancesSmall.Appearance.Image = Galtarix.ProjectExtension.Resources.DictionaryImport
+            btMenu.Tools("@@@" & m_oProj.Dictionaries.Item(i).Name).InstanceProps.AppearancesSmall.Appearance.Image = Galtarix.ProjectExtension.My.Resources.Resources.DictionaryImport
         Next
     End Sub
 

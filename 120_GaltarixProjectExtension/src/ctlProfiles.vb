@@ -1,7 +1,6 @@
 Imports System.Collections.Generic
 Imports System.Windows.Forms
 
-Imports Galtarix.Cascade.Collection
 Imports Galtarix.Memphis.Extensions
 Imports Galtarix.Memphis.Forms
 Imports Galtarix.Memphis.FR
@@ -69,6 +68,10 @@ Public Class ctlProfiles
             CheckReadOnlyProfileStatus(ProfileList.ItemData(ProfileList.ListIndex))
         End If
     End Sub
+
+    Public Function AreChangesIrreversible() As Boolean Implements Galtarix.ProjectExtension.IProjectSettingsTabViewModel.AreChangesIrreversible
+        Return False
+    End Function
 
     Public Sub Save() Implements Galtarix.ProjectExtension.IProjectSettingsTabViewModel.Save
         ' Replaces the project's profile collection with the working copy, including any

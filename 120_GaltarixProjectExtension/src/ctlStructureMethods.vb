@@ -62,6 +62,10 @@ Public Class ctlStructureMethods
         RefreshSettings()
     End Sub
 
+    Public Function AreChangesIrreversible() As Boolean Implements IProjectSettingsTabViewModel.AreChangesIrreversible
+        Return False
+    End Function
+
     Public Sub Save() Implements IProjectSettingsTabViewModel.Save
         SaveChangesBackToProject()
     End Sub

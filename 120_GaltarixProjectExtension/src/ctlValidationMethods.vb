@@ -3,7 +3,6 @@ Imports Galtarix.TransConf.Repository.[Interface]
 Imports System.ComponentModel
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Memphis.TreeGrid
-Imports Galtarix.Cascade.Collection
 Imports Galtarix.Shared.WPF.Services
 Imports Galtarix.Shared.WPF.Dialogs
 

@@ -321,7 +321,7 @@ Public Class dlgAdvancedOnlineLearning
 
     End Sub
 
-    Private Sub gridComments_BeforeExitEditMode(sender As Object, e As BeforeExitEditModeEventArgs) Handles gridComments.BeforeExitEditMode
+    Private Sub gridComments_BeforeExitEditMode(sender As Object, e As Infragistics.Win.UltraWinGrid.BeforeExitEditModeEventArgs) Handles gridComments.BeforeExitEditMode
         ' Leaving edit mode with empty text is cancelled, so a comment cannot be left blank once
         ' it is being edited.
         If gridComments.ActiveCell.Text = String.Empty Then

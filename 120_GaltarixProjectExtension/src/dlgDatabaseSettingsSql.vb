@@ -1,5 +1,5 @@
 Imports Galtarix.Cascade.Project
-Imports Galtarix.ProjectBuilder.RelationalDatabase
+Imports Galtarix.Database
 Public Class dlgDatabaseSettingsSql
 
     Private m_oDatabase As CscDatabase
@@ -22,7 +22,7 @@ Public Class dlgDatabaseSettingsSql
         InitConnectionList()
         InitDialogFromObject()
         cbConnection.Focus()
-        Me.Text = String.Format(dlgDatabaseSettingsSql_lng.DialogCaption, m_oDatabase.Name)
+        Me.Text = String.Format(My.Resources.dlgDatabaseSqlSettings_lng.DialogCaption, m_oDatabase.Name)
         Dim res As DialogResult = ShowDialog(windowOwner)
         m_oDatabase = Nothing
         ' True only when the dialog closed with OK.
@@ -43,13 +43,13 @@ Public Class dlgDatabaseSettingsSql
 
     Private Function ThrowMessages() As Boolean
         If cbConnection.SelectedItem Is Nothing Then
-            MessageBox.Show(dlgDatabaseSettingsSql_lng.CNStrMissing, MsgBoxTitle, _
+            MessageBox.Show(My.Resources.dlgDatabaseSqlSettings_lng.CNStrMissing, MsgBoxTitle, _
                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
         End If
         ' A whitespace-only name counts as missing.
         If cbTableViewName.Text.Trim() = String.Empty Then
-            MessageBox.Show(dlgDatabaseSettingsSql_lng.TBLMissing, MsgBoxTitle, _
+            MessageBox.Show(My.Resources.dlgDatabaseSqlSettings_lng.TBLMissing, MsgBoxTitle, _
                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
         End If
@@ -86,11 +86,11 @@ Public Class dlgDatabaseSettingsSql
             Try
                 Dim message As Exception = Nothing
                 If Not Oracle.CheckOracleProviderComponent(message) Then
-                    MessageBox.Show(String.Format(dlgDatabaseSettingsSql_lng.OracleProviderIsNotInstalled, message.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show(String.Format(My.Resources.dlgDatabaseSqlSettings_lng.OracleProviderIsNotInstalled, message.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
             Catch ex As Exception
-                MessageBox.Show(String.Format(dlgDatabaseSettingsSql_lng.OracleProviderIsNotInstalled, ex.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(String.Format(My.Resources.dlgDatabaseSqlSettings_lng.OracleProviderIsNotInstalled, ex.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
         Dim bValidateOK = True
@@ -103,7 +103,7 @@ Public Class dlgDatabaseSettingsSql
             ' input instead.
             If (CStr(ep1.GetError(cbTableViewName)) <> String.Empty) Or _
                 (CStr(ep1.GetError(cbConnection)) <> String.Empty) Then
-                MessageBox.Show(dlgDatabaseSettingsSql_lng.ErrorAviable, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(My.Resources.dlgDatabaseSqlSettings_lng.ErrorAviable, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             Else
                 If Not ThrowMessages() Then Exit Sub
@@ -164,7 +164,7 @@ Public Class dlgDatabaseSettingsSql
         ' presence checks in ThrowMessages, without the table existence check that OK runs.
         If m_bAskOnExit Then
             If m_bChanged Then
-                Dim ask As MsgBoxResult = MsgBox(dlgDatabaseSettingsSql_lng.Do_you_want_to_save_changes_, _
+                Dim ask As MsgBoxResult = MsgBox(My.Resources.dlgDatabaseSqlSettings_lng.Do_you_want_to_save_changes_, _
                                                     MsgBoxStyle.YesNoCancel, MsgBoxTitle)
                 Select Case ask
                     Case MsgBoxResult.Cancel
@@ -306,7 +306,7 @@ Public Class dlgDatabaseSettingsSql
                     ' An unmatched non-empty name is flagged as not existing; an empty name leaves
                     ' no error.
                     If sTableName <> String.Empty Then
-                        ep1.SetError(cbTableViewName, String.Format(dlgDatabaseSettingsSql_lng.DBNotExist, sTableName))
+                        ep1.SetError(cbTableViewName, String.Format(My.Resources.dlgDatabaseSqlSettings_lng.DBNotExist, sTableName))
                     End If
                 End If
                 m_bFilling = False
@@ -354,11 +354,11 @@ Public Class dlgDatabaseSettingsSql
                     m_bFilling = False
                 Catch ex As Exception
                     If ShowMsgErr Then
-                        MessageBox.Show(String.Format(dlgDatabaseSettingsSql_lng.Failed_to_retrieve_data_for_selected_table_view) & vbLf & vbLf & ex.Message, _
+                        MessageBox.Show(String.Format(My.Resources.dlgDatabaseSqlSettings_lng.Failed_to_retrieve_data_for_selected_table_view) & vbLf & vbLf & ex.Message, _
                                         MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
 
-                    ep1.SetError(cbTableViewName, dlgDatabaseSettingsSql_lng.Failed_to_retrieve_data_for_selected_table_view)
+                    ep1.SetError(cbTableViewName, My.Resources.dlgDatabaseSqlSettings_lng.Failed_to_retrieve_data_for_selected_table_view)
                     ' Columns from a previous preview are removed after a failure.
                     dgvDataTableviewer.Columns.Clear()
                     m_bFilling = False
@@ -381,7 +381,7 @@ Public Class dlgDatabaseSettingsSql
             Return False
         End If
         If cbTableViewName.Text = String.Empty Then
-            ep1.SetError(cbTableViewName, dlgDatabaseSettingsSql_lng.TBLMissing)
+            ep1.SetError(cbTableViewName, My.Resources.dlgDatabaseSqlSettings_lng.TBLMissing)
             Return False
         End If
 
@@ -400,7 +400,7 @@ Public Class dlgDatabaseSettingsSql
         Dim database As New DBGeneral(con.ConnectionString1, sTableName, con.ConnectionType)
         Dim bReturn As Boolean = database.checkTableName()
         If Not bReturn Then
-            ep1.SetError(cbTableViewName, String.Format(dlgDatabaseSettingsSql_lng.DBNotExist, cbTableViewName.Text))
+            ep1.SetError(cbTableViewName, String.Format(My.Resources.dlgDatabaseSqlSettings_lng.DBNotExist, cbTableViewName.Text))
         Else
             ' On success the name reported by DBGeneral replaces the typed one, so that name is
             ' what gets saved.
@@ -416,7 +416,7 @@ Public Class dlgDatabaseSettingsSql
             Case CscInitializationState.ciInititalized
                 ep1.SetError(cbConnection, "")
             Case CscInitializationState.ciInitializationError
-                ep1.SetError(cbConnection, dlgDatabaseSettingsSql_lng.The_Connection_String_is_invalid)
+                ep1.SetError(cbConnection, My.Resources.dlgDatabaseSqlSettings_lng.The_Connection_String_is_invalid)
         End Select
     End Sub
 
@@ -503,7 +503,7 @@ Public Class dlgDatabaseSettingsSql
                 ' The Finally block still runs after Exit Sub, so the cursor is restored.
                 Exit Sub
             Catch ex As Exception
-                MessageBox.Show(String.Format(dlgDatabaseSettingsSql_lng.Failed_to_retrieve_data_for_selected_table_view) & vbLf & vbLf & ex.Message, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(String.Format(My.Resources.dlgDatabaseSqlSettings_lng.Failed_to_retrieve_data_for_selected_table_view) & vbLf & vbLf & ex.Message, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 Cursor = Cursors.Default
             End Try

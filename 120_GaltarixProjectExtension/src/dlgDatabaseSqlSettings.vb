@@ -3,7 +3,7 @@ Option Explicit On
 Imports Galtarix.Cascade.Project
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinEditors
-Imports Galtarix.ProjectBuilder.RelationalDatabase
+Imports Galtarix.Database
 
 Public Class dlgDatabaseSqlSettings
 

@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.XDoc
-Imports Galtarix.ProjectBuilder.RelationalDatabase
+Imports Galtarix.Database
 Imports Galtarix.Shared
 Imports DorvolinTran = Galtarix.Transformation
 
@@ -1021,7 +1021,7 @@ Partial Public Class dlgEditDocument
     ''' empty. locatorClass is the first of the current and parent class whose locator of that
     ''' name has a method, or Nothing.
     ''' </summary>
-    Private Sub CtlDocEditor1_DisplayLocatorProperties(ByVal oField As Galtarix.Locator.Field) Handles CtlDocEditor1.DisplayLocatorProperties
+    Private Sub CtlDocEditor1_DisplayLocatorProperties(ByVal oField As Galtarix.ProjectExtension.Field) Handles CtlDocEditor1.DisplayLocatorProperties
         ' First check locator map. Dont check locator map if class is locked
         Dim locatorName As String = oField.FieldDef.Locator
 
@@ -1049,7 +1049,7 @@ Partial Public Class dlgEditDocument
         RaiseEvent OnDisplayLocatorProperties(locatorName, locatorClass, CurrentDocNode, _documentType)
     End Sub
 
-    Private Sub CtlDocEditor1_DisplayFieldProperties(ByVal oField As Galtarix.Locator.Field) Handles CtlDocEditor1.DisplayFieldProperties
+    Private Sub CtlDocEditor1_DisplayFieldProperties(ByVal oField As Galtarix.ProjectExtension.Field) Handles CtlDocEditor1.DisplayFieldProperties
         RaiseEvent OnDisplayFieldProperties(oField.FieldDef)
     End Sub
 

@@ -17,7 +17,6 @@ Partial Public Class dlgFieldOptions
 
 #Region "Controls"
 
-    Friend WithEvents tbProportion As Galtarix.Shared.TrackBar
 
 #End Region
 

@@ -3,11 +3,6 @@ Imports Galtarix.Cascade.Project
 Partial Public Class dlgFieldOptions
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents tbMinValidConf As Galtarix.Shared.TrackBar
-    Friend WithEvents tbMinValidDist As Galtarix.Shared.TrackBar
-    Friend WithEvents tbMinCopyConf As Galtarix.Shared.TrackBar
-    Friend WithEvents tbRereadMinConf As Galtarix.Shared.TrackBar
-    Friend WithEvents tbProportion As Galtarix.Shared.TrackBar
 
     ''' <summary>
     ''' Loads the controls from all field definitions. A checkbox becomes Indeterminate when the

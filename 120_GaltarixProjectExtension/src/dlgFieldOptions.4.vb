@@ -25,11 +25,6 @@ Partial Public Class dlgFieldOptions
 
 #Region "Variables"
 
-    Friend WithEvents tbMinValidConf As Galtarix.Shared.TrackBar
-    Friend WithEvents tbMinValidDist As Galtarix.Shared.TrackBar
-    Friend WithEvents tbMinCopyConf As Galtarix.Shared.TrackBar
-    Friend WithEvents tbRereadMinConf As Galtarix.Shared.TrackBar
-    Friend WithEvents tbProportion As Galtarix.Shared.TrackBar
 
 #End Region
 

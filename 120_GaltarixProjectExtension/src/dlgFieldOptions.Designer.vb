@@ -5,7 +5,6 @@ Imports Galtarix.Shared
 Partial Class dlgFieldOptions
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents tbRereadMinConf As Galtarix.Shared.TrackBar
     Friend WithEvents txtRereadMinConf As Infragistics.Win.UltraWinEditors.UltraTextEditor
     Friend WithEvents ErrorProvider As System.Windows.Forms.ErrorProvider
     Friend WithEvents ToolTip As System.Windows.Forms.ToolTip

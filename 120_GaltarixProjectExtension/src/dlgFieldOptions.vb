@@ -128,7 +128,7 @@ Partial Public Class dlgFieldOptions
     ''' The reread threshold follows the same pattern, with tbRereadMinConf and txtRereadMinConf.
     ''' </summary>
     Private m_RereadMinConf As Double
-    Private m_Profiles As MpsRecogProfiles
+    Private m_Profiles As Galtarix.Cascade.Project.MpsRecogProfiles
 
     Private m_bDisable As Boolean = False
 

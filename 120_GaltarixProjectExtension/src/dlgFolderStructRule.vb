@@ -1,5 +1,4 @@
 Imports Galtarix.Cascade.Project
-Imports Galtarix.Cascade.Collection
 Imports Galtarix.Shared
 Imports Galtarix.Locator
 Imports Galtarix.Locator.modInfo

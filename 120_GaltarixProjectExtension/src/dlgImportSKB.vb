@@ -6,6 +6,7 @@ Imports Galtarix.Locator.modExtrTrainSet
 Imports Galtarix.Shared.modHelp
 Imports Galtarix.OEM
 Imports Galtarix.Mailroom.NewSamples
+Imports Galtarix.Mailroom.NewSamples.DatabaseConversion
 Imports Galtarix.Mailroom.NewSamples.Main
 Imports Galtarix.Mailroom.Common
 Imports Galtarix.Locator

@@ -29,7 +29,7 @@ Public Class dlgInvoiceValidation
     ''' </summary>
     Public Shared Function DisplayValidationDlg(ByVal oValidation As ICscValidationMethod, _
                                                 ByVal oProject As CscProject, _
-                                                ByVal oParent As IMetaWindow) As Boolean
+                                                ByVal oParent As Galtarix.Shared.WPF.Services.IMetaWindow) As Boolean
 
         Dim dlgValidate As New dlgInvoiceValidation
         dlgValidate.Text = ProjectExt.PropertyDlgCaption(oValidation.TypeDisplayName, oValidation.Name)
@@ -42,7 +42,7 @@ Public Class dlgInvoiceValidation
 
     Public Function ShowValidationDlg(ByVal oValidation As ICscValidationMethod, _
                                       ByVal oProject As CscProject, _
-                                      ByVal oParent As IMetaWindow) As Boolean
+                                      ByVal oParent As Galtarix.Shared.WPF.Services.IMetaWindow) As Boolean
 
         Dim Result As Boolean
 

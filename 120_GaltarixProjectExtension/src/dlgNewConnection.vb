@@ -51,8 +51,8 @@ Public Class dlgNewConnection
         Try
             Dim sBuf As Exception = Nothing
             If Me.ConnectionType = CscSQLCNType.CscSQLCNTypeOracle Then
-                If Not Galtarix.ProjectBuilder.RelationalDatabase.Oracle.CheckOracleProviderComponent(sBuf) Then
-                    MessageBox.Show(String.Format(dlgDatabaseSettingsSql_lng.OracleProviderIsNotInstalled, sBuf.Message), _
+                If Not Galtarix.Database.Oracle.CheckOracleProviderComponent(sBuf) Then
+                    MessageBox.Show(String.Format(My.Resources.dlgDatabaseSqlSettings_lng.OracleProviderIsNotInstalled, sBuf.Message), _
                                     MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ' An Oracle connection without the provider closes the dialog as cancelled
                     ' instead of keeping it open.
@@ -61,7 +61,7 @@ Public Class dlgNewConnection
             End If
         Catch ex As Exception
             ' Any exception during the provider check is reported as a missing provider.
-            MessageBox.Show(String.Format(dlgDatabaseSettingsSql_lng.OracleProviderIsNotInstalled, ex.Message), _
+            MessageBox.Show(String.Format(My.Resources.dlgDatabaseSqlSettings_lng.OracleProviderIsNotInstalled, ex.Message), _
                                     MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.DialogResult = DialogResult.Cancel
         End Try

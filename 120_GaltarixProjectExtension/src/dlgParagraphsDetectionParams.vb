@@ -1,4 +1,5 @@
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Memphis.FR
 Public Class dlgParagraphsDetectionParams
     Private m_oProject As CscProject
     Private m_bDuringLoad As Boolean = False

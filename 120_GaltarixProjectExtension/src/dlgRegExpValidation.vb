@@ -11,7 +11,7 @@ Public Class dlgRegExpValidation
     Private m_bModified As Boolean = False
     Private HELP_CONTEXT_ID As Integer = 2009
 
-    Shared Function DisplayValidationDlg(ByVal oValidation As ICscValidationMethod, ByVal oProject As CscProject, ByVal oParent As IMetaWindow, ByVal isTDMode As Boolean) As Boolean
+    Shared Function DisplayValidationDlg(ByVal oValidation As ICscValidationMethod, ByVal oProject As CscProject, ByVal oParent As Galtarix.Shared.WPF.Services.IMetaWindow, ByVal isTDMode As Boolean) As Boolean
         Dim dlg As New dlgRegExpValidation
         dlg.Text = PropertyDlgCaption(oValidation.TypeDisplayName(), oValidation.Name)
         DisplayValidationDlg = dlg.ShowValidationDlg(oValidation, oProject, oParent, isTDMode)
@@ -19,7 +19,7 @@ Public Class dlgRegExpValidation
         dlg.Dispose()
     End Function
 
-    Function ShowValidationDlg(ByVal oValidation As ICscValidationMethod, ByVal oProject As CscProject, ByVal oParent As IMetaWindow, ByVal isTDMode As Boolean) As Boolean
+    Function ShowValidationDlg(ByVal oValidation As ICscValidationMethod, ByVal oProject As CscProject, ByVal oParent As Galtarix.Shared.WPF.Services.IMetaWindow, ByVal isTDMode As Boolean) As Boolean
         m_bInitializing = True
         m_oRegExpValidation = oValidation
         m_oProject = oProject

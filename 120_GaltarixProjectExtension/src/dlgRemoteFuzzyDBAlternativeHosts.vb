@@ -35,7 +35,7 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
     ''' through IsModified and GetChangedDB.
     ''' </summary>
     Public Function Run(ByVal oParent As Form, ByVal DatabaseName As String, ByVal fuzzyDatabaseHost As FuzzyDatabaseHost, ByVal oAltHosts As List(Of FuzzyDatabaseHost)) As DialogResult
-        Me.Text = String.Format(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.DialogCaption, DatabaseName)
+        Me.Text = String.Format(dlgRemoteFuzzyDBAlternativeHosts_lng.DialogCaption, DatabaseName)
         ' The label text is used as a format string, and {0} receives the database name.
         Me.lblADBSName.Text = String.Format(Me.lblADBSName.Text, DatabaseName)
         Me.DialogResult = DialogResult.OK
@@ -63,11 +63,11 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
     Private Function ValidateHost(ByVal oDB As CscDatabase, ByVal nIndex As Integer, ByRef sError As String) As Boolean
         For nHostCounter As Integer = 0 To m_oDatabase.GetADBSHostCount() - 1
             If oDB.GetADBSHostname(nHostCounter).Length() = 0 Then
-                sError = My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.HostNameEmpty
+                sError = dlgRemoteFuzzyDBAlternativeHosts_lng.HostNameEmpty
                 Return False
             End If
             If Uri.CheckHostName(oDB.GetADBSHostname(nHostCounter)) = UriHostNameType.Unknown Then
-                sError = My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.HostNameInvalid
+                sError = dlgRemoteFuzzyDBAlternativeHosts_lng.HostNameInvalid
                 Return False
             End If
         Next
@@ -230,13 +230,13 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
     Private Function DBTypeToString(ByVal eDBType As CscRemoteFuzzyDBMode) As String
         Select Case eDBType
             Case CscRemoteFuzzyDBMode.eRemoteExtractionDB
-                Return My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.eDBExtraction
+                Return dlgRemoteFuzzyDBAlternativeHosts_lng.eDBExtraction
             Case CscRemoteFuzzyDBMode.eRemoteValidationDB
-                Return My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.eDBValidation
+                Return dlgRemoteFuzzyDBAlternativeHosts_lng.eDBValidation
             Case CscRemoteFuzzyDBMode.eRemoteAnyDB
                 'We do not have this option in sever manager UI, Any means not Validation nor Extraction
                 'Still let us display the Any in client side as it is engine representation code now.
-                Return My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.eDBAny
+                Return dlgRemoteFuzzyDBAlternativeHosts_lng.eDBAny
             Case Else
                 ' Every host mode must be one of the three handled values. Any other value makes
                 ' filling the grid throw.
@@ -247,9 +247,9 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
     Private Sub FillComboBoxes(ByVal oDB As CscDatabase)
         cmbTypes.Items.Clear()
         ' Item order is display only. AfterExitEditMode maps the chosen text, not its position.
-        cmbTypes.Items.Add(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.eDBAny)
-        cmbTypes.Items.Add(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.eDBExtraction)
-        cmbTypes.Items.Add(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.eDBValidation)
+        cmbTypes.Items.Add(dlgRemoteFuzzyDBAlternativeHosts_lng.eDBAny)
+        cmbTypes.Items.Add(dlgRemoteFuzzyDBAlternativeHosts_lng.eDBExtraction)
+        cmbTypes.Items.Add(dlgRemoteFuzzyDBAlternativeHosts_lng.eDBValidation)
     End Sub
 
     Private Function DatabaseExists(ByVal sHostName As String, ByVal nPort As Integer, ByVal sDBName As String, ByVal credentials As CscNetworkCredential) As Boolean
@@ -336,19 +336,19 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
             Select Case nColumn
                 Case COLHOSTNAME
                     If String.IsNullOrEmpty(currentCell.Text) Then
-                        MessageBox.Show(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.HostNameEmpty, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show(dlgRemoteFuzzyDBAlternativeHosts_lng.HostNameEmpty, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         e.Cancel = True
                     ElseIf Uri.CheckHostName(currentCell.Text) = UriHostNameType.Unknown Then
-                        MessageBox.Show(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.HostNameInvalid, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show(dlgRemoteFuzzyDBAlternativeHosts_lng.HostNameInvalid, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         e.Cancel = True
                     End If
                 Case COLPORT
                     Dim nPort As Integer = 0
                     If Int32.TryParse(currentCell.Text, nPort) = False Then
-                        MessageBox.Show(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.PortNotNumeric, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show(dlgRemoteFuzzyDBAlternativeHosts_lng.PortNotNumeric, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         e.Cancel = True
                     ElseIf nPort < 1 Or nPort > 65535 Then
-                        MessageBox.Show(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.PortRangeInvalid, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show(dlgRemoteFuzzyDBAlternativeHosts_lng.PortRangeInvalid, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         e.Cancel = True
                     End If
                 Case COLDBMODE
@@ -378,11 +378,11 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
                 ' Matches on the display text from cmbTypes. Text that matches none of the three
                 ' leaves the stored mode unchanged.
                 Select Case currentCell.Text
-                    Case My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.eDBAny
+                    Case dlgRemoteFuzzyDBAlternativeHosts_lng.eDBAny
                         m_oDatabase.SetADBSDBMode(currentRow, CscRemoteFuzzyDBMode.eRemoteAnyDB)
-                    Case My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.eDBExtraction
+                    Case dlgRemoteFuzzyDBAlternativeHosts_lng.eDBExtraction
                         m_oDatabase.SetADBSDBMode(currentRow, CscRemoteFuzzyDBMode.eRemoteExtractionDB)
-                    Case My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.eDBValidation
+                    Case dlgRemoteFuzzyDBAlternativeHosts_lng.eDBValidation
                         m_oDatabase.SetADBSDBMode(currentRow, CscRemoteFuzzyDBMode.eRemoteValidationDB)
                 End Select
         End Select
@@ -392,9 +392,9 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
 
     Private Sub ugHosts_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles ugHostGrid.InitializeLayout
 
-        e.Layout.Bands(0).Columns(COLHOSTNAME).Header.Caption = My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.HostName
-        e.Layout.Bands(0).Columns(COLPORT).Header.Caption = My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.Port
-        e.Layout.Bands(0).Columns(COLDBMODE).Header.Caption = My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.DBAccessType
+        e.Layout.Bands(0).Columns(COLHOSTNAME).Header.Caption = dlgRemoteFuzzyDBAlternativeHosts_lng.HostName
+        e.Layout.Bands(0).Columns(COLPORT).Header.Caption = dlgRemoteFuzzyDBAlternativeHosts_lng.Port
+        e.Layout.Bands(0).Columns(COLDBMODE).Header.Caption = dlgRemoteFuzzyDBAlternativeHosts_lng.DBAccessType
 
         e.Layout.Bands(0).Columns(COLHOSTNAME).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Edit
         e.Layout.Bands(0).Columns(COLPORT).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Edit
@@ -466,7 +466,7 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
                 Dim tempDB As CscDatabase = CreateTempDB(m_oDatabase.GetADBSHostname(nRow), m_oDatabase.GetADBSInstance(nRow), m_oDatabase.GetADBSDatabasePort(nRow), m_oDatabase.GetHostCredentials(nRow))
                 tempDB.ADBSDatabaseName = m_oDatabase.ADBSDatabaseName
             Catch hexp As Exception
-                MessageBox.Show(String.Format(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.UnexpectedError, hexp.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(String.Format(dlgRemoteFuzzyDBAlternativeHosts_lng.UnexpectedError, hexp.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
     End Sub
@@ -524,16 +524,16 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
                 If DatabaseExists(m_oDatabase.GetADBSHostname(0), m_oDatabase.GetADBSDatabasePort(0), m_oDatabase.ADBSDatabaseName, m_oDatabase.GetHostCredentials(0)) Then
                     If nIndexToTest = 0 Then
                         Cursor = oldCursor
-                        MessageBox.Show(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.PrimaryHostAndDBSuccess, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        MessageBox.Show(dlgRemoteFuzzyDBAlternativeHosts_lng.PrimaryHostAndDBSuccess, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
                 Else
                     Cursor = oldCursor
-                    MessageBox.Show(String.Format(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.PrimaryDBDoesNotExist, m_oDatabase.ADBSDatabaseName), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show(String.Format(dlgRemoteFuzzyDBAlternativeHosts_lng.PrimaryDBDoesNotExist, m_oDatabase.ADBSDatabaseName), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
             Else
                 Cursor = oldCursor
-                MessageBox.Show(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.PrimaryHostNotReachable, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(dlgRemoteFuzzyDBAlternativeHosts_lng.PrimaryHostNotReachable, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
 
@@ -554,14 +554,14 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
 
                         If sPrimaryChecksum <> sAlternateChecksum Then
                             Cursor = oldCursor
-                            MessageBox.Show(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.DBNotValid, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            MessageBox.Show(dlgRemoteFuzzyDBAlternativeHosts_lng.DBNotValid, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Else
                             Cursor = oldCursor
-                            MessageBox.Show(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.DBSuccess, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show(dlgRemoteFuzzyDBAlternativeHosts_lng.DBSuccess, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
                     Else
                         Cursor = oldCursor
-                        MessageBox.Show(String.Format(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.DBDoesNotExist, oTempDatabase.ADBSDatabaseName), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show(String.Format(dlgRemoteFuzzyDBAlternativeHosts_lng.DBDoesNotExist, oTempDatabase.ADBSDatabaseName), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
 
                     ' Removes the temporary host on both the match and mismatch paths.
@@ -569,11 +569,11 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
                     oTempDatabase = Nothing
                 Else
                     Cursor = oldCursor
-                    MessageBox.Show(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.CannotConnect, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show(dlgRemoteFuzzyDBAlternativeHosts_lng.CannotConnect, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show(String.Format(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.UnexpectedError, ex.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(String.Format(dlgRemoteFuzzyDBAlternativeHosts_lng.UnexpectedError, ex.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Cursor = oldCursor
         End Try
@@ -621,11 +621,11 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
 
                 If Not Me.ProbeServer(primaryDB) Then
                     Cursor = oldCursor
-                    MessageBox.Show(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.PrimaryHostNotReachable, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show(dlgRemoteFuzzyDBAlternativeHosts_lng.PrimaryHostNotReachable, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     e.Cancel = True
                 ElseIf Not Me.DatabaseExists(primaryDB, m_oDatabase.ADBSDatabaseName) Then
                     Cursor = oldCursor
-                    MessageBox.Show(String.Format(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.PrimaryDBDoesNotExist, primaryDB.ADBSDatabaseName), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show(String.Format(dlgRemoteFuzzyDBAlternativeHosts_lng.PrimaryDBDoesNotExist, primaryDB.ADBSDatabaseName), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     e.Cancel = True
                 End If
 
@@ -635,7 +635,7 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
                 primaryDB = Nothing
             End If
         Catch ex As Exception
-            MessageBox.Show(String.Format(My.Resources.dlgRemoteFuzzyDBAlternativeHosts_lng.UnexpectedError, ex.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(String.Format(dlgRemoteFuzzyDBAlternativeHosts_lng.UnexpectedError, ex.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' On an unexpected error the message is shown and the dialog still closes with its
             ' current DialogResult.
             e.Cancel = False

@@ -1,5 +1,4 @@
 Option Strict On
-Imports Galtarix.Cascade.Collection
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.Image
@@ -185,7 +184,7 @@ Public Class frmLPDocView
         End Get
     End Property
 
-    Public Sub DisplayImageFile(Filename As String) Implements IDocumentViewer.DisplayImageFile
+    Public Sub DisplayImageFile(Filename As String) 
         Dim oImage As CscImage = New CscImage
         oImage.Load(Filename, 0)
         MpsViewer1.Document = oImage
@@ -237,10 +236,10 @@ Public Class frmLPDocView
         End If
     End Sub
 
-    Public Sub DisplayInBW(value As ICscColorConversion) Implements IDocumentViewer.DisplayInBW
+    Public Sub DisplayInBW(value As ICscColorConversion) Implements IViewerControl.DisplayInBW
     End Sub
 
-    Public Sub ForwardKeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Implements IDocumentViewer.ForwardKeyDown
+    Public Sub ForwardKeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Implements IViewerControl.ForwardKeyDown
     End Sub
 
     Public Sub DisplayXDocPage(pageNr As Integer, Optional bLoadImage As Boolean = False) Implements IDocumentViewer.DisplayXDocPage
@@ -611,43 +610,43 @@ Public Class frmLPDocView
         End If
     End Sub
 
-    Public Function GetWindowHeight() As Integer Implements IViewerControl.GetWindowHeight
+    Public Function GetWindowHeight() As Integer Implements IDocumentViewerProperties.GetWindowHeight
         Return Me.Height
     End Function
 
-    Public Function GetWindowLeft() As Integer Implements IViewerControl.GetWindowLeft
+    Public Function GetWindowLeft() As Integer Implements IDocumentViewerProperties.GetWindowLeft
         Return Me.Left
     End Function
 
-    Public Function GetWindowTop() As Integer Implements IViewerControl.GetWindowTop
+    Public Function GetWindowTop() As Integer Implements IDocumentViewerProperties.GetWindowTop
         Return Me.Top
     End Function
 
-    Public Function GetWindowVisible() As Boolean Implements IViewerControl.GetWindowVisible
+    Public Function GetWindowVisible() As Boolean Implements IDocumentViewerProperties.GetWindowVisible
         Return Me.Visible
     End Function
 
-    Public Function GetWindowWidth() As Integer Implements IViewerControl.GetWindowWidth
+    Public Function GetWindowWidth() As Integer Implements IDocumentViewerProperties.GetWindowWidth
         Return Me.Width
     End Function
 
-    Public Sub SetWindowHeight(nVal As Integer) Implements IViewerControl.SetWindowHeight
+    Public Sub SetWindowHeight(nVal As Integer) Implements IDocumentViewerProperties.SetWindowHeight
         Me.Height = nVal
     End Sub
 
-    Public Sub SetWindowLeft(nVal As Integer) Implements IViewerControl.SetWindowLeft
+    Public Sub SetWindowLeft(nVal As Integer) Implements IDocumentViewerProperties.SetWindowLeft
         Me.Left = nVal
     End Sub
 
-    Public Sub SetWindowTop(nVal As Integer) Implements IViewerControl.SetWindowTop
+    Public Sub SetWindowTop(nVal As Integer) Implements IDocumentViewerProperties.SetWindowTop
         Me.Top = nVal
     End Sub
 
-    Public Sub SetWindowVisible(bVal As Boolean) Implements IViewerControl.SetWindowVisible
+    Public Sub SetWindowVisible(bVal As Boolean) Implements IDocumentViewerProperties.SetWindowVisible
         Me.Visible = bVal
     End Sub
 
-    Public Sub SetWindowWidth(nVal As Integer) Implements IViewerControl.SetWindowWidth
+    Public Sub SetWindowWidth(nVal As Integer) Implements IDocumentViewerProperties.SetWindowWidth
         Me.Width = nVal
     End Sub
 
@@ -668,31 +667,31 @@ Public Class frmLPDocView
         DisplayFilename("")
     End Sub
 
-    Public Function GetCurrentFilename() As String Implements IDocumentViewer.GetCurrentFilename
+    Public Function GetCurrentFilename() As String Implements IViewerControl.GetCurrentFilename
         Return m_CurrentFilename
     End Function
 
-    Public Sub RefreshImage(pageNr As Integer) Implements IDocumentViewer.RefreshImage
+    Public Sub RefreshImage(pageNr As Integer) Implements IViewerControl.RefreshImage
         If m_CurrentXDoc IsNot Nothing AndAlso pageNr = m_CurrentDisplayPage Then
             MpsViewer1.ShowPageImage(m_CurrentXDoc, pageNr)
         End If
     End Sub
 
-    Public Property CurrentTableRowIndex As Integer Implements IDocumentViewerProperties.CurrentTableRowIndex
+    Public Property CurrentTableRowIndex As Integer Implements IDocumentViewer.CurrentTableRowIndex
 
-    Public Property ContrastedHighlighting As Boolean Implements IDocumentViewerProperties.ContrastedHighlighting
+    Public Property ContrastedHighlighting As Boolean Implements IDocumentViewer.ContrastedHighlighting
 
-    Public Property CurrentAlternativeIndex As Integer Implements IDocumentViewerProperties.CurrentAlternativeIndex
+    Public Property CurrentAlternativeIndex As Integer Implements IDocumentViewer.CurrentAlternativeIndex
 
-    Public Property CurrentAlternativeSubFieldIndex As Integer Implements IDocumentViewerProperties.CurrentAlternativeSubFieldIndex
+    Public Property CurrentAlternativeSubFieldIndex As Integer Implements IDocumentViewer.CurrentAlternativeSubFieldIndex
 
-    Public Property CurrentFieldIndex As Integer Implements IDocumentViewerProperties.CurrentFieldIndex
+    Public Property CurrentFieldIndex As Integer Implements IDocumentViewer.CurrentFieldIndex
 
-    Public Property HighlightKeywords As Boolean Implements IDocumentViewerProperties.HighlightKeywords
+    Public Property HighlightKeywords As Boolean Implements IDocumentViewer.HighlightKeywords
 
-    Public Property CurrentLocatorIndex As Integer Implements IDocumentViewerProperties.CurrentLocatorIndex
+    Public Property CurrentLocatorIndex As Integer Implements IDocumentViewer.CurrentLocatorIndex
 
-    Public Property ShowAllAlternatives As Boolean Implements IDocumentViewerProperties.ShowAllAlternatives
+    Public Property ShowAllAlternatives As Boolean Implements IDocumentViewer.ShowAllAlternatives
 
     Public Sub ShowDocNodePage(PageIndex As Integer) Implements IViewerControl.ShowDocNodePage
         DisplayXDocPage(PageIndex, False)

@@ -6,6 +6,10 @@ Public Module modMain
     Friend Const ROOT_NAMESPACE As String = "Galtarix.ProjectExtension"
 
     Public Property MsgBoxTitle As String
+    ''' <summary>
+    ''' The host application (the designer's main window), which the host sets at its start.
+    ''' </summary>
+    Public oIApplication As IApplication
     Public Property RegRoot As String
 
     Private _showHelpAction As Action(Of Integer)

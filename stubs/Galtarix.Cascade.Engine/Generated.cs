@@ -465,6 +465,8 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ADBSProbeForHost(int nHostIndex) { var args = new object[] { nHostIndex }; var result = Call<bool>("ADBSProbeForHost", args); return result; }
         public virtual bool ADBSMoveHost(int nHostIndex, int nNewIndex) { var args = new object[] { nHostIndex, nNewIndex }; var result = Call<bool>("ADBSMoveHost", args); return result; }
         public virtual void ADBSResetHosts() { var args = new object[] {  }; Call("ADBSResetHosts", args); }
+        public virtual event global::Galtarix.Cascade.Project._ICscDatabaseEvents_OnCopyImportFileEventHandler OnCopyImportFile { add { AddHandler("OnCopyImportFile", value); } remove { RemoveHandler("OnCopyImportFile", value); } }
+        public virtual event global::Galtarix.Cascade.Project._ICscDatabaseEvents_OnImportDatabaseEventHandler OnImportDatabase { add { AddHandler("OnImportDatabase", value); } remove { RemoveHandler("OnImportDatabase", value); } }
         public global::Galtarix.Cascade.Project.CscDatabaseFieldType FieldType(int Index) => get_FieldType(Index);
     }
 
@@ -641,6 +643,8 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscDictionaryResItems Search(string QText, global::Galtarix.Cascade.Project.CscQueryEvalMode QMode, int MaxResults) { var args = new object[] { QText, QMode, MaxResults }; var result = Call<global::Galtarix.Cascade.Project.CscDictionaryResItems>("Search", args); return result; }
         public virtual void GetRecordData(int RecordID, ref string pData1, ref string pData2) { var args = new object[] { RecordID, pData1, pData2 }; Call("GetRecordData", args); pData1 = Out<string>(args[1]); pData2 = Out<string>(args[2]); }
         public virtual global::Galtarix.Cascade.Project.CscDictionaryResItems SearchExpanded(string QText, global::Galtarix.Cascade.Project.CscQueryEvalMode QMode, int MaxResults, sbyte bExactSearch, double MinThreshold) { var args = new object[] { QText, QMode, MaxResults, bExactSearch, MinThreshold }; var result = Call<global::Galtarix.Cascade.Project.CscDictionaryResItems>("SearchExpanded", args); return result; }
+        public virtual event global::Galtarix.Cascade.Project._ICscDictionaryEvents_OnCopyImportFileEventHandler OnCopyImportFile { add { AddHandler("OnCopyImportFile", value); } remove { RemoveHandler("OnCopyImportFile", value); } }
+        public virtual event global::Galtarix.Cascade.Project._ICscDictionaryEvents_OnImportDictionaryEventHandler OnImportDictionary { add { AddHandler("OnImportDictionary", value); } remove { RemoveHandler("OnImportDictionary", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDictionaryResItemsClass.</summary>

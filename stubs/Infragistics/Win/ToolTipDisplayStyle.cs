@@ -5,6 +5,8 @@ namespace Infragistics.Win
     public enum ToolTipDisplayStyle
     {
         Default,
-        BalloonTip
+        BalloonTip,
+        BoldFont,
+        Office2007
     }
 }

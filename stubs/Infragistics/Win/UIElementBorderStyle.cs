@@ -8,6 +8,10 @@ namespace Infragistics.Win
         None,
         Raised,
         Solid,
-        Dotted
+        Dotted,
+        Dashed,
+        Rounded1,
+        Dotted4,
+        Etched
     }
 }

@@ -8,6 +8,9 @@ namespace Infragistics.Win.UltraWinDataSource
 {
     public class UltraDataSource : Component, IListSource, ISupportInitialize
     {
+        /// <summary>Raised when the edit of a row has ended.</summary>
+        public event RowEndEditEventHandler RowEndEdit;
+
         public UltraDataSource()
         {
             Band = new UltraDataBand();

@@ -8,6 +8,16 @@ namespace Infragistics.Win.UltraWinEditors
 {
     public class UltraCheckEditor : CheckBox, ISupportInitialize
     {
+        /// <summary>Raised before the check state changes by a click; a cancel keeps it.</summary>
+        public event CancelEventHandler BeforeCheckStateChanged;
+
+        protected override void OnClick(System.EventArgs e)
+        {
+            var before = new CancelEventArgs();
+            BeforeCheckStateChanged?.Invoke(this, before);
+            if (!before.Cancel) base.OnClick(e);
+        }
+
         public UltraCheckEditor()
         {
             SetStyle(ControlStyles.SupportsTransparentBackColor, true);

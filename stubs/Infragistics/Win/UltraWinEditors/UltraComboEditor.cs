@@ -88,6 +88,15 @@ namespace Infragistics.Win.UltraWinEditors
 
         public event EventHandler SelectionChanged;
 
+        /// <summary>Raised when the drop-down list has closed.</summary>
+        public event EventHandler AfterCloseUp;
+
+        protected override void OnDropDownClosed(EventArgs e)
+        {
+            base.OnDropDownClosed(e);
+            AfterCloseUp?.Invoke(this, EventArgs.Empty);
+        }
+
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
             base.OnSelectedIndexChanged(e);

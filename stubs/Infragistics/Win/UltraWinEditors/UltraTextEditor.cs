@@ -19,6 +19,9 @@ namespace Infragistics.Win.UltraWinEditors
 
         public event EventHandler ValueChanged;
 
+        /// <summary>Raised when one of the editor's buttons is clicked.</summary>
+        public event EditorButtonEventHandler EditorButtonClick;
+
         public object Value
         {
             get { return Text; }

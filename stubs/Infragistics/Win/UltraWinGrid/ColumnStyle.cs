@@ -11,6 +11,9 @@ namespace Infragistics.Win.UltraWinGrid
         EditButton,
         Date,
         DateTime,
-        DropDown
+        DropDown,
+        DropDownValidate,
+        Button,
+        CheckBox
     }
 }

@@ -103,6 +103,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         public event CancelableCellEventHandler BeforeCellListDropDown;
 
+        /// <summary>Raised when an entry of a cell's drop-down list is chosen.</summary>
+        public event CellEventHandler CellListSelect;
+
+        /// <summary>Raised before the selected rows are deleted; a cancel keeps them.</summary>
+        public event BeforeRowsDeletedEventHandler BeforeRowsDeleted;
+
         public UltraGridLayout DisplayLayout { get; }
 
         public RowsCollection Rows { get; }

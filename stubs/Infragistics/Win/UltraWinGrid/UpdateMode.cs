@@ -9,6 +9,7 @@ namespace Infragistics.Win.UltraWinGrid
         OnCellChangeOrLostFocus,
         OnCellChange,
         OnRowChange,
-        OnUpdate
+        OnUpdate,
+        OnLostFocus
     }
 }

@@ -10,6 +10,30 @@ namespace Infragistics.Win.UltraWinListView
 {
     public class UltraListView : ListView, ISupportInitialize
     {
+        /// <summary>Raised before an item's check box changes; a cancel keeps it.</summary>
+        public event ItemCheckStateChangingEventHandler ItemCheckStateChanging;
+
+        /// <summary>Raised after an item's check box changed.</summary>
+        public event ItemCheckStateChangedEventHandler ItemCheckStateChanged;
+
+        /// <summary>Raised before an item's tool tip is shown.</summary>
+        public event ToolTipDisplayingEventHandler ToolTipDisplaying;
+
+        protected override void OnItemCheck(ItemCheckEventArgs ice)
+        {
+            var item = base.Items[ice.Index] as UltraListViewItem;
+            var changing = new ItemCheckStateChangingEventArgs(item, ice.NewValue);
+            ItemCheckStateChanging?.Invoke(this, changing);
+            if (changing.Cancel) ice.NewValue = ice.CurrentValue;
+            base.OnItemCheck(ice);
+        }
+
+        protected override void OnItemChecked(ItemCheckedEventArgs e)
+        {
+            base.OnItemChecked(e);
+            ItemCheckStateChanged?.Invoke(this, new ItemCheckStateChangedEventArgs(e.Item as UltraListViewItem));
+        }
+
         private Appearance appearance;
         private UltraListViewItem activatedItem;
 

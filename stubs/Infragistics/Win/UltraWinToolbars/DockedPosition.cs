@@ -7,6 +7,7 @@ namespace Infragistics.Win.UltraWinToolbars
         Left,
         Right,
         Top,
-        Bottom
+        Bottom,
+        Floating
     }
 }

@@ -7,6 +7,7 @@ namespace Infragistics.Win.UltraWinToolbars
     {
         Default,
         DisplayCheckmark,
-        DisplayToolImage
+        DisplayToolImage,
+        AlwaysShowText
     }
 }

@@ -33,6 +33,18 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public event BeforeShortcutKeyProcessedEventHandler BeforeShortcutKeyProcessed;
 
+        /// <summary>Raised before a popup tool drops down; a cancel keeps it closed.</summary>
+        public event BeforeToolDropdownEventHandler BeforeToolDropdown;
+
+        /// <summary>Raised after a popup tool's menu closed.</summary>
+        public event ToolDropdownEventHandler AfterToolCloseup;
+
+        /// <summary>Raised before a tool is activated; a cancel keeps it inactive.</summary>
+        public event CancelableToolEventHandler BeforeToolActivate;
+
+        /// <summary>Raised before the application menu drops down; a cancel keeps it closed.</summary>
+        public event CancelEventHandler BeforeApplicationMenuDropDown;
+
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
 
