@@ -32,7 +32,10 @@ namespace Galtarix.Memphis.Viewer
         MpsWidth = MPSFitToWidth,
         mpsZoomWidth = MPSFitToWidth,
         MpsFullHeight = MPSFitToHeight,
-        mpsZoomHeight = MPSFitToHeight
+        mpsZoomHeight = MPSFitToHeight,
+        MpsZoomBestFit = MPSBestFit,
+        MpsZoomFitWidth = MPSFitToWidth,
+        MpsZoomFree = MPSCustomZoom
     }
 
     /// <summary>

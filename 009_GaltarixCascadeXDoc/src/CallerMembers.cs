@@ -1044,7 +1044,7 @@ namespace Galtarix.Cascade.XDoc
         int Index { get; }
 
         [DispId(65)]
-        CscXDocKeywordState KeywordState { get; }
+        CscXDocKeywordState KeywordState { get; [param: In] set; }
 
         [DispId(66)]
         CscXDocKeywords Keywords { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1146,7 +1146,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(65)]
-        public virtual extern CscXDocKeywordState KeywordState { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscXDocKeywordState KeywordState { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(66)]
         public virtual extern CscXDocKeywords Keywords { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -4187,6 +4187,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(45)]
         void SetDocumentReviewForceValid([In] bool ForceValid);
+        // The text line of a page that a vertical position falls on (the language-pack training picks header lines so).
+        [DispId(46)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocTextLine GetTextLineAtPos([In] int PageIndex, [In] int Top);
     }
 
     public partial class CscXDocumentClass
@@ -4196,6 +4200,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(45), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void SetDocumentReviewForceValid([In] bool ForceValid);
+        [DispId(46), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocTextLine GetTextLineAtPos([In] int PageIndex, [In] int Top);
     }
 
     public partial interface ICscXFolder

@@ -87,6 +87,7 @@ namespace Galtarix.Cascade.XDoc
 		CscStgCtrlTIFFKeepExistingPages,
 		CscStgCtrlTIFFColorType,
 		// Further names that callers use.
+		CscStgControlDefault = 0,
 		CI_STG_SINGLEFILE_SAVE_INIT = CscStgCtrlTIFFKeepFileOpen,
 		CI_STG_SINGLEFILE_SAVE_END = CscStgCtrlTIFFCloseFile,
 		CscSTGControl_EnumerateActive = 6,

@@ -115,6 +115,18 @@ Public Module modHelp
    End Sub
 
    ''' <summary>
+   ''' Shows the help topic of the given ID from the calling application's help file, looked for as ShowCHMHelp
+   ''' does (the name under which the modules and the designer call it).
+   ''' </summary>
+   Public Sub ShowHelp(ByVal lhWnd As Integer, _
+                 ByVal lHelpID As Integer, _
+                 ByVal oExecutingAssembly As System.Reflection.Assembly, _
+                 ByVal sMsgBoxTitle As String, _
+                 ByVal sPrivateFolder As String)
+      ShowCHMHelp(lhWnd, lHelpID, oExecutingAssembly, sMsgBoxTitle, sPrivateFolder)
+   End Sub
+
+   ''' <summary>
    ''' Shows the help file with the given ID, if possible.
    ''' The help file has to be in the same folder as the EXE calling assembly
    ''' </summary>

@@ -50,4 +50,111 @@ Public Module modExtrTrainSet
 
         Return sSN
     End Function
+
+    ''' <summary>
+    ''' A class name as a folder name: characters that a folder name cannot hold become "_".
+    ''' </summary>
+    Public Function GetValidFolderName(ByVal Name As String) As String
+        Dim sb As New System.Text.StringBuilder(Name)
+        For Each c As Char In System.IO.Path.GetInvalidFileNameChars()
+            sb.Replace(c, "_"c)
+        Next
+        For Each c As Char In "\/:*?""<>|"
+            sb.Replace(c, "_"c)
+        Next
+        Return sb.ToString()
+    End Function
+
+    ''' <summary>
+    ''' The extraction training folder of a class: Training\(class folder) beside the project file, and the
+    ''' training set folder in it when one is named.
+    ''' </summary>
+    Public Function GetExtractionTrainingPath(ByVal oProject As CscProject, ByVal oClass As CscClass, ByVal FolderName As String) As String
+        Dim fi As New System.IO.FileInfo(oProject.FileName)
+        Dim sPath As String = fi.Directory.FullName & "\Training\" & GetValidFolderName(oClass.Name)
+        If Not String.IsNullOrEmpty(FolderName) Then
+            sPath = sPath & "\" & FolderName
+        End If
+        Return sPath
+    End Function
+
+    ''' <summary>
+    ''' A file name in the folder that no file has yet: the name itself, else the name with _1, _2 ... before its
+    ''' extension.
+    ''' </summary>
+    Public Function GetUniqueFilename(ByVal TargetPath As String, ByVal FileName As String) As String
+        Dim sBase As String = System.IO.Path.GetFileNameWithoutExtension(FileName)
+        Dim sExt As String = System.IO.Path.GetExtension(FileName)
+        Dim sTarget As String = TargetPath & "\" & FileName
+        Dim i As Integer = 0
+        While System.IO.File.Exists(sTarget)
+            i += 1
+            sTarget = TargetPath & "\" & sBase & "_" & i.ToString() & sExt
+        End While
+        Return sTarget
+    End Function
+
+    ''' <summary>
+    ''' The names of the project's classes that carry the name (compared without case): one for a class that the
+    ''' name identifies, none for a missing class, several when it is ambiguous.
+    ''' </summary>
+    Public Function GetClassList(ByVal oProject As CscProject, ByVal ClassName As String) As String()
+        Dim names As New System.Collections.Generic.List(Of String)
+        For i As Integer = 0 To oProject.ClassCount - 1
+            Dim oClass As CscClass = oProject.get_ClassByIndex(i)
+            If String.Equals(oClass.Name, ClassName, StringComparison.OrdinalIgnoreCase) Then
+                names.Add(oClass.Name)
+            End If
+        Next
+        Return names.ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Copies the document and its images into the folder under a name that is free there (images take the
+    ''' document's base name, later pages with _P1, _P2 ...) and returns the copy's file name. The document in
+    ''' memory keeps its own file and image names.
+    ''' </summary>
+    Public Function CopyXDocToFolder(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal TargetPath As String) As String
+        Dim sSourceXDoc As String = XDoc.FileName
+        Dim sTarget As String = GetUniqueFilename(TargetPath, System.IO.Path.GetFileName(sSourceXDoc))
+        Dim sBase As String = System.IO.Path.GetFileNameWithoutExtension(sTarget)
+        Dim nFiles As Integer = XDoc.CDoc.SourceFiles.Count
+        Dim sSourceFiles(nFiles) As String
+        For i As Integer = 0 To nFiles - 1
+            Dim sFileName As String = XDoc.CDoc.SourceFiles.Item(i).FileName
+            sSourceFiles(i) = sFileName
+            Dim sName As String = sBase & If(i = 0, "", "_P" & i.ToString()) & System.IO.Path.GetExtension(sFileName)
+            Dim sCopy As String = TargetPath & "\" & sName
+            System.IO.File.Copy(sFileName, sCopy, False)
+            XDoc.CDoc.SourceFiles.Item(i).FileName = sCopy
+        Next
+        XDoc.FileName = sTarget
+        XDoc.Save()
+
+        XDoc.FileName = sSourceXDoc
+        For i As Integer = 0 To nFiles - 1
+            XDoc.CDoc.SourceFiles.Item(i).FileName = sSourceFiles(i)
+        Next
+        Return sTarget
+    End Function
+
+    ''' <summary>
+    ''' Notes that a training document failed its validation: a line in TrainingValidationErrors.txt beside it.
+    ''' </summary>
+    Public Sub AppendValidationError(ByVal XDocFileName As String, ByVal ErrorDesc As String)
+        AppendToFolderLog(XDocFileName, "TrainingValidationErrors.txt", ErrorDesc)
+    End Sub
+
+    ''' <summary>
+    ''' Notes that training a document collided with an earlier trained one: a line in TrainingConflicts.txt
+    ''' beside it.
+    ''' </summary>
+    Public Sub AppendToConflictFile(ByVal XDocFileName As String, ByVal Message As String)
+        AppendToFolderLog(XDocFileName, "TrainingConflicts.txt", Message)
+    End Sub
+
+    Private Sub AppendToFolderLog(ByVal XDocFileName As String, ByVal LogName As String, ByVal Message As String)
+        Dim sFolder As String = System.IO.Path.GetDirectoryName(XDocFileName)
+        System.IO.File.AppendAllText(System.IO.Path.Combine(sFolder, LogName), System.IO.Path.GetFileName(XDocFileName) & ": " & Message & Environment.NewLine)
+    End Sub
 End Module

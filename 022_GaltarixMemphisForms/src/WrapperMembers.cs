@@ -221,6 +221,6 @@ namespace Galtarix.Memphis.Forms
 
         IMpsFormPreprocessing Preprocessing { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        MpsFormRegistration Registration { [return: MarshalAs(UnmanagedType.Interface)] get; }
+        MpsFormRegistration Registration { [return: MarshalAs(UnmanagedType.Interface)] get; [param: In, MarshalAs(UnmanagedType.Interface)] set; }
     }
 }

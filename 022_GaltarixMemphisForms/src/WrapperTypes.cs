@@ -648,6 +648,17 @@ namespace Galtarix.Memphis.Forms
 
         public virtual extern IMpsFormPreprocessing Preprocessing { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        public virtual extern MpsFormRegistration Registration { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        public virtual extern MpsFormRegistration Registration { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.Interface)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+    }
+
+    // The recognition profiles that stand for the project's default ones, as the zone locators store them in a
+    // zone's profile id (zonal OCR -2, zonal OMR -3); the default OCR profile of a text anchor is the zonal OCR one.
+    public enum MpsDefaultRecogProfile
+    {
+        mpsDefaultRecogProfileZonalOcr = -2,
+        mpsDefaultRecogProfileZonalOmr = -3,
+        mpsDefaultRecogProfileDefaultOcr = mpsDefaultRecogProfileZonalOcr,
+        MpsDefaultZrOcr = mpsDefaultRecogProfileZonalOcr,
+        MpsDefaultZrOmr = mpsDefaultRecogProfileZonalOmr
     }
 }

@@ -20,6 +20,11 @@ namespace Galtarix.TransConf.Repository.Interface
         Classification,
         Extraction,
         /// <summary>A project of the repository (the designer's repository mode, 117's TreeCommandShared).</summary>
-        Barracuda
+        Barracuda,
+        /// <summary>Further kinds of project that the designer's project settings pages (120) test for.</summary>
+        Invoice,
+        MLC,
+        ECM,
+        VRS
     }
 }

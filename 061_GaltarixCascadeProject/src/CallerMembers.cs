@@ -134,6 +134,27 @@ namespace Galtarix.Cascade.Project
         [DispId(40)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
+
+        [DispId(12)]
+        void set_ColumnIsSearchField([In] int Index, [In] bool pVal);
+
+        [DispId(13)]
+        bool ColumnIsFilterField([In] int Index);
+
+        [DispId(13)]
+        void set_ColumnIsFilterField([In] int Index, [In] bool pVal);
+
+        [DispId(14)]
+        string OriginalDatabaseName { get; }
+
+        [DispId(15)]
+        string ConnectionName { get; }
+
+        [DispId(16)]
+        void Clear();
+
+        [DispId(17)]
+        void GeneratePool();
     }
 
     public partial class CscAssociativeSearchDatabaseClass
@@ -178,6 +199,27 @@ namespace Galtarix.Cascade.Project
         [DispId(40), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
+
+        [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void set_ColumnIsSearchField([In] int Index, [In] bool pVal);
+
+        [DispId(13), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ColumnIsFilterField([In] int Index);
+
+        [DispId(13), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void set_ColumnIsFilterField([In] int Index, [In] bool pVal);
+
+        [DispId(14)]
+        public virtual extern string OriginalDatabaseName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(15)]
+        public virtual extern string ConnectionName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(16), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Clear();
+
+        [DispId(17), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void GeneratePool();
     }
 
     public partial interface ICscClass
@@ -595,6 +637,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(6)]
         void Remove([In, MarshalAs(UnmanagedType.BStr)] string FieldName);
+
+        [DispId(7)]
+        bool ItemNameExists([In, MarshalAs(UnmanagedType.BStr)] string FieldName);
+
+        [DispId(8)]
+        void Rename([In, MarshalAs(UnmanagedType.BStr)] string OldName, [In, MarshalAs(UnmanagedType.BStr)] string NewName);
     }
 
     public partial class CscCollectionClass
@@ -618,6 +666,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void Remove([In, MarshalAs(UnmanagedType.BStr)] string FieldName);
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ItemNameExists([In, MarshalAs(UnmanagedType.BStr)] string FieldName);
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Rename([In, MarshalAs(UnmanagedType.BStr)] string OldName, [In, MarshalAs(UnmanagedType.BStr)] string NewName);
     }
 
     public partial interface ICscConnection
@@ -810,7 +864,7 @@ namespace Galtarix.Cascade.Project
         CscDatabaseType DatabaseType { get; [param: In] set; }
 
         [DispId(68)]
-        int FieldCount { get; }
+        int FieldCount { get; [param: In] set; }
 
         [DispId(69)]
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -823,6 +877,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(72)]
         CscAssociativeSearchDatabase AssociativeSearch { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(71)]
+        void set_FieldName([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string pVal);
     }
 
     public partial class CscDatabaseClass
@@ -843,7 +900,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscDatabaseType DatabaseType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(68)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(69)]
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -856,6 +913,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(72)]
         public virtual extern CscAssociativeSearchDatabase AssociativeSearch { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void set_FieldName([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string pVal);
     }
 
     public partial interface ICscDatabaseResItem
@@ -1042,10 +1102,10 @@ namespace Galtarix.Cascade.Project
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1000)]
-        string DelimiterChars { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string DelimiterChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1001)]
-        bool HaveReplaceValues { get; }
+        bool HaveReplaceValues { get; [param: In] set; }
 
         [DispId(1002)]
         string TextFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -1057,10 +1117,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1000)]
-        public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1001)]
-        public virtual extern bool HaveReplaceValues { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool HaveReplaceValues { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1002)]
         public virtual extern string TextFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -1144,7 +1204,7 @@ namespace Galtarix.Cascade.Project
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(4)]
-        CscStructureMethod StructureMethod { [return: MarshalAs(UnmanagedType.Interface)] get; [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+        string StructureMethod { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial interface ICscDocStructureRules
@@ -1194,13 +1254,13 @@ namespace Galtarix.Cascade.Project
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1006)]
-        bool ShowInTrainingDialog { get; }
+        bool ShowInTrainingDialog { get; [param: In] set; }
 
         [DispId(1007)]
         string TableModelName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1008)]
-        bool UseForStatistics { get; }
+        bool UseForStatistics { get; [param: In] set; }
 
         [DispId(1009)]
         [return: MarshalAs(UnmanagedType.Struct)]
@@ -1237,13 +1297,13 @@ namespace Galtarix.Cascade.Project
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1006)]
-        public virtual extern bool ShowInTrainingDialog { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool ShowInTrainingDialog { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1007)]
         public virtual extern string TableModelName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1008)]
-        public virtual extern bool UseForStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool UseForStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
@@ -1563,7 +1623,7 @@ namespace Galtarix.Cascade.Project
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(4)]
-        CscStructureMethod StructureMethod { [return: MarshalAs(UnmanagedType.Interface)] get; }
+        string StructureMethod { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscFolderStructureRules
@@ -2030,7 +2090,7 @@ namespace Galtarix.Cascade.Project
         string Notes { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(27)]
-        object Quality { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int Quality { get; }
     }
 
     public partial class CscLanguagePackageClass
@@ -2058,7 +2118,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string Notes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(27)]
-        public virtual extern object Quality { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int Quality { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscLanguagePackages
@@ -2594,6 +2654,9 @@ namespace Galtarix.Cascade.Project
         [DispId(1103)]
         bool HasWritePassword { get; }
 
+        [DispId(1104)]
+        bool HasReadPassword { get; }
+
         [DispId(1101)]
         bool WritePasswordEntered { get; }
 
@@ -2601,10 +2664,10 @@ namespace Galtarix.Cascade.Project
         bool ReadOnly { get; [param: In] set; }
 
         [DispId(357)]
-        bool ADSEnabled { get; }
+        bool ADSEnabled { get; [param: In] set; }
 
         [DispId(358)]
-        bool ActivateDocumentSeparation { get; }
+        bool ActivateDocumentSeparation { get; [param: In] set; }
 
         [DispId(359)]
         object ActiveConfigurationSet { [return: MarshalAs(UnmanagedType.Struct)] get; }
@@ -2619,7 +2682,7 @@ namespace Galtarix.Cascade.Project
         CscClassificationOnlineLearning ClassificationOnlineLearning { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(363)]
-        object ClsResultRepTag { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string ClsResultRepTag { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(364)]
         ICscColorConversion ColorConversion { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2628,7 +2691,7 @@ namespace Galtarix.Cascade.Project
         CscConnections Connections { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(366)]
-        CscContentClassificationType ContentClassificationType { get; }
+        CscContentClassificationType ContentClassificationType { get; [param: In] set; }
 
         [DispId(367)]
         CscContentTrainingType ContentTrainingType { get; }
@@ -2643,7 +2706,7 @@ namespace Galtarix.Cascade.Project
         CscDatabases Databases { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(371)]
-        string DefaultAmountFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string DefaultAmountFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(372)]
         CscDictionaries Dictionaries { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2652,16 +2715,16 @@ namespace Galtarix.Cascade.Project
         object DocSetPathClassificationTraining { [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(374)]
-        bool DocumentReviewAllowForce { get; }
+        bool DocumentReviewAllowForce { get; [param: In] set; }
 
         [DispId(375)]
-        bool DocumentReviewAutomaticNavigation { get; }
+        bool DocumentReviewAutomaticNavigation { get; [param: In] set; }
 
         [DispId(376)]
-        CscAutoNavMode DocumentReviewAutomaticNavigationMode { get; }
+        CscAutoNavMode DocumentReviewAutomaticNavigationMode { get; [param: In] set; }
 
         [DispId(377)]
-        bool DocumentReviewShowConfidence { get; }
+        bool DocumentReviewShowConfidence { get; [param: In] set; }
 
         [DispId(378)]
         CscFieldFormatters FieldFormatters { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2685,40 +2748,40 @@ namespace Galtarix.Cascade.Project
         CscLanguagePackages LanguagePackages { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(385)]
-        CscLayoutClassificatonType LayoutClassificationType { get; }
+        CscLayoutClassificatonType LayoutClassificationType { get; [param: In] set; }
 
         [DispId(386)]
         CscLoadOptions LoadOptions { get; [param: In] set; }
 
         [DispId(387)]
-        bool OLAutomaticTrainingEnabled { get; }
+        bool OLAutomaticTrainingEnabled { get; [param: In] set; }
 
         [DispId(388)]
-        bool OLCustomReasonEnabled { get; }
+        bool OLCustomReasonEnabled { get; [param: In] set; }
 
         [DispId(389)]
-        bool OLEnabled { get; }
+        bool OLEnabled { get; [param: In] set; }
 
         [DispId(390)]
-        int OLGeneration { get; }
+        int OLGeneration { get; [param: In] set; }
 
         [DispId(391)]
-        bool OLGenericEnabled { get; }
+        bool OLGenericEnabled { get; [param: In] set; }
 
         [DispId(392)]
-        string OLGroup { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string OLGroup { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(393)]
-        int OLMaxDocCount { get; }
+        int OLMaxDocCount { get; [param: In] set; }
 
         [DispId(394)]
-        string OLPath { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string OLPath { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(395)]
         CscOLProblemComments OLProblemComments { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(396)]
-        bool OLSpecificEnabled { get; }
+        bool OLSpecificEnabled { get; [param: In] set; }
 
         [DispId(397)]
         IMpsRecogProfiles RecogProfiles { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2751,13 +2814,13 @@ namespace Galtarix.Cascade.Project
         string UATPath { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(407)]
-        bool UseClsResultAsGroupValueForReporting { get; }
+        bool UseClsResultAsGroupValueForReporting { get; [param: In] set; }
 
         [DispId(408)]
-        bool UseGroupValueForReporting { get; }
+        bool UseGroupValueForReporting { get; [param: In] set; }
 
         [DispId(409)]
-        bool UseIntegratedTDS { get; }
+        bool UseIntegratedTDS { get; [param: In] set; }
 
         [DispId(410)]
         CscValidationMethods ValidationMethods { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2767,16 +2830,16 @@ namespace Galtarix.Cascade.Project
         CscClass get_ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
 
         [DispId(412)]
-        int DefaultClassId { get; }
+        int DefaultClassId { get; [param: In] set; }
 
         [DispId(413)]
-        bool RotationOnDisk { get; }
+        bool RotationOnDisk { get; [param: In] set; }
 
         [DispId(414)]
         int LanguagesCount { get; }
 
         [DispId(415)]
-        bool FolderingEnabled { get; }
+        bool FolderingEnabled { get; [param: In] set; }
 
         [DispId(416)]
         bool ValidateAfterBatchRestructuring { get; [param: In] set; }
@@ -2785,19 +2848,19 @@ namespace Galtarix.Cascade.Project
         CscXDocRadanHelper XDocRadanHelper { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(418)]
-        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(419)]
         bool WebBasedDocumentReviewEnabled { get; }
 
         [DispId(420)]
-        bool WebBasedCorrectionEnabled { get; }
+        bool WebBasedCorrectionEnabled { get; [param: In] set; }
 
         [DispId(421)]
-        bool WebBasedValidationEnabled { get; }
+        bool WebBasedValidationEnabled { get; [param: In] set; }
 
         [DispId(422)]
-        bool WebBasedVerificationEnabled { get; }
+        bool WebBasedVerificationEnabled { get; [param: In] set; }
         [DispId(400)]
         string ActiveLanguage { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
@@ -2816,6 +2879,9 @@ namespace Galtarix.Cascade.Project
         [DispId(1103)]
         public virtual extern bool HasWritePassword { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
+        [DispId(1104)]
+        public virtual extern bool HasReadPassword { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
         [DispId(1101)]
         public virtual extern bool WritePasswordEntered { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
@@ -2823,10 +2889,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool ReadOnly { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(357)]
-        public virtual extern bool ADSEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool ADSEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(358)]
-        public virtual extern bool ActivateDocumentSeparation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool ActivateDocumentSeparation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(359)]
         public virtual extern object ActiveConfigurationSet { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
@@ -2841,7 +2907,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscClassificationOnlineLearning ClassificationOnlineLearning { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(363)]
-        public virtual extern object ClsResultRepTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string ClsResultRepTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(364)]
         public virtual extern ICscColorConversion ColorConversion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2850,7 +2916,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscConnections Connections { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(366)]
-        public virtual extern CscContentClassificationType ContentClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscContentClassificationType ContentClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(367)]
         public virtual extern CscContentTrainingType ContentTrainingType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -2865,7 +2931,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscDatabases Databases { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(371)]
-        public virtual extern string DefaultAmountFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string DefaultAmountFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(372)]
         public virtual extern CscDictionaries Dictionaries { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2874,16 +2940,16 @@ namespace Galtarix.Cascade.Project
         public virtual extern object DocSetPathClassificationTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(374)]
-        public virtual extern bool DocumentReviewAllowForce { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool DocumentReviewAllowForce { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(375)]
-        public virtual extern bool DocumentReviewAutomaticNavigation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool DocumentReviewAutomaticNavigation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(376)]
-        public virtual extern CscAutoNavMode DocumentReviewAutomaticNavigationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscAutoNavMode DocumentReviewAutomaticNavigationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(377)]
-        public virtual extern bool DocumentReviewShowConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool DocumentReviewShowConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(378)]
         public virtual extern CscFieldFormatters FieldFormatters { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2907,40 +2973,40 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscLanguagePackages LanguagePackages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(385)]
-        public virtual extern CscLayoutClassificatonType LayoutClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscLayoutClassificatonType LayoutClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(386)]
         public virtual extern CscLoadOptions LoadOptions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(387)]
-        public virtual extern bool OLAutomaticTrainingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool OLAutomaticTrainingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(388)]
-        public virtual extern bool OLCustomReasonEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool OLCustomReasonEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(389)]
-        public virtual extern bool OLEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool OLEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(390)]
-        public virtual extern int OLGeneration { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int OLGeneration { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(391)]
-        public virtual extern bool OLGenericEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool OLGenericEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(392)]
-        public virtual extern string OLGroup { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string OLGroup { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(393)]
-        public virtual extern int OLMaxDocCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int OLMaxDocCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(394)]
-        public virtual extern string OLPath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string OLPath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(395)]
         public virtual extern CscOLProblemComments OLProblemComments { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(396)]
-        public virtual extern bool OLSpecificEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool OLSpecificEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(397)]
         public virtual extern IMpsRecogProfiles RecogProfiles { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2973,13 +3039,13 @@ namespace Galtarix.Cascade.Project
         public virtual extern string UATPath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(407)]
-        public virtual extern bool UseClsResultAsGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool UseClsResultAsGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(408)]
-        public virtual extern bool UseGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool UseGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(409)]
-        public virtual extern bool UseIntegratedTDS { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool UseIntegratedTDS { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(410)]
         public virtual extern CscValidationMethods ValidationMethods { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2989,16 +3055,16 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscClass get_ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
 
         [DispId(412)]
-        public virtual extern int DefaultClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int DefaultClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(413)]
-        public virtual extern bool RotationOnDisk { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool RotationOnDisk { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(414)]
         public virtual extern int LanguagesCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(415)]
-        public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(416)]
         public virtual extern bool ValidateAfterBatchRestructuring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -3007,19 +3073,19 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscXDocRadanHelper XDocRadanHelper { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(418)]
-        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(419)]
         public virtual extern bool WebBasedDocumentReviewEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(420)]
-        public virtual extern bool WebBasedCorrectionEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool WebBasedCorrectionEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(421)]
-        public virtual extern bool WebBasedValidationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool WebBasedValidationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(422)]
-        public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
         [DispId(400)]
         public virtual extern string ActiveLanguage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
@@ -3458,6 +3524,13 @@ namespace Galtarix.Cascade.Project
 
         [DispId(5)]
         public virtual extern decimal NumberOfDocuments { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        // A standard folder rule is also a folder structure rule (FolderStructureRules holds it as one).
+        [DispId(1001)]
+        public virtual extern CscLocalizations DescriptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1002)]
+        public virtual extern string StructureMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscStandardValidation
@@ -4787,7 +4860,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscValidationMethod
     {
         [DispId(1000)]
-        int FieldCount { get; }
+        int FieldCount { get; [param: In] set; }
 
         [DispId(1001)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4809,7 +4882,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscDateValidationClass
     {
         [DispId(1000)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4831,7 +4904,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscInvoiceValidationClass
     {
         [DispId(1000)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4853,7 +4926,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscMultiFieldScriptValidationClass
     {
         [DispId(1000)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4875,7 +4948,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscRegExpValidationClass
     {
         [DispId(1000)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4897,7 +4970,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscValidationMethodClass
     {
         [DispId(1000)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]

@@ -839,7 +839,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string DisplayName { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(2)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)] 
-        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(3)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(3)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(4)] 
         public virtual extern CscExtractionFieldType RequiredFieldType { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(4)] get; }
@@ -1076,7 +1076,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string DisplayName { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(2)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)] 
-        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(3)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(3)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(4)] 
         public virtual extern CscExtractionFieldType RequiredFieldType { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(4)] get; }

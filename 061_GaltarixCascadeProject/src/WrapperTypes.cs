@@ -1005,7 +1005,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [ComImport, Guid("04B4BDAA-A916-39A1-A55C-A901FE73E5D4"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public partial class CscStandardFolderRuleClass : ICscStandardFolderRule, CscStandardFolderRule
+    public partial class CscStandardFolderRuleClass : ICscStandardFolderRule, CscStandardFolderRule, ICscFolderStructureRule
     {
     }
 

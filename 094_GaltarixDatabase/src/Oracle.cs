@@ -74,6 +74,17 @@ namespace Galtarix.Database
         }
 
         /// <summary>
+        /// The same check for callers that show why it failed: error tells that the provider is not registered
+        /// (null when it is).
+        /// </summary>
+        public static bool checkOracleProviderComponent(out Exception error)
+        {
+            bool isInstalled = checkOracleProviderComponent();
+            error = isInstalled ? null : new NotSupportedException("ODP.NET 2.112.2.0 or later is not registered (HKLM\\SOFTWARE\\ORACLE\\ODP.NET).");
+            return isInstalled;
+        }
+
+        /// <summary>
         /// Tells whether a version of ODP.NET at or above the listed one is registered under HKLM;
         /// false when the key is absent.
         /// </summary>

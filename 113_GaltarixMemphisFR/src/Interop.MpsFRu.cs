@@ -50,6 +50,12 @@ namespace Galtarix.Memphis.FR
         ///The enumerator MpsRecogTypeZone.
         ///</summary>
         MpsRecogTypeZone = 2,
+
+        // Further names that the zone locators use for zone recognition profiles.
+        MpsRecogTypeZr = MpsRecogTypeZone,
+        MpsRecogTypeFr = MpsRecogTypeZone,
+        MpsRecogTypeOCRText = MpsRecogTypeZone,
+        MpsTypeTableRecog = 3,
     }
     
     /// <summary>
@@ -66,6 +72,20 @@ namespace Galtarix.Memphis.FR
         ///The enumerator MpsRecogSubtypeOmr.
         ///</summary>
         MpsRecogSubtypeOmr = 2,
+
+        // Further names that the zone locators use: the machine-print text subtypes are OCR; hand print, form
+        // fields and the check box and hash mark matrices are kinds of their own.
+        MpsRecogSubtypeText = MpsRecogSubtypeOcr,
+        MPS_RECOG_SUBTYPE_TEXT = MpsRecogSubtypeOcr,
+        MpsRecogSubtypeFr = MpsRecogSubtypeOcr,
+        MpsRecogSubtypeMachinePrint = MpsRecogSubtypeOcr,
+        MpsRecogSubtypeHandprint = 3,
+        MpsRecogSubtypeFormfield = 4,
+        MpsRecogSubtypeCheckboxMatrix = 5,
+        MpsRecogSubtypeHashMatrix = 6,
+        MpsSubTypeTextStandard = MpsRecogSubtypeOcr,
+        MpsSubTypeOMR = MpsRecogSubtypeOmr,
+        MpsSubtypeRowRecog = 7,
     }
     
     /// <summary>

@@ -162,8 +162,8 @@ Public Class dlgDictionarySettings
     End Sub
 
     Private Sub DisplayDictionary(ByVal oDictionary As Galtarix.Cascade.Project.CscDictionary)
-        Dim scr As Galtarix.Cascade.RecSearch.CscTextReader = Nothing
-        Dim fd As Galtarix.Cascade.RecSearch.CscRecordFilter
+        Dim scr As Galtarix.Cascade.Project.CscTextReader = Nothing
+        Dim fd As Galtarix.Cascade.Project.CscRecordFilter
         Dim sLine As String
         Dim i As Integer
         Dim nRow As Integer
@@ -171,7 +171,7 @@ Public Class dlgDictionarySettings
         ' Without a chosen source there is nothing to preview.
         If ResourceSelector1.Uri Is Nothing OrElse Len(ResourceSelector1.Uri.OriginalString) = 0 Then Exit Sub
         Try
-            scr = New Galtarix.Cascade.RecSearch.CscTextReader
+            scr = New Galtarix.Cascade.Project.CscTextReader
             scr.ConvertToLower = False
 
             'Import only the first 1000 words in file (since it is a word list to display and not a complete dictionary)
@@ -214,7 +214,7 @@ Public Class dlgDictionarySettings
                     If Len(sLine) > 0 Then MpsWordList.AddItem(sLine)
                 Next
             Else
-                fd = New Galtarix.Cascade.RecSearch.CscRecordFilter
+                fd = New Galtarix.Cascade.Project.CscRecordFilter
                 fd.ConvertToLower = False
                 ' Empty fields are kept so a blank replacement stays in the second field rather
                 ' than being dropped.

@@ -29,7 +29,7 @@ Public Class DocumentValidation
 
             ' Locators with no method, or whose method does not support training, are skipped and
             ' never make the result False.
-            If (extractionMethod IsNot Nothing AndAlso extractionMethod.SupportTraining()) Then
+            If (extractionMethod IsNot Nothing AndAlso extractionMethod.SupportTraining(CInt(Galtarix.Cascade.Image.CscTrainingMode.cstmDefault))) Then
                 Dim trainingData As CscXDocField = TrainingFieldGenerator.CreateTrainingData(locatorDef, cscClass, xDoc, locatorNameInfoToFieldNameMapping)
                 Dim trainableExtractionMethod As ICscTrainableExtractionMethod = TryCast(extractionMethod, ICscTrainableExtractionMethod)
                 If (trainableExtractionMethod IsNot Nothing) Then
@@ -66,7 +66,7 @@ Public Class DocumentValidation
         For iLoc As Integer = 0 To locDefs.Count - 1
             Dim locatorDef As CscLocatorDef = locDefs(iLoc)
             Dim extractionMethod As ICscExtractionMethod = locatorDef.LocatorMethod
-            If (extractionMethod IsNot Nothing AndAlso extractionMethod.SupportTraining()) Then
+            If (extractionMethod IsNot Nothing AndAlso extractionMethod.SupportTraining(CInt(Galtarix.Cascade.Image.CscTrainingMode.cstmDefault))) Then
                 Dim locName As String = locatorDef.Name
                 For iSub As Integer = 0 To locatorDef.SubFieldCount - 1
                     Dim locSubFieldName As String = locatorDef.SubFieldName(iSub)

@@ -17,4 +17,6 @@ Public Enum DocumentType
     TestDocument = 1
     TemplateDocument = 2
     Unknown = 3
+    ''' <summary>A document whose last validation message its key/value pairs keep; the document editor shows it.</summary>
+    DEDTST = 4
 End Enum

@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports System.IO
 Imports Galtarix.Cascade.Project
-Imports Galtarix.Cascade.RecSearch
 Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Transformation.Help
 

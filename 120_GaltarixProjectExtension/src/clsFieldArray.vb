@@ -385,8 +385,8 @@ Public Class clsFieldArray
 
         Dim objField As ctlField
         '-- For each xdoc field in the xdoc
-        For nXDocFieldIdx = 0 To oXDocFields.z.Count - 1
-            oXDocField = oXDocFields.z.Values(nXDocFieldIdx)
+        For nXDocFieldIdx = 0 To oXDocFields.XDocFields.Count - 1
+            oXDocField = oXDocFields.XDocFields.Values(nXDocFieldIdx)
 
             '-- Look for the field with the same name in the field array control
             '   and populate it.
@@ -406,7 +406,7 @@ Public Class clsFieldArray
         '   This caused the confidence colors not to show. Now, we test
         '   for that condition and show the confidence colors, if enabled.
 
-        If (oXDocFields.z.Count = 0 And m_ShowConfidence = True) Then
+        If (oXDocFields.XDocFields.Count = 0 And m_ShowConfidence = True) Then
             Dim nIdx As Integer
             For nIdx = 0 To List.Count - 1
                 objField = CType(List(nIdx), ctlField)

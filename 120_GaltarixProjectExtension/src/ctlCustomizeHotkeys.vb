@@ -307,7 +307,7 @@ Public Class ctlCustomizeHotkeys
 
         EditLocalizations(Name, cscLocal)
         If Name <> cscLocal.Default Then
-            CtlCustomizeHotkeysGrid1.RenameCustomMenu(Galtarix.Shared.ctlCustomizeHotkeysGrid.eRenamedItem.Command, cscLocal.Default)
+            CtlCustomizeHotkeysGrid1.RenameCustomMenu(Galtarix.Shared.ctlCustomizeHotkeysGrid.eRenamedItem.eTool, cscLocal.Default)
         End If
     End Sub
 
@@ -325,7 +325,7 @@ Public Class ctlCustomizeHotkeys
         ' Keeps the grid's menu name equal to the edited Default, because later lookups search by
         ' that name.
         If Name <> cscLocal.Default Then
-            CtlCustomizeHotkeysGrid1.RenameCustomMenu(Galtarix.Shared.ctlCustomizeHotkeysGrid.eRenamedItem.Menu, cscLocal.Default)
+            CtlCustomizeHotkeysGrid1.RenameCustomMenu(Galtarix.Shared.ctlCustomizeHotkeysGrid.eRenamedItem.eMenu, cscLocal.Default)
         End If
     End Sub
 

@@ -859,19 +859,22 @@ Public Class ctlDatabaseOptions
                 newConnString = Nothing
                 Select Case .ConnectionType
                     Case DBSQLCN.CscMSSQL
-                        Dim conndlg As New Forms.dlgDBConn(.ConnectionString1, AddressOf HelpCalled)
+                        ' The database library's connection dialogs take the help handler when made and the
+                        ' connection string as a property.
+                        Dim conndlg As New Galtarix.Database.Forms.dlgDBConn(AddressOf HelpCalled)
+                        conndlg.ConnectionString = .ConnectionString1
                         conndlg.MsgBoxTitle = MsgBoxTitle
                         dlg = conndlg.ShowDialog
                         newConnString = conndlg.ConnectionString
                         conndlg.Dispose()
                     Case DBSQLCN.CscODBC
-                        Dim conndlg As New Forms.dlgODBCDBConn(.ConnectionString1, AddressOf HelpCalled)
+                        Dim conndlg As New Galtarix.Database.Forms.dlgODBCDBConn(AddressOf HelpCalled)
+                        conndlg.ConnectionString = .ConnectionString1
                         conndlg.MsgBoxTitle = MsgBoxTitle
                         dlg = conndlg.ShowDialog
                         newConnString = conndlg.ConnectionString
-                        ' Only the ODBC dialog reports a state. For MSSQL and Oracle, connState
-                        ' keeps the enum's default value when it is written below.
-                        connState = conndlg.ConnectionState
+                        ' The database library's ODBC dialog reports no state (it keeps it to itself), so
+                        ' connState keeps the enum's default value here too, as for MSSQL and Oracle.
                         conndlg.Dispose()
                     Case DBSQLCN.CscOracle
                         Try
@@ -879,10 +882,11 @@ Public Class ctlDatabaseOptions
                             ' If the provider check fails or throws, dlg keeps its default value,
                             ' DialogResult.None (0). That value is not OK, so the function returns
                             ' False and leaves the connection unchanged.
-                            If Not Oracle.CheckOracleProviderComponent(sqlError) Then
+                            If Not Galtarix.Database.Oracle.CheckOracleProviderComponent(sqlError) Then
                                 MessageBox.Show(String.Format(My.Resources.dlgDatabaseSqlSettings_lng.OracleProviderIsNotInstalled, sqlError.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Else
-                                Dim conndlg As New Forms.dlgOracleDBConn(.ConnectionString1, AddressOf HelpCalled)
+                                Dim conndlg As New Galtarix.Database.Forms.dlgOracleDBConn(AddressOf HelpCalled)
+                                conndlg.ConnectionString = .ConnectionString1
                                 conndlg.MsgBoxTitle = MsgBoxTitle
                                 dlg = conndlg.ShowDialog
                                 newConnString = conndlg.ConnectionString

@@ -3,7 +3,6 @@ Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.InvoiceLoc
 Imports System.ComponentModel
 Imports Galtarix.Cascade.Extensions
-Imports Galtarix.Cascade.RecSearch
 Imports Galtarix.Cascade.Project
 Imports System.Drawing
 Imports Galtarix.Shared
@@ -299,7 +298,7 @@ Partial Public Class ctlDocEditor
             RemoveKeywordsOfField(oXDocField)
             oXDocField.Clear()
             ' The entry with the same name in z is cleared as well, so both hold an empty value.
-            m_oXDocFields.z(sFieldName).Clear()
+            m_oXDocFields.XDocFields(sFieldName).Clear()
 
             If bRefreshFieldList = True Then
                 ' hide fields that can't be edited
@@ -368,7 +367,7 @@ Partial Public Class ctlDocEditor
             If Me.m_oXDoc.Fields.Exists(sFieldName) Then
                 ' Existence is checked in m_oXDoc.Fields, but the field is taken from z of
                 ' m_oXDocFields.
-                xdocField = m_oXDocFields.z(sFieldName)
+                xdocField = m_oXDocFields.XDocFields(sFieldName)
             End If
         End If
 
@@ -401,7 +400,7 @@ Partial Public Class ctlDocEditor
 
         If Not Me.m_oXDoc Is Nothing Then
             If Me.m_oXDoc.Fields.Exists(sFieldName) Then
-                xdocField = m_oXDocFields.z(sFieldName)
+                xdocField = m_oXDocFields.XDocFields(sFieldName)
             End If
         End If
 
@@ -432,7 +431,7 @@ Partial Public Class ctlDocEditor
             If (Len(oXDocField.Text) > 0) Then
                 If oXDocField.Confidence <= 0 Then
                     If (oXDocField.Width = 0) Then
-                        If m_oXDocFields.z.ContainsKey(oXDocField.Name) Then
+                        If m_oXDocFields.XDocFields.ContainsKey(oXDocField.Name) Then
 
 
                             ' Field has text but no coordinates
@@ -592,8 +591,8 @@ Partial Public Class ctlDocEditor
             If Not m_CurrentFieldName Is Nothing And
                 m_eFieldSource = eFieldSource.Extraction Then
 
-                If m_oExtrFields.z.ContainsKey(m_CurrentFieldName) Then
-                    m_InternalField = m_oExtrFields.z(m_CurrentFieldName)
+                If m_oExtrFields.XDocFields.ContainsKey(m_CurrentFieldName) Then
+                    m_InternalField = m_oExtrFields.XDocFields(m_CurrentFieldName)
                     m_CurrentFieldSource = eFieldSource.Extraction
                 End If
 
@@ -624,8 +623,8 @@ Partial Public Class ctlDocEditor
                 If Not m_CurrentFieldName Is Nothing And
                     m_eFieldSource = eFieldSource.XDoc Then
 
-                    If m_oXDocFields.z.ContainsKey(m_CurrentFieldName) Then
-                        m_InternalField = m_oXDocFields.z(m_CurrentFieldName)
+                    If m_oXDocFields.XDocFields.ContainsKey(m_CurrentFieldName) Then
+                        m_InternalField = m_oXDocFields.XDocFields(m_CurrentFieldName)
                         m_CurrentFieldSource = eFieldSource.XDoc
                     End If
 

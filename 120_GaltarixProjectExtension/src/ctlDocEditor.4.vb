@@ -7,7 +7,6 @@ Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Cascade.Image
 Imports Galtarix.Cascade.InvoiceLoc
 Imports Galtarix.Cascade.Project
-Imports Galtarix.Cascade.RecSearch
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Locator
 Imports Galtarix.Locator.Table
@@ -156,7 +155,7 @@ Partial Public Class ctlDocEditor
         Dim fields As XDocFields
         ' The field source decides which set is used here. HighlightWords instead uses
         ' m_ShowExtractionFields, so the two can show different sets.
-        If m_CurrentFieldSource = eFieldSource.TypeSourceXDocFields Then
+        If m_CurrentFieldSource = eFieldSource.XDoc Then
             fields = m_oExtrFields
         Else
             fields = m_oXDocFields

@@ -295,8 +295,8 @@ Partial Public Class ctlDocEditor
             m_InternalField = Nothing
         ElseIf Me.m_oExtrFields Is Nothing Then
             m_InternalField = Nothing
-        ElseIf Me.m_oExtrFields.z.ContainsKey(sFieldName) = True Then
-            m_InternalField = Me.m_oExtrFields.z(sFieldName)
+        ElseIf Me.m_oExtrFields.XDocFields.ContainsKey(sFieldName) = True Then
+            m_InternalField = Me.m_oExtrFields.XDocFields(sFieldName)
             m_CurrentFieldSource = eFieldSource.Extraction
         Else
             m_InternalField = Nothing
@@ -324,8 +324,8 @@ Partial Public Class ctlDocEditor
             m_InternalField = Nothing
         ElseIf Me.m_oXDocFields Is Nothing Then
             m_InternalField = Nothing
-        ElseIf Me.m_oXDocFields.z.ContainsKey(sFieldName) = True Then
-            m_InternalField = Me.m_oXDocFields.z(sFieldName)
+        ElseIf Me.m_oXDocFields.XDocFields.ContainsKey(sFieldName) = True Then
+            m_InternalField = Me.m_oXDocFields.XDocFields(sFieldName)
             m_CurrentFieldSource = eFieldSource.XDoc
         Else
             m_InternalField = Nothing

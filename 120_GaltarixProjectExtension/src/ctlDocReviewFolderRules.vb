@@ -273,13 +273,13 @@ Public Class ctlDocReviewFolderRules
 
         ' The rule is appended before its grid row is added, so Count - 1 below is the new row's
         ' index.
-        m_oFolder.FolderStructureRules.Add(oFolderRule)
+        m_oFolder.FolderStructureRules.Add(CType(oFolderRule, ICscFolderStructureRule))
 
         Dim oDS As DataSet = DirectCast(Me.DocReviewRulesGrid.DataSource, System.Data.DataSet)
         Dim NewGridRow As System.Data.DataRow
         Dim strNewGridText(1) As String
 
-        strNewGridText = InitFolderStructureRulesGridRow(oFolderRule)
+        strNewGridText = InitFolderStructureRulesGridRow(CType(oFolderRule, ICscFolderStructureRule))
         NewGridRow = oDS.Tables(DOCREVIEWRULESTABLE).Rows.Add(strNewGridText)
 
         Dim oldActiveRowIndex As Integer

@@ -329,7 +329,7 @@ ByVal e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_ItemDblClickEvent) Hand
 
         sItemData = MpsFormatterList.ItemDataString(MpsFormatterList.ListIndex)
         ff = m_Project.FieldFormatters.ItemByName(sItemData)
-        Dim metaWindow As IMetaWindow = New MetaWindowWinForms(ParentForm)
+        Dim metaWindow As Galtarix.Shared.WPF.Services.IMetaWindow = New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(ParentForm)
         ' Dispatch is by type name. Any other type opens no dialog, lRes stays False and no change
         ' is reported.
         Select Case ff.TypeName

@@ -105,8 +105,8 @@ Partial Public Class ctlImageCleanupProfiles
         ProfileList.OpenEnded = True
         ProfileList.ColumnText(0) = ctlImageCleanupProfiles_lng.ListColName
         ProfileList.ColumnText(1) = ctlImageCleanupProfiles_lng.ListColMethods
-        ProfileList.ColHeaderAppearance = COLUMN_HEADER_APPEARANCE.MPS_TG_COLHEADER_APPEARANCE_3D
-        ProfileList.RowHeaderAppearance = ROW_HEADER_APPEARANCE.MPS_TG_ROWHEADER_APPEARANCE_NONE
+        ProfileList.ColHeaderAppearance = Galtarix.Memphis.TreeGrid.HeaderAppearanceConstants.mpsThreeD
+        ProfileList.RowHeaderAppearance = Galtarix.Memphis.TreeGrid.RowHeaderAppearanceConstants.mpsRowHeaderAppearanceNone
         ' ProfileList_Update re-sorts by this column on every refresh, so a sort picked from a
         ' header click stays in effect until Setup runs again.
         m_SortColumn = 0
@@ -116,7 +116,7 @@ Partial Public Class ctlImageCleanupProfiles
         UpdateButtonStates()
     End Sub
 
-    Private Function ProfileList_Add(Profile As Galtarix.Cascade.Project.IMpsImageCleanupProfile) As Integer
+    Private Function ProfileList_Add(Profile As Galtarix.Memphis.Forms.IMpsImageCleanupProfile) As Integer
 
         ' Add the item
         Dim i As Integer = ProfileList.AddItem(Profile.Name)
@@ -143,7 +143,7 @@ Partial Public Class ctlImageCleanupProfiles
         Dim Count As Integer = m_CleanupProfiles.Count - 1
         Dim i As Integer
 
-        Dim profile As Galtarix.Cascade.Project.IMpsImageCleanupProfile
+        Dim profile As Galtarix.Memphis.Forms.IMpsImageCleanupProfile
         For i = 0 To Count
             profile = m_CleanupProfiles.Item(i)
             If Not profile.Name.StartsWith(LOCAL_PROFILE_PREFIX) Then
@@ -205,7 +205,7 @@ Partial Public Class ctlImageCleanupProfiles
             Handles btnAdd.Click
 
         'Add a new profile
-        Dim CleanupProfile As Galtarix.Cascade.Project.IMpsImageCleanupProfile = Nothing
+        Dim CleanupProfile As Galtarix.Memphis.Forms.IMpsImageCleanupProfile = Nothing
         ' The profile is appended before DoProperties runs, because DoProperties looks it up by
         ' ID.
         CleanupProfile = New MpsImageCleanupProfileClass
@@ -277,11 +277,11 @@ Partial Public Class ctlImageCleanupProfiles
 
             Dim profileId As Integer = ProfileList.ItemData(index)
 
-            Dim existingProfile As Galtarix.Cascade.Project.IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(profileId)
+            Dim existingProfile As Galtarix.Memphis.Forms.IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(profileId)
             ' For example, the copy prefix plus "Default". GetUniqueName is applied to it below.
             profileName = ctlImageCleanupProfiles_lng.CopyOf & existingProfile.Name
 
-            Dim newProfile As Galtarix.Cascade.Project.IMpsImageCleanupProfile = New MpsImageCleanupProfileClass
+            Dim newProfile As Galtarix.Memphis.Forms.IMpsImageCleanupProfile = New MpsImageCleanupProfileClass
 
             ' The copy gets its own ID and GUID after DataXML is taken from the source, so it is a
             ' separate profile.
@@ -401,7 +401,7 @@ Partial Public Class ctlImageCleanupProfiles
             e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_AfterEditEvent) _
             Handles ProfileList.AfterEdit
         Dim profileId As Integer = ProfileList.ItemData(e.index)
-        Dim profile As Galtarix.Cascade.Project.IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(profileId)
+        Dim profile As Galtarix.Memphis.Forms.IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(profileId)
 
         Dim oldName As String = profile.Name
         ' A name that is unchanged after trimming returns without cancelling the edit and without
@@ -440,7 +440,7 @@ Partial Public Class ctlImageCleanupProfiles
     End Sub
 
     Private Function DoProperties(Id As Integer, AlwaysUpdate As Boolean) As DialogResult
-        Dim profile As Galtarix.Cascade.Project.IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(Id)
+        Dim profile As Galtarix.Memphis.Forms.IMpsImageCleanupProfile = m_CleanupProfiles.ItemById(Id)
         ' This snapshot is restored below whenever the dialog does not return OK, so a cancelled
         ' edit leaves the profile's data as it was.
         Dim dataXML As String = profile.DataXML

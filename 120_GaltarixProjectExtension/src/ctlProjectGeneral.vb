@@ -391,7 +391,7 @@ Public Class ctlProjectGeneral
         ' loop reads the new value.
         For i As Integer = 0 To m_Project.RecogProfiles.Count - 1
             Dim recogProfile As Galtarix.Memphis.FR.IMpsRecogProfile = CType(m_Project.RecogProfiles.Item(i), Galtarix.Memphis.FR.IMpsRecogProfile)
-            If recogProfile.Type = Memphis.FR.MpsRecogType.MpsPageRecog Then
+            If recogProfile.Type = Memphis.FR.MpsRecogType.MpsRecogTypePage Then
                 CType(recogProfile, Galtarix.Memphis.FR.IMpsPageRecogProfile).DetectOrientation = m_Project.AllowRotationByOcr
             End If
         Next
@@ -612,9 +612,9 @@ Public Class ctlProjectGeneral
         dialog.cmbGroup.Items.Add("___ClassificationResult___", lng.ClassificationResult)
         If Not firstLevelClass Is Nothing Then
             For i As Integer = 0 To firstLevelClass.Fields.Count - 1
-                dialog.cmbGroup.Items.Add(firstLevelClass.Fields.Item(CType(i, Object)).Name)
+                dialog.cmbGroup.Items.Add(firstLevelClass.Fields.Item(i).Name)
                 ' Field i sits at combo index i + 1 because entry 0 is the classification result.
-                If firstLevelClass.Fields.Item(CType(i, Object)).Name = m_OLGroup Then selectedGroupIndex = i
+                If firstLevelClass.Fields.Item(i).Name = m_OLGroup Then selectedGroupIndex = i
             Next
         End If
 
@@ -791,7 +791,7 @@ Public Class ctlProjectGeneral
     Private Sub RaiseBitonalizationSettingChanged()
         ' A fresh conversion object carries the two values, so the project's own ColorConversion
         ' stays unchanged until Save.
-        Dim color As New Galtarix.Cascade.Project.CscColorConversion
+        Dim color As New Galtarix.Cascade.XDoc.CscColorConversion
         color.ContrastSensitivity = m_ContrastSensitivity
         color.NoiseSensitivity = m_NoiseSensitivity
 

@@ -419,7 +419,7 @@ Public Class ctlStructureMethods
                 ' The last custom menu is the one marked as upgraded, and only when it is of the
                 ' Normal type.
                 Dim mainmenu = m_MenuCustomisation.CustomMenues(m_MenuCustomisation.CustomMenues.Count - 1)
-                If mainmenu.Type = Galtarix.Shared.MainMenu.eToolType.Normal Then
+                If mainmenu.Type = Galtarix.Shared.MainMenu.eToolType.eRegular Then
                     mainmenu.Upgraded = True
                 End If
                 m_AllowCustomKeycodes = d.AllowCustomKeycodes

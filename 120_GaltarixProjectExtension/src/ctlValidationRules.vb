@@ -499,7 +499,7 @@ Public Class ctlValidationRules
         End If
 
         If oValRule.Active Then
-            ValidationRulesGrid.Rows(Index).Cells(1).Appearance.ForeColor = Color.FromKnownColor(Color.WindowText.ToKnownColor)
+            ValidationRulesGrid.Rows(Index).Cells(1).Appearance.ForeColor = Color.FromKnownColor(KnownColor.WindowText)
         Else
             ValidationRulesGrid.Rows(Index).Cells(1).Appearance.ForeColor = Color.FromArgb(120, 120, 120)
         End If

@@ -264,7 +264,7 @@ Public Class dlgAdvancedOnlineLearning
         For i As Integer = 0 To _project.OLProblemComments.Count - 1
             Dim newRow() As Object = {i + 1, _project.OLProblemComments.ItemByIndex(i).DisplayText}
             UltraDataSource1.Rows.Add(newRow)
-            gridComments.DisplayLayout.Bands(0).Columns(2).ButtonDisplayStyle = ButtonDisplayStyle.Always
+            gridComments.DisplayLayout.Bands(0).Columns(2).ButtonDisplayStyle = Infragistics.Win.UltraWinGrid.ButtonDisplayStyle.Always
             ' A clone is stored so that edits and translations made here do not touch the project
             ' until OK.
             _commentsList.Add(_project.OLProblemComments.ItemByIndex(i).Localizations.GetClone())

@@ -2,6 +2,13 @@ Imports System.IO
 Imports Galtarix.Cascade.Project
 
 Public Class dlgDatabaseSettingsAssociativeSearch
+
+    ''' <summary>The positions of the columns grid's columns (name, search field, filter field), as the designer adds them.</summary>
+    Private Enum ColumnConfiguration
+        Name = 0
+        Search = 1
+        Filter = 2
+    End Enum
     Private Const HELP_CONTEXT_ID As Integer = 3213
 
     Private _cscDatabase As CscDatabase
@@ -386,12 +393,12 @@ Public Class dlgDatabaseSettingsAssociativeSearch
                     Dim bValue As Boolean = CBool(gridColumns.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
                     ' Grid rows are added in database column order, so the row index is also the
                     ' column index in the database.
-                    _cscCopiedAssociativeDatabase.ColumnIsSearchField(e.RowIndex) = bValue
+                    _cscCopiedAssociativeDatabase.set_ColumnIsSearchField(e.RowIndex, bValue)
                 Case ColumnConfiguration.Filter
                     _mustReimport = True
                     _changedDatabasePool = True
                     Dim bValue As Boolean = CBool(gridColumns.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
-                    _cscCopiedAssociativeDatabase.ColumnIsFilterField(e.RowIndex) = bValue
+                    _cscCopiedAssociativeDatabase.set_ColumnIsFilterField(e.RowIndex, bValue)
                 Case Else
             End Select
         End If

@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Net
 Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Cascade.Project
-Imports Galtarix.Cascade.RecSearch
 Imports Galtarix.Transformation.Shared.IO
 
 Partial Public Class dlgDatabaseSettingsLocalFuzzy
@@ -758,7 +757,7 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
                     Else
                         fieldName = ProvideDefaultColumnName(i)
                     End If
-                    _cscCurrentDatabase.FieldName(i) = fieldName
+                    _cscCurrentDatabase.set_FieldName(i, fieldName)
                 Next i
             End If
             UpdatePreviewRecords()
@@ -1341,7 +1340,7 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
                     End If
                     ' In this grid, the row index, the field index and the preview column index
                     ' are the same number.
-                    _cscCurrentDatabase.FieldName(e.RowIndex) = newFieldName
+                    _cscCurrentDatabase.set_FieldName(e.RowIndex, newFieldName)
                     DataGridViewRecordsPreview.Columns(e.RowIndex).HeaderText = newFieldName
                     currentCell.ErrorText = Nothing
                 Case ColumnConfigurationSearch

@@ -1,5 +1,4 @@
 Imports System.Windows.Forms
-Imports TSMS.Interface.Common
 Imports Galtarix.Cascade.Project
 Imports Infragistics.Win.UltraWinGrid
 Imports Galtarix.Transformation.Shared.Registry
@@ -1031,8 +1030,9 @@ Public NotInheritable Class dlgDatabaseSettingsRemoteFuzzy
 
     Private Sub btnServerDiscovery_Click(sender As Object, e As EventArgs) Handles btnServerDiscovery.Click
         Try
-            ' Show the dialog
-            Dim dlg = New ServerDiscoveryDialog(ServerRole.Fuzzy_Search_Server)
+            ' Show the dialog: the QUANODOR administration's server discovery, which lists the servers that
+            ' answer its broadcast and preselects the one of the host name entered.
+            Dim dlg = New Galtarix.QUANODOR.Global.ServerDiscoveryDialog(cmbHostname.Text)
             Dim nresult = dlg.ShowDialog()
             If nresult = DialogResult.OK Then
                 ' User selected a server - copy the setting into the UI

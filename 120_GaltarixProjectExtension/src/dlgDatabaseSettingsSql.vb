@@ -85,7 +85,7 @@ Public Class dlgDatabaseSettingsSql
             CType(cbConnection.SelectedItem.DataValue, CscConnection).ConnectionType = CscSQLCNType.SQLORACLE Then
             Try
                 Dim message As Exception = Nothing
-                If Not Oracle.CheckOracleProviderComponent(message) Then
+                If Not Galtarix.Database.Oracle.CheckOracleProviderComponent(message) Then
                     MessageBox.Show(String.Format(My.Resources.dlgDatabaseSqlSettings_lng.OracleProviderIsNotInstalled, message.Message), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If

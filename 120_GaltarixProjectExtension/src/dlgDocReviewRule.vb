@@ -13,7 +13,7 @@ Public Class dlgDocReviewRule
         ' This function displays the rule's properties modally
 
         Dim dlgPrps As New dlgDocReviewRule
-        dlgPrps.Text = PropertyDlgCaption(oDocReviewRule.Name)
+        dlgPrps.Text = ProjectExt.PropertyDlgCaption(oDocReviewRule.Name)
 
         ShowDocRevRuleProperties = dlgPrps.DisplayDocReviewRule(oDocReviewRule, nRuleIndex, oClass, oProject, oParent)
 

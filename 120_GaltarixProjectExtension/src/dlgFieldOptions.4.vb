@@ -411,7 +411,7 @@ Partial Public Class dlgFieldOptions
         Dim nItem As Integer
         Dim nSelectedItem As Integer
         Dim i As Integer
-        Dim oProfile As IMpsRecogProfile
+        Dim oProfile As Galtarix.Memphis.FR.IMpsRecogProfile
 
         cmbOcrProfiles.Items.Clear()
 
@@ -422,7 +422,7 @@ Partial Public Class dlgFieldOptions
 
         ' Shows the name of the project's default ZR OCR profile next to the default entry.
         text = "<" & m_oResMgr.GetString("UseProfileDefault") & "> (" & m_oProject.RecogProfiles.ItemById(m_oProject.RecogProfiles.DefaultProfileIdZrOcr).Name & ")"
-        cmbOcrProfiles.Items.Add(MpsDefaultRecogProfile.MpsDefaultNormal, text)
+        cmbOcrProfiles.Items.Add(Galtarix.Memphis.Forms.MpsDefaultRecogProfile.MpsDefaultZrOcr, text)
 
         ' nItem counts only the profiles actually added, so it stays equal to their index in the
         ' combo. Example: a non-extraction profile is skipped, and the first extraction profile
@@ -432,7 +432,7 @@ Partial Public Class dlgFieldOptions
         For i = 0 To m_oProject.RecogProfiles.Count - 1
             oProfile = m_oProject.RecogProfiles.Item(i)
 
-            If oProfile.Type = Cascade.Project.MpsRecogType.MpsDataExtraction Then
+            If oProfile.Type = Galtarix.Memphis.FR.MpsRecogType.MpsRecogTypeZone Then
                 text = oProfile.Name & " (" & oProfile.Displayname & ")"
                 cmbOcrProfiles.Items.Add(oProfile.Id, text)
 
@@ -450,7 +450,7 @@ Partial Public Class dlgFieldOptions
         If m_CurrentProfileId = Int32.MinValue Then
             cmbOcrProfiles.SelectedIndex = 0
 
-        ElseIf m_CurrentProfileId = MpsDefaultRecogProfile.MpsDefaultNormal Then
+        ElseIf m_CurrentProfileId = Galtarix.Memphis.Forms.MpsDefaultRecogProfile.MpsDefaultZrOcr Then
             cmbOcrProfiles.SelectedIndex = 1
 
         Else
@@ -468,7 +468,7 @@ Partial Public Class dlgFieldOptions
 
         End If
 
-        Dim newZoneRecogDlg As dlgZoneRecogProfile
+        Dim newZoneRecogDlg As Galtarix.Recognizer.dlgZoneRecogProfile
 
         newZoneRecogDlg = New Recognizer.dlgZoneRecogProfile
 
@@ -491,7 +491,7 @@ Partial Public Class dlgFieldOptions
         Dim OriginalProfile As IMpsZoneRecogProfile
 
         ' Load the original profile
-        If m_CurrentProfileId = Int32.MinValue OrElse m_CurrentProfileId = MpsDefaultRecogProfile.MpsDefaultNormal Then
+        If m_CurrentProfileId = Int32.MinValue OrElse m_CurrentProfileId = Galtarix.Memphis.Forms.MpsDefaultRecogProfile.MpsDefaultZrOcr Then
             ' The default entry edits the project's default ZR OCR profile itself.
             OriginalProfile = m_Profiles.ItemById(m_Profiles.DefaultProfileIdZrOcr)
 

@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports Galtarix.Memphis
 Imports Galtarix.Memphis.Forms
 Imports Galtarix.OEM
-Imports Galtarix.Cascade.RecSearch
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.InvoiceLoc
 Imports Galtarix.Cascade.UnstructuredExtractionLoc

@@ -473,11 +473,11 @@ Public Class dlgFieldOptionsTable
         Dim profile As IMpsRecogProfile = m_oProject.RecogProfiles.ItemByID(m_oProject.RecogProfiles.DefaultProfileIdZrOcr)
         ' The label shows the name of the project's default ZrOcr profile, while the stored value
         ' is MpsDefaultProfile.
-        List.ValueListItems.Add(Galtarix.Memphis.Forms.MpsDefaultRecogProfile.MpsDefaultProfile, m_oResMgr.GetString("Reread_Default") & " (" & profile.Name & ")")
+        List.ValueListItems.Add(Galtarix.Memphis.Forms.MpsDefaultRecogProfile.MpsDefaultZrOcr, m_oResMgr.GetString("Reread_Default") & " (" & profile.Name & ")")
         Dim i As Integer
         For i = 0 To m_oProject.RecogProfiles.Count - 1
             profile = m_oProject.RecogProfiles.Item(i)
-            If profile.Type = MpsRecogType.MpsCharRecog Then
+            If profile.Type = Galtarix.Memphis.FR.MpsRecogType.MpsRecogTypeZone Then
                 List.ValueListItems.Add(profile.ID, profile.Name & " (" & profile.Displayname & ")")
             End If
         Next

@@ -196,7 +196,7 @@ Public Class dlgGlobalMenuSettings
     ''' Nothing when the key is missing or has no values.
     ''' </summary>
     Private Function GetKtmInstalledCultures() As String()
-        Dim ktmLanguagesKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Galtarix\Transformation\4.0\Languages", False)
+        Dim ktmLanguagesKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Galtarix\Transformation\4.0\Languages", False)
 
         If (Not ((ktmLanguagesKey Is Nothing))) AndAlso (ktmLanguagesKey.ValueCount > 0) Then
             Return ktmLanguagesKey.GetValueNames()
@@ -262,7 +262,7 @@ Public Class dlgGlobalMenuSettings
 
 #Region "Grid events"
     Private Sub InternalShowHelp()
-        ShowHelp(0, nCONTEXTID, Reflection.Assembly.GetEntryAssembly, oIApplication.MsgBoxTitle, "")
+        Galtarix.Shared.modHelp.ShowHelp(0, nCONTEXTID, Reflection.Assembly.GetEntryAssembly, oIApplication.MsgBoxTitle, "")
     End Sub
 
     Private Sub Grid_AfterCellActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Grid.AfterCellActivate

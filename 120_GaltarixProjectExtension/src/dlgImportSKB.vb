@@ -26,7 +26,7 @@ Public Class dlgImportSKB
     ''' To delete exported specific samples from database
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_oNewSamplesDB As NewSamplesDatabase
+    Private m_oNewSamplesDB As Galtarix.Mailroom.NewSamples.NewSamplesDatabase
 
     Const ONLINELEARNING_TRAINFLD As String = "OnlineLearning_Gen"
     Const SPECIFICSAMPLES_DIR As String = "SpecificSamples"
@@ -58,7 +58,7 @@ Public Class dlgImportSKB
 
 #Region "Main Public Function"
 
-    Public Sub InitForm(ByVal oProject As CscProject, ByVal oIOEM As IOEM_ProjectBuilder, ByVal oNewSamplesDB As NewSamplesDatabase)
+    Public Sub InitForm(ByVal oProject As CscProject, ByVal oIOEM As IOEM_ProjectBuilder, ByVal oNewSamplesDB As Galtarix.Mailroom.NewSamples.NewSamplesDatabase)
         m_oProject = oProject
         m_IOEM = oIOEM
         m_OLRoot = m_oProject.OLPath
@@ -296,7 +296,7 @@ Public Class dlgImportSKB
                         Continue For
                     End If
                     'the class could be resolved
-                    Dim oTargetClass As CscClass = m_oProject.ClassByName(sLastClass)
+                    Dim oTargetClass As CscClass = m_oProject.get_ClassByName(sLastClass)
                     If Not oTargetClass Is Nothing Then
                         MoveToTrainingSet(oXDoc, oTargetClass, m_oProject)
                         CountOk += 1

@@ -35,7 +35,7 @@ Public Class dlgMultiFieldScriptValidation
     Public Shared Function DisplayValidationDlg(ByVal oValidation As ICscValidationMethod, ByVal oProject As CscProject, ByVal oParent As Galtarix.Shared.WPF.Services.IMetaWindow, ByVal isCebpm As Boolean) As Boolean
         Dim oDlg As New dlgMultiFieldScriptValidation
         oDlg.m_bIsCebpm = isCebpm
-        oDlg.Text = PropertyDlgCaption(oValidation.TypeDisplayName, oValidation.Name)
+        oDlg.Text = ProjectExt.PropertyDlgCaption(oValidation.TypeDisplayName, oValidation.Name)
         DisplayValidationDlg = oDlg.ShowValidationDlg(oValidation, oProject, oParent)
         oDlg.Dispose()
     End Function

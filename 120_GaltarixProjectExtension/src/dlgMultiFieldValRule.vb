@@ -98,7 +98,7 @@ Public Class dlgMultiFieldValRule
         ' does nothing. This removal does not set m_bModified.
         If Me.m_oValRule.ValidationMethodCount > 0 Then
             Try
-                Me.m_oValMethod = Me.m_oProject.ValidationMethods.Item(Me.m_oValRule.ValidationMethodName(0))
+                Me.m_oValMethod = Me.m_oProject.ValidationMethods.ItemByName(Me.m_oValRule.ValidationMethodName(0))
             Catch ex As Exception
                 Me.m_oValRule.RemoveValidationMethod(0)
             End Try
@@ -166,7 +166,7 @@ Public Class dlgMultiFieldValRule
 
         If Me.m_oValRule.ValidationMethodCount > 0 Then
             Try
-                Me.m_oValMethod = Me.m_oProject.ValidationMethods.Item(Me.m_oValRule.ValidationMethodName(0))
+                Me.m_oValMethod = Me.m_oProject.ValidationMethods.ItemByName(Me.m_oValRule.ValidationMethodName(0))
             Catch ex As Exception
                 Me.m_oValRule.RemoveValidationMethod(0)
             End Try

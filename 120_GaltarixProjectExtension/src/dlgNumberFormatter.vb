@@ -10,7 +10,7 @@ Public Class dlgNumberFormatter
         Dim oDlg As New dlgNumberFormatter()
         Dim bCreated As Boolean
 
-        oDlg.Text = PropertyDlgCaption(oDlg.Text, oFormatter.Name)
+        oDlg.Text = ProjectExt.PropertyDlgCaption(oDlg.Text, oFormatter.Name)
 
         bCreated = oDlg.ShowFormatterDlg(oFormatter, oProject, oParent)
         ' ShowDialog does not dispose the form when it closes, so it is disposed here after the

@@ -299,7 +299,7 @@ Public Class dlgOldImportKnowledgeBase
                 oExistingKBInfo = New CscKnowledgeBaseInfoClass
                 oExistingKBInfo.LoadInfo(oKBFInfo.FullName)
                 'if the user selected not to replace the existing KB, exit here
-                If Not dlgAskKBReplace.AskToReplaceKB(oKBFInfo, oExistingKBInfo, oKBFileinfo, oKnowledgeBaseInfo, Me) Then Exit Sub
+                If Not Galtarix.Locator.dlgAskKBReplace.AskToReplaceKB(oKBFInfo, oExistingKBInfo, oKBFileinfo, oKnowledgeBaseInfo, Me) Then Exit Sub
 
                 'if the existing KB is used by the current project,
                 'remove it from the project

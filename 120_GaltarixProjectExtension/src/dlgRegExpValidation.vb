@@ -13,7 +13,7 @@ Public Class dlgRegExpValidation
 
     Shared Function DisplayValidationDlg(ByVal oValidation As ICscValidationMethod, ByVal oProject As CscProject, ByVal oParent As Galtarix.Shared.WPF.Services.IMetaWindow, ByVal isTDMode As Boolean) As Boolean
         Dim dlg As New dlgRegExpValidation
-        dlg.Text = PropertyDlgCaption(oValidation.TypeDisplayName(), oValidation.Name)
+        dlg.Text = ProjectExt.PropertyDlgCaption(oValidation.TypeDisplayName(), oValidation.Name)
         DisplayValidationDlg = dlg.ShowValidationDlg(oValidation, oProject, oParent, isTDMode)
         ' Forms shown with ShowDialog are not disposed on close, so it is disposed here.
         dlg.Dispose()

@@ -1,6 +1,5 @@
 Imports Galtarix
 Imports Galtarix.Cascade.Project
-Imports TSMS.Interface.Common
 Imports Infragistics.Win
 
 Public Class dlgRemoteFuzzyDBAlternativeHosts
@@ -307,11 +306,13 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
 
     Private Function SelectHost(ByRef sHostname As String, ByRef nPort As Integer) As DialogResult
         Try
-            Dim oServerSelect As ServerDiscoveryDialog = New ServerDiscoveryDialog(ServerRole.RemoteFuzzyDatabase)
+            ' The QUANODOR administration's server discovery lists the servers that answer its broadcast and
+            ' preselects the host passed in.
+            Dim oServerSelect As Galtarix.QUANODOR.Global.ServerDiscoveryDialog = New Galtarix.QUANODOR.Global.ServerDiscoveryDialog(sHostname)
             Dim dResult As DialogResult = oServerSelect.ShowDialog()
 
             If dResult = DialogResult.OK Then
-                Dim ServerItem As BroadcastServerItem = oServerSelect.SelectedServer
+                Dim ServerItem As Galtarix.QUANODOR.Global.BroadcastServerItem = oServerSelect.SelectedServer
                 If Not ServerItem Is Nothing Then
                     sHostname = ServerItem.DisplayName
                     nPort = ServerItem.ServerPort

@@ -13,7 +13,7 @@ Public Class dlgSingleFieldScriptValidation
     Public Shared Function DisplayValidationDlg(ByVal oValidation As ICscValidationMethod, ByVal oProject As CscProject, ByVal oParent As Galtarix.Shared.WPF.Services.IMetaWindow) As Boolean
 
         Dim oDlg As New dlgSingleFieldScriptValidation
-        oDlg.Text = PropertyDlgCaption(oValidation.TypeDisplayName, oValidation.Name)
+        oDlg.Text = ProjectExt.PropertyDlgCaption(oValidation.TypeDisplayName, oValidation.Name)
         DisplayValidationDlg = oDlg.ShowValidationDlg(oValidation, oProject, oParent)
         ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here.
         oDlg.Dispose()

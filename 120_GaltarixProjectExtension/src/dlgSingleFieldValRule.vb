@@ -18,7 +18,7 @@ Public Class dlgSingleFieldValRule
     Public Shared Function ShowValidationRule(ByVal oValRule As CscValidationRule, ByVal oProject As CscProject, ByVal oParent As System.Windows.Forms.IWin32Window) As Boolean
         Dim frm As New dlgSingleFieldValRule
 
-        frm.Text = PropertyDlgCaption(oValRule.Name)
+        frm.Text = ProjectExt.PropertyDlgCaption(oValRule.Name)
         ShowValidationRule = frm.DisplayValidationRule(oValRule, oProject, oParent)
         
         ' A form shown with ShowDialog is hidden, not disposed, on close, so it is disposed here.

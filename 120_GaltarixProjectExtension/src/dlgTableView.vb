@@ -86,7 +86,7 @@ Public Class dlgTableView
         Dim oFieldDef As CscFieldDef
         Dim oTM As CscTableModel
         m_oProject = oProject
-        oClass = m_oProject.ClassByName(ClassName)
+        oClass = m_oProject.get_ClassByName(ClassName)
         If (oClass is Nothing) Then
             MsgBox(String.Format(dlgTableView_lng.ErrInvalidClassName, ClassName), _
                      MsgBoxStyle.Exclamation, MsgBoxTitle)

@@ -355,7 +355,7 @@ Public Class frmLPDocView
                     oResult = oNode.GetResult(m_oProjectIntern.ClsResultRepTag)
                     ' Class 1 is the header class trained by Retrain. A line counts as a
                     ' header only if it is the best class and its confidence exceeds 0.8.
-                    If oResult IsNot Nothing AndAlso oResult.BestClassId(0) = 1 AndAlso oResult.BestConfidence(0) > 0.8 Then
+                    If oResult IsNot Nothing AndAlso oResult.get_BestClassId(0) = 1 AndAlso oResult.get_BestConfidence(0) > 0.8 Then
                         Dim oZone As MpsSelectionZone = MpsViewer1.Zones.Append(oLine.Left, oLine.Top, oLine.Width, oLine.Height, "")
                         oZone.BorderVisible = False
                         oZone.BackgroundColor = Convert.ToUInt32(RGB(57, 192, 67))

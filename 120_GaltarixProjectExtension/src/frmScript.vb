@@ -433,24 +433,24 @@ Public Class frmScript
     Private Sub InitializeEditMenu()
 
         'Enable ALL Toolbar Edit buttons
-        Enable_Menu(CType(utmMain.Tools("Undo"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdUndo)
-        Enable_Menu(CType(utmMain.Tools("Redo"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdRedo)
-        Enable_Menu(CType(utmMain.Tools("Cut"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdCut)
-        Enable_Menu(CType(utmMain.Tools("Copy"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdCopy)
-        Enable_Menu(CType(utmMain.Tools("Paste"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdPaste)
-        Enable_Menu(CType(utmMain.Tools("Delete"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdDelete)
-        Enable_Menu(CType(utmMain.Tools("SelectAll"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdSelectAll)
-        Enable_Menu(CType(utmMain.Tools("Indent"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdIndent)
-        Enable_Menu(CType(utmMain.Tools("Outdent"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdUnindent)
-        Enable_Menu(CType(utmMain.Tools("TabAsSpaces"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabAsSpaces)
-        Enable_Menu(CType(utmMain.Tools("Find"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdFind)
-        Enable_Menu(CType(utmMain.Tools("Replace"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdReplace)
-        Enable_Menu(CType(utmMain.Tools("Again"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdFindAgain)
-        Enable_Menu(CType(utmMain.Tools("CompleteWord"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdCompleteWord)
-        Enable_Menu(CType(utmMain.Tools("ParameterInfo"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdParameterInfo)
-        Enable_Menu(CType(utmMain.Tools("UserDialog"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdDialogEditor)
-        Enable_Menu(CType(utmMain.Tools("References"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdFormEditor)
-        Enable_Menu(CType(utmMain.Tools("Properties"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdProperties)
+        Enable_Menu(utmMain.Tools("Undo"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdUndo)
+        Enable_Menu(utmMain.Tools("Redo"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdRedo)
+        Enable_Menu(utmMain.Tools("Cut"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdCut)
+        Enable_Menu(utmMain.Tools("Copy"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdCopy)
+        Enable_Menu(utmMain.Tools("Paste"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdPaste)
+        Enable_Menu(utmMain.Tools("Delete"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdDelete)
+        Enable_Menu(utmMain.Tools("SelectAll"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdSelectAll)
+        Enable_Menu(utmMain.Tools("Indent"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdIndent)
+        Enable_Menu(utmMain.Tools("Outdent"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdUnindent)
+        Enable_Menu(utmMain.Tools("TabAsSpaces"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabAsSpaces)
+        Enable_Menu(utmMain.Tools("Find"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdFind)
+        Enable_Menu(utmMain.Tools("Replace"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdReplace)
+        Enable_Menu(utmMain.Tools("Again"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdFindAgain)
+        Enable_Menu(utmMain.Tools("CompleteWord"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdCompleteWord)
+        Enable_Menu(utmMain.Tools("ParameterInfo"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdParameterInfo)
+        Enable_Menu(utmMain.Tools("UserDialog"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdDialogEditor)
+        Enable_Menu(utmMain.Tools("References"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdFormEditor)
+        Enable_Menu(utmMain.Tools("Properties"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdProperties)
 
         Check_Menu(CType(utmMain.Tools("TabAsSpaces"), Infragistics.Win.UltraWinToolbars.StateButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabAsSpaces)
 
@@ -461,22 +461,22 @@ Public Class frmScript
     ''' </summary>
     Private Sub InitializeFileMenu()
         'Enable File Menu items
-        Enable_Menu(CType(utmMain.Tools("Print"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdPrint) 'Print
-        Enable_Menu(CType(utmMain.Tools("PrintSetup"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdPrint) 'PrintSetup
-        Enable_Menu(CType(utmMain.Tools("CloseWindow"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdPrint) 'Close
+        Enable_Menu(utmMain.Tools("Print"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdPrint) 'Print
+        Enable_Menu(utmMain.Tools("PrintSetup"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdPrint) 'PrintSetup
+        Enable_Menu(utmMain.Tools("CloseWindow"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdPrint) 'Close
     End Sub
 
     Private Sub InitializeViewMenu()
         'Enable View Menu items
-        Enable_Menu(CType(utmMain.Tools("Immediate"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdImmediateWindow) 'ShowImmediate
-        Enable_Menu(CType(utmMain.Tools("Watch"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdWatchWindow) 'ShowWatch
-        Enable_Menu(CType(utmMain.Tools("Stack"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStackWindow) 'ShowStack
-        Enable_Menu(CType(utmMain.Tools("Loaded"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdLoadedWindow) 'ShowLoaded
-        Enable_Menu(CType(utmMain.Tools("Toolbar"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdToolbar) 'ViewToolbar
-        Enable_Menu(CType(utmMain.Tools("Statusbar"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStatus) 'ViewStatusbar
-        Enable_Menu(CType(utmMain.Tools("EditButtons"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdEditTools) 'Edit Buttons
-        Enable_Menu(CType(utmMain.Tools("AlwaysSplit"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdAlwaysSplit) 'Always Split
-        Enable_Menu(CType(utmMain.Tools("Font"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdFont) 'Select Font
+        Enable_Menu(utmMain.Tools("Immediate"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdImmediateWindow) 'ShowImmediate
+        Enable_Menu(utmMain.Tools("Watch"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdWatchWindow) 'ShowWatch
+        Enable_Menu(utmMain.Tools("Stack"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStackWindow) 'ShowStack
+        Enable_Menu(utmMain.Tools("Loaded"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdLoadedWindow) 'ShowLoaded
+        Enable_Menu(utmMain.Tools("Toolbar"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdToolbar) 'ViewToolbar
+        Enable_Menu(utmMain.Tools("Statusbar"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStatus) 'ViewStatusbar
+        Enable_Menu(utmMain.Tools("EditButtons"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdEditTools) 'Edit Buttons
+        Enable_Menu(utmMain.Tools("AlwaysSplit"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdAlwaysSplit) 'Always Split
+        Enable_Menu(utmMain.Tools("Font"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdFont) 'Select Font
 
         'Enable menuitems and sync state with toolbars
         Check_Menu(CType(utmMain.Tools("Immediate"), Infragistics.Win.UltraWinToolbars.StateButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdImmediateWindow)
@@ -491,36 +491,36 @@ Public Class frmScript
 
     Private Sub InitializeTabWidthMenu()
         'Enable TabWidth Menu items
-        Enable_Menu(CType(utmMain.Tools("TabWidth1"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth1) ' Tab Width 1-8
-        Enable_Menu(CType(utmMain.Tools("TabWidth2"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth2) ' Tab Width 1-8
-        Enable_Menu(CType(utmMain.Tools("TabWidth3"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth3) ' Tab Width 1-8
-        Enable_Menu(CType(utmMain.Tools("TabWidth4"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth4) ' Tab Width 1-8
-        Enable_Menu(CType(utmMain.Tools("TabWidth5"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth5) ' Tab Width 1-8
-        Enable_Menu(CType(utmMain.Tools("TabWidth6"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth6) ' Tab Width 1-8
-        Enable_Menu(CType(utmMain.Tools("TabWidth7"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth7) ' Tab Width 1-8
-        Enable_Menu(CType(utmMain.Tools("TabWidth8"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth8) ' Tab Width 1-8
+        Enable_Menu(utmMain.Tools("TabWidth1"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth1) ' Tab Width 1-8
+        Enable_Menu(utmMain.Tools("TabWidth2"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth2) ' Tab Width 1-8
+        Enable_Menu(utmMain.Tools("TabWidth3"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth3) ' Tab Width 1-8
+        Enable_Menu(utmMain.Tools("TabWidth4"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth4) ' Tab Width 1-8
+        Enable_Menu(utmMain.Tools("TabWidth5"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth5) ' Tab Width 1-8
+        Enable_Menu(utmMain.Tools("TabWidth6"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth6) ' Tab Width 1-8
+        Enable_Menu(utmMain.Tools("TabWidth7"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth7) ' Tab Width 1-8
+        Enable_Menu(utmMain.Tools("TabWidth8"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdTabWidth8) ' Tab Width 1-8
     End Sub
 
     Private Sub InitializeDebugMenu()
         'Enable Debug Menu items
-        Enable_Menu(CType(utmMain.Tools("StepInto"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStepInto) 'StepInto
-        Enable_Menu(CType(utmMain.Tools("StepOver"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStepOver) 'StepOver
-        Enable_Menu(CType(utmMain.Tools("StepOut"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStepOut) 'StepOut
-        Enable_Menu(CType(utmMain.Tools("SteptoCursor"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStepToCursor) 'StepToCursor
-        Enable_Menu(CType(utmMain.Tools("ToggleBreak"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdBreakpoint) 'ToggleBreak
-        Enable_Menu(CType(utmMain.Tools("ClearAllBreaks"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdClearAllBreakpoints) 'ClearAllBreaks
-        Enable_Menu(CType(utmMain.Tools("QuickWatch"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdQuickWatch) 'QuickWatch
-        Enable_Menu(CType(utmMain.Tools("AddWatch"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdAddWatch) 'AddWatch
-        Enable_Menu(CType(utmMain.Tools("Browse"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdBrowse) 'Browse
-        Enable_Menu(CType(utmMain.Tools("SetNextStatement"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdSetNextStatement) 'SetNextStatement
-        Enable_Menu(CType(utmMain.Tools("ShowNextStatement"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdShowNextStatement) 'ShowNextStatement
+        Enable_Menu(utmMain.Tools("StepInto"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStepInto) 'StepInto
+        Enable_Menu(utmMain.Tools("StepOver"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStepOver) 'StepOver
+        Enable_Menu(utmMain.Tools("StepOut"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStepOut) 'StepOut
+        Enable_Menu(utmMain.Tools("SteptoCursor"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdStepToCursor) 'StepToCursor
+        Enable_Menu(utmMain.Tools("ToggleBreak"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdBreakpoint) 'ToggleBreak
+        Enable_Menu(utmMain.Tools("ClearAllBreaks"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdClearAllBreakpoints) 'ClearAllBreaks
+        Enable_Menu(utmMain.Tools("QuickWatch"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdQuickWatch) 'QuickWatch
+        Enable_Menu(utmMain.Tools("AddWatch"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdAddWatch) 'AddWatch
+        Enable_Menu(utmMain.Tools("Browse"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdBrowse) 'Browse
+        Enable_Menu(utmMain.Tools("SetNextStatement"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdSetNextStatement) 'SetNextStatement
+        Enable_Menu(utmMain.Tools("ShowNextStatement"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdShowNextStatement) 'ShowNextStatement
     End Sub
 
     Private Sub InitializeHelpMenu()
         'Enable Help Menu items
-        Enable_Menu(CType(utmMain.Tools("EditorHelp"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdFirstKOFAXMENUCOMMAND) 'EditorHelp
-        Enable_Menu(CType(utmMain.Tools("LanguageHelp"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdLookupHelp) 'LanguageHelp
-        Enable_Menu(CType(utmMain.Tools("TopicSearch"), Infragistics.Win.UltraWinToolbars.ButtonTool), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdSearchMSDN) 'TopicSearch
+        Enable_Menu(utmMain.Tools("EditorHelp"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdFirstKOFAXMENUCOMMAND) 'EditorHelp
+        Enable_Menu(utmMain.Tools("LanguageHelp"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdLookupHelp) 'LanguageHelp
+        Enable_Menu(utmMain.Tools("TopicSearch"), Galtarix.WinWrapBasic.BasicCmdConstants.bbxCmdSearchMSDN) 'TopicSearch
     End Sub
 
     ''' <summary>
@@ -881,7 +881,7 @@ Public Class frmScript
             'script
             sClassName = ""
 
-            sFileName = AxBasicIdeCtl1.FileName(AxBasicIdeCtl1.ActiveSheet)
+            sFileName = AxBasicIdeCtl1.get_FileName(AxBasicIdeCtl1.ActiveSheet)
             ' Keeps only the part after the last backslash. For example, a name ending in "\42"
             ' gives "42" and nId 42.
             sFileName = Mid(sFileName, InStrRev(sFileName, "\") + 1)
@@ -915,7 +915,7 @@ Public Class frmScript
 
         'content changed
 
-        If AxBasicIdeCtl1.Changed(AxBasicIdeCtl1.ActiveSheet) Then
+        If AxBasicIdeCtl1.get_Changed(AxBasicIdeCtl1.ActiveSheet) Then
             'check changed status, because view changes will import activesheetchanges
             ' get class name before value was changed in project object
 
@@ -958,4 +958,18 @@ Public Class frmScript
 
     Private Sub frmScript_Fill_Panel_ChangeUICues(ByVal sender As Object, ByVal e As System.Windows.Forms.UICuesEventArgs) Handles frmScript_Fill_Panel.ChangeUICues
     End Sub
+    ''' <summary>
+    ''' A menu item or toolbar button is enabled as the IDE reports its command.
+    ''' </summary>
+    Private Sub Enable_Menu(ByVal tool As Infragistics.Win.UltraWinToolbars.ToolBase, ByVal command As Galtarix.WinWrapBasic.BasicCmdConstants)
+        tool.SharedProps.Enabled = AxBasicIdeCtl1.IsMenuCommandEnabled(CShort(command))
+    End Sub
+
+    ''' <summary>
+    ''' A state button is checked as the IDE reports its command.
+    ''' </summary>
+    Private Sub Check_Menu(ByVal tool As Infragistics.Win.UltraWinToolbars.StateButtonTool, ByVal command As Galtarix.WinWrapBasic.BasicCmdConstants)
+        tool.Checked = AxBasicIdeCtl1.IsMenuCommandChecked(CShort(command))
+    End Sub
+
 End Class

@@ -218,4 +218,23 @@ Public Module modFiles
     End Sub
 
 #End Region
+#Region "Local file operations"
+    ' The locator core's file helpers, under this module's name where the designer and this library call them.
+
+    ''' <summary>A name for a temporary copy of the file: its file name in the temp folder.</summary>
+    Public Function CreateTempFilename(ByVal OrgFilename As String) As String
+        Return Galtarix.Locator.modFiles.CreateTempFilename(OrgFilename)
+    End Function
+
+    ''' <summary>Creates the folder and every missing parent.</summary>
+    Public Sub CreatePathRecursive(ByVal path As String)
+        Galtarix.Locator.modFiles.CreatePathRecursive(path)
+    End Sub
+
+    ''' <summary>Copies the file (overwriting) and clears the copy's read-only attribute.</summary>
+    Public Sub CopyFileWithoutAttributes(ByVal sSource As String, ByVal sTarget As String)
+        Galtarix.Locator.modFiles.CopyFileWithoutAttributes(sSource, sTarget)
+    End Sub
+#End Region
+
 End Module

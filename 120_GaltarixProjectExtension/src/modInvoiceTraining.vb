@@ -13,6 +13,25 @@ Public Module modInvoiceTraining
 
 #Region "Helper"
 
+    ' The names that a new invoice project gives its base class and its standard locators.
+    Private Const INVOICE_BASE_CLASS_NAME As String = "Invoice"
+
+    Private Function GetInvoiceBaseClassName() As String
+        Return INVOICE_BASE_CLASS_NAME
+    End Function
+
+    Private Function GetStdInvoiceLocName() As String
+        Return "InvoiceLocator"
+    End Function
+
+    Private Function GetStdOrderDateLocName() As String
+        Return "OrderLocator"
+    End Function
+
+    Private Function GetStdAmountLocName() As String
+        Return "AmountLocator"
+    End Function
+
     ''' <summary>
     ''' Inserts a new dictionary to the project.
     ''' </summary>
@@ -179,7 +198,7 @@ Public Module modInvoiceTraining
 
         ''''''''''''' setup Invoice Base Class '''''''''''''''''''''
         oProject.AddClass(GetInvoiceBaseClassName(), "")
-        oBaseClass = oProject.ClassByName(GetInvoiceBaseClassName())
+        oBaseClass = oProject.get_ClassByName(GetInvoiceBaseClassName())
 
         oProject.DefaultClassId = oBaseClass.ClassID
         oProject.ContentClassificationType = CscContentClassificationType.csContentClassificationTypeOCRKeywordsAndImage
@@ -463,7 +482,7 @@ Public Module modInvoiceTraining
                 TempLocDef = oBaseClass.Locators.Item(i)
                 Method = TempLocDef.LocatorMethod
                 If Not Method Is Nothing AndAlso _
-                   Method.SupportTraining Then
+                   Method.SupportTraining(CInt(Galtarix.Cascade.Image.CscTrainingMode.cstmDefault)) Then
 
                     OldName1 = ""
                     OldName2 = ""

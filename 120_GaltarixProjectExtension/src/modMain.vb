@@ -34,6 +34,13 @@ Public Module modMain
 
 
 #Region "Language Utils"
+    ''' <summary>
+    ''' The language that the designer shows (the culture name of its user interface, e.g. "en-US").
+    ''' </summary>
+    Public Function GetLanguage() As String
+        Return Threading.Thread.CurrentThread.CurrentUICulture.Name
+    End Function
+
     Public Function GetLangDisplayName(languageId As String) As String
         ' An unknown or malformed language id throws CultureNotFoundException.
         Dim kulture As New Globalization.CultureInfo(languageId)

@@ -133,6 +133,8 @@ namespace Galtarix.Transformation
             OnPropertyChanged(() => Modified);
         }
 
+        public void SetXDocModified(bool newVal) => SetModified(newVal);
+
         /// <summary>
         /// Lets go of the loaded XDocument; a modified one stays loaded unless forced.
         /// </summary>

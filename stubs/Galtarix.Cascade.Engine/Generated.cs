@@ -40,10 +40,17 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ImportFromAsset { get { return Get<bool>("ImportFromAsset"); } }
         public virtual global::Galtarix.Cascade.Project.CscAssociativeSearchDatabaseImportType ImportType { get { return Get<global::Galtarix.Cascade.Project.CscAssociativeSearchDatabaseImportType>("ImportType"); } }
         public virtual object SettingsFileIsAvailable { get { return Get<object>("SettingsFileIsAvailable"); } }
+        public virtual string OriginalDatabaseName { get { return Get<string>("OriginalDatabaseName"); } }
+        public virtual string ConnectionName { get { return Get<string>("ConnectionName"); } }
         public virtual string ColumnName(int Index) { var args = new object[] { Index }; var result = Call<string>("ColumnName", args); return result; }
         public virtual void ImportColumnNames() { var args = new object[] {  }; Call("ImportColumnNames", args); }
         public virtual bool ColumnIsSearchField(int Index) { var args = new object[] { Index }; var result = Call<bool>("ColumnIsSearchField", args); return result; }
         public virtual object SearchText(string Text, int MaxResults) { var args = new object[] { Text, MaxResults }; var result = Call<object>("SearchText", args); return result; }
+        public virtual void set_ColumnIsSearchField(int Index, bool pVal) { var args = new object[] { Index, pVal }; Call("set_ColumnIsSearchField", args); }
+        public virtual bool ColumnIsFilterField(int Index) { var args = new object[] { Index }; var result = Call<bool>("ColumnIsFilterField", args); return result; }
+        public virtual void set_ColumnIsFilterField(int Index, bool pVal) { var args = new object[] { Index, pVal }; Call("set_ColumnIsFilterField", args); }
+        public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
+        public virtual void GeneratePool() { var args = new object[] {  }; Call("GeneratePool", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Forms.CscAutoRegistrationClass.</summary>
@@ -327,6 +334,8 @@ namespace Galtarix.Cascade.Engine
         public virtual object ItemName(int CurrentDisplayZone) { var args = new object[] { CurrentDisplayZone }; var result = Call<object>("ItemName", args); return result; }
         public virtual void MoveItem(int FromIndex, int ToIndex) { var args = new object[] { FromIndex, ToIndex }; Call("MoveItem", args); }
         public virtual void Remove(string FieldName) { var args = new object[] { FieldName }; Call("Remove", args); }
+        public virtual bool ItemNameExists(string FieldName) { var args = new object[] { FieldName }; var result = Call<bool>("ItemNameExists", args); return result; }
+        public virtual void Rename(string OldName, string NewName) { var args = new object[] { OldName, NewName }; Call("Rename", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscColorConversionClass.</summary>
@@ -421,12 +430,13 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ADBSOffline { get { return Get<bool>("ADBSOffline"); } set { Set("ADBSOffline", value); } }
         public virtual global::Galtarix.Cascade.Project.CscDatabaseConnectionState ConnectionState { get { return Get<global::Galtarix.Cascade.Project.CscDatabaseConnectionState>("ConnectionState"); } set { Set("ConnectionState", value); } }
         public virtual global::Galtarix.Cascade.Project.CscDatabaseType DatabaseType { get { return Get<global::Galtarix.Cascade.Project.CscDatabaseType>("DatabaseType"); } set { Set("DatabaseType", value); } }
-        public virtual int FieldCount { get { return Get<int>("FieldCount"); } }
+        public virtual int FieldCount { get { return Get<int>("FieldCount"); } set { Set("FieldCount", value); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual global::Galtarix.Cascade.Project.CscSQLDataTable SQLTable { get { return Child<global::Galtarix.Cascade.Project.CscSQLDataTable>("SQLTable", () => new CscSQLDataTableClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase AssociativeSearch { get { return Child<global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase>("AssociativeSearch", () => new CscAssociativeSearchDatabaseClass()); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual string FieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("FieldName", args); return result; }
+        public virtual void set_FieldName(int Index, string pVal) { var args = new object[] { Index, pVal }; Call("set_FieldName", args); }
         public virtual void GetSubstitutionPair(int Index, ref string pSearchText, out string pReplaceText) { pReplaceText = default(string); var args = new object[] { Index, pSearchText, pReplaceText }; Call("GetSubstitutionPair", args); pSearchText = Out<string>(args[1]); pReplaceText = Out<string>(args[2]); }
         public virtual void UpdateSubstitutionPair(int Index, string SearchText, string ReplaceText) { var args = new object[] { Index, SearchText, ReplaceText }; Call("UpdateSubstitutionPair", args); }
         public virtual void RemoveSubstitutionPair(int Index) { var args = new object[] { Index }; Call("RemoveSubstitutionPair", args); }
@@ -581,7 +591,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void dummy19() { var args = new object[] {  }; Call("dummy19", args); }
         public virtual void dummy20() { var args = new object[] {  }; Call("dummy20", args); }
         public virtual void SetReferenceDate(int RefDay, int RefMonth, int RefYear) { var args = new object[] { RefDay, RefMonth, RefYear }; Call("SetReferenceDate", args); }
-        public virtual int FieldCount { get { return Get<int>("FieldCount"); } }
+        public virtual int FieldCount { get { return Get<int>("FieldCount"); } set { Set("FieldCount", value); } }
         public virtual bool IsSingleFieldMethod { get { return Get<bool>("IsSingleFieldMethod"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual object TypeDisplayName { get { return Get<object>("TypeDisplayName"); } }
@@ -631,8 +641,8 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscDictionaryClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDictionary, global::Galtarix.Cascade.Project.CscDictionary, global::Galtarix.Cascade.Project._ICscDictionaryEvents_Event
     {
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
-        public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } }
-        public virtual bool HaveReplaceValues { get { return Get<bool>("HaveReplaceValues"); } }
+        public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } set { Set("DelimiterChars", value); } }
+        public virtual bool HaveReplaceValues { get { return Get<bool>("HaveReplaceValues"); } set { Set("HaveReplaceValues", value); } }
         public virtual string TextFilename { get { return Get<string>("TextFilename"); } }
         public virtual void ImportDictionary2() { var args = new object[] {  }; Call("ImportDictionary2", args); }
         public virtual global::Galtarix.Cascade.Project.CscDictionary Clone(global::Galtarix.Cascade.Project.CscProject pProject) { var args = new object[] { pProject }; var result = Call<global::Galtarix.Cascade.Project.CscDictionary>("Clone", args); return result; }
@@ -692,7 +702,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscLocalizations DescriptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DescriptionLocalizations", () => new CscLocalizationsClass()); } }
         public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
         public virtual string Name { get { return Get<string>("Name"); } }
-        public virtual global::Galtarix.Cascade.Project.CscStructureMethod StructureMethod { get { return Get<global::Galtarix.Cascade.Project.CscStructureMethod>("StructureMethod"); } set { Set("StructureMethod", value); } }
+        public virtual string StructureMethod { get { return Get<string>("StructureMethod"); } set { Set("StructureMethod", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDocStructureRulesClass.</summary>
@@ -794,9 +804,9 @@ namespace Galtarix.Cascade.Engine
         public virtual string Locator { get { return Get<string>("Locator"); } set { Set("Locator", value); } }
         public virtual string LocatorSubField { get { return Get<string>("LocatorSubField"); } set { Set("LocatorSubField", value); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
-        public virtual bool ShowInTrainingDialog { get { return Get<bool>("ShowInTrainingDialog"); } }
+        public virtual bool ShowInTrainingDialog { get { return Get<bool>("ShowInTrainingDialog"); } set { Set("ShowInTrainingDialog", value); } }
         public virtual string TableModelName { get { return Get<string>("TableModelName"); } set { Set("TableModelName", value); } }
-        public virtual bool UseForStatistics { get { return Get<bool>("UseForStatistics"); } }
+        public virtual bool UseForStatistics { get { return Get<bool>("UseForStatistics"); } set { Set("UseForStatistics", value); } }
         public virtual global::Galtarix.Cascade.Project.CscLocalizations DisplayNameLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DisplayNameLocalizations", () => new CscLocalizationsClass()); } }
         public virtual object get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<object>("get_ItemByName", args); return result; }
         public virtual string GetColumnFormatting(string ColName) { var args = new object[] { ColName }; var result = Call<string>("GetColumnFormatting", args); return result; }
@@ -1106,23 +1116,12 @@ namespace Galtarix.Cascade.Engine
         public global::Galtarix.Cascade.Project.CscFolderFieldDef ItemByIndex(int Index) => get_ItemByIndex(Index);
     }
 
-    /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.ICscFolderStructureRule.</summary>
-    internal partial class CscFolderStructureRuleClass : CscFolderStructureRuleClassBase { }
-
-    internal abstract class CscFolderStructureRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFolderStructureRule
-    {
-        public virtual global::Galtarix.Cascade.Project.CscLocalizations DescriptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DescriptionLocalizations", () => new CscLocalizationsClass()); } }
-        public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
-        public virtual string Name { get { return Get<string>("Name"); } }
-        public virtual global::Galtarix.Cascade.Project.CscStructureMethod StructureMethod { get { return Child<global::Galtarix.Cascade.Project.CscStructureMethod>("StructureMethod", () => new CscStructureMethodClass()); } }
-    }
-
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.ICscFolderStructureRules.</summary>
     internal partial class CscFolderStructureRulesClass : CscFolderStructureRulesClassBase { }
 
     internal abstract class CscFolderStructureRulesClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscFolderStructureRules
     {
-        protected override object NewItem() => new CscFolderStructureRuleClass();
+        protected override object NewItem() => new CscStandardFolderRuleClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.ICscFolderStructureRule ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.ICscFolderStructureRule>("ItemByIndex", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.ICscFolderStructureRule pNewRule) { var args = new object[] { pNewRule }; Call("Add", args); }
@@ -1375,7 +1374,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void RemoveGeoIDByID(int GeoID) { var args = new object[] { GeoID }; Call("RemoveGeoIDByID", args); }
         public virtual bool GeoIDExists(int GeoID) { var args = new object[] { GeoID }; var result = Call<bool>("GeoIDExists", args); return result; }
         public virtual void ClearGeoIDs() { var args = new object[] {  }; Call("ClearGeoIDs", args); }
-        public virtual int FieldCount { get { return Get<int>("FieldCount"); } }
+        public virtual int FieldCount { get { return Get<int>("FieldCount"); } set { Set("FieldCount", value); } }
         public virtual bool IsSingleFieldMethod { get { return Get<bool>("IsSingleFieldMethod"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual object TypeDisplayName { get { return Get<object>("TypeDisplayName"); } }
@@ -1422,7 +1421,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int NonHeaderLineCount { get { return Get<int>("NonHeaderLineCount"); } }
         public virtual string NonHeaderText { get { return Get<string>("NonHeaderText"); } }
         public virtual string Notes { get { return Get<string>("Notes"); } set { Set("Notes", value); } }
-        public virtual object Quality { get { return Get<object>("Quality"); } }
+        public virtual int Quality { get { return Get<int>("Quality"); } }
         public virtual global::Galtarix.Cascade.Project.CscHeaderWords HeaderWords(int GCID) { var args = new object[] { GCID }; var result = Call<global::Galtarix.Cascade.Project.CscHeaderWords>("HeaderWords", args); return result; }
         public virtual void Save(string path) { var args = new object[] { path }; Call("Save", args); }
         public virtual void Load(string FileName) { var args = new object[] { FileName }; Call("Load", args); }
@@ -1822,7 +1821,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void MoveRequiredField(int OldIndex, int NewIndex) { var args = new object[] { OldIndex, NewIndex }; Call("MoveRequiredField", args); }
         public virtual void ChangeRequiredField(int FieldIndex, string NewName) { var args = new object[] { FieldIndex, NewName }; Call("ChangeRequiredField", args); }
         public virtual bool RequiredFieldExists(string FieldName) { var args = new object[] { FieldName }; var result = Call<bool>("RequiredFieldExists", args); return result; }
-        public virtual int FieldCount { get { return Get<int>("FieldCount"); } }
+        public virtual int FieldCount { get { return Get<int>("FieldCount"); } set { Set("FieldCount", value); } }
         public virtual bool IsSingleFieldMethod { get { return Get<bool>("IsSingleFieldMethod"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual object TypeDisplayName { get { return Get<object>("TypeDisplayName"); } }
@@ -1932,47 +1931,48 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual bool SuppressOnCollectionChangedEvents { get { return Get<bool>("SuppressOnCollectionChangedEvents"); } set { Set("SuppressOnCollectionChangedEvents", value); } }
         public virtual bool HasWritePassword { get { return Get<bool>("HasWritePassword"); } }
+        public virtual bool HasReadPassword { get { return Get<bool>("HasReadPassword"); } }
         public virtual bool WritePasswordEntered { get { return Get<bool>("WritePasswordEntered"); } }
         public virtual bool ReadOnly { get { return Get<bool>("ReadOnly"); } set { Set("ReadOnly", value); } }
-        public virtual bool ADSEnabled { get { return Get<bool>("ADSEnabled"); } }
-        public virtual bool ActivateDocumentSeparation { get { return Get<bool>("ActivateDocumentSeparation"); } }
+        public virtual bool ADSEnabled { get { return Get<bool>("ADSEnabled"); } set { Set("ADSEnabled", value); } }
+        public virtual bool ActivateDocumentSeparation { get { return Get<bool>("ActivateDocumentSeparation"); } set { Set("ActivateDocumentSeparation", value); } }
         public virtual object ActiveConfigurationSet { get { return Get<object>("ActiveConfigurationSet"); } }
         public virtual global::Galtarix.Cascade.Project.CscClasses BaseClasses { get { return Child<global::Galtarix.Cascade.Project.CscClasses>("BaseClasses", () => new CscClassesClass()); } }
         public virtual int ClassCount { get { return Get<int>("ClassCount"); } }
         public virtual global::Galtarix.Cascade.Project.CscClassificationOnlineLearning ClassificationOnlineLearning { get { return Child<global::Galtarix.Cascade.Project.CscClassificationOnlineLearning>("ClassificationOnlineLearning", () => new CscClassificationOnlineLearningClass()); } }
-        public virtual object ClsResultRepTag { get { return Get<object>("ClsResultRepTag"); } }
+        public virtual string ClsResultRepTag { get { return Get<string>("ClsResultRepTag"); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscColorConversion ColorConversion { get { return Child<global::Galtarix.Cascade.XDoc.ICscColorConversion>("ColorConversion", () => new CscColorConversionClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscConnections Connections { get { return Child<global::Galtarix.Cascade.Project.CscConnections>("Connections", () => new CscConnectionsClass()); } }
-        public virtual global::Galtarix.Cascade.Project.CscContentClassificationType ContentClassificationType { get { return Get<global::Galtarix.Cascade.Project.CscContentClassificationType>("ContentClassificationType"); } }
+        public virtual global::Galtarix.Cascade.Project.CscContentClassificationType ContentClassificationType { get { return Get<global::Galtarix.Cascade.Project.CscContentClassificationType>("ContentClassificationType"); } set { Set("ContentClassificationType", value); } }
         public virtual global::Galtarix.Cascade.Project.CscContentTrainingType ContentTrainingType { get { return Get<global::Galtarix.Cascade.Project.CscContentTrainingType>("ContentTrainingType"); } }
         public virtual global::Galtarix.Cascade.Project.CscCorrectionSettings CorrectionSettings { get { return Child<global::Galtarix.Cascade.Project.CscCorrectionSettings>("CorrectionSettings", () => new CscCorrectionSettingsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscCountrySettings CountrySettings { get { return Child<global::Galtarix.Cascade.Project.CscCountrySettings>("CountrySettings", () => new CscCountrySettingsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscDatabases Databases { get { return Child<global::Galtarix.Cascade.Project.CscDatabases>("Databases", () => new CscDatabasesClass()); } }
-        public virtual string DefaultAmountFormatter { get { return Get<string>("DefaultAmountFormatter"); } }
+        public virtual string DefaultAmountFormatter { get { return Get<string>("DefaultAmountFormatter"); } set { Set("DefaultAmountFormatter", value); } }
         public virtual global::Galtarix.Cascade.Project.CscDictionaries Dictionaries { get { return Child<global::Galtarix.Cascade.Project.CscDictionaries>("Dictionaries", () => new CscDictionariesClass()); } }
         public virtual object DocSetPathClassificationTraining { get { return Get<object>("DocSetPathClassificationTraining"); } }
-        public virtual bool DocumentReviewAllowForce { get { return Get<bool>("DocumentReviewAllowForce"); } }
-        public virtual bool DocumentReviewAutomaticNavigation { get { return Get<bool>("DocumentReviewAutomaticNavigation"); } }
-        public virtual global::Galtarix.Cascade.Project.CscAutoNavMode DocumentReviewAutomaticNavigationMode { get { return Get<global::Galtarix.Cascade.Project.CscAutoNavMode>("DocumentReviewAutomaticNavigationMode"); } }
-        public virtual bool DocumentReviewShowConfidence { get { return Get<bool>("DocumentReviewShowConfidence"); } }
+        public virtual bool DocumentReviewAllowForce { get { return Get<bool>("DocumentReviewAllowForce"); } set { Set("DocumentReviewAllowForce", value); } }
+        public virtual bool DocumentReviewAutomaticNavigation { get { return Get<bool>("DocumentReviewAutomaticNavigation"); } set { Set("DocumentReviewAutomaticNavigation", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscAutoNavMode DocumentReviewAutomaticNavigationMode { get { return Get<global::Galtarix.Cascade.Project.CscAutoNavMode>("DocumentReviewAutomaticNavigationMode"); } set { Set("DocumentReviewAutomaticNavigationMode", value); } }
+        public virtual bool DocumentReviewShowConfidence { get { return Get<bool>("DocumentReviewShowConfidence"); } set { Set("DocumentReviewShowConfidence", value); } }
         public virtual global::Galtarix.Cascade.Project.CscFieldFormatters FieldFormatters { get { return Child<global::Galtarix.Cascade.Project.CscFieldFormatters>("FieldFormatters", () => new CscFieldFormattersClass()); } }
         public virtual string FileName { get { return Get<string>("FileName"); } }
         public virtual global::Galtarix.Cascade.Project.CscGlobalColumns GlobalColumns { get { return Child<global::Galtarix.Cascade.Project.CscGlobalColumns>("GlobalColumns", () => new CscGlobalColumnsClass()); } }
         public virtual bool HasScriptCode { get { return Get<bool>("HasScriptCode"); } }
         public virtual global::Galtarix.Cascade.Project.IMpsImageCleanupProfiles ImageCleanupProfiles { get { return Child<global::Galtarix.Cascade.Project.IMpsImageCleanupProfiles>("ImageCleanupProfiles", () => new MpsImageCleanupProfilesClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscLanguagePackages LanguagePackages { get { return Child<global::Galtarix.Cascade.Project.CscLanguagePackages>("LanguagePackages", () => new CscLanguagePackagesClass()); } }
-        public virtual global::Galtarix.Cascade.Project.CscLayoutClassificatonType LayoutClassificationType { get { return Get<global::Galtarix.Cascade.Project.CscLayoutClassificatonType>("LayoutClassificationType"); } }
+        public virtual global::Galtarix.Cascade.Project.CscLayoutClassificatonType LayoutClassificationType { get { return Get<global::Galtarix.Cascade.Project.CscLayoutClassificatonType>("LayoutClassificationType"); } set { Set("LayoutClassificationType", value); } }
         public virtual global::Galtarix.Cascade.Project.CscLoadOptions LoadOptions { get { return Get<global::Galtarix.Cascade.Project.CscLoadOptions>("LoadOptions"); } set { Set("LoadOptions", value); } }
-        public virtual bool OLAutomaticTrainingEnabled { get { return Get<bool>("OLAutomaticTrainingEnabled"); } }
-        public virtual bool OLCustomReasonEnabled { get { return Get<bool>("OLCustomReasonEnabled"); } }
-        public virtual bool OLEnabled { get { return Get<bool>("OLEnabled"); } }
-        public virtual int OLGeneration { get { return Get<int>("OLGeneration"); } }
-        public virtual bool OLGenericEnabled { get { return Get<bool>("OLGenericEnabled"); } }
-        public virtual string OLGroup { get { return Get<string>("OLGroup"); } }
-        public virtual int OLMaxDocCount { get { return Get<int>("OLMaxDocCount"); } }
-        public virtual string OLPath { get { return Get<string>("OLPath"); } }
+        public virtual bool OLAutomaticTrainingEnabled { get { return Get<bool>("OLAutomaticTrainingEnabled"); } set { Set("OLAutomaticTrainingEnabled", value); } }
+        public virtual bool OLCustomReasonEnabled { get { return Get<bool>("OLCustomReasonEnabled"); } set { Set("OLCustomReasonEnabled", value); } }
+        public virtual bool OLEnabled { get { return Get<bool>("OLEnabled"); } set { Set("OLEnabled", value); } }
+        public virtual int OLGeneration { get { return Get<int>("OLGeneration"); } set { Set("OLGeneration", value); } }
+        public virtual bool OLGenericEnabled { get { return Get<bool>("OLGenericEnabled"); } set { Set("OLGenericEnabled", value); } }
+        public virtual string OLGroup { get { return Get<string>("OLGroup"); } set { Set("OLGroup", value); } }
+        public virtual int OLMaxDocCount { get { return Get<int>("OLMaxDocCount"); } set { Set("OLMaxDocCount", value); } }
+        public virtual string OLPath { get { return Get<string>("OLPath"); } set { Set("OLPath", value); } }
         public virtual global::Galtarix.Cascade.Project.CscOLProblemComments OLProblemComments { get { return Child<global::Galtarix.Cascade.Project.CscOLProblemComments>("OLProblemComments", () => new CscOLProblemCommentsClass()); } }
-        public virtual bool OLSpecificEnabled { get { return Get<bool>("OLSpecificEnabled"); } }
+        public virtual bool OLSpecificEnabled { get { return Get<bool>("OLSpecificEnabled"); } set { Set("OLSpecificEnabled", value); } }
         public virtual global::Galtarix.Cascade.Project.IMpsRecogProfiles RecogProfiles { get { return Child<global::Galtarix.Cascade.Project.IMpsRecogProfiles>("RecogProfiles", () => new MpsRecogProfilesClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscClass RootClass { get { return Child<global::Galtarix.Cascade.Project.CscClass>("RootClass", () => new CscClassClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscScriptBatch ScriptBatch { get { return Child<global::Galtarix.Cascade.Project.CscScriptBatch>("ScriptBatch", () => new CscScriptBatchClass()); } }
@@ -1983,21 +1983,21 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscSubTreeClassifiers TDSPageClassifiers { get { return Child<global::Galtarix.Cascade.Project.CscSubTreeClassifiers>("TDSPageClassifiers", () => new CscSubTreeClassifiersClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscTableModels TableModels { get { return Child<global::Galtarix.Cascade.Project.CscTableModels>("TableModels", () => new CscTableModelsClass()); } }
         public virtual string UATPath { get { return Get<string>("UATPath"); } }
-        public virtual bool UseClsResultAsGroupValueForReporting { get { return Get<bool>("UseClsResultAsGroupValueForReporting"); } }
-        public virtual bool UseGroupValueForReporting { get { return Get<bool>("UseGroupValueForReporting"); } }
-        public virtual bool UseIntegratedTDS { get { return Get<bool>("UseIntegratedTDS"); } }
+        public virtual bool UseClsResultAsGroupValueForReporting { get { return Get<bool>("UseClsResultAsGroupValueForReporting"); } set { Set("UseClsResultAsGroupValueForReporting", value); } }
+        public virtual bool UseGroupValueForReporting { get { return Get<bool>("UseGroupValueForReporting"); } set { Set("UseGroupValueForReporting", value); } }
+        public virtual bool UseIntegratedTDS { get { return Get<bool>("UseIntegratedTDS"); } set { Set("UseIntegratedTDS", value); } }
         public virtual global::Galtarix.Cascade.Project.CscValidationMethods ValidationMethods { get { return Child<global::Galtarix.Cascade.Project.CscValidationMethods>("ValidationMethods", () => new CscValidationMethodsClass()); } }
-        public virtual int DefaultClassId { get { return Get<int>("DefaultClassId"); } }
-        public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } }
+        public virtual int DefaultClassId { get { return Get<int>("DefaultClassId"); } set { Set("DefaultClassId", value); } }
+        public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } set { Set("RotationOnDisk", value); } }
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
-        public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
+        public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } set { Set("FolderingEnabled", value); } }
         public virtual bool ValidateAfterBatchRestructuring { get { return Get<bool>("ValidateAfterBatchRestructuring"); } set { Set("ValidateAfterBatchRestructuring", value); } }
         public virtual global::Galtarix.Cascade.Project.CscXDocRadanHelper XDocRadanHelper { get { return Child<global::Galtarix.Cascade.Project.CscXDocRadanHelper>("XDocRadanHelper", () => new CscXDocRadanHelperClass()); } }
-        public virtual string Description { get { return Get<string>("Description"); } }
+        public virtual string Description { get { return Get<string>("Description"); } set { Set("Description", value); } }
         public virtual bool WebBasedDocumentReviewEnabled { get { return Get<bool>("WebBasedDocumentReviewEnabled"); } }
-        public virtual bool WebBasedCorrectionEnabled { get { return Get<bool>("WebBasedCorrectionEnabled"); } }
-        public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } }
-        public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } }
+        public virtual bool WebBasedCorrectionEnabled { get { return Get<bool>("WebBasedCorrectionEnabled"); } set { Set("WebBasedCorrectionEnabled", value); } }
+        public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } set { Set("WebBasedValidationEnabled", value); } }
+        public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } set { Set("WebBasedVerificationEnabled", value); } }
         public virtual string ActiveLanguage { get { return Get<string>("ActiveLanguage"); } set { Set("ActiveLanguage", value); } }
         public virtual int ValidationInstances { get { return Get<int>("ValidationInstances"); } set { Set("ValidationInstances", value); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
@@ -2312,7 +2312,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void dummy18() { var args = new object[] {  }; Call("dummy18", args); }
         public virtual void dummy19() { var args = new object[] {  }; Call("dummy19", args); }
         public virtual void dummy20() { var args = new object[] {  }; Call("dummy20", args); }
-        public virtual int FieldCount { get { return Get<int>("FieldCount"); } }
+        public virtual int FieldCount { get { return Get<int>("FieldCount"); } set { Set("FieldCount", value); } }
         public virtual bool IsSingleFieldMethod { get { return Get<bool>("IsSingleFieldMethod"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual object TypeDisplayName { get { return Get<object>("TypeDisplayName"); } }
@@ -2698,12 +2698,15 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscStandardFolderRuleClass.</summary>
     internal partial class CscStandardFolderRuleClass : CscStandardFolderRuleClassBase { }
 
-    internal abstract class CscStandardFolderRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscStandardFolderRule, global::Galtarix.Cascade.Project.CscStandardFolderRule
+    internal abstract class CscStandardFolderRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFolderStructureRule, global::Galtarix.Cascade.Project.ICscStandardFolderRule, global::Galtarix.Cascade.Project.CscStandardFolderRule
     {
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations DescriptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DescriptionLocalizations", () => new CscLocalizationsClass()); } }
+        public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
+        public virtual string Name { get { return Get<string>("Name"); } }
+        public virtual string StructureMethod { get { return Get<string>("StructureMethod"); } }
         public virtual global::Galtarix.Cascade.Project.CscComparative Comparative { get { return Get<global::Galtarix.Cascade.Project.CscComparative>("Comparative"); } set { Set("Comparative", value); } }
         public virtual string Description { get { return Get<string>("Description"); } set { Set("Description", value); } }
-        public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
-        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        string global::Galtarix.Cascade.Project.ICscStandardFolderRule.Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual decimal NumberOfDocuments { get { return Get<decimal>("NumberOfDocuments"); } set { Set("NumberOfDocuments", value); } }
     }
 
@@ -3185,7 +3188,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscValidationMethodClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscValidationMethod
     {
-        public virtual int FieldCount { get { return Get<int>("FieldCount"); } }
+        public virtual int FieldCount { get { return Get<int>("FieldCount"); } set { Set("FieldCount", value); } }
         public virtual bool IsSingleFieldMethod { get { return Get<bool>("IsSingleFieldMethod"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual object TypeDisplayName { get { return Get<object>("TypeDisplayName"); } }
@@ -3669,7 +3672,7 @@ namespace Galtarix.Cascade.Engine
         public virtual string ForcedValidDescription { get { return Get<string>("ForcedValidDescription"); } }
         public virtual int Height { get { return Get<int>("Height"); } set { Set("Height", value); } }
         public virtual int Index { get { return Get<int>("Index"); } }
-        public virtual global::Galtarix.Cascade.XDoc.CscXDocKeywordState KeywordState { get { return Get<global::Galtarix.Cascade.XDoc.CscXDocKeywordState>("KeywordState"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocKeywordState KeywordState { get { return Get<global::Galtarix.Cascade.XDoc.CscXDocKeywordState>("KeywordState"); } set { Set("KeywordState", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocKeywords Keywords { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocKeywords>("Keywords", () => new CscXDocKeywordsClass()); } }
         public virtual int Left { get { return Get<int>("Left"); } set { Set("Left", value); } }
         public virtual string LocatorType { get { return Get<string>("LocatorType"); } set { Set("LocatorType", value); } }
@@ -4548,6 +4551,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermission(global::Galtarix.Cascade.XDoc.CscXFolderAccessPermissions eNewVal) { var args = new object[] { eNewVal }; Call("SetFolderAccessPermission", args); }
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocTextLine GetTextLineAtPos(int PageIndex, int Top) { var args = new object[] { PageIndex, Top }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocTextLine>("GetTextLineAtPos", args); return result; }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_FieldTextChangedEventHandler FieldTextChanged { add { AddHandler("FieldTextChanged", value); } remove { RemoveHandler("FieldTextChanged", value); } }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_FieldStateChangedEventHandler FieldStateChanged { add { AddHandler("FieldStateChanged", value); } remove { RemoveHandler("FieldStateChanged", value); } }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_TableCellTextChangedEventHandler TableCellTextChanged { add { AddHandler("TableCellTextChanged", value); } remove { RemoveHandler("TableCellTextChanged", value); } }
@@ -4717,7 +4721,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual string FileName { get { return Get<string>("FileName"); } set { Set("FileName", value); } }
         public virtual global::Galtarix.Memphis.Forms.IMpsFormPreprocessing Preprocessing { get { return Child<global::Galtarix.Memphis.Forms.IMpsFormPreprocessing>("Preprocessing", () => new MpsFormPreprocessingClass()); } }
-        public virtual global::Galtarix.Memphis.Forms.MpsFormRegistration Registration { get { return Child<global::Galtarix.Memphis.Forms.MpsFormRegistration>("Registration", () => new MpsFormRegistrationClass()); } }
+        public virtual global::Galtarix.Memphis.Forms.MpsFormRegistration Registration { get { return Get<global::Galtarix.Memphis.Forms.MpsFormRegistration>("Registration"); } set { Set("Registration", value); } }
         public virtual void Save() { var args = new object[] {  }; Call("Save", args); }
         public virtual void Load(string FileName) { var args = new object[] { FileName }; Call("Load", args); }
     }

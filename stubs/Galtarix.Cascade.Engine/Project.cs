@@ -126,6 +126,8 @@ namespace Galtarix.Cascade.Engine
         private static string Hash(string password) =>
             System.Convert.ToBase64String(SHA256.Create().ComputeHash(Encoding.UTF8.GetBytes(password ?? "")));
 
+        public override bool HasReadPassword => Values.ContainsKey("ReadPassword");
+
         public override void SetReadPassword(string Password)
         {
             if (string.IsNullOrEmpty(Password)) Values.Remove("ReadPassword");

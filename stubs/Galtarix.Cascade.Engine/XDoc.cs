@@ -112,6 +112,18 @@ namespace Galtarix.Cascade.Engine
     {
         internal void FieldAdded(string fieldName) =>
             Handler<_ICscXDocumentEvents_FieldAddedEventHandler>("FieldAdded")?.Invoke(fieldName);
+
+        /// <summary>The page's text line whose vertical extent holds the position, or null.</summary>
+        public override CscXDocTextLine GetTextLineAtPos(int PageIndex, int Top)
+        {
+            var lines = Pages.ItemByIndex(PageIndex).TextLines;
+            for (int i = 0; i < lines.Count; i++)
+            {
+                var line = lines.ItemByIndex(i);
+                if (Top >= line.Top && Top < line.Top + line.Height) return line;
+            }
+            return null;
+        }
     }
 
     internal partial class CscXDocFieldClass

@@ -91,9 +91,16 @@ namespace Galtarix.Memphis.AxViewer
             changed();
         }
 
+        /// <summary>The background colour and border that zones appended from now on start with.</summary>
+        public uint DefBackgroundColor { get; set; } = 0xFFFFFF;
+
+        public bool DefBorderVisible { get; set; } = true;
+
         public MpsSelectionZone Append(int Left, int Top, int Width, int Height, string Text = "")
         {
             var zone = new ViewerZone(changed, Left, Top, Width, Height, Text);
+            zone.BackgroundColor = DefBackgroundColor;
+            zone.BorderVisible = DefBorderVisible;
             zones.Add(zone);
             changed();
             return zone;

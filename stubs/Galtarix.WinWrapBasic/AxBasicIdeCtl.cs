@@ -97,6 +97,12 @@ namespace Galtarix.WinWrapBasic
             set { editor.Font = value; }
         }
 
+        /// <summary>The file of a sheet (the COM property FileName(sheet)); the editor shows one sheet.</summary>
+        public string get_FileName(int sheet) => FileName;
+
+        /// <summary>Whether a sheet's text changed since it was loaded or saved (the COM property Changed(sheet)).</summary>
+        public bool get_Changed(int sheet) => Changed;
+
         /// <summary>The control object behind the host.</summary>
         public BasicIdeCtl GetOcx() => ocx;
 
@@ -126,9 +132,9 @@ namespace Galtarix.WinWrapBasic
         }
 
         /// <summary>True for the editing commands that the editor runs.</summary>
-        public bool CommandEnabled(BasicCmdConstants command)
+        public bool IsMenuCommandEnabled(short command)
         {
-            switch (command)
+            switch ((BasicCmdConstants)command)
             {
                 case BasicCmdConstants.bbxCmdUndo: return editor.CanUndo;
                 case BasicCmdConstants.bbxCmdCut:
@@ -139,6 +145,20 @@ namespace Galtarix.WinWrapBasic
                 case BasicCmdConstants.bbxCmdIndent:
                 case BasicCmdConstants.bbxCmdUnindent:
                 case BasicCmdConstants.bbxCmdTabAsSpaces: return true;
+                default: return false;
+            }
+        }
+
+        /// <summary>True for the view and editing switches that are on.</summary>
+        public bool IsMenuCommandChecked(short command)
+        {
+            switch ((BasicCmdConstants)command)
+            {
+                case BasicCmdConstants.bbxCmdTabAsSpaces: return TabAsSpaces;
+                case BasicCmdConstants.bbxCmdToolbar: return ToolbarVisible;
+                case BasicCmdConstants.bbxCmdStatus: return StatusVisible;
+                case BasicCmdConstants.bbxCmdEditTools: return EditTools;
+                case BasicCmdConstants.bbxCmdAlwaysSplit: return AlwaysSplit;
                 default: return false;
             }
         }
@@ -187,7 +207,6 @@ namespace Galtarix.WinWrapBasic
             set { host.Changed = value; }
         }
 
-        public bool CommandEnabled(BasicCmdConstants command) => host.CommandEnabled(command);
 
         public void Save() => host.Save();
     }

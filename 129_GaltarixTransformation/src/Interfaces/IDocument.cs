@@ -54,6 +54,9 @@ namespace Galtarix.Transformation.Interfaces
 
         void SetModified(bool newVal);
 
+        /// <summary>Marks the document's XDoc as changed (or not): what XDocModified tells while the XDoc is loaded.</summary>
+        void SetXDocModified(bool newVal);
+
         void UnloadDocument(bool force = false);
 
         /// <summary>

@@ -225,6 +225,7 @@ static class Generate
                 sb.AppendLine("        protected override object NewItem() => new " + itemPlan.Name + "();");
         }
         var emitted = new Dictionary<string, Type>();   // signature without return -> return type of the public member
+        Writable.Clear();
         string indexerName = null;
         var eventNames = new HashSet<string>();
         foreach (var iface in plan.Interfaces)
@@ -251,6 +252,9 @@ static class Generate
         m.DeclaringType.GetProperties().Any(p => p.GetGetMethod() == m || p.GetSetMethod() == m)
         || m.DeclaringType.GetEvents().Any(e => e.GetAddMethod() == m || e.GetRemoveMethod() == m);
 
+    // The public properties of the class being written that have a setter.
+    static readonly HashSet<string> Writable = new HashSet<string>();
+
     static void EmitProperty(StringBuilder sb, Type iface, PropertyInfo p, Dictionary<string, Type> emitted, ref string indexerName)
     {
         var ps = p.GetIndexParameters();
@@ -258,7 +262,9 @@ static class Generate
         bool indexer = ps.Length > 0;
         string key = (indexer ? "this" : p.Name) + "(" + string.Join(",", ps.Select(x => Name(x.ParameterType))) + ")";
         bool isPublic = !emitted.ContainsKey(key);
-        if (!isPublic && emitted[key] == p.PropertyType && (!indexer || indexerName == p.Name)) return;
+        // A property that an earlier interface gives read-only and this one writable is implemented once more, with
+        // its setter, for this interface.
+        if (!isPublic && emitted[key] == p.PropertyType && (!indexer || indexerName == p.Name) && (!p.CanWrite || Writable.Contains(key))) return;
         if (indexer && isPublic && indexerName != null && indexerName != p.Name) isPublic = false;
         string decl = indexer ? "this[" + Params(ps) + "]" : Id(p.Name);
         string args = "new object[] { " + string.Join(", ", ps.Select(x => Id(x.Name))) + " }";
@@ -275,6 +281,7 @@ static class Generate
         if (isPublic)
         {
             emitted[key] = p.PropertyType;
+            if (p.CanWrite) Writable.Add(key);
             if (indexer) { indexerName = p.Name; if (p.Name != "Item") sb.AppendLine("        [System.Runtime.CompilerServices.IndexerName(\"" + p.Name + "\")]"); }
             sb.AppendLine("        public virtual " + t + " " + decl + " { " + get + (set != null ? " " + set : "") + " }");
         }

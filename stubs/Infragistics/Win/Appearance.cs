@@ -20,6 +20,15 @@ namespace Infragistics.Win
             FontData = new FontData();
         }
 
+        /// <summary>An appearance that an appearances collection knows by its key.</summary>
+        public Appearance(string key)
+            : this()
+        {
+            Key = key;
+        }
+
+        public string Key { get; set; }
+
         public Color BorderColor { get; set; } = Color.Empty;
 
         public Color BorderColor2 { get; set; } = Color.Empty;
@@ -98,5 +107,10 @@ namespace Infragistics.Win
         {
             Changed?.Invoke(this, EventArgs.Empty);
         }
+        /// <summary>Kept as set.</summary>
+        public Alpha BorderAlpha { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public string TextVAlignAsString { get; set; }
     }
 }

@@ -19,6 +19,29 @@ namespace Infragistics.Win
 
         public UIElement Parent { get; }
 
+        /// <summary>The object the part shows (a grid row for a part of a grid), if any.</summary>
+        internal object Context { get; set; }
+
+        /// <summary>Finds the part at a point; a grid's element gives a part whose context is the row there.</summary>
+        internal Func<Point, UIElement> HitTest { get; set; }
+
+        /// <summary>The part at a point of the control (this part when there is no finer one).</summary>
+        public UIElement ElementFromPoint(Point point)
+        {
+            return HitTest?.Invoke(point) ?? this;
+        }
+
+        /// <summary>The object of a type that the part (or a part above it) shows, or Nothing.</summary>
+        public object GetContext(Type type)
+        {
+            for (UIElement element = this; element != null; element = element.Parent)
+            {
+                if (element.Context != null && type.IsInstanceOfType(element.Context)) return element.Context;
+            }
+
+            return null;
+        }
+
         public Rectangle Rect { get; }
 
         /// <summary>The first part below this one (depth first) of the given type, or Nothing.</summary>

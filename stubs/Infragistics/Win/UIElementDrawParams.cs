@@ -21,5 +21,7 @@ namespace Infragistics.Win
         public Graphics Graphics { get; }
 
         public Rectangle InvalidRect { get; }
+        /// <summary>The look of option buttons; kept as set.</summary>
+        public static readonly object Office2007RadioButtonGlyphInfo = new object();
     }
 }

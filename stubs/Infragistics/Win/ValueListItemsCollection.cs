@@ -26,6 +26,12 @@ namespace Infragistics.Win
             get { return items[index]; }
         }
 
+        /// <summary>The place of the item, or -1.</summary>
+        public int IndexOf(ValueListItem item)
+        {
+            return items.IndexOf(item);
+        }
+
         /// <summary>Adds the item itself (not an item whose value is the item).</summary>
         public int Add(ValueListItem item)
         {
@@ -87,6 +93,14 @@ namespace Infragistics.Win
             List<ValueListItem> sorted = order.ToList();
             items.Clear();
             items.AddRange(sorted);
+        }
+        /// <summary>Inserts an entry at a place.</summary>
+        public ValueListItem Insert(int index, object dataValue, string displayText)
+        {
+            var item = new ValueListItem(dataValue, displayText) { Owner = ValueList };
+            items.Insert(index, item);
+            ValueList.OnItemChanged();
+            return item;
         }
     }
 }

@@ -28,5 +28,7 @@ namespace Infragistics.Win.Misc
         void ISupportInitialize.EndInit()
         {
         }
+        /// <summary>Kept as set.</summary>
+        public Appearance HeaderAppearance { get; set; } = new Appearance();
     }
 }

@@ -73,5 +73,7 @@ namespace Infragistics.Win.Misc
                 BackColor = appearance.BackColor;
             }
         }
+        /// <summary>Kept as set.</summary>
+        public Size InnerBorderPadding { get; set; }
     }
 }

@@ -6,12 +6,23 @@ namespace Infragistics.Win.UltraWinDataSource
 {
     public class UltraDataRow
     {
-        private readonly DataRow row;
+        private DataRow row;
 
         internal UltraDataRow(DataRow row)
         {
             this.row = row;
+            Values = row.RowState == DataRowState.Detached || row.RowState == DataRowState.Deleted ? new object[0] : row.ItemArray;
         }
+
+        /// <summary>The row of the band's table.</summary>
+        internal DataRow DataRow
+        {
+            get { return row; }
+            set { row = value; }
+        }
+
+        /// <summary>The cell values as they were when the row was taken, kept for moving it (remove, then insert).</summary>
+        internal object[] Values { get; }
 
         public int Index
         {
@@ -33,6 +44,12 @@ namespace Infragistics.Win.UltraWinDataSource
         public object GetCellValue(int column)
         {
             return row[column];
+        }
+
+        /// <summary>Sets the value of a cell of the row.</summary>
+        public void SetCellValue(int column, object value)
+        {
+            this[column] = value;
         }
     }
 }

@@ -1,12 +1,10 @@
-// Stand-in for Infragistics.Win.UltraWinEditors.SpinEditorButton: up and down buttons beside an editor; kept as set
-// (the editor here shows no buttons).
+// Stand-in for Infragistics.Win.UltraWinEditors.SpinEditorButton: up and down buttons beside an editor; the button
+// shows in the editor, its spinning is kept as set.
 
 namespace Infragistics.Win.UltraWinEditors
 {
-    public class SpinEditorButton
+    public class SpinEditorButton : EditorButtonBase
     {
         public UIElementButtonStyle ButtonStyle { get; set; }
-
-        public Appearance Appearance { get; set; } = new Appearance();
     }
 }

@@ -29,6 +29,16 @@ namespace Infragistics.Win.UltraWinEditors
             set { BackColor = value; }
         }
 
+        /// <summary>The colours and image the check box is drawn with (Appearance of the CheckBox is its style).</summary>
+        public new Appearance Appearance { get; set; } = new Appearance();
+
+        /// <summary>Button draws the check box as a toggle button.</summary>
+        public EditCheckStyle Style
+        {
+            get { return base.Appearance == System.Windows.Forms.Appearance.Button ? EditCheckStyle.Button : EditCheckStyle.CheckBox; }
+            set { base.Appearance = value == EditCheckStyle.Button ? System.Windows.Forms.Appearance.Button : System.Windows.Forms.Appearance.Normal; }
+        }
+
         /// <summary>Kept as set; the check box draws as the platform's.</summary>
         public DefaultableBoolean UseFlatMode { get; set; }
 

@@ -158,5 +158,29 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+        /// <summary>Kept as set.</summary>
+        public bool ShowOverflowIndicator { get; set; }
+
+        /// <summary>A read-only editor cannot be changed by the user.</summary>
+        public bool ReadOnly
+        {
+            get { return !Enabled; }
+            set { Enabled = !value; }
+        }
+
+        /// <summary>The editor of the combo: whether its list is dropped down.</summary>
+        public ComboEditorState Editor => new ComboEditorState(this);
+
+        public class ComboEditorState
+        {
+            private readonly ComboBox combo;
+
+            internal ComboEditorState(ComboBox combo)
+            {
+                this.combo = combo;
+            }
+
+            public bool IsDroppedDown => combo.DroppedDown;
+        }
     }
 }

@@ -27,5 +27,10 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+        /// <summary>Kept as set.</summary>
+        public string MaskInput { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public bool Nullable { get; set; }
     }
 }

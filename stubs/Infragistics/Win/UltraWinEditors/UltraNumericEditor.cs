@@ -46,5 +46,10 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+        /// <summary>Kept as set.</summary>
+        public NumericType NumericType { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public string NullText { get; set; }
     }
 }

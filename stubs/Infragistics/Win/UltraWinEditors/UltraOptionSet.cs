@@ -166,5 +166,18 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+        /// <summary>Kept as set.</summary>
+        public object GlyphInfo { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public int MinColumnWidth { get; set; }
+
+        /// <summary>The entry that is checked, or Nothing.</summary>
+        /// <summary>The checked item; setting it checks that item (null: none).</summary>
+        public ValueListItem CheckedItem
+        {
+            get { return CheckedIndex < 0 || CheckedIndex >= Items.Count ? null : Items[CheckedIndex]; }
+            set { CheckedIndex = value == null ? -1 : Items.IndexOf(value); }
+        }
     }
 }

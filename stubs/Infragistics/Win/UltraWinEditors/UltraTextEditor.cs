@@ -14,13 +14,24 @@ namespace Infragistics.Win.UltraWinEditors
 
         public Appearance Appearance { get; set; } = new Appearance();
 
-        /// <summary>The editor buttons at the right, kept as added (the text box shows none).</summary>
-        public System.Collections.ArrayList ButtonsRight { get; } = new System.Collections.ArrayList();
-
         public event EventHandler ValueChanged;
 
         /// <summary>Raised when one of the editor's buttons is clicked.</summary>
         public event EditorButtonEventHandler EditorButtonClick;
+
+        private EditorButtonsCollection buttonsLeft;
+        private EditorButtonsCollection buttonsRight;
+
+        /// <summary>The buttons shown inside the editor on its left; a click raises EditorButtonClick.</summary>
+        public EditorButtonsCollection ButtonsLeft => buttonsLeft ?? (buttonsLeft = new EditorButtonsCollection(this, DockStyle.Left, OnEditorButtonClick));
+
+        /// <summary>The buttons shown inside the editor on its right; a click raises EditorButtonClick.</summary>
+        public EditorButtonsCollection ButtonsRight => buttonsRight ?? (buttonsRight = new EditorButtonsCollection(this, DockStyle.Right, OnEditorButtonClick));
+
+        private void OnEditorButtonClick(EditorButtonBase button)
+        {
+            EditorButtonClick?.Invoke(this, new EditorButtonEventArgs(button));
+        }
 
         public object Value
         {

@@ -20,7 +20,7 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinGrid
 {
-    public class UltraGrid : Control, ISupportInitialize
+    public class UltraGrid : UltraGridBase, ISupportInitialize
     {
         private readonly GridView view;
         private readonly HashSet<Control> hookedEditors = new HashSet<Control>();
@@ -109,7 +109,7 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Raised before the selected rows are deleted; a cancel keeps them.</summary>
         public event BeforeRowsDeletedEventHandler BeforeRowsDeleted;
 
-        public UltraGridLayout DisplayLayout { get; }
+        public override UltraGridLayout DisplayLayout { get; }
 
         public RowsCollection Rows { get; }
 
@@ -122,7 +122,24 @@ namespace Infragistics.Win.UltraWinGrid
             set { SetActive(value, value != null && value == activeRow ? ActiveCell : null); }
         }
 
-        public UltraGridCell ActiveCell { get; private set; }
+        /// <summary>The active cell; setting it activates the cell (and its row), null leaves the row without a cell.</summary>
+        public UltraGridCell ActiveCell
+        {
+            get { return activeCell; }
+            set
+            {
+                if (value == null)
+                {
+                    SetActive(activeRow, null);
+                }
+                else
+                {
+                    ActivateCell(value);
+                }
+            }
+        }
+
+        private UltraGridCell activeCell;
 
         public UpdateMode UpdateMode { get; set; }
 
@@ -169,6 +186,11 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 view.EndEdit();
             }
+        }
+
+        public bool PerformAction(UltraGridAction action)
+        {
+            return PerformAction(action, false, false);
         }
 
         public bool PerformAction(UltraGridAction action, bool shiftKeyDown, bool ctlKeyDown)
@@ -227,7 +249,7 @@ namespace Infragistics.Win.UltraWinGrid
                 {
                     Rows.Sync(new object[0]);
                     activeRow = null;
-                    ActiveCell = null;
+                    activeCell = null;
                     laidOutSource = null;
                 }
 
@@ -327,7 +349,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (ActiveRow != null && ActiveRow.Index < 0)
                 {
                     activeRow = null;
-                    ActiveCell = null;
+                    activeCell = null;
                 }
             }
             finally
@@ -710,7 +732,7 @@ namespace Infragistics.Win.UltraWinGrid
             bool rowChanged = row != ActiveRow;
             bool cellChanged = cell != ActiveCell;
             activeRow = row;
-            ActiveCell = cell;
+            activeCell = cell;
             if (rowChanged && row != null)
             {
                 AfterRowActivate?.Invoke(this, EventArgs.Empty);
@@ -982,5 +1004,20 @@ namespace Infragistics.Win.UltraWinGrid
 
             RefreshView();
         }
+        /// <summary>The row shown at a point of the grid, or Nothing.</summary>
+        internal UltraGridRow RowAt(Point point)
+        {
+            DataGridView.HitTestInfo hit = view.HitTest(point.X, point.Y);
+            return hit.RowIndex < 0 ? null : view.Rows[hit.RowIndex].Tag as UltraGridRow;
+        }
+
+        /// <summary>The cell shown at a point of the grid, or Nothing.</summary>
+        internal UltraGridCell CellAt(Point point)
+        {
+            DataGridView.HitTestInfo hit = view.HitTest(point.X, point.Y);
+            return hit.RowIndex < 0 || hit.ColumnIndex < 0 ? null : ModelCell(view.Rows[hit.RowIndex].Cells[hit.ColumnIndex]);
+        }
+        /// <summary>The keys that perform grid actions.</summary>
+        public GridKeyActionMappings KeyActionMappings { get; } = new GridKeyActionMappings();
     }
 }

@@ -6,6 +6,7 @@ namespace Infragistics.Win.UltraWinGrid
     {
         ExitEditMode,
         EnterEditMode,
-        NextCellByTab
+        NextCellByTab,
+        NextRowCellByTab
     }
 }

@@ -26,5 +26,13 @@ namespace Infragistics.Win.UltraWinGrid
         {
             return Layout.Grid.AddNewRow();
         }
+        /// <summary>Kept as set.</summary>
+        public string AddButtonCaption { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public RowLayoutStyle RowLayoutStyle { get; set; }
+
+        /// <summary>The band's header; kept as set.</summary>
+        public HeaderBase Header { get; } = new HeaderBase();
     }
 }

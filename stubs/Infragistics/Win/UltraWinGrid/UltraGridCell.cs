@@ -200,5 +200,7 @@ namespace Infragistics.Win.UltraWinGrid
 
             Value = newValue;
         }
+        /// <summary>The value the cell had before the edit in progress (its value, when none is).</summary>
+        public object OriginalValue => Value;
     }
 }

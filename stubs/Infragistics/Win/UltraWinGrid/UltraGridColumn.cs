@@ -22,6 +22,11 @@ namespace Infragistics.Win.UltraWinGrid
             Header = new ColumnHeader(this);
         }
 
+        /// <summary>A designer's column: key and band index.</summary>
+        public UltraGridColumn(string key, int index) : this(key)
+        {
+        }
+
         /// <summary>A designer's unbound column: key, band index, value list, sort position and order, hidden.</summary>
         public UltraGridColumn(string key, int index, object valueList, int sortPosition, SortIndicator sortIndicator, bool hidden) : this(key)
         {
@@ -124,5 +129,13 @@ namespace Infragistics.Win.UltraWinGrid
         {
             Band?.Layout?.Grid.OnColumnChanged(this, changesLayout);
         }
+        /// <summary>Kept as set.</summary>
+        public int MaxLength { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public SortIndicator SortIndicator { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public RowLayoutColumnInfo RowLayoutColumnInfo { get; } = new RowLayoutColumnInfo();
     }
 }

@@ -55,5 +55,7 @@ namespace Infragistics.Win.UltraWinGrid
         public ViewStyle ViewStyle { get; set; }
 
         public GroupByBox GroupByBox { get; } = new GroupByBox();
+        /// <summary>The grid's drawn element: a hit test gives the part at a point, with the row and cell there.</summary>
+        public UltraGridUIElement UIElement => new UltraGridUIElement(Grid);
     }
 }

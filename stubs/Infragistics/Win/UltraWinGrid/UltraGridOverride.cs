@@ -79,5 +79,10 @@ namespace Infragistics.Win.UltraWinGrid
         public AllowColSizing AllowColSizing { get; set; }
 
         public int RowSelectorWidth { get; set; }
+        /// <summary>Kept as set.</summary>
+        public Appearance ActiveRowAppearance { get; set; } = new Appearance();
+
+        /// <summary>Kept as set.</summary>
+        public FixedRowIndicator FixedRowIndicator { get; set; }
     }
 }

@@ -71,5 +71,13 @@ namespace Infragistics.Win.UltraWinGrid
         {
             get { return Grid.DisplayLayout.Bands[0]; }
         }
+        /// <summary>Kept as set.</summary>
+        public int Height { get; set; } = 20;
+
+        /// <summary>The row's place in its rows.</summary>
+        public int ListIndex => Index;
+
+        /// <summary>A hidden row is not shown.</summary>
+        public bool Hidden { get; set; }
     }
 }

@@ -140,5 +140,24 @@ namespace Infragistics.Win.UltraWinListView
         void ISupportInitialize.EndInit()
         {
         }
+        /// <summary>The items whose check box is checked.</summary>
+        public new System.Collections.Generic.List<UltraListViewItem> CheckedItems
+        {
+            get
+            {
+                var items = new System.Collections.Generic.List<UltraListViewItem>();
+                foreach (ListViewItem item in base.CheckedItems) items.Add((UltraListViewItem)item);
+                return items;
+            }
+        }
+
+        /// <summary>Settings of the details and list views; check boxes show in either.</summary>
+        public UltraListViewViewSettings ViewSettingsDetails => viewSettings;
+
+        public UltraListViewViewSettings ViewSettingsList => viewSettings;
+
+        private UltraListViewViewSettings viewSettingsField;
+
+        private UltraListViewViewSettings viewSettings => viewSettingsField ?? (viewSettingsField = new UltraListViewViewSettings(this));
     }
 }

@@ -52,5 +52,11 @@ namespace Infragistics.Win.UltraWinListView
         {
             EnsureVisible();
         }
+        /// <summary>The item's check box.</summary>
+        public CheckState CheckState
+        {
+            get { return Checked ? CheckState.Checked : CheckState.Unchecked; }
+            set { Checked = value != CheckState.Unchecked; }
+        }
     }
 }

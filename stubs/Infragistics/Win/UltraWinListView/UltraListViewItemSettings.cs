@@ -33,5 +33,10 @@ namespace Infragistics.Win.UltraWinListView
             get { return defaultImage; }
             set { defaultImage = value; listView.ShowImages(); }
         }
+        /// <summary>Kept as set.</summary>
+        public bool AllowEdit { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public ItemTipStyle TipStyle { get; set; }
     }
 }

@@ -18,5 +18,16 @@ namespace Infragistics.Win.UltraWinListView
             get { return listView.Sorting == SortOrder.Ascending ? Sorting.Ascending : Sorting.None; }
             set { listView.Sorting = value == Sorting.Ascending ? SortOrder.Ascending : SortOrder.None; }
         }
+        /// <summary>Kept as set.</summary>
+        public bool AllowMoving { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public bool AllowSizing { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public bool AllowSorting { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public System.Type DataType { get; set; }
     }
 }

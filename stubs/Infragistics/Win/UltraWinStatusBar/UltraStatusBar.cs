@@ -38,5 +38,7 @@ namespace Infragistics.Win.UltraWinStatusBar
             }
             TextRenderer.DrawText(e.Graphics, Text, Font, bounds, ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.EndEllipsis);
         }
+        /// <summary>Kept as set.</summary>
+        public object ImageList { get; set; }
     }
 }

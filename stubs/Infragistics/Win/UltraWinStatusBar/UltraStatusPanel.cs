@@ -41,5 +41,7 @@ namespace Infragistics.Win.UltraWinStatusBar
         {
             Changed?.Invoke(this, EventArgs.Empty);
         }
+        /// <summary>Kept as set.</summary>
+        public Appearance Appearance { get; set; }
     }
 }

@@ -9,6 +9,15 @@ namespace Infragistics.Win.UltraWinTabControl
         private bool enabled = true;
         private UltraTabPageControl tabPage;
 
+        public UltraTab()
+        {
+        }
+
+        /// <summary>A tab as the designer makes it, saying whether it may be closed (it is not closed here).</summary>
+        public UltraTab(bool allowClosing)
+        {
+        }
+
         public string Key { get; set; }
 
         public string ForceApplyResources { get; set; }
@@ -65,5 +74,7 @@ namespace Infragistics.Win.UltraWinTabControl
                 }
             }
         }
+        /// <summary>Kept as set.</summary>
+        public Appearance Appearance { get; set; }
     }
 }

@@ -152,5 +152,19 @@ namespace Infragistics.Win.UltraWinTabControl
         void ISupportInitialize.EndInit()
         {
         }
+        /// <summary>Kept as set; the tabs draw as the platform's.</summary>
+        public Appearance Appearance { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public UltraTabControlStyle Style { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public UIElementButtonStyle TabButtonStyle { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public Infragistics.Win.UltraWinTabs.TabLayoutStyle TabLayoutStyle { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public int TabsPerRow { get; set; }
     }
 }

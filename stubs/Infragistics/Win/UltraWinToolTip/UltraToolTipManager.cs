@@ -55,5 +55,16 @@ namespace Infragistics.Win.UltraWinToolTip
 
             base.Dispose(disposing);
         }
+        /// <summary>Kept as set.</summary>
+        public ToolTipImage ToolTipImage { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public ToolTipTextStyle ToolTipTextStyle { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public int InitialDelay { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public int AutoPopDelay { get; set; }
     }
 }

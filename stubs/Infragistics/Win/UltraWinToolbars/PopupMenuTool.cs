@@ -22,6 +22,12 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public void ShowPopup()
         {
+            ShowPopup(Control.MousePosition);
+        }
+
+        /// <summary>Shows the menu at a point of the screen.</summary>
+        public void ShowPopup(Point screenLocation)
+        {
             ClosePopup();
             menu = new ContextMenuStrip();
             foreach (ToolBase item in Tools)
@@ -35,7 +41,7 @@ namespace Infragistics.Win.UltraWinToolbars
                 menuItem.Click += (sender, e) => { if (Manager != null) Manager.OnToolClick(tool); };
                 menu.Items.Add(menuItem);
             }
-            menu.Show(Control.MousePosition);
+            menu.Show(screenLocation);
         }
 
         public void ClosePopup()

@@ -13,7 +13,7 @@ namespace Infragistics.Win.UltraWinToolbars
             InstanceProps = new InstanceProps();
         }
 
-        public string Key { get; }
+        public string Key { get; set; }
 
         public object Tag { get; set; }
 

@@ -44,5 +44,7 @@ namespace Infragistics.Win.UltraWinToolbars
         public System.Drawing.Point FloatingLocation { get; set; }
 
         public System.Drawing.Size FloatingSize { get; set; }
+        /// <summary>Kept as set.</summary>
+        public bool ShowInToolbarList { get; set; } = true;
     }
 }

@@ -80,6 +80,12 @@ namespace Infragistics.Win.UltraWinToolbars
             (RootTool(key) as PopupMenuTool)?.ShowPopup();
         }
 
+        /// <summary>Shows the popup menu tool of the key at a point of the screen (the control is the one it is shown for).</summary>
+        public void ShowPopup(string key, System.Drawing.Point screenLocation, System.Windows.Forms.Control owner)
+        {
+            (RootTool(key) as PopupMenuTool)?.ShowPopup(screenLocation);
+        }
+
         /// <summary>The manager's own tool of a key (the one whose SharedProps its instances show), or null.</summary>
         internal ToolBase RootTool(string key)
         {
@@ -109,6 +115,20 @@ namespace Infragistics.Win.UltraWinToolbars
         void ISupportInitialize.EndInit()
         {
             Initialized?.Invoke(this, System.EventArgs.Empty);
+        }
+        /// <summary>Kept as set.</summary>
+        public DefaultableBoolean AlwaysShowMenusExpanded { get; set; }
+
+        /// <summary>A disabled manager's toolbars do nothing.</summary>
+        public bool Enabled { get; set; } = true;
+
+        /// <summary>Shows the popup menu tool of a key when the control is right-clicked.</summary>
+        public void SetContextMenuUltra(Control control, string key)
+        {
+            control.MouseUp += (sender, e) =>
+            {
+                if (e.Button == MouseButtons.Right) (RootTool(key) as PopupMenuTool)?.ShowPopup();
+            };
         }
     }
 }

@@ -1,0 +1,91 @@
+// Stand-in for the maker's recognizer library Galtarix.Recognizer (not in this tree): the dialogs that the project
+// settings open to edit a page or a zone recognition profile. Each names the profile and its recognizer and lets the
+// profile's name be changed; the engines' own settings pages are that library's work and are not rebuilt. The
+// profile is edited in place (callers keep a copy to restore on Cancel). F1 asks the caller for help.
+namespace Galtarix.Recognizer.View
+{
+    using System;
+    using System.Windows.Forms;
+    using Galtarix.Memphis.FR;
+    using Galtarix.Memphis.Forms;
+
+    public abstract class RecogProfileSettingsDialogStarter : Form
+    {
+        private readonly Label engineLabel = new Label { Dock = DockStyle.Top, Height = 24 };
+        private readonly TextBox nameText = new TextBox { Dock = DockStyle.Top };
+        private readonly int helpContextId;
+
+        public event EventHandler<ShowHelpEventArgs> ShowHelp;
+
+        protected RecogProfileSettingsDialogStarter(int helpContextId)
+        {
+            this.helpContextId = helpContextId;
+            var ok = new Button { Text = "OK", DialogResult = DialogResult.OK, Dock = DockStyle.Right };
+            var cancel = new Button { Text = "Cancel", DialogResult = DialogResult.Cancel, Dock = DockStyle.Right };
+            var buttons = new Panel { Dock = DockStyle.Bottom, Height = 30 };
+            buttons.Controls.AddRange(new Control[] { ok, cancel });
+            Controls.Add(nameText);
+            Controls.Add(engineLabel);
+            Controls.Add(buttons);
+            AcceptButton = ok;
+            CancelButton = cancel;
+            KeyPreview = true;
+            Width = 420;
+            Height = 160;
+            KeyDown += (s, e) => { if (e.KeyCode == Keys.F1) ShowHelp?.Invoke(this, new ShowHelpEventArgs(helpContextId)); };
+            FormClosing += (s, e) => { if (DialogResult == DialogResult.OK) TakeName(); };
+        }
+
+        /// <summary>The profile that the dialog edits.</summary>
+        public IMpsRecogProfile Profile { get; private set; }
+
+        /// <summary>The dialog changed the profile (set when it closes with OK).</summary>
+        public bool Modified { get; private set; }
+
+        public bool AllowEngineChange { get; private set; }
+
+        protected void Start(IMpsRecogProfile profile, bool allowEngineChange)
+        {
+            Profile = profile;
+            AllowEngineChange = allowEngineChange;
+            Text = profile == null ? string.Empty : profile.Name;
+            engineLabel.Text = profile == null ? string.Empty : profile.Displayname + " (" + profile.ClassName + ")";
+            nameText.Text = profile == null ? string.Empty : profile.Name;
+        }
+
+        private void TakeName()
+        {
+            if (Profile == null || Profile.Name == nameText.Text) return;
+            Profile.Name = nameText.Text;
+            Modified = true;
+        }
+    }
+
+    /// <summary>Edits a page recognition profile.</summary>
+    public class PageRecogProfileSettingsDialogStarter : RecogProfileSettingsDialogStarter
+    {
+        public PageRecogProfileSettingsDialogStarter()
+            : base(1320)
+        {
+        }
+
+        public void Init(MpsPageRecogProfileRegistry registry, IMpsRecogProfile profile, bool allowEngineChange, MpsRecogProfiles profiles, string productName)
+        {
+            Start(profile, allowEngineChange);
+        }
+    }
+
+    /// <summary>Edits a zone recognition profile.</summary>
+    public class ZoneRecogProfileSettingsDialogStarter : RecogProfileSettingsDialogStarter
+    {
+        public ZoneRecogProfileSettingsDialogStarter()
+            : base(1310)
+        {
+        }
+
+        public void Init(MpsZoneRecogProfileRegistry registry, IMpsRecogProfile profile, bool allowEngineChange, bool showResultStrings, bool noFurtherRecognition, MpsRecogProfiles profiles)
+        {
+            Start(profile, allowEngineChange);
+        }
+    }
+}
