@@ -433,6 +433,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int FieldCount { get { return Get<int>("FieldCount"); } set { Set("FieldCount", value); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual global::Galtarix.Cascade.Project.CscSQLDataTable SQLTable { get { return Child<global::Galtarix.Cascade.Project.CscSQLDataTable>("SQLTable", () => new CscSQLDataTableClass()); } }
+        public virtual global::Galtarix.Cascade.Project.CscCareVersion CareVersion { get { return Get<global::Galtarix.Cascade.Project.CscCareVersion>("CareVersion"); } set { Set("CareVersion", value); } }
         public virtual global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase AssociativeSearch { get { return Child<global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase>("AssociativeSearch", () => new CscAssociativeSearchDatabaseClass()); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual string FieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("FieldName", args); return result; }
@@ -1557,7 +1558,7 @@ namespace Galtarix.Cascade.Engine
     {
         public virtual int AlternativeCount { get { return Get<int>("AlternativeCount"); } }
         public virtual string LocatorName { get { return Get<string>("LocatorName"); } set { Set("LocatorName", value); } }
-        public virtual int Threshold { get { return Get<int>("Threshold"); } }
+        public virtual int Threshold { get { return Get<int>("Threshold"); } set { Set("Threshold", value); } }
         public virtual void Locate(int Left, int Top, int Width, int Height, int PageIndex, global::Galtarix.Cascade.XDoc.CscXDocument document) { var args = new object[] { Left, Top, Width, Height, PageIndex, document }; Call("Locate", args); }
         public virtual global::Galtarix.Cascade.XDoc.CscLocatorAlternative GetAlternative(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscLocatorAlternative>("GetAlternative", args); return result; }
     }
@@ -1575,6 +1576,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.ICscExtractionMethod LocatorMethod { get { return Child<global::Galtarix.Cascade.Project.ICscExtractionMethod>("LocatorMethod", () => new CscExtractionMethodClass()); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual global::Galtarix.Cascade.Project.CscLocatorRegions LocatorRegions { get { return Child<global::Galtarix.Cascade.Project.CscLocatorRegions>("LocatorRegions", () => new CscLocatorRegionsClass()); } }
+        public virtual string SourceLocator { get { return Get<string>("SourceLocator"); } set { Set("SourceLocator", value); } }
         public virtual int SubFieldCount { get { return Get<int>("SubFieldCount"); } set { Set("SubFieldCount", value); } }
         [System.Runtime.CompilerServices.IndexerName("SubFieldName")]
         public virtual string this[int Index] { get { return GetIndexed<string>("SubFieldName", new object[] { Index }); } set { SetIndexed("SubFieldName", new object[] { Index }, value); } }
@@ -1949,6 +1951,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscCountrySettings CountrySettings { get { return Child<global::Galtarix.Cascade.Project.CscCountrySettings>("CountrySettings", () => new CscCountrySettingsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscDatabases Databases { get { return Child<global::Galtarix.Cascade.Project.CscDatabases>("Databases", () => new CscDatabasesClass()); } }
         public virtual string DefaultAmountFormatter { get { return Get<string>("DefaultAmountFormatter"); } set { Set("DefaultAmountFormatter", value); } }
+        public virtual string DefaultDateFormatter { get { return Get<string>("DefaultDateFormatter"); } set { Set("DefaultDateFormatter", value); } }
         public virtual global::Galtarix.Cascade.Project.CscDictionaries Dictionaries { get { return Child<global::Galtarix.Cascade.Project.CscDictionaries>("Dictionaries", () => new CscDictionariesClass()); } }
         public virtual object DocSetPathClassificationTraining { get { return Get<object>("DocSetPathClassificationTraining"); } }
         public virtual bool DocumentReviewAllowForce { get { return Get<bool>("DocumentReviewAllowForce"); } set { Set("DocumentReviewAllowForce", value); } }

@@ -5,8 +5,12 @@ namespace Infragistics.Win
     public enum ToolTipDisplayStyle
     {
         Default,
+        Standard,
         BalloonTip,
-        BoldFont,
-        Office2007
+        Office2003,
+        Office2007,
+        Borderless,
+        WindowsVista,
+        BoldFont
     }
 }

@@ -26,12 +26,6 @@ namespace Infragistics.Win
             get { return items[index]; }
         }
 
-        /// <summary>The place of the item, or -1.</summary>
-        public int IndexOf(ValueListItem item)
-        {
-            return items.IndexOf(item);
-        }
-
         /// <summary>Adds the item itself (not an item whose value is the item).</summary>
         public int Add(ValueListItem item)
         {
@@ -59,6 +53,12 @@ namespace Infragistics.Win
                 items.Add(item);
             }
 
+            ValueList.OnItemChanged();
+        }
+
+        public void Remove(ValueListItem item)
+        {
+            items.Remove(item);
             ValueList.OnItemChanged();
         }
 
@@ -94,6 +94,7 @@ namespace Infragistics.Win
             items.Clear();
             items.AddRange(sorted);
         }
+
         /// <summary>Inserts an entry at a place.</summary>
         public ValueListItem Insert(int index, object dataValue, string displayText)
         {
@@ -101,6 +102,20 @@ namespace Infragistics.Win
             items.Insert(index, item);
             ValueList.OnItemChanged();
             return item;
+        }
+
+        /// <summary>The position of an entry in the list, -1 for none.</summary>
+        public int IndexOf(ValueListItem item)
+        {
+            for (int i = 0; i < Count; i++)
+            {
+                if (ReferenceEquals(this[i], item))
+                {
+                    return i;
+                }
+            }
+
+            return -1;
         }
     }
 }

@@ -28,7 +28,14 @@ namespace Infragistics.Win.Misc
         void ISupportInitialize.EndInit()
         {
         }
+
         /// <summary>Kept as set.</summary>
         public Appearance HeaderAppearance { get; set; } = new Appearance();
+
+        /// <summary>Kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
+
+        /// <summary>Kept as set.</summary>
+        public Appearance ContentAreaAppearance { get; set; } = new Appearance();
     }
 }

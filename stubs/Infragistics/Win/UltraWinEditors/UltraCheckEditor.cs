@@ -1,5 +1,6 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraCheckEditor: a check box on the plain WinForms CheckBox
-// (Checked, CheckedChanged); BackColorInternal is the back colour the designer sets.
+// (Checked, CheckedChanged); BackColorInternal is the back colour the designer sets, Style draws it as a check box or a
+// toggle button.
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
@@ -23,12 +24,6 @@ namespace Infragistics.Win.UltraWinEditors
             SetStyle(ControlStyles.SupportsTransparentBackColor, true);
         }
 
-        public Color BackColorInternal
-        {
-            get { return BackColor; }
-            set { BackColor = value; }
-        }
-
         /// <summary>The colours and image the check box is drawn with (Appearance of the CheckBox is its style).</summary>
         public new Appearance Appearance { get; set; } = new Appearance();
 
@@ -37,6 +32,12 @@ namespace Infragistics.Win.UltraWinEditors
         {
             get { return base.Appearance == System.Windows.Forms.Appearance.Button ? EditCheckStyle.Button : EditCheckStyle.CheckBox; }
             set { base.Appearance = value == EditCheckStyle.Button ? System.Windows.Forms.Appearance.Button : System.Windows.Forms.Appearance.Normal; }
+        }
+
+        public Color BackColorInternal
+        {
+            get { return BackColor; }
+            set { BackColor = value; }
         }
 
         /// <summary>Kept as set; the check box draws as the platform's.</summary>
@@ -52,5 +53,8 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+
+        /// <summary>Kept as set: the look of the check glyph.</summary>
+        public object GlyphInfo { get; set; }
     }
 }

@@ -13,13 +13,30 @@ namespace Infragistics.Win.UltraWinEditors
     {
         private bool mirroring;
 
+        private ValueList valueList;
+
         public UltraComboEditor()
         {
             ValueList = new ValueList();
-            ValueList.Changed += (sender, e) => MirrorItems();
         }
 
-        public ValueList ValueList { get; }
+        /// <summary>The entries; a list set here replaces them.</summary>
+        public ValueList ValueList
+        {
+            get { return valueList; }
+            set
+            {
+                if (valueList != null) valueList.Changed -= ValueListChanged;
+                valueList = value ?? new ValueList();
+                valueList.Changed += ValueListChanged;
+                MirrorItems();
+            }
+        }
+
+        private void ValueListChanged(object sender, EventArgs e)
+        {
+            MirrorItems();
+        }
 
         public new ValueListItemsCollection Items
         {
@@ -30,24 +47,6 @@ namespace Infragistics.Win.UltraWinEditors
         {
             get { return base.SelectedItem as ValueListItem; }
             set { base.SelectedItem = value; }
-        }
-
-        /// <summary>The data value of the chosen entry; setting it chooses the entry with that value.</summary>
-        public object Value
-        {
-            get { return SelectedItem?.DataValue; }
-            set
-            {
-                foreach (ValueListItem item in Items)
-                {
-                    if (Equals(item.DataValue, value))
-                    {
-                        SelectedItem = item;
-                        return;
-                    }
-                }
-                SelectedIndex = -1;
-            }
         }
 
         public ValueListSortStyle SortStyle
@@ -67,7 +66,21 @@ namespace Infragistics.Win.UltraWinEditors
 
         public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
 
-        /// <summary>Only the listed items may be chosen (the list here is a drop-down list).</summary>
+        /// <summary>Whether the text is the text of one of the entries.</summary>
+        public bool IsItemInList
+        {
+            get
+            {
+                foreach (ValueListItem item in ValueList.ValueListItems)
+                {
+                    if (item.DisplayText == Text) return true;
+                }
+
+                return false;
+            }
+        }
+
+        /// <summary>Kept as set; the text that is typed stays as typed.</summary>
         public bool LimitToList { get; set; }
 
         public int DropDownListWidth
@@ -77,6 +90,9 @@ namespace Infragistics.Win.UltraWinEditors
         }
 
         public ButtonDisplayStyle DropDownButtonDisplayStyle { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public DefaultableBoolean ShowOverflowIndicator { get; set; }
 
         /// <summary>Removes all entries (and so the choice).</summary>
         public void Clear()
@@ -158,9 +174,6 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
-        /// <summary>Kept as set.</summary>
-        public bool ShowOverflowIndicator { get; set; }
-
         /// <summary>A read-only editor cannot be changed by the user.</summary>
         public bool ReadOnly
         {
@@ -182,5 +195,27 @@ namespace Infragistics.Win.UltraWinEditors
 
             public bool IsDroppedDown => combo.DroppedDown;
         }
+
+        /// <summary>The data value of the chosen entry; set, it chooses the first entry of that data value (none when there is none).</summary>
+        public object Value
+        {
+            get { return SelectedItem?.DataValue; }
+            set
+            {
+                foreach (ValueListItem item in ValueList.ValueListItems)
+                {
+                    if (Equals(item.DataValue, value))
+                    {
+                        SelectedItem = item;
+                        return;
+                    }
+                }
+
+                SelectedIndex = -1;
+            }
+        }
+
+        /// <summary>Kept as set: whether the editor may be left without a value.</summary>
+        public bool Nullable { get; set; } = true;
     }
 }

@@ -167,17 +167,19 @@ namespace Infragistics.Win.UltraWinEditors
         {
         }
         /// <summary>Kept as set.</summary>
-        public object GlyphInfo { get; set; }
-
-        /// <summary>Kept as set.</summary>
         public int MinColumnWidth { get; set; }
 
-        /// <summary>The entry that is checked, or Nothing.</summary>
         /// <summary>The checked item; setting it checks that item (null: none).</summary>
         public ValueListItem CheckedItem
         {
             get { return CheckedIndex < 0 || CheckedIndex >= Items.Count ? null : Items[CheckedIndex]; }
             set { CheckedIndex = value == null ? -1 : Items.IndexOf(value); }
         }
+
+        /// <summary>Kept as set: the look of the option glyphs.</summary>
+        public object GlyphInfo { get; set; }
+
+        /// <summary>Kept as set: where the first option starts.</summary>
+        public System.Drawing.Point ItemOrigin { get; set; }
     }
 }

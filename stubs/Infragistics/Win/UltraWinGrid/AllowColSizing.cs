@@ -1,12 +1,9 @@
-// Stand-in for Infragistics.Win.UltraWinGrid.AllowColSizing: whether columns of a grid may be sized; kept as set.
+// Stand-in for Infragistics.Win.UltraWinGrid.AllowColSizing: whether the user may size columns.
 
 namespace Infragistics.Win.UltraWinGrid
 {
     public enum AllowColSizing
     {
-        Default,
-        None,
-        Free,
-        Synchronized
+        Default, None, Free, Synchronized
     }
 }

@@ -1,14 +1,9 @@
-// Stand-in for Infragistics.Win.UltraWinGrid.RowSizing: how rows of a grid may be sized; kept as set.
+// Stand-in for Infragistics.Win.UltraWinGrid.RowSizing: how rows are sized.
 
 namespace Infragistics.Win.UltraWinGrid
 {
     public enum RowSizing
     {
-        Default,
-        Fixed,
-        Free,
-        Sychronized,
-        AutoFixed,
-        AutoFree
+        Default, Fixed, Free, Sychronized, AutoFixed, AutoFree
     }
 }

@@ -84,5 +84,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         /// <summary>Kept as set.</summary>
         public FixedRowIndicator FixedRowIndicator { get; set; }
+
+        public RowSizingArea RowSizingArea { get; set; }
     }
 }

@@ -1,5 +1,5 @@
-// Stand-in for Infragistics.Win.UltraWinToolbars.BeforeDisplayCustomizeDialogEventArgs: raised before the
-// toolbars' customize dialog shows; a handler may cancel.
+// Stand-in for Infragistics.Win.UltraWinToolbars.BeforeDisplayCustomizeDialogEventArgs: setting Cancel keeps the
+// customize dialog from showing.
 using System.ComponentModel;
 
 namespace Infragistics.Win.UltraWinToolbars
@@ -7,6 +7,4 @@ namespace Infragistics.Win.UltraWinToolbars
     public class BeforeDisplayCustomizeDialogEventArgs : CancelEventArgs
     {
     }
-
-    public delegate void BeforeDisplayCustomizeDialogEventHandler(object sender, BeforeDisplayCustomizeDialogEventArgs e);
 }

@@ -1,13 +1,14 @@
-// Stand-in for Infragistics.Win.UltraWinToolbars.BeforeToolDropdownEventArgs: the popup tool about to drop down; a cancel keeps it closed.
+// Stand-in for Infragistics.Win.UltraWinToolbars.BeforeToolDropdownEventArgs: the tool whose menu is about to drop down.
+using System;
+
 namespace Infragistics.Win.UltraWinToolbars
 {
-    public class BeforeToolDropdownEventArgs : System.ComponentModel.CancelEventArgs
+    public class BeforeToolDropdownEventArgs : ToolEventArgs
     {
-        public BeforeToolDropdownEventArgs(ToolBase tool)
+        public BeforeToolDropdownEventArgs(ToolBase tool) : base(tool)
         {
-            Tool = tool;
         }
-
-        public ToolBase Tool { get; }
     }
+
+    public delegate void BeforeToolDropdownEventHandler(object sender, BeforeToolDropdownEventArgs e);
 }

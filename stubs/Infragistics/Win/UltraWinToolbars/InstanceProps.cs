@@ -7,10 +7,13 @@ namespace Infragistics.Win.UltraWinToolbars
     {
         public string Caption { get; set; } = string.Empty;
 
+        /// <summary>The image this instance shows; kept as set.</summary>
+        public AppearancesSmall AppearancesSmall { get; } = new AppearancesSmall();
+
         /// <summary>A separator goes before this instance on its toolbar.</summary>
         public bool IsFirstInGroup { get; set; }
 
-        /// <summary>The image this instance shows in place of the shared one, kept as set.</summary>
-        public AppearancesSmall AppearancesSmall { get; } = new AppearancesSmall();
+        /// <summary>Kept as set: the width of this instance (combo box tools).</summary>
+        public int Width { get; set; }
     }
 }

@@ -1,5 +1,5 @@
-// Stand-in for Infragistics.Win.UltraWinToolbars.OptionSet: a group of state buttons (those whose OptionSetKey is its
-// Key) of which one at most is checked.
+// Stand-in for Infragistics.Win.UltraWinToolbars.OptionSet: a named group of state buttons of which one is
+// checked; kept as set.
 
 namespace Infragistics.Win.UltraWinToolbars
 {

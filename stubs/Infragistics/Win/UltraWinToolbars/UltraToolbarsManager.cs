@@ -2,7 +2,9 @@
 // form: all its tools (Tools) and the toolbars that place them (Toolbars). The captions, tags and
 // tooltips of the tools are kept as set; the toolbars show on the form in its dock areas
 // (UltraToolbarsDockArea, on plain ToolStrips), popup menus on a ContextMenuStrip, and a click on a
-// tool raises ToolClick with the manager's tool of that key.
+// tool raises ToolClick with the manager's tool of that key; so does a tool's shortcut key pressed on the form of
+// DockWithinContainer, after BeforeShortcutKeyProcessed (a handler may cancel).
+// A popup menu raises BeforeToolDropdown before it drops down.
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -27,14 +29,21 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public event ToolClickEventHandler ToolClick;
 
+        /// <summary>Raised when a click has changed the value of a tool (a state button's Checked).</summary>
+        public event ToolEventHandler ToolValueChanged;
+
+        /// <summary>
+        /// Raised before the toolbars' customize dialog would show; the stand-in has no such dialog (its toolbars are
+        /// not customized), so it is never raised.
+        /// </summary>
         public event BeforeDisplayCustomizeDialogEventHandler BeforeDisplayCustomizeDialog;
+        public event BeforeToolDropdownEventHandler BeforeToolDropdown;
+
+        public OptionSetsCollection OptionSets { get; } = new OptionSetsCollection();
 
         public event BeforeToolbarListDropdownEventHandler BeforeToolbarListDropdown;
 
         public event BeforeShortcutKeyProcessedEventHandler BeforeShortcutKeyProcessed;
-
-        /// <summary>Raised before a popup tool drops down; a cancel keeps it closed.</summary>
-        public event BeforeToolDropdownEventHandler BeforeToolDropdown;
 
         /// <summary>Raised after a popup tool's menu closed.</summary>
         public event ToolDropdownEventHandler AfterToolCloseup;
@@ -56,11 +65,67 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public bool UseLargeImagesOnToolbar { get; set; }
 
-        /// <summary>The form or control whose dock areas show the toolbars.</summary>
-        public Control DockWithinContainer { get; set; }
-
-        /// <summary>Kept as set: the type of the container the toolbars dock within.</summary>
+        /// <summary>The type of the form or control that holds the dock areas; kept as set.</summary>
         public System.Type DockWithinContainerBaseType { get; set; }
+
+        /// <summary>The form or control whose dock areas show the toolbars. Shortcut keys pressed anywhere on its form
+        /// click the manager's tool of that shortcut, unless a BeforeShortcutKeyProcessed handler cancels.</summary>
+        public Control DockWithinContainer
+        {
+            get { return dockWithinContainer; }
+            set
+            {
+                if (dockWithinContainer == null && value != null) Application.AddMessageFilter(shortcuts ?? (shortcuts = new ShortcutFilter(this)));
+                dockWithinContainer = value;
+            }
+        }
+
+        private Control dockWithinContainer;
+        private ShortcutFilter shortcuts;
+
+        /// <summary>The tool of a shortcut key, after BeforeShortcutKeyProcessed; true when it was clicked.</summary>
+        internal bool ProcessShortcut(Keys keyData)
+        {
+            foreach (ToolBase tool in Tools)
+            {
+                if (tool.SharedProps.Shortcut == Shortcut.None || (Keys)(int)tool.SharedProps.Shortcut != keyData || !tool.SharedProps.Enabled) continue;
+                var e = new BeforeShortcutKeyProcessedEventArgs(tool);
+                BeforeShortcutKeyProcessed?.Invoke(this, e);
+                if (e.Cancel) return false;
+                OnToolClick(tool);
+                return true;
+            }
+            return false;
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (shortcuts != null) Application.RemoveMessageFilter(shortcuts);
+            shortcuts = null;
+            base.Dispose(disposing);
+        }
+
+        /// <summary>Sees the keys pressed in the windows of the container's form before they reach them.</summary>
+        private sealed class ShortcutFilter : IMessageFilter
+        {
+            private const int WM_KEYDOWN = 0x100, WM_SYSKEYDOWN = 0x104;
+            private readonly UltraToolbarsManager manager;
+
+            internal ShortcutFilter(UltraToolbarsManager manager)
+            {
+                this.manager = manager;
+            }
+
+            public bool PreFilterMessage(ref Message m)
+            {
+                if (m.Msg != WM_KEYDOWN && m.Msg != WM_SYSKEYDOWN || manager.dockWithinContainer == null) return false;
+                Control target = Control.FromChildHandle(m.HWnd);
+                Control scope = manager.dockWithinContainer.FindForm() ?? manager.dockWithinContainer;
+                if (target == null || !(target == scope || scope.Contains(target))) return false;
+                return manager.ProcessShortcut((Keys)(int)m.WParam | Control.ModifierKeys);
+            }
+        }
+
 
         /// <summary>The settings that every toolbar takes unless it sets its own; kept as set.</summary>
         public ToolbarSettings ToolbarSettings { get; } = new ToolbarSettings();
@@ -71,19 +136,10 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public bool LockToolbars { get; set; }
 
-        /// <summary>The groups of state buttons of which one at most is checked.</summary>
-        public System.Collections.Generic.List<OptionSet> OptionSets { get; } = new System.Collections.Generic.List<OptionSet>();
-
         /// <summary>Shows the popup menu tool of the key at the mouse.</summary>
         public void ShowPopup(string key)
         {
             (RootTool(key) as PopupMenuTool)?.ShowPopup();
-        }
-
-        /// <summary>Shows the popup menu tool of the key at a point of the screen (the control is the one it is shown for).</summary>
-        public void ShowPopup(string key, System.Drawing.Point screenLocation, System.Windows.Forms.Control owner)
-        {
-            (RootTool(key) as PopupMenuTool)?.ShowPopup(screenLocation);
         }
 
         /// <summary>The manager's own tool of a key (the one whose SharedProps its instances show), or null.</summary>
@@ -99,10 +155,34 @@ namespace Infragistics.Win.UltraWinToolbars
             var stateButton = (RootTool(tool.Key) ?? tool) as StateButtonTool;
             if (stateButton != null)
             {
-                stateButton.Checked = !stateButton.Checked;
+                OptionSet optionSet = stateButton.OptionSetKey == null ? null : OptionSets[stateButton.OptionSetKey];
+                if (optionSet != null)
+                {
+                    foreach (ToolBase other in Tools)
+                        if (other != stateButton && other is StateButtonTool sibling && sibling.OptionSetKey == stateButton.OptionSetKey) sibling.Checked = false;
+                    stateButton.Checked = !stateButton.Checked || !optionSet.AllowAllUp;
+                }
+                else
+                {
+                    stateButton.Checked = !stateButton.Checked;
+                }
+
+                ToolValueChanged?.Invoke(this, new ToolEventArgs(stateButton));
             }
 
             ToolClick?.Invoke(this, new ToolClickEventArgs(RootTool(tool.Key) ?? tool));
+        }
+
+        /// <summary>Drops down the menu of the popup menu tool of a key at a point of the screen.</summary>
+        public void ShowPopup(string key, System.Drawing.Point location, Control owner)
+        {
+            var popup = RootTool(key) as PopupMenuTool;
+            popup?.ShowPopup(location);
+        }
+
+        internal void OnBeforeToolDropdown(ToolBase tool)
+        {
+            BeforeToolDropdown?.Invoke(this, new BeforeToolDropdownEventArgs(RootTool(tool.Key) ?? tool));
         }
 
         void ISupportInitialize.BeginInit()
@@ -116,6 +196,7 @@ namespace Infragistics.Win.UltraWinToolbars
         {
             Initialized?.Invoke(this, System.EventArgs.Empty);
         }
+
         /// <summary>Kept as set.</summary>
         public DefaultableBoolean AlwaysShowMenusExpanded { get; set; }
 
@@ -129,6 +210,17 @@ namespace Infragistics.Win.UltraWinToolbars
             {
                 if (e.Button == MouseButtons.Right) (RootTool(key) as PopupMenuTool)?.ShowPopup();
             };
+        }
+
+        /// <summary>Drops down the menu of the popup menu tool of a key at a point of the screen.</summary>
+        public void ShowPopup(string key, System.Drawing.Point location)
+        {
+            ShowPopup(key, location, null);
+        }
+
+        internal void OnToolValueChanged(ToolBase tool)
+        {
+            ToolValueChanged?.Invoke(this, new ToolEventArgs(tool));
         }
     }
 }
