@@ -33,6 +33,7 @@ namespace Galtarix.Memphis.Viewer
         // Further names that callers use.
         MPS_ZOOM_FIT_VIEW = MPSBestFit,
         MPS_ZOOM_FIXED = MPSCustomZoom,
+        mpsZoomNone = MPSCustomZoom,
         ZOOM_MODE_ZOOM_TO_FIT = MPSBestFit,
         MpsDocFitToWindow = MPSBestFit,
         MpsZoomCurrent = MPSCustomZoom,
@@ -43,7 +44,10 @@ namespace Galtarix.Memphis.Viewer
         mpsZoomHeight = MPSFitToHeight,
         mpsZoomModeFitPage = MPSBestFit,
         linActualSize = MPSBestFit,
-        ZoomModeNone = MPSCustomZoom
+        ZoomModeNone = MPSCustomZoom,
+        MpsZoomBestFit = MPSBestFit,
+        MpsZoomFitWidth = MPSFitToWidth,
+        MpsZoomFree = MPSCustomZoom
     }
 
     /// <summary>

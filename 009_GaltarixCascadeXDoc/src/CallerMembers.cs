@@ -1050,7 +1050,7 @@ namespace Galtarix.Cascade.XDoc
         int Index { get; }
 
         [DispId(65)]
-        CscXDocKeywordState KeywordState { get; }
+        CscXDocKeywordState KeywordState { get; [param: In] set; }
 
         [DispId(66)]
         CscXDocKeywords Keywords { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1152,7 +1152,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(65)]
-        public virtual extern CscXDocKeywordState KeywordState { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscXDocKeywordState KeywordState { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(66)]
         public virtual extern CscXDocKeywords Keywords { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -4220,6 +4220,11 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(47)]
         string ErrorDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        // The text line of a page that a vertical position falls on (the language-pack training picks header lines so).
+        [DispId(48)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocTextLine GetTextLineAtPos([In] int PageIndex, [In] int Top);
     }
 
     public partial class CscXDocumentClass
@@ -4235,6 +4240,10 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(47)]
         public virtual extern string ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(48), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocTextLine GetTextLineAtPos([In] int PageIndex, [In] int Top);
     }
 
     public partial interface ICscXFolder

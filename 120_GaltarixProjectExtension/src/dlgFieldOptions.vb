@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports Galtarix.Memphis
 Imports Galtarix.Memphis.Forms
 Imports Galtarix.OEM
-Imports Galtarix.Cascade.RecSearch
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.InvoiceLoc
 Imports Galtarix.Cascade.UnstructuredExtractionLoc
@@ -128,7 +127,7 @@ Partial Public Class dlgFieldOptions
     ''' The reread threshold follows the same pattern, with tbRereadMinConf and txtRereadMinConf.
     ''' </summary>
     Private m_RereadMinConf As Double
-    Private m_Profiles As MpsRecogProfiles
+    Private m_Profiles As Galtarix.Cascade.Project.MpsRecogProfiles
 
     Private m_bDisable As Boolean = False
 

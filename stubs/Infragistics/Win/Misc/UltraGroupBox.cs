@@ -14,6 +14,8 @@ namespace Infragistics.Win.Misc
 
         /// <summary>The colours the frame is drawn with; kept as set.</summary>
         public Appearance Appearance { get; set; } = new Appearance();
+        /// <summary>Kept as set; every border style draws as the GroupBox's frame.</summary>
+        public GroupBoxBorderStyle BorderStyle { get; set; }
 
         public Color BackColorInternal
         {
@@ -30,6 +32,8 @@ namespace Infragistics.Win.Misc
         }
 
         /// <summary>Kept as set.</summary>
+        public Appearance HeaderAppearance { get; set; } = new Appearance();
+
         public Appearance ContentAreaAppearance { get; set; } = new Appearance();
     }
 }

@@ -130,6 +130,15 @@ namespace Infragistics.Win.UltraWinEditors
 
         public event EventHandler SelectionChanged;
 
+        /// <summary>Raised when the drop-down list has closed.</summary>
+        public event EventHandler AfterCloseUp;
+
+        protected override void OnDropDownClosed(EventArgs e)
+        {
+            base.OnDropDownClosed(e);
+            AfterCloseUp?.Invoke(this, EventArgs.Empty);
+        }
+
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
             base.OnSelectedIndexChanged(e);
@@ -190,6 +199,20 @@ namespace Infragistics.Win.UltraWinEditors
 
         void ISupportInitialize.EndInit()
         {
+        }
+        /// <summary>The editor of the combo: whether its list is dropped down.</summary>
+        public ComboEditorState Editor => new ComboEditorState(this);
+
+        public class ComboEditorState
+        {
+            private readonly ComboBox combo;
+
+            internal ComboEditorState(ComboBox combo)
+            {
+                this.combo = combo;
+            }
+
+            public bool IsDroppedDown => combo.DroppedDown;
         }
 
         /// <summary>Kept as set: whether the editor may be left without a value.</summary>

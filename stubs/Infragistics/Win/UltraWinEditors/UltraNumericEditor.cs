@@ -61,6 +61,9 @@ namespace Infragistics.Win.UltraWinEditors
         {
         }
 
+        /// <summary>Kept as set.</summary>
+        public string NullText { get; set; }
+
         /// <summary>Kept as set: whether the editor may be left without a value.</summary>
         public bool Nullable { get; set; }
     }

@@ -21,7 +21,7 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinGrid
 {
-    public class UltraGrid : Control, ISupportInitialize
+    public class UltraGrid : UltraGridBase, ISupportInitialize
     {
         private readonly GridView view;
         private readonly HashSet<Control> hookedEditors = new HashSet<Control>();
@@ -104,11 +104,14 @@ namespace Infragistics.Win.UltraWinGrid
 
         public event CancelableCellEventHandler BeforeCellListDropDown;
 
+        /// <summary>Raised when an entry of a cell's drop-down list is chosen.</summary>
+        public event CellEventHandler CellListSelect;
+
         public event BeforeRowsDeletedEventHandler BeforeRowsDeleted;
 
         public event EventHandler AfterRowsDeleted;
 
-        public UltraGridLayout DisplayLayout { get; }
+        public override UltraGridLayout DisplayLayout { get; }
 
         /// <summary>Whether a row meets the filters of its band.</summary>
         internal bool PassesFilters(UltraGridRow row)
@@ -132,7 +135,24 @@ namespace Infragistics.Win.UltraWinGrid
             set { SetActive(value, value != null && value == activeRow ? ActiveCell : null); }
         }
 
-        public UltraGridCell ActiveCell { get; private set; }
+        /// <summary>The active cell; setting it activates the cell (and its row), null leaves the row without a cell.</summary>
+        public UltraGridCell ActiveCell
+        {
+            get { return activeCell; }
+            set
+            {
+                if (value == null)
+                {
+                    SetActive(activeRow, null);
+                }
+                else
+                {
+                    ActivateCell(value);
+                }
+            }
+        }
+
+        private UltraGridCell activeCell;
 
         public UpdateMode UpdateMode { get; set; }
 
@@ -250,7 +270,7 @@ namespace Infragistics.Win.UltraWinGrid
                 {
                     Rows.Sync(new object[0]);
                     activeRow = null;
-                    ActiveCell = null;
+                    activeCell = null;
                     laidOutSource = null;
                 }
 
@@ -350,7 +370,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (ActiveRow != null && ActiveRow.Index < 0)
                 {
                     activeRow = null;
-                    ActiveCell = null;
+                    activeCell = null;
                 }
             }
             finally
@@ -733,7 +753,7 @@ namespace Infragistics.Win.UltraWinGrid
             bool rowChanged = row != ActiveRow;
             bool cellChanged = cell != ActiveCell;
             activeRow = row;
-            ActiveCell = cell;
+            activeCell = cell;
             if (rowChanged && row != null)
             {
                 AfterRowActivate?.Invoke(this, EventArgs.Empty);
@@ -1005,5 +1025,20 @@ namespace Infragistics.Win.UltraWinGrid
 
             RefreshView();
         }
+        /// <summary>The row shown at a point of the grid, or Nothing.</summary>
+        internal UltraGridRow RowAt(Point point)
+        {
+            DataGridView.HitTestInfo hit = view.HitTest(point.X, point.Y);
+            return hit.RowIndex < 0 ? null : view.Rows[hit.RowIndex].Tag as UltraGridRow;
+        }
+
+        /// <summary>The cell shown at a point of the grid, or Nothing.</summary>
+        internal UltraGridCell CellAt(Point point)
+        {
+            DataGridView.HitTestInfo hit = view.HitTest(point.X, point.Y);
+            return hit.RowIndex < 0 || hit.ColumnIndex < 0 ? null : ModelCell(view.Rows[hit.RowIndex].Cells[hit.ColumnIndex]);
+        }
+        /// <summary>The keys that perform grid actions.</summary>
+        public GridKeyActionMappings KeyActionMappings { get; } = new GridKeyActionMappings();
     }
 }

@@ -36,5 +36,10 @@ namespace Infragistics.Win.UltraWinGrid
         {
             return Layout.Grid.AddNewRow();
         }
+        /// <summary>Kept as set.</summary>
+        public RowLayoutStyle RowLayoutStyle { get; set; }
+
+        /// <summary>The band's header; kept as set.</summary>
+        public HeaderBase Header { get; } = new HeaderBase();
     }
 }

@@ -7,7 +7,9 @@ namespace Infragistics.Win.UltraWinGrid
         Default,
         OnRowChangeOrLostFocus,
         OnCellChangeOrLostFocus,
+        OnCellChange,
+        OnRowChange,
         OnUpdate,
-        OnCellChange
+        OnLostFocus
     }
 }

@@ -11,6 +11,30 @@ namespace Infragistics.Win.UltraWinListView
 {
     public class UltraListView : ListView, ISupportInitialize
     {
+        /// <summary>Raised before an item's check box changes; a cancel keeps it.</summary>
+        public event ItemCheckStateChangingEventHandler ItemCheckStateChanging;
+
+        /// <summary>Raised after an item's check box changed.</summary>
+        public event ItemCheckStateChangedEventHandler ItemCheckStateChanged;
+
+        /// <summary>Raised before an item's tool tip is shown.</summary>
+        public event ToolTipDisplayingEventHandler ToolTipDisplaying;
+
+        protected override void OnItemCheck(ItemCheckEventArgs ice)
+        {
+            var item = base.Items[ice.Index] as UltraListViewItem;
+            var changing = new ItemCheckStateChangingEventArgs(item, ice.NewValue);
+            ItemCheckStateChanging?.Invoke(this, changing);
+            if (changing.Cancel) ice.NewValue = ice.CurrentValue;
+            base.OnItemCheck(ice);
+        }
+
+        protected override void OnItemChecked(ItemCheckedEventArgs e)
+        {
+            base.OnItemChecked(e);
+            ItemCheckStateChanged?.Invoke(this, new ItemCheckStateChangedEventArgs(e.Item as UltraListViewItem));
+        }
+
         private Appearance appearance;
         private UltraListViewItem activatedItem;
 
@@ -32,8 +56,6 @@ namespace Infragistics.Win.UltraWinListView
         public UltraListViewItemSettings ItemSettings { get; }
 
         public UltraListViewMainColumn MainColumn { get; }
-
-        public UltraListViewListSettings ViewSettingsList { get; } = new UltraListViewListSettings();
 
         /// <summary>List shows the items as a list, Details with their sub-items in columns.</summary>
         public new UltraListViewStyle View
@@ -148,5 +170,24 @@ namespace Infragistics.Win.UltraWinListView
         void ISupportInitialize.EndInit()
         {
         }
+        /// <summary>The items whose check box is checked.</summary>
+        public new System.Collections.Generic.List<UltraListViewItem> CheckedItems
+        {
+            get
+            {
+                var items = new System.Collections.Generic.List<UltraListViewItem>();
+                foreach (ListViewItem item in base.CheckedItems) items.Add((UltraListViewItem)item);
+                return items;
+            }
+        }
+
+        /// <summary>Settings of the details and list views; check boxes show in either.</summary>
+        public UltraListViewViewSettings ViewSettingsDetails => viewSettings;
+
+        public UltraListViewViewSettings ViewSettingsList => viewSettings;
+
+        private UltraListViewViewSettings viewSettingsField;
+
+        private UltraListViewViewSettings viewSettings => viewSettingsField ?? (viewSettingsField = new UltraListViewViewSettings(this));
     }
 }

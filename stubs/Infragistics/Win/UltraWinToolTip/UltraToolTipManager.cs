@@ -91,6 +91,9 @@ namespace Infragistics.Win.UltraWinToolTip
             base.Dispose(disposing);
         }
 
+        /// <summary>Kept as set.</summary>
+        public ToolTipImage ToolTipImage { get; set; }
+
         /// <summary>Kept as set: how the tool tip texts are read (formatted or plain).</summary>
         public ToolTipTextStyle ToolTipTextStyle { get; set; }
     }

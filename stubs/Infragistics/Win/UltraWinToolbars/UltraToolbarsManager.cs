@@ -45,6 +45,15 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public event BeforeShortcutKeyProcessedEventHandler BeforeShortcutKeyProcessed;
 
+        /// <summary>Raised after a popup tool's menu closed.</summary>
+        public event ToolDropdownEventHandler AfterToolCloseup;
+
+        /// <summary>Raised before a tool is activated; a cancel keeps it inactive.</summary>
+        public event CancelableToolEventHandler BeforeToolActivate;
+
+        /// <summary>Raised before the application menu drops down; a cancel keeps it closed.</summary>
+        public event CancelEventHandler BeforeApplicationMenuDropDown;
+
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
 
@@ -186,6 +195,21 @@ namespace Infragistics.Win.UltraWinToolbars
         void ISupportInitialize.EndInit()
         {
             Initialized?.Invoke(this, System.EventArgs.Empty);
+        }
+
+        /// <summary>Kept as set.</summary>
+        public DefaultableBoolean AlwaysShowMenusExpanded { get; set; }
+
+        /// <summary>A disabled manager's toolbars do nothing.</summary>
+        public bool Enabled { get; set; } = true;
+
+        /// <summary>Shows the popup menu tool of a key when the control is right-clicked.</summary>
+        public void SetContextMenuUltra(Control control, string key)
+        {
+            control.MouseUp += (sender, e) =>
+            {
+                if (e.Button == MouseButtons.Right) (RootTool(key) as PopupMenuTool)?.ShowPopup();
+            };
         }
 
         /// <summary>Drops down the menu of the popup menu tool of a key at a point of the screen.</summary>
