@@ -98,6 +98,7 @@ namespace Infragistics.Win.UltraWinGrid
         public AllowColSizing AllowColSizing { get; set; }
 
         public int RowSelectorWidth { get; set; }
+
         /// <summary>Kept as set.</summary>
         public Appearance ActiveRowAppearance { get; set; } = new Appearance();
 
