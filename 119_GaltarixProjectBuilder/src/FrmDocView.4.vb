@@ -1,4 +1,4 @@
-Imports Galtarix.Cascade.XDoc
+﻿Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Memphis.Viewer
 Imports Galtarix.Locator
 
@@ -38,6 +38,23 @@ Partial Public Class frmDocView
     Friend WithEvents StatusBar1 As System.Windows.Forms.StatusBar
     Friend WithEvents StatusBarPanel2 As System.Windows.Forms.StatusBarPanel
     Friend WithEvents StatusBarPanel3 As System.Windows.Forms.StatusBarPanel
+    Private components As System.ComponentModel.IContainer
+    Private m_ViewerObserver As Galtarix.Locator.IViewerObserver
+    Friend WithEvents frmDocView_Fill_Panel As System.Windows.Forms.Panel
+    Friend WithEvents grpBoxClassifiedTo As System.Windows.Forms.GroupBox
+    Friend WithEvents picSelection As System.Windows.Forms.PictureBox
+    Friend WithEvents picTrainSet As System.Windows.Forms.PictureBox
+    Friend WithEvents picTestFolder As System.Windows.Forms.PictureBox
+    Friend WithEvents picClassified As System.Windows.Forms.PictureBox
+    Friend WithEvents lblClassifiedTo As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents _frmDocView_Toolbars_Dock_Area_Left As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmDocView_Toolbars_Dock_Area_Right As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmDocView_Toolbars_Dock_Area_Top As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmDocView_Toolbars_Dock_Area_Bottom As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents StatusBarPanel1 As System.Windows.Forms.StatusBarPanel
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolTip2 As System.Windows.Forms.ToolTip
 
 #End Region
 

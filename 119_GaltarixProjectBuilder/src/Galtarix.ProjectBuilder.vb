@@ -56,8 +56,7 @@ Partial Class frmMain
                      ByVal Index As Integer, _
                      ByVal Rotation As Galtarix.Memphis.FR.MpsRotationType, _
                      ByRef bRotated As Boolean, _
-                     ByRef bCancel As Boolean) _
-                     Implements IDisable.OnPageRecognizingRotate
+                     ByRef bCancel As Boolean)
         ' Rotation none exits here, before any page or event work. The select below leaves
         ' bReverse False for any value it does not list, so such a page is not rotated but the
         ' event is still raised.

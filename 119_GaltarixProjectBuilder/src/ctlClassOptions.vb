@@ -26,7 +26,7 @@ Public Class ctlClassOptions
     Private m_SubClsMinDist As Double
     Private m_PageRecognizing As MpsPageRecognizing
     Private m_PageRecogProfileRegistry As MpsPageRecogProfileRegistry
-    Private m_Profiles As MpsRecogProfiles
+    Private m_Profiles As Galtarix.Cascade.Project.MpsRecogProfiles
 
     Private m_AdvancedOptions As ctlClassAdvancedOptions
 

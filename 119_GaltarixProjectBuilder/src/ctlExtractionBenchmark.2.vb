@@ -16,9 +16,6 @@ Partial Public Class ctlExtractionBenchmark
     Private m_LightYellow As Color = ColorTranslator.FromWin32(RGB(255, 255, 150))
     Private m_LightSkyBlue As Color = Color.LightSkyBlue
     Private m_LightRed As Color = ColorTranslator.FromWin32(RGB(255, 200, 200))
-    Private Property m_clsBenchmarkExt As clsBenchmarkExtraction = Nothing
-    Private Property m_gridSumColumnHeaderButton As New clsBenchmarkExtraction.ColumnHeaderButton
-    Private Property m_gridFieldsRowSelectorHeaderButton As New clsBenchmarkExtraction.RowSelectorHeaderButton
     Private m_bInitializedFieldsGrid As Boolean = False
     Private m_bInitializedSumGrid As Boolean = False
     Private m_bInitializedSumCompGrid As Boolean = False

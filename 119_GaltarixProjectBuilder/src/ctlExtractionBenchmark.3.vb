@@ -30,11 +30,11 @@ Partial Public Class ctlExtractionBenchmark
     ''' Header button on the summary grid. Held WithEvents so its clicks reach handlers in this
     ''' control.
     ''' </summary>
-    Private WithEvents m_gridSumColumnHeaderButton As clsBenchmarkExtraction.ColumnHeaderButton
+    Private WithEvents m_gridSumColumnHeaderButton As New clsBenchmarkExtraction.ColumnHeaderButton
     ''' <summary>
     ''' Row-selector header button on the fields grid, held WithEvents for the same reason.
     ''' </summary>
-    Private WithEvents m_gridFieldsRowSelectorHeaderButton As clsBenchmarkExtraction.RowSelectorHeaderButton
+    Private WithEvents m_gridFieldsRowSelectorHeaderButton As New clsBenchmarkExtraction.RowSelectorHeaderButton
 
     ''' <summary>
     ''' Read-only, so outside code can use the instance but cannot swap out the one whose events

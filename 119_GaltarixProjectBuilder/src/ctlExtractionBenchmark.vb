@@ -152,4 +152,19 @@ Partial Public Class ctlExtractionBenchmark
     Public Event DocumentExtractionRequested As DocumentExtractionRequestedEventHandler
     Public Event InitRequested As InitRequestedEventHandler
 
+    Public Delegate Sub UpdateProgressBarEventHandler(ByVal currentDocIndex As Integer)
+    Public Delegate Sub UpdateProgressLabelEventHandler(ByVal text As String)
+    Public Delegate Sub BenchmarkSavedEventHandler()
+    Public Delegate Sub BenchmarkDeletedEventHandler()
+    Public Delegate Sub HiddenEventHandler()
+    Public Delegate Sub DocumentSelectedEventHandler(ByVal DocIndex As Integer, ByVal DocID As Integer)
+    Public Delegate Sub DisplaySelectionListEventHandler()
+    Public Delegate Sub HideSelectionListEventHandler()
+    Public Delegate Sub DisplayDocumentViewerEventHandler(ByVal DocIndex As Integer, ByVal DocID As Integer)
+    Public Delegate Sub BtnCloseClickedEventHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Public Delegate Sub SelectionChangedEventHandler(ByVal DocNodes() As Galtarix.Cascade.Project.CscDocNode)
+    Public Delegate Sub BenchmarkStartRequestedEventHandler()
+    Public Delegate Sub DocumentExtractionRequestedEventHandler(ByVal extractionClass As Galtarix.Cascade.Project.CscClass, ByVal xDocument As Galtarix.Cascade.XDoc.CscXDocument)
+    Public Delegate Sub InitRequestedEventHandler(ByRef proj As Galtarix.Cascade.Project.CscProject)
+
 End Class

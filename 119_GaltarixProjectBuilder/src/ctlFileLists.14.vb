@@ -35,8 +35,8 @@ Partial Friend Class ctlFileLists
     ''' EditResult is ByRef so the handler can pass the edit outcome back to the code that
     ''' raised the event.
     ''' </summary>
-    Public Delegate Sub EditNewSamplesDocumentEventHandler(ByVal oDocNode As CscDocNode, ByVal bAllowDelete As Boolean, ByRef EditResult As dlgEditDocument.eEditResult)
-    Public Delegate Sub EditExtractionTrainingDocumentEventHandler(ByVal oDocNode As CscDocNode, ByVal bAllowDelete As Boolean, ByRef EditResult As dlgEditDocument.eEditResult)
+    Public Delegate Sub EditNewSamplesDocumentEventHandler(ByVal oDocNode As CscDocNode, ByVal bAllowDelete As Boolean, ByRef EditResult As dlgEditDocument.EditResult)
+    Public Delegate Sub EditExtractionTrainingDocumentEventHandler(ByVal oDocNode As CscDocNode, ByVal bAllowDelete As Boolean, ByRef EditResult As dlgEditDocument.EditResult)
     Public Delegate Sub ExtractionSampleDocCountChangedEventHandler()
     Public Delegate Sub DocViewerSourceChangedEventHandler(ByVal Source As modMain.DocViewerSource)
     Public Delegate Sub NewViewSelectedEventHandler(ByVal Index As Integer)

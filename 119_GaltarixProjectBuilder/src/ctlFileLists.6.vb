@@ -14,7 +14,6 @@ Imports Galtarix.Memphis.TreeGrid
 Partial Friend Class ctlFileLists
     Inherits System.Windows.Forms.UserControl
 
-    Private Const COL_NEWSAMPLES_INSERTDATE As Integer = 10
 
     Private Sub DeleteAllDocuments()
         Dim FilesToDel As Integer

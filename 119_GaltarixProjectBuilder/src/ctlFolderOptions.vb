@@ -34,7 +34,7 @@ Partial Public Class ctlFolderOptions
 
        Private m_PageRecognizing As MpsPageRecognizing
        Private m_PageRecogProfileRegistry As MpsPageRecogProfileRegistry
-       Private m_Profiles As MpsRecogProfiles
+       Private m_Profiles As Galtarix.Cascade.Project.MpsRecogProfiles
        Dim m_oResMgr As System.Resources.ResourceManager = New System.Resources.ResourceManager("Galtarix.ProjectBuilder.ctlFolderOptions_lng", GetType(frmMain).Module.Assembly)
 
 #End Region

@@ -1,12 +1,8 @@
 Imports Galtarix.Cascade.Project
-Imports Galtarix.Cascade.Project.ICscProject
-Imports Galtarix.Cascade.Project.ICscClass
-Imports Galtarix.Cascade.Project.ICscClasses
 Imports Infragistics.Win.UltraWinGrid
 Imports Galtarix.Shared.modHelp
 Imports Galtarix.Mailroom.Common.modMain
 Imports Galtarix.ProjectBuilder.modMain
-Imports Galtarix.OEM.IOEM_Base
 
 ''' <summary>
 ''' Ermöglicht es Schwellenwerte pro Klasse zu vergeben, sowie das verwenden ausschlischlich nur

@@ -51,6 +51,13 @@ Partial Public Class frmDocView
     Public Event OnSaveCurrentDocument As OnSaveCurrentDocumentEventHandler
 	Public Event ViewerVisible As ViewerVisibleEventHandler
 
+    Public Delegate Sub OnClassifySelectionEventHandler(ByVal RichTextBox As System.Windows.Forms.RichTextBox)
+    Public Delegate Sub OnClassifyLinesEventHandler(ByVal RichTextBox As System.Windows.Forms.RichTextBox, ByRef ClassIds() As Integer)
+    Public Delegate Sub OnClassifyParagraphsEventHandler(ByVal RichTextBox As System.Windows.Forms.RichTextBox)
+    Public Delegate Sub OnProcessCurrentDocumentEventHandler(ByVal bClassify As Boolean, ByVal bExtract As Boolean)
+    Public Delegate Sub OnSaveCurrentDocumentEventHandler(ByRef bCancel As Boolean)
+    Public Delegate Sub ViewerVisibleEventHandler(ByVal bVisible As Boolean)
+
     Friend WithEvents txtClassName As System.Windows.Forms.TextBox
 
 #Region "Private member variables"
@@ -199,14 +206,14 @@ Partial Public Class frmDocView
     ''' <summary>
     ''' Only stores the values; the window is not moved or resized here.
     ''' </summary>
-    Public Sub SetTheBounds(ByVal l As Integer, ByVal t As Integer, ByVal w As Integer, ByVal h As Integer) Implements Galtarix.Locator.IDocumentViewer.SetTheBounds
+    Public Sub SetTheBounds(ByVal l As Integer, ByVal t As Integer, ByVal w As Integer, ByVal h As Integer)
         m_Left = l
         m_Top = t
         m_Width = w
         m_Height = h
     End Sub
 
-    Public Property HighlightMode() As Galtarix.Locator.eHighlightMode Implements Galtarix.Locator.IDocumentViewerProperties.HighlightMode
+    Public Property HighlightMode() As Galtarix.Locator.eHighlightMode Implements Galtarix.Locator.IDocumentViewer.HighlightMode
         Get
             Return m_HighlightMode
         End Get
@@ -215,9 +222,9 @@ Partial Public Class frmDocView
         End Set
     End Property
 
-    Public Property CurrentTableRowIndex() As Integer Implements Galtarix.Locator.IDocumentViewerProperties.CurrentTableRowIndex
+    Public Property CurrentTableRowIndex() As Integer Implements Galtarix.Locator.IDocumentViewer.CurrentTableRowIndex
 
-    Public Property ContrastedHighlighting() As Boolean Implements Galtarix.Locator.IDocumentViewerProperties.ContrastedHighlighting
+    Public Property ContrastedHighlighting() As Boolean Implements Galtarix.Locator.IDocumentViewer.ContrastedHighlighting
         Get
             Return m_ContrastedHighlighting
         End Get
@@ -226,7 +233,7 @@ Partial Public Class frmDocView
         End Set
     End Property
 
-    Public Property HighlightKeywords() As Boolean Implements Galtarix.Locator.IDocumentViewerProperties.HighlightKeywords
+    Public Property HighlightKeywords() As Boolean Implements Galtarix.Locator.IDocumentViewer.HighlightKeywords
 
     Public Property CurrentLocatorIndex() As Integer Implements Galtarix.Locator.IDocumentViewer.CurrentLocatorIndex
         Get
@@ -241,7 +248,7 @@ Partial Public Class frmDocView
         End Set
     End Property
 
-    Public Property CurrentAlternativeIndex() As Integer Implements Galtarix.Locator.IDocumentViewerProperties.CurrentAlternativeIndex
+    Public Property CurrentAlternativeIndex() As Integer Implements Galtarix.Locator.IDocumentViewer.CurrentAlternativeIndex
         Get
             Return m_CurrentAlternativeIndex
         End Get
@@ -250,7 +257,7 @@ Partial Public Class frmDocView
         End Set
     End Property
 
-    Public Property CurrentAlternativeSubFieldIndex() As Integer Implements Galtarix.Locator.IDocumentViewerProperties.CurrentAlternativeSubFieldIndex
+    Public Property CurrentAlternativeSubFieldIndex() As Integer Implements Galtarix.Locator.IDocumentViewer.CurrentAlternativeSubFieldIndex
         Get
             Return m_CurrentAlternativeSubFieldIndex
         End Get
@@ -259,7 +266,7 @@ Partial Public Class frmDocView
         End Set
     End Property
 
-    Public Property ShowAllAlternatives() As Boolean Implements Galtarix.Locator.IDocumentViewerProperties.ShowAllAlternatives
+    Public Property ShowAllAlternatives() As Boolean Implements Galtarix.Locator.IDocumentViewer.ShowAllAlternatives
         Get
             Return m_bShowAllAlternatives
         End Get
@@ -268,7 +275,7 @@ Partial Public Class frmDocView
         End Set
     End Property
 
-    Public Property CurrentFieldIndex() As Integer Implements Galtarix.Locator.IDocumentViewerProperties.CurrentFieldIndex
+    Public Property CurrentFieldIndex() As Integer Implements Galtarix.Locator.IDocumentViewer.CurrentFieldIndex
         Get
             Return m_CurrentFieldIndex
         End Get
@@ -292,13 +299,13 @@ Partial Public Class frmDocView
         End Set
     End Property
 
-    Public ReadOnly Property CurrentDisplayPage() As Integer Implements Galtarix.Locator.IDocumentViewerProperties.CurrentDisplayPage
+    Public ReadOnly Property CurrentDisplayPage() As Integer Implements Galtarix.Locator.IDocumentViewer.CurrentDisplayPage
         Get
             Return m_CurrentDisplayPage
         End Get
     End Property
 
-    Public ReadOnly Property PageCount() As Integer Implements Galtarix.Locator.IDocumentViewerProperties.PageCount
+    Public ReadOnly Property PageCount() As Integer Implements Galtarix.Locator.IDocumentViewer.PageCount
         Get
             ' With no XDocument loaded the page count is 0.
             If m_CurrentXDoc Is Nothing Then
@@ -313,7 +320,7 @@ Partial Public Class frmDocView
 
 #Region "IDocumentViewer"
 
-    Public Sub DisplayTextFile(ByVal Filename As String) Implements Galtarix.Locator.IDocumentViewer.DisplayTextFile
+    Public Sub DisplayTextFile(ByVal Filename As String)
         ' Tools are only switched back on here, never off.
         If m_bCanProcess Then
             InternalActivateButtons(True)

@@ -78,7 +78,7 @@ Partial Public Class frmDocView
         End If
     End Sub
 
-    Public Sub DisplayInBW(ByVal colorConversion As ICscColorConversion)
+    Public Sub DisplayInBW(ByVal colorConversion As ICscColorConversion) Implements IViewerControl.DisplayInBW
         ' There is nothing to convert without a document or with a negative page index.
         If (m_CurrentXDoc Is Nothing Or m_CurrentDisplayPage < 0) Then Return
 
@@ -97,7 +97,7 @@ Partial Public Class frmDocView
     End Sub
 
 
-    Public Sub ForwardKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Implements IDocumentViewer.ForwardKeyDown
+    Public Sub ForwardKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Implements IViewerControl.ForwardKeyDown
         ' Do Nothing
     End Sub
 

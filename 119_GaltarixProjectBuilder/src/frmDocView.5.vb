@@ -337,39 +337,39 @@ Partial Public Class frmDocView
 		m_ViewerObserver.ViewerZoneSelected(e.zoneIndex, e.bSelected)
 	End Sub
 
-    Public Function GetWindowHeight() As Integer Implements IDocumentViewer.GetWindowHeight
+    Public Function GetWindowHeight() As Integer Implements IDocumentViewerProperties.GetWindowHeight
         Return Me.Height
     End Function
 
-    Public Function GetWindowLeft() As Integer Implements IDocumentViewer.GetWindowLeft
+    Public Function GetWindowLeft() As Integer Implements IDocumentViewerProperties.GetWindowLeft
         Return Me.Left
     End Function
-    Public Function GetWindowTop() As Integer Implements IDocumentViewer.GetWindowTop
+    Public Function GetWindowTop() As Integer Implements IDocumentViewerProperties.GetWindowTop
         Return Me.Top
     End Function
 
-    Public Function GetWindowVisible() As Boolean Implements IDocumentViewer.GetWindowVisible
+    Public Function GetWindowVisible() As Boolean Implements IDocumentViewerProperties.GetWindowVisible
         Return Me.Visible
     End Function
-    Public Function GetWindowWidth() As Integer Implements IDocumentViewer.GetWindowWidth
+    Public Function GetWindowWidth() As Integer Implements IDocumentViewerProperties.GetWindowWidth
         Return Me.Width
     End Function
 
-    Public Sub SetWindowHeight(ByVal nVal As Integer) Implements IDocumentViewer.SetWindowHeight
+    Public Sub SetWindowHeight(ByVal nVal As Integer) Implements IDocumentViewerProperties.SetWindowHeight
         Me.Height = nVal
     End Sub
 
-    Public Sub SetWindowLeft(ByVal nVal As Integer) Implements IDocumentViewer.SetWindowLeft
+    Public Sub SetWindowLeft(ByVal nVal As Integer) Implements IDocumentViewerProperties.SetWindowLeft
         Me.Left = nVal
     End Sub
-    Public Sub SetWindowTop(ByVal nVal As Integer) Implements IDocumentViewer.SetWindowTop
+    Public Sub SetWindowTop(ByVal nVal As Integer) Implements IDocumentViewerProperties.SetWindowTop
         Me.Top = nVal
     End Sub
-    Public Sub SetWindowVisible(ByVal bVal As Boolean) Implements IDocumentViewer.SetWindowVisible
+    Public Sub SetWindowVisible(ByVal bVal As Boolean) Implements IDocumentViewerProperties.SetWindowVisible
         Me.Visible = bVal
     End Sub
 
-    Public Sub SetWindowWidth(ByVal nVal As Integer) Implements IDocumentViewer.SetWindowWidth
+    Public Sub SetWindowWidth(ByVal nVal As Integer) Implements IDocumentViewerProperties.SetWindowWidth
         ' The width is applied only while the form is visible; the other setters have no such
         ' check.
         If Me.Visible Then

@@ -34,7 +34,7 @@ Partial Public Class frmDocView
         TTMParagraphs = 2
     End Enum
 
-    Public Sub ShowDocNode(DocNode As CscDocNode, MakeVisible As Boolean) Implements IDocumentViewer.ShowDocNode
+    Public Sub ShowDocNode(DocNode As CscDocNode, MakeVisible As Boolean) Implements IViewerControl.ShowDocNode
         Dim Filename As String = ""
         Dim cscText As CscTextRepresentation
         Dim cscTiff As CscTiffRepresentation
@@ -185,7 +185,7 @@ Partial Public Class frmDocView
         m_TooltipMode = TooltipMode.TTMNothing
     End Sub
 
-    Public Sub Clear() Implements IDocumentViewer.Clear
+    Public Sub Clear() Implements IViewerControl.Clear
         ' The images are unloaded before the last reference to the XDoc is dropped.
         If Not m_CurrentXDoc Is Nothing Then
             m_CurrentXDoc.CDoc.UnloadImages()
@@ -216,11 +216,11 @@ Partial Public Class frmDocView
         m_TooltipMode = TooltipMode.TTMNothing
     End Sub
 
-    Public Function GetCurrentFilename() As String Implements IDocumentViewer.GetCurrentFilename
+    Public Function GetCurrentFilename() As String Implements IViewerControl.GetCurrentFilename
         Return (m_CurrentFilename)
     End Function
 
-    Public Sub RefreshImage(PageNr As Integer) Implements IDocumentViewer.RefreshImage
+    Public Sub RefreshImage(PageNr As Integer) Implements IViewerControl.RefreshImage
         If m_CurrentXDoc Is Nothing Then
             Return
         End If
@@ -379,6 +379,26 @@ Partial Public Class frmDocView
         m_LocatorHighlightMode = 0
     End Sub
 
+    ''' <summary>
+    ''' Shows a page of the current XDoc: its image and its text, and the page tools for it. A page number out of
+    ''' range (-1 when the field has no page) keeps the page that is shown; bLoadImage loads the image again.
+    ''' </summary>
+    Public Sub DisplayXDocPage(ByVal PageNr As Integer, Optional ByVal bLoadImage As Boolean = False) Implements IDocumentViewer.DisplayXDocPage
+        If m_CurrentXDoc Is Nothing Then Return
+        Dim nCount As Integer = m_CurrentXDoc.CDoc.Pages.Count
+        If nCount = 0 Then Return
+        If PageNr < 0 OrElse PageNr >= nCount Then
+            PageNr = If(m_CurrentDisplayPage >= 0 AndAlso m_CurrentDisplayPage < nCount, m_CurrentDisplayPage, 0)
+        End If
+        If bLoadImage OrElse PageNr <> m_CurrentDisplayPage OrElse MpsViewer1.Document Is Nothing Then
+            m_CurrentDisplayPage = PageNr
+            AssignDocument(PageNr)
+            SetTextFromXDocPage(m_CurrentXDoc.CDoc.Pages.ItemByIndex(PageNr))
+        End If
+        UltraToolbarsManager1.Tools("PrevPage").SharedProps.Enabled = PageNr > 0
+        UltraToolbarsManager1.Tools("NextPage").SharedProps.Enabled = PageNr < nCount - 1
+    End Sub
+
     Private Sub AssignDocument(pageNr As Integer)
         MpsViewer1.ShowPageImage(m_CurrentXDoc, pageNr)
         ' PDF pages keep rotate and save disabled. Other pages switch to the image view only while
@@ -394,7 +414,7 @@ Partial Public Class frmDocView
         End If
     End Sub
 
-    Public Sub SetImageToBW(bCheked As Boolean) Implements IDocumentViewer.bwState
+    Public Sub SetImageToBW(bCheked As Boolean)
         CType(UltraToolbarsManager1.Tools("ShowImageBW"), StateButtonTool).Checked = bCheked
     End Sub
 End Class

@@ -551,10 +551,10 @@ Partial Friend Class frmMain
 #Region "Window Management Subs"
 
 
-    Public Sub OnExit() Implements Galtarix.ProjectExtension.IApplication.OnExit
+    Public Sub OnExit()
         Me.Close()
     End Sub
-    Public Sub ProjectModified() Implements IApplicationWindow.ProjectModified
+    Public Sub ProjectModified()
         ' Read-only projects are never marked modified.
         If m_Project.ReadOnly Then
             Exit Sub

@@ -21,7 +21,6 @@ Partial Friend Class frmMain
 #Region "Memaber Variables"
 
     ' declarations of variables in use for the project
-    Private m_DRMenuCustomization As Galtarix.Shared.MenuCustomization
 
 #End Region
 

@@ -9,7 +9,6 @@ Partial Friend Class frmMain
 
     ' Array enthaelt Liste der letzten projekte
 
-    Private m_DRMenuCustomization As Galtarix.Shared.MenuCustomization
 
 
    Private Sub LoadProject(ByVal Filename As String, Optional ByVal bReadOnly As Boolean = False, Optional ByVal bUpdateApplicationMode As Boolean = True)

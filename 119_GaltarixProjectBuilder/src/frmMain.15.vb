@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 Imports Galtarix.Cascade.AFC
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Shared
-Imports IDisable = Galtarix.ProjectExtension.IDisable
+Imports IDisable = Galtarix.ProjectBuilder.IDisable
 Imports Galtarix.ProjectExtension
 Imports Galtarix.Validation
 Imports System.ServiceProcess

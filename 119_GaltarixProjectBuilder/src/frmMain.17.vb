@@ -484,7 +484,7 @@ Partial Friend Class frmMain
     ''' Always returns True. The invoice flag is set before the first save, and the project is saved
     ''' again after the setup modules have changed it.
     ''' </summary>
-    Public Function InternalSetupInvoiceProject(ByVal pPreviousDlg As System.Windows.Forms.Form, ByVal sProjFilename As String, ByVal oInvoiceSettings As clsInvoiceOptions) As Boolean Implements Galtarix.ProjectExtension.IApplication.InternalSetupInvoiceProject
+    Public Function InternalSetupInvoiceProject(ByVal pPreviousDlg As System.Windows.Forms.Form, ByVal sProjFilename As String, ByVal oInvoiceSettings As clsInvoiceOptions) As Boolean
         m_Project.IsInvoiceProject = True ' Section //Header//Invoice//Activate must be 1
 
         OnSaveProject(True, sProjFilename)

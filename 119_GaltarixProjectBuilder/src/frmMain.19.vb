@@ -12,7 +12,6 @@ Partial Friend Class frmMain
 
    ' Menu tags for class design
 
-   Public Declare Function GetActiveWindow Lib "user32" () As Integer
 
    Private Sub CopyFromClassAndInstance(ByVal oClass As CscClass, ByVal instance As Integer)
       Dim iRC As DialogResult

@@ -358,11 +358,15 @@ Partial Friend Class frmMain
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property MsgBoxTitle() As String Implements Galtarix.Locator.IApplicationWindow.MsgBoxTitle
+    Public ReadOnly Property MsgBoxTitle() As String Implements Galtarix.ProjectExtension.IApplication.MsgBoxTitle
         Get
             Return m_IOEM.MsgBoxTitle
         End Get
     End Property
+
+    Public Function GetTitle() As String Implements Galtarix.Locator.IApplicationWindow.GetTitle
+        Return MsgBoxTitle
+    End Function
 
     ''' <summary>
     ''' Validation may ask for a private folder name which is intended only as a 
@@ -375,7 +379,7 @@ Partial Friend Class frmMain
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property PrivateFolder() As String Implements Galtarix.Locator.IApplicationWindow.PrivateFolder
+    Public ReadOnly Property PrivateFolder() As String Implements Galtarix.ProjectExtension.IApplication.PrivateFolder
         Get
             Return ""
         End Get
@@ -388,7 +392,7 @@ Partial Friend Class frmMain
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property RegRoot() As String Implements Galtarix.Locator.IApplicationWindow.RegRoot, IApplication.RegRoot
+    Public ReadOnly Property RegRoot() As String Implements Galtarix.ProjectExtension.IApplication.RegRoot
         Get
             Return "SOFTWARE\Galtarix\Transformation\4.0"
         End Get
@@ -397,7 +401,7 @@ Partial Friend Class frmMain
     ''' <summary>
     ''' The module name used to locate the online help
     ''' </summary>
-    Public ReadOnly Property WebHelp_Modulename() As String Implements Galtarix.Locator.IApplicationWindow.WebHelp_Modulename
+    Public ReadOnly Property WebHelp_Modulename() As String Implements Galtarix.ProjectExtension.IApplication.WebHelp_Modulename
         Get
             Return "ProjectBuilder"
         End Get
@@ -406,7 +410,7 @@ Partial Friend Class frmMain
     ''' <summary>
     ''' The registry value name holding the online help root path
     ''' </summary>
-    Public ReadOnly Property WebHelp_ValueName() As String Implements Galtarix.Locator.IApplicationWindow.WebHelp_ValueName
+    Public ReadOnly Property WebHelp_ValueName() As String Implements Galtarix.ProjectExtension.IApplication.WebHelp_ValueName
         Get
             Return "HelpRootPath"
         End Get
@@ -415,7 +419,7 @@ Partial Friend Class frmMain
     ''' <summary>
     ''' The registry section holding the online help settings
     ''' </summary>
-    Public ReadOnly Property WebHelp_RegRoot() As String Implements Galtarix.Locator.IApplicationWindow.WebHelp_RegRoot
+    Public ReadOnly Property WebHelp_RegRoot() As String Implements Galtarix.ProjectExtension.IApplication.WebHelp_RegRoot
         Get
             Return m_IOEM.RegSection
         End Get
@@ -455,7 +459,7 @@ Partial Friend Class frmMain
         ProjectModified()
     End Sub
 
-    Public Sub TrainingPropsChanged() Implements Galtarix.Locator.IApplicationWindow.TrainingPropsChanged
+    Public Sub TrainingPropsChanged()
         ' Only an open edit dialog is told to refresh. With none open the call does nothing.
         If Not m_oDlgEditDocument Is Nothing Then m_oDlgEditDocument.SetMustRefresh(True)
     End Sub
@@ -656,7 +660,7 @@ Partial Friend Class frmMain
     ''' <param name="bAllowDelete">Set to TRUE if this file can be deleted while in the Viewer</param>
     ''' <param name="EditResult">The operation the user selected to perform</param>
     ''' <remarks></remarks>
-    Private Sub CtlFileLists1_EditExtractionTrainingDocument(ByVal oDocNode As CscDocNode, ByVal bAllowDelete As Boolean, ByRef EditResult As Galtarix.ProjectExtension.dlgEditDocument.eEditResult) Handles CtlFileLists.EditExtractionTrainingDocument
+    Private Sub CtlFileLists1_EditExtractionTrainingDocument(ByVal oDocNode As CscDocNode, ByVal bAllowDelete As Boolean, ByRef EditResult As Galtarix.ProjectExtension.dlgEditDocument.EditResult) Handles CtlFileLists.EditExtractionTrainingDocument
         Dim training As Boolean
         ' Disable separation lines.
         If Not m_SepViewer Is Nothing Then DocSepDisplay(False)

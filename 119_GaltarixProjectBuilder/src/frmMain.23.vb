@@ -12,7 +12,7 @@ Partial Friend Class frmMain
 
 
 #Region " IEXTCallingApplication routines related to AutoFoldering "
-    Public Sub OnProcessBatch() Implements Galtarix.ProjectExtension.IApplication.OnProcessBatch
+    Public Sub OnProcessBatch()
 
         If (CtlFileLists.XRootFolder Is Nothing) Then
             Return
@@ -51,7 +51,7 @@ Partial Friend Class frmMain
         End Try
     End Sub
 
-    Public Sub OnExtractSelectedItems(ByVal bRecursive As Boolean, ByVal eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType) Implements Galtarix.ProjectExtension.IApplication.OnExtractSelectedItems
+    Public Sub OnExtractSelectedItems(ByVal bRecursive As Boolean, ByVal eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType)
         Dim frm As dlgProgress
         Dim XFolders As List(Of Galtarix.Cascade.XDoc.CscXFolder) = New List(Of Galtarix.Cascade.XDoc.CscXFolder)
         Dim XDocInfos As List(Of Galtarix.Cascade.XDoc.CscXDocInfo) = New List(Of Galtarix.Cascade.XDoc.CscXDocInfo)
@@ -283,7 +283,7 @@ Partial Friend Class frmMain
         Return True
     End Function
 
-    Public Sub OnPerformAutoFoldering() Implements Galtarix.ProjectExtension.IApplication.OnPerformAutoFoldering
+    Public Sub OnPerformAutoFoldering()
 
         If (Nothing Is CtlFileLists.BatchView.XRootFolder) Then
             Return
@@ -326,7 +326,7 @@ Partial Friend Class frmMain
         CtlFileLists.UpdateBatchView()
     End Sub
 
-    Public Sub OnProcessSelectedItems(ByVal bRecursive As Boolean) Implements Galtarix.ProjectExtension.IApplication.OnProcessSelectedItems
+    Public Sub OnProcessSelectedItems(ByVal bRecursive As Boolean)
         Dim XFolders As List(Of Galtarix.Cascade.XDoc.CscXFolder) = New List(Of Galtarix.Cascade.XDoc.CscXFolder)
         Dim XDocInfos As List(Of Galtarix.Cascade.XDoc.CscXDocInfo) = New List(Of Galtarix.Cascade.XDoc.CscXDocInfo)
         Dim frm As dlgProgress

@@ -1,4 +1,4 @@
-Imports Infragistics.Win.UltraWinExplorerBar
+﻿Imports Infragistics.Win.UltraWinExplorerBar
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Cascade.InvoiceLoc
@@ -29,7 +29,7 @@ Partial Friend Class frmMain
     ''' nothing happens. Errors from classification or extraction are shown in a message box and not
     ''' rethrown.
     ''' </summary>
-    Public Sub ProcessDocument(ByVal oDocNode As CscDocNode) Implements Galtarix.ProjectExtension.IApplication.ProcessDocument
+    Public Sub ProcessDocument(ByVal oDocNode As CscDocNode)
 
         If m_Project Is Nothing Then
             Exit Sub
@@ -128,7 +128,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub m_oDlgEditDocument_OnDocumentDeleted(ByRef bAllowPrevious As Boolean, ByRef bAllowNext As Boolean, ByRef oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal EditMode As dlgEditDocument.eEditMode, ByRef bCancel As Boolean) Handles m_oDlgEditDocument.OnDocumentDeleted
+    Private Sub m_oDlgEditDocument_OnDocumentDeleted(ByVal oDeletedDoc As Galtarix.Transformation.Interfaces.IDocument, ByRef bAllowPrevious As Boolean, ByRef bAllowNext As Boolean, ByRef oXDoc As Galtarix.Transformation.Interfaces.IDocument, ByVal EditMode As dlgEditDocument.EditMode, ByRef bCancel As Boolean) Handles m_oDlgEditDocument.OnDocumentDeleted
         'Deletion affects the Batch View and the FileList views (combined into one control CtlFileLists)
         'We don't need to update the Extraction Training file list, since the training set is not affected by a test doc deletion
         If CtlFileLists.DocNodeCount > 0 Then
@@ -162,7 +162,7 @@ Partial Friend Class frmMain
         End If
 
     End Sub
-    Private Sub m_oDlgEditDocument_OnNextDocument(ByRef bAllowPrevious As Boolean, ByRef bAllowNext As Boolean, ByRef oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal EditMode As dlgEditDocument.eEditMode) Handles m_oDlgEditDocument.OnNextDocument
+    Private Sub m_oDlgEditDocument_OnNextDocument(ByRef bAllowPrevious As Boolean, ByRef bAllowNext As Boolean, ByRef oXDoc As Galtarix.Transformation.Interfaces.IDocument, ByVal EditMode As dlgEditDocument.EditMode) Handles m_oDlgEditDocument.OnNextDocument
         ' The list position must move before the flags and the document are read, since all of
         ' them come from the new current node.
         CtlFileLists.UpdateListsAfterNextDocClicked()
@@ -187,7 +187,7 @@ Partial Friend Class frmMain
     Private Sub m_oDlgEditDocument_OnShowAbout() Handles m_oDlgEditDocument.OnShowAbout
         m_IOEM.ShowAbout(Me)
     End Sub
-    Private Sub m_oDlgEditDocument_OnPreviousDocument(ByRef bAllowPrevious As Boolean, ByRef bAllowNext As Boolean, ByRef oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal EditMode As dlgEditDocument.eEditMode) Handles m_oDlgEditDocument.OnPreviousDocument
+    Private Sub m_oDlgEditDocument_OnPreviousDocument(ByRef bAllowPrevious As Boolean, ByRef bAllowNext As Boolean, ByRef oXDoc As Galtarix.Transformation.Interfaces.IDocument, ByVal EditMode As dlgEditDocument.EditMode) Handles m_oDlgEditDocument.OnPreviousDocument
         ' The list position must move before the flags and the document are read, since all of
         ' them come from the new current node.
         CtlFileLists.UpdateListsAfterPrevDocClicked()
@@ -209,7 +209,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub m_oDlgEditDocument_OnAddToTrainingFolder(ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal DocSource As eDocumentSource, ByRef bCancel As Boolean) Handles m_oDlgEditDocument.OnAddToTrainingFolder
+    Private Sub m_oDlgEditDocument_OnAddToTrainingFolder(ByVal oDocument As Galtarix.Transformation.Interfaces.IDocument, ByVal oSelectedClass As CscClass, ByVal DocSource As DocumentSource, ByRef bCancel As Boolean) Handles m_oDlgEditDocument.OnAddToTrainingFolder
         Dim IsOCRProcessingActive As Boolean = False
         ' Training needs OCR words, so a document is accepted if any representation has at least
         ' one word. With no representations at all, the warning is shown and bCancel is left as

@@ -126,7 +126,7 @@ Partial Friend Class frmMain
     ''' <summary>
     ''' These steps match the file-list handler, so keep the two in step.
     ''' </summary>
-    Private Sub m_oDlgEditDocument_UnloadPDF() Handles m_oDlgEditDocument.UnloadPDF
+    Private Sub m_oDlgEditDocument_UnloadPDF()
 
         If m_ViewerControl IsNot Nothing Then
             m_ViewerControl.Clear()

@@ -25,7 +25,8 @@ Public Class BatchView
         gotoLast
     End Enum
 
-    Public Event SelectionChanged()
+    ''' <summary>The selection changed; SkipDocRefresh is False here (the host shows the selected document).</summary>
+    Public Event SelectionChanged(ByVal SkipDocRefresh As Boolean)
     Public Event LoadDocument(ByVal oXDocInfo As CscXDocInfo)
     Public Event QueryUnloadXDocument(ByRef bCanceled As Boolean, ByVal oXDocInfo As CscXDocInfo)
     Public Event SaveXDocument(ByVal oXDocInfo As CscXDocInfo)
@@ -44,6 +45,16 @@ Public Class BatchView
     Public Event ShowContextMenuXPageWithPos(ByVal x As Integer, ByVal y As Integer)
     Public Event XDocInfoVerifiedStateChanged(ByVal oXDocInfo As CscXDocInfo)
     Public Event XFolderVerifiedStateChanged(ByVal oXFolder As CscXFolder)
+    ''' <summary>A document was double-clicked.</summary>
+    Public Event ShowDocument(ByVal oXDocInfo As CscXDocInfo)
+    ''' <summary>A document node is added: the host may hand back the texts of its columns.</summary>
+    Public Event DocumentInsertedIDispatch(ByVal oXDocInfo As CscXDocInfo, ByRef sColumnText() As String, ByRef oCellPictures() As Object)
+    ''' <summary>Raised by the batch editing of the maker's tree (new, renamed, deleted, rotated documents), which this tree does not offer.</summary>
+    Public Event CreatingNewXDocument(ByRef sFilename As String)
+    Public Event RenameXDocument(ByVal oXDocInfo As CscXDocInfo, ByRef sNewFilename As String)
+    Public Event DeleteXDocument(ByVal sXDCFilename As String)
+    Public Event AfterRotatePage(ByVal pXDocInfo As CscXDocInfo, ByVal PageIndex As Integer, ByVal eRotationInfo As CscRotationInfo)
+    Public Event ColumnWidthChanged()
 
     Private ReadOnly m_Tree As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False, .Name = "Tree"}
     Private m_sMsgBoxTitle As String = String.Empty
@@ -59,6 +70,7 @@ Public Class BatchView
         Controls.Add(m_Tree)
         AddHandler m_Tree.AfterSelect, Sub(sender, e) OnNodeSelected(e.Node)
         AddHandler m_Tree.NodeMouseClick, AddressOf Tree_NodeMouseClick
+        AddHandler m_Tree.NodeMouseDoubleClick, Sub(sender, e) If TypeOf e.Node.Tag Is CscXDocInfo Then RaiseEvent ShowDocument(DirectCast(e.Node.Tag, CscXDocInfo))
     End Sub
 
 #Region "Settings kept as set"
@@ -132,7 +144,11 @@ Public Class BatchView
         Next
         For i As Integer = 0 To oXFolder.DocInfos.Count - 1
             Dim oXDocInfo As CscXDocInfo = oXFolder.DocInfos.ItemByIndex(i)
-            Dim docNode As TreeNode = nodes.Add("Document " & (oXDocInfo.GlobalIndex + 1))
+            Dim sColumnText() As String = Nothing
+            Dim oCellPictures() As Object = Nothing
+            RaiseEvent DocumentInsertedIDispatch(oXDocInfo, sColumnText, oCellPictures)
+            Dim sText As String = If(sColumnText Is Nothing, "", String.Join("  ", sColumnText.Where(Function(t) Not String.IsNullOrEmpty(t))))
+            Dim docNode As TreeNode = nodes.Add(If(sText = "", "Document " & (oXDocInfo.GlobalIndex + 1), sText))
             docNode.Tag = oXDocInfo
             MarkState(docNode)
             If DisplayPages Then
@@ -356,7 +372,7 @@ Public Class BatchView
                 m_nPageIndex = nNewPage
             End If
             RaiseNavigation()
-            RaiseEvent SelectionChanged()
+            RaiseEvent SelectionChanged(False)
         Finally
             m_bSelecting = False
         End Try

@@ -11,13 +11,38 @@ namespace Infragistics.Win.UltraWinExplorerBar
     public class UltraExplorerBar : Control, ISupportInitialize
     {
         private readonly FlowLayoutPanel header = new FlowLayoutPanel { Dock = DockStyle.Top, Height = 28, WrapContents = false };
+        private readonly FlowLayoutPanel itemsPage = new FlowLayoutPanel { Dock = DockStyle.Fill, FlowDirection = FlowDirection.TopDown, WrapContents = false, AutoScroll = true, Visible = false };
         private UltraExplorerBarGroup selectedGroup;
 
         public UltraExplorerBar()
         {
             Groups = new UltraExplorerBarGroupsCollection(this);
+            Controls.Add(itemsPage);
             Controls.Add(header);
         }
+
+        public ImageList ImageListLarge { get; set; }
+
+        public ImageList ImageListSmall { get; set; }
+
+        public UltraExplorerBarItemSettings ItemSettings { get; } = new UltraExplorerBarItemSettings();
+
+        /// <summary>An item of the selected group was clicked.</summary>
+        public event ItemEventHandler ItemClick;
+
+        /// <summary>Raised with SelectedGroupChanged when another group becomes the shown one.</summary>
+        public event GroupEventHandler ActiveGroupChanged;
+
+        /// <summary>Raised by the item editing, checking and dragging of the maker's bar, which this bar does not offer.</summary>
+        public event ItemEventHandler ItemCheckStateChanged;
+
+        public event ItemEventHandler ItemExitedEditMode;
+
+        public event CancelableItemExitingEditModeEventHandler ItemExitingEditMode;
+
+        public event CancelableItemEventHandler ItemDragging;
+
+        public event ItemDragOverEventHandler ItemDragOver;
 
         public UltraExplorerBarGroupsCollection Groups { get; }
 
@@ -48,6 +73,7 @@ namespace Infragistics.Win.UltraWinExplorerBar
                 selectedGroup = value;
                 ShowGroups();
                 SelectedGroupChanged?.Invoke(this, new GroupEventArgs(value));
+                ActiveGroupChanged?.Invoke(this, new GroupEventArgs(value));
             }
         }
 
@@ -55,6 +81,7 @@ namespace Infragistics.Win.UltraWinExplorerBar
         {
             if (selectedGroup == null && Groups.Count > 0) selectedGroup = Groups[0];
             header.Controls.Clear();
+            ShowItems();
             foreach (UltraExplorerBarGroup group in Groups)
             {
                 var button = new Button { Text = group.Text, AutoSize = true, FlatStyle = FlatStyle.Flat };
@@ -69,6 +96,30 @@ namespace Infragistics.Win.UltraWinExplorerBar
                     if (group == selectedGroup) group.Container.BringToFront();
                 }
             }
+        }
+
+        /// <summary>The selected group's items as links, when the group has no container of its own.</summary>
+        private void ShowItems()
+        {
+            itemsPage.Controls.Clear();
+            itemsPage.Visible = selectedGroup != null && selectedGroup.Container == null && selectedGroup.Items.Count > 0;
+            if (!itemsPage.Visible) return;
+            foreach (UltraExplorerBarItem item in selectedGroup.Items)
+            {
+                if (!item.Visible) continue;
+                if (item.Settings.Style == ItemStyle.Separator)
+                {
+                    itemsPage.Controls.Add(new Label { AutoSize = false, Height = 2, Width = Math.Max(20, Width - 10), BorderStyle = BorderStyle.Fixed3D });
+                    continue;
+                }
+
+                var link = new LinkLabel { Text = item.Text, AutoSize = true };
+                var clicked = item;
+                link.LinkClicked += (sender, e) => ItemClick?.Invoke(this, new ItemEventArgs(clicked));
+                itemsPage.Controls.Add(link);
+            }
+
+            itemsPage.BringToFront();
         }
 
         void ISupportInitialize.BeginInit()

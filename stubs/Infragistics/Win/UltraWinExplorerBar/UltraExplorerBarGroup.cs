@@ -6,6 +6,14 @@ namespace Infragistics.Win.UltraWinExplorerBar
     {
         private string text = string.Empty;
 
+        public UltraExplorerBarGroup()
+        {
+            Items = new UltraExplorerBarItemsCollection(this);
+        }
+
+        /// <summary>The group's items, shown as links on its page when it has no container.</summary>
+        public UltraExplorerBarItemsCollection Items { get; }
+
         internal UltraExplorerBar Bar { get; set; }
 
         public string Key { get; set; }

@@ -9,5 +9,14 @@ namespace Infragistics.Win.UltraWinExplorerBar
         public ExplorerBarAppearances AppearancesLarge { get; } = new ExplorerBarAppearances();
 
         public ExplorerBarAppearances AppearancesSmall { get; } = new ExplorerBarAppearances();
+
+        /// <summary>A separator item is drawn as a line, not as a link.</summary>
+        public ItemStyle Style { get; set; }
+
+        public ItemDragStyle AllowDragCopy { get; set; }
+
+        public ItemDragStyle AllowDragMove { get; set; }
+
+        public int Indent { get; set; }
     }
 }

@@ -3,7 +3,7 @@
 
 namespace Infragistics.Win.UltraWinGrid
 {
-    public class ColumnHeader
+    public class ColumnHeader : HeaderBase
     {
         private readonly UltraGridColumn column;
         private string caption;
@@ -15,14 +15,14 @@ namespace Infragistics.Win.UltraWinGrid
             this.column = column;
         }
 
-        public UltraGridColumn Column
+        public override UltraGridColumn Column
         {
             get { return column; }
         }
 
-        public Appearance Appearance { get; set; } = new Appearance();
+        public new Appearance Appearance { get; set; } = new Appearance();
 
-        public string Caption
+        public new string Caption
         {
             get { return caption ?? column.Key; }
             set { caption = value; column.OnChanged(false); }
@@ -34,7 +34,7 @@ namespace Infragistics.Win.UltraWinGrid
             set { toolTipText = value; column.OnChanged(false); }
         }
 
-        public int VisiblePosition
+        public new int VisiblePosition
         {
             get { return visiblePosition; }
             set { visiblePosition = value; column.OnChanged(true); }

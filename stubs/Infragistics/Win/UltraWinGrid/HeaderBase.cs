@@ -8,5 +8,11 @@ namespace Infragistics.Win.UltraWinGrid
         public int Height { get; set; } = 20;
         public Appearance Appearance { get; set; } = new Appearance();
         public int VisiblePosition { get; set; }
+
+        /// <summary>The column of a column's header; a band's header has none.</summary>
+        public virtual UltraGridColumn Column
+        {
+            get { return null; }
+        }
     }
 }

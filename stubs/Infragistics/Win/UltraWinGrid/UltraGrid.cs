@@ -111,6 +111,17 @@ namespace Infragistics.Win.UltraWinGrid
 
         public event EventHandler AfterRowsDeleted;
 
+        /// <summary>Raised when the user starts dragging selected rows (a cancel stops the drag).</summary>
+        public event CancelEventHandler SelectionDrag;
+
+        /// <summary>Raised when the mouse enters or leaves a drawn part of the grid (parts are made only where a filter is set).</summary>
+        public event UIElementEventHandler MouseEnterElement;
+
+        public event UIElementEventHandler MouseLeaveElement;
+
+        /// <summary>Raised before columns are moved; a cancel keeps them where they were.</summary>
+        public event BeforeColPosChangedEventHandler BeforeColPosChanged;
+
         public override UltraGridLayout DisplayLayout { get; }
 
         /// <summary>Whether a row meets the filters of its band.</summary>

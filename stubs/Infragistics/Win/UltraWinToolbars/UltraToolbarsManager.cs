@@ -54,6 +54,14 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>Raised before the application menu drops down; a cancel keeps it closed.</summary>
         public event CancelEventHandler BeforeApplicationMenuDropDown;
 
+        /// <summary>
+        /// Raised around the toolbars' "more items" and customize dialogs, which the stand-in does not have (its
+        /// toolbars are not customized), so they are never raised.
+        /// </summary>
+        public event CancelableToolEventHandler BeforeDisplayMoreItemsDialog;
+
+        public event System.EventHandler AfterCustomizeDialogClosed;
+
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
 
