@@ -47,7 +47,13 @@ namespace Galtarix.Memphis.Viewer
         ZoomModeNone = MPSCustomZoom,
         MpsZoomBestFit = MPSBestFit,
         MpsZoomFitWidth = MPSFitToWidth,
-        MpsZoomFree = MPSCustomZoom
+        MpsZoomFree = MPSCustomZoom,
+        // Further names that the designer (119) uses.
+        MPS_ZOOM_MODE_BEST_FIT = MPSBestFit,
+        mpsZoomFitBoth = MPSBestFit,
+        mpsZoomFixedPercent = MPSCustomZoom,
+        mpszmBestFit = MPSBestFit,
+        mpszmFitToWidth = MPSFitToWidth
     }
 
     /// <summary>

@@ -96,4 +96,25 @@ namespace Galtarix.Cascade.AFC
         [DispId(8)]
         public virtual extern string Filter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
+
+    // Members that the designer (119) uses.
+    public partial interface ICscInstructionClassifier
+    {
+        [DispId(200)]
+        bool DebuggingActive { get; [param: In] set; }
+        [DispId(201)]
+        string DebuggingTag { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(202)]
+        int DebuggingClassId { get; [param: In] set; }
+    }
+
+    public partial class CscInstructionClassifierClass
+    {
+        [DispId(200)]
+        public virtual extern bool DebuggingActive { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        [DispId(201)]
+        public virtual extern string DebuggingTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(202)]
+        public virtual extern int DebuggingClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
 }

@@ -4269,4 +4269,70 @@ namespace Galtarix.Cascade.XDoc
         [DispId(43)]
         public virtual extern string ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
+
+    // Members that the designer (119) uses.
+    public partial interface ICscXFolder
+    {
+        [DispId(200)]
+        CscInteractiveMode InteractiveMode { get; [param: In] set; }
+        [DispId(201)]
+        int TotalFolders { get; }
+        [DispId(202)]
+        bool ValidateAllPerformed { get; }
+    }
+
+    public partial class CscXFolderClass
+    {
+        [DispId(200)]
+        public virtual extern CscInteractiveMode InteractiveMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        [DispId(201)]
+        public virtual extern int TotalFolders { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        [DispId(202)]
+        public virtual extern bool ValidateAllPerformed { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    // Members that the designer (119) uses.
+    public partial interface ICscXDocKeyword
+    {
+        [DispId(200)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(201)]
+        double Confidence { get; [param: In] set; }
+        [DispId(202)]
+        int PageNr { get; [param: In] set; }
+        [DispId(203)]
+        int Left { get; [param: In] set; }
+        [DispId(204)]
+        int Top { get; [param: In] set; }
+        [DispId(205)]
+        int Width { get; [param: In] set; }
+        [DispId(206)]
+        int Height { get; [param: In] set; }
+    }
+
+    public partial class CscXDocKeywordClass
+    {
+        [DispId(200)]
+        public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(201)]
+        public virtual extern double Confidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        [DispId(202)]
+        public virtual extern int PageNr { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        [DispId(203)]
+        public virtual extern int Left { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        [DispId(204)]
+        public virtual extern int Top { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        [DispId(205)]
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        [DispId(206)]
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    // Members that the designer (119) uses.
+    public partial interface ICscResult
+    {
+        [DispId(200)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string SaveAsXmlString();
+    }
 }

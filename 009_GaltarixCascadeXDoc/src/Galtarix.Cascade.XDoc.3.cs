@@ -333,7 +333,10 @@ namespace Galtarix.Cascade.XDoc {
 		CscXDocRotateTextRep270Degree = Csc_RT_Counterclockwise,
 		eCscXDocRotationType90 = Csc_RT_Clockwise,
 		eCscXDocRotationType180 = Csc_RT_Upsidedown,
-		eCscXDocRotationType270 = Csc_RT_Counterclockwise
+		eCscXDocRotationType270 = Csc_RT_Counterclockwise,
+		// Further names that the designer (119) uses.
+		rt_Right = Csc_RT_Clockwise,
+		rt_Left = Csc_RT_Counterclockwise
 	}
 	// CscXDocSubField
 	[Guid("F80F1EC7-2479-44D9-A841-059167003AFC")]

@@ -275,6 +275,10 @@ namespace Galtarix.Cascade.XDoc {
         CscIMDocumentReview = 4,
         // Further names that callers use.
         cscInteractive = 5,
-        Enabled = cscInteractive
+        Enabled = cscInteractive,
+        // Further names that the designer (119) uses.
+        eclXInteractiveOff = CscIMNone,
+        eclXInteractiveValidation = CscIMValidation,
+        eclXInteractiveVerification = CscIMVerification
     }
 }

@@ -157,4 +157,62 @@ Public Module modExtrTrainSet
         Dim sFolder As String = System.IO.Path.GetDirectoryName(XDocFileName)
         System.IO.File.AppendAllText(System.IO.Path.Combine(sFolder, LogName), System.IO.Path.GetFileName(XDocFileName) & ": " & Message & Environment.NewLine)
     End Sub
+
+    ''' <summary>
+    ''' Checks a document against each trainable locator of the class that it holds results of (found by the
+    ''' locator's name); the first failure gives its description in sReason.
+    ''' </summary>
+    Public Function ValidateSingleDocument(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oClass As CscClass, ByRef sReason As String) As Boolean
+        sReason = ""
+        For Each Item As KeyValuePair(Of ICscExtractionMethod, Integer) In TrainableLocators(XDoc, oClass)
+            Dim ErrorDesc As String = ""
+            If Not Item.Key.ValidateTrainingDocument(XDoc, Item.Value, ErrorDesc) Then
+                sReason = ErrorDesc
+                Return False
+            End If
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Trains each trainable locator of the class with the document's results of it, in one training run each.
+    ''' </summary>
+    Public Sub TrainSingleDocument(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oClass As CscClass)
+        For Each Item As KeyValuePair(Of ICscExtractionMethod, Integer) In TrainableLocators(XDoc, oClass)
+            Item.Key.StartTraining(True)
+            Try
+                Item.Key.TrainDocument(XDoc, Item.Value)
+            Finally
+                Item.Key.StopTraining()
+            End Try
+        Next
+    End Sub
+
+    Private Function TrainableLocators(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oClass As CscClass) As List(Of KeyValuePair(Of ICscExtractionMethod, Integer))
+        Dim Result As New List(Of KeyValuePair(Of ICscExtractionMethod, Integer))
+        For i As Integer = 0 To oClass.Locators.Count - 1
+            Dim LocDef As CscLocatorDef = oClass.Locators.Item(i)
+            Dim Method As ICscExtractionMethod = LocDef.LocatorMethod
+            If Method IsNot Nothing AndAlso Method.SupportTraining(CInt(Galtarix.Cascade.Image.CscTrainingMode.cstmDefault)) AndAlso XDoc.Locators.Exists(LocDef.Name) Then
+                Result.Add(New KeyValuePair(Of ICscExtractionMethod, Integer)(Method, XDoc.Locators.ItemByName(LocDef.Name).Index))
+            End If
+        Next
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' Deletes a training document: the source files of its pages and its XDoc file.
+    ''' </summary>
+    Public Sub DeleteXDoc(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument)
+        Dim sFileName As String = XDoc.FileName
+        Dim SourceFiles As New List(Of String)
+        For i As Integer = 0 To XDoc.CDoc.Pages.Count - 1
+            SourceFiles.Add(XDoc.CDoc.Pages.ItemByIndex(i).SourceFileName)
+        Next
+        XDoc.CDoc.UnloadImages()
+        For Each sFile As String In SourceFiles
+            If System.IO.File.Exists(sFile) Then System.IO.File.Delete(sFile)
+        Next
+        If System.IO.File.Exists(sFileName) Then System.IO.File.Delete(sFileName)
+    End Sub
 End Module

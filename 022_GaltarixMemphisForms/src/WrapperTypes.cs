@@ -659,6 +659,8 @@ namespace Galtarix.Memphis.Forms
         mpsDefaultRecogProfileZonalOmr = -3,
         mpsDefaultRecogProfileDefaultOcr = mpsDefaultRecogProfileZonalOcr,
         MpsDefaultZrOcr = mpsDefaultRecogProfileZonalOcr,
-        MpsDefaultZrOmr = mpsDefaultRecogProfileZonalOmr
+        MpsDefaultZrOmr = mpsDefaultRecogProfileZonalOmr,
+        // Further names that the designer (119) uses.
+        MpsDefaultRecogProfileNone = -1
     }
 }

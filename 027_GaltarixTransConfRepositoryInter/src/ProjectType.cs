@@ -25,6 +25,8 @@ namespace Galtarix.TransConf.Repository.Interface
         Invoice,
         MLC,
         ECM,
-        VRS
+        VRS,
+        /// <summary>A project of the older designer (119), whose extraction benchmark tests for it.</summary>
+        CascadeArchitect
     }
 }

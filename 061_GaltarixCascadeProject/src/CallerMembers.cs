@@ -1157,7 +1157,7 @@ namespace Galtarix.Cascade.Project
         int DefClassID { get; [param: In] set; }
 
         [DispId(7)]
-        object LongTag { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        object LongTag { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(8)]
         CscRepresentations Representations { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1172,7 +1172,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern int DefClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(7)]
-        public virtual extern object LongTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern object LongTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
 
         [DispId(8)]
         public virtual extern CscRepresentations Representations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2899,7 +2899,7 @@ namespace Galtarix.Cascade.Project
         bool WebBasedVerificationEnabled { get; [param: In] set; }
 
         [DispId(1104)]
-        CscScriptExecutionMode ScriptExecutionMode { get; }
+        CscScriptExecutionMode ScriptExecutionMode { get; [param: In] set; }
 
         [DispId(1105)]
         bool AllowScriptDebugging { get; [param: In] set; }
@@ -3134,7 +3134,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1104)]
-        public virtual extern CscScriptExecutionMode ScriptExecutionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscScriptExecutionMode ScriptExecutionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1105)]
         public virtual extern bool AllowScriptDebugging { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }

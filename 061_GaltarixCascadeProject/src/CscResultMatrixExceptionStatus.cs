@@ -16,6 +16,9 @@ namespace Galtarix.Cascade.Project
 
 		CscResultMatrixExceptionUnclassified = 2,
 		// Further names that callers use.
-		cscResultMatrixExceptionStatus_Accept = CscResultMatrixExceptionValid
+		cscResultMatrixExceptionStatus_Accept = CscResultMatrixExceptionValid,
+		// Further names that the designer (119) uses.
+		cscMEST_OK = CscResultMatrixExceptionValid,
+		cscMEST_Unsure = CscResultMatrixExceptionUnclassified
 	}
 }

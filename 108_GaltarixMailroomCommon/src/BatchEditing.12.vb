@@ -483,6 +483,8 @@ Partial Public Class BatchEditing
         Folder = 2
         Document = 4
         Page = 8
+        ''' <summary>A document that is still being processed (the designer lists the selected ones apart).</summary>
+        DocumentInProgress = 16
         All = &HFF
     End Enum
 

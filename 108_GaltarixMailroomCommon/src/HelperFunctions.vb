@@ -3,6 +3,14 @@ Imports Galtarix.Cascade.XDoc
 
 Public Class HelperFunctions
     ''' <summary>
+    ''' The root folder of the batch that a document belongs to; Nothing for a document outside a folder.
+    ''' </summary>
+    Public Shared Function GetRootFolder(ByVal oXDoc As CscXDocument) As CscXFolder
+        If oXDoc Is Nothing OrElse oXDoc.ParentFolder Is Nothing Then Return Nothing
+        Return oXDoc.ParentFolder.GetRootFolder()
+    End Function
+
+    ''' <summary>
     ''' Handles application wide Statistic style counting.
     ''' </summary>
     ''' <param name="oXDocInfo"></param>

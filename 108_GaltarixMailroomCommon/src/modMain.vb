@@ -232,6 +232,14 @@ Public Module modMain
     End Sub
 
     ''' <summary>
+    ''' Lets the project sort the batch's documents into folders (its auto foldering) like RaiseEventBatchOpen.
+    ''' </summary>
+    Public Sub RaiseEventPerformAutoFoldering(ByVal project As CscProject, ByVal rootFolder As Cascade.XDoc.CscXFolder, ByVal bMarkDocumentsModified As Boolean,
+                                              ByRef modifiedInfo As ModifiedInfo, ByVal bMarkFoldersModified As Boolean)
+        RaiseEventBatch(rootFolder, modifiedInfo, bMarkDocumentsModified, bMarkFoldersModified, Sub() project.PerformAutoFoldering(rootFolder))
+    End Sub
+
+    ''' <summary>
     ''' Raises the project script's batch close event (in the given close mode) like RaiseEventBatchOpen.
     ''' </summary>
     Public Sub RaiseEventBatchClose(ByVal project As CscProject, ByVal rootFolder As Cascade.XDoc.CscXFolder, ByRef modifiedInfo As ModifiedInfo,

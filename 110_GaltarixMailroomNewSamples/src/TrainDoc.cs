@@ -67,6 +67,15 @@ namespace Galtarix.Mailroom.NewSamples
 
 		#region Public
 		#region getters
+		/// <summary>Whether the document's training is completed (UpdateCompleted stores it).</summary>
+		public bool Completed
+		{
+			get { return m_Completed; }
+		}
+
+		/// <summary>True once Delete has taken the row out of the table.</summary>
+		public bool IsDeleted { get; private set; }
+
 		public int ID
 		{
 			get{return m_ID;}
@@ -283,6 +292,29 @@ namespace Galtarix.Mailroom.NewSamples
 			m_TrainExtraction = bTrainExtraction;
 			//return the autoincrement value
 		    return m_ID;
+		}
+
+		/// <summary>
+		/// Stores whether the document's training is completed in its row.
+		/// </summary>
+		public void UpdateCompleted(bool bCompleted)
+		{
+			var cmd = new OleDbCommand("UPDATE " + T_TABLE + " SET " + COL_COMPLETED + " = ? WHERE " + COL_ID + " = ?;", m_oNewSamplesDB.Connection);
+			cmd.Parameters.Add(new OleDbParameter { OleDbType = OleDbType.Boolean, Value = bCompleted });
+			cmd.Parameters.Add(new OleDbParameter { OleDbType = OleDbType.Integer, Value = m_ID });
+			cmd.ExecuteNonQuery();
+			m_Completed = bCompleted;
+		}
+
+		/// <summary>
+		/// Takes the document's row out of the table.
+		/// </summary>
+		public void Delete()
+		{
+			var cmd = new OleDbCommand("DELETE FROM " + T_TABLE + " WHERE " + COL_ID + " = ?;", m_oNewSamplesDB.Connection);
+			cmd.Parameters.Add(new OleDbParameter { OleDbType = OleDbType.Integer, Value = m_ID });
+			cmd.ExecuteNonQuery();
+			IsDeleted = true;
 		}
 		#endregion Public
 		#region Internal / Private

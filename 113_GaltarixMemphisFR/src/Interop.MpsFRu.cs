@@ -56,6 +56,9 @@ namespace Galtarix.Memphis.FR
         MpsRecogTypeFr = MpsRecogTypeZone,
         MpsRecogTypeOCRText = MpsRecogTypeZone,
         MpsTypeTableRecog = 3,
+        // Further names that the designer (119) uses.
+        MpsRecogTypeDcoImport = MpsRecogTypePage,
+        XDOCRECOG_OCR_PROFILE_TYPE = MpsRecogTypePage
     }
     
     /// <summary>

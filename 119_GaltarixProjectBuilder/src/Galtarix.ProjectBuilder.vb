@@ -20,6 +20,7 @@ Imports Infragistics.Win.UltraWinDataSource
 Imports Infragistics.Win.UltraWinChart
 Imports Galtarix.Memphis.TreeGrid
 Imports Galtarix.Mailroom.NewSamples
+Imports Galtarix.Memphis.FR
 
 #End Region
 
@@ -671,9 +672,9 @@ Partial Class frmMain
             Dim DocIDs As System.Collections.Generic.List(Of String)
             Dim ResultIDs As System.Collections.Generic.List(Of String)
 
-            FolderIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.eFolder)
-            DocIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.eDocument)
-            ResultIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.eDocumentInProgress)
+            FolderIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.Folder)
+            DocIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.Document)
+            ResultIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.DocumentInProgress)
 
             Dim XDocInfos2 As System.Collections.Generic.List(Of Galtarix.Cascade.XDoc.CscXDocInfo) = CtlFileLists.GetXDocInfosByIdentifiers(DocIDs)
             Dim XDocInfos3 As System.Collections.Generic.List(Of Galtarix.Cascade.XDoc.CscXDocInfo) = CtlFileLists.GetXDocInfosByIdentifiers(ResultIDs)

@@ -286,7 +286,7 @@ Public Class clsBenchmarkSeparation
         ' from the pages of the XDocument.
         Dim iDoc As IDocument = TryCast(goldXDocInfo, Galtarix.Transformation.Interfaces.IDocument)
         If iDoc IsNot Nothing Then
-            goldPageCount = iDoc.PageCount
+            goldPageCount = iDoc.Pages.Count
         Else
             goldPageCount = goldXDocInfo.XDocument.CDoc.Pages.Count
         End If

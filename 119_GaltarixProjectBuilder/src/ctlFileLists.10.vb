@@ -655,7 +655,7 @@ Friend Partial Class ctlFileLists
         BatchView.RefreshBatch()
 
         If oDocInfo IsNot Nothing Then
-            BatchView.SelectObject(Mailroom.Common.BatchEditing.ObjectType.DocInfo, oDocInfo.GlobalIndex, 0)
+            BatchView.SelectObject(Mailroom.Common.BatchEditing.ObjectType.Document, oDocInfo.GlobalIndex, 0)
         ElseIf oFolder IsNot Nothing Then
             BatchView.SelectObject(Mailroom.Common.BatchEditing.ObjectType.Folder, oFolder.GlobalIndex, 0)
         End If

@@ -70,7 +70,7 @@ Partial Friend Class ctlFileLists
         ' A selected document wins over a selected folder. If neither was captured, nothing is
         ' reselected.
         If oXDocInfo IsNot Nothing Then
-            BatchView.SelectObject(Galtarix.Mailroom.Common.BatchEditing.ObjectType.DocInfo, oXDocInfo.GlobalIndex, 0)
+            BatchView.SelectObject(Galtarix.Mailroom.Common.BatchEditing.ObjectType.Document, oXDocInfo.GlobalIndex, 0)
         ElseIf oXFolder IsNot Nothing Then
             BatchView.SelectObject(Galtarix.Mailroom.Common.BatchEditing.ObjectType.Folder, oXFolder.GlobalIndex, 0)
         End If

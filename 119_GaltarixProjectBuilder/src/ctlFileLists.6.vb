@@ -451,7 +451,7 @@ Partial Friend Class ctlFileLists
                 ' i is the position within the selection and moves in step with selDocs. It lets
                 ' GetSelectedObject report the kind, document and page of each selected item.
                 BatchView.GetSelectedObject(selObjKind, parentDocIdx, pageIdx, i)
-                If selObjKind = BatchEditing.ObjectType.BatchRoot Then
+                If selObjKind = BatchEditing.ObjectType.Batch Then
                     ' The batch root is only listed if its file still exists on disk.
                     filename = BatchView.XRootFolder.FileName
                     If File.Exists(filename) AndAlso Not filesOrFolders.Contains(filename) Then
@@ -571,7 +571,7 @@ Partial Friend Class ctlFileLists
 
     Private Function ConvertColorIfNeeded(ByVal Filename As String, ByVal tmpFilenames As Collection) As String
         Dim ColorSpace As CscImage
-        Dim oPDF As ICscPDFDocument
+        Dim oPDF As Galtarix.Cascade.Image.PDFDocument.ICscPDFDocument
         Dim NewFileName As String
 
         ' Only .pdf and .tif files, matched case-insensitively, are checked. All other files,

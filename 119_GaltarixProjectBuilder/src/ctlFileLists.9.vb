@@ -16,6 +16,7 @@ Imports Galtarix.Mailroom.NewSamples
 Imports System.Security.Permissions
 Imports System.Windows.Forms.Form
 Imports Galtarix.Shared
+Imports Galtarix.Memphis.FR
 
 #End Region
 

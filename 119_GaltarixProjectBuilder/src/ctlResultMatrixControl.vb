@@ -262,7 +262,7 @@ Public Class ctlResultMatrixControl
             ' Exceptions are looked up by the classified class first and the source class second.
             oExc = Me.m_oProject.ResultMatrixExceptions.Item(e.clsClassId, e.srcClassId)
             If oExc IsNot Nothing Then
-                If oExc.ExceptionStatus <> eExceptionStatus.CLSCEXC_NotUsed Then
+                If oExc.ExceptionStatus <> CscResultMatrixExceptionStatus.CscResultMatrixExceptionNone Then
                     sMessage = sMessage & vbCrLf & m_oResMgr.GetString("ExceptionApplied")
                 End If
                 If oExc.Comment.Length > 0 Then

@@ -60,7 +60,7 @@ Partial Friend Class frmMain
             ' we do this because if we don't, it may take forever to set the
             ' new modified stamp on every file in the folder if it has been validated
             oXDoc = CtlFileLists.BatchView.XDocInfo.XDocument
-            oXFolder = GetRootFolder(oXDoc)
+            oXFolder = HelperFunctions.GetRootFolder(oXDoc)
 
             ' Permissions drop to 0 on the root folder if there is one, otherwise on the document
             ' itself. The old level is restored in Finally, even when validation throws.

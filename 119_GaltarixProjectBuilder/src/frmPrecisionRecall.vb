@@ -65,7 +65,7 @@ Public Class frmPrecisionRecall
             DocRejected = 0
             ExpectedClassID = m_Project.ClassByIndex(Index).ClassID
             DocCorrectExpect = ErrMatrix.GetDocumentCount(ExpectedClassID, ExpectedClassID)
-            DocsInProject = ErrMatrix.RefDocCount(ExpectedClassID)
+            DocsInProject = ErrMatrix.get_RefDocCount(ExpectedClassID)
 
             'Get Information for classes imported into this folder
             For ClassCnt1 = 0 To ClassCount - 1

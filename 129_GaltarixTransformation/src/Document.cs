@@ -30,6 +30,9 @@ namespace Galtarix.Transformation
 
         public DataRow DocDataRow { get; }
 
+        /// <summary>True once the document's row has been deleted from its set.</summary>
+        public bool IsDeleted => DocDataRow.RowState == DataRowState.Deleted || DocDataRow.RowState == DataRowState.Detached;
+
         public long ID => BackendShared.GetDataRowValue<long>(DocDataRow, Constants.Col_Document_GlobalDocID);
 
         public string Filename => RelativeFilename;

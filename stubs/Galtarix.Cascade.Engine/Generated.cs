@@ -673,7 +673,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscDocNodeClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDocNode, global::Galtarix.Cascade.Project.CscDocNode
     {
         public virtual int DefClassID { get { return Get<int>("DefClassID"); } set { Set("DefClassID", value); } }
-        public virtual object LongTag { get { return Get<object>("LongTag"); } }
+        public virtual object LongTag { get { return Get<object>("LongTag"); } set { Set("LongTag", value); } }
         public virtual global::Galtarix.Cascade.Project.CscRepresentations Representations { get { return Child<global::Galtarix.Cascade.Project.CscRepresentations>("Representations", () => new CscRepresentationsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscDocNodes Subnodes { get { return Child<global::Galtarix.Cascade.Project.CscDocNodes>("Subnodes", () => new CscDocNodesClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscRepresentation GetRepresentation(string RepTypeName) { var args = new object[] { RepTypeName }; var result = Call<global::Galtarix.Cascade.Project.CscRepresentation>("GetRepresentation", args); return result; }
@@ -1260,6 +1260,9 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscInstructionClassifierClassBase : EngineObject, global::Galtarix.Cascade.AFC.ICscInstructionClassifier, global::Galtarix.Cascade.AFC.ICscView, global::Galtarix.Cascade.Project.ICscView, global::Galtarix.Cascade.AFC.CscInstructionClassifier
     {
         public virtual global::Galtarix.Cascade.AFC.CscInstructions Instructions { get { return Child<global::Galtarix.Cascade.AFC.CscInstructions>("Instructions", () => new CscInstructionsClass()); } }
+        public virtual bool DebuggingActive { get { return Get<bool>("DebuggingActive"); } set { Set("DebuggingActive", value); } }
+        public virtual string DebuggingTag { get { return Get<string>("DebuggingTag"); } set { Set("DebuggingTag", value); } }
+        public virtual int DebuggingClassId { get { return Get<int>("DebuggingClassId"); } set { Set("DebuggingClassId", value); } }
         public virtual void Classify(global::Galtarix.Cascade.AFC.ICscDocNode pDocNode) { var args = new object[] { pDocNode }; Call("Classify", args); }
         public virtual void Train(global::Galtarix.Cascade.AFC.ICscDocNode pTrainSet) { var args = new object[] { pTrainSet }; Call("Train", args); }
         public virtual void Retrain(global::Galtarix.Cascade.AFC.ICscDocNode pAddTrainSet, global::Galtarix.Cascade.AFC.ICscDocNode pRemoveTrainSet) { var args = new object[] { pAddTrainSet, pRemoveTrainSet }; Call("Retrain", args); }
@@ -2004,7 +2007,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool WebBasedCorrectionEnabled { get { return Get<bool>("WebBasedCorrectionEnabled"); } set { Set("WebBasedCorrectionEnabled", value); } }
         public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } set { Set("WebBasedValidationEnabled", value); } }
         public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } set { Set("WebBasedVerificationEnabled", value); } }
-        public virtual global::Galtarix.Cascade.Project.CscScriptExecutionMode ScriptExecutionMode { get { return Get<global::Galtarix.Cascade.Project.CscScriptExecutionMode>("ScriptExecutionMode"); } }
+        public virtual global::Galtarix.Cascade.Project.CscScriptExecutionMode ScriptExecutionMode { get { return Get<global::Galtarix.Cascade.Project.CscScriptExecutionMode>("ScriptExecutionMode"); } set { Set("ScriptExecutionMode", value); } }
         public virtual bool AllowScriptDebugging { get { return Get<bool>("AllowScriptDebugging"); } set { Set("AllowScriptDebugging", value); } }
         public virtual string ActiveLanguage { get { return Get<string>("ActiveLanguage"); } set { Set("ActiveLanguage", value); } }
         public virtual int ValidationInstances { get { return Get<int>("ValidationInstances"); } set { Set("ValidationInstances", value); } }
@@ -3904,6 +3907,13 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscXDocKeywordClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocKeyword, global::Galtarix.Cascade.XDoc.CscXDocKeyword
     {
         public virtual object WordId { get { return Get<object>("WordId"); } set { Set("WordId", value); } }
+        public virtual string Text { get { return Get<string>("Text"); } set { Set("Text", value); } }
+        public virtual double Confidence { get { return Get<double>("Confidence"); } set { Set("Confidence", value); } }
+        public virtual int PageNr { get { return Get<int>("PageNr"); } set { Set("PageNr", value); } }
+        public virtual int Left { get { return Get<int>("Left"); } set { Set("Left", value); } }
+        public virtual int Top { get { return Get<int>("Top"); } set { Set("Top", value); } }
+        public virtual int Width { get { return Get<int>("Width"); } set { Set("Width", value); } }
+        public virtual int Height { get { return Get<int>("Height"); } set { Set("Height", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocKeywordsClass.</summary>
@@ -4630,6 +4640,9 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
         public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual string ErrorDescription { get { return Get<string>("ErrorDescription"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
+        public virtual int TotalFolders { get { return Get<int>("TotalFolders"); } }
+        public virtual bool ValidateAllPerformed { get { return Get<bool>("ValidateAllPerformed"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInfo GetDocInfoByGlobalIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocInfo>("GetDocInfoByGlobalIndex", args); return result; }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder GetFolderByGlobalIndex(int GlobalFolderIndex) { var args = new object[] { GlobalFolderIndex }; var result = Call<global::Galtarix.Cascade.XDoc.CscXFolder>("GetFolderByGlobalIndex", args); return result; }
@@ -5142,6 +5155,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int get_BestClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("get_BestClassId", args); return result; }
         public virtual int get_FinalClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("get_FinalClassId", args); return result; }
         public virtual double get_Confidence(int ClassId) { var args = new object[] { ClassId }; var result = Call<double>("get_Confidence", args); return result; }
+        public virtual string SaveAsXmlString() { var args = new object[] {  }; var result = Call<string>("SaveAsXmlString", args); return result; }
     }
 
     internal static partial class EngineClasses

@@ -23,6 +23,16 @@ namespace Galtarix.Cascade.Image.PDFDocument
         [DispId(7)]
         [return: MarshalAs(UnmanagedType.Interface)]
         ICscImage GetImageAsThumbnail(int lPageIndex, int MaxThumbnailWidth, int MaxThumbnailHeight);
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscImage GetImage(int lPageIndex, int XRes, int YRes);
+
+        [DispId(10)]
+        void StopPDFLibEngineGracefully();
+
+        [DispId(11)]
+        bool IsEngineModeManual { get; [param: In] set; }
     }
 
     [ComImport, Guid("0B7A6C55-3D1E-4F7A-9C2B-5E8D1F3A6C47"), CoClass(typeof(CscPDFDocumentClass))]
@@ -51,6 +61,21 @@ namespace Galtarix.Cascade.Image.PDFDocument
         {
             document?.Dispose();
             document = null;
+        }
+
+        /// <summary>Whether the caller starts and stops the PDF engine itself; kept as set.</summary>
+        public virtual bool IsEngineModeManual { get; set; }
+
+        /// <summary>There is no PDF engine process to stop: the loaded document is let go.</summary>
+        public virtual void StopPDFLibEngineGracefully()
+        {
+            Unload();
+        }
+
+        /// <summary>Pages are not rendered here (no PDF renderer): asking for one fails.</summary>
+        public virtual ICscImage GetImage(int lPageIndex, int XRes, int YRes)
+        {
+            return GetImageAsThumbnail(lPageIndex, XRes, YRes);
         }
 
         /// <summary>Pages are not rendered here (no PDF renderer): asking for one fails.</summary>

@@ -7,6 +7,9 @@ Imports Galtarix.Cascade.XDoc
 ''' <summary>How the tree lists the batch; kept as set (the tree here is always a list of folders and documents).</summary>
 Public Enum ViewMode
     modeListView
+    ''' <summary>The designer's file lists: the batch tree, or the documents alone.</summary>
+    Batch
+    Document
 End Enum
 
 Public Class BatchView
@@ -16,6 +19,8 @@ Public Class BatchView
     Public Enum Mode
         modValidation
         modVerification
+        ''' <summary>The designer's lists: no state is marked.</summary>
+        Document
     End Enum
 
     Public Enum GotoOptions
@@ -23,6 +28,9 @@ Public Class BatchView
         gotoPrevious
         gotoNext
         gotoLast
+        ''' <summary>The names under which the designer's lists step through the documents.</summary>
+        DOC_PREV = gotoPrevious
+        DOC_NEXT = gotoNext
     End Enum
 
     ''' <summary>The selection changed; SkipDocRefresh is False here (the host shows the selected document).</summary>
@@ -165,6 +173,7 @@ Public Class BatchView
     End Sub
 
     Private Function StateOf(ByVal item As Object) As Boolean
+        If StateMode = Mode.Document Then Return True
         If TypeOf item Is CscXDocInfo Then
             Dim oXDocInfo As CscXDocInfo = DirectCast(item, CscXDocInfo)
             Return If(StateMode = Mode.modVerification, oXDocInfo.Verified, oXDocInfo.Valid)
@@ -445,5 +454,240 @@ Public Class BatchView
         m_oXRootFolder = Nothing
         m_oProject = Nothing
     End Sub
+
+#Region "The designer's file lists"
+    ''' <summary>The icons of the maker's tree; kept as set (the tree here shows texts and colours).</summary>
+    Public Property BatchIcon As Icon
+    Public Property BatchInvalidIcon As Icon
+    Public Property DocumentIcon As Icon
+    Public Property DocumentCutIcon As Icon
+    Public Property DocumentInvalidIcon As Icon
+    Public Property DocumentInvalidCutIcon As Icon
+    Public Property FolderIcon As Icon
+    Public Property FolderCutIcon As Icon
+    Public Property FolderInvalidIcon As Icon
+    Public Property FolderInvalidCutIcon As Icon
+    Public Property PageIcon As Icon
+    Public Property PageCutIcon As Icon
+    Public Property PagePDFIcon As Icon
+    Public Property TrainedDocumentIcon As Icon
+    Public Property TrainedDocumentCutIcon As Icon
+    Public Property TrainedDocumentInvalidIcon As Icon
+    Public Property TrainedDocumentInvalidCutIcon As Icon
+
+    ''' <summary>The nodes in the order the tree lists them (the row index of SetCellText and GetIndexOfObject).</summary>
+    Private Function ListedNodes() As List(Of TreeNode)
+        Dim nodes As New List(Of TreeNode)
+        AddListed(m_Tree.Nodes, nodes)
+        Return nodes
+    End Function
+
+    Private Shared Sub AddListed(ByVal nodes As TreeNodeCollection, ByVal list As List(Of TreeNode))
+        For Each node As TreeNode In nodes
+            list.Add(node)
+            AddListed(node.Nodes, list)
+        Next
+    End Sub
+
+    Public Function GetTreeListCount() As Integer
+        Return ListedNodes().Count
+    End Function
+
+    ''' <summary>The row of a folder or document (-1 where the tree does not list it).</summary>
+    Public Function GetIndexOfObject(ByVal oObject As Object, ByVal bSearchAll As Boolean) As Integer
+        Return ListedNodes().FindIndex(Function(n) n.Tag Is oObject)
+    End Function
+
+    Private ReadOnly m_CellTexts As New Dictionary(Of TreeNode, Dictionary(Of Integer, String))
+
+    ''' <summary>Sets the text of a column of a row; the node shows the texts of its columns.</summary>
+    Public Sub SetCellText(ByVal nIndex As Integer, ByVal nColumn As Integer, ByVal sText As String)
+        Dim nodes As List(Of TreeNode) = ListedNodes()
+        If nIndex < 0 OrElse nIndex >= nodes.Count Then Exit Sub
+        Dim node As TreeNode = nodes(nIndex)
+        Dim columns As Dictionary(Of Integer, String) = Nothing
+        If Not m_CellTexts.TryGetValue(node, columns) Then
+            columns = New Dictionary(Of Integer, String) From {{0, node.Text}}
+            m_CellTexts(node) = columns
+        End If
+        columns(nColumn) = If(sText, "")
+        node.Text = String.Join("  ", columns.OrderBy(Function(c) c.Key).Select(Function(c) c.Value.Trim()).Where(Function(t) t <> ""))
+    End Sub
+
+    ''' <summary>The picture of a column of a row; kept (the tree shows texts).</summary>
+    Public Sub SetCellPictureIDispatch(ByVal nIndex As Integer, ByVal nColumn As Integer, ByVal oPicture As Object)
+    End Sub
+
+    ''' <summary>The kind of the selected object.</summary>
+    Public Function GetObjectType() As Galtarix.Mailroom.Common.BatchEditing.ObjectType
+        Dim eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType
+        GetSelectedObject(eObjectType, 0, 0)
+        Return eObjectType
+    End Function
+
+    ''' <summary>The selected object of a place in the selection (only place 0: one object is selected at a time).</summary>
+    Public Sub GetSelectedObject(ByRef eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType, ByRef nGlobalIndex As Integer, ByRef nPageIndex As Integer, ByVal nSelectionIndex As Integer)
+        If nSelectionIndex = 0 Then
+            GetSelectedObject(eObjectType, nGlobalIndex, nPageIndex)
+        Else
+            eObjectType = Galtarix.Mailroom.Common.BatchEditing.ObjectType.None
+            nGlobalIndex = -1
+            nPageIndex = -1
+        End If
+    End Sub
+
+    Public Function GetSelectionCount() As Integer
+        Return If(m_Tree.SelectedNode Is Nothing, 0, 1)
+    End Function
+
+    Public Function GetSelectedDocumentCount() As Integer
+        Return If(IsDocumentSelected, 1, 0)
+    End Function
+
+    Public Function GetSelectedFolderCount() As Integer
+        Return If(IsFolderSelected Or IsBatchSelected, 1, 0)
+    End Function
+
+    Public ReadOnly Property IsBatchMultiSelected() As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
+    Public ReadOnly Property IsMultiplePageSelected() As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
+    Public ReadOnly Property AreDocumentsSelected() As Boolean
+        Get
+            Return IsDocumentSelected
+        End Get
+    End Property
+
+    Public ReadOnly Property ArePagesSelected() As Boolean
+        Get
+            Return IsPageSelected
+        End Get
+    End Property
+
+    ''' <summary>The identifiers (global index; the batch "-1") of the selected objects of a kind.</summary>
+    Public Function GetSelected(ByVal eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType) As List(Of String)
+        Dim ids As New List(Of String)
+        Dim eSelected As Galtarix.Mailroom.Common.BatchEditing.ObjectType
+        Dim nGlobalIndex, nPageIndex As Integer
+        GetSelectedObject(eSelected, nGlobalIndex, nPageIndex)
+        If eSelected = Galtarix.Mailroom.Common.BatchEditing.ObjectType.Batch AndAlso eObjectType = Galtarix.Mailroom.Common.BatchEditing.ObjectType.Folder Then
+            ids.Add("-1")
+        ElseIf eSelected = eObjectType AndAlso eSelected <> Galtarix.Mailroom.Common.BatchEditing.ObjectType.None Then
+            ids.Add(nGlobalIndex.ToString())
+        End If
+        Return ids
+    End Function
+
+    Public Function GetXDocInfoByIdentifier(ByVal sIdentifier As String) As CscXDocInfo
+        Dim nIndex As Integer
+        If m_oXRootFolder Is Nothing OrElse Not Integer.TryParse(sIdentifier, nIndex) Then Return Nothing
+        If nIndex < 0 OrElse nIndex >= m_oXRootFolder.GetTotalDocumentCount() Then Return Nothing
+        Return m_oXRootFolder.GetDocInfoByGlobalIndex(nIndex)
+    End Function
+
+    Public Function GetXDocInfosByIdentifiers(ByVal identifiers As List(Of String)) As List(Of CscXDocInfo)
+        Return identifiers.Select(Function(id) GetXDocInfoByIdentifier(id)).Where(Function(d) d IsNot Nothing).ToList()
+    End Function
+
+    ''' <summary>The folder of an identifier ("-1": the root folder).</summary>
+    Public Function GetXFolderByIdentifier(ByVal sIdentifier As String) As CscXFolder
+        If sIdentifier = "-1" Then Return m_oXRootFolder
+        Dim node As TreeNode = FindNode(m_Tree.Nodes, Function(n) TypeOf n.Tag Is CscXFolder AndAlso DirectCast(n.Tag, CscXFolder).GlobalIndex.ToString() = sIdentifier)
+        Return If(node Is Nothing, Nothing, DirectCast(node.Tag, CscXFolder))
+    End Function
+
+    ''' <summary>Selects an object: the batch, a folder or document of a global index, or a page of a document.</summary>
+    Public Sub SelectObject(ByVal eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType, ByVal nGlobalIndex As Integer, ByVal nPageIndex As Integer)
+        Select Case eObjectType
+            Case Galtarix.Mailroom.Common.BatchEditing.ObjectType.Batch
+                SelectAll()
+            Case Galtarix.Mailroom.Common.BatchEditing.ObjectType.Folder
+                GotoFolder(nGlobalIndex)
+            Case Galtarix.Mailroom.Common.BatchEditing.ObjectType.Document
+                GotoDocument(nGlobalIndex)
+            Case Galtarix.Mailroom.Common.BatchEditing.ObjectType.Page
+                GotoDocument(nGlobalIndex)
+                GotoPage(nPageIndex)
+        End Select
+    End Sub
+
+    ''' <summary>Selects the batch node (the tree selects one node at a time).</summary>
+    Public Sub SelectAll()
+        If m_Tree.Nodes.Count > 0 Then m_Tree.SelectedNode = m_Tree.Nodes(0)
+    End Sub
+
+    Public Sub GotoDocumentInTree(ByVal eOption As GotoOptions)
+        GotoDocument(eOption)
+    End Sub
+
+    ''' <summary>Shows the batch again as it now stands.</summary>
+    Public Sub RefreshBatch()
+        If m_oXRootFolder IsNot Nothing Then InitBatch(m_oXRootFolder, m_oProject)
+    End Sub
+
+    ''' <summary>Shows the folders' names again.</summary>
+    Public Sub UpdateFolderNaming()
+        RefreshBatch()
+    End Sub
+
+    ' The batch editing of the maker's tree (create, cut, copy, paste, split, merge, delete, rotate, add files, rename)
+    ' is not offered by this tree: none of it can be done, and the commands leave the batch as it is.
+    Public ReadOnly Property CanAddDocument As Boolean = False
+    Public ReadOnly Property CanAddPage As Boolean = False
+    Public ReadOnly Property CanCreateDocument As Boolean = False
+    Public ReadOnly Property CanCreateFolder As Boolean = False
+    Public ReadOnly Property CanCut As Boolean = False
+    Public ReadOnly Property CanCopy As Boolean = False
+    Public ReadOnly Property CanPaste As Boolean = False
+    Public ReadOnly Property CanDelete As Boolean = False
+    Public ReadOnly Property CanSplitDocument As Boolean = False
+    Public ReadOnly Property CanSplitFolder As Boolean = False
+    Public ReadOnly Property CanMergeDocument As Boolean = False
+    Public ReadOnly Property CanMergeFolder As Boolean = False
+
+    Public Sub AddDocument(ByVal filenames As List(Of String))
+    End Sub
+
+    Public Sub AddPage(ByVal sFilename As String)
+    End Sub
+
+    Public Sub CreateDocument()
+    End Sub
+
+    Public Sub CreateFolder()
+    End Sub
+
+    Public Sub Cut()
+    End Sub
+
+    Public Sub Copy()
+    End Sub
+
+    Public Sub Paste()
+    End Sub
+
+    Public Sub Delete()
+    End Sub
+
+    Public Sub Split()
+    End Sub
+
+    Public Sub Merge()
+    End Sub
+
+    Public Sub Rotate(ByVal eRotation As CscXDocRotationTypeEnum)
+    End Sub
+
+    Public Sub RenameFolder()
+    End Sub
+#End Region
 
 End Class

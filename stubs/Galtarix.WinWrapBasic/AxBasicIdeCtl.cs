@@ -209,6 +209,20 @@ namespace Galtarix.WinWrapBasic
 
 
         public void Save() => host.Save();
+
+        /// <summary>Whether a macro runs (the host's Run).</summary>
+        public bool Run
+        {
+            get { return host.Run; }
+            set { host.Run = value; }
+        }
+
+        /// <summary>Whether the running macro is paused (the host's Pause).</summary>
+        public bool Pause
+        {
+            get { return host.Pause; }
+            set { host.Pause = value; }
+        }
     }
 
     public class _DBasicIdeCtlEvents_MacroBeginEvent : EventArgs

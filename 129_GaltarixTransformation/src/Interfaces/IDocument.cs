@@ -49,6 +49,9 @@ namespace Galtarix.Transformation.Interfaces
         /// <summary>True where the document's file is encrypted (a document of a protected project).</summary>
         bool IsProtectedDocument { get; }
 
+        /// <summary>True once the document has been taken out of its set.</summary>
+        bool IsDeleted { get; }
+
         /// <summary>Takes the page count and description that the set keeps of the document from its XDoc again.</summary>
         void UpdateMetaData(CscXDocument xDocument);
 

@@ -118,5 +118,14 @@ namespace Infragistics.Win
 
         /// <summary>Kept as set.</summary>
         public string TextVAlignAsString { get; set; }
+
+        /// <summary>A background image and how it fills the part; kept as set.</summary>
+        public System.Drawing.Image ImageBackground { get; set; }
+
+        public ImageBackgroundStyle ImageBackgroundStyle { get; set; }
+
+        public HAlign TextHAlign { get; set; }
+
+        public VAlign TextVAlign { get; set; }
     }
 }

@@ -7,6 +7,7 @@ namespace Infragistics.Win
     {
         None = 0,
         AfterDrawElement = 1,
-        BeforeDrawBackColor = 2
+        BeforeDrawBackColor = 2,
+        BeforeDrawBorders = 4
     }
 }

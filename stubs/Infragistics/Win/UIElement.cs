@@ -42,7 +42,30 @@ namespace Infragistics.Win
             return null;
         }
 
-        public Rectangle Rect { get; }
+        public Rectangle Rect { get; set; }
+
+        /// <summary>The rectangle less a border of one pixel on each side.</summary>
+        public Rectangle RectInsideBorders
+        {
+            get { return Rectangle.Inflate(Rect, -1, -1); }
+        }
+
+        /// <summary>This part or the first part above it of the given type, or Nothing.</summary>
+        public UIElement GetAncestor(Type type)
+        {
+            for (UIElement element = this; element != null; element = element.Parent)
+            {
+                if (type.IsInstanceOfType(element)) return element;
+            }
+
+            return null;
+        }
+
+        /// <summary>The part at a point whose size the user may change (a column border); here the part at the point.</summary>
+        public UIElement AdjustableElementFromPoint(Point point)
+        {
+            return HitTest?.Invoke(point);
+        }
 
         /// <summary>The parts made inside this one.</summary>
         public List<UIElement> ChildElements

@@ -12,6 +12,10 @@ namespace Infragistics.Win
         Dashed,
         Rounded1,
         Dotted4,
-        Etched
+        Etched,
+        Rounded3,
+        Rounded4,
+        Inset,
+        InsetSoft
     }
 }

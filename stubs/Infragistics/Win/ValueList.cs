@@ -133,5 +133,17 @@ namespace Infragistics.Win
 
             Changed?.Invoke(this, EventArgs.Empty);
         }
+
+        /// <summary>Kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
+
+        /// <summary>A new list with copies of the items (same values and texts) and the same sort style.</summary>
+        public ValueList Clone()
+        {
+            var copy = new ValueList(Key) { DisplayStyle = DisplayStyle };
+            foreach (ValueListItem item in ValueListItems) copy.ValueListItems.Add(item.DataValue, item.DisplayText);
+            copy.SortStyle = SortStyle;
+            return copy;
+        }
     }
 }

@@ -117,5 +117,10 @@ namespace Infragistics.Win
 
             return -1;
         }
+
+        public void RemoveAt(int index)
+        {
+            Remove(items[index]);
+        }
     }
 }

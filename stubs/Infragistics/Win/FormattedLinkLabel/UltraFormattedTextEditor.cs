@@ -80,6 +80,9 @@ namespace Infragistics.Win.FormattedLinkLabel
             if (!Text.Equals(Decode(Markup.Replace(value, m => m.Groups["text"].Success ? m.Value : string.Empty)))) value = Text.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;");
             base.OnTextChanged(e);
         }
+
+        /// <summary>Kept as set.</summary>
+        public UltraWinScrollBar.ScrollBarDisplayStyle ScrollBarDisplayStyle { get; set; }
     }
 
     /// <summary>The caret and selection of a formatted text editor.</summary>

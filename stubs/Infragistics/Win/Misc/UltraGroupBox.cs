@@ -35,5 +35,8 @@ namespace Infragistics.Win.Misc
         public Appearance HeaderAppearance { get; set; } = new Appearance();
 
         public Appearance ContentAreaAppearance { get; set; } = new Appearance();
+
+        /// <summary>The space between the border and the content; kept as set.</summary>
+        public GroupBoxContentPadding ContentPadding { get; } = new GroupBoxContentPadding();
     }
 }

@@ -217,5 +217,8 @@ namespace Infragistics.Win.UltraWinEditors
 
         /// <summary>Kept as set: whether the editor may be left without a value.</summary>
         public bool Nullable { get; set; } = true;
+
+        /// <summary>Kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
     }
 }

@@ -6,10 +6,10 @@ namespace Infragistics.Win.UltraWinExplorerBar
     {
         public CancelableItemExitingEditModeEventArgs(UltraExplorerBarItem item, string editText) : base(item)
         {
-            EditText = editText;
+            EditedText = editText;
         }
 
-        public string EditText { get; set; }
+        public string EditedText { get; set; }
     }
 
     public delegate void CancelableItemExitingEditModeEventHandler(object sender, CancelableItemExitingEditModeEventArgs e);

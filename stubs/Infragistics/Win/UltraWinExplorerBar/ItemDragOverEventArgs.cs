@@ -13,7 +13,9 @@ namespace Infragistics.Win.UltraWinExplorerBar
 
         public UltraExplorerBarItem Item { get; }
 
-        public bool DragAllowed { get; set; } = true;
+        public bool AllowDrop { get; set; } = true;
+
+        public System.Windows.Forms.Cursor DragCursor { get; set; }
     }
 
     public delegate void ItemDragOverEventHandler(object sender, ItemDragOverEventArgs e);

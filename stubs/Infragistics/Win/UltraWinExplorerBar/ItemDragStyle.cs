@@ -4,6 +4,7 @@ namespace Infragistics.Win.UltraWinExplorerBar
     public enum ItemDragStyle
     {
         Default,
+        None,
         Disabled,
         WithinGroup,
         WithinAndAcrossGroups

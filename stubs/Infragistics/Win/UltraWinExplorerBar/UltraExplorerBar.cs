@@ -84,7 +84,8 @@ namespace Infragistics.Win.UltraWinExplorerBar
             ShowItems();
             foreach (UltraExplorerBarGroup group in Groups)
             {
-                var button = new Button { Text = group.Text, AutoSize = true, FlatStyle = FlatStyle.Flat };
+                if (!group.Visible) continue;
+                var button = new Button { Text = group.Text, AutoSize = true, FlatStyle = FlatStyle.Flat, Tag = group, Enabled = group.Enabled };
                 button.FlatAppearance.BorderSize = group == selectedGroup ? 2 : 0;
                 var shown = group;
                 button.Click += (sender, e) => SelectedGroup = shown;
@@ -113,7 +114,8 @@ namespace Infragistics.Win.UltraWinExplorerBar
                     continue;
                 }
 
-                var link = new LinkLabel { Text = item.Text, AutoSize = true };
+                var link = new LinkLabel { Text = item.Text, AutoSize = true, Tag = item, Enabled = item.Settings.Enabled != DefaultableBoolean.False };
+                if (item.Checked) link.Font = new Font(link.Font, FontStyle.Bold);
                 var clicked = item;
                 link.LinkClicked += (sender, e) => ItemClick?.Invoke(this, new ItemEventArgs(clicked));
                 itemsPage.Controls.Add(link);
@@ -129,6 +131,51 @@ namespace Infragistics.Win.UltraWinExplorerBar
         void ISupportInitialize.EndInit()
         {
             ShowGroups();
+        }
+
+        /// <summary>The shown group (the same as SelectedGroup).</summary>
+        public UltraExplorerBarGroup ActiveGroup
+        {
+            get { return SelectedGroup; }
+            set { SelectedGroup = value; }
+        }
+
+        /// <summary>The checked item of the bar (items are checked one at a time), or Nothing.</summary>
+        public UltraExplorerBarItem CheckedItem
+        {
+            get
+            {
+                foreach (UltraExplorerBarGroup group in Groups)
+                {
+                    foreach (UltraExplorerBarItem item in group.Items)
+                    {
+                        if (item.Checked) return item;
+                    }
+                }
+
+                return null;
+            }
+        }
+
+        /// <summary>The group whose button is at a point of the bar, or Nothing.</summary>
+        public UltraExplorerBarGroup GroupFromPoint(int x, int y)
+        {
+            Control button = header.GetChildAtPoint(header.PointToClient(PointToScreen(new Point(x, y))));
+            return button == null ? null : button.Tag as UltraExplorerBarGroup;
+        }
+
+        /// <summary>The item whose link is at a point of the bar, or Nothing.</summary>
+        public UltraExplorerBarItem ItemFromPoint(int x, int y)
+        {
+            if (!itemsPage.Visible) return null;
+            Control link = itemsPage.GetChildAtPoint(itemsPage.PointToClient(PointToScreen(new Point(x, y))));
+            return link == null ? null : link.Tag as UltraExplorerBarItem;
+        }
+
+        internal void OnItemCheckStateChanged(UltraExplorerBarItem item)
+        {
+            ShowGroups();
+            ItemCheckStateChanged?.Invoke(this, new ItemEventArgs(item));
         }
     }
 }

@@ -34,5 +34,35 @@ namespace Infragistics.Win.UltraWinExplorerBar
         public UltraExplorerBarGroupSettings Settings { get; } = new UltraExplorerBarGroupSettings();
 
         public string ForceApplyResources { get; set; }
+
+        private bool visible = true;
+        private bool enabled = true;
+
+        /// <summary>A hidden group shows no button.</summary>
+        public bool Visible
+        {
+            get { return visible; }
+            set { visible = value; Bar?.ShowGroups(); }
+        }
+
+        /// <summary>A disabled group's button cannot be clicked.</summary>
+        public bool Enabled
+        {
+            get { return enabled; }
+            set { enabled = value; Bar?.ShowGroups(); }
+        }
+
+        /// <summary>The group's place in the bar; -1 outside a bar.</summary>
+        public int Index
+        {
+            get { return Bar == null ? -1 : Bar.Groups.IndexOf(this); }
+        }
+
+        /// <summary>Whether the group is the shown one.</summary>
+        public bool Selected
+        {
+            get { return Bar != null && ReferenceEquals(Bar.SelectedGroup, this); }
+            set { if (value && Bar != null) Bar.SelectedGroup = this; }
+        }
     }
 }

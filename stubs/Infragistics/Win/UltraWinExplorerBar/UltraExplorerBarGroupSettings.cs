@@ -17,5 +17,10 @@ namespace Infragistics.Win.UltraWinExplorerBar
         public ExplorerBarAppearances AppearancesLarge { get; } = new ExplorerBarAppearances();
 
         public ExplorerBarAppearances AppearancesSmall { get; } = new ExplorerBarAppearances();
+
+        /// <summary>Kept as set: this bar does not drag.</summary>
+        public DefaultableBoolean AllowDrag { get; set; }
+
+        public DefaultableBoolean AllowItemDrop { get; set; }
     }
 }

@@ -51,5 +51,10 @@ namespace Infragistics.Win.UltraWinExplorerBar
         {
             return GetEnumerator();
         }
+
+        public int IndexOf(UltraExplorerBarGroup group)
+        {
+            return groups.IndexOf(group);
+        }
     }
 }

@@ -16,7 +16,7 @@ namespace Infragistics.Win.UltraWinExplorerBar
             Key = key;
         }
 
-        internal UltraExplorerBarGroup Group { get; set; }
+        public UltraExplorerBarGroup Group { get; internal set; }
 
         public string Key { get; set; }
 
@@ -37,5 +37,35 @@ namespace Infragistics.Win.UltraWinExplorerBar
         public object Tag { get; set; }
 
         public UltraExplorerBarItemSettings Settings { get; } = new UltraExplorerBarItemSettings();
+
+        private bool isChecked;
+
+        /// <summary>Checking an item unchecks the others of the bar and raises its ItemCheckStateChanged.</summary>
+        public bool Checked
+        {
+            get { return isChecked; }
+            set
+            {
+                if (isChecked == value) return;
+                if (value && Group?.Bar != null)
+                {
+                    UltraExplorerBarItem other = Group.Bar.CheckedItem;
+                    if (other != null) other.isChecked = false;
+                }
+                isChecked = value;
+                Group?.Bar?.OnItemCheckStateChanged(this);
+            }
+        }
+
+        /// <summary>The settings in force for the item (its own).</summary>
+        public UltraExplorerBarItemSettings SettingsResolved
+        {
+            get { return Settings; }
+        }
+
+        /// <summary>Starts editing the caption; this bar edits no captions, so the item keeps its text.</summary>
+        public void Rename()
+        {
+        }
     }
 }

@@ -18,5 +18,19 @@ namespace Infragistics.Win.UltraWinExplorerBar
         public ItemDragStyle AllowDragMove { get; set; }
 
         public int Indent { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public DefaultableBoolean AllowEdit { get; set; }
+
+        public DefaultableBoolean HotTracking { get; set; }
+
+        /// <summary>A disabled item shows as text, not as a link.</summary>
+        public DefaultableBoolean Enabled { get; set; }
+
+        /// <summary>The editor of the item caption; this bar edits none.</summary>
+        public EmbeddableEditorBase Editor()
+        {
+            return null;
+        }
     }
 }

@@ -51,5 +51,25 @@ namespace Infragistics.Win.UltraWinExplorerBar
         {
             return GetEnumerator();
         }
+
+        /// <summary>Adds an item with a key and caption and gives it.</summary>
+        public UltraExplorerBarItem Add(string key, string text)
+        {
+            var item = new UltraExplorerBarItem(key) { Text = text };
+            AddRange(new[] { item });
+            return item;
+        }
+
+        public void Remove(UltraExplorerBarItem item)
+        {
+            items.Remove(item);
+            group.Bar?.ShowGroups();
+        }
+
+        public void Clear()
+        {
+            items.Clear();
+            group.Bar?.ShowGroups();
+        }
     }
 }

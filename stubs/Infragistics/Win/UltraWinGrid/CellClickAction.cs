@@ -7,6 +7,8 @@ namespace Infragistics.Win.UltraWinGrid
         Default,
         Edit,
         RowSelect,
-        EditAndSelectText
+        EditAndSelectText,
+        CellSelect,
+        ActivateOnly
     }
 }

@@ -39,5 +39,10 @@ namespace Infragistics.Win.UltraWinGrid
             get { return visiblePosition; }
             set { visiblePosition = value; column.OnChanged(true); }
         }
+
+        /// <summary>Kept as set: the header is never disabled or fixed here.</summary>
+        public bool Enabled { get; set; } = true;
+
+        public bool Fixed { get; set; }
     }
 }

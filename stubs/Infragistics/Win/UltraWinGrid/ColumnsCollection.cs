@@ -101,5 +101,10 @@ namespace Infragistics.Win.UltraWinGrid
         {
             return GetEnumerator();
         }
+
+        public bool Exists(string key)
+        {
+            return this[key] != null;
+        }
     }
 }

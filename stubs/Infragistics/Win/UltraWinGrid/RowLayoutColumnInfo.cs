@@ -8,5 +8,6 @@ namespace Infragistics.Win.UltraWinGrid
         public int SpanX { get; set; }
         public int SpanY { get; set; }
         public System.Drawing.Size PreferredCellSize { get; set; }
+        public System.Drawing.Size PreferredLabelSize { get; set; }
     }
 }

@@ -86,9 +86,14 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
-        public IEnumerator<UltraGridRow> GetEnumerator()
+        public RowEnumerator GetEnumerator()
         {
-            return rows.GetEnumerator();
+            return new RowEnumerator(rows);
+        }
+
+        IEnumerator<UltraGridRow> IEnumerable<UltraGridRow>.GetEnumerator()
+        {
+            return GetEnumerator();
         }
 
         IEnumerator IEnumerable.GetEnumerator()

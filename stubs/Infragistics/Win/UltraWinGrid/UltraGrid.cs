@@ -1051,5 +1051,10 @@ namespace Infragistics.Win.UltraWinGrid
         }
         /// <summary>The keys that perform grid actions.</summary>
         public GridKeyActionMappings KeyActionMappings { get; } = new GridKeyActionMappings();
+
+        /// <summary>Kept as set: this grid draws no parts of its own for the filters to change.</summary>
+        public IUIElementCreationFilter CreationFilter { get; set; }
+
+        public IUIElementDrawFilter DrawFilter { get; set; }
     }
 }

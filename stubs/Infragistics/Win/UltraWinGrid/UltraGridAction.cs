@@ -7,6 +7,10 @@ namespace Infragistics.Win.UltraWinGrid
         ExitEditMode,
         EnterEditMode,
         NextCellByTab,
-        NextRowCellByTab
+        NextRowCellByTab,
+        FirstCellInRow,
+        LastCellInRow,
+        LastColumn,
+        FirstRowInGrid
     }
 }

@@ -23,7 +23,13 @@ namespace Infragistics.Win.UltraWinGrid
 
         public string AddButtonToolTipText { get; set; }
 
-        internal UltraGridLayout Layout { get; set; }
+        public UltraGridLayout Layout { get; internal set; }
+
+        /// <summary>The columns that show a sort order, in column order.</summary>
+        public SortedColumnsCollection SortedColumns
+        {
+            get { return new SortedColumnsCollection(this); }
+        }
 
         /// <summary>The band's filters: rows whose cells do not meet them are not shown.</summary>
         public ColumnFiltersCollection ColumnFilters { get; } = new ColumnFiltersCollection();

@@ -202,5 +202,8 @@ namespace Infragistics.Win.UltraWinGrid
         }
         /// <summary>The value the cell had before the edit in progress (its value, when none is).</summary>
         public object OriginalValue => Value;
+
+        /// <summary>Whether the cell is selected (kept as set; the grid selects rows).</summary>
+        public bool Selected { get; set; }
     }
 }

@@ -153,5 +153,22 @@ namespace Infragistics.Win.UltraWinGrid
 
         /// <summary>Kept as set.</summary>
         public RowLayoutColumnInfo RowLayoutColumnInfo { get; } = new RowLayoutColumnInfo();
+
+        /// <summary>Kept as set: this grid does not sort its rows.</summary>
+        public System.Collections.IComparer SortComparer { get; set; }
+
+        public SortComparisonType SortComparisonType { get; set; }
+
+        public CellDisplayStyle CellDisplayStyle { get; set; }
+
+        public DefaultableBoolean CellMultiLine { get; set; }
+
+        public char PromptChar { get; set; } = '_';
+
+        /// <summary>The editor of the column's cells; its value is that of the active cell of the column.</summary>
+        public EmbeddableEditorBase Editor
+        {
+            get { return new EmbeddableEditorBase(this); }
+        }
     }
 }

@@ -60,5 +60,10 @@ namespace Infragistics.Win.UltraWinGrid
         public GroupByBox GroupByBox { get; } = new GroupByBox();
         /// <summary>The grid's drawn element: a hit test gives the part at a point, with the row and cell there.</summary>
         public UltraGridUIElement UIElement => new UltraGridUIElement(Grid);
+
+        /// <summary>Kept as set.</summary>
+        public bool UseFixedHeaders { get; set; }
+
+        public Scrollbars Scrollbars { get; set; }
     }
 }

@@ -103,5 +103,24 @@ namespace Infragistics.Win.UltraWinGrid
         public Appearance ActiveRowAppearance { get; set; } = new Appearance();
 
         public RowSizingArea RowSizingArea { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public FixedHeaderIndicator FixedHeaderIndicator { get; set; }
+
+        public TipStyle TipStyleCell { get; set; }
+
+        public TipStyle TipStyleHeader { get; set; }
+
+        public RowSelectorHeaderStyle RowSelectorHeaderStyle { get; set; }
+
+        public UIElementButtonStyle ButtonStyle { get; set; }
+
+        public Appearance CellAppearance { get; set; } = new Appearance();
+
+        public Appearance FixedHeaderAppearance { get; set; } = new Appearance();
+
+        public Appearance FixedCellAppearance { get; set; } = new Appearance();
+
+        public Appearance RowSelectorHeaderAppearance { get; set; } = new Appearance();
     }
 }

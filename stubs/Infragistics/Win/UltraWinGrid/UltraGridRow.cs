@@ -85,5 +85,15 @@ namespace Infragistics.Win.UltraWinGrid
 
         /// <summary>A hidden row is not shown.</summary>
         public bool Hidden { get; set; }
+
+        /// <summary>Whether the row is the active one; setting it activates the row.</summary>
+        public bool Activated
+        {
+            get { return ReferenceEquals(Grid.ActiveRow, this); }
+            set { if (value) Activate(); }
+        }
+
+        /// <summary>The row's look; kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
     }
 }

@@ -6,16 +6,25 @@ namespace Infragistics.Win.UltraWinGrid
 {
     public class UltraGridUIElement : UIElement
     {
+        private readonly UltraGrid grid;
+
         internal UltraGridUIElement(UltraGrid grid) : base(null, new Rectangle(Point.Empty, grid.Size))
         {
+            this.grid = grid;
             HitTest = point =>
             {
                 UltraGridRow row = grid.RowAt(point);
                 if (row == null) return null;
-                var rowElement = new UIElement(this, Rect) { Context = row };
+                var rowElement = new RowUIElement(this, Rect) { Context = row };
                 UltraGridCell cell = grid.CellAt(point);
-                return cell == null ? rowElement : new UIElement(rowElement, Rect) { Context = cell };
+                return cell == null ? (UIElement)rowElement : new CellUIElement(rowElement, Rect) { Context = cell };
             };
+        }
+
+        /// <summary>The part under the mouse pointer.</summary>
+        public UIElement LastElementEntered
+        {
+            get { return ElementFromPoint(grid.PointToClient(System.Windows.Forms.Control.MousePosition)); }
         }
     }
 }

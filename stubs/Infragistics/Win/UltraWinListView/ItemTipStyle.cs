@@ -6,6 +6,7 @@ namespace Infragistics.Win.UltraWinListView
         Default,
         None,
         Show,
-        DisplayDescriptionComplete
+        DisplayDescriptionComplete,
+        PartialTextAndImage
     }
 }

@@ -16,7 +16,11 @@ namespace Infragistics.Win.UltraWinTabControl
         /// <summary>A tab as the designer makes it, saying whether it may be closed (it is not closed here).</summary>
         public UltraTab(bool allowClosing)
         {
+            AllowClosing = allowClosing ? DefaultableBoolean.True : DefaultableBoolean.Default;
         }
+
+        /// <summary>Kept as set: tabs are not closed here.</summary>
+        public DefaultableBoolean AllowClosing { get; set; }
 
         public string Key { get; set; }
 

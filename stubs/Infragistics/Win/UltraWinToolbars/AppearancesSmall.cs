@@ -8,5 +8,7 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>Kept as set: the appearance on a menu.</summary>
         public Appearance AppearanceOnMenu { get; set; } = new Appearance();
+
+        public Appearance AppearanceOnToolbar { get; set; } = new Appearance();
     }
 }

@@ -32,5 +32,17 @@ namespace Infragistics.Win.UltraWinToolbars
         {
             get { return selectedIndex < 0 ? null : ValueList.ValueListItems[selectedIndex].DataValue; }
         }
+
+        /// <summary>The chosen entry (Nothing when none is chosen).</summary>
+        public ValueListItem SelectedItem
+        {
+            get { return selectedIndex < 0 ? null : ValueList.ValueListItems[selectedIndex]; }
+            set { SelectedIndex = value == null ? -1 : ValueList.ValueListItems.IndexOf(value); }
+        }
+
+        /// <summary>Kept as set.</summary>
+        public Appearance EditAppearance { get; set; } = new Appearance();
+
+        public VerticalDisplayStyle VerticalDisplayStyle { get; set; }
     }
 }

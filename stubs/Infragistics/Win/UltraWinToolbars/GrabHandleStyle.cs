@@ -11,6 +11,7 @@ namespace Infragistics.Win.UltraWinToolbars
         Standard,
         Office2007,
         Hidden,
-        Edge
+        Edge,
+        NoGlyph
     }
 }

@@ -15,5 +15,8 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>Kept as set: the width of this instance (combo box tools).</summary>
         public int Width { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public ToolDisplayStyle DisplayStyle { get; set; }
     }
 }

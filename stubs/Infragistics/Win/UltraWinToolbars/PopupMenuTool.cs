@@ -68,5 +68,8 @@ namespace Infragistics.Win.UltraWinToolbars
             menu.Dispose();
             menu = null;
         }
+
+        /// <summary>The checked state of a menu that shows one of its state buttons; kept as set.</summary>
+        public bool Checked { get; set; }
     }
 }

@@ -59,5 +59,18 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>Kept as set: the category the customize dialog lists the tool under.</summary>
         public string Category { get; set; } = string.Empty;
+
+        /// <summary>Kept as set.</summary>
+        public bool ShowInCustomizer { get; set; } = true;
+
+        public string CustomizerCaption { get; set; } = string.Empty;
+
+        public string CustomizerDescription { get; set; } = string.Empty;
+
+        public int Width { get; set; }
+
+        public int MinWidth { get; set; }
+
+        public int MaxWidth { get; set; }
     }
 }

@@ -30,5 +30,12 @@ namespace Infragistics.Win.UltraWinToolbars
         public int ToolSpacing { get; set; }
 
         public ToolOrientation ToolOrientation { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
+
+        public Appearance HotTrackAppearance { get; set; } = new Appearance();
+
+        public Appearance IconAreaAppearance { get; set; } = new Appearance();
     }
 }

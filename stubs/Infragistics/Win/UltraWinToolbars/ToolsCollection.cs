@@ -90,5 +90,10 @@ namespace Infragistics.Win.UltraWinToolbars
         {
             return GetEnumerator();
         }
+
+        public void Remove(ToolBase tool)
+        {
+            tools.Remove(tool);
+        }
     }
 }

@@ -236,5 +236,36 @@ namespace Infragistics.Win.UltraWinToolbars
         {
             ToolValueChanged?.Invoke(this, new ToolEventArgs(tool));
         }
+
+        /// <summary>Kept as set: the toolbars show small images.</summary>
+        public ImageList ImageListLarge { get; set; }
+
+        /// <summary>The toolbars show their tools as they are; there are no merged toolbars to refresh.</summary>
+        public void RefreshMerge()
+        {
+        }
+
+        /// <summary>Writes the toolbars and the keys of their tools (the layout that the manager keeps) as XML.</summary>
+        public void SaveAsXml(System.IO.Stream stream, bool saveUserCustomizations)
+        {
+            var settings = new System.Xml.XmlWriterSettings { Indent = true, CloseOutput = false };
+            using (var writer = System.Xml.XmlWriter.Create(stream, settings))
+            {
+                writer.WriteStartElement("Toolbars");
+                foreach (UltraToolbar toolbar in Toolbars)
+                {
+                    writer.WriteStartElement("Toolbar");
+                    writer.WriteAttributeString("Key", toolbar.Key);
+                    foreach (ToolBase tool in toolbar.Tools)
+                    {
+                        writer.WriteStartElement("Tool");
+                        writer.WriteAttributeString("Key", tool.Key);
+                        writer.WriteEndElement();
+                    }
+                    writer.WriteEndElement();
+                }
+                writer.WriteEndElement();
+            }
+        }
     }
 }

@@ -30,5 +30,10 @@ namespace Infragistics.Win.UltraWinTree
         public int NodeSpacingAfter { get; set; }
 
         public NodeStyle NodeStyle { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public DefaultableBoolean Multiline { get; set; }
+
+        public int MaxLabelWidth { get; set; }
     }
 }

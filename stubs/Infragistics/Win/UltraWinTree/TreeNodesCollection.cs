@@ -7,11 +7,42 @@ namespace Infragistics.Win.UltraWinTree
     public class TreeNodesCollection : IEnumerable<UltraTreeNode>
     {
         private readonly List<UltraTreeNode> nodes = new List<UltraTreeNode>();
-        private readonly UltraTree tree;
+        private UltraTree tree;
+        private readonly UltraTreeNode parent;
 
-        internal TreeNodesCollection(UltraTree tree)
+        internal TreeNodesCollection(UltraTree tree) : this(tree, null)
+        {
+        }
+
+        /// <summary>The child nodes of a node (parent Nothing for the tree's own nodes).</summary>
+        internal TreeNodesCollection(UltraTree tree, UltraTreeNode parent)
         {
             this.tree = tree;
+            this.parent = parent;
+        }
+
+        internal void Join(UltraTree owner)
+        {
+            tree = owner;
+            foreach (UltraTreeNode node in nodes) node.Join(owner);
+        }
+
+        /// <summary>Adds a node with a key and a text at the end and gives it.</summary>
+        public UltraTreeNode Add(string key, string text)
+        {
+            var node = new UltraTreeNode(key, text);
+            AddRange(new[] { node });
+            return node;
+        }
+
+        public void AddRange(UltraTreeNode[] newNodes)
+        {
+            foreach (UltraTreeNode node in newNodes)
+            {
+                node.Join(tree);
+                nodes.Add(node);
+            }
+            tree?.Show();
         }
 
         public int Count
@@ -29,21 +60,21 @@ namespace Infragistics.Win.UltraWinTree
         {
             var node = new UltraTreeNode(tree);
             nodes.Add(node);
-            tree.Show();
+            tree?.Show();
             return node;
         }
 
         public void Clear()
         {
             nodes.Clear();
-            tree.SelectedNodes.Clear();
-            tree.Show();
+            tree?.SelectedNodes.Clear();
+            tree?.Show();
         }
 
         internal void Remove(UltraTreeNode node)
         {
             nodes.Remove(node);
-            tree.Show();
+            tree?.Show();
         }
 
         internal int IndexOf(UltraTreeNode node)

@@ -149,6 +149,11 @@ namespace Infragistics.Win.UltraWinTree
             try
             {
                 UltraTreeColumnSet columnSet = ColumnSet;
+                if (columnSet == null)
+                {
+                    ShowTexts();
+                    return;
+                }
                 if (!ReferenceEquals(columnSet, shownColumnSet) || (columnSet != null && grid.Columns.Count != columnSet.Columns.Count))
                 {
                     grid.Rows.Clear();
@@ -252,7 +257,7 @@ namespace Infragistics.Win.UltraWinTree
 
         private void Grid_CellValueChanged(object sender, DataGridViewCellEventArgs e)
         {
-            if (showing || e.RowIndex < 0 || e.RowIndex >= Nodes.Count) return;
+            if (showing || ColumnSet == null || e.RowIndex < 0 || e.RowIndex >= Nodes.Count) return;
             UltraTreeNodeCell cell = Nodes[e.RowIndex].Cells[e.ColumnIndex];
             object shown = grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value;
             var combo = cell.Column.EditorComponent as UltraWinEditors.UltraComboEditor;
@@ -270,7 +275,7 @@ namespace Infragistics.Win.UltraWinTree
         private void Grid_CurrentCellChanged(object sender, EventArgs e)
         {
             DataGridViewCell current = grid.CurrentCell;
-            if (showing || current == null || current.RowIndex >= Nodes.Count) return;
+            if (showing || current == null || ColumnSet == null || current.RowIndex >= Nodes.Count) return;
             UltraTreeNodeCell cell = Nodes[current.RowIndex].Cells[current.ColumnIndex];
             Select(cell.Node, true);
             Activate(cell);
@@ -294,6 +299,29 @@ namespace Infragistics.Win.UltraWinTree
 
         void ISupportInitialize.EndInit()
         {
+        }
+
+        /// <summary>Kept as set.</summary>
+        public bool FullRowSelect { get; set; }
+
+        /// <summary>A tree without a column set shows its nodes' texts in one column, children indented below their parent.</summary>
+        private void ShowTexts()
+        {
+            grid.Rows.Clear();
+            grid.Columns.Clear();
+            shownColumnSet = null;
+            grid.Columns.Add(new DataGridViewTextBoxColumn { AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill, ReadOnly = true });
+            grid.ColumnHeadersVisible = false;
+            AddTexts(Nodes, 0);
+        }
+
+        private void AddTexts(TreeNodesCollection nodes, int level)
+        {
+            foreach (UltraTreeNode node in nodes)
+            {
+                grid.Rows.Add(new string(' ', level * 4) + node.Text);
+                AddTexts(node.Nodes, level + 1);
+            }
         }
     }
 }

@@ -4,12 +4,42 @@ namespace Infragistics.Win.UltraWinTree
 {
     public class UltraTreeNode
     {
-        private readonly UltraTree tree;
+        private UltraTree tree;
 
         internal UltraTreeNode(UltraTree tree)
         {
             this.tree = tree;
             Cells = new UltraTreeNodeCellsCollection(this);
+            Nodes = new TreeNodesCollection(tree, this);
+        }
+
+        /// <summary>A node not yet in a tree; it joins the tree of the collection it is added to.</summary>
+        public UltraTreeNode() : this(null)
+        {
+        }
+
+        /// <summary>A node with a key and a text, not yet in a tree.</summary>
+        public UltraTreeNode(string key, string text) : this(null)
+        {
+            Key = key;
+            Text = text;
+        }
+
+        public string Key { get; set; }
+
+        /// <summary>The text that a tree without a column set shows for the node.</summary>
+        public string Text { get; set; }
+
+        /// <summary>The node's child nodes.</summary>
+        public TreeNodesCollection Nodes { get; }
+
+        /// <summary>The images shown left of the text; kept.</summary>
+        public System.Collections.Generic.List<object> LeftImages { get; } = new System.Collections.Generic.List<object>();
+
+        internal void Join(UltraTree owner)
+        {
+            tree = owner;
+            Nodes.Join(owner);
         }
 
         internal UltraTree Tree
@@ -24,7 +54,7 @@ namespace Infragistics.Win.UltraWinTree
         /// <summary>The node's position among the tree's nodes; -1 once it is taken out.</summary>
         public int Index
         {
-            get { return tree.Nodes.IndexOf(this); }
+            get { return tree == null ? -1 : tree.Nodes.IndexOf(this); }
         }
 
         public bool Selected

@@ -1,0 +1,26 @@
+// Stand-in for Infragistics.Win.EmbeddableEditorBase: the editor of a grid column's cells; Value is the value of the
+// column's cell in the active row.
+using System;
+
+namespace Infragistics.Win
+{
+    public class EmbeddableEditorBase
+    {
+        private readonly UltraWinGrid.UltraGridColumn column;
+
+        internal EmbeddableEditorBase(UltraWinGrid.UltraGridColumn column)
+        {
+            this.column = column;
+        }
+
+        public object Value
+        {
+            get
+            {
+                UltraWinGrid.UltraGrid grid = column.Band?.Layout?.Grid;
+                UltraWinGrid.UltraGridRow row = grid?.ActiveRow;
+                return row == null ? DBNull.Value : row.Cells[column.Index].Value;
+            }
+        }
+    }
+}

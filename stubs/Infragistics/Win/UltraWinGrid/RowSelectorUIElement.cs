@@ -1,0 +1,12 @@
+// Stand-in for Infragistics.Win.UltraWinGrid.RowSelectorUIElement: the drawn part of a row selector.
+using System.Drawing;
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public class RowSelectorUIElement : UIElement
+    {
+        public RowSelectorUIElement(UIElement parent, Rectangle rect) : base(parent, rect)
+        {
+        }
+    }
+}
