@@ -287,16 +287,7 @@ namespace Galtarix.Cascade.Project
         CscResultTypeReclassification = 0x800,
         CscResultTypeFirstPage = 0x1000,
         CscResultTypeMiddlePage = 0x2000,
-        CscResultTypeLastPage = 0x4000,
-        // Further names that the designer (119) uses.
-        cscResAttributeReclassification = CscResultTypeReclassification,
-        cscResAttributeRedirection = CscResultTypeRedirected,
-        cscResAttributeDefault = CscResultTypeDefault,
-        cscResAttributeSubtree = CscResultTypeSubtree,
-        cscResAttributeChildOverrulesParent = CscResultTypeChildOverrulesParent,
-        cscResAttributeParentRepresentsCompetingChildren = CscResultTypeParentRepChilds,
-        cscResAttributeLocalConstraint = CscResultTypeLocalNo,
-        cscResAttributeSpreadConstraint = CscResultTypePropagatedNo
+        CscResultTypeLastPage = 0x4000
     }
 
     /// <summary>

@@ -176,7 +176,9 @@ namespace Galtarix.Cascade.XDoc {
         eCscImageFileFormatTIFF_2D = CscImgFileFormatTIFFRLE,
         eCscImageFileFormatTIFF_GIV = CscImgFileFormatTIFFPACKBITS,
         eCscImageFileFormatTIFF_JPEG_411 = CscImgFileFormatTIFFJPG,
-        eCscImageFileFormatTIFF_JPEG_422 = CscImgFileFormatTIFFOJPG
+        eCscImageFileFormatTIFF_JPEG_422 = CscImgFileFormatTIFFOJPG,
+        // Further names that the designer (119) uses.
+        cscFileFormatImage = CscImgFileFormatDefault
     }
     
     public enum CscCDocSourceFileType {

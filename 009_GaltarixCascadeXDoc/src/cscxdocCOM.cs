@@ -68,7 +68,10 @@ namespace Galtarix.Cascade.XDoc
 		CscRotateNone = CscImgRotation0,
 		CscRotateRight = CscImgRotation90Right,
 		CscRotateLeft = CscImgRotation90Left,
-		CscRotate180 = CscImgRotation180
+		CscRotate180 = CscImgRotation180,
+		// Further names that the designer (119) uses.
+		CscRotate90Degree = CscImgRotation90Right,
+		CscRotate270Degree = CscImgRotation90Left
 	}
 	public enum CscStgControlOptions
 	{

@@ -6076,4 +6076,50 @@ namespace Galtarix.Cascade.Project
         [DispId(4)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
+
+    // Members that the designer (119) uses.
+    public partial interface ICscProject
+    {
+        [DispId(300)]
+        double MinConfidence { get; [param: In] set; }
+    }
+
+    public partial class CscProjectClass
+    {
+        [DispId(300)]
+        public virtual extern double MinConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    // Members that the designer (119) uses.
+    public partial interface ICscResult
+    {
+        [DispId(300)]
+        int FinalClassCount { get; }
+        [DispId(301)]
+        int NumberOfConfidences { get; }
+        [DispId(302)]
+        int FinalClassId([In] int Index);
+        [DispId(303)]
+        int BestClassId([In] int Index);
+        [DispId(304)]
+        float Confidence([In] int ClassId);
+        [DispId(305)]
+        CscResultType ResultType([In] int ClassID);
+    }
+
+    public partial class CscResultClass
+    {
+        [DispId(300)]
+        public virtual extern int FinalClassCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        [DispId(301)]
+        public virtual extern int NumberOfConfidences { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        [DispId(302), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int FinalClassId([In] int Index);
+        [DispId(303), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int BestClassId([In] int Index);
+        [DispId(304), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern float Confidence([In] int ClassId);
+        [DispId(305), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern CscResultType ResultType([In] int ClassID);
+    }
 }

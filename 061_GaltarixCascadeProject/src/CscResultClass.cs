@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
 	[System.Runtime.InteropServices.Guid("138C0611-9D0C-440E-BC48-6C09EF389ED8")]
 	[System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
-	public class CscResultClass : ICscResult, CscResult
+	public partial class CscResultClass : ICscResult, CscResult
 	{
 
 		/// <summary>

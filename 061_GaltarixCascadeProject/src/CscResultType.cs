@@ -33,6 +33,15 @@ namespace Galtarix.Cascade.Project
         csResSubtree = CscResultTypeSubtree,
         csResWinsParent = CscResultTypeParentRepChilds,
         csResWinsChild = CscResultTypeChildOverrulesParent,
-        csResSubRedirect = 32768
+        csResSubRedirect = 32768,
+        // Further names that the designer (119) uses.
+        cscResAttributeReclassification = CscResultTypeReclassification,
+        cscResAttributeRedirection = CscResultTypeRedirected,
+        cscResAttributeDefault = CscResultTypeDefault,
+        cscResAttributeSubtree = CscResultTypeSubtree,
+        cscResAttributeChildOverrulesParent = CscResultTypeChildOverrulesParent,
+        cscResAttributeParentRepresentsCompetingChildren = CscResultTypeParentRepChilds,
+        cscResAttributeLocalConstraint = CscResultTypeLocalNo,
+        cscResAttributeSpreadConstraint = CscResultTypePropagatedNo
     }
 }

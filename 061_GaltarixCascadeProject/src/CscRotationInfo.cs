@@ -8,9 +8,6 @@ namespace Galtarix.Cascade.Project
         CscImgRotation0 = 0,
         CscImgRotation180 = 3,
         CscImgRotation90Left = 2,
-        CscImgRotation90Right = 1,
-        // Further names that the designer (119) uses.
-        CscRotate90Degree = CscImgRotation90Right,
-        CscRotate270Degree = CscImgRotation90Left
+        CscImgRotation90Right = 1
     }
 }

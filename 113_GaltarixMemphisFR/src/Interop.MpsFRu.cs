@@ -34,6 +34,11 @@ namespace Galtarix.Memphis.FR
         ///The enumerator MpsRTUnknown.
         ///</summary>
         MpsRTUnknown = 4,
+        // Further names that the designer (119) uses.
+        rotationNone = MpsRTNoRotation,
+        rotation90 = MpsRTClockwise,
+        rotation180 = MpsRTUpsidedown,
+        rotation270 = MpsRTCounterclockwise
     }
     
     /// <summary>

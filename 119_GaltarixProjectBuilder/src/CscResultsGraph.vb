@@ -145,7 +145,7 @@ Imports Galtarix.Cascade.Project
             If Not Me.m_CscProject Is Nothing Then
                 ' Stored scaled by 100, so a MinConfidence of 0.7 becomes 70. Only bars that
                 ' already exist receive it.
-                Me.m_ConfidenceThreshold = Me.m_CscProject.MinConfidence * 100.0
+                Me.m_ConfidenceThreshold = CDbl(Me.m_CscProject.MinConfidence) * 100.0
 
                 If Not m_vResGraph Is Nothing Then
                     Dim i As Integer

@@ -40,6 +40,11 @@ Partial Public Class frmDocView
     Friend WithEvents StatusBarPanel3 As System.Windows.Forms.StatusBarPanel
     Private components As System.ComponentModel.IContainer
     Private m_ViewerObserver As Galtarix.Locator.IViewerObserver
+    Private m_bHighlighting As Boolean
+    ' Where the mouse stood over the text when its tool tip was last set, and that tool tip.
+    Private m_x As Integer
+    Private m_y As Integer
+    Private m_LastToolTipOnText As String
     Friend WithEvents frmDocView_Fill_Panel As System.Windows.Forms.Panel
     Friend WithEvents grpBoxClassifiedTo As System.Windows.Forms.GroupBox
     Friend WithEvents picSelection As System.Windows.Forms.PictureBox

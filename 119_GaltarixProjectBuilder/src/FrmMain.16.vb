@@ -42,7 +42,7 @@ Partial Friend Class frmMain
             ' shown.
             Dim bDontAskAgain As Boolean = CInt(Registry.Instance.GetUserSettings(REG_ROOT, REG_SEC_SETTINGS, "AskForSaveBeforeTraining", "0"))
             If Not bDontAskAgain Then
-                Dim f As New dlgNotAgain
+                Dim f As New Galtarix.Shared.dlgNotAgain
                 Dim sText As String = FrmMainResources.frmMain_lng.MESSAGE_YouMadeChanges
                 Dim sCaption As String = FrmMainResources.frmMain_lng.CAPTION_SaveProject
                 ' Only Cancel stops training. Any other answer continues, and the project is saved

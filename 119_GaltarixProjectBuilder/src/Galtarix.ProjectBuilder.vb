@@ -41,8 +41,6 @@ Partial Class frmMain
             "SOFTWARE\Galtarix\Transformation\4.0\Languages", _
             "SOFTWARE\Galtarix\Transformation\4.0", _
             MsgBoxTitle, _
-            PrivateFolder, _
-            "ProjectBuilder", _
             m_IOEM.ShowLanguageLink)
 
         dlgSelectLanguage.Dispose()

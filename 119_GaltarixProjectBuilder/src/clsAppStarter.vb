@@ -141,7 +141,7 @@ Public Class clsAppStarter
         ' These are assigned only after frmMain is created, so code in its constructor sees the
         ' earlier values.
         REG_ROOT = modMain.ROOT_KEY
-        HKLM_REG_KEY_LANGUAGES = REG_ROOT & "\Languages"
+        Galtarix.Locator.modInfo.HKLM_REG_KEY_LANGUAGES = REG_ROOT & "\Languages"
         REG_SEC_SETTINGS = "Settings"
 
         Galtarix.Shared.InitAppInfo(m_IOEM.MsgBoxTitle, Galtarix.Mailroom.Common.GetWebHelpRegistryPath(m_IOEM.RegSection), "HelpRootPath")
@@ -231,7 +231,7 @@ Public Class clsAppStarter
         m_IOEM.ShowSplash()
 
         REG_ROOT = modMain.ROOT_KEY
-        HKLM_REG_KEY_LANGUAGES = REG_ROOT & "\Languages"
+        Galtarix.Locator.modInfo.HKLM_REG_KEY_LANGUAGES = REG_ROOT & "\Languages"
         REG_SEC_SETTINGS = "Settings"
 
         Galtarix.Shared.InitAppInfo(m_IOEM.MsgBoxTitle, Galtarix.Mailroom.Common.GetWebHelpRegistryPath(m_IOEM.RegSection), "HelpRootPath")
@@ -244,5 +244,18 @@ Public Class clsAppStarter
         Return True
 
     End Function
+
+    ''' <summary>
+    ''' Shows an exception of the UI thread in the error dialog; Abort there ends the designer.
+    ''' </summary>
+    Friend Class CustomExceptionHandler
+
+        Public Sub OnThreadException(ByVal sender As System.Object, ByVal t As System.Threading.ThreadExceptionEventArgs)
+            If Galtarix.Shared.dlgErrorMessage.ShowErrorEx(t.Exception) = DialogResult.Abort Then
+                Application.Exit()
+            End If
+        End Sub
+
+    End Class
 
 End Class

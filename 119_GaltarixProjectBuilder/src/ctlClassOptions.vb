@@ -531,7 +531,7 @@ Public Class ctlClassOptions
 
         For iProfileIndex = 0 To m_Project.RecogProfiles.Count - 1
             With m_Project.RecogProfiles.Item(iProfileIndex)
-                If .Type = MpsRecogType.MpsRecogTypeDcoImport Then
+                If CInt(.Type) = MpsRecogType.MpsRecogTypeDcoImport Then
                     strProfileName = .Name
                     cmbOcrProfiles.Items.Add(.ID, strProfileName)
 
@@ -566,7 +566,7 @@ Public Class ctlClassOptions
             m_PageRecogProfileRegistry = New MpsPageRecogProfileRegistry
         End If
         If m_Profiles Is Nothing Then
-            m_Profiles = CType(m_Project.RecogProfiles, MpsRecogProfiles)
+            m_Profiles = CType(m_Project.RecogProfiles, Galtarix.Cascade.Project.MpsRecogProfiles)
         End If
 
         ' -1 means the class uses the project default, so the default profile itself is the one

@@ -349,7 +349,7 @@ Partial Public Class ctlExtractionBenchmark
     End Sub
 
     Private Sub SetGridRowSelectorButton(ByVal grid As UltraGrid)
-        Me.m_gridFieldsRowSelectorHeaderButton.BackgroundImage = Resources.SortData
+        Me.m_gridFieldsRowSelectorHeaderButton.BackgroundImage = My.Resources.SortData
         ' This replaces any creation filter already set on the grid.
         grid.CreationFilter = m_gridFieldsRowSelectorHeaderButton
     End Sub

@@ -364,7 +364,7 @@ Partial Public Class ctlExtractionBenchmark
         column.ButtonDisplayStyle = Infragistics.Win.UltraWinGrid.ButtonDisplayStyle.Always
         column.CellClickAction = CellClickAction.CellSelect
         ' set button style to present a button with a down arrow
-        column.Style = CType(8, ColumnStyle)
+        column.Style = CType(8, Infragistics.Win.UltraWinGrid.ColumnStyle)
         column.CellButtonAppearance.ThemedElementAlpha = Infragistics.Win.Alpha.UseAlphaLevel
         ' Fixed headers keep the category and All Fields columns in view while the field columns
         ' scroll horizontally.
@@ -424,7 +424,7 @@ Partial Public Class ctlExtractionBenchmark
         Me.m_gridSumColumnHeaderButton.AddButtonToSpecificColumn(0)
 
         ' Assign Image to "m_gridSumColumnHeaderButton"
-        Me.m_gridSumColumnHeaderButton.BackgroundImage = Resources.SortData
+        Me.m_gridSumColumnHeaderButton.BackgroundImage = My.Resources.SortData
 
         ' apply the ColumnHeaderButton.
         grid.CreationFilter = Me.m_gridSumColumnHeaderButton
@@ -490,25 +490,25 @@ Partial Public Class ctlExtractionBenchmark
         ' on the same index mapping, so both must change together.
         If e.Row.Index = 0 Then
 
-            e.Row.Cells(0).Value = SummaryRow.A.ToString()
+            e.Row.Cells(0).Value = ctlExtractionBenchmark.SummaryRow.A.ToString()
             e.Row.Cells(0).Appearance.ForeColor = Color.Black
             e.Row.Cells(0).ToolTipText = ctlExtractionBenchmark_lng.TruePositivesSummaryTooltip
             e.Row.Cells(0).ButtonAppearance.BackColor = m_LightGreen
 
         ElseIf e.Row.Index = 1 Then
-            e.Row.Cells(0).Value = SummaryRow.B.ToString()
+            e.Row.Cells(0).Value = ctlExtractionBenchmark.SummaryRow.B.ToString()
             e.Row.Cells(0).Appearance.ForeColor = Color.Black
             e.Row.Cells(0).ButtonAppearance.BackColor = m_LightSkyBlue
             e.Row.Cells(0).ToolTipText = ctlExtractionBenchmark_lng.TrueNegativesSummaryTooltip
 
         ElseIf e.Row.Index = 2 Then
-            e.Row.Cells(0).Value = SummaryRow.C.ToString()
+            e.Row.Cells(0).Value = ctlExtractionBenchmark.SummaryRow.C.ToString()
             e.Row.Cells(0).Appearance.ForeColor = Color.Black
             e.Row.Cells(0).ButtonAppearance.BackColor = m_LightYellow
             e.Row.Cells(0).ToolTipText = ctlExtractionBenchmark_lng.FalseNegativesSummaryTooltip
 
         ElseIf e.Row.Index = 3 Then
-            e.Row.Cells(0).Value = SummaryRow.D.ToString()
+            e.Row.Cells(0).Value = ctlExtractionBenchmark.SummaryRow.D.ToString()
             e.Row.Cells(0).Appearance.ForeColor = Color.Black
             e.Row.Cells(0).ButtonAppearance.BackColor = m_LightRed
             e.Row.Cells(0).ToolTipText = ctlExtractionBenchmark_lng.FalsePositivesSummaryTooltip

@@ -167,4 +167,65 @@ Partial Public Class ctlExtractionBenchmark
     Public Delegate Sub DocumentExtractionRequestedEventHandler(ByVal extractionClass As Galtarix.Cascade.Project.CscClass, ByVal xDocument As Galtarix.Cascade.XDoc.CscXDocument)
     Public Delegate Sub InitRequestedEventHandler(ByRef proj As Galtarix.Cascade.Project.CscProject)
 
+    ''' <summary>The rows of the summary grid: true positives, true negatives, false negatives, false positives.</summary>
+    Public Enum SummaryRow
+        A
+        B
+        C
+        D
+    End Enum
+
+    ''' <summary>The rate columns of the fields grid, in the order of the summary rows.</summary>
+    Public Enum FieldsColumns
+        A
+        B
+        C
+        D
+    End Enum
+
+    ''' <summary>
+    ''' Benchmarks every document of the folder and gives the seconds it took.
+    ''' </summary>
+    Private Function PerformBenchmark() As Integer
+        Dim nStart As Integer = Environment.TickCount
+        m_clsBenchmarkExt.PerformBenchmark(m_cscXfolder, m_cscXfolder.GetTotalDocumentCount())
+        Return (Environment.TickCount - nStart) \ 1000
+    End Function
+
+    ''' <summary>
+    ''' Sets the data source of the compared summary grid.
+    ''' </summary>
+    Private WriteOnly Property GridSumCompDataSource() As Object
+        Set(ByVal value As Object)
+            m_bInitializedSumCompGrid = False
+            gridSumComp.DataSource = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Sets the data source of the compared fields grid.
+    ''' </summary>
+    Private WriteOnly Property GridFieldsCompDataSource() As Object
+        Set(ByVal value As Object)
+            m_bInitializedFieldsCompGrid = False
+            gridFieldsComp.DataSource = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Sizes each column of the grid to its values.
+    ''' </summary>
+    Private Sub PerformGridAutoResize(ByVal grid As Infragistics.Win.UltraWinGrid.UltraGrid)
+        For Each column As Infragistics.Win.UltraWinGrid.UltraGridColumn In grid.DisplayLayout.Bands(0).Columns
+            column.PerformAutoResize(Infragistics.Win.UltraWinGrid.PerformAutoSizeType.AllRowsInBand)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Shows the help page of the tab that is shown: the benchmark or the comparison.
+    ''' </summary>
+    Public Sub InternalShowHelp()
+        Galtarix.ProjectExtension.modMain.ShowHelp(If(utcBenchmark.Tabs(0).Selected, HELP_CONTEXT_ID_TAB_BENCHMARK, HELP_CONTEXT_ID_TAB_COMPARISON))
+    End Sub
+
 End Class

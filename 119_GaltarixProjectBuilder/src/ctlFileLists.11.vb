@@ -890,7 +890,7 @@ Partial Friend Class ctlFileLists
 
         Dim DocWriteLock As Boolean
         Dim NodeIndex As Integer
-        Dim EditResult As Galtarix.ProjectExtension.dlgEditDocument.eEditResult
+        Dim EditResult As Galtarix.ProjectExtension.dlgEditDocument.EditResult
 
         If m_CurrentFileList = modMain.DocViewerSource.DocViewerFromExtrationTrainset Then
             'This is for ExtractionTrainingFolder
@@ -902,7 +902,7 @@ Partial Friend Class ctlFileLists
             RaiseEvent EditExtractionTrainingDocument(m_ExtractionTrainingFDS.RootDoc.Subnodes.ItemByIndex(NodeIndex), DocWriteLock, EditResult)
 
             Select Case EditResult
-                Case Galtarix.ProjectExtension.dlgEditDocument.eEditResult.ERESULT_DeleteDoc
+                Case Galtarix.ProjectExtension.dlgEditDocument.EditResult.Deleted
                     LoadExractionTrainingFolder(m_SelectedFolderName)
                     If Me.Tree_Extraction.ListCount = 0 Then
                         ' Nothing to select...
@@ -919,7 +919,7 @@ Partial Friend Class ctlFileLists
                         Me.Tree_Extraction.ListIndex = Me.Tree_Extraction.ListCount - 1
                     End If
 
-                Case Galtarix.ProjectExtension.dlgEditDocument.eEditResult.ERESULT_ClassDef_Changed
+                Case Galtarix.ProjectExtension.dlgEditDocument.EditResult.Modified
             End Select
         ElseIf m_CurrentFileList = modMain.DocViewerSource.DocViewerFromMyNewSamples Then
             NodeIndex = CInt(Me.Tree_NewSamples.get_ItemData(TreeIndex))

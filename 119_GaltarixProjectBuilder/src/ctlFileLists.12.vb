@@ -360,7 +360,7 @@ Partial Friend Class ctlFileLists
             FolderPath = GetFullFolderPath(m_SelectedFolderName)
             ' The folder is created first so the marker can be written. With an empty name this is
             ' the class root.
-            If Not Directory.Exists(FolderPath) Then CreatePathRecursive(FolderPath)
+            If Not Directory.Exists(FolderPath) Then Galtarix.Locator.modFiles.CreatePathRecursive(FolderPath)
             ' A folder's exclusion from training is stored only as this marker file inside the
             ' folder.
             Dim ExcludeFilePath As String = FolderPath & "\TrainingExclude.lck"
@@ -456,7 +456,7 @@ Partial Friend Class ctlFileLists
             Try
                 ' The list is reloaded even if creation failed. Loading a missing folder only
                 ' clears the tree.
-                CreatePathRecursive(NewPath)
+                Galtarix.Locator.modFiles.CreatePathRecursive(NewPath)
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, m_IOEM.MsgBoxTitle)
             End Try

@@ -282,7 +282,7 @@ Partial Friend Class ctlFileLists
         Dim ViewIndex As Int32
         Dim DocNode As CscDocNode
         Dim bWritable As Boolean
-        Dim EditResult As dlgEditDocument.eEditResult = dlgEditDocument.eEditResult.edNothingChanged
+        Dim EditResult As dlgEditDocument.EditResult = dlgEditDocument.EditResult.Unchanged
 
         Select Case m_CurrentFileList
             Case DocViewerSource.DocViewerFromXFolder
@@ -317,12 +317,12 @@ Partial Friend Class ctlFileLists
                 ViewIndex = CInt(Tree_Extraction.ItemData(Tree_Extraction.ListIndex))
                 bWritable = Not m_oProject.ReadOnly
                 RaiseEvent EditExtractionTrainingDocument(CType(m_ExtractionTrainingFDS.RootDoc.Subnodes.ItemByIndex(ViewIndex), CscDocNode), bWritable, EditResult)
-                ' Only a class change reloads the extraction folder list. A change to extraction
-                ' data leaves the list as it is.
+                ' A changed or deleted document (the editor tells no class change apart) reloads the
+                ' extraction folder list. An unchanged one leaves the list as it is.
                 Select Case EditResult
-                    Case dlgEditDocument.eEditResult.edClassChanged
+                    Case dlgEditDocument.EditResult.Modified, dlgEditDocument.EditResult.Deleted
                         LoadExractionTrainingFolder(m_SelectedFolderName)
-                    Case dlgEditDocument.eEditResult.edExtractionDataChanged
+                    Case dlgEditDocument.EditResult.Unchanged
                         ' do nothing
                 End Select
 

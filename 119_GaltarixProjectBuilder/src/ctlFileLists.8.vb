@@ -45,7 +45,7 @@ Partial Class ctlFileLists
                         ' keys into the benchmark node list or the clustered node list.
                         Select Case m_SelListMode
                             Case eSelectionSource.SelectionSourceBenchmark
-                                oDocNode = m_SelNodeList.Item(lDocId)
+                                oDocNode = m_SelNodeList(lDocId)
                             Case eSelectionSource.SelectionSourceImgClustering
                                 oDocNode = m_SelNodesClustered.Item(lDocId)
                         End Select
@@ -304,6 +304,9 @@ Partial Class ctlFileLists
     Private Sub Tree_NewSamples_CaretChange(ByVal sender As Object, ByVal e As _IMpsTreeGridEvents_CaretChangeEvent) Handles Tree_NewSamples.CaretChange
         Tree_NewSamples_Show(e.index)
     End Sub
+
+    ' The sort order of the new-samples list.
+    Private v As SortTypeConstants
 
     Private Sub Tree_NewSamples_ItemClick(ByVal sender As Object, ByVal e As _IMpsTreeGridEvents_ItemClickEvent) Handles Tree_NewSamples.ItemClick
 

@@ -130,7 +130,7 @@ Partial Friend Class ctlFileLists
         oPerformOcrReconfigureWithMenu.Tools.Clear()
 
         If m_oProject IsNot Nothing Then
-            Dim oDefaultProfile As IMpsRecogProfile = m_oProject.RecogProfiles.ItemByID(m_oProject.RecogProfiles.DefaultProfileIdPr)
+            Dim oDefaultProfile As Galtarix.Cascade.Project.IMpsRecogProfile = m_oProject.RecogProfiles.ItemByID(m_oProject.RecogProfiles.DefaultProfileIdPr)
 
             ' The "-1" suffix marks the default entry. ToolClick parses it back to -1 and
             ' passes that in place of a profile ID.

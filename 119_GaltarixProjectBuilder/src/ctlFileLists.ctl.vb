@@ -477,7 +477,7 @@ Partial Friend Class ctlFileLists
 
             ' update columns for selected entries
             For i = 0 To oResultTree.SelCount - 1
-                docNode = Me.Item(oResultTree.ItemData(oResultTree.ListSelection(i)))
+                docNode = DocNodeByIndex(oResultTree.ItemData(oResultTree.ListSelection(i)))
                 UpdateClassificationResults(oResultTree, oResultTree.ListSelection(i), docNode)
             Next
 

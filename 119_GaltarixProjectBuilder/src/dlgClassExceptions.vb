@@ -246,7 +246,7 @@ Public Class dlgClassExceptions
         c.Width = 50
         c.DataType = GetType(Integer)
         c.Style = ColumnStyle.DropDownValidate
-        c.ButtonDisplayStyle = ButtonDisplayStyle.OnCellActivate
+        c.ButtonDisplayStyle = Infragistics.Win.UltraWinGrid.ButtonDisplayStyle.OnCellActivate
         c.CellClickAction = CellClickAction.Edit
 
         ' Create the Source Class column
@@ -260,7 +260,7 @@ Public Class dlgClassExceptions
         c.Width = 50
         c.DataType = GetType(Integer)
         c.Style = ColumnStyle.DropDownValidate
-        c.ButtonDisplayStyle = ButtonDisplayStyle.OnCellActivate
+        c.ButtonDisplayStyle = Infragistics.Win.UltraWinGrid.ButtonDisplayStyle.OnCellActivate
         c.CellClickAction = CellClickAction.Edit
 
         ' Create the Exception Status column
@@ -274,7 +274,7 @@ Public Class dlgClassExceptions
         c.Width = 50
         c.DataType = GetType(Integer)
         c.Style = ColumnStyle.DropDownValidate
-        c.ButtonDisplayStyle = ButtonDisplayStyle.OnCellActivate
+        c.ButtonDisplayStyle = Infragistics.Win.UltraWinGrid.ButtonDisplayStyle.OnCellActivate
         c.CellClickAction = CellClickAction.Edit
 
         ' Create the Comment column

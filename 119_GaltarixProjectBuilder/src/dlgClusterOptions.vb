@@ -195,7 +195,7 @@ Public Class dlgClusterOptions
 
     Private Sub ShowInternalHelp()
 
-        Call modHelp.ShowWebHelp(nContextID, "ProjectBuilder", Mailroom.Common.GetWebHelpRegistryPath(m_IOEM.RegSection), "HelpRootPath", m_IOEM.MsgBoxTitle)
+        Call Galtarix.Shared.modHelp.ShowWebHelp(nContextID, "ProjectBuilder", Mailroom.Common.GetWebHelpRegistryPath(m_IOEM.RegSection), "HelpRootPath", m_IOEM.MsgBoxTitle)
 
     End Sub
 

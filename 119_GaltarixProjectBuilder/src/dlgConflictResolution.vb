@@ -632,7 +632,7 @@ Public Class dlgConflictResolution
     End Function
 
     Private Sub OnShowHelp()
-        modHelp.ShowWebHelp(CONTEXT_ID, "ProjectBuilder", GetWebHelpRegistryPath(m_IOEM.RegSection), "HelpRootPath", Galtarix.Shared.modMain.AppTitle)
+        Galtarix.Shared.modHelp.ShowWebHelp(CONTEXT_ID, "ProjectBuilder", GetWebHelpRegistryPath(m_IOEM.RegSection), "HelpRootPath", Galtarix.Shared.modMain.AppTitle)
     End Sub
 
     ''' <summary>

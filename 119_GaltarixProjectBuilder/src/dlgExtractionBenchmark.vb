@@ -75,20 +75,20 @@ Friend Class dlgExtractionBenchmark
 
         Dim ParentKey As String
         Dim ThisKey As String
-        ParentKey = oIApplication.RegRoot & "\" & gszREG_KEY
+        ParentKey = Galtarix.ProjectExtension.modMain.oIApplication.RegRoot & "\" & Galtarix.Locator.modInfo.REG_SEC_SETTINGS
         ThisKey = "ExtractionBenchmark"
         ' Each stored value is a string, and the current designer value is the fallback, so
         ' missing keys leave the size and position unchanged.
-        Me.Top = CInt(GetUserSettings(ParentKey, ThisKey, "WindowTop", CStr(Me.Top)))
-        Me.Left = CInt(GetUserSettings(ParentKey, ThisKey, "WindowLeft", CStr(Me.Left)))
-        Me.Height = CInt(GetUserSettings(ParentKey, ThisKey, "WindowHeight", CStr(Me.Height)))
-        Me.Width = CInt(GetUserSettings(ParentKey, ThisKey, "WindowWidth", CStr(Me.Width)))
+        Me.Top = CInt(Galtarix.Shared.Registry.Instance.GetUserSettings(ParentKey, ThisKey, "WindowTop", CStr(Me.Top)))
+        Me.Left = CInt(Galtarix.Shared.Registry.Instance.GetUserSettings(ParentKey, ThisKey, "WindowLeft", CStr(Me.Left)))
+        Me.Height = CInt(Galtarix.Shared.Registry.Instance.GetUserSettings(ParentKey, ThisKey, "WindowHeight", CStr(Me.Height)))
+        Me.Width = CInt(Galtarix.Shared.Registry.Instance.GetUserSettings(ParentKey, ThisKey, "WindowWidth", CStr(Me.Width)))
         ' A fallback of 0 is FormWindowState.Normal.
-        Me.WindowState = CInt(GetUserSettings(ParentKey, ThisKey, "WindowState", CStr(0)))
+        Me.WindowState = CInt(Galtarix.Shared.Registry.Instance.GetUserSettings(ParentKey, ThisKey, "WindowState", CStr(0)))
 
         ' If the restored bounds are off every screen, the window goes back to the top-left corner
         ' in the normal state.
-        If (Not IsWindowVisible(Me)) Then
+        If (Not Galtarix.Shared.modMain.IsWindowVisible(Me)) Then
             Me.WindowState = FormWindowState.Normal
             Me.Left = 0
             Me.Top = 0
@@ -107,14 +107,14 @@ Friend Class dlgExtractionBenchmark
 
         Dim ParentKey As String
         Dim ThisKey As String
-        ParentKey = oIApplication.RegRoot & "\" & gszREG_KEY
+        ParentKey = Galtarix.ProjectExtension.modMain.oIApplication.RegRoot & "\" & Galtarix.Locator.modInfo.REG_SEC_SETTINGS
         ThisKey = "ExtractionBenchmark"
 
-        SaveUserSettings(ParentKey, ThisKey, "WindowState", CStr(Me.WindowState))
-        SaveUserSettings(ParentKey, ThisKey, "WindowTop", CStr(Me.Top))
-        SaveUserSettings(ParentKey, ThisKey, "WindowLeft", CStr(Me.Left))
-        SaveUserSettings(ParentKey, ThisKey, "WindowHeight", CStr(Me.Height))
-        SaveUserSettings(ParentKey, ThisKey, "WindowWidth", CStr(Me.Width))
+        Galtarix.Shared.Registry.Instance.SaveUserSettings(ParentKey, ThisKey, "WindowState", CStr(Me.WindowState))
+        Galtarix.Shared.Registry.Instance.SaveUserSettings(ParentKey, ThisKey, "WindowTop", CStr(Me.Top))
+        Galtarix.Shared.Registry.Instance.SaveUserSettings(ParentKey, ThisKey, "WindowLeft", CStr(Me.Left))
+        Galtarix.Shared.Registry.Instance.SaveUserSettings(ParentKey, ThisKey, "WindowHeight", CStr(Me.Height))
+        Galtarix.Shared.Registry.Instance.SaveUserSettings(ParentKey, ThisKey, "WindowWidth", CStr(Me.Width))
 
     End Sub
     

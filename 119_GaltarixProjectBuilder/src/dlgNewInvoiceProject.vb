@@ -80,7 +80,7 @@ Friend Class dlgNewInvoiceProject
             geoID = cscProject.CountrySettings.ItemByIndex(i).GeoID
             ' The item key is the GeoID as a string, which the handlers parse back with CInt. All
             ' items start unchecked, so the GeoID list starts empty.
-            uilvItem = Me.ulvCountries.Items.Add(geoID.ToString, Culture.GeoID2CountryName(geoID))
+            uilvItem = Me.ulvCountries.Items.Add(geoID.ToString, Galtarix.Shared.Culture.GeoID2CountryName(geoID))
             uilvItem.CheckState = CheckState.Unchecked
         Next
     End Sub
@@ -421,7 +421,7 @@ End Sub
 
 Private Sub InternalShowHelp()
 
-    modHelp.ShowWebHelp(nCONTEXTID, _
+    Galtarix.Shared.modHelp.ShowWebHelp(nCONTEXTID, _
                               "ProjectBuilder", _
                               GetWebHelpRegistryPath(m_IOEM.RegSection), _
                                "HelpRootPath", _

@@ -106,7 +106,7 @@ Public Class dlgSetupInvoiceProject
     Private Sub btnDateFormatter_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDateFormatter.Click
         ' Option Strict needs the explicit CType; it throws InvalidCastException if the member
         ' does not implement ICscFieldFormatter.
-        dlgDateFormatter.DisplayFormatterDlg(CType(m_oInvoiceSettings.m_DateFormatter, Cascade.Project.ICscFieldFormatter), m_oProject, New [Shared].MetaWindowWinForms(Me))
+        dlgDateFormatter.DisplayFormatterDlg(CType(m_oInvoiceSettings.m_DateFormatter, Cascade.Project.ICscFieldFormatter), m_oProject, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Me))
         ' The mark only records that the sub-dialog was opened and closed; it is shown even if
         ' nothing was changed there.
         picDateFormatter.Visible = True
@@ -114,57 +114,57 @@ Public Class dlgSetupInvoiceProject
 
 
     Private Sub btnAmountFormatter_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAmountFormatter.Click
-        dlgAmountFormatter.DisplayFormatterDlg(CType(m_oInvoiceSettings.m_AmountFormatter, Cascade.Project.ICscFieldFormatter), m_oProject, New [Shared].MetaWindowWinForms(Me))
+        dlgAmountFormatter.DisplayFormatterDlg(CType(m_oInvoiceSettings.m_AmountFormatter, Cascade.Project.ICscFieldFormatter), m_oProject, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Me))
         picAmountFormatter.Visible = True
     End Sub
 
 
     Private Sub btnInvoiceDate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnInvoiceDate.Click
-        dlgDateValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_InvoiceDateVali, ICscValidationMethod), m_oProject, New [Shared].MetaWindowWinForms(Me))
+        dlgDateValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_InvoiceDateVali, ICscValidationMethod), m_oProject, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Me))
         picInvoiceDate.Visible = True
     End Sub
 
 
     Private Sub btnOrderDate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOrderDate.Click
-        dlgDateValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_OrderDateVali, ICscValidationMethod), m_oProject, New [Shared].MetaWindowWinForms(Me))
+        dlgDateValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_OrderDateVali, ICscValidationMethod), m_oProject, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Me))
         picOrderDate.Visible = True
     End Sub
 
 
     Private Sub btnInvoiceNumber_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnInvoiceNumber.Click
-        dlgRegExpValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_InvoiceNumberVali, ICscValidationMethod), m_oProject, New [Shared].MetaWindowWinForms(Me))
+        dlgRegExpValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_InvoiceNumberVali, ICscValidationMethod), m_oProject, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Me), False)
         picInvoiceNumber.Visible = True
     End Sub
 
 
     Private Sub btnCustomerNumber_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCustomerNumber.Click
-        dlgRegExpValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_CustomerNumberVali, ICscValidationMethod), m_oProject, New [Shared].MetaWindowWinForms(Me))
+        dlgRegExpValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_CustomerNumberVali, ICscValidationMethod), m_oProject, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Me), False)
         picCustomerNumber.Visible = True
     End Sub
 
 
     Private Sub btnVATNumber_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnVATNumber.Click
-        dlgRegExpValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_VATIdVali, ICscValidationMethod), m_oProject, New [Shared].MetaWindowWinForms(Me))
+        dlgRegExpValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_VATIdVali, ICscValidationMethod), m_oProject, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Me), False)
         picVatNumber.Visible = True
     End Sub
 
 
     Private Sub btnOrderNumber_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOrderNumber.Click
-        dlgRegExpValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_OrderNumberVali, ICscValidationMethod), m_oProject, New [Shared].MetaWindowWinForms(Me))
+        dlgRegExpValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_OrderNumberVali, ICscValidationMethod), m_oProject, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Me), False)
         picOrderNumber.Visible = True
     End Sub
 
 
     Private Sub btnAmountValidation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAmountValidation.Click
-        dlgInvoiceValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_InvoiceVali, ICscValidationMethod), m_oProject, New [Shared].MetaWindowWinForms(Me))
+        dlgInvoiceValidation.DisplayValidationDlg(CType(m_oInvoiceSettings.m_InvoiceVali, ICscValidationMethod), m_oProject, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Me))
         picAmountFields.Visible = True
     End Sub
 
 
     Private Sub btnKnowledgeBases_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnKnowledgeBases.Click
-        ' The import always targets the invoice base class of the project. The mark is shown once
+        ' The import always targets the invoice base class of the project (base class 1). The mark is shown once
         ' the import dialog closes, whatever myReturn holds.
-        Dim currentClass As CscClass = m_oProject.BaseClasses.Item(BaseClassIndex.cscCSMailBaseClassInvoice)
+        Dim currentClass As CscClass = m_oProject.BaseClasses.Item(1)
 
         Dim myImportDialog As New Galtarix.ProjectExtension.dlgOldImportKnowledgeBase
         Dim myReturn As Boolean = myImportDialog.ShowImportDialog(m_oProject, currentClass, Me)

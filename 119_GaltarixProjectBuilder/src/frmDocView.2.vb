@@ -358,7 +358,7 @@ Partial Public Class frmDocView
         RichTextBox1.ZoomFactor = 1.0F
         Dim t As String = oPage.Text
         RichTextBox1.Text = t
-        If oPage.RightToLeft Then
+        If CBool(oPage.RightToLeft) Then
             RichTextBox1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
             RichTextBox1.ZoomFactor = 1.6F
         Else
@@ -415,7 +415,7 @@ Partial Public Class frmDocView
             ' With no XDocument, the image in the viewer is rotated directly and saved over its
             ' own file in its own format. An image without a filename is not rotated.
             If m_CurrentXDoc Is Nothing Then
-                Dim img As CscImage = MpsViewer1.Document
+                Dim img As CscImage = CType(MpsViewer1.Document, CscImage)
                 If img Is Nothing Then
                     Return
                 End If
@@ -452,7 +452,7 @@ Partial Public Class frmDocView
                 If (xdocInfo.IsPageStructureReadOnly) Then
 				    Throw New Exception(frmDocView_lng.Cannot_rotate)
 			    End If
-                RotatePage.Execute(Project, xdocInfo, m_CurrentDisplayPage, RotationType, False)
+                Call New RotatePage(Project, Nothing).Execute(xdocInfo, m_CurrentDisplayPage, Rotation)
                 ' The page is redisplayed so the viewer shows the rotated result.
                 DisplayXDocPage(m_CurrentDisplayPage, True)
             End If

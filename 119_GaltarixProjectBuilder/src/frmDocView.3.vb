@@ -109,7 +109,7 @@ Partial Public Class frmDocView
     ''' </summary>
     Private Function IsImageColor(Optional ByVal xDoc As CscXDocument = Nothing) As Boolean
         Dim pageIsPdf As Boolean
-        Dim cscImg As ICscImage
+        Dim cscImg As Galtarix.Cascade.Image.ICscImage
         Dim currentFile As String
         Dim fTypeCode As Integer
         If xDoc Is Nothing Then

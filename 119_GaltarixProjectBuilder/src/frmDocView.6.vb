@@ -286,7 +286,7 @@ Partial Public Class frmDocView
     ''' be set, because it is read without a check.
     ''' </summary>
     Private Sub DisplayKeywords()
-        If OemFeatures.HighlightKeywords = False Then Return
+        If Me.HighlightKeywords = False Then Return
         ' A locator index past the end draws nothing rather than failing.
         If m_CurrentLocatorIndex >= m_CurrentXDoc.Locators.Count Then Return
 
@@ -372,6 +372,13 @@ Partial Public Class frmDocView
             m_eZoneInformation = value
         End Set
     End Property
+
+    ''' <summary>
+    ''' The keywords of the shown field: with none (an empty text) no keywords are marked on the page.
+    ''' </summary>
+    Public Sub SetKeywords(ByVal sKeywords As String)
+        HighlightKeywords = Len(sKeywords) > 0
+    End Sub
 
     Public Sub ResetHighlighting() Implements IDocumentViewer.ResetHighlighting
         ' Both settings go back to the zero value of their enums.

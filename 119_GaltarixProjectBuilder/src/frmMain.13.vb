@@ -568,7 +568,7 @@ Partial Class frmMain
 
 #End Region
 
-    Private Sub DisplayStatusMessage(ByRef Msg As String)
+    Private Sub DisplayStatusMessage(Optional ByRef Msg As String = "")
         ' Display a message on the status bar, if the passed string is zero-length, reset to "ready"
         If Len(Msg) = 0 Then
             ' Panel 0 holds the status, panel 1 the class name, and panel 2 the file name.
@@ -578,7 +578,7 @@ Partial Class frmMain
         End If
     End Sub
 
-    Private Sub DisplayFilename(ByRef path As String)
+    Private Sub DisplayFilename(Optional ByRef path As String = "")
         ' Display the file name on the status bar, if the passed string is zero-length, clear it
         If Len(path) = 0 Then
             StatusBar.Panels.Item(2).Text = ""

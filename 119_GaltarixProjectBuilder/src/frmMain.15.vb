@@ -226,7 +226,7 @@ Partial Friend Class frmMain
                                 ' A binary image is saved unchanged under a temporary name.
                                 ' Other images are converted to bitonal first.
                                 If (oImage.IsBinary()) Then
-                                    sNewFilename = CreateTempFilename(oXDoc.CDoc.Pages.ItemByIndex(0).SourceFileName)
+                                    sNewFilename = Galtarix.Locator.modFiles.CreateTempFilename(oXDoc.CDoc.Pages.ItemByIndex(0).SourceFileName)
                                 Else
                                     sNewFilename = ConvertColor2Bitonal(oImage, oXDoc.CDoc.Pages.ItemByIndex(0).SourceFileName)
                                 End If
@@ -596,8 +596,8 @@ Partial Friend Class frmMain
             ' True, and the prompt is not shown again.
             AskForSaveBeforeTraining = CBool(CInt(Registry.Instance.GetUserSettings(REG_ROOT, REG_SEC_SETTINGS, "AskForSaveBeforeTraining", "0")))
             If Not AskForSaveBeforeTraining Then
-                Dim ctlNotAgain As dlgNotAgain
-                ctlNotAgain = New dlgNotAgain()
+                Dim ctlNotAgain As Galtarix.Shared.dlgNotAgain
+                ctlNotAgain = New Galtarix.Shared.dlgNotAgain()
                 ' Cancel abandons training. Any other answer continues.
                 If ctlNotAgain.ShowNotAgain(Me, CAPTION_SaveProject, MESSAGE_YouMadeChanges, AskForSaveBeforeTraining) = Windows.Forms.DialogResult.Cancel Then
                     Exit Sub
@@ -678,8 +678,8 @@ oIApplication.MsgBoxTitle)
             Dim AskForSaveBeforeTraining As Boolean
             AskForSaveBeforeTraining = CBool(CInt(Registry.Instance.GetUserSettings(REG_ROOT, REG_SEC_SETTINGS, "AskForSaveBeforeTraining", "0")))
             If Not AskForSaveBeforeTraining Then
-                Dim ctlNotAgain As dlgNotAgain
-                ctlNotAgain = New dlgNotAgain()
+                Dim ctlNotAgain As Galtarix.Shared.dlgNotAgain
+                ctlNotAgain = New Galtarix.Shared.dlgNotAgain()
                 If ctlNotAgain.ShowNotAgain(Me, CAPTION_SaveProject, MESSAGE_YouMadeChanges, AskForSaveBeforeTraining) = Windows.Forms.DialogResult.Cancel Then
                     Exit Sub
                 End If

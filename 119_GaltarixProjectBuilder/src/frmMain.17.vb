@@ -513,7 +513,7 @@ Partial Friend Class frmMain
         Dim ext As String
         Dim AddSingleFile As Boolean = False
         Dim oXDoc As Galtarix.Cascade.XDoc.CscXDocument
-        Dim EditRes As dlgEditDocument.eEditResult
+        Dim EditRes As dlgEditDocument.EditResult
         Dim oClass As CscClass
         Dim bAllowPageBack As Boolean
         Dim bAllowPageNext As Boolean
@@ -568,14 +568,14 @@ Partial Friend Class frmMain
                 If Not bWithoutEditDlg Then
 
                     ' Cancel on the last file ends the loop without asking, since no files remain.
-                    EditRes = m_oDlgEditDocument.StartEditDocument(m_Project, True, oXDoc, False, False, _
-                                          Me, EVENTINFO_TRAINING, dlgEditDocument.eEditMode.EditModeTraining, _
-                                          eDocumentType.DocTypeAny, eDocumentSource.DocSourceFileSystem, _
-                                          bAllowPageBack, bAllowPageNext, False, oClass, True, False)
+                    EditRes = m_oDlgEditDocument.StartEditDocument(m_Project, oClass, Nothing, New XDocDocument(oXDoc), False, _
+                                          Me, EVENTINFO_TRAINING, dlgEditDocument.EditMode.AddExtractionTraining, _
+                                          DocumentType.TrainDocument, DocumentSource.None, _
+                                          bAllowPageBack, bAllowPageNext, False, True, "")
 
                     ' If the user selects the CANCEL button during a multipage training session,
                     ' asks the user if he wishes to terminate the process.
-                    If (EditRes = dlgEditDocument.eEditResult.EditResultCancel) AndAlso (j < LastEntry - 1) AndAlso _
+                    If (EditRes = dlgEditDocument.EditResult.Canceled) AndAlso (j < LastEntry - 1) AndAlso _
                         (MsgBox(FrmMainResources.frmMain_lng.MESSAGE_CancelDocTraining, vbQuestion Or MsgBoxStyle.YesNo, _
                          oIApplication.MsgBoxTitle) = MsgBoxResult.Yes) Then
                         Exit For     ' the user wants to cancel training
@@ -583,7 +583,7 @@ Partial Friend Class frmMain
                 Else
                     ' Cancel in the invalid-document prompt stops the remaining files, while No
                     ' skips only this one.
-                    AddCurrentDocumentToTrainingSet(oXDoc, eDocumentSource.DocSourceTrainingSet, bCancelling)
+                    AddCurrentDocumentToTrainingSet(oXDoc, eDocumentSource.None, bCancelling)
                     If bCancelling Then
                         Exit For
                     End If

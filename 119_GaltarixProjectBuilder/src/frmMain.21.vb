@@ -691,7 +691,7 @@ Partial Friend Class frmMain
             ' or no class is selected.
             If Not oXDoc Is Nothing Then
                 If Not (m_SelectedClass Is Nothing) Then
-                    EditResult = m_oDlgEditDocument.StartEditDocument(m_Project, False, oXDoc, False, bAllowDelete, Me, EVENTINFO_TRAINING, dlgEditDocument.eEditMode.EditModeSample, eDocumentType.DocTypeTraining, eDocumentSource.DocSourceValidationSample, bHasPrevious, training, False, m_SelectedClass, True, False)
+                    EditResult = m_oDlgEditDocument.StartEditDocument(m_Project, m_SelectedClass, Nothing, New XDocDocument(oXDoc), bAllowDelete, Me, EVENTINFO_TRAINING, dlgEditDocument.EditMode.Modify, DocumentType.TrainDocument, DocumentSource.Testing, bHasPrevious, training, False, True, "")
                 ElseIf (m_SelectedClass Is Nothing) Then
                     MessageBox.Show(FrmMainResources.frmMain_lng.WARNING_NoClassSelected, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If

@@ -149,8 +149,8 @@ Partial Friend Class frmMain
                 If Not oXDocNode Is Nothing Then
                     'Released old doc before creating a new one to save memory!
                     oXDocNode.UnloadDocument()
-                    oXDoc = oXDocNode.XDoc
-                    EditMode = dlgEditDocument.eEditMode.modeEditExtraction
+                    oXDoc = New XDocDocument(oXDocNode.XDoc)
+                    EditMode = dlgEditDocument.EditMode.Modify
                 End If
             End If
         Else 'The last doc was deleted...
@@ -178,8 +178,8 @@ Partial Friend Class frmMain
                 'Released old doc before creating a new one to save memory!
                 oXDocNode.UnloadDocument()
 
-                oXDoc = oXDocNode.XDoc
-                EditMode = dlgEditDocument.eEditMode.modeEditExtraction
+                oXDoc = New XDocDocument(oXDocNode.XDoc)
+                EditMode = dlgEditDocument.EditMode.Modify
             End If
         End If
 
@@ -202,8 +202,8 @@ Partial Friend Class frmMain
                 'Release old doc before creating a new one to save memory!
                 oXDocNode.UnloadDocument()
 
-                oXDoc = oXDocNode.XDoc
-                EditMode = dlgEditDocument.eEditMode.modeEditExtraction
+                oXDoc = New XDocDocument(oXDocNode.XDoc)
+                EditMode = dlgEditDocument.EditMode.Modify
             End If
         End If
 
@@ -214,6 +214,7 @@ Partial Friend Class frmMain
         ' Training needs OCR words, so a document is accepted if any representation has at least
         ' one word. With no representations at all, the warning is shown and bCancel is left as
         ' the caller passed it.
+        Dim oXDoc As Galtarix.Cascade.XDoc.CscXDocument = oDocument.XDocument
         For iPage As Integer = 0 To oXDoc.Representations.Count - 1
             If oXDoc.Representations(iPage).Words.Count > 0 Then ' added check to prevent error message from popping up
                 IsOCRProcessingActive = True
@@ -221,7 +222,7 @@ Partial Friend Class frmMain
         Next iPage
 
         If IsOCRProcessingActive Then
-            AddCurrentDocumentToTrainingSet(oXDoc, DocSource, bCancel)
+            AddCurrentDocumentToTrainingSet(oXDoc, CType(DocSource, eDocumentSource), bCancel)
         Else
             MessageBox.Show(frmMain_lng.WARNING_NoOCRforExtractionTraining, m_IOEM.MsgBoxTitle)
         End If

@@ -514,7 +514,7 @@ Partial Friend Class frmMain
 
             ' Classes are created from the directory before the set is loaded.
             If ViewOptions.bCreateAddClasses Then
-                AddClassesFromDir(strPath, m_Project)
+                AddClassesFromDir(strPath, m_Project, "")
             End If
 
             ' m_FDSEvent and m_ViewOpt are set only for the duration of this load.

@@ -196,7 +196,7 @@ Partial Friend Class frmNewProject
                             ' time below.
                             m_MainWindow.ClearProject()
                             bSyncViews = True
-                            modFiles.DeleteFolderRecursive(sNewProjDir, False)
+                            Galtarix.Locator.modFiles.DeleteFolderRecursive(sNewProjDir, False)
                         Catch ex As Exception
                             Me.Cursor = System.Windows.Forms.Cursors.Default
                             MessageBox.Show(m_oResMgr.GetString("Failed to delete base folder, because:") & vbCrLf & ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -220,7 +220,7 @@ Partial Friend Class frmNewProject
         Else
             Try
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-                CreatePathRecursive(sNewProjDir)
+                Galtarix.Locator.modFiles.CreatePathRecursive(sNewProjDir)
             Catch ex As Exception
                 Me.Cursor = System.Windows.Forms.Cursors.Default
                 MessageBox.Show(m_oResMgr.GetString("Failed to create project folder, because:") & vbCrLf & ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -522,7 +522,7 @@ Partial Friend Class frmNewProject
     End Sub
 
     Private Sub InternalShowHelp()
-        modHelp.ShowWebHelp(nCONTEXTID, "ProjectBuilder", Galtarix.Mailroom.Common.modMain.GetWebHelpRegistryPath(m_IOEM.RegSection), "HelpRootPath", m_IOEM.MsgBoxTitle)
+        Galtarix.Shared.modHelp.ShowWebHelp(nCONTEXTID, "ProjectBuilder", Galtarix.Mailroom.Common.modMain.GetWebHelpRegistryPath(m_IOEM.RegSection), "HelpRootPath", m_IOEM.MsgBoxTitle)
     End Sub
 
 End Class

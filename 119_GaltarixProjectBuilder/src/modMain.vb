@@ -11,6 +11,11 @@ Public Module modMain
     ''' <summary>
     ''' The registry root of the designer's settings (HKCU/HKLM), read before the OEM object is loaded.
     ''' </summary>
+    ' The mouse buttons of the tree grids' events, and the drop effect that refuses a drop.
+    Public Const MPSBtnLeft As Integer = Galtarix.Memphis.TreeGrid.ButtonConstants.LeftButton
+    Public Const MPSBtnRight As Integer = Galtarix.Memphis.TreeGrid.ButtonConstants.eButtonRight
+    Public Const DROPEFFECT_NONE As Integer = 0
+
     Public Const ROOT_KEY As String = Galtarix.Mailroom.Common.modMain.REG_ROOT_TRANSFORMATION
 
     Public m_IOEM As IOEM_ProjectBuilder

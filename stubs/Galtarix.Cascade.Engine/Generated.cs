@@ -2011,6 +2011,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool AllowScriptDebugging { get { return Get<bool>("AllowScriptDebugging"); } set { Set("AllowScriptDebugging", value); } }
         public virtual string ActiveLanguage { get { return Get<string>("ActiveLanguage"); } set { Set("ActiveLanguage", value); } }
         public virtual int ValidationInstances { get { return Get<int>("ValidationInstances"); } set { Set("ValidationInstances", value); } }
+        public virtual double MinConfidence { get { return Get<double>("MinConfidence"); } set { Set("MinConfidence", value); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass ClassByID(int ClassID) { var args = new object[] { ClassID }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByID", args); return result; }
@@ -2369,6 +2370,12 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscResultClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscRepresentation, global::Galtarix.Cascade.Project.ICscResult, global::Galtarix.Cascade.Project.CscResult
     {
+        public virtual int FinalClassCount { get { return Get<int>("FinalClassCount"); } }
+        public virtual int NumberOfConfidences { get { return Get<int>("NumberOfConfidences"); } }
+        public virtual int FinalClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("FinalClassId", args); return result; }
+        public virtual int BestClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("BestClassId", args); return result; }
+        public virtual float Confidence(int ClassId) { var args = new object[] { ClassId }; var result = Call<float>("Confidence", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscResultType ResultType(int ClassID) { var args = new object[] { ClassID }; var result = Call<global::Galtarix.Cascade.Project.CscResultType>("ResultType", args); return result; }
         public virtual string SaveAsXmlString() { var args = new object[] {  }; var result = Call<string>("SaveAsXmlString", args); return result; }
         public virtual void LoadFromXmlString(string pVal) { var args = new object[] { pVal }; Call("LoadFromXmlString", args); }
         public virtual float get_BestConfidence(int Index) { var args = new object[] { Index }; var result = Call<float>("get_BestConfidence", args); return result; }
@@ -2383,9 +2390,6 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetPageLevelConfidence(int ClassID, global::Galtarix.Cascade.Project.CscResultType PageType, float Confidence) { var args = new object[] { ClassID, PageType, Confidence }; Call("SetPageLevelConfidence", args); }
         public virtual void InitializeAsPageResult() { var args = new object[] {  }; Call("InitializeAsPageResult", args); }
         public float BestConfidence(int Index) => get_BestConfidence(Index);
-        public int BestClassId(int Index) => get_BestClassId(Index);
-        public global::Galtarix.Cascade.Project.CscResultType ResultType(int ClassID) => get_ResultType(ClassID);
-        public int FinalClassId(int Index) => get_FinalClassId(Index);
         public global::Galtarix.Cascade.Project.CscResultType BestResultType(int Index) => get_BestResultType(Index);
     }
 

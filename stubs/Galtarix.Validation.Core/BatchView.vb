@@ -514,6 +514,15 @@ Public Class BatchView
         node.Text = String.Join("  ", columns.OrderBy(Function(c) c.Key).Select(Function(c) c.Value.Trim()).Where(Function(t) t <> ""))
     End Sub
 
+    ''' <summary>Sets the text of a column of the selected row.</summary>
+    Public Sub SetCellText(ByVal nColumn As Integer, ByVal sText As String)
+        If m_Tree.SelectedNode IsNot Nothing Then SetCellText(ListedNodes().IndexOf(m_Tree.SelectedNode), nColumn, sText)
+    End Sub
+
+    ''' <summary>The picture of a column of the selected row; kept (the tree shows texts).</summary>
+    Public Sub SetCellPictureIDispatch(ByVal nColumn As Integer, ByVal oPicture As Object)
+    End Sub
+
     ''' <summary>The picture of a column of a row; kept (the tree shows texts).</summary>
     Public Sub SetCellPictureIDispatch(ByVal nIndex As Integer, ByVal nColumn As Integer, ByVal oPicture As Object)
     End Sub
@@ -653,7 +662,7 @@ Public Class BatchView
     Public ReadOnly Property CanMergeDocument As Boolean = False
     Public ReadOnly Property CanMergeFolder As Boolean = False
 
-    Public Sub AddDocument(ByVal filenames As List(Of String))
+    Public Sub AddDocument(ByVal filenames As IEnumerable(Of String))
     End Sub
 
     Public Sub AddPage(ByVal sFilename As String)

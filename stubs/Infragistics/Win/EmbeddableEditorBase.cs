@@ -22,5 +22,15 @@ namespace Infragistics.Win
                 return row == null ? DBNull.Value : row.Cells[column.Index].Value;
             }
         }
+
+        /// <summary>The editor of a caption (explorer bar item); such editing is not offered, so it is never in edit mode.</summary>
+        public bool IsInEditMode
+        {
+            get { return false; }
+        }
+
+        public void ExitEditMode(bool forceExit, bool applyChanges)
+        {
+        }
     }
 }

@@ -122,5 +122,14 @@ namespace Infragistics.Win
         {
             Remove(items[index]);
         }
+
+        /// <summary>Inserts the item itself at a place.</summary>
+        public ValueListItem Insert(int index, ValueListItem item)
+        {
+            item.Owner = ValueList;
+            items.Insert(index, item);
+            ValueList.OnItemChanged();
+            return item;
+        }
     }
 }

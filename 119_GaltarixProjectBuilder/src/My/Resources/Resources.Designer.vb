@@ -386,5 +386,11 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property SortData() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("SortData", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
     End Module
 End Namespace

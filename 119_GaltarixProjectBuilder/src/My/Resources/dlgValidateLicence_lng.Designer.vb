@@ -716,5 +716,17 @@ Namespace My.Resources
                 Return ResourceManager.GetString("You cannot have fields or locators in a project if your licence disallows extraction.", resourceCulture)
             End Get
         End Property
+        
+        Friend Shared ReadOnly Property CursiveRecognitionUsedButNotLicensed() As String
+            Get
+                Return ResourceManager.GetString("CursiveRecognitionUsedButNotLicensed", resourceCulture)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property Error_PostFix() As String
+            Get
+                Return ResourceManager.GetString("Error_PostFix", resourceCulture)
+            End Get
+        End Property
     End Class
 End Namespace

@@ -64,5 +64,19 @@ namespace Infragistics.Win.UltraWinExplorerBar
             get { return Bar != null && ReferenceEquals(Bar.SelectedGroup, this); }
             set { if (value && Bar != null) Bar.SelectedGroup = this; }
         }
+
+        /// <summary>The checked item of the group, or Nothing.</summary>
+        public UltraExplorerBarItem CheckedItem
+        {
+            get
+            {
+                foreach (UltraExplorerBarItem item in Items)
+                {
+                    if (item.Checked) return item;
+                }
+
+                return null;
+            }
+        }
     }
 }

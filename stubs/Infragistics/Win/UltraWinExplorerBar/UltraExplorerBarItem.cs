@@ -67,5 +67,11 @@ namespace Infragistics.Win.UltraWinExplorerBar
         public void Rename()
         {
         }
+
+        /// <summary>The item's place in its group; -1 outside a group.</summary>
+        public int Index
+        {
+            get { return Group == null ? -1 : Group.Items.IndexOf(this); }
+        }
     }
 }

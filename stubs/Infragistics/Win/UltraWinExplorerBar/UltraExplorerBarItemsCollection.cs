@@ -71,5 +71,10 @@ namespace Infragistics.Win.UltraWinExplorerBar
             items.Clear();
             group.Bar?.ShowGroups();
         }
+
+        public int IndexOf(UltraExplorerBarItem item)
+        {
+            return items.IndexOf(item);
+        }
     }
 }

@@ -8,5 +8,10 @@ namespace Infragistics.Win.UltraWinGrid
         public RowSelectorUIElement(UIElement parent, Rectangle rect) : base(parent, rect)
         {
         }
+
+        public UltraGridRow Row
+        {
+            get { return (UltraGridRow)GetContext(typeof(UltraGridRow)); }
+        }
     }
 }

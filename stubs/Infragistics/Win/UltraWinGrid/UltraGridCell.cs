@@ -139,6 +139,7 @@ namespace Infragistics.Win.UltraWinGrid
         public bool Activated
         {
             get { return Row.Grid.ActiveCell == this; }
+            set { if (value) Activate(); }
         }
 
         /// <summary>The most restricted of the cell's, its row's and its column's activation.</summary>

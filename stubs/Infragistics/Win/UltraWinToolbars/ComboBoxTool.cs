@@ -28,9 +28,15 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>Raised when the chosen entry changes, so that the toolbar shows it.</summary>
         internal event System.Action SelectedIndexSet;
 
+        /// <summary>The data value of the chosen entry; setting it chooses the entry of that value (none where no entry has it).</summary>
         public object Value
         {
             get { return selectedIndex < 0 ? null : ValueList.ValueListItems[selectedIndex].DataValue; }
+            set
+            {
+                ValueListItem item = ValueList.FindByDataValue(value);
+                SelectedIndex = item == null ? -1 : ValueList.ValueListItems.IndexOf(item);
+            }
         }
 
         /// <summary>The chosen entry (Nothing when none is chosen).</summary>

@@ -72,5 +72,8 @@ namespace Infragistics.Win.UltraWinToolbars
         public int MinWidth { get; set; }
 
         public int MaxWidth { get; set; }
+
+        /// <summary>Set by the designer code with the resources applied; kept.</summary>
+        public string ForceApplyResources { get; set; }
     }
 }
