@@ -249,7 +249,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [Guid("0B7B0B3E-2D7F-4BA1-9453-293D27B673F6"), 
         TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscResultMatrixExceptions
+    public partial interface ICscResultMatrixExceptions
     {
         /// <summary>
         /// The item is looked up by a destination and source class pair, not by position.

@@ -79,6 +79,18 @@ Public Module modExtrTrainSet
     End Function
 
     ''' <summary>
+    ''' Renames the training folder of a class after the class was renamed (where the new one is not there yet).
+    ''' </summary>
+    Public Sub RenameExtractionTrainingPath(ByVal oProject As CscProject, ByVal OldClassName As String, ByVal NewClassName As String)
+        Dim fi As New System.IO.FileInfo(oProject.FileName)
+        Dim sOldPath As String = fi.Directory.FullName & "\Training\" & GetValidFolderName(OldClassName)
+        Dim sNewPath As String = fi.Directory.FullName & "\Training\" & GetValidFolderName(NewClassName)
+        If System.IO.Directory.Exists(sOldPath) AndAlso Not System.IO.Directory.Exists(sNewPath) Then
+            System.IO.Directory.Move(sOldPath, sNewPath)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' A file name in the folder that no file has yet: the name itself, else the name with _1, _2 ... before its
     ''' extension.
     ''' </summary>

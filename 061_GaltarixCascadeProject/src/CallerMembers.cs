@@ -6015,12 +6015,18 @@ namespace Galtarix.Cascade.Project
     {
         [DispId(1)]
         string Key { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        string Value { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial class CscScriptVariableClass
     {
         [DispId(1)]
         public virtual extern string Key { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(2)]
+        public virtual extern string Value { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial interface IMpsImageCleanupProfile
@@ -6082,12 +6088,44 @@ namespace Galtarix.Cascade.Project
     {
         [DispId(300)]
         double MinConfidence { get; [param: In] set; }
+
+        [DispId(301)]
+        bool IsInvoiceProject { get; [param: In] set; }
+
+        [DispId(302)]
+        bool DocumentSeparationTwoSided { get; [param: In] set; }
+
+        [DispId(303)]
+        CscScriptVariables ScriptResources { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(304)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscClass ClassByIndex([In] int Index);
+
+        [DispId(305)]
+        CscResultMatrixExceptions ResultMatrixExceptions { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscProjectClass
     {
         [DispId(300)]
         public virtual extern double MinConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(301)]
+        public virtual extern bool IsInvoiceProject { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(302)]
+        public virtual extern bool DocumentSeparationTwoSided { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(303)]
+        public virtual extern CscScriptVariables ScriptResources { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(304), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscClass ClassByIndex([In] int Index);
+
+        [DispId(305)]
+        public virtual extern CscResultMatrixExceptions ResultMatrixExceptions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     // Members that the designer (119) uses.
@@ -6103,6 +6141,9 @@ namespace Galtarix.Cascade.Project
         int BestClassId([In] int Index);
         [DispId(304)]
         float Confidence([In] int ClassId);
+
+        [DispId(306)]
+        float BestConfidence([In] int Index);
         [DispId(305)]
         CscResultType ResultType([In] int ClassID);
     }
@@ -6119,7 +6160,54 @@ namespace Galtarix.Cascade.Project
         public virtual extern int BestClassId([In] int Index);
         [DispId(304), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern float Confidence([In] int ClassId);
+
+        [DispId(306), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern float BestConfidence([In] int Index);
         [DispId(305), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern CscResultType ResultType([In] int ClassID);
+    }
+
+    // Members that the designer (119) uses.
+    public partial interface ICscDocNodes
+    {
+        [DispId(300)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscDocNode ItemByIndex([In] int Index);
+    }
+
+    public partial class CscDocNodesClass
+    {
+        [DispId(300), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscDocNode ItemByIndex([In] int Index);
+    }
+
+    // Members that the designer (119) uses.
+    public partial interface ICscResultMatrixExceptions
+    {
+        [DispId(5)]
+        int Count { get; }
+
+        [DispId(7)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscResultMatrixException ItemByIndex([In] int Index);
+
+        [DispId(8)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscResultMatrixException Item([In] int DestinationClassID, [In] int SourceClassID);
+    }
+
+    public partial class CscResultMatrixExceptionsClass
+    {
+        [DispId(5)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscResultMatrixException ItemByIndex([In] int Index);
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscResultMatrixException Item([In] int DestinationClassID, [In] int SourceClassID);
     }
 }

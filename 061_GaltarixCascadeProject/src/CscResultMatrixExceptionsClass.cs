@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Project
 	[System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
 	[System.Runtime.InteropServices.Guid("D8F15F3C-9C68-4E14-90EB-834AB6CF50D3")]
-	public class CscResultMatrixExceptionsClass : ICscResultMatrixExceptions, CscResultMatrixExceptions
+	public partial class CscResultMatrixExceptionsClass : ICscResultMatrixExceptions, CscResultMatrixExceptions
 	{
 
 		/// <summary>

@@ -291,4 +291,78 @@ Public Class FieldChooser
     Private Sub Add(ByVal name As String, ByVal lock As Boolean, ByVal show As Boolean, ByVal width As Int32, ByVal colType As ColumnType, ByVal fixed As Boolean)
         _fieldRenderers.Add(New FieldRenderer(name, lock, show, width, colType, fixed))
     End Sub
+
+    ''' <summary>
+    ''' The chooser of a project for the file lists, which name their column captions from their own resources
+    ''' (the chooser names them from FieldChooser_lng).
+    ''' </summary>
+    Public Shared Function Create(ByVal project As CscProject, ByVal resourceManager As System.Resources.ResourceManager) As FieldChooser
+        Return Create(project)
+    End Function
+
+    ''' <summary>The renderers of the columns that the batch view shows, in column order.</summary>
+    Private ReadOnly Property ShownRenderers() As List(Of FieldRenderer)
+        Get
+            Return _fieldRenderers.Where(Function(r) r.Show).ToList()
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Gives the batch view one column per shown renderer, headed by the renderers' captions; bResetColumns
+    ''' starts the columns anew.
+    ''' </summary>
+    Public Sub Render(ByVal batchView As BatchView, ByVal bResetColumns As Boolean)
+        Dim shown As List(Of FieldRenderer) = ShownRenderers
+        batchView.ColumnCount = shown.Count
+        batchView.HeaderText = String.Join(vbTab, shown.Select(Function(r) GetDisplayName(r)))
+    End Sub
+
+    ''' <summary>
+    ''' Writes the values of the project fields of a document into its row of the batch view (index -1: the
+    ''' document's own row).
+    ''' </summary>
+    Public Sub RenderFields(ByVal xDocInfo As CscXDocInfo, ByVal batchView As BatchView, ByVal index As Integer)
+        If xDocInfo Is Nothing Then Exit Sub
+        If index < 0 Then index = batchView.GetIndexOfObject(xDocInfo, True)
+        Dim xDoc As CscXDocument = xDocInfo.XDocument
+        Dim shown As List(Of FieldRenderer) = ShownRenderers
+        For column As Integer = 0 To shown.Count - 1
+            Dim name As String = shown(column).Name
+            If Not name.StartsWith(PreFix) AndAlso xDoc.Fields.Exists(name) Then
+                batchView.SetCellText(index, column, xDoc.Fields.ItemByName(name).Text)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Puts the values of the project fields of a document into the column texts of its new row (the batch
+    ''' view asks for them as it adds the row); the arrays grow to the shown columns.
+    ''' </summary>
+    Public Sub RenderFields(ByVal xDocInfo As CscXDocInfo, ByRef sColumnText() As String, ByRef oCellPictures() As Object)
+        Dim shown As List(Of FieldRenderer) = ShownRenderers
+        If sColumnText Is Nothing OrElse sColumnText.Length < shown.Count Then ReDim Preserve sColumnText(shown.Count - 1)
+        If oCellPictures Is Nothing OrElse oCellPictures.Length < shown.Count Then ReDim Preserve oCellPictures(shown.Count - 1)
+        If xDocInfo Is Nothing Then Exit Sub
+        Dim xDoc As CscXDocument = xDocInfo.XDocument
+        For column As Integer = 0 To shown.Count - 1
+            Dim name As String = shown(column).Name
+            If Not name.StartsWith(PreFix) AndAlso xDoc.Fields.Exists(name) Then
+                sColumnText(column) = xDoc.Fields.ItemByName(name).Text
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Empties the project field columns of a row of the batch view.</summary>
+    Public Sub ClearFields(ByVal batchView As BatchView, ByVal index As Integer)
+        Dim shown As List(Of FieldRenderer) = ShownRenderers
+        For column As Integer = 0 To shown.Count - 1
+            If Not shown(column).Name.StartsWith(PreFix) Then batchView.SetCellText(index, column, "")
+        Next
+    End Sub
+
+    ''' <summary>The user changed a column width: the column choice is stored again.</summary>
+    Public Sub OnWidthChanged(ByVal batchView As BatchView)
+        Save()
+    End Sub
+
 End Class

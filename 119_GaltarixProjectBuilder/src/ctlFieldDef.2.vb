@@ -562,7 +562,7 @@ Partial Public Class ctlFieldDef
     ''' Opens the dialog that matches the formatter's type, owned by the locator property dialog.
     ''' Any other type name opens nothing.
     ''' </summary>
-    Private Sub m_ILocatorDlg_ShowFormatter(ByVal sFormatterName As String)
+    Private Sub m_ILocatorDlg_ShowFormatter(ByVal sFormatterName As String) Handles m_ILocatorDlg.ShowFormatter
         Dim oWindow As New MetaWindowWinForms(m_oLocatorPropDlg)
         Dim oFormatter As ICscFieldFormatter = m_oProject.FieldFormatters.ItemByName(sFormatterName)
         Dim sType As String
@@ -584,7 +584,7 @@ Partial Public Class ctlFieldDef
     ''' <summary>
     ''' m_CurrentLocator must still index the locator whose property dialog reported the rename.
     ''' </summary>
-    Private Sub m_ILocatorDlg_SubfieldsChanged(ByVal OldSubfieldName As String, ByVal NewSubfieldName As String)
+    Private Sub m_ILocatorDlg_SubfieldsChanged(ByVal OldSubfieldName As String, ByVal NewSubfieldName As String) Handles m_ILocatorDlg.SubfieldsChanged
         CheckFieldsAfterSubFieldRename(m_oClass.Locators.Item(m_CurrentLocator).Name, OldSubfieldName, NewSubfieldName)
     End Sub
 

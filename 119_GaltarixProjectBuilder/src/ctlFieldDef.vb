@@ -108,4 +108,244 @@ Partial Public Class ctlFieldDef
         ' are released even when there is nothing of our own to dispose.
         MyBase.Dispose(disposing)
     End Sub
+
+#Region "Project, class and document"
+
+    ''' <summary>The project whose classes the control shows; the grids are emptied.</summary>
+    Public Sub SetProject(ByVal oProject As CscProject)
+        m_oProject = oProject
+        m_oExMethReg = New CscExtractionMethodRegistry
+        m_MethodNameMapping = New clsNameMapping
+        SetClass(Nothing)
+    End Sub
+
+    ''' <summary>Shows the fields and locators of a class (none for Nothing).</summary>
+    Public Sub SetClass(ByVal oClass As CscClass)
+        HideCurrentPropDlg()
+        m_oClass = oClass
+        m_CurrentLocator = -1
+        FillGrids()
+    End Sub
+
+    ''' <summary>The viewer that a locator dialog shows its document in.</summary>
+    Public Sub SetViewer(ByVal oViewer As frmDocView)
+        m_oViewer = oViewer
+    End Sub
+
+    ''' <summary>The document a locator dialog tests on, and the file of its XDoc; an open dialog gets it too.</summary>
+    Public Sub SetDocnode(ByVal oDocNode As CscDocNode, ByVal XDocFilename As String)
+        m_oDocNode = oDocNode
+        m_XDocFilename = XDocFilename
+        If m_ILocatorDlg IsNot Nothing Then m_ILocatorDlg.SetDocNode(oDocNode, True)
+    End Sub
+
+    ''' <summary>Empties the grids and forgets the class.</summary>
+    Public Sub Clear()
+        SetClass(Nothing)
+    End Sub
+
+    ''' <summary>Ends the edits of the grids and of an open locator dialog, so that they are in the project.</summary>
+    Public Sub SaveChanges()
+        FieldGrid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.ExitEditMode)
+        LocatorGrid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.ExitEditMode)
+        If m_ILocatorDlg IsNot Nothing Then m_ILocatorDlg.SaveChanges()
+    End Sub
+
+    ''' <summary>Whether the open locator dialog has the focus.</summary>
+    Public ReadOnly Property LocatorPropertiesHasFocus() As Boolean
+        Get
+            Return m_LocatorPropertiesHasFocus
+        End Get
+    End Property
+
+    ''' <summary>Closes the open locator dialog (its changes are kept).</summary>
+    Public Sub HideCurrentPropDlg()
+        If m_ILocatorDlg Is Nothing Then Exit Sub
+        m_ILocatorDlg.SaveChanges()
+        If m_oLocatorPropDlg IsNot Nothing Then
+            m_oLocatorPropDlg.Close()
+            m_oLocatorPropDlg.Dispose()
+        End If
+        m_oLocatorPropDlg = Nothing
+        m_ILocatorDlg = Nothing
+        CurrentlyOpenLocDlg = ""
+        m_LocatorPropertiesHasFocus = False
+    End Sub
+
+    ''' <summary>Shows the help of the open locator dialog (F1 while it has the focus).</summary>
+    Public Sub DisplayLocatorPropHelp()
+        If m_oLocatorPropDlg IsNot Nothing Then
+            Dim e As New HelpEventArgs(Control.MousePosition)
+            m_oLocatorPropDlg.GetType().GetMethod("OnHelpRequested", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(m_oLocatorPropDlg, New Object() {e})
+        End If
+    End Sub
+
+    Private Sub FillGrids()
+        udsFields.Rows.Clear()
+        udsLocators.Rows.Clear()
+        If m_oClass Is Nothing Then Exit Sub
+        For i As Integer = 0 To m_oClass.Fields.Count - 1
+            Dim oField As CscFieldDef = m_oClass.Fields.Item(i)
+            udsFields.Rows.Add(New Object() {oField.Name, DefinitionClassName(oField.Derived), oField.Locator})
+        Next
+        For i As Integer = 0 To m_oClass.Locators.Count - 1
+            Dim oLoc As CscLocatorDef = m_oClass.Locators.Item(i)
+            udsLocators.Rows.Add(New Object() {oLoc.Name, MethodDisplayName(oLoc), DefinitionClassName(oLoc.Derived), ""})
+        Next
+    End Sub
+
+    ''' <summary>The class a field or locator is defined in: this one, or (derived) a class above it.</summary>
+    Private Function DefinitionClassName(ByVal bDerived As Boolean) As String
+        If bDerived AndAlso m_oClass.ParentClass IsNot Nothing Then Return m_oClass.ParentClass.Name
+        Return m_oClass.Name
+    End Function
+
+    ''' <summary>What the method cell shows for a locator: its method, the script, inherited or none.</summary>
+    Private Function MethodDisplayName(ByVal oLoc As CscLocatorDef) As String
+        If oLoc.LocatorMethod IsNot Nothing Then
+            Dim sName As String = oLoc.LocatorMethod.Name
+            Dim sDisplay As String = sName
+            If m_oExMethReg IsNot Nothing AndAlso m_oExMethReg.ItemExists(sName) Then sDisplay = m_oExMethReg.get_DisplayName(m_oExMethReg.get_ItemIndex(sName))
+            If String.IsNullOrEmpty(sDisplay) Then sDisplay = sName
+            If m_MethodNameMapping.GetInternalNameByDisplayName(sDisplay) = "" Then m_MethodNameMapping.AddItem(sName, sDisplay)
+            Return sDisplay
+        End If
+        If oLoc.FireScriptEvent Then Return ctlFieldDef_lng.LocScript
+        If oLoc.Derived Then Return ctlFieldDef_lng.Inherited
+        Return ctlFieldDef_lng.None
+    End Function
+
+    ''' <summary>Shows a locator's row again after its method changed.</summary>
+    Private Sub UpdateLocator(ByVal nIndex As Integer)
+        If m_oClass Is Nothing OrElse nIndex < 0 OrElse nIndex >= udsLocators.Rows.Count Then Exit Sub
+        udsLocators.Rows(nIndex).SetCellValue(1, MethodDisplayName(m_oClass.Locators.Item(nIndex)))
+    End Sub
+
+    ''' <summary>Whether the locator of the row is one that the class takes over from the project (a class above it).</summary>
+    Private Function IsDerivedProjectLocator(ByVal oClass As CscClass, ByVal nIndex As Integer) As Boolean
+        Return CType(oClass.Locators.Item(nIndex), CscLocatorDef).Derived
+    End Function
+
+    ''' <summary>The internal name of a locator method from the name the method cell shows.</summary>
+    Private Function GetExtractionNameFromDisplayName(ByVal sDisplayName As String) As String
+        Dim sName As String = m_MethodNameMapping.GetInternalNameByDisplayName(sDisplayName)
+        Return If(String.IsNullOrEmpty(sName), sDisplayName, sName)
+    End Function
+
+    ''' <summary>
+    ''' Fills the drop-down of the method cell: none, the script, inherited (for a locator the class takes over)
+    ''' and the locator's own method; sSelect, where given, is chosen.
+    ''' </summary>
+    Private Sub FillLocatorMethodCombo(ByVal oLoc As CscLocatorDef, ByVal sSelect As String)
+        Dim oList As New Infragistics.Win.ValueList
+        oList.ValueListItems.Add(ctlFieldDef_lng.None)
+        oList.ValueListItems.Add(ctlFieldDef_lng.LocScript)
+        If oLoc.Derived Then oList.ValueListItems.Add(ctlFieldDef_lng.Inherited)
+        If oLoc.LocatorMethod IsNot Nothing Then oList.ValueListItems.Add(MethodDisplayName(oLoc))
+        LocatorGrid.DisplayLayout.Bands(0).Columns(1).ValueList = oList
+        If Len(sSelect) > 0 AndAlso LocatorGrid.ActiveRow IsNot Nothing Then LocatorGrid.ActiveRow.Cells(1).Value = sSelect
+    End Sub
+
+    ''' <summary>Fills the drop-down of a field's locator cell with the class's locators and their subfields.</summary>
+    Private Sub GetLocatorList(ByVal oField As CscFieldDef)
+        Dim oList As New Infragistics.Win.ValueList
+        oList.ValueListItems.Add("")
+        For i As Integer = 0 To m_oClass.Locators.Count - 1
+            Dim oLoc As CscLocatorDef = m_oClass.Locators.Item(i)
+            oList.ValueListItems.Add(oLoc.Name)
+        Next
+        FieldGrid.DisplayLayout.Bands(0).Columns(2).ValueList = oList
+    End Sub
+
+    ''' <summary>Shows the type of the active field (simple, group or table) on the field type button.</summary>
+    Private Sub SetFieldTypeMenuButton(ByVal eFieldType As CscExtractionFieldType)
+        Dim sKey As String = "Simple field"
+        If eFieldType = CscExtractionFieldType.CscExtractionFieldTypeTable Then sKey = "Table field"
+        If utmFieldDefs.Tools.Exists(sKey) Then
+            utmFieldDefs.Tools(sKey).SharedProps.Enabled = True
+        End If
+    End Sub
+
+#End Region
+
+#Region "Locator dialogs"
+
+    ''' <summary>Opens the dialog of the locator of the active row of the locator grid.</summary>
+    Private Sub DisplayLocatorPropDialog()
+        If LocatorGrid.ActiveRow Is Nothing Then Exit Sub
+        DisplayLocatorDialog(m_oClass.Locators.Item(LocatorGrid.ActiveRow.Index).Name)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the dialog of a locator of the class, chosen by the locator's type: the dialog "dlgLoc" and the type
+    ''' in the locator's assembly (Galtarix.Locator.Format holds Galtarix.Locator.Format.dlgLocFormat), or in the
+    ''' advanced locator's (Galtarix.Locator.AdvZone holds the zone locator's dlgLocZone), or in the locator
+    ''' core (Galtarix.Locator holds the script locator's dlgLocScript). It is started on the class and the
+    ''' locator and its events are handled here; a locator of a type without a dialog gives a message.
+    ''' </summary>
+    Public Sub DisplayLocatorDialog(ByVal sLocatorName As String)
+        If m_oClass Is Nothing OrElse Not m_oClass.Locators.ItemExists(sLocatorName) Then Exit Sub
+        Dim oLoc As CscLocatorDef = m_oClass.Locators.ItemByName(sLocatorName)
+        Dim sType As String
+        If oLoc.LocatorMethod IsNot Nothing Then
+            sType = oLoc.LocatorMethod.Name
+        ElseIf oLoc.FireScriptEvent Then
+            sType = "Script"
+        Else
+            MessageBox.Show(ctlFieldDef_lng.CannotDisplayLocatorDialog, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+
+        HideCurrentPropDlg()
+        Dim oDialog As Object = CreateLocatorDialog(sType)
+        m_ILocatorDlg = TryCast(oDialog, ILocatorDialog)
+        If m_ILocatorDlg Is Nothing Then
+            MessageBox.Show(String.Format(ctlFieldDef_lng.CreateInstanceFailed, sType), m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+        m_oLocatorPropDlg = TryCast(oDialog, Form)
+        m_CurrentLocator = m_oClass.Locators.ItemByName(sLocatorName).Index
+        CurrentlyOpenLocDlg = sLocatorName
+        m_ILocatorDlg.Start(m_oProject, m_oClass, New List(Of String), oLoc, m_oViewer, Nothing)
+        If m_oDocNode IsNot Nothing Then m_ILocatorDlg.SetDocNode(m_oDocNode, True)
+    End Sub
+
+    ''' <summary>The dialog of a locator type, or Nothing where no assembly holds one.</summary>
+    Friend Shared Function CreateLocatorDialog(ByVal sType As String) As Object
+        Dim Candidates As String()() = {
+            New String() {"Galtarix.Locator." & sType, "Galtarix.Locator." & sType & ".dlgLoc" & sType},
+            New String() {"Galtarix.Locator.Adv" & sType, "Galtarix.Locator.Adv" & sType & ".dlgLoc" & sType},
+            New String() {"Galtarix.Locator", "Galtarix.Locator.dlgLoc" & sType}}
+        For Each Candidate As String() In Candidates
+            Dim oAssembly As System.Reflection.Assembly
+            Try
+                oAssembly = System.Reflection.Assembly.Load(Candidate(0))
+            Catch ex As Exception
+                Continue For
+            End Try
+            Dim oType As Type = oAssembly.GetType(Candidate(1))
+            If oType IsNot Nothing Then Return Activator.CreateInstance(oType)
+        Next
+        Return Nothing
+    End Function
+
+    Private Sub m_ILocatorDlg_DialogGotFocus() Handles m_ILocatorDlg.DialogGotFocus
+        m_LocatorPropertiesHasFocus = True
+    End Sub
+
+    Private Sub m_ILocatorDlg_DialogLostFocus() Handles m_ILocatorDlg.DialogLostFocus
+        m_LocatorPropertiesHasFocus = False
+    End Sub
+
+    Private Sub m_ILocatorDlg_Modified() Handles m_ILocatorDlg.Modified
+        RaiseEvent Changed()
+        UpdateLocator(m_CurrentLocator)
+    End Sub
+
+    Private Sub m_ILocatorDlg_ShowHelp(ByVal nTopicId As Integer) Handles m_ILocatorDlg.ShowHelp
+        Galtarix.ProjectExtension.modMain.ShowHelp(nTopicId)
+    End Sub
+
+#End Region
+
 End Class

@@ -1199,7 +1199,7 @@ Public Class dlgConflictResolution
     ''' closest to the mouse-down Y. The rectangle is inclusive: a drag from (120, 40) to (100, 60)
     ''' gives left 100, top 40, width 21, height 21.
     ''' </summary>
-    Private Function GetWordsInRect(ByVal XDoc As CscXDocument, ByVal PageIndex As Integer, ByVal MouseDownX As Integer, ByVal MouseDownY As Integer, ByVal MouseX As Integer, ByVal MouseY As Integer) As ICscXDocWords
+    Friend Shared Function GetWordsInRect(ByVal XDoc As CscXDocument, ByVal PageIndex As Integer, ByVal MouseDownX As Integer, ByVal MouseDownY As Integer, ByVal MouseX As Integer, ByVal MouseY As Integer) As ICscXDocWords
         ' Exclude select most top not totaly containing word
         Dim index As Integer
         Dim Word As ICscXDocWord
@@ -1769,6 +1769,39 @@ Public Class dlgConflictResolution
             End If
             Return DlgResult
         End If
+    End Function
+
+    ''' <summary>
+    ''' Whether two training documents still conflict on a field: both hold a value for the class field that the
+    ''' conflict's field maps to, and the values differ.
+    ''' </summary>
+    Private Function AreInConflict(ByVal XDoc1 As CscXDocument, ByVal XDoc2 As CscXDocument, ByVal FieldName As String, ByVal oClass As CscClass, ByVal oProject As CscProject) As Boolean
+        Dim sField As String = If(mFieldMapping.ContainsKey(FieldName), mFieldMapping(FieldName), FieldName)
+        If XDoc1 Is Nothing OrElse XDoc2 Is Nothing Then Return False
+        If Not (XDoc1.Fields.Exists(sField) AndAlso XDoc2.Fields.Exists(sField)) Then Return False
+        Dim sText1 As String = XDoc1.Fields.ItemByName(sField).Text
+        Dim sText2 As String = XDoc2.Fields.ItemByName(sField).Text
+        Return Len(sText1) > 0 AndAlso Len(sText2) > 0 AndAlso sText1 <> sText2
+    End Function
+
+    ''' <summary>
+    ''' Maps the fields of a training document onto the fields of its class: fields that the class no longer
+    ''' defines (renamed or deleted there) are taken out. Returns True where the document changed.
+    ''' </summary>
+    Private Function RemapXDocFieldsForTrainingDocuments(ByVal XDoc As CscXDocument, ByVal oClass As CscClass) As Boolean
+        Dim bChanged As Boolean = False
+        For index As Integer = XDoc.Fields.Count - 1 To 0 Step -1
+            Dim sName As String = XDoc.Fields.ItemByIndex(index).Name
+            Dim bDefined As Boolean = False
+            For nField As Integer = 0 To oClass.Fields.Count - 1
+                If oClass.Fields.Item(nField).Name = sName Then bDefined = True
+            Next
+            If Not bDefined Then
+                XDoc.Fields.Remove(index)
+                bChanged = True
+            End If
+        Next
+        Return bChanged
     End Function
 
 End Class

@@ -453,6 +453,14 @@ ExitEarly:
     End Sub
 
     ''' <summary>
+    ''' Optimizes the content classifier of a view: its learn set is the set tested, and the classifier is trained
+    ''' with the project's training set.
+    ''' </summary>
+    Public Sub DisplayDialog(ByVal oParent As Form, ByVal Proj As Galtarix.Cascade.Project.CscProject, ByVal ViewOptions As clsViewOptions, ByVal SubSetName As String)
+        DisplayDialogV6(New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(oParent), Proj, Nothing, ViewOptions.Learnset, ViewOptions.ViewName, SubSetName)
+    End Sub
+
+    ''' <summary>
     ''' Records the classifier's current settings as the starting point before any test changes
     ''' them. Their precision is only measured when Start is pressed. ShowDialog blocks until the
     ''' dialog closes.

@@ -397,7 +397,7 @@ _LoadProject:
 	Public Sub OnValidateLicense()
 
       Dim frm As New dlgValidateLicence
-      frm.Start(Me, m_Project)
+      frm.Start(m_Project)
 
 	End Sub
 

@@ -63,7 +63,8 @@ Partial Class frmMain
             ClassParent = m_Project.ClassByID(Child.DefClassID)
             If ClassParent Is Nothing Then
                 ' We must delete this subnode
-                bRemoved = CType(Child.Parent.Subnodes, CscDocNodes).Remove(c)
+                CType(Child.Parent.Subnodes, CscDocNodes).Remove(c)
+                bRemoved = True
                 InternalCleanDocNode = True
             End If
         Next

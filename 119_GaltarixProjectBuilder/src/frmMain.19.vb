@@ -425,7 +425,7 @@ Partial Friend Class frmMain
       If m_Script.Visible Then
          m_Script.BringToFront()
       Else
-         m_Script.ShowScriptWindow(m_Project)
+         m_Script.ShowScriptWindow(m_Project, Galtarix.Locator.modInfo.REG_ROOT)
       End If
    End Sub
 

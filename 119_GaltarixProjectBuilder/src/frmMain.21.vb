@@ -529,6 +529,9 @@ Partial Friend Class frmMain
         MyBase.AddOwnedForm(Form)
     End Sub
 
+    ' AddTrainingFiles and CreateSampleSets belong to an older version of the designer: nothing calls them, and
+    ' they are written against a New Forms dialog, a file-list control and class walking that no file holds.
+#If False Then
     ''' <summary>
     ''' Display the New Forms dialog box to allow training files to
     ''' be browsed and added to the project.
@@ -652,6 +655,7 @@ Partial Friend Class frmMain
 
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
+#End If
 
     ''' <summary>
     ''' Handles viewing a file by launching a new viewer window

@@ -58,7 +58,7 @@ Partial Friend Class frmMain
         ' A single document is read directly, without the progress dialog or disabling the
         ' toolbar.
         If aXDocsList.Count = 1 Then
-            ReadDocNode(ConvertXDocInfo2DocNode(m_Project, aXDocsList.Item(0)).GetRepresentation("XDoc").XDoc, ProfileId)
+            ReadDocNode(CType(ConvertXDocInfo2DocNode(m_Project, aXDocsList.Item(0)).GetRepresentation("XDoc"), CscXDocNode).XDoc, ProfileId)
             CtlFileLists.RefreshCurrentDocument()
             Return
         End If

@@ -208,6 +208,13 @@ Partial Friend Class frmMain
         pixelPerfectPDFDocument.IsEngineModeManual = True
     End Sub
 
+    ''' <summary>The start is done: the splash screen goes.</summary>
+    Private Sub ResumeStartUp()
+        If m_IOEM IsNot Nothing Then
+            m_IOEM.HideSplash()
+        End If
+    End Sub
+
     Private Sub InitClassTree()
         ClassTree.Clear()
         ClassTree.OpenEnded = False

@@ -537,6 +537,33 @@ Partial Friend Class frmMain
         ClassTree_DisplayAddItem(UltraTreeExtensionCommands.InsertClass)
     End Sub
 
+    ''' <summary>What a new row of the class tree is for.</summary>
+    Private Enum UltraTreeExtensionCommands
+        InsertClass
+    End Enum
+
+    ''' <summary>
+    ''' Adds a row for a new class below the selected class (at the top level when none is selected), with the
+    ''' first free numbered name, and starts editing its name; ending the edit (ClassTree_AfterEdit) adds the class.
+    ''' </summary>
+    Private Sub ClassTree_DisplayAddItem(ByVal Command As UltraTreeExtensionCommands)
+        Dim i As Integer = 0
+        Dim index As Integer
+        Dim newIndex As Integer
+
+        ClassTree.EndEdit()
+        Do
+            i = i + 1
+            m_CurrentAddClass = FrmMainResources.frmMain_lng.NAME_NewClass & i.ToString
+        Loop While Not m_Project.ClassByName(m_CurrentAddClass) Is Nothing
+        m_bAddClass = True
+        index = ClassTree.ListIndex
+        newIndex = ClassTree.InsertItem(index + 1, m_CurrentAddClass)
+        ClassTree.set_ItemPicture(newIndex, My.Resources.ClassNode_New_16_256.ToBitmap)
+        ClassTree.set_ItemLevel(newIndex, If(index >= 0, ClassTree.get_ItemLevel(index) + 1, 1))
+        ClassTree.StartEdit(newIndex, 0)
+    End Sub
+
     Private Sub OnAddFolder()
         Dim FolderDef As CscFolderDef, i As Integer, newIndex As Integer, index As Integer
         Dim strName As String

@@ -75,7 +75,7 @@ Public Class frmPrecisionRecall
                     ' Pairs that have a result matrix exception are never counted as imported: an
                     ' accepted exception moves their documents into the correct count, and any
                     ' other status leaves them out of both counts.
-                    LastClassError = m_Project.ResultMatrixExceptions(SuggestedClassID, ExpectedClassID)
+                    LastClassError = m_Project.ResultMatrixExceptions.Item(SuggestedClassID, ExpectedClassID)
                     If Not LastClassError Is Nothing Then
                         If LastClassError.ExceptionStatus = Cascade.Project.CscResultMatrixExceptionStatus.cscResultMatrixExceptionStatus_Accept Then
                             DocCorrectExpect = DocCorrectExpect + ImportDocs
@@ -92,7 +92,7 @@ Public Class frmPrecisionRecall
                     ImportDocs = ErrMatrix.GetDocumentCount(ExpectedClassID, SuggestedClassID)
                     ' Only pairs without an exception count as exported, whatever the exception
                     ' status.
-                    LastClassError = m_Project.ResultMatrixExceptions(ExpectedClassID, SuggestedClassID)
+                    LastClassError = m_Project.ResultMatrixExceptions.Item(ExpectedClassID, SuggestedClassID)
                     If LastClassError Is Nothing Then
                         DocExported = DocExported + ImportDocs
                     End If

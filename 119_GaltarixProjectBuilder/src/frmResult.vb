@@ -61,7 +61,7 @@ Public Class frmResult
 		MpsResults.ColumnText(0S) = frmResult_lng.Class_Name
 		MpsResults.ColumnText(1S) = frmResult_lng.Confidence
 		MpsResults.OpenEnded = True
-		MpsResults.ColHeaderAppearance = CType(CscTreeGridHeaderAppearanceConstants.cscTreeGridHeaderAppearanceThreeD, Memphis.TreeGrid.HeaderAppearanceConstants)
+		MpsResults.ColHeaderAppearance = Memphis.TreeGrid.HeaderAppearanceConstants.HA_ThreeD
 	End Sub
 
 	Private Sub LegacyDisplayResultDocNode(ByRef Doc As CscDocNode, ByRef Proj As CscProject)
@@ -210,7 +210,7 @@ Public Class frmResult
 
 
 		MpsResults.OpenEnded = True
-		MpsResults.ColHeaderAppearance = CType(CscTreeGridHeaderAppearanceConstants.cscTreeGridHeaderAppearanceThreeD, Memphis.TreeGrid.HeaderAppearanceConstants)
+		MpsResults.ColHeaderAppearance = Memphis.TreeGrid.HeaderAppearanceConstants.HA_ThreeD
 	End Sub
 
 	Private Sub DisplayResultDocNode(ByRef Doc As CscDocNode, ByRef Proj As CscProject)

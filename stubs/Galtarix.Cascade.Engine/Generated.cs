@@ -688,6 +688,7 @@ namespace Galtarix.Cascade.Engine
         protected override object NewItem() => new CscDocNodeClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.CscDocNode this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscDocNode>("Item", new object[] { Index }); } }
+        public virtual global::Galtarix.Cascade.Project.CscDocNode ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscDocNode>("ItemByIndex", args); return result; }
         public virtual int Append(global::Galtarix.Cascade.Project.CscDocNode pDocNode) { var args = new object[] { pDocNode }; var result = Call<int>("Append", args); return result; }
         public virtual void Insert(global::Galtarix.Cascade.Project.CscDocNode pDocNode, int Index) { var args = new object[] { pDocNode, Index }; Call("Insert", args); }
         public virtual void Move(int FromIndex, int ToIndex) { var args = new object[] { FromIndex, ToIndex }; Call("Move", args); }
@@ -2012,9 +2013,14 @@ namespace Galtarix.Cascade.Engine
         public virtual string ActiveLanguage { get { return Get<string>("ActiveLanguage"); } set { Set("ActiveLanguage", value); } }
         public virtual int ValidationInstances { get { return Get<int>("ValidationInstances"); } set { Set("ValidationInstances", value); } }
         public virtual double MinConfidence { get { return Get<double>("MinConfidence"); } set { Set("MinConfidence", value); } }
+        public virtual bool IsInvoiceProject { get { return Get<bool>("IsInvoiceProject"); } set { Set("IsInvoiceProject", value); } }
+        public virtual bool DocumentSeparationTwoSided { get { return Get<bool>("DocumentSeparationTwoSided"); } set { Set("DocumentSeparationTwoSided", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscScriptVariables ScriptResources { get { return Child<global::Galtarix.Cascade.Project.CscScriptVariables>("ScriptResources", () => new CscScriptVariablesClass()); } }
+        public virtual global::Galtarix.Cascade.Project.CscResultMatrixExceptions ResultMatrixExceptions { get { return Child<global::Galtarix.Cascade.Project.CscResultMatrixExceptions>("ResultMatrixExceptions", () => new CscResultMatrixExceptionsClass()); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass ClassByID(int ClassID) { var args = new object[] { ClassID }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByID", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscClass ClassByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByIndex", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
         public virtual void RecogProfilesRemoveItemById(int ID, bool bRemove, bool bReplace) { var args = new object[] { ID, bRemove, bReplace }; Call("RecogProfilesRemoveItemById", args); }
         public virtual string GetDocSetPathBenchmarksByIndex(int Index) { var args = new object[] { Index }; var result = Call<string>("GetDocSetPathBenchmarksByIndex", args); return result; }
@@ -2245,7 +2251,6 @@ namespace Galtarix.Cascade.Engine
         public string ViewLearnsetSharedView(int Index) => get_ViewLearnsetSharedView(Index);
         public global::Galtarix.Cascade.Project.CscViewLearnsetManagement ViewLearnsetManagement(int Index) => get_ViewLearnsetManagement(Index);
         public string ViewFDSXmlPath(int Index) => get_ViewFDSXmlPath(Index);
-        public global::Galtarix.Cascade.Project.CscClass ClassByIndex(int Index) => get_ClassByIndex(Index);
         public global::Galtarix.Cascade.Project.CscFolderDef FolderByName(string FolderName) => get_FolderByName(FolderName);
         public global::Galtarix.Cascade.Project.CscFolderDef FolderByLevel(int Level) => get_FolderByLevel(Level);
         public string UATBaseName(int ClassID, int LocatorIndex) => get_UATBaseName(ClassID, LocatorIndex);
@@ -2375,6 +2380,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int FinalClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("FinalClassId", args); return result; }
         public virtual int BestClassId(int Index) { var args = new object[] { Index }; var result = Call<int>("BestClassId", args); return result; }
         public virtual float Confidence(int ClassId) { var args = new object[] { ClassId }; var result = Call<float>("Confidence", args); return result; }
+        public virtual float BestConfidence(int Index) { var args = new object[] { Index }; var result = Call<float>("BestConfidence", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscResultType ResultType(int ClassID) { var args = new object[] { ClassID }; var result = Call<global::Galtarix.Cascade.Project.CscResultType>("ResultType", args); return result; }
         public virtual string SaveAsXmlString() { var args = new object[] {  }; var result = Call<string>("SaveAsXmlString", args); return result; }
         public virtual void LoadFromXmlString(string pVal) { var args = new object[] { pVal }; Call("LoadFromXmlString", args); }
@@ -2389,7 +2395,6 @@ namespace Galtarix.Cascade.Engine
         public virtual float GetPageLevelConfidence(int ClassID, global::Galtarix.Cascade.Project.CscResultType PageType) { var args = new object[] { ClassID, PageType }; var result = Call<float>("GetPageLevelConfidence", args); return result; }
         public virtual void SetPageLevelConfidence(int ClassID, global::Galtarix.Cascade.Project.CscResultType PageType, float Confidence) { var args = new object[] { ClassID, PageType, Confidence }; Call("SetPageLevelConfidence", args); }
         public virtual void InitializeAsPageResult() { var args = new object[] {  }; Call("InitializeAsPageResult", args); }
-        public float BestConfidence(int Index) => get_BestConfidence(Index);
         public global::Galtarix.Cascade.Project.CscResultType BestResultType(int Index) => get_BestResultType(Index);
     }
 
@@ -2402,6 +2407,22 @@ namespace Galtarix.Cascade.Engine
         public virtual int DestinationClassID { get { return Get<int>("DestinationClassID"); } set { Set("DestinationClassID", value); } }
         public virtual int ExceptionStatus { get { return Get<int>("ExceptionStatus"); } set { Set("ExceptionStatus", value); } }
         public virtual int SourceClassID { get { return Get<int>("SourceClassID"); } set { Set("SourceClassID", value); } }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscResultMatrixExceptionsClass.</summary>
+    internal partial class CscResultMatrixExceptionsClass : CscResultMatrixExceptionsClassBase { }
+
+    internal abstract class CscResultMatrixExceptionsClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscResultMatrixExceptions, global::Galtarix.Cascade.Project.CscResultMatrixExceptions
+    {
+        protected override object NewItem() => new CscResultMatrixExceptionClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscResultMatrixException ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscResultMatrixException>("ItemByIndex", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscResultMatrixException Item(int DestinationClassID, int SourceClassID) { var args = new object[] { DestinationClassID, SourceClassID }; var result = Call<global::Galtarix.Cascade.Project.CscResultMatrixException>("Item", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscResultMatrixException get_Item(int DestinationClassID, int SourceClassID) { var args = new object[] { DestinationClassID, SourceClassID }; var result = Call<global::Galtarix.Cascade.Project.CscResultMatrixException>("get_Item", args); return result; }
+        public virtual void Add(global::Galtarix.Cascade.Project.CscResultMatrixException pNewResultMatrixException) { var args = new object[] { pNewResultMatrixException }; Call("Add", args); }
+        public virtual void RemoveByIndex(int Index) { var args = new object[] { Index }; Call("RemoveByIndex", args); }
+        public virtual void RemoveByClassId(int ClassID) { var args = new object[] { ClassID }; Call("RemoveByClassId", args); }
+        public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscSQLCellClass.</summary>
@@ -2626,6 +2647,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscScriptVariableClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscScriptVariable, global::Galtarix.Cascade.Project.CscScriptVariable
     {
         public virtual string Key { get { return Get<string>("Key"); } }
+        public virtual string Value { get { return Get<string>("Value"); } set { Set("Value", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscScriptVariablesClass.</summary>
@@ -5271,6 +5293,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("91A6C2D3-0ADA-44D7-A647-884E115865D5"), "Galtarix.Cascade.Engine.CscRepresentationsClass" },
             { new Guid("138C0611-9D0C-440E-BC48-6C09EF389ED8"), "Galtarix.Cascade.Engine.CscResultClass" },
             { new Guid("1A91A6F5-C5D9-3647-8768-32F7F49B3DBD"), "Galtarix.Cascade.Engine.CscResultMatrixExceptionClass" },
+            { new Guid("D8F15F3C-9C68-4E14-90EB-834AB6CF50D3"), "Galtarix.Cascade.Engine.CscResultMatrixExceptionsClass" },
             { new Guid("BF58B850-C4C2-3DF9-9E92-4C3E276A4244"), "Galtarix.Cascade.Engine.CscSQLCellClass" },
             { new Guid("6D390D1E-022F-41E5-BE9E-5A2F7F0820E3"), "Galtarix.Cascade.Engine.CscSQLDataTableClass" },
             { new Guid("CA14FE9A-EC40-472D-96B9-43C57D7B2EC8"), "Galtarix.Cascade.Engine.CscSQLQueryClass" },

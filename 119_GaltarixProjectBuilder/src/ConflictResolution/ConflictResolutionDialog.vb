@@ -970,7 +970,7 @@ Public Class ConflictResolutionDialog
                     viewer.Zones(highlights.Item(i)).BackgroundColor = COLOR_TRANSPARENT
                 Next
                 highlights.Clear()
-                words = ConflictResolutionHelper.GetWordsInRect(xDoc, pageIndex, mouseDownX, mouseDownY, mouseX, mouseY)
+                words = dlgConflictResolution.GetWordsInRect(xDoc, pageIndex, mouseDownX, mouseDownY, mouseX, mouseY)
                 For i = 0 To words.Count - 1
                     word = words.ItemByIndex(i)
                     If Len(tooltipText) > 0 Then
@@ -1129,7 +1129,7 @@ Public Class ConflictResolutionDialog
         Try
             changingViewer.Client2Doc(mouseDownX, mouseDownY)
             changingViewer.Client2Doc(mouseUpX, mouseUpY)
-            Dim words As ICscXDocWords = ConflictResolutionHelper.GetWordsInRect(changingDocument.XDocument, pageIndex, mouseDownX, mouseDownY, mouseUpX, mouseUpY)
+            Dim words As ICscXDocWords = dlgConflictResolution.GetWordsInRect(changingDocument.XDocument, pageIndex, mouseDownX, mouseDownY, mouseUpX, mouseUpY)
             ' An empty selection leaves the field unchanged and skips the UpdateView at the end.
             If words.Count = 0 Then
                 Return False

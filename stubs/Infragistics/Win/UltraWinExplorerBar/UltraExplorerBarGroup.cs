@@ -65,7 +65,7 @@ namespace Infragistics.Win.UltraWinExplorerBar
             set { if (value && Bar != null) Bar.SelectedGroup = this; }
         }
 
-        /// <summary>The checked item of the group, or Nothing.</summary>
+        /// <summary>The checked item of the group, or Nothing; setting an item checks it.</summary>
         public UltraExplorerBarItem CheckedItem
         {
             get
@@ -76,6 +76,10 @@ namespace Infragistics.Win.UltraWinExplorerBar
                 }
 
                 return null;
+            }
+            set
+            {
+                if (value != null) value.Checked = true;
             }
         }
     }

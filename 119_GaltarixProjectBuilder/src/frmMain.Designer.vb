@@ -1,0 +1,323 @@
+''' <summary>
+''' The layout of the designer's main window: the explorer bar with the project and invoice bars, the class and
+''' folder trees on the left; the field definitions, results, rules and result matrix over the file lists on the
+''' right; the tool managers with the tools that the window switches by key, and the status bar.
+''' </summary>
+Partial Class frmMain
+
+
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.StatusBar = New System.Windows.Forms.StatusBar()
+        Me.OpenFileDialog = New System.Windows.Forms.OpenFileDialog()
+        Me.SaveFileDialog = New System.Windows.Forms.SaveFileDialog()
+        Me.FolderBrowserDialog = New System.Windows.Forms.FolderBrowserDialog()
+        Me.StatusBarPanel1 = New System.Windows.Forms.StatusBarPanel()
+        Me.StatusBarPanel2 = New System.Windows.Forms.StatusBarPanel()
+        Me.StatusBarPanel3 = New System.Windows.Forms.StatusBarPanel()
+        Me.lblHeaderClasses = New Infragistics.Win.Misc.UltraLabel()
+        Me.Panel_frmMain_Fill = New System.Windows.Forms.Panel()
+        Me.Splitter1 = New System.Windows.Forms.Splitter()
+        Me.PanelMainNonMatrix = New System.Windows.Forms.Panel()
+        Me.PanelMainMatrix = New System.Windows.Forms.Panel()
+        Me.CtlFileLists = New ctlFileLists()
+        Me.CtlClassificationResults = New ctlClassificationResults()
+        Me.CtlFieldDef = New ctlFieldDef()
+        Me.CtlFolderFieldDef = New ctlFolderFieldDef()
+        Me.CtlInstructions = New ctlInstructions()
+        Me.PanelNonMatrixUpperHalf = New System.Windows.Forms.Panel()
+        Me.CtlResultMatrix = New ctlResultMatrix()
+        Me.labelSystemColor = New System.Windows.Forms.Label()
+        Me.lblHeaderResultMatrix = New Infragistics.Win.Misc.UltraLabel()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Panel_Left = New System.Windows.Forms.Panel()
+        Me.Panel_ClassTree = New System.Windows.Forms.Panel()
+        Me.Panel_Filelist = New System.Windows.Forms.Panel()
+        Me.Panel_Filelist_Fill_Panel = New System.Windows.Forms.Panel()
+        Me.Panel_LblProject = New System.Windows.Forms.Panel()
+        Me.Splitter3 = New System.Windows.Forms.Splitter()
+        Me.CtlValidationRules = New Galtarix.ProjectExtension.ctlValidationRules()
+        Me.PanelNonMatrixLowerHalf = New System.Windows.Forms.Panel()
+        Me.Panel_ExplorerBar = New System.Windows.Forms.Panel()
+        Me.UltraExplorerBar1 = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar()
+        Me.UltraExplorerBarContainerControl1 = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl()
+        Me.UltraExplorerBarContainerControl2 = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl()
+        Me.CtlProjectExBar = New ctlProjectExBar()
+        Me.CtlInvoiceExBar = New ctlInvoiceExBar()
+        Me.SplitContainerClasses = New System.Windows.Forms.SplitContainer()
+        Me.ClassTree = New Galtarix.Memphis.TreeGrid.AxMpsTreeGrid()
+        Me.CtlFieldView = New ctlFieldView()
+        Me.FolderTree = New Galtarix.Memphis.TreeGrid.AxMpsTreeGrid()
+        Me.CtlFolderValidationRules = New Galtarix.ProjectExtension.ctlFolderValidationRules()
+        Me.CtlDocumentReviewRules = New Galtarix.ProjectExtension.ctlDocumentReviewRules()
+        Me.CtlDocReviewFolderRules = New Galtarix.ProjectExtension.ctlDocReviewFolderRules()
+        Me.ToolTip = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.imgListExBar = New System.Windows.Forms.ImageList(Me.components)
+        Me.utmMain = New Infragistics.Win.UltraWinToolbars.UltraToolbarsManager(Me.components)
+        Me.utmMode = New Infragistics.Win.UltraWinToolbars.UltraToolbarsManager(Me.components)
+        Me.utmFileList = New Infragistics.Win.UltraWinToolbars.UltraToolbarsManager(Me.components)
+        Me._frmMain_Toolbars_Dock_Area_Left = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._frmMain_Toolbars_Dock_Area_Right = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._frmMain_Toolbars_Dock_Area_Top = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._frmMain_Toolbars_Dock_Area_Bottom = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._Panel_Filelist_Toolbars_Dock_Area_Left = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._Panel_Filelist_Toolbars_Dock_Area_Right = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._Panel_Filelist_Toolbars_Dock_Area_Top = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._Panel_Filelist_Toolbars_Dock_Area_Bottom = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Left = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Right = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Top = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Bottom = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea()
+        Me.SuspendLayout()
+
+        ' The tools that the window finds by key: menus and commands of the main manager, the view modes of the
+        ' mode manager and the file lists of the file list manager.
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Add Template"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Add benchmark exception (unconfident)"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Add benchmark exception (valid)"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("AddClassNode"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("AddFolder"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("CMenuClasses"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ChangeLicense"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ChooseDetails"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ClassLevelThresholds"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ClassProperties"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Classification"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ClassifySelectedDocuments"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ClassifySelectedDocumentsRecursive"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ClearInfoAll"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("CutClass"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Delete Folder Validation Panel..."))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Delete Template"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Delete Validation Form"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("DeleteClass"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ExtractBatchFoldersRecursive"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ExtractSelectedDocuments"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ExtractSelectedFolders"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ExtractionBenchmark"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Image Clustering"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("My New Samples"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("New Invoice Project..."))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("OCRSelectedDocuments"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("OCRSelectedDocumentsRecursive"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("OptimizeParameters"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("PasteClass"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Perform Auto-Foldering"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ProcessBatch"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ProcessSelectedDocuments"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ProcessSelectedDocumentsRecursive"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ProjProperties"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Project"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ProjectSettings"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Recent Test Folder"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentProjects"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Remove benchmark exception"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Rename Template"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RenameClass"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Result Matrix"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Save Project As..."))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("SaveProject"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("SaveasMailroomProject"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ScriptResources"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ScriptVariables"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("SelectionList"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ShowDocumentViewer"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ShowScript"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Template Properties"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("Templates"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Test Document Separation"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("TestFolder"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("TestScriptRuntimeEvents"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("TestValidation"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("TestVerification"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Train Classification"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Train Extraction"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("TrainProject"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Training Set (Extraction)"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("TrainingSet"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("UpgradeZoneLocs"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Use for Extraction"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Use for both classification types"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Use for context classification"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Use for layout classification"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Validate License ..."))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Validate Project"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("ValidationFormLayout"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("popTestValidation"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowClassificationDesign"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowExtractionDesign"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowClassificationResults"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowExtractionResults"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowMatrix"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowValidationRules"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowDocumentReviewRules"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Col_1"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Col_2"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Col_3"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Col_4"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Col_5"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Col_6"))
+        CType(Me.utmMain.Tools("Templates"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Validation Form..."))
+        CType(Me.utmMain.Tools("Templates"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Me.utmMain.Tools("Delete Validation Form"))
+        CType(Me.utmMain.Tools("Templates"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Me.utmMain.Tools("ValidationFormLayout"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowClassificationDesign"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowExtractionDesign"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowClassificationResults"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowExtractionResults"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowMatrix"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowValidationRules"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowDocumentReviewRules"))
+        Me.utmFileList.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("TestXFolder"))
+        Me.utmFileList.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Training Set (Classification)"))
+        Me.utmFileList.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Selection"))
+        Me.utmFileList.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Training Set (Extraction)"))
+        Me.utmFileList.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("My New Samples"))
+        Dim ModeToolbar As New Infragistics.Win.UltraWinToolbars.UltraToolbar("Mode")
+        Me.utmMode.Toolbars.AddRange(New Infragistics.Win.UltraWinToolbars.UltraToolbar() {ModeToolbar})
+        ModeToolbar.Tools.Add(Me.utmMode.Tools("ShowClassificationDesign"))
+        ModeToolbar.Tools.Add(Me.utmMode.Tools("ShowExtractionDesign"))
+        ModeToolbar.Tools.Add(Me.utmMode.Tools("ShowClassificationResults"))
+        ModeToolbar.Tools.Add(Me.utmMode.Tools("ShowExtractionResults"))
+        ModeToolbar.Tools.Add(Me.utmMode.Tools("ShowMatrix"))
+        ModeToolbar.Tools.Add(Me.utmMode.Tools("ShowValidationRules"))
+        ModeToolbar.Tools.Add(Me.utmMode.Tools("ShowDocumentReviewRules"))
+        Dim MainToolbar As New Infragistics.Win.UltraWinToolbars.UltraToolbar("Main")
+        Me.utmMain.Toolbars.AddRange(New Infragistics.Win.UltraWinToolbars.UltraToolbar() {MainToolbar})
+        MainToolbar.Tools.Add(Me.utmMain.Tools("SaveProject"))
+        MainToolbar.Tools.Add(Me.utmMain.Tools("ProjectSettings"))
+        MainToolbar.Tools.Add(Me.utmMain.Tools("TrainProject"))
+        MainToolbar.Tools.Add(Me.utmMain.Tools("ClassifySelectedDocuments"))
+        MainToolbar.Tools.Add(Me.utmMain.Tools("ShowScript"))
+        Me.utmMain.DockWithinContainer = Me
+        Me.utmMode.DockWithinContainer = Me
+        Me.utmFileList.DockWithinContainer = Me.Panel_Filelist
+
+        ' Status bar: status, class and file name.
+        Me.StatusBar.Panels.AddRange(New System.Windows.Forms.StatusBarPanel() {Me.StatusBarPanel1, Me.StatusBarPanel2, Me.StatusBarPanel3})
+        Me.StatusBar.ShowPanels = True
+        Me.StatusBarPanel1.AutoSize = System.Windows.Forms.StatusBarPanelAutoSize.Spring
+        Me.StatusBarPanel2.Width = 200
+        Me.StatusBarPanel3.Width = 300
+
+        ' Left: the explorer bar (project and invoice groups) over the class and folder trees.
+        Me.UltraExplorerBarContainerControl1.Controls.Add(Me.CtlProjectExBar)
+        Me.UltraExplorerBarContainerControl2.Controls.Add(Me.CtlInvoiceExBar)
+        Me.CtlProjectExBar.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CtlInvoiceExBar.Dock = System.Windows.Forms.DockStyle.Fill
+        Dim ProjectGroup As New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup With {.Key = "Project", .Text = "Project", .Container = Me.UltraExplorerBarContainerControl1}
+        Dim InvoiceGroup As New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup With {.Key = "Invoice", .Text = "Invoice", .Container = Me.UltraExplorerBarContainerControl2}
+        Dim TemplatesGroup As New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup With {.Key = "Templates", .Text = "Templates"}
+        Me.UltraExplorerBar1.Groups.AddRange(New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup() {ProjectGroup, InvoiceGroup, TemplatesGroup})
+        Me.UltraExplorerBar1.Controls.Add(Me.UltraExplorerBarContainerControl1)
+        Me.UltraExplorerBar1.Controls.Add(Me.UltraExplorerBarContainerControl2)
+        Me.UltraExplorerBar1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel_ExplorerBar.Controls.Add(Me.UltraExplorerBar1)
+        Me.Panel_ExplorerBar.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel_ExplorerBar.Height = 160
+        Me.lblHeaderClasses.Dock = System.Windows.Forms.DockStyle.Top
+        Me.lblHeaderClasses.Height = 20
+        Me.ClassTree.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.FolderTree.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainerClasses.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainerClasses.Orientation = System.Windows.Forms.Orientation.Horizontal
+        Me.SplitContainerClasses.Panel1.Controls.Add(Me.ClassTree)
+        Me.SplitContainerClasses.Panel2.Controls.Add(Me.FolderTree)
+        Me.Panel_ClassTree.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel_ClassTree.Controls.Add(Me.SplitContainerClasses)
+        Me.Panel_ClassTree.Controls.Add(Me.lblHeaderClasses)
+        Me.Panel_LblProject.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel_LblProject.Height = 4
+        Me.Panel_Left.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Panel_Left.Width = 260
+        Me.Panel_Left.Controls.Add(Me.Panel_ClassTree)
+        Me.Panel_Left.Controls.Add(Me.Panel_ExplorerBar)
+        Me.Panel_Left.Controls.Add(Me.Panel_LblProject)
+        Me.Splitter3.Dock = System.Windows.Forms.DockStyle.Left
+
+        ' Right: the views of the selected mode over the file lists; the result matrix replaces them in its mode.
+        Me.CtlFieldDef.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelNonMatrixUpperHalf.Controls.Add(Me.CtlFieldDef)
+        Me.CtlFolderFieldDef.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelNonMatrixUpperHalf.Controls.Add(Me.CtlFolderFieldDef)
+        Me.CtlClassificationResults.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelNonMatrixUpperHalf.Controls.Add(Me.CtlClassificationResults)
+        Me.CtlInstructions.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelNonMatrixUpperHalf.Controls.Add(Me.CtlInstructions)
+        Me.CtlValidationRules.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelNonMatrixUpperHalf.Controls.Add(Me.CtlValidationRules)
+        Me.CtlFolderValidationRules.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelNonMatrixUpperHalf.Controls.Add(Me.CtlFolderValidationRules)
+        Me.CtlDocumentReviewRules.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelNonMatrixUpperHalf.Controls.Add(Me.CtlDocumentReviewRules)
+        Me.CtlDocReviewFolderRules.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelNonMatrixUpperHalf.Controls.Add(Me.CtlDocReviewFolderRules)
+        Me.CtlFieldView.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelNonMatrixUpperHalf.Controls.Add(Me.CtlFieldView)
+        Me.PanelNonMatrixUpperHalf.Dock = System.Windows.Forms.DockStyle.Top
+        Me.PanelNonMatrixUpperHalf.Height = 380
+        Me.Splitter1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.CtlFileLists.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel_Filelist_Fill_Panel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel_Filelist_Fill_Panel.Controls.Add(Me.CtlFileLists)
+        Me.Panel_Filelist.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel_Filelist.Controls.Add(Me.Panel_Filelist_Fill_Panel)
+        Me._Panel_Filelist_Toolbars_Dock_Area_Left.ToolbarsManager = Me.utmFileList
+        Me._Panel_Filelist_Toolbars_Dock_Area_Left.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Left
+        Me.Panel_Filelist.Controls.Add(Me._Panel_Filelist_Toolbars_Dock_Area_Left)
+        Me._Panel_Filelist_Toolbars_Dock_Area_Right.ToolbarsManager = Me.utmFileList
+        Me._Panel_Filelist_Toolbars_Dock_Area_Right.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Right
+        Me.Panel_Filelist.Controls.Add(Me._Panel_Filelist_Toolbars_Dock_Area_Right)
+        Me._Panel_Filelist_Toolbars_Dock_Area_Top.ToolbarsManager = Me.utmFileList
+        Me._Panel_Filelist_Toolbars_Dock_Area_Top.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Top
+        Me.Panel_Filelist.Controls.Add(Me._Panel_Filelist_Toolbars_Dock_Area_Top)
+        Me._Panel_Filelist_Toolbars_Dock_Area_Bottom.ToolbarsManager = Me.utmFileList
+        Me._Panel_Filelist_Toolbars_Dock_Area_Bottom.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Bottom
+        Me.Panel_Filelist.Controls.Add(Me._Panel_Filelist_Toolbars_Dock_Area_Bottom)
+        Me.PanelNonMatrixLowerHalf.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelNonMatrixLowerHalf.Controls.Add(Me.Panel_Filelist)
+        Me.PanelMainNonMatrix.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelMainNonMatrix.Controls.Add(Me.PanelNonMatrixLowerHalf)
+        Me.PanelMainNonMatrix.Controls.Add(Me.Splitter1)
+        Me.PanelMainNonMatrix.Controls.Add(Me.PanelNonMatrixUpperHalf)
+        Me.lblHeaderResultMatrix.Dock = System.Windows.Forms.DockStyle.Top
+        Me.CtlResultMatrix.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelMainMatrix.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelMainMatrix.Visible = False
+        Me.PanelMainMatrix.Controls.Add(Me.CtlResultMatrix)
+        Me.PanelMainMatrix.Controls.Add(Me.lblHeaderResultMatrix)
+        Me.labelSystemColor.Visible = False
+        Me.Label1.Visible = False
+        Me.Panel_frmMain_Fill.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel_frmMain_Fill.Controls.Add(Me.PanelMainNonMatrix)
+        Me.Panel_frmMain_Fill.Controls.Add(Me.PanelMainMatrix)
+        Me.Panel_frmMain_Fill.Controls.Add(Me.labelSystemColor)
+        Me.Panel_frmMain_Fill.Controls.Add(Me.Label1)
+
+        Me.ClientSize = New System.Drawing.Size(1200, 860)
+        Me.Text = "Project Builder"
+        Me.AllowDrop = True
+        Me.Controls.Add(Me.Panel_frmMain_Fill)
+        Me.Controls.Add(Me.Splitter3)
+        Me.Controls.Add(Me.Panel_Left)
+        Me.Controls.Add(Me.StatusBar)
+        Me._frmMain_Toolbars_Dock_Area_Left.ToolbarsManager = Me.utmMain
+        Me._frmMain_Toolbars_Dock_Area_Left.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Left
+        Me.Controls.Add(Me._frmMain_Toolbars_Dock_Area_Left)
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Left.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Left
+        Me._frmMain_Toolbars_Dock_Area_Right.ToolbarsManager = Me.utmMain
+        Me._frmMain_Toolbars_Dock_Area_Right.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Right
+        Me.Controls.Add(Me._frmMain_Toolbars_Dock_Area_Right)
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Right.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Right
+        Me._frmMain_Toolbars_Dock_Area_Top.ToolbarsManager = Me.utmMain
+        Me._frmMain_Toolbars_Dock_Area_Top.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Top
+        Me.Controls.Add(Me._frmMain_Toolbars_Dock_Area_Top)
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Top.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Top
+        Me._frmMain_Toolbars_Dock_Area_Bottom.ToolbarsManager = Me.utmMain
+        Me._frmMain_Toolbars_Dock_Area_Bottom.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Bottom
+        Me.Controls.Add(Me._frmMain_Toolbars_Dock_Area_Bottom)
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Bottom.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Bottom
+        Me.ResumeLayout(False)
+    End Sub
+
+End Class
