@@ -84,9 +84,9 @@ Public Class clsAppStarter
 
         Dim sLaunch As String
         sLaunch = System.Reflection.Assembly.GetExecutingAssembly().Location
-        ' This is the folder of the running assembly, without a trailing backslash. For example,
+        ' This is the folder of the running assembly, without a trailing separator. For example,
         ' "C:\App\pb.exe" gives "C:\App".
-        Dim strOEMPath As String = sLaunch.Substring(0, sLaunch.LastIndexOf("\"c))
+        Dim strOEMPath As String = System.IO.Path.GetDirectoryName(sLaunch)
 
         If (System.IO.File.Exists(strOEMPath & "\Galtarix.OEM.Product.dll") = False) Then
             MessageBox.Show(String.Format(m_oResMgr.GetString("ErrorGaltarixOEMProductDllMissing"), "Galtarix.OEM.Product", strOEMPath), "", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -186,7 +186,7 @@ Public Class clsAppStarter
 
         Dim sLaunch As String
         sLaunch = System.Reflection.Assembly.GetExecutingAssembly().Location
-        Dim strOEMPath As String = sLaunch.Substring(0, sLaunch.LastIndexOf("\"c))
+        Dim strOEMPath As String = System.IO.Path.GetDirectoryName(sLaunch)
 
         If (System.IO.File.Exists(strOEMPath & "\Galtarix.OEM.Product.dll") = False) Then
             MessageBox.Show(String.Format(m_oResMgr.GetString("ErrorGaltarixOEMProductDllMissing"), "Galtarix.OEM.Product", strOEMPath), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
