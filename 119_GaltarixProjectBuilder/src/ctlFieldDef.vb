@@ -308,14 +308,24 @@ Partial Public Class ctlFieldDef
         CurrentlyOpenLocDlg = sLocatorName
         m_ILocatorDlg.Start(m_oProject, m_oClass, New List(Of String), oLoc, m_oViewer, Nothing)
         If m_oDocNode IsNot Nothing Then m_ILocatorDlg.SetDocNode(m_oDocNode, True)
+        If m_oLocatorPropDlg IsNot Nothing Then m_oLocatorPropDlg.Show(ParentForm)
     End Sub
 
-    ''' <summary>The dialog of a locator type, or Nothing where no assembly holds one.</summary>
-    Friend Shared Function CreateLocatorDialog(ByVal sType As String) As Object
-        Dim Candidates As String()() = {
-            New String() {"Galtarix.Locator." & sType, "Galtarix.Locator." & sType & ".dlgLoc" & sType},
-            New String() {"Galtarix.Locator.Adv" & sType, "Galtarix.Locator.Adv" & sType & ".dlgLoc" & sType},
-            New String() {"Galtarix.Locator", "Galtarix.Locator.dlgLoc" & sType}}
+    ''' <summary>
+    ''' The dialog of a locator type, or Nothing where no assembly holds one. The type is the method's name less its
+    ''' "Csc" and "Locator" (CscFormatLocator: Format), also without a plural s (Tables: Table).
+    ''' </summary>
+    Friend Shared Function CreateLocatorDialog(ByVal sMethodName As String) As Object
+        Dim sType As String = sMethodName
+        If sType.StartsWith("Csc") Then sType = sType.Substring(3)
+        If sType.EndsWith("Locator") Then sType = sType.Substring(0, sType.Length - 7)
+        If sType.EndsWith("Loc") Then sType = sType.Substring(0, sType.Length - 3)
+        Dim Candidates As New List(Of String())
+        For Each sName As String In If(sType.EndsWith("s"), {sType, sType.Substring(0, sType.Length - 1)}, {sType})
+            Candidates.Add(New String() {"Galtarix.Locator." & sName, "Galtarix.Locator." & sName & ".dlgLoc" & sName})
+            Candidates.Add(New String() {"Galtarix.Locator.Adv" & sName, "Galtarix.Locator.Adv" & sName & ".dlgLoc" & sName})
+            Candidates.Add(New String() {"Galtarix.Locator", "Galtarix.Locator.dlgLoc" & sName})
+        Next
         For Each Candidate As String() In Candidates
             Dim oAssembly As System.Reflection.Assembly
             Try

@@ -21,6 +21,10 @@ Partial Public Class frmDocView
 
 #Region " Windows Form Designer generated code "
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     'This call is required by the Windows Form Designer.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()

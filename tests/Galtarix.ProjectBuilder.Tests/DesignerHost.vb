@@ -1,0 +1,53 @@
+Imports Galtarix.ProjectBuilder
+
+' What the designer's start and windows need in a test: the folder of the program (the product assembly beside it),
+' its registry licence, and the user's hand on the message boxes and dialogs it shows under Xvfb.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Friend Module DesignerHost
+
+    Friend ReadOnly Folder As String = IO.Path.GetDirectoryName(GetType(clsAppStarter).Assembly.Location)
+
+    Friend Const LicenceKey As String = "SOFTWARE\Galtarix\Transformation\4.0\Licensing"
+
+    ''' <summary>No licence in the registry.</summary>
+    Friend Sub ClearLicence()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(LicenceKey, False)
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(LicenceKey, False)
+    End Sub
+
+    ''' <summary>The product object, as the start makes it from the product assembly beside the program.</summary>
+    Friend Function Product() As Galtarix.OEM.IOEM_ProjectBuilder
+        Dim oem As Galtarix.OEM.IOEM_ProjectBuilder = New Galtarix.OEM.OEMInfo().InitProjectBuilderResources(Folder)
+        modMain.m_IOEM = oem
+        Galtarix.Locator.modInfo.REG_ROOT = modMain.ROOT_KEY
+        Galtarix.Locator.modInfo.REG_SEC_SETTINGS = "Settings"
+        Return oem
+    End Function
+
+    ''' <summary>
+    ''' Runs an action and answers each message box or dialog it shows in turn; gives the message boxes' texts and,
+    ''' for the other dialogs, their type names.
+    ''' </summary>
+    Friend Function Answering(ByVal action As Action, ParamArray ByVal answers As DialogResult()) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim handled As New List(Of Form)
+        Dim onIdle As EventHandler =
+            Sub(sender, e)
+                Dim shown As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not handled.Contains(f))
+                If shown Is Nothing Then Return
+                handled.Add(shown)
+                Dim text = shown.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                texts.Add(If(text Is Nothing, shown.GetType().Name, CStr(text.GetValue(shown))))
+                shown.DialogResult = If(handled.Count <= answers.Length, answers(handled.Count - 1), DialogResult.Cancel)
+            End Sub
+        AddHandler Application.Idle, onIdle
+        Try
+            action()
+        Finally
+            RemoveHandler Application.Idle, onIdle
+        End Try
+        Return texts
+    End Function
+
+End Module
