@@ -33,7 +33,12 @@ Public Class Registry : Implements IRegistry
     Public Shared Sub InitUserKey()
         ' An empty machine name opens the local hive, which is cached and shared by every instance
         ' until reopened.
-        hkcuKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(RegistryHive.CurrentUser, String.Empty)
+        Try
+            hkcuKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(RegistryHive.CurrentUser, String.Empty)
+        Catch ex As NotImplementedException
+            ' Mono opens no remote hives, not even the local one by an empty name; its own user hive is the same.
+            hkcuKey = Microsoft.Win32.Registry.CurrentUser
+        End Try
     End Sub
 
     ''' <summary>

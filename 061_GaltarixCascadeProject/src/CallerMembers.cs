@@ -6104,6 +6104,15 @@ namespace Galtarix.Cascade.Project
 
         [DispId(305)]
         CscResultMatrixExceptions ResultMatrixExceptions { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(306)]
+        CscViewTypes ViewTypes { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(307)]
+        bool CheckPassword { get; [param: In] set; }
+
+        [DispId(308)]
+        CscFolderDef RootFolder { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscProjectClass
@@ -6126,6 +6135,59 @@ namespace Galtarix.Cascade.Project
 
         [DispId(305)]
         public virtual extern CscResultMatrixExceptions ResultMatrixExceptions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(306)]
+        public virtual extern CscViewTypes ViewTypes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(307)]
+        public virtual extern bool CheckPassword { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(308)]
+        public virtual extern CscFolderDef RootFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    // The view (classifier) types that a project offers, which the designer (119) lists when a view is added.
+    [ComImport, Guid("5E0C8B52-7A41-4C6B-9D0E-3F2A1B7C9D14"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface ICscViewTypes
+    {
+        [DispId(1)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string Name([In] int Index);
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string DisplayName([In] int Index);
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string ExternalRepTag([In] int Index);
+    }
+
+    [ComImport, Guid("9B3D6E21-4C8F-4A7E-B2D5-6F1E0A3C8B47"), CoClass(typeof(CscViewTypesClass))]
+    public partial interface CscViewTypes : ICscViewTypes
+    {
+    }
+
+    [ComImport, Guid("C2F47A19-8E3B-4D60-A5C1-7B9D2E4F6A83"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscViewTypesClass : ICscViewTypes, CscViewTypes
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string Name([In] int Index);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string DisplayName([In] int Index);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string ExternalRepTag([In] int Index);
     }
 
     // Members that the designer (119) uses.

@@ -2017,6 +2017,9 @@ namespace Galtarix.Cascade.Engine
         public virtual bool DocumentSeparationTwoSided { get { return Get<bool>("DocumentSeparationTwoSided"); } set { Set("DocumentSeparationTwoSided", value); } }
         public virtual global::Galtarix.Cascade.Project.CscScriptVariables ScriptResources { get { return Child<global::Galtarix.Cascade.Project.CscScriptVariables>("ScriptResources", () => new CscScriptVariablesClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscResultMatrixExceptions ResultMatrixExceptions { get { return Child<global::Galtarix.Cascade.Project.CscResultMatrixExceptions>("ResultMatrixExceptions", () => new CscResultMatrixExceptionsClass()); } }
+        public virtual global::Galtarix.Cascade.Project.CscViewTypes ViewTypes { get { return Child<global::Galtarix.Cascade.Project.CscViewTypes>("ViewTypes", () => new CscViewTypesClass()); } }
+        public virtual bool CheckPassword { get { return Get<bool>("CheckPassword"); } set { Set("CheckPassword", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscFolderDef RootFolder { get { return Child<global::Galtarix.Cascade.Project.CscFolderDef>("RootFolder", () => new CscFolderDefClass()); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass ClassByID(int ClassID) { var args = new object[] { ClassID }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByID", args); return result; }
@@ -3513,6 +3516,17 @@ namespace Galtarix.Cascade.Engine
         protected override object NewItem() => new CscVerificationLabelClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.CscVerificationLabel ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscVerificationLabel>("ItemByIndex", args); return result; }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscViewTypesClass.</summary>
+    internal partial class CscViewTypesClass : CscViewTypesClassBase { }
+
+    internal abstract class CscViewTypesClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscViewTypes, global::Galtarix.Cascade.Project.CscViewTypes
+    {
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual string Name(int Index) { var args = new object[] { Index }; var result = Call<string>("Name", args); return result; }
+        public virtual string DisplayName(int Index) { var args = new object[] { Index }; var result = Call<string>("DisplayName", args); return result; }
+        public virtual string ExternalRepTag(int Index) { var args = new object[] { Index }; var result = Call<string>("ExternalRepTag", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocAnnotationClass.</summary>
@@ -5355,6 +5369,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("6ED0B1F0-E124-352A-8BC4-DBF9058DF968"), "Galtarix.Cascade.Engine.CscVerificationFormClass" },
             { new Guid("02FF1401-74D4-3ACC-955E-6449A56C4256"), "Galtarix.Cascade.Engine.CscVerificationLabelClass" },
             { new Guid("E2B7935C-06D4-4F81-A3C6-9D5E18B27F40"), "Galtarix.Cascade.Engine.CscVerificationLabelsClass" },
+            { new Guid("C2F47A19-8E3B-4D60-A5C1-7B9D2E4F6A83"), "Galtarix.Cascade.Engine.CscViewTypesClass" },
             { new Guid("9621FFEA-285C-3720-8EF1-8E9276BD503A"), "Galtarix.Cascade.Engine.CscXDocAnnotationClass" },
             { new Guid("924DDCCC-DFED-4001-9DC1-C1D29234B013"), "Galtarix.Cascade.Engine.CscXDocAnnotationsClass" },
             { new Guid("3A7D2BB0-08E6-36BD-A43E-9C02691A0A2A"), "Galtarix.Cascade.Engine.CscXDocBarcodeClass" },

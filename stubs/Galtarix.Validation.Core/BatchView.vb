@@ -130,7 +130,9 @@ Public Class BatchView
         m_nPageIndex = -1
         m_Tree.BeginUpdate()
         m_Tree.Nodes.Clear()
-        If DisplayBatchNode Then
+        ' Without a folder (no test folder loaded yet) the batch is empty.
+        If oXRootFolder Is Nothing Then
+        ElseIf DisplayBatchNode Then
             Dim batchNode As TreeNode = m_Tree.Nodes.Add(oXRootFolder.Displayname)
             batchNode.Tag = oXRootFolder
             AddFolderContent(batchNode.Nodes, oXRootFolder)

@@ -38,7 +38,14 @@ Friend Module DesignerHost
                 If shown Is Nothing Then Return
                 handled.Add(shown)
                 Dim text = shown.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                texts.Add(If(text Is Nothing, shown.GetType().Name, CStr(text.GetValue(shown))))
+                If text IsNot Nothing Then
+                    texts.Add(CStr(text.GetValue(shown)))
+                ElseIf shown.GetType().Name = "dlgErrorMessage" Then
+                    ' The program's error dialog: its message and details, as its label and text box show them.
+                    texts.Add("dlgErrorMessage: " & String.Join(" ", TextsOf(shown)))
+                Else
+                    texts.Add(shown.GetType().Name)
+                End If
                 shown.DialogResult = If(handled.Count <= answers.Length, answers(handled.Count - 1), DialogResult.Cancel)
             End Sub
         AddHandler Application.Idle, onIdle
@@ -48,6 +55,11 @@ Friend Module DesignerHost
             RemoveHandler Application.Idle, onIdle
         End Try
         Return texts
+    End Function
+
+    Private Function TextsOf(ByVal parent As Control) As IEnumerable(Of String)
+        Return parent.Controls.Cast(Of Control)().SelectMany(
+            Function(c) If(TypeOf c Is Label OrElse TypeOf c Is TextBox, {c.Text}, TextsOf(c)))
     End Function
 
 End Module

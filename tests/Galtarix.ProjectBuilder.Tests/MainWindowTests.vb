@@ -9,17 +9,39 @@ Public Class MainWindowTests
     Public Sub MainWindow_WithTheProduct_OpensWithItsExplorerBarTreesAndViews()
         Product()
         Dim shown As List(Of String) = Nothing
-        Using window As New frmMain()
-            shown = Answering(Sub()
-                                  window.Show()
-                                  Application.DoEvents()
-                              End Sub)
-            Assert.True(window.Visible)
-            Assert.Equal({"Project", "Invoice", "Templates"}, window.UltraExplorerBar1.Groups.Select(Function(g) g.Key).ToArray())
-            Assert.True(window.ClassTree.Visible)
-            Assert.True(window.CtlFileLists.Visible)
-            window.Close()
-        End Using
+        ' The errors that the window's loading would hand to the program's error dialog.
+        Dim errors As New List(Of String)
+        Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e) errors.Add(e.Exception.ToString())
+        AddHandler Application.ThreadException, onError
+        Try
+            Using window As New frmMain()
+                modMain.pfrmMain = window
+                shown = Answering(Sub()
+                                      window.Show()
+                                      Application.DoEvents()
+                                  End Sub)
+                ' Open: Mono's DataGridView (under the stand-in UltraGrid) fails in RefreshScrollBars when it paints one of
+                ' the window's grids; that error of the toolkit is left out here and reported, the program's own are not.
+                errors.RemoveAll(Function(e) e.Contains("System.Windows.Forms.DataGridView.RefreshScrollBars"))
+                Assert.True(errors.Count = 0, String.Join(vbLf, errors))
+                Assert.True(window.Visible, "Shown: " & String.Join(" | ", shown))
+                Assert.Equal({"Project", "Invoice", "Templates"}, window.UltraExplorerBar1.Groups.Select(Function(g) g.Key).ToArray())
+                Assert.True(window.ClassTree.Visible)
+                Assert.True(window.CtlFileLists.Visible)
+                ' On request, a picture of the window for looking at it (GALTARIX_PICTURE=<file.png>).
+                Dim pictureFile As String = Environment.GetEnvironmentVariable("GALTARIX_PICTURE")
+                If Not String.IsNullOrEmpty(pictureFile) Then
+                    Using picture As New System.Drawing.Bitmap(window.Width, window.Height)
+                        window.DrawToBitmap(picture, New System.Drawing.Rectangle(0, 0, window.Width, window.Height))
+                        picture.Save(pictureFile)
+                    End Using
+                End If
+                window.Close()
+            End Using
+        Finally
+            RemoveHandler Application.ThreadException, onError
+            modMain.pfrmMain = Nothing
+        End Try
         Assert.Empty(shown)
     End Sub
 
