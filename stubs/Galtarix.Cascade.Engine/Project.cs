@@ -46,6 +46,9 @@ namespace Galtarix.Cascade.Engine
         public override CscFolderDef get_FolderByLevel(int Level) =>
             Level == 0 ? Child<CscFolderDef>("RootFolder", () => new CscFolderDefClass()) : base.get_FolderByLevel(Level);
 
+        /// <summary>The folder definition of level 0, the top of the project's folder chain.</summary>
+        public override CscFolderDef RootFolder => get_FolderByLevel(0);
+
         public override CscClass AddClass(string ClassName, string ParentClassName)
         {
             if (string.IsNullOrEmpty(ClassName)) throw new ArgumentException("A class needs a name", "ClassName");
@@ -246,5 +249,13 @@ namespace Galtarix.Cascade.Engine
         public override int get_ItemID(int Index) => ((CscClass)Item("ItemByIndex", Index)).ClassID;
 
         public override bool ItemIDExists(int ID) => get_ItemByID(ID) != null;
+    }
+
+    internal partial class CscFolderDefClass
+    {
+        /// <summary>The folder definitions form one chain: none below or above a folder until one is made there.</summary>
+        public override CscFolderDef ChildFolder => Values.TryGetValue("ChildFolder", out var child) ? (CscFolderDef)child : null;
+
+        public override CscFolderDef ParentFolder => Owner as CscFolderDef;
     }
 }
