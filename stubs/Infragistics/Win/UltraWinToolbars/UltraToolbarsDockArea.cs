@@ -56,7 +56,7 @@ namespace Infragistics.Win.UltraWinToolbars
             strip.LayoutStyle = vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : ToolStripLayoutStyle.HorizontalStackWithOverflow;
             foreach (UltraToolbar toolbar in manager == null ? new ToolbarsCollection() : manager.Toolbars)
             {
-                if (toolbar.DockedPosition != dockedPosition) continue;
+                if (toolbar.DockedPosition != dockedPosition || !toolbar.Visible) continue;
                 foreach (ToolBase instance in toolbar.Tools)
                 {
                     ToolBase tool = manager.RootTool(instance.Key) ?? instance;
