@@ -29,7 +29,7 @@ Partial Class dlgStdEval
     Friend WithEvents lblMinConf As Infragistics.Win.Misc.UltraLabel
     Friend WithEvents numThreshold As System.Windows.Forms.NumericUpDown
     Friend WithEvents grpThreshold As Infragistics.Win.Misc.UltraGroupBox
-    Friend WithEvents CtlLocatorTest1 As Galtarix.Locator.StandardEvaluator.ctlLocatorTest
+    Friend WithEvents CtlLocatorTest1 As Galtarix.Locator.ctlLocatorTest
     Friend WithEvents lblMaxNumberAlt As Infragistics.Win.Misc.UltraLabel
     Friend WithEvents numReturns As System.Windows.Forms.NumericUpDown
 
@@ -81,11 +81,11 @@ Partial Class dlgStdEval
         Me.nudRows = New System.Windows.Forms.NumericUpDown
         Me.UltraLabel2 = New Infragistics.Win.Misc.UltraLabel
         Me.UltraTabPageControl2 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-        Me.CtlLocatorTest1 = New Galtarix.Locator.StandardEvaluator.ctlLocatorTest
+        Me.CtlLocatorTest1 = New Galtarix.Locator.ctlLocatorTest
         Me.tabStdEval = New Infragistics.Win.UltraWinTabControl.UltraTabControl
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
         Me.ImageList = New System.Windows.Forms.ImageList(Me.components)
-        Me.TestButtons1 = New Galtarix.Locator.StandardEvaluator.TestButtons
+        Me.TestButtons1 = New Galtarix.Locator.TestButtons
         Me.UltraTabPageControl1.SuspendLayout()
         CType(Me.UltraGroupBox2, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.UltraGroupBox2.SuspendLayout()
@@ -435,7 +435,7 @@ Partial Class dlgStdEval
     Friend WithEvents grpTable As Infragistics.Win.Misc.UltraGroupBox
     Friend WithEvents nudRows As System.Windows.Forms.NumericUpDown
     Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
-    Friend WithEvents TestButtons1 As Galtarix.Locator.StandardEvaluator.TestButtons
+    Friend WithEvents TestButtons1 As Galtarix.Locator.TestButtons
     Friend WithEvents PanelPicked As System.Windows.Forms.Panel
     Friend WithEvents PanelAvailable As System.Windows.Forms.Panel
 End Class

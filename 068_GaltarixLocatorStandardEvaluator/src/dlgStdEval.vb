@@ -32,9 +32,9 @@ Public Class dlgStdEval
     Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
     Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
     Public Event Modified() Implements ILocatorDialog.Modified
-    Public Event SubfieldsChanged(ByVal bCreateDefaultAlternative As Boolean) Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldsChanged(ByVal oldSubfieldName As String, ByVal newSubfieldName As String) Implements ILocatorDialog.SubfieldsChanged
     Public Event SubfieldDeleted(ByVal sName As String) Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter(ByVal LocDef As Galtarix.Cascade.Project.CscLocatorDef) Implements ILocatorDialog.ShowFormatter
+    Public Event ShowFormatter(ByVal formatterName As String) Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal lHelpContextId As Int32) Implements ILocatorDialog.ShowHelp
 
     ' Methods =================================================================================================

@@ -2,7 +2,9 @@
 // assigned to it. A class locates with its definition at an index: the document gets the definition's locator field
 // (made where it has none), and the field's alternatives are the values that the locator finds, where its method is
 // one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
-// the word's text, place and page. What the native engine's own locators compute is not computed: those find nothing.
+// the word's text, place and page; where it is an evaluator stand-in, the alternatives it takes from its input locators'
+// fields. What the native engine's own locators compute is not computed: those find nothing. The locators that a
+// definition depends on are its source locator and the input locators of its method.
 // A document made from a text file has the words of that text (one page; a word per run of non-blanks, placed by its
 // line and column).
 using System;
@@ -42,17 +44,37 @@ namespace Galtarix.Cascade.Engine
                 foreach (var key in new[] { "Left", "Top", "Width", "Height", "PageIndex" }) alternative.Values[key] = ((EngineObject)Unwrap(word)).Values[key];
                 alternatives.AddItem(alternative, -1);
             }
+
+            foreach (var input in method.Evaluate(document).ToList())
+            {
+                var alternative = new CscXDocFieldAlternativeClass();
+                alternative.Values["Text"] = input.Text;
+                alternative.Values["Confidence"] = input.Confidence;
+                alternative.Values["Left"] = input.Left;
+                alternative.Values["Top"] = input.Top;
+                alternative.Values["Width"] = input.Width;
+                alternative.Values["Height"] = input.Height;
+                alternative.Values["PageIndex"] = input.PageIndex;
+                alternatives.AddItem(alternative, -1);
+            }
         }
 
         /// <summary>The names of the class's locators before the one at an index.</summary>
         public override string[] AllLocatorsBeforeIndex(int Index) =>
             Enumerable.Range(0, Math.Min(Index, Locators.Count)).Select(i => Locators.ItemByIndex(i).Name).ToArray();
 
-        /// <summary>The locator whose results the definition evaluates, where it names one of the class.</summary>
+        /// <summary>The class's locators whose results the definition evaluates: its source locator and its method's input locators.</summary>
         public override string[] DependentLocators(CscLocatorDef CscLocatorDef)
         {
-            string source = CscLocatorDef.SourceLocator;
-            return Enumerable.Range(0, Locators.Count).Select(i => Locators.ItemByIndex(i).Name).Where(n => !string.IsNullOrEmpty(source) && n == source).ToArray();
+            var inputs = new List<string> { CscLocatorDef.SourceLocator };
+            var method = CscLocatorDef.LocatorMethod;
+            for (int i = 0; method != null && i < method.GetInputLocatorCount(0); i++)
+            {
+                string subField = string.Empty;
+                inputs.Add(method.GetInputLocator(0, i, ref subField));
+            }
+
+            return Enumerable.Range(0, Locators.Count).Select(i => Locators.ItemByIndex(i).Name).Where(n => !string.IsNullOrEmpty(n) && inputs.Contains(n)).ToArray();
         }
     }
 

@@ -1,10 +1,16 @@
 // Stand-in for the native engine's standard evaluator type library wrapper (Galtarix.Cascade.StandardEvaluator),
 // which no file of the suite holds: the standard and the relation evaluator, with only the members that callers
-// use. The settings and the list of input locators are kept as set; evaluating alternatives is the native
-// engine's work.
+// use. The settings and the list of input locators are kept as set. The standard evaluator takes the alternatives of
+// its input locators (best first, as many as it returns; empty ones dropped where it ignores them, and those under
+// its threshold where it asks for agreement); weighing them against each other, and sub-fields' results, are the
+// native engine's work. The relation evaluator takes the alternatives of its first locator that stand in its relation
+// (left of, right of, above, below; on the same line where it asks) to an alternative of its second locator; their
+// confidence stays theirs, and the distance in millimetres is kept as set (the stand-in's documents have no
+// resolution to measure it by).
 namespace Galtarix.Cascade.StandardEvaluator
 {
     using System.Collections.Generic;
+    using System.Linq;
     using System.Runtime.InteropServices;
     using Galtarix.Cascade.Project;
     using Galtarix.Cascade.StandIn;
@@ -48,7 +54,7 @@ namespace Galtarix.Cascade.StandardEvaluator
         public virtual CscStandardEvaluatorType Type { get; set; }
         public virtual double Threshold { get; set; }
         public virtual int NumberOfAlternatives { get; set; } = 1;
-        public virtual int MinNumOfRows { get; set; }
+        public virtual int MinNumOfRows { get; set; } = 1;
         public virtual bool IgnoreEmptyAlternatives { get; set; }
         public virtual int LocatorCount => locators.Count;
         public override bool CanEvaluate => true;
@@ -71,6 +77,14 @@ namespace Galtarix.Cascade.StandardEvaluator
             var parts = locators[InputLocatorIndex].Split(new[] { '.' }, 2);
             InputLocatorSubFieldName = parts.Length > 1 ? parts[1] : string.Empty;
             return parts[0];
+        }
+
+        public override IEnumerable<XDoc.CscXDocFieldAlternative> Evaluate(XDoc.CscXDocument document)
+        {
+            return locators.Where(l => !l.Contains(".")).SelectMany(l => AlternativesOf(document, l))
+                .Where(a => !IgnoreEmptyAlternatives || !string.IsNullOrEmpty(a.Text))
+                .Where(a => Type != CscStandardEvaluatorType.cevtEquals || a.Confidence >= Threshold)
+                .OrderByDescending(a => a.Confidence).Take(NumberOfAlternatives);
         }
     }
 
@@ -130,6 +144,25 @@ namespace Galtarix.Cascade.StandardEvaluator
             var parts = (InputLocatorIndex == 0 ? Locator1 : Locator2).Split(new[] { '.' }, 2);
             InputLocatorSubFieldName = parts.Length > 1 ? parts[1] : string.Empty;
             return parts[0];
+        }
+
+        public override IEnumerable<XDoc.CscXDocFieldAlternative> Evaluate(XDoc.CscXDocument document)
+        {
+            var others = AlternativesOf(document, Locator2).ToList();
+            return AlternativesOf(document, Locator1).Where(a => others.Any(b => InRelation(a, b))).Take(NumberOfAlternatives);
+        }
+
+        /// <summary>Whether the alternative stands in the relation to the other one.</summary>
+        private bool InRelation(XDoc.CscXDocFieldAlternative alternative, XDoc.CscXDocFieldAlternative other)
+        {
+            bool sameLine = alternative.PageIndex == other.PageIndex && alternative.Top < other.Top + other.Height && other.Top < alternative.Top + alternative.Height;
+            switch (Relation)
+            {
+                case CscRelationEvaluatorRelation.left: return alternative.Left + alternative.Width <= other.Left && (!SameLine || sameLine);
+                case CscRelationEvaluatorRelation.right: return alternative.Left >= other.Left + other.Width && (!SameLine || sameLine);
+                case CscRelationEvaluatorRelation.above: return alternative.Top + alternative.Height <= other.Top;
+                default: return alternative.Top >= other.Top + other.Height;
+            }
         }
     }
 }

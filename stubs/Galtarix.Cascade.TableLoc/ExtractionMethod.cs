@@ -2,8 +2,9 @@
 // extraction method interface (Galtarix.Cascade.Project.ICscExtractionMethod) that a locator definition
 // holds. Built here, once: every locator stand-in (TableLoc, FormatLoc, AdvZoneLoc, StandardEvaluator, InvoiceLoc,
 // DBLoc, InvoiceEvaluator) derives from it and only says what differs from these plain answers. Locate gives the
-// words of a document that the locator finds; the engine stand-in makes its results from them (the plain answer is
-// none: locating is the native engine's work).
+// words of a document that the locator finds, Evaluate the alternatives that an evaluator makes of the results of its
+// input locators in the document; the engine stand-in makes its results from them (the plain answer is none: locating
+// is the native engine's work).
 namespace Galtarix.Cascade.StandIn
 {
     using System;
@@ -55,5 +56,16 @@ namespace Galtarix.Cascade.StandIn
 
         /// <summary>The words of the document that the locator takes as its values, best first.</summary>
         public virtual IEnumerable<CscXDocWord> Locate(CscXDocument document) => Enumerable.Empty<CscXDocWord>();
+
+        /// <summary>The alternatives that the evaluator takes from its input locators' fields of the document, best first.</summary>
+        public virtual IEnumerable<CscXDocFieldAlternative> Evaluate(CscXDocument document) => Enumerable.Empty<CscXDocFieldAlternative>();
+
+        /// <summary>The alternatives of a locator's field of the document; none where the document has no such field.</summary>
+        protected static IEnumerable<CscXDocFieldAlternative> AlternativesOf(CscXDocument document, string locatorName)
+        {
+            if (string.IsNullOrEmpty(locatorName) || !document.Locators.get_Exists(locatorName)) yield break;
+            var alternatives = document.Locators.get_ItemByName(locatorName).Alternatives;
+            for (int i = 0; i < alternatives.Count; i++) yield return alternatives.ItemByIndex(i);
+        }
     }
 }

@@ -6,6 +6,7 @@ namespace Infragistics.Win
     {
         Default,
         Standard,
-        XPThemed
+        XPThemed,
+        WindowsXPCommand
     }
 }

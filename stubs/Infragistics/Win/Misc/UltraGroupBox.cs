@@ -11,6 +11,22 @@ namespace Infragistics.Win.Misc
 
         public bool SupportThemes { get; set; }
 
+        /// <summary>The frame's look; its back colour is the frame's.</summary>
+        public Appearance Appearance
+        {
+            get { return appearance; }
+            set
+            {
+                appearance = value;
+                if (appearance != null && !appearance.BackColor.IsEmpty)
+                {
+                    BackColor = appearance.BackColor;
+                }
+            }
+        }
+
+        private Appearance appearance;
+
         void ISupportInitialize.BeginInit()
         {
         }

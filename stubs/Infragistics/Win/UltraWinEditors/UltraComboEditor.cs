@@ -2,7 +2,7 @@
 // WinForms ComboBox whose entries are the items of its ValueList (a data value each, shown by its
 // text). The ComboBox's own list mirrors the ValueList in its order; SelectedItem is the ValueListItem
 // chosen, and ValueChanged is raised when the choice or the typed text changes, SelectionChanged when
-// the choice does.
+// the choice does. Value is the chosen entry's data value (setting it chooses the entry that has it).
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -65,6 +65,49 @@ namespace Infragistics.Win.UltraWinEditors
         public new AutoCompleteMode AutoCompleteMode { get; set; }
 
         public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
+
+        /// <summary>The chosen entry's data value; Nothing when none is chosen. Setting it chooses the entry with that value.</summary>
+        public object Value
+        {
+            get { return SelectedItem != null ? SelectedItem.DataValue : null; }
+            set
+            {
+                foreach (ValueListItem item in ValueList.ValueListItems)
+                {
+                    if (Equals(item.DataValue, value))
+                    {
+                        SelectedItem = item;
+                        return;
+                    }
+                }
+
+                SelectedIndex = -1;
+            }
+        }
+
+        /// <summary>The editor's back and fore colours.</summary>
+        public Appearance Appearance
+        {
+            get { return appearance; }
+            set
+            {
+                appearance = value ?? new Appearance();
+                if (!appearance.BackColor.IsEmpty) BackColor = appearance.BackColor;
+                if (!appearance.ForeColor.IsEmpty) ForeColor = appearance.ForeColor;
+            }
+        }
+
+        private Appearance appearance = new Appearance();
+
+        /// <summary>The width of the drop-down list; 0 for the editor's own.</summary>
+        public int DropDownListWidth
+        {
+            get { return DropDownWidth == Width ? 0 : DropDownWidth; }
+            set { if (value > 0) DropDownWidth = value; }
+        }
+
+        /// <summary>Kept as set: only the entries of the list can be chosen in a drop-down list.</summary>
+        public bool LimitToList { get; set; }
 
         /// <summary>Removes all entries (and so the choice).</summary>
         public void Clear()

@@ -1,6 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinListView.UltraListView: a list of items on the plain WinForms
 // ListView (list view, one column). Items are found by index or by Key; SelectedItems selects them;
 // ActiveItem is the focused item. Each item shows its Appearance image, else ItemSettings.DefaultImage.
+// Double-clicking an item raises ItemDoubleClick.
 using System;
 using System.ComponentModel;
 using System.Drawing;
@@ -15,22 +16,87 @@ namespace Infragistics.Win.UltraWinListView
 
         public UltraListView()
         {
-            View = View.List;
+            base.View = System.Windows.Forms.View.List;
             SmallImageList = new ImageList { ColorDepth = ColorDepth.Depth32Bit };
             Items = new UltraListViewItemsCollection(this);
             SelectedItems = new UltraListViewSelectedItemsCollection(this);
             ItemSettings = new UltraListViewItemSettings(this);
             MainColumn = new UltraListViewMainColumn(this);
+            ViewSettingsDetails = new UltraListViewDetailsSettings(this);
             Appearance = new Appearance();
         }
 
         public new UltraListViewItemsCollection Items { get; }
+
+        /// <summary>Raised when an item is double-clicked.</summary>
+        public event ItemDoubleClickEventHandler ItemDoubleClick;
+
+        protected override void OnMouseDoubleClick(MouseEventArgs e)
+        {
+            base.OnMouseDoubleClick(e);
+            var item = GetItemAt(e.X, e.Y) as UltraListViewItem;
+            if (item != null)
+            {
+                ItemDoubleClick?.Invoke(this, new ItemDoubleClickEventArgs(item));
+            }
+        }
 
         public new UltraListViewSelectedItemsCollection SelectedItems { get; }
 
         public UltraListViewItemSettings ItemSettings { get; }
 
         public UltraListViewMainColumn MainColumn { get; }
+
+        /// <summary>How the list looks in the details view.</summary>
+        public UltraListViewDetailsSettings ViewSettingsDetails { get; }
+
+        public DefaultableBoolean GroupHeadersVisible { get; set; }
+
+        public DefaultableBoolean UseFlatMode { get; set; }
+
+        /// <summary>The list's view; the details view shows the main column with its header.</summary>
+        public new UltraListViewStyle View
+        {
+            get
+            {
+                switch (base.View)
+                {
+                    case System.Windows.Forms.View.Details: return UltraListViewStyle.Details;
+                    case System.Windows.Forms.View.SmallIcon: return UltraListViewStyle.Icons;
+                    case System.Windows.Forms.View.Tile: return UltraListViewStyle.Tiles;
+                    case System.Windows.Forms.View.LargeIcon: return UltraListViewStyle.Thumbnails;
+                    default: return UltraListViewStyle.List;
+                }
+            }
+            set
+            {
+                switch (value)
+                {
+                    case UltraListViewStyle.Details: base.View = System.Windows.Forms.View.Details; break;
+                    case UltraListViewStyle.Icons: base.View = System.Windows.Forms.View.SmallIcon; break;
+                    case UltraListViewStyle.Tiles: base.View = System.Windows.Forms.View.Tile; break;
+                    case UltraListViewStyle.Thumbnails: base.View = System.Windows.Forms.View.LargeIcon; break;
+                    default: base.View = System.Windows.Forms.View.List; break;
+                }
+
+                FitColumns();
+            }
+        }
+
+        /// <summary>Where the columns fill the list, the main column takes its width.</summary>
+        internal void FitColumns()
+        {
+            if (ViewSettingsDetails != null && ViewSettingsDetails.AutoFitColumns == AutoFitColumns.ResizeAllColumns && Columns.Count > 0)
+            {
+                Columns[0].Width = ClientSize.Width;
+            }
+        }
+
+        protected override void OnClientSizeChanged(EventArgs e)
+        {
+            base.OnClientSizeChanged(e);
+            FitColumns();
+        }
 
         /// <summary>The focused item, which keyboard moves start from (else the item last activated).</summary>
         public UltraListViewItem ActiveItem

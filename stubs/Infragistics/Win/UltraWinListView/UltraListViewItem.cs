@@ -1,5 +1,6 @@
 // Stand-in for Infragistics.Win.UltraWinListView.UltraListViewItem: one entry of an UltraListView, on
-// the plain ListViewItem; it shows its value's text, and its Key is the ListViewItem's Name.
+// the plain ListViewItem; it shows its value's text, and its Key is the ListViewItem's Name. Its appearance is
+// made on first use, and the list shows the image set on it.
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinListView
@@ -7,11 +8,15 @@ namespace Infragistics.Win.UltraWinListView
     public class UltraListViewItem : ListViewItem
     {
         private Appearance appearance;
+        private object value;
+
+        public UltraListViewItem()
+        {
+        }
 
         public UltraListViewItem(object value, object[] subItemValues, Appearance appearance)
         {
             Value = value;
-            Text = value == null ? string.Empty : value.ToString();
             if (subItemValues != null)
             {
                 foreach (object subItemValue in subItemValues)
@@ -20,10 +25,18 @@ namespace Infragistics.Win.UltraWinListView
                 }
             }
 
-            this.appearance = appearance;
+            Appearance = appearance;
         }
 
-        public object Value { get; }
+        public object Value
+        {
+            get { return value; }
+            set
+            {
+                this.value = value;
+                Text = value == null ? string.Empty : value.ToString();
+            }
+        }
 
         public string Key
         {
@@ -33,12 +46,35 @@ namespace Infragistics.Win.UltraWinListView
 
         public Appearance Appearance
         {
-            get { return appearance; }
+            get
+            {
+                if (appearance == null)
+                {
+                    Appearance = new Appearance();
+                }
+
+                return appearance;
+            }
             set
             {
+                if (appearance != null)
+                {
+                    appearance.Changed -= AppearanceChanged;
+                }
+
                 appearance = value;
+                if (appearance != null)
+                {
+                    appearance.Changed += AppearanceChanged;
+                }
+
                 (ListView as UltraListView)?.ShowImage(this);
             }
+        }
+
+        private void AppearanceChanged(object sender, System.EventArgs e)
+        {
+            (ListView as UltraListView)?.ShowImage(this);
         }
 
         /// <summary>Makes this the list's active (focused) item.</summary>

@@ -21,6 +21,13 @@ namespace Infragistics.Win.UltraWinListView
             set { listView.HideSelection = value; }
         }
 
+        /// <summary>Whether the user may edit an item's text.</summary>
+        public DefaultableBoolean AllowEdit
+        {
+            get { return listView.LabelEdit ? DefaultableBoolean.True : DefaultableBoolean.False; }
+            set { listView.LabelEdit = value == DefaultableBoolean.True; }
+        }
+
         public SelectionType SelectionType
         {
             get { return listView.MultiSelect ? SelectionType.Extended : SelectionType.Single; }

@@ -54,6 +54,12 @@ namespace Infragistics.Win.UltraWinListView
             }
         }
 
+        public void Insert(int index, UltraListViewItem item)
+        {
+            listView.BaseItems.Insert(index, item);
+            listView.ShowImage(item);
+        }
+
         public void Clear()
         {
             listView.BaseItems.Clear();

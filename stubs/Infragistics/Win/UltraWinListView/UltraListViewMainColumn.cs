@@ -1,5 +1,5 @@
 // Stand-in for Infragistics.Win.UltraWinListView.UltraListViewMainColumn: the column of the items'
-// own texts, by which the list sorts.
+// own texts, by which the list sorts; the details view shows it as the list's first column, with its text as header.
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinListView
@@ -11,6 +11,15 @@ namespace Infragistics.Win.UltraWinListView
         internal UltraListViewMainColumn(UltraListView listView)
         {
             this.listView = listView;
+            listView.Columns.Add(header);
+        }
+
+        private readonly ColumnHeader header = new ColumnHeader { Width = 200 };
+
+        public string Text
+        {
+            get { return header.Text; }
+            set { header.Text = value; }
         }
 
         public Sorting Sorting

@@ -1,0 +1,39 @@
+// Stand-in for Infragistics.Win.UltraWinEditors.UltraPictureBox: a picture on the plain WinForms PictureBox. Its Image
+// is an Image (another value shows none); it is scaled to fit unless ScaleImage is Never.
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinEditors
+{
+    public class UltraPictureBox : PictureBox, ISupportInitialize
+    {
+        private ScaleImage scaleImage;
+
+        public Color BorderShadowColor { get; set; }
+
+        public new object Image
+        {
+            get { return base.Image; }
+            set { base.Image = value as Image; }
+        }
+
+        public ScaleImage ScaleImage
+        {
+            get { return scaleImage; }
+            set
+            {
+                scaleImage = value;
+                SizeMode = value == ScaleImage.Never ? PictureBoxSizeMode.CenterImage : PictureBoxSizeMode.Zoom;
+            }
+        }
+
+        void ISupportInitialize.BeginInit()
+        {
+        }
+
+        void ISupportInitialize.EndInit()
+        {
+        }
+    }
+}

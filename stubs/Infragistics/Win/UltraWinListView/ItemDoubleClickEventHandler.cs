@@ -1,0 +1,5 @@
+// Stand-in for Infragistics.Win.UltraWinListView.ItemDoubleClickEventHandler.
+namespace Infragistics.Win.UltraWinListView
+{
+    public delegate void ItemDoubleClickEventHandler(object sender, ItemDoubleClickEventArgs e);
+}
