@@ -41,9 +41,9 @@ Public Class dlgRelationEval
     Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
     Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
     Public Event Modified() Implements ILocatorDialog.Modified
-    Public Event SubfieldsChanged() Implements ILocatorDialog.SubfieldsChanged
-    Public Event SubfieldDeleted(ByVal Index As Integer) Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+    Public Event SubfieldsChanged(ByVal oldSubfieldName As String, ByVal newSubfieldName As String) Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldDeleted(ByVal subfieldName As String) Implements ILocatorDialog.SubfieldDeleted
+    Public Event ShowFormatter(ByVal formatterName As String) Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal HelpContextID As Integer) Implements ILocatorDialog.ShowHelp
 
 
@@ -102,8 +102,8 @@ Public Class dlgRelationEval
         Dim sWidth As String = Me.Width.ToString
         ' The current size is the default, so a missing registry value leaves the form unchanged.
         ' The values are written by FormClosing as whole numbers, which CInt reads back.
-        Dim iHeight As Integer = CInt(Registry.RegistryAccessor.Instance.GetValue(modInfo.REG_ROOT & "\\" & modInfo.REG_SEC_SETTINGS, REG_LOCNAME & ".Height", sHeight))
-        Dim iWidth As Integer = CInt(Registry.RegistryAccessor.Instance.GetValue(modInfo.REG_ROOT & "\\" & modInfo.REG_SEC_SETTINGS, REG_LOCNAME & ".Width", sWidth))
+        Dim iHeight As Integer = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(modInfo.REG_ROOT & "\\" & modInfo.REG_SEC_SETTINGS, REG_LOCNAME & ".Height", sHeight))
+        Dim iWidth As Integer = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue(modInfo.REG_ROOT & "\\" & modInfo.REG_SEC_SETTINGS, REG_LOCNAME & ".Width", sWidth))
 
         If (Not Me.Height = iHeight) Then
             Me.Height = iHeight
@@ -265,9 +265,9 @@ Public Class dlgRelationEval
                 ' Input locators run first so this locator finds their results in the document
                 ' when it runs.
                 m_oClass.Locate(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), m_oLocatorDef.Index)
-                If m_oXDoc.Locators.Exists(m_oRelationEval.Locator1) Then
+                If m_oXDoc.Locators.get_Exists(m_oRelationEval.Locator1) Then
                     Dim oXDocField As Galtarix.Cascade.XDoc.CscXDocField
-                    oXDocField = m_oXDoc.Locators.ItemByName(m_oRelationEval.Locator1)
+                    oXDocField = m_oXDoc.Locators.get_ItemByName(m_oRelationEval.Locator1)
                     If oXDocField.Alternatives.Count > 0 Then
                         Dim oAlt As Galtarix.Cascade.XDoc.CscXDocFieldAlternative
                         Dim sCommand As String
@@ -287,7 +287,7 @@ Public Class dlgRelationEval
                     End If
                 End If
 
-                CtlLocatorTest1.DisplayAlternatives(m_oViewer, m_oLocatorDef, m_oXDoc.Locators.ItemByName(m_oLocatorDef.Name))
+                CtlLocatorTest1.DisplayAlternatives(m_oViewer, m_oLocatorDef, m_oXDoc.Locators.get_ItemByName(m_oLocatorDef.Name))
 
                 m_oViewer.HighlightSpecialRects("")
             Catch f As Exception
@@ -300,7 +300,7 @@ Public Class dlgRelationEval
             End Try
         End If
     End Sub
-    Private Sub cmbRelation_ValueChanged(sender As Object, e As EventArgs) Handles cmbRelation.ValueChanged
+    Private Sub cmbRelation_ValueChanged(sender As Object, e As System.EventArgs) Handles cmbRelation.ValueChanged
         If m_bDuringLoad Then Exit Sub
         ' Both sides go through CStr, so the boxed enum stored as item data compares equal to the
         ' constant.
@@ -334,27 +334,27 @@ Public Class dlgRelationEval
         End If
     End Sub
 
-    Private Sub cmbLocator1_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cmbLocator1.SelectionChangeCommitted
+    Private Sub cmbLocator1_SelectionChangeCommitted(sender As Object, e As System.EventArgs) Handles cmbLocator1.SelectionChangeCommitted
         If m_bDuringLoad Then Exit Sub
         m_oRelationEval.Locator1 = CStr(cmbLocator1.Value)
         RaiseEvent Modified()
 
     End Sub
 
-    Private Sub cmbLocator2_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cmbLocator2.SelectionChangeCommitted
+    Private Sub cmbLocator2_SelectionChangeCommitted(sender As Object, e As System.EventArgs) Handles cmbLocator2.SelectionChangeCommitted
         If m_bDuringLoad Then Exit Sub
 
         m_oRelationEval.Locator2 = CStr(cmbLocator2.Value)
         RaiseEvent Modified()
     End Sub
 
-    Private Sub numReturns_ValueChanged(sender As Object, e As EventArgs) Handles numReturns.ValueChanged
+    Private Sub numReturns_ValueChanged(sender As Object, e As System.EventArgs) Handles numReturns.ValueChanged
         If m_bDuringLoad Then Exit Sub
         m_oRelationEval.NumberOfAlternatives = CInt(numReturns.Value)
         RaiseEvent Modified()
     End Sub
 
-    Private Sub optConfidence_ValueChanged(sender As Object, e As EventArgs) Handles optConfidence.ValueChanged
+    Private Sub optConfidence_ValueChanged(sender As Object, e As System.EventArgs) Handles optConfidence.ValueChanged
         If m_bDuringLoad Then Exit Sub
         ' CStr is needed because the third option's DataValue is the string "2" while the first
         ' two are integers. Without it, the item values would not match one case style.
@@ -369,11 +369,11 @@ Public Class dlgRelationEval
         RaiseEvent Modified()
     End Sub
 
-    Private Sub dlgRelationEval_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub dlgRelationEval_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
         RaiseEvent DialogGotFocus()
     End Sub
 
-    Private Sub dlgRelationEval_Deactivate(sender As Object, e As EventArgs) Handles Me.Deactivate
+    Private Sub dlgRelationEval_Deactivate(sender As Object, e As System.EventArgs) Handles Me.Deactivate
         RaiseEvent DialogLostFocus()
     End Sub
 
@@ -381,8 +381,8 @@ Public Class dlgRelationEval
     ''' Stores the size that Start reads back next time.
     ''' </summary>
     Private Sub dlgRelationEval_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        Registry.RegistryAccessor.Instance.SetValue(modInfo.REG_ROOT & "\\" & modInfo.REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString)
-        Registry.RegistryAccessor.Instance.SetValue(modInfo.REG_ROOT & "\\" & modInfo.REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString)
+        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(modInfo.REG_ROOT & "\\" & modInfo.REG_SEC_SETTINGS, REG_LOCNAME & ".Height", Me.Height.ToString)
+        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(modInfo.REG_ROOT & "\\" & modInfo.REG_SEC_SETTINGS, REG_LOCNAME & ".Width", Me.Width.ToString)
 
     End Sub
 
@@ -394,7 +394,7 @@ Public Class dlgRelationEval
         End If
     End Sub
 
-    Private Sub dlgRelationEval_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub dlgRelationEval_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         optConfidence.ValueList.ValueListItems(0).DisplayText = m_oResMgr.GetString("opt0")
         optConfidence.ValueList.ValueListItems(1).DisplayText = m_oResMgr.GetString("opt1")
         optConfidence.ValueList.ValueListItems(2).DisplayText = m_oResMgr.GetString("opt2")
@@ -403,7 +403,7 @@ Public Class dlgRelationEval
 
     End Sub
 
-    Private Sub chkDistance_CheckedChanged(sender As Object, e As EventArgs) Handles chkDistance.CheckedChanged
+    Private Sub chkDistance_CheckedChanged(sender As Object, e As System.EventArgs) Handles chkDistance.CheckedChanged
         If m_bDuringLoad Then Exit Sub
         m_oRelationEval.UseDistance = chkDistance.Checked
         Me.numMM.Enabled = chkDistance.Checked
@@ -411,14 +411,14 @@ Public Class dlgRelationEval
 
     End Sub
 
-    Private Sub numMM_ValueChanged(sender As Object, e As EventArgs) Handles numMM.ValueChanged
+    Private Sub numMM_ValueChanged(sender As Object, e As System.EventArgs) Handles numMM.ValueChanged
         If m_bDuringLoad Then Exit Sub
         m_oRelationEval.Distance = CDbl(numMM.Value)
         RaiseEvent Modified()
 
     End Sub
 
-    Private Sub chkSameLine_CheckedChanged(sender As Object, e As EventArgs) Handles chkSameLine.CheckedChanged
+    Private Sub chkSameLine_CheckedChanged(sender As Object, e As System.EventArgs) Handles chkSameLine.CheckedChanged
         If m_bDuringLoad Then Exit Sub
         m_oRelationEval.SameLine = chkSameLine.Checked
         RaiseEvent Modified()

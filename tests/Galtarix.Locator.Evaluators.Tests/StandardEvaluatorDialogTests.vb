@@ -1,4 +1,3 @@
-Imports Galtarix.Cascade.FormatLoc
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.StandardEvaluator
 Imports Galtarix.Cascade.TableLoc
@@ -9,19 +8,10 @@ Imports Infragistics.Win.UltraWinListView
 Public Class StandardEvaluatorDialogTests
 
     ''' <summary>A class with the format locators "Numbers" and "Dates" and the evaluator "Eval" after them.</summary>
-    Private Shared Function Started(ByVal evaluator As CscStandardEvaluatorClass, ByRef locator As CscLocatorDef, ByRef invoice As CscClass, Optional ByVal secondMethod As ICscExtractionMethod = Nothing) As dlgStdEval
+    Private Shared Function Started(ByVal evaluator As CscStandardEvaluatorClass, ByRef locator As CscLocatorDef, Optional ByVal secondMethod As ICscExtractionMethod = Nothing) As dlgStdEval
         Dim project As CscProject = Nothing
-        Dim numbers As New CscFormatLocatorClass()
-        numbers.FormatDefinitions.Add("\d{5}")
-        LocatorOf("Numbers", numbers, project, invoice)
-        For Each added In {New KeyValuePair(Of String, ICscExtractionMethod)("Dates", If(secondMethod, New CscFormatLocatorClass())), New KeyValuePair(Of String, ICscExtractionMethod)("Eval", evaluator)}
-            Dim definition As New CscLocatorDefClass()
-            definition.Name = added.Key
-            invoice.Locators.Add(definition)
-            invoice.Locators.ItemByName(added.Key).AssignLocatorMethod(added.Value)
-        Next
-        locator = invoice.Locators.ItemByName("Eval")
-        Host()
+        Dim invoice As CscClass = Nothing
+        locator = LocatorsOf(project, invoice, Named("Numbers", Formats("\d{5}")), Named("Dates", If(secondMethod, Formats())), Named("Eval", evaluator))
         Dim dialog As New dlgStdEval()
         dialog.Start(project, invoice, New List(Of String) From {"Numbers", "Dates"}, locator, Viewer().Object, Nothing)
         Return dialog
@@ -36,8 +26,7 @@ Public Class StandardEvaluatorDialogTests
         Dim evaluator As New CscStandardEvaluatorClass()
         evaluator.AddLocator("Numbers")
         Dim locator As CscLocatorDef = Nothing
-        Dim invoice As CscClass = Nothing
-        Using dialog = Started(evaluator, locator, invoice)
+        Using dialog = Started(evaluator, locator)
             Dim available = Find(Of UltraListView)(dialog, "ListAvailable")
             Dim picked = Find(Of UltraListView)(dialog, "ListPicked")
             Assert.Equal({"Dates"}, Texts(available))
@@ -69,15 +58,10 @@ Public Class StandardEvaluatorDialogTests
         evaluator.AddLocator("Numbers")
         evaluator.NumberOfAlternatives = 5
         Dim locator As CscLocatorDef = Nothing
-        Dim invoice As CscClass = Nothing
-        Using dialog = Started(evaluator, locator, invoice)
+        Using dialog = Started(evaluator, locator)
             dialog.SetDocNode(NodeOf(TextDocument("Invoice 12345 of 2024-01-31", "Order 4711 and 67890")), False)
             RunTest(dialog, ILocatorDialog.eTestExecutionMode.Dependent)
-
-            Dim results = Find(Of Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)(dialog, "Tree_Alternatives")
-            Assert.Equal(2, results.ListCount)
-            Assert.Equal("12345", results.CellText(0, 2))
-            Assert.Equal("67890", results.CellText(1, 2))
+            Assert.Equal({"12345", "67890"}, Shown(dialog))
         End Using
     End Sub
 
@@ -89,9 +73,8 @@ Public Class StandardEvaluatorDialogTests
         Dim table As New CscTableLocatorClass()
         table.TableModelName = "LineItems"
         Dim locator As CscLocatorDef = Nothing
-        Dim invoice As CscClass = Nothing
         Dim dialog As dlgStdEval = Nothing
-        Dim told = Answering(Sub() dialog = Started(evaluator, locator, invoice, table), DialogResult.OK)
+        Dim told = Answering(Sub() dialog = Started(evaluator, locator, table), DialogResult.OK)
         Using dialog
             Assert.Equal({"The locators Numbers.Amount have no subfields anymore and were removed from the evaluator."}, told.ToArray())
             Assert.Equal(1, evaluator.LocatorCount)
