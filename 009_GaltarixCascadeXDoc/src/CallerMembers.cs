@@ -1227,7 +1227,7 @@ namespace Galtarix.Cascade.XDoc
         string BarcodeSource { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(2)]
-        int Confidence { get; [param: In] set; }
+        double Confidence { get; [param: In] set; }
 
         [DispId(3)]
         int Height { get; [param: In] set; }
@@ -1276,7 +1276,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern string BarcodeSource { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(2)]
-        public virtual extern int Confidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+        public virtual extern double Confidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(3)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -2916,6 +2916,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(21)]
         int get_Left([In] int PageIndex);
+
+        [DispId(22)]
+        int Tag { get; }
     }
 
     public partial class CscXDocTableRowClass
@@ -2946,6 +2949,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(21), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern int get_Left([In] int PageIndex);
+
+        [DispId(22)]
+        public virtual extern int Tag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscXDocTableRows

@@ -1859,6 +1859,14 @@ namespace Galtarix.Cascade.Engine
         public virtual double VerticalSpacingSensitivity { get { return Get<double>("VerticalSpacingSensitivity"); } set { Set("VerticalSpacingSensitivity", value); } }
     }
 
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscPdfXDocClass.</summary>
+    internal partial class CscPdfXDocClass : CscPdfXDocClassBase { }
+
+    internal abstract class CscPdfXDocClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscPdfXDoc, global::Galtarix.Cascade.Project.CscPdfXDoc
+    {
+        public virtual void SaveDebugStreamToFile(string FileName) { var args = new object[] { FileName }; Call("SaveDebugStreamToFile", args); }
+    }
+
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscPercentageFormatterClass.</summary>
     internal partial class CscPercentageFormatterClass : CscPercentageFormatterClassBase { }
 
@@ -1954,6 +1962,13 @@ namespace Galtarix.Cascade.Engine
         public virtual bool RotationOnDisk { get { return Get<bool>("RotationOnDisk"); } }
         public virtual int LanguagesCount { get { return Get<int>("LanguagesCount"); } }
         public virtual bool FolderingEnabled { get { return Get<bool>("FolderingEnabled"); } }
+        public virtual bool ValidateAfterBatchRestructuring { get { return Get<bool>("ValidateAfterBatchRestructuring"); } set { Set("ValidateAfterBatchRestructuring", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscXDocRadanHelper XDocRadanHelper { get { return Child<global::Galtarix.Cascade.Project.CscXDocRadanHelper>("XDocRadanHelper", () => new CscXDocRadanHelperClass()); } }
+        public virtual string Description { get { return Get<string>("Description"); } }
+        public virtual bool WebBasedDocumentReviewEnabled { get { return Get<bool>("WebBasedDocumentReviewEnabled"); } }
+        public virtual bool WebBasedCorrectionEnabled { get { return Get<bool>("WebBasedCorrectionEnabled"); } }
+        public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } }
+        public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
@@ -3576,7 +3591,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscXDocFieldAlternativeClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocFieldAlternative, global::Galtarix.Cascade.XDoc.CscXDocFieldAlternative
     {
         public virtual string BarcodeSource { get { return Get<string>("BarcodeSource"); } }
-        public virtual int Confidence { get { return Get<int>("Confidence"); } set { Set("Confidence", value); } }
+        public virtual double Confidence { get { return Get<double>("Confidence"); } set { Set("Confidence", value); } }
         public virtual int Height { get { return Get<int>("Height"); } set { Set("Height", value); } }
         public virtual int KBDocumentIndex { get { return Get<int>("KBDocumentIndex"); } }
         public virtual string KBName { get { return Get<string>("KBName"); } }
@@ -3995,6 +4010,14 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.CscXDocPropertyChange this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocPropertyChange>("Item", new object[] { Index }); } }
     }
 
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscXDocRadanHelperClass.</summary>
+    internal partial class CscXDocRadanHelperClass : CscXDocRadanHelperClassBase { }
+
+    internal abstract class CscXDocRadanHelperClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscXDocRadanHelper, global::Galtarix.Cascade.Project.CscXDocRadanHelper
+    {
+        public virtual global::Galtarix.Cascade.Project.CscPdfXDoc CreatePdfXDocForDemostration(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc) { var args = new object[] { pXDoc }; var result = Call<global::Galtarix.Cascade.Project.CscPdfXDoc>("CreatePdfXDocForDemostration", args); return result; }
+    }
+
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocReadOnlyWordsClass.</summary>
     internal partial class CscXDocReadOnlyWordsClass : CscXDocReadOnlyWordsClassBase { }
 
@@ -4313,6 +4336,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int EndPage { get { return Get<int>("EndPage"); } }
         public virtual int ID { get { return Get<int>("ID"); } }
         public virtual int StartPage { get { return Get<int>("StartPage"); } }
+        public virtual int Tag { get { return Get<int>("Tag"); } }
         public virtual int Height(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Height", args); return result; }
         public virtual int Left(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Left", args); return result; }
         public virtual int Top(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<int>("Top", args); return result; }
@@ -5135,6 +5159,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("339D8EAC-D34D-11E0-B521-89104924019B"), "Galtarix.Cascade.Engine.CscOLProblemCommentsClass" },
             { new Guid("0F7F8142-8388-439B-BCBB-C81EDC3D39FA"), "Galtarix.Cascade.Engine.CscOMRProcessingClass" },
             { new Guid("85EE391C-A1CF-3546-A787-F5F087733539"), "Galtarix.Cascade.Engine.CscParagraphDetectionParamsClass" },
+            { new Guid("094C52D0-D84F-0ABC-00D7-919DECDB4530"), "Galtarix.Cascade.Engine.CscPdfXDocClass" },
             { new Guid("E6A7CD34-5995-42AD-8AA1-83DA0DAF9479"), "Galtarix.Cascade.Engine.CscPercentageFormatterClass" },
             { new Guid("1050A40F-98D2-41D3-9AA3-4FD598D460FA"), "Galtarix.Cascade.Engine.CscProjectClass" },
             { new Guid("54EC96B2-0B68-492C-8B7B-40CE46F68EA8"), "Galtarix.Cascade.Engine.CscProjectLicensingClass" },
@@ -5240,6 +5265,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("268C904A-3D83-4FCC-92CC-073A416BEDFC"), "Galtarix.Cascade.Engine.CscXDocParagraphsClass" },
             { new Guid("CFAB12E3-9336-3E47-B791-5CAFE1AB1054"), "Galtarix.Cascade.Engine.CscXDocPropertyChangeClass" },
             { new Guid("5FFB6A06-676C-379E-9D95-64CB5DC356FF"), "Galtarix.Cascade.Engine.CscXDocPropertyChangesClass" },
+            { new Guid("B0B816F6-05BF-F1BD-BE42-A0C1F898FEF9"), "Galtarix.Cascade.Engine.CscXDocRadanHelperClass" },
             { new Guid("43673B42-737A-30B7-B055-C49E90030CFD"), "Galtarix.Cascade.Engine.CscXDocReadOnlyWordsClass" },
             { new Guid("97FBA294-16DB-43FE-90DC-C0A899BAEED8"), "Galtarix.Cascade.Engine.CscXDocRepresentationClass" },
             { new Guid("05998965-7BD9-41D6-BBCF-EB0516D2D2A5"), "Galtarix.Cascade.Engine.CscXDocRepresentationsClass" },

@@ -1,5 +1,5 @@
-// Stand-in for the native document engine: locating with a locator definition. A definition keeps the locator method
-// assigned to it. A class locates with its definition at an index: the document gets the definition's locator field
+// Stand-in for the native document engine: locating with a locator definition (which keeps the locator method assigned
+// to it, LocatorDef.cs). A class locates with its definition at an index: the document gets the definition's locator field
 // (made where it has none), and the field's alternatives are the values that the locator finds, where its method is
 // one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
 // the word's text, place and page; where it is an evaluator stand-in, the alternatives it takes from its input locators'
@@ -17,13 +17,6 @@ using Galtarix.Cascade.XDoc;
 
 namespace Galtarix.Cascade.Engine
 {
-    internal partial class CscLocatorDefClass
-    {
-        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod, object force) => Set("LocatorMethod", pLocatorMethod);
-
-        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod) => Set("LocatorMethod", pLocatorMethod);
-    }
-
     internal partial class CscClassClass
     {
         public override void Locate(CscXDocument pXDoc, int LocatorIndex)

@@ -22,8 +22,6 @@ namespace Infragistics.Win
 
         public Color BorderColor { get; set; } = Color.Empty;
 
-        public Color BackColorDisabled { get; set; } = Color.Empty;
-
         /// <summary>Back to no back colour of its own.</summary>
         public void ResetBackColor()
         {
@@ -78,6 +76,14 @@ namespace Infragistics.Win
         public FontData FontData { get; }
 
         public TextTrimming TextTrimming { get; set; }
+
+        /// <summary>Kept as set: the back colours of a disabled control.</summary>
+        public Color BackColorDisabled { get; set; } = Color.Empty;
+
+        public Color BackColorDisabled2 { get; set; } = Color.Empty;
+
+        /// <summary>Kept as set; the control's own Cursor is what WinForms shows.</summary>
+        public System.Windows.Forms.Cursor Cursor { get; set; }
 
         /// <summary>Names the sub-objects whose resources the designer applies; nothing reads it here.</summary>
         public string ForceApplyResources { get; set; }

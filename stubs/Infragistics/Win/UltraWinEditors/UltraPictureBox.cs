@@ -1,5 +1,6 @@
-// Stand-in for Infragistics.Win.UltraWinEditors.UltraPictureBox: a picture on the plain WinForms PictureBox. Its Image
-// is an Image (another value shows none); it is scaled to fit unless ScaleImage is Never.
+// Stand-in for Infragistics.Win.UltraWinEditors.UltraPictureBox: a picture on the plain WinForms PictureBox; Image
+// takes what the designer's resources hold (an Image, or Nothing). It is scaled to fit unless ScaleImage is Never.
+// The shadow and transparent colours are kept as set.
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
@@ -11,6 +12,8 @@ namespace Infragistics.Win.UltraWinEditors
         private ScaleImage scaleImage;
 
         public Color BorderShadowColor { get; set; }
+
+        public Color ImageTransparentColor { get; set; }
 
         public new object Image
         {

@@ -36,8 +36,11 @@ namespace Infragistics.Win.UltraWinToolTip
             set { toolTip.InitialDelay = value; }
         }
 
-        /// <summary>Kept as set; the tips are drawn as the plain ToolTip draws them.</summary>
-        public ToolTipDisplayStyle DisplayStyle { get; set; }
+        public ToolTipDisplayStyle DisplayStyle
+        {
+            get { return toolTip.IsBalloon ? ToolTipDisplayStyle.BalloonTip : ToolTipDisplayStyle.Default; }
+            set { toolTip.IsBalloon = value == ToolTipDisplayStyle.BalloonTip; }
+        }
 
         public Appearance ToolTipTitleAppearance { get; set; } = new Appearance();
 
