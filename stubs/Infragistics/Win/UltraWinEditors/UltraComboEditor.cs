@@ -115,6 +115,8 @@ namespace Infragistics.Win.UltraWinEditors
             ValueList.ValueListItems.Clear();
         }
 
+        public bool ShowOverflowIndicator { get; set; }
+
         public event EventHandler ValueChanged;
 
         public event EventHandler SelectionChanged;

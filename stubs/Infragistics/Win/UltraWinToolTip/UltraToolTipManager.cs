@@ -58,6 +58,13 @@ namespace Infragistics.Win.UltraWinToolTip
             foreach (Control control in infos.Keys) toolTip.Hide(control);
         }
 
+        /// <summary>Whether the tips pop up.</summary>
+        public bool Enabled
+        {
+            get { return toolTip.Active; }
+            set { toolTip.Active = value; }
+        }
+
         public void SetUltraToolTip(Control control, UltraToolTipInfo toolTipInfo)
         {
             infos[control] = toolTipInfo;
