@@ -11,6 +11,7 @@ namespace Infragistics.Win.Misc
         XP,
         WindowsVista,
         ExplorerBar,
-        StandardAlternate
+        StandardAlternate,
+        DoubleBorder
     }
 }

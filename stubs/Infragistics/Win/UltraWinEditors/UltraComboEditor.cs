@@ -109,6 +109,20 @@ namespace Infragistics.Win.UltraWinEditors
         /// <summary>Kept as set: only the entries of the list can be chosen in a drop-down list.</summary>
         public bool LimitToList { get; set; }
 
+        /// <summary>Whether the text is the text of one of the entries.</summary>
+        public bool IsItemInList
+        {
+            get
+            {
+                foreach (ValueListItem item in ValueList.ValueListItems)
+                {
+                    if (item.DisplayText == Text) return true;
+                }
+
+                return false;
+            }
+        }
+
         /// <summary>Removes all entries (and so the choice).</summary>
         public void Clear()
         {

@@ -90,5 +90,9 @@ namespace Infragistics.Win.UltraWinGrid
         public RowSizing RowSizing { get; set; }
 
         public FixedRowIndicator FixedRowIndicator { get; set; }
+
+        public AllowColSizing AllowColSizing { get; set; }
+
+        public RowSizingArea RowSizingArea { get; set; }
     }
 }
