@@ -198,6 +198,29 @@ Partial Public Class ctlMappingGrid
 		SaveChanges()
 	End Sub
 
+	''' <summary>
+	''' Writes the grid into the evaluator, a field a row: its database field, the locator chosen for it (none for the
+	''' "no locator" entry) and its evaluation and reconstruction types. Nothing is written while nothing changed.
+	''' </summary>
+	Private Sub SaveChanges()
+		If Not m_bChanged Then Exit Sub
+
+		Dim count As Integer = DatabaseEvalGrid.Rows.Count
+		Dim fieldNames(count - 1) As String
+		Dim locatorNames(count - 1) As String
+		For i As Integer = 0 To count - 1
+			fieldNames(i) = CStr(DatabaseEvalGrid.Rows(i).Cells(0).Value)
+			locatorNames(i) = CStr(DatabaseEvalGrid.Rows(i).Cells(1).Value)
+			If locatorNames(i) = My.Resources.ctlMappingGrid_lng.NoLocator Then locatorNames(i) = ""
+		Next i
+
+		m_oDatabaseEvaluator.FieldNames = fieldNames
+		m_oDatabaseEvaluator.LocatorNames = locatorNames
+		m_oDatabaseEvaluator.EvaluationType = m_EvaluationTypes.Take(count).ToArray()
+		m_oDatabaseEvaluator.ReconstructionType = m_ReconstructionTypes.Take(count).ToArray()
+		m_bChanged = False
+	End Sub
+
 	Public Sub CheckFieldTypes()
 
 		Dim oDatabase As CscDatabase = Nothing

@@ -23,7 +23,7 @@ Partial Class dlgEvalDatabase
 	Friend WithEvents Label1 As System.Windows.Forms.Label
 	Friend WithEvents btnShowAddrSettings As Infragistics.Win.Misc.UltraButton
 	Friend WithEvents CtlMappingGrid1 As Galtarix.Locator.DatabaseEval.ctlMappingGrid
-	Friend WithEvents TestButtons1 As Galtarix.Locator.DatabaseEval.TestButtons
+	Friend WithEvents TestButtons1 As Galtarix.Locator.TestButtons
 	<System.Diagnostics.DebuggerStepThrough()> _
 	Private Sub InitializeComponent()
 		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(dlgEvalDatabase))
@@ -43,7 +43,7 @@ Partial Class dlgEvalDatabase
 		Me.ErrorProvider1 = New System.Windows.Forms.ErrorProvider
 		Me.UltraTabControl1 = New Infragistics.Win.UltraWinTabControl.UltraTabControl
 		Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
-		Me.TestButtons1 = New Galtarix.Locator.DatabaseEval.TestButtons
+		Me.TestButtons1 = New Galtarix.Locator.TestButtons
 		Me.UltraTabPageControl1.SuspendLayout()
 		CType(Me.cmbDatabase, System.ComponentModel.ISupportInitialize).BeginInit()
 		Me.UltraTabPageControl3.SuspendLayout()

@@ -210,9 +210,9 @@ Public Class dlgEvalDatabase
     Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
     Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
     Public Event Modified() Implements ILocatorDialog.Modified
-    Public Event SubfieldsChanged() Implements ILocatorDialog.SubfieldsChanged
-    Public Event SubfieldDeleted() Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+    Public Event SubfieldsChanged(ByVal oldSubfieldName As String, ByVal newSubfieldName As String) Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldDeleted(ByVal subfieldName As String) Implements ILocatorDialog.SubfieldDeleted
+    Public Event ShowFormatter(ByVal formatterName As String) Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal ContextId As Integer) Implements ILocatorDialog.ShowHelp
 
     Public Sub SaveChanges() Implements ILocatorDialog.SaveChanges

@@ -3,8 +3,9 @@
 // (made where it has none), and the field's alternatives are the values that the locator finds, where its method is
 // one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
 // the word's text, place and page; where it is an evaluator stand-in, the alternatives it takes from its input locators'
-// fields. What the native engine's own locators compute is not computed: those find nothing. The locators that a
-// definition depends on are its source locator and the input locators of its method.
+// fields, or the one alternative whose sub-fields it fills from them. What the native engine's own locators compute
+// is not computed: those find nothing. The locators that a definition depends on are its source locator and the input locators of its method. A document that a class locates
+// gets the class's locator fields in the class's order, as the engine gives them.
 // A document made from a text file has the words of that text (one page; a word per run of non-blanks, placed by its
 // line and column).
 using System;
@@ -30,6 +31,8 @@ namespace Galtarix.Cascade.Engine
             var definition = Locators.ItemByIndex(LocatorIndex);
             var document = (CscXDocument)Unwrap(pXDoc);
             var fields = (CscXDocFieldsClass)document.Locators;
+            for (int i = 0; i < Locators.Count; i++)
+                if (fields.Item("ItemByName", Locators.ItemByIndex(i).Name) == null) fields.Create(Locators.ItemByIndex(i).Name);
             var field = (CscXDocField)fields.Item("ItemByName", definition.Name) ?? fields.Create(definition.Name);
             var alternatives = (CscXDocFieldAlternativesClass)field.Alternatives;
             alternatives.Items.Clear();
@@ -56,6 +59,25 @@ namespace Galtarix.Cascade.Engine
                 alternative.Values["PageIndex"] = input.PageIndex;
                 alternatives.AddItem(alternative, -1);
             }
+
+            var subFields = method.EvaluateSubFields(document).ToList();
+            if (subFields.Count == 0) return;
+            var made = new CscXDocFieldAlternativeClass();
+            made.Values["Confidence"] = 1;
+            foreach (var pair in subFields)
+            {
+                var subField = made.SubFields.Create(pair.Key);
+                if (pair.Value == null) continue;
+                subField.Text = pair.Value.Text;
+                subField.Confidence = pair.Value.Confidence;
+                subField.Left = pair.Value.Left;
+                subField.Top = pair.Value.Top;
+                subField.Width = pair.Value.Width;
+                subField.Height = pair.Value.Height;
+                subField.PageIndex = pair.Value.PageIndex;
+            }
+            made.Values["Text"] = string.Join(" ", subFields.Where(p => p.Value != null).Select(p => p.Value.Text));
+            alternatives.AddItem(made, -1);
         }
 
         /// <summary>The names of the class's locators before the one at an index.</summary>

@@ -3,7 +3,8 @@
 // holds. Built here, once: every locator stand-in (TableLoc, FormatLoc, AdvZoneLoc, StandardEvaluator, InvoiceLoc,
 // DBLoc, InvoiceEvaluator) derives from it and only says what differs from these plain answers. Locate gives the
 // words of a document that the locator finds, Evaluate the alternatives that an evaluator makes of the results of its
-// input locators in the document; the engine stand-in makes its results from them (the plain answer is none: locating
+// input locators in the document, EvaluateSubFields the sub-fields of the one alternative that an evaluator makes of
+// them; the engine stand-in makes its results from them (the plain answer is none: locating
 // is the native engine's work).
 namespace Galtarix.Cascade.StandIn
 {
@@ -59,6 +60,10 @@ namespace Galtarix.Cascade.StandIn
 
         /// <summary>The alternatives that the evaluator takes from its input locators' fields of the document, best first.</summary>
         public virtual IEnumerable<CscXDocFieldAlternative> Evaluate(CscXDocument document) => Enumerable.Empty<CscXDocFieldAlternative>();
+
+        /// <summary>The sub-fields of the one alternative that the evaluator makes, by name, each with the input alternative
+        /// whose value it takes (null where it takes none); none where the evaluator makes no such alternative.</summary>
+        public virtual IEnumerable<KeyValuePair<string, CscXDocFieldAlternative>> EvaluateSubFields(CscXDocument document) => Enumerable.Empty<KeyValuePair<string, CscXDocFieldAlternative>>();
 
         /// <summary>The alternatives of a locator's field of the document; none where the document has no such field.</summary>
         protected static IEnumerable<CscXDocFieldAlternative> AlternativesOf(CscXDocument document, string locatorName)

@@ -16,17 +16,25 @@ Friend Module EvaluatorTesting
         Return method
     End Function
 
-    ''' <summary>The class "Invoice" of a new project with these locators in this order; gives the last one.</summary>
+    ''' <summary>The class "Invoice" of a project (a new one where none is given) with these locators in this order;
+    ''' gives the last one.</summary>
     Friend Function LocatorsOf(ByRef project As CscProject, ByRef invoice As CscClass, ParamArray ByVal locators As KeyValuePair(Of String, ICscExtractionMethod)()) As CscLocatorDef
-        LocatorOf(locators(0).Key, locators(0).Value, project, invoice)
-        For Each added In locators.Skip(1)
-            Dim definition As New CscLocatorDefClass()
-            definition.Name = added.Key
-            invoice.Locators.Add(definition)
-            invoice.Locators.ItemByName(added.Key).AssignLocatorMethod(added.Value)
+        If project Is Nothing Then project = New CscProjectClass()
+        invoice = project.AddClass("Invoice", "")
+        For Each added In locators
+            AddLocator(invoice, added.Key, added.Value)
         Next
         Host()
         Return invoice.Locators.ItemByName(locators.Last().Key)
+    End Function
+
+    ''' <summary>A project read from a file of the engine stand-in that holds an SQL database of this name with this many fields.</summary>
+    Friend Function ProjectWithFields(ByVal name As String, ByVal fieldCount As Integer) As CscProject
+        Dim project As CscProject = New CscProjectClass()
+        project.LoadFromString("<GaltarixEngineStandIn><object type=""CscProjectClass"" id=""1""><value name=""Databases"" type=""CscDatabasesClass"" id=""2""><item type=""CscDatabaseClass"" id=""3"">" &
+                               "<value name=""Name"" type=""String"">" & name & "</value><value name=""FieldCount"" type=""Int32"">" & fieldCount & "</value>" &
+                               "<value name=""DatabaseType"" type=""Galtarix.Cascade.Project.CscDatabaseType, Galtarix.Cascade.Project"">1</value></item></value></object></GaltarixEngineStandIn>")
+        Return project
     End Function
 
     Friend Function Named(ByVal name As String, ByVal method As ICscExtractionMethod) As KeyValuePair(Of String, ICscExtractionMethod)

@@ -42,6 +42,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         public ColScrollRegionsCollection ColScrollRegions { get; }
 
+        public GroupByBox GroupByBox { get; } = new GroupByBox();
+
         public int MaxColScrollRegions { get; set; }
 
         public int MaxRowScrollRegions { get; set; }
