@@ -169,6 +169,35 @@ Public Class ctlOCRMappingGrid
             End If
         End If
     End Sub
+    ''' <summary>
+    ''' Writes the voters of the grid into the evaluator, a row each: its two input locators (none for the no-locator
+    ''' entry), the name of its result field, its minimum confidences and its evaluation type, and hands the input
+    ''' locators and field names back. Refuses (False, the evaluator unchanged) where a field name is empty or stands twice.
+    ''' </summary>
+    Public Function Save(ByRef strLocators1() As String, ByRef strLocators2() As String, ByRef strFieldNames() As String) As Boolean
+        Dim count As Integer = OCRMappingGrid.Rows.Count
+        Dim locators1(count - 1) As String
+        Dim locators2(count - 1) As String
+        Dim fieldNames(count - 1) As String
+        For i As Integer = 0 To count - 1
+            locators1(i) = CStr(OCRMappingGrid.Rows(i).Cells(0).Value)
+            If locators1(i) = m_oResMgr.GetString("NoLocator") Then locators1(i) = ""
+            locators2(i) = CStr(OCRMappingGrid.Rows(i).Cells(1).Value)
+            If locators2(i) = m_oResMgr.GetString("NoLocator") Then locators2(i) = ""
+            fieldNames(i) = CStr(OCRMappingGrid.Rows(i).Cells(2).Value)
+            If String.IsNullOrEmpty(fieldNames(i)) OrElse Array.IndexOf(fieldNames, fieldNames(i)) < i Then Return False
+        Next
+
+        m_oOCRVotingEvaluator.SetVotingLocators(locators1, locators2, fieldNames)
+        m_oOCRVotingEvaluator.MinConfidenceForLocators1 = m_Locs1Confidence.ToArray()
+        m_oOCRVotingEvaluator.MinConfidenceForLocators2 = m_Locs2Confidence.ToArray()
+        m_oOCRVotingEvaluator.EvaluationType = m_EvaluationTypes.ToArray()
+        strLocators1 = locators1
+        strLocators2 = locators2
+        strFieldNames = fieldNames
+        Return True
+    End Function
+
 #End Region
 #Region "Private Methods"
 

@@ -18,7 +18,7 @@ Partial Class dlgEvalOCRVoting
     Friend WithEvents CtlOCRTestResult1 As Galtarix.Locator.OCRVotingEval.ctlOCRTestResult
     Friend WithEvents btnDeleteVoter As Infragistics.Win.Misc.UltraButton
     Friend WithEvents btnAddVoter As Infragistics.Win.Misc.UltraButton
-    Friend WithEvents TestButtons1 As Galtarix.Locator.OCRVotingEval.TestButtons
+    Friend WithEvents TestButtons1 As Galtarix.Locator.TestButtons
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -38,7 +38,7 @@ Partial Class dlgEvalOCRVoting
         Me.CtlOCRTestResult1 = New Galtarix.Locator.OCRVotingEval.ctlOCRTestResult
         Me.UltraTabControl1 = New Infragistics.Win.UltraWinTabControl.UltraTabControl
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
-        Me.TestButtons1 = New Galtarix.Locator.OCRVotingEval.TestButtons
+        Me.TestButtons1 = New Galtarix.Locator.TestButtons
         Me.UltraTabPageControl1.SuspendLayout()
         Me.UltraTabPageControl2.SuspendLayout()
         CType(Me.UltraTabControl1, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -49,7 +49,7 @@ Public Class dlgEvalOCRVoting
         End With
     End Sub
 
-    Public Sub Start(ByVal oProj As CscProject, ByVal oClass As CscClass, ByVal s As System.Collections.Generic.List(Of String), ByVal oLocDef As CscLocatorDef, ByVal oDocView As IDocumentViewer, ByVal extTrainingSet As Transformation.IDocumentSetReadOnly)
+    Public Sub Start(ByVal oProj As CscProject, ByVal oClass As CscClass, ByVal s As System.Collections.Generic.List(Of String), ByVal oLocDef As CscLocatorDef, ByVal oDocView As IDocumentViewer, ByVal extTrainingSet As Transformation.IDocumentSetReadOnly) Implements ILocatorDialog.Start
 
         m_oClass = oClass
         m_oLocatorDef = oLocDef
@@ -266,11 +266,11 @@ Public Class dlgEvalOCRVoting
 
     Public Event Modified() Implements ILocatorDialog.Modified
 
-    Public Event SubfieldsChanged() Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldsChanged(ByVal oldSubfieldName As String, ByVal newSubfieldName As String) Implements ILocatorDialog.SubfieldsChanged
 
-    Public Event SubfieldDeleted(ByVal arguments As ILocatorDialog.SubfieldDeletedEventArgs) Implements ILocatorDialog.SubfieldDeleted
+    Public Event SubfieldDeleted(ByVal subfieldName As String) Implements ILocatorDialog.SubfieldDeleted
 
-    Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+    Public Event ShowFormatter(ByVal formatterName As String) Implements ILocatorDialog.ShowFormatter
 
     Public Event ShowHelp(ByVal iContextID As Integer) Implements ILocatorDialog.ShowHelp
 

@@ -6,6 +6,7 @@ namespace Infragistics.Win.UltraWinGrid
     {
         Default,
         None,
-        Button
+        Button,
+        Image
     }
 }

@@ -33,6 +33,13 @@ namespace Infragistics.Win.UltraWinGrid
             set { Grid.SelectRow(this, value); }
         }
 
+        /// <summary>Whether this is the grid's active row; setting it makes it so.</summary>
+        public bool Activated
+        {
+            get { return Grid.ActiveRow == this; }
+            set { if (value) Grid.ActivateRow(this); }
+        }
+
         /// <summary>Makes this the grid's active row.</summary>
         public void Activate()
         {
