@@ -93,9 +93,9 @@ Public Class ctrlMappingGrid
         AddressEvalGrid.DataSource = myDS
         AddressEvalGrid.DisplayLayout.Bands(0).Columns(0).CellActivation = Activation.Disabled
         AddressEvalGrid.DisplayLayout.Bands(0).Columns(1).Style = ColumnStyle.DropDownList
-        AddressEvalGrid.DisplayLayout.Bands(0).Columns(1).ButtonDisplayStyle = ButtonDisplayStyle.Always
+        AddressEvalGrid.DisplayLayout.Bands(0).Columns(1).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.Always
         AddressEvalGrid.DisplayLayout.Bands(0).Columns(2).Style = ColumnStyle.DropDownList
-        AddressEvalGrid.DisplayLayout.Bands(0).Columns(2).ButtonDisplayStyle = ButtonDisplayStyle.Always
+        AddressEvalGrid.DisplayLayout.Bands(0).Columns(2).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.Always
 
         oValueList = New Infragistics.Win.ValueList
         ' Entry 0 of m_strLocFields is the "no locator" choice, so an unmapped row still matches
@@ -167,9 +167,9 @@ Public Class ctrlMappingGrid
     ReDim m_LocatorNamesInGrid(m_NoOfFields - 1)
     AddressEvalGrid.DisplayLayout.Bands(0).Columns(0).CellActivation = Activation.Disabled
     AddressEvalGrid.DisplayLayout.Bands(0).Columns(1).Style = ColumnStyle.DropDownList
-    AddressEvalGrid.DisplayLayout.Bands(0).Columns(1).ButtonDisplayStyle = ButtonDisplayStyle.Always
+    AddressEvalGrid.DisplayLayout.Bands(0).Columns(1).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.Always
     AddressEvalGrid.DisplayLayout.Bands(0).Columns(2).Style = ColumnStyle.DropDownList
-    AddressEvalGrid.DisplayLayout.Bands(0).Columns(2).ButtonDisplayStyle = ButtonDisplayStyle.Always
+    AddressEvalGrid.DisplayLayout.Bands(0).Columns(2).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.Always
 
     oValueList = New Infragistics.Win.ValueList
     For i As Integer = 0 To UBound(m_strLocFields)
@@ -381,6 +381,37 @@ Public Class ctrlMappingGrid
         Return SaveChanges(bAll)
     End Function
 
+    ''' <summary>
+    ''' Writes the grid into the evaluator: the type of each database column, and the locators of the other-text and
+    ''' numeric columns in column order; with bAll (before an import) also the column names. With bAll a database without
+    ''' a zip code and a city column is refused (False, nothing written): the import needs both.
+    ''' </summary>
+    Private Function SaveChanges(ByVal bAll As Boolean) As Boolean
+        Dim count As Integer = AddressEvalGrid.Rows.Count
+        Dim types(count - 1) As Integer
+        For i As Integer = 0 To count - 1
+            types(i) = Array.IndexOf(m_strFieldTypes, CStr(AddressEvalGrid.Rows(i).Cells(2).Value))
+        Next
+        If bAll AndAlso (Array.IndexOf(types, CInt(CSCDBFieldFormat.ZIP)) < 0 OrElse Array.IndexOf(types, CInt(CSCDBFieldFormat.CITY)) < 0) Then Return False
+
+        Dim textFields As New List(Of String)
+        Dim numericFields As New List(Of String)
+        For i As Integer = 0 To count - 1
+            Dim locator As String = CStr(AddressEvalGrid.Rows(i).Cells(1).Value)
+            If locator = m_oResMgr.GetString("NoLocator") Then locator = ""
+            If types(i) = CSCDBFieldFormat.TEXT Then textFields.Add(locator)
+            If types(i) = CSCDBFieldFormat.NUMERIC Then numericFields.Add(locator)
+            m_oAddressEvaluator.MapColumn(CType(types(i), CSCDBFieldFormat), i)
+        Next
+        Dim texts() As String = textFields.ToArray()
+        Dim numbers() As String = numericFields.ToArray()
+        m_oAddressEvaluator.set_TextFields(texts)
+        m_oAddressEvaluator.set_NumericFields(numbers)
+        If bAll Then m_oAddressEvaluator.set_FieldNames(m_strFieldNames)
+        m_bChanged = False
+        Return True
+    End Function
+
     Private Sub SetModified()
         m_bChanged = True
         RaiseEvent Changed()
@@ -397,9 +428,9 @@ Public Class ctrlMappingGrid
     Private Sub AddressEvalGrid_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles AddressEvalGrid.InitializeLayout
         e.Layout.Bands(0).Columns(0).CellActivation = Activation.Disabled
         e.Layout.Bands(0).Columns(1).Style = ColumnStyle.DropDownList
-        e.Layout.Bands(0).Columns(1).ButtonDisplayStyle = ButtonDisplayStyle.Always
+        e.Layout.Bands(0).Columns(1).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.Always
         e.Layout.Bands(0).Columns(2).Style = ColumnStyle.DropDownList
-        e.Layout.Bands(0).Columns(2).ButtonDisplayStyle = ButtonDisplayStyle.Always
+        e.Layout.Bands(0).Columns(2).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.Always
         e.Layout.Bands(0).Columns(0).Header.Caption = m_oResMgr.GetString("Table0")
         e.Layout.Bands(0).Columns(1).Header.Caption = m_oResMgr.GetString("Table1")
         e.Layout.Bands(0).Columns(2).Header.Caption = m_oResMgr.GetString("Table2")

@@ -18,7 +18,7 @@ Partial Class dlgEvalAddress
     Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
     Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents UltraTabPageControl2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents CtlLocatorTest1 As Galtarix.Locator.AddressEval.ctlLocatorTest
+    Friend WithEvents CtlLocatorTest1 As Galtarix.Locator.ctlLocatorTest
     Friend WithEvents UltraTabPageControl3 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents CtrlMappingGrid2 As Galtarix.Locator.AddressEval.ctrlMappingGrid
     Friend WithEvents DatabaseUltraGrid As Infragistics.Win.UltraWinGrid.UltraGrid
@@ -40,7 +40,7 @@ Partial Class dlgEvalAddress
     Friend WithEvents tbMinConfOtherText As Galtarix.Shared.TrackBar
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents txtMinConfOtherText As Infragistics.Win.UltraWinEditors.UltraTextEditor
-    Friend WithEvents TestButtons1 As Galtarix.Locator.AddressEval.TestButtons
+    Friend WithEvents TestButtons1 As Galtarix.Locator.TestButtons
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -87,12 +87,12 @@ Partial Class dlgEvalAddress
         Me.UltraGroupBox2 = New Infragistics.Win.Misc.UltraGroupBox
         Me.DatabaseUltraGrid = New Infragistics.Win.UltraWinGrid.UltraGrid
         Me.UltraTabPageControl2 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-        Me.CtlLocatorTest1 = New Galtarix.Locator.AddressEval.ctlLocatorTest
+        Me.CtlLocatorTest1 = New Galtarix.Locator.ctlLocatorTest
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.ErrorProvider1 = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.UltraTabControl1 = New Infragistics.Win.UltraWinTabControl.UltraTabControl
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
-        Me.TestButtons1 = New Galtarix.Locator.AddressEval.TestButtons
+        Me.TestButtons1 = New Galtarix.Locator.TestButtons
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.ep1 = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.UltraTabPageControl1.SuspendLayout()

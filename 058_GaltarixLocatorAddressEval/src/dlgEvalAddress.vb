@@ -68,10 +68,10 @@ Public Class dlgEvalAddress
     Public Event DialogGotFocus() Implements ILocatorDialog.DialogGotFocus
     Public Event DialogLostFocus() Implements ILocatorDialog.DialogLostFocus
     Public Event Modified() Implements ILocatorDialog.Modified
-    Public Event SubfieldsChanged() Implements ILocatorDialog.SubfieldsChanged
+    Public Event SubfieldsChanged(ByVal oldSubfieldName As String, ByVal newSubfieldName As String) Implements ILocatorDialog.SubfieldsChanged
     Public Event SubfieldDeleted(ByVal sFieldName As String) _
         Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter(ByVal oFormatter As Object, ByVal bFlag As Boolean) _
+    Public Event ShowFormatter(ByVal formatterName As String) _
         Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(ByVal nContextID As Integer) _
         Implements ILocatorDialog.ShowHelp

@@ -813,6 +813,13 @@ namespace Galtarix.Cascade.Project
         /// <summary>The version of the search engine that the database was built for.</summary>
         [DispId(71)]
         CscCareVersion CareVersion { get; }
+
+        /// <summary>The text file that a text database is imported from.</summary>
+        [DispId(72)]
+        string ImportFilename { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(73)]
+        bool FirstLineIsCaption { get; [param: In] set; }
     }
 
     public partial class CscDatabaseClass
@@ -843,6 +850,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(71)]
         public virtual extern CscCareVersion CareVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(72)]
+        public virtual extern string ImportFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(73)]
+        public virtual extern bool FirstLineIsCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscDatabaseResItem
@@ -3052,8 +3065,10 @@ namespace Galtarix.Cascade.Project
         [DispId(6)]
         string RemoveChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
+        /// <summary>The fields of a line, as an array of texts in a VARIANT (an array return does not cross Mono's COM interop).</summary>
         [DispId(7)]
-        string[] SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
     }
 
     public partial class CscRecordFilterClass
@@ -3077,7 +3092,8 @@ namespace Galtarix.Cascade.Project
         public virtual extern string RemoveChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        public virtual extern string[] SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
     }
 
     public partial interface ICscRegExpValidation

@@ -405,6 +405,8 @@ namespace Galtarix.Cascade.Engine
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual global::Galtarix.Cascade.Project.CscSQLDataTable SQLTable { get { return Child<global::Galtarix.Cascade.Project.CscSQLDataTable>("SQLTable", () => new CscSQLDataTableClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscCareVersion CareVersion { get { return Get<global::Galtarix.Cascade.Project.CscCareVersion>("CareVersion"); } }
+        public virtual string ImportFilename { get { return Get<string>("ImportFilename"); } set { Set("ImportFilename", value); } }
+        public virtual bool FirstLineIsCaption { get { return Get<bool>("FirstLineIsCaption"); } set { Set("FirstLineIsCaption", value); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual void GetSubstitutionPair(int Index, ref string pSearchText, out string pReplaceText) { pReplaceText = default(string); var args = new object[] { Index, pSearchText, pReplaceText }; Call("GetSubstitutionPair", args); pSearchText = Out<string>(args[1]); pReplaceText = Out<string>(args[2]); }
         public virtual void UpdateSubstitutionPair(int Index, string SearchText, string ReplaceText) { var args = new object[] { Index, SearchText, ReplaceText }; Call("UpdateSubstitutionPair", args); }
@@ -2253,7 +2255,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool KeepEmptyFields { get { return Get<bool>("KeepEmptyFields"); } set { Set("KeepEmptyFields", value); } }
         public virtual string RemoveChars { get { return Get<string>("RemoveChars"); } set { Set("RemoveChars", value); } }
         public virtual void AddSubstitutionPair(string SearchText, string ReplaceText) { var args = new object[] { SearchText, ReplaceText }; Call("AddSubstitutionPair", args); }
-        public virtual string[] SplitLine(string Buffer) { var args = new object[] { Buffer }; var result = Call<string[]>("SplitLine", args); return result; }
+        public virtual object SplitLine(string Buffer) { var args = new object[] { Buffer }; var result = Call<object>("SplitLine", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscRegExpValidationClass.</summary>

@@ -12,6 +12,8 @@ namespace Infragistics.Win.Misc
 
         public bool SupportThemes { get; set; }
 
+        public GroupBoxBorderStyle BorderStyle { get; set; }
+
         /// <summary>The frame's look; its back colour is the frame's.</summary>
         public Appearance Appearance
         {

@@ -5,6 +5,9 @@ namespace Infragistics.Win.UltraWinGrid
     public enum ButtonDisplayStyle
     {
         Default,
-        OnCellActivate
+        OnCellActivate,
+        Always,
+        OnMouseEnter,
+        OnRowActivate
     }
 }

@@ -5,6 +5,7 @@ namespace Infragistics.Win.UltraWinGrid
     public enum ScrollStyle
     {
         Default,
-        Immediate
+        Immediate,
+        Deferred
     }
 }

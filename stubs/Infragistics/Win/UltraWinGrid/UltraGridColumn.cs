@@ -94,6 +94,17 @@ namespace Infragistics.Win.UltraWinGrid
 
         public object MinValue { get; set; }
 
+        /// <summary>Kept as set: the format, input mask, exclusive limits and the text of an empty cell.</summary>
+        public string Format { get; set; }
+
+        public string MaskInput { get; set; }
+
+        public object MaxValueExclusive { get; set; }
+
+        public object MinValueExclusive { get; set; }
+
+        public string NullText { get; set; }
+
         public Appearance CellAppearance { get; set; } = new Appearance();
 
         /// <summary>Does nothing: the shown column takes its width from the grid.</summary>

@@ -1,0 +1,75 @@
+Imports Galtarix.Cascade.AddrEvaluator
+Imports Galtarix.Cascade.AddressEvaluator
+Imports Galtarix.Cascade.Project
+Imports Galtarix.Locator.AddressEval
+Imports Infragistics.Win.UltraWinGrid
+
+Public Class AddressEvaluatorDialogTests
+
+    ''' <summary>An address evaluator on a database file of zip codes, cities and streets (a caption line first), mapped as
+    ''' such, in a class with a format locator before it.</summary>
+    Private Shared Function Started(ByRef evaluator As CscAddressEvaluatorStandIn) As dlgEvalAddress
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "i17c-" & Guid.NewGuid().ToString("N") & ".txt")
+        IO.File.WriteAllLines(file, {"Zip;City;Street", "12345;Springfield;Main Street", "67890;Shelbyville;Oak Road"})
+        evaluator = New CscAddressEvaluatorStandIn() With {.DatabaseName = file, .DelimiterChars = ";", .FirstLineIsCaption = True}
+        Dim names As String() = {"Zip", "City", "Street"}
+        Dim texts As String() = {""}
+        evaluator.set_FieldNames(names)
+        evaluator.set_TextFields(texts)
+        evaluator.MapColumn(CSCDBFieldFormat.ZIP, 0)
+        evaluator.MapColumn(CSCDBFieldFormat.CITY, 1)
+        Dim project As CscProject = Nothing
+        Dim invoice As CscClass = Nothing
+        Dim locator = LocatorsOf(project, invoice, Named("Numbers", Formats("\d{5}")), Named("Address", evaluator))
+        Dim dialog As New dlgEvalAddress()
+        dialog.Start(project, invoice, New List(Of String) From {"Numbers"}, locator, Viewer().Object, Nothing)
+        Return dialog
+    End Function
+
+    Private Shared Function MappedType(ByVal evaluator As CscAddressEvaluator, ByVal column As Integer) As CSCDBFieldFormat
+        Dim type As CSCDBFieldFormat
+        evaluator.GetMappedColumnID(column, type)
+        Return type
+    End Function
+
+    <Fact>
+    Public Sub Closing_AsksToImportAgain_CancelKeepsTheDialog_ADatabaseWithoutACityIsRefused_YesImportsAndKeepsTheSettings()
+        Dim evaluator As CscAddressEvaluatorStandIn = Nothing
+        Dim dialog = Started(evaluator)
+        Assert.Equal(2, Find(Of UltraGrid)(dialog, "DatabaseUltraGrid1").Rows.Count)
+        Dim mapping = Find(Of UltraGrid)(dialog, "AddressEvalGrid")
+        Assert.Equal({"Zip", "City", "Street"}, mapping.Rows.Select(Function(r) CStr(r.Cells(0).Value)).ToArray())
+        Assert.Equal({"Zip code", "City", "Other text"}, mapping.Rows.Select(Function(r) CStr(r.Cells(2).Value)).ToArray())
+
+        Find(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(dialog, "chkConvToLCase").Checked = True
+        Dim close As Action = Sub() Find(Of Button)(dialog, "btnClose").PerformClick()
+        Assert.Equal({"The database settings changed. Import the database again?"}, Answering(close, DialogResult.Cancel).ToArray())
+        Assert.False(dialog.IsDisposed)
+        Assert.False(evaluator.IgnoreCase)
+
+        mapping.Rows(1).Cells(2).Value = "Street"
+        Assert.Equal({"The database settings changed. Import the database again?", "Map a zip code and a city column before the database is imported."},
+                     Answering(close, DialogResult.Yes, DialogResult.OK).ToArray())
+        Assert.False(dialog.IsDisposed)
+
+        mapping.Rows(1).Cells(2).Value = "City"
+        Answering(close, DialogResult.Yes)
+        Assert.True(dialog.IsDisposed)
+        Assert.True(evaluator.IgnoreCase)
+        Assert.Equal({"Zip", "City", "Street"}, evaluator.FieldNames)
+        Assert.Equal({CSCDBFieldFormat.ZIP, CSCDBFieldFormat.CITY, CSCDBFieldFormat.TEXT}, {MappedType(evaluator, 0), MappedType(evaluator, 1), MappedType(evaluator, 2)})
+    End Sub
+
+    <Fact>
+    Public Sub Test_LocatesWithTheEvaluatorAndShowsItsResults()
+        Dim evaluator As CscAddressEvaluatorStandIn = Nothing
+        Using dialog = Started(evaluator)
+            dialog.SetDocNode(NodeOf(TextDocument("Springfield 12345")), False)
+            Cursor.Position = New Drawing.Point(0, 0)
+            Assert.Empty(Answering(Sub() Find(Of Button)(dialog, "_testButton").PerformClick()))
+            Assert.Equal(2, Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(dialog, "UltraTabControl1").SelectedTab.Index)
+            Assert.Empty(Shown(dialog))
+        End Using
+    End Sub
+
+End Class
