@@ -1,11 +1,12 @@
-// Stand-in for the native document engine: locating with a locator definition (which keeps the locator method assigned
-// to it, LocatorDef.cs; its field type is the one that method requires). A class locates with its definition at an index: the document gets the definition's locator field
+// Stand-in for the native document engine: locating with a locator definition. A definition keeps the locator method
+// assigned to it, and its field type is the one that method requires. A class locates with its definition at an index: the document gets the definition's locator field
 // (made where it has none), and the field's alternatives are the values that the locator finds, where its method is
 // one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
 // the word's text, place and page; where it is an evaluator stand-in, the alternatives it takes from its input locators'
 // fields, or the one alternative whose sub-fields it fills from them. What the native engine's own locators compute
-// is not computed: those find nothing. The locators that a definition depends on are its source locator and the input locators of its method. A document that a class locates
-// gets the class's locator fields in the class's order, as the engine gives them.
+// is not computed: those find nothing. The locators that a definition depends on are its source locator and the input
+// locators of its method. A document that a class locates gets the class's locator fields in the class's order, as the
+// engine gives them.
 // A document made from a text file has the words of that text (one page; a word per run of non-blanks, placed by its
 // line and column).
 using System;
@@ -20,6 +21,10 @@ namespace Galtarix.Cascade.Engine
 {
     internal partial class CscLocatorDefClass
     {
+        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod, object force) => Set("LocatorMethod", pLocatorMethod);
+
+        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod) => Set("LocatorMethod", pLocatorMethod);
+
         public override CscExtractionFieldType FieldType =>
             Values.ContainsKey("FieldType") || !Values.ContainsKey("LocatorMethod") ? base.FieldType : (CscExtractionFieldType)(int)LocatorMethod.RequiredFieldType;
     }

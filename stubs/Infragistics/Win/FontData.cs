@@ -19,5 +19,10 @@ namespace Infragistics.Win
         public string StrikeoutAsString { get; set; } = "Default";
 
         public string UnderlineAsString { get; set; } = "Default";
+        public DefaultableBoolean Bold
+        {
+            get { return BoldAsString == "True" ? DefaultableBoolean.True : BoldAsString == "False" ? DefaultableBoolean.False : DefaultableBoolean.Default; }
+            set { BoldAsString = value.ToString(); }
+        }
     }
 }

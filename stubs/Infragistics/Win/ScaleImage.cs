@@ -1,4 +1,4 @@
-// Stand-in for Infragistics.Win.ScaleImage: when a picture box scales its image to fit.
+// Stand-in for Infragistics.Win.ScaleImage: when a picture box scales its image; the plain PictureBox shows it as it is.
 
 namespace Infragistics.Win
 {

@@ -1,4 +1,4 @@
-// Stand-in for Infragistics.Win.ToolTipDisplayStyle: how a tooltip is drawn.
+// Stand-in for Infragistics.Win.ToolTipDisplayStyle: how a tooltip manager draws its tips (BalloonTip: as balloons).
 
 namespace Infragistics.Win
 {

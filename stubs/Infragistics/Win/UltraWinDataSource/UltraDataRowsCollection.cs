@@ -1,10 +1,12 @@
-// Stand-in for Infragistics.Win.UltraWinDataSource.UltraDataRowsCollection: the rows of a data source's band,
-// kept as the rows of the band's DataTable; a row is added from its cell values in column order.
+// Stand-in for Infragistics.Win.UltraWinDataSource.UltraDataRowsCollection: the rows of a data source's band, the
+// rows of the band's table in order; Add appends a row of cell values.
+using System.Collections;
+using System.Collections.Generic;
 using System.Data;
 
 namespace Infragistics.Win.UltraWinDataSource
 {
-    public class UltraDataRowsCollection
+    public class UltraDataRowsCollection : IEnumerable<UltraDataRow>
     {
         private readonly DataTable table;
 
@@ -18,9 +20,29 @@ namespace Infragistics.Win.UltraWinDataSource
             get { return table.Rows.Count; }
         }
 
-        public void Add(object[] cellValues)
+        public UltraDataRow this[int index]
         {
-            table.Rows.Add(cellValues);
+            get { return new UltraDataRow(table.Rows[index]); }
+        }
+
+        public UltraDataRow Add(object[] cellValues)
+        {
+            return new UltraDataRow(table.Rows.Add(cellValues));
+        }
+
+        public void Clear()
+        {
+            table.Rows.Clear();
+        }
+
+        public IEnumerator<UltraDataRow> GetEnumerator()
+        {
+            foreach (DataRow row in table.Rows) yield return new UltraDataRow(row);
+        }
+
+        IEnumerator IEnumerable.GetEnumerator()
+        {
+            return GetEnumerator();
         }
     }
 }

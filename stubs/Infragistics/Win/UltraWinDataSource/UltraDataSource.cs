@@ -20,7 +20,7 @@ namespace Infragistics.Win.UltraWinDataSource
 
         public UltraDataBand Band { get; }
 
-        /// <summary>The root band's rows.</summary>
+        /// <summary>The rows of the root band (the rows of its table).</summary>
         public UltraDataRowsCollection Rows
         {
             get { return new UltraDataRowsCollection(Band.Table); }

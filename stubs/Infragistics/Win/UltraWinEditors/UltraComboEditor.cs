@@ -123,6 +123,8 @@ namespace Infragistics.Win.UltraWinEditors
             }
         }
 
+        public ButtonDisplayStyle DropDownButtonDisplayStyle { get; set; }
+
         /// <summary>Removes all entries (and so the choice).</summary>
         public void Clear()
         {

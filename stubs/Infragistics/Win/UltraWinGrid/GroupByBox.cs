@@ -1,5 +1,5 @@
-// Stand-in for Infragistics.Win.UltraWinGrid.GroupByBox: the area above a grid where columns are dropped to group its
-// rows; the grid does not group, so it is kept as set and never shown.
+// Stand-in for Infragistics.Win.UltraWinGrid.GroupByBox: the area above a grid where columns are dragged to group
+// rows; none is shown here, Hidden is kept as set.
 
 namespace Infragistics.Win.UltraWinGrid
 {

@@ -101,6 +101,11 @@ namespace Infragistics.Win.UltraWinGrid
         public event BeforeRowsDeletedEventHandler BeforeRowsDeleted;
 
         public event EventHandler AfterRowsDeleted;
+        public event DoubleClickRowEventHandler DoubleClickRow;
+
+        public event BeforeSortChangeEventHandler BeforeSortChange;
+
+        public event CancelableCellEventHandler BeforeCellListDropDown;
 
         public UltraGridLayout DisplayLayout { get; }
 

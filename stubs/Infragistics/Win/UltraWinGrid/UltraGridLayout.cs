@@ -58,5 +58,6 @@ namespace Infragistics.Win.UltraWinGrid
         public ScrollStyle ScrollStyle { get; set; }
 
         public ViewStyle ViewStyle { get; set; }
+
     }
 }

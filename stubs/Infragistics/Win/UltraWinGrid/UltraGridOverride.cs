@@ -86,12 +86,15 @@ namespace Infragistics.Win.UltraWinGrid
         public string NullText { get; set; }
 
         public string TemplateAddRowPrompt { get; set; }
-
         public RowSizing RowSizing { get; set; }
 
-        public FixedRowIndicator FixedRowIndicator { get; set; }
+        public AllowAddNew AllowAddNew { get; set; }
 
         public AllowColSizing AllowColSizing { get; set; }
+
+        public int RowSelectorWidth { get; set; }
+
+        public FixedRowIndicator FixedRowIndicator { get; set; }
 
         public RowSizingArea RowSizingArea { get; set; }
     }

@@ -24,6 +24,12 @@ namespace Infragistics.Win.UltraWinToolTip
 
         public Control ContainingControl { get; set; }
 
+        public ToolTipDisplayStyle DisplayStyle
+        {
+            get { return toolTip.IsBalloon ? ToolTipDisplayStyle.BalloonTip : ToolTipDisplayStyle.Default; }
+            set { toolTip.IsBalloon = value == ToolTipDisplayStyle.BalloonTip; }
+        }
+
         /// <summary>A disabled manager shows no tips.</summary>
         public bool Enabled
         {
@@ -41,12 +47,6 @@ namespace Infragistics.Win.UltraWinToolTip
         {
             get { return toolTip.InitialDelay; }
             set { toolTip.InitialDelay = value; }
-        }
-
-        public ToolTipDisplayStyle DisplayStyle
-        {
-            get { return toolTip.IsBalloon ? ToolTipDisplayStyle.BalloonTip : ToolTipDisplayStyle.Default; }
-            set { toolTip.IsBalloon = value == ToolTipDisplayStyle.BalloonTip; }
         }
 
         public Appearance ToolTipTitleAppearance { get; set; } = new Appearance();
