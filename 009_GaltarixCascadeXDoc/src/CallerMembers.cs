@@ -2262,6 +2262,26 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocWords Words { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
+    public partial interface ICscXDocFieldStateLogs
+    {
+        [DispId(1)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocFieldStateLog Item([In] int Index);
+    }
+
+    public partial class CscXDocFieldStateLogsClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocFieldStateLog Item([In] int Index);
+    }
+
     public partial interface ICscXDocSubFields
     {
         [DispId(8)]

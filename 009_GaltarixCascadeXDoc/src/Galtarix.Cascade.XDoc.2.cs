@@ -71,7 +71,7 @@ namespace Galtarix.Cascade.XDoc
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[Guid("66561A5F-CC20-489C-A352-696D0F9719F1")]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class CscXDocFieldStateLogsClass : ICscXDocFieldStateLogs, CscXDocFieldStateLogs
+	public partial class CscXDocFieldStateLogsClass : ICscXDocFieldStateLogs, CscXDocFieldStateLogs
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(3)]

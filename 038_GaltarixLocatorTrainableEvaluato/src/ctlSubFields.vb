@@ -180,7 +180,7 @@ Public Class ctlSubFields
     ''' shown and e.Cancel keeps the editor open. This is skipped while the form closes so that
     ''' closing does not raise prompts.
     ''' </summary>
-    Private Sub gridSubfields_BeforeExitEditMode(sender As Object, e As BeforeExitEditModeEventArgs) Handles gridSubfields.BeforeExitEditMode
+    Private Sub gridSubfields_BeforeExitEditMode(sender As Object, e As UltraWinGrid.BeforeExitEditModeEventArgs) Handles gridSubfields.BeforeExitEditMode
         If Not FormClosing AndAlso gridSubfields.ActiveCell IsNot Nothing AndAlso gridSubfields.ActiveCell.Column.Key = COLKEY_NAME Then
             Dim newName As String = gridSubfields.ActiveCell.Text.ToString
             ' An empty name leaves the evaluator untouched.
@@ -219,13 +219,13 @@ Public Class ctlSubFields
         ' The list is built from _availableLocators at layout time, with the unassigned entry
         ' first.
         e.Layout.Bands(0).Columns(COLKEY_INPUTLOCATOR).EditorComponent = CreateInputLocatorsCombo()
-        e.Layout.Bands(0).Columns(COLKEY_INPUTLOCATOR).ButtonDisplayStyle = ButtonDisplayStyle.OnCellActivate
+        e.Layout.Bands(0).Columns(COLKEY_INPUTLOCATOR).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.OnCellActivate
 
 
         'Right column: Microline
         e.Layout.Bands(0).Columns(COLKEY_MICROLAYOUT).Header.Caption = ctlSubFields_lng.COL_MicroLayout
         e.Layout.Bands(0).Columns(COLKEY_MICROLAYOUT).EditorComponent = CreateMicrolayoutCombo()
-        e.Layout.Bands(0).Columns(COLKEY_MICROLAYOUT).ButtonDisplayStyle = ButtonDisplayStyle.OnCellActivate
+        e.Layout.Bands(0).Columns(COLKEY_MICROLAYOUT).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.OnCellActivate
 
         e.Layout.AutoFitStyle = AutoFitStyle.ResizeAllColumns
     End Sub

@@ -31,8 +31,8 @@ Partial Class dlgTrainableEvaluator
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage()
         Me.tabLocator = New Infragistics.Win.UltraWinTabControl.UltraTabControl()
         Me.UltraToolTipManager1 = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager(Me.components)
-        Me.testBar = New Galtarix.Locator.TrainableEvaluator.TestButtons()
-        Me.CtlLocatorTest = New Galtarix.Locator.TrainableEvaluator.ctlLocatorIndependentSubfieldsTest()
+        Me.testBar = New Galtarix.Locator.TestButtons()
+        Me.CtlLocatorTest = New Galtarix.Locator.ctlLocatorIndependentSubfieldsTest()
         Me.UltraTabPageControl1.SuspendLayout()
         Me.UltraTabPageControl2.SuspendLayout()
         CType(Me.tabLocator, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -124,7 +124,7 @@ Partial Class dlgTrainableEvaluator
     Friend WithEvents UltraToolTipManager1 As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
     Friend WithEvents testBar As TestButtons
     Friend WithEvents CtlSubfields As Galtarix.Locator.TrainableEvaluator.ctlSubFields
-    Friend WithEvents CtlLocatorTest As Galtarix.Locator.TrainableEvaluator.ctlLocatorIndependentSubfieldsTest
+    Friend WithEvents CtlLocatorTest As Galtarix.Locator.ctlLocatorIndependentSubfieldsTest
 
 
 End Class

@@ -198,7 +198,7 @@ Public Class dlgTrainableEvaluator
     Public Event Modified() Implements ILocatorDialog.Modified
     Public Event SubfieldsChanged(ByVal oldName As String, newName As String) Implements ILocatorDialog.SubfieldsChanged
     Public Event SubfieldDeleted(ByVal subFieldName As String) Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter(locatorIndex As Integer) Implements ILocatorDialog.ShowFormatter
+    Public Event ShowFormatter(formatterName As String) Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(helpContext As Integer) Implements ILocatorDialog.ShowHelp
 
 #End Region
@@ -222,7 +222,7 @@ Public Class dlgTrainableEvaluator
         CtlSubfields.FormClosing = True
     End Sub
 
-    Private Sub dlgDalsanoGroupLocator_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub dlgDalsanoGroupLocator_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         ' Captions come from the language resources at load time and replace the designer texts.
         tabLocator.Tabs(KEY_TAB_GENERAL).Text = My.Resources.dlgTrainableEvaluator_lng.TAB_GENERAL
         tabLocator.Tabs(KEY_TAB_TEST).Text = My.Resources.dlgTrainableEvaluator_lng.TAB_TEST

@@ -3723,8 +3723,11 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocFieldStateLogsClass.</summary>
     internal partial class CscXDocFieldStateLogsClass : CscXDocFieldStateLogsClassBase { }
 
-    internal abstract class CscXDocFieldStateLogsClassBase : EngineObject, global::Galtarix.Cascade.XDoc.ICscXDocFieldStateLogs, global::Galtarix.Cascade.XDoc.CscXDocFieldStateLogs
+    internal abstract class CscXDocFieldStateLogsClassBase : EngineCollection, global::Galtarix.Cascade.XDoc.ICscXDocFieldStateLogs, global::Galtarix.Cascade.XDoc.CscXDocFieldStateLogs
     {
+        protected override object NewItem() => new CscXDocFieldStateLogClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocFieldStateLog Item(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocFieldStateLog>("Item", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.XDoc.CscXDocFieldStateLog pNewInfo) { var args = new object[] { pNewInfo }; Call("Add", args); }
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
     }

@@ -1,5 +1,5 @@
 // Stand-in for the native document engine: locating with a locator definition. A definition keeps the locator method
-// assigned to it, and its field type is the one that method requires. A class locates with its definition at an index: the document gets the definition's locator field
+// assigned to it (and takes the method's own sub-fields where it names them), and its field type is the one that method requires. A class locates with its definition at an index: the document gets the definition's locator field
 // (made where it has none), and the field's alternatives are the values that the locator finds, where its method is
 // one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
 // the word's text, place and page; where it is an evaluator stand-in, the alternatives it takes from its input locators'
@@ -21,9 +21,19 @@ namespace Galtarix.Cascade.Engine
 {
     internal partial class CscLocatorDefClass
     {
-        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod, object force) => Set("LocatorMethod", pLocatorMethod);
+        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod, object force) => Assign(pLocatorMethod);
 
-        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod) => Set("LocatorMethod", pLocatorMethod);
+        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod) => Assign(pLocatorMethod);
+
+        /// <summary>Keeps the method; the definition takes the method's own sub-fields where the method names them.</summary>
+        private void Assign(ICscExtractionMethod method)
+        {
+            Set("LocatorMethod", method);
+            var names = (Unwrap(method) as Galtarix.Cascade.StandIn.ExtractionMethod)?.SubFieldNames;
+            if (names == null) return;
+            SubFieldCount = names.Count;
+            for (int i = 0; i < names.Count; i++) this[i] = names[i];
+        }
 
         public override CscExtractionFieldType FieldType =>
             Values.ContainsKey("FieldType") || !Values.ContainsKey("LocatorMethod") ? base.FieldType : (CscExtractionFieldType)(int)LocatorMethod.RequiredFieldType;

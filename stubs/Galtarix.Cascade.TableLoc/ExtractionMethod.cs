@@ -61,6 +61,10 @@ namespace Galtarix.Cascade.StandIn
         /// <summary>The alternatives that the evaluator takes from its input locators' fields of the document, best first.</summary>
         public virtual IEnumerable<CscXDocFieldAlternative> Evaluate(CscXDocument document) => Enumerable.Empty<CscXDocFieldAlternative>();
 
+        /// <summary>The names of the method's own sub-fields, which a locator definition takes when the method is assigned
+        /// to it; null where the definition keeps its own.</summary>
+        public virtual IList<string> SubFieldNames => null;
+
         /// <summary>The sub-fields of the one alternative that the evaluator makes, by name, each with the input alternative
         /// whose value it takes (null where it takes none); none where the evaluator makes no such alternative.</summary>
         public virtual IEnumerable<KeyValuePair<string, CscXDocFieldAlternative>> EvaluateSubFields(CscXDocument document) => Enumerable.Empty<KeyValuePair<string, CscXDocFieldAlternative>>();

@@ -42,11 +42,15 @@ Friend Module EvaluatorTesting
     End Function
 
     Friend Sub RunTest(ByVal dialog As Form, ByVal mode As ILocatorDialog.eTestExecutionMode)
-        Dim bar = dialog.Controls.OfType(Of Control)().SelectMany(Function(c) If(TypeOf c Is TestButtons, {c}, c.Controls.Find("TestButtons1", True))).OfType(Of TestButtons)().First()
+        Dim bar = AllControls(dialog).OfType(Of TestButtons)().First()
         bar.SetTestExecutionMode(mode)
         Cursor.Position = New Drawing.Point(0, 0)
         DirectCast(bar.Controls.Find("_testDropDownButton", True)(0), Button).PerformClick()
     End Sub
+
+    Private Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
 
     ''' <summary>The texts of the alternatives that the dialog's result view shows.</summary>
     Friend Function Shown(ByVal dialog As Form) As String()

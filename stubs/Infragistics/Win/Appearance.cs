@@ -44,6 +44,9 @@ namespace Infragistics.Win
 
         public HAlign ImageHAlign { get; set; }
 
+        /// <summary>Kept as set: where the text stands up and down.</summary>
+        public VAlign TextVAlign { get; set; }
+
         public VAlign ImageVAlign { get; set; }
 
         public Color BackColor

@@ -6,6 +6,7 @@ namespace Infragistics.Win
     {
         Default,
         None,
-        Vertical
+        Vertical,
+        Horizontal
     }
 }

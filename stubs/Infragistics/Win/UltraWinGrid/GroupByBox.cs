@@ -8,5 +8,13 @@ namespace Infragistics.Win.UltraWinGrid
         public bool Hidden { get; set; }
 
         public string Prompt { get; set; }
+
+        public Appearance Appearance { get; set; } = new Appearance();
+
+        public Appearance BandLabelAppearance { get; set; } = new Appearance();
+
+        public Appearance PromptAppearance { get; set; } = new Appearance();
+
+        public UIElementBorderStyle BorderStyle { get; set; }
     }
 }

@@ -125,7 +125,18 @@ namespace Infragistics.Win.UltraWinGrid
             set { SetActive(value, value != null && value == activeRow ? ActiveCell : null); }
         }
 
-        public UltraGridCell ActiveCell { get; private set; }
+        /// <summary>The cell that has the focus; setting it activates the cell (and its row).</summary>
+        public UltraGridCell ActiveCell
+        {
+            get { return activeCell; }
+            set
+            {
+                if (value == null) activeCell = null;
+                else if (value != activeCell) ActivateCell(value);
+            }
+        }
+
+        private UltraGridCell activeCell;
 
         public UpdateMode UpdateMode { get; set; }
 
@@ -243,7 +254,7 @@ namespace Infragistics.Win.UltraWinGrid
                 {
                     Rows.Sync(new object[0]);
                     activeRow = null;
-                    ActiveCell = null;
+                    activeCell = null;
                     laidOutSource = null;
                 }
 
@@ -343,7 +354,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (ActiveRow != null && ActiveRow.Index < 0)
                 {
                     activeRow = null;
-                    ActiveCell = null;
+                    activeCell = null;
                 }
             }
             finally
@@ -726,7 +737,7 @@ namespace Infragistics.Win.UltraWinGrid
             bool rowChanged = row != ActiveRow;
             bool cellChanged = cell != ActiveCell;
             activeRow = row;
-            ActiveCell = cell;
+            activeCell = cell;
             if (rowChanged && row != null)
             {
                 AfterRowActivate?.Invoke(this, EventArgs.Empty);

@@ -19,6 +19,11 @@ namespace Infragistics.Win.UltraWinGrid
 
         public bool ColHeadersVisible { get; set; } = true;
 
+        /// <summary>Kept as set: the band's group headers and how its columns are laid out.</summary>
+        public bool GroupHeadersVisible { get; set; }
+
+        public RowLayoutStyle RowLayoutStyle { get; set; }
+
         public string AddButtonCaption { get; set; }
 
         public string AddButtonToolTipText { get; set; }

@@ -49,6 +49,9 @@ namespace Infragistics.Win.UltraWinGrid
             return Text;
         }
 
+        /// <summary>Kept as set; the grid selects rows.</summary>
+        public bool Selected { get; set; }
+
         /// <summary>Makes this the grid's active cell (and its row the active row).</summary>
         public void Activate()
         {

@@ -44,6 +44,9 @@ namespace Infragistics.Win.UltraWinGrid
 
         public GroupByBox GroupByBox { get; } = new GroupByBox();
 
+        /// <summary>Kept as set; the grid shows no caption.</summary>
+        public DefaultableBoolean CaptionVisible { get; set; }
+
         public int MaxColScrollRegions { get; set; }
 
         public int MaxRowScrollRegions { get; set; }

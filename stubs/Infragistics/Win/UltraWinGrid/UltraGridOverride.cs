@@ -79,6 +79,15 @@ namespace Infragistics.Win.UltraWinGrid
 
         public CellClickAction CellClickAction { get; set; }
 
+        /// <summary>Kept as set: the active cell's look, the header style and the rows' heights.</summary>
+        public Appearance ActiveCellAppearance { get; set; } = new Appearance();
+
+        public HeaderStyle HeaderStyle { get; set; }
+
+        public int DefaultRowHeight { get; set; }
+
+        public int MinRowHeight { get; set; }
+
         public string FilterRowPrompt { get; set; }
 
         public string GroupByRowDescriptionMask { get; set; }
