@@ -32,7 +32,7 @@ Public Class dlgMain
     Public Event Modified() Implements ILocatorDialog.Modified
     Public Event SubfieldsChanged(sOldSubfieldName As String, sNewSubfieldName As String) Implements ILocatorDialog.SubfieldsChanged
     Public Event SubfieldDeleted(sSubfieldName As String) Implements ILocatorDialog.SubfieldDeleted
-    Public Event ShowFormatter() Implements ILocatorDialog.ShowFormatter
+    Public Event ShowFormatter(formatterName As String) Implements ILocatorDialog.ShowFormatter
     Public Event ShowHelp(nHelpContextID As Integer) Implements ILocatorDialog.ShowHelp
 
     ''' <summary>
@@ -413,7 +413,7 @@ Public Class dlgMain
         End If
     End Sub
 
-    Private Sub NudMaximumNumberOfDocsValueChanged(sender As Object, e As EventArgs) Handles nudMaximumNumberOfDocs.ValueChanged
+    Private Sub NudMaximumNumberOfDocsValueChanged(sender As Object, e As System.EventArgs) Handles nudMaximumNumberOfDocs.ValueChanged
         If _duringLoad Then
             Return
         End If
@@ -421,7 +421,7 @@ Public Class dlgMain
         RaiseEvent Modified()
     End Sub
 
-    Private Sub ChkCollectCheckedChanged(sender As Object, e As EventArgs) Handles chkCollect.CheckedChanged
+    Private Sub ChkCollectCheckedChanged(sender As Object, e As System.EventArgs) Handles chkCollect.CheckedChanged
         If _duringLoad Then
             Return
         End If

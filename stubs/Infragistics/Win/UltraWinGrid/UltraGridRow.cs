@@ -33,6 +33,9 @@ namespace Infragistics.Win.UltraWinGrid
             set { Grid.SelectRow(this, value); }
         }
 
+        /// <summary>Any object the program keeps with the row.</summary>
+        public object Tag { get; set; }
+
         /// <summary>Whether this is the grid's active row; setting it makes it so.</summary>
         public bool Activated
         {
