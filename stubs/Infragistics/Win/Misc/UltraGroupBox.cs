@@ -12,10 +12,23 @@ namespace Infragistics.Win.Misc
 
         public bool SupportThemes { get; set; }
 
-        /// <summary>The colours the frame is drawn with; kept as set.</summary>
-        public Appearance Appearance { get; set; } = new Appearance();
-        /// <summary>Kept as set; every border style draws as the GroupBox's frame.</summary>
         public GroupBoxBorderStyle BorderStyle { get; set; }
+
+        /// <summary>The frame's look; its back colour is the frame's.</summary>
+        public Appearance Appearance
+        {
+            get { return appearance; }
+            set
+            {
+                appearance = value;
+                if (appearance != null && !appearance.BackColor.IsEmpty)
+                {
+                    BackColor = appearance.BackColor;
+                }
+            }
+        }
+
+        private Appearance appearance;
 
         public Color BackColorInternal
         {

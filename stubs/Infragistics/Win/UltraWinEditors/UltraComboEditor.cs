@@ -2,7 +2,7 @@
 // WinForms ComboBox whose entries are the items of its ValueList (a data value each, shown by its
 // text). The ComboBox's own list mirrors the ValueList in its order; SelectedItem is the ValueListItem
 // chosen, and ValueChanged is raised when the choice or the typed text changes, SelectionChanged when
-// the choice does.
+// the choice does. Value is the chosen entry's data value (setting it chooses the entry that has it).
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -85,6 +85,31 @@ namespace Infragistics.Win.UltraWinEditors
 
         public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
 
+
+        /// <summary>The editor's back and fore colours.</summary>
+        public Appearance Appearance
+        {
+            get { return appearance; }
+            set
+            {
+                appearance = value ?? new Appearance();
+                if (!appearance.BackColor.IsEmpty) BackColor = appearance.BackColor;
+                if (!appearance.ForeColor.IsEmpty) ForeColor = appearance.ForeColor;
+            }
+        }
+
+        private Appearance appearance = new Appearance();
+
+        /// <summary>The width of the drop-down list; 0 for the editor's own.</summary>
+        public int DropDownListWidth
+        {
+            get { return DropDownWidth == Width ? 0 : DropDownWidth; }
+            set { if (value > 0) DropDownWidth = value; }
+        }
+
+        /// <summary>Kept as set: only the entries of the list can be chosen in a drop-down list.</summary>
+        public bool LimitToList { get; set; }
+
         /// <summary>Whether the text is the text of one of the entries.</summary>
         public bool IsItemInList
         {
@@ -97,15 +122,6 @@ namespace Infragistics.Win.UltraWinEditors
 
                 return false;
             }
-        }
-
-        /// <summary>Kept as set; the text that is typed stays as typed.</summary>
-        public bool LimitToList { get; set; }
-
-        public int DropDownListWidth
-        {
-            get { return DropDownWidth; }
-            set { if (value > 0) DropDownWidth = value; }
         }
 
         public ButtonDisplayStyle DropDownButtonDisplayStyle { get; set; }
