@@ -47,7 +47,8 @@ namespace Galtarix.Memphis.Viewer
         ZoomModeNone = MPSCustomZoom,
         MpsZoomBestFit = MPSBestFit,
         MpsZoomFitWidth = MPSFitToWidth,
-        MpsZoomFree = MPSCustomZoom
+        MpsZoomFree = MPSCustomZoom,
+        BestFit = MPSBestFit
     }
 
     /// <summary>

@@ -39,6 +39,8 @@ Partial Public Class MailroomBatch
         Correction
         DocumentReview
         Verification
+        ''' <summary>The name under which document review (037) reports its module.</summary>
+        Review = DocumentReview
     End Enum
 
     ''' <summary>

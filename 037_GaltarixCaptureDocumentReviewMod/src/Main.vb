@@ -43,7 +43,7 @@ Public Module Main
                                    ByVal reportingEnabled As Boolean, ByVal noBoost As Boolean, _
                                    ByVal batchId As Int32)
 
-        Registry.RegistryAccessor.Instance.OpenHandle()
+        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.OpenHandle()
 
         Dim oCustomExceptionHandler As New CustomExceptionHandler()
         ' This is registered before any other startup step, so that UI-thread exceptions from here
@@ -245,7 +245,7 @@ Public Module Main
         Dim sessionInfo As ISessionInfo
 
         ApplicationLogger.LogInformation("Main", "StartDocumentReview", "Create session Info", MethodStartEnd.Started)
-        sessionInfo = Reporting.CreateSessionInfo()
+        sessionInfo = Galtarix.Reporting.Integration.Reporting.CreateSessionInfo()
         ApplicationLogger.LogInformation("Main", "StartDocumentReview", "Create session Info", MethodStartEnd.Ended)
 
         sessionInfo.AppId = ""

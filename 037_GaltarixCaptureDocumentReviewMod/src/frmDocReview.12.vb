@@ -206,7 +206,7 @@ Partial Public Class frmDocReview
             Dim rejectDialog As New Galtarix.Capture.Modules.Ui.dlgRejectNote()
             ' Paired with RemoveHandler before Dispose below.
             AddHandler rejectDialog.ShowHelp, AddressOf Main._oem.ShowHelp
-            ok = rejectDialog.ShowRejectDialog(Me, _rejectionNotes, sNote, Main._oem.RejectionNoteRegistryKeyName, Main._oem.MsgBoxTitle, Main._oem.PrivateFolder, ContextIDReject)
+            ok = rejectDialog.ShowRejectDialog(Me, _rejectionNotes, sNote, Main._oem.RegRoot, Main._oem.MsgBoxTitle, Main._oem.PrivateFolder, ContextIDReject)
             RemoveHandler rejectDialog.ShowHelp, AddressOf Main._oem.ShowHelp
             rejectDialog.Dispose()
         End If
@@ -451,7 +451,7 @@ Partial Public Class frmDocReview
                 ' initialize the scripting IDE and add scripting events
                 _frmScript = New frmScript
                 _frmScript.PreInitializeScriptWindow()
-                _cscProject.InitScriptEngine(_frmScript.ScriptControl)
+                _cscProject.InitScriptEngine(_frmScript.ScriptControl, 0)
 
                 ApplicationLogger.LogDebug("frmDocReview", "LoadProject", "Script engine initialized", MethodStartEnd.Start)
 
@@ -559,7 +559,7 @@ Partial Public Class frmDocReview
                     sConfigSetMsg)
             End If
 
-            _cscProject.SetApplicationUILanguage(Galtarix.Shared.Culture.GetApplicationUILanguage())
+            _cscProject.SetApplicationUILanguage(Galtarix.Shared.Culture.GetApplicationUILanguage("SOFTWARE\Galtarix\Transformation\4.0"))
 
             ' Per-project error and debug flags restart with every full load.
             _errorOccured = False
@@ -581,7 +581,7 @@ Partial Public Class frmDocReview
         ' keys.
         Try
             ' custom keycodes
-            _projCustomHotkeysFile = MenuCustomization.CreateCustomXMLFilename(sProjectPath)
+            _projCustomHotkeysFile = MenuCustomization.CreateCustomXMLFilename(sProjectPath, False)
             _localCustomHotkeysFile = MenuCustomization.CreateDRCustomXMLFilename(Application.UserAppDataPath)
             SetCustomShortcutKeys()
 

@@ -76,7 +76,7 @@ Partial Public Class frmDocReview
    Friend Sub LoadUserSettings()
       ApplicationLogger.LogDebug("frmDocReview", "LoadUserSettings", "Load user settings", MethodStartEnd.Start)
 
-      _batchSettings = New BatchSettings("SOFTWARE\Galtarix\Transformation\4.0\DocumentReview")
+      _batchSettings = New Galtarix.DocumentReview.BatchSettings("SOFTWARE\Galtarix\Transformation\4.0\DocumentReview")
       _userSettings = New UserSettings("SOFTWARE\Galtarix\Transformation\4.0\DocumentReview")
 
       LoadToolbarSettings()

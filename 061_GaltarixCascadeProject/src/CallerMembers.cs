@@ -2899,7 +2899,7 @@ namespace Galtarix.Cascade.Project
         bool WebBasedVerificationEnabled { get; [param: In] set; }
 
         [DispId(1104)]
-        CscScriptExecutionMode ScriptExecutionMode { get; }
+        CscScriptExecutionMode ScriptExecutionMode { get; [param: In] set; }
 
         [DispId(1105)]
         bool AllowScriptDebugging { get; [param: In] set; }
@@ -3134,7 +3134,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1104)]
-        public virtual extern CscScriptExecutionMode ScriptExecutionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscScriptExecutionMode ScriptExecutionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1105)]
         public virtual extern bool AllowScriptDebugging { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }

@@ -17,6 +17,10 @@ namespace Galtarix.Capture.Modules
         Undefined,
         Close,
         Reject,
-        Suspend
+        Suspend,
+        // The names under which document review (037) sets them.
+        closeRelease = Close,
+        closeReject = Reject,
+        closeSuspend = Suspend
     }
 }

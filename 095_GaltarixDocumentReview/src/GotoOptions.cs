@@ -12,6 +12,14 @@ namespace Galtarix.DocumentReview
         GoLast = 3,
         GoToNextProblem = 4,
         GoToPreviousProblem = 5,
-        GoToParentFolder = 6
+        GoToParentFolder = 6,
+        // The names under which the module (037) goes to a document.
+        FirstDocument = GoFirst,
+        FirstDoc = GoFirst,
+        PreviousDocument = GoPrevious,
+        NextDocument = GoNext,
+        LastDocument = GoLast,
+        NextProblemDocument = GoToNextProblem,
+        PreviousProblemDocument = GoToPreviousProblem
     }
 }

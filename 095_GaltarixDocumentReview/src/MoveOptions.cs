@@ -9,6 +9,11 @@ namespace Galtarix.DocumentReview
         MoveFirst = 0,
         MoveUp = 1,
         MoveDown = 2,
-        MoveLast = 3
+        MoveLast = 3,
+        // The names under which the module (037) moves a document.
+        ToBeginDocument = MoveFirst,
+        UpDocument = MoveUp,
+        DownDocument = MoveDown,
+        ToEndDocument = MoveLast
     }
 }

@@ -4,9 +4,10 @@ namespace Galtarix.DocumentReview
 {
     /// <summary>
     /// The document review's batch settings, kept under the machine-wide registry key given (…\DocumentReview):
-    /// read on construction and written back by Save.
+    /// read on construction and written back by Save. Closing a batch (confirmed, automatically) is the module's batch
+    /// handling, which the batch management (088) takes as the client logic's settings of that key.
     /// </summary>
-    public class BatchSettings
+    public class BatchSettings : Galtarix.Mailroom.ClientLogic.BatchSettingsBase
     {
         /// <summary>How the documents stand when a batch opens.</summary>
         public enum DocumentDisplayBehaviour
@@ -16,31 +17,22 @@ namespace Galtarix.DocumentReview
             ExpandAllOnLoad
         }
 
-        private const string REGKEY_CONFIRMBATCHCLOSING = "ConfirmBatchClosing";
-        private const string REGKEY_AUTOMATICALLYCLOSEBATCH = "AutomaticallyCloseBatch";
         private const string REGKEY_EXPANDPROBLEMSONLOAD = "ExpandProblemsOnLoad";
 
         private readonly string _registryPath;
 
         public BatchSettings(string sRegRoot)
+            : base(sRegRoot.Substring(0, sRegRoot.LastIndexOf('\\')), sRegRoot.Substring(sRegRoot.LastIndexOf('\\') + 1))
         {
             _registryPath = sRegRoot;
-            ConfirmBatchClosing = Read(REGKEY_CONFIRMBATCHCLOSING, 1) != 0;
-            AutomaticallyCloseBatch = Read(REGKEY_AUTOMATICALLYCLOSEBATCH, 0) != 0;
             ExpandProblemsOnLoad = (DocumentDisplayBehaviour)Read(REGKEY_EXPANDPROBLEMSONLOAD, (int)DocumentDisplayBehaviour.ExpandProblemsOnLoad);
         }
 
-        public bool ConfirmBatchClosing { get; set; }
-
-        /// <summary>The batch closes by itself when its last problem is solved.</summary>
-        public bool AutomaticallyCloseBatch { get; set; }
-
         public DocumentDisplayBehaviour ExpandProblemsOnLoad { get; set; }
 
-        public void Save()
+        public new void Save()
         {
-            Write(REGKEY_CONFIRMBATCHCLOSING, ConfirmBatchClosing ? 1 : 0);
-            Write(REGKEY_AUTOMATICALLYCLOSEBATCH, AutomaticallyCloseBatch ? 1 : 0);
+            base.Save();
             Write(REGKEY_EXPANDPROBLEMSONLOAD, (int)ExpandProblemsOnLoad);
         }
 

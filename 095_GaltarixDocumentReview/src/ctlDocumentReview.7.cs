@@ -736,6 +736,21 @@ namespace Galtarix.DocumentReview
             return !_treeModel.RaiseEventBeforeCustomMenuDropDown(cmKey, XFolder, SelectedDocumentIndex, SelectedPageIndex);
         }
 
+        /// <summary>
+        /// Runs the project script's handler of a custom menu item on the selected document and page; the selected
+        /// document is shown again when the script asks for it.
+        /// </summary>
+        public void CustomMenuClick(string cmKey)
+        {
+            var mustRefreshUi = false;
+            _treeModel.RaiseEventCustomMenuClicked(cmKey, XFolder, SelectedDocumentIndex, SelectedPageIndex, IsDocumentSelected(), ref mustRefreshUi);
+            var node = docReviewTree1.SelectedItem as DocReviewNode;
+            if (mustRefreshUi && node != null)
+            {
+                RefreshSelectedDocument(node);
+            }
+        }
+
         #region Annotations
 
         void XFolderOnDocumentClassChanged(int nGlobalDocumentIndex)

@@ -28,6 +28,10 @@ namespace Galtarix.Mailroom.Logger
         // The names under which the capture modules (031, 088) log the same levels.
         logFatalError = Error,
         logINFO_DETAILED = Debug,
-        MR_LOG_DIAGNOSTIC_INFO = Debug
+        MR_LOG_DIAGNOSTIC_INFO = Debug,
+        // The names under which document review (037) logs them.
+        Errors = Error,
+        Information = Info,
+        Trace = Debug
     }
 }

@@ -18,6 +18,9 @@ namespace Galtarix.Mailroom.Logger
         // The names under which 088 marks them.
         NONE = None,
         START = Start,
-        END = End
+        END = End,
+        // The names under which 037 marks them.
+        Started = Start,
+        Ended = End
     }
 }

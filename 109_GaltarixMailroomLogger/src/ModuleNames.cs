@@ -16,6 +16,8 @@ namespace Galtarix.Mailroom.Logger
         Correction,
         KBLS,
         /// <summary>A module of none of these kinds (019's batch logging of an unknown log file prefix).</summary>
-        None
+        None,
+        /// <summary>The application log of the interactive runtime modules (037's start).</summary>
+        Runtime
     }
 }

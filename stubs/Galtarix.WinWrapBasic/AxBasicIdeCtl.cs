@@ -209,6 +209,13 @@ namespace Galtarix.WinWrapBasic
 
 
         public void Save() => host.Save();
+
+        /// <summary>Whether a script runs (none runs here); setting it False stops it.</summary>
+        public bool Run
+        {
+            get { return host.Run; }
+            set { host.Run = value; }
+        }
     }
 
     public class _DBasicIdeCtlEvents_MacroBeginEvent : EventArgs

@@ -207,6 +207,9 @@ namespace Galtarix.DocumentReview.Classes
 
         public ClassSelectionComboBox DocumentClassSelectionComboBox { get; private set; }
 
+        /// <summary>The class picked in the node's class selection, or null when none is picked.</summary>
+        public string DocumentClassComboBoxSelectedValue { get { return DocumentClassSelectionComboBox.SelectedItem as string; } }
+
         public MenuItem MoveToBeginMenuItem { get; private set; }
         public MenuItem MoveUpMenuItem { get; private set; }
         public MenuItem MoveDownMenuItem { get; private set; }

@@ -46,5 +46,8 @@ namespace Infragistics.Win.UltraWinStatusBar
         }
         /// <summary>Kept as set.</summary>
         public Appearance Appearance { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public bool Enabled { get; set; } = true;
     }
 }

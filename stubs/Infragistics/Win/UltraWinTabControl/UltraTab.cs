@@ -18,6 +18,9 @@ namespace Infragistics.Win.UltraWinTabControl
         {
         }
 
+        /// <summary>Kept as set: whether the tab may be closed (it is not closed here).</summary>
+        public DefaultableBoolean AllowClosing { get; set; }
+
         public string Key { get; set; }
 
         public string ForceApplyResources { get; set; }

@@ -6,5 +6,7 @@ namespace Infragistics.Win.UltraWinToolbars
 {
     public class BeforeDisplayCustomizeDialogEventArgs : CancelEventArgs
     {
+        /// <summary>The customize dialog about to show.</summary>
+        public System.Windows.Forms.Form CustomizerForm { get; set; }
     }
 }

@@ -11,14 +11,6 @@ namespace Infragistics.Win.UltraWinToolbars
         private bool enabled = true;
         private bool visible = true;
 
-        public SharedProps()
-        {
-            AppearancesSmall = new AppearancesSmall();
-            AppearancesLarge = new AppearancesLarge();
-        }
-
-        public AppearancesLarge AppearancesLarge { get; }
-
         public override string Caption
         {
             get { return caption; }
@@ -36,10 +28,6 @@ namespace Infragistics.Win.UltraWinToolbars
             get { return visible; }
             set { visible = value; OnChanged(); }
         }
-
-        public ToolDisplayStyle DisplayStyle { get; set; }
-
-        public AppearancesSmall AppearancesSmall { get; }
 
         internal event EventHandler Changed;
 
@@ -59,5 +47,8 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>Kept as set: the category the customize dialog lists the tool under.</summary>
         public string Category { get; set; } = string.Empty;
+
+        /// <summary>Kept as set: whether the customize dialog lists the tool.</summary>
+        public bool ShowInCustomizer { get; set; } = true;
     }
 }

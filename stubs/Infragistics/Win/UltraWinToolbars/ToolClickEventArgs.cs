@@ -8,5 +8,10 @@ namespace Infragistics.Win.UltraWinToolbars
         public ToolClickEventArgs(ToolBase tool) : base(tool)
         {
         }
+
+        /// <summary>A click on a tool; the list item clicked (of a list tool) is not kept.</summary>
+        public ToolClickEventArgs(ToolBase tool, object listToolItem) : base(tool)
+        {
+        }
     }
 }

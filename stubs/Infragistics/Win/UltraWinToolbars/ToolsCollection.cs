@@ -71,6 +71,11 @@ namespace Infragistics.Win.UltraWinToolbars
             return this[key] != null;
         }
 
+        public void Remove(ToolBase tool)
+        {
+            tools.Remove(tool);
+        }
+
         public void RemoveAt(int index)
         {
             tools.RemoveAt(index);

@@ -37,6 +37,12 @@ namespace Infragistics.Win.UltraWinToolbars
         /// not customized), so it is never raised.
         /// </summary>
         public event BeforeDisplayCustomizeDialogEventHandler BeforeDisplayCustomizeDialog;
+
+        /// <summary>Raised after the user changed a toolbar, and after the customize dialog closed; the stand-in's
+        /// toolbars are not customized, so neither is raised.</summary>
+        public event ToolbarModifiedEventHandler ToolbarModified;
+        public event System.EventHandler AfterCustomizeDialogClosed;
+
         public event BeforeToolDropdownEventHandler BeforeToolDropdown;
 
         public OptionSetsCollection OptionSets { get; } = new OptionSetsCollection();
@@ -222,6 +228,26 @@ namespace Infragistics.Win.UltraWinToolbars
         public void ShowPopup(string key, System.Drawing.Point location)
         {
             ShowPopup(key, location, null);
+        }
+
+        /// <summary>Kept as set: the key under which the layout is stored.</summary>
+        public string SettingsKey { get; set; }
+
+        /// <summary>Writes the layout of the toolbars (each toolbar's key and whether it shows) to a file.</summary>
+        public void SaveAsXml(string fileName, bool saveUserCustomizations)
+        {
+            var root = new System.Xml.Linq.XElement("Toolbars");
+            foreach (UltraToolbar toolbar in Toolbars)
+                root.Add(new System.Xml.Linq.XElement("Toolbar", new System.Xml.Linq.XAttribute("Key", toolbar.Key), new System.Xml.Linq.XAttribute("Visible", toolbar.Visible)));
+            root.Save(fileName);
+        }
+
+        /// <summary>Reads a layout that SaveAsXml wrote: each toolbar of a key it names shows or hides as it says.</summary>
+        public void LoadFromXml(string fileName)
+        {
+            foreach (System.Xml.Linq.XElement element in System.Xml.Linq.XElement.Load(fileName).Elements("Toolbar"))
+                foreach (UltraToolbar toolbar in Toolbars)
+                    if (toolbar.Key == (string)element.Attribute("Key")) toolbar.Visible = (bool)element.Attribute("Visible");
         }
 
         internal void OnToolValueChanged(ToolBase tool)
