@@ -240,8 +240,9 @@ namespace Galtarix.Transformation
         /// <summary>
         /// Takes the document's row out of the set; its pages and mappings go with it.
         /// </summary>
-        internal void DeleteDocument(IDocument document)
+        public void DeleteDocument(IDocument document)
         {
+            _allDocumentsSubSet.Documents.Remove(document);
             foreach (var subSet in _subSets.Values)
             {
                 subSet.Documents.Remove(document);
@@ -249,6 +250,11 @@ namespace Galtarix.Transformation
 
             ((Document)document).DocDataRow.Delete();
             DocumentsCache.RemoveDocumentFromCache(document.ID);
+        }
+
+        public IEnumerable<IDocument> GetDocuments()
+        {
+            return _allDocumentsSubSet.Documents;
         }
 
         public string GetFolderDisplayNameByLevel(int level)

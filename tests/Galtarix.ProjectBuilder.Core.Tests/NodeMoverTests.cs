@@ -14,6 +14,7 @@ using Xunit;
 namespace Galtarix.ProjectBuilder.Core.Tests
 {
     using Classes = Galtarix.ProjectBuilder.Core.ProjectTree.Classes;
+    using Locator = Galtarix.ProjectBuilder.Core.ProjectTree.Locator;
 
     /// <summary>
     /// Moving fields, locators and rules in the project tree (NodeMover) and which selections may

@@ -63,5 +63,28 @@ namespace Galtarix.Transformation.Interfaces
         /// The source files of the document's pages (absolute names), each with its pages.
         /// </summary>
         Dictionary<string, List<IPageInfo>> GetSourceFiles(bool includeImages, bool includeBitonalImages);
+
+        /// <summary>The document's file with its full path.</summary>
+        string FileName { get; }
+
+        /// <summary>The XML of the document's extraction training conflicts (its conflict file); empty where it has none.</summary>
+        string ExtractionTrainingConflictsFile { get; set; }
+
+        /// <summary>The conflicting fields as they are shown, built from ExtractionTrainingConflictsFile.</summary>
+        string ExtractionTrainingConflicts { get; set; }
+
+        /// <summary>True while ExtractionTrainingConflicts was built from the conflicts the document holds.</summary>
+        bool ExtractionTrainingConflictInSynch { get; }
+
+        bool HasExtractionTrainingConflict { get; }
+
+        /// <summary>Reads the document's conflict file (once, or again when forced).</summary>
+        void ReadConflictFile(bool forceRead);
+
+        /// <summary>Reads the document's training error file (once, or again when forced).</summary>
+        void ReadErrorFile(bool forceRead);
+
+        /// <summary>Deletes the document's conflict and error files, as before the documents are trained again.</summary>
+        void ClearConflictsAndErrors();
     }
 }

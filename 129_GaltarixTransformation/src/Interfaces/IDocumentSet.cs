@@ -43,5 +43,11 @@ namespace Galtarix.Transformation.Interfaces
         string GetFolderDisplayNameByLevel(int level);
 
         void UnloadDocuments();
+
+        /// <summary>All documents of the set.</summary>
+        IEnumerable<IDocument> GetDocuments();
+
+        /// <summary>Takes the document out of the set and out of each of its subsets.</summary>
+        void DeleteDocument(IDocument document);
     }
 }
