@@ -1,3 +1,4 @@
+using System.Collections.Generic;
 using System.Windows;
 using System.Windows.Media;
 using System.Windows.Media.Media3D;
@@ -25,6 +26,26 @@ namespace Galtarix.Shared.WPF
             }
 
             return null;
+        }
+
+        /// <summary>
+        /// The descendants of type T in the visual tree, parents before their children.
+        /// </summary>
+        public static IEnumerable<T> FindVisualChildren<T>(this DependencyObject element) where T : DependencyObject
+        {
+            for (var i = 0; i < VisualTreeHelper.GetChildrenCount(element); i++)
+            {
+                var child = VisualTreeHelper.GetChild(element, i);
+                if (child is T)
+                {
+                    yield return (T)child;
+                }
+
+                foreach (var descendant in child.FindVisualChildren<T>())
+                {
+                    yield return descendant;
+                }
+            }
         }
     }
 }
