@@ -40,17 +40,5 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
                 SelectedItems.Remove(node);
             }
         }
-
-        /// <summary>Scrolls so that the last row below the node shows, and the node itself.</summary>
-        public void TryToShowLastChild(TreeNode node)
-        {
-            var last = node.AllVisibleChildren.LastOrDefault();
-            if (last != null)
-            {
-                ScrollIntoView(last);
-            }
-
-            ScrollIntoView(node);
-        }
     }
 }

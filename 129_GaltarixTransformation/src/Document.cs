@@ -174,6 +174,27 @@ namespace Galtarix.Transformation
             return result;
         }
 
+        public Shared.DocumentType DocType
+        {
+            get
+            {
+                var page = Pages.FirstOrDefault();
+                if (page == null)
+                {
+                    return Shared.DocumentType.XDocument;
+                }
+
+                if (string.IsNullOrEmpty(page.RelativeImageFilename))
+                {
+                    return Shared.DocumentType.Text;
+                }
+
+                var extension = new[] { Shared.FileExtensions.FileExtension.Pdf, Shared.FileExtensions.FileExtension.Tiff, Shared.FileExtensions.FileExtension.Jpeg, Shared.FileExtensions.FileExtension.Png, Shared.FileExtensions.FileExtension.Bitmap }
+                    .FirstOrDefault(e => e.Contains(page.RelativeImageFilename));
+                return extension == null ? Shared.DocumentType.XDocument : extension.Type;
+            }
+        }
+
         #region Extraction training conflicts and errors
 
         private string _conflictsFile;

@@ -15,6 +15,8 @@ namespace Galtarix.Transformation.Shared
     XDocument,
     XFolder,
     XML,
-    Lock
+    Lock,
+    // The name under which the designer's viewer asks for PDF documents.
+    Pdf = PDF
   }
 }

@@ -8,5 +8,13 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree
         string Name { get; }
 
         Node Parent { get; }
+
+        System.Collections.ObjectModel.ObservableCollection<Node> SubNodes { get; }
+
+        /// <summary>How the tree shows the node's children: grouped, flat (their groups left out), shrunk or expanded.</summary>
+        FilterType Filter { get; set; }
+
+        /// <summary>Asks the tree to expand (true) or collapse (false) the node.</summary>
+        event System.Action<bool> ExpandAction;
     }
 }

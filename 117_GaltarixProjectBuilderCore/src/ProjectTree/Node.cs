@@ -22,6 +22,10 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree
 
         public ObservableCollection<Node> SubNodes { get; }
 
+        public FilterType Filter { get; set; }
+
+        public event System.Action<bool> ExpandAction;
+
         /// <summary>
         /// The first sub-node of type T with the given name, searched depth first when recursive;
         /// null if there is none.

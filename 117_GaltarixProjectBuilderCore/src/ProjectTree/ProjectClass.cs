@@ -5,7 +5,7 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree
     /// <summary>
     /// The project class: the root class of the project, right under the project node.
     /// </summary>
-    public class ProjectClass : Class
+    public class ProjectClass : Class, IProjectClass
     {
         public ProjectClass(CscClass cscClass)
             : base(cscClass)

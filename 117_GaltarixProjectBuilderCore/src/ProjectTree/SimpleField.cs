@@ -2,7 +2,7 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree
 {
     using Galtarix.Cascade.Project;
 
-    public class SimpleField : BaseField
+    public class SimpleField : BaseField, ISimpleField
     {
         public SimpleField(CscFieldDef cscFieldDef)
             : base(cscFieldDef)

@@ -2,7 +2,7 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree
 {
     using Galtarix.Cascade.Project;
 
-    public class TableField : BaseField
+    public class TableField : BaseField, ITableField
     {
         public TableField(CscFieldDef cscFieldDef)
             : base(cscFieldDef)

@@ -21,9 +21,43 @@ namespace Galtarix.Shared.WPF.TreeList
         }
 
         /// <summary>The selected nodes.</summary>
-        public System.Collections.IList SelectedNodes => SelectedItems;
+        /// <summary>The selected rows; setting it selects the rows given.</summary>
+        public System.Collections.IList SelectedNodes
+        {
+            get { return SelectedItems; }
+            set { SetSelectedItems(value); }
+        }
+
+        protected override void OnSelectionChanged(SelectionChangedEventArgs e)
+        {
+            base.OnSelectionChanged(e);
+            SetSelectedNodes(SelectedItems);
+        }
+
+        /// <summary>Called with the selected rows when the selection changes, for a list that hands on the items they show.</summary>
+        protected virtual void SetSelectedNodes(System.Collections.IEnumerable selectedNodes)
+        {
+        }
+
+        /// <summary>Selects the rows given; false where the list can't select several.</summary>
+        protected new virtual bool SetSelectedItems(System.Collections.IEnumerable selectedItems)
+        {
+            return base.SetSelectedItems(selectedItems);
+        }
 
         /// <summary>The row under a point of the list, or null.</summary>
+        /// <summary>Scrolls so that the last row below the node shows, and the node itself.</summary>
+        public void TryToShowLastChild(TreeNode node)
+        {
+            var last = System.Linq.Enumerable.LastOrDefault(node.AllVisibleChildren);
+            if (last != null)
+            {
+                ScrollIntoView(last);
+            }
+
+            ScrollIntoView(node);
+        }
+
         public TreeListItem GetTreeListItemFromPoint(Point point)
         {
             var hit = InputHitTest(point) as DependencyObject;

@@ -13,13 +13,9 @@ namespace Galtarix.Shared.WPF.TreeList
     /// </summary>
     public class TreeNode : INotifyPropertyChanged
     {
-        private bool _isExpanded;
+        protected ObservableCollection<TreeNode> _children;
 
-        public TreeNode()
-        {
-            Children = new ObservableCollection<TreeNode>();
-            Children.CollectionChanged += OnChildrenChanged;
-        }
+        protected bool _isExpanded;
 
         public static event EventHandler NodeExpand;
 
@@ -29,15 +25,34 @@ namespace Galtarix.Shared.WPF.TreeList
 
         public event PropertyChangedEventHandler PropertyChanged;
 
-        public TreeNode Parent { get; private set; }
+        /// <summary>The node above this one in the list; an owner that shows the nodes otherwise than their items nest sets it.</summary>
+        public TreeNode Parent { get; set; }
 
-        public ObservableCollection<TreeNode> Children { get; }
+        /// <summary>The node's place among the children of its parent.</summary>
+        public int Index { get; set; }
+
+        /// <summary>The item that the node shows; a node of its own kind tells which.</summary>
+        public virtual object Data => null;
+
+        public virtual ObservableCollection<TreeNode> Children
+        {
+            get
+            {
+                if (_children == null)
+                {
+                    _children = new ObservableCollection<TreeNode>();
+                    _children.CollectionChanged += OnChildrenChanged;
+                }
+
+                return _children;
+            }
+        }
 
         /// <summary>The depth of the node: 0 for a root node.</summary>
         public int Level => Parent == null ? 0 : Parent.Level + 1;
 
         /// <summary>True where the node has children, made or not (NodeHasChildren tells).</summary>
-        public bool HasChildren
+        public virtual bool HasChildren
         {
             get
             {
@@ -59,8 +74,30 @@ namespace Galtarix.Shared.WPF.TreeList
 
                 _isExpanded = value;
                 OnPropertyChanged(nameof(IsExpanded));
-                (value ? NodeExpand : NodeCollapse)?.Invoke(this, EventArgs.Empty);
+                if (value)
+                {
+                    OnNodeExpand();
+                }
+                else
+                {
+                    OnNodeCollapse();
+                }
             }
+        }
+
+        /// <summary>True where the node is shown: a root node, or a node whose parents are all expanded.</summary>
+        public virtual bool IsVisible => Parent == null || (Parent.IsExpanded && Parent.IsVisible);
+
+        /// <summary>Called when the node is expanded: tells NodeExpand, so that the owner of the list inserts its rows.</summary>
+        protected virtual void OnNodeExpand()
+        {
+            NodeExpand?.Invoke(this, EventArgs.Empty);
+        }
+
+        /// <summary>Called when the node is collapsed: tells NodeCollapse, so that the owner of the list removes its rows.</summary>
+        protected virtual void OnNodeCollapse()
+        {
+            NodeCollapse?.Invoke(this, EventArgs.Empty);
         }
 
         /// <summary>

@@ -64,6 +64,9 @@ namespace Galtarix.Transformation.Interfaces
         /// </summary>
         Dictionary<string, List<IPageInfo>> GetSourceFiles(bool includeImages, bool includeBitonalImages);
 
+        /// <summary>The kind of the document's source (image, PDF, text), or XDocument where it has none.</summary>
+        Galtarix.Transformation.Shared.DocumentType DocType { get; }
+
         /// <summary>The document's file with its full path.</summary>
         string FileName { get; }
 

@@ -8,6 +8,16 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.Documents
     /// </summary>
     public class DocumentSubSetViewModel : ViewModelBase
     {
+        /// <summary>The icon that a subset shows in the set list: whether it is the default subset and whether it is left out of training.</summary>
+        public enum SubSetIconType
+        {
+            none,
+            Normal,
+            TuningAndDefaultSampleSet,
+            DefaultAndTuningExcluded,
+            TuningExcluded
+        }
+
         public DocumentSubSetViewModel(IDocumentSetViewModel parentDocumentSetVm)
         {
             ParentDocumentSetVm = parentDocumentSetVm;
@@ -17,6 +27,9 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.Documents
 
         /// <summary>The subset of the document set that this view model shows.</summary>
         public Galtarix.Transformation.Interfaces.IDocumentSubSet DocumentSubSet { get; set; }
+
+        /// <summary>The name of the subset shown.</summary>
+        public string Name => DocumentSubSet?.Name;
 
         /// <summary>True once the subset's documents are loaded.</summary>
         public bool IsLoaded { get; set; }

@@ -7,5 +7,11 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.Documents
     /// </summary>
     public class NewSamplesSetViewModel : ViewModelBase
     {
+        /// <summary>True once the new samples are converted into a document set of the designer.</summary>
+        public bool Converted
+        {
+            get { return GetValue(() => Converted); }
+            set { SetValue(() => Converted, value); }
+        }
     }
 }

@@ -7,7 +7,12 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.GeneralPurpose
     /// Drives how a property is edited: Choices uses SetChoices, Range uses SetRangeMin and
     /// SetRangeMax.
     /// </summary>
-    public enum PropertyTypes { Boolean, Value, Choices, Range }
+    public enum PropertyTypes
+    {
+        Boolean, Value, Choices, Range,
+        // The names under which the property grid picks the editor of each kind.
+        Bool = Boolean, String = Value, Combo = Choices, Slider = Range
+    }
 
     /// <summary>
     /// A property reached through getter and setter delegates, so that many selected objects can be

@@ -1,6 +1,8 @@
 namespace Galtarix.ProjectBuilder.Core.ViewModels.ProjectBuilder
 {
     using Galtarix.ProjectBuilder.Core.ViewModels.Base;
+    using Galtarix.ProjectBuilder.Core.ViewModels.Documents;
+    using Galtarix.ProjectBuilder.Core.ViewModels.Script;
     using Galtarix.ProjectBuilder.Core.ViewModels.Viewer;
     using Galtarix.TransConf.Repository.Interface.ServiceInterfaces;
 
@@ -14,6 +16,22 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.ProjectBuilder
 
         public IRepositoryConnector ProjectRepositoryConnector { get; set; }
 
-        public ViewerViewModel ViewerViewModel { get; set; }
+        public ViewerViewModel ViewerViewModel { get; set; } = new ViewerViewModel();
+
+        public IDocSetManagementViewModel DocSetManagementViewModel { get; set; }
+
+        public ScriptViewModel ScriptViewModel { get; } = new ScriptViewModel();
+
+        public bool IsScriptVisible
+        {
+            get { return GetValue(() => IsScriptVisible); }
+            set { SetValue(() => IsScriptVisible, value); }
+        }
+
+        public object LocatorViewer
+        {
+            get { return GetValue(() => LocatorViewer); }
+            set { SetValue(() => LocatorViewer, value); }
+        }
     }
 }

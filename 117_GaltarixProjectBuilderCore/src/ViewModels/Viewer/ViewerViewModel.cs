@@ -1,13 +1,53 @@
 namespace Galtarix.ProjectBuilder.Core.ViewModels.Viewer
 {
+    using System.Windows.Input;
+    using Galtarix.ProjectBuilder.Core.Services;
     using Galtarix.ProjectBuilder.Core.ViewModels.Base;
+    using Galtarix.ProjectBuilder.Core.ViewModels.Documents.Interfaces;
+    using Galtarix.Shared.WPF.Interactivity;
+    using Galtarix.Transformation.Interfaces;
 
     /// <summary>
-    /// The view model of the document viewer pane.
+    /// The view model of the document viewer pane: the document and page shown, the document set
+    /// they come from, and the previous and next document of the subset shown.
     /// </summary>
     public class ViewerViewModel : ViewModelBase
     {
+        public ViewerViewModel()
+        {
+            PrevDocCommand = new RelayCommand(p => DocumentSet.SelectedDocumentSubSet.GotoPreviousDocumentCommand.Execute(p),
+                p => DocumentSet?.SelectedDocumentSubSet != null && DocumentSet.SelectedDocumentSubSet.GotoPreviousDocumentCommand.CanExecute(p));
+            NextDocCommand = new RelayCommand(p => DocumentSet.SelectedDocumentSubSet.GotoNextDocumentCommand.Execute(p),
+                p => DocumentSet?.SelectedDocumentSubSet != null && DocumentSet.SelectedDocumentSubSet.GotoNextDocumentCommand.CanExecute(p));
+        }
+
         /// <summary>True while a locator dialog shows its results in the viewer.</summary>
         public bool IsInLocatorMode { get; set; }
+
+        public IDocument Document
+        {
+            get { return GetValue(() => Document); }
+            set { SetValue(() => Document, value); }
+        }
+
+        public IPageInfo Page
+        {
+            get { return GetValue(() => Page); }
+            set { SetValue(() => Page, value); }
+        }
+
+        /// <summary>The document set whose document is shown.</summary>
+        public IDocumentSetViewModel DocumentSet
+        {
+            get { return GetValue(() => DocumentSet); }
+            set { SetValue(() => DocumentSet, value); }
+        }
+
+        /// <summary>The viewer through which the locator dialogs show their results.</summary>
+        public IViewerLegacy DocumentViewerLegacy { get; set; }
+
+        public ICommand PrevDocCommand { get; }
+
+        public ICommand NextDocCommand { get; }
     }
 }
