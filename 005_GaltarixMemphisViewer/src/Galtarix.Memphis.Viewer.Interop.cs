@@ -48,7 +48,13 @@ namespace Galtarix.Memphis.Viewer
         MpsZoomBestFit = MPSBestFit,
         MpsZoomFitWidth = MPSFitToWidth,
         MpsZoomFree = MPSCustomZoom,
-        BestFit = MPSBestFit
+        BestFit = MPSBestFit,
+        // Further names that the designer (119) uses.
+        MPS_ZOOM_MODE_BEST_FIT = MPSBestFit,
+        mpsZoomFitBoth = MPSBestFit,
+        mpsZoomFixedPercent = MPSCustomZoom,
+        mpszmBestFit = MPSBestFit,
+        mpszmFitToWidth = MPSFitToWidth
     }
 
     /// <summary>

@@ -176,7 +176,9 @@ namespace Galtarix.Cascade.XDoc {
         eCscImageFileFormatTIFF_2D = CscImgFileFormatTIFFRLE,
         eCscImageFileFormatTIFF_GIV = CscImgFileFormatTIFFPACKBITS,
         eCscImageFileFormatTIFF_JPEG_411 = CscImgFileFormatTIFFJPG,
-        eCscImageFileFormatTIFF_JPEG_422 = CscImgFileFormatTIFFOJPG
+        eCscImageFileFormatTIFF_JPEG_422 = CscImgFileFormatTIFFOJPG,
+        // Further names that the designer (119) uses.
+        cscFileFormatImage = CscImgFileFormatDefault
     }
     
     public enum CscCDocSourceFileType {
@@ -275,6 +277,10 @@ namespace Galtarix.Cascade.XDoc {
         CscIMDocumentReview = 4,
         // Further names that callers use.
         cscInteractive = 5,
-        Enabled = cscInteractive
+        Enabled = cscInteractive,
+        // Further names that the designer (119) uses.
+        eclXInteractiveOff = CscIMNone,
+        eclXInteractiveValidation = CscIMValidation,
+        eclXInteractiveVerification = CscIMVerification
     }
 }

@@ -34,6 +34,11 @@ namespace Galtarix.Memphis.FR
         ///The enumerator MpsRTUnknown.
         ///</summary>
         MpsRTUnknown = 4,
+        // Further names that the designer (119) uses.
+        rotationNone = MpsRTNoRotation,
+        rotation90 = MpsRTClockwise,
+        rotation180 = MpsRTUpsidedown,
+        rotation270 = MpsRTCounterclockwise
     }
     
     /// <summary>
@@ -56,6 +61,9 @@ namespace Galtarix.Memphis.FR
         MpsRecogTypeFr = MpsRecogTypeZone,
         MpsRecogTypeOCRText = MpsRecogTypeZone,
         MpsTypeTableRecog = 3,
+        // Further names that the designer (119) uses.
+        MpsRecogTypeDcoImport = MpsRecogTypePage,
+        XDOCRECOG_OCR_PROFILE_TYPE = MpsRecogTypePage
     }
     
     /// <summary>

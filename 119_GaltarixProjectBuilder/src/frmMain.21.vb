@@ -358,11 +358,15 @@ Partial Friend Class frmMain
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property MsgBoxTitle() As String Implements Galtarix.Locator.IApplicationWindow.MsgBoxTitle
+    Public ReadOnly Property MsgBoxTitle() As String Implements Galtarix.ProjectExtension.IApplication.MsgBoxTitle
         Get
             Return m_IOEM.MsgBoxTitle
         End Get
     End Property
+
+    Public Function GetTitle() As String Implements Galtarix.Locator.IApplicationWindow.GetTitle
+        Return MsgBoxTitle
+    End Function
 
     ''' <summary>
     ''' Validation may ask for a private folder name which is intended only as a 
@@ -375,7 +379,7 @@ Partial Friend Class frmMain
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property PrivateFolder() As String Implements Galtarix.Locator.IApplicationWindow.PrivateFolder
+    Public ReadOnly Property PrivateFolder() As String Implements Galtarix.ProjectExtension.IApplication.PrivateFolder
         Get
             Return ""
         End Get
@@ -388,7 +392,7 @@ Partial Friend Class frmMain
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property RegRoot() As String Implements Galtarix.Locator.IApplicationWindow.RegRoot, IApplication.RegRoot
+    Public ReadOnly Property RegRoot() As String Implements Galtarix.ProjectExtension.IApplication.RegRoot
         Get
             Return "SOFTWARE\Galtarix\Transformation\4.0"
         End Get
@@ -397,7 +401,7 @@ Partial Friend Class frmMain
     ''' <summary>
     ''' The module name used to locate the online help
     ''' </summary>
-    Public ReadOnly Property WebHelp_Modulename() As String Implements Galtarix.Locator.IApplicationWindow.WebHelp_Modulename
+    Public ReadOnly Property WebHelp_Modulename() As String Implements Galtarix.ProjectExtension.IApplication.WebHelp_Modulename
         Get
             Return "ProjectBuilder"
         End Get
@@ -406,7 +410,7 @@ Partial Friend Class frmMain
     ''' <summary>
     ''' The registry value name holding the online help root path
     ''' </summary>
-    Public ReadOnly Property WebHelp_ValueName() As String Implements Galtarix.Locator.IApplicationWindow.WebHelp_ValueName
+    Public ReadOnly Property WebHelp_ValueName() As String Implements Galtarix.ProjectExtension.IApplication.WebHelp_ValueName
         Get
             Return "HelpRootPath"
         End Get
@@ -415,7 +419,7 @@ Partial Friend Class frmMain
     ''' <summary>
     ''' The registry section holding the online help settings
     ''' </summary>
-    Public ReadOnly Property WebHelp_RegRoot() As String Implements Galtarix.Locator.IApplicationWindow.WebHelp_RegRoot
+    Public ReadOnly Property WebHelp_RegRoot() As String Implements Galtarix.ProjectExtension.IApplication.WebHelp_RegRoot
         Get
             Return m_IOEM.RegSection
         End Get
@@ -455,7 +459,7 @@ Partial Friend Class frmMain
         ProjectModified()
     End Sub
 
-    Public Sub TrainingPropsChanged() Implements Galtarix.Locator.IApplicationWindow.TrainingPropsChanged
+    Public Sub TrainingPropsChanged()
         ' Only an open edit dialog is told to refresh. With none open the call does nothing.
         If Not m_oDlgEditDocument Is Nothing Then m_oDlgEditDocument.SetMustRefresh(True)
     End Sub
@@ -525,6 +529,9 @@ Partial Friend Class frmMain
         MyBase.AddOwnedForm(Form)
     End Sub
 
+    ' AddTrainingFiles and CreateSampleSets belong to an older version of the designer: nothing calls them, and
+    ' they are written against a New Forms dialog, a file-list control and class walking that no file holds.
+#If False Then
     ''' <summary>
     ''' Display the New Forms dialog box to allow training files to
     ''' be browsed and added to the project.
@@ -648,6 +655,7 @@ Partial Friend Class frmMain
 
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
+#End If
 
     ''' <summary>
     ''' Handles viewing a file by launching a new viewer window
@@ -656,7 +664,7 @@ Partial Friend Class frmMain
     ''' <param name="bAllowDelete">Set to TRUE if this file can be deleted while in the Viewer</param>
     ''' <param name="EditResult">The operation the user selected to perform</param>
     ''' <remarks></remarks>
-    Private Sub CtlFileLists1_EditExtractionTrainingDocument(ByVal oDocNode As CscDocNode, ByVal bAllowDelete As Boolean, ByRef EditResult As Galtarix.ProjectExtension.dlgEditDocument.eEditResult) Handles CtlFileLists.EditExtractionTrainingDocument
+    Private Sub CtlFileLists1_EditExtractionTrainingDocument(ByVal oDocNode As CscDocNode, ByVal bAllowDelete As Boolean, ByRef EditResult As Galtarix.ProjectExtension.dlgEditDocument.EditResult) Handles CtlFileLists.EditExtractionTrainingDocument
         Dim training As Boolean
         ' Disable separation lines.
         If Not m_SepViewer Is Nothing Then DocSepDisplay(False)
@@ -687,7 +695,7 @@ Partial Friend Class frmMain
             ' or no class is selected.
             If Not oXDoc Is Nothing Then
                 If Not (m_SelectedClass Is Nothing) Then
-                    EditResult = m_oDlgEditDocument.StartEditDocument(m_Project, False, oXDoc, False, bAllowDelete, Me, EVENTINFO_TRAINING, dlgEditDocument.eEditMode.EditModeSample, eDocumentType.DocTypeTraining, eDocumentSource.DocSourceValidationSample, bHasPrevious, training, False, m_SelectedClass, True, False)
+                    EditResult = m_oDlgEditDocument.StartEditDocument(m_Project, m_SelectedClass, Nothing, New XDocDocument(oXDoc), bAllowDelete, Me, EVENTINFO_TRAINING, dlgEditDocument.EditMode.Modify, DocumentType.TrainDocument, DocumentSource.Testing, bHasPrevious, training, False, True, "")
                 ElseIf (m_SelectedClass Is Nothing) Then
                     MessageBox.Show(FrmMainResources.frmMain_lng.WARNING_NoClassSelected, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If

@@ -64,5 +64,10 @@ namespace Infragistics.Win.UltraWinGrid
 
         /// <summary>The grid's drawn element: a hit test gives the part at a point, with the row and cell there.</summary>
         public UltraGridUIElement UIElement => new UltraGridUIElement(Grid);
+
+        /// <summary>Kept as set.</summary>
+        public bool UseFixedHeaders { get; set; }
+
+        public Scrollbars Scrollbars { get; set; }
     }
 }

@@ -95,5 +95,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         /// <summary>A hidden row is not shown.</summary>
         public bool Hidden { get; set; }
+
+        /// <summary>The row's look; kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
     }
 }

@@ -50,5 +50,18 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>Kept as set: whether the customize dialog lists the tool.</summary>
         public bool ShowInCustomizer { get; set; } = true;
+
+        public string CustomizerCaption { get; set; } = string.Empty;
+
+        public string CustomizerDescription { get; set; } = string.Empty;
+
+        public int Width { get; set; }
+
+        public int MinWidth { get; set; }
+
+        public int MaxWidth { get; set; }
+
+        /// <summary>Set by the designer code with the resources applied; kept.</summary>
+        public string ForceApplyResources { get; set; }
     }
 }

@@ -60,6 +60,12 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>Raised before the application menu drops down; a cancel keeps it closed.</summary>
         public event CancelEventHandler BeforeApplicationMenuDropDown;
 
+        /// <summary>
+        /// Raised around the toolbars' "more items" and customize dialogs, which the stand-in does not have (its
+        /// toolbars are not customized), so they are never raised.
+        /// </summary>
+        public event CancelableToolEventHandler BeforeDisplayMoreItemsDialog;
+
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
 
@@ -253,6 +259,37 @@ namespace Infragistics.Win.UltraWinToolbars
         internal void OnToolValueChanged(ToolBase tool)
         {
             ToolValueChanged?.Invoke(this, new ToolEventArgs(tool));
+        }
+
+        /// <summary>Kept as set: the toolbars show small images.</summary>
+        public ImageList ImageListLarge { get; set; }
+
+        /// <summary>The toolbars show their tools as they are; there are no merged toolbars to refresh.</summary>
+        public void RefreshMerge()
+        {
+        }
+
+        /// <summary>Writes the toolbars and the keys of their tools (the layout that the manager keeps) as XML.</summary>
+        public void SaveAsXml(System.IO.Stream stream, bool saveUserCustomizations)
+        {
+            var settings = new System.Xml.XmlWriterSettings { Indent = true, CloseOutput = false };
+            using (var writer = System.Xml.XmlWriter.Create(stream, settings))
+            {
+                writer.WriteStartElement("Toolbars");
+                foreach (UltraToolbar toolbar in Toolbars)
+                {
+                    writer.WriteStartElement("Toolbar");
+                    writer.WriteAttributeString("Key", toolbar.Key);
+                    foreach (ToolBase tool in toolbar.Tools)
+                    {
+                        writer.WriteStartElement("Tool");
+                        writer.WriteAttributeString("Key", tool.Key);
+                        writer.WriteEndElement();
+                    }
+                    writer.WriteEndElement();
+                }
+                writer.WriteEndElement();
+            }
         }
     }
 }
