@@ -15,9 +15,9 @@ Public Interface IDocumentViewer
 		''' None shows no zone text. The other values label zones with the subfield name or the
 		''' confidence.
 		''' </summary>
-		None = 0
+		NONE = 0
 		SubFieldName = 1
-		Confidence = 2
+		CONFIDENCE = 2
 		' The names under which the locator dialogs and hosts ask for the same ways.
 		eNoZoneInformation = None
 		eInputAndLocated = None
@@ -26,6 +26,7 @@ Public Interface IDocumentViewer
 		All = None
 		zoneNoneShowSuggestedLabels = None
 		zoneNormalShowSynonyms = SubFieldName
+		NAME = SubFieldName
 	End Enum
 
 	''' <summary>

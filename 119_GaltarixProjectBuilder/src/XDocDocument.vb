@@ -12,6 +12,7 @@ Friend Class XDocDocument
     Private ReadOnly m_XDoc As CscXDocument
     Private m_Modified As Boolean
     Private m_XDocModified As Boolean
+    Private m_TrainingFiles As Galtarix.Transformation.ExtractionTrainingFiles
 
     Public Sub New(ByVal XDoc As CscXDocument)
         m_XDoc = XDoc
@@ -140,6 +141,70 @@ Friend Class XDocDocument
 
     Public Sub RecursiveSetProperty(Of TProperty)(ByVal propertyLambda As System.Linq.Expressions.Expression(Of Func(Of TProperty)), ByVal value As TProperty) Implements Galtarix.Transformation.IBatchTreeItem.RecursiveSetProperty
     End Sub
+
+    ''' <summary>The file of the XDoc with its full path.</summary>
+    Public ReadOnly Property FullFilename As String Implements IDocumentFile.FileName
+        Get
+            Return m_XDoc.FileName
+        End Get
+    End Property
+
+    ''' <summary>Where the XDoc was trained from a training folder: the conflict and error files beside it.</summary>
+    Private ReadOnly Property TrainingFiles As Galtarix.Transformation.ExtractionTrainingFiles
+        Get
+            If m_TrainingFiles Is Nothing Then m_TrainingFiles = New Galtarix.Transformation.ExtractionTrainingFiles(Function() m_XDoc.FileName, Nothing)
+            Return m_TrainingFiles
+        End Get
+    End Property
+
+    Public Property ExtractionTrainingConflictsFile As String Implements IDocument.ExtractionTrainingConflictsFile
+        Get
+            Return TrainingFiles.ConflictsFile
+        End Get
+        Set(ByVal value As String)
+            TrainingFiles.ConflictsFile = value
+        End Set
+    End Property
+
+    Public Property ExtractionTrainingConflicts As String Implements IDocument.ExtractionTrainingConflicts
+        Get
+            Return TrainingFiles.Conflicts
+        End Get
+        Set(ByVal value As String)
+            TrainingFiles.Conflicts = value
+        End Set
+    End Property
+
+    Public ReadOnly Property ExtractionTrainingConflictInSynch As Boolean Implements IDocument.ExtractionTrainingConflictInSynch
+        Get
+            Return TrainingFiles.ConflictInSynch
+        End Get
+    End Property
+
+    Public ReadOnly Property HasExtractionTrainingConflict As Boolean Implements IDocument.HasExtractionTrainingConflict
+        Get
+            Return TrainingFiles.HasConflict
+        End Get
+    End Property
+
+    Public Sub ReadConflictFile(ByVal forceRead As Boolean) Implements IDocument.ReadConflictFile
+        TrainingFiles.ReadConflictFile(forceRead)
+    End Sub
+
+    Public Sub ReadErrorFile(ByVal forceRead As Boolean) Implements IDocument.ReadErrorFile
+        TrainingFiles.ReadErrorFile(forceRead)
+    End Sub
+
+    Public Sub ClearConflictsAndErrors() Implements IDocument.ClearConflictsAndErrors
+        TrainingFiles.ClearConflictsAndErrors()
+    End Sub
+
+    ''' <summary>An XDoc of the designer's lists is of its own kind.</summary>
+    Public ReadOnly Property DocType As Galtarix.Transformation.Shared.DocumentType Implements IDocument.DocType
+        Get
+            Return Galtarix.Transformation.Shared.DocumentType.XDocument
+        End Get
+    End Property
 
     Public Sub Dispose() Implements IDisposable.Dispose
     End Sub

@@ -200,89 +200,35 @@ namespace Galtarix.Transformation
 
         #region Extraction training conflicts and errors
 
-        private string _conflictsFile;
-        private string _conflicts = string.Empty;
-        private string _errors;
+        private ExtractionTrainingFiles _trainingFiles;
 
-        /// <summary>The conflict file beside the document: "a.xdc" has "a.conflict.xml".</summary>
-        public string ConflictFilename => Path.ChangeExtension(AbsoluteFilename, "conflict.xml");
+        /// <summary>The conflict and error files of extraction training beside the document's file.</summary>
+        private ExtractionTrainingFiles TrainingFiles => _trainingFiles ?? (_trainingFiles = new ExtractionTrainingFiles(() => AbsoluteFilename, NotifyPropertyChanged));
 
-        /// <summary>The training error file beside the document: "a.xdc" has "a.err".</summary>
-        public string ErrorFilename => Path.ChangeExtension(AbsoluteFilename, "err");
-
-        /// <summary>
-        /// Setting it writes the conflict file, or deletes it when no conflict is left.
-        /// </summary>
         public string ExtractionTrainingConflictsFile
         {
-            get { return _conflictsFile ?? string.Empty; }
-            set
-            {
-                _conflictsFile = value ?? string.Empty;
-                if (_conflictsFile.Length == 0)
-                {
-                    File.Delete(ConflictFilename);
-                }
-                else
-                {
-                    File.WriteAllText(ConflictFilename, _conflictsFile);
-                }
-
-                ExtractionTrainingConflictInSynch = false;
-                OnPropertyChanged(() => HasExtractionTrainingConflict);
-            }
+            get { return TrainingFiles.ConflictsFile; }
+            set { TrainingFiles.ConflictsFile = value; }
         }
 
         public string ExtractionTrainingConflicts
         {
-            get { return _conflicts; }
-            set
-            {
-                _conflicts = value ?? string.Empty;
-                ExtractionTrainingConflictInSynch = true;
-                OnPropertyChanged(() => ExtractionTrainingConflicts);
-            }
+            get { return TrainingFiles.Conflicts; }
+            set { TrainingFiles.Conflicts = value; }
         }
 
-        public bool ExtractionTrainingConflictInSynch { get; private set; }
+        public bool ExtractionTrainingConflictInSynch => TrainingFiles.ConflictInSynch;
 
-        public bool HasExtractionTrainingConflict => !string.IsNullOrEmpty(ExtractionTrainingConflictsFile);
+        public bool HasExtractionTrainingConflict => TrainingFiles.HasConflict;
 
         /// <summary>The text of the document's training error file; empty where it has none.</summary>
-        public string ExtractionTrainingErrors => _errors ?? string.Empty;
+        public string ExtractionTrainingErrors => TrainingFiles.Errors;
 
-        public void ReadConflictFile(bool forceRead)
-        {
-            if (_conflictsFile != null && !forceRead)
-            {
-                return;
-            }
+        public void ReadConflictFile(bool forceRead) => TrainingFiles.ReadConflictFile(forceRead);
 
-            var conflictsFile = File.Exists(ConflictFilename) ? File.ReadAllText(ConflictFilename) : string.Empty;
-            if (conflictsFile != _conflictsFile)
-            {
-                _conflictsFile = conflictsFile;
-                ExtractionTrainingConflictInSynch = false;
-                OnPropertyChanged(() => HasExtractionTrainingConflict);
-            }
-        }
+        public void ReadErrorFile(bool forceRead) => TrainingFiles.ReadErrorFile(forceRead);
 
-        public void ReadErrorFile(bool forceRead)
-        {
-            if (_errors == null || forceRead)
-            {
-                _errors = File.Exists(ErrorFilename) ? File.ReadAllText(ErrorFilename) : string.Empty;
-                OnPropertyChanged(() => ExtractionTrainingErrors);
-            }
-        }
-
-        public void ClearConflictsAndErrors()
-        {
-            ExtractionTrainingConflictsFile = string.Empty;
-            ExtractionTrainingConflicts = string.Empty;
-            File.Delete(ErrorFilename);
-            ReadErrorFile(true);
-        }
+        public void ClearConflictsAndErrors() => TrainingFiles.ClearConflictsAndErrors();
 
         #endregion
 

@@ -1,4 +1,3 @@
-using ProjectBuilder2.Common;
 using System;
 using System.Globalization;
 using System.Windows;

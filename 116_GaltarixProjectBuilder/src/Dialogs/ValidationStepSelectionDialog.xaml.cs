@@ -103,7 +103,7 @@ namespace Galtarix.ProjectBuilder.Dialogs
       {
         // Only initialized forms are listed, and each Tag keeps the original index. If form 1 is
         // not initialized, the items carry tags 0 and 2 and are labelled with 1 and 3.
-        CscValidationForm form = (CscValidationForm)cscProject.ClassByName[className].LocalValidationForm[i];
+        CscValidationForm form = (CscValidationForm)cscProject.get_ClassByName(className).LocalValidationForm(i);
         if (form.Initialized)
         {
           ValidationStepComboBox.Items.Add(new ComboBoxItem

@@ -43,6 +43,11 @@ namespace Galtarix.ProjectBuilder.Legacy
             Tools.SetOwner(form, _applicationView);
         }
 
+        public string GetTitle()
+        {
+            return _applicationView.Title;
+        }
+
         public IViewerControl GetViewerControl()
         {
             if (_viewerControl == null)
@@ -284,7 +289,7 @@ namespace Galtarix.ProjectBuilder.Legacy
                 CscXDocNode clsRes = docNode.Representations[cscProject.ClsResultRepTag] as CscXDocNode;
                 if (clsRes != null)
                 {
-                    Core.Tools.CopyClsResult(cscProject, docNode, clsRes);
+                    modMain.CopyClsResult(cscProject, docNode, clsRes);
                 }
 
                 return docNode;

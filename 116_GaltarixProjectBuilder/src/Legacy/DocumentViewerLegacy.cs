@@ -16,7 +16,6 @@ using Galtarix.ProjectBuilder.Core.ViewModels.Documents;
 using Galtarix.ProjectBuilder.Core.ViewModels.Viewer;
 using Galtarix.ProjectBuilder.DockManager;
 using Galtarix.Shared.WPF.Classes;
-using Galtarix.Shared.WPF.Classes.Messaging;
 using Galtarix.Shared.WPF.Services;
 using Galtarix.Transformation.Interfaces;
 
@@ -141,6 +140,8 @@ namespace Galtarix.ProjectBuilder.Legacy
         }
 
         public int CurrentFieldIndex { get; set; }
+
+        public int CurrentTableRowIndex { get; set; }
 
         public bool HighlightKeywords { get; set; }
 
@@ -476,7 +477,8 @@ namespace Galtarix.ProjectBuilder.Legacy
 
             // The mouse position is converted from client to document coordinates before looking
             // up the word.
-            _viewer.Client2Doc(out var x, out var y);
+            int x = e.x, y = e.y;
+            _viewer.Client2Doc(ref x, ref y);
 
             var word = _viewModel.Document.XDocument.GetWordAtPoint(CurrentDisplayPage, x, y);
 
@@ -862,7 +864,7 @@ namespace Galtarix.ProjectBuilder.Legacy
         {
             for (var i = 0; i <= subfield.Keywords.Count - 1; i++)
             {
-                var selectedKeywordIndex = subfield.Keywords[i].WordId;
+                var selectedKeywordIndex = Convert.ToInt32(subfield.Keywords[i].WordId);
 
                 // Keyword word IDs outside the document's word list are ignored, so a stale or
                 // negative ID does not cause an indexing error.

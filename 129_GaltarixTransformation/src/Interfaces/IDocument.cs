@@ -8,7 +8,7 @@ namespace Galtarix.Transformation.Interfaces
     /// A document of a document set: its row in the set, its pages, class, key-value pairs,
     /// place in the folder tree, and its XDocument, loaded when first asked for.
     /// </summary>
-    public interface IDocument : IBatchTreeItem, IDisposable
+    public interface IDocument : IBatchTreeItem, IDisposable, IDocumentFile
     {
         long ID { get; }
 
@@ -70,9 +70,6 @@ namespace Galtarix.Transformation.Interfaces
         /// <summary>The kind of the document's source (image, PDF, text), or XDocument where it has none.</summary>
         Galtarix.Transformation.Shared.DocumentType DocType { get; }
 
-        /// <summary>The document's file with its full path.</summary>
-        string FileName { get; }
-
         /// <summary>The XML of the document's extraction training conflicts (its conflict file); empty where it has none.</summary>
         string ExtractionTrainingConflictsFile { get; set; }
 
@@ -92,5 +89,14 @@ namespace Galtarix.Transformation.Interfaces
 
         /// <summary>Deletes the document's conflict and error files, as before the documents are trained again.</summary>
         void ClearConflictsAndErrors();
+    }
+
+    /// <summary>
+    /// The file of a document with its full path (IDocument's FileName: an interface of its own, as
+    /// Visual Basic tells FileName from IDocument's Filename only by the interface that holds it).
+    /// </summary>
+    public interface IDocumentFile
+    {
+        string FileName { get; }
     }
 }

@@ -43,6 +43,33 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.Viewer
             set { SetValue(() => DocumentSet, value); }
         }
 
+        /// <summary>True while the page is shown in black and white.</summary>
+        public bool IsShowingBlackAndWhite
+        {
+            get { return GetValue(() => IsShowingBlackAndWhite); }
+            set { SetValue(() => IsShowingBlackAndWhite, value); }
+        }
+
+        /// <summary>The highlights on the page shown.</summary>
+        public SelectionItemCollection Selections { get; } = new SelectionItemCollection();
+
+        /// <summary>Tells the page shown (its index) and the document's page count.</summary>
+        public event System.Action<int, int> ViewerPageChanged;
+
+        /// <summary>Tells that the image shown was loaded again.</summary>
+        public event System.Action ViewerImageChanged;
+
+        /// <summary>Shows the page of the document; with loadImage its image is loaded again.</summary>
+        public void SetPage(IPageInfo page, bool loadImage)
+        {
+            Page = page;
+            ViewerPageChanged?.Invoke(page.PageIndex, Document?.Pages.Count ?? 0);
+            if (loadImage)
+            {
+                ViewerImageChanged?.Invoke();
+            }
+        }
+
         /// <summary>The viewer through which the locator dialogs show their results.</summary>
         public IViewerLegacy DocumentViewerLegacy { get; set; }
 

@@ -1,0 +1,96 @@
+using System;
+using System.Windows;
+using System.Windows.Input;
+using Galtarix.ProjectBuilder.Core.Services;
+
+namespace Galtarix.ProjectBuilder
+{
+    /// <summary>
+    /// The designer's main window: the project tree beside the viewer pane, whose host shows the
+    /// document viewer or a locator's own viewer. It is the designer's main view and its dialog
+    /// service.
+    /// </summary>
+    public partial class ApplicationView : Window, IMainView, IProjectBuilderDialogService
+    {
+        private dlgSimpleProgress _progressDialog;
+
+        public ApplicationView()
+        {
+            InitializeComponent();
+        }
+
+        public string FriendlyName => "Main view";
+
+        public string MessageBoxTitle { get; set; }
+
+        public object GetDataContext()
+        {
+            return DataContext;
+        }
+
+        public object GetWindow()
+        {
+            return this;
+        }
+
+        public void SetMouseWaiting(bool waiting)
+        {
+            Mouse.OverrideCursor = waiting ? Cursors.Wait : null;
+        }
+
+        public bool GetMouseWaiting()
+        {
+            return Mouse.OverrideCursor == Cursors.Wait;
+        }
+
+        public void GetPaneScreenRectangle(string paneName, out int x, out int y, out int width, out int height)
+        {
+            var pane = (FrameworkElement)FindName(paneName);
+            var topLeft = pane.PointToScreen(new Point(0, 0));
+            x = (int)topLeft.X;
+            y = (int)topLeft.Y;
+            width = (int)pane.ActualWidth;
+            height = (int)pane.ActualHeight;
+        }
+
+        public MessageBoxResult ShowMessageBox(string text, MessageBoxButton buttons, MessageBoxImage image)
+        {
+            return MessageBox.Show(this, text, MessageBoxTitle, buttons, image);
+        }
+
+        public string ShowInputBox(string text, string defaultValue, string caption)
+        {
+            return Galtarix.Shared.InputDialog.InputBox(text, caption, defaultValue);
+        }
+
+        public void ShowProgressDialog(string title, string message, int maximum, bool canCancel, bool isIndeterminate, int showDelay,
+            int minimumDisplayTime, Window owner = null, string details = "", bool showProgressValue = true,
+            bool allowMinimize = false, bool topMost = false, bool keepOpen = false)
+        {
+            HideProgressDialog();
+            _progressDialog = new dlgSimpleProgress { Title = title, Message = message, Min = 0, Max = Math.Max(maximum, 1), TopMost = topMost };
+            Galtarix.Shared.WPF.Tools.SetOwner(_progressDialog, owner ?? this);
+            _progressDialog.Show();
+        }
+
+        public void UpdateProgressDialog(int value)
+        {
+            if (_progressDialog != null)
+            {
+                _progressDialog.Value = value;
+                System.Windows.Forms.Application.DoEvents();
+            }
+        }
+
+        public bool ProgressDialogIsCanceled()
+        {
+            return _progressDialog != null && _progressDialog.IsCanceled;
+        }
+
+        public void HideProgressDialog()
+        {
+            _progressDialog?.Close();
+            _progressDialog = null;
+        }
+    }
+}
