@@ -2,6 +2,9 @@ using System;
 using System.Windows;
 using System.Windows.Input;
 using Galtarix.ProjectBuilder.Core.Services;
+using Galtarix.ProjectBuilder.Core.ViewModels.Project;
+using Galtarix.Shared.WPF;
+using Galtarix.Shared.WPF.Classes;
 
 namespace Galtarix.ProjectBuilder
 {
@@ -12,6 +15,13 @@ namespace Galtarix.ProjectBuilder
     /// </summary>
     public partial class ApplicationView : Window, IMainView, IProjectBuilderDialogService
     {
+        /// <summary>The tabs of 119's project settings dialog, in its order.</summary>
+        private static readonly string[] ProjectSettingsTabs =
+        {
+            "General", "DocumentSeparation", "Classification", "CleanupProfiles", "CountrySettings", "Localization",
+            "Databases", "Dictionaries", "Formatting", "Validation", "Tables"
+        };
+
         private dlgSimpleProgress _progressDialog;
 
         public ApplicationView()
@@ -91,6 +101,15 @@ namespace Galtarix.ProjectBuilder
         {
             _progressDialog?.Close();
             _progressDialog = null;
+        }
+
+        /// <summary>119's project settings dialog over the open project, on the tab named (the first one where it has no such tab).</summary>
+        public bool ShowProjectSettings(string tab)
+        {
+            var project = ServiceLocator.GetService<IProjectViewModel>().Project.CscProject;
+            var allowUpdateDocuments = false;
+            return new dlgProjectSettings().ShowOptionsDialog(project, new Microsoft.VisualBasic.Collection(), new MetaWindowWPF(this),
+                Array.IndexOf(ProjectSettingsTabs, tab), null, null, ref allowUpdateDocuments) == System.Windows.Forms.DialogResult.OK;
         }
     }
 }

@@ -311,7 +311,7 @@ Partial Public Class ctlFieldDef
     End Sub
 
     ''' <summary>The dialog of a locator type, or Nothing where no assembly holds one.</summary>
-    Friend Shared Function CreateLocatorDialog(ByVal sType As String) As Object
+    Public Shared Function CreateLocatorDialog(ByVal sType As String) As Object
         Dim Candidates As String()() = {
             New String() {"Galtarix.Locator." & sType, "Galtarix.Locator." & sType & ".dlgLoc" & sType},
             New String() {"Galtarix.Locator.Adv" & sType, "Galtarix.Locator.Adv" & sType & ".dlgLoc" & sType},

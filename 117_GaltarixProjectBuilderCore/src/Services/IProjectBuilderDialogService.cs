@@ -16,5 +16,8 @@ namespace Galtarix.ProjectBuilder.Core.Services
         bool ProgressDialogIsCanceled();
 
         void HideProgressDialog();
+
+        /// <summary>Shows the project settings on the tab named ("Databases", "Tables", ...); true where they were saved.</summary>
+        bool ShowProjectSettings(string tab);
     }
 }

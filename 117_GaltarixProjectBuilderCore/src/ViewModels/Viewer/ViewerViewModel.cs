@@ -3,6 +3,7 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.Viewer
     using System.Windows.Input;
     using Galtarix.ProjectBuilder.Core.Services;
     using Galtarix.ProjectBuilder.Core.ViewModels.Base;
+    using Galtarix.ProjectBuilder.Core.ViewModels.Base.Messaging;
     using Galtarix.ProjectBuilder.Core.ViewModels.Documents.Interfaces;
     using Galtarix.Shared.WPF.Interactivity;
     using Galtarix.Transformation.Interfaces;
@@ -24,10 +25,20 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.Viewer
         /// <summary>True while a locator dialog shows its results in the viewer.</summary>
         public bool IsInLocatorMode { get; set; }
 
+        /// <summary>The document shown: the active document; another one is told to the other view models.</summary>
         public IDocument Document
         {
             get { return GetValue(() => Document); }
-            set { SetValue(() => Document, value); }
+            set
+            {
+                if (value == Document)
+                {
+                    return;
+                }
+
+                SetValue(() => Document, value);
+                Messenger.Send(new NewActiveDocumentMessage(value));
+            }
         }
 
         public IPageInfo Page
