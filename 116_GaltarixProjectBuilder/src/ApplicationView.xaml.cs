@@ -103,6 +103,12 @@ namespace Galtarix.ProjectBuilder
             _progressDialog = null;
         }
 
+        /// <summary>The designer's web help on the topic, where the product's settings put it (as 119's dialogs show it).</summary>
+        public void ShowWebHelp(int helpId)
+        {
+            Galtarix.Shared.modHelp.ShowWebHelp(helpId, "ProjectBuilder", Galtarix.Mailroom.Common.modMain.GetWebHelpRegistryPath(modMain.m_IOEM.RegSection), "HelpRootPath", MessageBoxTitle);
+        }
+
         /// <summary>119's project settings dialog over the open project, on the tab named (the first one where it has no such tab).</summary>
         public bool ShowProjectSettings(string tab)
         {

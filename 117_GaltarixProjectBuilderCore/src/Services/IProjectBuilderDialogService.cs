@@ -19,5 +19,8 @@ namespace Galtarix.ProjectBuilder.Core.Services
 
         /// <summary>Shows the project settings on the tab named ("Databases", "Tables", ...); true where they were saved.</summary>
         bool ShowProjectSettings(string tab);
+
+        /// <summary>Shows the designer's web help on the topic.</summary>
+        void ShowWebHelp(int helpId);
     }
 }
