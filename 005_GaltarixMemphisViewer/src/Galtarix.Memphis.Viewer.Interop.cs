@@ -47,7 +47,8 @@ namespace Galtarix.Memphis.Viewer
         ZoomModeNone = MPSCustomZoom,
         MpsZoomBestFit = MPSBestFit,
         MpsZoomFitWidth = MPSFitToWidth,
-        MpsZoomFree = MPSCustomZoom
+        MpsZoomFree = MPSCustomZoom,
+        A2iAVIEWER_ZOOM_WINDOW = MPSBestFit
     }
 
     /// <summary>

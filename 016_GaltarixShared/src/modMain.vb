@@ -122,6 +122,19 @@ Public Module modMain
       End If
    End Sub
 
+   ''' <summary>
+   ''' The temporary copy of a page image that GetTempCopy writes (one a process); its caller deletes it when done.
+   ''' </summary>
+   Public ReadOnly TempFileName As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "GaltarixPage" & Process.GetCurrentProcess().Id.ToString() & ".tif")
+
+   ''' <summary>
+   ''' Writes the page's black and white image (after the color conversion) to TempFileName as TIFF and gives its name.
+   ''' </summary>
+   Public Function GetTempCopy(ByVal page As Galtarix.Cascade.XDoc.ICscCDocPage, ByVal colorConversion As Galtarix.Cascade.XDoc.ICscColorConversion) As String
+      DirectCast(page.GetBitonalImage(colorConversion), Galtarix.Cascade.Image.ICscImage).Save(TempFileName, Galtarix.Cascade.XDoc.CscImageFileFormat.CSC_IMAGE_FILE_FORMAT_TIFF)
+      Return TempFileName
+   End Function
+
    Public Enum Tasks
       tasknext
       taskAbort

@@ -35,7 +35,7 @@ Partial Class dlgLocZone
         Me.CtlTest = New Galtarix.Locator.A2iAZone.ctlTest()
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage()
         Me.tabLocZone = New Infragistics.Win.UltraWinTabControl.UltraTabControl()
-        Me.TestButtons1 = New Galtarix.Locator.A2iAZone.TestButtons()
+        Me.TestButtons1 = New Galtarix.Locator.TestButtons()
         Me.UltraTabPageControl1.SuspendLayout()
         Me.UltraTabPageControl2.SuspendLayout()
         Me.UltraTabPageControl3.SuspendLayout()
@@ -182,7 +182,7 @@ Partial Class dlgLocZone
     Friend WithEvents UltraTabPageControl5 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents tabLocZone As Infragistics.Win.UltraWinTabControl.UltraTabControl
     Friend WithEvents CtlTest As Galtarix.Locator.A2iAZone.ctlTest
-    Friend WithEvents TestButtons1 As Galtarix.Locator.A2iAZone.TestButtons
+    Friend WithEvents TestButtons1 As Galtarix.Locator.TestButtons
     Friend WithEvents UltraTabPageControl4 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents CtlCustomSubfields As Galtarix.Locator.A2iAZone.ctlCustomSubfields
 End Class

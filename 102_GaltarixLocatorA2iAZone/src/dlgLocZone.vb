@@ -304,6 +304,30 @@ Public Class dlgLocZone
     End Function
 
     ''' <summary>
+    ''' Recognizes the document with the project's default page profile when it has no text yet or a page lacks OCR;
+    ''' an error is shown and not passed on.
+    ''' </summary>
+    Public Sub CheckXDocForOCR(ByVal XDoc As Galtarix.Cascade.XDoc.CscXDocument)
+        If XDoc Is Nothing Then Exit Sub
+
+        Dim NeedToRecognize As Boolean = Not Galtarix.Locator.AdvZone.Recognizing.OcrChecker.HasSomeRepresentation(XDoc)
+        For i As Integer = 0 To XDoc.Pages.Count - 1
+            If Not XDoc.Pages.ItemByIndex(i).OCRPerformed Then NeedToRecognize = True
+        Next
+        If Not NeedToRecognize Then Exit Sub
+
+        Dim SavedCursor As Cursor = Cursor
+        Cursor = Cursors.WaitCursor
+        Try
+            Dim Recognizer As New Galtarix.Locator.AdvZone.Recognizing.PageRecognizer(New Galtarix.Locator.AdvZone.Globals.RecognitionProfilesWrapper(m_Project.RecogProfiles))
+            Recognizer.PerformOcrOnDocument(XDoc)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, AppTitle)
+        End Try
+        Cursor = SavedCursor
+    End Sub
+
+    ''' <summary>
     ''' The TAB_ constants are positions in the Tabs collection. They follow the AddRange order in
     ''' InitializeComponent (General, Zones, Subfields, CustomSubfields, Test Results), not the
     ''' UltraTab variable numbers. InternalShowHelp relies on the same positions.

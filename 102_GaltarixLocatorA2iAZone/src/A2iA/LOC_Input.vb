@@ -66,7 +66,7 @@ End Structure
 Friend Structure MarkerLocation
   Private id As String
   Private found As Boolean 'Galtarix output
-  Private box As Galtarix.Locator.Box
+  Private box As Box
 End Structure
 
 ''' <summary>
@@ -186,11 +186,11 @@ Friend Structure Marker
     End Structure
 
     Private Structure Logo_Type
-      Private LogoImage As Galtarix.Locator.Image ' used only in Galtarix
+      Private LogoImage As Image ' used only in Galtarix
     End Structure
   End Structure
 
-  Private seekingZone As Galtarix.Locator.Box
+  Private seekingZone As Box
   Private inverted As Boolean
 End Structure
 

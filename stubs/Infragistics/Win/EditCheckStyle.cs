@@ -7,6 +7,7 @@ namespace Infragistics.Win
         Default,
         CheckBox,
         Button,
-        Check
+        Check,
+        Switch
     }
 }

@@ -13,6 +13,7 @@ namespace Infragistics.Win.Misc
         ExplorerBar,
         StandardAlternate,
         Standard,
-        DoubleBorder
+        DoubleBorder,
+        OfficeXP
     }
 }

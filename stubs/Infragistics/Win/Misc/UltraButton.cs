@@ -23,6 +23,9 @@ namespace Infragistics.Win.Misc
             set { BackColor = value; }
         }
 
+        /// <summary>Whether the focused button draws its focus outline; the plain button always draws it.</summary>
+        public bool ShowOutline { get; set; } = true;
+
         public Appearance Appearance
         {
             get { return appearance; }

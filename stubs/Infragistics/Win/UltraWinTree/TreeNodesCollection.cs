@@ -1,4 +1,5 @@
-// Stand-in for Infragistics.Win.UltraWinTree.TreeNodesCollection: the nodes of a tree, in order.
+// Stand-in for Infragistics.Win.UltraWinTree.TreeNodesCollection: the nodes of a tree, or the child nodes of a node,
+// in order.
 using System.Collections;
 using System.Collections.Generic;
 
@@ -7,11 +8,22 @@ namespace Infragistics.Win.UltraWinTree
     public class TreeNodesCollection : IEnumerable<UltraTreeNode>
     {
         private readonly List<UltraTreeNode> nodes = new List<UltraTreeNode>();
-        private readonly UltraTree tree;
+        private readonly UltraTree ownerTree;
+        private readonly UltraTreeNode parent;
 
         internal TreeNodesCollection(UltraTree tree)
         {
-            this.tree = tree;
+            ownerTree = tree;
+        }
+
+        internal TreeNodesCollection(UltraTreeNode parent)
+        {
+            this.parent = parent;
+        }
+
+        private UltraTree tree
+        {
+            get { return ownerTree ?? parent.Tree; }
         }
 
         public int Count
@@ -27,23 +39,32 @@ namespace Infragistics.Win.UltraWinTree
         /// <summary>Adds a node at the end and gives it.</summary>
         public UltraTreeNode Add()
         {
-            var node = new UltraTreeNode(tree);
+            var node = new UltraTreeNode(ownerTree) { Parent = parent };
             nodes.Add(node);
-            tree.Show();
+            tree?.Show();
             return node;
+        }
+
+        /// <summary>Adds a node made apart at the end.</summary>
+        public void Add(UltraTreeNode node)
+        {
+            node.Parent = parent;
+            if (ownerTree != null) node.Tree = ownerTree;
+            nodes.Add(node);
+            tree?.Show();
         }
 
         public void Clear()
         {
             nodes.Clear();
-            tree.SelectedNodes.Clear();
-            tree.Show();
+            tree?.SelectedNodes.Clear();
+            tree?.Show();
         }
 
         internal void Remove(UltraTreeNode node)
         {
             nodes.Remove(node);
-            tree.Show();
+            tree?.Show();
         }
 
         internal int IndexOf(UltraTreeNode node)

@@ -4,8 +4,10 @@
 // A cell's value is the node's own (UltraTreeNodeCell.Value); a user's edit in an editable cell sets it and
 // raises CellValueChanged, a value set in code only shows. Activating a cell (in code, or by the user moving
 // to it) raises AfterCellActivate; a click on a column header raises BeforeSortChange, and the nodes are
-// never sorted.
+// never sorted. A tree without columns (the standard view) shows the text of each node whose ancestors are
+// expanded, indented by its depth; selecting a node raises AfterSelect.
 using System;
+using System.Collections.Generic;
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -29,6 +31,7 @@ namespace Infragistics.Win.UltraWinTree
         private UltraTreeNodeCell activeCell;
         private bool showing;
         private int updating;
+        private readonly List<UltraTreeNode> shownNodes = new List<UltraTreeNode>();
 
         public UltraTree()
         {
@@ -44,6 +47,10 @@ namespace Infragistics.Win.UltraWinTree
             grid.CurrentCellChanged += Grid_CurrentCellChanged;
             grid.ColumnHeaderMouseClick += Grid_ColumnHeaderMouseClick;
             grid.KeyDown += (sender, e) => OnKeyDown(e);
+            grid.CellDoubleClick += (sender, e) =>
+            {
+                if (ColumnSet == null && e.RowIndex >= 0 && e.RowIndex < shownNodes.Count) shownNodes[e.RowIndex].Expanded = !shownNodes[e.RowIndex].Expanded;
+            };
         }
 
         public event CellValueChangedEventHandler CellValueChanged;
@@ -56,6 +63,15 @@ namespace Infragistics.Win.UltraWinTree
         public event UIElementEventHandler MouseEnterElement;
 
         public event UIElementEventHandler MouseLeaveElement;
+
+        public event AfterNodeSelectEventHandler AfterSelect;
+
+        public DefaultableBoolean DrawsFocusRect { get; set; }
+
+        /// <summary>The separator of the node texts in a node's FullPath.</summary>
+        public string PathSeparator { get; set; } = "\\";
+
+        public ScrollBounds ScrollBounds { get; set; }
 
         public TreeNodesCollection Nodes { get; }
 
@@ -134,6 +150,8 @@ namespace Infragistics.Win.UltraWinTree
             {
                 SelectedNodes.Clear();
                 SelectedNodes.Add(node);
+                if (ColumnSet == null) ShowStandardSelection();
+                AfterSelect?.Invoke(this, new SelectEventArgs(SelectedNodes));
             }
             else if (!selected)
             {
@@ -145,6 +163,11 @@ namespace Infragistics.Win.UltraWinTree
         internal void Show()
         {
             if (updating > 0) return;
+            if (ColumnSet == null)
+            {
+                ShowStandard();
+                return;
+            }
             showing = true;
             try
             {
@@ -153,6 +176,7 @@ namespace Infragistics.Win.UltraWinTree
                 {
                     grid.Rows.Clear();
                     grid.Columns.Clear();
+                    grid.ColumnHeadersVisible = true;
                     shownColumnSet = columnSet;
                     if (columnSet != null)
                     {
@@ -175,6 +199,62 @@ namespace Infragistics.Win.UltraWinTree
             finally
             {
                 showing = false;
+            }
+        }
+
+        /// <summary>Shows the nodes whose ancestors are expanded, one row each, indented by depth.</summary>
+        private void ShowStandard()
+        {
+            showing = true;
+            try
+            {
+                shownNodes.Clear();
+                AddShown(Nodes, 0);
+                if (grid.Columns.Count != 1 || shownColumnSet != null)
+                {
+                    grid.Rows.Clear();
+                    grid.Columns.Clear();
+                    shownColumnSet = null;
+                    grid.Columns.Add(new DataGridViewTextBoxColumn { ReadOnly = true, AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill, SortMode = DataGridViewColumnSortMode.NotSortable });
+                    grid.ColumnHeadersVisible = false;
+                }
+                grid.Rows.Clear();
+                foreach (UltraTreeNode node in shownNodes)
+                {
+                    int depth = 0;
+                    for (UltraTreeNode parent = node.Parent; parent != null; parent = parent.Parent) depth++;
+                    grid.Rows.Add(new string(' ', 4 * depth) + (node.Nodes.Count > 0 ? (node.Expanded ? "- " : "+ ") : "  ") + node.Text);
+                }
+                ShowStandardSelection();
+            }
+            finally
+            {
+                showing = false;
+            }
+        }
+
+        private void AddShown(TreeNodesCollection nodes, int depth)
+        {
+            foreach (UltraTreeNode node in nodes)
+            {
+                shownNodes.Add(node);
+                if (node.Expanded) AddShown(node.Nodes, depth + 1);
+            }
+        }
+
+        private void ShowStandardSelection()
+        {
+            int row = SelectedNodes.Count > 0 ? shownNodes.IndexOf(SelectedNodes[0]) : -1;
+            if (row < 0 || row >= grid.Rows.Count) return;
+            bool wasShowing = showing;
+            showing = true;
+            try
+            {
+                grid.CurrentCell = grid.Rows[row].Cells[0];
+            }
+            finally
+            {
+                showing = wasShowing;
             }
         }
 
@@ -270,6 +350,11 @@ namespace Infragistics.Win.UltraWinTree
         private void Grid_CurrentCellChanged(object sender, EventArgs e)
         {
             DataGridViewCell current = grid.CurrentCell;
+            if (!showing && current != null && ColumnSet == null && current.RowIndex < shownNodes.Count)
+            {
+                Select(shownNodes[current.RowIndex], true);
+                return;
+            }
             if (showing || current == null || current.RowIndex >= Nodes.Count) return;
             UltraTreeNodeCell cell = Nodes[current.RowIndex].Cells[current.ColumnIndex];
             Select(cell.Node, true);
