@@ -275,6 +275,9 @@ namespace Galtarix.Cascade.Engine
             return image;
         }
 
+        /// <summary>The page's black and white image: the stand-in converts no colours and gives the page's image.</summary>
+        public override ICscImage GetBitonalImage(ICscColorConversion settings) => GetImage();
+
         public override bool IsImageLoaded => image != null;
 
         public override void UnloadImage() => image = null;

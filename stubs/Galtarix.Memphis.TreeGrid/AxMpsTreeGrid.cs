@@ -1,7 +1,8 @@
 // Stand-in for AxMpsTreeGrid, the ActiveX wrapper of the native tree grid control, which no file holds: a plain
 // WinForms control, since an AxHost cannot open under Mono. It keeps rows of cells in columns, with a tree given by
 // each row's level (a row's dependents are the rows after it with a higher level), draws them, and raises the
-// control's events on the user's mouse, key, edit and drag actions. Only what callers use.
+// control's events on the user's mouse, key, edit and drag actions. The data tag of no row (index -1) is Nothing. Only
+// what callers use.
 namespace Galtarix.Memphis.TreeGrid
 {
     using System;
@@ -73,7 +74,7 @@ namespace Galtarix.Memphis.TreeGrid
             Selected = new TreeGridItems<bool>(i => rows[i].Selected, (i, v) => SetSelected(i, v));
             ItemData = new TreeGridItems<int>(i => rows[i].Data, (i, v) => rows[i].Data = v);
             ItemDataString = new TreeGridItems<string>(i => rows[i].DataString, (i, v) => rows[i].DataString = v ?? string.Empty);
-            ItemDataTag = new TreeGridItems<object>(i => rows[i].DataTag, (i, v) => rows[i].DataTag = v);
+            ItemDataTag = new TreeGridItems<object>(i => i >= 0 && i < rows.Count ? rows[i].DataTag : null, (i, v) => rows[i].DataTag = v);
             ItemDataFloat = new TreeGridItems<double>(i => rows[i].DataFloat, (i, v) => rows[i].DataFloat = v);
             ItemLevel = new TreeGridItems<short>(i => rows[i].Level, (i, v) => { rows[i].Level = v; Redraw(); });
             ItemExpand = new TreeGridItems<bool>(i => rows[i].Expanded, (i, v) => { rows[i].Expanded = v; Redraw(); });

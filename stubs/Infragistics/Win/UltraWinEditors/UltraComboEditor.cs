@@ -62,6 +62,13 @@ namespace Infragistics.Win.UltraWinEditors
             }
         }
 
+        /// <summary>The position of the chosen entry; a position past the entries chooses none (the editor does not throw).</summary>
+        public new int SelectedIndex
+        {
+            get { return base.SelectedIndex; }
+            set { base.SelectedIndex = value >= -1 && value < base.Items.Count ? value : -1; }
+        }
+
         public new ValueListItem SelectedItem
         {
             get { return base.SelectedItem as ValueListItem; }

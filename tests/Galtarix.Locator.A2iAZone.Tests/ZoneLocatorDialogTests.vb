@@ -1,0 +1,124 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Reflection
+Imports Galtarix.Cascade.A2iAZoneLoc
+Imports Galtarix.Cascade.Project
+Imports Galtarix.Locator
+Imports Galtarix.Locator.A2iAZone
+Imports Galtarix.Memphis.Viewer
+Imports Moq
+
+Public Class ZoneLocatorDialogTests
+
+    ''' <summary>
+    ''' Runs the action and tries the next step on each idle turn of the message loop until it is taken; a step that
+    ''' opens a modal window is still running while the next one acts on that window.
+    ''' </summary>
+    Private Shared Sub Run(action As Action, ParamArray steps As Func(Of Boolean)())
+        Dim nextStep As Integer = 0
+        Dim onIdle As EventHandler = Sub(sender, e)
+                                         Dim current As Integer = nextStep
+                                         If current >= steps.Length Then Return
+                                         nextStep = current + 1
+                                         If Not steps(current)() Then nextStep = current
+                                     End Sub
+        AddHandler Application.Idle, onIdle
+        Try
+            action()
+        Finally
+            RemoveHandler Application.Idle, onIdle
+        End Try
+    End Sub
+
+    Private Shared Function Shown(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+    End Function
+
+    ''' <summary>
+    ''' A project of the engine stand-in with a class "Check" whose reference sample is a 96 dpi page, and the class's
+    ''' locator definition "Zones" with an A2iA zone locator.
+    ''' </summary>
+    Private Shared Function NewProject(ByRef checkClass As CscClass, ByRef zoneLocator As CscA2iAZoneLocator) As CscProject
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "A2iAZone-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(folder, "Samples", "Check"))
+        Dim project = DirectCast(Galtarix.Cascade.Engine.EngineFactory.Create(GetType(CscProjectClass).GUID), CscProject)
+        project.Save(Path.Combine(folder, "Project.fpr"))
+        checkClass = project.AddClass("Check", "")
+        Dim page As String = Path.Combine(folder, "page.png")
+        Using image As New Bitmap(850, 400)
+            image.Save(page, Imaging.ImageFormat.Png)
+        End Using
+        Dim sample As New Galtarix.Cascade.XDoc.CscXDocumentClass()
+        sample.Import(page, "PNG")
+        sample.SaveAs(Path.Combine(folder, "Samples", "Check", "Sample0.xdc"), False)
+
+        zoneLocator = New CscA2iAZoneLocatorClass()
+        zoneLocator.ClassId = checkClass.ClassID
+        Dim definition As New CscLocatorDefClass()
+        definition.Name = "Zones"
+        definition.AssignLocatorMethod(zoneLocator, Type.Missing)
+        checkClass.Locators.Add(definition)
+        Return project
+    End Function
+
+    Private Shared Function StartHost() As Mock(Of IDocumentViewer)
+        modInfo.REG_ROOT = "SOFTWARE\Galtarix\Transformation\4.0"
+        modInfo.REG_SEC_SETTINGS = "Settings"
+        modInfo.pApplicationWindow = New Mock(Of IApplicationWindow)().Object
+        Dim viewer = New Mock(Of IDocumentViewer)()
+        Dim properties = viewer.As(Of IDocumentViewerProperties)()
+        properties.Setup(Function(p) p.GetWindowVisible()).Returns(True)
+        properties.Setup(Function(p) p.GetWindowWidth()).Returns(900)
+        properties.Setup(Function(p) p.GetWindowHeight()).Returns(500)
+        Return viewer
+    End Function
+
+    Private Shared Sub Mouse(target As Control, name As String, x As Integer, y As Integer)
+        GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
+    ''' <summary>The top of a row of the tree grid stand-in in its client area (below its header).</summary>
+    Private Shared Function RowTop(grid As Control, row As Integer) As Integer
+        Dim height = Function(name As String) CInt(grid.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(grid))
+        Return height("HeaderHeight") + row * height("RowHeight")
+    End Function
+
+    <Fact>
+    Public Sub AZoneDrawnOnTheReferenceSample_IsKeptInTheLocatorWithItsSubfield()
+        Dim checkClass As CscClass = Nothing
+        Dim zoneLocator As CscA2iAZoneLocator = Nothing
+        Dim project As CscProject = NewProject(checkClass, zoneLocator)
+        Dim viewer = StartHost()
+        Dim modified As Integer = 0
+
+        Using dialog As New dlgLocZone()
+            AddHandler dialog.Modified, Sub() modified += 1
+            dialog.Start(project, checkClass, New List(Of String)(), checkClass.Locators.ItemByName("Zones"), viewer.Object, Nothing)
+            Dim zoneViewer As frmZoneView = Shown(Of frmZoneView)()
+            Assert.NotNull(zoneViewer)
+            ' The user opens the reference sample from the General tab's sample list.
+            Dim samples = dialog.Controls.Find("TreeSamples", True)(0)
+            Mouse(samples, "OnMouseDoubleClick", 20, RowTop(samples, 0) + 4)
+
+            Run(Sub()
+                    Mouse(zoneViewer.Viewer, "OnMouseDown", 100, 100)
+                    Mouse(zoneViewer.Viewer, "OnMouseMove", 300, 160)
+                    Mouse(zoneViewer.Viewer, "OnMouseUp", 300, 160)
+                End Sub,
+                Function()
+                    Dim settings = Shown(Of dlgZoneSettings)()
+                    If settings Is Nothing Then Return False
+                    settings.Close()
+                    Return True
+                End Function)
+            dialog.SaveChanges()
+            dialog.Close()
+        End Using
+
+        Assert.Equal(1, zoneLocator.Zones.Count)
+        Assert.Equal("Zone0", zoneLocator.Zones(0).Name)
+        Assert.Equal("SF_Zone0", zoneLocator.Subfields(0).Name)
+        Assert.True(modified > 0)
+    End Sub
+
+End Class
