@@ -61,7 +61,8 @@ Public Class frmZoneView
         btnPrevPage = New ToolStripButton(m_ResMgr.GetString("PrevPage")) With {.Enabled = False}
         btnNextPage = New ToolStripButton(m_ResMgr.GetString("NextPage")) With {.Enabled = False}
         lblPage = New ToolStripLabel()
-        m_ToolStrip = New ToolStrip(New ToolStripItem() {btnPrevDoc, btnNextDoc, New ToolStripSeparator(), btnPrevPage, lblPage, btnNextPage}) With {.Name = "ToolStrip"}
+        m_ToolStrip = New ToolStrip() With {.Name = "ToolStrip"}
+        m_ToolStrip.Items.AddRange(New ToolStripItem() {btnPrevDoc, btnNextDoc, New ToolStripSeparator(), btnPrevPage, lblPage, btnNextPage})
         Controls.Add(m_Viewer)
         Controls.Add(m_ToolStrip)
         Text = m_ResMgr.GetString("Caption")

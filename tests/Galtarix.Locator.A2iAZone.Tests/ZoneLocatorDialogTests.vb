@@ -121,4 +121,42 @@ Public Class ZoneLocatorDialogTests
         Assert.True(modified > 0)
     End Sub
 
+    <Fact>
+    Public Sub RenamingAZoneToAnEmptyName_IsRefusedAndTheNameKept()
+        Dim checkClass As CscClass = Nothing
+        Dim zoneLocator As CscA2iAZoneLocator = Nothing
+        Dim project As CscProject = NewProject(checkClass, zoneLocator)
+        Dim amount As New CscA2iAZoneLocZoneClass()
+        amount.Id = zoneLocator.Zones.GetNextId()
+        amount.Name = "Amount"
+        zoneLocator.Zones.Append(amount)
+        Dim viewer = StartHost()
+        Dim refusal As String = Nothing
+
+        Using dialog As New dlgLocZone()
+            dialog.Start(project, checkClass, New List(Of String)(), checkClass.Locators.ItemByName("Zones"), viewer.Object, Nothing)
+            Dim tabs = DirectCast(dialog.Controls.Find("tabLocZone", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl)
+            tabs.SelectedTab = tabs.Tabs(1)
+            Dim zones As Control = dialog.Controls.Find("CtlZones", True)(0)
+            Dim grid = DirectCast(zones.Controls.Find("TreeGrid", True)(0), Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)
+            grid.ListIndex = 0
+            DirectCast(zones.Controls.Find("btnRename", True)(0), Infragistics.Win.Misc.UltraButton).PerformClick()
+            grid.Controls.OfType(Of TextBox)().Single().Text = ""
+
+            Run(Sub() grid.EndEdit(True),
+                Function()
+                    Dim message = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso TypeOf f IsNot dlgLocZone AndAlso TypeOf f IsNot frmZoneView)
+                    If message Is Nothing Then Return False
+                    ' Mono's message box draws its text, which it keeps in a field of its own.
+                    refusal = CStr(message.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(message))
+                    message.Close()
+                    Return True
+                End Function)
+            dialog.Close()
+        End Using
+
+        Assert.Equal("The zone name is empty.", refusal)
+        Assert.Equal("Amount", zoneLocator.Zones(0).Name)
+    End Sub
+
 End Class
