@@ -884,6 +884,13 @@ namespace Galtarix.Cascade.Project
 
         [DispId(71)]
         void set_FieldName([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string pVal);
+
+        /// <summary>The text file that a text database is imported from.</summary>
+        [DispId(73)]
+        string ImportFilename { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(74)]
+        bool FirstLineIsCaption { get; [param: In] set; }
     }
 
     public partial class CscDatabaseClass
@@ -923,6 +930,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void set_FieldName([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string pVal);
+
+        [DispId(73)]
+        public virtual extern string ImportFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(74)]
+        public virtual extern bool FirstLineIsCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscDatabaseResItem
@@ -3211,8 +3224,10 @@ namespace Galtarix.Cascade.Project
         [DispId(6)]
         string RemoveChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
+        /// <summary>The fields of a line, as an array of texts in a VARIANT (an array return does not cross Mono's COM interop).</summary>
         [DispId(7)]
-        string[] SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
     }
 
     public partial class CscRecordFilterClass
@@ -3236,7 +3251,8 @@ namespace Galtarix.Cascade.Project
         public virtual extern string RemoveChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        public virtual extern string[] SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
     }
 
     public partial interface ICscRegExpValidation

@@ -10,6 +10,7 @@ namespace Infragistics.Win.Misc
         RectangularSolid,
         RectangularInset,
         HeaderLine,
-        HeaderDoubleSolid
+        HeaderDoubleSolid,
+        RoundedSoft
     }
 }

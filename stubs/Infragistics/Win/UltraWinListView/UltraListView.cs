@@ -46,35 +46,14 @@ namespace Infragistics.Win.UltraWinListView
             SelectedItems = new UltraListViewSelectedItemsCollection(this);
             ItemSettings = new UltraListViewItemSettings(this);
             MainColumn = new UltraListViewMainColumn(this);
+            ViewSettingsDetails = new UltraListViewDetailsSettings(this);
             Appearance = new Appearance();
         }
 
         public new UltraListViewItemsCollection Items { get; }
 
-        public new UltraListViewSelectedItemsCollection SelectedItems { get; }
-
-        public UltraListViewItemSettings ItemSettings { get; }
-
-        public UltraListViewMainColumn MainColumn { get; }
-
-        /// <summary>List shows the items as a list, Details with their sub-items in columns.</summary>
-        public new UltraListViewStyle View
-        {
-            get { return base.View == System.Windows.Forms.View.Details ? UltraListViewStyle.Details : UltraListViewStyle.List; }
-            set { base.View = value == UltraListViewStyle.Details ? System.Windows.Forms.View.Details : System.Windows.Forms.View.List; }
-        }
-
-        /// <summary>Raised when the selected items change.</summary>
-        public new event ItemSelectionChangedEventHandler ItemSelectionChanged;
-
         /// <summary>Raised when an item is double-clicked.</summary>
         public event ItemDoubleClickEventHandler ItemDoubleClick;
-
-        protected override void OnSelectedIndexChanged(EventArgs e)
-        {
-            base.OnSelectedIndexChanged(e);
-            ItemSelectionChanged?.Invoke(this, new ItemSelectionChangedEventArgs(SelectedItems));
-        }
 
         protected override void OnMouseDoubleClick(MouseEventArgs e)
         {
@@ -84,6 +63,72 @@ namespace Infragistics.Win.UltraWinListView
             {
                 ItemDoubleClick?.Invoke(this, new ItemDoubleClickEventArgs(item));
             }
+        }
+
+        public new UltraListViewSelectedItemsCollection SelectedItems { get; }
+
+        public UltraListViewItemSettings ItemSettings { get; }
+
+        public UltraListViewMainColumn MainColumn { get; }
+
+        /// <summary>How the list looks in the details view.</summary>
+        public UltraListViewDetailsSettings ViewSettingsDetails { get; }
+
+        public DefaultableBoolean GroupHeadersVisible { get; set; }
+
+        public DefaultableBoolean UseFlatMode { get; set; }
+
+        /// <summary>The list's view; the details view shows the main column with its header.</summary>
+        public new UltraListViewStyle View
+        {
+            get
+            {
+                switch (base.View)
+                {
+                    case System.Windows.Forms.View.Details: return UltraListViewStyle.Details;
+                    case System.Windows.Forms.View.SmallIcon: return UltraListViewStyle.Icons;
+                    case System.Windows.Forms.View.Tile: return UltraListViewStyle.Tiles;
+                    case System.Windows.Forms.View.LargeIcon: return UltraListViewStyle.Thumbnails;
+                    default: return UltraListViewStyle.List;
+                }
+            }
+            set
+            {
+                switch (value)
+                {
+                    case UltraListViewStyle.Details: base.View = System.Windows.Forms.View.Details; break;
+                    case UltraListViewStyle.Icons: base.View = System.Windows.Forms.View.SmallIcon; break;
+                    case UltraListViewStyle.Tiles: base.View = System.Windows.Forms.View.Tile; break;
+                    case UltraListViewStyle.Thumbnails: base.View = System.Windows.Forms.View.LargeIcon; break;
+                    default: base.View = System.Windows.Forms.View.List; break;
+                }
+
+                FitColumns();
+            }
+        }
+
+        /// <summary>Where the columns fill the list, the main column takes its width.</summary>
+        internal void FitColumns()
+        {
+            if (ViewSettingsDetails != null && ViewSettingsDetails.AutoFitColumns == AutoFitColumns.ResizeAllColumns && Columns.Count > 0)
+            {
+                Columns[0].Width = ClientSize.Width;
+            }
+        }
+
+        protected override void OnClientSizeChanged(EventArgs e)
+        {
+            base.OnClientSizeChanged(e);
+            FitColumns();
+        }
+
+        /// <summary>Raised when the selected items change.</summary>
+        public new event ItemSelectionChangedEventHandler ItemSelectionChanged;
+
+        protected override void OnSelectedIndexChanged(EventArgs e)
+        {
+            base.OnSelectedIndexChanged(e);
+            ItemSelectionChanged?.Invoke(this, new ItemSelectionChangedEventArgs(SelectedItems));
         }
 
         /// <summary>The focused item, which keyboard moves start from (else the item last activated).</summary>
@@ -182,7 +227,6 @@ namespace Infragistics.Win.UltraWinListView
         }
 
         /// <summary>Settings of the details and list views; check boxes show in either.</summary>
-        public UltraListViewViewSettings ViewSettingsDetails => viewSettings;
 
         public UltraListViewViewSettings ViewSettingsList => viewSettings;
 
