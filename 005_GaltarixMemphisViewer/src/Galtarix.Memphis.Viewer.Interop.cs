@@ -48,7 +48,8 @@ namespace Galtarix.Memphis.Viewer
         MpsZoomBestFit = MPSBestFit,
         MpsZoomFitWidth = MPSFitToWidth,
         MpsZoomFree = MPSCustomZoom,
-        BestFit = MPSBestFit
+        BestFit = MPSBestFit,
+        A2iAVIEWER_ZOOM_WINDOW = MPSBestFit
     }
 
     /// <summary>
