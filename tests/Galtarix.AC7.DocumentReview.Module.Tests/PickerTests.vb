@@ -1,0 +1,121 @@
+Imports Galtarix.AC7.DocumentReview.Module
+Imports Galtarix.Capture.BatchData
+Imports Galtarix.Capture.BatchDef
+Imports Microsoft.Win32
+
+''' <summary>
+''' A capture host installed in a folder of its own (its registry key in the test run's own registry) whose batch class
+''' Mail has the folder classes Customer and Supplier and the form types Letter and Invoice Form.
+''' </summary>
+Public Class MailInstallation
+    Implements IDisposable
+
+    Public ReadOnly ServerPath As String = Path.Combine(Path.GetTempPath(), "galtarix-ac7-review-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(ServerPath, "BatchClasses"))
+        Directory.CreateDirectory(Path.Combine(ServerPath, "Local"))
+        Directory.CreateDirectory(Path.Combine(ServerPath, "Config"))
+        File.WriteAllText(Path.Combine(ServerPath, "Config", "ACConfig.xml"), "<ACConfig/>")
+        Using key = Registry.LocalMachine.CreateSubKey(Galtarix.SDK.CaptureInfo.CaptureInfo.RegistryKey)
+            key.SetValue("ServerPath", ServerPath)
+            key.SetValue("LocalPath", Path.Combine(ServerPath, "Local"))
+            key.SetValue("CurrentVersion", "10.2")
+            key.SetValue("AppTitle", "Galtarix Capture 10.2")
+        End Using
+        File.WriteAllText(Path.Combine(ServerPath, "BatchClasses", "Mail.xml"),
+            "<AscentCaptureSetup><BatchClasses><BatchClass Name='Mail'><BatchModules><BatchModule ModuleID='LCI.DocumentReview'/>" &
+            "</BatchModules></BatchClass></BatchClasses><DocumentClasses><DocumentClass Name='Correspondence'><IndexFieldDefinitions/>" &
+            "<FormTypes><FormType Name='Letter' FixedPageCount='0' SamplePageCount='1'/><FormType Name='Invoice Form' FixedPageCount='0' SamplePageCount='1'/>" &
+            "</FormTypes></DocumentClass></DocumentClasses><FolderClasses><FolderClass Name='Customer'><IndexFieldDefinitions/></FolderClass>" &
+            "<FolderClass Name='Supplier'><IndexFieldDefinitions/></FolderClass></FolderClasses></AscentCaptureSetup>")
+        Galtarix.Capture.SDK.CaptureHost.CreateBatch("Mail", "Monday", "Letter")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(ServerPath, True)
+    End Sub
+
+End Class
+
+Public Class PickerTests
+    Implements IClassFixture(Of MailInstallation)
+
+    Private Shared _setup As ACSetup
+
+    ''' <summary>The setup of the host's open batch, as 085 reads it for the batch (the host is read once a process).</summary>
+    Private Shared Function BatchSetup() As ACSetup
+        If _setup Is Nothing Then
+            Dim manager As New ACBatchManager("LCI.DocumentReview", "Tests", "1.0")
+            manager.LoginToRuntimeSession(False, "", "")
+            Assert.True(manager.BatchOpenNext())
+            _setup = New ACSetup(CType(manager.ActiveBatch, Global.ACDB.Batch))
+        End If
+        Return _setup
+    End Function
+
+    Private Shared Function Tree(dialog As Form) As TreeView
+        Return DialogDriver.Find(Of TreeView)(dialog, If(TypeOf dialog Is dlgSelectFolderClass, "trvFolderClasses", "trvFormTypes"))
+    End Function
+
+    ''' <summary>
+    ''' The picker lists the batch's folder classes with the given one selected, or the first where none is given, and
+    ''' gives the selected one on OK. (Mono destroys the dialog's window when it closes, and its tree then gives the node
+    ''' selected before it was shown, so the tests keep the one the picker makes.)
+    ''' </summary>
+    <Fact>
+    Public Sub PickingAFolderClass_ListsTheBatchsClassesAndGivesTheGivenOneOrTheFirst()
+        Dim canceled As Boolean = True
+        Dim listed As String() = Nothing
+
+        Dim given As String = DialogDriver.WhenShown(
+            Function() New dlgSelectFolderClass().SelectFolderClass(BatchSetup(), canceled, Nothing, "Supplier"),
+            Sub(dialog)
+                listed = Tree(dialog).Nodes.Cast(Of TreeNode)().Select(Function(node) node.Text).ToArray()
+                dialog.DialogResult = DialogResult.OK
+            End Sub)
+        Dim first As String = DialogDriver.WhenShown(
+            Function() New dlgSelectFolderClass().SelectFolderClass(BatchSetup(), canceled, Nothing),
+            Sub(dialog) dialog.DialogResult = DialogResult.OK)
+
+        Assert.Equal({"Customer", "Supplier"}, listed)
+        Assert.Equal("Supplier", given)
+        Assert.Equal("Customer", first)
+        Assert.False(canceled)
+    End Sub
+
+    <Fact>
+    Public Sub CancellingTheFolderClassPicker_GivesNoClass()
+        Dim canceled As Boolean = False
+
+        Dim picked As String = DialogDriver.WhenShown(
+            Function() New dlgSelectFolderClass().SelectFolderClass(BatchSetup(), canceled, Nothing),
+            Sub(dialog) dialog.DialogResult = DialogResult.Cancel)
+
+        Assert.True(canceled)
+        Assert.Equal("", picked)
+    End Sub
+
+    ''' <summary>The form types of all document classes follow the "none" entry; the first is offered where none is given.</summary>
+    <Fact>
+    Public Sub PickingAFormType_ListsThemAfterNoneAndGivesTheGivenOneOrTheFirst()
+        Dim canceled As Boolean = True
+        Dim listed As String() = Nothing
+
+        Dim first As String = DialogDriver.WhenShown(
+            Function() New dlgSelectFormType().SelectFormType(BatchSetup(), canceled, Nothing),
+            Sub(dialog)
+                listed = Tree(dialog).Nodes.Cast(Of TreeNode)().Select(Function(node) node.Text).ToArray()
+                dialog.DialogResult = DialogResult.OK
+            End Sub)
+        Dim given As String = DialogDriver.WhenShown(
+            Function() New dlgSelectFormType().SelectFormType(BatchSetup(), canceled, Nothing, "Invoice Form"),
+            Sub(dialog) dialog.DialogResult = DialogResult.OK)
+
+        Assert.Equal({"<None>", "Letter", "Invoice Form"}, listed)
+        Assert.Equal("Letter", first)
+        Assert.Equal("Invoice Form", given)
+        Assert.False(canceled)
+    End Sub
+
+End Class
