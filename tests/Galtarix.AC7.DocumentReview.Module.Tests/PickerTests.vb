@@ -1,51 +1,32 @@
 Imports Galtarix.AC7.DocumentReview.Module
 Imports Galtarix.Capture.BatchData
 Imports Galtarix.Capture.BatchDef
-Imports Microsoft.Win32
 
 ''' <summary>
-''' A capture host installed in a folder of its own (its registry key in the test run's own registry) whose batch class
-''' Mail has the folder classes Customer and Supplier and the form types Letter and Invoice Form.
+''' Over the capture host's installation of the tests, a batch of the batch class Mail, which has the folder classes
+''' Customer and Supplier and the form types Letter and Invoice Form, opened for document review.
 ''' </summary>
-Public Class MailInstallation
-    Implements IDisposable
-
-    Public ReadOnly ServerPath As String = Path.Combine(Path.GetTempPath(), "galtarix-ac7-review-" & Guid.NewGuid().ToString("N"))
-
-    Public Sub New()
-        Directory.CreateDirectory(Path.Combine(ServerPath, "BatchClasses"))
-        Directory.CreateDirectory(Path.Combine(ServerPath, "Local"))
-        Directory.CreateDirectory(Path.Combine(ServerPath, "Config"))
-        File.WriteAllText(Path.Combine(ServerPath, "Config", "ACConfig.xml"), "<ACConfig/>")
-        Using key = Registry.LocalMachine.CreateSubKey(Galtarix.SDK.CaptureInfo.CaptureInfo.RegistryKey)
-            key.SetValue("ServerPath", ServerPath)
-            key.SetValue("LocalPath", Path.Combine(ServerPath, "Local"))
-            key.SetValue("CurrentVersion", "10.2")
-            key.SetValue("AppTitle", "Galtarix Capture 10.2")
-        End Using
-        File.WriteAllText(Path.Combine(ServerPath, "BatchClasses", "Mail.xml"),
-            "<AscentCaptureSetup><BatchClasses><BatchClass Name='Mail'><BatchModules><BatchModule ModuleID='LCI.DocumentReview'/>" &
-            "</BatchModules></BatchClass></BatchClasses><DocumentClasses><DocumentClass Name='Correspondence'><IndexFieldDefinitions/>" &
-            "<FormTypes><FormType Name='Letter' FixedPageCount='0' SamplePageCount='1'/><FormType Name='Invoice Form' FixedPageCount='0' SamplePageCount='1'/>" &
-            "</FormTypes></DocumentClass></DocumentClasses><FolderClasses><FolderClass Name='Customer'><IndexFieldDefinitions/></FolderClass>" &
-            "<FolderClass Name='Supplier'><IndexFieldDefinitions/></FolderClass></FolderClasses></AscentCaptureSetup>")
-        Galtarix.Capture.SDK.CaptureHost.CreateBatch("Mail", "Monday", "Letter")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(ServerPath, True)
-    End Sub
-
-End Class
-
+<Collection("Capture host")>
 Public Class PickerTests
-    Implements IClassFixture(Of MailInstallation)
 
     Private Shared _setup As ACSetup
 
-    ''' <summary>The setup of the host's open batch, as 085 reads it for the batch (the host is read once a process).</summary>
-    Private Shared Function BatchSetup() As ACSetup
+    Private ReadOnly _host As CaptureInstallation
+
+    Public Sub New(host As CaptureInstallation)
+        _host = host
+    End Sub
+
+    ''' <summary>The setup of the open batch, as 085 reads it for the batch (the host is read once a process).</summary>
+    Private Function BatchSetup() As ACSetup
         If _setup Is Nothing Then
+            File.WriteAllText(Path.Combine(_host.ServerPath, "BatchClasses", "Mail.xml"),
+                "<AscentCaptureSetup><BatchClasses><BatchClass Name='Mail'><BatchModules><BatchModule ModuleID='LCI.DocumentReview'/>" &
+                "</BatchModules></BatchClass></BatchClasses><DocumentClasses><DocumentClass Name='Correspondence'><IndexFieldDefinitions/>" &
+                "<FormTypes><FormType Name='Letter' FixedPageCount='0' SamplePageCount='1'/><FormType Name='Invoice Form' FixedPageCount='0' SamplePageCount='1'/>" &
+                "</FormTypes></DocumentClass></DocumentClasses><FolderClasses><FolderClass Name='Customer'><IndexFieldDefinitions/></FolderClass>" &
+                "<FolderClass Name='Supplier'><IndexFieldDefinitions/></FolderClass></FolderClasses></AscentCaptureSetup>")
+            Galtarix.Capture.SDK.CaptureHost.CreateBatch("Mail", "Monday", "Letter")
             Dim manager As New ACBatchManager("LCI.DocumentReview", "Tests", "1.0")
             manager.LoginToRuntimeSession(False, "", "")
             Assert.True(manager.BatchOpenNext())
