@@ -4215,4 +4215,22 @@ namespace Galtarix.Cascade.XDoc
         [DispId(42), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void SetDocumentReviewForceValid([In] bool ForceValid);
     }
+
+    public partial interface ICscXFolder
+    {
+        [DispId(43)]
+        int GetInvalidDocumentCount();
+
+        [DispId(44)]
+        int GetInvalidFolderCount([In] int InstanceIndex);
+    }
+
+    public partial class CscXFolderClass
+    {
+        [DispId(43), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetInvalidDocumentCount();
+
+        [DispId(44), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetInvalidFolderCount([In] int InstanceIndex);
+    }
 }

@@ -4615,6 +4615,8 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
         public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
+        public virtual int GetInvalidDocumentCount() { var args = new object[] {  }; var result = Call<int>("GetInvalidDocumentCount", args); return result; }
+        public virtual int GetInvalidFolderCount(int InstanceIndex) { var args = new object[] { InstanceIndex }; var result = Call<int>("GetInvalidFolderCount", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>

@@ -410,6 +410,11 @@ namespace Galtarix.Cascade.Engine
 
         public override int GetNotVerifiedDocumentCount() => AllDocuments().Count(d => !d.Verified);
 
+        public override int GetInvalidDocumentCount() => AllDocuments().Count(d => !d.XDocument.Valid);
+
+        /// <summary>The folders (this one and its sub-folders) that are not valid; one validation instance here.</summary>
+        public override int GetInvalidFolderCount(int InstanceIndex) => AllFolders().Count(f => !f.Valid);
+
         public override void MoveDocumentIntoFolder(CscXDocInfo XDocInfo, int Index)
         {
             var info = As<CscXDocInfoClass>(XDocInfo);

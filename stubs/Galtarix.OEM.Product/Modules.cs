@@ -99,4 +99,18 @@ namespace Galtarix.OEM.Product
         {
         }
     }
+
+    public class Validation : ProductModule, IOEM_Validation
+    {
+        public Validation() : base("Validation", "Validation", "GTX_VAL")
+        {
+        }
+    }
+
+    public class Correction : ProductModule, IOEM_Correction
+    {
+        public Correction() : base("Correction", "Correction", "GTX_COR")
+        {
+        }
+    }
 }

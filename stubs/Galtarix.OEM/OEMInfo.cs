@@ -53,6 +53,18 @@ namespace Galtarix.OEM
             return CreateProductObject<IOEM_DocumentReview>(oemFolder);
         }
 
+        /// <summary>The validation module passes True for its rich client.</summary>
+        public IOEM_Validation InitValidationResources(string oemFolder, bool richClient)
+        {
+            return CreateProductObject<IOEM_Validation>(oemFolder);
+        }
+
+        /// <summary>The correction module passes True for its rich client.</summary>
+        public IOEM_Correction InitCorrectionResources(string oemFolder, bool richClient)
+        {
+            return CreateProductObject<IOEM_Correction>(oemFolder);
+        }
+
         /// <summary>
         /// Throws when the folder holds no product assembly or the assembly no class for the
         /// program; the programs show or log the message and stop.

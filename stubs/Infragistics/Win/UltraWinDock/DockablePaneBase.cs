@@ -8,6 +8,9 @@ namespace Infragistics.Win.UltraWinDock
     {
         public string Text { get; set; } = string.Empty;
 
+        /// <summary>The name under which the dock manager finds the pane (PaneFromKey).</summary>
+        public string Key { get; set; } = string.Empty;
+
         public DockablePaneSettings Settings { get; } = new DockablePaneSettings();
 
         public Size Size { get; set; }

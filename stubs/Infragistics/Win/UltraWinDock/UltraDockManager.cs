@@ -28,6 +28,12 @@ namespace Infragistics.Win.UltraWinDock
             return DockAreas.SelectMany(area => area.Panes).OfType<DockableControlPane>().FirstOrDefault(pane => pane.Control == control);
         }
 
+        /// <summary>The pane of a key in any dock area, or null.</summary>
+        public DockablePaneBase PaneFromKey(string key)
+        {
+            return DockAreas.SelectMany(area => area.Panes).FirstOrDefault(pane => pane.Key == key);
+        }
+
         public DockablePaneSettings DefaultPaneSettings { get; } = new DockablePaneSettings();
 
         public bool ShowDisabledButtons { get; set; }

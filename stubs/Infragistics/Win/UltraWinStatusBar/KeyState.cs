@@ -4,6 +4,8 @@ namespace Infragistics.Win.UltraWinStatusBar
 {
     public enum KeyState
     {
-        Insert
+        Insert,
+        NumLock,
+        CapsLock
     }
 }

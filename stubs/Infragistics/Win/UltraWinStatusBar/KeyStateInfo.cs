@@ -36,7 +36,7 @@ namespace Infragistics.Win.UltraWinStatusBar
                 bool on;
                 try
                 {
-                    on = Control.IsKeyLocked(Keys.Insert);
+                    on = Control.IsKeyLocked(Key == KeyState.NumLock ? Keys.NumLock : Key == KeyState.CapsLock ? Keys.CapsLock : Keys.Insert);
                 }
                 catch (NotSupportedException)
                 {
