@@ -33,6 +33,7 @@ namespace Galtarix.Memphis.Viewer
         // Further names that callers use.
         MPS_ZOOM_FIT_VIEW = MPSBestFit,
         MPS_ZOOM_FIXED = MPSCustomZoom,
+        mpsZoomNone = MPSCustomZoom,
         ZOOM_MODE_ZOOM_TO_FIT = MPSBestFit,
         MpsDocFitToWindow = MPSBestFit,
         MpsZoomCurrent = MPSCustomZoom,
@@ -40,7 +41,13 @@ namespace Galtarix.Memphis.Viewer
         MpsWidth = MPSFitToWidth,
         mpsZoomWidth = MPSFitToWidth,
         MpsFullHeight = MPSFitToHeight,
-        mpsZoomHeight = MPSFitToHeight
+        mpsZoomHeight = MPSFitToHeight,
+        mpsZoomModeFitPage = MPSBestFit,
+        linActualSize = MPSBestFit,
+        ZoomModeNone = MPSCustomZoom,
+        MpsZoomBestFit = MPSBestFit,
+        MpsZoomFitWidth = MPSFitToWidth,
+        MpsZoomFree = MPSCustomZoom
     }
 
     /// <summary>

@@ -567,6 +567,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(9)]
         int TimeSpan { get; }
+
+        [DispId(10)]
+        ICscXFolderFieldStatistics XFolderFieldStatistics { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscUsrStatisticClass
@@ -579,6 +582,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(9)]
         public virtual extern int TimeSpan { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(10)]
+        public virtual extern ICscXFolderFieldStatistics XFolderFieldStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscUsrStatistics
@@ -1044,7 +1050,7 @@ namespace Galtarix.Cascade.XDoc
         int Index { get; }
 
         [DispId(65)]
-        CscXDocKeywordState KeywordState { get; }
+        CscXDocKeywordState KeywordState { get; [param: In] set; }
 
         [DispId(66)]
         CscXDocKeywords Keywords { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1146,7 +1152,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern int Index { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(65)]
-        public virtual extern CscXDocKeywordState KeywordState { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscXDocKeywordState KeywordState { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(66)]
         public virtual extern CscXDocKeywords Keywords { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1363,6 +1369,24 @@ namespace Galtarix.Cascade.XDoc
     {
         [DispId(1)]
         public virtual extern object InfoText { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial interface ICscXDocFieldStateLogs
+    {
+        [DispId(1)]
+        int Count { get; }
+
+        [DispId(0)]
+        CscXDocFieldStateLog this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscXDocFieldStateLogsClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscXDocFieldStateLog this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscXDocFieldTrackedProperties
@@ -3118,7 +3142,7 @@ namespace Galtarix.Cascade.XDoc
         int Index { get; }
 
         [DispId(4)]
-        object IsCell { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        bool IsCell { get; }
 
         [DispId(5)]
         int Left { get; [param: In] set; }
@@ -3127,7 +3151,7 @@ namespace Galtarix.Cascade.XDoc
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(7)]
-        object OwnerType { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscValidationItemOwnerType OwnerType { get; }
 
         [DispId(8)]
         int PageIndex { get; [param: In] set; }
@@ -3959,6 +3983,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(0)]
         ICscXFolderFieldStatistic this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(2)]
+        void SetUserChanged([In, MarshalAs(UnmanagedType.BStr)] string FieldName, [In] bool newVal);
     }
 
     public partial interface ICscXFolderFields
@@ -3975,7 +4002,7 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(3)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        ICscXFolderField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+        CscXFolderField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(0)]
         CscXFolderField this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -4187,6 +4214,17 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(45)]
         void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(46)]
+        bool Verified { get; }
+
+        [DispId(47)]
+        string ErrorDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        // The text line of a page that a vertical position falls on (the language-pack training picks header lines so).
+        [DispId(48)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocTextLine GetTextLineAtPos([In] int PageIndex, [In] int Top);
     }
 
     public partial class CscXDocumentClass
@@ -4196,6 +4234,16 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(45), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(46)]
+        public virtual extern bool Verified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(47)]
+        public virtual extern string ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(48), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocTextLine GetTextLineAtPos([In] int PageIndex, [In] int Top);
     }
 
     public partial interface ICscXFolder
@@ -4205,6 +4253,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(42)]
         void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(43)]
+        string ErrorDescription { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial class CscXFolderClass
@@ -4214,6 +4265,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(42), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void SetDocumentReviewForceValid([In] bool ForceValid);
+
+        [DispId(43)]
+        public virtual extern string ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscXFolder

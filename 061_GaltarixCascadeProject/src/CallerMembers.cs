@@ -134,6 +134,27 @@ namespace Galtarix.Cascade.Project
         [DispId(40)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
+
+        [DispId(12)]
+        void set_ColumnIsSearchField([In] int Index, [In] bool pVal);
+
+        [DispId(13)]
+        bool ColumnIsFilterField([In] int Index);
+
+        [DispId(13)]
+        void set_ColumnIsFilterField([In] int Index, [In] bool pVal);
+
+        [DispId(14)]
+        string OriginalDatabaseName { get; }
+
+        [DispId(15)]
+        string ConnectionName { get; }
+
+        [DispId(16)]
+        void Clear();
+
+        [DispId(17)]
+        void GeneratePool();
     }
 
     public partial class CscAssociativeSearchDatabaseClass
@@ -178,6 +199,27 @@ namespace Galtarix.Cascade.Project
         [DispId(40), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object SearchText([In, MarshalAs(UnmanagedType.BStr)] string Text, [In] int MaxResults);
+
+        [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void set_ColumnIsSearchField([In] int Index, [In] bool pVal);
+
+        [DispId(13), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ColumnIsFilterField([In] int Index);
+
+        [DispId(13), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void set_ColumnIsFilterField([In] int Index, [In] bool pVal);
+
+        [DispId(14)]
+        public virtual extern string OriginalDatabaseName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(15)]
+        public virtual extern string ConnectionName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(16), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Clear();
+
+        [DispId(17), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void GeneratePool();
     }
 
     public partial interface ICscClass
@@ -595,6 +637,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(6)]
         void Remove([In, MarshalAs(UnmanagedType.BStr)] string FieldName);
+
+        [DispId(7)]
+        bool ItemNameExists([In, MarshalAs(UnmanagedType.BStr)] string FieldName);
+
+        [DispId(8)]
+        void Rename([In, MarshalAs(UnmanagedType.BStr)] string OldName, [In, MarshalAs(UnmanagedType.BStr)] string NewName);
     }
 
     public partial class CscCollectionClass
@@ -618,6 +666,12 @@ namespace Galtarix.Cascade.Project
 
         [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void Remove([In, MarshalAs(UnmanagedType.BStr)] string FieldName);
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ItemNameExists([In, MarshalAs(UnmanagedType.BStr)] string FieldName);
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Rename([In, MarshalAs(UnmanagedType.BStr)] string OldName, [In, MarshalAs(UnmanagedType.BStr)] string NewName);
     }
 
     public partial interface ICscConnection
@@ -810,7 +864,7 @@ namespace Galtarix.Cascade.Project
         CscDatabaseType DatabaseType { get; [param: In] set; }
 
         [DispId(68)]
-        int FieldCount { get; }
+        int FieldCount { get; [param: In] set; }
 
         [DispId(69)]
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -820,13 +874,16 @@ namespace Galtarix.Cascade.Project
 
         /// <summary>The version of the search engine that the database was built for.</summary>
         [DispId(71)]
-        CscCareVersion CareVersion { get; }
+        CscCareVersion CareVersion { get; [param: In] set; }
 
         [DispId(71)]
         string FieldName([In] int Index);
 
         [DispId(72)]
         CscAssociativeSearchDatabase AssociativeSearch { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(71)]
+        void set_FieldName([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string pVal);
     }
 
     public partial class CscDatabaseClass
@@ -847,7 +904,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscDatabaseType DatabaseType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(68)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(69)]
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -856,13 +913,16 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscSQLDataTable SQLTable { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(71)]
-        public virtual extern CscCareVersion CareVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscCareVersion CareVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern string FieldName([In] int Index);
 
         [DispId(72)]
         public virtual extern CscAssociativeSearchDatabase AssociativeSearch { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void set_FieldName([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string pVal);
     }
 
     public partial interface ICscDatabaseResItem
@@ -1049,10 +1109,10 @@ namespace Galtarix.Cascade.Project
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1000)]
-        string DelimiterChars { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string DelimiterChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1001)]
-        bool HaveReplaceValues { get; }
+        bool HaveReplaceValues { get; [param: In] set; }
 
         [DispId(1002)]
         string TextFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -1064,10 +1124,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1000)]
-        public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1001)]
-        public virtual extern bool HaveReplaceValues { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool HaveReplaceValues { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1002)]
         public virtual extern string TextFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
@@ -1151,7 +1211,7 @@ namespace Galtarix.Cascade.Project
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(4)]
-        CscStructureMethod StructureMethod { [return: MarshalAs(UnmanagedType.Interface)] get; [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+        string StructureMethod { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial interface ICscDocStructureRules
@@ -1201,17 +1261,23 @@ namespace Galtarix.Cascade.Project
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1006)]
-        bool ShowInTrainingDialog { get; }
+        bool ShowInTrainingDialog { get; [param: In] set; }
 
         [DispId(1007)]
         string TableModelName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1008)]
-        bool UseForStatistics { get; }
+        bool UseForStatistics { get; [param: In] set; }
 
         [DispId(1009)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1012)]
+        bool ForceCapital { get; [param: In] set; }
+
+        [DispId(1013)]
+        CscVerificationMode VerificationMode { get; [param: In] set; }
 
         [DispId(1100)]
         CscLocalizations DisplayNameLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1244,17 +1310,23 @@ namespace Galtarix.Cascade.Project
         public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1006)]
-        public virtual extern bool ShowInTrainingDialog { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool ShowInTrainingDialog { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1007)]
         public virtual extern string TableModelName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1008)]
-        public virtual extern bool UseForStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool UseForStatistics { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object get_ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(1012)]
+        public virtual extern bool ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1013)]
+        public virtual extern CscVerificationMode VerificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1100)]
         public virtual extern CscLocalizations DisplayNameLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -1469,7 +1541,7 @@ namespace Galtarix.Cascade.Project
         string FieldFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
-        object ForceCapital { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        bool ForceCapital { get; [param: In] set; }
 
         [DispId(8)]
         string GroupName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -1511,7 +1583,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string FieldFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
-        public virtual extern object ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern bool ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(8)]
         public virtual extern string GroupName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -1570,7 +1642,7 @@ namespace Galtarix.Cascade.Project
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(4)]
-        CscStructureMethod StructureMethod { [return: MarshalAs(UnmanagedType.Interface)] get; }
+        string StructureMethod { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscFolderStructureRules
@@ -1699,7 +1771,7 @@ namespace Galtarix.Cascade.Project
         CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(6)]
-        object Labels { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscVerificationLabels Labels { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(7)]
         void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
@@ -1737,7 +1809,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(6)]
-        public virtual extern object Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscVerificationLabels Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXFolder XFolder, [In, MarshalAs(UnmanagedType.Interface)] CscXFolderField XFolderField);
@@ -2037,7 +2109,7 @@ namespace Galtarix.Cascade.Project
         string Notes { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(27)]
-        object Quality { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int Quality { get; }
     }
 
     public partial class CscLanguagePackageClass
@@ -2065,7 +2137,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string Notes { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(27)]
-        public virtual extern object Quality { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int Quality { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscLanguagePackages
@@ -2174,6 +2246,10 @@ namespace Galtarix.Cascade.Project
         [DispId(1010)]
         CscLocatorRegions LocatorRegions { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
+        /// <summary>Whether locating with the definition keeps, per sub-field, the log of how its result was reached.</summary>
+        [DispId(1011)]
+        bool StateLogging { get; [param: In] set; }
+
         /// <summary>The locator whose results this locator evaluates; empty where it works on the document.</summary>
         [DispId(1012)]
         string SourceLocator { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -2214,6 +2290,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1010)]
         public virtual extern CscLocatorRegions LocatorRegions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1011)]
+        public virtual extern bool StateLogging { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1012)]
         public virtual extern string SourceLocator { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -2290,12 +2369,18 @@ namespace Galtarix.Cascade.Project
     {
         [DispId(3)]
         int Count { get; }
+
+        [DispId(0)]
+        CscLocatorFieldInfo this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscLocatorFieldInfosClass
     {
         [DispId(3)]
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscLocatorFieldInfo this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial interface ICscLocatorRegion
@@ -2602,6 +2687,9 @@ namespace Galtarix.Cascade.Project
         [DispId(1103)]
         bool HasWritePassword { get; }
 
+        [DispId(1104)]
+        bool HasReadPassword { get; }
+
         [DispId(1101)]
         bool WritePasswordEntered { get; }
 
@@ -2609,10 +2697,10 @@ namespace Galtarix.Cascade.Project
         bool ReadOnly { get; [param: In] set; }
 
         [DispId(357)]
-        bool ADSEnabled { get; }
+        bool ADSEnabled { get; [param: In] set; }
 
         [DispId(358)]
-        bool ActivateDocumentSeparation { get; }
+        bool ActivateDocumentSeparation { get; [param: In] set; }
 
         [DispId(359)]
         object ActiveConfigurationSet { [return: MarshalAs(UnmanagedType.Struct)] get; }
@@ -2627,7 +2715,7 @@ namespace Galtarix.Cascade.Project
         CscClassificationOnlineLearning ClassificationOnlineLearning { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(363)]
-        object ClsResultRepTag { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string ClsResultRepTag { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(364)]
         ICscColorConversion ColorConversion { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2636,7 +2724,7 @@ namespace Galtarix.Cascade.Project
         CscConnections Connections { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(366)]
-        CscContentClassificationType ContentClassificationType { get; }
+        CscContentClassificationType ContentClassificationType { get; [param: In] set; }
 
         [DispId(367)]
         CscContentTrainingType ContentTrainingType { get; }
@@ -2651,10 +2739,10 @@ namespace Galtarix.Cascade.Project
         CscDatabases Databases { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(371)]
-        string DefaultAmountFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string DefaultAmountFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1371)]
-        string DefaultDateFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string DefaultDateFormatter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(372)]
         CscDictionaries Dictionaries { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2663,16 +2751,16 @@ namespace Galtarix.Cascade.Project
         object DocSetPathClassificationTraining { [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(374)]
-        bool DocumentReviewAllowForce { get; }
+        bool DocumentReviewAllowForce { get; [param: In] set; }
 
         [DispId(375)]
-        bool DocumentReviewAutomaticNavigation { get; }
+        bool DocumentReviewAutomaticNavigation { get; [param: In] set; }
 
         [DispId(376)]
-        CscAutoNavMode DocumentReviewAutomaticNavigationMode { get; }
+        CscAutoNavMode DocumentReviewAutomaticNavigationMode { get; [param: In] set; }
 
         [DispId(377)]
-        bool DocumentReviewShowConfidence { get; }
+        bool DocumentReviewShowConfidence { get; [param: In] set; }
 
         [DispId(378)]
         CscFieldFormatters FieldFormatters { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2696,40 +2784,40 @@ namespace Galtarix.Cascade.Project
         CscLanguagePackages LanguagePackages { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(385)]
-        CscLayoutClassificatonType LayoutClassificationType { get; }
+        CscLayoutClassificatonType LayoutClassificationType { get; [param: In] set; }
 
         [DispId(386)]
         CscLoadOptions LoadOptions { get; [param: In] set; }
 
         [DispId(387)]
-        bool OLAutomaticTrainingEnabled { get; }
+        bool OLAutomaticTrainingEnabled { get; [param: In] set; }
 
         [DispId(388)]
-        bool OLCustomReasonEnabled { get; }
+        bool OLCustomReasonEnabled { get; [param: In] set; }
 
         [DispId(389)]
-        bool OLEnabled { get; }
+        bool OLEnabled { get; [param: In] set; }
 
         [DispId(390)]
-        int OLGeneration { get; }
+        int OLGeneration { get; [param: In] set; }
 
         [DispId(391)]
-        bool OLGenericEnabled { get; }
+        bool OLGenericEnabled { get; [param: In] set; }
 
         [DispId(392)]
-        string OLGroup { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string OLGroup { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(393)]
-        int OLMaxDocCount { get; }
+        int OLMaxDocCount { get; [param: In] set; }
 
         [DispId(394)]
-        string OLPath { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string OLPath { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(395)]
         CscOLProblemComments OLProblemComments { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(396)]
-        bool OLSpecificEnabled { get; }
+        bool OLSpecificEnabled { get; [param: In] set; }
 
         [DispId(397)]
         IMpsRecogProfiles RecogProfiles { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2762,13 +2850,13 @@ namespace Galtarix.Cascade.Project
         string UATPath { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(407)]
-        bool UseClsResultAsGroupValueForReporting { get; }
+        bool UseClsResultAsGroupValueForReporting { get; [param: In] set; }
 
         [DispId(408)]
-        bool UseGroupValueForReporting { get; }
+        bool UseGroupValueForReporting { get; [param: In] set; }
 
         [DispId(409)]
-        bool UseIntegratedTDS { get; }
+        bool UseIntegratedTDS { get; [param: In] set; }
 
         [DispId(410)]
         CscValidationMethods ValidationMethods { [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2778,16 +2866,16 @@ namespace Galtarix.Cascade.Project
         CscClass get_ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
 
         [DispId(412)]
-        int DefaultClassId { get; }
+        int DefaultClassId { get; [param: In] set; }
 
         [DispId(413)]
-        bool RotationOnDisk { get; }
+        bool RotationOnDisk { get; [param: In] set; }
 
         [DispId(414)]
         int LanguagesCount { get; }
 
         [DispId(415)]
-        bool FolderingEnabled { get; }
+        bool FolderingEnabled { get; [param: In] set; }
 
         [DispId(416)]
         bool ValidateAfterBatchRestructuring { get; [param: In] set; }
@@ -2796,19 +2884,25 @@ namespace Galtarix.Cascade.Project
         CscXDocRadanHelper XDocRadanHelper { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(418)]
-        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(419)]
         bool WebBasedDocumentReviewEnabled { get; }
 
         [DispId(420)]
-        bool WebBasedCorrectionEnabled { get; }
+        bool WebBasedCorrectionEnabled { get; [param: In] set; }
 
         [DispId(421)]
-        bool WebBasedValidationEnabled { get; }
+        bool WebBasedValidationEnabled { get; [param: In] set; }
 
         [DispId(422)]
-        bool WebBasedVerificationEnabled { get; }
+        bool WebBasedVerificationEnabled { get; [param: In] set; }
+
+        [DispId(1104)]
+        CscScriptExecutionMode ScriptExecutionMode { get; }
+
+        [DispId(1105)]
+        bool AllowScriptDebugging { get; [param: In] set; }
 
         [DispId(400)]
         string ActiveLanguage { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -2828,6 +2922,9 @@ namespace Galtarix.Cascade.Project
         [DispId(1103)]
         public virtual extern bool HasWritePassword { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
+        [DispId(1104)]
+        public virtual extern bool HasReadPassword { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
         [DispId(1101)]
         public virtual extern bool WritePasswordEntered { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
@@ -2835,10 +2932,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool ReadOnly { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(357)]
-        public virtual extern bool ADSEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool ADSEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(358)]
-        public virtual extern bool ActivateDocumentSeparation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool ActivateDocumentSeparation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(359)]
         public virtual extern object ActiveConfigurationSet { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
@@ -2853,7 +2950,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscClassificationOnlineLearning ClassificationOnlineLearning { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(363)]
-        public virtual extern object ClsResultRepTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string ClsResultRepTag { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(364)]
         public virtual extern ICscColorConversion ColorConversion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2862,7 +2959,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscConnections Connections { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(366)]
-        public virtual extern CscContentClassificationType ContentClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscContentClassificationType ContentClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(367)]
         public virtual extern CscContentTrainingType ContentTrainingType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -2877,10 +2974,10 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscDatabases Databases { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(371)]
-        public virtual extern string DefaultAmountFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string DefaultAmountFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(1371)]
-        public virtual extern string DefaultDateFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string DefaultDateFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(372)]
         public virtual extern CscDictionaries Dictionaries { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2889,16 +2986,16 @@ namespace Galtarix.Cascade.Project
         public virtual extern object DocSetPathClassificationTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(374)]
-        public virtual extern bool DocumentReviewAllowForce { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool DocumentReviewAllowForce { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(375)]
-        public virtual extern bool DocumentReviewAutomaticNavigation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool DocumentReviewAutomaticNavigation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(376)]
-        public virtual extern CscAutoNavMode DocumentReviewAutomaticNavigationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscAutoNavMode DocumentReviewAutomaticNavigationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(377)]
-        public virtual extern bool DocumentReviewShowConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool DocumentReviewShowConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(378)]
         public virtual extern CscFieldFormatters FieldFormatters { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2922,40 +3019,40 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscLanguagePackages LanguagePackages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(385)]
-        public virtual extern CscLayoutClassificatonType LayoutClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscLayoutClassificatonType LayoutClassificationType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(386)]
         public virtual extern CscLoadOptions LoadOptions { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(387)]
-        public virtual extern bool OLAutomaticTrainingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool OLAutomaticTrainingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(388)]
-        public virtual extern bool OLCustomReasonEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool OLCustomReasonEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(389)]
-        public virtual extern bool OLEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool OLEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(390)]
-        public virtual extern int OLGeneration { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int OLGeneration { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(391)]
-        public virtual extern bool OLGenericEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool OLGenericEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(392)]
-        public virtual extern string OLGroup { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string OLGroup { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(393)]
-        public virtual extern int OLMaxDocCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int OLMaxDocCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(394)]
-        public virtual extern string OLPath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string OLPath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(395)]
         public virtual extern CscOLProblemComments OLProblemComments { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(396)]
-        public virtual extern bool OLSpecificEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool OLSpecificEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(397)]
         public virtual extern IMpsRecogProfiles RecogProfiles { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -2988,13 +3085,13 @@ namespace Galtarix.Cascade.Project
         public virtual extern string UATPath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(407)]
-        public virtual extern bool UseClsResultAsGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool UseClsResultAsGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(408)]
-        public virtual extern bool UseGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool UseGroupValueForReporting { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(409)]
-        public virtual extern bool UseIntegratedTDS { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool UseIntegratedTDS { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(410)]
         public virtual extern CscValidationMethods ValidationMethods { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -3004,16 +3101,16 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscClass get_ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
 
         [DispId(412)]
-        public virtual extern int DefaultClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int DefaultClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(413)]
-        public virtual extern bool RotationOnDisk { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool RotationOnDisk { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(414)]
         public virtual extern int LanguagesCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(415)]
-        public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool FolderingEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(416)]
         public virtual extern bool ValidateAfterBatchRestructuring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -3022,19 +3119,25 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscXDocRadanHelper XDocRadanHelper { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(418)]
-        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(419)]
         public virtual extern bool WebBasedDocumentReviewEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(420)]
-        public virtual extern bool WebBasedCorrectionEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool WebBasedCorrectionEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(421)]
-        public virtual extern bool WebBasedValidationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool WebBasedValidationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(422)]
-        public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1104)]
+        public virtual extern CscScriptExecutionMode ScriptExecutionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1105)]
+        public virtual extern bool AllowScriptDebugging { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(400)]
         public virtual extern string ActiveLanguage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
@@ -3474,6 +3577,13 @@ namespace Galtarix.Cascade.Project
 
         [DispId(5)]
         public virtual extern decimal NumberOfDocuments { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        // A standard folder rule is also a folder structure rule (FolderStructureRules holds it as one).
+        [DispId(1001)]
+        public virtual extern CscLocalizations DescriptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1002)]
+        public virtual extern string StructureMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscStandardValidation
@@ -4803,7 +4913,7 @@ namespace Galtarix.Cascade.Project
     public partial interface ICscValidationMethod
     {
         [DispId(1000)]
-        int FieldCount { get; }
+        int FieldCount { get; [param: In] set; }
 
         [DispId(1001)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4825,7 +4935,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscDateValidationClass
     {
         [DispId(1000)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4847,7 +4957,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscInvoiceValidationClass
     {
         [DispId(1000)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4869,7 +4979,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscMultiFieldScriptValidationClass
     {
         [DispId(1000)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4891,7 +5001,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscRegExpValidationClass
     {
         [DispId(1000)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -4913,7 +5023,7 @@ namespace Galtarix.Cascade.Project
     public partial class CscValidationMethodClass
     {
         [DispId(1000)]
-        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -5384,7 +5494,7 @@ namespace Galtarix.Cascade.Project
         string FieldName { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
-        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string FontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(4)]
         int Height { get; }
@@ -5414,7 +5524,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string FieldName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
-        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(4)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -5455,6 +5565,26 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscVerificationField ItemByIndex([In] int Index);
     }
 
+    public partial interface ICscVerificationLabels
+    {
+        [DispId(1)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscVerificationLabel ItemByIndex([In] int Index);
+    }
+
+    public partial class CscVerificationLabelsClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscVerificationLabel ItemByIndex([In] int Index);
+    }
+
     public partial interface ICscVerificationForm
     {
         [DispId(1)]
@@ -5469,7 +5599,7 @@ namespace Galtarix.Cascade.Project
         CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(4)]
-        object Labels { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscVerificationLabels Labels { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(5)]
         void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
@@ -5487,7 +5617,7 @@ namespace Galtarix.Cascade.Project
         void ScriptFireFieldGotFocus([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
 
         [DispId(10)]
-        object SeparatorStyle { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        CscFolderFieldsValidationSeparatorStyle SeparatorStyle { get; }
     }
 
     public partial class CscVerificationFormClass
@@ -5504,7 +5634,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern CscVerificationLabel GetLabel([In, MarshalAs(UnmanagedType.BStr)] string Name);
 
         [DispId(4)]
-        public virtual extern object Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscVerificationLabels Labels { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void ScriptFireAfterFieldChanged([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
@@ -5522,7 +5652,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern void ScriptFireFieldGotFocus([In, MarshalAs(UnmanagedType.Interface)] CscXDocument XDocument, [In, MarshalAs(UnmanagedType.Interface)] CscXDocField XDocField);
 
         [DispId(10)]
-        public virtual extern object SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern CscFolderFieldsValidationSeparatorStyle SeparatorStyle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     public partial interface ICscVerificationLabel
@@ -5531,7 +5661,7 @@ namespace Galtarix.Cascade.Project
         int Anchoring { get; }
 
         [DispId(2)]
-        object FontDesc { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        string FontDesc { [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
         int Height { get; }
@@ -5558,7 +5688,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern int Anchoring { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(2)]
-        public virtual extern object FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern string FontDesc { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)]
         public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }

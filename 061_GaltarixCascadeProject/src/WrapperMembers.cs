@@ -413,6 +413,24 @@ namespace Galtarix.Cascade.Project
         public virtual extern event _ICscProjectLicensingEvents_BackToPrimaryServerEventHandler BackToPrimaryServer;
     }
 
+    public partial class CscDatabaseClass
+    {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern event _ICscDatabaseEvents_OnCopyImportFileEventHandler OnCopyImportFile;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern event _ICscDatabaseEvents_OnImportDatabaseEventHandler OnImportDatabase;
+    }
+
+    public partial class CscDictionaryClass
+    {
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern event _ICscDictionaryEvents_OnCopyImportFileEventHandler OnCopyImportFile;
+
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern event _ICscDictionaryEvents_OnImportDictionaryEventHandler OnImportDictionary;
+    }
+
     public partial class CscMultiFieldScriptValidationClass
     {
         [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
@@ -821,7 +839,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string DisplayName { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(2)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)] 
-        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(3)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(3)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(4)] 
         public virtual extern CscExtractionFieldType RequiredFieldType { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(4)] get; }
@@ -1058,7 +1076,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern string DisplayName { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(2)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 
         [DispId(3)] 
-        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(3)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(3)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(4)] 
         public virtual extern CscExtractionFieldType RequiredFieldType { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(4)] get; }

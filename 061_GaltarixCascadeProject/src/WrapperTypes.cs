@@ -1005,7 +1005,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [ComImport, Guid("04B4BDAA-A916-39A1-A55C-A901FE73E5D4"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public partial class CscStandardFolderRuleClass : ICscStandardFolderRule, CscStandardFolderRule
+    public partial class CscStandardFolderRuleClass : ICscStandardFolderRule, CscStandardFolderRule, ICscFolderStructureRule
     {
     }
 
@@ -1411,6 +1411,21 @@ namespace Galtarix.Cascade.Project
 
     [ComImport, Guid("02FF1401-74D4-3ACC-955E-6449A56C4256"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
     public partial class CscVerificationLabelClass : ICscVerificationLabel, CscVerificationLabel
+    {
+    }
+
+    [ComImport, Guid("5C0E2A61-8F3B-4D57-9A1E-2B7C64D0E913"), CoClass(typeof(CscVerificationLabelsClass))]
+    public partial interface CscVerificationLabels : ICscVerificationLabels
+    {
+    }
+
+    [ComImport, Guid("8A41D6F2-3C95-4E0B-B7D8-61F29E0C4A75"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface ICscVerificationLabels
+    {
+    }
+
+    [ComImport, Guid("E2B7935C-06D4-4F81-A3C6-9D5E18B27F40"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscVerificationLabelsClass : ICscVerificationLabels, CscVerificationLabels
     {
     }
 
@@ -2093,7 +2108,15 @@ namespace Galtarix.Cascade.Project
     [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("ABE606EA-DD3B-38C9-91C6-C0EFBAFB842C")]
     public partial interface _ICscDatabaseEvents_Event
     {
+        event _ICscDatabaseEvents_OnCopyImportFileEventHandler OnCopyImportFile;
+        event _ICscDatabaseEvents_OnImportDatabaseEventHandler OnImportDatabase;
     }
+
+    [ComVisible(false)]
+    public delegate void _ICscDatabaseEvents_OnCopyImportFileEventHandler(string strFullPath);
+
+    [ComVisible(false)]
+    public delegate void _ICscDatabaseEvents_OnImportDatabaseEventHandler(int LineIndex, ref bool Cancel);
 
     [ComImport, Guid("52C640C4-53D8-3235-9B1F-CF0FCCAB2E51"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable)]
     public partial interface _ICscDictionaryEvents
@@ -2105,6 +2128,8 @@ namespace Galtarix.Cascade.Project
     [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden), Guid("3049A669-4509-3779-B163-3047D1559550")]
     public partial interface _ICscDictionaryEvents_Event
     {
+        event _ICscDictionaryEvents_OnCopyImportFileEventHandler OnCopyImportFile;
+        event _ICscDictionaryEvents_OnImportDictionaryEventHandler OnImportDictionary;
     }
 
     [ComVisible(false)]

@@ -7,7 +7,7 @@ Public Class clsFieldArray
     Inherits CollectionBase
 
     Private WithEvents HostForm As ctlFieldGroup
-    Private m_Fields As Galtarix.Cascade.Collection.CscCollection
+    Private m_Fields As Galtarix.Cascade.Project.CscCollection
     Private m_Enabled As Boolean = True
     Private m_InitialTop As Integer
     Private m_Height As Integer
@@ -371,7 +371,7 @@ Public Class clsFieldArray
     ''' The flags must be stored before CreateFieldControls, since CreateFieldControl reads
     ''' m_OnlyTrainableFields, m_ShowExtractionFields and m_ShowXDocFields for each new control.
     ''' </summary>
-    Public Sub DisplayFields(ByVal oFields As Galtarix.Cascade.Collection.CscCollection, ByVal oClass As Galtarix.Cascade.Project.CscClass, ByVal bOnlyTrainableFields As Boolean, ByVal bShowExtractionFields As Boolean, ByVal bShowXDocFields As Boolean, ByVal oParent As Windows.Forms.Form)
+    Public Sub DisplayFields(ByVal oFields As Galtarix.Cascade.Project.CscCollection, ByVal oClass As Galtarix.Cascade.Project.CscClass, ByVal bOnlyTrainableFields As Boolean, ByVal bShowExtractionFields As Boolean, ByVal bShowXDocFields As Boolean, ByVal oParent As Windows.Forms.Form)
         m_ShowExtractionFields = bShowExtractionFields
         m_ShowXDocFields = bShowXDocFields
         m_OnlyTrainableFields = bOnlyTrainableFields
@@ -385,8 +385,8 @@ Public Class clsFieldArray
 
         Dim objField As ctlField
         '-- For each xdoc field in the xdoc
-        For nXDocFieldIdx = 0 To oXDocFields.z.Count - 1
-            oXDocField = oXDocFields.z.Values(nXDocFieldIdx)
+        For nXDocFieldIdx = 0 To oXDocFields.XDocFields.Count - 1
+            oXDocField = oXDocFields.XDocFields.Values(nXDocFieldIdx)
 
             '-- Look for the field with the same name in the field array control
             '   and populate it.
@@ -406,7 +406,7 @@ Public Class clsFieldArray
         '   This caused the confidence colors not to show. Now, we test
         '   for that condition and show the confidence colors, if enabled.
 
-        If (oXDocFields.z.Count = 0 And m_ShowConfidence = True) Then
+        If (oXDocFields.XDocFields.Count = 0 And m_ShowConfidence = True) Then
             Dim nIdx As Integer
             For nIdx = 0 To List.Count - 1
                 objField = CType(List(nIdx), ctlField)
@@ -522,7 +522,7 @@ Public Class clsFieldArray
         Next nIdx
     End Sub
 
-    Private Sub CreateFieldControls(ByVal oFields As Galtarix.Cascade.Collection.CscCollection, ByVal oClass As Galtarix.Cascade.Project.CscClass, ByVal oParent As Form)
+    Private Sub CreateFieldControls(ByVal oFields As Galtarix.Cascade.Project.CscCollection, ByVal oClass As Galtarix.Cascade.Project.CscClass, ByVal oParent As Form)
         Dim oField As Field
         Dim nIdx As Integer
         m_Fields = oFields

@@ -3,7 +3,7 @@ Imports Infragistics.Win
 Imports Galtarix.Memphis.TreeGrid
 Imports Galtarix.Cascade
 Imports Galtarix.Cascade.Project
-Imports Galtarix.ProjectBuilder.RelationalDatabase
+Imports Galtarix.Database
 Imports Galtarix.Shared
 Imports Galtarix.Shared.WPF.Dialogs
 Imports Galtarix.Shared.WPF.Services
@@ -329,7 +329,7 @@ ByVal e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_ItemDblClickEvent) Hand
 
         sItemData = MpsFormatterList.ItemDataString(MpsFormatterList.ListIndex)
         ff = m_Project.FieldFormatters.ItemByName(sItemData)
-        Dim metaWindow As IMetaWindow = New MetaWindowWinForms(ParentForm)
+        Dim metaWindow As Galtarix.Shared.WPF.Services.IMetaWindow = New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(ParentForm)
         ' Dispatch is by type name. Any other type opens no dialog, lRes stays False and no change
         ' is reported.
         Select Case ff.TypeName

@@ -6,6 +6,8 @@ namespace Infragistics.Win
     {
         Default,
         None,
-        Vertical
+        Vertical,
+        Horizontal,
+        VerticalBump
     }
 }

@@ -10,6 +10,7 @@ namespace Infragistics.Win
         Office2003,
         Office2007,
         Borderless,
-        WindowsVista
+        WindowsVista,
+        BoldFont
     }
 }

@@ -95,6 +95,15 @@ namespace Infragistics.Win
             items.AddRange(sorted);
         }
 
+        /// <summary>Inserts an entry at a place.</summary>
+        public ValueListItem Insert(int index, object dataValue, string displayText)
+        {
+            var item = new ValueListItem(dataValue, displayText) { Owner = ValueList };
+            items.Insert(index, item);
+            ValueList.OnItemChanged();
+            return item;
+        }
+
         /// <summary>The position of an entry in the list, -1 for none.</summary>
         public int IndexOf(ValueListItem item)
         {

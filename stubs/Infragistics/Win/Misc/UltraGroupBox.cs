@@ -12,6 +12,11 @@ namespace Infragistics.Win.Misc
 
         public bool SupportThemes { get; set; }
 
+        /// <summary>The colours the frame is drawn with; kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
+        /// <summary>Kept as set; every border style draws as the GroupBox's frame.</summary>
+        public GroupBoxBorderStyle BorderStyle { get; set; }
+
         public Color BackColorInternal
         {
             get { return BackColor; }
@@ -27,9 +32,8 @@ namespace Infragistics.Win.Misc
         }
 
         /// <summary>Kept as set.</summary>
-        public Appearance Appearance { get; set; } = new Appearance();
+        public Appearance HeaderAppearance { get; set; } = new Appearance();
 
-        /// <summary>Kept as set.</summary>
         public Appearance ContentAreaAppearance { get; set; } = new Appearance();
     }
 }

@@ -9,6 +9,16 @@ namespace Infragistics.Win.UltraWinEditors
 {
     public class UltraCheckEditor : CheckBox, ISupportInitialize
     {
+        /// <summary>Raised before the check state changes by a click; a cancel keeps it.</summary>
+        public event CancelEventHandler BeforeCheckStateChanged;
+
+        protected override void OnClick(System.EventArgs e)
+        {
+            var before = new CancelEventArgs();
+            BeforeCheckStateChanged?.Invoke(this, before);
+            if (!before.Cancel) base.OnClick(e);
+        }
+
         public UltraCheckEditor()
         {
             SetStyle(ControlStyles.SupportsTransparentBackColor, true);
@@ -29,6 +39,12 @@ namespace Infragistics.Win.UltraWinEditors
             get { return BackColor; }
             set { BackColor = value; }
         }
+
+        /// <summary>Kept as set; the check box draws as the platform's.</summary>
+        public DefaultableBoolean UseFlatMode { get; set; }
+
+        /// <summary>Kept as set; the check box draws as the platform's.</summary>
+        public DefaultableBoolean UseOsThemes { get; set; }
 
         void ISupportInitialize.BeginInit()
         {

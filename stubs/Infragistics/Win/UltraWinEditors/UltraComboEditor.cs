@@ -43,6 +43,25 @@ namespace Infragistics.Win.UltraWinEditors
             get { return ValueList.ValueListItems; }
         }
 
+        /// <summary>The data value of the chosen entry; setting it chooses the entry of that value.</summary>
+        public object Value
+        {
+            get { return SelectedItem == null ? null : SelectedItem.DataValue; }
+            set
+            {
+                foreach (ValueListItem item in Items)
+                {
+                    if (Equals(item.DataValue, value))
+                    {
+                        SelectedItem = item;
+                        return;
+                    }
+                }
+
+                SelectedIndex = -1;
+            }
+        }
+
         public new ValueListItem SelectedItem
         {
             get { return base.SelectedItem as ValueListItem; }
@@ -100,9 +119,25 @@ namespace Infragistics.Win.UltraWinEditors
             ValueList.ValueListItems.Clear();
         }
 
+        /// <summary>A read-only editor keeps its choice: the user cannot open or change it.</summary>
+        public bool ReadOnly
+        {
+            get { return !Enabled; }
+            set { Enabled = !value; }
+        }
+
         public event EventHandler ValueChanged;
 
         public event EventHandler SelectionChanged;
+
+        /// <summary>Raised when the drop-down list has closed.</summary>
+        public event EventHandler AfterCloseUp;
+
+        protected override void OnDropDownClosed(EventArgs e)
+        {
+            base.OnDropDownClosed(e);
+            AfterCloseUp?.Invoke(this, EventArgs.Empty);
+        }
 
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
@@ -165,24 +200,19 @@ namespace Infragistics.Win.UltraWinEditors
         void ISupportInitialize.EndInit()
         {
         }
+        /// <summary>The editor of the combo: whether its list is dropped down.</summary>
+        public ComboEditorState Editor => new ComboEditorState(this);
 
-        /// <summary>The data value of the chosen entry; set, it chooses the first entry of that data value (none when there is none).</summary>
-        public object Value
+        public class ComboEditorState
         {
-            get { return SelectedItem?.DataValue; }
-            set
-            {
-                foreach (ValueListItem item in ValueList.ValueListItems)
-                {
-                    if (Equals(item.DataValue, value))
-                    {
-                        SelectedItem = item;
-                        return;
-                    }
-                }
+            private readonly ComboBox combo;
 
-                SelectedIndex = -1;
+            internal ComboEditorState(ComboBox combo)
+            {
+                this.combo = combo;
             }
+
+            public bool IsDroppedDown => combo.DroppedDown;
         }
 
         /// <summary>Kept as set: whether the editor may be left without a value.</summary>

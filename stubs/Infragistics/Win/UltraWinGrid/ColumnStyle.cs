@@ -12,6 +12,8 @@ namespace Infragistics.Win.UltraWinGrid
         Date,
         DateTime,
         DropDown,
-        DropDownValidate
+        DropDownValidate,
+        Button,
+        CheckBox
     }
 }

@@ -10,6 +10,7 @@
 // CellChange as the edited text changes, CellDataError for text the column's type does not take (the
 // cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
 // ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows.
+// Deleting a row raises BeforeRowsDeleted (a cancel keeps it) and AfterRowsDeleted.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -20,7 +21,7 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinGrid
 {
-    public class UltraGrid : Control, ISupportInitialize
+    public class UltraGrid : UltraGridBase, ISupportInitialize
     {
         private readonly GridView view;
         private readonly HashSet<Control> hookedEditors = new HashSet<Control>();
@@ -103,7 +104,25 @@ namespace Infragistics.Win.UltraWinGrid
 
         public event CancelableCellEventHandler BeforeCellListDropDown;
 
-        public UltraGridLayout DisplayLayout { get; }
+        /// <summary>Raised when an entry of a cell's drop-down list is chosen.</summary>
+        public event CellEventHandler CellListSelect;
+
+        public event BeforeRowsDeletedEventHandler BeforeRowsDeleted;
+
+        public event EventHandler AfterRowsDeleted;
+
+        public override UltraGridLayout DisplayLayout { get; }
+
+        /// <summary>Whether a row meets the filters of its band.</summary>
+        internal bool PassesFilters(UltraGridRow row)
+        {
+            return DisplayLayout.Bands.Count == 0 || DisplayLayout.Bands[0].ColumnFilters.Pass(row);
+        }
+
+        internal bool MultiSelectRows
+        {
+            set { view.MultiSelect = value; }
+        }
 
         public RowsCollection Rows { get; }
 
@@ -116,7 +135,24 @@ namespace Infragistics.Win.UltraWinGrid
             set { SetActive(value, value != null && value == activeRow ? ActiveCell : null); }
         }
 
-        public UltraGridCell ActiveCell { get; private set; }
+        /// <summary>The active cell; setting it activates the cell (and its row), null leaves the row without a cell.</summary>
+        public UltraGridCell ActiveCell
+        {
+            get { return activeCell; }
+            set
+            {
+                if (value == null)
+                {
+                    SetActive(activeRow, null);
+                }
+                else
+                {
+                    ActivateCell(value);
+                }
+            }
+        }
+
+        private UltraGridCell activeCell;
 
         public UpdateMode UpdateMode { get; set; }
 
@@ -165,6 +201,11 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        public bool PerformAction(UltraGridAction action)
+        {
+            return PerformAction(action, false, false);
+        }
+
         public bool PerformAction(UltraGridAction action, bool shiftKeyDown, bool ctlKeyDown)
         {
             if (action == UltraGridAction.ExitEditMode)
@@ -193,6 +234,13 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Removes the row's item from the bound list.</summary>
         internal bool DeleteRow(UltraGridRow row)
         {
+            var before = new BeforeRowsDeletedEventArgs(new[] { row }, true);
+            BeforeRowsDeleted?.Invoke(this, before);
+            if (before.Cancel)
+            {
+                return false;
+            }
+
             var rowView = row.ListObject as System.Data.DataRowView;
             if (rowView != null)
             {
@@ -204,6 +252,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             RefreshRows();
+            AfterRowsDeleted?.Invoke(this, EventArgs.Empty);
             return true;
         }
 
@@ -221,7 +270,7 @@ namespace Infragistics.Win.UltraWinGrid
                 {
                     Rows.Sync(new object[0]);
                     activeRow = null;
-                    ActiveCell = null;
+                    activeCell = null;
                     laidOutSource = null;
                 }
 
@@ -321,7 +370,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (ActiveRow != null && ActiveRow.Index < 0)
                 {
                     activeRow = null;
-                    ActiveCell = null;
+                    activeCell = null;
                 }
             }
             finally
@@ -404,7 +453,7 @@ namespace Infragistics.Win.UltraWinGrid
                     return;
                 }
 
-                foreach (UltraGridRow row in Rows)
+                foreach (UltraGridRow row in Rows.Where(r => r.VisibleIndex >= 0))
                 {
                     view.Rows[view.Rows.Add()].Tag = row;
                     ShowRow(row);
@@ -704,7 +753,7 @@ namespace Infragistics.Win.UltraWinGrid
             bool rowChanged = row != ActiveRow;
             bool cellChanged = cell != ActiveCell;
             activeRow = row;
-            ActiveCell = cell;
+            activeCell = cell;
             if (rowChanged && row != null)
             {
                 AfterRowActivate?.Invoke(this, EventArgs.Empty);
@@ -976,5 +1025,20 @@ namespace Infragistics.Win.UltraWinGrid
 
             RefreshView();
         }
+        /// <summary>The row shown at a point of the grid, or Nothing.</summary>
+        internal UltraGridRow RowAt(Point point)
+        {
+            DataGridView.HitTestInfo hit = view.HitTest(point.X, point.Y);
+            return hit.RowIndex < 0 ? null : view.Rows[hit.RowIndex].Tag as UltraGridRow;
+        }
+
+        /// <summary>The cell shown at a point of the grid, or Nothing.</summary>
+        internal UltraGridCell CellAt(Point point)
+        {
+            DataGridView.HitTestInfo hit = view.HitTest(point.X, point.Y);
+            return hit.RowIndex < 0 || hit.ColumnIndex < 0 ? null : ModelCell(view.Rows[hit.RowIndex].Cells[hit.ColumnIndex]);
+        }
+        /// <summary>The keys that perform grid actions.</summary>
+        public GridKeyActionMappings KeyActionMappings { get; } = new GridKeyActionMappings();
     }
 }

@@ -19,12 +19,27 @@ namespace Infragistics.Win.UltraWinGrid
 
         public bool ColHeadersVisible { get; set; } = true;
 
+        public string AddButtonCaption { get; set; }
+
+        public string AddButtonToolTipText { get; set; }
+
         internal UltraGridLayout Layout { get; set; }
+
+        /// <summary>The band's filters: rows whose cells do not meet them are not shown.</summary>
+        public ColumnFiltersCollection ColumnFilters { get; } = new ColumnFiltersCollection();
+
+        /// <summary>The band's own settings; kept as set, the grid's override applies.</summary>
+        public UltraGridOverride Override { get; } = new UltraGridOverride(null);
 
         /// <summary>Adds an item to the end of the bound list and returns its row.</summary>
         public UltraGridRow AddNew()
         {
             return Layout.Grid.AddNewRow();
         }
+        /// <summary>Kept as set.</summary>
+        public RowLayoutStyle RowLayoutStyle { get; set; }
+
+        /// <summary>The band's header; kept as set.</summary>
+        public HeaderBase Header { get; } = new HeaderBase();
     }
 }

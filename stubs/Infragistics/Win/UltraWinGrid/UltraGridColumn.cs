@@ -22,6 +22,11 @@ namespace Infragistics.Win.UltraWinGrid
             Header = new ColumnHeader(this);
         }
 
+        /// <summary>A designer's column: key and band index.</summary>
+        public UltraGridColumn(string key, int index) : this(key)
+        {
+        }
+
         /// <summary>A designer's unbound column: key, band index, value list, sort position and order, hidden.</summary>
         public UltraGridColumn(string key, int index, object valueList, int sortPosition, SortIndicator sortIndicator, bool hidden) : this(key)
         {
@@ -33,9 +38,6 @@ namespace Infragistics.Win.UltraWinGrid
         {
             get { return Band?.Layout; }
         }
-
-        /// <summary>The editor the column's cells are edited with, kept as set (a drop-down column lists its value list).</summary>
-        public object EditorComponent { get; set; }
 
         public Appearance CellButtonAppearance { get; set; } = new Appearance();
 
@@ -94,6 +96,25 @@ namespace Infragistics.Win.UltraWinGrid
 
         private IValueList valueList;
 
+        /// <summary>The editor the cells are edited with: a combo editor gives them its list of values.</summary>
+        public object EditorComponent
+        {
+            get { return editorComponent; }
+            set
+            {
+                editorComponent = value;
+                var combo = value as UltraWinEditors.UltraComboEditor;
+                if (combo != null) ValueList = combo.ValueList;
+            }
+        }
+
+        private object editorComponent;
+
+        /// <summary>The largest and smallest value the cells take; kept as set.</summary>
+        public object MaxValue { get; set; }
+
+        public object MinValue { get; set; }
+
         public Appearance CellAppearance { get; set; } = new Appearance();
 
         /// <summary>Does nothing: the shown column takes its width from the grid.</summary>
@@ -124,5 +145,13 @@ namespace Infragistics.Win.UltraWinGrid
         {
             Band?.Layout?.Grid.OnColumnChanged(this, changesLayout);
         }
+        /// <summary>Kept as set.</summary>
+        public int MaxLength { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public SortIndicator SortIndicator { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public RowLayoutColumnInfo RowLayoutColumnInfo { get; } = new RowLayoutColumnInfo();
     }
 }

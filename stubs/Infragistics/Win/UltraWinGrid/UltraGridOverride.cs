@@ -19,19 +19,19 @@ namespace Infragistics.Win.UltraWinGrid
         public DefaultableBoolean AllowUpdate
         {
             get { return allowUpdate; }
-            set { allowUpdate = value; layout.Grid.RefreshView(); }
+            set { allowUpdate = value; layout?.Grid.RefreshView(); }
         }
 
         public DefaultableBoolean RowSelectors
         {
             get { return rowSelectors; }
-            set { rowSelectors = value; layout.Grid.RefreshView(); }
+            set { rowSelectors = value; layout?.Grid.RefreshView(); }
         }
 
         public Appearance SelectedRowAppearance
         {
             get { return selectedRowAppearance; }
-            set { selectedRowAppearance = value ?? new Appearance(); layout.Grid.RefreshView(); }
+            set { selectedRowAppearance = value ?? new Appearance(); layout?.Grid.RefreshView(); }
         }
 
         public DefaultableBoolean AllowDelete { get; set; }
@@ -64,7 +64,14 @@ namespace Infragistics.Win.UltraWinGrid
 
         public SelectType SelectTypeCol { get; set; }
 
-        public SelectType SelectTypeRow { get; set; }
+        /// <summary>Extended lets the user select several rows.</summary>
+        public SelectType SelectTypeRow
+        {
+            get { return selectTypeRow; }
+            set { selectTypeRow = value; if (layout != null) layout.Grid.MultiSelectRows = value == SelectType.Extended; }
+        }
+
+        private SelectType selectTypeRow;
 
         public UIElementBorderStyle BorderStyleCell { get; set; }
 
@@ -76,9 +83,24 @@ namespace Infragistics.Win.UltraWinGrid
 
         public AllowAddNew AllowAddNew { get; set; }
 
+        public string FilterRowPrompt { get; set; }
+
+        public string GroupByRowDescriptionMask { get; set; }
+
+        public string NullText { get; set; }
+
+        public string TemplateAddRowPrompt { get; set; }
+
+        public FixedRowIndicator FixedRowIndicator { get; set; }
+
+        public RowSelectorNumberStyle RowSelectorNumberStyle { get; set; }
+
         public AllowColSizing AllowColSizing { get; set; }
 
         public int RowSelectorWidth { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public Appearance ActiveRowAppearance { get; set; } = new Appearance();
 
         public RowSizingArea RowSizingArea { get; set; }
     }

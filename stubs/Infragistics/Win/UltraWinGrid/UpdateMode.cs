@@ -7,6 +7,9 @@ namespace Infragistics.Win.UltraWinGrid
         Default,
         OnRowChangeOrLostFocus,
         OnCellChangeOrLostFocus,
-        OnCellChange
+        OnCellChange,
+        OnRowChange,
+        OnUpdate,
+        OnLostFocus
     }
 }

@@ -1,6 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinListView.UltraListView: a list of items on the plain WinForms
 // ListView (list view, one column). Items are found by index or by Key; SelectedItems selects them;
 // ActiveItem is the focused item. Each item shows its Appearance image, else ItemSettings.DefaultImage.
+// A change of the selected items raises ItemSelectionChanged, a double click on an item ItemDoubleClick.
 using System;
 using System.ComponentModel;
 using System.Drawing;
@@ -10,12 +11,36 @@ namespace Infragistics.Win.UltraWinListView
 {
     public class UltraListView : ListView, ISupportInitialize
     {
+        /// <summary>Raised before an item's check box changes; a cancel keeps it.</summary>
+        public event ItemCheckStateChangingEventHandler ItemCheckStateChanging;
+
+        /// <summary>Raised after an item's check box changed.</summary>
+        public event ItemCheckStateChangedEventHandler ItemCheckStateChanged;
+
+        /// <summary>Raised before an item's tool tip is shown.</summary>
+        public event ToolTipDisplayingEventHandler ToolTipDisplaying;
+
+        protected override void OnItemCheck(ItemCheckEventArgs ice)
+        {
+            var item = base.Items[ice.Index] as UltraListViewItem;
+            var changing = new ItemCheckStateChangingEventArgs(item, ice.NewValue);
+            ItemCheckStateChanging?.Invoke(this, changing);
+            if (changing.Cancel) ice.NewValue = ice.CurrentValue;
+            base.OnItemCheck(ice);
+        }
+
+        protected override void OnItemChecked(ItemCheckedEventArgs e)
+        {
+            base.OnItemChecked(e);
+            ItemCheckStateChanged?.Invoke(this, new ItemCheckStateChangedEventArgs(e.Item as UltraListViewItem));
+        }
+
         private Appearance appearance;
         private UltraListViewItem activatedItem;
 
         public UltraListView()
         {
-            View = View.List;
+            base.View = System.Windows.Forms.View.List;
             SmallImageList = new ImageList { ColorDepth = ColorDepth.Depth32Bit };
             Items = new UltraListViewItemsCollection(this);
             SelectedItems = new UltraListViewSelectedItemsCollection(this);
@@ -31,6 +56,35 @@ namespace Infragistics.Win.UltraWinListView
         public UltraListViewItemSettings ItemSettings { get; }
 
         public UltraListViewMainColumn MainColumn { get; }
+
+        /// <summary>List shows the items as a list, Details with their sub-items in columns.</summary>
+        public new UltraListViewStyle View
+        {
+            get { return base.View == System.Windows.Forms.View.Details ? UltraListViewStyle.Details : UltraListViewStyle.List; }
+            set { base.View = value == UltraListViewStyle.Details ? System.Windows.Forms.View.Details : System.Windows.Forms.View.List; }
+        }
+
+        /// <summary>Raised when the selected items change.</summary>
+        public new event ItemSelectionChangedEventHandler ItemSelectionChanged;
+
+        /// <summary>Raised when an item is double-clicked.</summary>
+        public event ItemDoubleClickEventHandler ItemDoubleClick;
+
+        protected override void OnSelectedIndexChanged(EventArgs e)
+        {
+            base.OnSelectedIndexChanged(e);
+            ItemSelectionChanged?.Invoke(this, new ItemSelectionChangedEventArgs(SelectedItems));
+        }
+
+        protected override void OnMouseDoubleClick(MouseEventArgs e)
+        {
+            base.OnMouseDoubleClick(e);
+            var item = GetItemAt(e.X, e.Y) as UltraListViewItem;
+            if (item != null)
+            {
+                ItemDoubleClick?.Invoke(this, new ItemDoubleClickEventArgs(item));
+            }
+        }
 
         /// <summary>The focused item, which keyboard moves start from (else the item last activated).</summary>
         public UltraListViewItem ActiveItem
@@ -116,5 +170,24 @@ namespace Infragistics.Win.UltraWinListView
         void ISupportInitialize.EndInit()
         {
         }
+        /// <summary>The items whose check box is checked.</summary>
+        public new System.Collections.Generic.List<UltraListViewItem> CheckedItems
+        {
+            get
+            {
+                var items = new System.Collections.Generic.List<UltraListViewItem>();
+                foreach (ListViewItem item in base.CheckedItems) items.Add((UltraListViewItem)item);
+                return items;
+            }
+        }
+
+        /// <summary>Settings of the details and list views; check boxes show in either.</summary>
+        public UltraListViewViewSettings ViewSettingsDetails => viewSettings;
+
+        public UltraListViewViewSettings ViewSettingsList => viewSettings;
+
+        private UltraListViewViewSettings viewSettingsField;
+
+        private UltraListViewViewSettings viewSettings => viewSettingsField ?? (viewSettingsField = new UltraListViewViewSettings(this));
     }
 }

@@ -31,9 +31,10 @@ namespace Infragistics.Win.UltraWinListView
             set { Name = value; }
         }
 
+        /// <summary>The item's own colours and image, made on first use.</summary>
         public Appearance Appearance
         {
-            get { return appearance; }
+            get { return appearance ?? (appearance = new Appearance()); }
             set
             {
                 appearance = value;
@@ -51,6 +52,12 @@ namespace Infragistics.Win.UltraWinListView
         public void BringIntoView()
         {
             EnsureVisible();
+        }
+        /// <summary>The item's check box.</summary>
+        public CheckState CheckState
+        {
+            get { return Checked ? CheckState.Checked : CheckState.Unchecked; }
+            set { Checked = value != CheckState.Unchecked; }
         }
     }
 }

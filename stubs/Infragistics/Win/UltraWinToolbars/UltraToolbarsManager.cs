@@ -45,6 +45,15 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public event BeforeShortcutKeyProcessedEventHandler BeforeShortcutKeyProcessed;
 
+        /// <summary>Raised after a popup tool's menu closed.</summary>
+        public event ToolDropdownEventHandler AfterToolCloseup;
+
+        /// <summary>Raised before a tool is activated; a cancel keeps it inactive.</summary>
+        public event CancelableToolEventHandler BeforeToolActivate;
+
+        /// <summary>Raised before the application menu drops down; a cancel keeps it closed.</summary>
+        public event CancelEventHandler BeforeApplicationMenuDropDown;
+
         /// <summary>The images of the tools' small appearances (the designer names them by key).</summary>
         public ImageList ImageListSmall { get; set; }
 
@@ -188,7 +197,28 @@ namespace Infragistics.Win.UltraWinToolbars
             Initialized?.Invoke(this, System.EventArgs.Empty);
         }
 
+        /// <summary>Kept as set.</summary>
+        public DefaultableBoolean AlwaysShowMenusExpanded { get; set; }
+
+        /// <summary>A disabled manager's toolbars do nothing.</summary>
+        public bool Enabled { get; set; } = true;
+
+        /// <summary>Shows the popup menu tool of a key when the control is right-clicked.</summary>
+        public void SetContextMenuUltra(Control control, string key)
+        {
+            control.MouseUp += (sender, e) =>
+            {
+                if (e.Button == MouseButtons.Right) (RootTool(key) as PopupMenuTool)?.ShowPopup();
+            };
+        }
+
         /// <summary>Drops down the menu of the popup menu tool of a key at a point of the screen.</summary>
+        /// <summary>Drops down the menu of the popup menu tool of a key at the mouse, over a control of another window.</summary>
+        public void ShowPopup(string key, Control owner)
+        {
+            ShowPopup(key, Control.MousePosition, owner);
+        }
+
         public void ShowPopup(string key, System.Drawing.Point location)
         {
             ShowPopup(key, location, null);
