@@ -3669,6 +3669,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(23)]
         void MoveDocumentIntoFolder([In, MarshalAs(UnmanagedType.Interface)] CscXDocInfo XDocInfo, [In] int Index);
 
+        [DispId(37)]
+        CscInteractiveMode InteractiveMode { get; [param: In] set; }
+
         [DispId(24)]
         int NextValidationInstance { get; [param: In] set; }
 
@@ -3782,6 +3785,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(23), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void MoveDocumentIntoFolder([In, MarshalAs(UnmanagedType.Interface)] CscXDocInfo XDocInfo, [In] int Index);
+
+        [DispId(37)]
+        public virtual extern CscInteractiveMode InteractiveMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(24)]
         public virtual extern int NextValidationInstance { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }

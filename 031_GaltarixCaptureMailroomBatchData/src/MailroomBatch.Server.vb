@@ -124,6 +124,20 @@ Partial Public Class MailroomBatch
         End Get
     End Property
 
+    ''' <summary>The documents not valid (the deleted ones left out when bNotDeleted).</summary>
+    Public ReadOnly Property InvalidDocumentCount(ByVal bNotDeleted As Boolean) As Integer
+        Get
+            Return IndexedDocumentList.OfType(Of MailroomDocument)().Where(Function(d) Not (bNotDeleted AndAlso d.IsDeleted) AndAlso Not d.IsValid).Count()
+        End Get
+    End Property
+
+    ''' <summary>The batch class's setting under the name the correction module reads it.</summary>
+    Public ReadOnly Property AllowOnlineLearning() As Boolean
+        Get
+            Return BatchMapping.CSS_AllowOnlineLearning
+        End Get
+    End Property
+
     Public ReadOnly Property RejectedPageCount() As Integer
         Get
             Dim nCount As Integer = 0

@@ -323,6 +323,13 @@ Namespace Galtarix.Capture.Mailroom.BatchData
         ''' zone, page and confidence too unless the batch saves text only). Without a result mapping only the
         ''' form type is updated.
         ''' </summary>
+        ''' <summary>Saves the document's XDocument and writes its index data to the capture batch.</summary>
+        Public Sub SaveXDocument()
+            Dim oXDoc As CscXDocument = m_oXDocInfo.XDocument
+            HighAvailability.TryFileOperation(AddressOf oXDoc.Save)
+            SaveXDocToCapture(False)
+        End Sub
+
         Public Sub SaveXDocToCapture(ByVal bUseBulkUpdate As Boolean)
             Dim ResultMap As ACResultMapping = GetResultMapping()
             SaveFormType()

@@ -315,7 +315,7 @@ Partial Public Class frmCorrection
 		' The state goes back to Normal before moving so that Left and Top apply to the
 		' restored bounds, then the window is maximized from the top-left of the primary
 		' screen.
-		If Not modMain.IsWindowVisible(Me) Then
+		If Not Galtarix.Shared.modMain.IsWindowVisible(Me) Then
 			Me.WindowState = FormWindowState.Normal
 			Me.Left = 0
 			Me.Top = 0

@@ -32,7 +32,7 @@ namespace Galtarix.Correction
 
         private readonly string _registryPath;
 
-        public BatchSettings(string sRegRoot, bool bKC10OrGreater)
+        public BatchSettings(string sRegRoot, bool bKC10OrGreater = true)
         {
             // The registry root passed in is prefixed to the section, so every value lives in one
             // subkey below it.

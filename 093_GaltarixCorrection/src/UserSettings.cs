@@ -36,7 +36,9 @@ namespace Galtarix.Correction
         public enum eState
         {
             Colapsed = 0,
-            Expanded = 1
+            Expanded = 1,
+            // The name under which the correction module (086) resets the fields beside the current one.
+            Never = Colapsed
         }
 
         public enum efiState

@@ -28,6 +28,8 @@ namespace Galtarix.Mailroom.Logger
         // The names under which the capture modules (031, 088) log the same levels.
         logFatalError = Error,
         logINFO_DETAILED = Debug,
-        MR_LOG_DIAGNOSTIC_INFO = Debug
+        MR_LOG_DIAGNOSTIC_INFO = Debug,
+        // The name under which the correction and verification modules (086, 040) log their steps.
+        Trace = Debug
     }
 }

@@ -18,6 +18,8 @@ namespace Galtarix.Mailroom.Logger
         // The names under which 088 marks them.
         NONE = None,
         START = Start,
-        END = End
+        END = End,
+        // The name under which the capture modules (086, 040) mark the end.
+        Finish = End
     }
 }

@@ -25,6 +25,11 @@ namespace Galtarix.Reporting.Integration
 		DS_SUSPENDED =		Suspended,
 		DS_REJECTED =		Error,
 		DS_ERROR =			Error,
+		// The names under which the correction module (086) closes a batch in the reporting.
+		BatchState_Ready =		Ready,
+		BatchState_Suspended =	Suspended,
+		BatchState_Error =		Error,
+		BatchState_Completed =	Completed,
 	}
 	
 	//--------------------------------------------------

@@ -4623,6 +4623,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Level { get { return Get<int>("Level"); } }
         public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
         public virtual bool Modified { get { return Get<bool>("Modified"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
         public virtual int NextValidationInstance { get { return Get<int>("NextValidationInstance"); } set { Set("NextValidationInstance", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder ParentFolder { get { return Child<global::Galtarix.Cascade.XDoc.CscXFolder>("ParentFolder", () => new CscXFolderClass()); } }
         public virtual bool Valid { get { return Get<bool>("Valid"); } }

@@ -207,6 +207,13 @@ namespace Galtarix.WinWrapBasic
             set { host.Changed = value; }
         }
 
+        /// <summary>No script runs here.</summary>
+        public bool Run
+        {
+            get { return host.Run; }
+            set { host.Run = value; }
+        }
+
 
         public void Save() => host.Save();
     }

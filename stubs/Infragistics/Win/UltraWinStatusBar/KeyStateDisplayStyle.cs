@@ -6,6 +6,8 @@ namespace Infragistics.Win.UltraWinStatusBar
     public enum KeyStateDisplayStyle
     {
         OnText,
-        Text
+        Text,
+        /// <summary>The same text whatever the state (the stand-in shows the off text).</summary>
+        NoStateChange
     }
 }

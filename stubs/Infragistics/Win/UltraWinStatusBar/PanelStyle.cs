@@ -5,6 +5,10 @@ namespace Infragistics.Win.UltraWinStatusBar
     public enum PanelStyle
     {
         Text,
-        KeyState
+        KeyState,
+        /// <summary>A key-state panel under its other name.</summary>
+        Key = KeyState,
+        /// <summary>A progress bar; the stand-in shows the panel's text.</summary>
+        ProgressBar
     }
 }

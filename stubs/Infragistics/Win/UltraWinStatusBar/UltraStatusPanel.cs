@@ -27,6 +27,18 @@ namespace Infragistics.Win.UltraWinStatusBar
         /// <summary>Kept as set: the panel's width (the bar here sizes its panels to their texts).</summary>
         public int Width { get; set; }
 
+        /// <summary>Kept as set.</summary>
+        public int MinWidth { get; set; }
+
+        /// <summary>A hidden panel shows no text.</summary>
+        public bool Visible
+        {
+            get { return visible; }
+            set { visible = value; OnChanged(); }
+        }
+
+        private bool visible = true;
+
         public string Text
         {
             get { return text; }
@@ -35,7 +47,7 @@ namespace Infragistics.Win.UltraWinStatusBar
 
         internal string ShownText
         {
-            get { return Style == PanelStyle.KeyState ? KeyStateInfo.ShownText : Text; }
+            get { return !Visible ? string.Empty : Style == PanelStyle.KeyState ? KeyStateInfo.ShownText : Text; }
         }
 
         internal event EventHandler Changed;

@@ -8,5 +8,10 @@ namespace Infragistics.Win.UltraWinToolbars
         public ToolClickEventArgs(ToolBase tool) : base(tool)
         {
         }
+
+        /// <summary>A click on a tool, or on an item of a list tool (none here).</summary>
+        public ToolClickEventArgs(ToolBase tool, object listToolItem) : base(tool)
+        {
+        }
     }
 }

@@ -18,6 +18,12 @@ namespace Infragistics.Win.UltraWinToolbars
             get { return toolbars[index]; }
         }
 
+        /// <summary>The toolbar with the key (also "Toolbars(key)" in VB), or null.</summary>
+        public UltraToolbar this[string key]
+        {
+            get { return toolbars.Find(t => t.Key == key); }
+        }
+
         public void AddRange(UltraToolbar[] newToolbars)
         {
             toolbars.AddRange(newToolbars);

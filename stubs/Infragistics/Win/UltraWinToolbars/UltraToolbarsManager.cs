@@ -39,6 +39,12 @@ namespace Infragistics.Win.UltraWinToolbars
         public event BeforeDisplayCustomizeDialogEventHandler BeforeDisplayCustomizeDialog;
         public event BeforeToolDropdownEventHandler BeforeToolDropdown;
 
+        /// <summary>Raised after the user changed a toolbar; the stand-in's toolbars are not customized, so it is never raised.</summary>
+        public event ToolbarModifiedEventHandler ToolbarModified;
+
+        /// <summary>Raised after the customize dialog closed; the stand-in has no such dialog, so it is never raised.</summary>
+        public event System.EventHandler AfterCustomizeDialogClosed;
+
         public OptionSetsCollection OptionSets { get; } = new OptionSetsCollection();
 
         public event BeforeToolbarListDropdownEventHandler BeforeToolbarListDropdown;
@@ -62,6 +68,29 @@ namespace Infragistics.Win.UltraWinToolbars
         public int DesignerFlags { get; set; }
 
         public int ShowFullMenusDelay { get; set; }
+
+        /// <summary>Kept as set: how menus open.</summary>
+        public MenuAnimationStyle MenuAnimationStyle { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public DefaultableBoolean ShowMenuShadows { get; set; }
+
+        /// <summary>Writes the layout that the stand-in keeps, each tool's shortcut, to an XML file.</summary>
+        public void SaveAsXml(string fileName, bool saveUserCustomizations)
+        {
+            new System.Xml.Linq.XElement("Tools", System.Linq.Enumerable.Select(Tools, tool => new System.Xml.Linq.XElement("Tool",
+                new System.Xml.Linq.XAttribute("Key", tool.Key), new System.Xml.Linq.XAttribute("Shortcut", tool.SharedProps.Shortcut)))).Save(fileName);
+        }
+
+        /// <summary>Reads back a layout that SaveAsXml wrote: the shortcuts of the tools it names.</summary>
+        public void LoadFromXml(string fileName)
+        {
+            foreach (var element in System.Xml.Linq.XElement.Load(fileName).Elements("Tool"))
+            {
+                var tool = Tools[(string)element.Attribute("Key")];
+                if (tool != null) tool.SharedProps.Shortcut = (Shortcut)System.Enum.Parse(typeof(Shortcut), (string)element.Attribute("Shortcut"));
+            }
+        }
 
         public bool UseLargeImagesOnToolbar { get; set; }
 
