@@ -21,6 +21,8 @@ namespace Galtarix.Mailroom.Logger
         END = End,
         // The names under which 037 marks them.
         Started = Start,
-        Ended = End
+        Ended = End,
+        // The name under which the capture modules (086, 040) mark the end.
+        Finish = End
     }
 }

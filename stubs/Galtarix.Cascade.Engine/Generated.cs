@@ -4625,6 +4625,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Level { get { return Get<int>("Level"); } }
         public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
         public virtual bool Modified { get { return Get<bool>("Modified"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
         public virtual int NextValidationInstance { get { return Get<int>("NextValidationInstance"); } set { Set("NextValidationInstance", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder ParentFolder { get { return Child<global::Galtarix.Cascade.XDoc.CscXFolder>("ParentFolder", () => new CscXFolderClass()); } }
         public virtual bool Valid { get { return Get<bool>("Valid"); } }
@@ -4649,6 +4650,8 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
         public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
+        public virtual int GetInvalidDocumentCount() { var args = new object[] {  }; var result = Call<int>("GetInvalidDocumentCount", args); return result; }
+        public virtual int GetInvalidFolderCount(int InstanceIndex) { var args = new object[] { InstanceIndex }; var result = Call<int>("GetInvalidFolderCount", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>

@@ -38,12 +38,13 @@ namespace Infragistics.Win.UltraWinToolbars
         /// </summary>
         public event BeforeDisplayCustomizeDialogEventHandler BeforeDisplayCustomizeDialog;
 
-        /// <summary>Raised after the user changed a toolbar, and after the customize dialog closed; the stand-in's
-        /// toolbars are not customized, so neither is raised.</summary>
-        public event ToolbarModifiedEventHandler ToolbarModified;
-        public event System.EventHandler AfterCustomizeDialogClosed;
-
         public event BeforeToolDropdownEventHandler BeforeToolDropdown;
+
+        /// <summary>Raised after the user changed a toolbar; the stand-in's toolbars are not customized, so it is never raised.</summary>
+        public event ToolbarModifiedEventHandler ToolbarModified;
+
+        /// <summary>Raised after the customize dialog closed; the stand-in has no such dialog, so it is never raised.</summary>
+        public event System.EventHandler AfterCustomizeDialogClosed;
 
         public OptionSetsCollection OptionSets { get; } = new OptionSetsCollection();
 
@@ -68,6 +69,12 @@ namespace Infragistics.Win.UltraWinToolbars
         public int DesignerFlags { get; set; }
 
         public int ShowFullMenusDelay { get; set; }
+
+        /// <summary>Kept as set: how menus open.</summary>
+        public MenuAnimationStyle MenuAnimationStyle { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public DefaultableBoolean ShowMenuShadows { get; set; }
 
         public bool UseLargeImagesOnToolbar { get; set; }
 
@@ -233,19 +240,29 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>Kept as set: the key under which the layout is stored.</summary>
         public string SettingsKey { get; set; }
 
-        /// <summary>Writes the layout of the toolbars (each toolbar's key and whether it shows) to a file.</summary>
+        /// <summary>Writes the layout that the stand-in keeps to an XML file: each tool's shortcut, and each toolbar's key
+        /// and whether it shows.</summary>
         public void SaveAsXml(string fileName, bool saveUserCustomizations)
         {
             var root = new System.Xml.Linq.XElement("Toolbars");
+            foreach (ToolBase tool in Tools)
+                root.Add(new System.Xml.Linq.XElement("Tool", new System.Xml.Linq.XAttribute("Key", tool.Key), new System.Xml.Linq.XAttribute("Shortcut", tool.SharedProps.Shortcut)));
             foreach (UltraToolbar toolbar in Toolbars)
                 root.Add(new System.Xml.Linq.XElement("Toolbar", new System.Xml.Linq.XAttribute("Key", toolbar.Key), new System.Xml.Linq.XAttribute("Visible", toolbar.Visible)));
             root.Save(fileName);
         }
 
-        /// <summary>Reads a layout that SaveAsXml wrote: each toolbar of a key it names shows or hides as it says.</summary>
+        /// <summary>Reads back a layout that SaveAsXml wrote: the shortcuts of the tools it names, and each toolbar of a
+        /// key it names shows or hides as it says.</summary>
         public void LoadFromXml(string fileName)
         {
-            foreach (System.Xml.Linq.XElement element in System.Xml.Linq.XElement.Load(fileName).Elements("Toolbar"))
+            var root = System.Xml.Linq.XElement.Load(fileName);
+            foreach (var element in root.Elements("Tool"))
+            {
+                var tool = Tools[(string)element.Attribute("Key")];
+                if (tool != null) tool.SharedProps.Shortcut = (Shortcut)System.Enum.Parse(typeof(Shortcut), (string)element.Attribute("Shortcut"));
+            }
+            foreach (System.Xml.Linq.XElement element in root.Elements("Toolbar"))
                 foreach (UltraToolbar toolbar in Toolbars)
                     if (toolbar.Key == (string)element.Attribute("Key")) toolbar.Visible = (bool)element.Attribute("Visible");
         }
