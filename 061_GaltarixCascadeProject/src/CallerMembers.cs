@@ -2901,6 +2901,10 @@ namespace Galtarix.Cascade.Project
         [DispId(1104)]
         CscScriptExecutionMode ScriptExecutionMode { get; }
 
+        /// <summary>The validation instance of the folders, which SetFolderValidationInstance sets.</summary>
+        [DispId(1372)]
+        int FolderValidationInstance { get; }
+
         [DispId(1105)]
         bool AllowScriptDebugging { get; [param: In] set; }
 
@@ -3135,6 +3139,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1104)]
         public virtual extern CscScriptExecutionMode ScriptExecutionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1372)]
+        public virtual extern int FolderValidationInstance { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(1105)]
         public virtual extern bool AllowScriptDebugging { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }

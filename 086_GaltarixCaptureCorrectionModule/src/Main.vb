@@ -21,7 +21,7 @@ Public Module Main
     Friend BatchManager As IBatchManager
     Friend LicenseProvider As ILicenseProvider
     Friend ReportingSession As Galtarix.Mailroom.Reporting.Session.Correction
-    ''' <summary>The folder of the user's toolbar layout.</summary>
+    ''' <summary>The folder of the user's toolbar layout (093's per-user folder of the module).</summary>
     Friend UserSettingsPath As String = String.Empty
     ''' <summary>The capture host's title, which the messages name.</summary>
     Friend m_sCaptureAppTitle As String = String.Empty
@@ -77,8 +77,7 @@ Public Module Main
     Friend Function CreateWindow(ByVal nBatchId As Integer) As frmCorrection
         BatchID = nBatchId
         m_sCaptureAppTitle = CaptureBackend.Default.CaptureInfo.AppTitle
-        UserSettingsPath = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Galtarix", "Correction")
-        Directory.CreateDirectory(UserSettingsPath)
+        UserSettingsPath = New Galtarix.Correction.BatchSettings("SOFTWARE\Galtarix\Transformation\4.0").UserSettingsPath("Correction")
         ReportingSession = New Galtarix.Mailroom.Reporting.Session.Correction(Not BatchManager.SupportsReporting)
         m_ofrmCorrection = New frmCorrection()
         m_ofrmCorrection.LoadUserSettings()

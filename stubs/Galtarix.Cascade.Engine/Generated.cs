@@ -2005,6 +2005,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } set { Set("WebBasedValidationEnabled", value); } }
         public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } set { Set("WebBasedVerificationEnabled", value); } }
         public virtual global::Galtarix.Cascade.Project.CscScriptExecutionMode ScriptExecutionMode { get { return Get<global::Galtarix.Cascade.Project.CscScriptExecutionMode>("ScriptExecutionMode"); } }
+        public virtual int FolderValidationInstance { get { return Get<int>("FolderValidationInstance"); } }
         public virtual bool AllowScriptDebugging { get { return Get<bool>("AllowScriptDebugging"); } set { Set("AllowScriptDebugging", value); } }
         public virtual string ActiveLanguage { get { return Get<string>("ActiveLanguage"); } set { Set("ActiveLanguage", value); } }
         public virtual int ValidationInstances { get { return Get<int>("ValidationInstances"); } set { Set("ValidationInstances", value); } }

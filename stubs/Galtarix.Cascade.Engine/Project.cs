@@ -117,6 +117,9 @@ namespace Galtarix.Cascade.Engine
         /// <summary>The project of a configuration set: the file itself (the stand-in keeps no configuration sets).</summary>
         public override void LoadConfiguration(string FileName, string configSetName) => Load(FileName);
 
+        /// <summary>The folders' validation instance, which FolderValidationInstance reads back.</summary>
+        public override void SetFolderValidationInstance(int InstanceID) => Values["FolderValidationInstance"] = InstanceID;
+
         /// <summary>
         /// A class's sample documents are the files Sample0.xdc, Sample1.xdc, ... in Samples\(class path) beside the
         /// project file, named as the locator dialogs name them (path separator "\"; MONO_IOMAP finds them).
