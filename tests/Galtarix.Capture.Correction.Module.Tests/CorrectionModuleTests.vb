@@ -112,7 +112,7 @@ Public Class CorrectionModuleTests
     ''' The host's scan and the extraction: a batch of two invoices in correction's queue, each with its page and its
     ''' document in the root folder, each document's number read with its third character rejected.
     ''' </summary>
-    Private Shared Function ScannedBatch(ByVal name As String) As Integer
+    Private Shared Function ScannedBatch(ByVal name As String, Optional ByVal secondRejected As Boolean = False) As Integer
         Dim batchId As Integer = CaptureHost.CreateBatch("Invoices", name, "Invoice Form", "Invoice Form")
         Using scan As ACBatchManager = LoggedIn()
             Assert.True(scan.BatchOpenById(batchId))
@@ -126,7 +126,9 @@ Public Class CorrectionModuleTests
                 Using page As New Bitmap(300, 120)
                     page.Save(pageFile, ImageFormat.Tiff)
                 End Using
-                batchElement.FindChildElementByName("Documents").FindChildElementsByName("Document")(i).FindChildElementByName("Pages").CreateChildElement("Page").AttributeValue("ImageFile") = pageFile
+                Dim documentElement = batchElement.FindChildElementByName("Documents").FindChildElementsByName("Document")(i)
+                documentElement.FindChildElementByName("Pages").CreateChildElement("Page").AttributeValue("ImageFile") = pageFile
+                If secondRejected AndAlso i = 2 Then documentElement.AttributeValue("Rejected") = "1"
                 Dim document As New CscXDocumentClass()
                 document.Import(pageFile, "TIFF")
                 document.ExtractionClass = "Invoice"
@@ -197,13 +199,13 @@ Public Class CorrectionModuleTests
     End Sub
 
     ''' <summary>
-    ''' Answers each message box that the window shows from now on with the result, and keeps its text.
+    ''' Answers each message box or dialog that the window shows from now on with the result, and keeps its text.
     ''' </summary>
     Private Shared Function Answering(ByVal result As DialogResult, ByVal shown As List(Of String)) As Timer
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
-                                   For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
-                                       shown.Add(CStr(box.GetType().GetField("msgbox_text", Hidden).GetValue(box)))
+                                   For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                       shown.Add(If(box.GetType().Name = "MessageBoxForm", CStr(box.GetType().GetField("msgbox_text", Hidden).GetValue(box)), box.Text))
                                        box.DialogResult = result
                                    Next
                                End Sub
@@ -351,22 +353,82 @@ Public Class CorrectionModuleTests
     End Sub
 
     <Fact>
-    Public Sub TheFieldTools_ClearInsertTheOcrValueAndForce()
+    Public Sub ABatchWithARejectedDocument_IsSentToQualityControlWhenClosed()
+        Dim batchId As Integer = ScannedBatch("Holiday", True)
+        Using manager As ACBatchManager = LoggedIn()
+            Dim window As frmCorrection = ShowWindow(manager)
+            Dim shown As New List(Of String)
+            Try
+                Correcting(window)
+                Dim answers As Timer = Answering(DialogResult.OK, shown)
+                Click(window, "CloseBatch")
+                answers.Stop()
+
+                Assert.Single(shown)
+                Assert.Equal("LCI.QC", ModuleOf(StoredBatch(batchId)))
+                Assert.Equal(CInt(DorvolinDbState.Error).ToString(), CStr(StoredBatch(batchId).Attribute("State")))
+            Finally
+                Dim closing As Timer = Answering(DialogResult.Cancel, shown)
+                window.Dispose()
+                closing.Stop()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheFieldTools_FullKeyModeClearOcrValueLastValueAndForce()
         ScannedBatch("Saturday")
         Using manager As ACBatchManager = LoggedIn()
             Dim window As frmCorrection = ShowWindow(manager)
             Dim shown As New List(Of String)
             Try
                 Dim control As ctlCorrection = Correcting(window)
+                Dim tools As ToolsCollection = Member(Of UltraToolbarsManager)(window, "utmCor").Tools
+                Assert.False(tools("Cut").SharedProps.Enabled)
+                Click(window, "Switch toFullKey")
+                Assert.True(control.IsInFullKeyMode)
+                Assert.True(tools("Cut").SharedProps.Enabled)
 
                 Click(window, "ClearCurrentField")
                 Assert.Equal("", control.CurrentFieldText)
                 Click(window, "Insert OCR Value")
                 Assert.Equal("47l1", control.CurrentFieldText)
-                Click(window, "Force Current Field")
 
-                Assert.True(control.Current Is Nothing OrElse control.CurrentFieldPosition = 2)
-                Assert.Equal(1, control.UnconfidentFieldCount)
+                control.CurrentFieldText = "4711"
+                control.Confirm()
+                Click(window, "Insert last value")
+                Assert.Equal("4711", control.CurrentFieldText)
+
+                Click(window, "Force Current Field")
+                Assert.Equal(0, control.UnconfidentFieldCount)
+            Finally
+                Dim closing As Timer = Answering(DialogResult.Cancel, shown)
+                window.Dispose()
+                closing.Stop()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheSettingsDialog_AppliesTheBatchSettingsChangedOnItsPage()
+        Using manager As ACBatchManager = LoggedIn()
+            Dim window As frmCorrection = ShowWindow(manager)
+            Dim shown As New List(Of String)
+            Try
+                Assert.False(window.BatchSettings.ConfirmBatchClosing)
+                Dim user As New Timer With {.Interval = 50}
+                AddHandler user.Tick, Sub()
+                                          For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                              Dim ask As Object = dialog.Controls.Find("chkAskClosingBatch", True).Single()
+                                              ask.Checked = True
+                                              dialog.DialogResult = DialogResult.OK
+                                          Next
+                                      End Sub
+                user.Start()
+                Click(window, "Settings")
+                user.Stop()
+
+                Assert.True(window.BatchSettings.ConfirmBatchClosing)
             Finally
                 Dim closing As Timer = Answering(DialogResult.Cancel, shown)
                 window.Dispose()
