@@ -437,4 +437,21 @@ Public Class CorrectionModuleTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ExitWithoutABatch_EndsTheSessionAndKeepsTheWindowPlacement()
+        Using manager As ACBatchManager = LoggedIn()
+            Dim window As frmCorrection = ShowWindow(manager)
+            WaitFor(Function() window.Visible)
+            window.Width = 880
+
+            Click(window, "Exit")
+
+            Assert.True(window.IsDisposed)
+            Assert.Null(StartModule.GetField("BatchManager", Hidden).GetValue(Nothing))
+            Using key = Registry.CurrentUser.OpenSubKey("SOFTWARE\Galtarix\Transformation\4.0\Correction\Settings")
+                Assert.Equal("880", CStr(key.GetValue("Width")))
+            End Using
+        End Using
+    End Sub
+
 End Class
