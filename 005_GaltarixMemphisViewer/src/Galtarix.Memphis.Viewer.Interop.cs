@@ -47,7 +47,9 @@ namespace Galtarix.Memphis.Viewer
         ZoomModeNone = MPSCustomZoom,
         MpsZoomBestFit = MPSBestFit,
         MpsZoomFitWidth = MPSFitToWidth,
-        MpsZoomFree = MPSCustomZoom
+        MpsZoomFree = MPSCustomZoom,
+        BestFit = MPSBestFit,
+        A2iAVIEWER_ZOOM_WINDOW = MPSBestFit
     }
 
     /// <summary>

@@ -29,7 +29,9 @@ namespace Galtarix.Mailroom.Logger
         logFatalError = Error,
         logINFO_DETAILED = Debug,
         MR_LOG_DIAGNOSTIC_INFO = Debug,
-        // The name under which the correction and verification modules (086, 040) log their steps.
+        // The names under which document review (037) logs them.
+        Errors = Error,
+        Information = Info,
         Trace = Debug
     }
 }

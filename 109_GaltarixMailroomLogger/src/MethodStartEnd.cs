@@ -19,6 +19,9 @@ namespace Galtarix.Mailroom.Logger
         NONE = None,
         START = Start,
         END = End,
+        // The names under which 037 marks them.
+        Started = Start,
+        Ended = End,
         // The name under which the capture modules (086, 040) mark the end.
         Finish = End
     }

@@ -5,14 +5,14 @@ namespace Galtarix.Cascade.RecSearch
     using System;
     using System.Runtime.InteropServices;
 
-    [ComImport, Guid("3E8B1C47-9A2D-4F60-B7E5-1D9C3A6F2B84"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
+    [ComImport, Guid("5B2E9C14-7F3A-3D68-B1E4-8C6A0F2D7E35"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface ICscRecordSearchLicensing
     {
         [DispId(1)]
         void ActivateLicense([MarshalAs(UnmanagedType.BStr)] string CompanyName, [MarshalAs(UnmanagedType.BStr)] string DeveloperName, [MarshalAs(UnmanagedType.BStr)] string ExpirationDate, int CheckSum);
     }
 
-    [ComImport, Guid("6B2F9D15-4C8E-4A73-9E1B-7F5A2C8D3E69"), CoClass(typeof(CscRecordSearchLicensingClass))]
+    [ComImport, Guid("E83A6D27-1C5B-3F94-A7D2-6B0E4C9F2A18"), CoClass(typeof(CscRecordSearchLicensingClass))]
     public interface CscRecordSearchLicensing : ICscRecordSearchLicensing
     {
     }

@@ -42,6 +42,11 @@ namespace Infragistics.Win.UltraWinGrid
 
         public ColScrollRegionsCollection ColScrollRegions { get; }
 
+        public GroupByBox GroupByBox { get; } = new GroupByBox();
+
+        /// <summary>Kept as set; the grid shows no caption.</summary>
+        public DefaultableBoolean CaptionVisible { get; set; }
+
         public int MaxColScrollRegions { get; set; }
 
         public int MaxRowScrollRegions { get; set; }
@@ -57,7 +62,6 @@ namespace Infragistics.Win.UltraWinGrid
 
         public ViewStyle ViewStyle { get; set; }
 
-        public GroupByBox GroupByBox { get; } = new GroupByBox();
         /// <summary>The grid's drawn element: a hit test gives the part at a point, with the row and cell there.</summary>
         public UltraGridUIElement UIElement => new UltraGridUIElement(Grid);
     }

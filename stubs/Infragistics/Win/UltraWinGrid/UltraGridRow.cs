@@ -39,6 +39,16 @@ namespace Infragistics.Win.UltraWinGrid
             set { Grid.SelectRow(this, value); }
         }
 
+        /// <summary>Any object the program keeps with the row.</summary>
+        public object Tag { get; set; }
+
+        /// <summary>Whether this is the grid's active row; setting it makes it so.</summary>
+        public bool Activated
+        {
+            get { return Grid.ActiveRow == this; }
+            set { if (value) Grid.ActivateRow(this); }
+        }
+
         /// <summary>Makes this the grid's active row.</summary>
         public void Activate()
         {

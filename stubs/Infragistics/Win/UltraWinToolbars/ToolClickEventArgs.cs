@@ -9,7 +9,7 @@ namespace Infragistics.Win.UltraWinToolbars
         {
         }
 
-        /// <summary>A click on a tool, or on an item of a list tool (none here).</summary>
+        /// <summary>A click on a tool; the list item clicked (of a list tool) is not kept.</summary>
         public ToolClickEventArgs(ToolBase tool, object listToolItem) : base(tool)
         {
         }

@@ -12,6 +12,4 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public UltraToolbar Toolbar { get; }
     }
-
-    public delegate void ToolbarModifiedEventHandler(object sender, ToolbarModifiedEventArgs e);
 }

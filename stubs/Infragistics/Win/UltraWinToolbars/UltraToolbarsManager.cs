@@ -37,13 +37,13 @@ namespace Infragistics.Win.UltraWinToolbars
         /// not customized), so it is never raised.
         /// </summary>
         public event BeforeDisplayCustomizeDialogEventHandler BeforeDisplayCustomizeDialog;
-        public event BeforeToolDropdownEventHandler BeforeToolDropdown;
 
-        /// <summary>Raised after the user changed a toolbar; the stand-in's toolbars are not customized, so it is never raised.</summary>
+        /// <summary>Raised after the user changed a toolbar, and after the customize dialog closed; the stand-in's
+        /// toolbars are not customized, so neither is raised.</summary>
         public event ToolbarModifiedEventHandler ToolbarModified;
-
-        /// <summary>Raised after the customize dialog closed; the stand-in has no such dialog, so it is never raised.</summary>
         public event System.EventHandler AfterCustomizeDialogClosed;
+
+        public event BeforeToolDropdownEventHandler BeforeToolDropdown;
 
         public OptionSetsCollection OptionSets { get; } = new OptionSetsCollection();
 
@@ -74,23 +74,6 @@ namespace Infragistics.Win.UltraWinToolbars
 
         /// <summary>Kept as set.</summary>
         public DefaultableBoolean ShowMenuShadows { get; set; }
-
-        /// <summary>Writes the layout that the stand-in keeps, each tool's shortcut, to an XML file.</summary>
-        public void SaveAsXml(string fileName, bool saveUserCustomizations)
-        {
-            new System.Xml.Linq.XElement("Tools", System.Linq.Enumerable.Select(Tools, tool => new System.Xml.Linq.XElement("Tool",
-                new System.Xml.Linq.XAttribute("Key", tool.Key), new System.Xml.Linq.XAttribute("Shortcut", tool.SharedProps.Shortcut)))).Save(fileName);
-        }
-
-        /// <summary>Reads back a layout that SaveAsXml wrote: the shortcuts of the tools it names.</summary>
-        public void LoadFromXml(string fileName)
-        {
-            foreach (var element in System.Xml.Linq.XElement.Load(fileName).Elements("Tool"))
-            {
-                var tool = Tools[(string)element.Attribute("Key")];
-                if (tool != null) tool.SharedProps.Shortcut = (Shortcut)System.Enum.Parse(typeof(Shortcut), (string)element.Attribute("Shortcut"));
-            }
-        }
 
         public bool UseLargeImagesOnToolbar { get; set; }
 
@@ -251,6 +234,26 @@ namespace Infragistics.Win.UltraWinToolbars
         public void ShowPopup(string key, System.Drawing.Point location)
         {
             ShowPopup(key, location, null);
+        }
+
+        /// <summary>Kept as set: the key under which the layout is stored.</summary>
+        public string SettingsKey { get; set; }
+
+        /// <summary>Writes the layout of the toolbars (each toolbar's key and whether it shows) to a file.</summary>
+        public void SaveAsXml(string fileName, bool saveUserCustomizations)
+        {
+            var root = new System.Xml.Linq.XElement("Toolbars");
+            foreach (UltraToolbar toolbar in Toolbars)
+                root.Add(new System.Xml.Linq.XElement("Toolbar", new System.Xml.Linq.XAttribute("Key", toolbar.Key), new System.Xml.Linq.XAttribute("Visible", toolbar.Visible)));
+            root.Save(fileName);
+        }
+
+        /// <summary>Reads a layout that SaveAsXml wrote: each toolbar of a key it names shows or hides as it says.</summary>
+        public void LoadFromXml(string fileName)
+        {
+            foreach (System.Xml.Linq.XElement element in System.Xml.Linq.XElement.Load(fileName).Elements("Toolbar"))
+                foreach (UltraToolbar toolbar in Toolbars)
+                    if (toolbar.Key == (string)element.Attribute("Key")) toolbar.Visible = (bool)element.Attribute("Visible");
         }
 
         internal void OnToolValueChanged(ToolBase tool)
