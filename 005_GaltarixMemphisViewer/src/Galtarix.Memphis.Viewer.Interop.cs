@@ -54,7 +54,8 @@ namespace Galtarix.Memphis.Viewer
         mpsZoomFitBoth = MPSBestFit,
         mpsZoomFixedPercent = MPSCustomZoom,
         mpszmBestFit = MPSBestFit,
-        mpszmFitToWidth = MPSFitToWidth
+        mpszmFitToWidth = MPSFitToWidth,
+        A2iAVIEWER_ZOOM_WINDOW = MPSBestFit
     }
 
     /// <summary>

@@ -32,6 +32,7 @@ namespace Galtarix.Mailroom.Logger
         // The names under which document review (037) logs them.
         Errors = Error,
         Information = Info,
+        // The name under which the correction and verification modules (086, 040) log their steps.
         Trace = Debug
     }
 }

@@ -2011,6 +2011,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } set { Set("WebBasedValidationEnabled", value); } }
         public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } set { Set("WebBasedVerificationEnabled", value); } }
         public virtual global::Galtarix.Cascade.Project.CscScriptExecutionMode ScriptExecutionMode { get { return Get<global::Galtarix.Cascade.Project.CscScriptExecutionMode>("ScriptExecutionMode"); } set { Set("ScriptExecutionMode", value); } }
+        public virtual int FolderValidationInstance { get { return Get<int>("FolderValidationInstance"); } }
         public virtual bool AllowScriptDebugging { get { return Get<bool>("AllowScriptDebugging"); } set { Set("AllowScriptDebugging", value); } }
         public virtual string ActiveLanguage { get { return Get<string>("ActiveLanguage"); } set { Set("ActiveLanguage", value); } }
         public virtual int ValidationInstances { get { return Get<int>("ValidationInstances"); } set { Set("ValidationInstances", value); } }
@@ -4661,6 +4662,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Level { get { return Get<int>("Level"); } }
         public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
         public virtual bool Modified { get { return Get<bool>("Modified"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
         public virtual int NextValidationInstance { get { return Get<int>("NextValidationInstance"); } set { Set("NextValidationInstance", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder ParentFolder { get { return Child<global::Galtarix.Cascade.XDoc.CscXFolder>("ParentFolder", () => new CscXFolderClass()); } }
         public virtual bool Valid { get { return Get<bool>("Valid"); } }
@@ -4668,7 +4670,6 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
         public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual string ErrorDescription { get { return Get<string>("ErrorDescription"); } }
-        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
         public virtual int TotalFolders { get { return Get<int>("TotalFolders"); } }
         public virtual bool ValidateAllPerformed { get { return Get<bool>("ValidateAllPerformed"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInfo GetDocInfoByGlobalIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocInfo>("GetDocInfoByGlobalIndex", args); return result; }
@@ -4688,6 +4689,8 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
         public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
+        public virtual int GetInvalidDocumentCount() { var args = new object[] {  }; var result = Call<int>("GetInvalidDocumentCount", args); return result; }
+        public virtual int GetInvalidFolderCount(int InstanceIndex) { var args = new object[] { InstanceIndex }; var result = Call<int>("GetInvalidFolderCount", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>

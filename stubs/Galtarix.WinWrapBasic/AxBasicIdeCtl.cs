@@ -207,7 +207,6 @@ namespace Galtarix.WinWrapBasic
             set { host.Changed = value; }
         }
 
-
         public void Save() => host.Save();
 
         /// <summary>Whether a script runs (none runs here); setting it False stops it.</summary>

@@ -54,11 +54,12 @@ Public Class ServerMailroomTests
         Dim projectFile As String = Path.Combine(m_ServerPath, "Invoices.fpr")
         project.Save(projectFile)
 
+        ' The server loads the project where TM.Project names it (TM.COPYPROJECT 0: no published copy).
         File.WriteAllText(Path.Combine(m_ServerPath, "BatchClasses", "Invoices.xml"),
             "<AscentCaptureSetup><BatchClasses><BatchClass Name='Invoices'><BatchModules>" &
             "<BatchModule ModuleID='LCI.Mailroom' ExceptionModuleID='LCI.QC'/><BatchModule ModuleID='LCI.Validation'/>" &
             "</BatchModules><BatchClassCustomStorageStrings><BatchClassCustomStorageString Name='TM.Project' Value='" & projectFile & "'/>" &
-            "<BatchClassCustomStorageString Name='TM.1stServerDoExtraction' Value='1'/></BatchClassCustomStorageStrings></BatchClass></BatchClasses>" &
+            "<BatchClassCustomStorageString Name='TM.COPYPROJECT' Value='0'/><BatchClassCustomStorageString Name='TM.1stServerDoExtraction' Value='1'/></BatchClassCustomStorageStrings></BatchClass></BatchClasses>" &
             "<DocumentClasses><DocumentClass Name='Invoice'><IndexFieldDefinitions><IndexFieldDefinition Name='Total' FieldTypeName='Amount'/></IndexFieldDefinitions>" &
             "<FormTypes><FormType Name='Invoice Form' FixedPageCount='0' SamplePageCount='1'><FormTypeCustomStorageStrings>" &
             "<FormTypeCustomStorageString Name='TM.Class' Value='Invoice'/></FormTypeCustomStorageStrings></FormType></FormTypes>" &

@@ -14,6 +14,7 @@ namespace Infragistics.Win.Misc
         StandardAlternate,
         Standard,
         DoubleBorder,
-        Office2000
+        Office2000,
+        OfficeXP
     }
 }

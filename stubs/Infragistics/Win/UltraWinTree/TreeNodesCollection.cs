@@ -1,4 +1,5 @@
-// Stand-in for Infragistics.Win.UltraWinTree.TreeNodesCollection: the nodes of a tree, in order.
+// Stand-in for Infragistics.Win.UltraWinTree.TreeNodesCollection: the nodes of a tree, or the child nodes of a node,
+// in order.
 using System.Collections;
 using System.Collections.Generic;
 
@@ -7,42 +8,22 @@ namespace Infragistics.Win.UltraWinTree
     public class TreeNodesCollection : IEnumerable<UltraTreeNode>
     {
         private readonly List<UltraTreeNode> nodes = new List<UltraTreeNode>();
-        private UltraTree tree;
+        private readonly UltraTree ownerTree;
         private readonly UltraTreeNode parent;
 
-        internal TreeNodesCollection(UltraTree tree) : this(tree, null)
+        internal TreeNodesCollection(UltraTree tree)
         {
+            ownerTree = tree;
         }
 
-        /// <summary>The child nodes of a node (parent Nothing for the tree's own nodes).</summary>
-        internal TreeNodesCollection(UltraTree tree, UltraTreeNode parent)
+        internal TreeNodesCollection(UltraTreeNode parent)
         {
-            this.tree = tree;
             this.parent = parent;
         }
 
-        internal void Join(UltraTree owner)
+        private UltraTree tree
         {
-            tree = owner;
-            foreach (UltraTreeNode node in nodes) node.Join(owner);
-        }
-
-        /// <summary>Adds a node with a key and a text at the end and gives it.</summary>
-        public UltraTreeNode Add(string key, string text)
-        {
-            var node = new UltraTreeNode(key, text);
-            AddRange(new[] { node });
-            return node;
-        }
-
-        public void AddRange(UltraTreeNode[] newNodes)
-        {
-            foreach (UltraTreeNode node in newNodes)
-            {
-                node.Join(tree);
-                nodes.Add(node);
-            }
-            tree?.Show();
+            get { return ownerTree ?? parent.Tree; }
         }
 
         public int Count
@@ -58,10 +39,35 @@ namespace Infragistics.Win.UltraWinTree
         /// <summary>Adds a node at the end and gives it.</summary>
         public UltraTreeNode Add()
         {
-            var node = new UltraTreeNode(tree);
+            var node = new UltraTreeNode(ownerTree) { Parent = parent };
             nodes.Add(node);
             tree?.Show();
             return node;
+        }
+
+        /// <summary>Adds a node made apart at the end.</summary>
+        /// <summary>Adds a node with a key and a text at the end and gives it.</summary>
+        public UltraTreeNode Add(string key, string text)
+        {
+            var node = new UltraTreeNode(key, text);
+            Add(node);
+            return node;
+        }
+
+        public void AddRange(UltraTreeNode[] newNodes)
+        {
+            foreach (var node in newNodes)
+            {
+                Add(node);
+            }
+        }
+
+        public void Add(UltraTreeNode node)
+        {
+            node.Parent = parent;
+            if (ownerTree != null) node.Tree = ownerTree;
+            nodes.Add(node);
+            tree?.Show();
         }
 
         public void Clear()
