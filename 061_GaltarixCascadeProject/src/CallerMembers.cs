@@ -1275,6 +1275,63 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1100)]
         CscLocalizations DisplayNameLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1101)]
+        double LocatorThreshold { get; [param: In] set; }
+
+        [DispId(1102)]
+        double LocatorDistance { get; [param: In] set; }
+
+        [DispId(1103)]
+        double LocatorCopyThreshold { get; [param: In] set; }
+
+        [DispId(1104)]
+        int RereadProfileId { get; [param: In] set; }
+
+        [DispId(1105)]
+        double RereadMinConf { get; [param: In] set; }
+
+        [DispId(1106)]
+        bool ShowInCorrection { get; [param: In] set; }
+
+        [DispId(1107)]
+        int CorrectionMode { get; [param: In] set; }
+
+        [DispId(1108)]
+        short CorrectionLimit { get; [param: In] set; }
+
+        [DispId(1109)]
+        bool AutomaticTraining { get; [param: In] set; }
+
+        [DispId(1110)]
+        int TableSumGlobalColumnID { get; [param: In] set; }
+
+        [DispId(1111)]
+        bool AlwaysValid { get; [param: In] set; }
+
+        [DispId(1112)]
+        string DefaultResult { get; [param: In] set; }
+
+        [DispId(1113)]
+        string Displayname { get; [param: In] set; }
+
+        [DispId(1114)]
+        string FieldFormatter { get; [param: In] set; }
+
+        [DispId(1115)]
+        bool ForceCapital { get; [param: In] set; }
+
+        [DispId(1116)]
+        string GroupName { get; [param: In] set; }
+
+        [DispId(1117)]
+        bool MustConfirmField { get; [param: In] set; }
+
+        [DispId(1118)]
+        bool UseDefaultResult { get; [param: In] set; }
+
+        [DispId(1119)]
+        CscVerificationMode VerificationMode { get; [param: In] set; }
     }
 
     public partial class CscFieldDefClass
@@ -1318,6 +1375,63 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1100)]
         public virtual extern CscLocalizations DisplayNameLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1101)]
+        public virtual extern double LocatorThreshold { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1102)]
+        public virtual extern double LocatorDistance { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1103)]
+        public virtual extern double LocatorCopyThreshold { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1104)]
+        public virtual extern int RereadProfileId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1105)]
+        public virtual extern double RereadMinConf { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1106)]
+        public virtual extern bool ShowInCorrection { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1107)]
+        public virtual extern int CorrectionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1108)]
+        public virtual extern short CorrectionLimit { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1109)]
+        public virtual extern bool AutomaticTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1110)]
+        public virtual extern int TableSumGlobalColumnID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1111)]
+        public virtual extern bool AlwaysValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1112)]
+        public virtual extern string DefaultResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1113)]
+        public virtual extern string Displayname { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1114)]
+        public virtual extern string FieldFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1115)]
+        public virtual extern bool ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1116)]
+        public virtual extern string GroupName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1117)]
+        public virtual extern bool MustConfirmField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1118)]
+        public virtual extern bool UseDefaultResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1119)]
+        public virtual extern CscVerificationMode VerificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscFieldDefs

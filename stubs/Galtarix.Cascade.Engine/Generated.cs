@@ -809,6 +809,25 @@ namespace Galtarix.Cascade.Engine
         public virtual string TableModelName { get { return Get<string>("TableModelName"); } set { Set("TableModelName", value); } }
         public virtual bool UseForStatistics { get { return Get<bool>("UseForStatistics"); } set { Set("UseForStatistics", value); } }
         public virtual global::Galtarix.Cascade.Project.CscLocalizations DisplayNameLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DisplayNameLocalizations", () => new CscLocalizationsClass()); } }
+        public virtual double LocatorThreshold { get { return Get<double>("LocatorThreshold"); } set { Set("LocatorThreshold", value); } }
+        public virtual double LocatorDistance { get { return Get<double>("LocatorDistance"); } set { Set("LocatorDistance", value); } }
+        public virtual double LocatorCopyThreshold { get { return Get<double>("LocatorCopyThreshold"); } set { Set("LocatorCopyThreshold", value); } }
+        public virtual int RereadProfileId { get { return Get<int>("RereadProfileId"); } set { Set("RereadProfileId", value); } }
+        public virtual double RereadMinConf { get { return Get<double>("RereadMinConf"); } set { Set("RereadMinConf", value); } }
+        public virtual bool ShowInCorrection { get { return Get<bool>("ShowInCorrection"); } set { Set("ShowInCorrection", value); } }
+        public virtual int CorrectionMode { get { return Get<int>("CorrectionMode"); } set { Set("CorrectionMode", value); } }
+        public virtual short CorrectionLimit { get { return Get<short>("CorrectionLimit"); } set { Set("CorrectionLimit", value); } }
+        public virtual bool AutomaticTraining { get { return Get<bool>("AutomaticTraining"); } set { Set("AutomaticTraining", value); } }
+        public virtual int TableSumGlobalColumnID { get { return Get<int>("TableSumGlobalColumnID"); } set { Set("TableSumGlobalColumnID", value); } }
+        public virtual bool AlwaysValid { get { return Get<bool>("AlwaysValid"); } set { Set("AlwaysValid", value); } }
+        public virtual string DefaultResult { get { return Get<string>("DefaultResult"); } set { Set("DefaultResult", value); } }
+        public virtual string Displayname { get { return Get<string>("Displayname"); } set { Set("Displayname", value); } }
+        public virtual string FieldFormatter { get { return Get<string>("FieldFormatter"); } set { Set("FieldFormatter", value); } }
+        public virtual bool ForceCapital { get { return Get<bool>("ForceCapital"); } set { Set("ForceCapital", value); } }
+        public virtual string GroupName { get { return Get<string>("GroupName"); } set { Set("GroupName", value); } }
+        public virtual bool MustConfirmField { get { return Get<bool>("MustConfirmField"); } set { Set("MustConfirmField", value); } }
+        public virtual bool UseDefaultResult { get { return Get<bool>("UseDefaultResult"); } set { Set("UseDefaultResult", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscVerificationMode VerificationMode { get { return Get<global::Galtarix.Cascade.Project.CscVerificationMode>("VerificationMode"); } set { Set("VerificationMode", value); } }
         public virtual object get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<object>("get_ItemByName", args); return result; }
         public virtual string GetColumnFormatting(string ColName) { var args = new object[] { ColName }; var result = Call<string>("GetColumnFormatting", args); return result; }
         public virtual void AddColumnFormatting(string ColName, string FormatorName) { var args = new object[] { ColName, FormatorName }; Call("AddColumnFormatting", args); }
