@@ -3358,8 +3358,8 @@ namespace Galtarix.Cascade.Project
         int Count { get; }
 
         [DispId(5)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        object ItemByIndex([In] int Index);
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscRegExp ItemByIndex([In] int Index);
     }
 
     public partial class CscRegExpsClass
@@ -3368,8 +3368,32 @@ namespace Galtarix.Cascade.Project
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        public virtual extern object ItemByIndex([In] int Index);
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern ICscRegExp ItemByIndex([In] int Index);
+    }
+
+    // One format definition of a regular-expression validation (an item of its RegularExpressions), with the
+    // members that the format definition page reads and writes.
+    [ComImport, Guid("F1A1246C-8A67-43DB-BD9E-34555EA429B6"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public interface ICscRegExp
+    {
+        [DispId(1)]
+        string RegularExpression { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        string IgnoreChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
+        bool IgnoreCase { get; [param: In] set; }
+
+        [DispId(5)]
+        bool IgnoreBlanks { get; [param: In] set; }
+
+        [DispId(6)]
+        bool HighPerformance { get; [param: In] set; }
     }
 
     public partial interface ICscRepresentations

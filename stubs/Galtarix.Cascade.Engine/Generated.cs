@@ -2308,6 +2308,19 @@ namespace Galtarix.Cascade.Engine
         public virtual string[] SplitLine(string Buffer) { var args = new object[] { Buffer }; var result = Call<string[]>("SplitLine", args); return result; }
     }
 
+    /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.ICscRegExp.</summary>
+    internal partial class CscRegExpClass : CscRegExpClassBase { }
+
+    internal abstract class CscRegExpClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscRegExp
+    {
+        public virtual string RegularExpression { get { return Get<string>("RegularExpression"); } set { Set("RegularExpression", value); } }
+        public virtual string Description { get { return Get<string>("Description"); } set { Set("Description", value); } }
+        public virtual string IgnoreChars { get { return Get<string>("IgnoreChars"); } set { Set("IgnoreChars", value); } }
+        public virtual bool IgnoreCase { get { return Get<bool>("IgnoreCase"); } set { Set("IgnoreCase", value); } }
+        public virtual bool IgnoreBlanks { get { return Get<bool>("IgnoreBlanks"); } set { Set("IgnoreBlanks", value); } }
+        public virtual bool HighPerformance { get { return Get<bool>("HighPerformance"); } set { Set("HighPerformance", value); } }
+    }
+
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscRegExpValidationClass.</summary>
     internal partial class CscRegExpValidationClass : CscRegExpValidationClassBase { }
 
@@ -2345,10 +2358,11 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscRegExpsClass.</summary>
     internal partial class CscRegExpsClass : CscRegExpsClassBase { }
 
-    internal abstract class CscRegExpsClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscRegExps, global::Galtarix.Cascade.Project.CscRegExps
+    internal abstract class CscRegExpsClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscRegExps, global::Galtarix.Cascade.Project.CscRegExps
     {
+        protected override object NewItem() => new CscRegExpClass();
         public virtual int Count { get { return Get<int>("Count"); } }
-        public virtual object ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<object>("ItemByIndex", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.ICscRegExp ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.ICscRegExp>("ItemByIndex", args); return result; }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Add(string NewRegExp) { var args = new object[] { NewRegExp }; Call("Add", args); }
     }

@@ -45,4 +45,60 @@ Public Class FieldTests
         Assert.Equal("", invoice.Fields.ItemByName("Total").FieldFormatter)
     End Sub
 
+    <Fact>
+    Public Sub RegExpValidation_FormatAdded_EmptyExpressionRefused()
+        Dim invoice As CscClass = Nothing
+        Dim project As CscProject = Host.ProjectWithFields(invoice, "InvoiceNumber")
+        Dim validation As CscRegExpValidation = New CscRegExpValidation()
+        validation.Name = "InvoiceNumbers"
+        project.ValidationMethods.Add(validation)
+        Dim dialog As dlgRegExpValidation = Nothing
+        Dim addEnabledWhenEmpty As Boolean = True
+        Dim refusal As Form = Nothing
+
+        Dim saved As Boolean = Host.Run(
+            Function() dlgRegExpValidation.DisplayValidationDlg(validation, project, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Nothing), False),
+            Function()
+                dialog = Host.Shown(Of dlgRegExpValidation)()
+                If dialog Is Nothing Then Return False
+                Host.Find(Of RichTextBox)(dialog, "txtRegExp").Text = "[0-9]{4}-[0-9]{3}"
+                Host.Find(Of UltraButton)(dialog, "btnAddRegExp").PerformClick()
+                Return True
+            End Function,
+            Function()
+                ' An empty expression: the add button goes off; pressed all the same, a message refuses it.
+                Dim expression As RichTextBox = Host.Find(Of RichTextBox)(dialog, "txtRegExp")
+                expression.Text = ""
+                Dim add As UltraButton = Host.Find(Of UltraButton)(dialog, "btnAddRegExp")
+                addEnabledWhenEmpty = add.Enabled
+                add.Enabled = True
+                add.PerformClick()
+                Return True
+            End Function,
+            Function()
+                refusal = Host.TopFormOtherThan(dialog)
+                If refusal Is Nothing Then Return False
+                refusal.DialogResult = DialogResult.OK
+                Return True
+            End Function,
+            Function()
+                If Host.TopFormOtherThan(dialog) IsNot Nothing Then Return False
+                Host.Find(Of UltraButton)(dialog, "UltraButton2").PerformClick()
+                Return True
+            End Function,
+            Function()
+                ' The format definitions changed: the dialog asks whether to close; yes.
+                Dim question As Form = Host.TopFormOtherThan(dialog)
+                If question Is Nothing Then Return dialog.IsDisposed OrElse Not dialog.Visible
+                question.DialogResult = DialogResult.Yes
+                Return True
+            End Function)
+
+        Assert.Equal(1, validation.RegularExpressions.Count)
+        Assert.True(saved)
+        Assert.False(addEnabledWhenEmpty)
+        Assert.NotNull(refusal)
+        Assert.Equal("[0-9]{4}-[0-9]{3}", validation.RegularExpressions.ItemByIndex(0).RegularExpression)
+    End Sub
+
 End Class
