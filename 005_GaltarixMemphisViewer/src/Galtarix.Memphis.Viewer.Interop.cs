@@ -42,6 +42,9 @@ namespace Galtarix.Memphis.Viewer
         mpsZoomWidth = MPSFitToWidth,
         MpsFullHeight = MPSFitToHeight,
         mpsZoomHeight = MPSFitToHeight,
+        mpsZoomModeFitPage = MPSBestFit,
+        linActualSize = MPSBestFit,
+        ZoomModeNone = MPSCustomZoom,
         MpsZoomBestFit = MPSBestFit,
         MpsZoomFitWidth = MPSFitToWidth,
         MpsZoomFree = MPSCustomZoom

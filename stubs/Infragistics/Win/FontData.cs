@@ -19,5 +19,11 @@ namespace Infragistics.Win
             get { return BoldAsString == "True" ? DefaultableBoolean.True : BoldAsString == "False" ? DefaultableBoolean.False : DefaultableBoolean.Default; }
             set { BoldAsString = value.ToString(); }
         }
+
+        public string ItalicAsString { get; set; } = "Default";
+
+        public string StrikeoutAsString { get; set; } = "Default";
+
+        public string UnderlineAsString { get; set; } = "Default";
     }
 }

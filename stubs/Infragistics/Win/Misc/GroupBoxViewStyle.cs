@@ -11,6 +11,8 @@ namespace Infragistics.Win.Misc
         XP,
         WindowsVista,
         ExplorerBar,
+        StandardAlternate,
+        Standard,
         DoubleBorder
     }
 }

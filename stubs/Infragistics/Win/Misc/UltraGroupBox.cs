@@ -12,6 +12,8 @@ namespace Infragistics.Win.Misc
 
         public bool SupportThemes { get; set; }
 
+        /// <summary>The colours the frame is drawn with; kept as set.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
         /// <summary>Kept as set; every border style draws as the GroupBox's frame.</summary>
         public GroupBoxBorderStyle BorderStyle { get; set; }
 
@@ -32,10 +34,6 @@ namespace Infragistics.Win.Misc
         /// <summary>Kept as set.</summary>
         public Appearance HeaderAppearance { get; set; } = new Appearance();
 
-        /// <summary>Kept as set.</summary>
-        public Appearance Appearance { get; set; } = new Appearance();
-
-        /// <summary>Kept as set.</summary>
         public Appearance ContentAreaAppearance { get; set; } = new Appearance();
     }
 }

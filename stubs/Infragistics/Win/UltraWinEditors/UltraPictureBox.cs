@@ -18,5 +18,8 @@ namespace Infragistics.Win.UltraWinEditors
         public Color ImageTransparentColor { get; set; }
 
         public ScaleImage ScaleImage { get; set; }
+
+        /// <summary>Kept as set: the picture's appearance (the picture box draws its image as it is).</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
     }
 }

@@ -1,5 +1,5 @@
-// Stand-in for Infragistics.Win.UltraWinGrid.BeforeRowsDeletedEventArgs: the rows about to be deleted; a cancel
-// keeps them, DisplayPromptMsg asks the user first.
+// Stand-in for Infragistics.Win.UltraWinGrid.BeforeRowsDeletedEventArgs: rows are about to be deleted; setting
+// Cancel keeps them, DisplayPromptMsg says whether the grid asks first (this grid never asks).
 using System.ComponentModel;
 
 namespace Infragistics.Win.UltraWinGrid

@@ -39,9 +39,6 @@ namespace Infragistics.Win.UltraWinGrid
             get { return Band?.Layout; }
         }
 
-        /// <summary>The editor the column's cells are edited with, kept as set (a drop-down column lists its value list).</summary>
-        public object EditorComponent { get; set; }
-
         public Appearance CellButtonAppearance { get; set; } = new Appearance();
 
         public bool TabStop { get; set; } = true;
@@ -98,6 +95,25 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         private IValueList valueList;
+
+        /// <summary>The editor the cells are edited with: a combo editor gives them its list of values.</summary>
+        public object EditorComponent
+        {
+            get { return editorComponent; }
+            set
+            {
+                editorComponent = value;
+                var combo = value as UltraWinEditors.UltraComboEditor;
+                if (combo != null) ValueList = combo.ValueList;
+            }
+        }
+
+        private object editorComponent;
+
+        /// <summary>The largest and smallest value the cells take; kept as set.</summary>
+        public object MaxValue { get; set; }
+
+        public object MinValue { get; set; }
 
         public Appearance CellAppearance { get; set; } = new Appearance();
 

@@ -1,11 +1,11 @@
-// Stand-in for Infragistics.Win.UltraWinListView.UltraListViewStyle: the views of an UltraListView.
+// Stand-in for Infragistics.Win.UltraWinListView.UltraListViewStyle: how a list view shows its items.
 
 namespace Infragistics.Win.UltraWinListView
 {
     public enum UltraListViewStyle
     {
-        Details,
         List,
+        Details,
         Icons,
         Tiles,
         Thumbnails

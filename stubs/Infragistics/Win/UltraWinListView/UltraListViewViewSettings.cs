@@ -23,5 +23,9 @@ namespace Infragistics.Win.UltraWinListView
         }
 
         public bool MultiColumn { get; set; }
+
+        public System.Drawing.Size ImageSize { get; set; }
+
+        public System.Windows.Forms.ImageList ImageList { get; set; }
     }
 }
