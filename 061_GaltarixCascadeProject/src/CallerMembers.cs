@@ -884,6 +884,60 @@ namespace Galtarix.Cascade.Project
 
         [DispId(71)]
         void set_FieldName([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string pVal);
+
+        [DispId(73)]
+        void ShallowCopy([In, MarshalAs(UnmanagedType.Interface)] CscDatabase Source);
+
+        [DispId(74)]
+        string ImportFilename { get; [param: In] set; }
+
+        [DispId(75)]
+        string DelimiterChars { get; [param: In] set; }
+
+        [DispId(76)]
+        bool FirstLineIsCaption { get; [param: In] set; }
+
+        [DispId(77)]
+        bool IgnoreCase { get; [param: In] set; }
+
+        [DispId(78)]
+        string AdditionalDelimiterChars { get; [param: In] set; }
+
+        [DispId(79)]
+        string RemoveChars { get; [param: In] set; }
+
+        [DispId(80)]
+        bool AutoUpdate { get; [param: In] set; }
+
+        [DispId(81)]
+        bool KeepInMemory { get; [param: In] set; }
+
+        [DispId(82)]
+        bool FilteringIsCaseSensitive { get; [param: In] set; }
+
+        [DispId(83)]
+        bool KeepPreviousFuzzyDatabaseVersion { get; [param: In] set; }
+
+        [DispId(84)]
+        CscNetworkCredential Credentials { get; [param: In] set; }
+
+        [DispId(85)]
+        bool ImportFromAsset { get; }
+
+        [DispId(86)]
+        int SubstitutionPairCount { get; }
+
+        [DispId(87)]
+        bool FieldIsUsedForFiltering([In] int Index);
+
+        [DispId(88)]
+        void ResetImportFileName();
+
+        [DispId(87)]
+        void set_FieldIsUsedForFiltering([In] int Index, [In] bool pVal);
+
+        [DispId(17)]
+        CscDatabaseFieldType FieldType([In] int Index);
     }
 
     public partial class CscDatabaseClass
@@ -923,6 +977,60 @@ namespace Galtarix.Cascade.Project
 
         [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void set_FieldName([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string pVal);
+
+        [DispId(73), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ShallowCopy([In, MarshalAs(UnmanagedType.Interface)] CscDatabase Source);
+
+        [DispId(74)]
+        public virtual extern string ImportFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(75)]
+        public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(76)]
+        public virtual extern bool FirstLineIsCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(77)]
+        public virtual extern bool IgnoreCase { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(78)]
+        public virtual extern string AdditionalDelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(79)]
+        public virtual extern string RemoveChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(80)]
+        public virtual extern bool AutoUpdate { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(81)]
+        public virtual extern bool KeepInMemory { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(82)]
+        public virtual extern bool FilteringIsCaseSensitive { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(83)]
+        public virtual extern bool KeepPreviousFuzzyDatabaseVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(84)]
+        public virtual extern CscNetworkCredential Credentials { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(85)]
+        public virtual extern bool ImportFromAsset { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(86)]
+        public virtual extern int SubstitutionPairCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(87), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool FieldIsUsedForFiltering([In] int Index);
+
+        [DispId(88), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ResetImportFileName();
+
+        [DispId(87), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void set_FieldIsUsedForFiltering([In] int Index, [In] bool pVal);
+
+        [DispId(17), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern CscDatabaseFieldType FieldType([In] int Index);
     }
 
     public partial interface ICscDatabaseResItem
@@ -1324,9 +1432,6 @@ namespace Galtarix.Cascade.Project
         [DispId(1114)]
         string FieldFormatter { get; [param: In] set; }
 
-        [DispId(1115)]
-        bool ForceCapital { get; [param: In] set; }
-
         [DispId(1116)]
         string GroupName { get; [param: In] set; }
 
@@ -1335,9 +1440,6 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1118)]
         bool UseDefaultResult { get; [param: In] set; }
-
-        [DispId(1119)]
-        CscVerificationMode VerificationMode { get; [param: In] set; }
     }
 
     public partial class CscFieldDefClass
@@ -1430,9 +1532,6 @@ namespace Galtarix.Cascade.Project
         [DispId(1114)]
         public virtual extern string FieldFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(1115)]
-        public virtual extern bool ForceCapital { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
-
         [DispId(1116)]
         public virtual extern string GroupName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
@@ -1441,9 +1540,6 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1118)]
         public virtual extern bool UseDefaultResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
-
-        [DispId(1119)]
-        public virtual extern CscVerificationMode VerificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscFieldDefs
@@ -3326,7 +3422,8 @@ namespace Galtarix.Cascade.Project
         string RemoveChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7)]
-        string[] SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
     }
 
     public partial class CscRecordFilterClass
@@ -3350,7 +3447,8 @@ namespace Galtarix.Cascade.Project
         public virtual extern string RemoveChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        public virtual extern string[] SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);
     }
 
     public partial interface ICscRegExpValidation

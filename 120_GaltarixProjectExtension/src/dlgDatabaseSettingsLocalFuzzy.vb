@@ -956,7 +956,7 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
     ''' </summary>
     Private Sub DisableAndClearFiltering()
         For i As Integer = 0 To _cscCurrentDatabase.FieldCount - 1
-            _cscCurrentDatabase.FieldIsUsedForFiltering(i) = False
+            _cscCurrentDatabase.set_FieldIsUsedForFiltering(i, False)
         Next
         For i As Integer = 0 To DataGridViewColumnConfiguration.Rows.Count - 1
             DataGridViewColumnConfiguration.Rows(i).Cells(ColumnConfigurationFilter).Value = False
@@ -1354,12 +1354,12 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
                     Else
                         FieldType = CscDatabaseFieldType.cscDBFieldTypeIgnore
                     End If
-                    _cscCurrentDatabase.FieldType(e.RowIndex) = FieldType
+                    _cscCurrentDatabase.set_FieldType(e.RowIndex, FieldType)
                     SetPreviewGridViewColors(e.RowIndex, isUsedForFuzzySearch, isUsedForFiltering)
                 Case ColumnConfigurationFilter
                     Dim isUsedForFuzzySearch As Boolean = CBool(DataGridViewColumnConfiguration.Rows(e.RowIndex).Cells(ColumnConfigurationSearch).Value)
                     Dim isUsedForFiltering As Boolean = CBool(DataGridViewColumnConfiguration.Rows(e.RowIndex).Cells(ColumnConfigurationFilter).Value)
-                    _cscCurrentDatabase.FieldIsUsedForFiltering(e.RowIndex) = isUsedForFiltering
+                    _cscCurrentDatabase.set_FieldIsUsedForFiltering(e.RowIndex, isUsedForFiltering)
                     SetPreviewGridViewColors(e.RowIndex, isUsedForFuzzySearch, isUsedForFiltering)
                     UpdateFilteringIsCaseSensitiveCheckboxEnabling()
 

@@ -435,9 +435,27 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscSQLDataTable SQLTable { get { return Child<global::Galtarix.Cascade.Project.CscSQLDataTable>("SQLTable", () => new CscSQLDataTableClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscCareVersion CareVersion { get { return Get<global::Galtarix.Cascade.Project.CscCareVersion>("CareVersion"); } set { Set("CareVersion", value); } }
         public virtual global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase AssociativeSearch { get { return Child<global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase>("AssociativeSearch", () => new CscAssociativeSearchDatabaseClass()); } }
+        public virtual string ImportFilename { get { return Get<string>("ImportFilename"); } set { Set("ImportFilename", value); } }
+        public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } set { Set("DelimiterChars", value); } }
+        public virtual bool FirstLineIsCaption { get { return Get<bool>("FirstLineIsCaption"); } set { Set("FirstLineIsCaption", value); } }
+        public virtual bool IgnoreCase { get { return Get<bool>("IgnoreCase"); } set { Set("IgnoreCase", value); } }
+        public virtual string AdditionalDelimiterChars { get { return Get<string>("AdditionalDelimiterChars"); } set { Set("AdditionalDelimiterChars", value); } }
+        public virtual string RemoveChars { get { return Get<string>("RemoveChars"); } set { Set("RemoveChars", value); } }
+        public virtual bool AutoUpdate { get { return Get<bool>("AutoUpdate"); } set { Set("AutoUpdate", value); } }
+        public virtual bool KeepInMemory { get { return Get<bool>("KeepInMemory"); } set { Set("KeepInMemory", value); } }
+        public virtual bool FilteringIsCaseSensitive { get { return Get<bool>("FilteringIsCaseSensitive"); } set { Set("FilteringIsCaseSensitive", value); } }
+        public virtual bool KeepPreviousFuzzyDatabaseVersion { get { return Get<bool>("KeepPreviousFuzzyDatabaseVersion"); } set { Set("KeepPreviousFuzzyDatabaseVersion", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscNetworkCredential Credentials { get { return Get<global::Galtarix.Cascade.Project.CscNetworkCredential>("Credentials"); } set { Set("Credentials", value); } }
+        public virtual bool ImportFromAsset { get { return Get<bool>("ImportFromAsset"); } }
+        public virtual int SubstitutionPairCount { get { return Get<int>("SubstitutionPairCount"); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual string FieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("FieldName", args); return result; }
         public virtual void set_FieldName(int Index, string pVal) { var args = new object[] { Index, pVal }; Call("set_FieldName", args); }
+        public virtual void ShallowCopy(global::Galtarix.Cascade.Project.CscDatabase Source) { var args = new object[] { Source }; Call("ShallowCopy", args); }
+        public virtual bool FieldIsUsedForFiltering(int Index) { var args = new object[] { Index }; var result = Call<bool>("FieldIsUsedForFiltering", args); return result; }
+        public virtual void ResetImportFileName() { var args = new object[] {  }; Call("ResetImportFileName", args); }
+        public virtual void set_FieldIsUsedForFiltering(int Index, bool pVal) { var args = new object[] { Index, pVal }; Call("set_FieldIsUsedForFiltering", args); }
+        public virtual global::Galtarix.Cascade.Project.CscDatabaseFieldType FieldType(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscDatabaseFieldType>("FieldType", args); return result; }
         public virtual void GetSubstitutionPair(int Index, ref string pSearchText, out string pReplaceText) { pReplaceText = default(string); var args = new object[] { Index, pSearchText, pReplaceText }; Call("GetSubstitutionPair", args); pSearchText = Out<string>(args[1]); pReplaceText = Out<string>(args[2]); }
         public virtual void UpdateSubstitutionPair(int Index, string SearchText, string ReplaceText) { var args = new object[] { Index, SearchText, ReplaceText }; Call("UpdateSubstitutionPair", args); }
         public virtual void RemoveSubstitutionPair(int Index) { var args = new object[] { Index }; Call("RemoveSubstitutionPair", args); }
@@ -478,7 +496,6 @@ namespace Galtarix.Cascade.Engine
         public virtual void ADBSResetHosts() { var args = new object[] {  }; Call("ADBSResetHosts", args); }
         public virtual event global::Galtarix.Cascade.Project._ICscDatabaseEvents_OnCopyImportFileEventHandler OnCopyImportFile { add { AddHandler("OnCopyImportFile", value); } remove { RemoveHandler("OnCopyImportFile", value); } }
         public virtual event global::Galtarix.Cascade.Project._ICscDatabaseEvents_OnImportDatabaseEventHandler OnImportDatabase { add { AddHandler("OnImportDatabase", value); } remove { RemoveHandler("OnImportDatabase", value); } }
-        public global::Galtarix.Cascade.Project.CscDatabaseFieldType FieldType(int Index) => get_FieldType(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDatabaseResItemClass.</summary>
@@ -825,11 +842,9 @@ namespace Galtarix.Cascade.Engine
         public virtual string DefaultResult { get { return Get<string>("DefaultResult"); } set { Set("DefaultResult", value); } }
         public virtual string Displayname { get { return Get<string>("Displayname"); } set { Set("Displayname", value); } }
         public virtual string FieldFormatter { get { return Get<string>("FieldFormatter"); } set { Set("FieldFormatter", value); } }
-        public virtual bool ForceCapital { get { return Get<bool>("ForceCapital"); } set { Set("ForceCapital", value); } }
         public virtual string GroupName { get { return Get<string>("GroupName"); } set { Set("GroupName", value); } }
         public virtual bool MustConfirmField { get { return Get<bool>("MustConfirmField"); } set { Set("MustConfirmField", value); } }
         public virtual bool UseDefaultResult { get { return Get<bool>("UseDefaultResult"); } set { Set("UseDefaultResult", value); } }
-        public virtual global::Galtarix.Cascade.Project.CscVerificationMode VerificationMode { get { return Get<global::Galtarix.Cascade.Project.CscVerificationMode>("VerificationMode"); } set { Set("VerificationMode", value); } }
         public virtual object get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<object>("get_ItemByName", args); return result; }
         public virtual string GetColumnFormatting(string ColName) { var args = new object[] { ColName }; var result = Call<string>("GetColumnFormatting", args); return result; }
         public virtual void AddColumnFormatting(string ColName, string FormatorName) { var args = new object[] { ColName, FormatorName }; Call("AddColumnFormatting", args); }
@@ -2310,7 +2325,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool KeepEmptyFields { get { return Get<bool>("KeepEmptyFields"); } set { Set("KeepEmptyFields", value); } }
         public virtual string RemoveChars { get { return Get<string>("RemoveChars"); } set { Set("RemoveChars", value); } }
         public virtual void AddSubstitutionPair(string SearchText, string ReplaceText) { var args = new object[] { SearchText, ReplaceText }; Call("AddSubstitutionPair", args); }
-        public virtual string[] SplitLine(string Buffer) { var args = new object[] { Buffer }; var result = Call<string[]>("SplitLine", args); return result; }
+        public virtual object SplitLine(string Buffer) { var args = new object[] { Buffer }; var result = Call<object>("SplitLine", args); return result; }
     }
 
     /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.ICscRegExp.</summary>

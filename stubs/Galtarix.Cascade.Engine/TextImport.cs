@@ -44,7 +44,7 @@ namespace Galtarix.Cascade.Engine
             substitutions.Add(new KeyValuePair<string, string>(SearchText, ReplaceText));
         }
 
-        public override string[] SplitLine(string Buffer)
+        public override object SplitLine(string Buffer)
         {
             string line = Buffer ?? string.Empty;
             foreach (char c in RemoveChars ?? string.Empty) line = line.Replace(c.ToString(), string.Empty);
