@@ -103,4 +103,13 @@ Friend Module Host
         Return DirectCast(found(0), T)
     End Function
 
+    Friend Function FindAll(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {DirectCast(c, T)}, FindAll(Of T)(c)))
+    End Function
+
+    ''' <summary>The user acts on a control with the mouse (left button, client coordinates).</summary>
+    Friend Sub Mouse(ByVal target As Control, ByVal action As String, ByVal x As Integer, ByVal y As Integer)
+        target.GetType().GetMethod("OnMouse" & action, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
 End Module

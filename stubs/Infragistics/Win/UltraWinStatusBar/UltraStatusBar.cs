@@ -5,7 +5,7 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinStatusBar
 {
-    public class UltraStatusBar : Control
+    public class UltraStatusBar : Control, System.ComponentModel.ISupportInitialize
     {
         public UltraStatusBar()
         {
@@ -16,6 +16,14 @@ namespace Infragistics.Win.UltraWinStatusBar
         }
 
         public StatusPanelsCollection Panels { get; }
+
+        void System.ComponentModel.ISupportInitialize.BeginInit()
+        {
+        }
+
+        void System.ComponentModel.ISupportInitialize.EndInit()
+        {
+        }
 
         protected override void OnTextChanged(System.EventArgs e)
         {
