@@ -3669,6 +3669,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(23)]
         void MoveDocumentIntoFolder([In, MarshalAs(UnmanagedType.Interface)] CscXDocInfo XDocInfo, [In] int Index);
 
+        [DispId(37)]
+        CscInteractiveMode InteractiveMode { get; [param: In] set; }
+
         [DispId(24)]
         int NextValidationInstance { get; [param: In] set; }
 
@@ -3782,6 +3785,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(23), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void MoveDocumentIntoFolder([In, MarshalAs(UnmanagedType.Interface)] CscXDocInfo XDocInfo, [In] int Index);
+
+        [DispId(37)]
+        public virtual extern CscInteractiveMode InteractiveMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(24)]
         public virtual extern int NextValidationInstance { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4268,5 +4274,23 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(43)]
         public virtual extern string ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscXFolder
+    {
+        [DispId(43)]
+        int GetInvalidDocumentCount();
+
+        [DispId(44)]
+        int GetInvalidFolderCount([In] int InstanceIndex);
+    }
+
+    public partial class CscXFolderClass
+    {
+        [DispId(43), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetInvalidDocumentCount();
+
+        [DispId(44), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetInvalidFolderCount([In] int InstanceIndex);
     }
 }

@@ -885,55 +885,56 @@ namespace Galtarix.Cascade.Project
         [DispId(71)]
         void set_FieldName([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string pVal);
 
+        /// <summary>The text file that a text database is imported from.</summary>
         [DispId(73)]
-        void ShallowCopy([In, MarshalAs(UnmanagedType.Interface)] CscDatabase Source);
+        string ImportFilename { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(74)]
-        string ImportFilename { get; [param: In] set; }
-
-        [DispId(75)]
-        string DelimiterChars { get; [param: In] set; }
-
-        [DispId(76)]
         bool FirstLineIsCaption { get; [param: In] set; }
 
-        [DispId(77)]
+        [DispId(90)]
+        void ShallowCopy([In, MarshalAs(UnmanagedType.Interface)] CscDatabase Source);
+
+        [DispId(92)]
+        string DelimiterChars { get; [param: In] set; }
+
+        [DispId(94)]
         bool IgnoreCase { get; [param: In] set; }
 
-        [DispId(78)]
+        [DispId(95)]
         string AdditionalDelimiterChars { get; [param: In] set; }
 
-        [DispId(79)]
+        [DispId(96)]
         string RemoveChars { get; [param: In] set; }
 
-        [DispId(80)]
+        [DispId(97)]
         bool AutoUpdate { get; [param: In] set; }
 
-        [DispId(81)]
+        [DispId(98)]
         bool KeepInMemory { get; [param: In] set; }
 
-        [DispId(82)]
+        [DispId(99)]
         bool FilteringIsCaseSensitive { get; [param: In] set; }
 
-        [DispId(83)]
+        [DispId(100)]
         bool KeepPreviousFuzzyDatabaseVersion { get; [param: In] set; }
 
-        [DispId(84)]
+        [DispId(101)]
         CscNetworkCredential Credentials { get; [param: In] set; }
 
-        [DispId(85)]
+        [DispId(102)]
         bool ImportFromAsset { get; }
 
-        [DispId(86)]
+        [DispId(103)]
         int SubstitutionPairCount { get; }
 
-        [DispId(87)]
+        [DispId(104)]
         bool FieldIsUsedForFiltering([In] int Index);
 
-        [DispId(88)]
+        [DispId(105)]
         void ResetImportFileName();
 
-        [DispId(87)]
+        [DispId(104)]
         void set_FieldIsUsedForFiltering([In] int Index, [In] bool pVal);
 
         [DispId(17)]
@@ -978,55 +979,55 @@ namespace Galtarix.Cascade.Project
         [DispId(71), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void set_FieldName([In] int Index, [In, MarshalAs(UnmanagedType.BStr)] string pVal);
 
-        [DispId(73), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        public virtual extern void ShallowCopy([In, MarshalAs(UnmanagedType.Interface)] CscDatabase Source);
+        [DispId(73)]
+        public virtual extern string ImportFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(74)]
-        public virtual extern string ImportFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
-
-        [DispId(75)]
-        public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
-
-        [DispId(76)]
         public virtual extern bool FirstLineIsCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(77)]
+        [DispId(90), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ShallowCopy([In, MarshalAs(UnmanagedType.Interface)] CscDatabase Source);
+
+        [DispId(92)]
+        public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(94)]
         public virtual extern bool IgnoreCase { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(78)]
+        [DispId(95)]
         public virtual extern string AdditionalDelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(79)]
+        [DispId(96)]
         public virtual extern string RemoveChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(80)]
+        [DispId(97)]
         public virtual extern bool AutoUpdate { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(81)]
+        [DispId(98)]
         public virtual extern bool KeepInMemory { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(82)]
+        [DispId(99)]
         public virtual extern bool FilteringIsCaseSensitive { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(83)]
+        [DispId(100)]
         public virtual extern bool KeepPreviousFuzzyDatabaseVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(84)]
+        [DispId(101)]
         public virtual extern CscNetworkCredential Credentials { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
-        [DispId(85)]
+        [DispId(102)]
         public virtual extern bool ImportFromAsset { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(86)]
+        [DispId(103)]
         public virtual extern int SubstitutionPairCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
-        [DispId(87), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(104), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool FieldIsUsedForFiltering([In] int Index);
 
-        [DispId(88), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(105), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void ResetImportFileName();
 
-        [DispId(87), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(104), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void set_FieldIsUsedForFiltering([In] int Index, [In] bool pVal);
 
         [DispId(17), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
@@ -3109,7 +3110,7 @@ namespace Galtarix.Cascade.Project
         bool WebBasedVerificationEnabled { get; [param: In] set; }
 
         [DispId(1104)]
-        CscScriptExecutionMode ScriptExecutionMode { get; }
+        CscScriptExecutionMode ScriptExecutionMode { get; [param: In] set; }
 
         [DispId(1105)]
         bool AllowScriptDebugging { get; [param: In] set; }
@@ -3344,7 +3345,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool WebBasedVerificationEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1104)]
-        public virtual extern CscScriptExecutionMode ScriptExecutionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscScriptExecutionMode ScriptExecutionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1105)]
         public virtual extern bool AllowScriptDebugging { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -3421,6 +3422,7 @@ namespace Galtarix.Cascade.Project
         [DispId(6)]
         string RemoveChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
+        /// <summary>The fields of a line, as an array of texts in a VARIANT (an array return does not cross Mono's COM interop).</summary>
         [DispId(7)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object SplitLine([In, MarshalAs(UnmanagedType.BStr)] string Buffer);

@@ -436,8 +436,8 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscCareVersion CareVersion { get { return Get<global::Galtarix.Cascade.Project.CscCareVersion>("CareVersion"); } set { Set("CareVersion", value); } }
         public virtual global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase AssociativeSearch { get { return Child<global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase>("AssociativeSearch", () => new CscAssociativeSearchDatabaseClass()); } }
         public virtual string ImportFilename { get { return Get<string>("ImportFilename"); } set { Set("ImportFilename", value); } }
-        public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } set { Set("DelimiterChars", value); } }
         public virtual bool FirstLineIsCaption { get { return Get<bool>("FirstLineIsCaption"); } set { Set("FirstLineIsCaption", value); } }
+        public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } set { Set("DelimiterChars", value); } }
         public virtual bool IgnoreCase { get { return Get<bool>("IgnoreCase"); } set { Set("IgnoreCase", value); } }
         public virtual string AdditionalDelimiterChars { get { return Get<string>("AdditionalDelimiterChars"); } set { Set("AdditionalDelimiterChars", value); } }
         public virtual string RemoveChars { get { return Get<string>("RemoveChars"); } set { Set("RemoveChars", value); } }
@@ -2038,7 +2038,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool WebBasedCorrectionEnabled { get { return Get<bool>("WebBasedCorrectionEnabled"); } set { Set("WebBasedCorrectionEnabled", value); } }
         public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } set { Set("WebBasedValidationEnabled", value); } }
         public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } set { Set("WebBasedVerificationEnabled", value); } }
-        public virtual global::Galtarix.Cascade.Project.CscScriptExecutionMode ScriptExecutionMode { get { return Get<global::Galtarix.Cascade.Project.CscScriptExecutionMode>("ScriptExecutionMode"); } }
+        public virtual global::Galtarix.Cascade.Project.CscScriptExecutionMode ScriptExecutionMode { get { return Get<global::Galtarix.Cascade.Project.CscScriptExecutionMode>("ScriptExecutionMode"); } set { Set("ScriptExecutionMode", value); } }
         public virtual bool AllowScriptDebugging { get { return Get<bool>("AllowScriptDebugging"); } set { Set("AllowScriptDebugging", value); } }
         public virtual string ActiveLanguage { get { return Get<string>("ActiveLanguage"); } set { Set("ActiveLanguage", value); } }
         public virtual int ValidationInstances { get { return Get<int>("ValidationInstances"); } set { Set("ValidationInstances", value); } }
@@ -4671,6 +4671,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Level { get { return Get<int>("Level"); } }
         public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
         public virtual bool Modified { get { return Get<bool>("Modified"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
         public virtual int NextValidationInstance { get { return Get<int>("NextValidationInstance"); } set { Set("NextValidationInstance", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder ParentFolder { get { return Child<global::Galtarix.Cascade.XDoc.CscXFolder>("ParentFolder", () => new CscXFolderClass()); } }
         public virtual bool Valid { get { return Get<bool>("Valid"); } }
@@ -4695,6 +4696,8 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
         public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
+        public virtual int GetInvalidDocumentCount() { var args = new object[] {  }; var result = Call<int>("GetInvalidDocumentCount", args); return result; }
+        public virtual int GetInvalidFolderCount(int InstanceIndex) { var args = new object[] { InstanceIndex }; var result = Call<int>("GetInvalidFolderCount", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>

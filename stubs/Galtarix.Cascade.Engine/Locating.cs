@@ -1,8 +1,12 @@
 // Stand-in for the native document engine: locating with a locator definition. A definition keeps the locator method
-// assigned to it, and its field type is the one that method requires. A class locates with its definition at an index: the document gets the definition's locator field
+// assigned to it (and takes the method's own sub-fields where it names them), and its field type is the one that method requires. A class locates with its definition at an index: the document gets the definition's locator field
 // (made where it has none), and the field's alternatives are the values that the locator finds, where its method is
 // one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
-// the word's text, place and page. What the native engine's own locators compute is not computed: those find nothing.
+// the word's text, place and page; where it is an evaluator stand-in, the alternatives it takes from its input locators'
+// fields, or the one alternative whose sub-fields it fills from them. What the native engine's own locators compute
+// is not computed: those find nothing. The locators that a definition depends on are its source locator and the input
+// locators of its method. A document that a class locates gets the class's locator fields in the class's order, as the
+// engine gives them.
 // A document made from a text file has the words of that text (one page; a word per run of non-blanks, placed by its
 // line and column). A table locator's field holds its table in one alternative (empty: locating tables is the native
 // engine's work).
@@ -18,9 +22,19 @@ namespace Galtarix.Cascade.Engine
 {
     internal partial class CscLocatorDefClass
     {
-        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod, object force) => Set("LocatorMethod", pLocatorMethod);
+        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod, object force) => Assign(pLocatorMethod);
 
-        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod) => Set("LocatorMethod", pLocatorMethod);
+        public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod) => Assign(pLocatorMethod);
+
+        /// <summary>Keeps the method; the definition takes the method's own sub-fields where the method names them.</summary>
+        private void Assign(ICscExtractionMethod method)
+        {
+            Set("LocatorMethod", method);
+            var names = (Unwrap(method) as Galtarix.Cascade.StandIn.ExtractionMethod)?.SubFieldNames;
+            if (names == null) return;
+            SubFieldCount = names.Count;
+            for (int i = 0; i < names.Count; i++) this[i] = names[i];
+        }
 
         public override CscExtractionFieldType FieldType =>
             Values.ContainsKey("FieldType") || !Values.ContainsKey("LocatorMethod") ? base.FieldType : (CscExtractionFieldType)(int)LocatorMethod.RequiredFieldType;
@@ -33,6 +47,8 @@ namespace Galtarix.Cascade.Engine
             var definition = Locators.ItemByIndex(LocatorIndex);
             var document = (CscXDocument)Unwrap(pXDoc);
             var fields = (CscXDocFieldsClass)document.Locators;
+            for (int i = 0; i < Locators.Count; i++)
+                if (fields.Item("ItemByName", Locators.ItemByIndex(i).Name) == null) fields.Create(Locators.ItemByIndex(i).Name);
             var field = (CscXDocField)fields.Item("ItemByName", definition.Name) ?? fields.Create(definition.Name);
             var alternatives = (CscXDocFieldAlternativesClass)field.Alternatives;
             alternatives.Items.Clear();
@@ -46,20 +62,60 @@ namespace Galtarix.Cascade.Engine
                 foreach (var key in new[] { "Left", "Top", "Width", "Height", "PageIndex" }) alternative.Values[key] = ((EngineObject)Unwrap(word)).Values[key];
                 alternatives.AddItem(alternative, -1);
             }
+
+            foreach (var input in method.Evaluate(document).ToList())
+            {
+                var alternative = new CscXDocFieldAlternativeClass();
+                alternative.Values["Text"] = input.Text;
+                alternative.Values["Confidence"] = input.Confidence;
+                alternative.Values["Left"] = input.Left;
+                alternative.Values["Top"] = input.Top;
+                alternative.Values["Width"] = input.Width;
+                alternative.Values["Height"] = input.Height;
+                alternative.Values["PageIndex"] = input.PageIndex;
+                alternatives.AddItem(alternative, -1);
+            }
+
             // A table locator's field holds its table in one alternative, an empty one where nothing is found.
             if (alternatives.Items.Count == 0 && method.RequiredFieldType == CscExtractionFieldType.CscFieldTypeTable)
                 alternatives.AddItem(new CscXDocFieldAlternativeClass(), -1);
+
+            var subFields = method.EvaluateSubFields(document).ToList();
+            if (subFields.Count == 0) return;
+            var made = new CscXDocFieldAlternativeClass();
+            made.Values["Confidence"] = 1;
+            foreach (var pair in subFields)
+            {
+                var subField = made.SubFields.Create(pair.Key);
+                if (pair.Value == null) continue;
+                subField.Text = pair.Value.Text;
+                subField.Confidence = pair.Value.Confidence;
+                subField.Left = pair.Value.Left;
+                subField.Top = pair.Value.Top;
+                subField.Width = pair.Value.Width;
+                subField.Height = pair.Value.Height;
+                subField.PageIndex = pair.Value.PageIndex;
+            }
+            made.Values["Text"] = string.Join(" ", subFields.Where(p => p.Value != null).Select(p => p.Value.Text));
+            alternatives.AddItem(made, -1);
         }
 
         /// <summary>The names of the class's locators before the one at an index.</summary>
         public override string[] AllLocatorsBeforeIndex(int Index) =>
             Enumerable.Range(0, Math.Min(Index, Locators.Count)).Select(i => Locators.ItemByIndex(i).Name).ToArray();
 
-        /// <summary>The locator whose results the definition evaluates, where it names one of the class.</summary>
+        /// <summary>The class's locators whose results the definition evaluates: its source locator and its method's input locators.</summary>
         public override string[] DependentLocators(CscLocatorDef CscLocatorDef)
         {
-            string source = CscLocatorDef.SourceLocator;
-            return Enumerable.Range(0, Locators.Count).Select(i => Locators.ItemByIndex(i).Name).Where(n => !string.IsNullOrEmpty(source) && n == source).ToArray();
+            var inputs = new List<string> { CscLocatorDef.SourceLocator };
+            var method = CscLocatorDef.LocatorMethod;
+            for (int i = 0; method != null && i < method.GetInputLocatorCount(0); i++)
+            {
+                string subField = string.Empty;
+                inputs.Add(method.GetInputLocator(0, i, ref subField));
+            }
+
+            return Enumerable.Range(0, Locators.Count).Select(i => Locators.ItemByIndex(i).Name).Where(n => !string.IsNullOrEmpty(n) && inputs.Contains(n)).ToArray();
         }
     }
 

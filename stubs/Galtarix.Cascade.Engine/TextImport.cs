@@ -44,6 +44,7 @@ namespace Galtarix.Cascade.Engine
             substitutions.Add(new KeyValuePair<string, string>(SearchText, ReplaceText));
         }
 
+        /// <summary>The fields, as a string array in a VARIANT (an array return does not cross Mono's COM interop).</summary>
         public override object SplitLine(string Buffer)
         {
             string line = Buffer ?? string.Empty;

@@ -21,6 +21,13 @@ namespace Infragistics.Win.UltraWinListView
             set { listView.HideSelection = value; }
         }
 
+        /// <summary>Whether the user may edit an item's text.</summary>
+        public DefaultableBoolean AllowEdit
+        {
+            get { return listView.LabelEdit ? DefaultableBoolean.True : DefaultableBoolean.False; }
+            set { listView.LabelEdit = value == DefaultableBoolean.True; }
+        }
+
         public SelectionType SelectionType
         {
             get { return listView.MultiSelect ? SelectionType.Extended : SelectionType.Single; }
@@ -33,9 +40,6 @@ namespace Infragistics.Win.UltraWinListView
             get { return defaultImage; }
             set { defaultImage = value; listView.ShowImages(); }
         }
-        /// <summary>Kept as set.</summary>
-        public bool AllowEdit { get; set; }
-
         /// <summary>Kept as set.</summary>
         public ItemTipStyle TipStyle { get; set; }
     }
