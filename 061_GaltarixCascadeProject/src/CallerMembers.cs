@@ -891,6 +891,54 @@ namespace Galtarix.Cascade.Project
 
         [DispId(74)]
         bool FirstLineIsCaption { get; [param: In] set; }
+
+        [DispId(90)]
+        void ShallowCopy([In, MarshalAs(UnmanagedType.Interface)] CscDatabase Source);
+
+        [DispId(92)]
+        string DelimiterChars { get; [param: In] set; }
+
+        [DispId(94)]
+        bool IgnoreCase { get; [param: In] set; }
+
+        [DispId(95)]
+        string AdditionalDelimiterChars { get; [param: In] set; }
+
+        [DispId(96)]
+        string RemoveChars { get; [param: In] set; }
+
+        [DispId(97)]
+        bool AutoUpdate { get; [param: In] set; }
+
+        [DispId(98)]
+        bool KeepInMemory { get; [param: In] set; }
+
+        [DispId(99)]
+        bool FilteringIsCaseSensitive { get; [param: In] set; }
+
+        [DispId(100)]
+        bool KeepPreviousFuzzyDatabaseVersion { get; [param: In] set; }
+
+        [DispId(101)]
+        CscNetworkCredential Credentials { get; [param: In] set; }
+
+        [DispId(102)]
+        bool ImportFromAsset { get; }
+
+        [DispId(103)]
+        int SubstitutionPairCount { get; }
+
+        [DispId(104)]
+        bool FieldIsUsedForFiltering([In] int Index);
+
+        [DispId(105)]
+        void ResetImportFileName();
+
+        [DispId(104)]
+        void set_FieldIsUsedForFiltering([In] int Index, [In] bool pVal);
+
+        [DispId(17)]
+        CscDatabaseFieldType FieldType([In] int Index);
     }
 
     public partial class CscDatabaseClass
@@ -936,6 +984,54 @@ namespace Galtarix.Cascade.Project
 
         [DispId(74)]
         public virtual extern bool FirstLineIsCaption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(90), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ShallowCopy([In, MarshalAs(UnmanagedType.Interface)] CscDatabase Source);
+
+        [DispId(92)]
+        public virtual extern string DelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(94)]
+        public virtual extern bool IgnoreCase { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(95)]
+        public virtual extern string AdditionalDelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(96)]
+        public virtual extern string RemoveChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(97)]
+        public virtual extern bool AutoUpdate { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(98)]
+        public virtual extern bool KeepInMemory { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(99)]
+        public virtual extern bool FilteringIsCaseSensitive { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(100)]
+        public virtual extern bool KeepPreviousFuzzyDatabaseVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(101)]
+        public virtual extern CscNetworkCredential Credentials { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(102)]
+        public virtual extern bool ImportFromAsset { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(103)]
+        public virtual extern int SubstitutionPairCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(104), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool FieldIsUsedForFiltering([In] int Index);
+
+        [DispId(105), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void ResetImportFileName();
+
+        [DispId(104), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void set_FieldIsUsedForFiltering([In] int Index, [In] bool pVal);
+
+        [DispId(17), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern CscDatabaseFieldType FieldType([In] int Index);
     }
 
     public partial interface ICscDatabaseResItem
@@ -1294,6 +1390,57 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1100)]
         CscLocalizations DisplayNameLocalizations { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1101)]
+        double LocatorThreshold { get; [param: In] set; }
+
+        [DispId(1102)]
+        double LocatorDistance { get; [param: In] set; }
+
+        [DispId(1103)]
+        double LocatorCopyThreshold { get; [param: In] set; }
+
+        [DispId(1104)]
+        int RereadProfileId { get; [param: In] set; }
+
+        [DispId(1105)]
+        double RereadMinConf { get; [param: In] set; }
+
+        [DispId(1106)]
+        bool ShowInCorrection { get; [param: In] set; }
+
+        [DispId(1107)]
+        int CorrectionMode { get; [param: In] set; }
+
+        [DispId(1108)]
+        short CorrectionLimit { get; [param: In] set; }
+
+        [DispId(1109)]
+        bool AutomaticTraining { get; [param: In] set; }
+
+        [DispId(1110)]
+        int TableSumGlobalColumnID { get; [param: In] set; }
+
+        [DispId(1111)]
+        bool AlwaysValid { get; [param: In] set; }
+
+        [DispId(1112)]
+        string DefaultResult { get; [param: In] set; }
+
+        [DispId(1113)]
+        string Displayname { get; [param: In] set; }
+
+        [DispId(1114)]
+        string FieldFormatter { get; [param: In] set; }
+
+        [DispId(1116)]
+        string GroupName { get; [param: In] set; }
+
+        [DispId(1117)]
+        bool MustConfirmField { get; [param: In] set; }
+
+        [DispId(1118)]
+        bool UseDefaultResult { get; [param: In] set; }
     }
 
     public partial class CscFieldDefClass
@@ -1343,6 +1490,57 @@ namespace Galtarix.Cascade.Project
 
         [DispId(1100)]
         public virtual extern CscLocalizations DisplayNameLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1101)]
+        public virtual extern double LocatorThreshold { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1102)]
+        public virtual extern double LocatorDistance { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1103)]
+        public virtual extern double LocatorCopyThreshold { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1104)]
+        public virtual extern int RereadProfileId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1105)]
+        public virtual extern double RereadMinConf { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1106)]
+        public virtual extern bool ShowInCorrection { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1107)]
+        public virtual extern int CorrectionMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1108)]
+        public virtual extern short CorrectionLimit { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1109)]
+        public virtual extern bool AutomaticTraining { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1110)]
+        public virtual extern int TableSumGlobalColumnID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1111)]
+        public virtual extern bool AlwaysValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1112)]
+        public virtual extern string DefaultResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1113)]
+        public virtual extern string Displayname { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1114)]
+        public virtual extern string FieldFormatter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1116)]
+        public virtual extern string GroupName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1117)]
+        public virtual extern bool MustConfirmField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1118)]
+        public virtual extern bool UseDefaultResult { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
     }
 
     public partial interface ICscFieldDefs
@@ -3298,8 +3496,8 @@ namespace Galtarix.Cascade.Project
         int Count { get; }
 
         [DispId(5)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        object ItemByIndex([In] int Index);
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscRegExp ItemByIndex([In] int Index);
     }
 
     public partial class CscRegExpsClass
@@ -3308,8 +3506,32 @@ namespace Galtarix.Cascade.Project
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
 
         [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.Struct)]
-        public virtual extern object ItemByIndex([In] int Index);
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern ICscRegExp ItemByIndex([In] int Index);
+    }
+
+    // One format definition of a regular-expression validation (an item of its RegularExpressions), with the
+    // members that the format definition page reads and writes.
+    [ComImport, Guid("F1A1246C-8A67-43DB-BD9E-34555EA429B6"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public interface ICscRegExp
+    {
+        [DispId(1)]
+        string RegularExpression { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(2)]
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(3)]
+        string IgnoreChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(4)]
+        bool IgnoreCase { get; [param: In] set; }
+
+        [DispId(5)]
+        bool IgnoreBlanks { get; [param: In] set; }
+
+        [DispId(6)]
+        bool HighPerformance { get; [param: In] set; }
     }
 
     public partial interface ICscRepresentations
