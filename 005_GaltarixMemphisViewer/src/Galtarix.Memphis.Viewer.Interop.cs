@@ -48,7 +48,8 @@ namespace Galtarix.Memphis.Viewer
         MpsZoomBestFit = MPSBestFit,
         MpsZoomFitWidth = MPSFitToWidth,
         MpsZoomFree = MPSCustomZoom,
-        BestFit = MPSBestFit
+        BestFit = MPSBestFit,
+        MPS_ZOOM_BESTFIT = MPSBestFit
     }
 
     /// <summary>

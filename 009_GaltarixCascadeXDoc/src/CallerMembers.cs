@@ -4269,4 +4269,33 @@ namespace Galtarix.Cascade.XDoc
         [DispId(43)]
         public virtual extern string ErrorDescription { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
+    public partial interface ICscXFolder
+    {
+        [DispId(45)]
+        int GetNotVerifiedFolderCount();
+
+        [DispId(46)]
+        CscInteractiveMode InteractiveMode { get; [param: In] set; }
+    }
+
+    public partial class CscXFolderClass
+    {
+        [DispId(45), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetNotVerifiedFolderCount();
+
+        [DispId(46)]
+        public virtual extern CscInteractiveMode InteractiveMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial interface ICscXDocInfo
+    {
+        [DispId(72)]
+        bool InitialVerified { get; }
+    }
+
+    public partial class CscXDocInfoClass
+    {
+        [DispId(72)]
+        public virtual extern bool InitialVerified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
 }

@@ -121,7 +121,9 @@ namespace Galtarix.Cascade.XDoc {
 		cscOemCorrectionDocumentData = CscXDocCorrection,
 		cscOemValidationDocumentData = CscXDocValidation,
 		cscOemDocumentReviewData = CscXDocDocumentReview,
-		cscOemVerificationDocumentData = CscXDocVerification
+		cscOemVerificationDocumentData = CscXDocVerification,
+		// The name under which verification (040) resets its statistics.
+		Page = CscXDocVerification
 	}
 	// CscXDocNamedEntities
 	[Guid("57E2441A-B577-4445-A296-C0FAE01E4587")]

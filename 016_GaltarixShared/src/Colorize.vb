@@ -20,6 +20,13 @@ Public Class Colorize
         End With
     End Sub
 
+    ''' <summary>The back colour of the dock managers' splitter bars.</summary>
+    Public Shared ReadOnly Property SPLITTER_BACK_COLOR As Color
+        Get
+            Return SystemColors.Control
+        End Get
+    End Property
+
     ''' <summary>Two colours are equal when their alpha, red, green and blue are (whatever their names).</summary>
     Public Shared Function ColorsAreEqual(ByVal color1 As Color, ByVal color2 As Color) As Boolean
         Return color1.ToArgb() = color2.ToArgb()

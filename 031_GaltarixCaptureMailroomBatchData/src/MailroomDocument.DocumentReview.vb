@@ -23,6 +23,12 @@ Namespace Galtarix.Capture.Mailroom.BatchData
             ePagesChanged
             ePageModificationDateChanged
             eFormTypeChanged
+            ' The names under which verification (040) reads them.
+            NO_XDOC = eNew
+            PAGES_ADDED = ePagesAdded
+            PAGES_DELETED = ePagesDeleted
+            PAGES_CHANGED = ePagesChanged
+            PAGES_MODIFICATIONDATE_CHANGED = ePageModificationDateChanged
         End Enum
 
         Private m_eDocChangeState As eDocChangeState

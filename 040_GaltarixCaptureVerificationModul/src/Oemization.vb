@@ -14,7 +14,7 @@ Public Class Oemization
    ''' PrivateFolder returns this empty string until SetPrivateFolder is called.
    ''' </summary>
    Private _privateFolder As String = String.Empty
-   Private ReadOnly _help As Help
+   Private ReadOnly _help As Galtarix.Transformation.Shared.Help
    Private _OemVerification As IOEM_Verification
 
    ''' <summary>
@@ -33,7 +33,7 @@ Public Class Oemization
 
       ' This must stay after the resources are loaded, because OemVerification returns the
       ' field set just above and would still be Nothing here otherwise.
-      _help = New Help(OemVerification.ModuleShortcutName, OemVerification.DefaultRootHostedHelp, getHelpPathFunc)
+      _help = New Galtarix.Transformation.Shared.Help(OemVerification.ModuleShortcutName, OemVerification.DefaultRootHostedHelp, getHelpPathFunc)
    End Sub
 
    Public ReadOnly Property OemVerification() As IOEM_Verification

@@ -20,7 +20,6 @@ Partial Public Class frmVerification
   Inherits System.Windows.Forms.Form
 
 #Region "Members"
-  Private Const nCONTEXTID_PAGEPROPERTIES As Integer = 4006
 
 #Region "Members - Batches"
 #End Region

@@ -54,7 +54,7 @@ Partial Public Class frmVerification
                 ' Owning the script window ties its lifetime and z-order to this form.
                 AddOwnedForm(m_Script)
                 CType(m_oProject, Galtarix.Cascade.Project.ICscProject).
-                    InitScriptEngine(m_Script.ScriptControl)
+                    InitScriptEngine(m_Script.ScriptControl, 0)
                 ApplicationLogger.LogDebug("frmVerification",
                 "LoadProject",
                 "Script engine initialized")
@@ -130,7 +130,7 @@ Partial Public Class frmVerification
                     "LoadProject",
                     "Loading Project",
                     MethodStartEnd.Start)
-                HighAvailability.TryFileOperation(Sub() m_oProject.Load(sProjectFileName, sConfigSet))
+                HighAvailability.TryFileOperation(Sub() m_oProject.LoadConfiguration(sProjectFileName, sConfigSet))
                 ApplicationLogger.LogDebug("frmVerification",
                         "LoadProject",
                         "Loading Project",

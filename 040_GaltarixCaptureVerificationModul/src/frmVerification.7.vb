@@ -11,6 +11,7 @@ Imports Galtarix.Capture.Modules.Ui
 Imports Galtarix.Mailroom
 Imports Galtarix.Mailroom.Reporting
 Imports Galtarix.Mailroom.BatchEditing
+Imports Galtarix.Mailroom.Common.BatchEditing
 Imports Galtarix.Mailroom.Logger
 Imports Galtarix.Capture.Mailroom.BatchData
 Imports lng = Galtarix.Capture.Verification.Module.My.Resources.frmVerification_lng
@@ -18,7 +19,6 @@ Imports lng = Galtarix.Capture.Verification.Module.My.Resources.frmVerification_
 Partial Public Class frmVerification
     Inherits System.Windows.Forms.Form
 
-    Private Const nCONTEXTID_REJECT As Integer = 4004
 
     ''' <summary>
     ''' Rejects every selected document or page with one note. Nothing changes unless the dialog is
@@ -29,7 +29,7 @@ Partial Public Class frmVerification
         BatchLogging.Log(LogLevels.LL_Debug, "frmVerification.Reject", "START Reject document", 0, False)
 
         Dim sNote As String = ""
-        Dim dlgReject As New dlgRejectNote
+        Dim dlgReject As New Galtarix.Capture.Modules.Ui.dlgRejectNote
 
         AddHandler dlgReject.ShowHelp, AddressOf Main._oem.ShowHelp
 

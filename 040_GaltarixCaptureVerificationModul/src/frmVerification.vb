@@ -16,7 +16,6 @@ Imports System.Windows.Forms
 Imports Infragistics.Win.UltraWinToolbars
 Imports Infragistics.Win.UltraWinStatusBar
 Imports Galtarix.Verification
-Imports Galtarix.Cascade.Project.CscProject
 Imports Infragistics.Win.UltraWinDock
 Imports Galtarix.Capture.Modules.Ui
 Imports Galtarix

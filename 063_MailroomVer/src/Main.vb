@@ -40,7 +40,7 @@ Module Main
             Dim executingAssemblyPath As String = [Assembly].GetExecutingAssembly().Location
             ' This handler runs only after normal probing fails, so the file is loaded from the
             ' Transformation subfolder beside this executable.
-            Dim folderPath As String = executingAssemblyPath.Substring(0, executingAssemblyPath.LastIndexOf("\"c))
+            Dim folderPath As String = Path.GetDirectoryName(executingAssemblyPath)
             Return [Assembly].LoadFrom(Path.Combine(folderPath, "Transformation", "Galtarix.Reporting.Integration.dll"))
         End If
 

@@ -484,6 +484,9 @@ Partial Public Class BatchEditing
         Document = 4
         Page = 8
         All = &HFF
+        ' The names under which verification (040) reads the batch tree's selection.
+        OBJECT_Document = Document
+        OBJECT_Page = Page
     End Enum
 
     ''' <summary>

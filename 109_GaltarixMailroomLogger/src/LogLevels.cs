@@ -32,6 +32,13 @@ namespace Galtarix.Mailroom.Logger
         // The names under which document review (037) logs them.
         Errors = Error,
         Information = Info,
+        // The names under which verification (040) logs them.
+        LOGLEVEL_ERROR = Error,
+        LOGLEVEL_INFO = Info,
+        LL_Debug = Debug,
+        LOGLEVEL_DEBUG = Debug,
+        Detail = Debug,
+        Progress = Debug,
         Trace = Debug
     }
 }

@@ -21,6 +21,11 @@ namespace Galtarix.Mailroom.Logger
         END = End,
         // The names under which 037 marks them.
         Started = Start,
-        Ended = End
+        Ended = End,
+        // The names under which verification (040) marks them.
+        Finish = End,
+        METHOD_NONE = None,
+        METHOD_START = Start,
+        METHOD_END = End
     }
 }

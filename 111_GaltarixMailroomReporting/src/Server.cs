@@ -16,7 +16,9 @@ namespace Galtarix.Mailroom.Reporting
         /// </summary>
         public enum ItemSource { Unkown, BatchClose, BatchOpen, RootFolderDoFoldering,
             // The name under which the modules (088) report the batch as a whole when they close it: its final values go.
-            Batch = Unkown };
+            Batch = Unkown,
+            // The names under which verification (040) reports the batch's closing and its opening (indexing) events.
+            Buffer = BatchClose, Index = BatchOpen };
 
         /// <summary>
         /// Each public entry point does nothing when the module is disabled globally or for the

@@ -25,6 +25,11 @@ namespace Galtarix.Reporting.Integration
 		DS_SUSPENDED =		Suspended,
 		DS_REJECTED =		Error,
 		DS_ERROR =			Error,
+		// The names under which verification (040) closes a batch.
+		E_DB_STATE_CLOSED =	Ready,
+		E_DB_STATE_SUSPENDED =	Suspended,
+		E_DB_STATE_ERROR =	Error,
+		E_DB_STATE_DELETED =	Deleted,
 	}
 	
 	//--------------------------------------------------

@@ -34,6 +34,8 @@ Public Class VerificationUserSettings
 	Public Enum eLeftMouseAction
 		LeftMouseActionZoom
 		LeftMouseActionPan
+		' The name under which verification's window (040) sets the default: the left mouse selects, it does not pan.
+		SELECT_WORD = LeftMouseActionZoom
 	End Enum
 	Private m_DefaultLeftMouseAcion As eLeftMouseAction = eLeftMouseAction.LeftMouseActionZoom
 	Private m_RegistryPath As String

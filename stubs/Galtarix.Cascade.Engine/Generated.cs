@@ -3823,6 +3823,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool Verified { get { return Get<bool>("Verified"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocument XDocument { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocument>("XDocument", () => new CscXDocumentClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
+        public virtual bool InitialVerified { get { return Get<bool>("InitialVerified"); } }
         public virtual void DeleteOllInfo() { var args = new object[] {  }; Call("DeleteOllInfo", args); }
         public virtual string ImageFilename(int Page) { var args = new object[] { Page }; var result = Call<string>("ImageFilename", args); return result; }
         public virtual string PageGUID(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<string>("PageGUID", args); return result; }
@@ -4630,6 +4631,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
         public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual string ErrorDescription { get { return Get<string>("ErrorDescription"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInfo GetDocInfoByGlobalIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocInfo>("GetDocInfoByGlobalIndex", args); return result; }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder GetFolderByGlobalIndex(int GlobalFolderIndex) { var args = new object[] { GlobalFolderIndex }; var result = Call<global::Galtarix.Cascade.XDoc.CscXFolder>("GetFolderByGlobalIndex", args); return result; }
@@ -4647,6 +4649,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
         public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
+        public virtual int GetNotVerifiedFolderCount() { var args = new object[] {  }; var result = Call<int>("GetNotVerifiedFolderCount", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>

@@ -114,6 +114,14 @@ namespace Galtarix.Cascade.Engine
             CheckReadPassword();
         }
 
+        /// <summary>Loads the project file with a configuration set, which becomes the active one (the stand-in's
+        /// projects hold no settings of their own per set).</summary>
+        public override void LoadConfiguration(string FileName, string configSetName)
+        {
+            Load(FileName);
+            Values["ActiveConfigurationSet"] = configSetName;
+        }
+
         /// <summary>
         /// A class's sample documents are the files Sample0.xdc, Sample1.xdc, ... in Samples\(class path) beside the
         /// project file, named as the locator dialogs name them (path separator "\"; MONO_IOMAP finds them).

@@ -1,7 +1,8 @@
 // Stand-in for the engine's verification: a document's fields and a folder's fields are the verification items that
 // the verification form shows (ICscXDocVerificationItem); a class (a folder definition) marks the field it is told is
 // verified (FieldVerified), and a document is verified when all its fields are; a document fits a project whose class
-// it has.
+// it has. A document info is verified as its document is while that is loaded (else as it last was), and keeps the
+// state its document had when it was loaded; a folder is verified when its documents and sub-folders are.
 using System.Linq;
 using Galtarix.Cascade.XDoc;
 
@@ -47,6 +48,33 @@ namespace Galtarix.Cascade.Engine
                 return fields.Count == 0 ? base.Verified : fields.All(item => item.Verified);
             }
         }
+    }
+
+    internal partial class CscXDocInfoClass
+    {
+        public override bool Verified
+        {
+            get
+            {
+                if (IsDocumentLoaded) Values["Verified"] = XDocument.Verified;
+                return Get<bool>("Verified");
+            }
+        }
+
+        /// <summary>The verified state the document had when it was loaded.</summary>
+        public override bool InitialVerified => Values.ContainsKey("InitialVerified") ? Get<bool>("InitialVerified") : Get<bool>("Verified");
+
+        public override void RestoreInitialVerifiedState() => Values["Verified"] = InitialVerified;
+    }
+
+    internal partial class CscXFolderClass
+    {
+        public override bool Verified => AllDocuments().All(d => d.Verified) && SubFolders().All(f => f.Verified);
+
+        public override int GetNotVerifiedFolderCount() => SubFolders().Count(f => !f.Verified) +
+            SubFolders().Sum(f => f.GetNotVerifiedFolderCount());
+
+        private System.Collections.Generic.IEnumerable<CscXFolderClass> SubFolders() => ((CscXFoldersClass)Folders).Items.Cast<CscXFolderClass>();
     }
 
     internal partial class CscClassClass

@@ -298,6 +298,7 @@ namespace Galtarix.Cascade.Engine
                     if (!string.IsNullOrEmpty(FileName)) document.Load(FileName);
                     Set("XDocument", document);
                     document.Owner = this;
+                    Values["InitialVerified"] = document.Verified;
                     loaded = document;
                 }
                 return (CscXDocument)loaded;

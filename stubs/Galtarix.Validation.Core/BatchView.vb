@@ -1,12 +1,14 @@
 ' Stand-in for the maker's Galtarix.Validation.BatchView: the batch tree of a module (batch, folders, documents, pages)
 ' on a plain TreeView. Selecting a node loads its document (the host is asked first whether the document it leaves may
-' be unloaded), and raises the navigation events with the global folder and document index and the page index.
+' be unloaded), and raises the navigation events with the global folder and document index and the page index. The host
+' names the rows and gives them pictures as they are inserted; Tab in the tree is handed to it.
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.XDoc
 
 ''' <summary>How the tree lists the batch; kept as set (the tree here is always a list of folders and documents).</summary>
 Public Enum ViewMode
     modeListView
+    AlwaysShowAllOpenDocuments
 End Enum
 
 Public Class BatchView
@@ -16,6 +18,10 @@ Public Class BatchView
     Public Enum Mode
         modValidation
         modVerification
+        ''' <summary>The tree marks no state: it only selects.</summary>
+        Selection
+        ' The name under which verification (040) sets it.
+        Verification = modVerification
     End Enum
 
     Public Enum GotoOptions
@@ -23,6 +29,20 @@ Public Class BatchView
         gotoPrevious
         gotoNext
         gotoLast
+        ' The names under which verification (040) goes to documents, pages and folders.
+        FirstDocument = gotoFirst
+        FirstACDocument = gotoFirst
+        PreviousACDocument = gotoPrevious
+        NextACDocument = gotoNext
+        LastACDocument = gotoLast
+        FirstACPage = gotoFirst
+        PreviousACPage = gotoPrevious
+        NextACPage = gotoNext
+        LastACPage = gotoLast
+        GOTO_First = gotoFirst
+        GOTO_Previous = gotoPrevious
+        GOTO_Next = gotoNext
+        GOTO_Last = gotoLast
     End Enum
 
     Public Event SelectionChanged()
@@ -44,6 +64,14 @@ Public Class BatchView
     Public Event ShowContextMenuXPageWithPos(ByVal x As Integer, ByVal y As Integer)
     Public Event XDocInfoVerifiedStateChanged(ByVal oXDocInfo As CscXDocInfo)
     Public Event XFolderVerifiedStateChanged(ByVal oXFolder As CscXFolder)
+    ''' <summary>A node is put into the tree: the host gives its column texts and cell pictures.</summary>
+    Public Event BatchInsertedIDispatch(ByVal oXBatchFolder As CscXFolder, ByRef sColumnText As String(), ByRef oCellPictures As Object())
+    Public Event FolderInsertedIDispatch(ByVal oXFolder As CscXFolder, ByRef sColumnText As String(), ByRef oCellPictures As Object())
+    Public Event DocumentInsertedIDispatch(ByVal oXDocInfo As CscXDocInfo, ByRef sColumnText As String(), ByRef oCellPictures As Object())
+    Public Event PageInsertedIDispatch(ByVal oXDocInfo As CscXDocInfo, ByVal nPageIndex As Integer, ByRef sColumnText As String(), ByRef oCellPictures As Object())
+    Public Event Log(ByVal eType As Galtarix.Mailroom.Logger.LogLevels, ByVal sFunction As String, ByVal sErrorMessage As String)
+    ''' <summary>Tab (or Shift+Tab) was pressed in the tree.</summary>
+    Public Event TabPressedOnBatchTree(ByVal bShiftDown As Boolean)
 
     Private ReadOnly m_Tree As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False, .Name = "Tree"}
     Private m_sMsgBoxTitle As String = String.Empty
@@ -59,6 +87,8 @@ Public Class BatchView
         Controls.Add(m_Tree)
         AddHandler m_Tree.AfterSelect, Sub(sender, e) OnNodeSelected(e.Node)
         AddHandler m_Tree.NodeMouseClick, AddressOf Tree_NodeMouseClick
+        AddHandler m_Tree.PreviewKeyDown, Sub(sender, e) If e.KeyCode = Keys.Tab Then e.IsInputKey = True
+        AddHandler m_Tree.KeyDown, AddressOf Tree_KeyDown
     End Sub
 
 #Region "Settings kept as set"
@@ -88,6 +118,8 @@ Public Class BatchView
     Public Property SupportMultiPageTif As Boolean
     Public Property ViewMode As ViewMode
     Public Property RunInDesigner As Boolean
+    Public Property ShowSuppressRotateWarning As Boolean
+    Public Property SuppressRotateWarning As Boolean
 #End Region
 
     ''' <summary>The tree shows the batch itself as its top node.</summary>
@@ -113,6 +145,9 @@ Public Class BatchView
         If DisplayBatchNode Then
             Dim batchNode As TreeNode = m_Tree.Nodes.Add(oXRootFolder.Displayname)
             batchNode.Tag = oXRootFolder
+            Dim texts As String() = NewColumnTexts(), pictures As Object() = NewColumnPictures()
+            RaiseEvent BatchInsertedIDispatch(oXRootFolder, texts, pictures)
+            ApplyColumns(batchNode, texts, pictures)
             AddFolderContent(batchNode.Nodes, oXRootFolder)
         Else
             AddFolderContent(m_Tree.Nodes, oXRootFolder)
@@ -127,6 +162,9 @@ Public Class BatchView
             Dim oSubFolder As CscXFolder = oXFolder.Folders.ItemByIndex(i)
             Dim folderNode As TreeNode = nodes.Add(If(String.IsNullOrEmpty(oSubFolder.Displayname), "Folder " & (oSubFolder.GlobalIndex + 1), oSubFolder.Displayname))
             folderNode.Tag = oSubFolder
+            Dim texts As String() = NewColumnTexts(), pictures As Object() = NewColumnPictures()
+            RaiseEvent FolderInsertedIDispatch(oSubFolder, texts, pictures)
+            ApplyColumns(folderNode, texts, pictures)
             MarkState(folderNode)
             AddFolderContent(folderNode.Nodes, oSubFolder)
         Next
@@ -134,13 +172,87 @@ Public Class BatchView
             Dim oXDocInfo As CscXDocInfo = oXFolder.DocInfos.ItemByIndex(i)
             Dim docNode As TreeNode = nodes.Add("Document " & (oXDocInfo.GlobalIndex + 1))
             docNode.Tag = oXDocInfo
+            Dim texts As String() = NewColumnTexts(), pictures As Object() = NewColumnPictures()
+            RaiseEvent DocumentInsertedIDispatch(oXDocInfo, texts, pictures)
+            ApplyColumns(docNode, texts, pictures)
             MarkState(docNode)
             If DisplayPages Then
                 For nPage As Integer = 0 To oXDocInfo.PageCount - 1
-                    docNode.Nodes.Add("Page " & (nPage + 1)).Tag = nPage
+                    Dim pageNode As TreeNode = docNode.Nodes.Add("Page " & (nPage + 1))
+                    pageNode.Tag = nPage
+                    texts = NewColumnTexts()
+                    pictures = NewColumnPictures()
+                    RaiseEvent PageInsertedIDispatch(oXDocInfo, nPage, texts, pictures)
+                    ApplyColumns(pageNode, texts, pictures)
                 Next
             End If
         Next
+    End Sub
+
+    ''' <summary>The columns of a new row, which the host's ...InsertedIDispatch handler fills (the tree shows the first).</summary>
+    Private Function NewColumnTexts() As String()
+        Return New String(Math.Max(ColumnCount, 1) - 1) {}
+    End Function
+
+    Private Function NewColumnPictures() As Object()
+        Return New Object(Math.Max(ColumnCount, 1) - 1) {}
+    End Function
+
+    ''' <summary>A row shows the host's text of its first column (where it gives one) and its picture.</summary>
+    Private Sub ApplyColumns(ByVal node As TreeNode, ByVal texts As String(), ByVal pictures As Object())
+        If Not String.IsNullOrEmpty(texts(0)) Then node.Text = texts(0)
+        SetPicture(node, pictures(0))
+    End Sub
+
+    ''' <summary>Shows an image (Nothing: none) before a row; the images are kept in the tree's image list.</summary>
+    Private Sub SetPicture(ByVal node As TreeNode, ByVal picture As Object)
+        Dim image As Image = TryCast(picture, Image)
+        If image Is Nothing Then
+            If m_Tree.ImageList IsNot Nothing Then node.ImageKey = NoPicture : node.SelectedImageKey = NoPicture
+            Return
+        End If
+        If m_Tree.ImageList Is Nothing Then
+            m_Tree.ImageList = New ImageList()
+            m_Tree.ImageList.Images.Add(NoPicture, New Bitmap(16, 16))
+            m_Tree.ImageKey = NoPicture
+            m_Tree.SelectedImageKey = NoPicture
+        End If
+        Dim sKey As String = image.GetHashCode().ToString()
+        If Not m_Tree.ImageList.Images.ContainsKey(sKey) Then m_Tree.ImageList.Images.Add(sKey, image)
+        node.ImageKey = sKey
+        node.SelectedImageKey = sKey
+    End Sub
+
+    Private Const NoPicture As String = "none"
+
+    ''' <summary>The rows of the tree, top down, as it lists them (every node: the tree is expanded).</summary>
+    Private Function Rows() As List(Of TreeNode)
+        Dim list As New List(Of TreeNode)
+        Dim add As Action(Of TreeNodeCollection) = Sub(nodes)
+                                                       For Each node As TreeNode In nodes
+                                                           list.Add(node)
+                                                           add(node.Nodes)
+                                                       Next
+                                                   End Sub
+        add(m_Tree.Nodes)
+        Return list
+    End Function
+
+    ''' <summary>The row of a folder or document (its pages follow it, one row each); -1 when the tree does not list it.</summary>
+    Public Function GetIndexOfObject(ByVal oObject As Object, ByVal bVisibleRowsOnly As Boolean) As Integer
+        Return Rows().FindIndex(Function(n) n.Tag Is oObject)
+    End Function
+
+    ''' <summary>Shows a picture (Nothing: none) in a cell of a row; the tree shows the first column.</summary>
+    Public Sub SetCellPictureIDispatch(ByVal nRow As Integer, ByVal nColumn As Integer, ByVal oPicture As Object)
+        Dim list As List(Of TreeNode) = Rows()
+        If nColumn = 0 AndAlso nRow >= 0 AndAlso nRow < list.Count Then SetPicture(list(nRow), oPicture)
+    End Sub
+
+    ''' <summary>Writes a document's display name into its row again.</summary>
+    Public Sub UpdateDisplayTextXDocInfo(ByVal oXDocInfo As CscXDocInfo, ByVal nColumn As Integer)
+        Dim node As TreeNode = FindNode(m_Tree.Nodes, Function(n) n.Tag Is oXDocInfo)
+        If node IsNot Nothing AndAlso nColumn = 0 Then node.Text = oXDocInfo.Displayname
     End Sub
 
     ''' <summary>A document or folder that is not verified (in validation mode: not valid) is shown in red.</summary>
@@ -149,6 +261,7 @@ Public Class BatchView
     End Sub
 
     Private Function StateOf(ByVal item As Object) As Boolean
+        If StateMode = Mode.Selection Then Return True
         If TypeOf item Is CscXDocInfo Then
             Dim oXDocInfo As CscXDocInfo = DirectCast(item, CscXDocInfo)
             Return If(StateMode = Mode.modVerification, oXDocInfo.Verified, oXDocInfo.Valid)
@@ -224,6 +337,17 @@ Public Class BatchView
         If nIndex <> 0 Then Return Nothing
         Return m_oXDocInfo
     End Function
+
+    ''' <summary>How many rows are selected (the tree selects one at most).</summary>
+    Public Function GetSelectionCount() As Integer
+        Return If(m_Tree.SelectedNode Is Nothing, 0, 1)
+    End Function
+
+    ''' <summary>The selected row of an index (the tree selects one at most: index 0).</summary>
+    Public Sub GetSelectedObject(ByRef eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType, ByRef nGlobalIndex As Integer, ByRef nPageIndex As Integer, ByVal nIndex As Integer)
+        GetSelectedObject(eObjectType, nGlobalIndex, nPageIndex)
+        If nIndex <> 0 Then eObjectType = Galtarix.Mailroom.Common.BatchEditing.ObjectType.None
+    End Sub
 
     ''' <summary>What is selected: its kind, its global index (a page: its document's) and the page index.</summary>
     Public Sub GetSelectedObject(ByRef eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType, ByRef nGlobalIndex As Integer, ByRef nPageIndex As Integer)
@@ -400,6 +524,13 @@ Public Class BatchView
         RaiseEvent PageNavigation(m_nPageIndex, If(m_oXDocInfo Is Nothing, 0, m_oXDocInfo.PageCount))
     End Sub
 
+    ''' <summary>Tab (Shift+Tab) in the tree is handed to the host, which moves on to its fields.</summary>
+    Private Sub Tree_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        If e.KeyCode <> Keys.Tab Then Exit Sub
+        e.Handled = True
+        RaiseEvent TabPressedOnBatchTree(e.Shift)
+    End Sub
+
     ''' <summary>A right click selects the node and asks the host for the context menu of its kind.</summary>
     Private Sub Tree_NodeMouseClick(ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs)
         If e.Button <> MouseButtons.Right Then Exit Sub
@@ -422,6 +553,14 @@ Public Class BatchView
         m_oXDocInfo = Nothing
         m_nPageIndex = -1
         m_Tree.Nodes.Clear()
+    End Sub
+
+    ''' <summary>The batch is closed: the tree is emptied and nothing is loaded.</summary>
+    Public Sub ClearBatch()
+        m_oXDocInfo = Nothing
+        m_nPageIndex = -1
+        m_Tree.Nodes.Clear()
+        m_oXRootFolder = Nothing
     End Sub
 
     ''' <summary>Lets the batch go.</summary>

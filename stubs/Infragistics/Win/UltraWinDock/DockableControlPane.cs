@@ -36,6 +36,20 @@ namespace Infragistics.Win.UltraWinDock
 
         public Rectangle OriginalControlBounds { get; set; }
 
+        /// <summary>A pinned pane stays shown in its dock area; an unpinned one would slide in from its side. Kept as
+        /// set: the panes here stay docked.</summary>
+        public bool Pinned { get; private set; } = true;
+
+        public void Pin()
+        {
+            Pinned = true;
+        }
+
+        public void Unpin()
+        {
+            Pinned = false;
+        }
+
         public void Close()
         {
             Closed = true;

@@ -30,9 +30,18 @@ namespace Infragistics.Win.UltraWinDock
             return DockAreas.SelectMany(area => area.Panes).OfType<DockableControlPane>().FirstOrDefault(pane => pane.Control == control);
         }
 
+        /// <summary>The pane of a key in any dock area, or null.</summary>
+        public DockablePaneBase PaneFromKey(string key)
+        {
+            return DockAreas.SelectMany(area => area.Panes).FirstOrDefault(pane => pane.Key == key);
+        }
+
         public DockablePaneSettings DefaultPaneSettings { get; } = new DockablePaneSettings();
 
         public bool ShowDisabledButtons { get; set; }
+
+        /// <summary>Kept as set.</summary>
+        public bool ShowToolTips { get; set; }
 
         public int SplitterBarWidth { get; set; }
 
@@ -46,6 +55,10 @@ namespace Infragistics.Win.UltraWinDock
 
         /// <summary>Raised when a pane has been docked at another side.</summary>
         public event PaneEventHandler AfterDockChange;
+
+        /// <summary>Raised after a button in a pane's caption was clicked (close, pin); the stand-in's panes show no
+        /// caption buttons, so it is not raised.</summary>
+        public event PaneButtonEventHandler AfterPaneButtonClick;
 
         internal void OnAfterDockChange(DockablePaneBase pane)
         {

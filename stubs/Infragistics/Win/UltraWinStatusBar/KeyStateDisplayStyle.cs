@@ -6,6 +6,7 @@ namespace Infragistics.Win.UltraWinStatusBar
     public enum KeyStateDisplayStyle
     {
         OnText,
-        Text
+        Text,
+        IndicatorOnly
     }
 }

@@ -48,6 +48,9 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>Kept as set: the category the customize dialog lists the tool under.</summary>
         public string Category { get; set; } = string.Empty;
 
+        /// <summary>Kept as set: the tool's role for accessibility clients.</summary>
+        public System.Windows.Forms.AccessibleRole AccessibleRole { get; set; }
+
         /// <summary>Kept as set: whether the customize dialog lists the tool.</summary>
         public bool ShowInCustomizer { get; set; } = true;
     }

@@ -1,0 +1,39 @@
+Imports System.IO
+Imports Galtarix.Capture.BatchData
+Imports Galtarix.Capture.Mailroom.Common
+Imports Galtarix.Cascade.Extensions
+Imports Galtarix.Cascade.XDoc
+Imports Galtarix.Mailroom.Common
+
+Namespace Galtarix.Capture.Mailroom.BatchData
+
+    Partial Public Class MailroomDocument
+
+        ''' <summary>
+        ''' The display name again as the document's position in its folder and its form type (where the mapping of its
+        ''' class shows no fields) or its text; True when it changed. The XDoc info must be set.
+        ''' </summary>
+        Public Function ResetDisplayText() As Boolean
+            Dim mapping As ACResultMapping = GetResultMapping()
+            If mapping IsNot Nothing AndAlso mapping.GetDisplayFields().Count > 0 Then Return SetDisplayText(Nothing)
+            Dim sText As String = (m_oXDocInfo.IndexInFolder + 1).ToString() & ": " & FormTypeName
+            If sText = m_oXDocInfo.Displayname Then Return False
+            m_oXDocInfo.Displayname = sText
+            Return True
+        End Function
+
+        ''' <summary>
+        ''' Writes the XDocument's values into Capture and its display text, saves it to its file, takes its validity
+        ''' into the document's flags and unloads its images.
+        ''' </summary>
+        Public Sub SaveXDocument()
+            SaveXDocToCapture(False)
+            Dim oXDoc As CscXDocument = m_oXDocInfo.XDocument
+            HAFileOperations.HA_SaveXDocToFile(oXDoc)
+            IsValid = oXDoc.Valid
+            oXDoc.CDoc.UnloadImages()
+        End Sub
+
+    End Class
+
+End Namespace
