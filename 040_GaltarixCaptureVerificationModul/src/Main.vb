@@ -9,6 +9,8 @@ Imports Galtarix.Mailroom.Licensing
 Imports Galtarix.Mailroom.Logger
 Imports Galtarix.Shared
 
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Galtarix.Capture.Verification.Module.Tests")>
+
 ''' <summary>
 ''' The verification module's start, which 063 calls: the product's OEM object and its licence, the component
 ''' licences, the login to the capture host as the verification module, then the window (frmVerification), which

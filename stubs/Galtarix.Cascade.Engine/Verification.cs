@@ -52,13 +52,22 @@ namespace Galtarix.Cascade.Engine
 
     internal partial class CscXDocInfoClass
     {
-        public override bool Verified
+        public override bool Verified => State("Verified", document => document.Verified);
+
+        public override bool Valid => State("Valid", document => document.Valid);
+
+        /// <summary>A state of the document: the loaded document's; else its file's (the engine keeps the state in the
+        /// folder, the stand-in's folder files do not); else as last seen.</summary>
+        private bool State(string name, System.Func<CscXDocument, bool> read)
         {
-            get
+            if (IsDocumentLoaded) Values[name] = read(XDocument);
+            else if (System.IO.File.Exists(FileName))
             {
-                if (IsDocumentLoaded) Values["Verified"] = XDocument.Verified;
-                return Get<bool>("Verified");
+                var stored = new CscXDocumentClass();
+                EngineFile.Load(stored, FileName);
+                Values[name] = read(stored);
             }
+            return Get<bool>(name);
         }
 
         /// <summary>The verified state the document had when it was loaded.</summary>
@@ -70,6 +79,9 @@ namespace Galtarix.Cascade.Engine
     internal partial class CscXFolderClass
     {
         public override bool Verified => AllDocuments().All(d => d.Verified) && SubFolders().All(f => f.Verified);
+
+        /// <summary>Valid when all its documents are, those of its sub-folders included.</summary>
+        public override bool Valid => AllDocuments().All(d => d.Valid);
 
         public override int GetNotVerifiedFolderCount() => SubFolders().Count(f => !f.Verified) +
             SubFolders().Sum(f => f.GetNotVerifiedFolderCount());
@@ -134,6 +146,9 @@ namespace Galtarix.Cascade.Engine
 
     internal partial class CscFolderDefClass
     {
+        /// <summary>The folder definition of the level above; none for the root folder's.</summary>
+        public override Galtarix.Cascade.Project.CscFolderDef ParentFolder => Find<CscFolderDefClass>();
+
         public override void FieldVerified(CscXFolder pXFolder, int FieldIndex)
         {
             As<CscXFolderFieldClass>(As<CscXFolderClass>(pXFolder).Fields.ItemByIndex(FieldIndex)).Verified = true;

@@ -5,7 +5,7 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinStatusBar
 {
-    public class UltraStatusBar : Control
+    public class UltraStatusBar : Control, System.ComponentModel.ISupportInitialize
     {
         public UltraStatusBar()
         {
@@ -16,6 +16,11 @@ namespace Infragistics.Win.UltraWinStatusBar
         }
 
         public StatusPanelsCollection Panels { get; }
+
+        /// <summary>The designer's batch initialization: nothing is deferred.</summary>
+        public void BeginInit() { }
+
+        public void EndInit() { }
 
         protected override void OnTextChanged(System.EventArgs e)
         {

@@ -18,6 +18,12 @@ namespace Infragistics.Win.UltraWinToolbars
             get { return toolbars[index]; }
         }
 
+        /// <summary>The toolbar of the key.</summary>
+        public UltraToolbar this[string key]
+        {
+            get { return toolbars.Find(toolbar => toolbar.Key == key); }
+        }
+
         public void AddRange(UltraToolbar[] newToolbars)
         {
             toolbars.AddRange(newToolbars);
