@@ -39,6 +39,9 @@ namespace Galtarix.Cascade.Engine
 
     internal partial class CscXDocumentClass
     {
+        /// <summary>Whether a field's text or state changed since the document was loaded or made (not written to its file).</summary>
+        internal bool Changed;
+
         /// <summary>Verified when every field of the document is (a document without fields: as set).</summary>
         public override bool Verified
         {
@@ -55,6 +58,16 @@ namespace Galtarix.Cascade.Engine
         public override bool Verified => State("Verified", document => document.Verified);
 
         public override bool Valid => State("Valid", document => document.Valid);
+
+        /// <summary>Modified as set, or when its loaded document changed.</summary>
+        public override bool Modified => Get<bool>("Modified") || (IsDocumentLoaded && As<CscXDocumentClass>(XDocument)?.Changed == true);
+
+        public override void SetModified(bool newVal)
+        {
+            Values["Modified"] = newVal;
+            var document = IsDocumentLoaded ? As<CscXDocumentClass>(XDocument) : null;
+            if (document != null) document.Changed = newVal;
+        }
 
         /// <summary>A state of the document: the loaded document's; else its file's (the engine keeps the state in the
         /// folder, the stand-in's folder files do not); else as last seen.</summary>
@@ -131,6 +144,7 @@ namespace Galtarix.Cascade.Engine
         {
             var field = As<CscXDocFieldClass>(As<CscXDocumentClass>(pXDoc).Fields.get_ItemByIndex(FieldIndex));
             field.Values["Verified"] = true;
+            As<CscXDocumentClass>(pXDoc).Changed = true;
         }
     }
 

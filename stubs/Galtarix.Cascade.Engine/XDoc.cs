@@ -90,6 +90,7 @@ namespace Galtarix.Cascade.Engine
         /// <summary>Raises the document's events for a change of the field at an index.</summary>
         internal void FieldTextChanged(int fieldIndex)
         {
+            Changed = true;
             Handler<_ICscXDocumentEvents_FieldTextChangedEventHandler>("FieldTextChanged")?.Invoke(fieldIndex);
             Handler<_ICscXDocumentEvents_FieldChangedEventHandler>("FieldChanged")?.Invoke(fieldIndex);
             Handler<_ICscXDocumentEvents_DocumentModifiedEventHandler>("DocumentModified")?.Invoke();
