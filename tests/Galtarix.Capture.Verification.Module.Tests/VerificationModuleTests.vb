@@ -1,6 +1,7 @@
 Imports System.Drawing
 Imports System.Drawing.Imaging
 Imports Galtarix.Capture.BatchData
+Imports Galtarix.Capture.Mailroom.BatchData
 Imports Galtarix.Capture.Verification.Module
 Imports Galtarix.Capture.SDK
 Imports Galtarix.Capture.SDK.CustomModule
@@ -54,7 +55,7 @@ Public Class VerificationModuleTests
                 Function()
                     If Main.m_ofrmVerification.TimerPolling.Enabled AndAlso Not arrived Then
                         arrived = True
-                        ScannedAndExtracted()
+                        ScannedAndExtracted("Monday")
                     End If
                     If closed Then Return modBatch.MailroomBatch Is Nothing
                     Dim box As TextBox = Main.m_ofrmVerification.CtlVerification1.Controls.Find("§$§CLASSFIELD§$§_Name", True).Cast(Of TextBox)().FirstOrDefault()
@@ -62,8 +63,7 @@ Public Class VerificationModuleTests
                     If box.Text = "Smith" Then
                         ' Both keyed, the window came round to the first document again: the user closes the batch.
                         closed = True
-                        Dim toolbars As UltraToolbarsManager = Main.m_ofrmVerification.Toolbars
-                        GetType(UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(toolbars, {toolbars.Tools("CloseBatch")})
+                        Click("CloseBatch")
                         Return False
                     End If
                     shown.Add(Main.m_ofrmVerification.stbValidation.Panels("Document").Text)
@@ -87,6 +87,56 @@ Public Class VerificationModuleTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Behind the licence check, on the batch that polling opened: the page shown is rejected with the note the user
+    ''' writes, and unrejected again; then the user suspends the batch (says yes).
+    ''' </summary>
+    <Fact>
+    Public Sub RejectingThePageKeepsTheNote_UnrejectTakesItBack_SuspendLetsTheBatchGo()
+        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Galtarix\Transformation\4.0\BatchSettings")
+            key.SetValue("PollToOpenBatch", "1")
+            key.SetValue("PollIntervall", "1")
+        End Using
+        Dim messages As New List(Of String)
+        Dim arrived As Boolean = False
+        Dim steps As New List(Of String)
+        Dim page As MailroomPage = Nothing
+
+        BehindTheLicenceCheck()
+        Using Main.BatchManager
+            RunWindow(messages,
+                Function()
+                    If Main.m_ofrmVerification.TimerPolling.Enabled AndAlso Not arrived Then
+                        arrived = True
+                        ScannedAndExtracted("Tuesday")
+                    End If
+                    If steps.Count = 3 Then Return True
+                    If modBatch.MailroomBatch Is Nothing OrElse Not Main.m_ofrmVerification.CtlVerification1.Visible Then Return False
+                    If page Is Nothing Then page = CType(modBatch.MailroomBatch.GetIndexedACDocument(1), MailroomDocument).Page(1)
+                    Dim tool As String = {"Reject", "Unreject", "SuspendBatch"}(steps.Count)
+                    Click(tool)
+                    steps.Add(tool & ":" & page.IsRejected & ":" & page.RejectNote)
+                    Return False
+                End Function,
+                Sub(dialog)
+                    DirectCast(dialog.Controls.Find("txtRejectNote", True)(0), RichTextBox).Text = "Torn"
+                    dialog.DialogResult = DialogResult.OK
+                End Sub)
+
+            Assert.Equal({"Reject:True:Torn", "Unreject:False:Torn", "SuspendBatch:False:Torn"}, steps)
+            Assert.Equal({"Do you want to suspend the batch?"}, messages)
+            Using verification As New ACBatchManager(Galtarix.Capture.Mailroom.Common.MODULE_VERIFICATION_UNIQUEID, "Tests", "1.0")
+                verification.LoginToRuntimeSession(False, "", "")
+                Assert.Equal("Suspended", verification.GetAvailableBatchCollection().BatchInfos("Tuesday").State)
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Sub Click(tool As String)
+        Dim toolbars As UltraToolbarsManager = Main.m_ofrmVerification.Toolbars
+        GetType(UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(toolbars, {toolbars.Tools(tool)})
+    End Sub
+
     Private Shared Sub BehindTheLicenceCheck()
         Main._oem = New Oemization(Function() "")
         Main._oem.License.SetLicense(New LicenseData50 With {.LicType = LicenseType.LicensePermanent})
@@ -101,19 +151,30 @@ Public Class VerificationModuleTests
 
     ''' <summary>
     ''' Shows the window as the start runs it, until done holds (asked each idle turn) or a minute passed; every other
-    ''' window that opens (a message) is noted by its text and answered Yes.
+    ''' window that opens is answered: a dialog by the answer given, a message (noted by its text) Yes.
     ''' </summary>
-    Private Shared Sub RunWindow(messages As List(Of String), done As Func(Of Boolean))
+    Private Shared Sub RunWindow(messages As List(Of String), done As Func(Of Boolean), Optional answer As Action(Of Form) = Nothing)
         Dim window As frmVerification = Main.m_ofrmVerification
         Dim started As DateTime = DateTime.Now
+        Dim handled As New List(Of Form)
+        Dim asking As Boolean = False
         Dim onIdle As EventHandler =
             Sub(sender, e)
-                For Each other As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot window AndAlso f.Visible).ToList()
+                For Each other As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot window AndAlso f.Visible AndAlso Not handled.Contains(f)).ToList()
+                    handled.Add(other)
                     Dim text = other.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                    If text Is Nothing AndAlso answer IsNot Nothing Then
+                        answer(other)
+                        Continue For
+                    End If
                     messages.Add(If(text Is Nothing, other.Text, CStr(text.GetValue(other))))
                     other.DialogResult = DialogResult.Yes
                 Next
+                ' A step that waits for a dialog turns here again: it is not asked anew until it returned.
+                If asking Then Return
+                asking = True
                 If done() OrElse DateTime.Now - started > TimeSpan.FromMinutes(1) Then window.Close()
+                asking = False
             End Sub
         AddHandler Application.Idle, onIdle
         Try
@@ -128,7 +189,7 @@ Public Class VerificationModuleTests
     ''' scan step gives a page each and the extraction a root folder (Folder.xfd) with an XDoc of each page; the scan step
     ''' closes it, so it waits for verification.
     ''' </summary>
-    Private Sub ScannedAndExtracted()
+    Private Sub ScannedAndExtracted(batchName As String)
         Dim project As String = Path.Combine(_host.ServerPath, "Letters.fpr")
         Dim engineProject As New Galtarix.Cascade.Project.CscProjectClass()
         engineProject.AddClass("Letter", "").Fields.AddByName("Name", CscExtractionFieldType.CscFieldTypeSimpleField, Type.Missing)
@@ -139,7 +200,7 @@ Public Class VerificationModuleTests
             "<BatchClassCustomStorageStrings><BatchClassCustomStorageString Name='TM.Project' Value='" & project & "'/><BatchClassCustomStorageString Name='TM.COPYPROJECT' Value='0'/></BatchClassCustomStorageStrings>" &
             "</BatchClass></BatchClasses><DocumentClasses><DocumentClass Name='Letter'><FormTypes><FormType Name='Letter Form' FixedPageCount='0' SamplePageCount='1'/></FormTypes>" &
             "</DocumentClass></DocumentClasses><FolderClasses/></AscentCaptureSetup>")
-        CaptureHost.CreateBatch("Letters", "Monday", "Letter Form", "Letter Form")
+        CaptureHost.CreateBatch("Letters", batchName, "Letter Form", "Letter Form")
 
         Using scan As New ACBatchManager("LCI.Scan", "Tests", "1.0")
             scan.LoginToRuntimeSession(False, "", "")
