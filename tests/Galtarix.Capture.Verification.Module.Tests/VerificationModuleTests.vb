@@ -8,6 +8,7 @@ Imports Galtarix.Capture.SDK.CustomModule
 Imports Galtarix.Capture.SDK.Data
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Mailroom.Licensing
+Imports Galtarix.Verification
 Imports Infragistics.Win.UltraWinToolbars
 Imports Microsoft.Win32
 
@@ -130,6 +131,38 @@ Public Class VerificationModuleTests
                 Assert.Equal("Suspended", verification.GetAvailableBatchCollection().BatchInfos("Tuesday").State)
             End Using
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Behind the licence check, the settings the user changes in the settings dialog (the left mouse pans) are saved
+    ''' and taken by the window's verification control; script debugging stays off without a batch that allows it.
+    ''' </summary>
+    <Fact>
+    Public Sub SettingsTakenWithOKAreSavedAndReachTheVerificationControl()
+        Dim messages As New List(Of String)
+        Dim scriptDebugging As Boolean = True
+
+        BehindTheLicenceCheck()
+        Using Main.BatchManager
+            Dim clicked As Boolean = False
+            RunWindow(messages,
+                Function()
+                    If clicked Then Return True
+                    clicked = True
+                    Click("Settings")
+                    Return False
+                End Function,
+                Sub(dialog)
+                    Dim misc As Control = dialog.Controls.Find("CtlVerificationUserSettingsMisc1", True)(0)
+                    scriptDebugging = misc.Controls.Find("chkAllowScriptDebugging", True)(0).Enabled
+                    DirectCast(misc.Controls.Find("optLeftMouse", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet).CheckedIndex = 1
+                    dialog.DialogResult = DialogResult.OK
+                End Sub)
+        End Using
+
+        Assert.False(scriptDebugging)
+        Assert.Equal(VerificationUserSettings.eLeftMouseAction.LeftMouseActionPan, Main.m_ofrmVerification.CtlVerification1.DefaultLeftMouseAction)
+        Assert.Equal(VerificationUserSettings.eLeftMouseAction.LeftMouseActionPan, New VerificationUserSettings("SOFTWARE\Galtarix\Transformation\4.0\Verification", "Settings").DefaultLeftMouseAction)
     End Sub
 
     Private Shared Sub Click(tool As String)
