@@ -49,7 +49,8 @@ namespace Galtarix.Memphis.Viewer
         MpsZoomFitWidth = MPSFitToWidth,
         MpsZoomFree = MPSCustomZoom,
         BestFit = MPSBestFit,
-        MPS_ZOOM_BESTFIT = MPSBestFit
+        MPS_ZOOM_BESTFIT = MPSBestFit,
+        A2iAVIEWER_ZOOM_WINDOW = MPSBestFit
     }
 
     /// <summary>

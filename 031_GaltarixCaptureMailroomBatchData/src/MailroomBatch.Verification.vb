@@ -33,13 +33,6 @@ Partial Public Class MailroomBatch
         End Get
     End Property
 
-    ''' <summary>The documents (not deleted) that are not valid, rejections counted as NotVerifiedDocumentCount counts them.</summary>
-    Public ReadOnly Property InvalidDocumentCount(ByVal bPartialBatchRelease As Boolean) As Integer
-        Get
-            Return CountDocuments(Function(doc) doc.XDocInfo.Valid, bPartialBatchRelease)
-        End Get
-    End Property
-
     Private Function CountDocuments(ByVal done As Func(Of MailroomDocument, Boolean), ByVal bPartialBatchRelease As Boolean) As Integer
         Dim nCount As Integer = 0
         For i As Integer = 1 To TotalACDocumentCount

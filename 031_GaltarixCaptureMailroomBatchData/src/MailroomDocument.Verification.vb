@@ -22,18 +22,6 @@ Namespace Galtarix.Capture.Mailroom.BatchData
             Return True
         End Function
 
-        ''' <summary>
-        ''' Writes the XDocument's values into Capture and its display text, saves it to its file, takes its validity
-        ''' into the document's flags and unloads its images.
-        ''' </summary>
-        Public Sub SaveXDocument()
-            SaveXDocToCapture(False)
-            Dim oXDoc As CscXDocument = m_oXDocInfo.XDocument
-            HAFileOperations.HA_SaveXDocToFile(oXDoc)
-            IsValid = oXDoc.Valid
-            oXDoc.CDoc.UnloadImages()
-        End Sub
-
     End Class
 
 End Namespace

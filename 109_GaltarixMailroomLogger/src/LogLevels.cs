@@ -39,6 +39,7 @@ namespace Galtarix.Mailroom.Logger
         LOGLEVEL_DEBUG = Debug,
         Detail = Debug,
         Progress = Debug,
+        // The name under which the correction and verification modules (086, 040) log their steps.
         Trace = Debug
     }
 }

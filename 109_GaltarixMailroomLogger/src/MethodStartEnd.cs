@@ -22,8 +22,9 @@ namespace Galtarix.Mailroom.Logger
         // The names under which 037 marks them.
         Started = Start,
         Ended = End,
-        // The names under which verification (040) marks them.
+        // The name under which the capture modules (086, 040) mark the end.
         Finish = End,
+        // The names under which verification (040) marks them.
         METHOD_NONE = None,
         METHOD_START = Start,
         METHOD_END = End

@@ -435,6 +435,8 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscSQLDataTable SQLTable { get { return Child<global::Galtarix.Cascade.Project.CscSQLDataTable>("SQLTable", () => new CscSQLDataTableClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscCareVersion CareVersion { get { return Get<global::Galtarix.Cascade.Project.CscCareVersion>("CareVersion"); } set { Set("CareVersion", value); } }
         public virtual global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase AssociativeSearch { get { return Child<global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase>("AssociativeSearch", () => new CscAssociativeSearchDatabaseClass()); } }
+        public virtual string ImportFilename { get { return Get<string>("ImportFilename"); } set { Set("ImportFilename", value); } }
+        public virtual bool FirstLineIsCaption { get { return Get<bool>("FirstLineIsCaption"); } set { Set("FirstLineIsCaption", value); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual string FieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("FieldName", args); return result; }
         public virtual void set_FieldName(int Index, string pVal) { var args = new object[] { Index, pVal }; Call("set_FieldName", args); }
@@ -2291,7 +2293,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool KeepEmptyFields { get { return Get<bool>("KeepEmptyFields"); } set { Set("KeepEmptyFields", value); } }
         public virtual string RemoveChars { get { return Get<string>("RemoveChars"); } set { Set("RemoveChars", value); } }
         public virtual void AddSubstitutionPair(string SearchText, string ReplaceText) { var args = new object[] { SearchText, ReplaceText }; Call("AddSubstitutionPair", args); }
-        public virtual string[] SplitLine(string Buffer) { var args = new object[] { Buffer }; var result = Call<string[]>("SplitLine", args); return result; }
+        public virtual object SplitLine(string Buffer) { var args = new object[] { Buffer }; var result = Call<object>("SplitLine", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscRegExpValidationClass.</summary>
@@ -4624,6 +4626,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Level { get { return Get<int>("Level"); } }
         public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
         public virtual bool Modified { get { return Get<bool>("Modified"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
         public virtual int NextValidationInstance { get { return Get<int>("NextValidationInstance"); } set { Set("NextValidationInstance", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder ParentFolder { get { return Child<global::Galtarix.Cascade.XDoc.CscXFolder>("ParentFolder", () => new CscXFolderClass()); } }
         public virtual bool Valid { get { return Get<bool>("Valid"); } }
@@ -4631,7 +4634,6 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
         public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual string ErrorDescription { get { return Get<string>("ErrorDescription"); } }
-        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInfo GetDocInfoByGlobalIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocInfo>("GetDocInfoByGlobalIndex", args); return result; }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder GetFolderByGlobalIndex(int GlobalFolderIndex) { var args = new object[] { GlobalFolderIndex }; var result = Call<global::Galtarix.Cascade.XDoc.CscXFolder>("GetFolderByGlobalIndex", args); return result; }
@@ -4649,6 +4651,8 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
         public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
+        public virtual int GetInvalidDocumentCount() { var args = new object[] {  }; var result = Call<int>("GetInvalidDocumentCount", args); return result; }
+        public virtual int GetInvalidFolderCount(int InstanceIndex) { var args = new object[] { InstanceIndex }; var result = Call<int>("GetInvalidFolderCount", args); return result; }
         public virtual int GetNotVerifiedFolderCount() { var args = new object[] {  }; var result = Call<int>("GetNotVerifiedFolderCount", args); return result; }
     }
 

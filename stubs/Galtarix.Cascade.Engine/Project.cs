@@ -114,13 +114,8 @@ namespace Galtarix.Cascade.Engine
             CheckReadPassword();
         }
 
-        /// <summary>Loads the project file with a configuration set, which becomes the active one (the stand-in's
-        /// projects hold no settings of their own per set).</summary>
-        public override void LoadConfiguration(string FileName, string configSetName)
-        {
-            Load(FileName);
-            Values["ActiveConfigurationSet"] = configSetName;
-        }
+        /// <summary>The project of a configuration set: the file itself (the stand-in keeps no configuration sets).</summary>
+        public override void LoadConfiguration(string FileName, string configSetName) => Load(FileName);
 
         /// <summary>
         /// A class's sample documents are the files Sample0.xdc, Sample1.xdc, ... in Samples\(class path) beside the

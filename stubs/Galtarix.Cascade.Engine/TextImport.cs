@@ -44,7 +44,8 @@ namespace Galtarix.Cascade.Engine
             substitutions.Add(new KeyValuePair<string, string>(SearchText, ReplaceText));
         }
 
-        public override string[] SplitLine(string Buffer)
+        /// <summary>The fields, as a string array in a VARIANT (an array return does not cross Mono's COM interop).</summary>
+        public override object SplitLine(string Buffer)
         {
             string line = Buffer ?? string.Empty;
             foreach (char c in RemoveChars ?? string.Empty) line = line.Replace(c.ToString(), string.Empty);

@@ -276,6 +276,9 @@ namespace Galtarix.Cascade.Engine
             return image;
         }
 
+        /// <summary>The page's black and white image: the stand-in converts no colours and gives the page's image.</summary>
+        public override ICscImage GetBitonalImage(ICscColorConversion settings) => GetImage();
+
         public override bool IsImageLoaded => image != null;
 
         public override void UnloadImage() => image = null;
@@ -423,6 +426,11 @@ namespace Galtarix.Cascade.Engine
         public override CscXFolder GetFolderByGlobalIndex(int GlobalFolderIndex) => AllFolders().Skip(1).ElementAt(GlobalFolderIndex);
 
         public override int GetNotVerifiedDocumentCount() => AllDocuments().Count(d => !d.Verified);
+
+        public override int GetInvalidDocumentCount() => AllDocuments().Count(d => !d.XDocument.Valid);
+
+        /// <summary>The folders (this one and its sub-folders) that are not valid; one validation instance here.</summary>
+        public override int GetInvalidFolderCount(int InstanceIndex) => AllFolders().Count(f => !f.Valid);
 
         public override void MoveDocumentIntoFolder(CscXDocInfo XDocInfo, int Index)
         {

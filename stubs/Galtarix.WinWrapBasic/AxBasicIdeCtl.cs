@@ -207,15 +207,15 @@ namespace Galtarix.WinWrapBasic
             set { host.Changed = value; }
         }
 
-
-        public void Save() => host.Save();
-
-        /// <summary>Whether a script runs (none runs here); setting it False stops it.</summary>
+        /// <summary>No script runs here.</summary>
         public bool Run
         {
             get { return host.Run; }
             set { host.Run = value; }
         }
+
+
+        public void Save() => host.Save();
     }
 
     public class _DBasicIdeCtlEvents_MacroBeginEvent : EventArgs

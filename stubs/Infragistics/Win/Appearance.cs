@@ -31,8 +31,6 @@ namespace Infragistics.Win
 
         public Color BorderColor { get; set; } = Color.Empty;
 
-        public Color BackColorDisabled { get; set; } = Color.Empty;
-
         /// <summary>Back to no back colour of its own.</summary>
         public void ResetBackColor()
         {
@@ -54,6 +52,9 @@ namespace Infragistics.Win
         }
 
         public HAlign ImageHAlign { get; set; }
+
+        /// <summary>Kept as set: where the text stands up and down.</summary>
+        public VAlign TextVAlign { get; set; }
 
         public VAlign ImageVAlign { get; set; }
 
@@ -98,7 +99,9 @@ namespace Infragistics.Win
 
         public TextTrimming TextTrimming { get; set; }
 
-        /// <summary>Kept as set: the second back colour of a disabled control.</summary>
+        /// <summary>Kept as set: the back colours of a disabled control.</summary>
+        public Color BackColorDisabled { get; set; } = Color.Empty;
+
         public Color BackColorDisabled2 { get; set; } = Color.Empty;
 
         /// <summary>Kept as set; the control's own Cursor is what WinForms shows.</summary>

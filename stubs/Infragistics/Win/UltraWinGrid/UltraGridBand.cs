@@ -19,6 +19,11 @@ namespace Infragistics.Win.UltraWinGrid
 
         public bool ColHeadersVisible { get; set; } = true;
 
+        /// <summary>Kept as set: the band's group headers and how its columns are laid out.</summary>
+        public bool GroupHeadersVisible { get; set; }
+
+        public RowLayoutStyle RowLayoutStyle { get; set; }
+
         public string AddButtonCaption { get; set; }
 
         public string AddButtonToolTipText { get; set; }
@@ -36,9 +41,6 @@ namespace Infragistics.Win.UltraWinGrid
         {
             return Layout.Grid.AddNewRow();
         }
-        /// <summary>Kept as set.</summary>
-        public RowLayoutStyle RowLayoutStyle { get; set; }
-
         /// <summary>The band's header; kept as set.</summary>
         public HeaderBase Header { get; } = new HeaderBase();
     }

@@ -7,6 +7,8 @@ namespace Infragistics.Win.UltraWinStatusBar
     {
         OnText,
         Text,
-        IndicatorOnly
+        IndicatorOnly,
+        /// <summary>The same text whatever the state (the stand-in shows the off text).</summary>
+        NoStateChange
     }
 }

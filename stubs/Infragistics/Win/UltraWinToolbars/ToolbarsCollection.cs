@@ -18,10 +18,10 @@ namespace Infragistics.Win.UltraWinToolbars
             get { return toolbars[index]; }
         }
 
-        /// <summary>The toolbar of the key.</summary>
+        /// <summary>The toolbar with the key (also "Toolbars(key)" in VB), or null.</summary>
         public UltraToolbar this[string key]
         {
-            get { return toolbars.Find(toolbar => toolbar.Key == key); }
+            get { return toolbars.Find(t => t.Key == key); }
         }
 
         public void AddRange(UltraToolbar[] newToolbars)
