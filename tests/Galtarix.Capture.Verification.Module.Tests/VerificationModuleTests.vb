@@ -134,6 +134,50 @@ Public Class VerificationModuleTests
     End Sub
 
     ''' <summary>
+    ''' Behind the licence check, on the batch that polling opened: the first document's field keyed is verified; back on
+    ''' the first document, the user sets the field to not verified again, and the window counts two documents to verify.
+    ''' </summary>
+    <Fact>
+    Public Sub AFieldSetToNotVerifiedCountsItsDocumentAsNotVerifiedAgain()
+        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Galtarix\Transformation\4.0\BatchSettings")
+            key.SetValue("PollToOpenBatch", "1")
+            key.SetValue("PollIntervall", "1")
+        End Using
+        Dim messages As New List(Of String)
+        Dim arrived As Boolean = False
+        Dim steps As New List(Of String)
+
+        BehindTheLicenceCheck()
+        Using Main.BatchManager
+            RunWindow(messages,
+                Function()
+                    If Main.m_ofrmVerification.TimerPolling.Enabled AndAlso Not arrived Then
+                        arrived = True
+                        ScannedAndExtracted("Wednesday")
+                    End If
+                    Dim box As TextBox = Main.m_ofrmVerification.CtlVerification1.Controls.Find("§$§CLASSFIELD§$§_Name", True).Cast(Of TextBox)().FirstOrDefault()
+                    If box Is Nothing OrElse Not box.Visible Then Return False
+                    Dim field = Function() Main.m_ofrmVerification.BatchView1.XDocInfo.XDocument.Fields.ItemByName("Name")
+                    Select Case steps.Count
+                        Case 0
+                            box.Text = "Smith"
+                            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {New KeyPressEventArgs(ChrW(13))})
+                            Click("FirstDocument")
+                            steps.Add(field().Text & ":" & field().Verified)
+                        Case 1
+                            Click("SetFieldToNotVerified")
+                            steps.Add(field().Text & ":" & field().Verified & ":" & modBatch.MailroomBatch.NotVerifiedDocumentCount(False))
+                        Case Else
+                            Return True
+                    End Select
+                    Return False
+                End Function)
+        End Using
+
+        Assert.Equal({"Smith:True", "Smith:False:2"}, steps)
+    End Sub
+
+    ''' <summary>
     ''' Behind the licence check, the settings the user changes in the settings dialog (the left mouse pans) are saved
     ''' and taken by the window's verification control; script debugging stays off without a batch that allows it.
     ''' </summary>
