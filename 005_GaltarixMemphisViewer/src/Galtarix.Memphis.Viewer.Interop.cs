@@ -55,6 +55,7 @@ namespace Galtarix.Memphis.Viewer
         mpsZoomFixedPercent = MPSCustomZoom,
         mpszmBestFit = MPSBestFit,
         mpszmFitToWidth = MPSFitToWidth,
+        MPS_ZOOM_BESTFIT = MPSBestFit,
         A2iAVIEWER_ZOOM_WINDOW = MPSBestFit
     }
 

@@ -4289,6 +4289,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(44)]
         int GetInvalidFolderCount([In] int InstanceIndex);
+
+        [DispId(45)]
+        int GetNotVerifiedFolderCount();
     }
 
     public partial class CscXFolderClass
@@ -4303,6 +4306,21 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(44), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern int GetInvalidFolderCount([In] int InstanceIndex);
+
+        [DispId(45), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetNotVerifiedFolderCount();
+    }
+
+    public partial interface ICscXDocInfo
+    {
+        [DispId(72)]
+        bool InitialVerified { get; }
+    }
+
+    public partial class CscXDocInfoClass
+    {
+        [DispId(72)]
+        public virtual extern bool InitialVerified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     // Members that the designer (119) uses.

@@ -486,6 +486,9 @@ Partial Public Class BatchEditing
         ''' <summary>A document that is still being processed (the designer lists the selected ones apart).</summary>
         DocumentInProgress = 16
         All = &HFF
+        ' The names under which verification (040) reads the batch tree's selection.
+        OBJECT_Document = Document
+        OBJECT_Page = Page
     End Enum
 
     ''' <summary>

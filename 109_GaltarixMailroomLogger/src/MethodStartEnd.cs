@@ -23,6 +23,10 @@ namespace Galtarix.Mailroom.Logger
         Started = Start,
         Ended = End,
         // The name under which the capture modules (086, 040) mark the end.
-        Finish = End
+        Finish = End,
+        // The names under which verification (040) marks them.
+        METHOD_NONE = None,
+        METHOD_START = Start,
+        METHOD_END = End
     }
 }

@@ -30,6 +30,11 @@ namespace Galtarix.Reporting.Integration
 		BatchState_Suspended =	Suspended,
 		BatchState_Error =		Error,
 		BatchState_Completed =	Completed,
+		// The names under which verification (040) closes a batch.
+		E_DB_STATE_CLOSED =	Ready,
+		E_DB_STATE_SUSPENDED =	Suspended,
+		E_DB_STATE_ERROR =	Error,
+		E_DB_STATE_DELETED =	Deleted,
 	}
 	
 	//--------------------------------------------------

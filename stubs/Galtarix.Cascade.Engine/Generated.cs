@@ -3901,6 +3901,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool Verified { get { return Get<bool>("Verified"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocument XDocument { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocument>("XDocument", () => new CscXDocumentClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
+        public virtual bool InitialVerified { get { return Get<bool>("InitialVerified"); } }
         public virtual void DeleteOllInfo() { var args = new object[] {  }; Call("DeleteOllInfo", args); }
         public virtual string ImageFilename(int Page) { var args = new object[] { Page }; var result = Call<string>("ImageFilename", args); return result; }
         public virtual string PageGUID(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<string>("PageGUID", args); return result; }
@@ -4737,6 +4738,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
         public virtual int GetInvalidDocumentCount() { var args = new object[] {  }; var result = Call<int>("GetInvalidDocumentCount", args); return result; }
         public virtual int GetInvalidFolderCount(int InstanceIndex) { var args = new object[] { InstanceIndex }; var result = Call<int>("GetInvalidFolderCount", args); return result; }
+        public virtual int GetNotVerifiedFolderCount() { var args = new object[] {  }; var result = Call<int>("GetNotVerifiedFolderCount", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>

@@ -1,7 +1,8 @@
 // Stand-in for the engine's verification: a document's fields and a folder's fields are the verification items that
 // the verification form shows (ICscXDocVerificationItem); a class (a folder definition) marks the field it is told is
 // verified (FieldVerified), and a document is verified when all its fields are; a document fits a project whose class
-// it has.
+// it has. A document info is verified as its document is while that is loaded (else as it last was), and keeps the
+// state its document had when it was loaded; a folder is verified when its documents and sub-folders are.
 using System.Linq;
 using Galtarix.Cascade.XDoc;
 
@@ -38,6 +39,9 @@ namespace Galtarix.Cascade.Engine
 
     internal partial class CscXDocumentClass
     {
+        /// <summary>Whether a field's text or state changed since the document was loaded or made (not written to its file).</summary>
+        internal bool Changed;
+
         /// <summary>Verified when every field of the document is (a document without fields: as set).</summary>
         public override bool Verified
         {
@@ -47,6 +51,55 @@ namespace Galtarix.Cascade.Engine
                 return fields.Count == 0 ? base.Verified : fields.All(item => item.Verified);
             }
         }
+    }
+
+    internal partial class CscXDocInfoClass
+    {
+        public override bool Verified => State("Verified", document => document.Verified);
+
+        public override bool Valid => State("Valid", document => document.Valid);
+
+        /// <summary>Modified as set, or when its loaded document changed.</summary>
+        public override bool Modified => Get<bool>("Modified") || (IsDocumentLoaded && As<CscXDocumentClass>(XDocument)?.Changed == true);
+
+        public override void SetModified(bool newVal)
+        {
+            Values["Modified"] = newVal;
+            var document = IsDocumentLoaded ? As<CscXDocumentClass>(XDocument) : null;
+            if (document != null) document.Changed = newVal;
+        }
+
+        /// <summary>A state of the document: the loaded document's; else its file's (the engine keeps the state in the
+        /// folder, the stand-in's folder files do not); else as last seen.</summary>
+        private bool State(string name, System.Func<CscXDocument, bool> read)
+        {
+            if (IsDocumentLoaded) Values[name] = read(XDocument);
+            else if (System.IO.File.Exists(FileName))
+            {
+                var stored = new CscXDocumentClass();
+                EngineFile.Load(stored, FileName);
+                Values[name] = read(stored);
+            }
+            return Get<bool>(name);
+        }
+
+        /// <summary>The verified state the document had when it was loaded.</summary>
+        public override bool InitialVerified => Values.ContainsKey("InitialVerified") ? Get<bool>("InitialVerified") : Get<bool>("Verified");
+
+        public override void RestoreInitialVerifiedState() => Values["Verified"] = InitialVerified;
+    }
+
+    internal partial class CscXFolderClass
+    {
+        public override bool Verified => AllDocuments().All(d => d.Verified) && SubFolders().All(f => f.Verified);
+
+        /// <summary>Valid when all its documents are, those of its sub-folders included.</summary>
+        public override bool Valid => AllDocuments().All(d => d.Valid);
+
+        public override int GetNotVerifiedFolderCount() => SubFolders().Count(f => !f.Verified) +
+            SubFolders().Sum(f => f.GetNotVerifiedFolderCount());
+
+        private System.Collections.Generic.IEnumerable<CscXFolderClass> SubFolders() => ((CscXFoldersClass)Folders).Items.Cast<CscXFolderClass>();
     }
 
     internal partial class CscClassClass
@@ -91,6 +144,7 @@ namespace Galtarix.Cascade.Engine
         {
             var field = As<CscXDocFieldClass>(As<CscXDocumentClass>(pXDoc).Fields.get_ItemByIndex(FieldIndex));
             field.Values["Verified"] = true;
+            As<CscXDocumentClass>(pXDoc).Changed = true;
         }
     }
 
@@ -106,6 +160,9 @@ namespace Galtarix.Cascade.Engine
 
     internal partial class CscFolderDefClass
     {
+        /// <summary>The folder definition of the level above; none for the root folder's.</summary>
+        public override Galtarix.Cascade.Project.CscFolderDef ParentFolder => Find<CscFolderDefClass>();
+
         public override void FieldVerified(CscXFolder pXFolder, int FieldIndex)
         {
             As<CscXFolderFieldClass>(As<CscXFolderClass>(pXFolder).Fields.ItemByIndex(FieldIndex)).Verified = true;

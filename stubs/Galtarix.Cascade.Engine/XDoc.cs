@@ -90,6 +90,7 @@ namespace Galtarix.Cascade.Engine
         /// <summary>Raises the document's events for a change of the field at an index.</summary>
         internal void FieldTextChanged(int fieldIndex)
         {
+            Changed = true;
             Handler<_ICscXDocumentEvents_FieldTextChangedEventHandler>("FieldTextChanged")?.Invoke(fieldIndex);
             Handler<_ICscXDocumentEvents_FieldChangedEventHandler>("FieldChanged")?.Invoke(fieldIndex);
             Handler<_ICscXDocumentEvents_DocumentModifiedEventHandler>("DocumentModified")?.Invoke();
@@ -301,6 +302,7 @@ namespace Galtarix.Cascade.Engine
                     if (!string.IsNullOrEmpty(FileName)) document.Load(FileName);
                     Set("XDocument", document);
                     document.Owner = this;
+                    Values["InitialVerified"] = document.Verified;
                     loaded = document;
                 }
                 return (CscXDocument)loaded;

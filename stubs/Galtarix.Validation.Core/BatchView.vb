@@ -1,6 +1,7 @@
 ' Stand-in for the maker's Galtarix.Validation.BatchView: the batch tree of a module (batch, folders, documents, pages)
 ' on a plain TreeView. Selecting a node loads its document (the host is asked first whether the document it leaves may
-' be unloaded), and raises the navigation events with the global folder and document index and the page index.
+' be unloaded), and raises the navigation events with the global folder and document index and the page index. The host
+' names the rows and gives them pictures as they are inserted; Tab in the tree is handed to it.
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.XDoc
 
@@ -10,6 +11,7 @@ Public Enum ViewMode
     ''' <summary>The designer's file lists: the batch tree, or the documents alone.</summary>
     Batch
     Document
+    AlwaysShowAllOpenDocuments
 End Enum
 
 Public Class BatchView
@@ -19,8 +21,12 @@ Public Class BatchView
     Public Enum Mode
         modValidation
         modVerification
-        ''' <summary>The designer's lists: no state is marked.</summary>
-        Document
+        ''' <summary>The tree marks no state: it only selects.</summary>
+        Selection
+        ' The name under which verification (040) sets it.
+        Verification = modVerification
+        ' The name under which the designer's lists (119) set it.
+        Document = Selection
     End Enum
 
     Public Enum GotoOptions
@@ -31,6 +37,20 @@ Public Class BatchView
         ''' <summary>The names under which the designer's lists step through the documents.</summary>
         DOC_PREV = gotoPrevious
         DOC_NEXT = gotoNext
+        ' The names under which verification (040) goes to documents, pages and folders.
+        FirstDocument = gotoFirst
+        FirstACDocument = gotoFirst
+        PreviousACDocument = gotoPrevious
+        NextACDocument = gotoNext
+        LastACDocument = gotoLast
+        FirstACPage = gotoFirst
+        PreviousACPage = gotoPrevious
+        NextACPage = gotoNext
+        LastACPage = gotoLast
+        GOTO_First = gotoFirst
+        GOTO_Previous = gotoPrevious
+        GOTO_Next = gotoNext
+        GOTO_Last = gotoLast
     End Enum
 
     ''' <summary>The selection changed; SkipDocRefresh is False here (the host shows the selected document).</summary>
@@ -55,14 +75,20 @@ Public Class BatchView
     Public Event XFolderVerifiedStateChanged(ByVal oXFolder As CscXFolder)
     ''' <summary>A document was double-clicked.</summary>
     Public Event ShowDocument(ByVal oXDocInfo As CscXDocInfo)
-    ''' <summary>A document node is added: the host may hand back the texts of its columns.</summary>
-    Public Event DocumentInsertedIDispatch(ByVal oXDocInfo As CscXDocInfo, ByRef sColumnText() As String, ByRef oCellPictures() As Object)
     ''' <summary>Raised by the batch editing of the maker's tree (new, renamed, deleted, rotated documents), which this tree does not offer.</summary>
     Public Event CreatingNewXDocument(ByRef sFilename As String)
     Public Event RenameXDocument(ByVal oXDocInfo As CscXDocInfo, ByRef sNewFilename As String)
     Public Event DeleteXDocument(ByVal sXDCFilename As String)
     Public Event AfterRotatePage(ByVal pXDocInfo As CscXDocInfo, ByVal PageIndex As Integer, ByVal eRotationInfo As CscRotationInfo)
     Public Event ColumnWidthChanged()
+    ''' <summary>A node is put into the tree: the host gives its column texts and cell pictures.</summary>
+    Public Event BatchInsertedIDispatch(ByVal oXBatchFolder As CscXFolder, ByRef sColumnText As String(), ByRef oCellPictures As Object())
+    Public Event FolderInsertedIDispatch(ByVal oXFolder As CscXFolder, ByRef sColumnText As String(), ByRef oCellPictures As Object())
+    Public Event DocumentInsertedIDispatch(ByVal oXDocInfo As CscXDocInfo, ByRef sColumnText As String(), ByRef oCellPictures As Object())
+    Public Event PageInsertedIDispatch(ByVal oXDocInfo As CscXDocInfo, ByVal nPageIndex As Integer, ByRef sColumnText As String(), ByRef oCellPictures As Object())
+    Public Event Log(ByVal eType As Galtarix.Mailroom.Logger.LogLevels, ByVal sFunction As String, ByVal sErrorMessage As String)
+    ''' <summary>Tab (or Shift+Tab) was pressed in the tree.</summary>
+    Public Event TabPressedOnBatchTree(ByVal bShiftDown As Boolean)
 
     Private ReadOnly m_Tree As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False, .Name = "Tree"}
     Private m_sMsgBoxTitle As String = String.Empty
@@ -79,6 +105,8 @@ Public Class BatchView
         AddHandler m_Tree.AfterSelect, Sub(sender, e) OnNodeSelected(e.Node)
         AddHandler m_Tree.NodeMouseClick, AddressOf Tree_NodeMouseClick
         AddHandler m_Tree.NodeMouseDoubleClick, Sub(sender, e) If TypeOf e.Node.Tag Is CscXDocInfo Then RaiseEvent ShowDocument(DirectCast(e.Node.Tag, CscXDocInfo))
+        AddHandler m_Tree.PreviewKeyDown, Sub(sender, e) If e.KeyCode = Keys.Tab Then e.IsInputKey = True
+        AddHandler m_Tree.KeyDown, AddressOf Tree_KeyDown
     End Sub
 
 #Region "Settings kept as set"
@@ -108,6 +136,8 @@ Public Class BatchView
     Public Property SupportMultiPageTif As Boolean
     Public Property ViewMode As ViewMode
     Public Property RunInDesigner As Boolean
+    Public Property ShowSuppressRotateWarning As Boolean
+    Public Property SuppressRotateWarning As Boolean
 #End Region
 
     ''' <summary>The tree shows the batch itself as its top node.</summary>
@@ -133,6 +163,9 @@ Public Class BatchView
         If DisplayBatchNode Then
             Dim batchNode As TreeNode = m_Tree.Nodes.Add(oXRootFolder.Displayname)
             batchNode.Tag = oXRootFolder
+            Dim texts As String() = NewColumnTexts(), pictures As Object() = NewColumnPictures()
+            RaiseEvent BatchInsertedIDispatch(oXRootFolder, texts, pictures)
+            ApplyColumns(batchNode, texts, pictures)
             AddFolderContent(batchNode.Nodes, oXRootFolder)
         Else
             AddFolderContent(m_Tree.Nodes, oXRootFolder)
@@ -147,24 +180,97 @@ Public Class BatchView
             Dim oSubFolder As CscXFolder = oXFolder.Folders.ItemByIndex(i)
             Dim folderNode As TreeNode = nodes.Add(If(String.IsNullOrEmpty(oSubFolder.Displayname), "Folder " & (oSubFolder.GlobalIndex + 1), oSubFolder.Displayname))
             folderNode.Tag = oSubFolder
+            Dim texts As String() = NewColumnTexts(), pictures As Object() = NewColumnPictures()
+            RaiseEvent FolderInsertedIDispatch(oSubFolder, texts, pictures)
+            ApplyColumns(folderNode, texts, pictures)
             MarkState(folderNode)
             AddFolderContent(folderNode.Nodes, oSubFolder)
         Next
         For i As Integer = 0 To oXFolder.DocInfos.Count - 1
             Dim oXDocInfo As CscXDocInfo = oXFolder.DocInfos.ItemByIndex(i)
-            Dim sColumnText() As String = Nothing
-            Dim oCellPictures() As Object = Nothing
-            RaiseEvent DocumentInsertedIDispatch(oXDocInfo, sColumnText, oCellPictures)
-            Dim sText As String = If(sColumnText Is Nothing, "", String.Join("  ", sColumnText.Where(Function(t) Not String.IsNullOrEmpty(t))))
-            Dim docNode As TreeNode = nodes.Add(If(sText = "", "Document " & (oXDocInfo.GlobalIndex + 1), sText))
+            Dim docNode As TreeNode = nodes.Add("Document " & (oXDocInfo.GlobalIndex + 1))
             docNode.Tag = oXDocInfo
+            Dim texts As String() = NewColumnTexts(), pictures As Object() = NewColumnPictures()
+            RaiseEvent DocumentInsertedIDispatch(oXDocInfo, texts, pictures)
+            ApplyColumns(docNode, texts, pictures)
             MarkState(docNode)
             If DisplayPages Then
                 For nPage As Integer = 0 To oXDocInfo.PageCount - 1
-                    docNode.Nodes.Add("Page " & (nPage + 1)).Tag = nPage
+                    Dim pageNode As TreeNode = docNode.Nodes.Add("Page " & (nPage + 1))
+                    pageNode.Tag = nPage
+                    texts = NewColumnTexts()
+                    pictures = NewColumnPictures()
+                    RaiseEvent PageInsertedIDispatch(oXDocInfo, nPage, texts, pictures)
+                    ApplyColumns(pageNode, texts, pictures)
                 Next
             End If
         Next
+    End Sub
+
+    ''' <summary>The columns of a new row, which the host's ...InsertedIDispatch handler fills (the tree shows the first).</summary>
+    Private Function NewColumnTexts() As String()
+        Return New String(Math.Max(ColumnCount, 1) - 1) {}
+    End Function
+
+    Private Function NewColumnPictures() As Object()
+        Return New Object(Math.Max(ColumnCount, 1) - 1) {}
+    End Function
+
+    ''' <summary>A row shows the host's text of its first column (where it gives one) and its picture.</summary>
+    Private Sub ApplyColumns(ByVal node As TreeNode, ByVal texts As String(), ByVal pictures As Object())
+        If Not String.IsNullOrEmpty(texts(0)) Then node.Text = texts(0)
+        SetPicture(node, pictures(0))
+    End Sub
+
+    ''' <summary>Shows an image (Nothing: none) before a row; the images are kept in the tree's image list.</summary>
+    Private Sub SetPicture(ByVal node As TreeNode, ByVal picture As Object)
+        Dim image As Image = TryCast(picture, Image)
+        If image Is Nothing Then
+            If m_Tree.ImageList IsNot Nothing Then node.ImageKey = NoPicture : node.SelectedImageKey = NoPicture
+            Return
+        End If
+        If m_Tree.ImageList Is Nothing Then
+            m_Tree.ImageList = New ImageList()
+            m_Tree.ImageList.Images.Add(NoPicture, New Bitmap(16, 16))
+            m_Tree.ImageKey = NoPicture
+            m_Tree.SelectedImageKey = NoPicture
+        End If
+        Dim sKey As String = image.GetHashCode().ToString()
+        If Not m_Tree.ImageList.Images.ContainsKey(sKey) Then m_Tree.ImageList.Images.Add(sKey, image)
+        node.ImageKey = sKey
+        node.SelectedImageKey = sKey
+    End Sub
+
+    Private Const NoPicture As String = "none"
+
+    ''' <summary>The rows of the tree, top down, as it lists them (every node: the tree is expanded).</summary>
+    Private Function Rows() As List(Of TreeNode)
+        Dim list As New List(Of TreeNode)
+        Dim add As Action(Of TreeNodeCollection) = Sub(nodes)
+                                                       For Each node As TreeNode In nodes
+                                                           list.Add(node)
+                                                           add(node.Nodes)
+                                                       Next
+                                                   End Sub
+        add(m_Tree.Nodes)
+        Return list
+    End Function
+
+    ''' <summary>The row of a folder or document (its pages follow it, one row each); -1 when the tree does not list it.</summary>
+    Public Function GetIndexOfObject(ByVal oObject As Object, ByVal bVisibleRowsOnly As Boolean) As Integer
+        Return Rows().FindIndex(Function(n) n.Tag Is oObject)
+    End Function
+
+    ''' <summary>Shows a picture (Nothing: none) in a cell of a row; the tree shows the first column.</summary>
+    Public Sub SetCellPictureIDispatch(ByVal nRow As Integer, ByVal nColumn As Integer, ByVal oPicture As Object)
+        Dim list As List(Of TreeNode) = Rows()
+        If nColumn = 0 AndAlso nRow >= 0 AndAlso nRow < list.Count Then SetPicture(list(nRow), oPicture)
+    End Sub
+
+    ''' <summary>Writes a document's display name into its row again.</summary>
+    Public Sub UpdateDisplayTextXDocInfo(ByVal oXDocInfo As CscXDocInfo, ByVal nColumn As Integer)
+        Dim node As TreeNode = FindNode(m_Tree.Nodes, Function(n) n.Tag Is oXDocInfo)
+        If node IsNot Nothing AndAlso nColumn = 0 Then node.Text = oXDocInfo.Displayname
     End Sub
 
     ''' <summary>A document or folder that is not verified (in validation mode: not valid) is shown in red.</summary>
@@ -173,7 +279,7 @@ Public Class BatchView
     End Sub
 
     Private Function StateOf(ByVal item As Object) As Boolean
-        If StateMode = Mode.Document Then Return True
+        If StateMode = Mode.Selection Then Return True
         If TypeOf item Is CscXDocInfo Then
             Dim oXDocInfo As CscXDocInfo = DirectCast(item, CscXDocInfo)
             Return If(StateMode = Mode.modVerification, oXDocInfo.Verified, oXDocInfo.Valid)
@@ -249,6 +355,17 @@ Public Class BatchView
         If nIndex <> 0 Then Return Nothing
         Return m_oXDocInfo
     End Function
+
+    ''' <summary>How many rows are selected (the tree selects one at most).</summary>
+    Public Function GetSelectionCount() As Integer
+        Return If(m_Tree.SelectedNode Is Nothing, 0, 1)
+    End Function
+
+    ''' <summary>The selected row of an index (the tree selects one at most: index 0).</summary>
+    Public Sub GetSelectedObject(ByRef eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType, ByRef nGlobalIndex As Integer, ByRef nPageIndex As Integer, ByVal nIndex As Integer)
+        GetSelectedObject(eObjectType, nGlobalIndex, nPageIndex)
+        If nIndex <> 0 Then eObjectType = Galtarix.Mailroom.Common.BatchEditing.ObjectType.None
+    End Sub
 
     ''' <summary>What is selected: its kind, its global index (a page: its document's) and the page index.</summary>
     Public Sub GetSelectedObject(ByRef eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType, ByRef nGlobalIndex As Integer, ByRef nPageIndex As Integer)
@@ -425,6 +542,13 @@ Public Class BatchView
         RaiseEvent PageNavigation(m_nPageIndex, If(m_oXDocInfo Is Nothing, 0, m_oXDocInfo.PageCount))
     End Sub
 
+    ''' <summary>Tab (Shift+Tab) in the tree is handed to the host, which moves on to its fields.</summary>
+    Private Sub Tree_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        If e.KeyCode <> Keys.Tab Then Exit Sub
+        e.Handled = True
+        RaiseEvent TabPressedOnBatchTree(e.Shift)
+    End Sub
+
     ''' <summary>A right click selects the node and asks the host for the context menu of its kind.</summary>
     Private Sub Tree_NodeMouseClick(ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs)
         If e.Button <> MouseButtons.Right Then Exit Sub
@@ -447,6 +571,14 @@ Public Class BatchView
         m_oXDocInfo = Nothing
         m_nPageIndex = -1
         m_Tree.Nodes.Clear()
+    End Sub
+
+    ''' <summary>The batch is closed: the tree is emptied and nothing is loaded.</summary>
+    Public Sub ClearBatch()
+        m_oXDocInfo = Nothing
+        m_nPageIndex = -1
+        m_Tree.Nodes.Clear()
+        m_oXRootFolder = Nothing
     End Sub
 
     ''' <summary>Lets the batch go.</summary>
@@ -475,34 +607,15 @@ Public Class BatchView
     Public Property TrainedDocumentInvalidIcon As Icon
     Public Property TrainedDocumentInvalidCutIcon As Icon
 
-    ''' <summary>The nodes in the order the tree lists them (the row index of SetCellText and GetIndexOfObject).</summary>
-    Private Function ListedNodes() As List(Of TreeNode)
-        Dim nodes As New List(Of TreeNode)
-        AddListed(m_Tree.Nodes, nodes)
-        Return nodes
-    End Function
-
-    Private Shared Sub AddListed(ByVal nodes As TreeNodeCollection, ByVal list As List(Of TreeNode))
-        For Each node As TreeNode In nodes
-            list.Add(node)
-            AddListed(node.Nodes, list)
-        Next
-    End Sub
-
     Public Function GetTreeListCount() As Integer
-        Return ListedNodes().Count
-    End Function
-
-    ''' <summary>The row of a folder or document (-1 where the tree does not list it).</summary>
-    Public Function GetIndexOfObject(ByVal oObject As Object, ByVal bSearchAll As Boolean) As Integer
-        Return ListedNodes().FindIndex(Function(n) n.Tag Is oObject)
+        Return Rows().Count
     End Function
 
     Private ReadOnly m_CellTexts As New Dictionary(Of TreeNode, Dictionary(Of Integer, String))
 
     ''' <summary>Sets the text of a column of a row; the node shows the texts of its columns.</summary>
     Public Sub SetCellText(ByVal nIndex As Integer, ByVal nColumn As Integer, ByVal sText As String)
-        Dim nodes As List(Of TreeNode) = ListedNodes()
+        Dim nodes As List(Of TreeNode) = Rows()
         If nIndex < 0 OrElse nIndex >= nodes.Count Then Exit Sub
         Dim node As TreeNode = nodes(nIndex)
         Dim columns As Dictionary(Of Integer, String) = Nothing
@@ -516,15 +629,11 @@ Public Class BatchView
 
     ''' <summary>Sets the text of a column of the selected row.</summary>
     Public Sub SetCellText(ByVal nColumn As Integer, ByVal sText As String)
-        If m_Tree.SelectedNode IsNot Nothing Then SetCellText(ListedNodes().IndexOf(m_Tree.SelectedNode), nColumn, sText)
+        If m_Tree.SelectedNode IsNot Nothing Then SetCellText(Rows().IndexOf(m_Tree.SelectedNode), nColumn, sText)
     End Sub
 
     ''' <summary>The picture of a column of the selected row; kept (the tree shows texts).</summary>
     Public Sub SetCellPictureIDispatch(ByVal nColumn As Integer, ByVal oPicture As Object)
-    End Sub
-
-    ''' <summary>The picture of a column of a row; kept (the tree shows texts).</summary>
-    Public Sub SetCellPictureIDispatch(ByVal nIndex As Integer, ByVal nColumn As Integer, ByVal oPicture As Object)
     End Sub
 
     ''' <summary>The kind of the selected object.</summary>
@@ -532,21 +641,6 @@ Public Class BatchView
         Dim eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType
         GetSelectedObject(eObjectType, 0, 0)
         Return eObjectType
-    End Function
-
-    ''' <summary>The selected object of a place in the selection (only place 0: one object is selected at a time).</summary>
-    Public Sub GetSelectedObject(ByRef eObjectType As Galtarix.Mailroom.Common.BatchEditing.ObjectType, ByRef nGlobalIndex As Integer, ByRef nPageIndex As Integer, ByVal nSelectionIndex As Integer)
-        If nSelectionIndex = 0 Then
-            GetSelectedObject(eObjectType, nGlobalIndex, nPageIndex)
-        Else
-            eObjectType = Galtarix.Mailroom.Common.BatchEditing.ObjectType.None
-            nGlobalIndex = -1
-            nPageIndex = -1
-        End If
-    End Sub
-
-    Public Function GetSelectionCount() As Integer
-        Return If(m_Tree.SelectedNode Is Nothing, 0, 1)
     End Function
 
     Public Function GetSelectedDocumentCount() As Integer

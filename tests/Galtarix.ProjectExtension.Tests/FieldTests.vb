@@ -55,6 +55,7 @@ Public Class FieldTests
         Dim dialog As dlgRegExpValidation = Nothing
         Dim addEnabledWhenEmpty As Boolean = True
         Dim refusal As Form = Nothing
+        Dim closing As Boolean = False
 
         Dim saved As Boolean = Host.Run(
             Function() dlgRegExpValidation.DisplayValidationDlg(validation, project, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Nothing), False),
@@ -81,17 +82,20 @@ Public Class FieldTests
                 refusal.DialogResult = DialogResult.OK
                 Return True
             End Function,
+            Function() Host.TopFormOtherThan(dialog) Is Nothing,
             Function()
-                If Host.TopFormOtherThan(dialog) IsNot Nothing Then Return False
-                Host.Find(Of UltraButton)(dialog, "UltraButton2").PerformClick()
-                Return True
-            End Function,
-            Function()
-                ' The format definitions changed: the dialog asks whether to close; yes.
+                ' OK closes the dialog; while the format definitions count as changed (the control's Changed, which
+                ' follows the state of its modify button) it asks first whether to close: yes.
                 Dim question As Form = Host.TopFormOtherThan(dialog)
-                If question Is Nothing Then Return dialog.IsDisposed OrElse Not dialog.Visible
-                question.DialogResult = DialogResult.Yes
-                Return True
+                If question IsNot Nothing Then
+                    question.DialogResult = DialogResult.Yes
+                    Return True
+                End If
+                If closing Then Return False
+                closing = True
+                Dim asks As Boolean = Host.Find(Of ctlLocFormatDef)(dialog, "CtlLocFormatDef1").Changed
+                dialog.BeginInvoke(New Action(Sub() Host.Find(Of UltraButton)(dialog, "UltraButton2").PerformClick()))
+                Return Not asks
             End Function)
 
         Assert.Equal(1, validation.RegularExpressions.Count)

@@ -40,6 +40,9 @@ namespace Infragistics.Win.UltraWinDock
 
         public bool ShowDisabledButtons { get; set; }
 
+        /// <summary>Kept as set.</summary>
+        public bool ShowToolTips { get; set; }
+
         public int SplitterBarWidth { get; set; }
 
         public Appearance SplitterBarAppearance { get; set; } = new Appearance();
@@ -52,6 +55,10 @@ namespace Infragistics.Win.UltraWinDock
 
         /// <summary>Raised when a pane has been docked at another side.</summary>
         public event PaneEventHandler AfterDockChange;
+
+        /// <summary>Raised after a button in a pane's caption was clicked (close, pin); the stand-in's panes show no
+        /// caption buttons, so it is not raised.</summary>
+        public event PaneButtonEventHandler AfterPaneButtonClick;
 
         internal void OnAfterDockChange(DockablePaneBase pane)
         {

@@ -17,13 +17,10 @@ namespace Infragistics.Win.UltraWinStatusBar
 
         public StatusPanelsCollection Panels { get; }
 
-        void System.ComponentModel.ISupportInitialize.BeginInit()
-        {
-        }
+        /// <summary>The designer's batch initialization: nothing is deferred.</summary>
+        public void BeginInit() { }
 
-        void System.ComponentModel.ISupportInitialize.EndInit()
-        {
-        }
+        public void EndInit() { }
 
         protected override void OnTextChanged(System.EventArgs e)
         {
