@@ -49,6 +49,12 @@ namespace Galtarix.Memphis.Viewer
         MpsZoomFitWidth = MPSFitToWidth,
         MpsZoomFree = MPSCustomZoom,
         BestFit = MPSBestFit,
+        // Further names that the designer (119) uses.
+        MPS_ZOOM_MODE_BEST_FIT = MPSBestFit,
+        mpsZoomFitBoth = MPSBestFit,
+        mpsZoomFixedPercent = MPSCustomZoom,
+        mpszmBestFit = MPSBestFit,
+        mpszmFitToWidth = MPSFitToWidth,
         A2iAVIEWER_ZOOM_WINDOW = MPSBestFit
     }
 

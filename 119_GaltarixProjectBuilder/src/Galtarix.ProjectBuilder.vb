@@ -20,6 +20,7 @@ Imports Infragistics.Win.UltraWinDataSource
 Imports Infragistics.Win.UltraWinChart
 Imports Galtarix.Memphis.TreeGrid
 Imports Galtarix.Mailroom.NewSamples
+Imports Galtarix.Memphis.FR
 
 #End Region
 
@@ -40,8 +41,6 @@ Partial Class frmMain
             "SOFTWARE\Galtarix\Transformation\4.0\Languages", _
             "SOFTWARE\Galtarix\Transformation\4.0", _
             MsgBoxTitle, _
-            PrivateFolder, _
-            "ProjectBuilder", _
             m_IOEM.ShowLanguageLink)
 
         dlgSelectLanguage.Dispose()
@@ -56,8 +55,7 @@ Partial Class frmMain
                      ByVal Index As Integer, _
                      ByVal Rotation As Galtarix.Memphis.FR.MpsRotationType, _
                      ByRef bRotated As Boolean, _
-                     ByRef bCancel As Boolean) _
-                     Implements IDisable.OnPageRecognizingRotate
+                     ByRef bCancel As Boolean)
         ' Rotation none exits here, before any page or event work. The select below leaves
         ' bReverse False for any value it does not list, so such a page is not rotated but the
         ' event is still raised.
@@ -672,9 +670,9 @@ Partial Class frmMain
             Dim DocIDs As System.Collections.Generic.List(Of String)
             Dim ResultIDs As System.Collections.Generic.List(Of String)
 
-            FolderIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.eFolder)
-            DocIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.eDocument)
-            ResultIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.eDocumentInProgress)
+            FolderIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.Folder)
+            DocIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.Document)
+            ResultIDs = CtlFileLists.GetFileListSelected(BatchEditing.ObjectType.DocumentInProgress)
 
             Dim XDocInfos2 As System.Collections.Generic.List(Of Galtarix.Cascade.XDoc.CscXDocInfo) = CtlFileLists.GetXDocInfosByIdentifiers(DocIDs)
             Dim XDocInfos3 As System.Collections.Generic.List(Of Galtarix.Cascade.XDoc.CscXDocInfo) = CtlFileLists.GetXDocInfosByIdentifiers(ResultIDs)

@@ -12,7 +12,6 @@ Partial Friend Class frmMain
 
    ' Menu tags for class design
 
-   Public Declare Function GetActiveWindow Lib "user32" () As Integer
 
    Private Sub CopyFromClassAndInstance(ByVal oClass As CscClass, ByVal instance As Integer)
       Dim iRC As DialogResult
@@ -426,7 +425,7 @@ Partial Friend Class frmMain
       If m_Script.Visible Then
          m_Script.BringToFront()
       Else
-         m_Script.ShowScriptWindow(m_Project)
+         m_Script.ShowScriptWindow(m_Project, Galtarix.Locator.modInfo.REG_ROOT)
       End If
    End Sub
 

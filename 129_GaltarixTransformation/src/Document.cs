@@ -30,6 +30,9 @@ namespace Galtarix.Transformation
 
         public DataRow DocDataRow { get; }
 
+        /// <summary>True once the document's row has been deleted from its set.</summary>
+        public bool IsDeleted => DocDataRow.RowState == DataRowState.Deleted || DocDataRow.RowState == DataRowState.Detached;
+
         public long ID => BackendShared.GetDataRowValue<long>(DocDataRow, Constants.Col_Document_GlobalDocID);
 
         public string Filename => RelativeFilename;
@@ -173,6 +176,61 @@ namespace Galtarix.Transformation
 
             return result;
         }
+
+        public Shared.DocumentType DocType
+        {
+            get
+            {
+                var page = Pages.FirstOrDefault();
+                if (page == null)
+                {
+                    return Shared.DocumentType.XDocument;
+                }
+
+                if (string.IsNullOrEmpty(page.RelativeImageFilename))
+                {
+                    return Shared.DocumentType.Text;
+                }
+
+                var extension = new[] { Shared.FileExtensions.FileExtension.Pdf, Shared.FileExtensions.FileExtension.Tiff, Shared.FileExtensions.FileExtension.Jpeg, Shared.FileExtensions.FileExtension.Png, Shared.FileExtensions.FileExtension.Bitmap }
+                    .FirstOrDefault(e => e.Contains(page.RelativeImageFilename));
+                return extension == null ? Shared.DocumentType.XDocument : extension.Type;
+            }
+        }
+
+        #region Extraction training conflicts and errors
+
+        private ExtractionTrainingFiles _trainingFiles;
+
+        /// <summary>The conflict and error files of extraction training beside the document's file.</summary>
+        private ExtractionTrainingFiles TrainingFiles => _trainingFiles ?? (_trainingFiles = new ExtractionTrainingFiles(() => AbsoluteFilename, NotifyPropertyChanged));
+
+        public string ExtractionTrainingConflictsFile
+        {
+            get { return TrainingFiles.ConflictsFile; }
+            set { TrainingFiles.ConflictsFile = value; }
+        }
+
+        public string ExtractionTrainingConflicts
+        {
+            get { return TrainingFiles.Conflicts; }
+            set { TrainingFiles.Conflicts = value; }
+        }
+
+        public bool ExtractionTrainingConflictInSynch => TrainingFiles.ConflictInSynch;
+
+        public bool HasExtractionTrainingConflict => TrainingFiles.HasConflict;
+
+        /// <summary>The text of the document's training error file; empty where it has none.</summary>
+        public string ExtractionTrainingErrors => TrainingFiles.Errors;
+
+        public void ReadConflictFile(bool forceRead) => TrainingFiles.ReadConflictFile(forceRead);
+
+        public void ReadErrorFile(bool forceRead) => TrainingFiles.ReadErrorFile(forceRead);
+
+        public void ClearConflictsAndErrors() => TrainingFiles.ClearConflictsAndErrors();
+
+        #endregion
 
         public override ICollection<IBatchTreeItem> GetChildNodes()
         {

@@ -215,6 +215,13 @@ namespace Galtarix.WinWrapBasic
             get { return host.Run; }
             set { host.Run = value; }
         }
+
+        /// <summary>Whether the running macro is paused (the host's Pause).</summary>
+        public bool Pause
+        {
+            get { return host.Pause; }
+            set { host.Pause = value; }
+        }
     }
 
     public class _DBasicIdeCtlEvents_MacroBeginEvent : EventArgs

@@ -117,5 +117,19 @@ namespace Infragistics.Win
 
             return -1;
         }
+
+        public void RemoveAt(int index)
+        {
+            Remove(items[index]);
+        }
+
+        /// <summary>Inserts the item itself at a place.</summary>
+        public ValueListItem Insert(int index, ValueListItem item)
+        {
+            item.Owner = ValueList;
+            items.Insert(index, item);
+            ValueList.OnItemChanged();
+            return item;
+        }
     }
 }

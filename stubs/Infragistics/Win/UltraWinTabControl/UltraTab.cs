@@ -16,6 +16,7 @@ namespace Infragistics.Win.UltraWinTabControl
         /// <summary>A tab as the designer makes it, saying whether it may be closed (it is not closed here).</summary>
         public UltraTab(bool allowClosing)
         {
+            AllowClosing = allowClosing ? DefaultableBoolean.True : DefaultableBoolean.Default;
         }
 
         /// <summary>Kept as set: whether the tab may be closed (it is not closed here).</summary>

@@ -46,6 +46,22 @@ namespace Infragistics.Win.UltraWinTree
         }
 
         /// <summary>Adds a node made apart at the end.</summary>
+        /// <summary>Adds a node with a key and a text at the end and gives it.</summary>
+        public UltraTreeNode Add(string key, string text)
+        {
+            var node = new UltraTreeNode(key, text);
+            Add(node);
+            return node;
+        }
+
+        public void AddRange(UltraTreeNode[] newNodes)
+        {
+            foreach (var node in newNodes)
+            {
+                Add(node);
+            }
+        }
+
         public void Add(UltraTreeNode node)
         {
             node.Parent = parent;

@@ -69,6 +69,9 @@ namespace Infragistics.Win.UltraWinTree
         public DefaultableBoolean DrawsFocusRect { get; set; }
 
         /// <summary>The separator of the node texts in a node's FullPath.</summary>
+        /// <summary>Kept as set.</summary>
+        public bool FullRowSelect { get; set; }
+
         public string PathSeparator { get; set; } = "\\";
 
         public ScrollBounds ScrollBounds { get; set; }

@@ -19,6 +19,18 @@ namespace Infragistics.Win.UltraWinTree
         {
         }
 
+        public UltraTreeNode(string key, string text)
+            : this(null)
+        {
+            Key = key;
+            Text = text;
+        }
+
+        public string Key { get; set; }
+
+        /// <summary>The images shown left of the text; kept.</summary>
+        public System.Collections.Generic.List<object> LeftImages { get; } = new System.Collections.Generic.List<object>();
+
         /// <summary>The tree of the node: its own once it is added to the tree's nodes, else its parent's.</summary>
         internal UltraTree Tree
         {
