@@ -1,8 +1,15 @@
 using System;
+using System.Collections.Generic;
+using System.Linq;
 using System.Windows;
 using System.Windows.Input;
+using Galtarix.ProjectBuilder.Core.ProjectTree;
 using Galtarix.ProjectBuilder.Core.Services;
+using Galtarix.ProjectBuilder.Core.ViewModels.Base.Messaging;
+using Galtarix.ProjectBuilder.Core.ViewModels.Base.Messaging.Implementations;
 using Galtarix.ProjectBuilder.Core.ViewModels.Project;
+using Galtarix.ProjectBuilder.Core.ViewModels.Viewer;
+using Galtarix.ProjectBuilder.Panes.ProjectTree;
 using Galtarix.Shared.WPF;
 using Galtarix.Shared.WPF.Classes;
 
@@ -10,10 +17,11 @@ namespace Galtarix.ProjectBuilder
 {
     /// <summary>
     /// The designer's main window: the project tree beside the viewer pane, whose host shows the
-    /// document viewer or a locator's own viewer. It is the designer's main view and its dialog
-    /// service.
+    /// document viewer or a locator's own viewer, the details pane (the dialog of the locator
+    /// selected in the tree) and the extraction benchmark pane. It is the designer's main view, its
+    /// dialog service and the window that 119's benchmark control disables while it runs.
     /// </summary>
-    public partial class ApplicationView : Window, IMainView, IProjectBuilderDialogService
+    public partial class ApplicationView : Window, IMainView, IProjectBuilderDialogService, IDisable
     {
         /// <summary>The tabs of 119's project settings dialog, in its order.</summary>
         private static readonly string[] ProjectSettingsTabs =
@@ -24,9 +32,58 @@ namespace Galtarix.ProjectBuilder
 
         private dlgSimpleProgress _progressDialog;
 
-        public ApplicationView()
+        private readonly ProjectTreeSelection _treeSelection;
+
+        public ApplicationView(ProjectTreeSelection treeSelection)
         {
             InitializeComponent();
+            _treeSelection = treeSelection;
+            _treeSelection.SelectionRequested += nodes => ProjectTree.SelectedNodes = nodes.ToList();
+            ProjectTree.SelectionChanged += OnProjectTreeSelectionChanged;
+            // The documents list asks so for the viewer pane (a document double-clicked, the benchmark's document shown).
+            Messenger.Default.Register<SetUiVisibilityMessage>(this, message =>
+            {
+                if (message.ViewModelType == typeof(ViewerViewModel))
+                {
+                    ViewerPane.Visibility = message.IsVisible ? Visibility.Visible : Visibility.Collapsed;
+                }
+            });
+        }
+
+        /// <summary>Shows the project's tree: the project node, expanded down to its classes.</summary>
+        public void ShowProject(Project project)
+        {
+            ProjectTree.Clear();
+            ProjectTree.Nodes.Add(new ProjectTreeNode(project, null));
+            ProjectTree.ExpandDefaultItems();
+        }
+
+        /// <summary>
+        /// The tree's selection becomes the project tree selection; a single locator shows its
+        /// dialog in the details pane, as the details pane shows a locator.
+        /// </summary>
+        private void OnProjectTreeSelectionChanged(object sender, System.Windows.Controls.SelectionChangedEventArgs e)
+        {
+            _treeSelection.SelectedItems = ProjectTree.SelectedNodes.Cast<ProjectTreeNode>().Select(treeNode => treeNode.Node).ToList();
+            if (_treeSelection.SelectedItems.Count == 1 && _treeSelection.SelectedItem is ILocator locator)
+            {
+                MyLocatorView.Update(locator);
+            }
+        }
+
+        public void Enable()
+        {
+            IsEnabled = true;
+        }
+
+        public void Disable()
+        {
+            IsEnabled = false;
+        }
+
+        public void SetGUIEnabled(bool enabled)
+        {
+            IsEnabled = enabled;
         }
 
         public string FriendlyName => "Main view";
@@ -89,6 +146,15 @@ namespace Galtarix.ProjectBuilder
             {
                 _progressDialog.Value = value;
                 System.Windows.Forms.Application.DoEvents();
+            }
+        }
+
+        public void UpdateProgressDialogSettings(string title, string message, bool isIndeterminate, bool showProgressValue)
+        {
+            if (_progressDialog != null)
+            {
+                _progressDialog.Title = title;
+                _progressDialog.Message = message;
             }
         }
 

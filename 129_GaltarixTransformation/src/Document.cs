@@ -86,6 +86,8 @@ namespace Galtarix.Transformation
 
         public IKeyValuePairCollection KeyValuePairs => _keyValuePairs ?? (_keyValuePairs = new KeyValuePairCollection(this, DocDataRow));
 
+        public MetadataDictionary Metadata { get; } = new MetadataDictionary();
+
         public IPageCollection Pages => new PageCollection(DocDataRow.GetChildRows(Constants.TableRelationPages)
             .OrderBy(row => row.Field<int>(Constants.Col_PageInfo_PageIndex))
             .Select(row => (IPageInfo)new PageInfo(this, row)).ToList());

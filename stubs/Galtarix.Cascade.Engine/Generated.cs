@@ -690,7 +690,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscDocNodeClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDocNode, global::Galtarix.Cascade.Project.CscDocNode
     {
         public virtual int DefClassID { get { return Get<int>("DefClassID"); } set { Set("DefClassID", value); } }
-        public virtual object LongTag { get { return Get<object>("LongTag"); } set { Set("LongTag", value); } }
+        public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
         public virtual global::Galtarix.Cascade.Project.CscRepresentations Representations { get { return Child<global::Galtarix.Cascade.Project.CscRepresentations>("Representations", () => new CscRepresentationsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscDocNodes Subnodes { get { return Child<global::Galtarix.Cascade.Project.CscDocNodes>("Subnodes", () => new CscDocNodesClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscRepresentation GetRepresentation(string RepTypeName) { var args = new object[] { RepTypeName }; var result = Call<global::Galtarix.Cascade.Project.CscRepresentation>("GetRepresentation", args); return result; }

@@ -5,7 +5,7 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree
     /// <summary>
     /// A locator node of a class.
     /// </summary>
-    public class Locator : Node
+    public class Locator : Node, ILocator
     {
         public Locator(CscLocatorDef cscLocatorDef)
             : base(cscLocatorDef.Name)

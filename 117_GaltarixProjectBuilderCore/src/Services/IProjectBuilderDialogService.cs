@@ -13,6 +13,12 @@ namespace Galtarix.ProjectBuilder.Core.Services
 
         void UpdateProgressDialog(int value);
 
+        /// <summary>Sets the title and message of the progress dialog shown.</summary>
+        void UpdateProgressDialogSettings(string title, string message, bool isIndeterminate, bool showProgressValue);
+
+        /// <summary>Enables or disables the input of the main window (while a modal message shows).</summary>
+        void SetGUIEnabled(bool enabled);
+
         bool ProgressDialogIsCanceled();
 
         void HideProgressDialog();

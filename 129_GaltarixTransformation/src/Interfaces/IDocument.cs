@@ -24,6 +24,9 @@ namespace Galtarix.Transformation.Interfaces
 
         IKeyValuePairCollection KeyValuePairs { get; }
 
+        /// <summary>Values that the designer's panes keep for the document (an extraction benchmark's field texts and confidences).</summary>
+        Galtarix.Transformation.MetadataDictionary Metadata { get; }
+
         IPageCollection Pages { get; }
 
         long ParentFolderID { get; set; }

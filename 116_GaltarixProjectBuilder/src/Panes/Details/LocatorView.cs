@@ -20,6 +20,21 @@ namespace Galtarix.ProjectBuilder.Panes.Details
         /// <summary>The dialog shown; null until a locator's dialog was started.</summary>
         public ILocatorDialog LocatorDialog { get; private set; }
 
+        /// <summary>
+        /// Shows the dialog of the locator node (none for null): the locator of its class in the
+        /// open project, on the designer's document viewer (the application window's).
+        /// </summary>
+        public void Update(Galtarix.ProjectBuilder.Core.ProjectTree.ILocator locator)
+        {
+            Content = null;
+            LocatorDialog = null;
+            if (locator != null)
+            {
+                var project = Galtarix.Shared.WPF.Classes.ServiceLocator.GetService<Galtarix.ProjectBuilder.Core.ViewModels.Project.IProjectViewModel>().CscProject;
+                ShowLocator(project, locator.Class.CscClass, locator.CscLocatorDef, modInfo.pApplicationWindow.GetDocViewer());
+            }
+        }
+
         /// <summary>Starts and shows the dialog of the locator's method (of its script where it has none).</summary>
         public void ShowLocator(CscProject project, CscClass cscClass, CscLocatorDef locator, IDocumentViewer viewer)
         {

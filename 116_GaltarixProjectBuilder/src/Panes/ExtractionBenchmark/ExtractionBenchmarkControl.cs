@@ -34,7 +34,7 @@ namespace Galtarix.ProjectBuilder.Panes.ExtractionBenchmark
         /// </summary>
         private ctlExtractionBenchmark _ctrl = null;
 
-        private clsBenchmarkCommon.BenchmarkType _currentBenchmarkType = clsBenchmarkCommon.BenchmarkType.ExtractionBenchmark;
+        private clsBenchmarkCommon.BenchmarkType _currentBenchmarkType = clsBenchmarkCommon.BenchmarkType.ExtractionAllClasses;
 
         public ExtractionBenchmarkControl()
         {

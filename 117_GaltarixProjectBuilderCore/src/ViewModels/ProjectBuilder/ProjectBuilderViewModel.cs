@@ -2,6 +2,7 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.ProjectBuilder
 {
     using Galtarix.ProjectBuilder.Core.ViewModels.Base;
     using Galtarix.ProjectBuilder.Core.ViewModels.Documents;
+    using Galtarix.ProjectBuilder.Core.ViewModels.Project;
     using Galtarix.ProjectBuilder.Core.ViewModels.Script;
     using Galtarix.ProjectBuilder.Core.ViewModels.Viewer;
     using Galtarix.TransConf.Repository.Interface.ServiceInterfaces;
@@ -21,6 +22,11 @@ namespace Galtarix.ProjectBuilder.Core.ViewModels.ProjectBuilder
         public IDocSetManagementViewModel DocSetManagementViewModel { get; set; }
 
         public ScriptViewModel ScriptViewModel { get; } = new ScriptViewModel();
+
+        /// <summary>The open project (the project pane's data).</summary>
+        public ProjectViewModel ProjectViewModel { get; } = new ProjectViewModel();
+
+        public ExtractionBenchmarkViewModel ExtractionBenchmarkViewModel { get; } = new ExtractionBenchmarkViewModel();
 
         public bool IsScriptVisible
         {
