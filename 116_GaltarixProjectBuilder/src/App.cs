@@ -42,6 +42,9 @@ namespace Galtarix.ProjectBuilder
             ServiceLocator.AddService<IMainView>(applicationView);
             ServiceLocator.AddService<IProjectBuilderDialogService>(applicationView);
             ServiceLocator.AddService<ILocatorDialogService>(applicationView.MyLocatorView);
+            // The document viewer's adapter, through which the locator dialogs show documents (as the viewer pane sets it).
+            projectBuilderViewModel.ViewerViewModel.DocumentViewerLegacy = new DocumentViewerLegacy(applicationView.DocumentViewer, projectBuilderViewModel.ViewerViewModel);
+            ServiceLocator.AddService<IViewerLegacy>(projectBuilderViewModel.ViewerViewModel.DocumentViewerLegacy);
             modInfo.pApplicationWindow = new ApplicationWindowLegacy(projectBuilderViewModel, applicationView);
 
             // The project that the designer was started with.
