@@ -48,12 +48,15 @@ namespace Galtarix.Memphis.Viewer
         MpsZoomBestFit = MPSBestFit,
         MpsZoomFitWidth = MPSFitToWidth,
         MpsZoomFree = MPSCustomZoom,
+        BestFit = MPSBestFit,
         // Further names that the designer (119) uses.
         MPS_ZOOM_MODE_BEST_FIT = MPSBestFit,
         mpsZoomFitBoth = MPSBestFit,
         mpsZoomFixedPercent = MPSCustomZoom,
         mpszmBestFit = MPSBestFit,
-        mpszmFitToWidth = MPSFitToWidth
+        mpszmFitToWidth = MPSFitToWidth,
+        MPS_ZOOM_BESTFIT = MPSBestFit,
+        A2iAVIEWER_ZOOM_WINDOW = MPSBestFit
     }
 
     /// <summary>

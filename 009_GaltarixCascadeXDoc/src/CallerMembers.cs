@@ -3669,6 +3669,9 @@ namespace Galtarix.Cascade.XDoc
         [DispId(23)]
         void MoveDocumentIntoFolder([In, MarshalAs(UnmanagedType.Interface)] CscXDocInfo XDocInfo, [In] int Index);
 
+        [DispId(37)]
+        CscInteractiveMode InteractiveMode { get; [param: In] set; }
+
         [DispId(24)]
         int NextValidationInstance { get; [param: In] set; }
 
@@ -3782,6 +3785,9 @@ namespace Galtarix.Cascade.XDoc
 
         [DispId(23), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void MoveDocumentIntoFolder([In, MarshalAs(UnmanagedType.Interface)] CscXDocInfo XDocInfo, [In] int Index);
+
+        [DispId(37)]
+        public virtual extern CscInteractiveMode InteractiveMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(24)]
         public virtual extern int NextValidationInstance { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
@@ -4273,22 +4279,48 @@ namespace Galtarix.Cascade.XDoc
     // Members that the designer (119) uses.
     public partial interface ICscXFolder
     {
-        [DispId(200)]
-        CscInteractiveMode InteractiveMode { get; [param: In] set; }
         [DispId(201)]
         int TotalFolders { get; }
         [DispId(202)]
         bool ValidateAllPerformed { get; }
+
+        [DispId(43)]
+        int GetInvalidDocumentCount();
+
+        [DispId(44)]
+        int GetInvalidFolderCount([In] int InstanceIndex);
+
+        [DispId(45)]
+        int GetNotVerifiedFolderCount();
     }
 
     public partial class CscXFolderClass
     {
-        [DispId(200)]
-        public virtual extern CscInteractiveMode InteractiveMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
         [DispId(201)]
         public virtual extern int TotalFolders { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
         [DispId(202)]
         public virtual extern bool ValidateAllPerformed { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(43), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetInvalidDocumentCount();
+
+        [DispId(44), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetInvalidFolderCount([In] int InstanceIndex);
+
+        [DispId(45), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetNotVerifiedFolderCount();
+    }
+
+    public partial interface ICscXDocInfo
+    {
+        [DispId(72)]
+        bool InitialVerified { get; }
+    }
+
+    public partial class CscXDocInfoClass
+    {
+        [DispId(72)]
+        public virtual extern bool InitialVerified { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
     }
 
     // Members that the designer (119) uses.

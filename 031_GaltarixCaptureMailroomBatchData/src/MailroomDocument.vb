@@ -318,6 +318,13 @@ Namespace Galtarix.Capture.Mailroom.BatchData
             Next
         End Sub
 
+        ''' <summary>Saves the document's XDocument and writes its index data to the capture batch.</summary>
+        Public Sub SaveXDocument()
+            Dim oXDoc As CscXDocument = m_oXDocInfo.XDocument
+            HighAvailability.TryFileOperation(AddressOf oXDoc.Save)
+            SaveXDocToCapture(False)
+        End Sub
+
         ''' <summary>
         ''' Writes the XDoc's class and field values into the Capture index fields and tables (text and validity;
         ''' zone, page and confidence too unless the batch saves text only). Without a result mapping only the

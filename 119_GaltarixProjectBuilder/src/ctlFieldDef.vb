@@ -315,7 +315,7 @@ Partial Public Class ctlFieldDef
     ''' The dialog of a locator type, or Nothing where no assembly holds one. The type is the method's name less its
     ''' "Csc" and "Locator" (CscFormatLocator: Format), also without a plural s (Tables: Table).
     ''' </summary>
-    Friend Shared Function CreateLocatorDialog(ByVal sMethodName As String) As Object
+    Public Shared Function CreateLocatorDialog(ByVal sMethodName As String) As Object
         Dim sType As String = sMethodName
         If sType.StartsWith("Csc") Then sType = sType.Substring(3)
         If sType.EndsWith("Locator") Then sType = sType.Substring(0, sType.Length - 7)

@@ -435,9 +435,27 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscSQLDataTable SQLTable { get { return Child<global::Galtarix.Cascade.Project.CscSQLDataTable>("SQLTable", () => new CscSQLDataTableClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscCareVersion CareVersion { get { return Get<global::Galtarix.Cascade.Project.CscCareVersion>("CareVersion"); } set { Set("CareVersion", value); } }
         public virtual global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase AssociativeSearch { get { return Child<global::Galtarix.Cascade.Project.CscAssociativeSearchDatabase>("AssociativeSearch", () => new CscAssociativeSearchDatabaseClass()); } }
+        public virtual string ImportFilename { get { return Get<string>("ImportFilename"); } set { Set("ImportFilename", value); } }
+        public virtual bool FirstLineIsCaption { get { return Get<bool>("FirstLineIsCaption"); } set { Set("FirstLineIsCaption", value); } }
+        public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } set { Set("DelimiterChars", value); } }
+        public virtual bool IgnoreCase { get { return Get<bool>("IgnoreCase"); } set { Set("IgnoreCase", value); } }
+        public virtual string AdditionalDelimiterChars { get { return Get<string>("AdditionalDelimiterChars"); } set { Set("AdditionalDelimiterChars", value); } }
+        public virtual string RemoveChars { get { return Get<string>("RemoveChars"); } set { Set("RemoveChars", value); } }
+        public virtual bool AutoUpdate { get { return Get<bool>("AutoUpdate"); } set { Set("AutoUpdate", value); } }
+        public virtual bool KeepInMemory { get { return Get<bool>("KeepInMemory"); } set { Set("KeepInMemory", value); } }
+        public virtual bool FilteringIsCaseSensitive { get { return Get<bool>("FilteringIsCaseSensitive"); } set { Set("FilteringIsCaseSensitive", value); } }
+        public virtual bool KeepPreviousFuzzyDatabaseVersion { get { return Get<bool>("KeepPreviousFuzzyDatabaseVersion"); } set { Set("KeepPreviousFuzzyDatabaseVersion", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscNetworkCredential Credentials { get { return Get<global::Galtarix.Cascade.Project.CscNetworkCredential>("Credentials"); } set { Set("Credentials", value); } }
+        public virtual bool ImportFromAsset { get { return Get<bool>("ImportFromAsset"); } }
+        public virtual int SubstitutionPairCount { get { return Get<int>("SubstitutionPairCount"); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual string FieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("FieldName", args); return result; }
         public virtual void set_FieldName(int Index, string pVal) { var args = new object[] { Index, pVal }; Call("set_FieldName", args); }
+        public virtual void ShallowCopy(global::Galtarix.Cascade.Project.CscDatabase Source) { var args = new object[] { Source }; Call("ShallowCopy", args); }
+        public virtual bool FieldIsUsedForFiltering(int Index) { var args = new object[] { Index }; var result = Call<bool>("FieldIsUsedForFiltering", args); return result; }
+        public virtual void ResetImportFileName() { var args = new object[] {  }; Call("ResetImportFileName", args); }
+        public virtual void set_FieldIsUsedForFiltering(int Index, bool pVal) { var args = new object[] { Index, pVal }; Call("set_FieldIsUsedForFiltering", args); }
+        public virtual global::Galtarix.Cascade.Project.CscDatabaseFieldType FieldType(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscDatabaseFieldType>("FieldType", args); return result; }
         public virtual void GetSubstitutionPair(int Index, ref string pSearchText, out string pReplaceText) { pReplaceText = default(string); var args = new object[] { Index, pSearchText, pReplaceText }; Call("GetSubstitutionPair", args); pSearchText = Out<string>(args[1]); pReplaceText = Out<string>(args[2]); }
         public virtual void UpdateSubstitutionPair(int Index, string SearchText, string ReplaceText) { var args = new object[] { Index, SearchText, ReplaceText }; Call("UpdateSubstitutionPair", args); }
         public virtual void RemoveSubstitutionPair(int Index) { var args = new object[] { Index }; Call("RemoveSubstitutionPair", args); }
@@ -478,7 +496,6 @@ namespace Galtarix.Cascade.Engine
         public virtual void ADBSResetHosts() { var args = new object[] {  }; Call("ADBSResetHosts", args); }
         public virtual event global::Galtarix.Cascade.Project._ICscDatabaseEvents_OnCopyImportFileEventHandler OnCopyImportFile { add { AddHandler("OnCopyImportFile", value); } remove { RemoveHandler("OnCopyImportFile", value); } }
         public virtual event global::Galtarix.Cascade.Project._ICscDatabaseEvents_OnImportDatabaseEventHandler OnImportDatabase { add { AddHandler("OnImportDatabase", value); } remove { RemoveHandler("OnImportDatabase", value); } }
-        public global::Galtarix.Cascade.Project.CscDatabaseFieldType FieldType(int Index) => get_FieldType(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDatabaseResItemClass.</summary>
@@ -673,7 +690,7 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscDocNodeClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDocNode, global::Galtarix.Cascade.Project.CscDocNode
     {
         public virtual int DefClassID { get { return Get<int>("DefClassID"); } set { Set("DefClassID", value); } }
-        public virtual object LongTag { get { return Get<object>("LongTag"); } set { Set("LongTag", value); } }
+        public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
         public virtual global::Galtarix.Cascade.Project.CscRepresentations Representations { get { return Child<global::Galtarix.Cascade.Project.CscRepresentations>("Representations", () => new CscRepresentationsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscDocNodes Subnodes { get { return Child<global::Galtarix.Cascade.Project.CscDocNodes>("Subnodes", () => new CscDocNodesClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscRepresentation GetRepresentation(string RepTypeName) { var args = new object[] { RepTypeName }; var result = Call<global::Galtarix.Cascade.Project.CscRepresentation>("GetRepresentation", args); return result; }
@@ -812,6 +829,23 @@ namespace Galtarix.Cascade.Engine
         public virtual bool ForceCapital { get { return Get<bool>("ForceCapital"); } set { Set("ForceCapital", value); } }
         public virtual global::Galtarix.Cascade.Project.CscVerificationMode VerificationMode { get { return Get<global::Galtarix.Cascade.Project.CscVerificationMode>("VerificationMode"); } set { Set("VerificationMode", value); } }
         public virtual global::Galtarix.Cascade.Project.CscLocalizations DisplayNameLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DisplayNameLocalizations", () => new CscLocalizationsClass()); } }
+        public virtual double LocatorThreshold { get { return Get<double>("LocatorThreshold"); } set { Set("LocatorThreshold", value); } }
+        public virtual double LocatorDistance { get { return Get<double>("LocatorDistance"); } set { Set("LocatorDistance", value); } }
+        public virtual double LocatorCopyThreshold { get { return Get<double>("LocatorCopyThreshold"); } set { Set("LocatorCopyThreshold", value); } }
+        public virtual int RereadProfileId { get { return Get<int>("RereadProfileId"); } set { Set("RereadProfileId", value); } }
+        public virtual double RereadMinConf { get { return Get<double>("RereadMinConf"); } set { Set("RereadMinConf", value); } }
+        public virtual bool ShowInCorrection { get { return Get<bool>("ShowInCorrection"); } set { Set("ShowInCorrection", value); } }
+        public virtual int CorrectionMode { get { return Get<int>("CorrectionMode"); } set { Set("CorrectionMode", value); } }
+        public virtual short CorrectionLimit { get { return Get<short>("CorrectionLimit"); } set { Set("CorrectionLimit", value); } }
+        public virtual bool AutomaticTraining { get { return Get<bool>("AutomaticTraining"); } set { Set("AutomaticTraining", value); } }
+        public virtual int TableSumGlobalColumnID { get { return Get<int>("TableSumGlobalColumnID"); } set { Set("TableSumGlobalColumnID", value); } }
+        public virtual bool AlwaysValid { get { return Get<bool>("AlwaysValid"); } set { Set("AlwaysValid", value); } }
+        public virtual string DefaultResult { get { return Get<string>("DefaultResult"); } set { Set("DefaultResult", value); } }
+        public virtual string Displayname { get { return Get<string>("Displayname"); } set { Set("Displayname", value); } }
+        public virtual string FieldFormatter { get { return Get<string>("FieldFormatter"); } set { Set("FieldFormatter", value); } }
+        public virtual string GroupName { get { return Get<string>("GroupName"); } set { Set("GroupName", value); } }
+        public virtual bool MustConfirmField { get { return Get<bool>("MustConfirmField"); } set { Set("MustConfirmField", value); } }
+        public virtual bool UseDefaultResult { get { return Get<bool>("UseDefaultResult"); } set { Set("UseDefaultResult", value); } }
         public virtual object get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<object>("get_ItemByName", args); return result; }
         public virtual string GetColumnFormatting(string ColName) { var args = new object[] { ColName }; var result = Call<string>("GetColumnFormatting", args); return result; }
         public virtual void AddColumnFormatting(string ColName, string FormatorName) { var args = new object[] { ColName, FormatorName }; Call("AddColumnFormatting", args); }
@@ -2009,6 +2043,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool WebBasedValidationEnabled { get { return Get<bool>("WebBasedValidationEnabled"); } set { Set("WebBasedValidationEnabled", value); } }
         public virtual bool WebBasedVerificationEnabled { get { return Get<bool>("WebBasedVerificationEnabled"); } set { Set("WebBasedVerificationEnabled", value); } }
         public virtual global::Galtarix.Cascade.Project.CscScriptExecutionMode ScriptExecutionMode { get { return Get<global::Galtarix.Cascade.Project.CscScriptExecutionMode>("ScriptExecutionMode"); } set { Set("ScriptExecutionMode", value); } }
+        public virtual int FolderValidationInstance { get { return Get<int>("FolderValidationInstance"); } }
         public virtual bool AllowScriptDebugging { get { return Get<bool>("AllowScriptDebugging"); } set { Set("AllowScriptDebugging", value); } }
         public virtual string ActiveLanguage { get { return Get<string>("ActiveLanguage"); } set { Set("ActiveLanguage", value); } }
         public virtual int ValidationInstances { get { return Get<int>("ValidationInstances"); } set { Set("ValidationInstances", value); } }
@@ -2303,7 +2338,20 @@ namespace Galtarix.Cascade.Engine
         public virtual bool KeepEmptyFields { get { return Get<bool>("KeepEmptyFields"); } set { Set("KeepEmptyFields", value); } }
         public virtual string RemoveChars { get { return Get<string>("RemoveChars"); } set { Set("RemoveChars", value); } }
         public virtual void AddSubstitutionPair(string SearchText, string ReplaceText) { var args = new object[] { SearchText, ReplaceText }; Call("AddSubstitutionPair", args); }
-        public virtual string[] SplitLine(string Buffer) { var args = new object[] { Buffer }; var result = Call<string[]>("SplitLine", args); return result; }
+        public virtual object SplitLine(string Buffer) { var args = new object[] { Buffer }; var result = Call<object>("SplitLine", args); return result; }
+    }
+
+    /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.ICscRegExp.</summary>
+    internal partial class CscRegExpClass : CscRegExpClassBase { }
+
+    internal abstract class CscRegExpClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscRegExp
+    {
+        public virtual string RegularExpression { get { return Get<string>("RegularExpression"); } set { Set("RegularExpression", value); } }
+        public virtual string Description { get { return Get<string>("Description"); } set { Set("Description", value); } }
+        public virtual string IgnoreChars { get { return Get<string>("IgnoreChars"); } set { Set("IgnoreChars", value); } }
+        public virtual bool IgnoreCase { get { return Get<bool>("IgnoreCase"); } set { Set("IgnoreCase", value); } }
+        public virtual bool IgnoreBlanks { get { return Get<bool>("IgnoreBlanks"); } set { Set("IgnoreBlanks", value); } }
+        public virtual bool HighPerformance { get { return Get<bool>("HighPerformance"); } set { Set("HighPerformance", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscRegExpValidationClass.</summary>
@@ -2343,10 +2391,11 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscRegExpsClass.</summary>
     internal partial class CscRegExpsClass : CscRegExpsClassBase { }
 
-    internal abstract class CscRegExpsClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscRegExps, global::Galtarix.Cascade.Project.CscRegExps
+    internal abstract class CscRegExpsClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscRegExps, global::Galtarix.Cascade.Project.CscRegExps
     {
+        protected override object NewItem() => new CscRegExpClass();
         public virtual int Count { get { return Get<int>("Count"); } }
-        public virtual object ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<object>("ItemByIndex", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.ICscRegExp ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.ICscRegExp>("ItemByIndex", args); return result; }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void Add(string NewRegExp) { var args = new object[] { NewRegExp }; Call("Add", args); }
     }
@@ -3866,6 +3915,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool Verified { get { return Get<bool>("Verified"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocument XDocument { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocument>("XDocument", () => new CscXDocumentClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
+        public virtual bool InitialVerified { get { return Get<bool>("InitialVerified"); } }
         public virtual void DeleteOllInfo() { var args = new object[] {  }; Call("DeleteOllInfo", args); }
         public virtual string ImageFilename(int Page) { var args = new object[] { Page }; var result = Call<string>("ImageFilename", args); return result; }
         public virtual string PageGUID(int PageIndex) { var args = new object[] { PageIndex }; var result = Call<string>("PageGUID", args); return result; }
@@ -4673,6 +4723,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Level { get { return Get<int>("Level"); } }
         public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
         public virtual bool Modified { get { return Get<bool>("Modified"); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
         public virtual int NextValidationInstance { get { return Get<int>("NextValidationInstance"); } set { Set("NextValidationInstance", value); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXFolder ParentFolder { get { return Child<global::Galtarix.Cascade.XDoc.CscXFolder>("ParentFolder", () => new CscXFolderClass()); } }
         public virtual bool Valid { get { return Get<bool>("Valid"); } }
@@ -4680,7 +4731,6 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.ICscXValues XValues { get { return Child<global::Galtarix.Cascade.XDoc.ICscXValues>("XValues", () => new CscXValuesClass()); } }
         public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual string ErrorDescription { get { return Get<string>("ErrorDescription"); } }
-        public virtual global::Galtarix.Cascade.XDoc.CscInteractiveMode InteractiveMode { get { return Get<global::Galtarix.Cascade.XDoc.CscInteractiveMode>("InteractiveMode"); } set { Set("InteractiveMode", value); } }
         public virtual int TotalFolders { get { return Get<int>("TotalFolders"); } }
         public virtual bool ValidateAllPerformed { get { return Get<bool>("ValidateAllPerformed"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocInfo GetDocInfoByGlobalIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocInfo>("GetDocInfoByGlobalIndex", args); return result; }
@@ -4700,6 +4750,9 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetSingleDocumentMode(bool Arg1) { var args = new object[] { Arg1 }; Call("SetSingleDocumentMode", args); }
         public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
+        public virtual int GetInvalidDocumentCount() { var args = new object[] {  }; var result = Call<int>("GetInvalidDocumentCount", args); return result; }
+        public virtual int GetInvalidFolderCount(int InstanceIndex) { var args = new object[] { InstanceIndex }; var result = Call<int>("GetInvalidFolderCount", args); return result; }
+        public virtual int GetNotVerifiedFolderCount() { var args = new object[] {  }; var result = Call<int>("GetNotVerifiedFolderCount", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXFolderFieldClass.</summary>

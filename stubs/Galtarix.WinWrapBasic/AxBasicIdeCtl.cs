@@ -207,10 +207,9 @@ namespace Galtarix.WinWrapBasic
             set { host.Changed = value; }
         }
 
-
         public void Save() => host.Save();
 
-        /// <summary>Whether a macro runs (the host's Run).</summary>
+        /// <summary>Whether a script runs (none runs here); setting it False stops it.</summary>
         public bool Run
         {
             get { return host.Run; }

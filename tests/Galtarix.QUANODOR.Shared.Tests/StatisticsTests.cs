@@ -25,7 +25,7 @@ namespace Galtarix.QUANODOR.Shared.Tests
             var settings = new StatisticsManagerSettings
             {
                 Enabled = false,
-                ReportingFrequency = TimeSpan.FromSeconds(1),
+                ReportingFrequency = TimeSpan.FromSeconds(3),
                 ProcessResourcesTrackingTime = TimeSpan.FromMilliseconds(50),
                 DatabaseNamesFilter = new List<string> { "Hidden" },
                 OperationsFiltered = new List<QueryInterfaceOperation>()

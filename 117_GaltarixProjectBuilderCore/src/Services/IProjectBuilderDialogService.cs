@@ -13,8 +13,20 @@ namespace Galtarix.ProjectBuilder.Core.Services
 
         void UpdateProgressDialog(int value);
 
+        /// <summary>Sets the title and message of the progress dialog shown.</summary>
+        void UpdateProgressDialogSettings(string title, string message, bool isIndeterminate, bool showProgressValue);
+
+        /// <summary>Enables or disables the input of the main window (while a modal message shows).</summary>
+        void SetGUIEnabled(bool enabled);
+
         bool ProgressDialogIsCanceled();
 
         void HideProgressDialog();
+
+        /// <summary>Shows the project settings on the tab named ("Databases", "Tables", ...); true where they were saved.</summary>
+        bool ShowProjectSettings(string tab);
+
+        /// <summary>Shows the designer's web help on the topic.</summary>
+        void ShowWebHelp(int helpId);
     }
 }

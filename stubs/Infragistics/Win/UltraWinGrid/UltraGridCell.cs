@@ -49,6 +49,9 @@ namespace Infragistics.Win.UltraWinGrid
             return Text;
         }
 
+        /// <summary>Kept as set; the grid selects rows.</summary>
+        public bool Selected { get; set; }
+
         /// <summary>Makes this the grid's active cell (and its row the active row).</summary>
         public void Activate()
         {
@@ -203,8 +206,5 @@ namespace Infragistics.Win.UltraWinGrid
         }
         /// <summary>The value the cell had before the edit in progress (its value, when none is).</summary>
         public object OriginalValue => Value;
-
-        /// <summary>Whether the cell is selected (kept as set; the grid selects rows).</summary>
-        public bool Selected { get; set; }
     }
 }

@@ -39,6 +39,16 @@ namespace Infragistics.Win.UltraWinGrid
             set { Grid.SelectRow(this, value); }
         }
 
+        /// <summary>Any object the program keeps with the row.</summary>
+        public object Tag { get; set; }
+
+        /// <summary>Whether this is the grid's active row; setting it makes it so.</summary>
+        public bool Activated
+        {
+            get { return Grid.ActiveRow == this; }
+            set { if (value) Grid.ActivateRow(this); }
+        }
+
         /// <summary>Makes this the grid's active row.</summary>
         public void Activate()
         {
@@ -85,13 +95,6 @@ namespace Infragistics.Win.UltraWinGrid
 
         /// <summary>A hidden row is not shown.</summary>
         public bool Hidden { get; set; }
-
-        /// <summary>Whether the row is the active one; setting it activates the row.</summary>
-        public bool Activated
-        {
-            get { return ReferenceEquals(Grid.ActiveRow, this); }
-            set { if (value) Activate(); }
-        }
 
         /// <summary>The row's look; kept as set.</summary>
         public Appearance Appearance { get; set; } = new Appearance();

@@ -19,7 +19,7 @@ namespace Infragistics.Win.UltraWinTabControl
             AllowClosing = allowClosing ? DefaultableBoolean.True : DefaultableBoolean.Default;
         }
 
-        /// <summary>Kept as set: tabs are not closed here.</summary>
+        /// <summary>Kept as set: whether the tab may be closed (it is not closed here).</summary>
         public DefaultableBoolean AllowClosing { get; set; }
 
         public string Key { get; set; }

@@ -71,6 +71,11 @@ namespace Infragistics.Win.UltraWinToolbars
             return this[key] != null;
         }
 
+        public void Remove(ToolBase tool)
+        {
+            tools.Remove(tool);
+        }
+
         public void RemoveAt(int index)
         {
             tools.RemoveAt(index);
@@ -89,11 +94,6 @@ namespace Infragistics.Win.UltraWinToolbars
         IEnumerator IEnumerable.GetEnumerator()
         {
             return GetEnumerator();
-        }
-
-        public void Remove(ToolBase tool)
-        {
-            tools.Remove(tool);
         }
     }
 }
