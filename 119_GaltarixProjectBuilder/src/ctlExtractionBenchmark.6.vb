@@ -101,8 +101,8 @@ Partial Public Class ctlExtractionBenchmark
         ShowBenchmark(Nothing, txtDateBenchmark1, txtCommentBenchmark1, btnDeleteBenchmark1)
         ShowBenchmark(Nothing, txtDateBenchmark2, txtCommentBenchmark2, btnDeleteBenchmark2)
         chkIsMasterBenchmark1.Checked = False
-        m_Benchmark1 = New clsBenchmarkExtraction
-        m_Benchmark2 = New clsBenchmarkExtraction
+        m_Benchmark1 = Nothing
+        m_Benchmark2 = Nothing
         UpdateCompareButton()
     End Sub
 

@@ -103,7 +103,6 @@ Partial Public Class ctlFieldDef
         Dim sNewName As String = FieldGrid.ActiveCell.Text
         Dim sOldName As String = CStr(FieldGrid.ActiveCell.Value)
         If sOldName = sNewName Then Exit Sub
-        RemoveForbiddenChars(sNewName)
         Try
             m_oClass.Fields.Rename(sOldName, sNewName)
             RaiseEvent Changed()
@@ -281,7 +280,6 @@ Partial Public Class ctlFieldDef
         Dim sNewName As String = LocatorGrid.ActiveCell.Text
         Dim sOldName As String = CStr(LocatorGrid.ActiveCell.Value)
         If sOldName = sNewName Then Exit Sub
-        RemoveForbiddenChars(sNewName)
         Try
             m_oClass.Locators.Rename(sOldName, sNewName)
             For i As Integer = 0 To m_oClass.Fields.Count - 1

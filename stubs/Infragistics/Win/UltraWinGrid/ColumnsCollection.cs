@@ -104,7 +104,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         public bool Exists(string key)
         {
-            return this[key] != null;
+            return Find(key) != null;
         }
     }
 }

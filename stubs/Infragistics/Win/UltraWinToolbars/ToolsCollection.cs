@@ -30,10 +30,10 @@ namespace Infragistics.Win.UltraWinToolbars
             get { return tools[index]; }
         }
 
-        /// <summary>The tool with the key (also "Tools(key)" in VB).</summary>
+        /// <summary>The tool with the key (also "Tools(key)" in VB); keys are compared ignoring case, as the grid's columns.</summary>
         public ToolBase this[string key]
         {
-            get { return tools.Find(t => t.Key == key); }
+            get { return tools.Find(t => string.Equals(t.Key, key, System.StringComparison.OrdinalIgnoreCase)); }
         }
 
         public void AddRange(ToolBase[] newTools)
