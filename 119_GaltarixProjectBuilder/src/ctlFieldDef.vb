@@ -313,7 +313,9 @@ Partial Public Class ctlFieldDef
 
     ''' <summary>
     ''' The dialog of a locator type, or Nothing where no assembly holds one. The type is the method's name less its
-    ''' "Csc" and "Locator" (CscFormatLocator: Format), also without a plural s (Tables: Table).
+    ''' "Csc" and "Locator" (CscFormatLocator: Format), also without a plural s (Tables: Table); an evaluator's assembly
+    ''' may name it "Eval" (CscDatabaseEvaluator: Galtarix.Locator.DatabaseEval). The dialog is the assembly's
+    ''' dlgLoc(type), else its one locator dialog (dlgStdEval, dlgEvalDatabase, ...).
     ''' </summary>
     Public Shared Function CreateLocatorDialog(ByVal sMethodName As String) As Object
         Dim sType As String = sMethodName
@@ -321,7 +323,10 @@ Partial Public Class ctlFieldDef
         If sType.EndsWith("Locator") Then sType = sType.Substring(0, sType.Length - 7)
         If sType.EndsWith("Loc") Then sType = sType.Substring(0, sType.Length - 3)
         Dim Candidates As New List(Of String())
-        For Each sName As String In If(sType.EndsWith("s"), {sType, sType.Substring(0, sType.Length - 1)}, {sType})
+        Dim Names As New List(Of String) From {sType}
+        If sType.EndsWith("s") Then Names.Add(sType.Substring(0, sType.Length - 1))
+        If sType.EndsWith("Evaluator") Then Names.Add(sType.Substring(0, sType.Length - 5))
+        For Each sName As String In Names
             Candidates.Add(New String() {"Galtarix.Locator." & sName, "Galtarix.Locator." & sName & ".dlgLoc" & sName})
             Candidates.Add(New String() {"Galtarix.Locator.Adv" & sName, "Galtarix.Locator.Adv" & sName & ".dlgLoc" & sName})
             Candidates.Add(New String() {"Galtarix.Locator", "Galtarix.Locator.dlgLoc" & sName})
@@ -334,6 +339,10 @@ Partial Public Class ctlFieldDef
                 Continue For
             End Try
             Dim oType As Type = oAssembly.GetType(Candidate(1))
+            If oType Is Nothing AndAlso Candidate(0) <> "Galtarix.Locator" Then
+                Dim Dialogs As Type() = oAssembly.GetTypes().Where(Function(t) t.IsPublic AndAlso Not t.IsAbstract AndAlso GetType(Form).IsAssignableFrom(t) AndAlso GetType(ILocatorDialog).IsAssignableFrom(t)).ToArray()
+                If Dialogs.Length = 1 Then oType = Dialogs(0)
+            End If
             If oType IsNot Nothing Then Return Activator.CreateInstance(oType)
         Next
         Return Nothing

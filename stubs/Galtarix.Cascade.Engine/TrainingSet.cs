@@ -50,8 +50,9 @@ namespace Galtarix.Cascade.Engine
     {
     }
 
-    /// <summary>An XDoc node is one of a node's representations too.</summary>
+    /// <summary>An XDoc node is one of a node's representations too; it keeps the file name that is set for it.</summary>
     internal partial class CscXDocNodeClass : CscRepresentation
     {
+        public override void SetFileName(object XDCFilePath, global::Galtarix.Cascade.Project.CscXDocNodeFileType NodeFileType) => Set("FileName", XDCFilePath as string);
     }
 }

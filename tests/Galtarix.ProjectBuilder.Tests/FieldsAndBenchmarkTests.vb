@@ -42,10 +42,7 @@ Public Class FieldsAndBenchmarkTests
             Function(c) If(TypeOf c Is ToolStrip, CType(c, ToolStrip).Items.Cast(Of ToolStripItem)(), ToolItems(c)))
     End Function
 
-    ' Open: the engine stand-in's CscXDocNode.SetFileName keeps no file name (a generic list call), so the benchmark's
-    ' list of document nodes gets the key "" twice; with SetFileName setting FileName in
-    ' stubs/Galtarix.Cascade.Engine/TrainingSet.cs the test passes.
-    <Fact(Skip:="Open: the engine stand-in's CscXDocNode.SetFileName keeps no file name (see the comment above).")>
+    <Fact>
     Public Sub ExtractionBenchmark_OfTwoDocuments_RatesEachAgainstItsStoredValue()
         Product()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "i16c-benchmark-" & Guid.NewGuid().ToString("N"))
