@@ -6358,6 +6358,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(308)]
         CscFolderDef RootFolder { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(309)]
+        CscViews Views { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     public partial class CscProjectClass
@@ -6389,6 +6392,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(308)]
         public virtual extern CscFolderDef RootFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(309)]
+        public virtual extern CscViews Views { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
     // The view (classifier) types that a project offers, which the designer (119) lists when a view is added.
@@ -6433,6 +6439,80 @@ namespace Galtarix.Cascade.Project
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string ExternalRepTag([In] int Index);
+    }
+
+    // The project's views (classifiers), counted from 1, which the designer (119) lists, trains and saves.
+    [ComImport, Guid("3D8F1C26-5B7A-4E93-A0C4-8E2B6F19D753"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    public partial interface ICscViews
+    {
+        [DispId(1)]
+        int Count { get; }
+
+        [DispId(0)]
+        ICscView this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(0)]
+        ICscView this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscView ItemByIndex([In] int Index);
+
+        [DispId(3)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        ICscView ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string ItemName([In] int Index);
+
+        [DispId(5)]
+        bool ItemNameExists([In, MarshalAs(UnmanagedType.BStr)] string Name);
+    }
+
+    [ComImport, Guid("6A2E9F47-1C3B-4D85-B7E0-2F4C8A61D9B3"), CoClass(typeof(CscViewsClass))]
+    public partial interface CscViews : ICscViews
+    {
+    }
+
+    [ComImport, Guid("B48C3E15-9D27-4F6A-8E1B-5C7D0A2F3E69"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    public partial class CscViewsClass : ICscViews, CscViews
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern ICscView this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(0)]
+        public virtual extern ICscView this[[In, MarshalAs(UnmanagedType.BStr)] string Name] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern ICscView ItemByIndex([In] int Index);
+
+        [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern ICscView ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string ItemName([In] int Index);
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ItemNameExists([In, MarshalAs(UnmanagedType.BStr)] string Name);
+    }
+
+    public partial interface ICscView
+    {
+        [DispId(6)]
+        string TypeName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(7)]
+        string TypeDisplayName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(8)]
+        string ExternalRepTag { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     // Members that the designer (119) uses.

@@ -160,6 +160,16 @@ Partial Class frmMain
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentProj7"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentProj8"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentProj9"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentFolder0"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentFolder1"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentFolder2"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentFolder3"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentFolder4"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentFolder5"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentFolder6"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentFolder7"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentFolder8"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentFolder9"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Remove benchmark exception"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Rename Template"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RenameClass"))
@@ -279,8 +289,8 @@ Partial Class frmMain
         Me.FolderTree.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SplitContainerClasses.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SplitContainerClasses.Orientation = System.Windows.Forms.Orientation.Horizontal
-        Me.SplitContainerClasses.Panel1.Controls.Add(Me.ClassTree)
-        Me.SplitContainerClasses.Panel2.Controls.Add(Me.FolderTree)
+        Me.SplitContainerClasses.Panel1.Controls.Add(Me.FolderTree)
+        Me.SplitContainerClasses.Panel2.Controls.Add(Me.ClassTree)
         Me.Panel_ClassTree.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel_ClassTree.Controls.Add(Me.SplitContainerClasses)
         Me.Panel_ClassTree.Controls.Add(Me.lblHeaderClasses)

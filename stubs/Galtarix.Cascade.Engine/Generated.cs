@@ -1334,6 +1334,9 @@ namespace Galtarix.Cascade.Engine
         public virtual int ClassID { get { return Get<int>("ClassID"); } }
         public virtual string Name { get { return Get<string>("Name"); } }
         public virtual string ClsResultRepTag { get { return Get<string>("ClsResultRepTag"); } }
+        public virtual string TypeName { get { return Get<string>("TypeName"); } }
+        public virtual string TypeDisplayName { get { return Get<string>("TypeDisplayName"); } }
+        public virtual string ExternalRepTag { get { return Get<string>("ExternalRepTag"); } }
         public virtual string ClassifierFilename { get { return Get<string>("ClassifierFilename"); } }
     }
 
@@ -2055,6 +2058,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscViewTypes ViewTypes { get { return Child<global::Galtarix.Cascade.Project.CscViewTypes>("ViewTypes", () => new CscViewTypesClass()); } }
         public virtual bool CheckPassword { get { return Get<bool>("CheckPassword"); } set { Set("CheckPassword", value); } }
         public virtual global::Galtarix.Cascade.Project.CscFolderDef RootFolder { get { return Child<global::Galtarix.Cascade.Project.CscFolderDef>("RootFolder", () => new CscFolderDefClass()); } }
+        public virtual global::Galtarix.Cascade.Project.CscViews Views { get { return Child<global::Galtarix.Cascade.Project.CscViews>("Views", () => new CscViewsClass()); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass ClassByID(int ClassID) { var args = new object[] { ClassID }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByID", args); return result; }
@@ -3576,6 +3580,21 @@ namespace Galtarix.Cascade.Engine
         public virtual string Name(int Index) { var args = new object[] { Index }; var result = Call<string>("Name", args); return result; }
         public virtual string DisplayName(int Index) { var args = new object[] { Index }; var result = Call<string>("DisplayName", args); return result; }
         public virtual string ExternalRepTag(int Index) { var args = new object[] { Index }; var result = Call<string>("ExternalRepTag", args); return result; }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscViewsClass.</summary>
+    internal partial class CscViewsClass : CscViewsClassBase { }
+
+    internal abstract class CscViewsClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscViews, global::Galtarix.Cascade.Project.CscViews
+    {
+        protected override object NewItem() => new CscInstructionClassifierClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.ICscView this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.ICscView>("Item", new object[] { Index }); } }
+        public virtual global::Galtarix.Cascade.Project.ICscView this[string Name] { get { return GetIndexed<global::Galtarix.Cascade.Project.ICscView>("Item", new object[] { Name }); } }
+        public virtual global::Galtarix.Cascade.Project.ICscView ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.ICscView>("ItemByIndex", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.ICscView ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.ICscView>("ItemByName", args); return result; }
+        public virtual string ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("ItemName", args); return result; }
+        public virtual bool ItemNameExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemNameExists", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocAnnotationClass.</summary>
@@ -5423,6 +5442,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("02FF1401-74D4-3ACC-955E-6449A56C4256"), "Galtarix.Cascade.Engine.CscVerificationLabelClass" },
             { new Guid("E2B7935C-06D4-4F81-A3C6-9D5E18B27F40"), "Galtarix.Cascade.Engine.CscVerificationLabelsClass" },
             { new Guid("C2F47A19-8E3B-4D60-A5C1-7B9D2E4F6A83"), "Galtarix.Cascade.Engine.CscViewTypesClass" },
+            { new Guid("B48C3E15-9D27-4F6A-8E1B-5C7D0A2F3E69"), "Galtarix.Cascade.Engine.CscViewsClass" },
             { new Guid("9621FFEA-285C-3720-8EF1-8E9276BD503A"), "Galtarix.Cascade.Engine.CscXDocAnnotationClass" },
             { new Guid("924DDCCC-DFED-4001-9DC1-C1D29234B013"), "Galtarix.Cascade.Engine.CscXDocAnnotationsClass" },
             { new Guid("3A7D2BB0-08E6-36BD-A43E-9C02691A0A2A"), "Galtarix.Cascade.Engine.CscXDocBarcodeClass" },

@@ -257,6 +257,12 @@ namespace Galtarix.Cascade.Engine
         public override bool ItemIDExists(int ID) => get_ItemByID(ID) != null;
     }
 
+    internal partial class CscViewsClass
+    {
+        // The engine counts views from 1.
+        protected override int IndexBase => 1;
+    }
+
     internal partial class CscFolderDefClass
     {
         /// <summary>The folder definitions form one chain: none below a folder until one is made there.</summary>

@@ -5,47 +5,69 @@ Imports Galtarix.ProjectBuilder
 ' dialogs that its field definitions open.
 Public Class MainWindowTests
 
-    ' Open: the window's loading still stops at the project's Views (not yet in the 061 wrapper; Mono's late binding
-    ' then throws NotImplementedException) and so the program closes it again; remove Skip and run
-    ' dotnet test --filter MainWindow_With to see the error dialogs it shows.
-    <Fact(Skip:="Open: frmMain's loading needs the project's Views in the 061 wrapper (see the comment above).")>
-    Public Sub MainWindow_WithTheProduct_OpensWithItsExplorerBarTreesAndViews()
+    ''' <summary>frmMain made with the product object and shown, as the start does; gives what its loading showed.</summary>
+    Private Shared Function OpenMainWindow(ByRef window As frmMain) As List(Of String)
         Product()
-        Dim shown As List(Of String) = Nothing
+        Dim opened As New frmMain()
+        window = opened
+        modMain.pfrmMain = opened
+        Return Answering(Sub()
+                             opened.Show()
+                             Application.DoEvents()
+                         End Sub)
+    End Function
+
+    ''' <summary>Closes the main window as the user does; gives what its closing showed.</summary>
+    Private Shared Function CloseMainWindow(ByVal window As frmMain, ParamArray ByVal answers As DialogResult()) As List(Of String)
+        Try
+            Return Answering(Sub()
+                                 window.Close()
+                                 Application.DoEvents()
+                             End Sub, answers)
+        Finally
+            window.Dispose()
+            modMain.pfrmMain = Nothing
+        End Try
+    End Function
+
+    ' The result matrix (042's AxCscErrorMatrix) is an ActiveX control that is not here: clearing it fails, and the
+    ' window says so with its own warning and goes on without the Result Matrix tool.
+    Private Shared Sub AssertOnlyTheResultMatrixWarning(ByVal shown As List(Of String))
+        Assert.True(shown.All(Function(t) t.Contains("InvalidActiveXStateException")), String.Join(" | ", shown))
+    End Sub
+
+    <Fact>
+    Public Sub MainWindow_WithTheProduct_OpensWithItsExplorerBarTreesAndViews()
+        Dim window As frmMain = Nothing
         ' The errors that the window's loading would hand to the program's error dialog.
         Dim errors As New List(Of String)
         Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e) errors.Add(e.Exception.ToString())
         AddHandler Application.ThreadException, onError
         Try
-            Using window As New frmMain()
-                modMain.pfrmMain = window
-                shown = Answering(Sub()
-                                      window.Show()
-                                      Application.DoEvents()
-                                  End Sub)
-                ' Open: Mono's DataGridView (under the stand-in UltraGrid) fails in RefreshScrollBars when it paints one of
-                ' the window's grids; that error of the toolkit is left out here and reported, the program's own are not.
-                errors.RemoveAll(Function(e) e.Contains("System.Windows.Forms.DataGridView.RefreshScrollBars"))
-                Assert.True(errors.Count = 0, String.Join(vbLf, errors))
-                Assert.True(window.Visible, "Shown: " & String.Join(" | ", shown))
-                Assert.Equal({"Project", "Invoice", "Templates"}, window.UltraExplorerBar1.Groups.Select(Function(g) g.Key).ToArray())
-                Assert.True(window.ClassTree.Visible)
-                Assert.True(window.CtlFileLists.Visible)
-                ' On request, a picture of the window for looking at it (GALTARIX_PICTURE=<file.png>).
-                Dim pictureFile As String = Environment.GetEnvironmentVariable("GALTARIX_PICTURE")
-                If Not String.IsNullOrEmpty(pictureFile) Then
-                    Using picture As New System.Drawing.Bitmap(window.Width, window.Height)
-                        window.DrawToBitmap(picture, New System.Drawing.Rectangle(0, 0, window.Width, window.Height))
-                        picture.Save(pictureFile)
-                    End Using
-                End If
-                window.Close()
-            End Using
+            Dim shown = OpenMainWindow(window)
+            ' Open: Mono's DataGridView (under the stand-in UltraGrid) fails in RefreshScrollBars when it paints one of
+            ' the window's grids; that error of the toolkit is left out here and reported, the program's own are not.
+            errors.RemoveAll(Function(e) e.Contains("System.Windows.Forms.DataGridView.RefreshScrollBars"))
+            Assert.True(errors.Count = 0, String.Join(vbLf, errors))
+            Assert.True(window.Visible, "Shown: " & String.Join(" | ", shown))
+            AssertOnlyTheResultMatrixWarning(shown)
+            Assert.Equal({"Project", "Invoice", "Templates"}, window.UltraExplorerBar1.Groups.Select(Function(g) g.Key).ToArray())
+            Assert.True(window.ClassTree.Visible)
+            Assert.True(window.CtlFileLists.Visible)
+            ' On request, a picture of the window for looking at it (GALTARIX_PICTURE=<file.png>).
+            Dim pictureFile As String = Environment.GetEnvironmentVariable("GALTARIX_PICTURE")
+            If Not String.IsNullOrEmpty(pictureFile) Then
+                Using picture As New System.Drawing.Bitmap(window.Width, window.Height)
+                    window.DrawToBitmap(picture, New System.Drawing.Rectangle(0, 0, window.Width, window.Height))
+                    picture.Save(pictureFile)
+                End Using
+            End If
+            AssertOnlyTheResultMatrixWarning(CloseMainWindow(window))
+            window = Nothing
         Finally
             RemoveHandler Application.ThreadException, onError
-            modMain.pfrmMain = Nothing
+            If window IsNot Nothing Then CloseMainWindow(window)
         End Try
-        Assert.Empty(shown)
     End Sub
 
     Private Shared Function ClassWithLocator(ByVal method As ICscExtractionMethod, ByRef project As CscProject) As CscClass
