@@ -6361,6 +6361,27 @@ namespace Galtarix.Cascade.Project
 
         [DispId(309)]
         CscViews Views { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(310)]
+        string DesignLanguage { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(311)]
+        int ProjectVersionMajor { get; }
+
+        [DispId(312)]
+        int ProjectVersionMinor { get; }
+
+        [DispId(313)]
+        int SoftwareVersionMajor { get; }
+
+        [DispId(314)]
+        int SoftwareVersionMinor { get; }
+
+        [DispId(315)]
+        bool SkipLoadErrors { get; [param: In] set; }
+
+        [DispId(316)]
+        string LastTestFolder { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     public partial class CscProjectClass
@@ -6395,6 +6416,27 @@ namespace Galtarix.Cascade.Project
 
         [DispId(309)]
         public virtual extern CscViews Views { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(310)]
+        public virtual extern string DesignLanguage { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(311)]
+        public virtual extern int ProjectVersionMajor { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(312)]
+        public virtual extern int ProjectVersionMinor { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(313)]
+        public virtual extern int SoftwareVersionMajor { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(314)]
+        public virtual extern int SoftwareVersionMinor { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(315)]
+        public virtual extern bool SkipLoadErrors { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(316)]
+        public virtual extern string LastTestFolder { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     // The view (classifier) types that a project offers, which the designer (119) lists when a view is added.

@@ -49,7 +49,12 @@ Public Class ctlResultMatrix
     ''' Clears both the matrix and the result control, so neither keeps data from the previous run.
     ''' </summary>
     Public Sub Clear()
-        CscErrorMatrix1.Clear()
+        Try
+            CscErrorMatrix1.Clear()
+        Catch ex As AxHost.InvalidActiveXStateException
+            ' The matrix's ActiveX control is not there (not installed, or not created, as under Mono): nothing of it
+            ' to clear, and the result control is still cleared.
+        End Try
         CtlResultMatrixControl1.Clear()
     End Sub
 

@@ -2059,6 +2059,13 @@ namespace Galtarix.Cascade.Engine
         public virtual bool CheckPassword { get { return Get<bool>("CheckPassword"); } set { Set("CheckPassword", value); } }
         public virtual global::Galtarix.Cascade.Project.CscFolderDef RootFolder { get { return Child<global::Galtarix.Cascade.Project.CscFolderDef>("RootFolder", () => new CscFolderDefClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscViews Views { get { return Child<global::Galtarix.Cascade.Project.CscViews>("Views", () => new CscViewsClass()); } }
+        public virtual string DesignLanguage { get { return Get<string>("DesignLanguage"); } set { Set("DesignLanguage", value); } }
+        public virtual int ProjectVersionMajor { get { return Get<int>("ProjectVersionMajor"); } }
+        public virtual int ProjectVersionMinor { get { return Get<int>("ProjectVersionMinor"); } }
+        public virtual int SoftwareVersionMajor { get { return Get<int>("SoftwareVersionMajor"); } }
+        public virtual int SoftwareVersionMinor { get { return Get<int>("SoftwareVersionMinor"); } }
+        public virtual bool SkipLoadErrors { get { return Get<bool>("SkipLoadErrors"); } set { Set("SkipLoadErrors", value); } }
+        public virtual string LastTestFolder { get { return Get<string>("LastTestFolder"); } set { Set("LastTestFolder", value); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass ClassByID(int ClassID) { var args = new object[] { ClassID }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByID", args); return result; }

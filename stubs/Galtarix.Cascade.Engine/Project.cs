@@ -20,6 +20,23 @@ namespace Galtarix.Cascade.Engine
 
         public override CscClasses BaseClasses => RootClass.SubClasses;
 
+        /// <summary>The definition is valid when every field and locator of each class has a name of its own in the
+        /// class; else the message names each class and the names that are missing or stand twice.</summary>
+        public override bool ValidateDefinition(out string pErrorMessage)
+        {
+            var problems = new List<string>();
+            foreach (var cls in AllClasses())
+                foreach (var list in new[] { (EngineCollection)cls.Fields, (EngineCollection)cls.Locators })
+                {
+                    var names = list.Items.OfType<EngineObject>().Select(i => i.NameOf() ?? "").ToList();
+                    if (names.Contains("")) problems.Add(cls.Name + ": an item without a name");
+                    foreach (var twice in names.Where(n => n != "").GroupBy(n => n, StringComparer.OrdinalIgnoreCase).Where(g => g.Count() > 1))
+                        problems.Add(cls.Name + ": " + twice.Key + " stands twice");
+                }
+            pErrorMessage = string.Join("CRLF", problems);
+            return problems.Count == 0;
+        }
+
         /// <summary>Every class of the project, base classes first, each followed by its sub-classes.</summary>
         internal IEnumerable<CscClassClass> AllClasses()
         {

@@ -26,10 +26,11 @@ Friend Module DesignerHost
     End Function
 
     ''' <summary>
-    ''' Runs an action and answers each message box or dialog it shows in turn; gives the message boxes' texts and,
-    ''' for the other dialogs, their type names.
+    ''' Runs an action and answers each message box or dialog it shows in turn (with a DialogResult, or by an
+    ''' Action(Of Form) that fills and finishes it as the user does); gives the message boxes' texts and, for the other
+    ''' dialogs, their type names.
     ''' </summary>
-    Friend Function Answering(ByVal action As Action, ParamArray ByVal answers As DialogResult()) As List(Of String)
+    Friend Function Answering(ByVal action As Action, ParamArray ByVal answers As Object()) As List(Of String)
         Dim texts As New List(Of String)
         Dim handled As New List(Of Form)
         Dim onIdle As EventHandler =
@@ -46,7 +47,12 @@ Friend Module DesignerHost
                 Else
                     texts.Add(shown.GetType().Name)
                 End If
-                shown.DialogResult = If(handled.Count <= answers.Length, answers(handled.Count - 1), DialogResult.Cancel)
+                Dim answer As Object = If(handled.Count <= answers.Length, answers(handled.Count - 1), DialogResult.Cancel)
+                If TypeOf answer Is Action(Of Form) Then
+                    DirectCast(answer, Action(Of Form))(shown)
+                Else
+                    shown.DialogResult = CType(answer, DialogResult)
+                End If
             End Sub
         AddHandler Application.Idle, onIdle
         Try

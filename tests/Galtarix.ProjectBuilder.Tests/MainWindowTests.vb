@@ -8,8 +8,8 @@ Public Class MainWindowTests
     ''' <summary>frmMain made with the product object and shown, as the start does; gives what its loading showed.</summary>
     Private Shared Function OpenMainWindow(ByRef window As frmMain) As List(Of String)
         Product()
-        Dim opened As New frmMain()
-        window = opened
+        If window Is Nothing Then window = New frmMain()
+        Dim opened As frmMain = window
         modMain.pfrmMain = opened
         Return Answering(Sub()
                              opened.Show()
@@ -30,10 +30,8 @@ Public Class MainWindowTests
         End Try
     End Function
 
-    ' The result matrix (042's AxCscErrorMatrix) is an ActiveX control that is not here: clearing it fails, and the
-    ' window says so with its own warning and goes on without the Result Matrix tool.
-    Private Shared Sub AssertOnlyTheResultMatrixWarning(ByVal shown As List(Of String))
-        Assert.True(shown.All(Function(t) t.Contains("InvalidActiveXStateException")), String.Join(" | ", shown))
+    Private Shared Sub NothingShown(ByVal shown As List(Of String))
+        Assert.True(shown.Count = 0, String.Join(" | ", shown))
     End Sub
 
     <Fact>
@@ -50,7 +48,7 @@ Public Class MainWindowTests
             errors.RemoveAll(Function(e) e.Contains("System.Windows.Forms.DataGridView.RefreshScrollBars"))
             Assert.True(errors.Count = 0, String.Join(vbLf, errors))
             Assert.True(window.Visible, "Shown: " & String.Join(" | ", shown))
-            AssertOnlyTheResultMatrixWarning(shown)
+            NothingShown(shown)
             Assert.Equal({"Project", "Invoice", "Templates"}, window.UltraExplorerBar1.Groups.Select(Function(g) g.Key).ToArray())
             Assert.True(window.ClassTree.Visible)
             Assert.True(window.CtlFileLists.Visible)
@@ -62,11 +60,77 @@ Public Class MainWindowTests
                     picture.Save(pictureFile)
                 End Using
             End If
-            AssertOnlyTheResultMatrixWarning(CloseMainWindow(window))
+            NothingShown(CloseMainWindow(window))
             window = Nothing
         Finally
             RemoveHandler Application.ThreadException, onError
             If window IsNot Nothing Then CloseMainWindow(window)
+        End Try
+    End Sub
+
+    ''' <summary>A command of the window's menus and toolbars, clicked as the user does.</summary>
+    Private Shared Sub Click(ByVal window As frmMain, ByVal key As String)
+        GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+            .Invoke(window.utmMain, {window.utmMain.Tools(key)})
+    End Sub
+
+    ''' <summary>Adds a class as the user does: Add Class, then the new row's name typed and Enter.</summary>
+    Private Shared Sub AddClass(ByVal window As frmMain, ByVal name As String)
+        Click(window, "AddClassNode")
+        window.ClassTree.Controls.OfType(Of TextBox)().Single().Text = name
+        window.ClassTree.EndEdit(True)
+    End Sub
+
+    <Fact>
+    Public Sub NewProject_WithTwoClassesAndAFieldWithALocator_IsSavedAndOpensAgain()
+        Dim root As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
+        Dim window As frmMain = Nothing
+        Try
+            NothingShown(OpenMainWindow(window))
+            Dim finishNewProject As Action(Of Form) =
+                Sub(dialog)
+                    Dim newProject = DirectCast(dialog, frmNewProject)
+                    newProject.txtProjRoot.Text = root
+                    newProject.txtProjName.Text = "Letters"
+                    newProject.chkImportForContentCLS.Checked = False
+                    newProject.chkImportForLayoutCLS.Checked = False
+                    newProject.btnFinish.PerformClick()
+                End Sub
+            Dim shown = Answering(Sub() Click(window, "NewProject"), finishNewProject)
+            Assert.True(shown.SequenceEqual({"frmNewProject"}), String.Join(" | ", shown))
+            Dim projectFile As String = window.ProjectFilename
+            Assert.True(IO.File.Exists(projectFile), projectFile)
+
+            NothingShown(Answering(Sub()
+                                       AddClass(window, "Invoice")
+                                       AddClass(window, "Letter")
+                                   End Sub))
+            ' The field and its locator, as the field definitions' toolbar adds them to the class.
+            Dim invoice As CscClass = window.Project.ClassByName("Invoice")
+            Dim field As New CscFieldDefClass()
+            field.Name = "InvoiceNumber"
+            invoice.Fields.Add(field)
+            Dim locator As New CscLocatorDefClass()
+            locator.Name = "NumberLocator"
+            invoice.Locators.Add(locator)
+            invoice.Locators.ItemByName("NumberLocator").AssignLocatorMethod(New Galtarix.Cascade.FormatLoc.CscFormatLocatorClass())
+            NothingShown(Answering(Sub() Click(window, "SaveProject")))
+            NothingShown(CloseMainWindow(window))
+            window = Nothing
+
+            ' Opened again, as the start opens the project given on its command line.
+            window = New frmMain()
+            window.ProjectFilename = projectFile
+            NothingShown(OpenMainWindow(window))
+            Dim project As CscProject = window.Project
+            Assert.Equal(projectFile, project.FileName)
+            Assert.NotNull(project.ClassByName("Letter"))
+            Dim reread As CscClass = project.ClassByName("Invoice")
+            Assert.Equal("InvoiceNumber", reread.Fields.ItemByName("InvoiceNumber").Name)
+            Assert.Equal("NumberLocator", reread.Locators.ItemByName("NumberLocator").Name)
+        Finally
+            If window IsNot Nothing Then CloseMainWindow(window)
+            If IO.Directory.Exists(root) Then IO.Directory.Delete(root, True)
         End Try
     End Sub
 
