@@ -21,6 +21,7 @@ Friend Module DesignerHost
         Dim oem As Galtarix.OEM.IOEM_ProjectBuilder = New Galtarix.OEM.OEMInfo().InitProjectBuilderResources(Folder)
         modMain.m_IOEM = oem
         Galtarix.Locator.modInfo.REG_ROOT = modMain.ROOT_KEY
+        Galtarix.Locator.modInfo.HKLM_REG_KEY_LANGUAGES = modMain.ROOT_KEY & "\Languages"
         Galtarix.Locator.modInfo.REG_SEC_SETTINGS = "Settings"
         Return oem
     End Function

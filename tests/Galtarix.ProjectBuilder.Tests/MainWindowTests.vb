@@ -144,21 +144,27 @@ Public Class MainWindowTests
         Return invoice
     End Function
 
-    ' Open: run in one process before StartTests, this test keeps the start's first message box from being seen
-    ' (cause not yet found); without Skip it passes.
-    <Fact(Skip:="Open: disturbs StartTests when run before them in the same process (see the comment above).")>
+    <Fact>
     Public Sub DisplayLocatorDialog_OfAFormatLocator_OpensTheFormatLocatorDialogOnIt()
         Product()
         Dim project As CscProject = Nothing
         Dim invoice As CscClass = ClassWithLocator(New Galtarix.Cascade.FormatLoc.CscFormatLocatorClass(), project)
-        Using fieldDefinitions As New ctlFieldDef()
+        Using fieldDefinitions As New ctlFieldDef(), viewer As New frmDocView()
             fieldDefinitions.SetProject(project)
             fieldDefinitions.SetClass(invoice)
-            fieldDefinitions.SetViewer(New frmDocView())
+            fieldDefinitions.SetViewer(viewer)
+            ' The errors that the dialog's loading would hand to the program's error dialog.
+            Dim errors As New List(Of String)
+            Dim onError As Threading.ThreadExceptionEventHandler = Sub(sender, e) errors.Add(e.Exception.ToString())
+            AddHandler Application.ThreadException, onError
             fieldDefinitions.DisplayLocatorDialog("InvoiceNumber")
+            Application.DoEvents()
             Dim dialog = Application.OpenForms.OfType(Of Galtarix.Locator.Format.dlgLocFormat)().Single()
             Assert.True(dialog.Visible)
             fieldDefinitions.HideCurrentPropDlg()
+            Application.DoEvents()
+            RemoveHandler Application.ThreadException, onError
+            Assert.True(errors.Count = 0, String.Join(vbLf, errors))
             Assert.Empty(Application.OpenForms.OfType(Of Galtarix.Locator.Format.dlgLocFormat)())
         End Using
     End Sub
