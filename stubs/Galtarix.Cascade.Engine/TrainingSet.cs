@@ -2,7 +2,7 @@
 // its document nodes. The set's tree of nodes (folders, and documents with their class and representations) is
 // saved to and loaded from the stand-in's own XML file (EngineFile), not the engine's format; SetPathInfo names the
 // folder that a representation's relative file name lies in. A node gives the representation of a kind by its tag:
-// "XDoc" the XDoc node, "Asci"/"XAsc" the text, "Tiff"/"XTif" the TIFF image.
+// "XDoc" the XDoc node (whose document is loaded from its file), "Asci"/"XAsc" the text, "Tiff"/"XTif" the TIFF image.
 using System;
 using System.IO;
 using System.Linq;
@@ -50,9 +50,25 @@ namespace Galtarix.Cascade.Engine
     {
     }
 
-    /// <summary>An XDoc node is one of a node's representations too; it keeps the file name that is set for it.</summary>
+    /// <summary>An XDoc node is one of a node's representations too; it keeps the file name that is set for it, and
+    /// its XDoc is the document loaded from that file on first use, where no document was set.</summary>
     internal partial class CscXDocNodeClass : CscRepresentation
     {
         public override void SetFileName(object XDCFilePath, global::Galtarix.Cascade.Project.CscXDocNodeFileType NodeFileType) => Set("FileName", XDCFilePath as string);
+
+        public override Galtarix.Cascade.XDoc.CscXDocument XDoc
+        {
+            get
+            {
+                if (base.XDoc == null && !string.IsNullOrEmpty(FileName))
+                {
+                    var document = new CscXDocumentClass();
+                    document.Load(FileName);
+                    Set("XDoc", document);
+                }
+                return base.XDoc;
+            }
+            set { base.XDoc = value; }
+        }
     }
 }

@@ -65,6 +65,18 @@ Friend Module DialogHost
         Return node.Object
     End Function
 
+    ''' <summary>A document node made from the document's file, as the designer makes its nodes (ctlFileLists).</summary>
+    Friend Function NodeFromFile(ByVal document As Galtarix.Cascade.XDoc.CscXDocument) As CscDocNode
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "i40-" & Guid.NewGuid().ToString("N") & ".xdc")
+        document.SaveAs(file, False)
+        Dim representation As CscXDocNode = New CscXDocNodeClass()
+        representation.SetFileName(file, CscXDocNodeFileType.CscXDocNodeFileTypeXDC)
+        representation.DeleteFieldsOnLoad = False
+        Dim node As CscDocNode = New CscDocNodeClass()
+        node.Representations.Append(representation)
+        Return node
+    End Function
+
     ''' <summary>A document made from a text file of these lines.</summary>
     Friend Function TextDocument(ParamArray ByVal lines As String()) As Galtarix.Cascade.XDoc.CscXDocument
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "i17-" & Guid.NewGuid().ToString("N") & ".txt")

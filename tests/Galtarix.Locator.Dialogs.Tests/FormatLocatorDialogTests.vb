@@ -61,12 +61,12 @@ Public Class FormatLocatorDialogTests
     End Sub
 
     <Fact>
-    Public Sub Test_ShowsTheWordsOfTheDocumentThatTheFormatsMatch()
+    Public Sub Test_ShowsTheWordsOfTheDocumentThatTheFormatsMatch_OnADocumentNodeMadeFromItsFile()
         Dim method As New CscFormatLocatorClass()
         method.FormatDefinitions.Add("\d{5}")
         Dim locator As CscLocatorDef = Nothing
         Using dialog = Started(method, locator, Viewer().Object)
-            dialog.SetDocNode(NodeOf(TextDocument("Invoice 12345 of 2024-01-31", "Order 4711 and 67890")), False)
+            dialog.SetDocNode(NodeFromFile(TextDocument("Invoice 12345 of 2024-01-31", "Order 4711 and 67890")), False)
             Find(Of Button)(dialog, "_testButton").PerformClick()
 
             Dim results = Find(Of Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)(dialog, "Tree_Alternatives")
