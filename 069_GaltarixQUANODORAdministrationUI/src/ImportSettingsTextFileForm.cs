@@ -729,8 +729,8 @@ namespace Galtarix.QUANODOR.AdministrationUI
             IKSMSStreaming QUANODORStreamingProxy = null;
             var fileInfo = new FileInfo(Filename);
             
-            // The message carries the full local path and the database name.
-            FileUploadMessage QUANODOR_Import_Upload_Msg = new FileUploadMessage(Filename, m_DatabaseName);
+            // The message carries the file's name (without its local folder) and the database name.
+            FileUploadMessage QUANODOR_Import_Upload_Msg = new FileUploadMessage(fileInfo.Name, m_DatabaseName);
 
             QUANODORStreamingProxy = ConnectionHelper.ConnectToStream(m_LoginCredentials.ServerName, m_LoginCredentials.InstanceName, m_LoginCredentials.ServerPort, m_LoginCredentials.IsSingleSignOn, m_LoginCredentials.Domain, m_LoginCredentials.Username, m_LoginCredentials.GetPassword());
 
