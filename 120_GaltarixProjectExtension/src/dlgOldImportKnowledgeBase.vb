@@ -142,7 +142,7 @@ Public Class dlgOldImportKnowledgeBase
         ' The shared folder is "KnowledgeBase" beside the entry executable. For example,
         ' "\Tools\App.exe" gives "\Tools\KnowledgeBase".
         m_oGlobalKnowledgeBaseFolder = System.Reflection.Assembly.GetEntryAssembly().Location
-        m_oGlobalKnowledgeBaseFolder = m_oGlobalKnowledgeBaseFolder.Substring(0, m_oGlobalKnowledgeBaseFolder.LastIndexOf("\"))
+        m_oGlobalKnowledgeBaseFolder = IO.Path.GetDirectoryName(m_oGlobalKnowledgeBaseFolder)
         m_oGlobalKnowledgeBaseFolder &= "\KnowledgeBase"
 
         ' Must run before FillKBList, because the license column is built from the extraction

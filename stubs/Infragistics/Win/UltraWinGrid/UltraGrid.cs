@@ -652,14 +652,16 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        /// <summary>The view's row of a row: the view shows the rows that are not hidden or filtered out, in order.</summary>
         private DataGridViewRow ViewRow(UltraGridRow row)
         {
-            if (row == null || row.Index < 0 || row.Index >= view.Rows.Count)
+            int index = row == null ? -1 : row.VisibleIndex;
+            if (index < 0 || index >= view.Rows.Count)
             {
                 return null;
             }
 
-            DataGridViewRow viewRow = view.Rows[row.Index];
+            DataGridViewRow viewRow = view.Rows[index];
             return viewRow.Tag == row ? viewRow : null;
         }
 

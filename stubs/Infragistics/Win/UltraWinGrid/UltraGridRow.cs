@@ -7,6 +7,7 @@ namespace Infragistics.Win.UltraWinGrid
     public class UltraGridRow
     {
         private Activation activation;
+        private bool hidden;
 
         internal UltraGridRow(UltraGrid grid, object listObject)
         {
@@ -19,10 +20,15 @@ namespace Infragistics.Win.UltraWinGrid
 
         public int Index { get; internal set; } = -1;
 
-        /// <summary>The row's place among the rows shown; -1 where the band's filters hide it.</summary>
+        /// <summary>The row's place among the rows shown; -1 where it is hidden or the band's filters hide it.</summary>
         public int VisibleIndex
         {
-            get { return Grid.PassesFilters(this) ? System.Linq.Enumerable.Count(Grid.Rows, r => r.Index < Index && Grid.PassesFilters(r)) : -1; }
+            get { return Shown ? System.Linq.Enumerable.Count(Grid.Rows, r => r.Index < Index && r.Shown) : -1; }
+        }
+
+        private bool Shown
+        {
+            get { return !hidden && Grid.PassesFilters(this); }
         }
 
         public CellsCollection Cells { get; }
@@ -94,7 +100,11 @@ namespace Infragistics.Win.UltraWinGrid
         public int ListIndex => Index;
 
         /// <summary>A hidden row is not shown.</summary>
-        public bool Hidden { get; set; }
+        public bool Hidden
+        {
+            get { return hidden; }
+            set { hidden = value; Grid.RefreshView(); }
+        }
 
         /// <summary>The row's look; kept as set.</summary>
         public Appearance Appearance { get; set; } = new Appearance();

@@ -26,12 +26,22 @@ namespace Infragistics.Win.UltraWinListView
             var changing = new ItemCheckStateChangingEventArgs(item, ice.NewValue);
             ItemCheckStateChanging?.Invoke(this, changing);
             if (changing.Cancel) ice.NewValue = ice.CurrentValue;
+            checkKept = ice.NewValue == ice.CurrentValue;
             base.OnItemCheck(ice);
         }
+
+        /// <summary>Whether the last check box change was cancelled (its item keeps its state: no change is told).</summary>
+        private bool checkKept;
 
         protected override void OnItemChecked(ItemCheckedEventArgs e)
         {
             base.OnItemChecked(e);
+            if (checkKept)
+            {
+                checkKept = false;
+                return;
+            }
+
             ItemCheckStateChanged?.Invoke(this, new ItemCheckStateChangedEventArgs(e.Item as UltraListViewItem));
         }
 

@@ -1,0 +1,21 @@
+// Stand-in for the native document engine (see EngineObject.cs): the fields of an invoice validation, which the engine
+// fixes. Their names are the stand-in's own, in the order in which the designer's invoice validation dialog and the
+// invoice project setup use them by index: the amounts before charges, the tax-free net amount, four groups of net
+// amount, tax amount and tax rate, the total, two charges and the discount. Validating them is the engine's work.
+namespace Galtarix.Cascade.Engine
+{
+    internal partial class CscInvoiceValidationClass
+    {
+        private static readonly string[] Fields =
+        {
+            "Subtotal", "NetAmount0",
+            "NetAmount1", "TaxAmount1", "TaxRate1", "NetAmount2", "TaxAmount2", "TaxRate2",
+            "NetAmount3", "TaxAmount3", "TaxRate3", "NetAmount4", "TaxAmount4", "TaxRate4",
+            "Total", "Freight", "Charges", "Discount",
+        };
+
+        public override int FieldCount => Fields.Length;
+
+        public override string FieldName(int Index) => Fields[Index];
+    }
+}
