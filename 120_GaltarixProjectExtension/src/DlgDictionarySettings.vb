@@ -380,9 +380,8 @@ Public Class dlgDictionarySettings
     Private Function GetAppPath() As String
         Dim sPath As String
         sPath = System.Reflection.Assembly.GetEntryAssembly.Location
-        ' Cuts at the last backslash to keep the folder of the entry executable, for example
-        ' "C:\App\Tool.exe" gives "C:\App".
-        sPath = sPath.Substring(0, sPath.LastIndexOf("\"))
+        ' Keeps the folder of the entry executable, for example "C:\App\Tool.exe" gives "C:\App".
+        sPath = IO.Path.GetDirectoryName(sPath)
         GetAppPath = sPath
     End Function
 

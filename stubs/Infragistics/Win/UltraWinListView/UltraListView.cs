@@ -22,6 +22,11 @@ namespace Infragistics.Win.UltraWinListView
 
         protected override void OnItemCheck(ItemCheckEventArgs ice)
         {
+            if (restoringCheck)
+            {
+                return;
+            }
+
             var item = base.Items[ice.Index] as UltraListViewItem;
             var changing = new ItemCheckStateChangingEventArgs(item, ice.NewValue);
             ItemCheckStateChanging?.Invoke(this, changing);
@@ -30,18 +35,36 @@ namespace Infragistics.Win.UltraWinListView
             base.OnItemCheck(ice);
         }
 
-        /// <summary>Whether the last check box change was cancelled (its item keeps its state: no change is told).</summary>
+        /// <summary>Whether the last check box change was cancelled: its item keeps its state, and no change is told.</summary>
         private bool checkKept;
+
+        private bool restoringCheck;
 
         protected override void OnItemChecked(ItemCheckedEventArgs e)
         {
-            base.OnItemChecked(e);
-            if (checkKept)
+            if (restoringCheck)
             {
-                checkKept = false;
                 return;
             }
 
+            if (checkKept)
+            {
+                // Mono's item takes the new state whatever ItemCheck said: it gets its state back.
+                checkKept = false;
+                restoringCheck = true;
+                try
+                {
+                    e.Item.Checked = !e.Item.Checked;
+                }
+                finally
+                {
+                    restoringCheck = false;
+                }
+
+                return;
+            }
+
+            base.OnItemChecked(e);
             ItemCheckStateChanged?.Invoke(this, new ItemCheckStateChangedEventArgs(e.Item as UltraListViewItem));
         }
 
