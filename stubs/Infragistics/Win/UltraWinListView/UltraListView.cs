@@ -22,15 +22,48 @@ namespace Infragistics.Win.UltraWinListView
 
         protected override void OnItemCheck(ItemCheckEventArgs ice)
         {
+            if (restoringCheck)
+            {
+                return;
+            }
+
             var item = base.Items[ice.Index] as UltraListViewItem;
             var changing = new ItemCheckStateChangingEventArgs(item, ice.NewValue);
             ItemCheckStateChanging?.Invoke(this, changing);
             if (changing.Cancel) ice.NewValue = ice.CurrentValue;
+            checkKept = ice.NewValue == ice.CurrentValue;
             base.OnItemCheck(ice);
         }
 
+        /// <summary>Whether the last check box change was cancelled: its item keeps its state, and no change is told.</summary>
+        private bool checkKept;
+
+        private bool restoringCheck;
+
         protected override void OnItemChecked(ItemCheckedEventArgs e)
         {
+            if (restoringCheck)
+            {
+                return;
+            }
+
+            if (checkKept)
+            {
+                // Mono's item takes the new state whatever ItemCheck said: it gets its state back.
+                checkKept = false;
+                restoringCheck = true;
+                try
+                {
+                    e.Item.Checked = !e.Item.Checked;
+                }
+                finally
+                {
+                    restoringCheck = false;
+                }
+
+                return;
+            }
+
             base.OnItemChecked(e);
             ItemCheckStateChanged?.Invoke(this, new ItemCheckStateChangedEventArgs(e.Item as UltraListViewItem));
         }
