@@ -86,6 +86,55 @@ namespace Galtarix.Reporting.Configuration.Server.Tests
         }
 
         [Fact]
+        public void NewConfigurationIsListedInItsPaneWhereItsFolderIsChangedAndSaved()
+        {
+            int listed = -1;
+            Exception error = null;
+            Thread ui = new Thread(() =>
+            {
+                try
+                {
+                    using (MainForm form = new MainForm())
+                    {
+                        form.Show();
+                        Application.DoEvents();
+                        typeof(MainForm).GetMethod("btnNewConfiguration_ItemClick", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { null, null });
+                        // The pane is handed the configuration after its list was read; it shows it once drawn.
+                        TreeList pane = (TreeList)typeof(ctlConfigurations).GetField("tlConfigurations", BindingFlags.Instance | BindingFlags.NonPublic)
+                            .GetValue(Descendants(form).OfType<ctlConfigurations>().Single());
+                        for (int i = 0; i < 50 && pane.Nodes.Count == 0; i++)
+                        {
+                            Application.DoEvents();
+                            Thread.Sleep(20);
+                        }
+                        listed = pane.Nodes.Count;
+                        // The folder chosen in the pane's Location cell, as its folder button sets it.
+                        clsConfiguration configuration = (clsConfiguration)pane.Nodes[0].GetValue(0);
+                        pane.Nodes[0].SetValue(pane.Columns["colLocation"], _folder);
+                        Complete(configuration);
+                        configuration.Save();
+                    }
+                }
+                catch (Exception e)
+                {
+                    error = e;
+                }
+            });
+            ui.SetApartmentState(ApartmentState.STA);
+            ui.IsBackground = true;
+            ui.Start();
+            Assert.True(ui.Join(TimeSpan.FromSeconds(60)), "The form did not finish.");
+            Assert.Null(error);
+            Assert.Equal(1, listed);
+            Assert.True(File.Exists(Path.Combine(_folder, clsConfiguration.CONFIG_FILE_NAME)));
+        }
+
+        private static System.Collections.Generic.IEnumerable<Control> Descendants(Control parent)
+        {
+            return parent.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
+        }
+
+        [Fact]
         public void ConfigurationIsSavedRenamedReopenedAndDeleted()
         {
             clsConfigurations tree = new clsConfigurations();

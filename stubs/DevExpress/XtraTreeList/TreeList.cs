@@ -3,7 +3,9 @@
 // children of each item and VirtualTreeGetCellValue for each cell, and shows a row per visible node
 // (indented, with a +/- sign for nodes with children, the state image from StateImageList as the node
 // cell style handler sets it). RefreshDataSource reads the whole tree again, keeping expanded and
-// focused items; Refresh reads the cells again. Focusing a row raises AfterFocusNode, collapsing a
+// focused items; Refresh reads the cells again. As the control asks for its nodes when it draws them,
+// the tree reads the whole tree again when it is drawn and its data's children have changed since
+// (a list that the program fills after handing it over). Focusing a row raises AfterFocusNode, collapsing a
 // node AfterCollapse. ShowEditor (or a click on an editable cell) raises ShowingEditor and, unless
 // cancelled, puts the column's in-place editor over the cell; Enter or leaving the editor hands its
 // text to VirtualTreeSetCellValue, Escape drops it; HiddenEditor follows either way.
@@ -38,6 +40,7 @@ namespace DevExpress.XtraTreeList
         private int updating;
         private bool showingRows;
         private bool closingEditor;
+        private bool refreshPending;
 
         public TreeList()
         {
@@ -69,6 +72,7 @@ namespace DevExpress.XtraTreeList
             grid.MouseDown += (sender, e) => OnMouseDown(e);
             grid.Scroll += (sender, e) => CloseEditor(true);
             grid.DataError += (sender, e) => e.ThrowException = false;
+            grid.Paint += GridPaint;
             Controls.Add(grid);
         }
 
@@ -362,6 +366,33 @@ namespace DevExpress.XtraTreeList
                 }
             }
             return node;
+        }
+
+        private void GridPaint(object sender, PaintEventArgs e)
+        {
+            if (!refreshPending && dataSource != null && ChildrenChanged(Nodes, dataSource))
+            {
+                refreshPending = true;
+                BeginInvoke(new MethodInvoker(() => { refreshPending = false; RefreshDataSource(); }));
+            }
+        }
+
+        /// <summary>Whether the data's children now differ from the nodes read of them.</summary>
+        private bool ChildrenChanged(TreeListNodes nodes, object item)
+        {
+            IList children = GetChildren(item);
+            if (children.Count != nodes.Count)
+            {
+                return true;
+            }
+            for (int i = 0; i < nodes.Count; i++)
+            {
+                if (!Equals(children[i], nodes[i].Data) || (nodes[i].Level < MaxDepth && ChildrenChanged(nodes[i].Nodes, nodes[i].Data)))
+                {
+                    return true;
+                }
+            }
+            return false;
         }
 
         private static void CollectExpanded(TreeListNodes nodes, HashSet<object> expanded)
