@@ -140,6 +140,7 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
                 GlobalSettings.CurrentDatabaseRootFolder = configSettings.DataRootFolder;
                 GlobalSettings.QuanodorPort = configSettings.Port;
                 GlobalSettings.LogLevel = configSettings.LogLevel;
+                GlobalSettings.LogFilePath = configSettings.LogFilePath;
                 GlobalSettings.Language = configSettings.Language;
                 GlobalSettings.ServiceRunningMode = configSettings.RunningMode == RunningMode.SingleNodeMode ? ServiceMode.Restricted : ServiceMode.Normal;
                 GlobalSettings.QuanodorGroupName = configSettings.QuanodorGroupName;

@@ -28,6 +28,8 @@ namespace Galtarix.QUANODOR.Shared
         public static string CurrentInstanceName = DefaultInstanceName;
         public static string LogSource = "QUANODOR";
         public static LogLevel LogLevel = LogLevel.Warn;
+        /// <summary>The log folder that the start names (null: the registry's).</summary>
+        public static string LogFilePath;
         public static string Language;
         public static ServiceMode ServiceRunningMode = ServiceMode.Normal;
         public static string ServerAddress;

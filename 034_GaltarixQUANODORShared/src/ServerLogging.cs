@@ -96,15 +96,18 @@ namespace Galtarix.QUANODOR.Shared
         }
 
         /// <summary>
-        /// The settings come from the registry of the current instance; a value that cannot be read
-        /// falls back to 10 files of 10 MB at level WARN, a missing log folder to the program's own
-        /// folder. The load balancer always logs under ProgramData\Galtarix\LoadBalancer\Logs.
+        /// The level and the log folder are those that the service was started with (GlobalSettings:
+        /// its command line or its config file); where the start names no folder, the registry of the
+        /// current instance does, else the program's own folder. The other settings come from that
+        /// registry; a value that cannot be read falls back to 10 files of 10 MB. The load balancer
+        /// always logs under ProgramData\Galtarix\LoadBalancer\Logs.
         /// </summary>
         public ServerLogging(string fileName, eServerType serverType, bool testMode)
             : this(Path.Combine(serverType == eServerType.LoadBalancer
                         ? Path.Combine(GlobalSettings.GetGaltarixProgramDataPath(), "LoadBalancer", "Logs")
+                        : !string.IsNullOrEmpty(GlobalSettings.LogFilePath) ? GlobalSettings.LogFilePath
                         : ReadOrDefault(() => QuanodorRegistryKeyReader.LogfilePath(GlobalSettings.CurrentInstanceName), ""), fileName),
-                   ReadOrDefault(() => QuanodorRegistryKeyReader.LogLevel(GlobalSettings.CurrentInstanceName), LogLevel.Warn),
+                   GlobalSettings.LogLevel,
                    ReadOrDefault(() => QuanodorRegistryKeyReader.RollingFileSize(GlobalSettings.CurrentInstanceName), 10),
                    ReadOrDefault(() => QuanodorRegistryKeyReader.RollingFileCount(GlobalSettings.CurrentInstanceName), 10),
                    ReadOrDefault(() => QuanodorRegistryKeyReader.LogThreaIdInfo(GlobalSettings.CurrentInstanceName), false),

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
 using Galtarix.QUANODOR.Global;
 using Galtarix.QUANODOR.Server;
 using Galtarix.QUANODOR.Shared;
@@ -48,6 +49,25 @@ namespace Galtarix.QUANODOR.Service.Tests
                 new object[] { statistics.CsvDelimiter, statistics.Enabled, statistics.Filename, statistics.ReportingFrequency, statistics.ProcessResourcesTrackingTime, statistics.FilterAllDatabasesStatistics, statistics.LimitReportingPeriod, statistics.LoggingStartTime, statistics.LoggingEndTime, statistics.ShowTimingStatistics, statistics.ShowIoTimingStatistics, statistics.ShowSynchTimingStatistics });
             Assert.Equal(new List<string> { "Vendors", "Orders" }, statistics.DatabaseNamesFilter);
             Assert.Equal(new List<QueryInterfaceOperation> { QueryInterfaceOperation.Search, QueryInterfaceOperation.Ping }, statistics.OperationsFiltered);
+        }
+
+        [Fact]
+        public void LogIsWrittenWhereTheSwitchSaysAtItsLevel()
+        {
+            string folder = Path.Combine(Path.GetTempPath(), "quanodor-log-" + Guid.NewGuid().ToString("N"));
+            try
+            {
+                using (new ServerHost("/logfilepath=" + folder, "/ll=debug"))
+                {
+                }
+                string log = File.ReadAllText(Path.Combine(folder, "QUANODOR.log"));
+                // Written at the start, at DEBUG only.
+                Assert.Contains("InitPerfromanceCounter Start", log);
+            }
+            finally
+            {
+                if (Directory.Exists(folder)) Directory.Delete(folder, true);
+            }
         }
 
         [Fact]

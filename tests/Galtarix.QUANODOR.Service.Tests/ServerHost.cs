@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Net;
 using System.Net.Sockets;
 using System.Threading;
@@ -12,8 +13,8 @@ using Galtarix.QUANODOR.Service;
 namespace Galtarix.QUANODOR.Service.Tests
 {
     /// <summary>
-    /// A search server started in the test process as the console mode starts it, on a free port, with its data
-    /// in a folder of its own, administered by the test user's group.
+    /// A search server started in the test process as the console mode starts it (with the given switches), on a
+    /// free port, with its data in a folder of its own, administered by the test user's group.
     /// </summary>
     public sealed class ServerHost : IDisposable
     {
@@ -24,14 +25,15 @@ namespace Galtarix.QUANODOR.Service.Tests
             Shared.WindowsRole.SetAppDomainPrincipalPolicy();
         }
 
-        public ServerHost()
+        public ServerHost(params string[] switches)
         {
             var listener = new TcpListener(IPAddress.Loopback, 0);
             listener.Start();
             Port = ((IPEndPoint)listener.LocalEndpoint).Port;
             listener.Stop();
             DataFolder = Path.Combine(Path.GetTempPath(), "quanodor-test-" + Guid.NewGuid().ToString("N"));
-            var settings = new ConfigSettings { SelfHosting = true, Port = Port, DataRootFolder = DataFolder, QuanodorGroupName = CurrentGroup() };
+            var settings = ParseParametersToConfigSettings.Parse(Shared.CommandLineParser.Parse(
+                new[] { "/t", "/p=" + Port, "/b=" + DataFolder, "/groupname=" + CurrentGroup() }.Concat(switches).ToArray(), true, "="));
             if (!_service.CreateServiceHost(settings))
                 throw new InvalidOperationException("The server did not start.");
             Config = Galtarix.QUANODOR.ConfigInterface.ConnectionHelper.Connect(Environment.MachineName, "", Port, true, "", "", "", false);

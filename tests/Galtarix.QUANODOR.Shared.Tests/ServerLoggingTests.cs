@@ -39,18 +39,19 @@ namespace Galtarix.QUANODOR.Shared.Tests
             Assert.Equal(0, log.GetCounterReport().ErrorCounter);
         }
 
-        // The server's logger takes its folder and level from the registry of its instance.
+        // The server's logger takes its folder from the registry of its instance where the start names none,
+        // and its level from the start.
         [Fact]
-        public void ServerLogWrittenWhereTheInstanceRegistrySaysAtItsLevel()
+        public void ServerLogWrittenWhereTheInstanceRegistrySaysAtTheStartsLevel()
         {
             string instance = "test" + Guid.NewGuid().ToString("N");
             string key = QuanodorRegistryKeyReader.GetCurrentRootRegistryWithVersion() + instance;
             using (Microsoft.Win32.RegistryKey settings = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key))
             {
                 settings.SetValue("LogfilePath", _dir);
-                settings.SetValue("LogLevel", "ERROR");
             }
             GlobalSettings.CurrentInstanceName = instance;
+            GlobalSettings.LogLevel = LogLevel.Error;
             try
             {
                 var log = new ServerLogging("QUANODOR-Server.log", Global.eServerType.StandaloneServer, false);
@@ -60,6 +61,7 @@ namespace Galtarix.QUANODOR.Shared.Tests
             finally
             {
                 GlobalSettings.CurrentInstanceName = GlobalSettings.DefaultInstanceName;
+                GlobalSettings.LogLevel = LogLevel.Warn;
                 Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(key);
             }
 
