@@ -190,4 +190,33 @@ Public Class MainWindowTests
         End Using
     End Sub
 
+    ''' <summary>119's CreateLocatorDialog run in a domain whose folder is another program's, as that program runs it.</summary>
+    Public Class LocatorDialogProbe
+        Inherits MarshalByRefObject
+
+        Public Function DialogType(ByVal methodName As String) As String
+            Dim dialog As Object = ctlFieldDef.CreateLocatorDialog(methodName)
+            Return If(dialog Is Nothing, Nothing, dialog.GetType().FullName)
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub CreateLocatorDialog_InTheWpfDesignersFolder_CreatesTheLocatorsDialog()
+        ' 116's LocatorView creates a locator's dialog through 119 from its own folder, with its own exe's settings; the
+        ' probe is loaded from a folder of its own, so that it finds nothing beside the tests.
+        Dim tests As String = GetType(LocatorDialogProbe).Assembly.Location
+        Dim folder As String = IO.Path.GetDirectoryName(tests).Replace(IO.Path.Combine("tests", "Galtarix.ProjectBuilder.Tests"), IO.Path.Combine("116_GaltarixProjectBuilder", "src"))
+        Dim probeFolder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))).FullName
+        Dim probeFile As String = IO.Path.Combine(probeFolder, IO.Path.GetFileName(tests))
+        IO.File.Copy(tests, probeFile)
+        Dim domain As AppDomain = AppDomain.CreateDomain("116", Nothing, New AppDomainSetup With {.ApplicationBase = folder, .ConfigurationFile = IO.Path.Combine(folder, "Galtarix.ProjectBuilder.WPF.exe.config")})
+        Try
+            Dim probe = CType(domain.CreateInstanceFromAndUnwrap(probeFile, GetType(LocatorDialogProbe).FullName), LocatorDialogProbe)
+            Assert.Equal("Galtarix.Locator.Format.dlgLocFormat", probe.DialogType("CscFormatLocator"))
+        Finally
+            AppDomain.Unload(domain)
+            IO.Directory.Delete(probeFolder, True)
+        End Try
+    End Sub
+
 End Class
