@@ -8,7 +8,7 @@ namespace Galtarix.Cascade.Project
     /// Collection of structure methods, reachable either by index or by name.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("648C94B3-B7CA-4B15-824F-A3C2342C3722")]
-    public class CscStructureMethodsClass : ICscStructureMethods, CscStructureMethods
+    public partial class CscStructureMethodsClass : ICscStructureMethods, CscStructureMethods
     {
         /// <summary>
         /// The SpecialName get_ accessor backs an indexed property on the COM interface.

@@ -188,7 +188,7 @@ namespace Galtarix.Cascade.Project
     }
 
     [Guid("AED2C695-7C05-49AA-9FE3-EAA2DC003EAD"), ComImport, TypeLibType((short) 0x10c0)]
-    public interface ICscMainMenus
+    public partial interface ICscMainMenus
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(1)]
         void Clear();

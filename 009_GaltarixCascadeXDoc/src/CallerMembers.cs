@@ -4367,4 +4367,62 @@ namespace Galtarix.Cascade.XDoc
         [return: MarshalAs(UnmanagedType.BStr)]
         string SaveAsXmlString();
     }
+
+    // Members that the code calls late-bound (an undeclared member of these dispatch interfaces): declared here, so
+    // that the calls are bound early and reach the engine through its interface, typed as the callers use them.
+    public partial interface ICscXDocument
+    {
+        [DispId(49)]
+        void DeletePages([In] int StartIndex, [In] int Count);
+
+        [DispId(50)]
+        void InsertPage([In, MarshalAs(UnmanagedType.BStr)] string ImageFileName, [In, MarshalAs(UnmanagedType.BStr)] string FileType, [In] int Index, [In] int PageInFile);
+
+        [DispId(51)]
+        void MovePage([In] int OldIndex, [In] int NewIndex);
+
+        [DispId(52)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(53)]
+        bool ValidateAllPerformed { get; }
+    }
+
+    public partial class CscXDocumentClass
+    {
+        [DispId(49), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void DeletePages([In] int StartIndex, [In] int Count);
+
+        [DispId(50), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void InsertPage([In, MarshalAs(UnmanagedType.BStr)] string ImageFileName, [In, MarshalAs(UnmanagedType.BStr)] string FileType, [In] int Index, [In] int PageInFile);
+
+        [DispId(51), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void MovePage([In] int OldIndex, [In] int NewIndex);
+
+        [DispId(52)]
+        public virtual extern string Text { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(53)]
+        public virtual extern bool ValidateAllPerformed { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial interface ICscXDocFields
+    {
+        [DispId(15)]
+        bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(16)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscXDocField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+    }
+
+    public partial class CscXDocFieldsClass
+    {
+        [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool Exists([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [DispId(16), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscXDocField ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+    }
 }

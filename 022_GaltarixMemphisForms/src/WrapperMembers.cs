@@ -82,6 +82,13 @@ namespace Galtarix.Memphis.Forms
         int Count { get; }
 
         MpsImageCleanupProfile this[int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        // The indexed properties get_ItemById/get_ItemByName under the names that Visual Basic callers use.
+        [return: MarshalAs(UnmanagedType.Interface)]
+        MpsImageCleanupProfile ItemById([In] int ID);
+
+        [return: MarshalAs(UnmanagedType.Interface)]
+        MpsImageCleanupProfile ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial class MpsImageCleanupProfilesClass
@@ -89,6 +96,14 @@ namespace Galtarix.Memphis.Forms
         public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall)] get; }
 
         public virtual extern MpsImageCleanupProfile this[int Index] { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern MpsImageCleanupProfile ItemById([In] int ID);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern MpsImageCleanupProfile ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial interface IMpsRecogProfiles
@@ -102,6 +117,19 @@ namespace Galtarix.Memphis.Forms
         int DefaultProfileIdZrOcr { get; [param: In] set; }
 
         int DefaultProfileIdZrOmr { get; [param: In] set; }
+
+        // The indexed properties get_ItemById/get_ItemByName/get_ItemByGuid under the names that Visual Basic callers use.
+        [return: MarshalAs(UnmanagedType.Interface)]
+        IMpsRecogProfile ItemById([In] int ID);
+
+        [return: MarshalAs(UnmanagedType.Interface)]
+        IMpsRecogProfile ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [return: MarshalAs(UnmanagedType.Interface)]
+        IMpsRecogProfile ItemByGuid([In, MarshalAs(UnmanagedType.BStr)] string GUID);
+
+        /// <summary>Adds the copy of a profile to the collection under a new ID and the given name.</summary>
+        void CopyProfile([In, MarshalAs(UnmanagedType.Interface)] IMpsRecogProfile Source, [In, MarshalAs(UnmanagedType.Interface)] IMpsRecogProfile Copy, [In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial class MpsRecogProfilesClass
@@ -115,6 +143,21 @@ namespace Galtarix.Memphis.Forms
         public virtual extern int DefaultProfileIdZrOcr { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: In] set; }
 
         public virtual extern int DefaultProfileIdZrOmr { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: In] set; }
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern IMpsRecogProfile ItemById([In] int ID);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern IMpsRecogProfile ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern IMpsRecogProfile ItemByGuid([In, MarshalAs(UnmanagedType.BStr)] string GUID);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void CopyProfile([In, MarshalAs(UnmanagedType.Interface)] IMpsRecogProfile Source, [In, MarshalAs(UnmanagedType.Interface)] IMpsRecogProfile Copy, [In, MarshalAs(UnmanagedType.BStr)] string Name);
     }
 
     public partial interface IMpsPageRecogProfileRegistry

@@ -6639,4 +6639,885 @@ namespace Galtarix.Cascade.Project
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscResultMatrixException Item([In] int DestinationClassID, [In] int SourceClassID);
     }
+
+    // Members that the code calls late-bound (an undeclared member of these dispatch interfaces): declared here, so
+    // that the calls are bound early and reach the engine through its interface, typed as the callers use them.
+    public partial interface ICscProject
+    {
+        [DispId(1373)]
+        CscADSClassificationMode ADSClassificationMode { get; [param: In] set; }
+
+        [DispId(1374)]
+        string ADSImportPath { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1375)]
+        bool AllowRotationByOcr { get; [param: In] set; }
+
+        [DispId(1376)]
+        bool AutoExportScript { get; [param: In] set; }
+
+        [DispId(1377)]
+        bool AutoRotation { get; [param: In] set; }
+
+        [DispId(1378)]
+        bool AutoXDocClassification { get; }
+
+        [DispId(1379)]
+        bool DisplayClassComboInValidation { get; [param: In] set; }
+
+        [DispId(1380)]
+        bool DocumentReviewAllowCustomKeys { get; [param: In] set; }
+
+        [DispId(1381)]
+        bool DocumentReviewAllowCustomMenu { get; [param: In] set; }
+
+        [DispId(1382)]
+        CscMainMenus DocumentReviewMainMenus { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1383)]
+        bool ForFormsLicenseResolved([In] bool FormsLicense);
+
+        [DispId(1384)]
+        int GetMaximumFieldCount([MarshalAs(UnmanagedType.BStr)] out string ClassName);
+
+        [DispId(1385)]
+        bool HandleImagesBitonalInWeb { get; [param: In] set; }
+
+        [DispId(1386)]
+        bool HandleThumbnailsInFileSystemForWeb { get; [param: In] set; }
+
+        [DispId(1387)]
+        bool HasContentClassifierForLicensing { get; }
+
+        [DispId(1388)]
+        bool HasLayoutClassifierForLicensing { get; }
+
+        [DispId(1389)]
+        bool IsSimple { get; }
+
+        [DispId(1390)]
+        int MaxClassId { get; }
+
+        [DispId(1391)]
+        double MinContentConfidence { get; }
+
+        [DispId(1392)]
+        bool OLSpecificEnabledInServer { get; [param: In] set; }
+
+        [DispId(1393)]
+        object ParagraphDetectionParams { [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1394)]
+        int ProjectCheckSum { get; }
+
+        [DispId(1395)]
+        CscScriptExecutionModuleType ScriptExecutionModuleType { get; [param: In] set; }
+
+        [DispId(1396)]
+        CscStructureMethods StructureMethods { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1397)]
+        bool TrackFieldPropertyChangesForExtraction { get; [param: In] set; }
+
+        [DispId(1398)]
+        CscUnclassifiedPagesTreatment UnclassifiedPagesTreatment { get; [param: In] set; }
+
+        [DispId(1399)]
+        bool UseHierarchicalRules { get; }
+
+        [DispId(1400)]
+        bool UseTableExtractionInValidation { get; [param: In] set; }
+
+        [DispId(1401)]
+        bool UsesClarityOcr([MarshalAs(UnmanagedType.BStr)] out string ProfileName);
+
+        [DispId(1402)]
+        bool UsesContentClassifier();
+
+        [DispId(1403)]
+        bool UsesCorrection([MarshalAs(UnmanagedType.BStr)] out string ClassName, [MarshalAs(UnmanagedType.BStr)] out string FieldName);
+
+        [DispId(1404)]
+        bool UsesDocumentReviewRules([MarshalAs(UnmanagedType.BStr)] out string ClassName, [MarshalAs(UnmanagedType.BStr)] out string FolderName);
+
+        [DispId(1405)]
+        bool UsesLayoutClassifier();
+
+        [DispId(1406)]
+        bool UsesTds();
+
+        [DispId(1407)]
+        bool UsesThinClients();
+
+        [DispId(1408)]
+        bool UsesValidationForms([MarshalAs(UnmanagedType.BStr)] out string ClassName);
+
+        [DispId(1409)]
+        bool UsesVerification([MarshalAs(UnmanagedType.BStr)] out string ClassName, [MarshalAs(UnmanagedType.BStr)] out string FieldName);
+
+        [DispId(1410)]
+        bool UsingNewClassifierSchema { get; }
+
+        [DispId(1411)]
+        bool WebBasedValidationLayoutEnabled { get; [param: In] set; }
+
+        [DispId(1412)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscClass ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
+    }
+
+    public partial interface ICscStructureMethods
+    {
+        [DispId(13)]
+        int Count { get; }
+
+        [DispId(0)]
+        CscStructureMethod this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(14)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscStructureMethod ItemByIndex([In] int Index);
+
+        [DispId(15)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscStructureMethod ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+    }
+
+    public partial interface ICscMainMenus
+    {
+        [DispId(4)]
+        int Count { get; }
+
+        [DispId(5)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscMainMenu ItemByIndex([In] int Index);
+    }
+
+    public partial interface ICscMainMenu
+    {
+        [DispId(9)]
+        string Caption { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscDocNode
+    {
+        [DispId(10)]
+        int ClsClassID { get; }
+
+        [DispId(11)]
+        CscDocNode Parent { [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial interface ICscRepresentations
+    {
+        [DispId(8)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscRepresentation ItemByType([In, MarshalAs(UnmanagedType.BStr)] string RepTypeName);
+    }
+
+    public partial interface ICscFileDocSet
+    {
+        [DispId(105)]
+        bool Recursive { get; [param: In] set; }
+    }
+
+    public partial interface ICscFieldDef
+    {
+        [DispId(1119)]
+        bool AllowEmptyTables { get; [param: In] set; }
+
+        [DispId(1120)]
+        bool ColumnFormattingExists([In, MarshalAs(UnmanagedType.BStr)] string ColName);
+
+        [DispId(1121)]
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscLocatorDef
+    {
+        [DispId(1013)]
+        string DisplayName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscValidationRule
+    {
+        [DispId(1002)]
+        bool Active { get; [param: In] set; }
+
+        [DispId(1003)]
+        int DependentFieldsCount { get; }
+
+        [DispId(1004)]
+        bool IsTableRule { get; [param: In] set; }
+
+        [DispId(1005)]
+        bool MakeFieldValid { get; [param: In] set; }
+
+        [DispId(1006)]
+        bool SingleFieldRule { get; [param: In] set; }
+
+        [DispId(1007)]
+        string TableName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1008)]
+        int ValidationMethodCount { get; }
+
+        [DispId(1009)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string ValidationMethodName([In] int Index);
+    }
+
+    public partial interface ICscFieldFormatter
+    {
+        [DispId(21)]
+        string TypeName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(22)]
+        string TypeDisplayName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscDateFormatter
+    {
+        [DispId(1000)]
+        bool AllowEmptyField { get; [param: In] set; }
+
+        [DispId(1001)]
+        CscAmbiguousDateDetection AmbiguousDateDetection { get; [param: In] set; }
+
+        [DispId(1002)]
+        CscAmbiguousDateFormats AmbiguousDateFormat([In] int Index);
+
+        [DispId(1003)]
+        int AmbiguousDateFormatCount { get; }
+
+        [DispId(1004)]
+        CscDateFormatDelimiter DateFormatDelimiter { get; [param: In] set; }
+
+        [DispId(1005)]
+        CscDateFormatType DateFormatType { get; [param: In] set; }
+
+        [DispId(1006)]
+        int MaxAcceptableYear { get; [param: In] set; }
+
+        [DispId(1007)]
+        int MinAcceptableYear { get; [param: In] set; }
+
+        [DispId(1008)]
+        string MonthDictionaryName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1009)]
+        int TwoDigitSwitchYear { get; [param: In] set; }
+    }
+
+    public partial interface ICscNumberFormatter
+    {
+        [DispId(1000)]
+        string AllowedDelimiter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1001)]
+        string NotAllowedDelimiter { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1002)]
+        int MaxPrefixLength { get; [param: In] set; }
+
+        [DispId(1003)]
+        int MinRequiredNumberLen { get; [param: In] set; }
+
+        [DispId(1004)]
+        int MaxAllowedNumberLen { get; [param: In] set; }
+    }
+
+    public partial interface ICscPercentageFormatter
+    {
+        [DispId(1001)]
+        bool AllowEmptyField { get; [param: In] set; }
+
+        [DispId(1002)]
+        int NumberDecimalPlaces { get; [param: In] set; }
+
+        [DispId(1003)]
+        CscAmountFormatType PercentageFormat { get; [param: In] set; }
+    }
+
+    public partial interface ICscScriptFormatter
+    {
+        [DispId(1000)]
+        CscScriptFormatterEventType ScriptEventType { get; [param: In] set; }
+    }
+
+    public partial interface ICscMultiFieldScriptValidation
+    {
+        [DispId(1000)]
+        CscScriptValidationEventType ScriptEventType { get; [param: In] set; }
+    }
+
+    public partial interface ICscSingleFieldScriptValidation
+    {
+        [DispId(21)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(22)]
+        string TypeName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(23)]
+        object TypeDisplayName { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial interface ICscDatabase
+    {
+        [DispId(106)]
+        bool ADBSCheckForSettingChanges();
+
+        [DispId(107)]
+        string AssetFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(108)]
+        CscConnection Connection { [return: MarshalAs(UnmanagedType.Interface)] get; [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+
+        [DispId(109)]
+        void CopyFrom([In, MarshalAs(UnmanagedType.Interface)] CscDatabase Source);
+
+        [DispId(110)]
+        string DatabasePath { [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(111)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscNetworkCredential GetHostCredentials([In] int nHostIndex);
+
+        [DispId(112)]
+        void SetHostCredentials([In] int nHostIndex, [In, MarshalAs(UnmanagedType.Interface)] CscNetworkCredential Credentials);
+
+        [DispId(113)]
+        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+        string[] GetRecordData64([In] long RecordID);
+
+        [DispId(114)]
+        int InvalidRecordCount { get; }
+
+        [DispId(115)]
+        CscInitializationState State { get; [param: In] set; }
+
+        [DispId(116)]
+        string TextFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscDictionary
+    {
+        [DispId(1004)]
+        string AdditionalDelimiterChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1005)]
+        bool AutoUpdate { get; [param: In] set; }
+
+        [DispId(1006)]
+        CscNetworkCredential Credentials { [return: MarshalAs(UnmanagedType.Interface)] get; [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+
+        [DispId(1007)]
+        bool IgnoreCase { get; [param: In] set; }
+
+        [DispId(1008)]
+        string ImportFilename { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1009)]
+        string RemoveChars { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial interface ICscExtractionMethod
+    {
+        [DispId(26)]
+        int GetFeatureLicenseID();
+
+        [DispId(27)]
+        void StartTraining([In] bool ResetAll);
+
+        [DispId(28)]
+        void StopTraining();
+
+        [DispId(29)]
+        void TrainDocument([In, MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [In] int FieldIndex);
+
+        [DispId(30)]
+        bool ValidateTrainingDocument([In, MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [In] int FieldIndex, [MarshalAs(UnmanagedType.BStr)] out string ValidationError);
+    }
+
+    public partial interface ICscNetworkCredential
+    {
+        [DispId(4)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        System.Net.NetworkCredential ToNetworkCredential();
+    }
+
+    public partial class CscDatabaseClass
+    {
+        [DispId(106), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ADBSCheckForSettingChanges();
+
+        [DispId(107)]
+        public virtual extern string AssetFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(108)]
+        public virtual extern CscConnection Connection { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+
+        [DispId(109), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void CopyFrom([In, MarshalAs(UnmanagedType.Interface)] CscDatabase Source);
+
+        [DispId(110)]
+        public virtual extern string DatabasePath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(111), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscNetworkCredential GetHostCredentials([In] int nHostIndex);
+
+        [DispId(112), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void SetHostCredentials([In] int nHostIndex, [In, MarshalAs(UnmanagedType.Interface)] CscNetworkCredential Credentials);
+
+        [DispId(113), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+        public virtual extern string[] GetRecordData64([In] long RecordID);
+
+        [DispId(114)]
+        public virtual extern int InvalidRecordCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(115)]
+        public virtual extern CscInitializationState State { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(116)]
+        public virtual extern string TextFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscDateFormatterClass
+    {
+        [DispId(21)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(22)]
+        public virtual extern string TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1000)]
+        public virtual extern bool AllowEmptyField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1001)]
+        public virtual extern CscAmbiguousDateDetection AmbiguousDateDetection { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1002), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern CscAmbiguousDateFormats AmbiguousDateFormat([In] int Index);
+
+        [DispId(1003)]
+        public virtual extern int AmbiguousDateFormatCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1004)]
+        public virtual extern CscDateFormatDelimiter DateFormatDelimiter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1005)]
+        public virtual extern CscDateFormatType DateFormatType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1006)]
+        public virtual extern int MaxAcceptableYear { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1007)]
+        public virtual extern int MinAcceptableYear { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1008)]
+        public virtual extern string MonthDictionaryName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1009)]
+        public virtual extern int TwoDigitSwitchYear { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial class CscDictionaryClass
+    {
+        [DispId(1004)]
+        public virtual extern string AdditionalDelimiterChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1005)]
+        public virtual extern bool AutoUpdate { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1006)]
+        public virtual extern CscNetworkCredential Credentials { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Interface)] set; }
+
+        [DispId(1007)]
+        public virtual extern bool IgnoreCase { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1008)]
+        public virtual extern string ImportFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1009)]
+        public virtual extern string RemoveChars { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscDocNodeClass
+    {
+        [DispId(10)]
+        public virtual extern int ClsClassID { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(11)]
+        public virtual extern CscDocNode Parent { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
+
+    public partial class CscExtractionMethodClass
+    {
+        [DispId(26), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetFeatureLicenseID();
+
+        [DispId(27), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void StartTraining([In] bool ResetAll);
+
+        [DispId(28), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void StopTraining();
+
+        [DispId(29), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void TrainDocument([In, MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [In] int FieldIndex);
+
+        [DispId(30), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ValidateTrainingDocument([In, MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [In] int FieldIndex, [MarshalAs(UnmanagedType.BStr)] out string ValidationError);
+    }
+
+    public partial class CscFieldDefClass
+    {
+        [DispId(1119)]
+        public virtual extern bool AllowEmptyTables { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1120), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ColumnFormattingExists([In, MarshalAs(UnmanagedType.BStr)] string ColName);
+
+        [DispId(1121)]
+        public virtual extern string Description { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscFieldFormatterClass
+    {
+        [DispId(21)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(22)]
+        public virtual extern string TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscFileDocSetClass
+    {
+        [DispId(105)]
+        public virtual extern bool Recursive { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial class CscLocatorDefClass
+    {
+        [DispId(1013)]
+        public virtual extern string DisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscMainMenuClass
+    {
+        [DispId(9)]
+        public virtual extern string Caption { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscMainMenusClass
+    {
+        [DispId(4)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscMainMenu ItemByIndex([In] int Index);
+    }
+
+    public partial class CscMultiFieldScriptValidationClass
+    {
+        [DispId(1000)]
+        public virtual extern CscScriptValidationEventType ScriptEventType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial class CscNetworkCredentialClass
+    {
+        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern System.Net.NetworkCredential ToNetworkCredential();
+    }
+
+    public partial class CscNumberFormatterClass
+    {
+        [DispId(21)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(22)]
+        public virtual extern string TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1000)]
+        public virtual extern string AllowedDelimiter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1001)]
+        public virtual extern string NotAllowedDelimiter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1002)]
+        public virtual extern int MaxPrefixLength { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1003)]
+        public virtual extern int MinRequiredNumberLen { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1004)]
+        public virtual extern int MaxAllowedNumberLen { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial class CscPercentageFormatterClass
+    {
+        [DispId(22)]
+        public virtual extern string TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1001)]
+        public virtual extern bool AllowEmptyField { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1002)]
+        public virtual extern int NumberDecimalPlaces { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1003)]
+        public virtual extern CscAmountFormatType PercentageFormat { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial class CscProjectClass
+    {
+        [DispId(1373)]
+        public virtual extern CscADSClassificationMode ADSClassificationMode { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1374)]
+        public virtual extern string ADSImportPath { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1375)]
+        public virtual extern bool AllowRotationByOcr { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1376)]
+        public virtual extern bool AutoExportScript { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1377)]
+        public virtual extern bool AutoRotation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1378)]
+        public virtual extern bool AutoXDocClassification { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1379)]
+        public virtual extern bool DisplayClassComboInValidation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1380)]
+        public virtual extern bool DocumentReviewAllowCustomKeys { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1381)]
+        public virtual extern bool DocumentReviewAllowCustomMenu { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1382)]
+        public virtual extern CscMainMenus DocumentReviewMainMenus { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1383), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ForFormsLicenseResolved([In] bool FormsLicense);
+
+        [DispId(1384), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetMaximumFieldCount([MarshalAs(UnmanagedType.BStr)] out string ClassName);
+
+        [DispId(1385)]
+        public virtual extern bool HandleImagesBitonalInWeb { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1386)]
+        public virtual extern bool HandleThumbnailsInFileSystemForWeb { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1387)]
+        public virtual extern bool HasContentClassifierForLicensing { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1388)]
+        public virtual extern bool HasLayoutClassifierForLicensing { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1389)]
+        public virtual extern bool IsSimple { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1390)]
+        public virtual extern int MaxClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1391)]
+        public virtual extern double MinContentConfidence { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1392)]
+        public virtual extern bool OLSpecificEnabledInServer { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1393)]
+        public virtual extern object ParagraphDetectionParams { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+
+        [DispId(1394)]
+        public virtual extern int ProjectCheckSum { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1395)]
+        public virtual extern CscScriptExecutionModuleType ScriptExecutionModuleType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1396)]
+        public virtual extern CscStructureMethods StructureMethods { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1397)]
+        public virtual extern bool TrackFieldPropertyChangesForExtraction { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1398)]
+        public virtual extern CscUnclassifiedPagesTreatment UnclassifiedPagesTreatment { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1399)]
+        public virtual extern bool UseHierarchicalRules { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1400)]
+        public virtual extern bool UseTableExtractionInValidation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1401), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool UsesClarityOcr([MarshalAs(UnmanagedType.BStr)] out string ProfileName);
+
+        [DispId(1402), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool UsesContentClassifier();
+
+        [DispId(1403), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool UsesCorrection([MarshalAs(UnmanagedType.BStr)] out string ClassName, [MarshalAs(UnmanagedType.BStr)] out string FieldName);
+
+        [DispId(1404), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool UsesDocumentReviewRules([MarshalAs(UnmanagedType.BStr)] out string ClassName, [MarshalAs(UnmanagedType.BStr)] out string FolderName);
+
+        [DispId(1405), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool UsesLayoutClassifier();
+
+        [DispId(1406), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool UsesTds();
+
+        [DispId(1407), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool UsesThinClients();
+
+        [DispId(1408), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool UsesValidationForms([MarshalAs(UnmanagedType.BStr)] out string ClassName);
+
+        [DispId(1409), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool UsesVerification([MarshalAs(UnmanagedType.BStr)] out string ClassName, [MarshalAs(UnmanagedType.BStr)] out string FieldName);
+
+        [DispId(1410)]
+        public virtual extern bool UsingNewClassifierSchema { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1411)]
+        public virtual extern bool WebBasedValidationLayoutEnabled { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1412), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscClass ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
+    }
+
+    public partial class CscRepresentationsClass
+    {
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscRepresentation ItemByType([In, MarshalAs(UnmanagedType.BStr)] string RepTypeName);
+    }
+
+    public partial class CscScriptFormatterClass
+    {
+        [DispId(21)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(22)]
+        public virtual extern string TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(1000)]
+        public virtual extern CscScriptFormatterEventType ScriptEventType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+    }
+
+    public partial class CscSingleFieldScriptValidationClass
+    {
+        [DispId(21)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(22)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(23)]
+        public virtual extern object TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+    }
+
+    public partial class CscStructureMethodsClass
+    {
+        [DispId(13)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(0)]
+        public virtual extern CscStructureMethod this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(14), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscStructureMethod ItemByIndex([In] int Index);
+
+        [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscStructureMethod ItemByName([In, MarshalAs(UnmanagedType.BStr)] string Name);
+    }
+
+    public partial class CscTrainableExtractionMethodClass
+    {
+        [DispId(26), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int GetFeatureLicenseID();
+
+        [DispId(29), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void TrainDocument([In, MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [In] int FieldIndex);
+
+        [DispId(30), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ValidateTrainingDocument([In, MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [In] int FieldIndex, [MarshalAs(UnmanagedType.BStr)] out string ValidationError);
+
+        [DispId(66), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string UsedKnowledgeBaseName([In] int Index);
+
+        [DispId(67), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string LicenseKB([In] int Index);
+
+        [DispId(68), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string LicenseSerialNumber([In] int Index);
+    }
+
+    public partial class CscValidationRuleClass
+    {
+        [DispId(1002)]
+        public virtual extern bool Active { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1003)]
+        public virtual extern int DependentFieldsCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1004)]
+        public virtual extern bool IsTableRule { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1005)]
+        public virtual extern bool MakeFieldValid { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1006)]
+        public virtual extern bool SingleFieldRule { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1007)]
+        public virtual extern string TableName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+
+        [DispId(1008)]
+        public virtual extern int ValidationMethodCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1009), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string ValidationMethodName([In] int Index);
+    }
+
+    public partial class CscVatIDFormatterClass
+    {
+        [DispId(21)]
+        public virtual extern string TypeName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+
+        [DispId(22)]
+        public virtual extern string TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial interface ICscTrainableExtractionMethod
+    {
+        [DispId(66)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string UsedKnowledgeBaseName([In] int Index);
+
+        [DispId(67)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string LicenseKB([In] int Index);
+
+        [DispId(68)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string LicenseSerialNumber([In] int Index);
+    }
 }

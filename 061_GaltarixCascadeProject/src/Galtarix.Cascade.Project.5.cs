@@ -27,7 +27,7 @@ namespace Galtarix.Cascade.Project
     [Guid("8C892C4F-A374-47D1-A097-8A6CE5790CFC")]
     [TypeLibType((short)((ushort)(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual)))]
     [ComConversionLoss()]
-    public interface ICscExtractionMethod
+    public partial interface ICscExtractionMethod
     {
         
         [DispId(1)]

@@ -17,7 +17,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [Guid("2E569662-77C5-4A0A-B494-822D10062AE0")]
     [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscTrainableExtractionMethod : ICscExtractionMethod
+    public partial interface ICscTrainableExtractionMethod : ICscExtractionMethod
     {
         /// <summary>
         /// Late-bound callers dispatch by these DispId values, so each one must stay as declared

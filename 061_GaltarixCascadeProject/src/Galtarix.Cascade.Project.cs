@@ -533,7 +533,7 @@ namespace Galtarix.Cascade.Project {
     [System.Runtime.InteropServices.GuidAttribute("5F4B58B1-7CB9-4D37-BE44-024D78B2AE29")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    public class CscMainMenusClass : ICscMainMenus, CscMainMenus {
+    public partial class CscMainMenusClass : ICscMainMenus, CscMainMenus {
         
         /// <summary>
         /// This clears all menus from the collection.

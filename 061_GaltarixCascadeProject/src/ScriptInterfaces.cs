@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
     [ComImport]
     [Guid("DC41EABE-5936-4E20-95AF-911399DA53BF")]
     [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface ICscScriptFormatter : ICscFieldFormatter
+    public partial interface ICscScriptFormatter : ICscFieldFormatter
     {
         /// <summary>
         /// Returns the success flag directly, with the result in FormattedText and the failure text

@@ -322,6 +322,9 @@ namespace Galtarix.Cascade.AdvZoneLoc
         bool IsGroupZoneByIndex(int Index);
         bool IsZoneInPageByIndex(int Index, int PageNr);
         bool UpdateGroupZoneMember(int Index, int GroupZoneId);
+        void RemoveById(int Id);
+        /// <summary>Puts the zone of the ID at the given position and size.</summary>
+        void MoveZoneById(int Id, double Left, double Top, double Width, double Height);
     }
 
     [ComImport, Guid("DA031869-E910-394C-9707-2B532D597657"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
@@ -359,6 +362,17 @@ namespace Galtarix.Cascade.AdvZoneLoc
             if (zones[Index].GroupId == GroupZoneId) return false;
             zones[Index].GroupId = GroupZoneId;
             return true;
+        }
+
+        public virtual void RemoveById(int Id) => zones.RemoveAll(z => z.Id == Id);
+
+        public virtual void MoveZoneById(int Id, double Left, double Top, double Width, double Height)
+        {
+            var zone = ItemById(Id);
+            zone.Left = Left;
+            zone.Top = Top;
+            zone.Width = Width;
+            zone.Height = Height;
         }
     }
 
@@ -489,6 +503,24 @@ namespace Galtarix.Cascade.AdvZoneLoc
         int GetMappedLeft(int PageWidth, int XRes);
         /// <summary>The top edge in pixels on a page of the given height and resolution.</summary>
         int GetMappedTop(int PageHeight, int YRes);
+        int CleanupProfileId { get; set; }
+        CscAdvZoneLocReferencePointType ReferencePointType { get; set; }
+        string Keyword { get; set; }
+        string LocatorName { get; set; }
+        bool CanTouchBorder { get; set; }
+        int AnchorLeft { get; set; }
+        int AnchorTop { get; set; }
+        int AnchorWidth { get; set; }
+        int AnchorHeight { get; set; }
+        int AnchorCenterX { get; set; }
+        int AnchorCenterY { get; set; }
+        double MinAnchorWidth { get; set; }
+        double MinAnchorHeight { get; set; }
+        double MaxAnchorWidth { get; set; }
+        double MaxAnchorHeight { get; set; }
+        void ResetInvalid();
+        /// <summary>Relates the anchor zone to the page of the given size (millimetres) at its reference point.</summary>
+        void UpdateRefs(double PageWidth, double PageHeight);
     }
 
     [ComImport, Guid("F76009AB-2235-377B-AFD1-2474CB57EB6F"), CoClass(typeof(CscAdvZoneLocAnchorZoneClass))]
@@ -513,6 +545,27 @@ namespace Galtarix.Cascade.AdvZoneLoc
         public virtual void SetInvalid() => IsInvalid = true;
         public virtual int GetMappedLeft(int PageWidth, int XRes) => (int)Math.Round(Left * XRes / 25.4);
         public virtual int GetMappedTop(int PageHeight, int YRes) => (int)Math.Round(Top * YRes / 25.4);
+        public virtual int CleanupProfileId { get; set; } = -1;
+        public virtual CscAdvZoneLocReferencePointType ReferencePointType { get; set; }
+        public virtual string Keyword { get; set; } = string.Empty;
+        public virtual string LocatorName { get; set; } = string.Empty;
+        public virtual bool CanTouchBorder { get; set; }
+        public virtual int AnchorLeft { get; set; }
+        public virtual int AnchorTop { get; set; }
+        public virtual int AnchorWidth { get; set; }
+        public virtual int AnchorHeight { get; set; }
+        public virtual int AnchorCenterX { get; set; }
+        public virtual int AnchorCenterY { get; set; }
+        public virtual double MinAnchorWidth { get; set; }
+        public virtual double MinAnchorHeight { get; set; }
+        public virtual double MaxAnchorWidth { get; set; }
+        public virtual double MaxAnchorHeight { get; set; }
+        public virtual void ResetInvalid() => IsInvalid = false;
+
+        /// <summary>Registering the anchor on a page is the native engine's work: the zone keeps its position.</summary>
+        public virtual void UpdateRefs(double PageWidth, double PageHeight)
+        {
+        }
     }
 
     [ComImport, Guid("3B958735-845F-34BF-86A5-90785A2A96E4"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
@@ -526,6 +579,7 @@ namespace Galtarix.Cascade.AdvZoneLoc
         bool ItemExistsByName(string Name);
         int GetNextId();
         int Append(CscAdvZoneLocAnchorZone pAnchorZone);
+        void RemoveById(int Id);
     }
 
     [ComImport, Guid("93688A41-F4FC-3F57-9980-19A9D4BF0C39"), CoClass(typeof(CscAdvZoneLocAnchorZonesClass))]
@@ -550,6 +604,8 @@ namespace Galtarix.Cascade.AdvZoneLoc
             anchorZones.Add(pAnchorZone);
             return anchorZones.Count - 1;
         }
+
+        public virtual void RemoveById(int Id) => anchorZones.RemoveAll(a => a.Id == Id);
     }
 
     /// <summary>Maps an anchor zone to a zone that it registers.</summary>
@@ -577,6 +633,7 @@ namespace Galtarix.Cascade.AdvZoneLoc
         int Count { get; }
         CscAdvZoneLocAnchorMapping this[int Index] { get; }
         int Append(CscAdvZoneLocAnchorMapping pMapping);
+        void Remove(int Index);
     }
 
     public class CscAdvZoneLocAnchorMappingsClass : CscAdvZoneLocAnchorMappings
@@ -591,6 +648,8 @@ namespace Galtarix.Cascade.AdvZoneLoc
             mappings.Add(pMapping);
             return mappings.Count - 1;
         }
+
+        public virtual void Remove(int Index) => mappings.RemoveAt(Index);
     }
 
     /// <summary>A region of a zone that is whitened before the zone is read.</summary>

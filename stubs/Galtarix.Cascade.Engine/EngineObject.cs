@@ -53,10 +53,27 @@ namespace Galtarix.Cascade.Engine
             if (name == "Index" && Owner is EngineCollection collection) return collection.IndexOf(this);
             // every engine object has its own GUID, given when it is first asked for and kept (and saved) after
             if (name == "GUID") return Values[name] = Guid.NewGuid().ToString("B").ToUpperInvariant();
+            // a formatter's or validation method's type, by its class: the name that callers know it by and its words
+            if (name == "TypeName" || name == "TypeDisplayName") return TypeNames(name == "TypeName");
             return null;
         }
 
         protected T Get<T>(string name) => Convert<T>(GetValue(name));
+
+        private static readonly Dictionary<string, string> KnownTypeNames = new Dictionary<string, string>
+        {
+            { "StandardValidation", "StandardValidationMethod" }, { "SingleFieldScriptValidation", "ScriptValidation1" },
+            { "MultiFieldScriptValidation", "ScriptValidation2" },
+        };
+
+        /// <summary>CscDateFormatterClass is a "DateFormatter", shown as "Date Formatter".</summary>
+        private string TypeNames(bool typeName)
+        {
+            string type = GetType().Name;
+            type = type.Substring(type.StartsWith("Csc", StringComparison.Ordinal) ? 3 : 0, type.Length - (type.StartsWith("Csc", StringComparison.Ordinal) ? 3 : 0) - (type.EndsWith("Class", StringComparison.Ordinal) ? 5 : 0));
+            if (!typeName) return System.Text.RegularExpressions.Regex.Replace(type, "(?<=[a-z])(?=[A-Z])", " ");
+            return KnownTypeNames.TryGetValue(type, out var known) ? known : type;
+        }
 
         protected virtual void Set(string name, object value)
         {

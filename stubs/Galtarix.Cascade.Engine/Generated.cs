@@ -448,6 +448,12 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscNetworkCredential Credentials { get { return Get<global::Galtarix.Cascade.Project.CscNetworkCredential>("Credentials"); } set { Set("Credentials", value); } }
         public virtual bool ImportFromAsset { get { return Get<bool>("ImportFromAsset"); } }
         public virtual int SubstitutionPairCount { get { return Get<int>("SubstitutionPairCount"); } }
+        public virtual string AssetFilename { get { return Get<string>("AssetFilename"); } }
+        public virtual global::Galtarix.Cascade.Project.CscConnection Connection { get { return Get<global::Galtarix.Cascade.Project.CscConnection>("Connection"); } set { Set("Connection", value); } }
+        public virtual string DatabasePath { get { return Get<string>("DatabasePath"); } }
+        public virtual int InvalidRecordCount { get { return Get<int>("InvalidRecordCount"); } }
+        public virtual global::Galtarix.Cascade.Project.CscInitializationState State { get { return Get<global::Galtarix.Cascade.Project.CscInitializationState>("State"); } set { Set("State", value); } }
+        public virtual string TextFilename { get { return Get<string>("TextFilename"); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual string FieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("FieldName", args); return result; }
         public virtual void set_FieldName(int Index, string pVal) { var args = new object[] { Index, pVal }; Call("set_FieldName", args); }
@@ -456,6 +462,11 @@ namespace Galtarix.Cascade.Engine
         public virtual void ResetImportFileName() { var args = new object[] {  }; Call("ResetImportFileName", args); }
         public virtual void set_FieldIsUsedForFiltering(int Index, bool pVal) { var args = new object[] { Index, pVal }; Call("set_FieldIsUsedForFiltering", args); }
         public virtual global::Galtarix.Cascade.Project.CscDatabaseFieldType FieldType(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscDatabaseFieldType>("FieldType", args); return result; }
+        public virtual bool ADBSCheckForSettingChanges() { var args = new object[] {  }; var result = Call<bool>("ADBSCheckForSettingChanges", args); return result; }
+        public virtual void CopyFrom(global::Galtarix.Cascade.Project.CscDatabase Source) { var args = new object[] { Source }; Call("CopyFrom", args); }
+        public virtual global::Galtarix.Cascade.Project.CscNetworkCredential GetHostCredentials(int nHostIndex) { var args = new object[] { nHostIndex }; var result = Call<global::Galtarix.Cascade.Project.CscNetworkCredential>("GetHostCredentials", args); return result; }
+        public virtual void SetHostCredentials(int nHostIndex, global::Galtarix.Cascade.Project.CscNetworkCredential Credentials) { var args = new object[] { nHostIndex, Credentials }; Call("SetHostCredentials", args); }
+        public virtual string[] GetRecordData64(long RecordID) { var args = new object[] { RecordID }; var result = Call<string[]>("GetRecordData64", args); return result; }
         public virtual void GetSubstitutionPair(int Index, ref string pSearchText, out string pReplaceText) { pReplaceText = default(string); var args = new object[] { Index, pSearchText, pReplaceText }; Call("GetSubstitutionPair", args); pSearchText = Out<string>(args[1]); pReplaceText = Out<string>(args[2]); }
         public virtual void UpdateSubstitutionPair(int Index, string SearchText, string ReplaceText) { var args = new object[] { Index, SearchText, ReplaceText }; Call("UpdateSubstitutionPair", args); }
         public virtual void RemoveSubstitutionPair(int Index) { var args = new object[] { Index }; Call("RemoveSubstitutionPair", args); }
@@ -548,6 +559,16 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscDateFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDateFormatter, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.CscDateFormatter
     {
+        public virtual bool AllowEmptyField { get { return Get<bool>("AllowEmptyField"); } set { Set("AllowEmptyField", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscAmbiguousDateDetection AmbiguousDateDetection { get { return Get<global::Galtarix.Cascade.Project.CscAmbiguousDateDetection>("AmbiguousDateDetection"); } set { Set("AmbiguousDateDetection", value); } }
+        public virtual int AmbiguousDateFormatCount { get { return Get<int>("AmbiguousDateFormatCount"); } }
+        public virtual global::Galtarix.Cascade.Project.CscDateFormatDelimiter DateFormatDelimiter { get { return Get<global::Galtarix.Cascade.Project.CscDateFormatDelimiter>("DateFormatDelimiter"); } set { Set("DateFormatDelimiter", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscDateFormatType DateFormatType { get { return Get<global::Galtarix.Cascade.Project.CscDateFormatType>("DateFormatType"); } set { Set("DateFormatType", value); } }
+        public virtual int MaxAcceptableYear { get { return Get<int>("MaxAcceptableYear"); } set { Set("MaxAcceptableYear", value); } }
+        public virtual int MinAcceptableYear { get { return Get<int>("MinAcceptableYear"); } set { Set("MinAcceptableYear", value); } }
+        public virtual string MonthDictionaryName { get { return Get<string>("MonthDictionaryName"); } set { Set("MonthDictionaryName", value); } }
+        public virtual int TwoDigitSwitchYear { get { return Get<int>("TwoDigitSwitchYear"); } set { Set("TwoDigitSwitchYear", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscAmbiguousDateFormats AmbiguousDateFormat(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscAmbiguousDateFormats>("AmbiguousDateFormat", args); return result; }
         public virtual global::Galtarix.Cascade.Project.ICscFieldFormatter Clone() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.ICscFieldFormatter>("Clone", args); return result; }
         public virtual void Copy(global::Galtarix.Cascade.Project.ICscFieldFormatter pOther) { var args = new object[] { pOther }; Call("Copy", args); }
         public virtual bool Equals(global::Galtarix.Cascade.Project.ICscFieldFormatter pOther) { var args = new object[] { pOther }; var result = Call<bool>("Equals", args); return result; }
@@ -574,6 +595,8 @@ namespace Galtarix.Cascade.Engine
         public virtual void MoveAmbiguousDateFormat(int OldIndex, int NewIndex) { var args = new object[] { OldIndex, NewIndex }; Call("MoveAmbiguousDateFormat", args); }
         public virtual bool AmbiguousDateFormatUsed(global::Galtarix.Cascade.Project.CscAmbiguousDateFormats Value) { var args = new object[] { Value }; var result = Call<bool>("AmbiguousDateFormatUsed", args); return result; }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string TypeName { get { return Get<string>("TypeName"); } }
+        public virtual string TypeDisplayName { get { return Get<string>("TypeDisplayName"); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDateValidationClass.</summary>
@@ -662,6 +685,12 @@ namespace Galtarix.Cascade.Engine
         public virtual string DelimiterChars { get { return Get<string>("DelimiterChars"); } set { Set("DelimiterChars", value); } }
         public virtual bool HaveReplaceValues { get { return Get<bool>("HaveReplaceValues"); } set { Set("HaveReplaceValues", value); } }
         public virtual string TextFilename { get { return Get<string>("TextFilename"); } }
+        public virtual string AdditionalDelimiterChars { get { return Get<string>("AdditionalDelimiterChars"); } set { Set("AdditionalDelimiterChars", value); } }
+        public virtual bool AutoUpdate { get { return Get<bool>("AutoUpdate"); } set { Set("AutoUpdate", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscNetworkCredential Credentials { get { return Get<global::Galtarix.Cascade.Project.CscNetworkCredential>("Credentials"); } set { Set("Credentials", value); } }
+        public virtual bool IgnoreCase { get { return Get<bool>("IgnoreCase"); } set { Set("IgnoreCase", value); } }
+        public virtual string ImportFilename { get { return Get<string>("ImportFilename"); } set { Set("ImportFilename", value); } }
+        public virtual string RemoveChars { get { return Get<string>("RemoveChars"); } set { Set("RemoveChars", value); } }
         public virtual void ImportDictionary2() { var args = new object[] {  }; Call("ImportDictionary2", args); }
         public virtual global::Galtarix.Cascade.Project.CscDictionary Clone(global::Galtarix.Cascade.Project.CscProject pProject) { var args = new object[] { pProject }; var result = Call<global::Galtarix.Cascade.Project.CscDictionary>("Clone", args); return result; }
         public virtual void Copy(global::Galtarix.Cascade.Project.CscDictionary pOther) { var args = new object[] { pOther }; Call("Copy", args); }
@@ -693,6 +722,8 @@ namespace Galtarix.Cascade.Engine
         public virtual int LongTag { get { return Get<int>("LongTag"); } set { Set("LongTag", value); } }
         public virtual global::Galtarix.Cascade.Project.CscRepresentations Representations { get { return Child<global::Galtarix.Cascade.Project.CscRepresentations>("Representations", () => new CscRepresentationsClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscDocNodes Subnodes { get { return Child<global::Galtarix.Cascade.Project.CscDocNodes>("Subnodes", () => new CscDocNodesClass()); } }
+        public virtual int ClsClassID { get { return Get<int>("ClsClassID"); } }
+        public virtual global::Galtarix.Cascade.Project.CscDocNode Parent { get { return Child<global::Galtarix.Cascade.Project.CscDocNode>("Parent", () => new CscDocNodeClass()); } }
         public virtual global::Galtarix.Cascade.Project.CscRepresentation GetRepresentation(string RepTypeName) { var args = new object[] { RepTypeName }; var result = Call<global::Galtarix.Cascade.Project.CscRepresentation>("GetRepresentation", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscResult GetResult(string ResultTypeName) { var args = new object[] { ResultTypeName }; var result = Call<global::Galtarix.Cascade.Project.CscResult>("GetResult", args); return result; }
     }
@@ -781,6 +812,11 @@ namespace Galtarix.Cascade.Engine
         public virtual bool CanEvaluate { get { return Get<bool>("CanEvaluate"); } }
         public virtual string TableModelName { get { return Get<string>("TableModelName"); } set { Set("TableModelName", value); } }
         public virtual bool IsDeprecated { get { return Get<bool>("IsDeprecated"); } }
+        public virtual int GetFeatureLicenseID() { var args = new object[] {  }; var result = Call<int>("GetFeatureLicenseID", args); return result; }
+        public virtual void StartTraining(bool ResetAll) { var args = new object[] { ResetAll }; Call("StartTraining", args); }
+        public virtual void StopTraining() { var args = new object[] {  }; Call("StopTraining", args); }
+        public virtual void TrainDocument(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc, int FieldIndex) { var args = new object[] { pXDoc, FieldIndex }; Call("TrainDocument", args); }
+        public virtual bool ValidateTrainingDocument(global::Galtarix.Cascade.XDoc.CscXDocument pXDoc, int FieldIndex, out string ValidationError) { ValidationError = default(string); var args = new object[] { pXDoc, FieldIndex, ValidationError }; var result = Call<bool>("ValidateTrainingDocument", args); ValidationError = Out<string>(args[2]); return result; }
         public virtual bool SupportTraining(int SubFieldIndex) { var args = new object[] { SubFieldIndex }; var result = Call<bool>("SupportTraining", args); return result; }
         public virtual bool ValidateDefinition(out string pErrorMessage) { pErrorMessage = default(string); var args = new object[] { pErrorMessage }; var result = Call<bool>("ValidateDefinition", args); pErrorMessage = Out<string>(args[0]); return result; }
         public virtual int GetInputLocatorCount(int SubFieldIndex) { var args = new object[] { SubFieldIndex }; var result = Call<int>("GetInputLocatorCount", args); return result; }
@@ -846,7 +882,10 @@ namespace Galtarix.Cascade.Engine
         public virtual string GroupName { get { return Get<string>("GroupName"); } set { Set("GroupName", value); } }
         public virtual bool MustConfirmField { get { return Get<bool>("MustConfirmField"); } set { Set("MustConfirmField", value); } }
         public virtual bool UseDefaultResult { get { return Get<bool>("UseDefaultResult"); } set { Set("UseDefaultResult", value); } }
+        public virtual bool AllowEmptyTables { get { return Get<bool>("AllowEmptyTables"); } set { Set("AllowEmptyTables", value); } }
+        public virtual string Description { get { return Get<string>("Description"); } }
         public virtual object get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<object>("get_ItemByName", args); return result; }
+        public virtual bool ColumnFormattingExists(string ColName) { var args = new object[] { ColName }; var result = Call<bool>("ColumnFormattingExists", args); return result; }
         public virtual string GetColumnFormatting(string ColName) { var args = new object[] { ColName }; var result = Call<string>("GetColumnFormatting", args); return result; }
         public virtual void AddColumnFormatting(string ColName, string FormatorName) { var args = new object[] { ColName, FormatorName }; Call("AddColumnFormatting", args); }
         public virtual void DeleteColumnFormatting(string ColName) { var args = new object[] { ColName }; Call("DeleteColumnFormatting", args); }
@@ -930,6 +969,8 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscFieldFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.CscFieldFormatter
     {
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string TypeName { get { return Get<string>("TypeName"); } }
+        public virtual string TypeDisplayName { get { return Get<string>("TypeDisplayName"); } }
         public virtual bool FormatFieldText(string FieldText, out string FormattedText, out string ErrDescription) { FormattedText = default(string); ErrDescription = default(string); var args = new object[] { FieldText, FormattedText, ErrDescription }; var result = Call<bool>("FormatFieldText", args); FormattedText = Out<string>(args[1]); ErrDescription = Out<string>(args[2]); return result; }
         public virtual bool FormatField(global::Galtarix.Cascade.XDoc.CscXDocField pField) { var args = new object[] { pField }; var result = Call<bool>("FormatField", args); return result; }
         public virtual bool FormatFolderField(global::Galtarix.Cascade.XDoc.CscXFolderField pFolderField) { var args = new object[] { pFolderField }; var result = Call<bool>("FormatFolderField", args); return result; }
@@ -1067,6 +1108,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void LoadDocumentTree(string RepTag) { var args = new object[] { RepTag }; Call("LoadDocumentTree", args); }
         public virtual void LoadTrainingSet(global::Galtarix.Cascade.Project.CscProject pProject, string RepTag) { var args = new object[] { pProject, RepTag }; Call("LoadTrainingSet", args); }
         public virtual global::Galtarix.Cascade.Project.CscDocNode RootDoc { get { return Child<global::Galtarix.Cascade.Project.CscDocNode>("RootDoc", () => new CscDocNodeClass()); } }
+        public virtual bool Recursive { get { return Get<bool>("Recursive"); } set { Set("Recursive", value); } }
         public virtual void SetPathInfo(string path, string extension) { var args = new object[] { path, extension }; Call("SetPathInfo", args); }
         public virtual global::Galtarix.Cascade.Project.CscProject CreateProjectFromDirectory() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.CscProject>("CreateProjectFromDirectory", args); return result; }
         public virtual void Load(string FileName) { var args = new object[] { FileName }; Call("Load", args); }
@@ -1625,6 +1667,7 @@ namespace Galtarix.Cascade.Engine
         [System.Runtime.CompilerServices.IndexerName("SubFieldName")]
         public virtual string this[int Index] { get { return GetIndexed<string>("SubFieldName", new object[] { Index }); } set { SetIndexed("SubFieldName", new object[] { Index }, value); } }
         public virtual global::Galtarix.Cascade.Project.CscLocatorDef Self { get { return Child<global::Galtarix.Cascade.Project.CscLocatorDef>("Self", () => new CscLocatorDefClass()); } }
+        public virtual string DisplayName { get { return Get<string>("DisplayName"); } }
         public virtual void AssignLocatorMethod(global::Galtarix.Cascade.Project.ICscExtractionMethod pLocatorMethod, object force) { var args = new object[] { pLocatorMethod, force }; Call("AssignLocatorMethod", args); }
         public virtual void RemoveLocatorMethod(object force) { var args = new object[] { force }; Call("RemoveLocatorMethod", args); }
         public virtual void ImportLocatorMethod(string FileName, string ImportPath, object force) { var args = new object[] { FileName, ImportPath, force }; Call("ImportLocatorMethod", args); }
@@ -1746,7 +1789,21 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscLocalizations CaptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("CaptionLocalizations", () => new CscLocalizationsClass()); } }
         public virtual string Key { get { return Get<string>("Key"); } set { Set("Key", value); } }
         public virtual global::Galtarix.Cascade.Project.CscSubMenus SubMenus { get { return Child<global::Galtarix.Cascade.Project.CscSubMenus>("SubMenus", () => new CscSubMenusClass()); } }
+        public virtual string Caption { get { return Get<string>("Caption"); } }
         public virtual void SetCaptionLocalizations(global::Galtarix.Cascade.Project.CscLocalizations pVal) { var args = new object[] { pVal }; Call("SetCaptionLocalizations", args); }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscMainMenusClass.</summary>
+    internal partial class CscMainMenusClass : CscMainMenusClassBase { }
+
+    internal abstract class CscMainMenusClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscMainMenus, global::Galtarix.Cascade.Project.CscMainMenus
+    {
+        protected override object NewItem() => new CscMainMenuClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscMainMenu ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscMainMenu>("ItemByIndex", args); return result; }
+        public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
+        public virtual void Add(global::Galtarix.Cascade.Project.CscMainMenu pMainMenu) { var args = new object[] { pMainMenu }; Call("Add", args); }
+        public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscMaskedAreaClass.</summary>
@@ -1844,6 +1901,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscMultiFieldScriptValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscMultiFieldScriptValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscMultiFieldScriptValidation, global::Galtarix.Cascade.Project._ICscMultiFieldScriptValidationEvents_Event
     {
+        public virtual global::Galtarix.Cascade.Project.CscScriptValidationEventType ScriptEventType { get { return Get<global::Galtarix.Cascade.Project.CscScriptValidationEventType>("ScriptEventType"); } set { Set("ScriptEventType", value); } }
         public virtual global::Galtarix.Cascade.Project.ICscValidationMethod Clone() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.ICscValidationMethod>("Clone", args); return result; }
         public virtual void Copy(global::Galtarix.Cascade.Project.ICscValidationMethod pOther) { var args = new object[] { pOther }; Call("Copy", args); }
         public virtual bool Equals(global::Galtarix.Cascade.Project.ICscValidationMethod pOther) { var args = new object[] { pOther }; var result = Call<bool>("Equals", args); return result; }
@@ -1885,6 +1943,7 @@ namespace Galtarix.Cascade.Engine
         public virtual string Password { get { return Get<string>("Password"); } set { Set("Password", value); } }
         public virtual bool UseWindowsAuthentication { get { return Get<bool>("UseWindowsAuthentication"); } set { Set("UseWindowsAuthentication", value); } }
         public virtual string UserName { get { return Get<string>("UserName"); } set { Set("UserName", value); } }
+        public virtual global::System.Net.NetworkCredential ToNetworkCredential() { var args = new object[] {  }; var result = Call<global::System.Net.NetworkCredential>("ToNetworkCredential", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscOLProblemCommentClass.</summary>
@@ -1947,6 +2006,8 @@ namespace Galtarix.Cascade.Engine
     internal abstract class CscPercentageFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.ICscPercentageFormatter, global::Galtarix.Cascade.Project.CscPercentageFormatter
     {
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string TypeName { get { return Get<string>("TypeName"); } }
+        public virtual string TypeDisplayName { get { return Get<string>("TypeDisplayName"); } }
         public virtual bool FormatFieldText(string FieldText, out string FormattedText, out string ErrDescription) { FormattedText = default(string); ErrDescription = default(string); var args = new object[] { FieldText, FormattedText, ErrDescription }; var result = Call<bool>("FormatFieldText", args); FormattedText = Out<string>(args[1]); ErrDescription = Out<string>(args[2]); return result; }
         public virtual bool FormatField(global::Galtarix.Cascade.XDoc.CscXDocField pField) { var args = new object[] { pField }; var result = Call<bool>("FormatField", args); return result; }
         public virtual bool FormatFolderField(global::Galtarix.Cascade.XDoc.CscXFolderField pFolderField) { var args = new object[] { pFolderField }; var result = Call<bool>("FormatFolderField", args); return result; }
@@ -1964,7 +2025,9 @@ namespace Galtarix.Cascade.Engine
         public virtual void dummy18() { var args = new object[] {  }; Call("dummy18", args); }
         public virtual void dummy19() { var args = new object[] {  }; Call("dummy19", args); }
         public virtual void dummy20() { var args = new object[] {  }; Call("dummy20", args); }
-        public virtual string TypeName { get { return Get<string>("TypeName"); } }
+        public virtual bool AllowEmptyField { get { return Get<bool>("AllowEmptyField"); } set { Set("AllowEmptyField", value); } }
+        public virtual int NumberDecimalPlaces { get { return Get<int>("NumberDecimalPlaces"); } set { Set("NumberDecimalPlaces", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscAmountFormatType PercentageFormat { get { return Get<global::Galtarix.Cascade.Project.CscAmountFormatType>("PercentageFormat"); } set { Set("PercentageFormat", value); } }
         public virtual global::Galtarix.Cascade.Project.ICscFieldFormatter Clone() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.ICscFieldFormatter>("Clone", args); return result; }
         public virtual void Copy(global::Galtarix.Cascade.Project.ICscFieldFormatter pOther) { var args = new object[] { pOther }; Call("Copy", args); }
         public virtual bool Equals(global::Galtarix.Cascade.Project.ICscFieldFormatter pOther) { var args = new object[] { pOther }; var result = Call<bool>("Equals", args); return result; }
@@ -2066,10 +2129,50 @@ namespace Galtarix.Cascade.Engine
         public virtual int SoftwareVersionMinor { get { return Get<int>("SoftwareVersionMinor"); } }
         public virtual bool SkipLoadErrors { get { return Get<bool>("SkipLoadErrors"); } set { Set("SkipLoadErrors", value); } }
         public virtual string LastTestFolder { get { return Get<string>("LastTestFolder"); } set { Set("LastTestFolder", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscADSClassificationMode ADSClassificationMode { get { return Get<global::Galtarix.Cascade.Project.CscADSClassificationMode>("ADSClassificationMode"); } set { Set("ADSClassificationMode", value); } }
+        public virtual string ADSImportPath { get { return Get<string>("ADSImportPath"); } set { Set("ADSImportPath", value); } }
+        public virtual bool AllowRotationByOcr { get { return Get<bool>("AllowRotationByOcr"); } set { Set("AllowRotationByOcr", value); } }
+        public virtual bool AutoExportScript { get { return Get<bool>("AutoExportScript"); } set { Set("AutoExportScript", value); } }
+        public virtual bool AutoRotation { get { return Get<bool>("AutoRotation"); } set { Set("AutoRotation", value); } }
+        public virtual bool AutoXDocClassification { get { return Get<bool>("AutoXDocClassification"); } }
+        public virtual bool DisplayClassComboInValidation { get { return Get<bool>("DisplayClassComboInValidation"); } set { Set("DisplayClassComboInValidation", value); } }
+        public virtual bool DocumentReviewAllowCustomKeys { get { return Get<bool>("DocumentReviewAllowCustomKeys"); } set { Set("DocumentReviewAllowCustomKeys", value); } }
+        public virtual bool DocumentReviewAllowCustomMenu { get { return Get<bool>("DocumentReviewAllowCustomMenu"); } set { Set("DocumentReviewAllowCustomMenu", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscMainMenus DocumentReviewMainMenus { get { return Child<global::Galtarix.Cascade.Project.CscMainMenus>("DocumentReviewMainMenus", () => new CscMainMenusClass()); } }
+        public virtual bool HandleImagesBitonalInWeb { get { return Get<bool>("HandleImagesBitonalInWeb"); } set { Set("HandleImagesBitonalInWeb", value); } }
+        public virtual bool HandleThumbnailsInFileSystemForWeb { get { return Get<bool>("HandleThumbnailsInFileSystemForWeb"); } set { Set("HandleThumbnailsInFileSystemForWeb", value); } }
+        public virtual bool HasContentClassifierForLicensing { get { return Get<bool>("HasContentClassifierForLicensing"); } }
+        public virtual bool HasLayoutClassifierForLicensing { get { return Get<bool>("HasLayoutClassifierForLicensing"); } }
+        public virtual bool IsSimple { get { return Get<bool>("IsSimple"); } }
+        public virtual int MaxClassId { get { return Get<int>("MaxClassId"); } }
+        public virtual double MinContentConfidence { get { return Get<double>("MinContentConfidence"); } }
+        public virtual bool OLSpecificEnabledInServer { get { return Get<bool>("OLSpecificEnabledInServer"); } set { Set("OLSpecificEnabledInServer", value); } }
+        public virtual object ParagraphDetectionParams { get { return Get<object>("ParagraphDetectionParams"); } }
+        public virtual int ProjectCheckSum { get { return Get<int>("ProjectCheckSum"); } }
+        public virtual global::Galtarix.Cascade.Project.CscScriptExecutionModuleType ScriptExecutionModuleType { get { return Get<global::Galtarix.Cascade.Project.CscScriptExecutionModuleType>("ScriptExecutionModuleType"); } set { Set("ScriptExecutionModuleType", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscStructureMethods StructureMethods { get { return Child<global::Galtarix.Cascade.Project.CscStructureMethods>("StructureMethods", () => new CscStructureMethodsClass()); } }
+        public virtual bool TrackFieldPropertyChangesForExtraction { get { return Get<bool>("TrackFieldPropertyChangesForExtraction"); } set { Set("TrackFieldPropertyChangesForExtraction", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscUnclassifiedPagesTreatment UnclassifiedPagesTreatment { get { return Get<global::Galtarix.Cascade.Project.CscUnclassifiedPagesTreatment>("UnclassifiedPagesTreatment"); } set { Set("UnclassifiedPagesTreatment", value); } }
+        public virtual bool UseHierarchicalRules { get { return Get<bool>("UseHierarchicalRules"); } }
+        public virtual bool UseTableExtractionInValidation { get { return Get<bool>("UseTableExtractionInValidation"); } set { Set("UseTableExtractionInValidation", value); } }
+        public virtual bool UsingNewClassifierSchema { get { return Get<bool>("UsingNewClassifierSchema"); } }
+        public virtual bool WebBasedValidationLayoutEnabled { get { return Get<bool>("WebBasedValidationLayoutEnabled"); } set { Set("WebBasedValidationLayoutEnabled", value); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass ClassByID(int ClassID) { var args = new object[] { ClassID }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByID", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass ClassByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByIndex", args); return result; }
+        public virtual bool ForFormsLicenseResolved(bool FormsLicense) { var args = new object[] { FormsLicense }; var result = Call<bool>("ForFormsLicenseResolved", args); return result; }
+        public virtual int GetMaximumFieldCount(out string ClassName) { ClassName = default(string); var args = new object[] { ClassName }; var result = Call<int>("GetMaximumFieldCount", args); ClassName = Out<string>(args[0]); return result; }
+        public virtual bool UsesClarityOcr(out string ProfileName) { ProfileName = default(string); var args = new object[] { ProfileName }; var result = Call<bool>("UsesClarityOcr", args); ProfileName = Out<string>(args[0]); return result; }
+        public virtual bool UsesContentClassifier() { var args = new object[] {  }; var result = Call<bool>("UsesContentClassifier", args); return result; }
+        public virtual bool UsesCorrection(out string ClassName, out string FieldName) { ClassName = default(string); FieldName = default(string); var args = new object[] { ClassName, FieldName }; var result = Call<bool>("UsesCorrection", args); ClassName = Out<string>(args[0]); FieldName = Out<string>(args[1]); return result; }
+        public virtual bool UsesDocumentReviewRules(out string ClassName, out string FolderName) { ClassName = default(string); FolderName = default(string); var args = new object[] { ClassName, FolderName }; var result = Call<bool>("UsesDocumentReviewRules", args); ClassName = Out<string>(args[0]); FolderName = Out<string>(args[1]); return result; }
+        public virtual bool UsesLayoutClassifier() { var args = new object[] {  }; var result = Call<bool>("UsesLayoutClassifier", args); return result; }
+        public virtual bool UsesTds() { var args = new object[] {  }; var result = Call<bool>("UsesTds", args); return result; }
+        public virtual bool UsesThinClients() { var args = new object[] {  }; var result = Call<bool>("UsesThinClients", args); return result; }
+        public virtual bool UsesValidationForms(out string ClassName) { ClassName = default(string); var args = new object[] { ClassName }; var result = Call<bool>("UsesValidationForms", args); ClassName = Out<string>(args[0]); return result; }
+        public virtual bool UsesVerification(out string ClassName, out string FieldName) { ClassName = default(string); FieldName = default(string); var args = new object[] { ClassName, FieldName }; var result = Call<bool>("UsesVerification", args); ClassName = Out<string>(args[0]); FieldName = Out<string>(args[1]); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscClass ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByName", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
         public virtual void RecogProfilesRemoveItemById(int ID, bool bRemove, bool bReplace) { var args = new object[] { ID, bRemove, bReplace }; Call("RecogProfilesRemoveItemById", args); }
         public virtual string GetDocSetPathBenchmarksByIndex(int Index) { var args = new object[] { Index }; var result = Call<string>("GetDocSetPathBenchmarksByIndex", args); return result; }
@@ -2294,7 +2397,6 @@ namespace Galtarix.Cascade.Engine
         public virtual event global::Galtarix.Cascade.Project._ICscProjectEvents_DictionaryAutoUpdatedEventHandler DictionaryAutoUpdated { add { AddHandler("DictionaryAutoUpdated", value); } remove { RemoveHandler("DictionaryAutoUpdated", value); } }
         public virtual event global::Galtarix.Cascade.Project._ICscProjectEvents_DatabaseAutoUpdatedEventHandler DatabaseAutoUpdated { add { AddHandler("DatabaseAutoUpdated", value); } remove { RemoveHandler("DatabaseAutoUpdated", value); } }
         public virtual event global::Galtarix.Cascade.Project._ICscProjectEvents_ShowInKeyingModulesChangedEventHandler ShowInKeyingModulesChanged { add { AddHandler("ShowInKeyingModulesChanged", value); } remove { RemoveHandler("ShowInKeyingModulesChanged", value); } }
-        public global::Galtarix.Cascade.Project.CscClass ClassByName(string ExtractionClass) => get_ClassByName(ExtractionClass);
         public string ServiceEndpoints(string Name) => get_ServiceEndpoints(Name);
         public string ViewLearnsetPath(int Index) => get_ViewLearnsetPath(Index);
         public string ViewLearnsetSharedView(int Index) => get_ViewLearnsetSharedView(Index);
@@ -2426,6 +2528,7 @@ namespace Galtarix.Cascade.Engine
         protected override object NewItem() => new CscRepresentationClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.CscRepresentation this[object Key] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscRepresentation>("Item", new object[] { Key }); } }
+        public virtual global::Galtarix.Cascade.Project.CscRepresentation ItemByType(string RepTypeName) { var args = new object[] { RepTypeName }; var result = Call<global::Galtarix.Cascade.Project.CscRepresentation>("ItemByType", args); return result; }
         public virtual void Append(global::Galtarix.Cascade.Project.CscRepresentation pRepresentation) { var args = new object[] { pRepresentation }; Call("Append", args); }
         public virtual void Remove(string RepTypeName) { var args = new object[] { RepTypeName }; Call("Remove", args); }
         public virtual global::Galtarix.Cascade.Project.CscRepresentation get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscRepresentation>("get_ItemByIndex", args); return result; }
@@ -2739,6 +2842,9 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscSingleFieldScriptValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscSingleFieldScriptValidation, global::Galtarix.Cascade.Project.CscSingleFieldScriptValidation, global::Galtarix.Cascade.Project._ICscSingleFieldScriptValidationEvents_Event
     {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string TypeName { get { return Get<string>("TypeName"); } }
+        public virtual object TypeDisplayName { get { return Get<object>("TypeDisplayName"); } }
         public virtual bool ValidateSingleField(global::Galtarix.Cascade.XDoc.ICscXDocValidationItem pValItem, out string ErrDescription) { ErrDescription = default(string); var args = new object[] { pValItem, ErrDescription }; var result = Call<bool>("ValidateSingleField", args); ErrDescription = Out<string>(args[1]); return result; }
         public virtual bool ValidateMultipleFields(global::Galtarix.Cascade.XDoc.CscXDocValidationItems pValItems, global::Galtarix.Cascade.XDoc.CscXDocument pXDoc, out string ErrDescription) { ErrDescription = default(string); var args = new object[] { pValItems, pXDoc, ErrDescription }; var result = Call<bool>("ValidateMultipleFields", args); ErrDescription = Out<string>(args[2]); return result; }
         public virtual bool ValidateMultipleFolderFields(global::Galtarix.Cascade.XDoc.CscXDocValidationItems pValItems, global::Galtarix.Cascade.XDoc.CscXFolder pXFolder, out string ErrDescription) { ErrDescription = default(string); var args = new object[] { pValItems, pXFolder, ErrDescription }; var result = Call<bool>("ValidateMultipleFolderFields", args); ErrDescription = Out<string>(args[2]); return result; }
@@ -2850,6 +2956,28 @@ namespace Galtarix.Cascade.Engine
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual int ScriptEventType { get { return Get<int>("ScriptEventType"); } set { Set("ScriptEventType", value); } }
         public virtual object TypeDisplayName { get { return Get<object>("TypeDisplayName"); } }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscStructureMethodsClass.</summary>
+    internal partial class CscStructureMethodsClass : CscStructureMethodsClassBase { }
+
+    internal abstract class CscStructureMethodsClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscStructureMethods, global::Galtarix.Cascade.Project.CscStructureMethods
+    {
+        protected override object NewItem() => new CscStructureMethodClass();
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual global::Galtarix.Cascade.Project.CscStructureMethod this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscStructureMethod>("Item", new object[] { Index }); } }
+        public virtual global::Galtarix.Cascade.Project.CscStructureMethod ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscStructureMethod>("ItemByIndex", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscStructureMethod ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscStructureMethod>("ItemByName", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscStructureMethod get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscStructureMethod>("get_ItemByIndex", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscStructureMethod get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.CscStructureMethod>("get_ItemByName", args); return result; }
+        public virtual void Remove(object Index) { var args = new object[] { Index }; Call("Remove", args); }
+        public virtual void RemoveByIndex(int Index) { var args = new object[] { Index }; Call("RemoveByIndex", args); }
+        public virtual void RemoveByName(string Name) { var args = new object[] { Name }; Call("RemoveByName", args); }
+        public virtual void Rename(string OldName, string NewName) { var args = new object[] { OldName, NewName }; Call("Rename", args); }
+        public virtual bool ItemExists(string Name) { var args = new object[] { Name }; var result = Call<bool>("ItemExists", args); return result; }
+        public virtual string get_ItemName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_ItemName", args); return result; }
+        public virtual void Add(global::Galtarix.Cascade.Project.CscStructureMethod pNewStructureMethod) { var args = new object[] { pNewStructureMethod }; Call("Add", args); }
+        public string ItemName(int Index) => get_ItemName(Index);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscSubMenuClass.</summary>
@@ -3328,6 +3456,14 @@ namespace Galtarix.Cascade.Engine
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual bool Derived { get { return Get<bool>("Derived"); } }
         public virtual int Index { get { return Get<int>("Index"); } }
+        public virtual bool Active { get { return Get<bool>("Active"); } set { Set("Active", value); } }
+        public virtual int DependentFieldsCount { get { return Get<int>("DependentFieldsCount"); } }
+        public virtual bool IsTableRule { get { return Get<bool>("IsTableRule"); } set { Set("IsTableRule", value); } }
+        public virtual bool MakeFieldValid { get { return Get<bool>("MakeFieldValid"); } set { Set("MakeFieldValid", value); } }
+        public virtual bool SingleFieldRule { get { return Get<bool>("SingleFieldRule"); } set { Set("SingleFieldRule", value); } }
+        public virtual string TableName { get { return Get<string>("TableName"); } set { Set("TableName", value); } }
+        public virtual int ValidationMethodCount { get { return Get<int>("ValidationMethodCount"); } }
+        public virtual string ValidationMethodName(int Index) { var args = new object[] { Index }; var result = Call<string>("ValidationMethodName", args); return result; }
         public virtual void ResetAllDependentFields() { var args = new object[] {  }; Call("ResetAllDependentFields", args); }
         public virtual void AddValidationMethodName(string Name) { var args = new object[] { Name }; Call("AddValidationMethodName", args); }
         public virtual void RemoveValidationMethod(int Index) { var args = new object[] { Index }; Call("RemoveValidationMethod", args); }
@@ -3894,6 +4030,8 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.XDoc.CscXDocFieldTrackedProperties TrackedProperties { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocFieldTrackedProperties>("TrackedProperties", () => new CscXDocFieldTrackedPropertiesClass()); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocField this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocField>("Item", new object[] { Index }); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocField get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocField>("get_ItemByIndex", args); return result; }
+        public virtual bool Exists(string Name) { var args = new object[] { Name }; var result = Call<bool>("Exists", args); return result; }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocField ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocField>("ItemByName", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocField get_ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocField>("get_ItemByName", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocField Create(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocField>("Create", args); return result; }
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
@@ -3902,8 +4040,6 @@ namespace Galtarix.Cascade.Engine
         public virtual void Move(int OldIndex, int NewIndex) { var args = new object[] { OldIndex, NewIndex }; Call("Move", args); }
         public virtual void ReloadFromXmlString(string xml) { var args = new object[] { xml }; Call("ReloadFromXmlString", args); }
         public global::Galtarix.Cascade.XDoc.CscXDocField ItemByIndex(int Index) => get_ItemByIndex(Index);
-        public global::Galtarix.Cascade.XDoc.CscXDocField ItemByName(string Name) => get_ItemByName(Name);
-        public bool Exists(string Name) => get_Exists(Name);
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocInfoClass.</summary>
@@ -4682,6 +4818,8 @@ namespace Galtarix.Cascade.Engine
         public virtual string DocumentReviewForceValidReason { get { return Get<string>("DocumentReviewForceValidReason"); } set { Set("DocumentReviewForceValidReason", value); } }
         public virtual bool Verified { get { return Get<bool>("Verified"); } }
         public virtual string ErrorDescription { get { return Get<string>("ErrorDescription"); } }
+        public virtual string Text { get { return Get<string>("Text"); } }
+        public virtual bool ValidateAllPerformed { get { return Get<bool>("ValidateAllPerformed"); } }
         public virtual void CopyPages(global::Galtarix.Cascade.XDoc.CscXDocument XDoc, int Index, int Count) { var args = new object[] { XDoc, Index, Count }; Call("CopyPages", args); }
         public virtual uint GetFolderAccessPermissions() { var args = new object[] {  }; var result = Call<uint>("GetFolderAccessPermissions", args); return result; }
         public virtual int GetLicensePayedCount(int VolumeData) { var args = new object[] { VolumeData }; var result = Call<int>("GetLicensePayedCount", args); return result; }
@@ -4702,6 +4840,9 @@ namespace Galtarix.Cascade.Engine
         public virtual void SetFolderAccessPermissions(uint nNewVal) { var args = new object[] { nNewVal }; Call("SetFolderAccessPermissions", args); }
         public virtual void SetDocumentReviewForceValid(bool ForceValid) { var args = new object[] { ForceValid }; Call("SetDocumentReviewForceValid", args); }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocTextLine GetTextLineAtPos(int PageIndex, int Top) { var args = new object[] { PageIndex, Top }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocTextLine>("GetTextLineAtPos", args); return result; }
+        public virtual void DeletePages(int StartIndex, int Count) { var args = new object[] { StartIndex, Count }; Call("DeletePages", args); }
+        public virtual void InsertPage(string ImageFileName, string FileType, int Index, int PageInFile) { var args = new object[] { ImageFileName, FileType, Index, PageInFile }; Call("InsertPage", args); }
+        public virtual void MovePage(int OldIndex, int NewIndex) { var args = new object[] { OldIndex, NewIndex }; Call("MovePage", args); }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_FieldTextChangedEventHandler FieldTextChanged { add { AddHandler("FieldTextChanged", value); } remove { RemoveHandler("FieldTextChanged", value); } }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_FieldStateChangedEventHandler FieldStateChanged { add { AddHandler("FieldStateChanged", value); } remove { RemoveHandler("FieldStateChanged", value); } }
         public virtual event global::Galtarix.Cascade.XDoc._ICscXDocumentEvents_TableCellTextChangedEventHandler TableCellTextChanged { add { AddHandler("TableCellTextChanged", value); } remove { RemoveHandler("TableCellTextChanged", value); } }
@@ -5361,6 +5502,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("1FC2C7BA-AF99-44EE-9BE0-0A164308B02C"), "Galtarix.Cascade.Engine.CscLocatorRegionsClass" },
             { new Guid("7C8A3F1E-23FA-48BF-8538-330A4BCC4206"), "Galtarix.Cascade.Engine.CscLocatorTrainingInfoClass" },
             { new Guid("4E9E9E04-9884-44F8-ACF9-2B1D40891333"), "Galtarix.Cascade.Engine.CscMainMenuClass" },
+            { new Guid("5F4B58B1-7CB9-4D37-BE44-024D78B2AE29"), "Galtarix.Cascade.Engine.CscMainMenusClass" },
             { new Guid("3D4F99DD-A725-39A5-BA10-616E25A65B4D"), "Galtarix.Cascade.Engine.CscMaskedAreaClass" },
             { new Guid("91EF6B21-48B3-4700-97FA-2842D141F2E2"), "Galtarix.Cascade.Engine.CscMaskedAreasClass" },
             { new Guid("E1601E40-4F9C-3B90-AE1A-07DF62719DAA"), "Galtarix.Cascade.Engine.CscMaskingSettingsClass" },
@@ -5407,6 +5549,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("04B4BDAA-A916-39A1-A55C-A901FE73E5D4"), "Galtarix.Cascade.Engine.CscStandardFolderRuleClass" },
             { new Guid("D5ED3A74-D7AE-41E9-8D02-B3FC61DD61FC"), "Galtarix.Cascade.Engine.CscStandardValidationClass" },
             { new Guid("2E21E190-662D-3346-8BAC-21A3A8B48A2B"), "Galtarix.Cascade.Engine.CscStructureMethodClass" },
+            { new Guid("648C94B3-B7CA-4B15-824F-A3C2342C3722"), "Galtarix.Cascade.Engine.CscStructureMethodsClass" },
             { new Guid("43636390-D72C-4A0F-80F7-9E7C24D1B1A9"), "Galtarix.Cascade.Engine.CscSubMenuClass" },
             { new Guid("B1B59513-AB2D-410C-98A7-6BDD7D0EFCDF"), "Galtarix.Cascade.Engine.CscSubMenusClass" },
             { new Guid("0DBDF2FA-EC17-4968-B448-EF1E3FC45246"), "Galtarix.Cascade.Engine.CscSubTreeClassifiersClass" },

@@ -55,6 +55,28 @@ namespace Galtarix.Cascade.StandIn
         public virtual string GetSubTypeName() => string.Empty;
         public virtual bool SupportRules(int SubFieldIndex) => false;
 
+        /// <summary>The licence feature of the locator type is the engine's: none.</summary>
+        public virtual int GetFeatureLicenseID() => 0;
+
+        /// <summary>Training is the native engine's work: a locator learns nothing from a document.</summary>
+        public virtual void StartTraining(bool ResetAll)
+        {
+        }
+
+        public virtual void StopTraining()
+        {
+        }
+
+        public virtual void TrainDocument(CscXDocument pXDoc, int FieldIndex)
+        {
+        }
+
+        public virtual bool ValidateTrainingDocument(CscXDocument pXDoc, int FieldIndex, out string ValidationError)
+        {
+            ValidationError = string.Empty;
+            return true;
+        }
+
         /// <summary>The words of the document that the locator takes as its values, best first.</summary>
         public virtual IEnumerable<CscXDocWord> Locate(CscXDocument document) => Enumerable.Empty<CscXDocWord>();
 

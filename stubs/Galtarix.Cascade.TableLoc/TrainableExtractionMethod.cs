@@ -32,16 +32,8 @@ namespace Galtarix.Cascade.StandIn
         {
         }
 
-        public virtual void StartTraining(bool ResetAll)
-        {
-        }
-
         /// <summary>Training is the native engine's work: no training information.</summary>
         public virtual CscLocatorTrainingInfo TrainDocument(CscXDocument pXDoc, CscXDocField pTrainingData, CscSpecificTrainingMode trainingMode) => null;
-
-        public virtual void StopTraining()
-        {
-        }
 
         public virtual bool ValidateTrainingDocument(CscXDocument pXDoc, CscXDocField pTrainingData, out string ValidationError)
         {
@@ -72,6 +64,9 @@ namespace Galtarix.Cascade.StandIn
         public virtual int LicenseSNCount => licenses.Count;
         public virtual string get_LicenseSerialNumber(int Index) => licenses[Index].Value;
         public virtual string get_LicenseKB(int Index) => licenses[Index].Key;
+        public string UsedKnowledgeBaseName(int Index) => get_UsedKnowledgeBaseName(Index);
+        public string LicenseSerialNumber(int Index) => get_LicenseSerialNumber(Index);
+        public string LicenseKB(int Index) => get_LicenseKB(Index);
         public virtual void RemoveLicenseSerialNumber(int Index) => licenses.RemoveAt(Index);
 
         /// <summary>A knowledge base licence cannot be activated here: always refused.</summary>
