@@ -6660,7 +6660,7 @@ namespace Galtarix.Cascade.Project
         bool AutoRotation { get; [param: In] set; }
 
         [DispId(1378)]
-        bool AutoXDocClassification { get; }
+        bool AutoXDocClassification { get; [param: In] set; }
 
         [DispId(1379)]
         bool DisplayClassComboInValidation { get; [param: In] set; }
@@ -7291,7 +7291,7 @@ namespace Galtarix.Cascade.Project
         public virtual extern bool AutoRotation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1378)]
-        public virtual extern bool AutoXDocClassification { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool AutoXDocClassification { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(1379)]
         public virtual extern bool DisplayClassComboInValidation { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }

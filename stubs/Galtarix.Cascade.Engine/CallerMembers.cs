@@ -119,6 +119,56 @@ namespace Galtarix.Cascade.Engine
             && !AllClasses().Any(c => ((EngineCollection)c.Locators).Items.OfType<CscLocatorDef>().Any(l => l.LocatorMethod?.GetFeatureLicenseID() > 0));
     }
 
+    internal partial class CscProjectClass
+    {
+        // The project's folder definitions form one chain from the root folder (level 0) down.
+        private IEnumerable<CscFolderDefClass> Folders()
+        {
+            for (var folder = (CscFolderDefClass)RootFolder; folder != null; folder = (CscFolderDefClass)folder.ChildFolder)
+                yield return folder;
+        }
+
+        public override CscClass ClassByName(string ExtractionClass) => get_ClassByName(ExtractionClass);
+
+        public override CscFolderDef get_FolderByName(string FolderName) =>
+            Folders().FirstOrDefault(f => string.Equals(f.Name, FolderName, StringComparison.OrdinalIgnoreCase));
+
+        public override void RenameFolder(string OldName, string NewName)
+        {
+            var folder = (CscFolderDefClass)get_FolderByName(OldName) ?? throw new ArgumentException("The project has no folder " + OldName, "OldName");
+            if (string.IsNullOrEmpty(NewName) || get_FolderByName(NewName) != null) throw new ArgumentException("The project already has a folder " + NewName, "NewName");
+            folder.Values["Name"] = NewName;
+        }
+    }
+
+    internal partial class CscFolderDefClass
+    {
+        /// <summary>The folder's level in the chain: 0 for the root folder.</summary>
+        public override int Level
+        {
+            get
+            {
+                int level = 0;
+                for (var up = ParentFolder; up != null; up = up.ParentFolder) level++;
+                return level;
+            }
+        }
+
+        /// <summary>The folder of the next level, with its name; a folder has one child folder at most.</summary>
+        public override CscFolderDef CreateChildFolder(string FolderName)
+        {
+            if (ChildFolder != null) throw new InvalidOperationException("The folder " + Name + " already has a child folder");
+            if (string.IsNullOrEmpty(FolderName)) throw new ArgumentException("A folder needs a name", "FolderName");
+            var child = new CscFolderDefClass();
+            child.Values["Name"] = FolderName;
+            Set("ChildFolder", child);
+            return child;
+        }
+
+        /// <summary>Deletes the child folder, and with it the folders below it.</summary>
+        public override void DeleteChildFolder() => Values.Remove("ChildFolder");
+    }
+
     internal partial class CscDocNodeClass
     {
         /// <summary>The class that the document belongs to.</summary>

@@ -2134,7 +2134,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool AllowRotationByOcr { get { return Get<bool>("AllowRotationByOcr"); } set { Set("AllowRotationByOcr", value); } }
         public virtual bool AutoExportScript { get { return Get<bool>("AutoExportScript"); } set { Set("AutoExportScript", value); } }
         public virtual bool AutoRotation { get { return Get<bool>("AutoRotation"); } set { Set("AutoRotation", value); } }
-        public virtual bool AutoXDocClassification { get { return Get<bool>("AutoXDocClassification"); } }
+        public virtual bool AutoXDocClassification { get { return Get<bool>("AutoXDocClassification"); } set { Set("AutoXDocClassification", value); } }
         public virtual bool DisplayClassComboInValidation { get { return Get<bool>("DisplayClassComboInValidation"); } set { Set("DisplayClassComboInValidation", value); } }
         public virtual bool DocumentReviewAllowCustomKeys { get { return Get<bool>("DocumentReviewAllowCustomKeys"); } set { Set("DocumentReviewAllowCustomKeys", value); } }
         public virtual bool DocumentReviewAllowCustomMenu { get { return Get<bool>("DocumentReviewAllowCustomMenu"); } set { Set("DocumentReviewAllowCustomMenu", value); } }

@@ -6,7 +6,7 @@ Imports Galtarix.ProjectBuilder
 Public Class MainWindowTests
 
     ''' <summary>frmMain made with the product object and shown, as the start does; gives what its loading showed.</summary>
-    Private Shared Function OpenMainWindow(ByRef window As frmMain) As List(Of String)
+    Friend Shared Function OpenMainWindow(ByRef window As frmMain) As List(Of String)
         Product()
         If window Is Nothing Then window = New frmMain()
         Dim opened As frmMain = window
@@ -18,7 +18,7 @@ Public Class MainWindowTests
     End Function
 
     ''' <summary>Closes the main window as the user does; gives what its closing showed.</summary>
-    Private Shared Function CloseMainWindow(ByVal window As frmMain, ParamArray ByVal answers As DialogResult()) As List(Of String)
+    Friend Shared Function CloseMainWindow(ByVal window As frmMain, ParamArray ByVal answers As DialogResult()) As List(Of String)
         Try
             Return Answering(Sub()
                                  window.Close()
@@ -30,7 +30,7 @@ Public Class MainWindowTests
         End Try
     End Function
 
-    Private Shared Sub NothingShown(ByVal shown As List(Of String))
+    Friend Shared Sub NothingShown(ByVal shown As List(Of String))
         Assert.True(shown.Count = 0, String.Join(" | ", shown))
     End Sub
 
@@ -69,13 +69,13 @@ Public Class MainWindowTests
     End Sub
 
     ''' <summary>A command of the window's menus and toolbars, clicked as the user does.</summary>
-    Private Shared Sub Click(ByVal window As frmMain, ByVal key As String)
+    Friend Shared Sub Click(ByVal window As frmMain, ByVal key As String)
         GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
             .Invoke(window.utmMain, {window.utmMain.Tools(key)})
     End Sub
 
     ''' <summary>Adds a class as the user does: Add Class, then the new row's name typed and Enter.</summary>
-    Private Shared Sub AddClass(ByVal window As frmMain, ByVal name As String)
+    Friend Shared Sub AddClass(ByVal window As frmMain, ByVal name As String)
         Click(window, "AddClassNode")
         window.ClassTree.Controls.OfType(Of TextBox)().Single().Text = name
         window.ClassTree.EndEdit(True)

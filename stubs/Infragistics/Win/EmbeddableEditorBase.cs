@@ -1,5 +1,5 @@
 // Stand-in for Infragistics.Win.EmbeddableEditorBase: the editor of a grid column's cells; Value is the value of the
-// column's cell in the active row.
+// column's cell in the active row, or the editor's text while that cell is edited.
 using System;
 
 namespace Infragistics.Win
@@ -19,7 +19,11 @@ namespace Infragistics.Win
             {
                 UltraWinGrid.UltraGrid grid = column.Band?.Layout?.Grid;
                 UltraWinGrid.UltraGridRow row = grid?.ActiveRow;
-                return row == null ? DBNull.Value : row.Cells[column.Index].Value;
+                if (row == null) return DBNull.Value;
+                // While the cell is edited, the value is what the editor holds (none while it is empty).
+                string edited = grid.EditorText(row.Cells[column.Index]);
+                if (edited != null) return edited.Length == 0 ? DBNull.Value : (object)edited;
+                return row.Cells[column.Index].Value;
             }
         }
 
