@@ -18,6 +18,14 @@ namespace Galtarix.Cascade.Engine
 {
     internal partial class CscProjectClass
     {
+        /// <summary>A new project has one validation step, and its folders are validated in it (the fewest that the
+        /// validation settings page offers).</summary>
+        public CscProjectClass()
+        {
+            Values["ValidationInstances"] = 1;
+            Values["FolderValidationInstance"] = 1;
+        }
+
         public override int MaxClassId => AllClasses().Select(c => c.ClassID).DefaultIfEmpty(0).Max();
 
         /// <summary>The project's paragraph detection settings, made on first use with the sensitivities at 1 (the

@@ -55,6 +55,8 @@ namespace Galtarix.Cascade.Engine
             if (name == "GUID") return Values[name] = Guid.NewGuid().ToString("B").ToUpperInvariant();
             // a formatter's or validation method's type, by its class: the name that callers know it by and its words
             if (name == "TypeName" || name == "TypeDisplayName") return TypeNames(name == "TypeName");
+            // a copy, where the wrapper reads Clone as a property
+            if (name == "Clone") return Call(name, new object[0]);
             return null;
         }
 
@@ -119,13 +121,25 @@ namespace Galtarix.Cascade.Engine
 
         protected void SetIndexed(string name, object[] index, object value) => SetIndexedValue(name, index, value);
 
-        /// <summary>A method of the engine. get_X/set_X keep indexed values; AddX, InsertX, SetXByIndex, RemoveX,
+        /// <summary>A method of the engine. Clone() copies the object, Copy(other) copies another one into it; get_X/set_X keep indexed values; AddX, InsertX, SetXByIndex, RemoveX,
         /// DeleteX, MoveX, ClearX(s), GetXByIndex, GetX(index), X(index), GetXCount, XUsed and XExists keep a list of
         /// values X (AddCurrency, Currency(i), CurrencyCount); any other call is the engine's own work, which the
         /// stand-in does not do: it gives no result.</summary>
         protected virtual object Call(string name, object[] args)
         {
             object result;
+            // Clone() gives a copy of the object and of all that it holds; Copy(other) takes another one's content.
+            if (name == "Clone" && args.Length == 0)
+            {
+                var copy = (EngineObject)Activator.CreateInstance(GetType(), true);
+                EngineFile.LoadFromString(copy, EngineFile.SaveToString(this));
+                return copy;
+            }
+            if (name == "Copy" && args.Length == 1 && Unwrap(args[0]) is EngineObject other && other.GetType() == GetType())
+            {
+                EngineFile.LoadFromString(this, EngineFile.SaveToString(other));
+                return null;
+            }
             if (name.StartsWith("get_", StringComparison.Ordinal))
             {
                 result = GetIndexedValue(name.Substring(4), args);
