@@ -6764,6 +6764,13 @@ namespace Galtarix.Cascade.Project
         [DispId(1412)]
         [return: MarshalAs(UnmanagedType.Interface)]
         CscClass ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
+
+        [DispId(1413)]
+        object OCRSettings { [return: MarshalAs(UnmanagedType.Struct)] get; [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1414)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object AllSubClasses([In] int ClassID);
     }
 
     public partial interface ICscStructureMethods
@@ -7395,6 +7402,13 @@ namespace Galtarix.Cascade.Project
         [DispId(1412), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern CscClass ClassByName([In, MarshalAs(UnmanagedType.BStr)] string ExtractionClass);
+
+        [DispId(1413)]
+        public virtual extern object OCRSettings { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+
+        [DispId(1414), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        public virtual extern object AllSubClasses([In] int ClassID);
     }
 
     public partial class CscRepresentationsClass
@@ -7519,5 +7533,19 @@ namespace Galtarix.Cascade.Project
         [DispId(68)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string LicenseSerialNumber([In] int Index);
+    }
+
+    public partial interface ICscDocNodes
+    {
+        [DispId(301)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        CscDocNode ItemByRelIndex([In] int Index);
+    }
+
+    public partial class CscDocNodesClass
+    {
+        [DispId(301), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Interface)]
+        public virtual extern CscDocNode ItemByRelIndex([In] int Index);
     }
 }

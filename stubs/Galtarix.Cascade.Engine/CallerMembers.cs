@@ -138,6 +138,23 @@ namespace Galtarix.Cascade.Engine
 
         public override CscClass ClassByName(string ExtractionClass) => get_ClassByName(ExtractionClass);
 
+        /// <summary>The classes below the class of the ID (0: the root class, so every class), each followed by its
+        /// own sub-classes; they stay where they are in the project.</summary>
+        public override object AllSubClasses(int ClassID)
+        {
+            var below = new CscClassesClass();
+            var parent = get_ClassByID(ClassID) as EngineObject;
+            below.Items.AddRange(AllClasses().Where(c => c != parent && IsBelow(c, parent)));
+            return below;
+        }
+
+        private static bool IsBelow(EngineObject cls, EngineObject parent)
+        {
+            for (var up = cls.Owner; up != null; up = up.Owner)
+                if (up == parent) return true;
+            return false;
+        }
+
         public override CscFolderDef get_FolderByName(string FolderName) =>
             Folders().FirstOrDefault(f => string.Equals(f.Name, FolderName, StringComparison.OrdinalIgnoreCase));
 
@@ -184,6 +201,12 @@ namespace Galtarix.Cascade.Engine
 
         /// <summary>The node whose sub-nodes hold this one; null for the root.</summary>
         public override CscDocNode Parent => Owner?.Owner as CscDocNode;
+    }
+
+    internal partial class CscDocNodesClass
+    {
+        /// <summary>The node at a position of the collection, counted from 0.</summary>
+        public override CscDocNode ItemByRelIndex(int Index) => (CscDocNode)Items[Index];
     }
 
     internal partial class CscRepresentationsClass

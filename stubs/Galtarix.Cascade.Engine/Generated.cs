@@ -737,6 +737,7 @@ namespace Galtarix.Cascade.Engine
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.CscDocNode this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.Project.CscDocNode>("Item", new object[] { Index }); } }
         public virtual global::Galtarix.Cascade.Project.CscDocNode ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscDocNode>("ItemByIndex", args); return result; }
+        public virtual global::Galtarix.Cascade.Project.CscDocNode ItemByRelIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.CscDocNode>("ItemByRelIndex", args); return result; }
         public virtual int Append(global::Galtarix.Cascade.Project.CscDocNode pDocNode) { var args = new object[] { pDocNode }; var result = Call<int>("Append", args); return result; }
         public virtual void Insert(global::Galtarix.Cascade.Project.CscDocNode pDocNode, int Index) { var args = new object[] { pDocNode, Index }; Call("Insert", args); }
         public virtual void Move(int FromIndex, int ToIndex) { var args = new object[] { FromIndex, ToIndex }; Call("Move", args); }
@@ -2157,6 +2158,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool UseTableExtractionInValidation { get { return Get<bool>("UseTableExtractionInValidation"); } set { Set("UseTableExtractionInValidation", value); } }
         public virtual bool UsingNewClassifierSchema { get { return Get<bool>("UsingNewClassifierSchema"); } }
         public virtual bool WebBasedValidationLayoutEnabled { get { return Get<bool>("WebBasedValidationLayoutEnabled"); } set { Set("WebBasedValidationLayoutEnabled", value); } }
+        public virtual object OCRSettings { get { return Get<object>("OCRSettings"); } set { Set("OCRSettings", value); } }
         public virtual global::System.Collections.Generic.IEnumerable<string> GetTdsPageClassifierFilenames() { var args = new object[] {  }; var result = Call<global::System.Collections.Generic.IEnumerable<string>>("GetTdsPageClassifierFilenames", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass get_ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("get_ClassByName", args); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass ClassByID(int ClassID) { var args = new object[] { ClassID }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByID", args); return result; }
@@ -2173,6 +2175,7 @@ namespace Galtarix.Cascade.Engine
         public virtual bool UsesValidationForms(out string ClassName) { ClassName = default(string); var args = new object[] { ClassName }; var result = Call<bool>("UsesValidationForms", args); ClassName = Out<string>(args[0]); return result; }
         public virtual bool UsesVerification(out string ClassName, out string FieldName) { ClassName = default(string); FieldName = default(string); var args = new object[] { ClassName, FieldName }; var result = Call<bool>("UsesVerification", args); ClassName = Out<string>(args[0]); FieldName = Out<string>(args[1]); return result; }
         public virtual global::Galtarix.Cascade.Project.CscClass ClassByName(string ExtractionClass) { var args = new object[] { ExtractionClass }; var result = Call<global::Galtarix.Cascade.Project.CscClass>("ClassByName", args); return result; }
+        public virtual object AllSubClasses(int ClassID) { var args = new object[] { ClassID }; var result = Call<object>("AllSubClasses", args); return result; }
         public virtual void RecogProfilesRemoveItem(int Index, bool bRemove, bool bReplace) { var args = new object[] { Index, bRemove, bReplace }; Call("RecogProfilesRemoveItem", args); }
         public virtual void RecogProfilesRemoveItemById(int ID, bool bRemove, bool bReplace) { var args = new object[] { ID, bRemove, bReplace }; Call("RecogProfilesRemoveItemById", args); }
         public virtual string GetDocSetPathBenchmarksByIndex(int Index) { var args = new object[] { Index }; var result = Call<string>("GetDocSetPathBenchmarksByIndex", args); return result; }
