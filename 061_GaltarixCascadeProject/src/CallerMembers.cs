@@ -7047,13 +7047,6 @@ namespace Galtarix.Cascade.Project
         bool ValidateTrainingDocument([In, MarshalAs(UnmanagedType.Interface)] CscXDocument pXDoc, [In] int FieldIndex, [MarshalAs(UnmanagedType.BStr)] out string ValidationError);
     }
 
-    public partial interface ICscNetworkCredential
-    {
-        [DispId(4)]
-        [return: MarshalAs(UnmanagedType.Interface)]
-        System.Net.NetworkCredential ToNetworkCredential();
-    }
-
     public partial class CscDatabaseClass
     {
         [DispId(106), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
@@ -7232,13 +7225,6 @@ namespace Galtarix.Cascade.Project
     {
         [DispId(1000)]
         public virtual extern CscScriptValidationEventType ScriptEventType { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
-    }
-
-    public partial class CscNetworkCredentialClass
-    {
-        [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-        [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern System.Net.NetworkCredential ToNetworkCredential();
     }
 
     public partial class CscNumberFormatterClass

@@ -1,10 +1,13 @@
 // Stand-in for the native document engine (see EngineObject.cs): the members that the suite's code calls late-bound
 // and the wrappers now declare (061/009/022 CallerMembers.cs), where a kept value is not the whole answer. The
 // project's settings are kept as set and saved with it (the generated members do that); what a member's name says it
-// gives is answered from the stand-in's own data: the highest class ID, a document's class and parent, a
-// representation by its tag, a rule's validation methods and dependent fields, a field definition's column
-// formatting, the project's use of licensed features (as the capture suite's licence helper, 108 LicenseHelper, reads
-// them from a project). Licensing itself, classification and server checks are the engine's: they give no result.
+// gives is answered from the stand-in's own data: the highest class ID, the classes below a class, the folder chain
+// (folders by name, a child folder made, renamed and deleted, levels), a document's class and parent, a representation
+// by its tag, a rule's validation methods and dependent fields, a field definition's column formatting and reread
+// profiles, a document's text and pages, a profile copied into a collection, the project's use of licensed features
+// (as the capture suite's licence helper, 108 LicenseHelper, reads them from a project). The settings that the settings
+// dialogs cannot show empty start as those dialogs offer them. Licensing itself, classification, training and server
+// checks are the engine's: they give no result.
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -18,13 +21,15 @@ namespace Galtarix.Cascade.Engine
 {
     internal partial class CscProjectClass
     {
-        /// <summary>A new project has one validation step, and its folders are validated in it (the fewest that the
-        /// validation settings page offers).</summary>
-        public CscProjectClass()
+        /// <summary>A project has one validation step until another number is set, and its folders are validated in the
+        /// first (the fewest that the validation settings page offers).</summary>
+        public override int ValidationInstances
         {
-            Values["ValidationInstances"] = 1;
-            Values["FolderValidationInstance"] = 1;
+            get { return Values.ContainsKey("ValidationInstances") ? Get<int>("ValidationInstances") : 1; }
+            set { Set("ValidationInstances", value); }
         }
+
+        public override int FolderValidationInstance => Values.ContainsKey("FolderValidationInstance") ? Get<int>("FolderValidationInstance") : 1;
 
         public override int MaxClassId => AllClasses().Select(c => c.ClassID).DefaultIfEmpty(0).Max();
 
@@ -337,11 +342,6 @@ namespace Galtarix.Cascade.Engine
 
         /// <summary>Whether a remote database's settings changed on its server is the server's to say: no change known here.</summary>
         public override bool ADBSCheckForSettingChanges() => false;
-    }
-
-    internal partial class CscNetworkCredentialClass
-    {
-        public override System.Net.NetworkCredential ToNetworkCredential() => new System.Net.NetworkCredential(UserName, Password);
     }
 
     internal partial class CscXDocumentClass

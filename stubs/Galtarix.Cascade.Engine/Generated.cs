@@ -1944,7 +1944,6 @@ namespace Galtarix.Cascade.Engine
         public virtual string Password { get { return Get<string>("Password"); } set { Set("Password", value); } }
         public virtual bool UseWindowsAuthentication { get { return Get<bool>("UseWindowsAuthentication"); } set { Set("UseWindowsAuthentication", value); } }
         public virtual string UserName { get { return Get<string>("UserName"); } set { Set("UserName", value); } }
-        public virtual global::System.Net.NetworkCredential ToNetworkCredential() { var args = new object[] {  }; var result = Call<global::System.Net.NetworkCredential>("ToNetworkCredential", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscOLProblemCommentClass.</summary>
