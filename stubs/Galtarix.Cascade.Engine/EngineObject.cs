@@ -53,10 +53,29 @@ namespace Galtarix.Cascade.Engine
             if (name == "Index" && Owner is EngineCollection collection) return collection.IndexOf(this);
             // every engine object has its own GUID, given when it is first asked for and kept (and saved) after
             if (name == "GUID") return Values[name] = Guid.NewGuid().ToString("B").ToUpperInvariant();
+            // a formatter's or validation method's type, by its class: the name that callers know it by and its words
+            if (name == "TypeName" || name == "TypeDisplayName") return TypeNames(name == "TypeName");
+            // a copy, where the wrapper reads Clone as a property
+            if (name == "Clone") return Call(name, new object[0]);
             return null;
         }
 
         protected T Get<T>(string name) => Convert<T>(GetValue(name));
+
+        private static readonly Dictionary<string, string> KnownTypeNames = new Dictionary<string, string>
+        {
+            { "StandardValidation", "StandardValidationMethod" }, { "SingleFieldScriptValidation", "ScriptValidation1" },
+            { "MultiFieldScriptValidation", "ScriptValidation2" },
+        };
+
+        /// <summary>CscDateFormatterClass is a "DateFormatter", shown as "Date Formatter".</summary>
+        private string TypeNames(bool typeName)
+        {
+            string type = GetType().Name;
+            type = type.Substring(type.StartsWith("Csc", StringComparison.Ordinal) ? 3 : 0, type.Length - (type.StartsWith("Csc", StringComparison.Ordinal) ? 3 : 0) - (type.EndsWith("Class", StringComparison.Ordinal) ? 5 : 0));
+            if (!typeName) return System.Text.RegularExpressions.Regex.Replace(type, "(?<=[a-z])(?=[A-Z])", " ");
+            return KnownTypeNames.TryGetValue(type, out var known) ? known : type;
+        }
 
         protected virtual void Set(string name, object value)
         {
@@ -102,13 +121,25 @@ namespace Galtarix.Cascade.Engine
 
         protected void SetIndexed(string name, object[] index, object value) => SetIndexedValue(name, index, value);
 
-        /// <summary>A method of the engine. get_X/set_X keep indexed values; AddX, InsertX, SetXByIndex, RemoveX,
+        /// <summary>A method of the engine. Clone() copies the object, Copy(other) copies another one into it; get_X/set_X keep indexed values; AddX, InsertX, SetXByIndex, RemoveX,
         /// DeleteX, MoveX, ClearX(s), GetXByIndex, GetX(index), X(index), GetXCount, XUsed and XExists keep a list of
         /// values X (AddCurrency, Currency(i), CurrencyCount); any other call is the engine's own work, which the
         /// stand-in does not do: it gives no result.</summary>
         protected virtual object Call(string name, object[] args)
         {
             object result;
+            // Clone() gives a copy of the object and of all that it holds; Copy(other) takes another one's content.
+            if (name == "Clone" && args.Length == 0)
+            {
+                var copy = (EngineObject)Activator.CreateInstance(GetType(), true);
+                EngineFile.LoadFromString(copy, EngineFile.SaveToString(this));
+                return copy;
+            }
+            if (name == "Copy" && args.Length == 1 && Unwrap(args[0]) is EngineObject other && other.GetType() == GetType())
+            {
+                EngineFile.LoadFromString(this, EngineFile.SaveToString(other));
+                return null;
+            }
             if (name.StartsWith("get_", StringComparison.Ordinal))
             {
                 result = GetIndexedValue(name.Substring(4), args);
