@@ -1,6 +1,6 @@
 // Stand-in for the native document engine (see EngineObject.cs): a database's settings copied from another database
 // (the settings dialogs edit a copy and copy it back on OK), the names and types of its fields, as set one by one, and its
-// credentials (empty until set).
+// credentials (empty until set); a dictionary's credentials likewise.
 namespace Galtarix.Cascade.Engine
 {
     internal partial class CscDatabaseClass
@@ -35,5 +35,15 @@ namespace Galtarix.Cascade.Engine
         public override bool ColumnIsSearchField(int Index) => GetIndexed<bool>("ColumnIsSearchField", new object[] { Index });
 
         public override bool ColumnIsFilterField(int Index) => GetIndexed<bool>("ColumnIsFilterField", new object[] { Index });
+    }
+
+    internal partial class CscDictionaryClass
+    {
+        /// <summary>A dictionary has credentials for its import file from the start, as a database has.</summary>
+        public override Galtarix.Cascade.Project.CscNetworkCredential Credentials
+        {
+            get { return Child<Galtarix.Cascade.Project.CscNetworkCredential>("Credentials", () => new CscNetworkCredentialClass()); }
+            set { Set("Credentials", value); }
+        }
     }
 }

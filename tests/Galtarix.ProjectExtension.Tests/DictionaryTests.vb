@@ -14,7 +14,7 @@ Public Class DictionaryTests
     ' The dialog reads the dictionary's ImportFilename, Credentials, AdditionalDelimiterChars, RemoveChars, IgnoreCase
     ' and AutoUpdate, which the wrapper does not declare yet (issue 32); with them declared and served (Credentials a
     ' sub-object made on first use) this test passes.
-    <Fact(Skip:="Stops at the dictionary's late-bound ImportFilename (DlgDictionarySettings.vb:114) until issue 32 declares it")>
+    <Fact>
     Public Sub DictionarySettings_IgnoreCaseChecked_IsKept()
         Dim invoice As CscClass = Nothing
         Dim project As CscProject = Host.ProjectWithFields(invoice)
