@@ -1,29 +1,15 @@
 using System.Collections.Generic;
 using System.Linq;
-using System.Runtime.Serialization;
 using Galtarix.QUANODOR.Global;
 
-namespace Galtarix.QUANODOR
+namespace Galtarix.QUANODOR.Shared
 {
     /// <summary>
-    /// Titles and mask are parallel lists: the entry at index i of ColumnMask sets visibility of
-    /// the column titled at index i.
+    /// The rest of 034's ColumnInfo (built here, beside DatabaseProperties): the copy and the comparison that
+    /// DatabaseProperties' copy constructor and Equals call.
     /// </summary>
-    [DataContract]
-    public class ColumnInfo
+    public partial class ColumnInfo
     {
-        [DataMember]
-        public List<string> ColumnTitle { set; get; }
-
-        [DataMember]
-        public List<bool> ColumnMask { set; get; }
-
-        public ColumnInfo()
-        {
-            this.ColumnTitle = new List<string>();
-            this.ColumnMask = new List<bool>();
-        }
-
         public ColumnInfo(ColumnInfo source)
         {
             this.ColumnTitle = (source.ColumnTitle != null) ? new List<string>(source.ColumnTitle) : null;

@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Runtime.Serialization;
 using Galtarix.QUANODOR.Global;
+using Galtarix.QUANODOR.Shared;
 
 namespace Galtarix.QUANODOR
 {
