@@ -939,6 +939,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(17)]
         CscDatabaseFieldType FieldType([In] int Index);
+
+        [DispId(106)]
+        string TextFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial class CscDatabaseClass
@@ -1032,6 +1035,9 @@ namespace Galtarix.Cascade.Project
 
         [DispId(17), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern CscDatabaseFieldType FieldType([In] int Index);
+
+        [DispId(106)]
+        public virtual extern string TextFilename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
     public partial interface ICscDatabaseResItem

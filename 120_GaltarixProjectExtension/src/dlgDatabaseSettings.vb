@@ -3,6 +3,7 @@ Imports System.IO
 Imports Inf = Infragistics.Win
 Imports Galtarix.Cascade
 Imports Galtarix.Cascade.Project
+Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Cascade.RecSearch
 Imports Galtarix.Memphis.TreeGrid
 Imports Galtarix.Shared
@@ -136,11 +137,11 @@ Public Class dlgDatabaseSettings
             m_oDatabase.FieldCount = MpsFieldList.Columns
 
             For i = 0 To MpsFieldList.Columns - 1
-                m_oDatabase.FieldName(i) = MpsFieldList.CellText(0, i)
+                m_oDatabase.set_FieldName(i, MpsFieldList.CellText(0, i))
                 If m_FieldTypes(i) = True Then
-                    m_oDatabase.FieldType(i) = CscDatabaseFieldType.cscDatabaseSearchTextField
+                    m_oDatabase.set_FieldType(i, CscDatabaseFieldType.cscDatabaseSearchTextField)
                 Else
-                    m_oDatabase.FieldType(i) = CscDatabaseFieldType.cscDatabaseTextField
+                    m_oDatabase.set_FieldType(i, CscDatabaseFieldType.cscDatabaseTextField)
                 End If
             Next
 
@@ -199,7 +200,8 @@ Public Class dlgDatabaseSettings
         ' An empty ImportFilename becomes a Nothing Uri, because New Uri cannot be built from an
         ' empty string.
         ResourceSelector1.SetUriAndCredentials(If(String.IsNullOrEmpty(m_oDatabase.ImportFilename), Nothing, New Uri(m_oDatabase.ImportFilename)),
-                                               ToDotNetCredential(m_oDatabase.Credentials))
+                                               m_oDatabase.Credentials.ToNetworkCredential(),
+                                               m_oDatabase.Credentials Is Nothing OrElse m_oDatabase.Credentials.UseWindowsAuthentication)
         txtFieldDelimiter.Text = m_oDatabase.DelimiterChars
         txtAdditionalDel.Text = m_oDatabase.AdditionalDelimiterChars
         txtDelChars.Text = m_oDatabase.RemoveChars
@@ -248,7 +250,7 @@ Public Class dlgDatabaseSettings
             Filter.HandleQuotes = True
 
             ' The caption line is skipped so the preview shows data rows only.
-            If chkFirstLineHasCaption.Checked Then Text.ReadNextLine()
+            If chkFirstLineHasCaption.Checked Then Dim caption As String = Text.ReadNextLine
 
             Dim j As Integer
             ' At most 20 data lines are previewed. Empty lines use up a slot but add no row.
@@ -298,7 +300,7 @@ Public Class dlgDatabaseSettings
             Dim result As DialogResult
             result = MessageBox.Show(My.Resources.dlgDatabaseSettings_lng.WarnManyColumns, oIApplication.MsgBoxTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If result = DialogResult.No Then
-                ResourceSelector1.SetUriAndCredentials(Nothing, ResourceSelector1.Credentials)
+                ResourceSelector1.SetUriAndCredentials(Nothing, ResourceSelector1.Credentials, True)
                 Return
             End If
         End If
@@ -342,7 +344,7 @@ Public Class dlgDatabaseSettings
         If String.IsNullOrEmpty(oDatabase.TextFilename) Then
             Dim uri As Uri = ResourceSelector1.Uri
             Dim filename As String
-            If IsWeb(uri) Then
+            If uri.IsWeb() Then
                 Try
                     If Not String.IsNullOrEmpty(_tempImportedFile) Then
                         CopyFromUriTo(uri, ResourceSelector1.Credentials, _tempImportedFile)
@@ -848,9 +850,9 @@ Public Class dlgDatabaseSettings
                 'The field count didn't change, so we'll keep the previous field types
                 For Idx As Integer = 0 To iNewFieldCount - 1
                     ' restore previous field types
-                    oDatabase.FieldType(Idx) = m_oDatabase.FieldType(Idx)
+                    oDatabase.set_FieldType(Idx, m_oDatabase.FieldType(Idx))
                     If Not chkFirstLineHasCaption.Checked Then
-                        oDatabase.FieldName(Idx) = m_oDatabase.FieldName(Idx)
+                        oDatabase.set_FieldName(Idx, m_oDatabase.FieldName(Idx))
                     End If
                 Next
             Else
@@ -881,7 +883,7 @@ Public Class dlgDatabaseSettings
                 FillFieldList(oDatabase)
             Else
                 ' A rejected file clears the selection, so the import source stays unset.
-                ResourceSelector1.SetUriAndCredentials(Nothing, ResourceSelector1.Credentials)
+                ResourceSelector1.SetUriAndCredentials(Nothing, ResourceSelector1.Credentials, True)
             End If
         Catch ex As Exception
             Cursor = Cursors.Default

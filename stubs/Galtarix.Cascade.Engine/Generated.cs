@@ -448,6 +448,7 @@ namespace Galtarix.Cascade.Engine
         public virtual global::Galtarix.Cascade.Project.CscNetworkCredential Credentials { get { return Get<global::Galtarix.Cascade.Project.CscNetworkCredential>("Credentials"); } set { Set("Credentials", value); } }
         public virtual bool ImportFromAsset { get { return Get<bool>("ImportFromAsset"); } }
         public virtual int SubstitutionPairCount { get { return Get<int>("SubstitutionPairCount"); } }
+        public virtual string TextFilename { get { return Get<string>("TextFilename"); } }
         public virtual void ADBSAddHostWithCredentials(string Text, decimal NewValue, global::Galtarix.Cascade.Project.CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, global::Galtarix.Cascade.Project.CscNetworkCredential CurrentCredentials) { var args = new object[] { Text, NewValue, RemoteFuzzyDBMode, Masterinstance, CurrentCredentials }; Call("ADBSAddHostWithCredentials", args); }
         public virtual string FieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("FieldName", args); return result; }
         public virtual void set_FieldName(int Index, string pVal) { var args = new object[] { Index, pVal }; Call("set_FieldName", args); }
