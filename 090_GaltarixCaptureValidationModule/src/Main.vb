@@ -68,9 +68,10 @@ Public Module Main
     ''' </summary>
     Friend Function CreateWindow(ByVal manager As IBatchManager, ByVal licenseProvider As ILicenseProvider, ByVal batchId As Integer) As frmValidation
         m_sCaptureAppTitle = CaptureBackend.Default.CaptureInfo.AppTitle
+        Dim reportingSession As New Global.Galtarix.Mailroom.Reporting.Session.Validation(Not manager.SupportsReporting)
         Dim management As New BatchManagement(manager, Global.Galtarix.Capture.Modules.ModuleType.Validation, m_IOEM, licenseProvider,
-                                              New Global.Galtarix.Mailroom.Reporting.Session.Validation(Not manager.SupportsReporting), batchId > -1)
-        Return New frmValidation(management, batchId)
+                                              reportingSession, batchId > -1)
+        Return New frmValidation(management, batchId, reportingSession)
     End Function
 
 End Module

@@ -6,14 +6,16 @@ Imports Galtarix.Capture.Modules.Ui
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Mailroom.ClientLogic
+Imports Galtarix.Memphis.Viewer
+Imports Galtarix.Validation
 Imports Infragistics.Win.UltraWinDock
 Imports Infragistics.Win.UltraWinToolbars
 
 ''' <summary>
 ''' The validation window over 088's batch management: it opens batches (by polling, from the batch-open window or
-''' the one batch it was started for), shows the batch's documents one at a time in 132's validation, where the user
-''' confirms the fields, and closes, suspends or leaves the batch. A batch whose documents are all valid is closed to
-''' the next module; one that still holds an invalid document is suspended back to the queue.
+''' the one batch it was started for), shows the batch in the batch tree and the document selected there in 132's
+''' validation, where the user confirms the fields, and closes, suspends or leaves the batch. A batch whose documents
+''' are all valid is closed to the next module; one that still holds an invalid document is suspended back to the queue.
 ''' </summary>
 Partial Public Class frmValidation
 
@@ -21,14 +23,16 @@ Partial Public Class frmValidation
 
     Private WithEvents _batchManagement As BatchManagement
     Private ReadOnly _batchId As Integer
+    ''' <summary>The reporting session that the batch management reports to; rejections are reported there too.</summary>
+    Private ReadOnly _reportingSession As Global.Galtarix.Mailroom.Reporting.Session.Module
     Private _project As CscProject
     Private _document As CscXDocument
-    Private _documentIndex As Integer = -1
 
-    Friend Sub New(ByVal batchManagement As BatchManagement, ByVal batchId As Integer)
+    Friend Sub New(ByVal batchManagement As BatchManagement, ByVal batchId As Integer, ByVal reportingSession As Global.Galtarix.Mailroom.Reporting.Session.Module)
         InitializeComponent()
         _batchManagement = batchManagement
         _batchId = batchId
+        _reportingSession = reportingSession
         _batchManagement.SetBatchSettings(New BatchSettingsBase(RegRoot, "Validation"))
         CType(utmVal.Tools("BatchContent"), StateButtonTool).Checked = True
     End Sub
@@ -54,33 +58,97 @@ Partial Public Class frmValidation
             Case "CloseBatch" : _batchManagement.CloseBatch()
             Case "SuspendBatch" : _batchManagement.SuspendBatch(False)
             Case "Exit" : Close()
-            Case "FirstDocument" : ShowDocument(0)
-            Case "PreviousDocument" : ShowDocument(_documentIndex - 1)
-            Case "NextDocument" : ShowDocument(_documentIndex + 1)
-            Case "LastDocument" : ShowDocument(lstBatch.Items.Count - 1)
-            Case "PreviousPage" : CtlValidation1.DisplayPreviousPage()
-            Case "NextPage" : CtlValidation1.DisplayNextPage()
+            Case "FirstFolder" : If BatchView1.XRootFolder() IsNot Nothing Then BatchView1.GotoFolder(BatchView.GotoOptions.gotoFirst)
+            Case "PreviousFolder" : If BatchView1.XRootFolder() IsNot Nothing Then BatchView1.GotoFolder(BatchView.GotoOptions.gotoPrevious)
+            Case "NextFolder" : If BatchView1.XRootFolder() IsNot Nothing Then BatchView1.GotoFolder(BatchView.GotoOptions.gotoNext)
+            Case "LastFolder" : If BatchView1.XRootFolder() IsNot Nothing Then BatchView1.GotoFolder(BatchView.GotoOptions.gotoLast)
+            Case "FirstDocument" : If BatchView1.XRootFolder() IsNot Nothing Then BatchView1.GotoDocument(BatchView.GotoOptions.gotoFirst)
+            Case "PreviousDocument" : If BatchView1.XRootFolder() IsNot Nothing Then BatchView1.GotoDocument(BatchView.GotoOptions.gotoPrevious)
+            Case "NextDocument" : If BatchView1.XRootFolder() IsNot Nothing Then BatchView1.GotoDocument(BatchView.GotoOptions.gotoNext)
+            Case "LastDocument" : If BatchView1.XRootFolder() IsNot Nothing Then BatchView1.GotoDocument(BatchView.GotoOptions.gotoLast)
+            Case "GoToDocument" : GoToDocument()
+            Case "Confirm", "ForceAllFieldsValid" : CtlValidation1.ConfirmAllFields()
+            Case "Reject" : Reject()
+            Case "Unreject" : Unreject()
+            Case "FirstPage" : BatchView1.GotoPage(BatchView.GotoOptions.gotoFirst)
+            Case "PreviousPage" : BatchView1.GotoPage(BatchView.GotoOptions.gotoPrevious)
+            Case "NextPage" : BatchView1.GotoPage(BatchView.GotoOptions.gotoNext)
+            Case "LastPage" : BatchView1.GotoPage(BatchView.GotoOptions.gotoLast)
+            Case "PageProperties" : OnShowPageProperties()
+            Case "PreviousField" : CtlValidation1.PreviousField()
+            Case "NextField" : CtlValidation1.NextField()
             Case "NextInvalidField" : CtlValidation1.FocusFirstField(True, 0)
+            Case "ClearCurrentField" : CtlValidation1.ClearCurrentField()
+            Case "ClearAllFields" : CtlValidation1.ClearAllFields()
+            Case "Insert last value" : CtlValidation1.InsertLastValue()
+            Case "ZoomIn" : CtlValidation1.ViewerZoomIn()
+            Case "ZoomOut" : CtlValidation1.ViewerZoomOut()
+            Case "BestFit" : CtlValidation1.SetViewerZoomMode(MpsZoomMode.MPSBestFit)
+            Case "FitToWidth" : CtlValidation1.SetViewerZoomMode(MpsZoomMode.MPSFitToWidth)
+            Case "AutomaticZoom" : CtlValidation1.AutomaticZoom = CType(e.Tool, StateButtonTool).Checked
+            Case "FirstPageTopLeft" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.TopLeft, 0)
+            Case "FirstPageTopRight" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.TopRight, 0)
+            Case "FirstPageBottomLeft" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.BottomLeft, 0)
+            Case "FirstPageBottomRight" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.BottomRight, 0)
+            Case "CurrentPageTopLeft" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.TopLeft, -1)
+            Case "CurrentPageTopRight" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.TopRight, -1)
+            Case "CurrentPageBottomLeft" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.BottomLeft, -1)
+            Case "CurrentPageBottomRight" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.BottomRight, -1)
+            Case "LastPageTopLeft" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.TopLeft, -2)
+            Case "LastPageTopRight" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.TopRight, -2)
+            Case "LastPageBottomLeft" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.BottomLeft, -2)
+            Case "LastPageBottomRight" : CtlValidation1.ZoomToPage(ctlValidation.ImageQuadrant.BottomRight, -2)
             Case "BatchContent" : CType(dockVal.PaneFromKey("Batch"), DockableControlPane).Closed = Not CType(e.Tool, StateButtonTool).Checked
+            Case "Show Script" : If _project IsNot Nothing AndAlso _document IsNot Nothing Then _project.ShowScriptWindow(_document.ExtractionClass)
+            Case "SelectLanguage" : ShowLanguageDialog()
+            Case "Settings" : OnShowSettings()
+            Case "Contents" : ShowHelp(0)
             Case "About" : m_IOEM.ShowAbout(Me)
         End Select
     End Sub
 
-    Private Sub lstBatch_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lstBatch.SelectedIndexChanged
-        If lstBatch.SelectedIndex <> _documentIndex Then ShowDocument(lstBatch.SelectedIndex)
-    End Sub
-
 #Region "Documents"
 
-    ''' <summary>Shows a document of the batch (by its index in the batch) for validation; the document left is saved.</summary>
+    ''' <summary>Selects a document of the batch (by its index in the batch) in the batch tree, which loads it.</summary>
     Private Sub ShowDocument(ByVal index As Integer)
-        If _batchManagement.ActiveBatch Is Nothing OrElse index < 0 OrElse index >= lstBatch.Items.Count Then Return
-        SaveDocument()
-        _documentIndex = index
-        _document = _batchManagement.ActiveBatch.XRootFolder.GetDocInfoByGlobalIndex(index).XDocument
+        If BatchView1.XRootFolder() Is Nothing OrElse index < 0 OrElse index >= BatchView1.XRootFolder().GetTotalDocumentCount() Then Return
+        BatchView1.GotoDocument(index)
+    End Sub
+
+    ''' <summary>The document selected in the batch tree is shown for validation (Nothing: none).</summary>
+    Private Sub BatchView1_LoadDocument(ByVal oXDocInfo As CscXDocInfo) Handles BatchView1.LoadDocument
+        If oXDocInfo Is Nothing Then
+            _document = Nothing
+            CtlValidation1.Clear()
+            Return
+        End If
+        _document = oXDocInfo.XDocument
         CtlValidation1.ValidateDoc(_project.ClassByName(_document.ExtractionClass), _document)
         CtlValidation1.FocusFirstField(Not _document.Valid, 0)
-        lstBatch.SelectedIndex = index
+    End Sub
+
+    ''' <summary>The document that the batch tree leaves is saved before the tree unloads it.</summary>
+    Private Sub BatchView1_QueryUnloadXDocument(ByRef bCanceled As Boolean, ByVal oXDocInfo As CscXDocInfo) Handles BatchView1.QueryUnloadXDocument
+        SaveDocument()
+    End Sub
+
+    ''' <summary>A document's row names its number and its class.</summary>
+    Private Sub BatchView1_DocumentInsertedIDispatch(ByVal oXDocInfo As CscXDocInfo, ByRef sColumnText As String(), ByRef oCellPictures As Object()) Handles BatchView1.DocumentInsertedIDispatch
+        sColumnText(0) = String.Format("{0} {1}", oXDocInfo.GlobalIndex + 1, oXDocInfo.ExtractionClass)
+    End Sub
+
+    ''' <summary>The page selected in the batch tree is shown.</summary>
+    Private Sub BatchView1_PageNavigation(ByVal nPageIndex As Integer, ByVal nPageCount As Integer) Handles BatchView1.PageNavigation
+        If nPageIndex >= 0 AndAlso _document IsNot Nothing Then CtlValidation1.DisplayPage(nPageIndex)
+    End Sub
+
+    Private Sub BatchView1_SelectionChanged(ByVal SkipDocRefresh As Boolean) Handles BatchView1.SelectionChanged
+        UpdateRejectTools()
+    End Sub
+
+    ''' <summary>The page that the validation shows (the page of a field focused there) is selected in the batch tree.</summary>
+    Private Sub CtlValidation1_PageChanged(ByVal PageIndex As Integer) Handles CtlValidation1.PageChanged
+        If BatchView1.XDocInfo IsNot Nothing AndAlso BatchView1.PageIndex <> PageIndex Then BatchView1.GotoPage(PageIndex)
     End Sub
 
     Private Sub SaveDocument()
@@ -91,8 +159,9 @@ Partial Public Class frmValidation
     Private Sub CtlValidation1_DocumentValid() Handles CtlValidation1.DocumentValid
         SaveDocument()
         Dim folder As CscXFolder = _batchManagement.ActiveBatch.XRootFolder
-        For n As Integer = 1 To lstBatch.Items.Count
-            Dim index As Integer = (_documentIndex + n) Mod lstBatch.Items.Count
+        Dim count As Integer = folder.GetTotalDocumentCount()
+        For n As Integer = 1 To count
+            Dim index As Integer = (BatchView1.XDocInfo.GlobalIndex + n) Mod count
             If Not folder.GetDocInfoByGlobalIndex(index).XDocument.Valid Then
                 ShowDocument(index)
                 Return
@@ -118,10 +187,7 @@ Partial Public Class frmValidation
     End Sub
 
     Private Sub _batchManagement_BatchOpened(ByVal sender As Object, ByVal e As EventArgs) Handles _batchManagement.BatchOpened
-        Dim folder As CscXFolder = _batchManagement.ActiveBatch.XRootFolder
-        For i As Integer = 0 To folder.GetTotalDocumentCount() - 1
-            lstBatch.Items.Add(String.Format("{0} {1}", i + 1, folder.GetDocInfoByGlobalIndex(i).ExtractionClass))
-        Next
+        BatchView1.InitBatch(_batchManagement.ActiveBatch.XRootFolder, _project)
         ShowDocument(0)
     End Sub
 
@@ -134,9 +200,9 @@ Partial Public Class frmValidation
     Private Sub _batchManagement_OnBatchClose(ByVal sender As Object, ByVal e As EventArgs) Handles _batchManagement.OnBatchClose
         SaveDocument()
         _document = Nothing
-        _documentIndex = -1
         CtlValidation1.Clear()
-        lstBatch.Items.Clear()
+        BatchView1.ClearBatch()
+        UpdateRejectTools()
     End Sub
 
     Private Sub _batchManagement_ShowSelectBatchWindow(ByVal sender As Object, ByVal e As BatchManagement.ShowSelectBatchWindowEventArgs) Handles _batchManagement.ShowSelectBatchWindow

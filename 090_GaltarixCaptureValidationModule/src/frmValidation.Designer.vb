@@ -3,9 +3,9 @@ Imports Infragistics.Win.UltraWinStatusBar
 Imports Infragistics.Win.UltraWinToolbars
 
 ''' <summary>
-''' The validation window's layout: the menus and toolbars (utmVal) with the tools that Localize names, the batch's
-''' documents in the docked pane "Batch" (dockVal), 132's validation of the document shown, and the status bar with the
-''' keyboard panels (stbValidation).
+''' The validation window's layout: the menus and toolbars (utmVal) with the tools that Localize names, the batch tree
+''' (BatchView1: folders, documents and their pages) in the docked pane "Batch" (dockVal), 132's validation of the
+''' document shown, and the status bar with the keyboard panels (stbValidation).
 ''' </summary>
 Partial Public Class frmValidation
 
@@ -22,7 +22,7 @@ Partial Public Class frmValidation
     Friend WithEvents dockVal As UltraDockManager
     Friend WithEvents stbValidation As UltraStatusBar
     Friend WithEvents CtlValidation1 As Galtarix.Validation.ctlValidation
-    Friend WithEvents lstBatch As ListBox
+    Friend WithEvents BatchView1 As Galtarix.Validation.BatchView
     Friend WithEvents WindowDockingArea1 As WindowDockingArea
     Friend WithEvents DockableWindow1 As DockableWindow
     Friend WithEvents _frmValidation_Toolbars_Dock_Area_Top As UltraToolbarsDockArea
@@ -59,9 +59,29 @@ Partial Public Class frmValidation
     Private Shared ReadOnly StateTools As String() = {"Display Color Image", "BatchContent", "OnlineLearningGeneric", "OnlineLearningSpecific",
         "EditBatch", "Re-classification", "AutomaticZoom", "ShowAnnotations", "InsertAnnotation"}
 
-    ''' <summary>The tools this window carries out (utmVal_ToolClick); the others are shown disabled.</summary>
-    Private Shared ReadOnly EnabledTools As String() = {"OpenBatch", "CloseBatch", "SuspendBatch", "Exit", "FirstDocument", "PreviousDocument",
-        "NextDocument", "LastDocument", "PreviousPage", "NextPage", "NextInvalidField", "BatchContent", "About"}
+    ''' <summary>
+    ''' The tools this window carries out (utmVal_ToolClick); the others are shown disabled. Reject and Unreject are
+    ''' carried out too: they follow the selection in the batch tree.
+    ''' </summary>
+    Private Shared ReadOnly EnabledTools As String() = {"OpenBatch", "CloseBatch", "SuspendBatch", "Exit", "FirstFolder", "PreviousFolder",
+        "NextFolder", "LastFolder", "FirstDocument", "PreviousDocument", "NextDocument", "LastDocument", "GoToDocument", "Confirm",
+        "FirstPage", "PreviousPage", "NextPage", "LastPage", "PageProperties", "PreviousField", "NextField", "NextInvalidField",
+        "ClearCurrentField", "ClearAllFields", "ForceAllFieldsValid", "Insert last value", "ZoomIn", "ZoomOut", "BestFit", "FitToWidth",
+        "AutomaticZoom", "FirstPageTopLeft", "FirstPageTopRight", "FirstPageBottomLeft", "FirstPageBottomRight", "CurrentPageTopLeft",
+        "CurrentPageTopRight", "CurrentPageBottomLeft", "CurrentPageBottomRight", "LastPageTopLeft", "LastPageTopRight",
+        "LastPageBottomLeft", "LastPageBottomRight", "BatchContent", "Show Script", "SelectLanguage", "Settings", "Contents", "About"}
+
+    ''' <summary>The tools that the window hides, as the older window (079) has them.</summary>
+    Private Shared ReadOnly HiddenTools As String() = {"PreviousInvalidField", "Display Color Image"}
+
+    ''' <summary>The shortcut keys of the tools, as the older window (079) gives them.</summary>
+    Private Shared ReadOnly Shortcuts As New Dictionary(Of String, Shortcut) From {
+        {"OpenBatch", Shortcut.CtrlO}, {"CloseBatch", Shortcut.CtrlL}, {"SuspendBatch", Shortcut.CtrlS}, {"Undo", Shortcut.CtrlZ},
+        {"Redo", Shortcut.CtrlY}, {"Cut", Shortcut.CtrlX}, {"Copy", Shortcut.CtrlC}, {"Paste", Shortcut.CtrlV}, {"Delete", Shortcut.Del},
+        {"Reject", Shortcut.CtrlR}, {"Unreject", Shortcut.CtrlU}, {"FirstDocument", Shortcut.CtrlF}, {"PreviousDocument", Shortcut.CtrlShiftP},
+        {"NextDocument", Shortcut.CtrlP}, {"LastDocument", Shortcut.CtrlShiftF}, {"GoToDocument", Shortcut.CtrlG}, {"Confirm", Shortcut.CtrlShiftC},
+        {"PreviousPage", Shortcut.CtrlShiftB}, {"NextPage", Shortcut.CtrlB}, {"PageProperties", Shortcut.ShiftF4},
+        {"Insert last value", Shortcut.F4}, {"Contents", Shortcut.F1}}
 
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
@@ -69,7 +89,7 @@ Partial Public Class frmValidation
         Me.dockVal = New UltraDockManager(Me.components)
         Me.stbValidation = New UltraStatusBar()
         Me.CtlValidation1 = New Galtarix.Validation.ctlValidation()
-        Me.lstBatch = New ListBox()
+        Me.BatchView1 = New Galtarix.Validation.BatchView()
         Me.WindowDockingArea1 = New WindowDockingArea()
         Me.DockableWindow1 = New DockableWindow()
         Me._frmValidation_Toolbars_Dock_Area_Top = New UltraToolbarsDockArea()
@@ -95,6 +115,8 @@ Partial Public Class frmValidation
                 End If
                 tool.SharedProps.Caption = key
                 tool.SharedProps.Enabled = menuKeys.Contains(key) OrElse EnabledTools.Contains(key)
+                tool.SharedProps.Visible = Not HiddenTools.Contains(key)
+                If Shortcuts.ContainsKey(key) Then tool.SharedProps.Shortcut = Shortcuts(key)
                 Me.utmVal.Tools.Add(tool)
             Next
         Next
@@ -114,11 +136,17 @@ Partial Public Class frmValidation
         Me._frmValidation_Toolbars_Dock_Area_Top.DockedPosition = DockedPosition.Top
         Me._frmValidation_Toolbars_Dock_Area_Top.Height = 50
 
-        ' the batch's documents, docked on the left
-        Me.lstBatch.Name = "lstBatch"
-        Me.lstBatch.Dock = DockStyle.Fill
-        Me.lstBatch.IntegralHeight = False
-        Me.DockableWindow1.Controls.Add(Me.lstBatch)
+        ' the batch tree, docked on the left: a document selects its first page
+        Me.BatchView1.Name = "BatchView1"
+        Me.BatchView1.Dock = DockStyle.Fill
+        Me.BatchView1.AllowBatchEditing = False
+        Me.BatchView1.ColumnCount = 1
+        Me.BatchView1.DisplayBatchNode = True
+        Me.BatchView1.DisplayPages = True
+        Me.BatchView1.SelectFirstDocumentOnFolderChange = True
+        Me.BatchView1.SelectFirstPageOnDocumentChange = True
+        Me.BatchView1.StateMode = Galtarix.Validation.BatchView.Mode.Selection
+        Me.DockableWindow1.Controls.Add(Me.BatchView1)
         Me.DockableWindow1.Dock = DockStyle.Fill
         Me.DockableWindow1.Owner = Me.dockVal
         Me.WindowDockingArea1.Controls.Add(Me.DockableWindow1)
@@ -126,7 +154,7 @@ Partial Public Class frmValidation
         Me.WindowDockingArea1.Width = 200
         Me.WindowDockingArea1.Owner = Me.dockVal
         Dim batchArea As New DockAreaPane(DockedLocation.DockedLeft, Guid.NewGuid())
-        batchArea.Panes.Add(New DockableControlPane(Guid.NewGuid(), Guid.Empty, Me.lstBatch) With {.Key = "Batch", .Text = "Batch"})
+        batchArea.Panes.Add(New DockableControlPane(Guid.NewGuid(), Guid.Empty, Me.BatchView1) With {.Key = "Batch", .Text = "Batch"})
         batchArea.DockingArea = Me.WindowDockingArea1
         Me.dockVal.DockAreas.Add(batchArea)
         Me.dockVal.HostControl = Me

@@ -40,6 +40,10 @@ Public Class ctlValidation
     Private m_TextColorValid As Color = Color.Green
     Private m_TextColorInvalid As Color = Color.Red
     Private m_ViewerZoomValue As Double = 100
+    ''' <summary>The index of the field shown last (focused or confirmed), -1 without one.</summary>
+    Private m_nCurrentField As Integer = -1
+    ''' <summary>The text that a field of each name was confirmed with last, in this document or one before.</summary>
+    Private ReadOnly m_LastValues As New Dictionary(Of String, String)
 
     Public Sub New()
         m_Fields.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
@@ -82,7 +86,7 @@ Public Class ctlValidation
         End Set
     End Property
 
-    ''' <summary>True once the user has changed the document (a text or its class).</summary>
+    ''' <summary>True once the user has changed the document (a text, its class or a field's state).</summary>
     Public Property Modified() As Boolean
 
     Public Property ShowClassCombo() As Boolean
@@ -149,6 +153,9 @@ Public Class ctlValidation
 
     ''' <summary>A confirmed field hands the focus on to the next invalid field.</summary>
     Public Property AutomaticFocus() As Boolean
+
+    ''' <summary>The viewer zooms to the place of the field shown (else it only scrolls the place into view).</summary>
+    Public Property AutomaticZoom() As Boolean
 
     ''' <summary>True while a document is loaded.</summary>
     Public ReadOnly Property IsReadyToDisplay() As Boolean
@@ -224,6 +231,7 @@ Public Class ctlValidation
         m_bReady = False
         m_oXDoc = Nothing
         m_PageIndex = -1
+        m_nCurrentField = -1
         m_Editors.Clear()
         For Each oControl As Control In m_Fields.Controls.Cast(Of Control)().ToList()
             oControl.Dispose()
@@ -286,6 +294,8 @@ Public Class ctlValidation
         Dim text As TextBox = TryCast(m_Editors(nIndex), TextBox)
         If text IsNot Nothing AndAlso oField.Text <> text.Text Then oField.Text = text.Text
         oField.Valid = True
+        Modified = True
+        m_LastValues(oField.Name) = oField.Text
         ShowFieldStates()
         ShowField(nIndex)
 
@@ -309,13 +319,85 @@ Public Class ctlValidation
     ''' <summary>Shows the page of a field with the field's place marked.</summary>
     Private Sub ShowField(ByVal nIndex As Integer)
         Dim oField As CscXDocField = m_oXDoc.Fields(nIndex)
+        m_nCurrentField = nIndex
         If oField.PageIndex >= 0 AndAlso oField.PageIndex <> m_PageIndex Then DisplayPage(oField.PageIndex)
         m_Viewer.Zones.Clear()
         If oField.Width > 0 AndAlso oField.Height > 0 AndAlso oField.PageIndex = m_PageIndex Then
             Dim zone As MpsSelectionZone = m_Viewer.Zones.Append(oField.Left, oField.Top, oField.Width, oField.Height)
             zone.BackgroundColor = If(oField.Valid, ViewerHighlightColorValid, ViewerHighlightColorInvalid)
-            m_Viewer.MakeRectangleVisible(oField.Left, oField.Top, oField.Width, oField.Height, 20)
+            If AutomaticZoom Then
+                m_Viewer.ZoomToRectangle(oField.Left, oField.Top, oField.Width, oField.Height)
+            Else
+                m_Viewer.MakeRectangleVisible(oField.Left, oField.Top, oField.Width, oField.Height, 20)
+            End If
         End If
+    End Sub
+
+    ''' <summary>Focuses the field after the one shown (after the last: the first).</summary>
+    Public Sub NextField()
+        FocusField(m_nCurrentField + 1)
+    End Sub
+
+    ''' <summary>Focuses the field before the one shown (before the first: the last).</summary>
+    Public Sub PreviousField()
+        FocusField(m_nCurrentField - 1)
+    End Sub
+
+    Private Sub FocusField(ByVal nIndex As Integer)
+        If m_oXDoc Is Nothing OrElse m_Editors.Count = 0 Then Return
+        nIndex = (nIndex + m_Editors.Count) Mod m_Editors.Count
+        m_Editors(nIndex).Select()
+        ShowField(nIndex)
+    End Sub
+
+    ''' <summary>Resets the field shown: its text is emptied and it is to be confirmed again.</summary>
+    Public Sub ClearCurrentField()
+        If m_oXDoc Is Nothing OrElse m_nCurrentField < 0 Then Return
+        ResetField(m_nCurrentField)
+        ShowFieldStates()
+    End Sub
+
+    ''' <summary>Resets every field of the document (a table keeps its cells).</summary>
+    Public Sub ClearAllFields()
+        If m_oXDoc Is Nothing Then Return
+        For i As Integer = 0 To m_Editors.Count - 1
+            ResetField(i)
+        Next
+        ShowFieldStates()
+    End Sub
+
+    Private Sub ResetField(ByVal nIndex As Integer)
+        Dim text As TextBox = TryCast(m_Editors(nIndex), TextBox)
+        If text Is Nothing Then Return
+        text.Text = String.Empty
+        m_oXDoc.Fields(nIndex).Text = String.Empty
+        m_oXDoc.Fields(nIndex).Valid = False
+        m_oXDoc.Valid = False
+        Modified = True
+    End Sub
+
+    ''' <summary>The field shown takes the text that a field of its name was confirmed with last.</summary>
+    Public Sub InsertLastValue()
+        If m_oXDoc Is Nothing OrElse m_nCurrentField < 0 Then Return
+        Dim text As TextBox = TryCast(m_Editors(m_nCurrentField), TextBox)
+        Dim sValue As String = Nothing
+        If text IsNot Nothing AndAlso m_LastValues.TryGetValue(m_oXDoc.Fields(m_nCurrentField).Name, sValue) Then text.Text = sValue
+    End Sub
+
+    ''' <summary>Every field is confirmed as its editor shows it: the document is valid.</summary>
+    Public Sub ConfirmAllFields()
+        If m_oXDoc Is Nothing Then Return
+        For i As Integer = 0 To m_Editors.Count - 1
+            Dim oField As CscXDocField = m_oXDoc.Fields(i)
+            Dim text As TextBox = TryCast(m_Editors(i), TextBox)
+            If text IsNot Nothing AndAlso oField.Text <> text.Text Then oField.Text = text.Text
+            oField.Valid = True
+            m_LastValues(oField.Name) = oField.Text
+        Next
+        ShowFieldStates()
+        m_oXDoc.Valid = True
+        Modified = True
+        RaiseEvent DocumentValid()
     End Sub
 
     Private Sub Editor_Enter(ByVal sender As Object, ByVal e As EventArgs)
@@ -389,12 +471,56 @@ Public Class ctlValidation
         Return m_oXDoc.CDoc.Pages.Count
     End Function
 
-    Private Sub DisplayPage(ByVal nPageIndex As Integer)
+    ''' <summary>Shows a page of the document (by its index).</summary>
+    Public Sub DisplayPage(ByVal nPageIndex As Integer)
         If nPageIndex < 0 OrElse nPageIndex >= PageCount() Then Return
         m_PageIndex = nPageIndex
         m_Viewer.Zones.Clear()
         m_Viewer.Document = m_oXDoc.CDoc.Pages.ItemByIndex(nPageIndex).GetImage()
         RaiseEvent PageChanged(nPageIndex)
+    End Sub
+
+#End Region
+
+#Region "Zoom"
+
+    ''' <summary>A quarter of a page, which ZoomToPage shows.</summary>
+    Public Enum ImageQuadrant
+        TopLeft
+        TopRight
+        BottomLeft
+        BottomRight
+    End Enum
+
+    Public Sub ViewerZoomIn()
+        m_Viewer.ZoomIn()
+    End Sub
+
+    Public Sub ViewerZoomOut()
+        m_Viewer.ZoomOut()
+    End Sub
+
+    ''' <summary>Best fit, fit to width or height.</summary>
+    Public Sub SetViewerZoomMode(ByVal eZoomMode As MpsZoomMode)
+        m_Viewer.ZoomMode = eZoomMode
+    End Sub
+
+    ''' <summary>Shows a quarter of a page: nPage 0 is the first page, -1 the page shown, -2 the last page.</summary>
+    Public Sub ZoomToPage(ByVal eQuadrant As ImageQuadrant, ByVal nPage As Integer)
+        If m_oXDoc Is Nothing Then Return
+        If nPage = -1 Then
+            nPage = m_PageIndex
+        ElseIf nPage = -2 Then
+            nPage = PageCount() - 1
+        End If
+        If nPage < 0 OrElse nPage >= PageCount() Then Return
+        If nPage <> m_PageIndex Then DisplayPage(nPage)
+        Dim oPage As ICscCDocPage = m_oXDoc.CDoc.Pages.ItemByIndex(nPage)
+        Dim nWidth As Integer = oPage.Width \ 2
+        Dim nHeight As Integer = oPage.Height \ 2
+        Dim bRight As Boolean = eQuadrant = ImageQuadrant.TopRight OrElse eQuadrant = ImageQuadrant.BottomRight
+        Dim bBottom As Boolean = eQuadrant = ImageQuadrant.BottomLeft OrElse eQuadrant = ImageQuadrant.BottomRight
+        m_Viewer.ZoomToRectangle(If(bRight, nWidth, 0), If(bBottom, nHeight, 0), nWidth, nHeight)
     End Sub
 
 #End Region
