@@ -1,9 +1,21 @@
 Imports System.IO
+Imports Galtarix.Cascade.Project
+Imports Galtarix.Mailroom.Common
 
 Namespace Galtarix.Capture.Mailroom.BatchData
 
-    ''' <summary>The batch library's file helpers (joined from the older copy, 077).</summary>
+    ''' <summary>The batch library's helpers (joined from the older copy, 077): file names and the auto-foldering.</summary>
     Public Module Main
+
+        ''' <summary>
+        ''' The project sorts the batch's documents into folders; what it changed (oModifiedInfo) goes back to the batch.
+        ''' </summary>
+        Public Sub PerformAutoFoldering(ByVal oProject As CscProject, ByVal oMailroomBatch As MailroomBatch, ByRef oModifiedInfo As ModifiedInfo)
+            ' Foldering must run before AfterBatchRestructuring, which receives the same
+            ' ModifiedInfo so it can update the folders and documents that foldering changed.
+            modMain.RaiseEventPerformAutoFoldering(oProject, oMailroomBatch.XRootFolder, False, oModifiedInfo, True)
+            oMailroomBatch.AfterBatchRestructuring(oModifiedInfo)
+        End Sub
 
         ''' <summary>
         ''' The file name itself when no file has it; else the first free "name_n.ext" (n from 1) in the same folder,

@@ -57,6 +57,7 @@ Partial Public Class frmValidation
             Case "OpenBatch" : _batchManagement.OpenBatch()
             Case "CloseBatch" : _batchManagement.CloseBatch()
             Case "SuspendBatch" : _batchManagement.SuspendBatch(False)
+            Case "AutoFoldering" : OnAutoFoldering()
             Case "Exit" : Close()
             Case "FirstFolder" : If BatchView1.XRootFolder() IsNot Nothing Then BatchView1.GotoFolder(BatchView.GotoOptions.gotoFirst)
             Case "PreviousFolder" : If BatchView1.XRootFolder() IsNot Nothing Then BatchView1.GotoFolder(BatchView.GotoOptions.gotoPrevious)
@@ -155,18 +156,25 @@ Partial Public Class frmValidation
         If _document IsNot Nothing AndAlso CtlValidation1.Modified Then _document.Save()
     End Sub
 
+    ''' <summary>Shows the first invalid document after the one shown (after the last: from the first); False with none.</summary>
+    Private Function ShowNextInvalidDocument() As Boolean
+        Dim folder As CscXFolder = _batchManagement.ActiveBatch.XRootFolder
+        Dim count As Integer = folder.GetTotalDocumentCount()
+        Dim current As Integer = If(BatchView1.XDocInfo Is Nothing, -1, BatchView1.XDocInfo.GlobalIndex)
+        For n As Integer = 1 To count
+            Dim index As Integer = (current + n) Mod count
+            If Not folder.GetDocInfoByGlobalIndex(index).XDocument.Valid Then
+                ShowDocument(index)
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
     ''' <summary>The document shown is valid: the next invalid one is shown; with none left the batch may be closed.</summary>
     Private Sub CtlValidation1_DocumentValid() Handles CtlValidation1.DocumentValid
         SaveDocument()
-        Dim folder As CscXFolder = _batchManagement.ActiveBatch.XRootFolder
-        Dim count As Integer = folder.GetTotalDocumentCount()
-        For n As Integer = 1 To count
-            Dim index As Integer = (BatchView1.XDocInfo.GlobalIndex + n) Mod count
-            If Not folder.GetDocInfoByGlobalIndex(index).XDocument.Valid Then
-                ShowDocument(index)
-                Return
-            End If
-        Next
+        If ShowNextInvalidDocument() Then Return
         If MessageBox.Show(My.Resources.frmValidation_lng.Msg_AllDocsValidCloseBatch, m_IOEM.MsgBoxTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             _batchManagement.CloseBatch()
         End If

@@ -63,7 +63,7 @@ Partial Public Class frmValidation
     ''' The tools this window carries out (utmVal_ToolClick); the others are shown disabled. Reject and Unreject are
     ''' carried out too: they follow the selection in the batch tree.
     ''' </summary>
-    Private Shared ReadOnly EnabledTools As String() = {"OpenBatch", "CloseBatch", "SuspendBatch", "Exit", "FirstFolder", "PreviousFolder",
+    Private Shared ReadOnly EnabledTools As String() = {"OpenBatch", "CloseBatch", "SuspendBatch", "AutoFoldering", "Exit", "FirstFolder", "PreviousFolder",
         "NextFolder", "LastFolder", "FirstDocument", "PreviousDocument", "NextDocument", "LastDocument", "GoToDocument", "Confirm",
         "FirstPage", "PreviousPage", "NextPage", "LastPage", "PageProperties", "PreviousField", "NextField", "NextInvalidField",
         "ClearCurrentField", "ClearAllFields", "ForceAllFieldsValid", "Insert last value", "ZoomIn", "ZoomOut", "BestFit", "FitToWidth",

@@ -3,19 +3,59 @@ Imports Galtarix.Capture.Backend
 Imports Galtarix.Capture.Mailroom.BatchData
 Imports Galtarix.Capture.Modules.Ui
 Imports Galtarix.Cascade.XDoc
+Imports Galtarix.Capture.Mailroom.Common.Logging
 Imports Galtarix.Mailroom.ClientLogic
+Imports Galtarix.Mailroom.Common
+Imports Galtarix.Mailroom.Logger
 Imports Galtarix.Shared
+Imports Infragistics.Win.UltraWinToolbars
 Imports lng = Galtarix.Capture.Validation.Module.My.Resources.frmValidation_lng
 
 ''' <summary>
-''' The tools of the window that open dialogs or change the batch: go to a document by its number, reject and unreject
-''' the document or page selected in the batch tree (with a note), the page's properties, the settings, the language and
-''' the help.
+''' The tools of the window that open dialogs or change the batch: the auto-foldering, go to a document by its number,
+''' reject and unreject the document or page selected in the batch tree (with a note), the page's properties, the
+''' settings, the language and the help.
 ''' </summary>
 Partial Public Class frmValidation
 
     Private Const nCONTEXTID_REJECT As Integer = 4004
     Private Const nCONTEXTID_PAGEPROPERTIES As Integer = 4003
+
+#Region "Batch"
+
+    ''' <summary>
+    ''' The project sorts the batch's documents into folders, with Edit batch switched on while it runs (then as the
+    ''' user had it); what it changed goes back to the host's batch, and the batch tree shows the batch again at its next
+    ''' invalid document.
+    ''' </summary>
+    Private Sub OnAutoFoldering()
+        If _batchManagement.ActiveBatch Is Nothing Then Return
+        Dim btnEditBatch As StateButtonTool = CType(utmVal.Tools("EditBatch"), StateButtonTool)
+        Dim bEditBatchChecked As Boolean = btnEditBatch.Checked
+        Dim oModInfo As ModifiedInfo = Nothing
+        btnEditBatch.Checked = True
+        Cursor = Cursors.WaitCursor
+        Try
+            SaveDocument()
+            Global.Galtarix.Capture.Mailroom.BatchData.Main.PerformAutoFoldering(_project, _batchManagement.ActiveBatch, oModInfo)
+            BatchLogging.Log(LogLevels.Debug, "OnAutoFoldering", String.Format(lng.Info_AutoFolderingBatchStructureModified, oModInfo.BatchStructureModified))
+            BatchLogging.Log(LogLevels.Debug, "OnAutoFoldering", String.Format(lng.Info_AutoFolderingFolderFieldsModified, oModInfo.FolderFieldsModified))
+            BatchLogging.Log(LogLevels.Debug, "OnAutoFoldering", String.Format(lng.Info_AutoFolderingDocumentsStructureModified, oModInfo.DocumentsStructureModified))
+            BatchLogging.Log(LogLevels.Debug, "OnAutoFoldering", String.Format(lng.Info_AutoFolderingDocumentFieldsModified, oModInfo.DocumentFieldsModified))
+            BatchLogging.Log(LogLevels.Debug, "OnAutoFoldering", String.Format(lng.Info_AutoFolderingDocumentClassChanged, oModInfo.DocumentClassChanged))
+            ' The tree is built again from the batch because auto-foldering may have moved documents between folders.
+            BatchView1.InitBatch(_batchManagement.ActiveBatch.XRootFolder, _project)
+            If Not ShowNextInvalidDocument() Then ShowDocument(0)
+        Catch objException As Exception
+            BatchLogging.Log(LogLevels.Error, "OnAutoFoldering", objException.Message & objException.StackTrace)
+            MessageBox.Show(objException.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            btnEditBatch.Checked = bEditBatchChecked
+            Cursor = Cursors.Default
+        End Try
+    End Sub
+
+#End Region
 
 #Region "Documents"
 

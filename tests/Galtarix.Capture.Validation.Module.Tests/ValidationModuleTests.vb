@@ -444,4 +444,30 @@ Public Class ValidationModuleTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Auto-foldering (the project's, which sorts nothing here) builds the batch tree again and shows the next invalid
+    ''' document; Edit batch, switched on while it runs, is off again.
+    ''' </summary>
+    <Fact>
+    Public Sub AutoFoldering_ShowsTheBatchAgainAtTheNextInvalidDocument()
+        ScannedBatch("Carnival")
+        Using manager As ACBatchManager = LoggedIn()
+            Dim window As frmValidation = ShowWindow(manager)
+            Try
+                Confirm(window, "InvoiceNumber")
+                Confirm(window, "Total")
+                Click(window, "FirstDocument")
+                Assert.Equal(0, Tree(window).XDocInfo.GlobalIndex)
+
+                Click(window, "AutoFoldering")
+
+                Assert.Equal(1, Tree(window).XDocInfo.GlobalIndex)
+                Assert.Single(window.Controls.Find("InvoiceDate", True))
+                Assert.False(CType(Member(Of UltraToolbarsManager)(window, "utmVal").Tools("EditBatch"), StateButtonTool).Checked)
+            Finally
+                window.Close()
+            End Try
+        End Using
+    End Sub
+
 End Class
