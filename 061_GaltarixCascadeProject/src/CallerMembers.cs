@@ -311,9 +311,6 @@ namespace Galtarix.Cascade.Project
         [DispId(87)]
         CscClass ParentClass { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
-        [DispId(88)]
-        object ROOT_INDEX { [return: MarshalAs(UnmanagedType.Struct)] get; }
-
         [DispId(89)]
         int RedirectionClassId { get; [param: In] set; }
 
@@ -452,9 +449,6 @@ namespace Galtarix.Cascade.Project
 
         [DispId(87)]
         public virtual extern CscClass ParentClass { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
-
-        [DispId(88)]
-        public virtual extern object ROOT_INDEX { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; }
 
         [DispId(89)]
         public virtual extern int RedirectionClassId { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }

@@ -185,7 +185,7 @@ Partial Friend Class ctlFileLists
     ''' Enable or disable command buttons
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub EnableTools()
+    Public Sub EnableTools()
         Dim bProjectSaved As Boolean = False
         Dim bAutoFoldering As Boolean = False
 

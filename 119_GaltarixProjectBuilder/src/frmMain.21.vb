@@ -529,9 +529,12 @@ Partial Friend Class frmMain
         MyBase.AddOwnedForm(Form)
     End Sub
 
-    ' AddTrainingFiles and CreateSampleSets belong to an older version of the designer: nothing calls them, and
-    ' they are written against a New Forms dialog, a file-list control and class walking that no file holds.
-#If False Then
+    ''' <summary>
+    ''' The most documents that the batch and the training set may hold together when training files are added
+    ''' (AddTrainingFiles). No file gives its value: it is set to the largest 16-bit count.
+    ''' </summary>
+    Private Const MaxDocPages As Integer = Short.MaxValue
+
     ''' <summary>
     ''' Display the New Forms dialog box to allow training files to
     ''' be browsed and added to the project.
@@ -544,7 +547,7 @@ Partial Friend Class frmMain
                 ' The batch and training-set counts together are checked against MaxDocPages
                 ' before any file is added. If over the limit, the method leaves after the
                 ' message whatever button is pressed.
-                If CtlFileLists.BatchFileCount() + Me.CtlFileLists.trainset_filelist1.ItemCount() > MaxDocPages Then
+                If CtlFileLists.GetFileListCount() + Me.CtlFileLists.GetTrainsetCount() > MaxDocPages Then
                     Dim lresult As Integer
                     lresult = MsgBox(FrmMainResources.frmMain_lng.MSG_SpaceForNoMorePages, MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton1 + MsgBoxStyle.Exclamation, m_IOEM.MsgBoxTitle)
                     Exit Sub
@@ -567,7 +570,7 @@ Partial Friend Class frmMain
                     Me.Cursor = System.Windows.Forms.Cursors.Default
                 End If
 
-                CtlFileLists.CheckButtonStatus()
+                CtlFileLists.EnableTools()
             End If
         End With
     End Sub
@@ -599,7 +602,7 @@ Partial Friend Class frmMain
 
         ' Walks every class below the root. Each class's training documents are added to that
         ' class's sample set.
-        For Each oClass As CscClass In m_Project.AllSubClasses(CscClass.ROOT_INDEX)
+        For Each oClass As CscClass In m_Project.AllSubClasses(Galtarix.Cascade.Extensions.CscClassExtensions.ROOT_CLASS_ID)
             IsToBeSaved = False
             IsToBeCreated = False
             oSampleSet = oClass.SampleSet
@@ -655,7 +658,6 @@ Partial Friend Class frmMain
 
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
-#End If
 
     ''' <summary>
     ''' Handles viewing a file by launching a new viewer window

@@ -217,7 +217,6 @@ namespace Galtarix.Cascade.Engine
         public virtual int PageRecogProfileId { get { return Get<int>("PageRecogProfileId"); } set { Set("PageRecogProfileId", value); } }
         public virtual object PageSequences { get { return Get<object>("PageSequences"); } }
         public virtual global::Galtarix.Cascade.Project.CscClass ParentClass { get { return Child<global::Galtarix.Cascade.Project.CscClass>("ParentClass", () => new CscClassClass()); } }
-        public virtual object ROOT_INDEX { get { return Get<object>("ROOT_INDEX"); } }
         public virtual int RedirectionClassId { get { return Get<int>("RedirectionClassId"); } set { Set("RedirectionClassId", value); } }
         public virtual int RequiredSubtreeClsID { get { return Get<int>("RequiredSubtreeClsID"); } set { Set("RequiredSubtreeClsID", value); } }
         public virtual global::Galtarix.Cascade.Project.CscSampleSet SampleSet { get { return Child<global::Galtarix.Cascade.Project.CscSampleSet>("SampleSet", () => new CscSampleSetClass()); } }

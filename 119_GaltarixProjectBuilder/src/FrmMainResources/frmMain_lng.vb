@@ -721,6 +721,12 @@ Friend Module frmMain_lng
         End Get
     End Property
 
+    Friend ReadOnly Property MSG_SpaceForNoMorePages() As String
+        Get
+            Return ResourceManager.GetString("MSG_SpaceForNoMorePages", resourceCulture)
+        End Get
+    End Property
+
     ''' <summary>
     ''' These are display texts and change with the culture. Any name built from them and stored
     ''' later keeps the wording of the culture active when it was read.
