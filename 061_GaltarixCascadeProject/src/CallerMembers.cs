@@ -1343,6 +1343,26 @@ namespace Galtarix.Cascade.Project
         public virtual extern ICscDocStructureRule ItemByIndex([In] int Index);
     }
 
+    public partial interface ICscExtractionMethodRegistry
+    {
+        [DispId(1)]
+        int Count { get; }
+
+        [DispId(2)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        string get_Name([In] int Index);
+    }
+
+    public partial class CscExtractionMethodRegistryClass
+    {
+        [DispId(1)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string get_Name([In] int Index);
+    }
+
     public partial interface ICscFieldDef
     {
         [DispId(1011)]

@@ -13,7 +13,7 @@ namespace Galtarix.Cascade.Project
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ComImport()]
-    public class CscExtractionMethodRegistryClass : ICscExtractionMethodRegistry, CscExtractionMethodRegistry
+    public partial class CscExtractionMethodRegistryClass : ICscExtractionMethodRegistry, CscExtractionMethodRegistry
     {
         
         // Properties

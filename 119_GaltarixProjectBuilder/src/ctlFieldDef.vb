@@ -116,6 +116,9 @@ Partial Public Class ctlFieldDef
         m_oProject = oProject
         m_oExMethReg = New CscExtractionMethodRegistry
         m_MethodNameMapping = New clsNameMapping
+        For i As Integer = 0 To m_oExMethReg.Count - 1
+            m_MethodNameMapping.AddItem(m_oExMethReg.get_Name(i), m_oExMethReg.get_DisplayName(i))
+        Next
         SetClass(Nothing)
     End Sub
 
@@ -234,14 +237,17 @@ Partial Public Class ctlFieldDef
 
     ''' <summary>
     ''' Fills the drop-down of the method cell: none, the script, inherited (for a locator the class takes over)
-    ''' and the locator's own method; sSelect, where given, is chosen.
+    ''' and the methods of the registry and the locator's own method; sSelect, where given, is chosen.
     ''' </summary>
     Private Sub FillLocatorMethodCombo(ByVal oLoc As CscLocatorDef, ByVal sSelect As String)
         Dim oList As New Infragistics.Win.ValueList
         oList.ValueListItems.Add(ctlFieldDef_lng.None)
         oList.ValueListItems.Add(ctlFieldDef_lng.LocScript)
         If oLoc.Derived Then oList.ValueListItems.Add(ctlFieldDef_lng.Inherited)
-        If oLoc.LocatorMethod IsNot Nothing Then oList.ValueListItems.Add(MethodDisplayName(oLoc))
+        If oLoc.LocatorMethod IsNot Nothing Then MethodDisplayName(oLoc)
+        For Each sDisplayName As String In Split(m_MethodNameMapping.GetComboString("|"), "|")
+            If sDisplayName <> "" Then oList.ValueListItems.Add(sDisplayName)
+        Next
         LocatorGrid.DisplayLayout.Bands(0).Columns(1).ValueList = oList
         If Len(sSelect) > 0 AndAlso LocatorGrid.ActiveRow IsNot Nothing Then LocatorGrid.ActiveRow.Cells(1).Value = sSelect
     End Sub

@@ -172,7 +172,8 @@ namespace Galtarix.Cascade.AdvZoneLoc
 
     public class CscAdvZoneLocatorClass : ExtractionMethod, CscAdvZoneLocator
     {
-        public CscAdvZoneLocatorClass() : base("CscAdvZoneLocator")
+        /// <summary>Named "Zone", the name that the designer knows it by (its zone locators, dlgLocZone).</summary>
+        public CscAdvZoneLocatorClass() : base("Zone")
         {
         }
 

@@ -38,7 +38,8 @@ namespace Galtarix.Cascade.ClassificationLoc
 
     public class CscClassificationLocatorClass : ExtractionMethod, CscClassificationLocator
     {
-        public CscClassificationLocatorClass() : base("CscClassificationLocator")
+        /// <summary>Named "Classification", the name that the zone locator's dialog knows it by.</summary>
+        public CscClassificationLocatorClass() : base("Classification")
         {
         }
 

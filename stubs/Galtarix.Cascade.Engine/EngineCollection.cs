@@ -1,7 +1,8 @@
 // Stand-in for the native document engine: the common part of its collections (fields, pages, classes, locator
-// definitions, ...). Items are added, created, inserted, removed, moved, found by index, name or ID, and enumerated,
-// as the wrapper's member names say (Add, Append, Create, Insert, Remove, Delete, Clear, Move, Item, ItemByName,
-// ItemByIndex, ItemExists, ItemIndex, GetEnumerator, Count).
+// definitions, ...). Items are added, created, inserted, removed, moved, renamed, found by index, name or ID, and
+// enumerated, as the wrapper's member names say (Add, Append, Create, Insert, Remove, Delete, Clear, Move, Rename,
+// Item, ItemByName, ItemByIndex, ItemExists, ItemIndex, GetEnumerator, Count); a rename to an empty name or to the
+// name of another item is refused with an error, as the engine refuses it.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -37,10 +38,11 @@ namespace Galtarix.Cascade.Engine
         }
 
         /// <summary>What a member of a collection does, from its name: Item (find an item), Exists, Index (of an
-        /// item), Name (of the item at an index), Clear, Remove, Move, Add, or null for another member.</summary>
+        /// item), Name (of the item at an index), Clear, Remove, Move, Rename, Add, or null for another member.</summary>
         private static string Verb(string name)
         {
             Func<string, bool> starts = p => name.StartsWith(p, StringComparison.OrdinalIgnoreCase);
+            if (name.Equals("Rename", StringComparison.OrdinalIgnoreCase)) return "Rename";
             if (name.EndsWith("Exists", StringComparison.OrdinalIgnoreCase) || starts("Contains")) return "Exists";
             if (name.Equals("ItemIndex", StringComparison.OrdinalIgnoreCase) || starts("IndexOf") || starts("IndexBy")) return "Index";
             if (name.Equals("ItemName", StringComparison.OrdinalIgnoreCase)) return "Name";
@@ -128,6 +130,16 @@ namespace Galtarix.Cascade.Engine
                     var item = Items[from];
                     Items.RemoveAt(from);
                     Items.Insert(Math.Min(to, Items.Count), item);
+                    return null;
+                }
+                case "Rename":
+                {
+                    var item = Item("Item", first) as EngineObject ?? throw new ArgumentException(GetType().Name + " has no item " + first);
+                    string newName = System.Convert.ToString(Unwrap(args[1]), System.Globalization.CultureInfo.InvariantCulture);
+                    if (string.IsNullOrEmpty(newName)) throw new ArgumentException("A name cannot be empty.");
+                    var other = Item("Item", newName);
+                    if (other != null && other != item) throw new ArgumentException("The name " + newName + " is already in use.");
+                    item.Values["Name"] = newName;
                     return null;
                 }
                 case "Add":

@@ -1,13 +1,19 @@
 // Stand-in for the native document engine: its files. A project, a document or a folder (with everything that it
 // holds: classes, field and locator definitions, formatters, rules, databases, fields, pages, ...) is written to and
 // read from a plain XML file of the stand-in's own, not the engine's format: each engine object as an <object> with
-// the values set on it, its indexed values and its items; an object held twice is written once and referred to.
+// the values set on it, its indexed values and its items; an object held twice is written once and referred to. A
+// locator method (a locator stand-in's object) is kept with its settings: the values of its fields, and of the objects,
+// lists and dictionaries that they hold.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Reflection;
+using System.Runtime.CompilerServices;
+using System.Runtime.Serialization;
 using System.Xml;
+using Galtarix.Cascade.Project;
 
 namespace Galtarix.Cascade.Engine
 {
@@ -29,7 +35,7 @@ namespace Galtarix.Cascade.Engine
             using (var writer = XmlWriter.Create(text, new XmlWriterSettings { Indent = true }))
             {
                 writer.WriteStartElement(Root);
-                Write(writer, "object", null, value, new Dictionary<EngineObject, int>());
+                Write(writer, "object", null, value, new Dictionary<object, int>(new Identity()));
                 writer.WriteEndElement();
             }
             return text.ToString();
@@ -55,15 +61,29 @@ namespace Galtarix.Cascade.Engine
             target.Values.Clear();
             target.IndexedValues.Clear();
             (target as EngineCollection)?.Items.Clear();
-            ReadMembers(target, top, new Dictionary<string, EngineObject> { { top.GetAttribute("id"), target } });
+            ReadMembers(target, top, new Dictionary<string, object> { { top.GetAttribute("id"), target } });
         }
 
-        private static void Write(XmlWriter writer, string element, string name, object value, Dictionary<EngineObject, int> written)
+        /// <summary>Objects are told apart by reference.</summary>
+        private sealed class Identity : IEqualityComparer<object>
+        {
+            bool IEqualityComparer<object>.Equals(object x, object y) => ReferenceEquals(x, y);
+
+            public int GetHashCode(object obj) => RuntimeHelpers.GetHashCode(obj);
+        }
+
+        /// <summary>Writes a value; inMethod: the value is held by a locator method, whose objects are kept by their fields.</summary>
+        private static void Write(XmlWriter writer, string element, string name, object value, Dictionary<object, int> written, bool inMethod = false)
         {
             value = EngineObject.Unwrap(value);
             if (value == null) return;
             var engineObject = value as EngineObject;
             string type = engineObject != null ? engineObject.GetType().Name : TypeName(value);
+            if (type == null && engineObject == null && (inMethod || value is ICscExtractionMethod))
+            {
+                WriteFields(writer, element, name, value, written);
+                return;
+            }
             if (type == null) return;
             writer.WriteStartElement(element);
             if (name != null) writer.WriteAttributeString("name", name);
@@ -96,11 +116,71 @@ namespace Galtarix.Cascade.Engine
                 var array = value as Array;
                 if (array != null && !(value is byte[]))
                     foreach (var item in array)
-                        Write(writer, "item", null, item, written);
+                        Write(writer, "item", null, item, written, inMethod);
                 else
                     writer.WriteString(Text(value));
             }
             writer.WriteEndElement();
+        }
+
+        /// <summary>An object that a locator method holds, by the values of its fields (a delegate, a COM object, a
+        /// pointer and what the framework holds other than its collections are not kept); an array of such objects by
+        /// its items, a null item as an empty one.</summary>
+        private static void WriteFields(XmlWriter writer, string element, string name, object value, Dictionary<object, int> written)
+        {
+            var type = value.GetType();
+            if (!Kept(type) || System.Runtime.InteropServices.Marshal.IsComObject(value)) return;
+            writer.WriteStartElement(element);
+            if (name != null) writer.WriteAttributeString("name", name);
+            int id;
+            if (!type.IsValueType && written.TryGetValue(value, out id))
+            {
+                writer.WriteAttributeString("ref", id.ToString(CultureInfo.InvariantCulture));
+                writer.WriteEndElement();
+                return;
+            }
+            if (!type.IsValueType)
+            {
+                id = written.Count + 1;
+                written[value] = id;
+                writer.WriteAttributeString("id", id.ToString(CultureInfo.InvariantCulture));
+            }
+            if (value is Array array)
+            {
+                writer.WriteAttributeString("type", "array:" + type.GetElementType().AssemblyQualifiedName);
+                foreach (var item in array)
+                {
+                    if (item == null) writer.WriteElementString("item", string.Empty);
+                    else Write(writer, "item", null, item, written, true);
+                }
+            }
+            else
+            {
+                writer.WriteAttributeString("type", "fields:" + type.AssemblyQualifiedName);
+                foreach (var field in Fields(type))
+                    Write(writer, "field", field.DeclaringType.Name + "." + field.Name, field.GetValue(value), written, true);
+            }
+            writer.WriteEndElement();
+        }
+
+        /// <summary>The kinds of objects of a locator method that are kept by their fields: its own, arrays of them, and
+        /// the framework's collections.</summary>
+        private static bool Kept(Type type)
+        {
+            if (type.IsArray) return type.GetArrayRank() == 1 && Kept(type.GetElementType());
+            if (typeof(Delegate).IsAssignableFrom(type) || typeof(MarshalByRefObject).IsAssignableFrom(type) || typeof(MemberInfo).IsAssignableFrom(type)
+                || type.IsPointer || type == typeof(IntPtr) || type == typeof(UIntPtr)) return false;
+            string assembly = type.Assembly.GetName().Name;
+            bool framework = assembly == "mscorlib" || assembly.StartsWith("System", StringComparison.Ordinal) || assembly.StartsWith("Microsoft", StringComparison.Ordinal);
+            return !framework || type.IsPrimitive || type.IsEnum || type.Namespace == "System.Collections.Generic" || type.Namespace == "System.Collections.ObjectModel"
+                || type.Name.StartsWith("Tuple`", StringComparison.Ordinal) || type.Name.StartsWith("ValueTuple`", StringComparison.Ordinal) || typeof(string) == type;
+        }
+
+        private static IEnumerable<FieldInfo> Fields(Type type)
+        {
+            for (var t = type; t != null && t != typeof(object) && t != typeof(ValueType); t = t.BaseType)
+                foreach (var field in t.GetFields(BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.DeclaredOnly))
+                    yield return field;
         }
 
         // The kinds of plain values that are kept: text, numbers, flags, dates, enums, bytes and arrays of them.
@@ -125,7 +205,7 @@ namespace Galtarix.Cascade.Engine
             return Convert.ToString(value, CultureInfo.InvariantCulture);
         }
 
-        private static void ReadMembers(EngineObject target, XmlElement element, Dictionary<string, EngineObject> read)
+        private static void ReadMembers(EngineObject target, XmlElement element, Dictionary<string, object> read)
         {
             foreach (var child in element.ChildNodes.OfType<XmlElement>())
             {
@@ -145,13 +225,24 @@ namespace Galtarix.Cascade.Engine
             }
         }
 
-        private static object Read(XmlElement element, EngineObject owner, Dictionary<string, EngineObject> read)
+        private static object Read(XmlElement element, EngineObject owner, Dictionary<string, object> read)
         {
-            EngineObject known;
+            object known;
             if (element.HasAttribute("ref"))
                 return read.TryGetValue(element.GetAttribute("ref"), out known) ? known : null;
             string type = element.GetAttribute("type");
-            if (element.HasAttribute("id"))
+            if (type.Length == 0) return null;
+            if (type.StartsWith("fields:", StringComparison.Ordinal))
+            {
+                var kind = Type.GetType(type.Substring(7), true);
+                object value = FormatterServices.GetUninitializedObject(kind);
+                if (element.HasAttribute("id")) read[element.GetAttribute("id")] = value;
+                var fields = Fields(kind).ToList();
+                foreach (var child in element.ChildNodes.OfType<XmlElement>())
+                    fields.FirstOrDefault(f => f.DeclaringType.Name + "." + f.Name == child.GetAttribute("name"))?.SetValue(value, Read(child, owner, read));
+                return value;
+            }
+            if (element.HasAttribute("id") && !type.StartsWith("array:", StringComparison.Ordinal))
             {
                 var standIn = typeof(EngineFile).Assembly.GetType(typeof(EngineFile).Namespace + "." + type, true);
                 var value = (EngineObject)Activator.CreateInstance(standIn, true);
@@ -167,6 +258,7 @@ namespace Galtarix.Cascade.Engine
                 var items = element.ChildNodes.OfType<XmlElement>().Select(e => Read(e, owner, read)).ToArray();
                 var array = Array.CreateInstance(elementType, items.Length);
                 for (int i = 0; i < items.Length; i++) array.SetValue(items[i], i);
+                if (element.HasAttribute("id")) read[element.GetAttribute("id")] = array;
                 return array;
             }
             if (type.Contains(","))

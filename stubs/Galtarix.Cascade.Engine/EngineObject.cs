@@ -24,14 +24,15 @@ namespace Galtarix.Cascade.Engine
         public EngineObject Owner { get; internal set; }
 
         /// <summary>The object behind a wrapper: an engine object that was created with `new` reaches managed code as
-        /// a COM wrapper around the stand-in; this gives the stand-in itself.</summary>
+        /// a COM wrapper around the stand-in, one that the engine hands back as a COM object (ComFront) as a wrapper
+        /// around libole32's COM object in front of the stand-in; this gives the stand-in itself.</summary>
         public static object Unwrap(object value)
         {
             if (value == null || !Marshal.IsComObject(value)) return value;
             IntPtr unknown = Marshal.GetIUnknownForObject(value);
             try
             {
-                return Marshal.GetObjectForIUnknown(unknown);
+                return Marshal.GetObjectForIUnknown(ComFront.GaltarixComTarget(unknown));
             }
             finally
             {

@@ -832,6 +832,8 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscExtractionMethodRegistryClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscExtractionMethodRegistry, global::Galtarix.Cascade.Project.CscExtractionMethodRegistry
     {
+        public virtual int Count { get { return Get<int>("Count"); } }
+        public virtual string get_Name(int Index) { var args = new object[] { Index }; var result = Call<string>("get_Name", args); return result; }
         public virtual string get_DisplayName(int Index) { var args = new object[] { Index }; var result = Call<string>("get_DisplayName", args); return result; }
         public virtual string get_Description(int Index) { var args = new object[] { Index }; var result = Call<string>("get_Description", args); return result; }
         public virtual global::Galtarix.Cascade.Project.ICscExtractionMethod CreateExtractionMethod(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.Project.ICscExtractionMethod>("CreateExtractionMethod", args); return result; }
@@ -840,6 +842,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Refresh() { var args = new object[] {  }; Call("Refresh", args); }
         public virtual bool get_CanLocate(int Index) { var args = new object[] { Index }; var result = Call<bool>("get_CanLocate", args); return result; }
         public virtual bool get_CanExtract(int Index) { var args = new object[] { Index }; var result = Call<bool>("get_CanExtract", args); return result; }
+        public string Name(int Index) => get_Name(Index);
         public string DisplayName(int Index) => get_DisplayName(Index);
         public string Description(int Index) => get_Description(Index);
         public int ItemIndex(string Name) => get_ItemIndex(Name);

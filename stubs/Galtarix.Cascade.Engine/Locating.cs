@@ -7,6 +7,9 @@
 // is not computed: those find nothing. The locators that a definition depends on are its source locator and the input
 // locators of its method. A document that a class locates gets the class's locator fields in the class's order, as the
 // engine gives them.
+// The extraction method registry knows the extraction methods of the locator stand-ins that are present beside the
+// engine stand-in (the Galtarix.Cascade.*.dll files that hold Galtarix.Cascade.StandIn.ExtractionMethod classes), by
+// their names, with their display names, descriptions and abilities, and creates them by name.
 // A document made from a text file has the words of that text (one page; a word per run of non-blanks, placed by its
 // line and column). A table locator's field holds its table in one alternative (empty: locating tables is the native
 // engine's work).
@@ -14,6 +17,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Text.RegularExpressions;
 using Galtarix.Cascade.Project;
 using Galtarix.Cascade.XDoc;
@@ -22,6 +26,13 @@ namespace Galtarix.Cascade.Engine
 {
     internal partial class CscLocatorDefClass
     {
+        /// <summary>The method assigned to the definition; null where it has none.</summary>
+        public override ICscExtractionMethod LocatorMethod => Values.TryGetValue("LocatorMethod", out var method) ? (ICscExtractionMethod)method : null;
+
+        public override void RemoveLocatorMethod() => Values.Remove("LocatorMethod");
+
+        public override void RemoveLocatorMethod(object force) => RemoveLocatorMethod();
+
         public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod, object force) => Assign(pLocatorMethod);
 
         public override void AssignLocatorMethod(ICscExtractionMethod pLocatorMethod) => Assign(pLocatorMethod);
@@ -38,6 +49,68 @@ namespace Galtarix.Cascade.Engine
 
         public override CscExtractionFieldType FieldType =>
             Values.ContainsKey("FieldType") || !Values.ContainsKey("LocatorMethod") ? base.FieldType : (CscExtractionFieldType)(int)LocatorMethod.RequiredFieldType;
+    }
+
+    internal partial class CscExtractionMethodRegistryClass
+    {
+        private static List<Galtarix.Cascade.StandIn.ExtractionMethod> methods;
+
+        /// <summary>One method of each kind that the locator stand-ins beside the engine stand-in hold, in the order of
+        /// their files and names.</summary>
+        private static List<Galtarix.Cascade.StandIn.ExtractionMethod> Methods()
+        {
+            if (methods != null) return methods;
+            var found = new List<Galtarix.Cascade.StandIn.ExtractionMethod>();
+            string folder = Path.GetDirectoryName(typeof(EngineFactory).Assembly.Location);
+            foreach (string file in Directory.GetFiles(folder, "Galtarix.Cascade.*.dll").OrderBy(f => f, StringComparer.OrdinalIgnoreCase))
+            {
+                Type[] types;
+                try
+                {
+                    types = Assembly.Load(AssemblyName.GetAssemblyName(file)).GetTypes();
+                }
+                catch (ReflectionTypeLoadException e)
+                {
+                    types = e.Types.Where(t => t != null).ToArray();
+                }
+                catch (Exception)
+                {
+                    continue;
+                }
+                found.AddRange(types.Where(t => t.IsPublic && !t.IsAbstract && typeof(Galtarix.Cascade.StandIn.ExtractionMethod).IsAssignableFrom(t) && t.GetConstructor(Type.EmptyTypes) != null)
+                    .OrderBy(t => t.Name, StringComparer.Ordinal).Select(t => (Galtarix.Cascade.StandIn.ExtractionMethod)Activator.CreateInstance(t)));
+            }
+            return methods = found;
+        }
+
+        private static int Find(string name) => Methods().FindIndex(m => string.Equals(m.Name, name, StringComparison.OrdinalIgnoreCase));
+
+        public override int Count => Methods().Count;
+
+        public override string get_Name(int Index) => Methods()[Index].Name;
+
+        public override string get_DisplayName(int Index) => Methods()[Index].DisplayName;
+
+        public override string get_Description(int Index) => Methods()[Index].Description;
+
+        public override bool get_CanLocate(int Index) => Methods()[Index].CanLocate;
+
+        public override bool get_CanExtract(int Index) => Methods()[Index].CanExtract;
+
+        public override bool ItemExists(string Name) => Find(Name) >= 0;
+
+        public override int get_ItemIndex(string Name)
+        {
+            int index = Find(Name);
+            if (index < 0) throw new ArgumentException("No extraction method is registered under the name " + Name + ".", "Name");
+            return index;
+        }
+
+        /// <summary>A new method of the kind registered under the name.</summary>
+        public override ICscExtractionMethod CreateExtractionMethod(string Name) =>
+            (ICscExtractionMethod)Activator.CreateInstance(Methods()[get_ItemIndex(Name)].GetType());
+
+        public override void Refresh() => methods = null;
     }
 
     internal partial class CscClassClass

@@ -2,7 +2,10 @@
 // tree, and the classes and class collections. A project holds a root class whose sub-classes are the base classes;
 // classes are found by name, ID and index, added, renamed, moved and deleted; the project is saved to and loaded from
 // the stand-in's own XML file (EngineFile), with a read password where one is set; a class's sample documents are
-// the Sample<n>.xdc files of its folder under Samples beside the project file. The RaiseEvent... calls fire the
+// the Sample<n>.xdc files of its folder under Samples beside the project file. A class's fields are added and inserted
+// with their type, and a name is taken (ItemExistsRec) where the class or a class below it has a field of that name;
+// the same for the folder fields of a folder and the folders below it. The project's script variables (and script
+// resources) are found by their key, which Add refuses where it is taken. The RaiseEvent... calls fire the
 // matching event of the project's script batch. Classification, training and the script engine are the engine's
 // work: such calls give no result.
 using System;
@@ -272,6 +275,59 @@ namespace Galtarix.Cascade.Engine
         public override int get_ItemID(int Index) => ((CscClass)Item("ItemByIndex", Index)).ClassID;
 
         public override bool ItemIDExists(int ID) => get_ItemByID(ID) != null;
+    }
+
+    internal partial class CscFieldDefsClass
+    {
+        /// <summary>Whether the class or a class below it has a field of the name.</summary>
+        public override bool ItemExistsRec(string Name) =>
+            ItemExists(Name) || Owner is CscClassClass cls && ((CscClassesClass)cls.SubClasses).Items.Cast<CscClass>().Any(sub => sub.Fields.ItemExistsRec(Name));
+
+        public override CscFieldDef AddByName(string Name, Galtarix.Cascade.XDoc.CscExtractionFieldType FieldType, object GroupName)
+        {
+            var field = base.AddByName(Name, FieldType, GroupName);
+            ((EngineObject)field).Values["FieldType"] = FieldType;
+            return field;
+        }
+
+        public override void Insert(int Index, CscFieldDef pNewField, Galtarix.Cascade.XDoc.CscExtractionFieldType FieldType)
+        {
+            var field = (EngineObject)Unwrap(pNewField);
+            field.Values["FieldType"] = FieldType;
+            AddItem(field, Index);
+        }
+    }
+
+    internal partial class CscFolderFieldDefsClass
+    {
+        /// <summary>Whether the folder or a folder below it has a folder field of the name.</summary>
+        public override bool ItemExistsRec(string Name) =>
+            ItemExists(Name) || Owner is CscFolderDefClass folder && folder.ChildFolder != null && folder.ChildFolder.FolderFields.ItemExistsRec(Name);
+    }
+
+    internal partial class CscScriptVariableClass
+    {
+        /// <summary>A variable's key is its name in the collection.</summary>
+        public override string Key => NameOf() ?? string.Empty;
+    }
+
+    internal partial class CscScriptVariablesClass
+    {
+        public override void Add(string Key, string Value)
+        {
+            if (string.IsNullOrEmpty(Key) || ItemExists(Key)) throw new ArgumentException("The key " + Key + " is empty or already in use.", "Key");
+            var variable = new CscScriptVariableClass();
+            variable.Values["Name"] = Key;
+            variable.Values["Value"] = Value;
+            AddItem(variable, -1);
+        }
+
+        /// <summary>The value of the variable of the key, which is added where there is none.</summary>
+        public override void Set(string Key, string Value)
+        {
+            if (!ItemExists(Key)) Add(Key, Value);
+            else get_ItemByName(Key).Value = Value;
+        }
     }
 
     internal partial class CscViewsClass

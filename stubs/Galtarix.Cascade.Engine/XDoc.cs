@@ -329,7 +329,7 @@ namespace Galtarix.Cascade.Engine
 
         public override int PageCount => XDocument.CDoc.Pages.Count;
 
-        public override string ImageFilename(int Page) => ((CscCDocPageClass)XDocument.CDoc.Pages.ItemByIndex(Page)).SourceFileName;
+        public override string ImageFilename(int Page) => ((CscCDocPageClass)((CscCDocPagesClass)XDocument.CDoc.Pages).Items[Page]).SourceFileName;
 
         public override string get_ImageFilename(int Page) => ImageFilename(Page);
 

@@ -101,7 +101,8 @@ namespace Galtarix.Cascade.LineItemMatchingLocator
 
     public class CscLineItemMatchingLocatorClass : ExtractionMethod, CscLineItemMatchingLocator
     {
-        public CscLineItemMatchingLocatorClass() : base("CscLineItemMatchingLocator")
+        /// <summary>Named "LineItemMatchingLocator", the name that the relation evaluator's dialog knows it by.</summary>
+        public CscLineItemMatchingLocatorClass() : base("LineItemMatchingLocator")
         {
         }
 

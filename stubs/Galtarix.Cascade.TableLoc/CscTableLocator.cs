@@ -40,7 +40,8 @@ namespace Galtarix.Cascade.TableLoc
 
     public class CscTableLocatorClass : TrainableExtractionMethod, CscTableLocator
     {
-        public CscTableLocatorClass() : base("CscTableLocator")
+        /// <summary>Named "Tables", the name that the designer creates it by and the evaluators' dialogs know it by.</summary>
+        public CscTableLocatorClass() : base("Tables")
         {
         }
 

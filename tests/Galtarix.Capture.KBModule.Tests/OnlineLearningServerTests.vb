@@ -44,13 +44,39 @@ Public Class OnlineLearningServerTests
         End Using
     End Function
 
+    ''' <summary>
+    ''' The learning server's run over the queued batches in a process of its own, as its host runs it: logs in, learns,
+    ''' writes its events, one a line; the collections after the batch run the finalizers of what the batch left.
+    ''' </summary>
+    Public Shared Function Main() As Integer
+        Dim run As New OnlineLearningServerTests(Nothing)
+        run.ProcessQueuedBatches()
+        For i As Integer = 1 To 2
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+        Next
+        run._events.ForEach(AddressOf Console.WriteLine)
+        Return 0
+    End Function
+
     <Fact>
     Public Sub CorrectedDocumentsOfAQueuedBatchAreLearnedAndTheBatchGoesOnToExport()
         Dim batchId As Integer = _host.QueueCorrectedBatch("Invoices", "Monday")
 
-        ProcessQueuedBatches()
+        ' In a process of its own (this program, Main), where an unhandled exception ends the process: the test host's
+        ' configuration hides them.
+        Dim start As New ProcessStartInfo("mono", """" & GetType(OnlineLearningServerTests).Assembly.Location & """") With
+            {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Dim output, errors As String
+        Using learning As Process = Process.Start(start)
+            Dim errorText = learning.StandardError.ReadToEndAsync()
+            output = learning.StandardOutput.ReadToEnd()
+            errors = errorText.Result
+            learning.WaitForExit()
+            Assert.True(learning.ExitCode = 0, "exit code " & learning.ExitCode & ": " & errors)
+        End Using
 
-        Assert.Equal({"open Monday Invoices", "0/2", "1/2", "2/2", "closed, stop False"}, _events)
+        Assert.Equal({"open Monday Invoices", "0/2", "1/2", "2/2", "closed, stop False"}, output.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.TrimEnd(ChrW(13))))
         Assert.Equal(2, New NewSamplesDocSet(New TerminateWaitingSignal()).CountAllGenericSamples(_host.OnlineLearningPath))
         Assert.True(OpensInModule("LCI.Export", batchId))
     End Sub

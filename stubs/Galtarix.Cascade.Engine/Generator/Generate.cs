@@ -183,7 +183,7 @@ static class Generate
         var plan = new Plan { Wrapper = wrapper };
         var list = wrapper.IsInterface ? new[] { wrapper }.Concat(wrapper.GetInterfaces()).ToList() : wrapper.GetInterfaces().ToList();
         plan.Interfaces = list.Where(i => IsWrapper(i) || i == typeof(System.Collections.IEnumerable))
-            .OrderBy(i => i.Name.EndsWith("_Event") ? 2 : i.Name.StartsWith("I") ? 0 : 1).ThenBy(i => i.Name, StringComparer.Ordinal).ToList();
+            .OrderBy(i => i.Name.EndsWith("_Event") ? 2 : i.Name.StartsWith("I") ? 0 : 1).ThenBy(i => i.Name, StringComparer.Ordinal).ThenBy(i => i.FullName, StringComparer.Ordinal).ToList();
         string name = wrapper.IsInterface ? (wrapper.Name.StartsWith("I") ? wrapper.Name.Substring(1) : wrapper.Name) + "Class" : wrapper.Name;
         if (Plans.Values.Any(p => p.Name == name)) name = wrapper.Namespace.Split('.').Last() + name;
         plan.Name = name;
