@@ -116,7 +116,10 @@ namespace Galtarix.Cascade.Engine
                 var array = value as Array;
                 if (array != null && !(value is byte[]))
                     foreach (var item in array)
-                        Write(writer, "item", null, item, written, inMethod);
+                    {
+                        if (item == null) writer.WriteElementString("item", string.Empty);
+                        else Write(writer, "item", null, item, written, inMethod);
+                    }
                 else
                     writer.WriteString(Text(value));
             }
@@ -124,8 +127,8 @@ namespace Galtarix.Cascade.Engine
         }
 
         /// <summary>An object that a locator method holds, by the values of its fields (a delegate, a COM object, a
-        /// pointer and what the framework holds other than its collections are not kept); an array of such objects by
-        /// its items, a null item as an empty one.</summary>
+        /// pointer and the framework's objects other than its collections are not kept); an array of such objects by
+        /// its items (a null item, here as in every array, as an empty one).</summary>
         private static void WriteFields(XmlWriter writer, string element, string name, object value, Dictionary<object, int> written)
         {
             var type = value.GetType();
@@ -163,8 +166,8 @@ namespace Galtarix.Cascade.Engine
             writer.WriteEndElement();
         }
 
-        /// <summary>The kinds of objects of a locator method that are kept by their fields: its own, arrays of them, and
-        /// the framework's collections.</summary>
+        /// <summary>The kinds of objects of a locator method that are kept by their fields: its own, arrays of them, the
+        /// framework's values, collections and tuples.</summary>
         private static bool Kept(Type type)
         {
             if (type.IsArray) return type.GetArrayRank() == 1 && Kept(type.GetElementType());
@@ -172,8 +175,8 @@ namespace Galtarix.Cascade.Engine
                 || type.IsPointer || type == typeof(IntPtr) || type == typeof(UIntPtr)) return false;
             string assembly = type.Assembly.GetName().Name;
             bool framework = assembly == "mscorlib" || assembly.StartsWith("System", StringComparison.Ordinal) || assembly.StartsWith("Microsoft", StringComparison.Ordinal);
-            return !framework || type.IsPrimitive || type.IsEnum || type.Namespace == "System.Collections.Generic" || type.Namespace == "System.Collections.ObjectModel"
-                || type.Name.StartsWith("Tuple`", StringComparison.Ordinal) || type.Name.StartsWith("ValueTuple`", StringComparison.Ordinal) || typeof(string) == type;
+            return !framework || type.IsValueType || type == typeof(string) || type.Namespace == "System.Collections.Generic"
+                || type.Namespace == "System.Collections.ObjectModel" || type.Name.StartsWith("Tuple`", StringComparison.Ordinal);
         }
 
         private static IEnumerable<FieldInfo> Fields(Type type)
