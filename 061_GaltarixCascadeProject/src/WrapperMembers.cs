@@ -1219,4 +1219,108 @@ namespace Galtarix.Cascade.Project
         [DispId(2)]
         string ClassifierFilename { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
+
+    // The amount formatter, the standard and single-field script validations and the document review rules are also
+    // of the general type that the project's collections hold and its pages use them as (ICscFieldFormatter,
+    // ICscValidationMethod, ICscDocStructureRule), as the other formatters, validation methods and folder rules are.
+    public partial class CscAmountFormatterClass : ICscFieldFormatter
+    {
+        [DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool FormatField([In, MarshalAs(UnmanagedType.Interface)] CscXDocField pField);
+
+        [DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool FormatFolderField([In, MarshalAs(UnmanagedType.Interface)] CscXFolderField pFolderField);
+
+        [DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool FormatValItem([In, MarshalAs(UnmanagedType.Interface)] ICscXDocValidationItem pValItem);
+
+        [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool FormatTableCell([In, MarshalAs(UnmanagedType.Interface)] CscXDocTableCell pTableCell);
+
+        [DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy9();
+
+        [DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy10();
+
+        [DispId(11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy11();
+
+        [DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy12();
+
+        [DispId(13), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy13();
+
+        [DispId(14), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy14();
+
+        [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy15();
+
+        [DispId(16), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy16();
+
+        [DispId(17), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy17();
+
+        [DispId(18), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy18();
+
+        [DispId(19), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy19();
+
+        [DispId(20), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void dummy20();
+
+        [DispId(22)]
+        public virtual extern string TypeDisplayName { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscStandardValidationClass : ICscValidationMethod
+    {
+        [DispId(1000)]
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(1002)]
+        public virtual extern bool IsSingleFieldMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+
+        [DispId(1003)]
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscSingleFieldScriptValidationClass : ICscValidationMethod
+    {
+        [DispId(1000)]
+        public virtual extern int FieldCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+
+        [DispId(1001), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string FieldName([In] int Index);
+
+        [DispId(1002)]
+        public virtual extern bool IsSingleFieldMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+    }
+
+    public partial class CscStandardDocRuleClass : ICscDocStructureRule
+    {
+        [DispId(1)]
+        public virtual extern CscLocalizations DescriptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(4)]
+        public virtual extern string StructureMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
+
+    public partial class CscScriptDocRuleClass : ICscDocStructureRule
+    {
+        [DispId(1)]
+        public virtual extern CscLocalizations DescriptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(4)]
+        public virtual extern string StructureMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+    }
 }

@@ -6,6 +6,7 @@ Imports Infragistics.Win.Misc
 Imports Infragistics.Win.UltraWinEditors
 Imports System.Windows.Forms
 
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmAreYouSure
     Inherits System.Windows.Forms.Form
 

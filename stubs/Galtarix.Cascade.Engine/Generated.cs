@@ -10,7 +10,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscAmountFormatterClass.</summary>
     internal partial class CscAmountFormatterClass : CscAmountFormatterClassBase { }
 
-    internal abstract class CscAmountFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscAmountFormatter, global::Galtarix.Cascade.Project.CscAmountFormatter
+    internal abstract class CscAmountFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscAmountFormatter, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.CscAmountFormatter, global::Galtarix.Cascade.Project.CscFieldFormatter
     {
         public virtual object Allow3DecimalPlaces { get { return Get<object>("Allow3DecimalPlaces"); } set { Set("Allow3DecimalPlaces", value); } }
         public virtual object AllowEmptyField { get { return Get<object>("AllowEmptyField"); } set { Set("AllowEmptyField", value); } }
@@ -24,6 +24,24 @@ namespace Galtarix.Cascade.Engine
         public virtual void ClearCurrencies() { var args = new object[] {  }; Call("ClearCurrencies", args); }
         public virtual object Currency(int Index) { var args = new object[] { Index }; var result = Call<object>("Currency", args); return result; }
         public virtual bool FormatFieldText(string FieldText, out string FormattedText, out string ErrDescription) { FormattedText = default(string); ErrDescription = default(string); var args = new object[] { FieldText, FormattedText, ErrDescription }; var result = Call<bool>("FormatFieldText", args); FormattedText = Out<string>(args[1]); ErrDescription = Out<string>(args[2]); return result; }
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string TypeDisplayName { get { return Get<string>("TypeDisplayName"); } }
+        public virtual bool FormatField(global::Galtarix.Cascade.XDoc.CscXDocField pField) { var args = new object[] { pField }; var result = Call<bool>("FormatField", args); return result; }
+        public virtual bool FormatFolderField(global::Galtarix.Cascade.XDoc.CscXFolderField pFolderField) { var args = new object[] { pFolderField }; var result = Call<bool>("FormatFolderField", args); return result; }
+        public virtual bool FormatValItem(global::Galtarix.Cascade.XDoc.ICscXDocValidationItem pValItem) { var args = new object[] { pValItem }; var result = Call<bool>("FormatValItem", args); return result; }
+        public virtual bool FormatTableCell(global::Galtarix.Cascade.XDoc.CscXDocTableCell pTableCell) { var args = new object[] { pTableCell }; var result = Call<bool>("FormatTableCell", args); return result; }
+        public virtual void dummy9() { var args = new object[] {  }; Call("dummy9", args); }
+        public virtual void dummy10() { var args = new object[] {  }; Call("dummy10", args); }
+        public virtual void dummy11() { var args = new object[] {  }; Call("dummy11", args); }
+        public virtual void dummy12() { var args = new object[] {  }; Call("dummy12", args); }
+        public virtual void dummy13() { var args = new object[] {  }; Call("dummy13", args); }
+        public virtual void dummy14() { var args = new object[] {  }; Call("dummy14", args); }
+        public virtual void dummy15() { var args = new object[] {  }; Call("dummy15", args); }
+        public virtual void dummy16() { var args = new object[] {  }; Call("dummy16", args); }
+        public virtual void dummy17() { var args = new object[] {  }; Call("dummy17", args); }
+        public virtual void dummy18() { var args = new object[] {  }; Call("dummy18", args); }
+        public virtual void dummy19() { var args = new object[] {  }; Call("dummy19", args); }
+        public virtual void dummy20() { var args = new object[] {  }; Call("dummy20", args); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscAssociativeSearchDatabaseClass.</summary>
@@ -557,7 +575,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDateFormatterClass.</summary>
     internal partial class CscDateFormatterClass : CscDateFormatterClassBase { }
 
-    internal abstract class CscDateFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDateFormatter, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.CscDateFormatter
+    internal abstract class CscDateFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDateFormatter, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.CscDateFormatter, global::Galtarix.Cascade.Project.CscFieldFormatter
     {
         public virtual bool AllowEmptyField { get { return Get<bool>("AllowEmptyField"); } set { Set("AllowEmptyField", value); } }
         public virtual global::Galtarix.Cascade.Project.CscAmbiguousDateDetection AmbiguousDateDetection { get { return Get<global::Galtarix.Cascade.Project.CscAmbiguousDateDetection>("AmbiguousDateDetection"); } set { Set("AmbiguousDateDetection", value); } }
@@ -602,7 +620,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDateValidationClass.</summary>
     internal partial class CscDateValidationClass : CscDateValidationClassBase { }
 
-    internal abstract class CscDateValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDateValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscDateValidation
+    internal abstract class CscDateValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDateValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscDateValidation, global::Galtarix.Cascade.Project.CscValidationMethod
     {
         public virtual object AllowEmptyField { get { return Get<object>("AllowEmptyField"); } set { Set("AllowEmptyField", value); } }
         public virtual object CheckFuture { get { return Get<object>("CheckFuture"); } set { Set("CheckFuture", value); } }
@@ -745,23 +763,12 @@ namespace Galtarix.Cascade.Engine
         public virtual void Clear() { var args = new object[] {  }; Call("Clear", args); }
     }
 
-    /// <summary>Stands in for engine objects behind Galtarix.Cascade.Project.ICscDocStructureRule.</summary>
-    internal partial class CscDocStructureRuleClass : CscDocStructureRuleClassBase { }
-
-    internal abstract class CscDocStructureRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDocStructureRule
-    {
-        public virtual global::Galtarix.Cascade.Project.CscLocalizations DescriptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DescriptionLocalizations", () => new CscLocalizationsClass()); } }
-        public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
-        public virtual string Name { get { return Get<string>("Name"); } }
-        public virtual string StructureMethod { get { return Get<string>("StructureMethod"); } set { Set("StructureMethod", value); } }
-    }
-
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscDocStructureRulesClass.</summary>
     internal partial class CscDocStructureRulesClass : CscDocStructureRulesClassBase { }
 
     internal abstract class CscDocStructureRulesClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscDocStructureRules, global::Galtarix.Cascade.Project.CscDocStructureRules
     {
-        protected override object NewItem() => new CscDocStructureRuleClass();
+        protected override object NewItem() => new CscScriptDocRuleClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.ICscDocStructureRule ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.ICscDocStructureRule>("ItemByIndex", args); return result; }
         public virtual void RemoveByName(string Name) { var args = new object[] { Name }; Call("RemoveByName", args); }
@@ -1423,7 +1430,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscInvoiceValidationClass.</summary>
     internal partial class CscInvoiceValidationClass : CscInvoiceValidationClassBase { }
 
-    internal abstract class CscInvoiceValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscInvoiceValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscInvoiceValidation
+    internal abstract class CscInvoiceValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscInvoiceValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscInvoiceValidation, global::Galtarix.Cascade.Project.CscValidationMethod
     {
         public virtual object AllowFieldReconstruction { get { return Get<object>("AllowFieldReconstruction"); } set { Set("AllowFieldReconstruction", value); } }
         public virtual object AllowTaxesOnReducedAmounts { get { return Get<object>("AllowTaxesOnReducedAmounts"); } set { Set("AllowTaxesOnReducedAmounts", value); } }
@@ -1900,7 +1907,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscMultiFieldScriptValidationClass.</summary>
     internal partial class CscMultiFieldScriptValidationClass : CscMultiFieldScriptValidationClassBase { }
 
-    internal abstract class CscMultiFieldScriptValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscMultiFieldScriptValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscMultiFieldScriptValidation, global::Galtarix.Cascade.Project._ICscMultiFieldScriptValidationEvents_Event
+    internal abstract class CscMultiFieldScriptValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscMultiFieldScriptValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscMultiFieldScriptValidation, global::Galtarix.Cascade.Project.CscValidationMethod, global::Galtarix.Cascade.Project._ICscMultiFieldScriptValidationEvents_Event
     {
         public virtual global::Galtarix.Cascade.Project.CscScriptValidationEventType ScriptEventType { get { return Get<global::Galtarix.Cascade.Project.CscScriptValidationEventType>("ScriptEventType"); } set { Set("ScriptEventType", value); } }
         public virtual global::Galtarix.Cascade.Project.ICscValidationMethod Clone() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.ICscValidationMethod>("Clone", args); return result; }
@@ -1944,6 +1951,41 @@ namespace Galtarix.Cascade.Engine
         public virtual string Password { get { return Get<string>("Password"); } set { Set("Password", value); } }
         public virtual bool UseWindowsAuthentication { get { return Get<bool>("UseWindowsAuthentication"); } set { Set("UseWindowsAuthentication", value); } }
         public virtual string UserName { get { return Get<string>("UserName"); } set { Set("UserName", value); } }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscNumberFormatterClass.</summary>
+    internal partial class CscNumberFormatterClass : CscNumberFormatterClassBase { }
+
+    internal abstract class CscNumberFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.ICscNumberFormatter, global::Galtarix.Cascade.Project.CscFieldFormatter, global::Galtarix.Cascade.Project.CscNumberFormatter
+    {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string TypeName { get { return Get<string>("TypeName"); } }
+        public virtual string TypeDisplayName { get { return Get<string>("TypeDisplayName"); } }
+        public virtual bool FormatFieldText(string FieldText, out string FormattedText, out string ErrDescription) { FormattedText = default(string); ErrDescription = default(string); var args = new object[] { FieldText, FormattedText, ErrDescription }; var result = Call<bool>("FormatFieldText", args); FormattedText = Out<string>(args[1]); ErrDescription = Out<string>(args[2]); return result; }
+        public virtual bool FormatField(global::Galtarix.Cascade.XDoc.CscXDocField pField) { var args = new object[] { pField }; var result = Call<bool>("FormatField", args); return result; }
+        public virtual bool FormatFolderField(global::Galtarix.Cascade.XDoc.CscXFolderField pFolderField) { var args = new object[] { pFolderField }; var result = Call<bool>("FormatFolderField", args); return result; }
+        public virtual bool FormatValItem(global::Galtarix.Cascade.XDoc.ICscXDocValidationItem pValItem) { var args = new object[] { pValItem }; var result = Call<bool>("FormatValItem", args); return result; }
+        public virtual bool FormatTableCell(global::Galtarix.Cascade.XDoc.CscXDocTableCell pTableCell) { var args = new object[] { pTableCell }; var result = Call<bool>("FormatTableCell", args); return result; }
+        public virtual void dummy9() { var args = new object[] {  }; Call("dummy9", args); }
+        public virtual void dummy10() { var args = new object[] {  }; Call("dummy10", args); }
+        public virtual void dummy11() { var args = new object[] {  }; Call("dummy11", args); }
+        public virtual void dummy12() { var args = new object[] {  }; Call("dummy12", args); }
+        public virtual void dummy13() { var args = new object[] {  }; Call("dummy13", args); }
+        public virtual void dummy14() { var args = new object[] {  }; Call("dummy14", args); }
+        public virtual void dummy15() { var args = new object[] {  }; Call("dummy15", args); }
+        public virtual void dummy16() { var args = new object[] {  }; Call("dummy16", args); }
+        public virtual void dummy17() { var args = new object[] {  }; Call("dummy17", args); }
+        public virtual void dummy18() { var args = new object[] {  }; Call("dummy18", args); }
+        public virtual void dummy19() { var args = new object[] {  }; Call("dummy19", args); }
+        public virtual void dummy20() { var args = new object[] {  }; Call("dummy20", args); }
+        public virtual string AllowedDelimiter { get { return Get<string>("AllowedDelimiter"); } set { Set("AllowedDelimiter", value); } }
+        public virtual string NotAllowedDelimiter { get { return Get<string>("NotAllowedDelimiter"); } set { Set("NotAllowedDelimiter", value); } }
+        public virtual int MaxPrefixLength { get { return Get<int>("MaxPrefixLength"); } set { Set("MaxPrefixLength", value); } }
+        public virtual int MinRequiredNumberLen { get { return Get<int>("MinRequiredNumberLen"); } set { Set("MinRequiredNumberLen", value); } }
+        public virtual int MaxAllowedNumberLen { get { return Get<int>("MaxAllowedNumberLen"); } set { Set("MaxAllowedNumberLen", value); } }
+        public virtual global::Galtarix.Cascade.Project.ICscFieldFormatter Clone() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.ICscFieldFormatter>("Clone", args); return result; }
+        public virtual void Copy(global::Galtarix.Cascade.Project.ICscFieldFormatter pOther) { var args = new object[] { pOther }; Call("Copy", args); }
+        public virtual bool Equals(global::Galtarix.Cascade.Project.ICscFieldFormatter pOther) { var args = new object[] { pOther }; var result = Call<bool>("Equals", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscOLProblemCommentClass.</summary>
@@ -2003,7 +2045,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscPercentageFormatterClass.</summary>
     internal partial class CscPercentageFormatterClass : CscPercentageFormatterClassBase { }
 
-    internal abstract class CscPercentageFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.ICscPercentageFormatter, global::Galtarix.Cascade.Project.CscPercentageFormatter
+    internal abstract class CscPercentageFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.ICscPercentageFormatter, global::Galtarix.Cascade.Project.CscFieldFormatter, global::Galtarix.Cascade.Project.CscPercentageFormatter
     {
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual string TypeName { get { return Get<string>("TypeName"); } }
@@ -2472,7 +2514,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscRegExpValidationClass.</summary>
     internal partial class CscRegExpValidationClass : CscRegExpValidationClassBase { }
 
-    internal abstract class CscRegExpValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscRegExpValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscRegExpValidation
+    internal abstract class CscRegExpValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscRegExpValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscRegExpValidation, global::Galtarix.Cascade.Project.CscValidationMethod
     {
         public virtual object AllowEmptyField { get { return Get<object>("AllowEmptyField"); } set { Set("AllowEmptyField", value); } }
         public virtual object ErrorDescription { get { return Get<object>("ErrorDescription"); } set { Set("ErrorDescription", value); } }
@@ -2541,7 +2583,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscResultClass.</summary>
     internal partial class CscResultClass : CscResultClassBase { }
 
-    internal abstract class CscResultClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscRepresentation, global::Galtarix.Cascade.Project.ICscResult, global::Galtarix.Cascade.Project.CscResult
+    internal abstract class CscResultClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscRepresentation, global::Galtarix.Cascade.Project.ICscResult, global::Galtarix.Cascade.Project.CscRepresentation, global::Galtarix.Cascade.Project.CscResult
     {
         public virtual int FinalClassCount { get { return Get<int>("FinalClassCount"); } }
         public virtual int NumberOfConfidences { get { return Get<int>("NumberOfConfidences"); } }
@@ -2793,10 +2835,13 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscScriptDocRuleClass.</summary>
     internal partial class CscScriptDocRuleClass : CscScriptDocRuleClassBase { }
 
-    internal abstract class CscScriptDocRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscScriptDocRule, global::Galtarix.Cascade.Project.CscScriptDocRule
+    internal abstract class CscScriptDocRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDocStructureRule, global::Galtarix.Cascade.Project.ICscScriptDocRule, global::Galtarix.Cascade.Project.CscScriptDocRule
     {
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations DescriptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DescriptionLocalizations", () => new CscLocalizationsClass()); } }
         public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
-        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string Name { get { return Get<string>("Name"); } }
+        public virtual string StructureMethod { get { return Get<string>("StructureMethod"); } set { Set("StructureMethod", value); } }
+        string global::Galtarix.Cascade.Project.ICscScriptDocRule.Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscScriptFolderRuleClass.</summary>
@@ -2807,6 +2852,39 @@ namespace Galtarix.Cascade.Engine
         public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual string StructureMethod { get { return Get<string>("StructureMethod"); } set { Set("StructureMethod", value); } }
+    }
+
+    /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscScriptFormatterClass.</summary>
+    internal partial class CscScriptFormatterClass : CscScriptFormatterClassBase { }
+
+    internal abstract class CscScriptFormatterClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFieldFormatter, global::Galtarix.Cascade.Project.ICscScriptFormatter, global::Galtarix.Cascade.Project.CscFieldFormatter, global::Galtarix.Cascade.Project.CscScriptFormatter, global::Galtarix.Cascade.Project._ICscScriptFormatterEvents_Event
+    {
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string TypeName { get { return Get<string>("TypeName"); } }
+        public virtual string TypeDisplayName { get { return Get<string>("TypeDisplayName"); } }
+        public virtual bool FormatFieldText(string FieldText, out string FormattedText, out string ErrDescription) { FormattedText = default(string); ErrDescription = default(string); var args = new object[] { FieldText, FormattedText, ErrDescription }; var result = Call<bool>("FormatFieldText", args); FormattedText = Out<string>(args[1]); ErrDescription = Out<string>(args[2]); return result; }
+        public virtual bool FormatField(global::Galtarix.Cascade.XDoc.CscXDocField pField) { var args = new object[] { pField }; var result = Call<bool>("FormatField", args); return result; }
+        public virtual bool FormatFolderField(global::Galtarix.Cascade.XDoc.CscXFolderField pFolderField) { var args = new object[] { pFolderField }; var result = Call<bool>("FormatFolderField", args); return result; }
+        public virtual bool FormatValItem(global::Galtarix.Cascade.XDoc.ICscXDocValidationItem pValItem) { var args = new object[] { pValItem }; var result = Call<bool>("FormatValItem", args); return result; }
+        public virtual bool FormatTableCell(global::Galtarix.Cascade.XDoc.CscXDocTableCell pTableCell) { var args = new object[] { pTableCell }; var result = Call<bool>("FormatTableCell", args); return result; }
+        public virtual void dummy9() { var args = new object[] {  }; Call("dummy9", args); }
+        public virtual void dummy10() { var args = new object[] {  }; Call("dummy10", args); }
+        public virtual void dummy11() { var args = new object[] {  }; Call("dummy11", args); }
+        public virtual void dummy12() { var args = new object[] {  }; Call("dummy12", args); }
+        public virtual void dummy13() { var args = new object[] {  }; Call("dummy13", args); }
+        public virtual void dummy14() { var args = new object[] {  }; Call("dummy14", args); }
+        public virtual void dummy15() { var args = new object[] {  }; Call("dummy15", args); }
+        public virtual void dummy16() { var args = new object[] {  }; Call("dummy16", args); }
+        public virtual void dummy17() { var args = new object[] {  }; Call("dummy17", args); }
+        public virtual void dummy18() { var args = new object[] {  }; Call("dummy18", args); }
+        public virtual void dummy19() { var args = new object[] {  }; Call("dummy19", args); }
+        public virtual void dummy20() { var args = new object[] {  }; Call("dummy20", args); }
+        public virtual global::Galtarix.Cascade.Project.CscScriptFormatterEventType ScriptEventType { get { return Get<global::Galtarix.Cascade.Project.CscScriptFormatterEventType>("ScriptEventType"); } set { Set("ScriptEventType", value); } }
+        public virtual global::Galtarix.Cascade.Project.ICscFieldFormatter Clone() { var args = new object[] {  }; var result = Call<global::Galtarix.Cascade.Project.ICscFieldFormatter>("Clone", args); return result; }
+        public virtual void Copy(global::Galtarix.Cascade.Project.ICscFieldFormatter pOther) { var args = new object[] { pOther }; Call("Copy", args); }
+        public virtual bool Equals(global::Galtarix.Cascade.Project.ICscFieldFormatter pOther) { var args = new object[] { pOther }; var result = Call<bool>("Equals", args); return result; }
+        public virtual event global::Galtarix.Cascade.Project._ICscScriptFormatterEvents_FormatDoubleFieldEventHandler FormatDoubleField { add { AddHandler("FormatDoubleField", value); } remove { RemoveHandler("FormatDoubleField", value); } }
+        public virtual event global::Galtarix.Cascade.Project._ICscScriptFormatterEvents_FormatDateFieldEventHandler FormatDateField { add { AddHandler("FormatDateField", value); } remove { RemoveHandler("FormatDateField", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscScriptVariableClass.</summary>
@@ -2842,7 +2920,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscSingleFieldScriptValidationClass.</summary>
     internal partial class CscSingleFieldScriptValidationClass : CscSingleFieldScriptValidationClassBase { }
 
-    internal abstract class CscSingleFieldScriptValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscSingleFieldScriptValidation, global::Galtarix.Cascade.Project.CscSingleFieldScriptValidation, global::Galtarix.Cascade.Project._ICscSingleFieldScriptValidationEvents_Event
+    internal abstract class CscSingleFieldScriptValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscSingleFieldScriptValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscSingleFieldScriptValidation, global::Galtarix.Cascade.Project.CscValidationMethod, global::Galtarix.Cascade.Project._ICscSingleFieldScriptValidationEvents_Event
     {
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual string TypeName { get { return Get<string>("TypeName"); } }
@@ -2861,6 +2939,9 @@ namespace Galtarix.Cascade.Engine
         public virtual void dummy18() { var args = new object[] {  }; Call("dummy18", args); }
         public virtual void dummy19() { var args = new object[] {  }; Call("dummy19", args); }
         public virtual void dummy20() { var args = new object[] {  }; Call("dummy20", args); }
+        public virtual int FieldCount { get { return Get<int>("FieldCount"); } set { Set("FieldCount", value); } }
+        public virtual bool IsSingleFieldMethod { get { return Get<bool>("IsSingleFieldMethod"); } }
+        public virtual string FieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("FieldName", args); return result; }
         public virtual event global::Galtarix.Cascade.Project._ICscSingleFieldScriptValidationEvents_ValidateEventHandler Validate { add { AddHandler("Validate", value); } remove { RemoveHandler("Validate", value); } }
     }
 
@@ -2894,12 +2975,15 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscStandardDocRuleClass.</summary>
     internal partial class CscStandardDocRuleClass : CscStandardDocRuleClassBase { }
 
-    internal abstract class CscStandardDocRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscStandardDocRule, global::Galtarix.Cascade.Project.CscStandardDocRule
+    internal abstract class CscStandardDocRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscDocStructureRule, global::Galtarix.Cascade.Project.ICscStandardDocRule, global::Galtarix.Cascade.Project.CscStandardDocRule
     {
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations DescriptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DescriptionLocalizations", () => new CscLocalizationsClass()); } }
+        public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
+        public virtual string Name { get { return Get<string>("Name"); } }
+        public virtual string StructureMethod { get { return Get<string>("StructureMethod"); } set { Set("StructureMethod", value); } }
         public virtual global::Galtarix.Cascade.Project.CscComparative Comparative { get { return Get<global::Galtarix.Cascade.Project.CscComparative>("Comparative"); } set { Set("Comparative", value); } }
         public virtual string Description { get { return Get<string>("Description"); } set { Set("Description", value); } }
-        public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
-        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        string global::Galtarix.Cascade.Project.ICscStandardDocRule.Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual decimal NumberOfPages { get { return Get<decimal>("NumberOfPages"); } set { Set("NumberOfPages", value); } }
     }
 
@@ -2921,7 +3005,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscStandardValidationClass.</summary>
     internal partial class CscStandardValidationClass : CscStandardValidationClassBase { }
 
-    internal abstract class CscStandardValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscStandardValidation, global::Galtarix.Cascade.Project.CscStandardValidation
+    internal abstract class CscStandardValidationClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscStandardValidation, global::Galtarix.Cascade.Project.ICscValidationMethod, global::Galtarix.Cascade.Project.CscStandardValidation, global::Galtarix.Cascade.Project.CscValidationMethod
     {
         public virtual object AllowEmptyField { get { return Get<object>("AllowEmptyField"); } set { Set("AllowEmptyField", value); } }
         public virtual object AllowedCharacters { get { return Get<object>("AllowedCharacters"); } set { Set("AllowedCharacters", value); } }
@@ -2948,6 +3032,10 @@ namespace Galtarix.Cascade.Engine
         public virtual void dummy18() { var args = new object[] {  }; Call("dummy18", args); }
         public virtual void dummy19() { var args = new object[] {  }; Call("dummy19", args); }
         public virtual void dummy20() { var args = new object[] {  }; Call("dummy20", args); }
+        public virtual int FieldCount { get { return Get<int>("FieldCount"); } set { Set("FieldCount", value); } }
+        public virtual bool IsSingleFieldMethod { get { return Get<bool>("IsSingleFieldMethod"); } }
+        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        public virtual string FieldName(int Index) { var args = new object[] { Index }; var result = Call<string>("FieldName", args); return result; }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscStructureMethodClass.</summary>
@@ -5514,6 +5602,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("AC03294D-3F22-451B-9B6A-8247C67C0132"), "Galtarix.Cascade.Engine.CscModelColumnsClass" },
             { new Guid("4F8EC09E-2979-4318-ACF8-4207003C9A94"), "Galtarix.Cascade.Engine.CscMultiFieldScriptValidationClass" },
             { new Guid("B0A4A017-779D-3715-92E8-AF8CAE8542E2"), "Galtarix.Cascade.Engine.CscNetworkCredentialClass" },
+            { new Guid("40A4ECA3-6176-411E-80C3-A0F9FA28DB68"), "Galtarix.Cascade.Engine.CscNumberFormatterClass" },
             { new Guid("C7506E40-D301-11E0-9572-0800200C9A66"), "Galtarix.Cascade.Engine.CscOLProblemCommentClass" },
             { new Guid("339D8EAC-D34D-11E0-B521-89104924019B"), "Galtarix.Cascade.Engine.CscOLProblemCommentsClass" },
             { new Guid("0F7F8142-8388-439B-BCBB-C81EDC3D39FA"), "Galtarix.Cascade.Engine.CscOMRProcessingClass" },
@@ -5542,6 +5631,7 @@ namespace Galtarix.Cascade.Engine
             { new Guid("460ED07B-96AC-445D-8C2F-6DFBD1C2F895"), "Galtarix.Cascade.Engine.CscScriptBatchClass" },
             { new Guid("3DDC4EBD-6A52-3C5B-859A-4BD810ECA727"), "Galtarix.Cascade.Engine.CscScriptDocRuleClass" },
             { new Guid("DB57F418-5134-3A44-A56D-2565D793ADD5"), "Galtarix.Cascade.Engine.CscScriptFolderRuleClass" },
+            { new Guid("09EFAFA2-A3DA-4999-BFD1-A939007B6DCD"), "Galtarix.Cascade.Engine.CscScriptFormatterClass" },
             { new Guid("86EB543C-D48B-3C10-8E00-2A71E0283C08"), "Galtarix.Cascade.Engine.CscScriptVariableClass" },
             { new Guid("54C68D66-83FF-43D2-AAC3-62441B75A191"), "Galtarix.Cascade.Engine.CscScriptVariablesClass" },
             { new Guid("10365A8B-81C5-4BFF-AE92-07853AA3042D"), "Galtarix.Cascade.Engine.CscSingleFieldScriptValidationClass" },

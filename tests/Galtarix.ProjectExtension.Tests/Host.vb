@@ -44,6 +44,34 @@ Friend Module Host
         Return project
     End Function
 
+    ''' <summary>A settings page of the project extension as the designer's project settings show it on a tab: made,
+    ''' put on a modal form, initialized with the project and shown; the steps act on it, the last one closes the form
+    ''' with OK or Cancel, and OK saves the page. Gives the form's result.</summary>
+    Friend Function OnPage(Of T As {Control, Galtarix.ProjectExtension.IProjectSettingsTabViewModel, New})(ByVal project As CscProject, ParamArray ByVal steps As Func(Of T, Form, Boolean)()) As DialogResult
+        Dim page As New T() With {.Dock = DockStyle.Fill}
+        Using settings As New Form() With {.Size = New Size(820, 620), .Text = GetType(T).Name}
+            settings.Controls.Add(page)
+            page.Initialize(project, New Moq.Mock(Of Galtarix.OEM.IOEM_ProjectBuilder)().Object, Galtarix.TransConf.Repository.Interface.ProjectType.StandardKtmProject)
+            Dim result As DialogResult = Run(Function() settings.ShowDialog(), steps.Select(Function(s) New Func(Of Boolean)(Function() s(page, settings))).ToArray())
+            If result = DialogResult.OK Then page.Save()
+            Return result
+        End Using
+    End Function
+
+    ''' <summary>The project saved to a file of its own and opened again from it.</summary>
+    Friend Function Reopened(ByVal project As CscProject) As CscProject
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectExtension.Tests-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Try
+            project.Save(IO.Path.Combine(folder, "Project.fpr"))
+            Dim again As CscProject = New CscProjectClass()
+            again.Load(IO.Path.Combine(folder, "Project.fpr"))
+            Return again
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Function
+
     ''' <summary>
     ''' Runs the modal dialog and tries the next step on each idle turn of its message loop until it is taken (a step
     ''' returns False to be tried again); an exception of a step ends the dialogs and is thrown here.
@@ -57,6 +85,7 @@ Friend Module Host
                 If current >= steps.Length OrElse failure IsNot Nothing Then Return
                 nextStep = current + 1
                 Try
+                    If laterFailure IsNot Nothing Then Throw New Exception("A click failed", laterFailure)
                     If Not steps(current)() Then nextStep = current
                 Catch ex As Exception
                     failure = ex
@@ -65,6 +94,7 @@ Friend Module Host
                     Next
                 End Try
             End Sub
+        laterFailure = Nothing
         AddHandler Application.Idle, onIdle
         Try
             Dim result As T = dialog()
@@ -75,6 +105,21 @@ Friend Module Host
             RemoveHandler Application.Idle, onIdle
         End Try
     End Function
+
+    Private laterFailure As Exception
+
+    ''' <summary>The user clicks the button once the step that asks for it is done (a click that opens a modal dialog);
+    ''' an exception of the click fails the next step.</summary>
+    Friend Sub ClickLater(ByVal button As Button)
+        button.BeginInvoke(New Action(
+            Sub()
+                Try
+                    button.PerformClick()
+                Catch ex As Exception
+                    laterFailure = ex
+                End Try
+            End Sub))
+    End Sub
 
     ''' <summary>The visible form of this type on top, or Nothing.</summary>
     Friend Function Shown(Of T As Form)() As T

@@ -54,12 +54,14 @@ static class Generate
         "Galtarix.Cascade.Project.CscLocalizableNameClass", "Galtarix.Cascade.Project.CscLocalizationsClass",
         "Galtarix.Cascade.Project.CscLocatorDefClass", "Galtarix.Cascade.Project.CscMainMenuClass",
         "Galtarix.Cascade.Project.CscModelColumnClass", "Galtarix.Cascade.Project.CscMultiFieldScriptValidationClass",
-        "Galtarix.Cascade.Project.CscNetworkCredentialClass", "Galtarix.Cascade.Project.CscOLProblemCommentClass",
+        "Galtarix.Cascade.Project.CscNetworkCredentialClass", "Galtarix.Cascade.Project.CscNumberFormatterClass",
+        "Galtarix.Cascade.Project.CscOLProblemCommentClass",
         "Galtarix.Cascade.Project.CscPercentageFormatterClass", "Galtarix.Cascade.Project.CscProjectClass",
         "Galtarix.Cascade.Project.CscProjectLicensingClass", "Galtarix.Cascade.Project.CscRecordFilterClass",
         "Galtarix.Cascade.Project.CscRegExpValidationClass", "Galtarix.Cascade.Project.CscResultMatrixExceptionClass",
         "Galtarix.Cascade.Project.CscSQLDataTableClass", "Galtarix.Cascade.Project.CscScriptBatchClass",
         "Galtarix.Cascade.Project.CscScriptDocRuleClass", "Galtarix.Cascade.Project.CscScriptFolderRuleClass",
+        "Galtarix.Cascade.Project.CscScriptFormatterClass",
         "Galtarix.Cascade.Project.CscSingleFieldScriptValidationClass", "Galtarix.Cascade.Project.CscStandardDocRuleClass",
         "Galtarix.Cascade.Project.CscStandardFolderRuleClass", "Galtarix.Cascade.Project.CscStandardValidationClass",
         "Galtarix.Cascade.Project.CscStructureMethodClass", "Galtarix.Cascade.Project.CscSubMenuClass",
@@ -182,6 +184,11 @@ static class Generate
         if (Plans.ContainsKey(wrapper)) return;
         var plan = new Plan { Wrapper = wrapper };
         var list = wrapper.IsInterface ? new[] { wrapper }.Concat(wrapper.GetInterfaces()).ToList() : wrapper.GetInterfaces().ToList();
+        // In COM a coclass interface is its default interface (one IID): an object that implements every interface of
+        // a coclass interface that adds no members of its own is of that type too (a date validation is a
+        // CscValidationMethod).
+        list.AddRange(AllTypes.Where(c => c.IsInterface && c.IsDefined(typeof(CoClassAttribute), false) && !list.Contains(c)
+            && c.GetMembers().Length == 0 && c.GetInterfaces().Length > 0 && c.GetInterfaces().All(list.Contains)));
         plan.Interfaces = list.Where(i => IsWrapper(i) || i == typeof(System.Collections.IEnumerable))
             .OrderBy(i => i.Name.EndsWith("_Event") ? 2 : i.Name.StartsWith("I") ? 0 : 1).ThenBy(i => i.Name, StringComparer.Ordinal).ToList();
         string name = wrapper.IsInterface ? (wrapper.Name.StartsWith("I") ? wrapper.Name.Substring(1) : wrapper.Name) + "Class" : wrapper.Name;
