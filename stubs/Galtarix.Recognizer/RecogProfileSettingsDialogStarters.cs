@@ -1,10 +1,14 @@
 // Stand-in for the maker's recognizer library Galtarix.Recognizer (not in this tree): the dialogs that the project
 // settings open to edit a page or a zone recognition profile. Each names the profile and its recognizer and lets the
-// profile's name be changed; the engines' own settings pages are that library's work and are not rebuilt. The
-// profile is edited in place (callers keep a copy to restore on Cancel). F1 asks the caller for help.
+// profile's name be changed; a page profile's settings are shown on the settings control that its recognizer names
+// (GetControlInfo: an assembly beside the program and a class implementing IPageRecogProfileControl, such as
+// FineReader's), which writes them to the profile on OK. The profile is edited in place (callers keep a copy to
+// restore on Cancel). F1 asks the caller for help.
 namespace Galtarix.Recognizer.View
 {
     using System;
+    using System.IO;
+    using System.Reflection;
     using System.Windows.Forms;
     using Galtarix.Memphis.FR;
     using Galtarix.Memphis.Forms;
@@ -33,7 +37,32 @@ namespace Galtarix.Recognizer.View
             Width = 420;
             Height = 160;
             KeyDown += (s, e) => { if (e.KeyCode == Keys.F1) ShowHelp?.Invoke(this, new ShowHelpEventArgs(helpContextId)); };
-            FormClosing += (s, e) => { if (DialogResult == DialogResult.OK) TakeName(); };
+            FormClosing += (s, e) =>
+            {
+                if (DialogResult == DialogResult.OK) TakeName();
+                if (page == null) return;
+                if (DialogResult == DialogResult.OK && pageModified) page.SaveChanges();
+                Modified |= DialogResult == DialogResult.OK && pageModified;
+                page.Deinit();
+            };
+        }
+
+        private IPageRecogProfileControl page;
+        private bool pageModified;
+
+        /// <summary>Shows the settings control of the page profile's recognizer below its name.</summary>
+        protected void ShowPage(IMpsPageRecogProfile profile, MpsRecogProfiles profiles, string productName)
+        {
+            profile.GetControlInfo(out string dllName, out string className);
+            page = (IPageRecogProfileControl)Assembly.Load(Path.GetFileNameWithoutExtension(dllName)).CreateInstance(className, false);
+            var control = (Control)page;
+            Width = Math.Max(Width, control.Width + 20);
+            Height = Math.Max(Height, control.Height + 160);
+            control.Dock = DockStyle.Fill;
+            Controls.Add(control);
+            control.BringToFront();
+            page.Init(ref profile, profiles, productName);
+            page.Modified += () => pageModified = true;
         }
 
         /// <summary>The profile that the dialog edits.</summary>
@@ -72,6 +101,7 @@ namespace Galtarix.Recognizer.View
         public void Init(MpsPageRecogProfileRegistry registry, IMpsRecogProfile profile, bool allowEngineChange, MpsRecogProfiles profiles, string productName)
         {
             Start(profile, allowEngineChange);
+            ShowPage((IMpsPageRecogProfile)profile, profiles, productName);
         }
     }
 

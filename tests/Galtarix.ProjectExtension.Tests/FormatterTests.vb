@@ -23,7 +23,7 @@ Public Class FormatterTests
 
         Dim result As DialogResult = Host.OnPage(Of ctlFieldFormatter)(project,
             Function(page, settings)
-                Host.ClickLater(Host.Find(Of Button)(page, "btnAdd"))
+                Host.Later(page, Sub() Host.Find(Of Button)(page, "btnAdd").PerformClick())
                 Return True
             End Function,
             Function(page, settings)

@@ -108,13 +108,13 @@ Friend Module Host
 
     Private laterFailure As Exception
 
-    ''' <summary>The user clicks the button once the step that asks for it is done (a click that opens a modal dialog);
-    ''' an exception of the click fails the next step.</summary>
-    Friend Sub ClickLater(ByVal button As Button)
-        button.BeginInvoke(New Action(
+    ''' <summary>The user acts on the control once the step that asks for it is done (a click that opens a modal
+    ''' dialog); an exception of the action fails the next step.</summary>
+    Friend Sub Later(ByVal target As Control, ByVal action As Action)
+        target.BeginInvoke(New Action(
             Sub()
                 Try
-                    button.PerformClick()
+                    action()
                 Catch ex As Exception
                     laterFailure = ex
                 End Try

@@ -17,7 +17,7 @@ Public Class ValidationMethodTests
         Dim settingsDialog As Form = Nothing
         Dim result As DialogResult = Host.OnPage(Of ctlValidationMethods)(project,
             Function(page, settings)
-                Host.ClickLater(Host.Find(Of Button)(page, "btnAdd"))
+                Host.Later(page, Sub() Host.Find(Of Button)(page, "btnAdd").PerformClick())
                 Return True
             End Function,
             Function(page, settings)
