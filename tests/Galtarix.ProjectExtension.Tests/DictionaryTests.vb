@@ -11,9 +11,6 @@ Public Class DictionaryTests
         Host.Start()
     End Sub
 
-    ' The dialog reads the dictionary's ImportFilename, Credentials, AdditionalDelimiterChars, RemoveChars, IgnoreCase
-    ' and AutoUpdate, which the wrapper does not declare yet (issue 32); with them declared and served (Credentials a
-    ' sub-object made on first use) this test passes.
     <Fact>
     Public Sub DictionarySettings_IgnoreCaseChecked_IsKept()
         Dim invoice As CscClass = Nothing
