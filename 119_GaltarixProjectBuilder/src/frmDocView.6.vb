@@ -400,7 +400,7 @@ Partial Public Class frmDocView
         If bLoadImage OrElse PageNr <> m_CurrentDisplayPage OrElse MpsViewer1.Document Is Nothing Then
             m_CurrentDisplayPage = PageNr
             AssignDocument(PageNr)
-            SetTextFromXDocPage(m_CurrentXDoc.CDoc.Pages.ItemByIndex(PageNr))
+            SetTextFromXDocPage(m_CurrentXDoc.Pages.ItemByIndex(PageNr))
         End If
         UltraToolbarsManager1.Tools("PrevPage").SharedProps.Enabled = PageNr > 0
         UltraToolbarsManager1.Tools("NextPage").SharedProps.Enabled = PageNr < nCount - 1

@@ -10,7 +10,13 @@ Public Module modMain
     ''' The host application (the designer's main window), which the host sets at its start.
     ''' </summary>
     Public oIApplication As IApplication
-    Public Property RegRoot As String
+
+    ''' <summary>The registry root of the add-in's settings: the host application's.</summary>
+    Public ReadOnly Property RegRoot As String
+        Get
+            Return oIApplication.RegRoot
+        End Get
+    End Property
 
     Private _showHelpAction As Action(Of Integer)
     Private _showScriptHelpAction As Action(Of Integer)

@@ -143,6 +143,8 @@ namespace Galtarix.Cascade.Engine
 
         public override CscClass ClassByName(string ExtractionClass) => get_ClassByName(ExtractionClass);
 
+        public override CscClass ClassByIndex(int Index) => get_ClassByIndex(Index);
+
         /// <summary>The classes below the class of the ID (0: the root class, so every class), each followed by its
         /// own sub-classes; they stay where they are in the project.</summary>
         public override object AllSubClasses(int ClassID)

@@ -130,8 +130,7 @@ namespace Galtarix.Cascade.Engine
             int line = 0;
             foreach (CscCDocSourceFileClass source in ((CscCDocSourceFilesClass)CDoc.SourceFiles).Items)
             {
-                bool text = string.Equals(source.FileType, "TEXT", StringComparison.OrdinalIgnoreCase) || source.FileName.EndsWith(".txt", StringComparison.OrdinalIgnoreCase);
-                if (!text) continue;
+                if (!IsTextFile(source.FileName, source.FileType)) continue;
                 string content = File.Exists(source.FileName) ? File.ReadAllText(source.FileName) : source.FileName;
                 foreach (string textLine in content.Split(new[] { "\r\n", "\n" }, StringSplitOptions.None))
                 {

@@ -55,8 +55,14 @@ namespace Galtarix.Cascade.Engine
             Values.Remove("Pages");
             Values.Remove("Fields");
             Values.Remove("Words");
+            Values.Remove("Representations");
             CDoc.SourceFiles.AppendFile(FileName, SourceFileType);
+            // A text file is the document's text: the document has a representation of it (its words, Locating.cs).
+            if (IsTextFile(FileName, SourceFileType)) Representations.Create("TEXT");
         }
+
+        internal static bool IsTextFile(string fileName, string fileType) =>
+            string.Equals(fileType, "TEXT", StringComparison.OrdinalIgnoreCase) || fileName.EndsWith(".txt", StringComparison.OrdinalIgnoreCase);
 
         public override CscXDocPages Pages
         {
@@ -95,6 +101,28 @@ namespace Galtarix.Cascade.Engine
             Handler<_ICscXDocumentEvents_FieldChangedEventHandler>("FieldChanged")?.Invoke(fieldIndex);
             Handler<_ICscXDocumentEvents_DocumentModifiedEventHandler>("DocumentModified")?.Invoke();
         }
+    }
+
+    internal partial class CscXDocPageClass
+    {
+        /// <summary>The page's text: where none is set, the document's words on the page, a line for each of their lines.</summary>
+        public override string Text
+        {
+            get
+            {
+                var document = Find<CscXDocumentClass>();
+                int page = (Owner as CscXDocPagesClass)?.Items.IndexOf(this) ?? -1;
+                if (Values.ContainsKey("Text") || document == null || page < 0) return base.Text;
+                var words = ((CscXDocWordsClass)document.Words).Items.Cast<CscXDocWordClass>().Where(w => w.PageIndex == page);
+                return string.Join("\r\n", words.GroupBy(w => w.LineIndex).Select(line => string.Join(" ", line.Select(w => w.Text))));
+            }
+        }
+    }
+
+    internal partial class CscXDocRepresentationClass
+    {
+        /// <summary>A representation of a document has the document's pages.</summary>
+        public override CscXDocPages Pages => Find<CscXDocumentClass>()?.Pages ?? base.Pages;
     }
 
     internal partial class CscXDocFieldsClass
@@ -325,7 +353,16 @@ namespace Galtarix.Cascade.Engine
 
         public override bool IsDocumentLoaded => Values.ContainsKey("XDocument") && Values["XDocument"] != null;
 
-        public override void UnloadDocument() => Values.Remove("XDocument");
+        /// <summary>The document's file: while it is loaded, the document's own file name (which may be changed before
+        /// it is saved), kept when it is unloaded.</summary>
+        public override string FileName =>
+            IsDocumentLoaded && Values["XDocument"] is CscXDocumentClass document && !string.IsNullOrEmpty(document.FileName) ? document.FileName : Get<string>("FileName");
+
+        public override void UnloadDocument()
+        {
+            Values["FileName"] = FileName;
+            Values.Remove("XDocument");
+        }
 
         public override int PageCount => XDocument.CDoc.Pages.Count;
 
@@ -439,28 +476,49 @@ namespace Galtarix.Cascade.Engine
             ((CscXDocInfosClass)DocInfos).AddItem(info, Index);
         }
 
-        /// <summary>A document for each image file of a folder (and its sub-folders, as documents or as folders).</summary>
-        public override void InitFromDirectory(string Path, bool ReadRecursive, bool ReadRecursiveAsFolders, bool Arg4)
-        {
-            var images = new[] { ".tif", ".tiff", ".png", ".jpg", ".jpeg", ".bmp", ".gif" };
-            foreach (var file in Directory.GetFiles(Path).OrderBy(f => f, StringComparer.OrdinalIgnoreCase)
-                         .Where(f => images.Contains(System.IO.Path.GetExtension(f).ToLowerInvariant())))
+        /// <summary>A document for each XDoc file (.xdc) of a folder (and its sub-folders, as documents or as folders),
+        /// read from that file when it is first used.</summary>
+        public override void InitFromDirectory(string Path, bool ReadRecursive, bool ReadRecursiveAsFolders, bool Arg4) =>
+            FromDirectory(Path, ReadRecursive, ReadRecursiveAsFolders, (folder, file) =>
             {
+                if (System.IO.Path.GetExtension(file).Equals(".xdc", StringComparison.OrdinalIgnoreCase))
+                    ((CscXDocInfosClass)folder.DocInfos).AddByFilename(file);
+            });
+
+        private static readonly string[] ImageExtensions = { ".tif", ".tiff", ".png", ".jpg", ".jpeg", ".bmp", ".gif" };
+
+        /// <summary>A document for each image, text and PDF file of a folder (of the kinds asked for), made from that
+        /// file, its XDoc file named as the source file with the extension .xdc (not written here).</summary>
+        public override void InitFromDirectoryMixedFiles(string Path, bool LoadTif, bool LoadTxt, bool LoadPDF, bool ReadRecursive, bool ReadRecursiveAsFolders) =>
+            FromDirectory(Path, ReadRecursive, ReadRecursiveAsFolders, (folder, file) =>
+            {
+                string extension = System.IO.Path.GetExtension(file).ToLowerInvariant();
+                var kind = LoadTif && ImageExtensions.Contains(extension) ? Tuple.Create("TIFF", CscXDocInfoInitMode.CscXDocIIMFromImage)
+                    : LoadTxt && extension == ".txt" ? Tuple.Create("TEXT", CscXDocInfoInitMode.CscXDocIIMFromText)
+                    : LoadPDF && extension == ".pdf" ? Tuple.Create("PDF", CscXDocInfoInitMode.CscXDocIIMFromPDF) : null;
+                if (kind == null) return;
                 var document = new CscXDocumentClass();
-                document.Import(file, "TIFF");
-                var info = (CscXDocInfoClass)((CscXDocInfosClass)DocInfos).AddByXDoc(document);
-                info.Values["FileName"] = "";
-            }
-            if (!ReadRecursive) return;
-            foreach (var directory in Directory.GetDirectories(Path).OrderBy(d => d, StringComparer.OrdinalIgnoreCase))
+                document.Import(file, kind.Item1);
+                document.Values["FileName"] = System.IO.Path.ChangeExtension(file, ".xdc");
+                var info = (CscXDocInfoClass)((CscXDocInfosClass)folder.DocInfos).AddByXDoc(document);
+                info.Values["InitMode"] = kind.Item2;
+            });
+
+        /// <summary>Hands each file of a folder, in name order, to add with the folder it goes to; then (where asked) the
+        /// files of its sub-folders, to this folder or to a new sub-folder of it for each.</summary>
+        private void FromDirectory(string path, bool recursive, bool asFolders, Action<CscXFolderClass, string> add)
+        {
+            foreach (var file in Directory.GetFiles(path).OrderBy(f => f, StringComparer.OrdinalIgnoreCase)) add(this, file);
+            if (!recursive) return;
+            foreach (var directory in Directory.GetDirectories(path).OrderBy(d => d, StringComparer.OrdinalIgnoreCase))
             {
                 CscXFolderClass target = this;
-                if (ReadRecursiveAsFolders)
+                if (asFolders)
                 {
                     target = new CscXFolderClass();
                     ((CscXFoldersClass)Folders).AddItem(target, -1);
                 }
-                target.InitFromDirectory(directory, true, ReadRecursiveAsFolders, Arg4);
+                target.FromDirectory(directory, true, asFolders, add);
             }
         }
     }
@@ -527,6 +585,32 @@ namespace Galtarix.Cascade.Engine
                 return cells;
             }
         }
+    }
+
+    /// <summary>A classification result is one engine object, which callers take as the project's result (CscResult)
+    /// or as a document's (ICscResult of the XDoc library): the project's result stands in for both.</summary>
+    internal partial class CscResultClass : ICscResult
+    {
+        int ICscResult.Confidence(int SuggestedClass) => (int)Confidence(SuggestedClass);
+
+        double ICscResult.BestConfidence(int Index) => BestConfidence(Index);
+
+        double ICscResult.get_Confidence(int ClassId) => Confidence(ClassId);
+    }
+
+    internal partial class CscCDocPageClass
+    {
+        public override ICscResult ClassificationResult => Child<ICscResult>("ClassificationResult", () => new CscResultClass());
+    }
+
+    internal partial class CscXDocPageClass
+    {
+        public override ICscResult ClassificationResult => Child<ICscResult>("ClassificationResult", () => new CscResultClass());
+    }
+
+    internal partial class CscXDocInfoClass
+    {
+        public override ICscResult ClassificationResult => Child<ICscResult>("ClassificationResult", () => new CscResultClass());
     }
 
     internal partial class CscXDocTableRowsClass
