@@ -134,6 +134,7 @@ Partial Friend Class frmMain
             m_ProjOptions = New clsProjOptions
             m_ViewOptions = New Collection
             m_DocViewer = New frmDocView
+            m_DocViewer.Project = m_Project
             m_DocViewer.HighlightMode = eHighlightMode.eHM_Disable
             ' As an owned form, the viewer is minimized and closed together with the main window
             ' and stays in front of it.

@@ -6,7 +6,8 @@
 // fields, or the one alternative whose sub-fields it fills from them. What the native engine's own locators compute
 // is not computed: those find nothing. The locators that a definition depends on are its source locator and the input
 // locators of its method. A document that a class locates gets the class's locator fields in the class's order, as the
-// engine gives them.
+// engine gives them. A class extracts a document (not classified: the document becomes one of that class) by
+// locating with each of its locators, each field taking the best alternative of the locator that it names.
 // A document made from a text file has the words of that text (one page; a word per run of non-blanks, placed by its
 // line and column). A table locator's field holds its table in one alternative (empty: locating tables is the native
 // engine's work).
@@ -47,8 +48,7 @@ namespace Galtarix.Cascade.Engine
             var definition = Locators.ItemByIndex(LocatorIndex);
             var document = (CscXDocument)Unwrap(pXDoc);
             var fields = (CscXDocFieldsClass)document.Locators;
-            for (int i = 0; i < Locators.Count; i++)
-                if (fields.Item("ItemByName", Locators.ItemByIndex(i).Name) == null) fields.Create(Locators.ItemByIndex(i).Name);
+            InitializeXDocLocators(document);
             var field = (CscXDocField)fields.Item("ItemByName", definition.Name) ?? fields.Create(definition.Name);
             var alternatives = (CscXDocFieldAlternativesClass)field.Alternatives;
             alternatives.Items.Clear();
@@ -98,6 +98,62 @@ namespace Galtarix.Cascade.Engine
             }
             made.Values["Text"] = string.Join(" ", subFields.Where(p => p.Value != null).Select(p => p.Value.Text));
             alternatives.AddItem(made, -1);
+        }
+
+        /// <summary>Gives the document a locator field for each of the class's locators that it has none for.</summary>
+        public override void InitializeXDocLocators(CscXDocument pXDoc)
+        {
+            var fields = (CscXDocFieldsClass)((CscXDocument)Unwrap(pXDoc)).Locators;
+            for (int i = 0; i < Locators.Count; i++)
+                if (fields.Item("ItemByName", Locators.ItemByIndex(i).Name) == null) fields.Create(Locators.ItemByIndex(i).Name);
+        }
+
+        /// <summary>Makes the document one of the class: its extraction class, and a field for each of the class's
+        /// fields in the class's order (without a value; InitializeXDocFieldsPreserve keeps the values of the fields
+        /// that the document has).</summary>
+        public override void InitializeXDocFields(CscXDocument pXDoc) => InitializeFields(pXDoc, false);
+
+        public override void InitializeXDocFieldsPreserve(CscXDocument pXDoc) => InitializeFields(pXDoc, true);
+
+        private void InitializeFields(CscXDocument pXDoc, bool preserve)
+        {
+            var document = (CscXDocumentClass)Unwrap(pXDoc);
+            document.ExtractionClass = Name;
+            var fields = (CscXDocFieldsClass)document.Fields;
+            var had = fields.Items.Cast<CscXDocFieldClass>().ToList();
+            fields.Items.Clear();
+            foreach (CscFieldDef definition in ((EngineCollection)Fields).Items)
+            {
+                var kept = preserve ? had.FirstOrDefault(f => string.Equals(f.Name, definition.Name, StringComparison.OrdinalIgnoreCase)) : null;
+                if (kept != null) fields.AddItem(kept, -1); else fields.Create(definition.Name);
+            }
+        }
+
+        /// <summary>Extracts the document with the class (the class is not computed: the document becomes one of this
+        /// class): each of its locators locates in turn, and a field takes the best (first) alternative of the locator
+        /// that it names, or that alternative's sub-field where it names one.</summary>
+        public override void Extract(CscXDocument pXDoc)
+        {
+            InitializeXDocFields(pXDoc);
+            var document = (CscXDocument)Unwrap(pXDoc);
+            for (int i = 0; i < Locators.Count; i++) Locate(document, i);
+            var locators = (CscXDocFieldsClass)document.Locators;
+            foreach (CscFieldDef definition in ((EngineCollection)Fields).Items)
+            {
+                var located = string.IsNullOrEmpty(definition.Locator) ? null : (CscXDocFieldClass)locators.Item("ItemByName", definition.Locator);
+                if (located == null || located.Alternatives.Count == 0) continue;
+                var field = (CscXDocFieldClass)((CscXDocFieldsClass)document.Fields).Item("ItemByName", definition.Name);
+                if (string.IsNullOrEmpty(definition.LocatorSubField))
+                {
+                    field.InitFromAlternative(0, located);
+                    continue;
+                }
+                var subField = (EngineObject)((EngineCollection)located.Alternatives.ItemByIndex(0).SubFields).Item("ItemByName", definition.LocatorSubField);
+                if (subField == null) continue;
+                foreach (var key in new[] { "Confidence", "Left", "Top", "Width", "Height", "PageIndex" })
+                    if (subField.Values.ContainsKey(key)) field.Values[key] = subField.Values[key];
+                field.Text = System.Convert.ToString(subField.Values.ContainsKey("Text") ? subField.Values["Text"] : "");
+            }
         }
 
         /// <summary>The names of the class's locators before the one at an index.</summary>

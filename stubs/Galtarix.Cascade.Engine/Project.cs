@@ -115,6 +115,19 @@ namespace Galtarix.Cascade.Engine
             ((CscClassesClass)parent.SubClasses).AddItem(moved, -1);
         }
 
+        /// <summary>A classification view: a classifier of the type given (as the designer names them, e.g.
+        /// "AFTextClassifier"), known by its name; the view classifies nothing here.</summary>
+        public override void AddView(string Type, string Name)
+        {
+            var view = new CscInstructionClassifierClass();
+            view.Values["Name"] = Name;
+            view.Values["TypeName"] = Type;
+            view.Values["TypeDisplayName"] = Type;
+            ((CscViewsClass)Views).AddItem(view, -1);
+        }
+
+        public override void DeleteView(string Name) => ((CscViewsClass)Views).Items.RemoveAll(v => ((EngineObject)v).NameOf() == Name);
+
         public override void Clear()
         {
             Values.Clear();

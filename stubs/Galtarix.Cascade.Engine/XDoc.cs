@@ -121,8 +121,10 @@ namespace Galtarix.Cascade.Engine
 
     internal partial class CscXDocRepresentationClass
     {
-        /// <summary>A representation of a document has the document's pages.</summary>
+        /// <summary>A representation of a document has the document's pages and words.</summary>
         public override CscXDocPages Pages => Find<CscXDocumentClass>()?.Pages ?? base.Pages;
+
+        public override CscXDocWords Words => Find<CscXDocumentClass>()?.Words ?? base.Words;
     }
 
     internal partial class CscXDocFieldsClass
