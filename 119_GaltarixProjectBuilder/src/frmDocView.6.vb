@@ -401,6 +401,8 @@ Partial Public Class frmDocView
             m_CurrentDisplayPage = PageNr
             AssignDocument(PageNr)
             SetTextFromXDocPage(m_CurrentXDoc.Pages.ItemByIndex(PageNr))
+            ' The status bar shows the page's resolution and number.
+            DisplayFilename(m_CurrentFilename)
         End If
         UltraToolbarsManager1.Tools("PrevPage").SharedProps.Enabled = PageNr > 0
         UltraToolbarsManager1.Tools("NextPage").SharedProps.Enabled = PageNr < nCount - 1
