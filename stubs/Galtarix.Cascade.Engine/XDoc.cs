@@ -3,8 +3,9 @@
 // from image files has one page per page of each image (read with System.Drawing; a PDF's pages are counted from its
 // page objects), and a page gives its image; fields keep their values and raise the document's change events;
 // documents and folders are saved to and loaded from the stand-in's own XML file (EngineFile), a folder's documents
-// each in its own file. OCR, locating and extraction are the engine's work: pages get no text and fields no value
-// that was not set. A document info's fields to correct are its document's fields that hold a rejected character.
+// each in its own file; a folder's documents are made from the image, text and PDF files of a directory. OCR is the
+// engine's work: a page's text is the document's words on it, which only a text file gives (Locating.cs). A document
+// info's fields to correct are its document's fields that hold a rejected character.
 using System;
 using System.Drawing;
 using System.Drawing.Imaging;
@@ -55,10 +56,7 @@ namespace Galtarix.Cascade.Engine
             Values.Remove("Pages");
             Values.Remove("Fields");
             Values.Remove("Words");
-            Values.Remove("Representations");
             CDoc.SourceFiles.AppendFile(FileName, SourceFileType);
-            // A text file is the document's text: the document has a representation of it (its words, Locating.cs).
-            if (IsTextFile(FileName, SourceFileType)) Representations.Create("TEXT");
         }
 
         internal static bool IsTextFile(string fileName, string fileType) =>
@@ -490,7 +488,8 @@ namespace Galtarix.Cascade.Engine
         private static readonly string[] ImageExtensions = { ".tif", ".tiff", ".png", ".jpg", ".jpeg", ".bmp", ".gif" };
 
         /// <summary>A document for each image, text and PDF file of a folder (of the kinds asked for), made from that
-        /// file, its XDoc file named as the source file with the extension .xdc (not written here).</summary>
+        /// file (a text file's with its text), its XDoc file named as the source file with the extension .xdc (not
+        /// written here).</summary>
         public override void InitFromDirectoryMixedFiles(string Path, bool LoadTif, bool LoadTxt, bool LoadPDF, bool ReadRecursive, bool ReadRecursiveAsFolders) =>
             FromDirectory(Path, ReadRecursive, ReadRecursiveAsFolders, (folder, file) =>
             {
@@ -501,6 +500,8 @@ namespace Galtarix.Cascade.Engine
                 if (kind == null) return;
                 var document = new CscXDocumentClass();
                 document.Import(file, kind.Item1);
+                // A text file of the folder is read with its text: the document has it as a representation (its words, Locating.cs).
+                if (kind.Item1 == "TEXT") document.Representations.Create("TEXT");
                 document.Values["FileName"] = System.IO.Path.ChangeExtension(file, ".xdc");
                 var info = (CscXDocInfoClass)((CscXDocInfosClass)folder.DocInfos).AddByXDoc(document);
                 info.Values["InitMode"] = kind.Item2;
