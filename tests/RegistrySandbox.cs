@@ -1,5 +1,6 @@
 using System;
 using System.IO;
+using System.Reflection;
 
 // Test classes of one assembly run one after another: Mono's runtime now and then crashes (SIGSEGV) when the file and
 // registry tests of one assembly run side by side.
@@ -24,5 +25,11 @@ internal static class RegistrySandbox
         if (Directory.Exists(path))
             Directory.Delete(path, true);
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", path);
+        // Mono keeps HKCU in the user's home (~/.mono/registry), whatever MONO_REGISTRY_PATH says, for every process
+        // of the user at once: the process's HKCU goes beside its HKLM. Setting Mono's field runs its registry's
+        // static constructor, which reads the machine's store; that is read again at the first access, as before.
+        Type store = typeof(Microsoft.Win32.Registry).Assembly.GetType("Microsoft.Win32.KeyHandler");
+        store?.GetField("user_store", BindingFlags.NonPublic | BindingFlags.Static)?.SetValue(null, path);
+        store?.GetField("machine_store", BindingFlags.NonPublic | BindingFlags.Static)?.SetValue(null, null);
     }
 }

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports Xunit.Abstractions
 Imports Xunit.Sdk
 
@@ -17,6 +18,12 @@ Namespace Global.RegistrySandbox
             Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "galtarix-test-registry", GetType(Framework).Assembly.GetName().Name & "-" & Process.GetCurrentProcess().Id)
             If Directory.Exists(path) Then Directory.Delete(path, True)
             Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", path)
+            ' Mono keeps HKCU in the user's home (~/.mono/registry), whatever MONO_REGISTRY_PATH says, for every process of
+            ' the user at once: the process's HKCU goes beside its HKLM. Setting Mono's field runs its registry's static
+            ' constructor, which reads the machine's store; that is read again at the first access, as before.
+            Dim store As Type = GetType(Microsoft.Win32.Registry).Assembly.GetType("Microsoft.Win32.KeyHandler")
+            store?.GetField("user_store", BindingFlags.NonPublic Or BindingFlags.Static)?.SetValue(Nothing, path)
+            store?.GetField("machine_store", BindingFlags.NonPublic Or BindingFlags.Static)?.SetValue(Nothing, Nothing)
         End Sub
 
     End Class

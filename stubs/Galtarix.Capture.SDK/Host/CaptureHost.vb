@@ -27,12 +27,26 @@ Namespace Galtarix.Capture.SDK
         Private Sub New()
         End Sub
 
-        ''' <summary>The host's server path, from its registry key.</summary>
+        ''' <summary>The host's server path, from its registry key (on a session's watcher thread, its session's).</summary>
         Public Shared ReadOnly Property ServerPath As String
             Get
-                Return New Galtarix.SDK.CaptureInfo.CaptureInfo().ServerPath
+                Return If(_sessionServerPath, New Galtarix.SDK.CaptureInfo.CaptureInfo().ServerPath)
             End Get
         End Property
+
+        ' Mono's registry does not take one key read on two threads at once (a key closed on one thread drops the key
+        ' that the other has open, whose values then read as missing), so a session's watcher thread does not read it.
+        <ThreadStatic> Private Shared _sessionServerPath As String
+
+        ''' <summary>Runs the work of a session's watcher thread in the session's server path.</summary>
+        Friend Shared Function InSession(Of T)(serverPath As String, work As Func(Of T)) As T
+            _sessionServerPath = serverPath
+            Try
+                Return work()
+            Finally
+                _sessionServerPath = Nothing
+            End Try
+        End Function
 
         Friend Shared ReadOnly Property BatchesPath As String
             Get

@@ -21,6 +21,7 @@ Namespace Galtarix.Capture.SDK.Host
         Private _filterEnabled As Boolean
         Private _criteria As New List(Of XElement)
         Private _watcher As FileSystemWatcher
+        Private ReadOnly _serverPath As String = CaptureHost.ServerPath
 
         Public Event BatchAvailable() Implements IRuntimeSession.BatchAvailable
 
@@ -46,7 +47,7 @@ Namespace Galtarix.Capture.SDK.Host
 
         Private Sub BatchFileChanged(sender As Object, e As FileSystemEventArgs)
             Try
-                If Batches(ProcessId, DorvolinDbState.Ready).Count > 0 Then RaiseEvent BatchAvailable()
+                If CaptureHost.InSession(_serverPath, Function() Batches(ProcessId, DorvolinDbState.Ready).Count) > 0 Then RaiseEvent BatchAvailable()
             Catch ex As IOException
                 ' A batch file that is being written is seen at its next change.
             End Try
