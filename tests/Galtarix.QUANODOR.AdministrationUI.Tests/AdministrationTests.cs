@@ -53,6 +53,13 @@ namespace Galtarix.QUANODOR.AdministrationUI.Tests
 
   public class AdministrationTests
   {
+    public AdministrationTests()
+    {
+      // The user's settings of the installed administration (HKCU): its login dialog's recent servers, none yet.
+      using (var key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Galtarix.QUANODOR.Shared.QuanodorRegistryKeyHandler.GetCurrentRootRegistryWithVersion()))
+        key.SetValue("RecentServers", "");
+    }
+
     private static T Find<T>(Control parent, string name) where T : Control
     {
       return (T)parent.Controls.Find(name, true).Single();
