@@ -6,7 +6,7 @@ Imports Galtarix.ProjectBuilder
 Public Class MainWindowTests
 
     ''' <summary>frmMain made with the product object and shown, as the start does; gives what its loading showed.</summary>
-    Private Shared Function OpenMainWindow(ByRef window As frmMain) As List(Of String)
+    Friend Shared Function OpenMainWindow(ByRef window As frmMain) As List(Of String)
         Product()
         If window Is Nothing Then window = New frmMain()
         Dim opened As frmMain = window
@@ -18,7 +18,7 @@ Public Class MainWindowTests
     End Function
 
     ''' <summary>Closes the main window as the user does; gives what its closing showed.</summary>
-    Private Shared Function CloseMainWindow(ByVal window As frmMain, ParamArray ByVal answers As DialogResult()) As List(Of String)
+    Friend Shared Function CloseMainWindow(ByVal window As frmMain, ParamArray ByVal answers As DialogResult()) As List(Of String)
         Try
             Return Answering(Sub()
                                  window.Close()
@@ -30,7 +30,7 @@ Public Class MainWindowTests
         End Try
     End Function
 
-    Private Shared Sub NothingShown(ByVal shown As List(Of String))
+    Friend Shared Sub NothingShown(ByVal shown As List(Of String))
         Assert.True(shown.Count = 0, String.Join(" | ", shown))
     End Sub
 
@@ -69,13 +69,13 @@ Public Class MainWindowTests
     End Sub
 
     ''' <summary>A command of the window's menus and toolbars, clicked as the user does.</summary>
-    Private Shared Sub Click(ByVal window As frmMain, ByVal key As String)
+    Friend Shared Sub Click(ByVal window As frmMain, ByVal key As String)
         GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
             .Invoke(window.utmMain, {window.utmMain.Tools(key)})
     End Sub
 
     ''' <summary>Adds a class as the user does: Add Class, then the new row's name typed and Enter.</summary>
-    Private Shared Sub AddClass(ByVal window As frmMain, ByVal name As String)
+    Friend Shared Sub AddClass(ByVal window As frmMain, ByVal name As String)
         Click(window, "AddClassNode")
         window.ClassTree.Controls.OfType(Of TextBox)().Single().Text = name
         window.ClassTree.EndEdit(True)
@@ -188,6 +188,35 @@ Public Class MainWindowTests
             Dim shown = Answering(Sub() fieldDefinitions.DisplayLocatorDialog("InvoiceNumber"), DialogResult.OK)
             Assert.Equal({"The dialog of the locator type CscPalmReadingLocator could not be created."}, shown.ToArray())
         End Using
+    End Sub
+
+    ''' <summary>119's CreateLocatorDialog run in a domain whose folder is another program's, as that program runs it.</summary>
+    Public Class LocatorDialogProbe
+        Inherits MarshalByRefObject
+
+        Public Function DialogType(ByVal methodName As String) As String
+            Dim dialog As Object = ctlFieldDef.CreateLocatorDialog(methodName)
+            Return If(dialog Is Nothing, Nothing, dialog.GetType().FullName)
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub CreateLocatorDialog_InTheWpfDesignersFolder_CreatesTheLocatorsDialog()
+        ' 116's LocatorView creates a locator's dialog through 119 from its own folder, with its own exe's settings; the
+        ' probe is loaded from a folder of its own, so that it finds nothing beside the tests.
+        Dim tests As String = GetType(LocatorDialogProbe).Assembly.Location
+        Dim folder As String = IO.Path.GetDirectoryName(tests).Replace(IO.Path.Combine("tests", "Galtarix.ProjectBuilder.Tests"), IO.Path.Combine("116_GaltarixProjectBuilder", "src"))
+        Dim probeFolder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))).FullName
+        Dim probeFile As String = IO.Path.Combine(probeFolder, IO.Path.GetFileName(tests))
+        IO.File.Copy(tests, probeFile)
+        Dim domain As AppDomain = AppDomain.CreateDomain("116", Nothing, New AppDomainSetup With {.ApplicationBase = folder, .ConfigurationFile = IO.Path.Combine(folder, "Galtarix.ProjectBuilder.WPF.exe.config")})
+        Try
+            Dim probe = CType(domain.CreateInstanceFromAndUnwrap(probeFile, GetType(LocatorDialogProbe).FullName), LocatorDialogProbe)
+            Assert.Equal("Galtarix.Locator.Format.dlgLocFormat", probe.DialogType("CscFormatLocator"))
+        Finally
+            AppDomain.Unload(domain)
+            IO.Directory.Delete(probeFolder, True)
+        End Try
     End Sub
 
 End Class
