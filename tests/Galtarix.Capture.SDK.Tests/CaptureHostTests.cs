@@ -56,16 +56,21 @@ namespace Galtarix.Capture.SDK.Tests
 </AscentCaptureSetup>");
         }
 
+        // The modules log out before the installation is removed: a logged-in module's session watches its files.
         public void Dispose()
         {
+            logins.ForEach(login => login.Logout());
             Directory.Delete(serverPath, true);
         }
 
-        private static ILogin2 LogIn(string moduleId, string user = "")
+        private readonly System.Collections.Generic.List<ILogin2> logins = new System.Collections.Generic.List<ILogin2>();
+
+        private ILogin2 LogIn(string moduleId, string user = "")
         {
             ILogin2 login = new Login2();
             login.Login(user, "");
             login.ValidateUser(moduleId, false, user, "");
+            logins.Add(login);
             return login;
         }
 

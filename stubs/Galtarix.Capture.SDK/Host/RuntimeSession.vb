@@ -21,6 +21,7 @@ Namespace Galtarix.Capture.SDK.Host
         Private _filterEnabled As Boolean
         Private _criteria As New List(Of XElement)
         Private _watcher As FileSystemWatcher
+        Private ReadOnly _watcherLock As New Object
         Private ReadOnly _serverPath As String = CaptureHost.ServerPath
 
         Public Event BatchAvailable() Implements IRuntimeSession.BatchAvailable
@@ -42,15 +43,23 @@ Namespace Galtarix.Capture.SDK.Host
 
         Public Sub Dispose() Implements IDisposable.Dispose
             If _watcher IsNot Nothing Then _watcher.Dispose()
-            _watcher = Nothing
+            ' A change that the watcher's thread is handling ends first: the ended session no longer touches the host's files.
+            SyncLock _watcherLock
+                _watcher = Nothing
+            End SyncLock
         End Sub
 
         Private Sub BatchFileChanged(sender As Object, e As FileSystemEventArgs)
-            Try
-                If CaptureHost.InSession(_serverPath, Function() Batches(ProcessId, DorvolinDbState.Ready).Count) > 0 Then RaiseEvent BatchAvailable()
-            Catch ex As IOException
-                ' A batch file that is being written is seen at its next change.
-            End Try
+            Dim available As Boolean
+            SyncLock _watcherLock
+                If _watcher Is Nothing Then Return
+                Try
+                    available = CaptureHost.InSession(_serverPath, Function() Batches(ProcessId, DorvolinDbState.Ready).Count) > 0
+                Catch ex As IOException
+                    ' A batch file that is being written is seen at its next change.
+                End Try
+            End SyncLock
+            If available Then RaiseEvent BatchAvailable()
         End Sub
 
         ''' <summary>The batches of the process in the given states (None: any), by priority and ID.</summary>
