@@ -23,13 +23,6 @@ namespace Galtarix.ProjectBuilder
     /// </summary>
     public partial class ApplicationView : Window, IMainView, IProjectBuilderDialogService, IDisable
     {
-        /// <summary>The tabs of 119's project settings dialog, in its order.</summary>
-        private static readonly string[] ProjectSettingsTabs =
-        {
-            "General", "DocumentSeparation", "Classification", "CleanupProfiles", "CountrySettings", "Localization",
-            "Databases", "Dictionaries", "Formatting", "Validation", "Tables"
-        };
-
         private dlgSimpleProgress _progressDialog;
 
         private readonly ProjectTreeSelection _treeSelection;
@@ -181,7 +174,7 @@ namespace Galtarix.ProjectBuilder
             var project = ServiceLocator.GetService<IProjectViewModel>().Project.CscProject;
             var allowUpdateDocuments = false;
             return new dlgProjectSettings().ShowOptionsDialog(project, new Microsoft.VisualBasic.Collection(), new MetaWindowWPF(this),
-                Array.IndexOf(ProjectSettingsTabs, tab), null, null, ref allowUpdateDocuments) == System.Windows.Forms.DialogResult.OK;
+                tab, null, null, ref allowUpdateDocuments) == System.Windows.Forms.DialogResult.OK;
         }
     }
 }

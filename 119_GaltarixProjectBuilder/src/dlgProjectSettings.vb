@@ -27,22 +27,23 @@ Public Class dlgProjectSettings
     End Sub
 
     ''' <summary>
-    ''' Shows the settings of the project, starting on a tab; OK saves them. The pages change the project itself,
+    ''' Shows the settings of the project, starting on the tab of the name given (General, Databases, Formatting, ...;
+    ''' the first tab where the dialog has no tab of that name); OK saves them. The pages change the project itself,
     ''' so documents need no update here (bAllowUpdateDocuments stays False).
     ''' </summary>
-    Public Function ShowOptionsDialog(ByVal oProject As CscProject, ByVal ViewOptions As Collection, ByVal oParent As Object, ByVal nStartTab As Integer, ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oMenuCustomization As Object, ByRef bAllowUpdateDocuments As Boolean) As DialogResult
-        AddPage(My.Resources.dlgProjectSettings_lng.TabGeneral, New ctlProjectGeneral, oProject)
-        AddPage(My.Resources.dlgProjectSettings_lng.TabDocumentSeparation, New ctlDocumentSeparation, oProject)
-        AddPage(My.Resources.dlgProjectSettings_lng.TabClassification, New ctlStructureMethods, oProject)
-        AddPage(My.Resources.dlgProjectSettings_lng.TabCleanupProfiles, New ctlImageCleanupProfiles, oProject)
-        AddPage(My.Resources.dlgProjectSettings_lng.TabCountrySettings, New ctlCountrySpecificSettings, oProject)
-        AddPage(My.Resources.dlgProjectSettings_lng.TabLocalization, New ctlLocalization, oProject)
-        AddPage(My.Resources.dlgProjectSettings_lng.TabDatabases, New ctlDatabaseOptions, oProject)
-        AddPage(My.Resources.dlgProjectSettings_lng.TabDictionaries, New ctlDictionaryOptions, oProject)
-        AddPage(My.Resources.dlgProjectSettings_lng.TabFormatting, New ctlFieldFormatter, oProject)
-        AddPage(My.Resources.dlgProjectSettings_lng.TabValidation, New ctlValidationMethods, oProject)
-        AddPage(My.Resources.dlgProjectSettings_lng.TabTables, New ctlTableSettings, oProject)
-        If nStartTab >= 0 AndAlso nStartTab < Tabs.TabPages.Count Then Tabs.SelectedIndex = nStartTab
+    Public Function ShowOptionsDialog(ByVal oProject As CscProject, ByVal ViewOptions As Collection, ByVal oParent As Object, ByVal nStartTab As String, ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oMenuCustomization As Object, ByRef bAllowUpdateDocuments As Boolean) As DialogResult
+        AddPage("General", My.Resources.dlgProjectSettings_lng.TabGeneral, New ctlProjectGeneral, oProject)
+        AddPage("DocumentSeparation", My.Resources.dlgProjectSettings_lng.TabDocumentSeparation, New ctlDocumentSeparation, oProject)
+        AddPage("Classification", My.Resources.dlgProjectSettings_lng.TabClassification, New ctlStructureMethods, oProject)
+        AddPage("CleanupProfiles", My.Resources.dlgProjectSettings_lng.TabCleanupProfiles, New ctlImageCleanupProfiles, oProject)
+        AddPage("CountrySettings", My.Resources.dlgProjectSettings_lng.TabCountrySettings, New ctlCountrySpecificSettings, oProject)
+        AddPage("Localization", My.Resources.dlgProjectSettings_lng.TabLocalization, New ctlLocalization, oProject)
+        AddPage("Databases", My.Resources.dlgProjectSettings_lng.TabDatabases, New ctlDatabaseOptions, oProject)
+        AddPage("Dictionaries", My.Resources.dlgProjectSettings_lng.TabDictionaries, New ctlDictionaryOptions, oProject)
+        AddPage("Formatting", My.Resources.dlgProjectSettings_lng.TabFormatting, New ctlFieldFormatter, oProject)
+        AddPage("Validation", My.Resources.dlgProjectSettings_lng.TabValidation, New ctlValidationMethods, oProject)
+        AddPage("Tables", My.Resources.dlgProjectSettings_lng.TabTables, New ctlTableSettings, oProject)
+        If Tabs.TabPages.ContainsKey(nStartTab) Then Tabs.SelectedTab = Tabs.TabPages(nStartTab)
         bAllowUpdateDocuments = False
         Dim eResult As DialogResult = ShowDialog()
         If eResult = DialogResult.OK Then
@@ -53,8 +54,8 @@ Public Class dlgProjectSettings
         Return eResult
     End Function
 
-    Private Sub AddPage(ByVal sCaption As String, ByVal oControl As Control, ByVal oProject As CscProject)
-        Dim oTab As New TabPage(sCaption)
+    Private Sub AddPage(ByVal sName As String, ByVal sCaption As String, ByVal oControl As Control, ByVal oProject As CscProject)
+        Dim oTab As New TabPage(sCaption) With {.Name = sName}
         oControl.Dock = DockStyle.Fill
         oTab.Controls.Add(oControl)
         Tabs.TabPages.Add(oTab)
