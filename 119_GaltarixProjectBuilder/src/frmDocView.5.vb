@@ -27,7 +27,7 @@ Partial Public Class frmDocView
 #Region " Toolbar "
 
 
-    Private Sub UltraToolbarsManager1_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
+    Private Sub UltraToolbarsManager1_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles UltraToolbarsManager1.ToolClick
         Try
             Select Case e.Tool.Key
                 Case "NextPage"                          'next page
@@ -122,7 +122,7 @@ Partial Public Class frmDocView
         End Try
     End Sub
 
-    Private Sub UltraToolbarsManager1_BeforeToolbarListDropdown(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.BeforeToolbarListDropdownEventArgs)
+    Private Sub UltraToolbarsManager1_BeforeToolbarListDropdown(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.BeforeToolbarListDropdownEventArgs) Handles UltraToolbarsManager1.BeforeToolbarListDropdown
         ' Always cancels, so the toolbar list dropdown never opens.
         e.Cancel = True
     End Sub
@@ -133,14 +133,14 @@ Partial Public Class frmDocView
     ''' Closing is always cancelled, so the form instance is kept. The image mode goes back to color
     ''' for the next time it is shown, and listeners learn through ViewerVisible(False).
     ''' </summary>
-    Private Sub frmDocView_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmDocView_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         m_CurrentImageMode = frmDocView.ImageMode.Color
         DirectCast(UltraToolbarsManager1.Tools("ShowImageColor"), Infragistics.Win.UltraWinToolbars.StateButtonTool).Checked = True
         e.Cancel = True
         RaiseEvent ViewerVisible(False)
     End Sub
 
-    Private Sub frmDocView_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmDocView_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         m_bHighlighting = True
         Me.RichTextBox1.HideSelection = False
         Me.InitToolbar()
@@ -150,7 +150,7 @@ Partial Public Class frmDocView
         Me.SetBounds(m_Left, m_Top, m_Width, m_Height)
     End Sub
 
-    Private Sub RichTextBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub RichTextBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' ClassifySelection in the popup is enabled only when some text is selected.
             If RichTextBox1.SelectionLength > 0 Then
@@ -170,7 +170,7 @@ Partial Public Class frmDocView
         End If
     End Sub
 
-    Private Sub RichTextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RichTextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.TextChanged
         ' m_bOnSetText stops text loaded by code from marking the text as modified.
         If Not m_bOnSetText And Not Me.TextModified Then
             Me.TextModified = True
@@ -178,11 +178,11 @@ Partial Public Class frmDocView
     End Sub
 
     'set the ToolTip to "" when the mouse leaves the RichTextBox
-    Private Sub RichTextBox1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RichTextBox1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.MouseLeave
         Me.ToolTip2.SetToolTip(RichTextBox1, "")
     End Sub
 
-    Private Sub RichTextBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub RichTextBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox1.MouseMove
         Dim csngLine As Int32
         Dim clngChar As Int32
         Dim clngClass As Int32
@@ -238,7 +238,7 @@ Partial Public Class frmDocView
     End Function
 
 
-	Private Sub MpsViewer1_KeyDownEvent(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_KeyDownEvent)
+	Private Sub MpsViewer1_KeyDownEvent(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_KeyDownEvent) Handles MpsViewer1.KeyDownEvent
 		' Ctrl+PageUp/PageDown moves between pages; PageUp/PageDown alone moves between documents.
 		If Galtarix.Shared.Keyboard.CtrlKeyPressed Then
 			If e.keyCode = Keys.PageUp Then
@@ -259,7 +259,7 @@ Partial Public Class frmDocView
 		End If
 	End Sub
 
-	Private Sub MpsViewer1_MouseMoveEvent(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_MouseMoveEvent)
+	Private Sub MpsViewer1_MouseMoveEvent(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_MouseMoveEvent) Handles MpsViewer1.MouseMoveEvent
 
 		' A non-empty zone StringTag comes before the word tooltip; a negative zoneIndex means no
 		' zone is under the mouse.
@@ -309,7 +309,7 @@ Partial Public Class frmDocView
 		Me.MpsViewer1.AllowSelection = AllowEdit
 	End Sub
 
-	Private Sub MpsViewer1_ZoneAdded(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneAddedEvent)
+	Private Sub MpsViewer1_ZoneAdded(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneAddedEvent) Handles MpsViewer1.ZoneAdded
 		' While m_bAutomaticZoneAdd is set, added zones are not passed to the observer.
 		If m_bAutomaticZoneAdd Then Exit Sub
 		' Without an observer, zone events are dropped.
@@ -317,22 +317,22 @@ Partial Public Class frmDocView
 		m_ViewerObserver.ViewerZoneAdded(e.zoneIndex)
 	End Sub
 
-	Private Sub MpsViewer1_ZoneDeleted(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneDeletedEvent)
+	Private Sub MpsViewer1_ZoneDeleted(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneDeletedEvent) Handles MpsViewer1.ZoneDeleted
 		If m_ViewerObserver Is Nothing Then Exit Sub
 		m_ViewerObserver.ViewerZoneDeleted(e.zoneIndex)
 	End Sub
 
-	Private Sub MpsViewer1_ZoneMoved(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneMovedEvent)
+	Private Sub MpsViewer1_ZoneMoved(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneMovedEvent) Handles MpsViewer1.ZoneMoved
 		If m_ViewerObserver Is Nothing Then Exit Sub
 		m_ViewerObserver.ViewerZoneMoved(e.zoneIndex)
 	End Sub
 
-	Private Sub MpsViewer1_ZoneResized(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneResizedEvent)
+	Private Sub MpsViewer1_ZoneResized(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneResizedEvent) Handles MpsViewer1.ZoneResized
 		If m_ViewerObserver Is Nothing Then Exit Sub
 		m_ViewerObserver.ViewerZoneResized(e.zoneIndex)
 	End Sub
 
-	Private Sub MpsViewer1_ZoneSelectionChanged(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneSelectionChangedEvent)
+	Private Sub MpsViewer1_ZoneSelectionChanged(ByVal sender As Object, ByVal e As Galtarix.Memphis.Viewer._IMpsViewerEvents_ZoneSelectionChangedEvent) Handles MpsViewer1.ZoneSelectionChanged
 		If m_ViewerObserver Is Nothing Then Exit Sub
 		m_ViewerObserver.ViewerZoneSelected(e.zoneIndex, e.bSelected)
 	End Sub

@@ -237,7 +237,7 @@ Partial Public Class frmDocView
 
     Private Const HELP_CONTEXT_ID As Integer = 102
 
-    Private Sub frmDocView_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub frmDocView_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
             Call InternalShowHelp()
         End If
@@ -247,7 +247,7 @@ Partial Public Class frmDocView
         m_Colors = Colors
     End Sub
 
-    Private Sub MpsViewer1_MouseDownEvent(sender As Object, e As Galtarix.Memphis.Viewer._IMpsViewerEvents_MouseDownEvent)
+    Private Sub MpsViewer1_MouseDownEvent(sender As Object, e As Galtarix.Memphis.Viewer._IMpsViewerEvents_MouseDownEvent) Handles MpsViewer1.MouseDownEvent
         If m_CurrentXDoc Is Nothing Then
             Return
         End If
