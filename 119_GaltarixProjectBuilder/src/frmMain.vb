@@ -252,6 +252,8 @@ Partial Friend Class frmMain
         m_bDuringFormLoad = True
         InitializeComponent()
         ColorizeStuff()
+        ' The extension's dialogs (and the script events dialog) keep their settings under the designer's key.
+        Galtarix.ProjectExtension.modMain.RegRoot = RegRoot
         Galtarix.ProjectExtension.modMain.oIApplication = Me
     End Sub
 
