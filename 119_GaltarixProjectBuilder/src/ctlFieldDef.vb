@@ -315,7 +315,8 @@ Partial Public Class ctlFieldDef
     ''' The dialog of a locator type, or Nothing where no assembly holds one. The type is the method's name less its
     ''' "Csc" and "Locator" (CscFormatLocator: Format), also without a plural s (Tables: Table); an evaluator's assembly
     ''' may name it "Eval" (CscDatabaseEvaluator: Galtarix.Locator.DatabaseEval). The dialog is the assembly's
-    ''' dlgLoc(type), else its one locator dialog (dlgStdEval, dlgEvalDatabase, ...).
+    ''' dlgLoc(type), else its one locator dialog (dlgStdEval, dlgEvalDatabase, ...). The invoice locators' dialogs share
+    ''' Galtarix.Locator.Invoice under names of their own (InvoiceDialogs).
     ''' </summary>
     Public Shared Function CreateLocatorDialog(ByVal sMethodName As String) As Object
         Dim sType As String = sMethodName
@@ -323,6 +324,7 @@ Partial Public Class ctlFieldDef
         If sType.EndsWith("Locator") Then sType = sType.Substring(0, sType.Length - 7)
         If sType.EndsWith("Loc") Then sType = sType.Substring(0, sType.Length - 3)
         Dim Candidates As New List(Of String())
+        If InvoiceDialogs.ContainsKey(sMethodName) Then Candidates.Add(New String() {"Galtarix.Locator.Invoice", "Galtarix.Locator.Invoice." & InvoiceDialogs(sMethodName)})
         Dim Names As New List(Of String) From {sType}
         If sType.EndsWith("s") Then Names.Add(sType.Substring(0, sType.Length - 1))
         If sType.EndsWith("Evaluator") Then Names.Add(sType.Substring(0, sType.Length - 5))
@@ -347,6 +349,11 @@ Partial Public Class ctlFieldDef
         Next
         Return Nothing
     End Function
+
+    ''' <summary>The invoice locators' methods and their dialogs in Galtarix.Locator.Invoice.</summary>
+    Private Shared ReadOnly InvoiceDialogs As New Dictionary(Of String, String) From {
+        {"CscGerAmountExtraction", "dlgLocInvoiceAmounts"}, {"CscGerDatesExtraction", "dlgLocInvoiceDates"},
+        {"CscGerOrderExtraction", "dlgLocOrderDates"}, {"CscGeneralGroupLocator", "dlgGeneralGroupLoc"}}
 
     Private Sub m_ILocatorDlg_DialogGotFocus() Handles m_ILocatorDlg.DialogGotFocus
         m_LocatorPropertiesHasFocus = True

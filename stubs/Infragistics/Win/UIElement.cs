@@ -61,10 +61,11 @@ namespace Infragistics.Win
             return null;
         }
 
-        /// <summary>The part at a point whose size the user may change (a column border); here the part at the point.</summary>
+        /// <summary>The part at a point whose size the user may change (a column border), or Nothing; the parts that the
+        /// stand-in makes (rows and cells) are not sized by the user, so Nothing.</summary>
         public UIElement AdjustableElementFromPoint(Point point)
         {
-            return HitTest?.Invoke(point);
+            return null;
         }
 
         /// <summary>The parts made inside this one.</summary>

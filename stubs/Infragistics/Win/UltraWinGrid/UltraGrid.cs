@@ -9,7 +9,9 @@
 // BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode and KeyDown;
 // CellChange as the edited text changes, CellDataError for text the column's type does not take (the
 // cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
-// ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows.
+// ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows;
+// DoubleClick for a double click in the grid; BeforeCellListDropDown as a cell's drop-down is opened (a cancel keeps
+// it closed; the drop-down shows the list as the handlers left it).
 // Deleting a row raises BeforeRowsDeleted (a cancel keeps it) and AfterRowsDeleted.
 using System;
 using System.Collections;
@@ -62,6 +64,7 @@ namespace Infragistics.Win.UltraWinGrid
             view.EditingControlShowing += ViewEditingControlShowing;
             view.CellEndEdit += ViewCellEndEdit;
             view.CellValidating += ViewCellValidating;
+            view.DoubleClick += (sender, e) => OnDoubleClick(e);
             view.KeyDown += (sender, e) => OnKeyDown(e);
             view.KeyPress += (sender, e) => OnKeyPress(e);
             view.DataError += (sender, e) => e.ThrowException = false;
@@ -963,6 +966,7 @@ namespace Infragistics.Win.UltraWinGrid
                 e.Control.TextChanged += EditorTextChanged;
                 if (editor != null)
                 {
+                    editor.DropDown += EditorDropDown;
                     editor.DropDownClosed += EditorDropDownClosed;
                 }
             }
@@ -981,6 +985,25 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 CellChange?.Invoke(this, new CellEventArgs(cell));
             }
+        }
+
+        private void EditorDropDown(object sender, EventArgs e)
+        {
+            UltraGridCell cell = ModelCell(view.CurrentCell);
+            if (cell == null || !view.IsCurrentCellInEditMode)
+            {
+                return;
+            }
+
+            var dropDown = new CancelableCellEventArgs(cell);
+            BeforeCellListDropDown?.Invoke(this, dropDown);
+            if (dropDown.Cancel)
+            {
+                ((ComboBox)sender).DroppedDown = false;
+                return;
+            }
+
+            ShowInEditor(cell, cell.DisplayText);
         }
 
         private void EditorDropDownClosed(object sender, EventArgs e)
