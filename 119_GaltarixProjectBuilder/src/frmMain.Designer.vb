@@ -118,7 +118,7 @@ Partial Class frmMain
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("AddFolder"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("CMenuClasses"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ChangeLicense"))
-        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ChooseDetails"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("ChooseDetails"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ClassLevelThresholds"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ClassProperties"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Classification"))
@@ -146,9 +146,9 @@ Partial Class frmMain
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ProcessSelectedDocuments"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ProcessSelectedDocumentsRecursive"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ProjProperties"))
-        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Project"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("Project"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ProjectSettings"))
-        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Recent Test Folder"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("Recent Test Folder"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("RecentProjects"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentProj0"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("RecentProj1"))
@@ -226,9 +226,28 @@ Partial Class frmMain
         CType(Me.utmMain.Tools("RecentProjects"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Me.utmMain.Tools("RecentProj7"))
         CType(Me.utmMain.Tools("RecentProjects"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Me.utmMain.Tools("RecentProj8"))
         CType(Me.utmMain.Tools("RecentProjects"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Me.utmMain.Tools("RecentProj9"))
-        CType(Me.utmMain.Tools("Templates"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Validation Form..."))
+        CType(Me.utmMain.Tools("Templates"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Me.utmMain.Tools("Validation Form..."))
         CType(Me.utmMain.Tools("Templates"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Me.utmMain.Tools("Delete Validation Form"))
         CType(Me.utmMain.Tools("Templates"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Me.utmMain.Tools("ValidationFormLayout"))
+        ' The menus, each holding the manager's own tools (what a handler sets on a menu's tool shows wherever it stands):
+        ' the menu bar's File, Project, View, Tools and Help, the class tree's context menu and the lists they open. A key
+        ' marked "|" begins a group.
+        Dim Menus As New Dictionary(Of String, String()) From {
+            {"File", {"NewProject", "New Invoice Project...", "OpenProject", "|SaveProject", "Save Project As...", "RecentProjects", "|Open Test Folder", "Recent Test Folder", "|Exit"}},
+            {"Project", {"ProjProperties", "ProjectSettings", "ScriptVariables", "ScriptResources", "ClassLevelThresholds", "|Validate Project", "|TrainProject", "Train Classification", "Train Extraction"}},
+            {"View", {"TestFolder", "TrainingSet", "Training Set (Extraction)", "SelectionList", "My New Samples", "|ShowDocumentViewer", "Image", "ShowScript", "|ChooseDetails"}},
+            {"Tools", {"OptimizeParameters", "Image Clustering", "|TrainingResultMatrix", "ReferenceResultMatrixHierarchical", "ReferenceResultMatrixNonHierarchical", "|ExtractSelectedClass", "ExtractClassAndSublasses", "ExtractAllClasses", "|Test Document Separation", "TestValidation", "popTestValidation", "TestVerification", "|Configure", "TestScriptRuntimeEvents", "|UpgradeZoneLocs", "Calculator", "Customize..."}},
+            {"Help", {"HelpContent", "|Validate License ...", "ChangeLicense", "|Info"}},
+            {"CMenuClasses", {"AddClassNode", "RenameClass", "DeleteClass", "|CutClass", "PasteClass", "|ClassProperties", "|Validation Form...", "Delete Validation Form", "ValidationFormLayout"}},
+            {"Recent Test Folder", {"RecentFolder0", "RecentFolder1", "RecentFolder2", "RecentFolder3", "RecentFolder4", "RecentFolder5", "RecentFolder6", "RecentFolder7", "RecentFolder8", "RecentFolder9"}},
+            {"ChooseDetails", {"Col_1", "Col_2", "Col_3", "Col_4", "Col_5", "Col_6"}}}
+        For Each Menu As KeyValuePair(Of String, String()) In Menus
+            For Each Key As String In Menu.Value
+                Dim Tool As Infragistics.Win.UltraWinToolbars.ToolBase = Me.utmMain.Tools(Key.TrimStart("|"c))
+                CType(Me.utmMain.Tools(Menu.Key), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Tool)
+                If Key.StartsWith("|") Then Tool.InstanceProps.IsFirstInGroup = True
+            Next
+        Next
         Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowClassificationDesign"))
         Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowExtractionDesign"))
         Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowClassificationResults"))
@@ -250,8 +269,12 @@ Partial Class frmMain
         ModeToolbar.Tools.Add(Me.utmMode.Tools("ShowMatrix"))
         ModeToolbar.Tools.Add(Me.utmMode.Tools("ShowValidationRules"))
         ModeToolbar.Tools.Add(Me.utmMode.Tools("ShowDocumentReviewRules"))
+        Dim MenuBar As New Infragistics.Win.UltraWinToolbars.UltraToolbar("MenuBar") With {.IsMainMenuBar = True}
+        For Each Key As String In New String() {"File", "Project", "View", "Tools", "Help"}
+            MenuBar.Tools.Add(Me.utmMain.Tools(Key))
+        Next
         Dim MainToolbar As New Infragistics.Win.UltraWinToolbars.UltraToolbar("Main")
-        Me.utmMain.Toolbars.AddRange(New Infragistics.Win.UltraWinToolbars.UltraToolbar() {MainToolbar})
+        Me.utmMain.Toolbars.AddRange(New Infragistics.Win.UltraWinToolbars.UltraToolbar() {MenuBar, MainToolbar})
         MainToolbar.Tools.Add(Me.utmMain.Tools("SaveProject"))
         MainToolbar.Tools.Add(Me.utmMain.Tools("ProjectSettings"))
         MainToolbar.Tools.Add(Me.utmMain.Tools("TrainProject"))
