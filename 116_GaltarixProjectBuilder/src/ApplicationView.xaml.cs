@@ -23,7 +23,6 @@ namespace Galtarix.ProjectBuilder
     /// </summary>
     public partial class ApplicationView : Window, IMainView, IProjectBuilderDialogService, IDisable
     {
-        /// <summary>The tabs of 119's project settings dialog, in its order.</summary>
         private dlgSimpleProgress _progressDialog;
 
         private readonly ProjectTreeSelection _treeSelection;

@@ -90,7 +90,7 @@ Public Class DocumentsTests
                                                            batch.GotoDocument(0)
                                                            MainWindowTests.Click(window, "ShowDocumentViewer")
                                                        End Sub))
-                Dim viewer As frmDocView = Application.OpenForms.OfType(Of frmDocView)().Single()
+                Dim viewer As frmDocView = Application.OpenForms.OfType(Of frmDocView)().Single(Function(shownViewer) shownViewer.Visible)
                 Assert.Equal(0, viewer.CurrentDisplayPage)
                 Assert.Equal(120, viewer.MpsViewer1.DocProps.Width)
                 Assert.Equal("1 / 2", viewer.StatusBarPanel3.Text)

@@ -10,8 +10,8 @@
 // CellChange as the edited text changes, CellDataError for text the column's type does not take (the
 // cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
 // ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows;
-// BeforeCellListDropDown as a cell's drop-down is opened (a cancel keeps it closed; the drop-down shows the list as
-// the handlers left it).
+// DoubleClick for a double click in the grid; BeforeCellListDropDown as a cell's drop-down is opened (a cancel keeps
+// it closed; the drop-down shows the list as the handlers left it).
 // Deleting a row raises BeforeRowsDeleted (a cancel keeps it) and AfterRowsDeleted.
 using System;
 using System.Collections;
@@ -64,6 +64,7 @@ namespace Infragistics.Win.UltraWinGrid
             view.EditingControlShowing += ViewEditingControlShowing;
             view.CellEndEdit += ViewCellEndEdit;
             view.CellValidating += ViewCellValidating;
+            view.DoubleClick += (sender, e) => OnDoubleClick(e);
             view.KeyDown += (sender, e) => OnKeyDown(e);
             view.KeyPress += (sender, e) => OnKeyPress(e);
             view.DataError += (sender, e) => e.ThrowException = false;
