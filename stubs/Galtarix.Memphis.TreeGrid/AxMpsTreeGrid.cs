@@ -314,7 +314,11 @@ namespace Galtarix.Memphis.TreeGrid
             // A row that is not there (the first row of an empty grid) is not selected; the control ignores it.
             if (index < 0 || index >= rows.Count) return;
             if (value && MultiSelect == 0)
+            {
+                // One row at a time: the row selected is the current row.
                 foreach (var row in rows) row.Selected = false;
+                listIndex = index;
+            }
             rows[index].Selected = value;
             Redraw();
         }
@@ -736,6 +740,8 @@ namespace Galtarix.Memphis.TreeGrid
             }
             else if (col >= 0 && CellOf(row, col)?.Picture != null)
                 area = AreaTypeConstants.TG_AREA_CELLPIC;
+            else if (col == displayOrder[0])
+                area = AreaTypeConstants.MpsItemLabel;
             bool again = row == listIndex && rows[row].Selected && e.Button == MouseButtons.Left;
             MoveCaret(row, (ModifierKeys & (Keys.Control | Keys.Shift)) != 0);
             if (col < 0) return;

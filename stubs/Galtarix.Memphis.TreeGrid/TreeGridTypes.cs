@@ -13,19 +13,22 @@ namespace Galtarix.Memphis.TreeGrid
         CenterRightAlign = 1,
     }
 
+    // The values that callers also test as numbers: 4 and 5 on a row (a right click there shows the row's menu), 6 the
+    // column headers, 9 a row's other cells, 10 a cell's picture (frmMain.14.vb ItemClick, ctlFileLists.8.vb,
+    // 120 ctlImageCleanupProfiles.vb).
     public enum AreaTypeConstants
     {
-        CellArea = 0,
-        tgCellArea = 0,
-        mpsArea_Cell = 0,
-        MpsItemLabel = 1,
-        MpsColumnLabel = 2,
-        mpsArea_Header = 2,
-        mpsHeaderArea = 2,
-        TG_AREA_CELLPIC = 3,
         ltvwHotSpot = 4,
-        mpsNonScrollableCells = 5,
-        mpsOnRowHeader = 6,
+        MpsItemLabel = 5,
+        MpsColumnLabel = 6,
+        mpsArea_Header = 6,
+        mpsHeaderArea = 6,
+        mpsNonScrollableCells = 7,
+        mpsOnRowHeader = 8,
+        CellArea = 9,
+        tgCellArea = 9,
+        mpsArea_Cell = 9,
+        TG_AREA_CELLPIC = 10,
     }
 
     public enum ButtonConstants

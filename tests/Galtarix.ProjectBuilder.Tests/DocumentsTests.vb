@@ -91,6 +91,8 @@ Public Class DocumentsTests
                                                            MainWindowTests.Click(window, "ShowDocumentViewer")
                                                        End Sub))
                 Dim viewer As frmDocView = Application.OpenForms.OfType(Of frmDocView)().Single(Function(shownViewer) shownViewer.Visible)
+                ' The page's image is shown, not the text.
+                Assert.True(viewer.MpsViewer1.Visible AndAlso Not viewer.RichTextBox1.Visible)
                 Assert.Equal(0, viewer.CurrentDisplayPage)
                 Assert.Equal(120, viewer.MpsViewer1.DocProps.Width)
                 Assert.Equal("1 / 2", viewer.StatusBarPanel3.Text)

@@ -78,6 +78,26 @@ Public Class FolderAndThresholdTests
     End Sub
 
     <Fact>
+    Public Sub FolderValidationPanel_OfTheNewProjectsRootFolder_OpensItsDesigner()
+        Dim root As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
+        Dim window As frmMain = Nothing
+        Try
+            MainWindowTests.NothingShown(MainWindowTests.OpenMainWindow(window))
+            NewProject(window, root)
+            ' The root folder, which the new project's folder tree selects, gets its panel designed (left with Cancel).
+            Dim opened As frmMain = window
+            Dim shown = Answering(Sub() MainWindowTests.Click(opened, "Design Folder Validation Panel..."))
+            Assert.True(shown.SequenceEqual({"frmFolderValidationDesign"}), String.Join(" | ", shown))
+            MainWindowTests.NothingShown(Answering(Sub() MainWindowTests.Click(opened, "SaveProject")))
+            MainWindowTests.NothingShown(MainWindowTests.CloseMainWindow(window))
+            window = Nothing
+        Finally
+            If window IsNot Nothing Then MainWindowTests.CloseMainWindow(window, DialogResult.No, DialogResult.No)
+            If IO.Directory.Exists(root) Then IO.Directory.Delete(root, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClassLevelThresholds_ContentThresholdTyped_IsTheClassesThreshold()
         Dim root As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
         Dim window As frmMain = Nothing

@@ -284,9 +284,14 @@ Public Class MainWindowTests
             Dim opened As frmMain = window
             NothingShown(Answering(Sub() AddClass(opened, "Invoice")))
             Dim row As Integer = window.ClassTree.FindStringExact(0, 0S, "Invoice")
-            ' The right click on the class's row as the tree raises it (on the row's class name, right button).
-            Dim rightClick As New Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_ItemClickEvent(row, 0S, Galtarix.Memphis.TreeGrid.ButtonConstants.eButtonRight, CType(5, Galtarix.Memphis.TreeGrid.AreaTypeConstants))
-            NothingShown(Answering(Sub() GetType(frmMain).GetMethod("ClassTree_ItemClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(opened, {opened.ClassTree, rightClick})))
+            ' The right mouse button pressed and let go on the class's name in the tree.
+            Dim tree As Control = window.ClassTree
+            Dim cell = CType(tree.GetType().GetMethod("CellBounds", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tree, {row, 0S}), Drawing.Rectangle)
+            NothingShown(Answering(Sub()
+                                       For Each action In {"OnMouseDown", "OnMouseUp"}
+                                           tree.GetType().GetMethod(action, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tree, {New MouseEventArgs(MouseButtons.Right, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)})
+                                       Next
+                                   End Sub))
             Assert.True(ShownMenu(window, "CMenuClasses").Visible)
             ' Yes, then OK where it says that the project is saved with the deletion (unless told not to ask again).
             Dim shown = Answering(Sub() ClickEntry(opened, "CMenuClasses", "DeleteClass"), DialogResult.Yes, DialogResult.OK)

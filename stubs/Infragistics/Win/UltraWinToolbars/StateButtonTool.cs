@@ -15,19 +15,18 @@ namespace Infragistics.Win.UltraWinToolbars
             OptionSetKey = optionSetKey;
         }
 
-        /// <summary>Checking a button of an option set unchecks the set's other buttons of its manager.</summary>
+        /// <summary>
+        /// Checking a button of an option set unchecks the set's other buttons of its manager. A change set in code
+        /// raises the manager's ToolClick, as a click does (InitializeChecked sets it without).
+        /// </summary>
         public bool Checked
         {
             get { return isChecked; }
             set
             {
-                isChecked = value;
-                if (!value || string.IsNullOrEmpty(OptionSetKey) || Manager == null) return;
-                foreach (ToolBase tool in Manager.Tools)
-                {
-                    var other = tool as StateButtonTool;
-                    if (other != null && other != this && other.OptionSetKey == OptionSetKey) other.isChecked = false;
-                }
+                bool changed = value != isChecked;
+                InitializeChecked(value);
+                if (changed) Manager?.OnCheckedChanged(this);
             }
         }
 
@@ -42,7 +41,13 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>Sets the state without raising the manager's events.</summary>
         public void InitializeChecked(bool isChecked)
         {
-            Checked = isChecked;
+            this.isChecked = isChecked;
+            if (!isChecked || string.IsNullOrEmpty(OptionSetKey) || Manager == null) return;
+            foreach (ToolBase tool in Manager.Tools)
+            {
+                var other = tool as StateButtonTool;
+                if (other != null && other != this && other.OptionSetKey == OptionSetKey) other.isChecked = false;
+            }
         }
     }
 }

@@ -178,12 +178,12 @@ namespace Infragistics.Win.UltraWinToolbars
                 if (optionSet != null)
                 {
                     foreach (ToolBase other in Tools)
-                        if (other != stateButton && other is StateButtonTool sibling && sibling.OptionSetKey == stateButton.OptionSetKey) sibling.Checked = false;
-                    stateButton.Checked = !stateButton.Checked || !optionSet.AllowAllUp;
+                        if (other != stateButton && other is StateButtonTool sibling && sibling.OptionSetKey == stateButton.OptionSetKey) sibling.InitializeChecked(false);
+                    stateButton.InitializeChecked(!stateButton.Checked || !optionSet.AllowAllUp);
                 }
                 else
                 {
-                    stateButton.Checked = !stateButton.Checked;
+                    stateButton.InitializeChecked(!stateButton.Checked);
                 }
 
                 ToolValueChanged?.Invoke(this, new ToolEventArgs(stateButton));
@@ -191,6 +191,14 @@ namespace Infragistics.Win.UltraWinToolbars
 
             ToolClick?.Invoke(this, new ToolClickEventArgs(RootTool(tool.Key) ?? tool));
         }
+
+        /// <summary>A state button's Checked changed in code: ToolClick, unless the designer is still placing the tools.</summary>
+        internal void OnCheckedChanged(StateButtonTool tool)
+        {
+            if (!initializing) ToolClick?.Invoke(this, new ToolClickEventArgs(tool));
+        }
+
+        private bool initializing;
 
         /// <summary>Drops down the menu of the popup menu tool of a key at a point of the screen.</summary>
         public void ShowPopup(string key, System.Drawing.Point location, Control owner)
@@ -206,6 +214,7 @@ namespace Infragistics.Win.UltraWinToolbars
 
         void ISupportInitialize.BeginInit()
         {
+            initializing = true;
         }
 
         /// <summary>Raised when the designer has placed the tools and toolbars, so that the dock areas show them.</summary>
@@ -213,6 +222,7 @@ namespace Infragistics.Win.UltraWinToolbars
 
         void ISupportInitialize.EndInit()
         {
+            initializing = false;
             Initialized?.Invoke(this, System.EventArgs.Empty);
         }
 
