@@ -10,6 +10,20 @@ using CascadeProject = Galtarix.Cascade.Project;
 
 namespace Galtarix.Cascade.Engine
 {
+    internal partial class CscProjectClass
+    {
+        public override CascadeProject.IMpsRecogProfiles RecogProfiles => Child<CascadeProject.IMpsRecogProfiles>("RecogProfiles", () =>
+        {
+            var profiles = new MpsRecogProfilesClass();
+            var page = (MemphisFR.IMpsRecogProfile)new MpsPageRecogProfileFRClass();
+            page.ID = 0;
+            page.Name = page.Displayname;
+            profiles.AddItem(page, -1);
+            ((MemphisForms.IMpsRecogProfiles)profiles).DefaultProfileIdPr = page.ID;
+            return profiles;
+        });
+    }
+
     internal partial class MpsRecogProfilesClass : MemphisForms.MpsRecogProfiles
     {
         void MemphisForms.IMpsRecogProfiles.Save(int Stream) { }
@@ -79,6 +93,14 @@ namespace Galtarix.Cascade.Engine
 
         /// <summary>The next free id; Arg1 is kept as the engine's flag.</summary>
         public override int GetNextId(bool Arg1) => Items.OfType<MemphisForms.IMpsImageCleanupProfile>().Select(p => p.ID + 1).DefaultIfEmpty(0).Max();
+    }
+
+    internal partial class MpsPageRecogProfileFRClass : CascadeProject.IMpsRecogProfile
+    {
+        object CascadeProject.IMpsRecogProfile.Displayname => Displayname;
+        int CascadeProject.IMpsRecogProfile.FeatureLicenseId => Get<int>("FeatureLicenseId");
+        object CascadeProject.IMpsRecogProfile.Subtype => Subtype;
+        object CascadeProject.IMpsRecogProfile.Type => Type;
     }
 
     internal partial class MpsZoneRecogProfileFRClass : CascadeProject.IMpsRecogProfile

@@ -276,7 +276,7 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub RightClickOnAClass_ShowsTheClassMenu_WhoseDeleteAsksByTheClassNameAndDeletesIt()
+    Public Sub RightClickOnAClass_ShowsTheClassMenu_WhosePropertiesOpenAndWhoseDeleteAsksByTheClassNameAndDeletesIt()
         Dim root As String = NewFolder()
         Dim window As frmMain = Nothing
         Try
@@ -293,6 +293,8 @@ Public Class MainWindowTests
                                        Next
                                    End Sub))
             Assert.True(ShownMenu(window, "CMenuClasses").Visible)
+            ' The class's properties, on a new project: its recognition profile is the project's default page profile.
+            Assert.Equal({"dlgClassOptions"}, Answering(Sub() ClickEntry(opened, "CMenuClasses", "ClassProperties")))
             ' Yes, then OK where it says that the project is saved with the deletion (unless told not to ask again).
             Dim shown = Answering(Sub() ClickEntry(opened, "CMenuClasses", "DeleteClass"), DialogResult.Yes, DialogResult.OK)
             Assert.Equal("Delete the class Invoice?", shown(0))

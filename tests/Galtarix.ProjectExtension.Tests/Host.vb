@@ -23,14 +23,14 @@ Friend Module Host
         Galtarix.Locator.modInfo.pApplicationWindow = window.Object
     End Sub
 
-    ''' <summary>A project with its default zone OCR and OMR profiles and a class "Invoice" that holds these simple
+    ''' <summary>A project with its default page profile (ID 0, the engine's), zone OCR and OMR profiles and a class "Invoice" that holds these simple
     ''' fields.</summary>
     Friend Function ProjectWithFields(ByRef invoice As CscClass, ParamArray ByVal fields As String()) As CscProject
         Dim project As CscProject = New CscProjectClass()
         Dim profiles = DirectCast(project.RecogProfiles, Galtarix.Memphis.Forms.MpsRecogProfiles)
         For Each name As String In {"Zone OCR", "Zone OMR"}
             Dim profile As New Galtarix.Memphis.FR.MpsZoneRecogProfileFRClass()
-            profile.ID = profiles.Count + 1
+            profile.ID = profiles.Count
             profile.Name = name
             profiles.Append(profile)
         Next

@@ -62,25 +62,19 @@ Public Class ProfileTests
     Public Sub RecognitionProfilesPage_PageProfileCopied_KeepsItsFineReaderSetting()
         Dim invoice As CscClass = Nothing
         Dim project As CscProject = Host.ProjectWithFields(invoice)
-        Dim profiles = DirectCast(project.RecogProfiles, Galtarix.Memphis.Forms.MpsRecogProfiles)
-        Dim pageProfile As New Galtarix.Memphis.FR.MpsPageRecogProfileFRClass()
-        pageProfile.ID = 3
-        pageProfile.Name = "Page"
-        profiles.Append(pageProfile)
-        profiles.DefaultProfileIdPr = 3
 
-        Dim settingsDialog As Form = CopyProfile(Of ctlProfiles)(project, 3,
+        Dim settingsDialog As Form = CopyProfile(Of ctlProfiles)(project, 0,
             Sub(dialog) Host.Find(Of CheckBox)(dialog, "chkRemoveNoise").Checked = True)
 
         Assert.IsType(Of Galtarix.Recognizer.View.PageRecogProfileSettingsDialogStarter)(settingsDialog)
         Dim kept = DirectCast(Host.Reopened(project).RecogProfiles, Galtarix.Memphis.Forms.MpsRecogProfiles)
         Assert.Equal(4, kept.Count)
         Dim copy = DirectCast(kept.Item(3), Galtarix.Memphis.FR.MpsPageRecogProfileFR)
-        Assert.Equal(4, copy.ID)
-        Assert.Contains("Page", copy.Name)
-        Assert.NotEqual("Page", copy.Name)
+        Assert.Equal(3, copy.ID)
+        Assert.Contains("FineReader", copy.Name)
+        Assert.NotEqual("FineReader", copy.Name)
         Assert.True(copy.RemoveNoise)
-        Assert.False(DirectCast(kept.Item(2), Galtarix.Memphis.FR.MpsPageRecogProfileFR).RemoveNoise)
+        Assert.False(DirectCast(kept.Item(0), Galtarix.Memphis.FR.MpsPageRecogProfileFR).RemoveNoise)
     End Sub
 
 End Class
