@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Diagnostics;
 using System.Net;
 using System.Net.Sockets;
@@ -14,11 +15,16 @@ namespace Galtarix.Server.Scheduler.Interface
     /// that it sets once it listens there. Mono has neither: a client cannot open its named-pipe
     /// channel ("Channel type IDuplexSessionChannel is not supported") and a named event does not
     /// reach another process. Under Mono the worker therefore listens on a free TCP port of this
-    /// machine under the same path, and the starter waits until that port answers.
+    /// machine under the same path, and the starter waits until that port answers. The port is held
+    /// for the worker until then by a socket bound to it (not listening): a port that was only picked
+    /// and closed could be given to another socket first, and then another program would answer there
+    /// in the worker's stead. The worker binds it beside that socket (Mono sets SO_REUSEADDR on its TCP sockets).
     /// </summary>
     public static class WorkerChannel
     {
         public static readonly bool IsMono = Type.GetType("Mono.Runtime") != null;
+
+        private static readonly Dictionary<string, Socket> HeldPorts = new Dictionary<string, Socket>();
 
         /// <summary>
         /// The address to start a worker with: the pipe address as given, under Mono
@@ -30,11 +36,15 @@ namespace Galtarix.Server.Scheduler.Interface
             {
                 return pipeAddress;
             }
-            TcpListener listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
-            return "net.tcp://localhost:" + port + new Uri(pipeAddress).AbsolutePath;
+            Socket held = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp);
+            held.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, true);
+            held.Bind(new IPEndPoint(IPAddress.Loopback, 0));
+            string address = "net.tcp://localhost:" + ((IPEndPoint)held.LocalEndPoint).Port + new Uri(pipeAddress).AbsolutePath;
+            lock (HeldPorts)
+            {
+                HeldPorts[address] = held;
+            }
+            return address;
         }
 
         /// <summary>
@@ -50,8 +60,8 @@ namespace Galtarix.Server.Scheduler.Interface
         }
 
         /// <summary>
-        /// Waits for the worker's ready event; under Mono until the worker's port answers. False
-        /// when the time runs out or the worker has ended first.
+        /// Waits for the worker's ready event; under Mono until the worker's port answers, then lets
+        /// the port go. False when the time runs out or the worker has ended first.
         /// </summary>
         public static bool WaitForReady(WaitHandle readyEvent, Process process, string address, TimeSpan timeout)
         {
@@ -61,22 +71,37 @@ namespace Galtarix.Server.Scheduler.Interface
             }
             Uri uri = new Uri(address);
             DateTime end = DateTime.Now + timeout;
-            while (DateTime.Now < end && !process.HasExited)
+            try
             {
-                try
+                while (DateTime.Now < end && !process.HasExited)
                 {
-                    using (TcpClient client = new TcpClient())
+                    try
                     {
-                        client.Connect(uri.Host, uri.Port);
-                        return true;
+                        using (TcpClient client = new TcpClient())
+                        {
+                            client.Connect(uri.Host, uri.Port);
+                            return true;
+                        }
+                    }
+                    catch (SocketException)
+                    {
+                        Thread.Sleep(100);
                     }
                 }
-                catch (SocketException)
+                return false;
+            }
+            finally
+            {
+                lock (HeldPorts)
                 {
-                    Thread.Sleep(100);
+                    Socket held;
+                    if (HeldPorts.TryGetValue(address, out held))
+                    {
+                        HeldPorts.Remove(address);
+                        held.Close();
+                    }
                 }
             }
-            return false;
         }
     }
 }

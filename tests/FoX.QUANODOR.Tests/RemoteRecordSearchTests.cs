@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.ServiceModel;
 using System.Threading;
 using Galtarix.QUANODOR.ClientInterface;
@@ -58,14 +56,14 @@ namespace FoX.QUANODOR.Tests
 
     public static ServiceHost Start(Server server, out int port)
     {
-      var listener = new TcpListener(IPAddress.Loopback, 0);
-      listener.Start();
-      port = ((IPEndPoint)listener.LocalEndpoint).Port;
-      listener.Stop();
-      var host = new ServiceHost(server, new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
-      host.AddServiceEndpoint(typeof(IServerQuery), new NetTcpBinding(SecurityMode.None), "Client");
-      host.Open();
-      return host;
+      using (var reserved = new ReservedPort())
+      {
+        port = reserved.Port;
+        var host = new ServiceHost(server, new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
+        host.AddServiceEndpoint(typeof(IServerQuery), new NetTcpBinding(SecurityMode.None), "Client");
+        host.Open();
+        return host;
+      }
     }
   }
 

@@ -16,7 +16,7 @@ Public Class ServerMailroomTests
     Implements IDisposable
 
     Private ReadOnly m_ServerPath As String = Path.Combine(Path.GetTempPath(), "galtarix-server-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly m_Port As Integer = FreePort()
+    Private ReadOnly m_Port As Integer
     Private ReadOnly m_SchedulerHost As ServiceHost
     Private ReadOnly m_Messages As New List(Of String)
 
@@ -67,10 +67,18 @@ Public Class ServerMailroomTests
 
         ' The scheduler, as its service hosts it, with one worker: ExtractionProcess.exe beside the tests.
         Dim worker As String = Path.Combine(Path.GetDirectoryName(GetType(ServerMailroomTests).Assembly.Location), "ExtractionProcess.exe")
-        Call New Configuration With {.RegistryKeyExtractionProcessFilePath = worker, .RegistryKeyMaxUsedCores = 1, .RegistryKeySchedulerPort = m_Port}.Commit()
-        m_SchedulerHost = New ServiceHost(New SchedulerImpl())
-        m_SchedulerHost.AddServiceEndpoint(GetType(IScheduler), New NetTcpBinding(SecurityMode.None), New Uri("net.tcp://localhost:" & m_Port & "/SchedulerSessionPipe"))
-        m_SchedulerHost.Open()
+        ' The scheduler's port is held by a socket bound to it (not listening) until the scheduler listens there: a port
+        ' that is only picked and closed can be given to another socket in between (the test assemblies run side by
+        ' side). The scheduler's host binds it beside that socket (Mono sets SO_REUSEADDR on its TCP sockets).
+        Using reserved As New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
+            reserved.SetSocketOption(Net.Sockets.SocketOptionLevel.Socket, Net.Sockets.SocketOptionName.ReuseAddress, True)
+            reserved.Bind(New Net.IPEndPoint(Net.IPAddress.Loopback, 0))
+            m_Port = CType(reserved.LocalEndPoint, Net.IPEndPoint).Port
+            Call New Configuration With {.RegistryKeyExtractionProcessFilePath = worker, .RegistryKeyMaxUsedCores = 1, .RegistryKeySchedulerPort = m_Port}.Commit()
+            m_SchedulerHost = New ServiceHost(New SchedulerImpl())
+            m_SchedulerHost.AddServiceEndpoint(GetType(IScheduler), New NetTcpBinding(SecurityMode.None), New Uri("net.tcp://localhost:" & m_Port & "/SchedulerSessionPipe"))
+            m_SchedulerHost.Open()
+        End Using
         Environment.SetEnvironmentVariable("NoSchedulerAutoStart", "1")
     End Sub
 
@@ -78,14 +86,6 @@ Public Class ServerMailroomTests
         m_SchedulerHost.Abort()
         Directory.Delete(m_ServerPath, True)
     End Sub
-
-    Private Shared Function FreePort() As Integer
-        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
-        listener.Stop()
-        Return port
-    End Function
 
     ''' <summary>The licence client as the test hands it in: it initializes.</summary>
     Private Shared Function LicenceClient() As ILicenseProvider

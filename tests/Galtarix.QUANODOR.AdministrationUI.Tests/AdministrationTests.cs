@@ -2,8 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Reflection;
 using System.ServiceModel;
 using System.Threading;
@@ -68,13 +66,15 @@ namespace Galtarix.QUANODOR.AdministrationUI.Tests
     [Fact]
     public void WindowConnectsToTheServerAndListsItsDatabases()
     {
-      var listener = new TcpListener(IPAddress.Loopback, 0);
-      listener.Start();
-      int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-      listener.Stop();
-      var host = new ServiceHost(typeof(Server), new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
-      host.AddServiceEndpoint(typeof(IServerConfiguration), new NetTcpBinding(SecurityMode.None), "Configuration");
-      host.Open();
+      int port;
+      ServiceHost host;
+      using (var reserved = new ReservedPort())
+      {
+        port = reserved.Port;
+        host = new ServiceHost(typeof(Server), new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
+        host.AddServiceEndpoint(typeof(IServerConfiguration), new NetTcpBinding(SecurityMode.None), "Configuration");
+        host.Open();
+      }
 
       string title = null;
       var databases = new List<string>();

@@ -1,7 +1,5 @@
 using System;
-using System.Net;
 using System.Net.Security;
-using System.Net.Sockets;
 using System.ServiceModel;
 using Galtarix.QUANODOR.Global;
 using Xunit;
@@ -48,13 +46,15 @@ namespace Galtarix.QUANODOR.ClientInterface.Tests
     [Fact]
     public void ConnectedProxySearchesTheServerOverNetTcp()
     {
-      var listener = new TcpListener(IPAddress.Loopback, 0);
-      listener.Start();
-      int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-      listener.Stop();
-      var host = new ServiceHost(typeof(TestQueryServer), new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
-      host.AddServiceEndpoint(typeof(ITestQueryServer), new NetTcpBinding(SecurityMode.None), "Client");
-      host.Open();
+      int port;
+      ServiceHost host;
+      using (var reserved = new ReservedPort())
+      {
+        port = reserved.Port;
+        host = new ServiceHost(typeof(TestQueryServer), new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
+        host.AddServiceEndpoint(typeof(ITestQueryServer), new NetTcpBinding(SecurityMode.None), "Client");
+        host.Open();
+      }
       try
       {
         QUANODORQueryProxy proxy = ConnectionHelper.Connect("localhost", "", port);

@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
-using System.Net;
-using System.Net.Sockets;
 using System.ServiceModel;
 using System.Text;
 using Galtarix.QUANODOR.Global;
@@ -63,14 +61,14 @@ namespace Galtarix.QUANODOR.ConfigInterface.Tests
     // Mono does not share one port between net.tcp listeners, so each endpoint gets its own host.
     private static ServiceHost Host(Type contract, NetTcpBinding binding, string endpoint, out int port)
     {
-      var listener = new TcpListener(IPAddress.Loopback, 0);
-      listener.Start();
-      port = ((IPEndPoint)listener.LocalEndpoint).Port;
-      listener.Stop();
-      var host = new ServiceHost(typeof(TestServer), new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
-      host.AddServiceEndpoint(contract, binding, endpoint);
-      host.Open();
-      return host;
+      using (var reserved = new ReservedPort())
+      {
+        port = reserved.Port;
+        var host = new ServiceHost(typeof(TestServer), new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
+        host.AddServiceEndpoint(contract, binding, endpoint);
+        host.Open();
+        return host;
+      }
     }
 
     [Fact]

@@ -2,8 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Diagnostics;
 using System.IO;
-using System.Net;
-using System.Net.Sockets;
 using System.ServiceModel;
 using Galtarix.QUANODOR.ClientInterface;
 using Galtarix.QUANODOR.ConfigInterface;
@@ -48,22 +46,16 @@ namespace Galtarix.QUANODOR.LoadBalancer.Tests
     // Both endpoints on one binding: Mono takes a net.tcp port once per binding.
     public static ServiceHost Start(string name, eInstanceType type, out int port)
     {
-      port = FreePort();
-      var host = new ServiceHost(new Node(name, type), new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
-      var binding = new NetTcpBinding(SecurityMode.None);
-      host.AddServiceEndpoint(typeof(INodeConfiguration), binding, "Configuration");
-      host.AddServiceEndpoint(typeof(INodeQuery), binding, "Client");
-      host.Open();
-      return host;
-    }
-
-    public static int FreePort()
-    {
-      var listener = new TcpListener(IPAddress.Loopback, 0);
-      listener.Start();
-      int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-      listener.Stop();
-      return port;
+      using (var reserved = new ReservedPort())
+      {
+        port = reserved.Port;
+        var host = new ServiceHost(new Node(name, type), new Uri(string.Format("net.tcp://localhost:{0}/Galtarix/QUANODOR/", port)));
+        var binding = new NetTcpBinding(SecurityMode.None);
+        host.AddServiceEndpoint(typeof(INodeConfiguration), binding, "Configuration");
+        host.AddServiceEndpoint(typeof(INodeQuery), binding, "Client");
+        host.Open();
+        return host;
+      }
     }
   }
 
@@ -74,18 +66,21 @@ namespace Galtarix.QUANODOR.LoadBalancer.Tests
     // Starts the service's host as its OnStart does, on a free port written to the instance's registry key.
     private static LoadBalancerService.LoadBalancerService StartLoadBalancer(out int port)
     {
-      port = Node.FreePort();
-      using (RegistryKey key = Registry.LocalMachine.CreateSubKey(@"SOFTWARE\Galtarix\SearchMatchingServer\5.5\" + GlobalSettings.DefaultLoadBalancerInstanceName))
+      using (var reserved = new ReservedPort())
       {
-        key.SetValue("CommunicationPort", port.ToString());
-        key.SetValue("ServerLanguage", "en-US");
+        port = reserved.Port;
+        using (RegistryKey key = Registry.LocalMachine.CreateSubKey(@"SOFTWARE\Galtarix\SearchMatchingServer\5.5\" + GlobalSettings.DefaultLoadBalancerInstanceName))
+        {
+          key.SetValue("CommunicationPort", port.ToString());
+          key.SetValue("ServerLanguage", "en-US");
+        }
+        WindowsRole.SetAppDomainPrincipalPolicy();
+        GlobalSettings.CurrentInstanceName = GlobalSettings.DefaultLoadBalancerInstanceName;
+        GlobalSettings.LoadBalancerFolder = Folder;
+        var service = new LoadBalancerService.LoadBalancerService();
+        Assert.True(service.CreateServiceHost(GlobalSettings.CurrentInstanceName));
+        return service;
       }
-      WindowsRole.SetAppDomainPrincipalPolicy();
-      GlobalSettings.CurrentInstanceName = GlobalSettings.DefaultLoadBalancerInstanceName;
-      GlobalSettings.LoadBalancerFolder = Folder;
-      var service = new LoadBalancerService.LoadBalancerService();
-      Assert.True(service.CreateServiceHost(GlobalSettings.CurrentInstanceName));
-      return service;
     }
 
     private static string UsersGroup()

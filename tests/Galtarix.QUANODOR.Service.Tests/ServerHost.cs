@@ -2,8 +2,6 @@ using System;
 using System.Diagnostics;
 using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using Galtarix.QUANODOR.ClientInterface;
 using Galtarix.QUANODOR.ConfigInterface;
@@ -27,15 +25,15 @@ namespace Galtarix.QUANODOR.Service.Tests
 
         public ServerHost(params string[] switches)
         {
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            Port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
             DataFolder = Path.Combine(Path.GetTempPath(), "quanodor-test-" + Guid.NewGuid().ToString("N"));
-            var settings = ParseParametersToConfigSettings.Parse(Shared.CommandLineParser.Parse(
-                new[] { "/t", "/p=" + Port, "/b=" + DataFolder, "/groupname=" + CurrentGroup() }.Concat(switches).ToArray(), true, "="));
-            if (!_service.CreateServiceHost(settings))
-                throw new InvalidOperationException("The server did not start.");
+            using (var port = new ReservedPort())
+            {
+                Port = port.Port;
+                var settings = ParseParametersToConfigSettings.Parse(Shared.CommandLineParser.Parse(
+                    new[] { "/t", "/p=" + Port, "/b=" + DataFolder, "/groupname=" + CurrentGroup() }.Concat(switches).ToArray(), true, "="));
+                if (!_service.CreateServiceHost(settings))
+                    throw new InvalidOperationException("The server did not start.");
+            }
             Config = Galtarix.QUANODOR.ConfigInterface.ConnectionHelper.Connect(Environment.MachineName, "", Port, true, "", "", "", false);
             Query = Galtarix.QUANODOR.ClientInterface.ConnectionHelper.Connect(Environment.MachineName, "", Port);
         }

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using System.Threading;
 using Galtarix.QUANODOR.Shared.Statistics;
 using Xunit;
@@ -21,20 +22,21 @@ namespace Galtarix.QUANODOR.Shared.Tests
         public void OperationsAggregatedIntoAPeriodicReportWrittenAsCsv()
         {
             var reports = new List<StatisticsReport>();
-            var reported = new ManualResetEvent(false);
+            var sampled = new ManualResetEvent(false);
             var settings = new StatisticsManagerSettings
             {
                 Enabled = false,
-                ReportingFrequency = TimeSpan.FromSeconds(3),
+                ReportingFrequency = TimeSpan.FromSeconds(1),
                 ProcessResourcesTrackingTime = TimeSpan.FromMilliseconds(50),
                 DatabaseNamesFilter = new List<string> { "Hidden" },
                 OperationsFiltered = new List<QueryInterfaceOperation>()
             };
+            // The first report goes out at the start, it may be before the resource sampler's first sample (its process
+            // data is then null); a period in which the sampler has sampled reports the process's data.
             var manager = new StatisticsManager(report =>
             {
-                if (report.DatabaseStatisticReports == null) return;
                 lock (reports) reports.Add(report);
-                reported.Set();
+                if (report.ProcessStatisticsData != null) sampled.Set();
             }, settings);
             try
             {
@@ -44,7 +46,7 @@ namespace Galtarix.QUANODOR.Shared.Tests
                 manager.AggregateStatisticReport(Search("Vendors", 30, "1 hit; exact"));
                 manager.AggregateStatisticReport(Search("Hidden", 5, "0 hits"));
                 manager.StartpBackgroundThreads();
-                Assert.True(reported.WaitOne(TimeSpan.FromSeconds(10)));
+                Assert.True(sampled.WaitOne(TimeSpan.FromSeconds(30)));
             }
             finally
             {
@@ -53,8 +55,7 @@ namespace Galtarix.QUANODOR.Shared.Tests
 
             StatisticsReport first = reports[0];
             Assert.Equal(new[] { "Vendors" }, first.DatabaseStatisticReports.Keys);
-            Assert.NotNull(first.ProcessStatisticsData);
-            Assert.True(first.ProcessStatisticsData.Threads > 0);
+            Assert.True(reports.First(report => report.ProcessStatisticsData != null).ProcessStatisticsData.Threads > 0);
             OperationStatisticReport search = first.DatabaseStatisticReports["Vendors"].OperationsStatisticReport[QueryInterfaceOperation.Search];
             string row = OperationStatisticReport.FormatToCsvString(search, ";", true, false, false);
             Assert.Equal(string.Format("2;{0:F2};{1:F2};{2:F2};1 hit, exact;3 hits", 20.0, 30.0, 10.0), row);

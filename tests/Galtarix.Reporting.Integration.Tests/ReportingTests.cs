@@ -24,19 +24,16 @@ namespace Galtarix.Reporting.Integration.Tests
     {
         private const string Key = "0123456789abcdef";
         private readonly RecordingSender _sender = new RecordingSender();
-        private readonly int _wsaPort;
+        // The web service's port, held until the test's listener listens there.
+        private readonly ReservedPort _wsa = new ReservedPort();
 
         public ReportingTests()
         {
             string folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString());
             Directory.CreateDirectory(folder);
             File.WriteAllText(folder + "\\config2.xml", "<config2><k1>" + Convert.ToBase64String(System.Text.Encoding.ASCII.GetBytes(Key)) + "</k1></config2>");
-            var port = new System.Net.Sockets.TcpListener(IPAddress.Loopback, 0);
-            port.Start();
-            _wsaPort = ((IPEndPoint)port.LocalEndpoint).Port;
-            port.Stop();
             File.WriteAllText(folder + "\\targets.xml", "<targets><target appId=\"\">http://127.0.0.1:1/soap/wsa</target>"
-                + "<target appId=\"wsa\">http://127.0.0.1:" + _wsaPort + "/soap/wsa/</target></targets>");
+                + "<target appId=\"wsa\">http://127.0.0.1:" + _wsa.Port + "/soap/wsa/</target></targets>");
             Config.SetConfigFolder(folder);
             Config.Instance.ResetKey();
             BgProcessing.Runnable = new BgRunnable((appId, tenant, environment) => _sender);
@@ -46,6 +43,7 @@ namespace Galtarix.Reporting.Integration.Tests
         {
             Reporting.Close();
             TargetQueue.Clear();
+            _wsa.Dispose();
         }
 
         private static IBatchSession OpenBatch(string appId = "")
@@ -172,8 +170,9 @@ namespace Galtarix.Reporting.Integration.Tests
         {
             var bodies = new List<string>();
             var listener = new HttpListener();
-            listener.Prefixes.Add("http://127.0.0.1:" + _wsaPort + "/soap/wsa/");
+            listener.Prefixes.Add("http://127.0.0.1:" + _wsa.Port + "/soap/wsa/");
             listener.Start();
+            _wsa.Dispose();
             listener.BeginGetContext(Answer, null);
             void Answer(IAsyncResult result)
             {

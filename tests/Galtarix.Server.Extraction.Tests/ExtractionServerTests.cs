@@ -4,6 +4,7 @@ using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
 using System.ServiceModel;
+using System.Threading;
 using Galtarix.Cascade.Project;
 using Galtarix.Cascade.XDoc;
 using Galtarix.Licensing;
@@ -103,7 +104,11 @@ namespace Galtarix.Server.Extraction.Tests
                     var factory = new ChannelFactory<IExtractionProcess>(WorkerChannel.CreateBinding(new Uri(address)), new EndpointAddress(address));
                     IExtractionProcess channel = factory.CreateChannel();
 
-                    var fault = Assert.ThrowsAny<FaultException>(() => channel.InitializeProcess(new ExtractionProcessInfo { ProcessID = Process.GetCurrentProcess().Id }));
+                    // Mono's net.tcp channel waits for the worker's answer without end: after a minute without one the
+                    // channel is aborted, which ends the call.
+                    FaultException fault;
+                    using (new Timer(state => factory.Abort(), null, TimeSpan.FromMinutes(1), Timeout.InfiniteTimeSpan))
+                        fault = Assert.ThrowsAny<FaultException>(() => channel.InitializeProcess(new ExtractionProcessInfo { ProcessID = Process.GetCurrentProcess().Id }));
 
                     Assert.Contains("Base-64", fault.Message);
                     factory.Abort();

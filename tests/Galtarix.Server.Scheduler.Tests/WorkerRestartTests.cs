@@ -4,6 +4,8 @@ using System.Collections.Generic;
 using System.Diagnostics;
 using System.IO;
 using System.Linq;
+using System.Runtime.ExceptionServices;
+using System.Threading;
 using Galtarix.Mailroom.Application;
 using Galtarix.Server.Scheduler.Interface;
 using Microsoft.CSharp;
@@ -61,31 +63,44 @@ public class Worker : IExtractionProcess {
         public void AFailedTaskIsRetriedOnARestartedWorkerUntilTheRetriesRunOut()
         {
             SchedulerImpl scheduler = new SchedulerImpl();
-            try
+            SchedulerTask result = null;
+            ExceptionDispatchInfo failure = null;
+            // The scheduler talks to its workers over Mono's net.tcp channels, which wait for an answer without end:
+            // the task is processed on a thread of its own, which the test waits for five minutes at most.
+            var processing = new Thread(() =>
             {
-                int session = scheduler.CreateSession("Invoices", Process.GetCurrentProcess().Id, 1);
-                scheduler.SetBatchInfo(new BatchStructureInfo { ListOfPageCountForEachDocument = new List<int> { 1 } }, session);
-                SchedulerTask task = new SchedulerTask();
-                task.InitForProcessDocument("batch.xfd", "project.fpr", string.Empty, 0, 1, true, true, true, 1);
-                scheduler.ProcessTask(task, session);
-
-                SchedulerTask result;
-                do
+                try
                 {
-                    result = scheduler.WaitForTaskCompletion(session);
-                }
-                while (result.ErrorCode == eReturnCode.TimeoutRetry);
-                scheduler.CloseSession(session);
+                    int session = scheduler.CreateSession("Invoices", Process.GetCurrentProcess().Id, 1);
+                    scheduler.SetBatchInfo(new BatchStructureInfo { ListOfPageCountForEachDocument = new List<int> { 1 } }, session);
+                    SchedulerTask task = new SchedulerTask();
+                    task.InitForProcessDocument("batch.xfd", "project.fpr", string.Empty, 0, 1, true, true, true, 1);
+                    scheduler.ProcessTask(task, session);
 
-                string[] workers = File.ReadAllLines(Path.Combine(_folder, "worker.log"));
-                Assert.Equal(3, workers.Distinct().Count());
-                Assert.Equal(eReturnCode.TaskError, result.ErrorCode);
-                Assert.Equal("refused by " + workers.Last(), result.ErrorMessage);
-            }
-            finally
-            {
-                scheduler.Close();
-            }
+                    do
+                    {
+                        result = scheduler.WaitForTaskCompletion(session);
+                    }
+                    while (result.ErrorCode == eReturnCode.TimeoutRetry);
+                    scheduler.CloseSession(session);
+                }
+                catch (Exception exception)
+                {
+                    failure = ExceptionDispatchInfo.Capture(exception);
+                }
+                finally
+                {
+                    scheduler.Close();
+                }
+            }) { IsBackground = true };
+            processing.Start();
+
+            Assert.True(processing.Join(TimeSpan.FromMinutes(5)), "The task was not completed in five minutes.");
+            failure?.Throw();
+            string[] workers = File.ReadAllLines(Path.Combine(_folder, "worker.log"));
+            Assert.Equal(3, workers.Distinct().Count());
+            Assert.Equal(eReturnCode.TaskError, result.ErrorCode);
+            Assert.Equal("refused by " + workers.Last(), result.ErrorMessage);
         }
     }
 }

@@ -2,6 +2,7 @@ using System;
 using System.Diagnostics;
 using System.IO;
 using System.ServiceModel;
+using System.Threading;
 using Galtarix.Server.Scheduler.Interface;
 using Xunit;
 
@@ -14,15 +15,20 @@ namespace MailroomProcess.Tests
         {
             string address = WorkerChannel.Address("net.pipe://localhost/Scheduler-" + Guid.NewGuid());
             string exe = Path.Combine(Path.GetDirectoryName(typeof(WorkerChannel).Assembly.Location), "MailroomProcess.exe");
-            using (Process scheduler = Process.Start(new ProcessStartInfo("sleep", "3") { UseShellExecute = false }))
+            // The scheduler runs until the test ends it, after the worker has taken its process id.
+            using (Process scheduler = Process.Start(new ProcessStartInfo("sleep", "600") { UseShellExecute = false }))
             using (Process worker = Process.Start(new ProcessStartInfo(exe, address + " ready-event") { UseShellExecute = false }))
             {
                 try
                 {
                     Assert.True(WorkerChannel.WaitForReady(null, worker, address, TimeSpan.FromSeconds(60)));
                     var factory = new ChannelFactory<IBatchProcessingProcess>(WorkerChannel.CreateBinding(new Uri(address)), new EndpointAddress(address));
-                    factory.CreateChannel().InitializeProcess(new BatchProcessingInfo { SchedulerProcessID = scheduler.Id, BatchMode = BatchMode.Server1 });
+                    // Mono's net.tcp channel waits for the worker's answer without end: after a minute without one the
+                    // channel is aborted, which ends the call.
+                    using (new Timer(state => factory.Abort(), null, TimeSpan.FromMinutes(1), Timeout.InfiniteTimeSpan))
+                        factory.CreateChannel().InitializeProcess(new BatchProcessingInfo { SchedulerProcessID = scheduler.Id, BatchMode = BatchMode.Server1 });
                     factory.Abort();
+                    scheduler.Kill();
 
                     Assert.True(worker.WaitForExit(60000));
                 }
@@ -31,6 +37,10 @@ namespace MailroomProcess.Tests
                     if (!worker.HasExited)
                     {
                         worker.Kill();
+                    }
+                    if (!scheduler.HasExited)
+                    {
+                        scheduler.Kill();
                     }
                 }
             }
