@@ -38,7 +38,7 @@ namespace Galtarix.Server.Scheduler.Interface
             }
             Socket held = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp);
             held.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, true);
-            held.Bind(new IPEndPoint(IPAddress.Loopback, 0));
+            held.Bind(new IPEndPoint(IPAddress.Any, 0));
             string address = "net.tcp://localhost:" + ((IPEndPoint)held.LocalEndPoint).Port + new Uri(pipeAddress).AbsolutePath;
             lock (HeldPorts)
             {

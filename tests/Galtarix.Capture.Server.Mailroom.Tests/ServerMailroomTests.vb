@@ -72,7 +72,7 @@ Public Class ServerMailroomTests
         ' side). The scheduler's host binds it beside that socket (Mono sets SO_REUSEADDR on its TCP sockets).
         Using reserved As New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
             reserved.SetSocketOption(Net.Sockets.SocketOptionLevel.Socket, Net.Sockets.SocketOptionName.ReuseAddress, True)
-            reserved.Bind(New Net.IPEndPoint(Net.IPAddress.Loopback, 0))
+            reserved.Bind(New Net.IPEndPoint(Net.IPAddress.Any, 0))
             m_Port = CType(reserved.LocalEndPoint, Net.IPEndPoint).Port
             Call New Configuration With {.RegistryKeyExtractionProcessFilePath = worker, .RegistryKeyMaxUsedCores = 1, .RegistryKeySchedulerPort = m_Port}.Commit()
             m_SchedulerHost = New ServiceHost(New SchedulerImpl())
