@@ -1,11 +1,11 @@
 // Stand-in for the native document engine: the engine objects that the suite's code releases with
 // Marshal.ReleaseComObject come back as COM objects, as the engine's do: the project's global columns (019's batch
 // mapping), its page classifiers for document separation and each of them (110's separation learning), a page of a
-// document's CDoc (110's layout learning) and a copy of a document (129's document import). libole32.so
-// (stubs/ole32) puts a COM object of its own in front of the stand-in object (GaltarixComWrap), so that Mono makes a
-// COM wrapper of it, which the release accepts; calls through the wrapper reach the stand-in object, and an object
-// that comes back in is the stand-in object again (GaltarixComTarget, in EngineObject.Unwrap). The engine counts the
-// page classifiers from 1.
+// document's CDoc (110's layout learning), a copy of a document (129's document import) and a database found by its
+// name (120's database page). libole32.so (stubs/ole32) puts a COM object of its own in front of the stand-in object
+// (GaltarixComWrap), so that Mono makes a COM wrapper of it, which the release accepts; calls through the wrapper reach
+// the stand-in object, and an object that comes back in is the stand-in object again (GaltarixComTarget, in
+// EngineObject.Unwrap). The engine counts the page classifiers from 1.
 using System;
 using System.Runtime.InteropServices;
 using Galtarix.Cascade.Project;
@@ -61,5 +61,10 @@ namespace Galtarix.Cascade.Engine
     internal partial class CscXDocumentClass
     {
         public override CscXDocument Clone() => ComFront.Of<CscXDocument>(base.Clone());
+    }
+
+    internal partial class CscDatabasesClass
+    {
+        public override CscDatabase ItemByName(string Name) => ComFront.Of<CscDatabase>(base.ItemByName(Name));
     }
 }

@@ -43,11 +43,11 @@ Public Class ZoneLocatorDialogTests
         Dim project = DirectCast(Galtarix.Cascade.Engine.EngineFactory.Create(GetType(CscProjectClass).GUID), CscProject)
         project.Save(Path.Combine(folder, "Project.fpr"))
         formClass = project.AddClass("Form", "")
-        ' The project's default zone OCR and OMR profiles.
+        ' The project's default zone OCR and OMR profiles (beside its default page profile, ID 0).
         Dim profiles = DirectCast(project.RecogProfiles, Galtarix.Memphis.Forms.MpsRecogProfiles)
         For Each name As String In {"Zone OCR", "Zone OMR"}
             Dim profile As New Galtarix.Memphis.FR.MpsZoneRecogProfileFRClass()
-            profile.ID = profiles.Count + 1
+            profile.ID = profiles.Count
             profile.Name = name
             profiles.Append(profile)
         Next
