@@ -11,6 +11,13 @@ Public Class HelperFunctions
     End Function
 
     ''' <summary>
+    ''' The root folder of the batch that a folder belongs to (the folder itself for a root folder).
+    ''' </summary>
+    Public Shared Function GetRootFolder(ByVal oXFolder As CscXFolder) As CscXFolder
+        Return oXFolder.GetRootFolder()
+    End Function
+
+    ''' <summary>
     ''' Handles application wide Statistic style counting.
     ''' </summary>
     ''' <param name="oXDocInfo"></param>

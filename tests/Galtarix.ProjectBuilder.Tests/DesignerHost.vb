@@ -64,6 +64,15 @@ Friend Module DesignerHost
         Return texts
     End Function
 
+    ''' <summary>The answer to a file dialog (Mono's): the file name typed in its name box, then Open or Save clicked.</summary>
+    Friend Function ChooseFile(ByVal fileDialog As FileDialog, ByVal fileName As String) As Action(Of Form)
+        Return Sub(dialog)
+                   Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                   CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fileDialog), ComboBox).Text = fileName
+                   CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fileDialog), Button).PerformClick()
+               End Sub
+    End Function
+
     Private Function TextsOf(ByVal parent As Control) As IEnumerable(Of String)
         Return parent.Controls.Cast(Of Control)().SelectMany(
             Function(c) If(TypeOf c Is Label OrElse TypeOf c Is TextBox, {c.Text}, TextsOf(c)))

@@ -137,6 +137,18 @@ Public Class DocumentsTests
     End Sub
 
     <Fact>
+    Public Sub ExtractFoldersRecursively_OfTheTestFolder_RunsInItsProgressDialog()
+        WithTestFolder(
+            Sub(window, root)
+                ' The progress dialog runs the folders and closes itself.
+                Dim letItRun As Action(Of Form) = Sub(progress)
+                                                  End Sub
+                Dim shown = Answering(Sub() ClickFileLists(window, "BVExtractFoldersRecursive"), letItRun)
+                Assert.True(shown.SequenceEqual({"dlgProgress"}), String.Join(" | ", shown))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ExtractSelectedDocument_OfTheTextFile_FindsItsInvoiceNumber()
         WithTestFolder(
             Sub(window, root)

@@ -128,6 +128,11 @@ Public Class FieldsAndBenchmarkTests
             Assert.Equal(2, benchmark.GridFields.Rows.Count)
             Assert.Equal("50.00%", benchmark.GridSum.Rows(0).Cells(1).Text)
             Assert.True(benchmark.btnSave.Enabled)
+            ' Exported to the file chosen in the save dialog.
+            Dim exportFile As String = IO.Path.Combine(folder, "Benchmark.xml")
+            shown = Answering(Sub() benchmark.btnExport.PerformClick(), ChooseFile(benchmark.SaveFileDialog, exportFile))
+            Assert.Equal({"DialogForm"}, shown.ToArray())
+            Assert.True(IO.File.Exists(exportFile))
         End Using
         IO.Directory.Delete(folder, True)
     End Sub

@@ -306,6 +306,29 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub OpenProject_FromTheFileMenu_OpensTheProjectChosenInTheFileDialog()
+        Dim root As String = NewFolder()
+        Dim window As frmMain = Nothing
+        Try
+            NewProjectOpen(window, root)
+            Dim projectFile As String = window.ProjectFilename
+            Dim opened As frmMain = window
+            NothingShown(Answering(Sub() AddClass(opened, "Invoice")))
+            NothingShown(Answering(Sub() Click(opened, "SaveProject")))
+            NothingShown(CloseMainWindow(window))
+            window = Nothing
+            NothingShown(OpenMainWindow(window))
+            opened = window
+            Dim shown = Answering(Sub() ClickInMenu(opened, "File", "OpenProject"), ChooseFile(opened.OpenFileDialog, projectFile))
+            Assert.True(shown.SequenceEqual({"DialogForm"}), String.Join(" | ", shown))
+            Assert.Equal(projectFile, window.Project.FileName)
+            Assert.NotNull(window.Project.ClassByName("Invoice"))
+        Finally
+            CloseAndDelete(window, root)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ProjectSettings_FromTheProjectMenu_OpenOnGeneral_AndForTheFormattersOnFormatting()
         Dim root As String = NewFolder()
         Dim window As frmMain = Nothing
