@@ -137,4 +137,38 @@ Public Class FieldsAndBenchmarkTests
         IO.Directory.Delete(folder, True)
     End Sub
 
+    ''' <summary>
+    ''' The locator's export and import (the locator toolbar) through their file dialogs, whose filter is the locator files':
+    ''' the file chosen reaches the locator, and the import marks the class changed.
+    ''' </summary>
+    <Fact>
+    Public Sub ExportAndImportLocator_ThroughTheirFileDialogs_RunToTheLocator()
+        Product()
+        Dim project As CscProject = Nothing
+        Dim invoice As CscClass = MainWindowTests.ClassWithLocator(New Galtarix.Cascade.FormatLoc.CscFormatLocatorClass(), project)
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "i34d-locator-" & Guid.NewGuid().ToString("N") & ".xml")
+        Using fieldDefinitions As New ctlFieldDef()
+            fieldDefinitions.CreateControl()
+            fieldDefinitions.SetProject(project)
+            fieldDefinitions.SetClass(invoice)
+            fieldDefinitions.LocatorGrid.Rows(0).Activate()
+            Dim changed As Integer = 0
+            AddHandler fieldDefinitions.Changed, Sub() changed += 1
+            Dim tools = fieldDefinitions.utmLocators
+            Dim click = Sub(key As String) GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+                .Invoke(tools, {tools.Tools(key)})
+            ' The file dialog answered with the file; any other dialog (the error that a refused filter gives) closed.
+            Dim choose = Function(dialog As FileDialog) New Action(Of Form)(
+                Sub(shownForm) If shownForm.GetType().Name = "DialogForm" Then ChooseFile(dialog, file)(shownForm) Else shownForm.DialogResult = DialogResult.Cancel)
+            Dim shown = Answering(Sub() click("Export Locator"), choose(fieldDefinitions.SaveFileDialog1))
+            Assert.True(shown.SequenceEqual({"DialogForm"}), String.Join(" | ", shown))
+            Assert.Equal(file, fieldDefinitions.SaveFileDialog1.FileName)
+            IO.File.WriteAllText(file, "")
+            shown = Answering(Sub() click("Import Locator"), choose(fieldDefinitions.OpenFileDialog1))
+            Assert.True(shown.SequenceEqual({"DialogForm"}), String.Join(" | ", shown))
+            Assert.Equal(1, changed)
+        End Using
+        IO.File.Delete(file)
+    End Sub
+
 End Class

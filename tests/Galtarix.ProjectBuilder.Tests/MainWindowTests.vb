@@ -161,7 +161,7 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    Private Shared Function ClassWithLocator(ByVal method As ICscExtractionMethod, ByRef project As CscProject) As CscClass
+    Friend Shared Function ClassWithLocator(ByVal method As ICscExtractionMethod, ByRef project As CscProject) As CscClass
         project = New CscProjectClass()
         Dim invoice As CscClass = project.AddClass("Invoice", "")
         Dim added As New CscLocatorDefClass()
