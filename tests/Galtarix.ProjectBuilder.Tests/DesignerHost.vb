@@ -64,6 +64,12 @@ Friend Module DesignerHost
         Return texts
     End Function
 
+    ''' <summary>A tool of a toolbars manager, clicked as the user does (on a toolbar, a menu or a popup).</summary>
+    Friend Sub ClickToolOf(ByVal tools As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager, ByVal key As String)
+        GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+            .Invoke(tools, {tools.Tools(key)})
+    End Sub
+
     ''' <summary>The answer to a file dialog (Mono's): the file name typed in its name box, then Open or Save clicked.</summary>
     Friend Function ChooseFile(ByVal fileDialog As FileDialog, ByVal fileName As String) As Action(Of Form)
         Return Sub(dialog)

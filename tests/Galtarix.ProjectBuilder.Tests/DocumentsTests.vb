@@ -46,9 +46,7 @@ Public Class DocumentsTests
 
     ''' <summary>A command of the file lists' toolbar, clicked as the user does.</summary>
     Private Shared Sub ClickFileLists(ByVal window As frmMain, ByVal key As String)
-        Dim tools = window.CtlFileLists.utmFileLists
-        GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
-            .Invoke(tools, {tools.Tools(key)})
+        ClickToolOf(window.CtlFileLists.utmFileLists, key)
     End Sub
 
     ''' <summary>Runs a job on a window with the test folder open, then closes the window and deletes the folder.</summary>
@@ -116,9 +114,7 @@ Public Class DocumentsTests
                 ' The document editor opens on it: added to the training folder, its empty field confirmed.
                 Dim addToTraining As Action(Of Form) =
                     Sub(editor)
-                        Dim tools = DirectCast(editor.GetType().GetProperty("utmEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(editor), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
-                        GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
-                            .Invoke(tools, {tools.Tools("AddToTrainingFolder")})
+                        ClickToolOf(DirectCast(editor.GetType().GetProperty("utmEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(editor), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager), "AddToTrainingFolder")
                     End Sub
                 Dim shown = Answering(Sub()
                                           window.CtlFileLists.BatchView.GotoDocument(1)

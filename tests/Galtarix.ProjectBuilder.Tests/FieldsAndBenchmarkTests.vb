@@ -24,8 +24,7 @@ Public Class FieldsAndBenchmarkTests
 
     ''' <summary>A tool of the field grid's context menu, as the user picks it there.</summary>
     Friend Shared Sub ClickMenuTool(ByVal fieldDefinitions As ctlFieldDef, ByVal key As String)
-        GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
-            .Invoke(fieldDefinitions.utmFieldDefs, {fieldDefinitions.utmFieldDefs.Tools(key)})
+        ClickToolOf(fieldDefinitions.utmFieldDefs, key)
     End Sub
 
     ''' <summary>The grid view that shows a grid of the pane (the user types into its cell editor).</summary>
@@ -154,17 +153,14 @@ Public Class FieldsAndBenchmarkTests
             fieldDefinitions.LocatorGrid.Rows(0).Activate()
             Dim changed As Integer = 0
             AddHandler fieldDefinitions.Changed, Sub() changed += 1
-            Dim tools = fieldDefinitions.utmLocators
-            Dim click = Sub(key As String) GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
-                .Invoke(tools, {tools.Tools(key)})
             ' The file dialog answered with the file; any other dialog (the error that a refused filter gives) closed.
             Dim choose = Function(dialog As FileDialog) New Action(Of Form)(
                 Sub(shownForm) If shownForm.GetType().Name = "DialogForm" Then ChooseFile(dialog, file)(shownForm) Else shownForm.DialogResult = DialogResult.Cancel)
-            Dim shown = Answering(Sub() click("Export Locator"), choose(fieldDefinitions.SaveFileDialog1))
+            Dim shown = Answering(Sub() ClickToolOf(fieldDefinitions.utmLocators, "Export Locator"), choose(fieldDefinitions.SaveFileDialog1))
             Assert.True(shown.SequenceEqual({"DialogForm"}), String.Join(" | ", shown))
             Assert.Equal(file, fieldDefinitions.SaveFileDialog1.FileName)
             IO.File.WriteAllText(file, "")
-            shown = Answering(Sub() click("Import Locator"), choose(fieldDefinitions.OpenFileDialog1))
+            shown = Answering(Sub() ClickToolOf(fieldDefinitions.utmLocators, "Import Locator"), choose(fieldDefinitions.OpenFileDialog1))
             Assert.True(shown.SequenceEqual({"DialogForm"}), String.Join(" | ", shown))
             Assert.Equal(1, changed)
         End Using

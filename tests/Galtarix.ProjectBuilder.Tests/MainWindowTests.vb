@@ -71,8 +71,7 @@ Public Class MainWindowTests
 
     ''' <summary>A command of the window's menus and toolbars, clicked as the user does.</summary>
     Friend Shared Sub Click(ByVal window As frmMain, ByVal key As String)
-        GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
-            .Invoke(window.utmMain, {window.utmMain.Tools(key)})
+        ClickToolOf(window.utmMain, key)
     End Sub
 
     ''' <summary>Adds a class as the user does: Add Class, then the new row's name typed and Enter.</summary>

@@ -23,8 +23,8 @@ Friend Module Host
         Galtarix.Locator.modInfo.pApplicationWindow = window.Object
     End Sub
 
-    ''' <summary>A project with its default page profile (ID 0, the engine's), zone OCR and OMR profiles and a class "Invoice" that holds these simple
-    ''' fields.</summary>
+    ''' <summary>A project with its default page profile (ID 0, the engine's), zone OCR and OMR profiles and a class
+    ''' "Invoice" that holds these simple fields.</summary>
     Friend Function ProjectWithFields(ByRef invoice As CscClass, ParamArray ByVal fields As String()) As CscProject
         Dim project As CscProject = New CscProjectClass()
         Dim profiles = DirectCast(project.RecogProfiles, Galtarix.Memphis.Forms.MpsRecogProfiles)
