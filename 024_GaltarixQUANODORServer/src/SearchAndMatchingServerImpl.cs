@@ -13,6 +13,7 @@ using System.Xml;
 using System.Threading;
 using Galtarix.Care2;
 using Galtarix.QUANODOR.Shared.FileOperations;
+using Galtarix.QUANODOR.Shared.Statistics;
 using Galtarix.QUANODOR.Server.RelationalDB;
 using Galtarix.QUANODOR.Server.Helper;
 
@@ -71,6 +72,11 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         /// The logging object
         /// </summary>
         private readonly ServerLogging _log;
+
+        /// <summary>
+        /// Times the operations of the query interface and writes the statistics log
+        /// </summary>
+        private readonly StatisticsManager _statisticsManager;
 
         /// <summary>
         /// Store the current search- and matchingServer status
@@ -160,6 +166,7 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
                 // text is formatted.
                 SetServerLanguage();
                 _log = new ServerLogging(ServerLogFilename, eServerType.StandaloneServer, false);
+                _statisticsManager = new StatisticsManager(new StatisticsFileReporter(configSettings.StatisticsManagerSettings, _log).Report, configSettings.StatisticsManagerSettings);
 
                 var versionInfo = new VersionInfo();
                 // The level is raised to All only for the start messages, so they are written
@@ -657,6 +664,7 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
                 // ends Dispose silently at the failing step.
                 Save();
                 _databaseManager.Dispose();
+                _statisticsManager.StopBackgroundThreads();
                 // The stop message is written with a separate logger set to All, so it appears
                 // whatever level is configured.
                 var tmplog = new ServerLogging(ServerLogFilename, eServerType.StandaloneServer, false);
@@ -733,6 +741,20 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
 #region implemention of IKSMSQuery
 
         /// <summary>
+        /// Hands the time and the result (null: succeeded) of a query interface operation to the statistics
+        /// </summary>
+        private void ReportStatistics(QueryInterfaceOperation operation, string databaseName, Stopwatch timer, string result)
+        {
+            _statisticsManager.AggregateStatisticReport(new DatabaseOperationReport
+            {
+                DatabaseName = databaseName ?? "",
+                Operation = operation,
+                OperationResult = result,
+                OperationTime = timer.Elapsed
+            });
+        }
+
+        /// <summary>
         /// This method is used by the clients to test the connection.
         /// </summary>
         /// <returns></returns>
@@ -740,7 +762,9 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         {
             // Every ping takes at least half a second; with ConcurrencyMode.Multiple other calls
             // keep running meanwhile.
+            var statisticsTimer = Stopwatch.StartNew();
             Thread.Sleep(500);
+            ReportStatistics(QueryInterfaceOperation.Ping, "", statisticsTimer, null);
             return true;
         }
 
@@ -1904,6 +1928,8 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         string IKSMSQuery.GetDatabaseHash(string DatabaseName)
         {
             SetCurrentThreadCulture();
+            var statisticsTimer = Stopwatch.StartNew();
+            string statisticsResult = null;
             try
             {
                 Database db = _databaseManager.GetDB(DatabaseName);
@@ -1911,11 +1937,16 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
             }
             catch (Exception e)
             {
+                statisticsResult = e.Message;
                 if (e.GetType() != typeof(QUANODORInternalPurposeException))
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
                 throw new FaultException(e.Message);
+            }
+            finally
+            {
+                ReportStatistics(QueryInterfaceOperation.GetDatabaseHash, DatabaseName, statisticsTimer, statisticsResult);
             }
         }
 
@@ -1928,17 +1959,24 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         void IKSMSQuery.LogMessage(string Message)
         {
             SetCurrentThreadCulture();
+            var statisticsTimer = Stopwatch.StartNew();
+            string statisticsResult = null;
             try
             {
                 ServerLogging.LogInfo(Message, _log);
             }
             catch (Exception e)
             {
+                statisticsResult = e.Message;
                 if (e.GetType() != typeof(QUANODORInternalPurposeException))
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
                 throw new FaultException(e.Message);
+            }
+            finally
+            {
+                ReportStatistics(QueryInterfaceOperation.LogMessage, "", statisticsTimer, statisticsResult);
             }
         }
 
@@ -1951,6 +1989,8 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         List<List<string>> IKSMSQuery.GetFirstLines(string databaseName, int numberOfLines)
         {
             SetCurrentThreadCulture();
+            var statisticsTimer = Stopwatch.StartNew();
+            string statisticsResult = null;
             try
             {
                 Database db = _databaseManager.GetDB(databaseName);
@@ -1960,11 +2000,16 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
             }
             catch (Exception e)
             {
+                statisticsResult = e.Message;
                 if (e.GetType() != typeof(QUANODORInternalPurposeException))
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
                 throw new FaultException(e.Message);
+            }
+            finally
+            {
+                ReportStatistics(QueryInterfaceOperation.GetFirstRecordLines, databaseName, statisticsTimer, statisticsResult);
             }
         }
          
@@ -1975,6 +2020,8 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
          string IKSMSQuery.GetLineToRecordID(String DatabaseName, UInt64 RecordID, int RevisionNumber)
         {
             SetCurrentThreadCulture();
+            var statisticsTimer = Stopwatch.StartNew();
+            string statisticsResult = null;
             try
             {
                 Database db = _databaseManager.GetDB(DatabaseName);
@@ -1991,11 +2038,16 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
             }
             catch (Exception e)
             {
+                statisticsResult = e.Message;
                 if (e.GetType() != typeof(QUANODORInternalPurposeException))
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
                 throw new FaultException(e.Message);
+            }
+            finally
+            {
+                ReportStatistics(QueryInterfaceOperation.GetRecordLine, DatabaseName, statisticsTimer, statisticsResult);
             }
         }
         /// <summary>
@@ -2003,6 +2055,8 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         /// </summary>
         public List<string> GetLinesToRecordIDs(String DatabaseName, List<UInt64> RecordIDs, int RevisionNumber)
         {
+            var statisticsTimer = Stopwatch.StartNew();
+            string statisticsResult = null;
              try
             {
                 Database db = _databaseManager.GetDB(DatabaseName);
@@ -2018,11 +2072,16 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
             }
             catch (Exception e)
             {
+                statisticsResult = e.Message;
                 if (e.GetType() != typeof(QUANODORInternalPurposeException))
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
                 throw new FaultException(e.Message);
+            }
+            finally
+            {
+                ReportStatistics(QueryInterfaceOperation.GetRecordLines, DatabaseName, statisticsTimer, statisticsResult);
             }
         }
 
@@ -2033,6 +2092,8 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         List<string> IKSMSQuery.GetSplitLineToRecordID(String DatabaseName, UInt64 RecordID, int RevisionNumber)
         {
             SetCurrentThreadCulture();
+            var statisticsTimer = Stopwatch.StartNew();
+            string statisticsResult = null;
             try
             {
                 Database db = _databaseManager.GetDB(DatabaseName);
@@ -2047,11 +2108,16 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
             }
             catch (Exception e)
             {
+                statisticsResult = e.Message;
                 if (e.GetType() != typeof(QUANODORInternalPurposeException))
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
                 throw new FaultException(e.Message);
+            }
+            finally
+            {
+                ReportStatistics(QueryInterfaceOperation.GetRecordSplitLine, DatabaseName, statisticsTimer, statisticsResult);
             }
         }
 
@@ -2062,6 +2128,8 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         DatabaseProperties IKSMSQuery.GetDatabaseProperties(String DatabaseName)
         {
             SetCurrentThreadCulture();
+            var statisticsTimer = Stopwatch.StartNew();
+            string statisticsResult = null;
             try
             {
                 Database db = _databaseManager.GetDB(DatabaseName);
@@ -2071,11 +2139,16 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
             }
             catch (Exception e)
             {
+                statisticsResult = e.Message;
                 if (e.GetType() != typeof(QUANODORInternalPurposeException))
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
                 throw new FaultException(e.Message);
+            }
+            finally
+            {
+                ReportStatistics(QueryInterfaceOperation.GetDatabaseProperties, DatabaseName, statisticsTimer, statisticsResult);
             }
         }
 
@@ -2085,6 +2158,7 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         /// <returns></returns>
         public eServerType GetServerType()
         {
+            ReportStatistics(QueryInterfaceOperation.GetServerType, "", Stopwatch.StartNew(), null);
             return _serverType;
         }
 
@@ -2095,17 +2169,24 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         eKSSStatus IKSMSQuery.GetSearchServerStatus()
         {
             SetCurrentThreadCulture();
+            var statisticsTimer = Stopwatch.StartNew();
+            string statisticsResult = null;
             try
             {
                 return _serverStatus;
             }
             catch (Exception e)
             {
+                statisticsResult = e.Message;
                if (e.GetType() != typeof(QUANODORInternalPurposeException))
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
                 throw new FaultException(e.Message);
+            }
+            finally
+            {
+                ReportStatistics(QueryInterfaceOperation.GetSearchServerStatus, "", statisticsTimer, statisticsResult);
             }
         }
 
@@ -2116,17 +2197,24 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         List<string> IKSMSQuery.GetAvailableDatabases()
         {
             SetCurrentThreadCulture();
+            var statisticsTimer = Stopwatch.StartNew();
+            string statisticsResult = null;
             try
             {
                 return _databaseManager.GetListDBs(false);
             }
             catch (Exception e)
             {
+                statisticsResult = e.Message;
                 if (e.GetType() != typeof(QUANODORInternalPurposeException))
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
                 }
                 throw new FaultException(e.Message);
+            }
+            finally
+            {
+                ReportStatistics(QueryInterfaceOperation.GetAvailableDatabases, "", statisticsTimer, statisticsResult);
             }
         }
 
@@ -2139,6 +2227,8 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
         SearchResult IKSMSQuery.Search(string databaseName, SearchQuery query)
         {
             SetCurrentThreadCulture();
+            var statisticsTimer = Stopwatch.StartNew();
+            string statisticsResult = null;
             bool isLowPriorityThread = false;
             int piggybackedRecords = 0;
 
@@ -2185,6 +2275,7 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
                 // applies QuanodorMaximumResultCountThreshold, so the counter can exceed the number of
                 // results returned.
                 int numberOfSearchHits = (int)careResult.GetResultsCount();
+                statisticsResult = numberOfSearchHits + " hits";
                 int maximumResultCount = GlobalSettings.QuanodorMaximumResultCountThreshold;
 
                 //Convert the results
@@ -2235,6 +2326,7 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
             }
             catch (Exception e)
             {
+                statisticsResult = e.Message;
                 if (e.GetType() != typeof(QUANODORInternalPurposeException))
                 {
                     ServerLogging.LogExceptionAsErrorWithStackTraceAndInnerException(e, _log);
@@ -2243,6 +2335,7 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
             }
             finally
             {
+                ReportStatistics(QueryInterfaceOperation.Search, databaseName, statisticsTimer, statisticsResult);
                 // WCF runs calls on pool threads, so a raised priority has to be undone or later
                 // requests on the same thread would also run at AboveNormal. The priority is set
                 // to Normal, not to the value the thread had before. isLowPriorityThread is true
