@@ -222,6 +222,14 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub DocSepBenchmark()
+        ' The benchmark window is made again once it was closed. As an owned form, it stays above the main window.
+        If m_SepBenchmark Is Nothing OrElse m_SepBenchmark.IsDisposed Then
+            m_SepBenchmark = New frmSeparationBenchmark
+            AddOwnedForm(m_SepBenchmark)
+        End If
+        ' Its rows select the documents of the XFolder file list.
+        SetFileListMode(DocViewerSource.DocViewerFromXFolder)
+        m_SepBenchmark.Init(CtlFileLists, m_Project)
     End Sub
 
     Private Sub OnTestVerification()
