@@ -143,6 +143,54 @@ Partial Public Class ctlFieldDef
         DisplayLocatorDialog(sLocator)
     End Sub
 
+    ''' <summary>
+    ''' The options of the selected fields that the class defines itself (those of the active row where none is
+    ''' selected), as ctlFolderFieldDef gives its own; a changed setting is the class's change.
+    ''' </summary>
+    Private Sub DisplayFieldPropDialog()
+        If FieldGrid.ActiveRow Is Nothing Then Exit Sub
+        ' A name being typed is taken first, so that the dialog shows the field under its new name.
+        If FieldGrid.ActiveCell IsNot Nothing AndAlso FieldGrid.ActiveCell.IsInEditMode Then FieldGrid.PerformAction(UltraGridAction.ExitEditMode, False, False)
+        Dim oFields As New List(Of CscFieldDef)
+        For Each oRow As UltraGridRow In FieldGrid.Selected.Rows
+            If Not m_oClass.Fields.Item(oRow.Index).Derived Then oFields.Add(m_oClass.Fields.Item(oRow.Index))
+        Next
+        If FieldGrid.Selected.Rows.Count = 0 AndAlso Not m_oClass.Fields.Item(FieldGrid.ActiveRow.Index).Derived Then oFields.Add(m_oClass.Fields.Item(FieldGrid.ActiveRow.Index))
+        If DisplayFieldProperties(oFields.ToArray(), ParentForm) Then RaiseEvent Changed()
+    End Sub
+
+    ''' <summary>
+    ''' The field options dialog of fields of the class: a table field's own (with the project's table models), else
+    ''' that of simple and group fields (one or more). Gives whether a setting changed; the rows are shown again then.
+    ''' </summary>
+    Public Function DisplayFieldProperties(ByVal oFields() As CscFieldDef, ByVal oOwner As IWin32Window) As Boolean
+        If m_oClass Is Nothing OrElse oFields.Length = 0 OrElse m_FieldPropertiesOpen Then Return False
+        Dim bChanged, bDefaultChanged, bTrainingPropsChanged As Boolean
+        m_FieldPropertiesOpen = True
+        Try
+            If oFields.Length = 1 AndAlso oFields(0).FieldType = Galtarix.Cascade.XDoc.CscExtractionFieldType.CscFieldTypeTable Then
+                Dim sModels(m_oProject.TableModels.Count - 1) As String
+                For i As Integer = 0 To m_oProject.TableModels.Count - 1
+                    sModels(i) = m_oProject.TableModels(i).Name
+                Next
+                Using oDialog As New Galtarix.ProjectExtension.dlgFieldOptionsTable
+                    oDialog.Start(oOwner, oFields(0), m_oClass, sModels, oFields(0).Derived, m_oProject, bChanged)
+                End Using
+            Else
+                Using oDialog As New Galtarix.ProjectExtension.dlgFieldOptions
+                    oDialog.Start(oOwner, oFields, m_oClass, m_oProject, bChanged, bDefaultChanged, bTrainingPropsChanged)
+                End Using
+            End If
+        Finally
+            m_FieldPropertiesOpen = False
+        End Try
+        If Not bChanged Then Return False
+        Dim nRow As Integer = If(FieldGrid.ActiveRow Is Nothing, -1, FieldGrid.ActiveRow.Index)
+        FillGrids()
+        If nRow >= 0 AndAlso nRow < FieldGrid.Rows.Count Then FieldGrid.Rows(nRow).Activate()
+        Return True
+    End Function
+
     ''' <summary>A new simple field with a name not yet in the class, put into name editing.</summary>
     Private Sub AddField()
         If m_oClass Is Nothing Then Exit Sub
@@ -222,7 +270,7 @@ Partial Public Class ctlFieldDef
                     FieldGrid.ActiveRow.Cells(0).Activate()
                     FieldGrid.PerformAction(UltraGridAction.EnterEditMode, False, False)
                 Case "FieldProperties"
-                    If FieldGrid.ActiveRow IsNot Nothing Then DisplayFieldLocatorDialog()
+                    DisplayFieldPropDialog()
                 Case "FieldInfo"
                     panelFieldInfo.Height = If(CType(e.Tool, StateButtonTool).Checked, 18, 0)
                 Case "Simple field"

@@ -165,9 +165,10 @@ Partial Public Class ctlFieldDef
     Public Sub HideCurrentPropDlg()
         If m_ILocatorDlg Is Nothing Then Exit Sub
         m_ILocatorDlg.SaveChanges()
-        If m_oLocatorPropDlg IsNot Nothing Then
-            m_oLocatorPropDlg.Close()
-            m_oLocatorPropDlg.Dispose()
+        Dim oDialog As Form = m_oLocatorPropDlg
+        If oDialog IsNot Nothing Then
+            oDialog.Close()
+            oDialog.Dispose()
         End If
         m_oLocatorPropDlg = Nothing
         m_ILocatorDlg = Nothing
@@ -360,6 +361,14 @@ Partial Public Class ctlFieldDef
     Private Shared ReadOnly InvoiceDialogs As New Dictionary(Of String, String) From {
         {"CscGerAmountExtraction", "dlgLocInvoiceAmounts"}, {"CscGerDatesExtraction", "dlgLocInvoiceDates"},
         {"CscGerOrderExtraction", "dlgLocOrderDates"}, {"CscGeneralGroupLocator", "dlgGeneralGroupLoc"}}
+
+    ''' <summary>The shown dialog closed by its own button: the pane forgets it, as HideCurrentPropDlg does.</summary>
+    Private Sub m_oLocatorPropDlg_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles m_oLocatorPropDlg.FormClosed
+        m_oLocatorPropDlg = Nothing
+        m_ILocatorDlg = Nothing
+        CurrentlyOpenLocDlg = ""
+        m_LocatorPropertiesHasFocus = False
+    End Sub
 
     Private Sub m_ILocatorDlg_DialogGotFocus() Handles m_ILocatorDlg.DialogGotFocus
         m_LocatorPropertiesHasFocus = True

@@ -23,6 +23,7 @@ Friend Class dlgExtractionBenchmark
 #Region "Member Variables"
 
     Private m_CtlFileLists As ctlFileLists
+    Private m_Project As CscProject
 
 #End Region
 
@@ -40,6 +41,7 @@ Friend Class dlgExtractionBenchmark
         LoadDialogRegSettings()
 
         m_CtlFileLists = CtlFileLists
+        m_Project = Project
 
         Dim lDocIndex As Integer
         Dim aDocs() As ICscXDocInfo
@@ -141,6 +143,16 @@ Friend Class dlgExtractionBenchmark
         ' The class is read at start time, so a selection made in the main window after the dialog
         ' opened is used.
         CtlExtractionBenchmark1.Start(pfrmMain.GetSelectedClass)
+    End Sub
+
+    ''' <summary>
+    ''' Each document of the run is extracted here with its class (else with the project class), its pages marked for
+    ''' OCR first, so that the benchmark compares what the project extracts with the stored values.
+    ''' </summary>
+    Private Sub CtlExtractionBenchmark1_DocumentExtractionRequested(ByVal extractionClass As CscClass, ByVal xDocument As CscXDocument) Handles CtlExtractionBenchmark1.DocumentExtractionRequested
+        Dim oClass As CscClass = If(extractionClass, m_Project.RootClass)
+        oClass.MarkPagesForOCR(xDocument)
+        oClass.Extract(xDocument)
     End Sub
 
     Private Sub CtlExtractionBenchmark1_Hidden() Handles CtlExtractionBenchmark1.Hidden

@@ -4,16 +4,25 @@ Imports Galtarix.ProjectExtension
 ''' <summary>
 ''' The project settings: a tab for each settings page of the project extension (general, document separation,
 ''' structure methods, cleanup and recognition profiles, countries, localization, databases, dictionaries,
-''' formatting, validation, tables). OK saves every page.
+''' formatting, validation, tables). OK saves every page, unless a page refuses its settings; Changed tells whether a
+''' page changed something.
 ''' </summary>
 Public Class dlgProjectSettings
     Inherits System.Windows.Forms.Form
 
     Private ReadOnly Tabs As New TabControl With {.Dock = DockStyle.Fill}
     Private ReadOnly ButtonPanel As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .FlowDirection = FlowDirection.RightToLeft, .Height = 36}
-    Private ReadOnly btnOK As New Button With {.Text = "OK", .DialogResult = DialogResult.OK}
+    Private WithEvents btnOK As New Button With {.Text = "OK"}
     Private ReadOnly btnCancel As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel}
     Private ReadOnly Pages As New List(Of IProjectSettingsTabViewModel)
+    Private m_bChanged As Boolean
+
+    ''' <summary>Whether a page raised SettingsChanged (something changed, kept with OK).</summary>
+    Public ReadOnly Property Changed() As Boolean
+        Get
+            Return m_bChanged
+        End Get
+    End Property
 
     Public Sub New()
         Size = New Size(820, 620)
@@ -63,6 +72,25 @@ Public Class dlgProjectSettings
         Dim oPage As IProjectSettingsTabViewModel = CType(oControl, IProjectSettingsTabViewModel)
         oPage.Initialize(oProject, m_IOEM, Galtarix.TransConf.Repository.Interface.ProjectType.StandardKtmProject)
         Pages.Add(oPage)
+        ' Each page has its own SettingsChanged event (of its own delegate type), raised when the user changes something.
+        Dim oEvent As Reflection.EventInfo = oControl.GetType().GetEvent("SettingsChanged")
+        If oEvent IsNot Nothing Then oEvent.AddEventHandler(oControl, [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "Page_SettingsChanged"))
+    End Sub
+
+    Private Sub Page_SettingsChanged()
+        m_bChanged = True
+    End Sub
+
+    ''' <summary>OK: a page that refuses its settings (the General page's path check) keeps the dialog open on it, with its message.</summary>
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
+        For Each oTab As TabPage In Tabs.TabPages
+            Dim oGeneral As ctlProjectGeneral = TryCast(oTab.Controls(0), ctlProjectGeneral)
+            If oGeneral IsNot Nothing AndAlso Not oGeneral.CanClose() Then
+                Tabs.SelectedTab = oTab
+                Exit Sub
+            End If
+        Next
+        DialogResult = DialogResult.OK
     End Sub
 
 End Class

@@ -417,6 +417,7 @@ Partial Class frmMain
         If dlgResult = DialogResult.Cancel Then
             Return False
         End If
+        If dialog.Changed Then ProjectModified()
 
         utmMain.Tools.Item("Test Document Separation").SharedProps.Enabled = m_Project.ActivateDocumentSeparation
 

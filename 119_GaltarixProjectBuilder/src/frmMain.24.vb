@@ -187,6 +187,12 @@ Partial Friend Class frmMain
     Private Sub m_oDlgEditDocument_OnShowAbout() Handles m_oDlgEditDocument.OnShowAbout
         m_IOEM.ShowAbout(Me)
     End Sub
+    ''' <summary>The document editor asks for a field's options: the field definitions' dialog on that field.</summary>
+    Private Sub m_oDlgEditDocument_OnDisplayFieldProperties(ByVal cscFieldDef As CscFieldDef) Handles m_oDlgEditDocument.OnDisplayFieldProperties
+        If Not CtlFieldDef.DisplayFieldProperties(New CscFieldDef() {cscFieldDef}, m_oDlgEditDocument) Then Exit Sub
+        ProjectModified()
+        TrainingPropsChanged()
+    End Sub
     Private Sub m_oDlgEditDocument_OnPreviousDocument(ByRef bAllowPrevious As Boolean, ByRef bAllowNext As Boolean, ByRef oXDoc As Galtarix.Transformation.Interfaces.IDocument, ByVal EditMode As dlgEditDocument.EditMode) Handles m_oDlgEditDocument.OnPreviousDocument
         ' The list position must move before the flags and the document are read, since all of
         ' them come from the new current node.

@@ -117,6 +117,13 @@ Partial Class frmMain
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("AddClassNode"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("AddFolder"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("CMenuClasses"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("CMenuProject"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("CMenuNoProject"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("CMenuProjectFolder"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("CMenuFolders"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("CMenuClassDrop"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("ctxNewTemplate"))
+        Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("ctxResultMenu"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ChangeLicense"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.PopupMenuTool("ChooseDetails"))
         Me.utmMain.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("ClassLevelThresholds"))
@@ -230,8 +237,9 @@ Partial Class frmMain
         CType(Me.utmMain.Tools("Templates"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Me.utmMain.Tools("Delete Validation Form"))
         CType(Me.utmMain.Tools("Templates"), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Add(Me.utmMain.Tools("ValidationFormLayout"))
         ' The menus, each holding the manager's own tools (what a handler sets on a menu's tool shows wherever it stands):
-        ' the menu bar's File, Project, View, Tools and Help, the class tree's context menu and the lists they open. A key
-        ' marked "|" begins a group.
+        ' the menu bar's File, Project, View, Tools and Help, the context menus of the class tree (project row, class row,
+        ' files dropped on a class, no project), of the folder tree (project row, folder row), of the templates and of the
+        ' result matrix, and the lists they open. A key marked "|" begins a group (in each menu that holds the tool).
         Dim Menus As New Dictionary(Of String, String()) From {
             {"File", {"NewProject", "New Invoice Project...", "OpenProject", "|SaveProject", "Save Project As...", "RecentProjects", "|Open Test Folder", "Recent Test Folder", "|Exit"}},
             {"Project", {"ProjProperties", "ProjectSettings", "ScriptVariables", "ScriptResources", "ClassLevelThresholds", "|Validate Project", "|TrainProject", "Train Classification", "Train Extraction"}},
@@ -239,6 +247,14 @@ Partial Class frmMain
             {"Tools", {"OptimizeParameters", "Image Clustering", "|TrainingResultMatrix", "ReferenceResultMatrixHierarchical", "ReferenceResultMatrixNonHierarchical", "|ExtractSelectedClass", "ExtractClassAndSublasses", "ExtractAllClasses", "|Test Document Separation", "TestValidation", "popTestValidation", "TestVerification", "|Configure", "TestScriptRuntimeEvents", "|UpgradeZoneLocs", "Calculator", "Customize..."}},
             {"Help", {"HelpContent", "|Validate License ...", "ChangeLicense", "|Info"}},
             {"CMenuClasses", {"AddClassNode", "RenameClass", "DeleteClass", "|CutClass", "PasteClass", "|ClassProperties", "|Validation Form...", "Delete Validation Form", "ValidationFormLayout"}},
+            {"CMenuProject", {"AddClassNode", "PasteClass", "|ProjProperties", "ProjectSettings", "ClassLevelThresholds"}},
+            {"CMenuNoProject", {"NewProject", "New Invoice Project...", "OpenProject", "RecentProjects"}},
+            {"CMenuClassDrop", {"Use for context classification", "Use for layout classification", "Use for both classification types", "Use for Extraction", "|ClassDropCancel"}},
+            {"CMenuProjectFolder", {"AddFolder", "|FolderProperties", "|Design Folder Validation Panel...", "Delete Folder Validation Panel..."}},
+            {"CMenuFolders", {"AddFolder", "RenameFolder", "DeleteFolder", "|FolderProperties", "|Design Folder Validation Panel...", "Delete Folder Validation Panel..."}},
+            {"ctxNewTemplate", {"Add Template"}},
+            {"Templates", {"|Rename Template", "Delete Template", "Template Properties"}},
+            {"ctxResultMenu", {"Display in Document Viewer", "Display in Selection List", "|Add benchmark exception (valid)", "Add benchmark exception (unconfident)", "Remove benchmark exception"}},
             {"Recent Test Folder", {"RecentFolder0", "RecentFolder1", "RecentFolder2", "RecentFolder3", "RecentFolder4", "RecentFolder5", "RecentFolder6", "RecentFolder7", "RecentFolder8", "RecentFolder9"}},
             {"ChooseDetails", {"Col_1", "Col_2", "Col_3", "Col_4", "Col_5", "Col_6"}}}
         For Each Menu As KeyValuePair(Of String, String()) In Menus
