@@ -24,7 +24,7 @@ Public Class MainWindowTests
             Return Answering(Sub()
                                  window.Close()
                                  Application.DoEvents()
-                             End Sub, answers)
+                             End Sub, answers.Cast(Of Object)().ToArray())
         Finally
             window.Dispose()
             modMain.pfrmMain = Nothing
