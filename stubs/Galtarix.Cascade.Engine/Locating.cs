@@ -8,6 +8,7 @@
 // locators of its method. A document that a class locates gets the class's locator fields in the class's order, as the
 // engine gives them. A class extracts a document (not classified: the document becomes one of that class) by
 // locating with each of its locators, each field taking the best alternative of the locator that it names.
+// A definition's method is exported to a file of its own (kept as a project keeps it) and imported from one.
 // The extraction method registry knows the extraction methods of the locator stand-ins that are present beside the
 // engine stand-in (the Galtarix.Cascade.*.dll files that hold Galtarix.Cascade.StandIn.ExtractionMethod classes), by
 // their names, with their display names, descriptions and abilities, and creates them by name.
@@ -50,6 +51,27 @@ namespace Galtarix.Cascade.Engine
 
         public override CscExtractionFieldType FieldType =>
             Values.ContainsKey("FieldType") || !Values.ContainsKey("LocatorMethod") ? base.FieldType : (CscExtractionFieldType)(int)LocatorMethod.RequiredFieldType;
+
+        /// <summary>Writes the definition's method, with its settings as a project keeps them, to the file FileName in
+        /// the folder ExportPath (FileName alone where the path is empty).</summary>
+        public override void ExportLocatorMethod(string FileName, string ExportPath)
+        {
+            if (LocatorMethod == null) throw new InvalidOperationException("The locator " + Name + " has no method to export.");
+            var exported = new CscLocatorDefClass();
+            exported.Values["LocatorMethod"] = Unwrap(LocatorMethod);
+            EngineFile.Save(exported, Path.Combine(ExportPath ?? string.Empty, FileName));
+        }
+
+        /// <summary>Takes the method of a file that ExportLocatorMethod wrote, as if it were assigned.</summary>
+        public override void ImportLocatorMethod(string FileName, string ImportPath)
+        {
+            var imported = new CscLocatorDefClass();
+            EngineFile.Load(imported, Path.Combine(ImportPath ?? string.Empty, FileName));
+            if (imported.LocatorMethod == null) throw new InvalidDataException("The file " + FileName + " holds no locator method.");
+            Assign(imported.LocatorMethod);
+        }
+
+        public override void ImportLocatorMethod(string FileName, string ImportPath, object force) => ImportLocatorMethod(FileName, ImportPath);
     }
 
     internal partial class CscExtractionMethodRegistryClass

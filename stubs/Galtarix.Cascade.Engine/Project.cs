@@ -4,6 +4,7 @@
 // the stand-in's own XML file (EngineFile), with a read password where one is set; a class's sample documents are
 // the Sample<n>.xdc files of its folder under Samples beside the project file. A class's fields are added and inserted
 // with their type, and a name is taken (ItemExistsRec) where the class or a class below it has a field of that name;
+// a class below another lists that class's fields first, marked Derived;
 // the same for the folder fields of a folder and the folders below it. The project's script variables (and script
 // resources) are found by their key, which Add refuses where it is taken. The RaiseEvent... calls fire the
 // matching event of the project's script batch. Classification, training and the script engine are the engine's
@@ -309,6 +310,63 @@ namespace Galtarix.Cascade.Engine
             field.Values["FieldType"] = FieldType;
             AddItem(field, Index);
         }
+
+        protected override object GetValue(string name)
+        {
+            Inherit();
+            return base.GetValue(name);
+        }
+
+        protected override object GetIndexedValue(string name, object[] index)
+        {
+            Inherit();
+            return base.GetIndexedValue(name, index);
+        }
+
+        protected override object Call(string name, object[] args)
+        {
+            Inherit();
+            return base.Call(name, args);
+        }
+
+        /// <summary>A class below another lists that class's fields first, as derived fields of its own (of their
+        /// name and type; each keeps the locator that it is given in this class), then its own fields.</summary>
+        private void Inherit()
+        {
+            var parent = (Owner as CscClassClass)?.ParentClass as CscClassClass;
+            var inherited = new List<object>();
+            if (parent != null)
+            {
+                var parentFields = (CscFieldDefsClass)parent.Fields;
+                parentFields.Inherit();
+                var derived = Items.OfType<CscFieldDefClass>().Where(f => f.Derived).ToList();
+                foreach (CscFieldDefClass field in parentFields.Items)
+                {
+                    var copy = derived.FirstOrDefault(d => d.Source == field) ?? derived.FirstOrDefault(d => d.Source == null && d.Name == field.Name);
+                    if (copy == null)
+                    {
+                        copy = new CscFieldDefClass { Owner = this };
+                        copy.Values["Derived"] = true;
+                        copy.Values["Locator"] = field.Locator;
+                    }
+                    derived.Remove(copy);
+                    copy.Source = field;
+                    copy.Values["Name"] = field.Name;
+                    copy.Values["FieldType"] = field.FieldType;
+                    inherited.Add(copy);
+                }
+            }
+            var own = Items.Where(i => !(i is CscFieldDefClass field && field.Derived)).ToList();
+            Items.Clear();
+            Items.AddRange(inherited);
+            Items.AddRange(own);
+        }
+    }
+
+    internal partial class CscFieldDefClass
+    {
+        /// <summary>The field of the class above that a derived field stands for (found by name after loading).</summary>
+        internal CscFieldDefClass Source;
     }
 
     internal partial class CscFolderFieldDefsClass

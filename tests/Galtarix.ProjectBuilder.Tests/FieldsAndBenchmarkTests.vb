@@ -159,7 +159,6 @@ Public Class FieldsAndBenchmarkTests
             Dim shown = Answering(Sub() ClickToolOf(fieldDefinitions.utmLocators, "Export Locator"), choose(fieldDefinitions.SaveFileDialog1))
             Assert.True(shown.SequenceEqual({"DialogForm"}), String.Join(" | ", shown))
             Assert.Equal(file, fieldDefinitions.SaveFileDialog1.FileName)
-            IO.File.WriteAllText(file, "")
             shown = Answering(Sub() ClickToolOf(fieldDefinitions.utmLocators, "Import Locator"), choose(fieldDefinitions.OpenFileDialog1))
             Assert.True(shown.SequenceEqual({"DialogForm"}), String.Join(" | ", shown))
             Assert.Equal(1, changed)
