@@ -316,7 +316,7 @@ Partial Class ctlFieldDef
     PopupMenuTool4.SharedProps.Caption = resources.GetString("resource.Caption7")
     PopupMenuTool4.SharedProps.Category = resources.GetString("resource.Category7")
     ButtonTool14.InstanceProps.IsFirstInGroup = True
-    PopupMenuTool4.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {ButtonTool12, ButtonTool13, PopupMenuTool5, ButtonTool14})
+    PopupMenuTool4.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {ButtonTool12, ButtonTool13, New Infragistics.Win.UltraWinToolbars.ButtonTool("Rename field"), PopupMenuTool5, ButtonTool14})
     Appearance18.Image = resources.GetObject("Appearance18.Image")
     resources.ApplyResources(Appearance18.FontData, "Appearance18.FontData")
     resources.ApplyResources(Appearance18, "Appearance18")
@@ -678,7 +678,7 @@ Partial Class ctlFieldDef
     PopupMenuTool21.SharedProps.Category = resources.GetString("resource.Category14")
     ButtonTool23.InstanceProps.IsFirstInGroup = True
     ButtonTool25.InstanceProps.IsFirstInGroup = True
-    PopupMenuTool21.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {ButtonTool20, ButtonTool22, ButtonTool23, ButtonTool24, ButtonTool25})
+    PopupMenuTool21.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {ButtonTool20, ButtonTool22, New Infragistics.Win.UltraWinToolbars.ButtonTool("Rename Locator ..."), New Infragistics.Win.UltraWinToolbars.ButtonTool("Assign Locator"), ButtonTool23, ButtonTool24, ButtonTool25})
     Appearance28.Image = resources.GetObject("Appearance27.Image")
     ButtonTool26.SharedProps.AppearancesSmall.Appearance = Appearance28
     ButtonTool26.SharedProps.Caption = resources.GetString("resource.Caption19")

@@ -1,6 +1,6 @@
 // Part of the Infragistics stand-in (no counterpart in the library): the DataGridView that shows an
 // UltraGrid. It tells the grid when Escape is about to drop an edit, so that BeforeExitEditMode is
-// raised first.
+// raised first, and hands Enter typed in a cell's editor to the grid's KeyPress first.
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinGrid
@@ -14,9 +14,31 @@ namespace Infragistics.Win.UltraWinGrid
             this.grid = grid;
         }
 
+        /// <summary>True while a press of a mouse button is handled (Mono's DataGridView then begins editing the
+        /// current cell at once; the grid starts a click's edit itself, after the time of a double click).</summary>
+        internal bool MouseDownHandling { get; private set; }
+
+        protected override void OnMouseDown(MouseEventArgs e)
+        {
+            MouseDownHandling = true;
+            try
+            {
+                base.OnMouseDown(e);
+            }
+            finally
+            {
+                MouseDownHandling = false;
+            }
+        }
+
         protected override bool ProcessDialogKey(Keys keyData)
         {
             if ((keyData & Keys.KeyCode) == Keys.Escape && IsCurrentCellInEditMode && grid.RaiseBeforeExitEditMode(true))
+            {
+                return true;
+            }
+
+            if ((keyData & Keys.KeyCode) == Keys.Enter && IsCurrentCellInEditMode && grid.RaiseEnterKeyPress())
             {
                 return true;
             }

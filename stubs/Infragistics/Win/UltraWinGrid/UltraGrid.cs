@@ -6,12 +6,14 @@
 // lists, activation and selection are mirrored into the DataGridView; what the user edits there goes
 // back into the cells (and so into the bound items). Clicking, moving and editing raise the grid's
 // events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
-// BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode and KeyDown;
+// BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode, KeyDown and KeyPress (also
+// for the keys typed into a cell's editor), MouseDown;
 // CellChange as the edited text changes, CellDataError for text the column's type does not take (the
 // cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
 // ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows;
-// DoubleClick for a double click in the grid; BeforeCellListDropDown as a cell's drop-down is opened (a cancel keeps
-// it closed; the drop-down shows the list as the handlers left it).
+// DoubleClick for a double click in the grid (a click on an editable cell starts its editing only once the time of a
+// double click has passed, so that a double click raises DoubleClick before any edit starts); BeforeCellListDropDown
+// as a cell's drop-down is opened (a cancel keeps it closed; the drop-down shows the list as the handlers left it).
 // Deleting a row raises BeforeRowsDeleted (a cancel keeps it) and AfterRowsDeleted.
 using System;
 using System.Collections;
@@ -39,6 +41,13 @@ namespace Infragistics.Win.UltraWinGrid
         private bool exitingEditMode;
         private IBindingList boundList;
         private UltraGridRow activeRow;
+        /// <summary>A click on an editable cell starts its editing once the time of a double click has passed (unless
+        /// the user went on elsewhere, or pressed a mouse button on a grid meanwhile).</summary>
+        private readonly Timer clickEdit = new Timer { Interval = SystemInformation.DoubleClickTime };
+        private DataGridViewCell clickedCell;
+        private MouseEventArgs mouseDown;
+        private static UltraGrid pendingClickEdit;
+        private int exitEditModeRaised;
 
         public UltraGrid()
         {
@@ -64,7 +73,9 @@ namespace Infragistics.Win.UltraWinGrid
             view.EditingControlShowing += ViewEditingControlShowing;
             view.CellEndEdit += ViewCellEndEdit;
             view.CellValidating += ViewCellValidating;
-            view.DoubleClick += (sender, e) => OnDoubleClick(e);
+            view.DoubleClick += (sender, e) => { clickEdit.Stop(); OnDoubleClick(e); };
+            view.MouseDown += (sender, e) => { pendingClickEdit?.clickEdit.Stop(); mouseDown = e; OnMouseDown(e); };
+            clickEdit.Tick += ClickEditTick;
             view.KeyDown += (sender, e) => OnKeyDown(e);
             view.KeyPress += (sender, e) => OnKeyPress(e);
             view.DataError += (sender, e) => e.ThrowException = false;
@@ -320,7 +331,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
-        /// <summary>Rows added to or removed from a bound list that tells of its changes show at once.</summary>
+        /// <summary>Rows added to or removed from a bound list that tells of its changes, and items changed in it, show at once.</summary>
         private void Listen(IBindingList list)
         {
             if (boundList != null)
@@ -340,6 +351,17 @@ namespace Infragistics.Win.UltraWinGrid
             if (e.ListChangedType != ListChangedType.ItemChanged)
             {
                 RefreshRows();
+            }
+            else if (writingView == 0 && e.NewIndex >= 0 && e.NewIndex < boundList.Count)
+            {
+                // An item changed in code (not through the grid's editor) shows its new values.
+                object item = boundList[e.NewIndex];
+                UltraGridRow row = Rows.Cast<UltraGridRow>().FirstOrDefault(r => Equals(r.ListObject, item)
+                    || r.ListObject is System.Data.DataRowView shown && item is System.Data.DataRowView changed && shown.Row == changed.Row);
+                if (row != null)
+                {
+                    OnRowChanged(row);
+                }
             }
         }
 
@@ -867,6 +889,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             exitingEditMode = true;
+            exitEditModeRaised++;
             try
             {
                 var e = new BeforeExitEditModeEventArgs(cancellingEditOperation);
@@ -877,6 +900,16 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 exitingEditMode = false;
             }
+        }
+
+        /// <summary>Enter typed in a cell's editor reaches the grid's KeyPress first; true where a handler took it (ended
+        /// the edit, tried to and was refused, or marked the key handled).</summary>
+        internal bool RaiseEnterKeyPress()
+        {
+            int raised = exitEditModeRaised;
+            var e = new KeyPressEventArgs('\r');
+            OnKeyPress(e);
+            return e.Handled || !view.IsCurrentCellInEditMode || exitEditModeRaised != raised;
         }
 
         private void ViewCurrentCellChanged(object sender, EventArgs e)
@@ -915,7 +948,19 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             if (cell.Column.CellClickAction != CellClickAction.RowSelect && cell.CanEdit
-                && view.CurrentCell == viewCell && !view.IsCurrentCellInEditMode)
+                && view.CurrentCell == viewCell && !view.IsCurrentCellInEditMode && (mouseDown == null || mouseDown.Button == MouseButtons.Left && mouseDown.Clicks < 2))
+            {
+                clickedCell = viewCell;
+                pendingClickEdit = this;
+                clickEdit.Stop();
+                clickEdit.Start();
+            }
+        }
+
+        private void ClickEditTick(object sender, EventArgs e)
+        {
+            clickEdit.Stop();
+            if (!IsDisposed && view.ContainsFocus && view.CurrentCell == clickedCell && !view.IsCurrentCellInEditMode)
             {
                 view.BeginEdit(true);
             }
@@ -954,6 +999,12 @@ namespace Infragistics.Win.UltraWinGrid
                 return;
             }
 
+            if (view.MouseDownHandling)
+            {
+                e.Cancel = true;
+                return;
+            }
+
             var enter = new CancelEventArgs();
             BeforeEnterEditMode?.Invoke(this, enter);
             e.Cancel = enter.Cancel;
@@ -965,6 +1016,7 @@ namespace Infragistics.Win.UltraWinGrid
             if (hookedEditors.Add(e.Control))
             {
                 e.Control.KeyDown += (control, key) => OnKeyDown(key);
+                e.Control.KeyPress += (control, key) => OnKeyPress(key);
                 e.Control.TextChanged += EditorTextChanged;
                 if (editor != null)
                 {
