@@ -248,13 +248,15 @@ Partial Class frmMain
                 If Key.StartsWith("|") Then Tool.InstanceProps.IsFirstInGroup = True
             Next
         Next
-        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowClassificationDesign"))
-        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowExtractionDesign"))
-        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowClassificationResults"))
-        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowExtractionResults"))
-        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowMatrix"))
-        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowValidationRules"))
-        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowDocumentReviewRules"))
+        ' The modes are one option set: checking a mode unchecks the others.
+        Me.utmMode.OptionSets.Add(New Infragistics.Win.UltraWinToolbars.OptionSet("Mode") With {.AllowAllUp = False})
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowClassificationDesign", "Mode"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowExtractionDesign", "Mode"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowClassificationResults", "Mode"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowExtractionResults", "Mode"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowMatrix", "Mode"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowValidationRules", "Mode"))
+        Me.utmMode.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("ShowDocumentReviewRules", "Mode"))
         Me.utmFileList.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("TestXFolder"))
         Me.utmFileList.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Training Set (Classification)"))
         Me.utmFileList.Tools.Add(New Infragistics.Win.UltraWinToolbars.StateButtonTool("Selection"))
@@ -281,7 +283,7 @@ Partial Class frmMain
         MainToolbar.Tools.Add(Me.utmMain.Tools("ClassifySelectedDocuments"))
         MainToolbar.Tools.Add(Me.utmMain.Tools("ShowScript"))
         Me.utmMain.DockWithinContainer = Me
-        Me.utmMode.DockWithinContainer = Me
+        Me.utmMode.DockWithinContainer = Me.PanelNonMatrixLowerHalf
         Me.utmFileList.DockWithinContainer = Me.Panel_Filelist
 
         ' Status bar: status, class and file name.
@@ -395,19 +397,27 @@ Partial Class frmMain
         Me._frmMain_Toolbars_Dock_Area_Left.ToolbarsManager = Me.utmMain
         Me._frmMain_Toolbars_Dock_Area_Left.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Left
         Me.Controls.Add(Me._frmMain_Toolbars_Dock_Area_Left)
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Left.ToolbarsManager = Me.utmMode
         Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Left.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Left
+        Me.PanelNonMatrixLowerHalf.Controls.Add(Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Left)
         Me._frmMain_Toolbars_Dock_Area_Right.ToolbarsManager = Me.utmMain
         Me._frmMain_Toolbars_Dock_Area_Right.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Right
         Me.Controls.Add(Me._frmMain_Toolbars_Dock_Area_Right)
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Right.ToolbarsManager = Me.utmMode
         Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Right.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Right
+        Me.PanelNonMatrixLowerHalf.Controls.Add(Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Right)
         Me._frmMain_Toolbars_Dock_Area_Top.ToolbarsManager = Me.utmMain
         Me._frmMain_Toolbars_Dock_Area_Top.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Top
         Me.Controls.Add(Me._frmMain_Toolbars_Dock_Area_Top)
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Top.ToolbarsManager = Me.utmMode
         Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Top.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Top
+        Me.PanelNonMatrixLowerHalf.Controls.Add(Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Top)
         Me._frmMain_Toolbars_Dock_Area_Bottom.ToolbarsManager = Me.utmMain
         Me._frmMain_Toolbars_Dock_Area_Bottom.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Bottom
         Me.Controls.Add(Me._frmMain_Toolbars_Dock_Area_Bottom)
+        Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Bottom.ToolbarsManager = Me.utmMode
         Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Bottom.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Bottom
+        Me.PanelNonMatrixLowerHalf.Controls.Add(Me._PanelNonMatrixLowerHalf_Toolbars_Dock_Area_Bottom)
         Me.ResumeLayout(False)
     End Sub
 

@@ -66,4 +66,26 @@ Public Class frmScriptVariablesEditor
         Return bChanged
     End Function
 
+    ''' <summary>OK refuses a row without a key, or with the key of a row above it, with its message; the dialog stays open.</summary>
+    Private Sub frmScriptVariablesEditor_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If DialogResult <> DialogResult.OK Then Exit Sub
+        Dim Keys As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        For Each oRow As DataGridViewRow In Grid.Rows
+            If oRow.IsNewRow Then Continue For
+            Dim sKey As String = CStr(oRow.Cells(0).Value)
+            Dim sMessage As String = Nothing
+            If String.IsNullOrEmpty(sKey) Then
+                sMessage = frmScriptVariablesEditor_lng.EmptyKey
+            ElseIf Not Keys.Add(sKey) Then
+                sMessage = frmScriptVariablesEditor_lng.KeyAlreadyExists
+            End If
+            If sMessage IsNot Nothing Then
+                MessageBox.Show(sMessage, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Grid.CurrentCell = oRow.Cells(0)
+                e.Cancel = True
+                Exit Sub
+            End If
+        Next
+    End Sub
+
 End Class
