@@ -1,8 +1,8 @@
 // Stand-in for the native engine's invoice header locator type library wrapper (Galtarix.Cascade.InvHeaderLoc),
 // which no file of the suite holds: the locator that finds an invoice's header fields through format locators (their
 // names, whether they run and their thresholds), the formatters of amounts and dates, the countries (geo ids) and
-// currencies it knows, and keyword lists; with only the members that callers use, kept as set. Locating is the
-// native engine's work: the stand-in finds nothing.
+// currencies it knows, and the keyword lists of its header fields; with only the members that callers use, kept as
+// set. Locating is the native engine's work: the stand-in finds nothing.
 namespace Galtarix.Cascade.InvHeaderLoc
 {
     using System.Collections.Generic;
@@ -36,6 +36,13 @@ namespace Galtarix.Cascade.InvHeaderLoc
         int GetGeoID(int Index);
         void AddGeoID(int GeoID);
         void RemoveGeoIDByID(int GeoID);
+        CscInvHeaderLocKeywords InvoiceNumberKeywords { get; }
+        CscInvHeaderLocKeywords InvoiceDateKeywords { get; }
+        CscInvHeaderLocKeywords OrderNumberKeywords { get; }
+        CscInvHeaderLocKeywords OrderDateKeywords { get; }
+        CscInvHeaderLocKeywords NetAmountKeywords { get; }
+        CscInvHeaderLocKeywords TotalKeywords { get; }
+        CscInvHeaderLocKeywords TaxKeywords { get; }
     }
 
     [ComImport, Guid("5D0E2B61-7C84-4A57-9B5E-2F7D1C3A6E02"), CoClass(typeof(CscInvHeaderLocatorClass))]
@@ -91,6 +98,15 @@ namespace Galtarix.Cascade.InvHeaderLoc
         }
 
         public virtual void RemoveGeoIDByID(int GeoID) => geoIds.Remove(GeoID);
+
+        // The keyword lists of the header fields (the fields whose results the dialog highlights).
+        public virtual CscInvHeaderLocKeywords InvoiceNumberKeywords { get; } = new CscInvHeaderLocKeywordsClass();
+        public virtual CscInvHeaderLocKeywords InvoiceDateKeywords { get; } = new CscInvHeaderLocKeywordsClass();
+        public virtual CscInvHeaderLocKeywords OrderNumberKeywords { get; } = new CscInvHeaderLocKeywordsClass();
+        public virtual CscInvHeaderLocKeywords OrderDateKeywords { get; } = new CscInvHeaderLocKeywordsClass();
+        public virtual CscInvHeaderLocKeywords NetAmountKeywords { get; } = new CscInvHeaderLocKeywordsClass();
+        public virtual CscInvHeaderLocKeywords TotalKeywords { get; } = new CscInvHeaderLocKeywordsClass();
+        public virtual CscInvHeaderLocKeywords TaxKeywords { get; } = new CscInvHeaderLocKeywordsClass();
     }
 
     /// <summary>A currency the locator knows: the abbreviation it reads and the result it gives for it.</summary>
