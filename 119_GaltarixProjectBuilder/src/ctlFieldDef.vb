@@ -313,7 +313,12 @@ Partial Public Class ctlFieldDef
         m_oLocatorPropDlg = TryCast(oDialog, Form)
         m_CurrentLocator = m_oClass.Locators.ItemByName(sLocatorName).Index
         CurrentlyOpenLocDlg = sLocatorName
-        m_ILocatorDlg.Start(m_oProject, m_oClass, New List(Of String), oLoc, m_oViewer, Nothing)
+        ' The locators that run before this one are the ones its pages offer as input.
+        Dim oInputLocators As New List(Of String)
+        For i As Integer = 0 To m_CurrentLocator - 1
+            oInputLocators.Add(m_oClass.Locators.Item(i).Name)
+        Next
+        m_ILocatorDlg.Start(m_oProject, m_oClass, oInputLocators, oLoc, m_oViewer, Nothing)
         If m_oDocNode IsNot Nothing Then m_ILocatorDlg.SetDocNode(m_oDocNode, True)
         If m_oLocatorPropDlg IsNot Nothing Then m_oLocatorPropDlg.Show(ParentForm)
     End Sub
