@@ -18,6 +18,7 @@ namespace Galtarix.Cascade.Project
 	public partial class CscDictionaryClass : ICscDictionary, CscDictionary, _ICscDictionaryEvents_Event
 	{
 		[DispId(10)]
+		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall, MethodCodeType = System.Runtime.CompilerServices.MethodCodeType.Runtime)]
 		public virtual extern void ImportDictionary();
 
 		[DispId(12)]

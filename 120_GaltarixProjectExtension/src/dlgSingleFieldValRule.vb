@@ -85,7 +85,7 @@ Public Class dlgSingleFieldValRule
         Dim bEncrypted As Boolean
 
         bEncrypted = False
-        sName = dlgSelectValMethod.ShowSelectDialog(m_oProject, Me, bEncrypted)
+        sName = dlgSelectValMethod.ShowSelectDialog(m_oProject, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Me), bEncrypted)
         ' An empty or Nothing name adds nothing.
         If Len(sName) Then
             Try

@@ -56,6 +56,8 @@ namespace Galtarix.Cascade.Engine
             if (name == "GUID") return Values[name] = Guid.NewGuid().ToString("B").ToUpperInvariant();
             // a formatter's or validation method's type, by its class: the name that callers know it by and its words
             if (name == "TypeName" || name == "TypeDisplayName") return TypeNames(name == "TypeName");
+            // a validation method checks one field, unless it is a multi-field script or the invoice validation
+            if (name == "IsSingleFieldMethod") return !(this is CscMultiFieldScriptValidationClass || this is CscInvoiceValidationClass);
             // a copy, where the wrapper reads Clone as a property
             if (name == "Clone") return Call(name, new object[0]);
             return null;

@@ -14,6 +14,7 @@ namespace Infragistics.Win.UltraWinEditors
         private int itemSpacingVertical;
         private Color backColorInternal = Color.Empty;
         private bool checking;
+        private int pendingCheckedIndex = -1;
 
         public UltraOptionSet()
         {
@@ -109,6 +110,8 @@ namespace Infragistics.Win.UltraWinEditors
             }
             set
             {
+                // An index set before its items (as the designer sets it) checks that item once it is added.
+                pendingCheckedIndex = value >= Items.Count ? value : -1;
                 Value = value >= 0 && value < Items.Count ? Items[value].DataValue : null;
             }
         }
@@ -132,7 +135,7 @@ namespace Infragistics.Win.UltraWinEditors
                     Tag = item,
                     AutoSize = true,
                     BackColor = Color.Transparent,
-                    Checked = value != null ? Equals(item.DataValue, value) : item.CheckState == CheckState.Checked
+                    Checked = value != null ? Equals(item.DataValue, value) : item.CheckState == CheckState.Checked || Controls.Count == pendingCheckedIndex
                 };
                 button.CheckedChanged += ButtonCheckedChanged;
                 Controls.Add(button);
