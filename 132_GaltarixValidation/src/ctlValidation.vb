@@ -59,10 +59,10 @@ Public Class ctlValidation
         AddHandler LocatorAlternatives.HelpCalled, AddressOf LookupHelpCalled
     End Sub
 
-    ''' <summary>The fields take two fifths of the width, the viewer the rest.</summary>
+    ''' <summary>The fields take two fifths of the width that the window shows (once it is laid out), the viewer the rest.</summary>
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
-        If Width > 0 Then m_Split.SplitterDistance = Width * 2 \ 5
+        BeginInvoke(New MethodInvoker(Sub() If Width > 0 Then m_Split.SplitterDistance = Width * 2 \ 5))
     End Sub
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
