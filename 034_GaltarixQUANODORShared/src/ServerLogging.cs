@@ -97,9 +97,9 @@ namespace Galtarix.QUANODOR.Shared
 
         /// <summary>
         /// The level and the log folder are those that the service was started with (GlobalSettings:
-        /// its command line or its config file); where the start names no folder, the registry of the
-        /// current instance does, else the program's own folder. The other settings come from that
-        /// registry; a value that cannot be read falls back to 10 files of 10 MB. The load balancer
+        /// its command line or its config file); where the start names none, the registry of the
+        /// current instance does, else WARN and the program's own folder. The other settings come from
+        /// that registry; a value that cannot be read falls back to 10 files of 10 MB. The load balancer
         /// always logs under ProgramData\Galtarix\LoadBalancer\Logs.
         /// </summary>
         public ServerLogging(string fileName, eServerType serverType, bool testMode)
@@ -107,7 +107,8 @@ namespace Galtarix.QUANODOR.Shared
                         ? Path.Combine(GlobalSettings.GetGaltarixProgramDataPath(), "LoadBalancer", "Logs")
                         : !string.IsNullOrEmpty(GlobalSettings.LogFilePath) ? GlobalSettings.LogFilePath
                         : ReadOrDefault(() => QuanodorRegistryKeyReader.LogfilePath(GlobalSettings.CurrentInstanceName), ""), fileName),
-                   GlobalSettings.LogLevel,
+                   GlobalSettings.LogLevel != LogLevel.Undefined ? GlobalSettings.LogLevel
+                   : ReadOrDefault(() => QuanodorRegistryKeyReader.LogLevel(GlobalSettings.CurrentInstanceName), LogLevel.Warn),
                    ReadOrDefault(() => QuanodorRegistryKeyReader.RollingFileSize(GlobalSettings.CurrentInstanceName), 10),
                    ReadOrDefault(() => QuanodorRegistryKeyReader.RollingFileCount(GlobalSettings.CurrentInstanceName), 10),
                    ReadOrDefault(() => QuanodorRegistryKeyReader.LogThreaIdInfo(GlobalSettings.CurrentInstanceName), false),

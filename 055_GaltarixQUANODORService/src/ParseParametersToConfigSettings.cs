@@ -20,9 +20,11 @@ namespace Galtarix.QUANODOR.Service {
     /// <returns>instance settings object (null if any error or /? was used).</returns>
     public static ConfigSettings Parse(Dictionary<string, string> parameters) {
       // SelfHosting is always true here because this parser only serves the command-line run; the
-      // statistics settings are created up front since several switches write into them.
+      // statistics settings are created up front since several switches write into them. Without /ll
+      // the level is Undefined: the logger takes the instance registry's.
       var configSettings = new ConfigSettings {
         SelfHosting = true,
+        LogLevel = LogLevel.Undefined,
         StatisticsManagerSettings = new StatisticsManagerSettings()
       };
 
