@@ -1,4 +1,5 @@
 using System;
+using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
 namespace Galtarix.Cascade.Project
@@ -279,12 +280,15 @@ namespace Galtarix.Cascade.Project
 		/// result.
 		/// </summary>
 		[DispId(4)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual bool ValidateSingleField([MarshalAs(UnmanagedType.Interface), In] ICscXDocValidationItem pValItem, [MarshalAs(UnmanagedType.BStr), Out] out string ErrDescription);
 
 		[DispId(5)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual bool ValidateMultipleFields([MarshalAs(UnmanagedType.Interface), In] CscXDocValidationItems pValItems, [MarshalAs(UnmanagedType.Interface), In] CscXDocument pXDoc, [MarshalAs(UnmanagedType.BStr), Out] out string ErrDescription);
 
 		[DispId(9)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual bool ValidateMultipleFolderFields([MarshalAs(UnmanagedType.Interface), In] CscXDocValidationItems pValItems, [MarshalAs(UnmanagedType.Interface), In] CscXFolder pXFolder, [MarshalAs(UnmanagedType.BStr), Out] out string ErrDescription);
 
 		/// <summary>
@@ -338,17 +342,21 @@ namespace Galtarix.Cascade.Project
 		[DispId(997)]
 		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[return: MarshalAs(UnmanagedType.Interface)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual ICscValidationMethod Clone();
 
 		[DispId(998)]
 		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual void Copy([MarshalAs(UnmanagedType.Interface), In] ICscValidationMethod pOther);
 
 		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[DispId(999)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual bool Equals([MarshalAs(UnmanagedType.Interface), In] ICscValidationMethod pOther);
 
 		[DispId(21)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual void AddRequiredFieldName([MarshalAs(UnmanagedType.BStr), In] string Name);
 
 		/// <summary>
@@ -356,18 +364,22 @@ namespace Galtarix.Cascade.Project
 		/// not checked here.
 		/// </summary>
 		[DispId(22)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual void RemoveRequiredFieldByIndex([In] int Index);
 
 		[DispId(23)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual void RemoveRequiredFieldByName([MarshalAs(UnmanagedType.BStr), In] string Name);
 
 		/// <summary>
 		/// OldIndex and NewIndex index the same required-field list as RemoveRequiredFieldByIndex.
 		/// </summary>
 		[DispId(24)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual void MoveRequiredField([In] int OldIndex, [In] int NewIndex);
 
 		[DispId(25)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual void ChangeRequiredField([In] int FieldIndex, [MarshalAs(UnmanagedType.BStr), In] string NewName);
 
 		/// <summary>
@@ -375,6 +387,7 @@ namespace Galtarix.Cascade.Project
 		/// in native code.
 		/// </summary>
 		[DispId(26)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public extern virtual bool RequiredFieldExists([MarshalAs(UnmanagedType.BStr), In] string FieldName);
 
 	}

@@ -1,6 +1,6 @@
 // Stand-in for the native document engine (see EngineObject.cs): a database's settings copied from another database
-// (the settings dialogs edit a copy and copy it back on OK), the names and types of its fields, as set one by one, and its
-// credentials (empty until set); a dictionary's credentials likewise.
+// (the settings dialogs edit a copy and copy it back on OK), the names and types of its fields, as set one by one, its
+// substitution pairs as added, and its credentials (empty until set); a dictionary's credentials likewise.
 namespace Galtarix.Cascade.Engine
 {
     internal partial class CscDatabaseClass
@@ -24,6 +24,17 @@ namespace Galtarix.Cascade.Engine
         }
 
         public override string FieldName(int Index) => GetIndexed<string>("FieldName", new object[] { Index });
+
+        /// <summary>A substitution pair, as AddSubstitutionPair stored it (or UpdateSubstitutionPair changed it).</summary>
+        public override void GetSubstitutionPair(int Index, ref string pSearchText, out string pReplaceText)
+        {
+            var pair = Call<object[]>("GetSubstitutionPair", new object[] { Index });
+            pSearchText = (string)pair[0];
+            pReplaceText = (string)pair[1];
+        }
+
+        public override void UpdateSubstitutionPair(int Index, string SearchText, string ReplaceText) =>
+            Call("SetSubstitutionPairByIndex", new object[] { Index, new object[] { SearchText, ReplaceText } });
 
         public override bool FieldIsUsedForFiltering(int Index) => GetIndexed<bool>("FieldIsUsedForFiltering", new object[] { Index });
 

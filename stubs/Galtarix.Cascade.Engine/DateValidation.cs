@@ -1,6 +1,6 @@
 // Stand-in for the native document engine (see EngineObject.cs): a date validation's reference date, which
-// SetReferenceDate sets; a new date validation refers to the day on which it was made. Validating a date is the
-// engine's work.
+// SetReferenceDate sets; a new date validation refers to the day on which it was made (ValidationMethods.cs validates
+// a date against it).
 using System;
 
 namespace Galtarix.Cascade.Engine

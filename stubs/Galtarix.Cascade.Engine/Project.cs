@@ -5,7 +5,8 @@
 // the Sample<n>.xdc files of its folder under Samples beside the project file. A class's fields are added and inserted
 // with their type, and a name is taken (ItemExistsRec) where the class or a class below it has a field of that name;
 // the same for the folder fields of a folder and the folders below it. The project's script variables (and script
-// resources) are found by their key, which Add refuses where it is taken. The RaiseEvent... calls fire the
+// resources) are found by their key, which Add refuses where it is taken. Its OCR error pairs are read back as
+// AddOCRError stored them. The RaiseEvent... calls fire the
 // matching event of the project's script batch. Classification, training and the script engine are the engine's
 // work: such calls give no result.
 using System;
@@ -38,6 +39,14 @@ namespace Galtarix.Cascade.Engine
                 }
             pErrorMessage = string.Join("CRLF", problems);
             return problems.Count == 0;
+        }
+
+        /// <summary>An OCR error and its replacement, as AddOCRError stored them.</summary>
+        public override void GetOCRError(out string pErrorChar, ref string pReplaceChar, int Index)
+        {
+            var pair = Call<object[]>("GetOCRError", new object[] { Index });
+            pErrorChar = (string)pair[0];
+            pReplaceChar = (string)pair[1];
         }
 
         /// <summary>Every class of the project, base classes first, each followed by its sub-classes.</summary>

@@ -2,7 +2,8 @@
 // the verification form shows (ICscXDocVerificationItem); a class (a folder definition) marks the field it is told is
 // verified (FieldVerified), and a document is verified when all its fields are; a document fits a project whose class
 // it has. A document info is verified as its document is while that is loaded (else as it last was), and keeps the
-// state its document had when it was loaded; a folder is verified when its documents and sub-folders are.
+// state its document had when it was loaded; it answers its document's class likewise; a folder is verified when its
+// documents and sub-folders are.
 using System.Linq;
 using Galtarix.Cascade.XDoc;
 
@@ -59,6 +60,9 @@ namespace Galtarix.Cascade.Engine
 
         public override bool Valid => State("Valid", document => document.Valid);
 
+        /// <summary>The class of its document, read as its states are.</summary>
+        public override string ExtractionClass => State("ExtractionClass", document => document.ExtractionClass);
+
         /// <summary>Modified as set, or when its loaded document changed.</summary>
         public override bool Modified => Get<bool>("Modified") || (IsDocumentLoaded && As<CscXDocumentClass>(XDocument)?.Changed == true);
 
@@ -71,7 +75,7 @@ namespace Galtarix.Cascade.Engine
 
         /// <summary>A state of the document: the loaded document's; else its file's (the engine keeps the state in the
         /// folder, the stand-in's folder files do not); else as last seen.</summary>
-        private bool State(string name, System.Func<CscXDocument, bool> read)
+        private T State<T>(string name, System.Func<CscXDocument, T> read)
         {
             if (IsDocumentLoaded) Values[name] = read(XDocument);
             else if (System.IO.File.Exists(FileName))
@@ -80,7 +84,7 @@ namespace Galtarix.Cascade.Engine
                 EngineFile.Load(stored, FileName);
                 Values[name] = read(stored);
             }
-            return Get<bool>(name);
+            return Get<T>(name);
         }
 
         /// <summary>The verified state the document had when it was loaded.</summary>
