@@ -239,7 +239,9 @@ namespace Galtarix.Cascade.Engine
             }
             try
             {
-                using (var image = System.Drawing.Image.FromFile(fileName))
+                // read through a stream of the managed file system, which resolves a path written with "\" (MONO_IOMAP)
+                using (var file = File.OpenRead(fileName))
+                using (var image = System.Drawing.Image.FromStream(file))
                 {
                     int count = image.FrameDimensionsList.Contains(FrameDimension.Page.Guid) ? image.GetFrameCount(FrameDimension.Page) : 1;
                     return Enumerable.Range(0, count).Select(i =>

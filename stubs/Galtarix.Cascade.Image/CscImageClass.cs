@@ -1,7 +1,8 @@
 // Stand-in for the native engine's image coclass (Galtarix.Cascade.Image.CscImageClass): a plain managed
 // image over System.Drawing, so that code creating a CscImage runs under Mono. As the engine's image object, it is
 // also the document model's ICscImage, which a page's GetImage gives (the engine stand-in's pages hand out one).
-// Only what callers use.
+// Files are read through a stream of the managed file system, which resolves a path as the system knows it (a path
+// written with "\" under MONO_IOMAP), where libgdiplus would open the path as given. Only what callers use.
 namespace Galtarix.Cascade.Image
 {
     using System;
@@ -21,7 +22,8 @@ namespace Galtarix.Cascade.Image
 
         public virtual void Load(string FileName, int PageIndex = 0)
         {
-            using (var source = System.Drawing.Image.FromFile(FileName))
+            using (var file = File.OpenRead(FileName))
+            using (var source = System.Drawing.Image.FromStream(file))
             {
                 if (PageIndex > 0) source.SelectActiveFrame(FrameDimension.Page, PageIndex);
                 SetBitmap(new Bitmap(source));
@@ -55,7 +57,8 @@ namespace Galtarix.Cascade.Image
         public virtual int StgFilterControl(CscImageFileFormat FileFormat, CscStgControlOptions Opt, string path, int Arg1 = 0, int Arg2 = 0)
         {
             if (Opt != CscStgControlOptions.CscStgCtrlTIFFGetPageCount) return 0;
-            using (var source = System.Drawing.Image.FromFile(path)) return source.GetFrameCount(FrameDimension.Page);
+            using (var file = File.OpenRead(path))
+            using (var source = System.Drawing.Image.FromStream(file)) return source.GetFrameCount(FrameDimension.Page);
         }
 
         public virtual void CreateImage(CscImageColorFormat ColorFormat, int Width, int Height, double XRes, double YRes)

@@ -1,5 +1,5 @@
 // Stand-in for Infragistics.Win.EmbeddableEditorBase: the editor of a grid column's cells; Value is the value of the
-// column's cell in the active row, or the editor's text while that cell is edited.
+// column's cell in the active row, or the editor's text read as the column's type while that cell is edited.
 using System;
 
 namespace Infragistics.Win
@@ -20,10 +20,13 @@ namespace Infragistics.Win
                 UltraWinGrid.UltraGrid grid = column.Band?.Layout?.Grid;
                 UltraWinGrid.UltraGridRow row = grid?.ActiveRow;
                 if (row == null) return DBNull.Value;
-                // While the cell is edited, the value is what the editor holds (none while it is empty).
-                string edited = grid.EditorText(row.Cells[column.Index]);
-                if (edited != null) return edited.Length == 0 ? DBNull.Value : (object)edited;
-                return row.Cells[column.Index].Value;
+                // While the cell is edited, the value is what the editor holds, as the column reads it (none while it is
+                // empty or holds a text that the column does not take).
+                UltraWinGrid.UltraGridCell cell = row.Cells[column.Index];
+                string edited = grid.EditorText(cell);
+                object value;
+                if (edited != null) return edited.Length > 0 && cell.TryRead(edited, out value) ? value : DBNull.Value;
+                return cell.Value;
             }
         }
 

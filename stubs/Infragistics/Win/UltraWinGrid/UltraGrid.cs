@@ -7,8 +7,8 @@
 // back into the cells (and so into the bound items). Clicking, moving and editing raise the grid's
 // events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
 // BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode and KeyDown;
-// CellChange as the edited text changes, CellDataError for text the column's type does not take (the
-// cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
+// CellChange as the edited text changes, CellDataError for text the column's type or range does not take (the cell
+// keeps its value; the edit stays unless the handler ends it), AfterRowUpdate when an edit reached the row's item, and
 // ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows;
 // DoubleClick for a double click in the grid; BeforeCellListDropDown as a cell's drop-down is opened (a cancel keeps
 // it closed; the drop-down shows the list as the handlers left it).
@@ -680,9 +680,11 @@ namespace Infragistics.Win.UltraWinGrid
             return row == null || column == null ? null : row.Cells[column];
         }
 
-        internal void OnCellDataError()
+        internal CellDataErrorEventArgs OnCellDataError(bool stayInEditMode = false)
         {
-            CellDataError?.Invoke(this, new CellDataErrorEventArgs());
+            var error = new CellDataErrorEventArgs { StayInEditMode = stayInEditMode };
+            CellDataError?.Invoke(this, error);
+            return error;
         }
 
         internal void OnCellChanged(UltraGridCell cell)
@@ -1040,6 +1042,12 @@ namespace Infragistics.Win.UltraWinGrid
             if (writingView == 0 && view.IsCurrentCellInEditMode && RaiseBeforeExitEditMode(false))
             {
                 e.Cancel = true;
+            }
+            else if (writingView == 0 && view.IsCurrentCellInEditMode && ModelCell(view.CurrentCell) is UltraGridCell cell
+                && EditorText(cell) is string text && text.Length > 0 && !cell.TryRead(text, out _))
+            {
+                // A text that the column does not take is refused: the cell stays in edit mode unless the handler lets it go.
+                e.Cancel = OnCellDataError(true).StayInEditMode;
             }
         }
 

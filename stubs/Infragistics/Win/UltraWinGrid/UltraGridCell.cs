@@ -180,29 +180,46 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
-        /// <summary>Takes a text the user entered or picked: the value list's value for it, else the text read as the column's type.</summary>
+        /// <summary>Takes a text the user entered or picked (see TryRead); a text that it refuses leaves the value as it was.</summary>
         internal void SetValueFromText(string text)
         {
-            int index = -1;
-            object newValue = ValueList != null ? ValueList.GetValue(text, ref index) : null;
-            if (index < 0)
+            object newValue;
+            if (!TryRead(text, out newValue))
             {
-                Type type = Nullable.GetUnderlyingType(Column.DataType) ?? Column.DataType;
-                try
-                {
-                    newValue = type == typeof(object) || type == typeof(string)
-                        ? text
-                        : Convert.ChangeType(text, type, CultureInfo.CurrentCulture);
-                }
-                catch (Exception e) when (e is FormatException || e is InvalidCastException || e is OverflowException)
-                {
-                    Row.Grid.OnCellDataError();
-                    Row.Grid.OnCellChanged(this);
-                    return;
-                }
+                Row.Grid.OnCellDataError();
+                Row.Grid.OnCellChanged(this);
+                return;
             }
 
             Value = newValue;
+        }
+
+        /// <summary>The value for a text: the value list's value for it, else the text read as the column's type, which
+        /// must lie within the column's MinValue and MaxValue where they are set. False where the column does not take it.</summary>
+        internal bool TryRead(string text, out object newValue)
+        {
+            int index = -1;
+            newValue = ValueList != null ? ValueList.GetValue(text, ref index) : null;
+            if (index >= 0)
+            {
+                return true;
+            }
+
+            Type type = Nullable.GetUnderlyingType(Column.DataType) ?? Column.DataType;
+            try
+            {
+                newValue = type == typeof(object) || type == typeof(string)
+                    ? text
+                    : Convert.ChangeType(text, type, CultureInfo.CurrentCulture);
+                var comparable = newValue as IComparable;
+                return comparable == null
+                    || ((Column.MinValue == null || comparable.CompareTo(Convert.ChangeType(Column.MinValue, type, CultureInfo.InvariantCulture)) >= 0)
+                        && (Column.MaxValue == null || comparable.CompareTo(Convert.ChangeType(Column.MaxValue, type, CultureInfo.InvariantCulture)) <= 0));
+            }
+            catch (Exception e) when (e is FormatException || e is InvalidCastException || e is OverflowException)
+            {
+                return false;
+            }
         }
         /// <summary>The value the cell had before the edit in progress (its value, when none is).</summary>
         public object OriginalValue => Value;

@@ -12,9 +12,10 @@ namespace Infragistics.Win.UltraWinToolbars
 
         public ValueList ValueList { get; set; } = new ValueList();
 
+        /// <summary>The chosen entry's index; -1 where none is chosen or the entry left the list.</summary>
         public int SelectedIndex
         {
-            get { return selectedIndex; }
+            get { return selectedIndex < ValueList.ValueListItems.Count ? selectedIndex : -1; }
             set
             {
                 int index = value >= 0 && value < ValueList.ValueListItems.Count ? value : -1;
@@ -31,7 +32,7 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>The data value of the chosen entry; setting it chooses the entry of that value (none where no entry has it).</summary>
         public object Value
         {
-            get { return selectedIndex < 0 ? null : ValueList.ValueListItems[selectedIndex].DataValue; }
+            get { return SelectedIndex < 0 ? null : ValueList.ValueListItems[SelectedIndex].DataValue; }
             set
             {
                 ValueListItem item = ValueList.FindByDataValue(value);
@@ -42,7 +43,7 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>The chosen entry (Nothing when none is chosen).</summary>
         public ValueListItem SelectedItem
         {
-            get { return selectedIndex < 0 ? null : ValueList.ValueListItems[selectedIndex]; }
+            get { return SelectedIndex < 0 ? null : ValueList.ValueListItems[SelectedIndex]; }
             set { SelectedIndex = value == null ? -1 : ValueList.ValueListItems.IndexOf(value); }
         }
 
