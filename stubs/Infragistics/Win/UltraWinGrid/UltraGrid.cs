@@ -8,8 +8,8 @@
 // events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
 // BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode, KeyDown and KeyPress (also
 // for the keys typed into a cell's editor), MouseDown;
-// CellChange as the edited text changes, CellDataError for text the column's type does not take (the
-// cell keeps its value), AfterRowUpdate when an edit was written to the row's item, and
+// CellChange as the edited text changes, CellDataError for text the column's type or range does not take (the cell
+// keeps its value; the edit stays unless the handler ends it), AfterRowUpdate when an edit reached the row's item, and
 // ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows;
 // DoubleClick for a double click in the grid (a click on an editable cell starts its editing only once the time of a
 // double click has passed, so that a double click raises DoubleClick before any edit starts); BeforeCellListDropDown
@@ -702,9 +702,11 @@ namespace Infragistics.Win.UltraWinGrid
             return row == null || column == null ? null : row.Cells[column];
         }
 
-        internal void OnCellDataError()
+        internal CellDataErrorEventArgs OnCellDataError(bool stayInEditMode = false)
         {
-            CellDataError?.Invoke(this, new CellDataErrorEventArgs());
+            var error = new CellDataErrorEventArgs { StayInEditMode = stayInEditMode };
+            CellDataError?.Invoke(this, error);
+            return error;
         }
 
         internal void OnCellChanged(UltraGridCell cell)
@@ -1092,6 +1094,12 @@ namespace Infragistics.Win.UltraWinGrid
             if (writingView == 0 && view.IsCurrentCellInEditMode && RaiseBeforeExitEditMode(false))
             {
                 e.Cancel = true;
+            }
+            else if (writingView == 0 && view.IsCurrentCellInEditMode && ModelCell(view.CurrentCell) is UltraGridCell cell
+                && EditorText(cell) is string text && text.Length > 0 && !cell.TryRead(text, out _))
+            {
+                // A text that the column does not take is refused: the cell stays in edit mode unless the handler lets it go.
+                e.Cancel = OnCellDataError(true).StayInEditMode;
             }
         }
 
