@@ -224,6 +224,9 @@ namespace Galtarix.Cascade.Engine
             string kind = RepTypeName == "XDoc" ? "XDocNode" : RepTypeName == "Asci" || RepTypeName == "XAsc" ? "TextRepresentation" : "TiffRepresentation";
             return (CscRepresentation)Items.FirstOrDefault(r => r.GetType().GetInterfaces().Any(i => i.Name.EndsWith(kind, StringComparison.Ordinal)));
         }
+
+        /// <summary>Keeps the representation itself, also one of another type library (the image classifier's TIFF one).</summary>
+        public override void Append(CscRepresentation pRepresentation) => AddItem(pRepresentation, -1);
     }
 
     internal partial class CscValidationRuleClass

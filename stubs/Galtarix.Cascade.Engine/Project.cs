@@ -129,10 +129,10 @@ namespace Galtarix.Cascade.Engine
         }
 
         /// <summary>A classification view: a classifier of the type given (as the designer names them, e.g.
-        /// "AFTextClassifier"), known by its name; the view classifies nothing here.</summary>
+        /// "AFTextClassifier"; "TiffClassifier" is the image classifier), known by its name; the view classifies nothing here.</summary>
         public override void AddView(string Type, string Name)
         {
-            var view = new CscInstructionClassifierClass();
+            var view = Type == "TiffClassifier" ? new CscImgClassifierClass() : (EngineObject)new CscInstructionClassifierClass();
             view.Values["Name"] = Name;
             view.Values["TypeName"] = Type;
             view.Values["TypeDisplayName"] = Type;

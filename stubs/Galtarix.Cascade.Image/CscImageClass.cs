@@ -36,7 +36,16 @@ namespace Galtarix.Cascade.Image
         public virtual void Save(string FileName, CscImageFileFormat FileFormat = CscImageFileFormat.CscImgFileFormatUnknown)
         {
             var format = FileFormat == CscImageFileFormat.CscImgFileFormatUnknown ? fileFormat : FileFormat;
-            Bits.Save(FileName, ImageFormatOf(format));
+            // libgdiplus writes TIFF from 24- and 32-bit images only: an indexed (binary, grey) image is written as its
+            // 24-bit copy, pixel for pixel (libgdiplus reads a bitonal TIFF as 24-bit too).
+            var written = Bits;
+            if ((written.PixelFormat & PixelFormat.Indexed) != 0 && ImageFormatOf(format).Equals(ImageFormat.Tiff))
+            {
+                written = new Bitmap(Bits.Width, Bits.Height, PixelFormat.Format24bppRgb);
+                CopyResolution(Bits, written);
+                using (var g = Graphics.FromImage(written)) g.DrawImage(Bits, new Rectangle(0, 0, Bits.Width, Bits.Height));
+            }
+            using (written == Bits ? null : written) written.Save(FileName, ImageFormatOf(format));
             fileName = FileName;
             fileFormat = format;
         }
