@@ -105,6 +105,19 @@ Public Class CscGerAmountExtractionClass
         MyBase.New("CscGerAmountExtraction")
     End Sub
 
+    ''' <summary>
+    ''' The amounts that the locator finds, as its 18 sub-fields: named and ordered as the fields of the invoice
+    ''' validation (the engine stand-in's), which the amount validation page pairs with them by position.
+    ''' </summary>
+    Public Overrides ReadOnly Property SubFieldNames As IList(Of String)
+        Get
+            Return {"Subtotal", "NetAmount0",
+                    "NetAmount1", "TaxAmount1", "TaxRate1", "NetAmount2", "TaxAmount2", "TaxRate2",
+                    "NetAmount3", "TaxAmount3", "TaxRate3", "NetAmount4", "TaxAmount4", "TaxRate4",
+                    "Total", "Freight", "Charges", "Discount"}
+        End Get
+    End Property
+
     Public Overridable Property AmountFormat As CscAmountFormatType Implements ICscGerAmountExtraction.AmountFormat
     Public Overridable Property AmountFormatter As String = String.Empty Implements ICscGerAmountExtraction.AmountFormatter
     Public Overridable Property PercentageFormatter As String = String.Empty Implements ICscGerAmountExtraction.PercentageFormatter
