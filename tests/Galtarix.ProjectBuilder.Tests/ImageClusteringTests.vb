@@ -9,7 +9,7 @@ Public Class ImageClusteringTests
     Public Sub ImageClustering_OnAFolderOfImages_ListsEachImageUnderItsClusterInTheSelection()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(IO.Path.Combine(folder, "Letters"))
-        For Each name As String In {"Letters\a.tif", "b.tif", "c.TIF", "notes.txt"}
+        For Each name As String In {"Letters\a.tif", "b.TIF", "notes.txt"}
             Using page As New Bitmap(60, 40)
                 page.Save(IO.Path.Combine(folder, name.Replace("\", IO.Path.DirectorySeparatorChar)), Imaging.ImageFormat.Tiff)
             End Using
@@ -30,7 +30,7 @@ Public Class ImageClusteringTests
             Dim shown = Answering(Sub() MainWindowTests.Click(window, "Image Clustering"), options, clustering)
             Assert.True(shown.SequenceEqual({"dlgClusterOptions", "frmAutoClustering"}), String.Join(" | ", shown))
             Dim list = window.CtlFileLists.Tree_Selection
-            Assert.Equal({"a.tif Cluster1", "b.tif Cluster2", "c.TIF Cluster3"},
+            Assert.Equal({"a.tif Cluster1", "b.TIF Cluster2"},
                          Enumerable.Range(0, list.ListCount).Select(Function(row) list.get_CellText(row, 0S) & " " & list.get_CellText(row, 1S)).ToArray())
         Finally
             MainWindowTests.CloseMainWindow(window)
