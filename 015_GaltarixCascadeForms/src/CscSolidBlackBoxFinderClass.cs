@@ -14,15 +14,18 @@ namespace Galtarix.Cascade.Forms
 	public partial class CscSolidBlackBoxFinderClass : ICscSolidBlackBoxFinder, CscSolidBlackBoxFinder
 	{
 		[DispId(5)]
+		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall, MethodCodeType = System.Runtime.CompilerServices.MethodCodeType.Runtime)]
 		public virtual extern  void Clear();
 
 		/// <summary>
 		/// The search is limited to the given rectangle of the image.
 		/// </summary>
 		[DispId(6)]
+		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall, MethodCodeType = System.Runtime.CompilerServices.MethodCodeType.Runtime)]
 		public virtual extern  void Find([MarshalAs(UnmanagedType.Interface)] ICscImage pImage, int Left, int Top, int Width, int Height);
 
 		[DispId(8)]
+		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall, MethodCodeType = System.Runtime.CompilerServices.MethodCodeType.Runtime)]
 		[return: MarshalAs(UnmanagedType.Interface)]
 		public virtual extern  CscSolidBlackBoxInfo GetBox(int Index);
 	}

@@ -540,7 +540,9 @@ namespace Galtarix.Cascade.AdvZoneLoc
         public virtual double Width { get; set; }
         public virtual double Height { get; set; }
         public virtual int RecogProfileId { get; set; } = -1;
-        public virtual double Threshold { get; set; }
+        /// <summary>A new anchor zone's match threshold is 0.9, the 90 % that the anchor pages' threshold boxes
+        /// (50 to 100 %) start with; a new graphic anchor is given 0.7 by the anchor properties dialog.</summary>
+        public virtual double Threshold { get; set; } = 0.9;
         public virtual bool UseForRegistration { get; set; }
         public virtual bool IsInvalid { get; private set; }
         public virtual void SetInvalid() => IsInvalid = true;

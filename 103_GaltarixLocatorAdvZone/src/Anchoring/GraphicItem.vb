@@ -23,8 +23,15 @@ Public Class GraphicItem
     Public ReadOnly Property Bounds As Rectangle
         Get
             Dim o As Object = Item
-            If TypeOf o Is CscLinePatternInfo OrElse TypeOf o Is CscSolidBlackBoxInfo Then
-                Return New Rectangle(o.StartX + OffsetX, o.StartY + OffsetY, o.Width, o.Height)
+            ' Read through their interfaces: a box that the structure anchor panel creates is a COM object, on
+            ' which Mono does not bind late.
+            If TypeOf o Is CscLinePatternInfo Then
+                Dim line As CscLinePatternInfo = CType(o, CscLinePatternInfo)
+                Return New Rectangle(line.StartX + OffsetX, line.StartY + OffsetY, line.Width, line.Height)
+            End If
+            If TypeOf o Is CscSolidBlackBoxInfo Then
+                Dim box As CscSolidBlackBoxInfo = CType(o, CscSolidBlackBoxInfo)
+                Return New Rectangle(box.StartX + OffsetX, box.StartY + OffsetY, box.Width, box.Height)
             End If
             Return New Rectangle(o.Left + OffsetX, o.Top + OffsetY, o.Width, o.Height)
         End Get
