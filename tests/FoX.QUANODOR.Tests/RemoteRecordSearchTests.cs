@@ -80,7 +80,7 @@ namespace FoX.QUANODOR.Tests
     public void SearchGoesToTheFastestHostAndFailsOverToTheNext()
     {
       int slowPort, fastPort;
-      ServiceHost slow = Server.Start(new Server("slow", 300), out slowPort);
+      ServiceHost slow = Server.Start(new Server("slow", 1500), out slowPort);
       ServiceHost fast = Server.Start(new Server("fast", 0), out fastPort);
       try
       {
