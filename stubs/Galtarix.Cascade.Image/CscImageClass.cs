@@ -38,13 +38,7 @@ namespace Galtarix.Cascade.Image
             var format = FileFormat == CscImageFileFormat.CscImgFileFormatUnknown ? fileFormat : FileFormat;
             // libgdiplus writes TIFF from 24- and 32-bit images only: an indexed (binary, grey) image is written as its
             // 24-bit copy, pixel for pixel (libgdiplus reads a bitonal TIFF as 24-bit too).
-            var written = Bits;
-            if ((written.PixelFormat & PixelFormat.Indexed) != 0 && ImageFormatOf(format).Equals(ImageFormat.Tiff))
-            {
-                written = new Bitmap(Bits.Width, Bits.Height, PixelFormat.Format24bppRgb);
-                CopyResolution(Bits, written);
-                using (var g = Graphics.FromImage(written)) g.DrawImage(Bits, new Rectangle(0, 0, Bits.Width, Bits.Height));
-            }
+            var written = (Bits.PixelFormat & PixelFormat.Indexed) != 0 && ImageFormatOf(format).Equals(ImageFormat.Tiff) ? Copy24(Bits) : Bits;
             using (written == Bits ? null : written) written.Save(FileName, ImageFormatOf(format));
             fileName = FileName;
             fileFormat = format;
@@ -81,13 +75,9 @@ namespace Galtarix.Cascade.Image
         public virtual void CopyRect(ICscImage pSrcImage, int SrcX, int SrcY, int DestX, int DestY, int Width, int Height)
         {
             var source = ((CscImageClass)pSrcImage).Bits;
-            var target = new Bitmap(Bits.Width, Bits.Height, PixelFormat.Format24bppRgb);
-            CopyResolution(Bits, target);
+            var target = Copy24(Bits);
             using (var g = Graphics.FromImage(target))
-            {
-                g.DrawImageUnscaled(Bits, 0, 0);
                 g.DrawImage(source, new Rectangle(DestX, DestY, Width, Height), new Rectangle(SrcX, SrcY, Width, Height), GraphicsUnit.Pixel);
-            }
             SetBitmap(IsBinary ? ToBinary(target) : target);
         }
 
@@ -175,10 +165,17 @@ namespace Galtarix.Cascade.Image
 
         private Bitmap Replace24()
         {
-            var image = new Bitmap(Bits.Width, Bits.Height, PixelFormat.Format24bppRgb);
-            CopyResolution(Bits, image);
-            using (var g = Graphics.FromImage(image)) g.DrawImageUnscaled(Bits, 0, 0);
+            var image = Copy24(Bits);
             SetBitmap(image);
+            return image;
+        }
+
+        /// <summary>A 24-bit copy of the image, pixel for pixel, at its resolution.</summary>
+        private static Bitmap Copy24(Bitmap source)
+        {
+            var image = new Bitmap(source.Width, source.Height, PixelFormat.Format24bppRgb);
+            CopyResolution(source, image);
+            using (var g = Graphics.FromImage(image)) g.DrawImage(source, new Rectangle(0, 0, source.Width, source.Height));
             return image;
         }
 

@@ -106,15 +106,13 @@ Public Class CscGerAmountExtractionClass
     End Sub
 
     ''' <summary>
-    ''' The amounts that the locator finds, as its 18 sub-fields: named and ordered as the fields of the invoice
-    ''' validation (the engine stand-in's), which the amount validation page pairs with them by position.
+    ''' The amounts that the locator finds, as its sub-fields: the fields of the invoice validation (the engine
+    ''' stand-in's), named and ordered as it gives them, which the amount validation page pairs with them by position.
     ''' </summary>
     Public Overrides ReadOnly Property SubFieldNames As IList(Of String)
         Get
-            Return {"Subtotal", "NetAmount0",
-                    "NetAmount1", "TaxAmount1", "TaxRate1", "NetAmount2", "TaxAmount2", "TaxRate2",
-                    "NetAmount3", "TaxAmount3", "TaxRate3", "NetAmount4", "TaxAmount4", "TaxRate4",
-                    "Total", "Freight", "Charges", "Discount"}
+            Dim validation As New CscInvoiceValidation()
+            Return Enumerable.Range(0, validation.FieldCount).Select(Function(i) validation.FieldName(i)).ToList()
         End Get
     End Property
 
