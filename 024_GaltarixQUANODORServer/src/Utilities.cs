@@ -293,7 +293,9 @@ namespace Galtarix.QUANODOR.Server.Helper
                 InstanceName = ConfigFile.GetInstanceNameIfExistsOrSetDefault(defaults.InstanceName),
                 DataRootFolder = ConfigFile.GetDataRootFolderIfExistsOrSetDefault(defaults.DataRootFolder),
                 Port = ConfigFile.GetPortIfExistsOrSetDefault(defaults.Port),
-                LogLevel = ConfigFile.GetLogLevelIfExistsOrSetDefault(defaults.LogLevel),
+                // Without a LogLevel the level stays Undefined: the log takes the instance registry's, as without /ll.
+                LogLevel = string.IsNullOrEmpty(System.Configuration.ConfigurationManager.AppSettings["LogLevel"]) ? LogLevel.Undefined
+                    : ConfigFile.GetLogLevelIfExistsOrSetDefault(defaults.LogLevel),
                 Language = ConfigFile.GetLanguageIfExistsOrSetDefault(defaults.Language),
                 RunningMode = ConfigFile.GetRunningModeIfExistsOrSetDefault(defaults.RunningMode),
                 QuanodorGroupName = ConfigFile.GetQuanodorAdministratorsGroupNameIfExistsOrSetDefault(defaults.QuanodorGroupName),

@@ -313,7 +313,11 @@ Partial Public Class ctlFolderFieldDef
     End Function
 
     Private Sub RenameField()
-
+        ' The name cell of the active row goes into edit mode; the new name reaches the model through
+        ' FieldGrid_BeforeExitEditMode.
+        If FieldGrid.ActiveRow Is Nothing Then Exit Sub
+        FieldGrid.ActiveRow.Cells(0).Activate()
+        FieldGrid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode, False, False)
     End Sub
 
     Private Sub DeleteField()

@@ -17,7 +17,7 @@ Public Class dlgProjectSettings
     Private ReadOnly Pages As New List(Of IProjectSettingsTabViewModel)
     Private m_bChanged As Boolean
 
-    ''' <summary>Whether a page raised SettingsChanged (something changed, kept with OK).</summary>
+    ''' <summary>Whether a page raised SettingsChanged or Modified (something changed, kept with OK).</summary>
     Public ReadOnly Property Changed() As Boolean
         Get
             Return m_bChanged
@@ -42,7 +42,7 @@ Public Class dlgProjectSettings
     Public Function ShowOptionsDialog(ByVal oProject As CscProject, ByVal ViewOptions As Collection, ByVal oParent As Object, ByVal nStartTab As String, ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oMenuCustomization As Object, ByRef bAllowUpdateDocuments As Boolean) As DialogResult
         AddPage("General", My.Resources.dlgProjectSettings_lng.TabGeneral, New ctlProjectGeneral, oProject)
         AddPage("DocumentSeparation", My.Resources.dlgProjectSettings_lng.TabDocumentSeparation, New ctlDocumentSeparation, oProject)
-        AddPage("Classification", My.Resources.dlgProjectSettings_lng.TabClassification, New ctlStructureMethods, oProject)
+        AddPage("DocReview", My.Resources.dlgProjectSettings_lng.TabClassification, New ctlStructureMethods, oProject)
         AddPage("CleanupProfiles", My.Resources.dlgProjectSettings_lng.TabCleanupProfiles, New ctlImageCleanupProfiles, oProject)
         AddPage("RecogProfiles", My.Resources.dlgProjectSettings_lng.TabRecogProfiles, New ctlProfiles, oProject)
         AddPage("CountrySettings", My.Resources.dlgProjectSettings_lng.TabCountrySettings, New ctlCountrySpecificSettings, oProject)
@@ -72,8 +72,9 @@ Public Class dlgProjectSettings
         Dim oPage As IProjectSettingsTabViewModel = CType(oControl, IProjectSettingsTabViewModel)
         oPage.Initialize(oProject, m_IOEM, Galtarix.TransConf.Repository.Interface.ProjectType.StandardKtmProject)
         Pages.Add(oPage)
-        ' Each page has its own SettingsChanged event (of its own delegate type), raised when the user changes something.
-        Dim oEvent As Reflection.EventInfo = oControl.GetType().GetEvent("SettingsChanged")
+        ' Each page has its own SettingsChanged event (of its own delegate type), raised when the user changes something;
+        ' the country and table pages raise Modified instead.
+        Dim oEvent As Reflection.EventInfo = If(oControl.GetType().GetEvent("SettingsChanged"), oControl.GetType().GetEvent("Modified"))
         If oEvent IsNot Nothing Then oEvent.AddEventHandler(oControl, [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "Page_SettingsChanged"))
     End Sub
 

@@ -140,8 +140,10 @@ Public Class frmSeparationBenchmark
         Dim alist As List(Of ICscXDocInfo) = New List(Of ICscXDocInfo)()
         For lDocIndex As Integer = 0 To oRootFolder.GetTotalDocumentCount - 1
             Dim oDocInfo As CscXDocInfo = oRootFolder.GetDocInfoByGlobalIndex(lDocIndex)
-            ' A text has no pages of images to be separated.
-            If oDocInfo.InitMode = CscXDocInfoInitMode.XDocInfoInitMode_DefaultFromText Then
+            ' A text has no pages of images to be separated, whether the folder was read from the text file or from its
+            ' XDoc file: its source file is the text file.
+            Dim oSourceFiles As CscCDocSourceFiles = oDocInfo.XDocument.CDoc.SourceFiles
+            If oSourceFiles.Count > 0 AndAlso IO.Path.GetExtension(oSourceFiles.ItemByIndex(0).FileName).ToLower() = ".txt" Then
                 MessageBox.Show(frmSeparationBenchmark_lng.WARNING_NotSupportedFiles, m_IOEM.MsgBoxTitle)
                 Exit Sub
             End If

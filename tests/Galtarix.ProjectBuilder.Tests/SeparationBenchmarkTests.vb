@@ -8,7 +8,7 @@ Imports Galtarix.ProjectBuilder
 Public Class SeparationBenchmarkTests
 
     ''' <summary>"Open Test Folder" on a folder, as the user chooses it; gives what the opening showed.</summary>
-    Private Shared Function OpenTestFolder(ByVal window As frmMain, ByVal folder As String) As List(Of String)
+    Friend Shared Function OpenTestFolder(ByVal window As frmMain, ByVal folder As String) As List(Of String)
         Dim chooseFolder As Action(Of Form) =
             Sub(dialog)
                 DirectCast(dialog, dlgGetFolder).cboFolder.Text = folder
@@ -21,7 +21,7 @@ Public Class SeparationBenchmarkTests
     ''' A new project whose document separation is switched on in its settings, and a test folder that the action fills
     ''' opened; runs the job on the window and the folder, then closes the window and deletes its folder.
     ''' </summary>
-    Private Shared Sub WithTestFolder(ByVal fill As Action(Of String), ByVal job As Action(Of frmMain, String))
+    Friend Shared Sub WithTestFolder(ByVal fill As Action(Of String), ByVal job As Action(Of frmMain, String))
         Dim root As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
         Dim window As New frmMain()
         Try
@@ -50,7 +50,7 @@ Public Class SeparationBenchmarkTests
         End Try
     End Sub
 
-    Private Shared Function Benchmark() As frmSeparationBenchmark
+    Friend Shared Function Benchmark() As frmSeparationBenchmark
         Return Application.OpenForms.OfType(Of frmSeparationBenchmark)().SingleOrDefault(Function(shownForm) shownForm.Visible)
     End Function
 
