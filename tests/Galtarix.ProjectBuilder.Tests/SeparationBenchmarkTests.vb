@@ -45,6 +45,8 @@ Public Class SeparationBenchmarkTests
             Assert.True(shown.SequenceEqual({"dlgGetFolder"}), String.Join(" | ", shown))
             job(window, folder)
         Finally
+            ' The benchmark window is a window of its own: closed with the test, so that the next finds none.
+            Benchmark()?.Close()
             MainWindowTests.CloseMainWindow(window, DialogResult.No, DialogResult.No)
             If IO.Directory.Exists(root) Then IO.Directory.Delete(root, True)
         End Try
