@@ -159,7 +159,11 @@ Public Class BatchView
         m_oXDocInfo = Nothing
         m_nPageIndex = -1
         m_Tree.BeginUpdate()
+        ' Mono's tree selects other rows while they are removed: none of the old batch's documents is taken for it.
+        Dim bSelecting As Boolean = m_bSelecting
+        m_bSelecting = True
         m_Tree.Nodes.Clear()
+        m_bSelecting = bSelecting
         ' Without a folder (no test folder loaded yet) the batch is empty.
         If oXRootFolder Is Nothing Then
         ElseIf DisplayBatchNode Then
@@ -478,6 +482,8 @@ Public Class BatchView
 #End Region
 
     Private Sub OnNodeSelected(ByVal node As TreeNode)
+        ' A page of the document that the host selects while the tree loads it (LoadDocument) is the page shown.
+        If m_bSelecting AndAlso m_oXDocInfo IsNot Nothing AndAlso TypeOf node.Tag Is Integer AndAlso node.Parent.Tag Is m_oXDocInfo Then m_nPageIndex = DirectCast(node.Tag, Integer)
         If m_bSelecting Then Exit Sub
         m_bSelecting = True
         Try

@@ -1,6 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar: a bar of groups, each with the container
 // control of its page. Here the groups are a row of buttons over the selected group's container; clicking one
-// selects its group and raises SelectedGroupChanged. Styles and settings are kept as set.
+// selects its group and raises SelectedGroupChanged. The buttons wrap into rows; mouse events of the buttons and links
+// reach the bar with their point, as on the maker's bar, which draws them itself. Styles and settings are kept as set.
 using System;
 using System.ComponentModel;
 using System.Drawing;
@@ -10,15 +11,32 @@ namespace Infragistics.Win.UltraWinExplorerBar
 {
     public class UltraExplorerBar : Control, ISupportInitialize
     {
-        private readonly FlowLayoutPanel header = new FlowLayoutPanel { Dock = DockStyle.Top, Height = 28, WrapContents = false };
+        private readonly FlowLayoutPanel header = new FlowLayoutPanel { Dock = DockStyle.Top, AutoSize = true };
         private readonly FlowLayoutPanel itemsPage = new FlowLayoutPanel { Dock = DockStyle.Fill, FlowDirection = FlowDirection.TopDown, WrapContents = false, AutoScroll = true, Visible = false };
         private UltraExplorerBarGroup selectedGroup;
+        private TextBox editor;
+        private bool exitingEdit;
 
         public UltraExplorerBar()
         {
             Groups = new UltraExplorerBarGroupsCollection(this);
             Controls.Add(itemsPage);
             Controls.Add(header);
+            ForwardMouse(header);
+            ForwardMouse(itemsPage);
+        }
+
+        /// <summary>A part's mouse button events are the bar's, at the point of the bar.</summary>
+        private void ForwardMouse(Control part)
+        {
+            part.MouseDown += (sender, e) => OnMouseDown(AtBar(part, e));
+            part.MouseUp += (sender, e) => OnMouseUp(AtBar(part, e));
+        }
+
+        private MouseEventArgs AtBar(Control part, MouseEventArgs e)
+        {
+            Point p = PointToClient(part.PointToScreen(e.Location));
+            return new MouseEventArgs(e.Button, e.Clicks, p.X, p.Y, e.Delta);
         }
 
         public ImageList ImageListLarge { get; set; }
@@ -33,13 +51,16 @@ namespace Infragistics.Win.UltraWinExplorerBar
         /// <summary>Raised with SelectedGroupChanged when another group becomes the shown one.</summary>
         public event GroupEventHandler ActiveGroupChanged;
 
-        /// <summary>Raised by the item editing, checking and dragging of the maker's bar, which this bar does not offer.</summary>
+        /// <summary>An item was checked or unchecked.</summary>
         public event ItemEventHandler ItemCheckStateChanged;
 
+        /// <summary>An item's caption edit (Rename) ended.</summary>
         public event ItemEventHandler ItemExitedEditMode;
 
+        /// <summary>An item's caption edit is ending, with the text typed; a cancel keeps it going.</summary>
         public event CancelableItemExitingEditModeEventHandler ItemExitingEditMode;
 
+        /// <summary>Raised by the item dragging of the maker's bar, which this bar does not offer.</summary>
         public event CancelableItemEventHandler ItemDragging;
 
         public event ItemDragOverEventHandler ItemDragOver;
@@ -89,6 +110,7 @@ namespace Infragistics.Win.UltraWinExplorerBar
                 button.FlatAppearance.BorderSize = group == selectedGroup ? 2 : 0;
                 var shown = group;
                 button.Click += (sender, e) => SelectedGroup = shown;
+                ForwardMouse(button);
                 header.Controls.Add(button);
                 if (group.Container != null)
                 {
@@ -118,10 +140,71 @@ namespace Infragistics.Win.UltraWinExplorerBar
                 if (item.Checked) link.Font = new Font(link.Font, FontStyle.Bold);
                 var clicked = item;
                 link.LinkClicked += (sender, e) => ItemClick?.Invoke(this, new ItemEventArgs(clicked));
+                ForwardMouse(link);
                 itemsPage.Controls.Add(link);
             }
 
             itemsPage.BringToFront();
+            editor?.BringToFront();
+        }
+
+        /// <summary>
+        /// Edits an item's caption in a box over its link: Enter or leaving the box ends the edit with the text typed,
+        /// Escape without it; ItemExitingEditMode may change the text or cancel (the edit goes on), then the item takes
+        /// the text and ItemExitedEditMode follows. Keys typed in the box are the bar's KeyDown too.
+        /// </summary>
+        internal void BeginEdit(UltraExplorerBarItem item)
+        {
+            if (editor != null) return;
+            Control link = null;
+            foreach (Control shown in itemsPage.Controls)
+            {
+                if (shown.Tag == item) link = shown;
+            }
+
+            if (link == null) return;
+            editor = new TextBox { Text = item.Text, Tag = item, Left = itemsPage.Left + link.Left, Top = itemsPage.Top + link.Top, Width = Math.Max(link.Width, itemsPage.ClientSize.Width - link.Left - 4) };
+            editor.KeyDown += (sender, e) =>
+            {
+                OnKeyDown(e);
+                if (e.KeyCode != Keys.Enter && e.KeyCode != Keys.Escape) return;
+                e.SuppressKeyPress = true;
+                EndEdit(e.KeyCode == Keys.Enter);
+            };
+            editor.LostFocus += (sender, e) => EndEdit(true);
+            Controls.Add(editor);
+            editor.BringToFront();
+            editor.Focus();
+            editor.SelectAll();
+        }
+
+        private void EndEdit(bool apply)
+        {
+            if (editor == null || exitingEdit) return;
+            var item = (UltraExplorerBarItem)editor.Tag;
+            var exiting = new CancelableItemExitingEditModeEventArgs(item, editor.Text);
+            exitingEdit = true;
+            try
+            {
+                ItemExitingEditMode?.Invoke(this, exiting);
+            }
+            finally
+            {
+                exitingEdit = false;
+            }
+
+            if (exiting.Cancel)
+            {
+                editor.Focus();
+                return;
+            }
+
+            TextBox box = editor;
+            editor = null;
+            Controls.Remove(box);
+            box.Dispose();
+            if (apply) item.Text = exiting.EditedText;
+            ItemExitedEditMode?.Invoke(this, new ItemEventArgs(item));
         }
 
         void ISupportInitialize.BeginInit()
@@ -157,10 +240,12 @@ namespace Infragistics.Win.UltraWinExplorerBar
             }
         }
 
-        /// <summary>The group whose button is at a point of the bar, or Nothing.</summary>
+        /// <summary>The group at a point of the bar: that of the button there, below the buttons the shown one; or Nothing.</summary>
         public UltraExplorerBarGroup GroupFromPoint(int x, int y)
         {
-            Control button = header.GetChildAtPoint(header.PointToClient(PointToScreen(new Point(x, y))));
+            if (!ClientRectangle.Contains(x, y)) return null;
+            if (y >= header.Bottom) return selectedGroup;
+            Control button = header.GetChildAtPoint(new Point(x - header.Left, y - header.Top));
             return button == null ? null : button.Tag as UltraExplorerBarGroup;
         }
 

@@ -63,9 +63,10 @@ namespace Infragistics.Win.UltraWinExplorerBar
             get { return Settings; }
         }
 
-        /// <summary>Starts editing the caption; this bar edits no captions, so the item keeps its text.</summary>
+        /// <summary>Starts editing the caption in the bar, where the item is shown (its group is the shown one).</summary>
         public void Rename()
         {
+            Group?.Bar?.BeginEdit(this);
         }
 
         /// <summary>The item's place in its group; -1 outside a group.</summary>

@@ -1,0 +1,72 @@
+Imports Galtarix.Cascade.Project
+Imports Galtarix.ProjectBuilder
+
+' The templates of an invoice project in frmMain's explorer bar: added and renamed from the menus that a right click on
+' the bar opens, their names typed in the bar.
+Public Class TemplateBarTests
+
+    Private Const Hidden As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+
+    Private Shared Function Parts(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Parts(c)))
+    End Function
+
+    ''' <summary>A right click on a part of the bar (its button or link of the caption given).</summary>
+    Private Shared Sub RightClick(ByVal window As frmMain, ByVal caption As String)
+        Dim part As Control = Parts(window.UltraExplorerBar1).Single(Function(c) c.Visible AndAlso c.Text = caption)
+        GetType(Control).GetMethod("OnMouseDown", Hidden).Invoke(part, {New MouseEventArgs(MouseButtons.Right, 1, 4, 4, 0)})
+    End Sub
+
+    ''' <summary>The name typed in the bar's caption editor, then Enter.</summary>
+    Private Shared Sub TypeName(ByVal window As frmMain, ByVal name As String)
+        Dim editor As TextBox = window.UltraExplorerBar1.Controls.OfType(Of TextBox)().Single()
+        editor.Text = name
+        GetType(Control).GetMethod("OnKeyDown", Hidden).Invoke(editor, {New KeyEventArgs(Keys.Enter)})
+    End Sub
+
+    <Fact>
+    Public Sub ATemplateAddedAndRenamedFromTheExplorerBar_MakesAndRenamesItsClass()
+        Product()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim project As CscProject = New CscProjectClass()
+        project.AddClass("Invoice", "")
+        project.IsInvoiceProject = True
+        Dim file As String = IO.Path.Combine(folder, "Invoices.fpr")
+        project.Save(file)
+        Dim window As New frmMain()
+        window.ProjectFilename = file.Replace("/", "\")
+        Try
+            MainWindowTests.NothingShown(MainWindowTests.OpenMainWindow(window))
+            Dim opened As frmMain = window
+            Dim popups As New List(Of String)
+            AddHandler window.utmMain.BeforeToolDropdown, Sub(sender, e) popups.Add(e.Tool.Key)
+
+            ' The Templates group's button right clicked: Add Template, the name typed.
+            MainWindowTests.NothingShown(Answering(
+                Sub()
+                    RightClick(opened, opened.UltraExplorerBar1.Groups("Templates").Text)
+                    ClickToolOf(opened.utmMain, "Add Template")
+                    TypeName(opened, "Acme")
+                End Sub))
+            Assert.Equal({"ctxNewTemplate"}, popups)
+            Assert.Equal("Acme", window.Project.BaseClasses(1).SubClasses(1).Name)
+
+            ' The template right clicked: Rename Template, the new name typed (the designer saves the project for it).
+            Dim shown = Answering(
+                Sub()
+                    RightClick(opened, "Acme")
+                    ClickToolOf(opened.utmMain, "Rename Template")
+                    TypeName(opened, "Acme Corp")
+                End Sub, DialogResult.OK)
+            Assert.Equal(1, shown.Count)
+            Assert.Equal({"ctxNewTemplate", "Templates"}, popups)
+            Assert.Equal("Acme Corp", window.Project.BaseClasses(1).SubClasses(1).Name)
+            Assert.Equal("Acme Corp", window.UltraExplorerBar1.Groups("Templates").Items(0).Key)
+        Finally
+            MainWindowTests.CloseMainWindow(window, DialogResult.No, DialogResult.No)
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+End Class
