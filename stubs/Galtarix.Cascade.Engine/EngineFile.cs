@@ -48,6 +48,19 @@ namespace Galtarix.Cascade.Engine
             LoadFromString(target, File.ReadAllText(fileName));
         }
 
+        /// <summary>A new object of the kind that a file written by Save holds, read from it.</summary>
+        public static EngineObject LoadNew(string fileName)
+        {
+            string xml = File.ReadAllText(fileName);
+            var document = new XmlDocument();
+            document.LoadXml(xml);
+            var kind = typeof(EngineFile).Assembly.GetType(typeof(EngineFile).Namespace + "." + (document.DocumentElement?.FirstChild as XmlElement)?.GetAttribute("type"), false);
+            if (kind == null || !typeof(EngineObject).IsAssignableFrom(kind)) throw new InvalidDataException("Not a file of the engine stand-in");
+            var value = (EngineObject)Activator.CreateInstance(kind, true);
+            LoadFromString(value, xml);
+            return value;
+        }
+
         public static void LoadFromString(EngineObject target, string xml)
         {
             var document = new XmlDocument();

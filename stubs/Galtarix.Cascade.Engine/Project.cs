@@ -4,7 +4,7 @@
 // the stand-in's own XML file (EngineFile), with a read password where one is set; a class's sample documents are
 // the Sample<n>.xdc files of its folder under Samples beside the project file. A class's fields are added and inserted
 // with their type, and a name is taken (ItemExistsRec) where the class or a class below it has a field of that name;
-// a class below another lists that class's fields first, marked Derived;
+// a class below another lists that class's fields and locators first, marked Derived, which are renamed only there;
 // the same for the folder fields of a folder and the folders below it. The project's script variables (and script
 // resources) are found by their key, which Add refuses where it is taken. Its OCR error pairs are read back as
 // AddOCRError stored them. The RaiseEvent... calls fire the
@@ -335,11 +335,21 @@ namespace Galtarix.Cascade.Engine
         protected override object Call(string name, object[] args)
         {
             Inherit();
+            RefuseDerivedRename(this, name, args);
             return base.Call(name, args);
         }
 
+        /// <summary>The engine renames a derived field or locator only in the class that defines it.</summary>
+        internal static void RefuseDerivedRename(EngineCollection items, string name, object[] args)
+        {
+            if (name == "Rename" && args.Length == 2 && items.Item("Item", args[0]) is EngineObject item && item.Values.TryGetValue("Derived", out var derived) && (bool)derived)
+                throw new ArgumentException("The " + (item is CscFieldDefClass ? "field " : "locator ") + args[0] + " is derived from the class "
+                    + ((CscClassClass)items.Owner).ParentClass.Name + ": it can be renamed only there.");
+        }
+
         /// <summary>A class below another lists that class's fields first, as derived fields of its own (of their
-        /// name and type; each keeps the locator that it is given in this class), then its own fields.</summary>
+        /// name and type; each names the parent's locator until it is given another one in this class), then its own
+        /// fields.</summary>
         private void Inherit()
         {
             var parent = (Owner as CscClassClass)?.ParentClass as CscClassClass;
@@ -356,12 +366,13 @@ namespace Galtarix.Cascade.Engine
                     {
                         copy = new CscFieldDefClass { Owner = this };
                         copy.Values["Derived"] = true;
-                        copy.Values["Locator"] = field.Locator;
                     }
                     derived.Remove(copy);
                     copy.Source = field;
                     copy.Values["Name"] = field.Name;
                     copy.Values["FieldType"] = field.FieldType;
+                    if (copy.Locator == Convert<string>(copy.Values.TryGetValue("InheritedLocator", out var followed) ? followed : null))
+                        copy.Values["Locator"] = copy.Values["InheritedLocator"] = field.Locator;
                     inherited.Add(copy);
                 }
             }
@@ -376,6 +387,58 @@ namespace Galtarix.Cascade.Engine
     {
         /// <summary>The field of the class above that a derived field stands for (found by name after loading).</summary>
         internal CscFieldDefClass Source;
+    }
+
+    internal partial class CscLocatorDefsClass
+    {
+        protected override object GetValue(string name)
+        {
+            Inherit();
+            return base.GetValue(name);
+        }
+
+        protected override object GetIndexedValue(string name, object[] index)
+        {
+            Inherit();
+            return base.GetIndexedValue(name, index);
+        }
+
+        protected override object Call(string name, object[] args)
+        {
+            Inherit();
+            CscFieldDefsClass.RefuseDerivedRename(this, name, args);
+            return base.Call(name, args);
+        }
+
+        /// <summary>A class below another lists that class's locators first, as derived locators of its own (of their
+        /// name; each keeps the method that it is given in this class), then its own locators.</summary>
+        private void Inherit()
+        {
+            var parent = ((Owner as CscClassClass)?.ParentClass as CscClassClass)?.Locators as CscLocatorDefsClass;
+            parent?.Inherit();
+            var derived = Items.OfType<CscLocatorDefClass>().Where(l => l.Derived).ToList();
+            var inherited = new List<object>();
+            foreach (CscLocatorDefClass locator in parent?.Items ?? new List<object>())
+            {
+                var copy = derived.FirstOrDefault(d => d.Source == locator) ?? derived.FirstOrDefault(d => d.Source == null && d.Name == locator.Name)
+                    ?? new CscLocatorDefClass { Owner = this };
+                derived.Remove(copy);
+                copy.Source = locator;
+                copy.Values["Derived"] = true;
+                copy.Values["Name"] = locator.Name;
+                inherited.Add(copy);
+            }
+            var own = Items.Where(i => !(i is CscLocatorDefClass locator && locator.Derived)).ToList();
+            Items.Clear();
+            Items.AddRange(inherited);
+            Items.AddRange(own);
+        }
+    }
+
+    internal partial class CscLocatorDefClass
+    {
+        /// <summary>The locator of the class above that a derived locator stands for (found by name after loading).</summary>
+        internal CscLocatorDefClass Source;
     }
 
     internal partial class CscFolderFieldDefsClass

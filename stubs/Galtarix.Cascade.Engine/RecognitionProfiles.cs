@@ -1,8 +1,11 @@
 // Stand-in for the native document engine (see EngineObject.cs): the project's recognition and image cleanup profile
 // collections are one engine object each, which both the project's and the Memphis forms type libraries describe: the
 // Memphis interfaces work on the same items (found by id and name, appended, removed, renamed, default profile ids
-// kept as set). A FineReader zone profile is an OCR zone profile, and it is also one of the project's recognition
-// profiles.
+// kept as set). A profile is exported to a file of its own (kept as a project keeps it) and imported from one as a
+// new profile (of the next free ID and a name that no profile has). A FineReader zone profile is an OCR zone profile,
+// and it is also one of the project's recognition profiles.
+using System;
+using System.IO;
 using System.Linq;
 using MemphisForms = Galtarix.Memphis.Forms;
 using MemphisFR = Galtarix.Memphis.FR;
@@ -51,8 +54,15 @@ namespace Galtarix.Cascade.Engine
         void MemphisForms.IMpsRecogProfiles.SetFallBackGuid(int ID, string pProfieGuid) => Set("FallBackGuid" + ID, pProfieGuid);
         MemphisForms.MpsRecogProfiles MemphisForms.IMpsRecogProfiles.Clone() => Call<MemphisForms.MpsRecogProfiles>("Clone", new object[0]);
         void MemphisForms.IMpsRecogProfiles.Copy(MemphisForms.MpsRecogProfiles pOther) => Call("Copy", new object[] { pOther });
-        void MemphisForms.IMpsRecogProfiles.Export(string FileName, int ProfileId) => Call("Export", new object[] { FileName, ProfileId });
-        int MemphisForms.IMpsRecogProfiles.Import(string FileName) => Call<int>("Import", new object[] { FileName });
+        void MemphisForms.IMpsRecogProfiles.Export(string FileName, int ProfileId) => ProfileFile.Export(this, FileName, ProfileId);
+        int MemphisForms.IMpsRecogProfiles.Import(string FileName)
+        {
+            var profile = ProfileFile.Import<MemphisFR.IMpsRecogProfile>(FileName);
+            profile.ID = Items.OfType<MemphisFR.IMpsRecogProfile>().Select(p => p.ID + 1).DefaultIfEmpty(0).Max();
+            profile.Name = UniqueName(profile.Name);
+            AddItem(profile, -1);
+            return profile.ID;
+        }
 
         /// <summary>The name, or the name with the lowest number appended that no item has.</summary>
         private string UniqueName(string name)
@@ -86,13 +96,38 @@ namespace Galtarix.Cascade.Engine
         void MemphisForms.IMpsImageCleanupProfiles.SetNextId(int NewVal) => Set("NextId", NewVal);
         MemphisForms.MpsImageCleanupProfiles MemphisForms.IMpsImageCleanupProfiles.Clone() => Call<MemphisForms.MpsImageCleanupProfiles>("Clone", new object[0]);
         void MemphisForms.IMpsImageCleanupProfiles.Copy(MemphisForms.MpsImageCleanupProfiles pOther) => Call("Copy", new object[] { pOther });
-        void MemphisForms.IMpsImageCleanupProfiles.Export(string FileName, int ProfileId) => Call("Export", new object[] { FileName, ProfileId });
-        int MemphisForms.IMpsImageCleanupProfiles.Import(string FileName) => Call<int>("Import", new object[] { FileName });
+        void MemphisForms.IMpsImageCleanupProfiles.Export(string FileName, int ProfileId) => ProfileFile.Export(this, FileName, ProfileId);
+        int MemphisForms.IMpsImageCleanupProfiles.Import(string FileName)
+        {
+            var profile = ProfileFile.Import<MemphisForms.IMpsImageCleanupProfile>(FileName);
+            string name = profile.Name;
+            ((MemphisForms.IMpsImageCleanupProfiles)this).GetUniqueName(ref name);
+            profile.Name = name;
+            profile.ID = GetNextId(true);
+            AddItem(profile, -1);
+            return profile.ID;
+        }
         int MemphisForms.IMpsImageCleanupProfiles.Count => Items.Count;
         MemphisForms.MpsImageCleanupProfile MemphisForms.IMpsImageCleanupProfiles.this[int Index] => (MemphisForms.MpsImageCleanupProfile)Items[Index];
 
         /// <summary>The next free id; Arg1 is kept as the engine's flag.</summary>
         public override int GetNextId(bool Arg1) => Items.OfType<MemphisForms.IMpsImageCleanupProfile>().Select(p => p.ID + 1).DefaultIfEmpty(0).Max();
+    }
+
+    /// <summary>A profile exported to a file of its own and imported from one.</summary>
+    internal static class ProfileFile
+    {
+        /// <summary>Writes the profile of the ID to the file, as a project keeps it.</summary>
+        internal static void Export(EngineCollection profiles, string fileName, int profileId) =>
+            EngineFile.Save((EngineObject)profiles.Item("ItemByID", profileId) ?? throw new ArgumentException("There is no profile of the ID " + profileId), fileName);
+
+        /// <summary>The profile of a file that Export wrote, read back as a new one, with a GUID of its own.</summary>
+        internal static T Import<T>(string fileName) where T : class
+        {
+            var profile = EngineFile.LoadNew(fileName);
+            profile.Values.Remove("GUID");
+            return profile as T ?? throw new InvalidDataException("The file " + fileName + " holds no profile of this kind.");
+        }
     }
 
     internal partial class MpsPageRecogProfileFRClass : CascadeProject.IMpsRecogProfile

@@ -1,12 +1,14 @@
 // Stand-in for the native document engine (see EngineObject.cs): a document's field is a validation item, which the
 // validation methods validate by its text. A standard validation checks the text's length and characters as its
 // settings ask; a date validation reads the text as a date (of the current culture: a date formatter's work is the
-// engine's) and checks it against the days allowed before and after its reference date. A multi-field script
+// engine's) and checks it against the days allowed before and after its reference date; a regular-expression
+// validation takes a text that one of its expressions matches as a whole. A multi-field script
 // validation keeps its fields in one list of names, which adding, removing, moving and renaming a field change and
 // FieldCount and FieldName read.
 using System;
 using System.Globalization;
 using System.Linq;
+using System.Text.RegularExpressions;
 using Galtarix.Cascade.XDoc;
 
 namespace Galtarix.Cascade.Engine
@@ -45,6 +47,24 @@ namespace Galtarix.Cascade.Engine
             else if (!DateTime.TryParse(text, CultureInfo.CurrentCulture, DateTimeStyles.None, out date)) ErrDescription = "The field holds no date.";
             else if (CheckPast && date < reference.AddDays(-MaxDaysPast)) ErrDescription = "The date lies more than " + MaxDaysPast + " days before the reference date.";
             else if (Convert<bool>(CheckFuture) && date > reference.AddDays(Convert<int>(MaxDaysFuture))) ErrDescription = "The date lies more than " + Convert<int>(MaxDaysFuture) + " days after the reference date.";
+            else ErrDescription = "";
+            return ErrDescription.Length == 0;
+        }
+    }
+
+    internal partial class CscRegExpValidationClass
+    {
+        /// <summary>Valid where an expression matches the whole text, once the expression's characters to ignore (and
+        /// blanks, where it ignores them) are taken out, in either case where it ignores case; else the validation's
+        /// error description (as typed, or its default localization) gives the reason.</summary>
+        public override bool ValidateSingleField(ICscXDocValidationItem pValItem, out string ErrDescription)
+        {
+            string text = CscXDocFieldClass.TextOf(pValItem);
+            bool matches = ((EngineCollection)RegularExpressions).Items.Cast<CscRegExpClass>().Any(e => Regex.IsMatch(
+                new string(text.Where(c => e.IgnoreChars.IndexOf(c) < 0 && !(e.IgnoreBlanks && c == ' ')).ToArray()),
+                "^(?:" + e.RegularExpression + ")$", e.IgnoreCase ? RegexOptions.IgnoreCase : RegexOptions.None));
+            if (text.Length == 0) ErrDescription = Convert<bool>(AllowEmptyField) ? "" : "The field is empty.";
+            else if (!matches) ErrDescription = new[] { Convert<string>(ErrorDescription), ErrorDescriptionLocalizations.Default, "The field matches none of the regular expressions." }.First(r => r.Length > 0);
             else ErrDescription = "";
             return ErrDescription.Length == 0;
         }
