@@ -56,7 +56,7 @@ Public Class ByHandTests
     ''' <summary>The button of a mode on the mode toolbar.</summary>
     Private Shared Function ModeTool(ByVal window As frmMain, ByVal key As String) As ToolStripItem
         Return window.PanelNonMatrixLowerHalf.Controls.OfType(Of UltraToolbarsDockArea)() _
-            .Where(Function(area) area.ToolbarsManager Is window.utmMode).SelectMany(Function(area) area.Controls.OfType(Of ToolStrip)().Single().Items.Cast(Of ToolStripItem)()) _
+            .Where(Function(area) area.ToolbarsManager Is window.utmMode).SelectMany(Function(area) area.Controls.OfType(Of ToolStrip)().SelectMany(Function(strip) strip.Items.Cast(Of ToolStripItem)())) _
             .Single(Function(item) TypeOf item.Tag Is ToolBase AndAlso CType(item.Tag, ToolBase).Key = key)
     End Function
 

@@ -253,9 +253,9 @@ Public Class MainWindowTests
 
     ''' <summary>Opens a menu of the main window's menu bar and clicks its entry of a tool, as the user does.</summary>
     Private Shared Sub ClickInMenu(ByVal window As frmMain, ByVal menuKey As String, ByVal toolKey As String)
-        Dim bar As ToolStrip = window.Controls.OfType(Of UltraToolbarsDockArea)() _
-            .Single(Function(area) area.ToolbarsManager Is window.utmMain AndAlso area.DockedPosition = DockedPosition.Top).Controls.OfType(Of ToolStrip)().Single()
-        bar.Items.Cast(Of ToolStripItem)().Single(Function(item) TypeOf item.Tag Is ToolBase AndAlso CType(item.Tag, ToolBase).Key = menuKey).PerformClick()
+        Dim bar As IEnumerable(Of ToolStripItem) = window.Controls.OfType(Of UltraToolbarsDockArea)() _
+            .Single(Function(area) area.ToolbarsManager Is window.utmMain AndAlso area.DockedPosition = DockedPosition.Top).Controls.OfType(Of ToolStrip)().SelectMany(Function(strip) strip.Items.Cast(Of ToolStripItem)())
+        bar.Single(Function(item) TypeOf item.Tag Is ToolBase AndAlso CType(item.Tag, ToolBase).Key = menuKey).PerformClick()
         ClickEntry(window, menuKey, toolKey)
     End Sub
 

@@ -184,6 +184,14 @@ namespace Infragistics.Win.UltraWinTabControl
             header.SendToBack();
         }
 
+        /// <summary>The selected page fills the rest once the control is shown, also where the designer resumed its
+        /// layout without performing it.</summary>
+        protected override void OnCreateControl()
+        {
+            base.OnCreateControl();
+            PerformLayout();
+        }
+
         void ISupportInitialize.BeginInit()
         {
         }

@@ -1,23 +1,26 @@
 // Stand-in for Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea: the strip along one side of a form where
-// the toolbars of its manager dock. Each area shows the toolbars docked at its side as a plain ToolStrip (laid out
-// top-down on the left and right): an item per tool instance, with the caption, image, enabled and visible state of
-// the manager's tool of that key, kept up to date as those change; a click raises the manager's ToolClick, or opens
-// the menu of a popup menu tool.
+// the toolbars of its manager dock. Each area shows the toolbars docked at its side as plain ToolStrips, one a toolbar
+// (laid out top-down on the left and right), in the order of their docked row and column: those of one row lie side by
+// side, and a new row, or a toolbar that no longer fits beside the others, begins a new line; a toolbar longer than the
+// area wraps its tools (Mono's overflow menu leaves tools that come back from it in its places). Each strip has an item
+// per tool instance, with the caption, image, enabled and visible state of the manager's tool of that key, kept up to
+// date as those change; a click raises the manager's ToolClick, or opens the menu of a popup menu tool.
 using System;
+using System.Collections.Generic;
 using System.Drawing;
+using System.Linq;
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinToolbars
 {
     public class UltraToolbarsDockArea : Control
     {
-        private readonly ToolStrip strip = new ToolStrip { Dock = DockStyle.Fill, GripStyle = ToolStripGripStyle.Hidden };
+        private readonly List<ToolStrip> strips = new List<ToolStrip>();
         private UltraToolbarsManager manager;
         private DockedPosition dockedPosition;
 
         public UltraToolbarsDockArea()
         {
-            Controls.Add(strip);
             Size = new Size(0, 0);
         }
 
@@ -51,12 +54,16 @@ namespace Infragistics.Win.UltraWinToolbars
 
         private void ShowToolbars()
         {
-            strip.Items.Clear();
+            foreach (ToolStrip old in strips) old.Dispose();
+            strips.Clear();
             bool vertical = dockedPosition == DockedPosition.Left || dockedPosition == DockedPosition.Right;
-            strip.LayoutStyle = vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : ToolStripLayoutStyle.HorizontalStackWithOverflow;
-            foreach (UltraToolbar toolbar in manager == null ? new ToolbarsCollection() : manager.Toolbars)
+            foreach (UltraToolbar toolbar in (manager == null ? new ToolbarsCollection() : manager.Toolbars).OrderBy(bar => bar.DockedRow).ThenBy(bar => bar.DockedColumn))
             {
-                if (toolbar.DockedPosition != dockedPosition || !toolbar.Visible) continue;
+                if (toolbar.DockedPosition != dockedPosition || !toolbar.Visible || toolbar.Tools.Count == 0) continue;
+                var strip = new ToolStrip { Dock = DockStyle.None, AutoSize = false, Tag = toolbar, GripStyle = ToolStripGripStyle.Hidden, LayoutStyle = ToolStripLayoutStyle.Flow };
+                ((FlowLayoutSettings)strip.LayoutSettings).FlowDirection = vertical ? FlowDirection.TopDown : FlowDirection.LeftToRight;
+                strips.Add(strip);
+                Controls.Add(strip);
                 foreach (ToolBase instance in toolbar.Tools)
                 {
                     ToolBase tool = manager.RootTool(instance.Key) ?? instance;
@@ -71,13 +78,45 @@ namespace Infragistics.Win.UltraWinToolbars
                     Show(item, instance, tool);
                     tool.SharedProps.Changed -= ToolChanged;
                     tool.SharedProps.Changed += ToolChanged;
-                    // A menu of the bar opens its tools; any other tool raises ToolClick.
-                    item.Click += (sender, e) => { if (tool is PopupMenuTool popup) popup.ShowPopup(); else { manager.OnToolClick(tool); ShowStates(); } };
+                    // A menu of the bar opens its tools under its button (beside it on the left and right); any other
+                    // tool raises ToolClick.
+                    item.Click += (sender, e) => { if (tool is PopupMenuTool popup) popup.ShowPopup(item.GetCurrentParent().PointToScreen(vertical ? new Point(item.Bounds.Right, item.Bounds.Top) : new Point(item.Bounds.Left, item.Bounds.Bottom))); else { manager.OnToolClick(tool); ShowStates(); } };
                     strip.Items.Add(item);
                 }
             }
-            if (vertical) Width = strip.Items.Count == 0 ? 0 : strip.PreferredSize.Width;
-            else Height = strip.Items.Count == 0 ? 0 : strip.PreferredSize.Height;
+            PerformLayout();
+        }
+
+        /// <summary>Places the toolbars in their rows and makes the area as deep as the rows.</summary>
+        protected override void OnLayout(LayoutEventArgs levent)
+        {
+            base.OnLayout(levent);
+            bool vertical = dockedPosition == DockedPosition.Left || dockedPosition == DockedPosition.Right;
+            int room = vertical ? Height : Width, along = 0, across = 0, depth = 0, row = 0;
+            foreach (ToolStrip strip in strips)
+            {
+                Size size = strip.PreferredSize;
+                int length = vertical ? size.Height : size.Width;
+                // A toolbar longer than the area takes a line of its own and wraps its tools.
+                if (room > 0 && length > room)
+                {
+                    size = strip.GetPreferredSize(vertical ? new Size(0, room) : new Size(room, 0));
+                    length = room;
+                }
+                int thickness = vertical ? size.Width : size.Height;
+                int stripRow = ((UltraToolbar)strip.Tag).DockedRow;
+                if (strip != strips[0] && (stripRow != row || along + length > room))
+                {
+                    across += depth;
+                    along = depth = 0;
+                }
+                row = stripRow;
+                strip.Bounds = vertical ? new Rectangle(across, along, thickness, length) : new Rectangle(along, across, length, thickness);
+                along += length;
+                depth = Math.Max(depth, thickness);
+            }
+            if (vertical) Width = across + depth;
+            else Height = across + depth;
         }
 
         /// <summary>A combo box of the tool's entries; choosing one sets the tool's SelectedIndex.</summary>
@@ -103,7 +142,7 @@ namespace Infragistics.Win.UltraWinToolbars
         /// <summary>Shows the checked state of every button again (a click in an option set changes the others).</summary>
         private void ShowStates()
         {
-            foreach (ToolStripItem item in strip.Items)
+            foreach (ToolStripItem item in strips.SelectMany(strip => strip.Items.Cast<ToolStripItem>()))
             {
                 var instance = item.Tag as ToolBase;
                 if (instance != null && item is ToolStripButton button) Show(button, instance, manager.RootTool(instance.Key) ?? instance);
@@ -123,13 +162,15 @@ namespace Infragistics.Win.UltraWinToolbars
 
         private void ToolChanged(object sender, EventArgs e)
         {
-            foreach (ToolStripItem item in strip.Items)
+            foreach (ToolStripItem item in strips.SelectMany(strip => strip.Items.Cast<ToolStripItem>()))
             {
                 var instance = item.Tag as ToolBase;
                 if (instance == null) continue;
                 ToolBase tool = manager.RootTool(instance.Key) ?? instance;
                 if (tool.SharedProps == sender) Show((ToolStripButton)item, instance, tool);
             }
+            // A new caption or a tool shown or hidden changes the length of its toolbar.
+            PerformLayout();
         }
     }
 }
