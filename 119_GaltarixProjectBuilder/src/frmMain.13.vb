@@ -223,7 +223,7 @@ Partial Class frmMain
         DisplayStatusMessage("")
     End Sub
 
-    Private Sub m_Project_OnLoad(ByVal pXmlAppNode As CscXmlNode)
+    Private Sub m_Project_OnLoad(ByVal pXmlAppNode As CscXmlNode) Handles m_Project.OnLoad
         Dim xChild As CscXmlNode
         Dim xNodes As CscXmlNodes
         Dim xL As Integer
@@ -261,7 +261,7 @@ Partial Class frmMain
         End With
     End Sub
 
-    Private Sub m_Project_OnSave(ByVal pXmlAppNode As CscXmlNode)
+    Private Sub m_Project_OnSave(ByVal pXmlAppNode As CscXmlNode) Handles m_Project.OnSave
         Dim xChild As CscXmlNode
         Dim xNodes As CscXmlNode
         Dim xL As Integer

@@ -1,7 +1,8 @@
 // Stand-in for the native document engine: its class factory. Under Mono, `new XClass()` of an engine class (a
 // ComImport class of the wrapper libraries) calls CoCreateInstance in ole32, which stubs/ole32 (libole32.so) answers
 // by calling CreateInstance here: the stand-in of that CLSID is created and handed back as a COM interface, through
-// which Mono then calls it.
+// which Mono then calls it. The engine's image (Galtarix.Cascade.Image's CscImageComClass) is the image stand-in's
+// CscImageClass.
 using System;
 using System.Runtime.InteropServices;
 
@@ -15,6 +16,7 @@ namespace Galtarix.Cascade.Engine
         public static object Create(Guid clsid)
         {
             string typeName;
+            if (clsid == typeof(Galtarix.Cascade.Image.CscImageComClass).GUID) return new Galtarix.Cascade.Image.CscImageClass();
             if (!EngineClasses.ByClsid.TryGetValue(clsid, out typeName)) return null;
             return Activator.CreateInstance(typeof(EngineFactory).Assembly.GetType(typeName, true));
         }

@@ -147,17 +147,23 @@ namespace Galtarix.Cascade.Engine
             IndexedValues.Clear();
         }
 
+        /// <summary>Saves the project with the application's node, which the OnSave handlers fill anew.</summary>
         public override void Save(string FileName)
         {
             Values["FileName"] = FileName;
+            var appNode = new CscXmlNodeClass();
+            Handler<_ICscProjectEvents_OnSaveEventHandler>("OnSave")?.Invoke(appNode);
+            Values["AppNode"] = appNode;
             EngineFile.Save(this, FileName);
         }
 
+        /// <summary>Loads the project; the OnLoad handlers then read the application's node that was saved with it.</summary>
         public override void Load(string FileName)
         {
             EngineFile.Load(this, FileName);
             Values["FileName"] = FileName;
             CheckReadPassword();
+            Handler<_ICscProjectEvents_OnLoadEventHandler>("OnLoad")?.Invoke(Child<CscXmlNode>("AppNode", () => new CscXmlNodeClass()));
         }
 
         /// <summary>The project of a configuration set: the file itself (the stand-in keeps no configuration sets).</summary>

@@ -2,7 +2,8 @@
 // of its table models. A global column has an ID of its own, by which it is found, checked and removed; a column that
 // the user creates takes the next ID above those that the engine fixes for its default columns (CscGlobalColumnIDs)
 // and above those in use. A table model's column refers to a global column by its ID, is shown until it is hidden,
-// and can be pointed at another global column (SwapGCID).
+// and can be pointed at another global column (SwapGCID). A table model is added under a name of its own: Add refuses a
+// name that another model has, as the engine refuses it.
 using System;
 using System.Linq;
 using Galtarix.Cascade.Project;
@@ -33,6 +34,16 @@ namespace Galtarix.Cascade.Engine
         {
             var column = ByID(ID) ?? throw new ArgumentException("The project has no global column " + ID, "ID");
             Items.Remove(column);
+        }
+    }
+
+    internal partial class CscTableModelsClass
+    {
+        public override void Add(CscTableModel pNewTableModel)
+        {
+            string name = ((EngineObject)Unwrap(pNewTableModel)).NameOf();
+            if (ItemExists(name)) throw new ArgumentException("The project already has a table model " + name);
+            base.Add(pNewTableModel);
         }
     }
 

@@ -1,8 +1,11 @@
 // Stand-in for the native engine's image coclass (Galtarix.Cascade.Image.CscImageClass): a plain managed
 // image over System.Drawing, so that code creating a CscImage runs under Mono. As the engine's image object, it is
 // also the document model's ICscImage, which a page's GetImage gives (the engine stand-in's pages hand out one).
-// Files are read through a stream of the managed file system, which resolves a path as the system knows it (a path
-// written with "\" under MONO_IOMAP), where libgdiplus would open the path as given. Only what callers use.
+// Files are read and written through a stream of the managed file system, which resolves a path as the system knows
+// it (a path written with "\" under MONO_IOMAP), where libgdiplus would open the path as given. A page of a file is
+// binary where the file stores it with one bit per sample (libgdiplus loads a bitonal TIFF at more bits per pixel).
+// An image that the image hands out (BinarizeWithVRS) is a COM object, as the engine's are: libole32 (stubs/ole32)
+// puts a COM object of its own in front of it, which Marshal.ReleaseComObject takes. Only what callers use.
 namespace Galtarix.Cascade.Image
 {
     using System;
@@ -17,6 +20,7 @@ namespace Galtarix.Cascade.Image
         private Bitmap bitmap;
         private string fileName = string.Empty;
         private CscImageFileFormat fileFormat;
+        private bool bitonalFile;
 
         private Bitmap Bits => bitmap ?? throw new InvalidOperationException("No image is loaded.");
 
@@ -29,6 +33,8 @@ namespace Galtarix.Cascade.Image
                 SetBitmap(new Bitmap(source));
                 CopyResolution(source, bitmap);
                 fileFormat = FormatOf(source.RawFormat);
+                // TIFF tag 258, BitsPerSample
+                bitonalFile = Array.IndexOf(source.PropertyIdList, 0x102) >= 0 && BitConverter.ToInt16(source.GetPropertyItem(0x102).Value, 0) == 1;
             }
             fileName = FileName;
         }
@@ -39,7 +45,8 @@ namespace Galtarix.Cascade.Image
             // libgdiplus writes TIFF from 24- and 32-bit images only: an indexed (binary, grey) image is written as its
             // 24-bit copy, pixel for pixel (libgdiplus reads a bitonal TIFF as 24-bit too).
             var written = (Bits.PixelFormat & PixelFormat.Indexed) != 0 && ImageFormatOf(format).Equals(ImageFormat.Tiff) ? Copy24(Bits) : Bits;
-            using (written == Bits ? null : written) written.Save(FileName, ImageFormatOf(format));
+            using (written == Bits ? null : written)
+            using (var file = File.Create(FileName)) written.Save(file, ImageFormatOf(format));
             fileName = FileName;
             fileFormat = format;
         }
@@ -52,7 +59,7 @@ namespace Galtarix.Cascade.Image
         public virtual double YResolution => Bits.VerticalResolution;
         public virtual CscImageFileFormat FileFormat => fileFormat;
         public virtual string Filename => fileName;
-        public virtual bool IsBinary => Bits.PixelFormat == PixelFormat.Format1bppIndexed;
+        public virtual bool IsBinary => Bits.PixelFormat == PixelFormat.Format1bppIndexed || bitonalFile;
         public virtual bool IsColor => !IsBinary && Bits.PixelFormat != PixelFormat.Format8bppIndexed && Bits.PixelFormat != PixelFormat.Format16bppGrayScale;
         public virtual bool SupportsMultiplePages => fileFormat != CscImageFileFormat.CscImgFileFormatUnknown && fileFormat <= CscImageFileFormat.CscImgFileFormatTIFFPACKBITS;
 
@@ -74,7 +81,7 @@ namespace Galtarix.Cascade.Image
 
         public virtual void CopyRect(ICscImage pSrcImage, int SrcX, int SrcY, int DestX, int DestY, int Width, int Height)
         {
-            var source = ((CscImageClass)pSrcImage).Bits;
+            var source = Behind(pSrcImage).Bits;
             var target = Copy24(Bits);
             using (var g = Graphics.FromImage(target))
                 g.DrawImage(source, new Rectangle(DestX, DestY, Width, Height), new Rectangle(SrcX, SrcY, Width, Height), GraphicsUnit.Pixel);
@@ -107,7 +114,33 @@ namespace Galtarix.Cascade.Image
         {
             var result = new CscImageClass { fileName = fileName, fileFormat = fileFormat };
             result.SetBitmap(ToBinary(Bits));
-            return result;
+            IntPtr front = GaltarixComWrap(Marshal.GetIUnknownForObject(result));
+            // As for an engine object that the engine stand-in hands out (ComFront): its COM interface stays valid until
+            // the front lets it go.
+            GC.SuppressFinalize(result);
+            try
+            {
+                return (CscImage)Marshal.GetObjectForIUnknown(front);
+            }
+            finally
+            {
+                Marshal.Release(front);
+            }
+        }
+
+        /// <summary>The image stand-in behind an image, also where it comes as a COM object.</summary>
+        private static CscImageClass Behind(ICscImage image)
+        {
+            if (!Marshal.IsComObject(image)) return (CscImageClass)image;
+            IntPtr unknown = Marshal.GetIUnknownForObject(image);
+            try
+            {
+                return (CscImageClass)Marshal.GetObjectForIUnknown(GaltarixComTarget(unknown));
+            }
+            finally
+            {
+                Marshal.Release(unknown);
+            }
         }
 
         /// <summary>Takes a BITMAPINFOHEADER and 24-bit bottom-up pixel rows from unmanaged memory.</summary>
@@ -157,10 +190,17 @@ namespace Galtarix.Cascade.Image
         [DllImport("gdiplus")]
         private static extern int GdipDisposeImage(IntPtr image);
 
+        [DllImport("ole32")]
+        private static extern IntPtr GaltarixComWrap(IntPtr unknown);
+
+        [DllImport("ole32")]
+        private static extern IntPtr GaltarixComTarget(IntPtr pointer);
+
         private void SetBitmap(Bitmap image)
         {
             bitmap?.Dispose();
             bitmap = image;
+            bitonalFile = false;
         }
 
         private Bitmap Replace24()

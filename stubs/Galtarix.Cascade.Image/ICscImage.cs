@@ -1,7 +1,9 @@
-// Stand-in for the native engine's image type library wrapper Galtarix.Cascade.Image (ICscImage and its
-// coclass interface CscImage), which no file of the suite holds: only the members that callers use.
+// Stand-in for the native engine's image type library wrapper Galtarix.Cascade.Image (ICscImage, its coclass
+// interface CscImage and the coclass that COM creates for it), which no file of the suite holds: only the members that
+// callers use.
 namespace Galtarix.Cascade.Image
 {
+    using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
     using Galtarix.Cascade.XDoc;
 
@@ -53,10 +55,51 @@ namespace Galtarix.Cascade.Image
         void LoadAsThumbnail([MarshalAs(UnmanagedType.BStr)] string FileName, int PageIndex, int MaxWidth, int MaxHeight);
     }
 
-    /// <summary>Creating CscImage goes through CoClass to the managed CscImageClass.</summary>
-    [ComImport, Guid("3F6F1C2E-8D4B-3A57-B0C2-9E1D7A4F6B20"), CoClass(typeof(CscImageClass))]
+    /// <summary>Creating CscImage creates the engine's image as a COM object (CscImageComClass).</summary>
+    [ComImport, Guid("3F6F1C2E-8D4B-3A57-B0C2-9E1D7A4F6B20"), CoClass(typeof(CscImageComClass))]
     public interface CscImage : ICscImage
     {
+    }
+
+    /// <summary>The engine's image coclass as COM creates it: a COM object, which Marshal.ReleaseComObject takes as it
+    /// takes the engine's, with the managed CscImageClass behind it (libole32's CoCreateInstance has the engine
+    /// stand-in's factory make it).</summary>
+    [ComImport, Guid("3B18AE4B-2CEC-4337-9F45-91E55CC09ABE"), ClassInterface(ClassInterfaceType.None)]
+    public class CscImageComClass : CscImage
+    {
+        public virtual extern int Width { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int Height { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int BitsPerSample { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern int SamplesPerPixel { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern double XResolution { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern double YResolution { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern CscImageFileFormat FileFormat { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern string Filename { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool IsBinary { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool IsColor { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        public virtual extern bool SupportsMultiplePages { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Load(string FileName, int PageIndex = 0);
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void Save(string FileName, CscImageFileFormat FileFormat = CscImageFileFormat.CscImgFileFormatUnknown);
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern int StgFilterControl(CscImageFileFormat FileFormat, CscStgControlOptions Opt, string path, int Arg1 = 0, int Arg2 = 0);
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void CreateImage(CscImageColorFormat ColorFormat, int Width, int Height, double XRes, double YRes);
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void CopyRect(ICscImage pSrcImage, int SrcX, int SrcY, int DestX, int DestY, int Width, int Height);
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void RotateImage(CscRotationInfo Rotation);
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void CopyRectSafe(ICscImage pSrcImage, int SrcX, int SrcY, int DestX, int DestY, int Width, int Height, bool Clear);
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern CscImage BinarizeWithVRS();
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern System.IntPtr GetHbitmap();
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void DeleteHbitmap(System.IntPtr ppHbitmap);
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void LoadAsThumbnail(string FileName, int PageIndex, int MaxWidth, int MaxHeight);
     }
 
     /// <summary>Import of a device-independent bitmap, reached by casting a CscImage.</summary>

@@ -1,0 +1,75 @@
+// Stand-in for the native document engine: what a field or locator definition knows of its class. A definition gives
+// the ID of the class that holds it, and the definition that it stands for (a derived one: that of the class above, up
+// to where it is defined). A field's display name is the default of its display name localizations. A class names the
+// trainable locators behind a locator's sub-field as "Locator.SubField": the locator itself where its method trains
+// that sub-field (for table output, a method with a table model), else those behind the input locators that the method
+// reads the sub-field from.
+using System.Collections.Generic;
+using Galtarix.Cascade.Project;
+
+namespace Galtarix.Cascade.Engine
+{
+    internal partial class CscFieldDefClass
+    {
+        private CscClassClass HoldingClass => Owner?.Owner as CscClassClass;
+
+        public override int ClassID => HoldingClass?.ClassID ?? 0;
+
+        public override CscFieldDef GetDefinition(bool skipRootClass)
+        {
+            var above = HoldingClass?.ParentClass;
+            return Derived && above != null && above.Fields.ItemExists(Name) ? above.Fields.ItemByName(Name).GetDefinition(skipRootClass) : this;
+        }
+
+        public override string Displayname
+        {
+            get => DisplayNameLocalizations.Default;
+            set => DisplayNameLocalizations.Default = value;
+        }
+    }
+
+    internal partial class CscLocatorDefClass
+    {
+        private CscClassClass HoldingClass => Owner?.Owner as CscClassClass;
+
+        public override int ClassID => HoldingClass?.ClassID ?? 0;
+
+        public override CscLocatorDef GetDefinition()
+        {
+            var above = HoldingClass?.ParentClass;
+            return Derived && above != null && above.Locators.ItemExists(Name) ? above.Locators.ItemByName(Name).GetDefinition() : this;
+        }
+    }
+
+    internal partial class CscClassClass
+    {
+        public override string[] get_TrainableLocatorNameInfos(string LocatorName, string SubFieldName, bool HasTableOutput)
+        {
+            var found = new List<string>();
+            AddTrainable(LocatorName, SubFieldName ?? string.Empty, HasTableOutput, found, 0);
+            return found.ToArray();
+        }
+
+        private void AddTrainable(string locatorName, string subFieldName, bool tableOutput, List<string> found, int depth)
+        {
+            var definition = Locators.ItemExists(locatorName) ? Locators.ItemByName(locatorName).GetDefinition() : null;
+            var method = definition?.LocatorMethod;
+            // an input chain longer than the class's locators goes round in a circle
+            if (method == null || depth > Locators.Count) return;
+            int subField = 0;
+            for (int i = 0; i < definition.SubFieldCount; i++)
+                if (definition[i] == subFieldName) subField = i;
+            if (method.SupportTraining(subField) && (!tableOutput || !string.IsNullOrEmpty(method.TableModelName)))
+            {
+                found.Add(locatorName + "." + subFieldName);
+                return;
+            }
+            for (int i = 0; i < method.GetInputLocatorCount(subField); i++)
+            {
+                string inputSubField = string.Empty;
+                string input = method.GetInputLocator(subField, i, ref inputSubField);
+                if (!string.IsNullOrEmpty(input)) AddTrainable(input, inputSubField ?? string.Empty, tableOutput, found, depth + 1);
+            }
+        }
+    }
+}
