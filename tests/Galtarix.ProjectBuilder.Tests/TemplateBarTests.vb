@@ -66,6 +66,8 @@ Public Class TemplateBarTests
         Finally
             MainWindowTests.CloseMainWindow(window, DialogResult.No, DialogResult.No)
             IO.Directory.Delete(folder, True)
+            ' The designer starts in the mode of its last project (invoice here): the other tests start without a project.
+            Galtarix.Shared.Registry.Instance.SaveUserSettings(modMain.ROOT_KEY, "Settings", "ApplicationMode", "0")
         End Try
     End Sub
 
