@@ -81,7 +81,7 @@ Partial Public Class ctlFieldDef
         End If
         utmFieldDefs.Tools("Remove field").SharedProps.Enabled = bAny
         utmFieldDefs.Tools("Rename field").SharedProps.Enabled = bOne
-        utmFieldDefs.Tools("FieldProperties").SharedProps.Enabled = bOne
+        utmFieldDefs.Tools("FieldProperties").SharedProps.Enabled = bAny
         lblFieldInfo.Text = m_oClass.Fields.Item(FieldGrid.ActiveRow.Index).Locator
     End Sub
 

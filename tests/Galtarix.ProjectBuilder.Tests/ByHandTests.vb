@@ -17,7 +17,7 @@ Public Class ByHandTests
     ''' without a method), saved in a new folder; the main window opened on it as the start opens the project named on
     ''' its command line, and Extraction design chosen on its mode toolbar. Gives the folder.
     ''' </summary>
-    Private Shared Function OpenProject(ByRef window As frmMain) As String
+    Friend Shared Function OpenProject(ByRef window As frmMain) As String
         Product()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "i51-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
@@ -45,7 +45,7 @@ Public Class ByHandTests
     End Function
 
     ''' <summary>The project saved (so that closing asks nothing), the window closed and the folder deleted.</summary>
-    Private Shared Sub CloseAndDelete(ByVal window As frmMain, ByVal folder As String)
+    Friend Shared Sub CloseAndDelete(ByVal window As frmMain, ByVal folder As String)
         If window IsNot Nothing Then
             MainWindowTests.NothingShown(Answering(Sub() MainWindowTests.Click(window, "SaveProject")))
             MainWindowTests.NothingShown(MainWindowTests.CloseMainWindow(window))
@@ -62,7 +62,7 @@ Public Class ByHandTests
 
     ''' <summary>A window message handed on as the message loop does: a key first to PreProcessMessage (where the
     ''' dialog keys go), then to the control's window procedure.</summary>
-    Private Shared Sub Send(ByVal control As Control, ByVal msg As Integer, ByVal wParam As Integer, Optional ByVal point As Drawing.Point = Nothing)
+    Friend Shared Sub Send(ByVal control As Control, ByVal msg As Integer, ByVal wParam As Integer, Optional ByVal point As Drawing.Point = Nothing)
         Dim m As Message = Message.Create(control.Handle, msg, New IntPtr(wParam), New IntPtr((point.Y << 16) Or (point.X And &HFFFF)))
         If (msg = WM_KEYDOWN OrElse msg = WM_CHAR) AndAlso control.PreProcessMessage(m) Then Return
         GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(control, {m})
@@ -78,7 +78,7 @@ Public Class ByHandTests
 
     ''' <summary>The view of a grid of the field definitions, given room for its rows (the pane's resources give its
     ''' grids no size yet), and the middle of a cell of it.</summary>
-    Private Shared Function Cell(ByVal grid As Control, ByVal row As Integer, ByVal column As Integer, ByRef view As DataGridView) As Drawing.Point
+    Friend Shared Function Cell(ByVal grid As Control, ByVal row As Integer, ByVal column As Integer, ByRef view As DataGridView) As Drawing.Point
         If grid.Width < 400 Then grid.Size = New Drawing.Size(400, 200)
         view = FieldsAndBenchmarkTests.View(grid)
         Application.DoEvents()

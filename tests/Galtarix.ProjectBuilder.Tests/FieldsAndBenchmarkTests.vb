@@ -125,6 +125,8 @@ Public Class FieldsAndBenchmarkTests
             Assert.Equal(clsBenchmarkExtraction.ResultType.ResultTruePositives, documents(0).DocumentFields(0).ResType)
             Assert.Equal(clsBenchmarkExtraction.ResultType.ResultFalsePositives, documents(1).DocumentFields(0).ResType)
             Assert.Equal(2, benchmark.GridFields.Rows.Count)
+            ' The second document's cell shows the value read and, in brackets, the stored one (its formatted text).
+            Assert.Equal("4713 " & ChrW(160) & " [4712]", benchmark.GridFields.Rows(1).Cells("InvoiceNumber").Text)
             Assert.Equal("50.00%", benchmark.GridSum.Rows(0).Cells(1).Text)
             Assert.True(benchmark.btnSave.Enabled)
             ' Exported to the file chosen in the save dialog.

@@ -12,7 +12,7 @@ Public Class ValidationMethodTests
     End Sub
 
     ''' <summary>Adds a validation method of the kind (its place in the new method dialog) named "Kept" on the page, and
-    ''' acts on its settings dialog; a message box that the dialog shows is answered with OK.</summary>
+    ''' acts on its settings dialog; a message box that the dialog shows is answered with OK, a question with Yes.</summary>
     Private Shared Function AddOnPage(ByVal project As CscProject, ByVal kind As Integer, ByVal onSettings As Action(Of Form)) As Form
         Dim settingsDialog As Form = Nothing
         Dim result As DialogResult = Host.OnPage(Of ctlValidationMethods)(project,
@@ -42,7 +42,7 @@ Public Class ValidationMethodTests
                     settings.DialogResult = DialogResult.OK
                     Return True
                 End If
-                If top IsNot settingsDialog Then top.DialogResult = DialogResult.OK
+                If top IsNot settingsDialog Then top.DialogResult = If(Host.FindAll(Of Button)(top).Any(Function(b) b.Text = "Yes"), DialogResult.Yes, DialogResult.OK)
                 Return False
             End Function)
         Assert.Equal(DialogResult.OK, result)

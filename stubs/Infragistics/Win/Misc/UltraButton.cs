@@ -3,6 +3,7 @@
 // the image and colours of its Appearance.
 using System;
 using System.Drawing;
+using System.Reflection;
 using System.Windows.Forms;
 
 namespace Infragistics.Win.Misc
@@ -43,20 +44,24 @@ namespace Infragistics.Win.Misc
         }
 
         /// <summary>
-        /// The form's DialogResult is set once the Click handlers have run, as the form's own loop would see it: under
-        /// Mono a modal form would otherwise close while a handler still shows a message box, before the handler can
-        /// cancel the closing.
+        /// The form's result is the button's while the Click handlers run, as with a WinForms button, so that a handler's
+        /// own result (None keeps the form open) stands; it takes effect once they have run: Mono closes a modal form as
+        /// soon as its DialogResult is set, also while a handler still shows a message box, so the result is held in the
+        /// form's field (Mono's dialog_result) meanwhile.
         /// </summary>
         protected override void OnClick(EventArgs e)
         {
             DialogResult result = DialogResult;
-            if (result == DialogResult.None)
+            Form form = FindForm();
+            FieldInfo held = typeof(Form).GetField("dialog_result", BindingFlags.Instance | BindingFlags.NonPublic);
+            if (result == DialogResult.None || form == null || held == null)
             {
                 base.OnClick(e);
                 return;
             }
 
             DialogResult = DialogResult.None;
+            held.SetValue(form, result);
             try
             {
                 base.OnClick(e);
@@ -66,10 +71,9 @@ namespace Infragistics.Win.Misc
                 DialogResult = result;
             }
 
-            Form form = FindForm();
-            if (form != null)
+            if (form.DialogResult != DialogResult.None)
             {
-                form.DialogResult = result;
+                form.DialogResult = form.DialogResult;
             }
         }
 

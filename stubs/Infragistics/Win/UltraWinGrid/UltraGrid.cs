@@ -10,7 +10,8 @@
 // for the keys typed into a cell's editor), MouseDown;
 // CellChange as the edited text changes, CellDataError for text the column's type or range does not take (the cell
 // keeps its value; the edit stays unless the handler ends it), AfterRowUpdate when an edit reached the row's item, and
-// ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows;
+// ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows
+// (Ctrl+click and Shift+click select several, unless SelectTypeRow is Single or None, and start no edit);
 // DoubleClick for a double click in the grid (a click on an editable cell starts its editing only once the time of a
 // double click has passed, so that a double click raises DoubleClick before any edit starts); BeforeCellListDropDown
 // as a cell's drop-down is opened (a cancel keeps it closed; the drop-down shows the list as the handlers left it).
@@ -61,7 +62,7 @@ namespace Infragistics.Win.UltraWinGrid
                 AllowUserToDeleteRows = false,
                 AllowUserToResizeRows = false,
                 SelectionMode = DataGridViewSelectionMode.FullRowSelect,
-                MultiSelect = false,
+                MultiSelect = true,
                 EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2,
                 BackgroundColor = SystemColors.Window
             };
@@ -745,7 +746,8 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
-        /// <summary>Selects or unselects the row (only one row is selected at a time); a row of Nothing unselects all.</summary>
+        /// <summary>Selects or unselects the row (beside the rows selected, where the user may select several); a row of
+        /// Nothing unselects all.</summary>
         internal void SelectRow(UltraGridRow row, bool selected)
         {
             foreach (UltraGridRow other in Rows)
@@ -754,13 +756,18 @@ namespace Infragistics.Win.UltraWinGrid
                 {
                     other.IsSelected = selected;
                 }
-                else if (selected || row == null)
+                else if ((selected && !view.MultiSelect) || row == null)
                 {
                     other.IsSelected = false;
                 }
             }
 
-            ShowSelection();
+            if (!view.MouseDownHandling)
+            {
+                // A click selects in the view after the clicked cell's activation, and the view's selection comes back here.
+                ShowSelection();
+            }
+
             AfterSelectChange?.Invoke(this, new AfterSelectChangeEventArgs(typeof(UltraGridRow)));
         }
 
@@ -949,7 +956,7 @@ namespace Infragistics.Win.UltraWinGrid
                 return;
             }
 
-            if (cell.Column.CellClickAction != CellClickAction.RowSelect && cell.CanEdit
+            if (cell.Column.CellClickAction != CellClickAction.RowSelect && cell.CanEdit && (ModifierKeys & (Keys.Control | Keys.Shift)) == 0
                 && view.CurrentCell == viewCell && !view.IsCurrentCellInEditMode && (mouseDown == null || mouseDown.Button == MouseButtons.Left && mouseDown.Clicks < 2))
             {
                 clickedCell = viewCell;
@@ -996,6 +1003,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         private void ViewCellBeginEdit(object sender, DataGridViewCellCancelEventArgs e)
         {
+            ModelCell(view.Rows[e.RowIndex].Cells[e.ColumnIndex])?.KeepOriginalValue();
             if (writingView > 0)
             {
                 return;

@@ -1,9 +1,12 @@
 // Stand-in for Infragistics.Win.UltraWinGrid.UltraGridCell: the cell of a row in a column. A bound
 // cell reads and writes its item's property; an unbound cell holds its own value (the column's
 // DefaultCellValue until set). With a value list, the cell shows the list's text for its value and
-// drops the list down while edited; Text is what the cell shows, or the editor's text while edited.
+// drops the list down while edited; Text is what the cell shows, or the editor's text while edited. A cell of a
+// FormattedText column shows the text that its markup formats.
 using System;
 using System.Globalization;
+using System.Net;
+using System.Text.RegularExpressions;
 
 namespace Infragistics.Win.UltraWinGrid
 {
@@ -75,6 +78,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
             set
             {
+                keepsOriginalValue = false;
                 if (Column.PropertyDescriptor != null && Row.ListObject != null)
                 {
                     Column.PropertyDescriptor.SetValue(Row.ListObject, value);
@@ -176,8 +180,16 @@ namespace Infragistics.Win.UltraWinGrid
                     }
                 }
 
-                return shown == null || shown is DBNull ? string.Empty : Convert.ToString(shown, CultureInfo.CurrentCulture);
+                string plain = shown == null || shown is DBNull ? string.Empty : Convert.ToString(shown, CultureInfo.CurrentCulture);
+                return Column.CellDisplayStyle == CellDisplayStyle.FormattedText ? FormattedText(plain) : plain;
             }
+        }
+
+        /// <summary>The text that formatted text (markup) shows: its tags left out and its character entities read
+        /// (&amp;edsp; is a blank).</summary>
+        private static string FormattedText(string markup)
+        {
+            return WebUtility.HtmlDecode(Regex.Replace(markup, "<[^>]*>", string.Empty).Replace("&edsp;", " "));
         }
 
         /// <summary>Takes a text the user entered or picked (see TryRead); a text that it refuses leaves the value as it was.</summary>
@@ -191,7 +203,9 @@ namespace Infragistics.Win.UltraWinGrid
                 return;
             }
 
+            bool keeps = keepsOriginalValue;
             Value = newValue;
+            keepsOriginalValue = keeps;
         }
 
         /// <summary>The value for a text: the value list's value for it, else the text read as the column's type, which
@@ -221,7 +235,17 @@ namespace Infragistics.Win.UltraWinGrid
                 return false;
             }
         }
-        /// <summary>The value the cell had before the edit in progress (its value, when none is).</summary>
-        public object OriginalValue => Value;
+        /// <summary>The value the cell had when its last edit began, until a value is set in code (its value, when it was
+        /// not edited).</summary>
+        public object OriginalValue => keepsOriginalValue ? originalValue : Value;
+
+        private object originalValue;
+        private bool keepsOriginalValue;
+
+        internal void KeepOriginalValue()
+        {
+            originalValue = Value;
+            keepsOriginalValue = true;
+        }
     }
 }

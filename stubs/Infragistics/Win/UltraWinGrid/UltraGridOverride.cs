@@ -64,11 +64,11 @@ namespace Infragistics.Win.UltraWinGrid
 
         public SelectType SelectTypeCol { get; set; }
 
-        /// <summary>Extended lets the user select several rows.</summary>
+        /// <summary>Extended (and Default) let the user select several rows, with Ctrl+click and Shift+click.</summary>
         public SelectType SelectTypeRow
         {
             get { return selectTypeRow; }
-            set { selectTypeRow = value; if (layout != null) layout.Grid.MultiSelectRows = value == SelectType.Extended; }
+            set { selectTypeRow = value; if (layout != null) layout.Grid.MultiSelectRows = value == SelectType.Extended || value == SelectType.Default; }
         }
 
         private SelectType selectTypeRow;
