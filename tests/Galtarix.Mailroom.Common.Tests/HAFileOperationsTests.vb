@@ -26,7 +26,9 @@ Public Class HAFileOperationsTests
         Dim target As String = Path.Combine(_folder, "copy.xml")
         Dim writer As New Thread(Sub()
                                      Thread.Sleep(300)
-                                     File.WriteAllText(source, "<batch/>")
+                                     ' Written beside it and moved in, so that the source appears with its content.
+                                     File.WriteAllText(source & ".part", "<batch/>")
+                                     File.Move(source & ".part", source)
                                  End Sub)
         writer.Start()
 
