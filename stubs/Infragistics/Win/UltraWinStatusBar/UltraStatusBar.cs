@@ -1,5 +1,5 @@
 // Stand-in for Infragistics.Win.UltraWinStatusBar.UltraStatusBar: the status bar along the bottom of a form, which
-// shows its Text and, right of it, its panels (drawn as plain text).
+// shows its panels (drawn as plain text), or its Text when it has no panels.
 using System.Drawing;
 using System.Windows.Forms;
 
@@ -41,7 +41,8 @@ namespace Infragistics.Win.UltraWinStatusBar
                 e.Graphics.DrawLine(SystemPens.ControlDark, panel.Left, panel.Top + 2, panel.Left, panel.Bottom - 2);
                 bounds.Width -= width;
             }
-            TextRenderer.DrawText(e.Graphics, Text, Font, bounds, ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.EndEllipsis);
+            if (Panels.Count == 0)
+                TextRenderer.DrawText(e.Graphics, Text, Font, bounds, ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.EndEllipsis);
         }
         /// <summary>Kept as set.</summary>
         public object ImageList { get; set; }
