@@ -50,6 +50,8 @@ Partial Public Class ctlFieldDef
     Friend WithEvents FieldGrid As Infragistics.Win.UltraWinGrid.UltraGrid
     Friend WithEvents cmbLocators As Infragistics.Win.UltraWinEditors.UltraComboEditor
     Friend WithEvents m_ILocatorDlg As ILocatorDialog
+    ''' <summary>The class's extraction training set that the open locator dialog got; Nothing where it got none.</summary>
+    Private m_oExtractionTrainingSet As Galtarix.Transformation.DocumentSet
 
 #Region "Class Variables..."
     Dim m_oProject As CscProject
@@ -318,9 +320,49 @@ Partial Public Class ctlFieldDef
         For i As Integer = 0 To m_CurrentLocator - 1
             oInputLocators.Add(m_oClass.Locators.Item(i).Name)
         Next
-        m_ILocatorDlg.Start(m_oProject, m_oClass, oInputLocators, oLoc, m_oViewer, Nothing)
+        m_ILocatorDlg.Start(m_oProject, m_oClass, oInputLocators, oLoc, m_oViewer, ExtractionTrainingSet(oLoc))
         If m_oDocNode IsNot Nothing Then m_ILocatorDlg.SetDocNode(m_oDocNode, True)
         If m_oLocatorPropDlg IsNot Nothing Then m_oLocatorPropDlg.Show(ParentForm)
+    End Sub
+
+    ''' <summary>
+    ''' The class's extraction training set as the dialog of a trainable locator reads it (its Knowledge base tab trains
+    ''' on it), Nothing for another locator: a document set in a folder of its own, with a subset for the class's training
+    ''' folder ("&lt;Default&gt;") and one for each of its training folders, as the Extraction Training list offers them,
+    ''' that is not excluded, each holding the documents of that folder as confirmed documents of the class. The set and
+    ''' its folder go when the dialog closes.
+    ''' </summary>
+    Private Function ExtractionTrainingSet(ByVal oLoc As CscLocatorDef) As Galtarix.Transformation.IDocumentSetReadOnly
+        ReleaseExtractionTrainingSet()
+        If Not TypeOf oLoc.LocatorMethod Is ICscTrainableExtractionMethod Then Return Nothing
+        Dim sRoot As String = GetExtractionTrainingPath(m_oProject, m_oClass, "")
+        Dim sDefault As String = dlgConflictResolution_lng._Default_
+        Dim sFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ExtractionTrainingSet-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(sFolder)
+        m_oExtractionTrainingSet = New Galtarix.Transformation.DocumentSet()
+        m_oExtractionTrainingSet.Create(Galtarix.Transformation.eDocumentSetType.SQLite, sFolder, New Galtarix.Transformation.ImportDocSettings(False, Galtarix.Transformation.ImportMode.Automatic), sDefault, False)
+        Dim TrainingFolders As New List(Of String) From {sRoot}
+        If IO.Directory.Exists(sRoot) Then TrainingFolders.AddRange(IO.Directory.GetDirectories(sRoot))
+        For Each sTrainingFolder As String In TrainingFolders
+            If Not IO.Directory.Exists(sTrainingFolder) OrElse Galtarix.ProjectExtension.IsTrainFolderExcluded(sTrainingFolder) Then Continue For
+            Dim oSubSet As Galtarix.Transformation.Interfaces.IDocumentSubSet = If(sTrainingFolder = sRoot, m_oExtractionTrainingSet.GetDocumentSubSet(sDefault),
+                m_oExtractionTrainingSet.CreateDocumentSubSet(IO.Path.GetFileName(sTrainingFolder)))
+            For Each sFile As String In IO.Directory.GetFiles(sTrainingFolder, "*.xdc")
+                Dim oXDoc As New CscXDocument()
+                oXDoc.Load(sFile)
+                oSubSet.AddReference(m_oExtractionTrainingSet.Add(oXDoc, m_oClass.Name, True))
+            Next
+        Next
+        Return m_oExtractionTrainingSet
+    End Function
+
+    ''' <summary>Forgets the training set made for the last dialog and deletes its folder.</summary>
+    Private Sub ReleaseExtractionTrainingSet()
+        If m_oExtractionTrainingSet Is Nothing Then Exit Sub
+        Dim sFolder As String = m_oExtractionTrainingSet.BaseDir
+        m_oExtractionTrainingSet.Dispose()
+        m_oExtractionTrainingSet = Nothing
+        IO.Directory.Delete(sFolder, True)
     End Sub
 
     ''' <summary>
@@ -369,6 +411,7 @@ Partial Public Class ctlFieldDef
 
     ''' <summary>The shown dialog closed by its own button: the pane forgets it, as HideCurrentPropDlg does.</summary>
     Private Sub m_oLocatorPropDlg_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles m_oLocatorPropDlg.FormClosed
+        ReleaseExtractionTrainingSet()
         m_oLocatorPropDlg = Nothing
         m_ILocatorDlg = Nothing
         CurrentlyOpenLocDlg = ""

@@ -3,9 +3,12 @@
 // to where it is defined). A field's display name is the default of its display name localizations. A class names the
 // trainable locators behind a locator's sub-field as "Locator.SubField": the locator itself where its method trains
 // that sub-field (for table output, a method with a table model), else those behind the input locators that the method
-// reads the sub-field from.
+// reads the sub-field from. It maps each of those to the field of the class that the locator's sub-field fills, as
+// "Locator.SubField.Field" (the first such field where several are). A locator definition initializes a field as
+// its training data: a sub-field for each of its own.
 using System.Collections.Generic;
 using Galtarix.Cascade.Project;
+using Galtarix.Cascade.XDoc;
 
 namespace Galtarix.Cascade.Engine
 {
@@ -39,10 +42,34 @@ namespace Galtarix.Cascade.Engine
             var above = HoldingClass?.ParentClass;
             return Derived && above != null && above.Locators.ItemExists(Name) ? above.Locators.ItemByName(Name).GetDefinition() : this;
         }
+
+        public override void InitXDocField(CscXDocField pVal)
+        {
+            var field = As<CscXDocFieldClass>(pVal);
+            field.Values["Name"] = Name;
+            field.SubFields.Clear();
+            for (int i = 0; i < SubFieldCount; i++) field.SubFields.Create(this[i]);
+        }
     }
 
     internal partial class CscClassClass
     {
+        public override string[] TrainableLocatorNameInfoToFieldNameMappings
+        {
+            get
+            {
+                var mappings = new List<string>();
+                foreach (CscFieldDef fieldDef in ((EngineCollection)Fields).Items)
+                {
+                    var definition = fieldDef.GetDefinition(false);
+                    if (string.IsNullOrEmpty(definition.Locator)) continue;
+                    foreach (string trainable in get_TrainableLocatorNameInfos(definition.Locator, definition.LocatorSubField, !string.IsNullOrEmpty(fieldDef.TableModelName)))
+                        if (!mappings.Exists(m => m.StartsWith(trainable + ".", System.StringComparison.Ordinal))) mappings.Add(trainable + "." + fieldDef.Name);
+                }
+                return mappings.ToArray();
+            }
+        }
+
         public override string[] get_TrainableLocatorNameInfos(string LocatorName, string SubFieldName, bool HasTableOutput)
         {
             var found = new List<string>();

@@ -143,6 +143,29 @@ namespace Galtarix.Cascade.Engine
         internal void FieldAdded(string fieldName) =>
             Handler<_ICscXDocumentEvents_FieldAddedEventHandler>("FieldAdded")?.Invoke(fieldName);
 
+        /// <summary>The document's words on the page that lie in the rectangle.</summary>
+        public override CscXDocWords GetWordsInRect(int PageIndex, int Left, int Top, int Width, int Height)
+        {
+            var found = new CscXDocWordsClass();
+            found.Items.AddRange(((CscXDocWordsClass)Words).Items.Cast<CscXDocWordClass>().Where(w => w.PageIndex == PageIndex
+                && w.Left >= Left && w.Top >= Top && w.Left + w.Width <= Left + Width && w.Top + w.Height <= Top + Height));
+            return found;
+        }
+
+        /// <summary>The document's text lines, by their index: each with its words in their order.</summary>
+        public override CscXDocTextLines TextLines => Child<CscXDocTextLines>("TextLines", () =>
+        {
+            var lines = new CscXDocTextLinesClass();
+            var words = ((CscXDocWordsClass)Words).Items.Cast<CscXDocWordClass>().ToList();
+            for (int i = 0; words.Count > 0 && i <= words.Max(w => w.LineIndex); i++)
+            {
+                var line = new CscXDocTextLineClass();
+                ((CscXDocWordsClass)line.Words).Items.AddRange(words.Where(w => w.LineIndex == i).OrderBy(w => w.IndexInTextLine));
+                lines.AddItem(line, -1);
+            }
+            return lines;
+        });
+
         /// <summary>The page's text line whose vertical extent holds the position, or null.</summary>
         public override CscXDocTextLine GetTextLineAtPos(int PageIndex, int Top)
         {
@@ -188,6 +211,14 @@ namespace Galtarix.Cascade.Engine
             foreach (var key in new[] { "Confidence", "Left", "Top", "Width", "Height", "PageIndex" })
                 if (alternative.Values.ContainsKey(key)) Values[key] = System.Convert.ToDouble(alternative.Values[key]);
             Text = System.Convert.ToString(alternative.Values.ContainsKey("Text") ? alternative.Values["Text"] : "");
+        }
+
+        /// <summary>Gives the sub-field the field's text, confidence and place.</summary>
+        public override void CopyTo(CscXDocSubField pCscXDocSubField)
+        {
+            var subField = As<CscXDocSubFieldClass>(pCscXDocSubField);
+            foreach (var key in new[] { "Text", "Confidence", "Left", "Top", "Width", "Height", "PageIndex" })
+                if (Values.ContainsKey(key)) subField.Values[key] = Values[key];
         }
 
         public override void Clear()

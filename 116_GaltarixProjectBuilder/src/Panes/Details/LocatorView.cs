@@ -57,7 +57,10 @@ namespace Galtarix.ProjectBuilder.Panes.Details
             form.TopLevel = false;
             form.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None;
             Content = new WindowsFormsHost { Child = form };
-            LocatorDialog.Start(project, cscClass, new List<string>(), locator, viewer, null);
+            // A trainable locator's dialog trains its knowledge bases on the document set open in the designer.
+            var documentSet = Galtarix.Shared.WPF.Classes.ServiceLocator.GetService<Galtarix.ProjectBuilder.Core.ViewModels.ProjectBuilder.IProjectBuilderViewModel>()
+                ?.DocSetManagementViewModel.ActiveDocSetViewModel?.DocumentSet;
+            LocatorDialog.Start(project, cscClass, new List<string>(), locator, viewer, documentSet);
             form.Show();
         }
     }
