@@ -33,6 +33,7 @@ Public Class KnowledgeBaseTests
         invoice.Fields.AddByName("Total", Galtarix.Cascade.XDoc.CscExtractionFieldType.CscFieldTypeSimpleField)
         invoice.Fields.ItemByName("Total").Locator = "Amounts"
         invoice.Fields.ItemByName("Total").LocatorSubField = "Total"
+        invoice.Fields.ItemByName("Total").ShowInTrainingDialog = True
         Dim root As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(IO.Path.Combine(root, "KnowledgeBase"))
         project.Save(IO.Path.Combine(root, "Project.fpr"))
