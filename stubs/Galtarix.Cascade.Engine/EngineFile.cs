@@ -2,8 +2,9 @@
 // holds: classes, field and locator definitions, formatters, rules, databases, fields, pages, ...) is written to and
 // read from a plain XML file of the stand-in's own, not the engine's format: each engine object as an <object> with
 // the values set on it, its indexed values and its items; an object held twice is written once and referred to. A
-// locator method (a locator stand-in's object) is kept with its settings: the values of its fields, and of the objects,
-// lists and dictionaries that they hold.
+// locator method (a locator stand-in's object), and a document node's representation of another library (the image
+// classifier's TIFF one), are kept with their settings: the values of their fields, and of the objects, lists and
+// dictionaries that they hold.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -85,14 +86,15 @@ namespace Galtarix.Cascade.Engine
             public int GetHashCode(object obj) => RuntimeHelpers.GetHashCode(obj);
         }
 
-        /// <summary>Writes a value; inMethod: the value is held by a locator method, whose objects are kept by their fields.</summary>
+        /// <summary>Writes a value; inMethod: the value is held by a locator method (or a representation of another library),
+        /// whose objects are kept by their fields.</summary>
         private static void Write(XmlWriter writer, string element, string name, object value, Dictionary<object, int> written, bool inMethod = false)
         {
             value = EngineObject.Unwrap(value);
             if (value == null) return;
             var engineObject = value as EngineObject;
             string type = engineObject != null ? engineObject.GetType().Name : TypeName(value);
-            if (type == null && engineObject == null && (inMethod || value is ICscExtractionMethod))
+            if (type == null && engineObject == null && (inMethod || value is ICscExtractionMethod || value is ICscRepresentation))
             {
                 WriteFields(writer, element, name, value, written);
                 return;

@@ -7,7 +7,8 @@
 // is not computed: those find nothing. The locators that a definition depends on are its source locator and the input
 // locators of its method. A document that a class locates gets the class's locator fields in the class's order, as the
 // engine gives them. A class extracts a document (not classified: the document becomes one of that class) by
-// locating with each of its locators, each field taking the best alternative of the locator that it names.
+// locating with each of its locators, each field taking the best alternative of the locator that it names (valid where
+// its confidence reaches its definition's locator threshold, or where the definition is always valid).
 // A definition's method is exported to a file of its own (kept as a project keeps it) and imported from one.
 // The extraction method registry knows the extraction methods of the locator stand-ins that are present beside the
 // engine stand-in (the Galtarix.Cascade.*.dll files that hold Galtarix.Cascade.StandIn.ExtractionMethod classes), by
@@ -226,7 +227,8 @@ namespace Galtarix.Cascade.Engine
 
         /// <summary>Extracts the document with the class (the class is not computed: the document becomes one of this
         /// class): each of its locators locates in turn, and a field takes the best (first) alternative of the locator
-        /// that it names, or that alternative's sub-field where it names one.</summary>
+        /// that it names, or that alternative's sub-field where it names one. A field so filled is valid where its
+        /// confidence reaches its definition's locator threshold, or where its definition is always valid.</summary>
         public override void Extract(CscXDocument pXDoc)
         {
             InitializeXDocFields(pXDoc);
@@ -238,16 +240,17 @@ namespace Galtarix.Cascade.Engine
                 var located = string.IsNullOrEmpty(definition.Locator) ? null : (CscXDocFieldClass)locators.Item("ItemByName", definition.Locator);
                 if (located == null || located.Alternatives.Count == 0) continue;
                 var field = (CscXDocFieldClass)((CscXDocFieldsClass)document.Fields).Item("ItemByName", definition.Name);
-                if (string.IsNullOrEmpty(definition.LocatorSubField))
+                if (string.IsNullOrEmpty(definition.LocatorSubField)) field.InitFromAlternative(0, located);
+                else
                 {
-                    field.InitFromAlternative(0, located);
-                    continue;
+                    var subField = (EngineObject)((EngineCollection)located.Alternatives.ItemByIndex(0).SubFields).Item("ItemByName", definition.LocatorSubField);
+                    if (subField == null) continue;
+                    foreach (var key in new[] { "Confidence", "Left", "Top", "Width", "Height", "PageIndex" })
+                        if (subField.Values.ContainsKey(key)) field.Values[key] = subField.Values[key];
+                    field.Text = System.Convert.ToString(subField.Values.ContainsKey("Text") ? subField.Values["Text"] : "");
                 }
-                var subField = (EngineObject)((EngineCollection)located.Alternatives.ItemByIndex(0).SubFields).Item("ItemByName", definition.LocatorSubField);
-                if (subField == null) continue;
-                foreach (var key in new[] { "Confidence", "Left", "Top", "Width", "Height", "PageIndex" })
-                    if (subField.Values.ContainsKey(key)) field.Values[key] = subField.Values[key];
-                field.Text = System.Convert.ToString(subField.Values.ContainsKey("Text") ? subField.Values["Text"] : "");
+
+                field.Valid = definition.AlwaysValid || field.Confidence >= definition.LocatorThreshold;
             }
         }
 

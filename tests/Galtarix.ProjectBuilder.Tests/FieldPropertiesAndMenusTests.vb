@@ -206,11 +206,11 @@ Public Class FieldPropertiesAndMenusTests
                 MainWindowTests.NothingShown(shown)
                 Dim documents = benchmark.ClsBenchmarkExt.BenchmarkDocuments
                 Assert.Equal(2, documents.Count)
-                ' Each document extracted with the class: the first gives its stored value again, the second another one
-                ' (the fields are not validated: true and false negatives).
+                ' Each document extracted with the class: the first gives its stored value again, the second another one,
+                ' each valid (its confidence reaches the field's threshold): a true and a false positive.
                 Assert.Equal({"INV-4711", "INV-4712"}, documents.Select(Function(d) d.DocumentFields(0).ExtractedText).ToArray())
-                Assert.Equal(clsBenchmarkExtraction.ResultType.ResultTrueNegatives, documents(0).DocumentFields(0).ResType)
-                Assert.Equal(clsBenchmarkExtraction.ResultType.ResultFalseNegatives, documents(1).DocumentFields(0).ResType)
+                Assert.Equal(clsBenchmarkExtraction.ResultType.ResultTruePositives, documents(0).DocumentFields(0).ResType)
+                Assert.Equal(clsBenchmarkExtraction.ResultType.ResultFalsePositives, documents(1).DocumentFields(0).ResType)
             End Sub)
     End Sub
 

@@ -4,7 +4,8 @@ Imports Galtarix.ProjectExtension
 
 ' frmMain with a project of the engine stand-in, as the user trains with it: a field ticked "Show in training dialog"
 ' through its options is listed by Train for Extraction; a project saved and opened again takes a file dropped on a
-' class; a bitonal and a colour TIFF dropped on a class go to the layout classification set.
+' class; a bitonal and a colour TIFF dropped on a class go to the layout classification set, which keeps them when the
+' project is saved and opened again.
 Public Class TrainingSetsTests
 
     ''' <summary>Runs a job on the main window with a new project "Letters" (class Invoice added) in a folder of its own.</summary>
@@ -129,6 +130,35 @@ Public Class TrainingSetsTests
                 Assert.True(shown.Count = 1, String.Join(" | ", shown))
                 Dim learnset As String = IO.Path.Combine(IO.Path.GetDirectoryName(window.ProjectFilename), "Learn")
                 Assert.Equal({"bitonal.tif", "colour.tif"}, IO.Directory.GetFiles(learnset, "*.tif", IO.SearchOption.AllDirectories).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LayoutTrainingSet_SavedAndOpenedAgain_StillListsTheTiffDroppedOnAClass()
+        WithNewProject(
+            Sub(window, root)
+                Dim scan As String = IO.Path.Combine(root, "scan.tif")
+                IO.File.Copy(IO.Path.Combine(DesignerHost.Folder, "TwoPages.tif"), scan)
+                Dim shown = Answering(Sub()
+                                          DropOnClass(window, "Invoice", {scan})
+                                          MainWindowTests.Click(window, "Use for layout classification")
+                                      End Sub, DialogResult.Yes)
+                Assert.True(shown.Count = 1, String.Join(" | ", shown))
+                MainWindowTests.NothingShown(Answering(Sub() MainWindowTests.Click(window, "SaveProject")))
+                Dim projectFile As String = window.ProjectFilename
+                MainWindowTests.NothingShown(MainWindowTests.CloseMainWindow(window))
+                window = New frmMain()
+                window.ProjectFilename = projectFile
+                MainWindowTests.NothingShown(MainWindowTests.OpenMainWindow(window))
+
+                Dim opened As frmMain = window
+                MainWindowTests.NothingShown(Answering(Sub()
+                                                           opened.ClassTree.ListIndex = opened.ClassTree.FindStringExact(0, 0S, "Invoice")
+                                                           MainWindowTests.Click(opened, "TrainingSet")
+                                                       End Sub))
+                Dim list = window.CtlFileLists.Tree_Trainset
+                Assert.Equal(1, list.ListCount)
+                Assert.Contains("scan", list.get_CellText(0, 0S))
             End Sub)
     End Sub
 
