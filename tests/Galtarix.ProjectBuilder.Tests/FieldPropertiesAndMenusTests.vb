@@ -214,6 +214,26 @@ Public Class FieldPropertiesAndMenusTests
             End Sub)
     End Sub
 
+    ''' <summary>The benchmark started twice: its details and summary grids show each of their columns once.</summary>
+    <Fact>
+    Public Sub ExtractionBenchmark_RunTwice_ShowsEachColumnOnce()
+        WithTestFolder({"INV-4711", "INV-4712"},
+            Sub(window, root)
+                MainWindowTests.NothingShown(Answering(Sub() MainWindowTests.Click(window, "ExtractSelectedClass")))
+                Dim dialog As dlgExtractionBenchmark = Application.OpenForms.OfType(Of dlgExtractionBenchmark)().Last()
+                Dim benchmark As ctlExtractionBenchmark = dialog.CtlExtractionBenchmark1
+                For run As Integer = 1 To 2
+                    MainWindowTests.NothingShown(Answering(Sub() benchmark.btnStart.PerformClick()))
+                Next
+                For Each grid In {benchmark.GridFields, benchmark.GridSum}
+                    Dim keys = grid.DisplayLayout.Bands(0).Columns.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridColumn)().Select(Function(c) c.Key).ToList()
+                    Assert.Equal(keys.Distinct().ToList(), keys)
+                Next
+                Assert.Equal({"Filename", "A", "B", "C", "D", "InvoiceNumber"}, benchmark.GridFields.DisplayLayout.Bands(0).Columns.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridColumn)().Where(Function(c) Not c.Hidden).Select(Function(c) c.Header.Caption))
+                dialog.Close()
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub LocatorDialogClosedByItsButton_ThenAnotherDocumentSelected_TheFieldViewShowsIt()
         WithTestFolder({"INV-4711", "INV-4712"},

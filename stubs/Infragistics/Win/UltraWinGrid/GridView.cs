@@ -1,6 +1,7 @@
 // Part of the Infragistics stand-in (no counterpart in the library): the DataGridView that shows an
 // UltraGrid. It tells the grid when Escape is about to drop an edit, so that BeforeExitEditMode is
-// raised first, and hands Enter typed in a cell's editor to the grid's KeyPress first.
+// raised first, closes a cell's dropped-down list on Enter as a click on its item does, and hands other Enter
+// typed in a cell's editor to the grid's KeyPress first.
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinGrid
@@ -35,6 +36,13 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if ((keyData & Keys.KeyCode) == Keys.Escape && IsCurrentCellInEditMode && grid.RaiseBeforeExitEditMode(true))
             {
+                return true;
+            }
+
+            if ((keyData & Keys.KeyCode) == Keys.Enter && IsCurrentCellInEditMode && EditingControl is ComboBox list && list.DroppedDown)
+            {
+                // Return takes the item of a dropped-down list as a click on it does: the list closes, the edit goes on.
+                list.DroppedDown = false;
                 return true;
             }
 

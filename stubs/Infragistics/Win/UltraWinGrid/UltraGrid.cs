@@ -374,15 +374,17 @@ namespace Infragistics.Win.UltraWinGrid
 
         private void LayOutBand()
         {
+            // The designer's band is the one there before the first list is bound; the columns the
+            // program adds in InitializeLayout go with the list they were added for.
             BandsCollection bands = DisplayLayout.Bands;
-            if (designedBand == null && bands.Count > 0)
+            if (designedColumns == null)
             {
-                designedBand = bands[0];
-                designedColumns = designedBand.Columns.ToList();
+                designedBand = bands.Count > 0 ? bands[0] : null;
+                designedColumns = designedBand?.Columns.ToList() ?? new List<UltraGridColumn>();
             }
 
             UltraGridBand band = designedBand ?? new UltraGridBand(ListBindingHelper.GetListName(BoundSource, null), -1);
-            band.Columns.Reset(designedColumns ?? new List<UltraGridColumn>());
+            band.Columns.Reset(designedColumns);
             foreach (PropertyDescriptor property in ListBindingHelper.GetListItemProperties(BoundSource))
             {
                 UltraGridColumn column = band.Columns.Find(property.Name);

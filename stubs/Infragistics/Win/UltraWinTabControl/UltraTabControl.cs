@@ -153,6 +153,13 @@ namespace Infragistics.Win.UltraWinTabControl
                 }
             }
 
+            // A clicked tab's button goes with the others: the focus moves to the tab control first, as a click on a
+            // tab gives it, so that it does not stay with a removed button and the page's controls can take it.
+            if (header.ContainsFocus)
+            {
+                Focus();
+            }
+
             header.Controls.Clear();
             foreach (UltraTab tab in Tabs)
             {
