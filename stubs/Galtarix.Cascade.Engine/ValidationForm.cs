@@ -6,7 +6,7 @@
 // of a form are found by their field name. A folder has a validation panel of its own once one is created, whose
 // default layout places the folder's fields in the same way; its background is white unless set. The fields, buttons, tables and groups of a tab, group or folder
 // panel share one tab order: an item added with none comes last, and ItemByTabIndex(i) is the i-th item of its
-// collection in that order.
+// collection in that order. Items are anchored at the top left unless set otherwise.
 using System;
 using System.Linq;
 using Galtarix.Cascade.Project;
@@ -184,5 +184,37 @@ namespace Galtarix.Cascade.Engine
     internal partial class CscValidationGroupsClass
     {
         protected override object Call(string name, object[] args) => TabOrder.Call(this, name, args, out var result) ? result : base.Call(name, args);
+    }
+
+    // An item with no anchoring set is anchored at the top left (5, a control's default), so that it keeps its place
+    // when its panel is resized.
+    internal partial class CscValidationFieldClass
+    {
+        public override int Anchoring { get => Values.ContainsKey("Anchoring") ? base.Anchoring : 5; set => base.Anchoring = value; }
+    }
+
+    internal partial class CscValidationButtonClass
+    {
+        public override int Anchoring { get => Values.ContainsKey("Anchoring") ? base.Anchoring : 5; set => base.Anchoring = value; }
+    }
+
+    internal partial class CscValidationTableClass
+    {
+        public override int Anchoring { get => Values.ContainsKey("Anchoring") ? base.Anchoring : 5; set => base.Anchoring = value; }
+    }
+
+    internal partial class CscValidationGroupClass
+    {
+        public override int Anchoring { get => Values.ContainsKey("Anchoring") ? base.Anchoring : 5; set => base.Anchoring = value; }
+    }
+
+    internal partial class CscValidationLabelClass
+    {
+        public override int Anchoring { get => Values.ContainsKey("Anchoring") ? base.Anchoring : 5; set => base.Anchoring = value; }
+    }
+
+    internal partial class CscValidationViewerClass
+    {
+        public override int Anchoring { get => Values.ContainsKey("Anchoring") ? base.Anchoring : 5; set => base.Anchoring = value; }
     }
 }

@@ -95,6 +95,47 @@ Public Class DesignerTests
         Assert.Equal(tab.ValidationButtons.ItemByIndex(0).Name, savedTab.ValidationButtons.ItemByIndex(0).Name)
     End Sub
 
+    ''' <summary>
+    ''' Add Button of the toolbar beside the canvas puts the button where the canvas shows it whole (the control under
+    ''' its middle is the button), and a drag with the mouse moves it and its definition.
+    ''' </summary>
+    <Fact>
+    Public Sub AddButton_PutsTheButtonWhereTheCanvasShowsIt_AndADragMovesIt()
+        Dim under As Control = Nothing, button As ValButton = Nothing, shown As Boolean
+        Dim before As Point, after As Point
+        WhenShown(Sub() Call Designer().ShowValDesign(_project, _invoice, Nothing, 0),
+                  Sub(f)
+                      Dim toolbar = FindAll(Of Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea)(f).Single(Function(area) area.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Left AndAlso area.Width > 0)
+                      toolbar.Controls.OfType(Of ToolStrip)().SelectMany(Function(strip) strip.Items.Cast(Of ToolStripItem)()).Single(Function(tool) TypeOf tool.Tag Is Infragistics.Win.UltraWinToolbars.ToolBase AndAlso DirectCast(tool.Tag, Infragistics.Win.UltraWinToolbars.ToolBase).Key = "AddButton").PerformClick()
+                      Application.DoEvents()
+                      button = FindAll(Of ValButton)(f).Single()
+                      shown = button.Parent.ClientRectangle.Contains(button.Bounds)
+                      Dim middle As Point = button.Parent.PointToScreen(New Point(button.Left + button.Width \ 2, button.Top + button.Height \ 2))
+                      under = f
+                      Do Until TypeOf under Is ValItem
+                          Dim child As Control = under.GetChildAtPoint(under.PointToClient(middle))
+                          If child Is Nothing Then Exit Do
+                          under = child
+                      Loop
+                      ' The user presses the mouse on it and moves it 40 to the right and 40 down.
+                      before = button.Location
+                      Cursor.Position = middle
+                      Mouse(button, "Down", button.Width \ 2, button.Height \ 2)
+                      Cursor.Position = middle + New Size(40, 40)
+                      Mouse(button, "Move", button.Width \ 2 + 40, button.Height \ 2 + 40)
+                      Mouse(button, "Up", button.Width \ 2 + 40, button.Height \ 2 + 40)
+                      after = button.Location
+                  End Sub)
+
+        Assert.True(shown)
+        Assert.Same(button, under)
+        ' It lands on the grid point nearest to where the mouse took it (the grid is 8 px).
+        Assert.InRange(after.X - before.X, 36, 44)
+        Assert.InRange(after.Y - before.Y, 36, 44)
+        Dim definition As CscValidationButton = _invoice.ValidationForm(0).ValidationTabs.ItemByIndex(0).ValidationButtons.ItemByIndex(0)
+        Assert.Equal({after.X, after.Y}, {definition.Left, definition.Top})
+    End Sub
+
     <Fact>
     Public Sub TheTabOrder_MovesTheLastFieldUp()
         _invoice.CreateValidationForm(0)

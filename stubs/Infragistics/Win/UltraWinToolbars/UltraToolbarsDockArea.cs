@@ -1,10 +1,11 @@
-// Stand-in for Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea: the strip along one side of a form where
-// the toolbars of its manager dock. Each area shows the toolbars docked at its side as plain ToolStrips, one a toolbar
-// (laid out top-down on the left and right), in the order of their docked row and column: those of one row lie side by
-// side, and a new row, or a toolbar that no longer fits beside the others, begins a new line; a toolbar longer than the
-// area wraps its tools (Mono's overflow menu leaves tools that come back from it in its places). Each strip has an item
-// per tool instance, with the caption, image, enabled and visible state of the manager's tool of that key, kept up to
-// date as those change; a click raises the manager's ToolClick, or opens the menu of a popup menu tool.
+// Stand-in for Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea: the strip along one side of a form where the
+// toolbars of its manager dock. Each area shows the toolbars docked at its side as plain ToolStrips, one a toolbar
+// (laid out top-down on the left and right, where the captions run downwards and a toolbar is as wide as a tool), in
+// the order of their docked row and column: those of one row lie side by side, and a new row, or a toolbar that no
+// longer fits beside the others, begins a new line; a toolbar longer than the area wraps its tools (Mono's overflow
+// menu leaves tools that come back from it in its places). Each strip has an item per tool instance, with the caption,
+// image, enabled and visible state of the manager's tool of that key, kept up to date as those change; a click raises
+// the manager's ToolClick, or opens the menu of a popup menu tool.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -61,6 +62,7 @@ namespace Infragistics.Win.UltraWinToolbars
             {
                 if (toolbar.DockedPosition != dockedPosition || !toolbar.Visible || toolbar.Tools.Count == 0) continue;
                 var strip = new ToolStrip { Dock = DockStyle.None, AutoSize = false, Tag = toolbar, GripStyle = ToolStripGripStyle.Hidden, LayoutStyle = ToolStripLayoutStyle.Flow };
+                if (vertical) strip.Renderer = new UprightTextRenderer();
                 ((FlowLayoutSettings)strip.LayoutSettings).FlowDirection = vertical ? FlowDirection.TopDown : FlowDirection.LeftToRight;
                 strips.Add(strip);
                 Controls.Add(strip);
@@ -74,7 +76,8 @@ namespace Infragistics.Win.UltraWinToolbars
                         continue;
                     }
 
-                    var item = new ToolStripButton { Tag = instance };
+                    // On the left and right a tool's caption runs downwards, so that the toolbar is as wide as a tool.
+                    var item = new ToolStripButton { Tag = instance, TextDirection = vertical ? ToolStripTextDirection.Vertical90 : ToolStripTextDirection.Horizontal };
                     Show(item, instance, tool);
                     tool.SharedProps.Changed -= ToolChanged;
                     tool.SharedProps.Changed += ToolChanged;
@@ -158,6 +161,33 @@ namespace Infragistics.Win.UltraWinToolbars
             item.Visible = tool.SharedProps.Visible;
             item.ToolTipText = tool.SharedProps.ToolTipText;
             item.Checked = (tool as StateButtonTool)?.Checked ?? false;
+            // Mono's flow layout sizes an item as if its caption ran across: a downward one gets the size it asks for.
+            if (item.TextDirection == ToolStripTextDirection.Vertical90)
+            {
+                item.AutoSize = true;
+                Size size = item.GetPreferredSize(Size.Empty);
+                item.AutoSize = false;
+                item.Size = size;
+            }
+        }
+
+        /// <summary>Draws the captions of a toolbar on the left or right downwards (Mono's renderer draws none).</summary>
+        private class UprightTextRenderer : ToolStripProfessionalRenderer
+        {
+            protected override void OnRenderItemText(ToolStripItemTextRenderEventArgs e)
+            {
+                if (e.TextDirection != ToolStripTextDirection.Vertical90)
+                {
+                    base.OnRenderItemText(e);
+                    return;
+                }
+                Rectangle bounds = e.Item.ContentRectangle;
+                System.Drawing.Drawing2D.GraphicsState state = e.Graphics.Save();
+                e.Graphics.TranslateTransform(bounds.Right, bounds.Top);
+                e.Graphics.RotateTransform(90);
+                TextRenderer.DrawText(e.Graphics, e.Text, e.TextFont, new Rectangle(0, 0, bounds.Height, bounds.Width), e.TextColor, TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter);
+                e.Graphics.Restore(state);
+            }
         }
 
         private void ToolChanged(object sender, EventArgs e)
