@@ -150,6 +150,7 @@ namespace Infragistics.Win.UltraWinToolbars
                 var instance = item.Tag as ToolBase;
                 if (instance != null && item is ToolStripButton button) Show(button, instance, manager.RootTool(instance.Key) ?? instance);
             }
+            PerformLayout();
         }
 
         private static void Show(ToolStripButton item, ToolBase instance, ToolBase tool)
@@ -161,19 +162,32 @@ namespace Infragistics.Win.UltraWinToolbars
             item.Visible = tool.SharedProps.Visible;
             item.ToolTipText = tool.SharedProps.ToolTipText;
             item.Checked = (tool as StateButtonTool)?.Checked ?? false;
-            // Mono's flow layout sizes an item as if its caption ran across: a downward one gets the size it asks for.
+            // Mono's flow layout sizes an item as if its caption ran across: a downward one gets the size it asks for
+            // (which leaves out its image, drawn above the caption).
             if (item.TextDirection == ToolStripTextDirection.Vertical90)
             {
                 item.AutoSize = true;
                 Size size = item.GetPreferredSize(Size.Empty);
                 item.AutoSize = false;
-                item.Size = size;
+                item.Size = item.DisplayStyle == ToolStripItemDisplayStyle.ImageAndText ? new Size(size.Width, size.Height + item.Image.Height + 2) : size;
             }
         }
 
-        /// <summary>Draws the captions of a toolbar on the left or right downwards (Mono's renderer draws none).</summary>
+        /// <summary>Draws the tools of a toolbar on the left or right, the image above the caption that runs downwards
+        /// (Mono's renderer draws neither).</summary>
         private class UprightTextRenderer : ToolStripProfessionalRenderer
         {
+            protected override void OnRenderItemImage(ToolStripItemImageRenderEventArgs e)
+            {
+                if (e.Item.TextDirection != ToolStripTextDirection.Vertical90)
+                {
+                    base.OnRenderItemImage(e);
+                    return;
+                }
+                Rectangle bounds = e.Item.ContentRectangle;
+                e.Graphics.DrawImage(e.Image, bounds.Left + (bounds.Width - e.Image.Width) / 2, bounds.Top, e.Image.Width, e.Image.Height);
+            }
+
             protected override void OnRenderItemText(ToolStripItemTextRenderEventArgs e)
             {
                 if (e.TextDirection != ToolStripTextDirection.Vertical90)
@@ -182,6 +196,7 @@ namespace Infragistics.Win.UltraWinToolbars
                     return;
                 }
                 Rectangle bounds = e.Item.ContentRectangle;
+                if (e.Item.DisplayStyle == ToolStripItemDisplayStyle.ImageAndText) bounds = Rectangle.FromLTRB(bounds.Left, bounds.Top + e.Item.Image.Height + 2, bounds.Right, bounds.Bottom);
                 System.Drawing.Drawing2D.GraphicsState state = e.Graphics.Save();
                 e.Graphics.TranslateTransform(bounds.Right, bounds.Top);
                 e.Graphics.RotateTransform(90);
