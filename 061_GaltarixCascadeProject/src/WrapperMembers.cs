@@ -1323,4 +1323,21 @@ namespace Galtarix.Cascade.Project
         [DispId(4)]
         public virtual extern string StructureMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
+
+    // The class and script folder rules are folder structure rules too (FolderStructureRules holds them as ones), as
+    // the standard folder rule is.
+    public partial class CscClassFolderRuleClass : ICscFolderStructureRule
+    {
+        [DispId(1001)]
+        public virtual extern CscLocalizations DescriptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+        [DispId(1002)]
+        public virtual extern string StructureMethod { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+    }
+
+    public partial class CscScriptFolderRuleClass : ICscFolderStructureRule
+    {
+        [DispId(1001)]
+        public virtual extern CscLocalizations DescriptionLocalizations { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+    }
 }

@@ -1,7 +1,7 @@
 // Stand-in for the native document engine: the common part of its collections (fields, pages, classes, locator
 // definitions, ...). Items are added, created, inserted, removed, moved, renamed, found by index, name or ID, and
 // enumerated, as the wrapper's member names say (Add, Append, Create, Insert, Remove, Delete, Clear, Move, Rename,
-// Item, ItemByName, ItemByIndex, ItemExists, ItemIndex, GetEnumerator, Count); a rename to an empty name or to the
+// Replace, Item, ItemByName, ItemByIndex, ItemExists, ItemIndex, GetEnumerator, Count); a rename to an empty name or to the
 // name of another item is refused with an error, as the engine refuses it.
 using System;
 using System.Collections;
@@ -38,11 +38,12 @@ namespace Galtarix.Cascade.Engine
         }
 
         /// <summary>What a member of a collection does, from its name: Item (find an item), Exists, Index (of an
-        /// item), Name (of the item at an index), Clear, Remove, Move, Rename, Add, or null for another member.</summary>
+        /// item), Name (of the item at an index), Clear, Remove, Move, Rename, Replace, Add, or null for another member.</summary>
         private static string Verb(string name)
         {
             Func<string, bool> starts = p => name.StartsWith(p, StringComparison.OrdinalIgnoreCase);
             if (name.Equals("Rename", StringComparison.OrdinalIgnoreCase)) return "Rename";
+            if (name.Equals("Replace", StringComparison.OrdinalIgnoreCase)) return "Replace";
             if (name.EndsWith("Exists", StringComparison.OrdinalIgnoreCase) || starts("Contains")) return "Exists";
             if (name.Equals("ItemIndex", StringComparison.OrdinalIgnoreCase) || starts("IndexOf") || starts("IndexBy")) return "Index";
             if (name.Equals("ItemName", StringComparison.OrdinalIgnoreCase)) return "Name";
@@ -130,6 +131,14 @@ namespace Galtarix.Cascade.Engine
                     var item = Items[from];
                     Items.RemoveAt(from);
                     Items.Insert(Math.Min(to, Items.Count), item);
+                    return null;
+                }
+                case "Replace":
+                {
+                    int i = System.Convert.ToInt32(first) - IndexBase;
+                    if (i < 0 || i >= Items.Count) throw new ArgumentOutOfRangeException("Index", first, GetType().Name + " has " + Items.Count + " items");
+                    Items.RemoveAt(i);
+                    AddItem(args[1], i);
                     return null;
                 }
                 case "Rename":

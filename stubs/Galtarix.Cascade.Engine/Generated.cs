@@ -289,7 +289,7 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscClassFolderRuleClass.</summary>
     internal partial class CscClassFolderRuleClass : CscClassFolderRuleClassBase { }
 
-    internal abstract class CscClassFolderRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscClassFolderRule, global::Galtarix.Cascade.Project.CscClassFolderRule
+    internal abstract class CscClassFolderRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscClassFolderRule, global::Galtarix.Cascade.Project.ICscFolderStructureRule, global::Galtarix.Cascade.Project.CscClassFolderRule
     {
         public virtual string ClassName { get { return Get<string>("ClassName"); } set { Set("ClassName", value); } }
         public virtual global::Galtarix.Cascade.Project.CscComparative Comparative { get { return Get<global::Galtarix.Cascade.Project.CscComparative>("Comparative"); } set { Set("Comparative", value); } }
@@ -297,6 +297,8 @@ namespace Galtarix.Cascade.Engine
         public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
         public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
         public virtual decimal NumberOfDocuments { get { return Get<decimal>("NumberOfDocuments"); } set { Set("NumberOfDocuments", value); } }
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations DescriptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DescriptionLocalizations", () => new CscLocalizationsClass()); } }
+        public virtual string StructureMethod { get { return Get<string>("StructureMethod"); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscClassesClass.</summary>
@@ -1211,7 +1213,7 @@ namespace Galtarix.Cascade.Engine
 
     internal abstract class CscFolderStructureRulesClassBase : EngineCollection, global::Galtarix.Cascade.Project.ICscFolderStructureRules
     {
-        protected override object NewItem() => new CscStandardFolderRuleClass();
+        protected override object NewItem() => new CscClassFolderRuleClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.Project.ICscFolderStructureRule ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.Project.ICscFolderStructureRule>("ItemByIndex", args); return result; }
         public virtual void Add(global::Galtarix.Cascade.Project.ICscFolderStructureRule pNewRule) { var args = new object[] { pNewRule }; Call("Add", args); }
@@ -2849,11 +2851,14 @@ namespace Galtarix.Cascade.Engine
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscScriptFolderRuleClass.</summary>
     internal partial class CscScriptFolderRuleClass : CscScriptFolderRuleClassBase { }
 
-    internal abstract class CscScriptFolderRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscScriptFolderRule, global::Galtarix.Cascade.Project.CscScriptFolderRule
+    internal abstract class CscScriptFolderRuleClassBase : EngineObject, global::Galtarix.Cascade.Project.ICscFolderStructureRule, global::Galtarix.Cascade.Project.ICscScriptFolderRule, global::Galtarix.Cascade.Project.CscScriptFolderRule
     {
+        public virtual global::Galtarix.Cascade.Project.CscLocalizations DescriptionLocalizations { get { return Child<global::Galtarix.Cascade.Project.CscLocalizations>("DescriptionLocalizations", () => new CscLocalizationsClass()); } }
         public virtual string FixedDescription { get { return Get<string>("FixedDescription"); } }
-        public virtual string Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
-        public virtual string StructureMethod { get { return Get<string>("StructureMethod"); } set { Set("StructureMethod", value); } }
+        public virtual string Name { get { return Get<string>("Name"); } }
+        public virtual string StructureMethod { get { return Get<string>("StructureMethod"); } }
+        string global::Galtarix.Cascade.Project.ICscScriptFolderRule.Name { get { return Get<string>("Name"); } set { Set("Name", value); } }
+        string global::Galtarix.Cascade.Project.ICscScriptFolderRule.StructureMethod { get { return Get<string>("StructureMethod"); } set { Set("StructureMethod", value); } }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.Project.CscScriptFormatterClass.</summary>
