@@ -133,6 +133,29 @@ Public Class DocumentsTests
     End Sub
 
     <Fact>
+    Public Sub TrainForExtraction_ValueTypedIntoTheField_IsAddedByTheFirstClick()
+        WithTestFolder(
+            Sub(window, root)
+                ' The typed value marks the document modified (its status panel's image) as the click takes it.
+                Dim typeAndAdd As Action(Of Form) =
+                    Sub(editor)
+                        Dim value As Control = editor.Controls.Find("txtFieldVal", True).Single()
+                        GetType(Control).GetMethod("OnEnter", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(value, {EventArgs.Empty})
+                        value.Text = "INV-4711"
+                        ClickToolOf(DirectCast(editor.GetType().GetProperty("utmEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(editor), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager), "AddToTrainingFolder")
+                        ' An editor left open by a failed add is closed, so that the test ends.
+                        If editor.Visible Then editor.Hide()
+                    End Sub
+                Dim shown = Answering(Sub()
+                                          window.CtlFileLists.BatchView.GotoDocument(1)
+                                          ClickFileLists(window, "Train for Extraction")
+                                      End Sub, typeAndAdd)
+                Assert.Equal({"dlgEditDocument"}, shown)
+                Assert.True(IO.File.Exists(IO.Path.Combine(root, "Letters", "Training", "Invoice", "b.xdc")))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ExtractFoldersRecursively_OfTheTestFolder_RunsInItsProgressDialog()
         WithTestFolder(
             Sub(window, root)

@@ -56,8 +56,8 @@ namespace Infragistics.Win.UltraWinStatusBar
         {
             Changed?.Invoke(this, EventArgs.Empty);
         }
-        /// <summary>Kept as set.</summary>
-        public Appearance Appearance { get; set; }
+        /// <summary>Kept as set: the panel's own appearance, there to be set as the other controls' are.</summary>
+        public Appearance Appearance { get; set; } = new Appearance();
 
         /// <summary>Kept as set.</summary>
         public bool Enabled { get; set; } = true;
