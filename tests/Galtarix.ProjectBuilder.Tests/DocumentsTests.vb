@@ -136,10 +136,18 @@ Public Class DocumentsTests
     Public Sub TrainForExtraction_ValueTypedIntoTheField_IsAddedByTheFirstClick()
         WithTestFolder(
             Sub(window, root)
-                ' The typed value marks the document modified (its status panel's image) as the click takes it.
+                ' The field found by a trainable locator, so that the editor shows it; the typed value marks the document
+                ' modified (its status panel's image) as the click takes it.
+                Dim invoice As CscClass = window.Project.ClassByName("Invoice")
+                Dim locator As New CscLocatorDefClass()
+                locator.Name = "OrderLocator"
+                invoice.Locators.Add(locator)
+                invoice.Locators.ItemByName("OrderLocator").AssignLocatorMethod(New Galtarix.Cascade.InvoiceLoc.CscGerOrderExtractionClass())
+                invoice.Fields.ItemByName("InvoiceNumber").Locator = "OrderLocator"
                 Dim typeAndAdd As Action(Of Form) =
                     Sub(editor)
                         Dim value As Control = editor.Controls.Find("txtFieldVal", True).Single()
+                        Assert.True(value.Visible)
                         GetType(Control).GetMethod("OnEnter", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(value, {EventArgs.Empty})
                         value.Text = "INV-4711"
                         ClickToolOf(DirectCast(editor.GetType().GetProperty("utmEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(editor), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager), "AddToTrainingFolder")
