@@ -143,7 +143,7 @@ Public Class ListsAndValidationDialogTests
         Assert.Equal({"Sums", "Total", "Net"}, {rule.ValidationMethodName(0), rule.DependentFieldName(0), rule.DependentFieldName(1)})
     End Sub
 
-    ''' <summary>Validate in a validation method's dialog: a text that the settings in the dialog take is "Field Valid",
+    ''' <summary>Validate in a validation method's dialog: a text that the settings in the dialog take is "The field is valid.",
     ''' one that they refuse shows the method's reason.</summary>
     <Theory>
     <InlineData(GetType(dlgStandardValidation), "uceCheckMinLength", "uneMinLength", 5, "4711-A", "4711")>
@@ -170,8 +170,8 @@ Public Class ListsAndValidationDialogTests
                 Return True
             End Function)
 
-        Assert.Equal("Field Valid", shown(0))
-        Assert.NotEqual("Field Valid", shown(1))
+        Assert.Equal("The field is valid.", shown(0))
+        Assert.NotEqual("The field is valid.", shown(1))
         Assert.NotEmpty(shown(1))
     End Sub
 

@@ -22,7 +22,7 @@ Public Class RegExpProfilesAndColumnsTests
     End Sub
 
     ''' <summary>An expression typed and added in the dialog, with the reason of its refusal: Validate takes a text that
-    ''' it matches as a whole ("Field Valid") and shows the reason for one that it does not match.</summary>
+    ''' it matches as a whole ("The field is valid.") and shows the reason for one that it does not match.</summary>
     <Fact>
     Public Sub RegExpValidation_Validate_TakesAMatchingTextAndGivesTheReasonForAnother()
         Dim invoice As CscClass = Nothing
@@ -48,7 +48,7 @@ Public Class RegExpProfilesAndColumnsTests
                 Return True
             End Function)
 
-        Assert.Equal({"Field Valid", "No invoice number"}, shown)
+        Assert.Equal({"The field is valid.", "No invoice number"}, shown)
     End Sub
 
     ''' <summary>The profile of the ID exported on the page, then imported there again; OK keeps the page's profiles.</summary>
