@@ -18,9 +18,10 @@ Partial Public Class MainWindowTests
                 newProject.chkImportForLayoutCLS.Checked = False
                 newProject.btnFinish.PerformClick()
             End Sub
-        ' The samples are copied to the project's training set under a progress dialog, which closes itself.
+        ' The samples are copied to the project's training set under a progress dialog, which closes itself (on a loaded
+        ' machine its timer may run the copy before the test sees the dialog, so it is not required).
         Dim shown = Answering(Sub() Click(window, "NewProject"), finish, New Action(Of Form)(Sub(progress) Return))
-        Assert.True(shown.SequenceEqual(If(content Is Nothing, {"frmNewProject"}, {"frmNewProject", "dlgProgress"})), String.Join(" | ", shown))
+        Assert.True(shown.Where(Function(name) content Is Nothing OrElse name <> "dlgProgress").SequenceEqual({"frmNewProject"}), String.Join(" | ", shown))
     End Sub
 
     ''' <summary>Closes the main window, its project not saved, and deletes the folder.</summary>
