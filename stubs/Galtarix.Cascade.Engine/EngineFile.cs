@@ -52,24 +52,30 @@ namespace Galtarix.Cascade.Engine
         /// <summary>A new object of the kind that a file written by Save holds, read from it.</summary>
         public static EngineObject LoadNew(string fileName)
         {
-            string xml = File.ReadAllText(fileName);
-            var document = new XmlDocument();
-            document.LoadXml(xml);
-            var kind = typeof(EngineFile).Assembly.GetType(typeof(EngineFile).Namespace + "." + (document.DocumentElement?.FirstChild as XmlElement)?.GetAttribute("type"), false);
+            var top = TopObject(File.ReadAllText(fileName));
+            var kind = typeof(EngineFile).Assembly.GetType(typeof(EngineFile).Namespace + "." + top.GetAttribute("type"), false);
             if (kind == null || !typeof(EngineObject).IsAssignableFrom(kind)) throw new InvalidDataException("Not a file of the engine stand-in");
             var value = (EngineObject)Activator.CreateInstance(kind, true);
-            LoadFromString(value, xml);
+            ReadInto(value, top);
             return value;
         }
 
-        public static void LoadFromString(EngineObject target, string xml)
+        public static void LoadFromString(EngineObject target, string xml) => ReadInto(target, TopObject(xml));
+
+        /// <summary>The element of the object that a file written by Save holds.</summary>
+        private static XmlElement TopObject(string xml)
         {
             var document = new XmlDocument();
             document.LoadXml(xml);
             var element = document.DocumentElement;
             if (element == null || element.Name != Root || !(element.FirstChild is XmlElement))
                 throw new InvalidDataException("Not a file of the engine stand-in");
-            var top = (XmlElement)element.FirstChild;
+            return (XmlElement)element.FirstChild;
+        }
+
+        /// <summary>Reads the object's element into the given object (its kind must be the element's).</summary>
+        private static void ReadInto(EngineObject target, XmlElement top)
+        {
             if (top.GetAttribute("type") != target.GetType().Name)
                 throw new InvalidDataException("The file holds a " + top.GetAttribute("type") + ", not a " + target.GetType().Name);
             target.Values.Clear();

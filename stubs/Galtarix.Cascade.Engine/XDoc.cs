@@ -157,7 +157,8 @@ namespace Galtarix.Cascade.Engine
         {
             var lines = new CscXDocTextLinesClass();
             var words = ((CscXDocWordsClass)Words).Items.Cast<CscXDocWordClass>().ToList();
-            for (int i = 0; words.Count > 0 && i <= words.Max(w => w.LineIndex); i++)
+            int lastLine = words.Count == 0 ? -1 : words.Max(w => w.LineIndex);
+            for (int i = 0; i <= lastLine; i++)
             {
                 var line = new CscXDocTextLineClass();
                 ((CscXDocWordsClass)line.Words).Items.AddRange(words.Where(w => w.LineIndex == i).OrderBy(w => w.IndexInTextLine));

@@ -20,7 +20,7 @@ Public Class HotkeyGridByHandTests
         Dim messages As New List(Of String)
         Dim answer As Action(Of Form) =
             Sub(box)
-                messages.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box)))
+                messages.Add(DocumentReviewModuleTests.MessageText(box))
                 box.DialogResult = DialogResult.No
             End Sub
         Using dialog As New dlgSettings()
