@@ -9,7 +9,7 @@ namespace Galtarix.Cascade.Project
 		CscByField,
 		CscUnordered,
 		// Further names that callers use.
-		csc_A2iA = 3,
-		csc_Instinct = 4
+		csc_A2iA = CscByDoc,
+		csc_Instinct = CscByField
 	}
 }

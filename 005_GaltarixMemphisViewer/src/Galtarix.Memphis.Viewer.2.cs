@@ -217,7 +217,7 @@ namespace Galtarix.Memphis.Viewer {
     Mps_TT_InvertSelection = 4,
     
     // Further names that the zone locator uses: a rubber band that selects, and one that inverts the selection.
-    MpsSelectRubber = 5,
+    MpsSelectRubber = Mps_TT_Insert,
     
     MpsSelectInvertRubber = Mps_TT_InvertSelection,
   }

@@ -544,7 +544,7 @@ namespace Galtarix.Cascade.XDoc
 		CscXDocKeywordState_NoKeywords = CscXDocKeywordsEmpty,
 		eXDocNone = CscXDocKeywordsEmpty,
 		CscXDocKeywordState_DefinedKeyword = CscXDocKeywordsManualSelected,
-		CscKeywordState_Valid = 3
+		CscKeywordState_Valid = CscXDocKeywordsEmpty
 	}
 
 	[Guid("510CAC30-49D3-469E-9F19-58CC04CA9F00")]

@@ -227,8 +227,8 @@ namespace Galtarix.Cascade.XDoc {
         kGroup = CscFieldTypeFieldGroup,
         EFT_IMAGEONLY = 4,
         eDocumentField = 5,
-        kscftDocument = 6,
-        kscftPage = 7,
+        kscftDocument = CscFieldTypeSimpleField,
+        kscftPage = CscFieldTypeFieldGroup,
         cscFieldButtonRadioGroup = 8,
         cscEFT_Table = CscFieldTypeTable,
         cscEFTpTable = CscFieldTypeTable,
@@ -237,8 +237,8 @@ namespace Galtarix.Cascade.XDoc {
         eTable = CscFieldTypeTable,
         CscExtractionFT_Table = CscFieldTypeTable,
         CscExtractionFT_Field = CscFieldTypeSimpleField,
-        CscExtractionFT_Document = eDocumentField,
-        CscExtractionFT_Word = 9,
+        CscExtractionFT_Document = CscFieldTypeEmpty,
+        CscExtractionFT_Word = CscFieldTypeFieldGroup,
         CscExtractionFieldTypeAll = 10
     }
     

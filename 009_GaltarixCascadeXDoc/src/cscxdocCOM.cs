@@ -93,7 +93,7 @@ namespace Galtarix.Cascade.XDoc
 		CscStgControlDefault = 0,
 		CI_STG_SINGLEFILE_SAVE_INIT = CscStgCtrlTIFFKeepFileOpen,
 		CI_STG_SINGLEFILE_SAVE_END = CscStgCtrlTIFFCloseFile,
-		CscSTGControl_EnumerateActive = 6,
+		CscSTGControl_EnumerateActive = CscStgCtrlTIFFGetPageCount,
 		CscSTGControl_Restore = 7,
 		CscSTGControl_SplitIntoFiles = 8,
 		CscSctDeallocateInformation = 9,

@@ -13,6 +13,6 @@ namespace Galtarix.Cascade.Forms
         CscFieldTypeUnderline,
         CscFieldTypePattern,
         // An OMR field, as the zone wizard's field detection (107) reads it.
-        CSC_FIELD_TYPE_OMRFIELD
+        CSC_FIELD_TYPE_OMRFIELD = CscFieldTypeCheckBox
     }
 }

@@ -8,6 +8,6 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
         OnPremise = 0,
         Azure = 1,
         OnPremises = OnPremise,
-        Local = 2
+        Local = OnPremise
     }
 }

@@ -39,8 +39,8 @@ namespace Galtarix.Cascade.Project
         kGroup = CscFieldTypeFieldGroup,
         EFT_IMAGEONLY = 4,
         eDocumentField = 5,
-        kscftDocument = 6,
-        kscftPage = 7,
+        kscftDocument = CscFieldTypeSimpleField,
+        kscftPage = CscFieldTypeFieldGroup,
         cscFieldButtonRadioGroup = 8
     }
 }

@@ -205,8 +205,8 @@ namespace Galtarix.Cascade.Engine
         }
 
         /// <summary>Makes the document one of the class: its extraction class, and a field for each of the class's
-        /// fields in the class's order (without a value; InitializeXDocFieldsPreserve keeps the values of the fields
-        /// that the document has).</summary>
+        /// fields in the class's order, of the field's type (without a value; InitializeXDocFieldsPreserve keeps the
+        /// values of the fields that the document has).</summary>
         public override void InitializeXDocFields(CscXDocument pXDoc) => InitializeFields(pXDoc, false);
 
         public override void InitializeXDocFieldsPreserve(CscXDocument pXDoc) => InitializeFields(pXDoc, true);
@@ -221,7 +221,8 @@ namespace Galtarix.Cascade.Engine
             foreach (CscFieldDef definition in ((EngineCollection)Fields).Items)
             {
                 var kept = preserve ? had.FirstOrDefault(f => string.Equals(f.Name, definition.Name, StringComparison.OrdinalIgnoreCase)) : null;
-                if (kept != null) fields.AddItem(kept, -1); else fields.Create(definition.Name);
+                if (kept != null) fields.AddItem(kept, -1);
+                ((EngineObject)Unwrap(kept ?? fields.Create(definition.Name))).Values["FieldType"] = definition.FieldType;
             }
         }
 
