@@ -1,6 +1,7 @@
 // Galtarix.Mailroom.ClientLogic, which no file holds, is built with 110's C# half (see ClientLogic/NewSamples): the
 // batch handling settings that a module keeps in the registry and hands to its batch management (088).
 using System;
+using System.ComponentModel;
 using Microsoft.Win32;
 
 namespace Galtarix.Mailroom.ClientLogic
@@ -42,10 +43,15 @@ namespace Galtarix.Mailroom.ClientLogic
             }
         }
 
+        [DisplayName("Close batches automatically"), Description("A batch is closed as soon as its work is done.")]
         public bool AutomaticallyCloseBatch { get; set; }
+        [DisplayName("Confirm closing a batch"), Description("The user is asked before a batch is closed.")]
         public bool ConfirmBatchClosing { get; set; }
+        [DisplayName("Open next batch on close"), Description("The next batch is opened automatically as soon as one is closed.")]
         public bool OpenNextBatchAutomatically { get; set; }
+        [DisplayName("Poll for a batch to open"), Description("When no batch can be opened, the module looks for one again after the poll interval.")]
         public bool PollToOpenBatch { get; set; }
+        [DisplayName("Poll interval (seconds)"), Description("The seconds between two looks for a batch to open.")]
         public int PollIntervall { get; set; }
     }
 }
