@@ -468,7 +468,7 @@ Partial Public Class ctlFieldDef
         If sLocatorName = "" Then
             e.Cell.Value = e.Cell.Value
         ElseIf m_oClass.Locators.ItemExists(sLocatorName) Then
-            e.Cell.Value = CType(m_oClass.Fields.Item(e.Cell.Row.Index), CscFieldDef).Locator
+            e.Cell.Value = LocatorText(m_oClass.Fields.Item(e.Cell.Row.Index))
         Else
             e.Cell.Value = e.Cell.Value
         End If

@@ -90,8 +90,11 @@ Partial Public Class ctlFieldDef
         m_bFieldCellListIsOpen = False
         If e.Cell.Column.Index <> 2 Then Exit Sub
         Dim oField As CscFieldDef = m_oClass.Fields.Item(e.Cell.Row.Index)
-        If oField.Locator = e.Cell.Text Then Exit Sub
-        oField.Locator = e.Cell.Text
+        If LocatorText(oField) = e.Cell.Text Then Exit Sub
+        ' "Locator.SubField" is split at the first dot, as CheckFieldsAfterSubFieldRename reads it; a plain locator takes no subfield.
+        Dim nIndex As Integer = e.Cell.Text.IndexOf(".")
+        oField.Locator = If(nIndex = -1, e.Cell.Text, e.Cell.Text.Substring(0, nIndex))
+        oField.LocatorSubField = If(nIndex = -1, "", e.Cell.Text.Substring(nIndex + 1))
         e.Cell.Value = e.Cell.Text
         RaiseEvent Changed()
     End Sub
@@ -241,6 +244,7 @@ Partial Public Class ctlFieldDef
         Dim oNew As New CscFieldDef
         oNew.Name = oField.Name
         oNew.Locator = oField.Locator
+        oNew.LocatorSubField = oField.LocatorSubField
         m_oClass.Fields.RemoveByIndex(nIndex)
         m_oClass.Fields.Insert(nIndex, oNew, eType)
         FillGrids()
@@ -332,12 +336,8 @@ Partial Public Class ctlFieldDef
             m_oClass.Locators.Rename(sOldName, sNewName)
             For i As Integer = 0 To m_oClass.Fields.Count - 1
                 Dim oField As CscFieldDef = m_oClass.Fields.Item(i)
-                If oField.Locator = sOldName Then
-                    oField.Locator = sNewName
-                ElseIf oField.Locator.StartsWith(sOldName & ".") Then
-                    oField.Locator = sNewName & oField.Locator.Substring(sOldName.Length)
-                End If
-                udsFields.Rows(i).SetCellValue(2, oField.Locator)
+                If oField.Locator = sOldName Then oField.Locator = sNewName
+                udsFields.Rows(i).SetCellValue(2, LocatorText(oField))
             Next
             RaiseEvent Changed()
         Catch
@@ -456,6 +456,7 @@ Partial Public Class ctlFieldDef
         If oRows.Count = 0 Then oRows.Add(FieldGrid.ActiveRow.Index)
         For Each nRow As Integer In oRows
             m_oClass.Fields.Item(nRow).Locator = sName
+            m_oClass.Fields.Item(nRow).LocatorSubField = ""
             udsFields.Rows(nRow).SetCellValue(2, sName)
         Next
         RaiseEvent Changed()

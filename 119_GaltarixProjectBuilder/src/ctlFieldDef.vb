@@ -192,7 +192,7 @@ Partial Public Class ctlFieldDef
         If m_oClass Is Nothing Then Exit Sub
         For i As Integer = 0 To m_oClass.Fields.Count - 1
             Dim oField As CscFieldDef = m_oClass.Fields.Item(i)
-            udsFields.Rows.Add(New Object() {oField.Name, DefinitionClassName(oField.Derived), oField.Locator})
+            udsFields.Rows.Add(New Object() {oField.Name, DefinitionClassName(oField.Derived), LocatorText(oField)})
         Next
         For i As Integer = 0 To m_oClass.Locators.Count - 1
             Dim oLoc As CscLocatorDef = m_oClass.Locators.Item(i)
@@ -262,9 +262,18 @@ Partial Public Class ctlFieldDef
         For i As Integer = 0 To m_oClass.Locators.Count - 1
             Dim oLoc As CscLocatorDef = m_oClass.Locators.Item(i)
             oList.ValueListItems.Add(oLoc.Name)
+            For j As Integer = 0 To oLoc.SubFieldCount - 1
+                oList.ValueListItems.Add(oLoc.Name & "." & oLoc.SubFieldName(j))
+            Next
         Next
         FieldGrid.DisplayLayout.Bands(0).Columns(2).ValueList = oList
     End Sub
+
+    ''' <summary>What a field's locator cell shows: its locator, or "Locator.SubField" where it takes a subfield.</summary>
+    Private Function LocatorText(ByVal oField As CscFieldDef) As String
+        If String.IsNullOrEmpty(oField.LocatorSubField) Then Return oField.Locator
+        Return oField.Locator & "." & oField.LocatorSubField
+    End Function
 
     ''' <summary>Shows the type of the active field (simple, group or table) on the field type button.</summary>
     Private Sub SetFieldTypeMenuButton(ByVal eFieldType As CscExtractionFieldType)

@@ -3,7 +3,8 @@ Imports Galtarix.ProjectBuilder
 Imports Infragistics.Win.UltraWinGrid
 
 ' The field and locator grids of the main window worked by hand: two field rows selected with Ctrl+click get their
-' options together, and a locator's method cell shows its method again when the user does not replace it.
+' options together, a locator's method cell shows its method again when the user does not replace it, and a field's
+' locator cell takes a locator's sub-field.
 Public Class FieldSelectionAndLocatorMethodTests
 
     Private Const WM_KEYDOWN As Integer = &H100, WM_CHAR As Integer = &H102, WM_LBUTTONDOWN As Integer = &H201, WM_LBUTTONUP As Integer = &H202
@@ -84,6 +85,39 @@ Public Class FieldSelectionAndLocatorMethodTests
             Assert.Equal({ctlFieldDef_lng.Replace}, shown)
             Assert.IsType(Of Galtarix.Cascade.FormatLoc.CscFormatLocatorClass)(window.Project.ClassByName("Invoice").Locators.Item(0).LocatorMethod)
             Assert.Equal("CscFormatLocator", method.Text)
+        Finally
+            ByHandTests.CloseAndDelete(window, folder)
+        End Try
+    End Sub
+
+    ''' <summary>An amount locator added to the class, and its sub-field "Amounts.Total" chosen in the list of the field's
+    ''' locator cell: the field takes the locator and its sub-field, and the project saved and opened again shows and
+    ''' keeps both.</summary>
+    <Fact>
+    Public Sub LocatorSubFieldChosenInTheFieldsLocatorCell_IsKeptAfterSaveAndReopen()
+        Dim window As frmMain = Nothing
+        Dim folder As String = ByHandTests.OpenProject(window)
+        Try
+            Dim amounts As New CscLocatorDefClass()
+            amounts.Name = "Amounts"
+            window.Project.ClassByName("Invoice").Locators.Add(amounts)
+            window.Project.ClassByName("Invoice").Locators.ItemByName("Amounts").AssignLocatorMethod(New Galtarix.Cascade.InvoiceLoc.CscGerAmountExtractionClass())
+            Dim opened As frmMain = window
+            MainWindowTests.NothingShown(Answering(Sub()
+                                                       opened.CtlFieldDef.FieldGrid.Rows(0).Cells(2).DroppedDown = True
+                                                       Dim list = DirectCast(FieldsAndBenchmarkTests.View(opened.CtlFieldDef.FieldGrid).EditingControl, ComboBox)
+                                                       list.SelectedIndex = list.FindStringExact("Amounts.Total")
+                                                       list.DroppedDown = False
+                                                   End Sub))
+            MainWindowTests.NothingShown(Answering(Sub() MainWindowTests.Click(opened, "SaveProject")))
+            MainWindowTests.NothingShown(MainWindowTests.CloseMainWindow(window))
+            window = Nothing
+            window = New frmMain()
+            window.ProjectFilename = IO.Path.Combine(folder, "Project.fpr").Replace("/", "\")
+            MainWindowTests.NothingShown(MainWindowTests.OpenMainWindow(window))
+            Dim field As CscFieldDef = window.Project.ClassByName("Invoice").Fields.Item(0)
+            Assert.Equal({"Amounts", "Total"}, {field.Locator, field.LocatorSubField})
+            Assert.Equal("Amounts.Total", window.CtlFieldDef.FieldGrid.Rows(0).Cells(2).Text)
         Finally
             ByHandTests.CloseAndDelete(window, folder)
         End Try

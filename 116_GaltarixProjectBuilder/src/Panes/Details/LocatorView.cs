@@ -59,7 +59,7 @@ namespace Galtarix.ProjectBuilder.Panes.Details
             Content = new WindowsFormsHost { Child = form };
             // A trainable locator's dialog trains its knowledge bases on the document set open in the designer.
             var documentSet = Galtarix.Shared.WPF.Classes.ServiceLocator.GetService<Galtarix.ProjectBuilder.Core.ViewModels.ProjectBuilder.IProjectBuilderViewModel>()
-                ?.DocSetManagementViewModel.ActiveDocSetViewModel?.DocumentSet;
+                ?.DocSetManagementViewModel?.ActiveDocSetViewModel?.DocumentSet;
             LocatorDialog.Start(project, cscClass, new List<string>(), locator, viewer, documentSet);
             form.Show();
         }
