@@ -66,4 +66,43 @@ Partial Public Class ZoneLocatorDialogTests
         Assert.Equal({100, 40}, {anchor.AnchorWidth, anchor.AnchorHeight})
     End Sub
 
+    <Fact>
+    Public Sub ASolidHorizontalLineAnchor_OpensItsStructurePageAsALineAnchor()
+        Dim formClass As CscClass = Nothing
+        Dim project As CscProject = NewProject(formClass)
+        Dim zoneLocator As CscAdvZoneLocator = AddZoneLocator(formClass)
+        Dim line As New CscAdvZoneLocAnchorZoneClass()
+        line.Id = 0
+        line.Name = "Line"
+        line.AnchorType = CscAdvZoneLocAnchorType.ALAT_HorizontalLine
+        zoneLocator.AnchorZones.Append(line)
+        Dim viewer As Mock(Of IDocumentViewer) = Nothing
+        StartHost(viewer)
+        Dim seen As String = Nothing
+
+        Using dialog As New dlgLocZone()
+            dialog.Start(project, formClass, New List(Of String)(), formClass.Locators.ItemByName("Zones"), viewer.Object, Nothing)
+            Dim tabs = DirectCast(dialog.Controls.Find("tabLocZone", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl)
+            tabs.SelectedTab = tabs.Tabs(2)
+            Dim anchors As Control = dialog.Controls.Find("CtlAnchors", True)(0)
+            Dim grid = DirectCast(anchors.Controls.Find("TreeGrid", True)(0), Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)
+            grid.ListIndex = 0
+            grid.Selected(0) = True
+            ' The anchor's settings open its properties on the structure page.
+            Run(Sub() DirectCast(anchors.Controls.Find("btnSettings", True)(0), Infragistics.Win.Misc.UltraButton).PerformClick(),
+                Function()
+                    Dim properties = Shown(Of dlgAnchorProperties)()
+                    If properties Is Nothing Then Return False
+                    seen = grid.CellText(0, 1) & " " & properties.Controls.Find("PanelType", True)(0).Controls(0).GetType().Name &
+                           " " & DirectCast(properties.Controls.Find("rbStructuralType", True)(0), RadioButton).Checked
+                    DirectCast(properties.Controls.Find("Cancel_Button", True)(0), Button).PerformClick()
+                    Return True
+                End Function)
+            dialog.Close()
+        End Using
+
+        Assert.Equal("Horizontal line ctlStructureAnchorType True", seen)
+        Assert.Equal(CscAdvZoneLocAnchorType.ALAT_HorizontalLine, line.AnchorType)
+    End Sub
+
 End Class
