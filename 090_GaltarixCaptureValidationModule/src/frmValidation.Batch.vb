@@ -222,7 +222,7 @@ Partial Public Class frmValidation
     End Sub
 
     Private Sub _batchManagement_SetStatusbarInfo(ByVal sender As Object, ByVal e As BatchManagement.SetStatusbarInfoEventArgs) Handles _batchManagement.SetStatusbarInfo
-        stbValidation.Text = e.InfoMessage
+        stbValidation.Panels(0).Text = e.InfoMessage
     End Sub
 
     Private Sub _batchManagement_Log(ByVal sender As Object, ByVal e As BatchManagement.LogEventArgs) Handles _batchManagement.Log

@@ -5,7 +5,7 @@ Imports Infragistics.Win.UltraWinToolbars
 ''' <summary>
 ''' The validation window's layout: the menus and toolbars (utmVal) with the tools that Localize names, the batch tree
 ''' (BatchView1: folders, documents and their pages) in the docked pane "Batch" (dockVal), 132's validation of the
-''' document shown, and the status bar with the keyboard panels (stbValidation).
+''' document shown, and the status bar with the message and keyboard panels (stbValidation).
 ''' </summary>
 Partial Public Class frmValidation
 
@@ -159,9 +159,10 @@ Partial Public Class frmValidation
         Me.dockVal.DockAreas.Add(batchArea)
         Me.dockVal.HostControl = Me
 
-        ' the keyboard panels of the status bar
+        ' the message panel and the keyboard panels of the status bar
         Me.stbValidation.Name = "stbValidation"
         Me.stbValidation.Panels.AddRange({
+            New UltraStatusPanel With {.Key = "Info", .SizingMode = PanelSizingMode.Spring},
             New UltraStatusPanel With {.Key = "Keyboard", .Style = PanelStyle.KeyState},
             New UltraStatusPanel With {.Key = "KeyboardNumLock", .Style = PanelStyle.KeyState},
             New UltraStatusPanel With {.Key = "KeyboardCaps", .Style = PanelStyle.KeyState}})

@@ -62,10 +62,16 @@ Public Class HotkeyGridByHandTests
         Return grid.Rows.Cast(Of UltraGridRow)().First(Function(r) r.Cells(HotkeyColumn).Activation = Activation.AllowEdit).Index
     End Function
 
-    ''' <summary>A click on the Shortcuts tab, then two clicks on an enabled hotkey cell: the cell is put in editing.</summary>
+    ''' <summary>The control that has the focus, in the control or among its children.</summary>
+    Private Shared Function FocusedIn(ByVal control As Control) As Control
+        Return If(control.Focused, control, control.Controls.Cast(Of Control)().Select(AddressOf FocusedIn).FirstOrDefault(Function(c) c IsNot Nothing))
+    End Function
+
+    ''' <summary>A click on the Shortcuts tab, then two clicks on an enabled hotkey cell: the cell is put in editing, and
+    ''' Alt+Down typed then opens the cell's list.</summary>
     <Fact>
-    Public Sub ShortcutsTabClicked_AHotkeyCellClickedTwice_IsEdited()
-        Dim edited As Boolean
+    Public Sub ShortcutsTabClicked_AHotkeyCellClickedTwice_IsEdited_AndAltDownOpensItsList()
+        Dim edited As Boolean, dropped As Boolean
         Dim messages = WithShortcuts(
             Sub(dialog, tabs, grid)
                 Dim tab As Button = tabs.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)().Single(Function(b) b.Text = tabs.Tabs(1).Text)
@@ -80,9 +86,12 @@ Public Class HotkeyGridByHandTests
                     Wait(SystemInformation.DoubleClickTime + 300)
                 Next
                 edited = view.IsCurrentCellInEditMode
+                GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(FocusedIn(view), {New KeyEventArgs(Keys.Alt Or Keys.Down)})
+                dropped = grid.Rows(EditableRow(grid)).Cells(HotkeyColumn).DroppedDown
             End Sub)
         Assert.Empty(messages)
         Assert.True(edited)
+        Assert.True(dropped)
     End Sub
 
     ''' <summary>The hotkey of another row picked in a cell's drop-down list and taken with Return: the grid asks whether

@@ -245,8 +245,9 @@ Public Class ValidationModuleTests
         End Using
     End Sub
 
+    ''' <summary>The batch closed, the status bar's message panel, beside the keyboard panels, says Ready.</summary>
     <Fact>
-    Public Sub ABatchWhoseEmptyRequiredFieldIsLeftInvalid_IsNotReleasedButSuspendedInValidation()
+    Public Sub ABatchWhoseEmptyRequiredFieldIsLeftInvalid_IsNotReleasedButSuspendedInValidation_AndTheStatusBarSaysReady()
         Dim batchId As Integer = ScannedBatch("Tuesday")
         Using manager As ACBatchManager = LoggedIn()
             Dim window As frmValidation = ShowWindow(manager)
@@ -260,6 +261,7 @@ Public Class ValidationModuleTests
                 Dim stored As XElement = StoredBatch(batchId)
                 Assert.Equal(CInt(DorvolinDbState.Suspended).ToString(), CStr(stored.Attribute("State")))
                 Assert.Equal(ModuleId, CStr(stored.Element("AscentCaptureRuntime").Element("Batch").Attribute("ModuleID")))
+                Assert.Equal("Ready", Member(Of Infragistics.Win.UltraWinStatusBar.UltraStatusBar)(window, "stbValidation").Panels(0).Text)
             Finally
                 window.Close()
             End Try

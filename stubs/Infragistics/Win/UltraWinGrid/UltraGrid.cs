@@ -12,8 +12,8 @@
 // keeps its value; the edit stays unless the handler ends it), AfterRowUpdate when an edit reached the row's item, and
 // ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows
 // (Ctrl+click and Shift+click select several, unless SelectTypeRow is Single or None, and start no edit);
-// DoubleClick for a double click in the grid (a click on an editable cell starts its editing only once the time of a
-// double click has passed, so that a double click raises DoubleClick before any edit starts); BeforeCellListDropDown
+// DoubleClick for a double click in the grid (a click on an editable cell starts its editing, its editor focused, only
+// once the time of a double click has passed, so that a double click raises DoubleClick before any edit starts); BeforeCellListDropDown
 // as a cell's drop-down is opened (a cancel keeps it closed; the drop-down shows the list as the handlers left it).
 // Deleting a row raises BeforeRowsDeleted (a cancel keeps it) and AfterRowsDeleted.
 using System;
@@ -971,9 +971,9 @@ namespace Infragistics.Win.UltraWinGrid
         private void ClickEditTick(object sender, EventArgs e)
         {
             clickEdit.Stop();
-            if (!IsDisposed && view.ContainsFocus && view.CurrentCell == clickedCell && !view.IsCurrentCellInEditMode)
+            if (!IsDisposed && view.ContainsFocus && view.CurrentCell == clickedCell && !view.IsCurrentCellInEditMode && view.BeginEdit(true))
             {
-                view.BeginEdit(true);
+                view.EditingControl?.Focus();
             }
         }
 
