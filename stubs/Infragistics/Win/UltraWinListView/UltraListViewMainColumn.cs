@@ -1,5 +1,6 @@
 // Stand-in for Infragistics.Win.UltraWinListView.UltraListViewMainColumn: the column of the items'
-// own texts, by which the list sorts; the details view shows it as the list's first column, with its text as header.
+// own texts, by which the list sorts; the details view shows it as the list's first column, with its text as header
+// (none until one is set: WinForms would name an unnamed header "ColumnHeader").
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinListView
@@ -14,7 +15,7 @@ namespace Infragistics.Win.UltraWinListView
             listView.Columns.Add(header);
         }
 
-        private readonly ColumnHeader header = new ColumnHeader { Width = 200 };
+        private readonly ColumnHeader header = new ColumnHeader { Width = 200, Text = "" };
 
         public string Text
         {
