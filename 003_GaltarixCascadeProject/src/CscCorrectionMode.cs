@@ -10,6 +10,6 @@ namespace Galtarix.Cascade.Project
 		CscCharacter,
 		CscProportion,
 		// Further names that callers use.
-		Threshold = 4
+		Threshold = CscProportion
 	}
 }

@@ -15,7 +15,7 @@ namespace Galtarix.Cascade.Project
 		cscDBFieldTypeIgnore = CscDatabaseFieldTypeNotOnDocument,
 		cscDatabaseSearchTextField = 3,
 		cscDatabaseTextField = 4,
-		cscDBFieldTypeAddress = 5,
+		cscDBFieldTypeAddress = CscDatabaseFieldTypeDefault,
 		cdbFieldTypeNumber = 6
 	}
 }

@@ -14,7 +14,7 @@ namespace Galtarix.Cascade.Project {
         SpecificTraining = CscKBAlgoSpecific,
         CSC_KBA_GENERAL = CscKBAlgoGeneral,
         CSC_KBA_SPECIFIC = CscKBAlgoSpecific,
-        cscKnowledgeBaseAlgoStatistical = 2,
+        cscKnowledgeBaseAlgoStatistical = CscKBAlgoGeneral,
         CKBA_FOX4 = 3,
         CKBA_FOX5 = 4
     }

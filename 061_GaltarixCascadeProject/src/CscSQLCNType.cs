@@ -18,6 +18,6 @@ namespace Galtarix.Cascade.Project
         csdbOracle = CscOracle,
         SQLORACLE = CscOracle,
         OleDb = 3,
-        CscSQLCNTypeDB2 = 4
+        CscSQLCNTypeDB2 = CscODBC
     }
 }

@@ -120,7 +120,7 @@ namespace Galtarix.Cascade.Project
         // Further names that callers use.
         ScriptSMEVENT_DOCUMENT = CscScriptStructureMethodEventTypeDocument,
         ScriptSMEVENT_FOLDER = CscScriptStructureMethodEventTypeFolder,
-        cssmeDetermineNewFolderStructure = 2
+        cssmeDetermineNewFolderStructure = CscScriptStructureMethodEventTypeFolder
     }
 
     [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), Guid("97FDB0E9-7A0D-4401-9187-6E24641776C7")]

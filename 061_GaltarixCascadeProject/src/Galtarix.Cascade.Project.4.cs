@@ -113,8 +113,8 @@ namespace Galtarix.Cascade.Project
     CT_VAT = CscTaxModelVAT,
     ctmVAT = CscTaxModelVAT,
     ctmSalesTax = CscTaxModelSalesAndUseTax,
-    cscTaxModelBasic = 2,
-    cscTaxModelTaxFree = 3,
+    cscTaxModelBasic = CscTaxModelVAT,
+    cscTaxModelTaxFree = CscTaxModelSalesAndUseTax,
     csTaxModelSimple = 4
   }
 
@@ -278,7 +278,7 @@ namespace Galtarix.Cascade.Project
     ValidationButtonSearchModeSearchAllColumns = CscValidationButtonSearchAllColumns,
     csc_vbsm_ConcatenatedQuery = CscValidationButtonSearchAllColumns,
     kCscVBSM_Separate = CscValidationButtonSearchPerColumn,
-    ValidationButtonSearchModeSearchRow = 2
+    ValidationButtonSearchModeSearchRow = CscValidationButtonSearchPerColumn
   }
 
   public enum CscValidationButtonType
@@ -290,9 +290,9 @@ namespace Galtarix.Cascade.Project
     CscValidationButtonTypeDBLookup = CscValidationButtonDBLookup,
     cscButtonTypeDbLookup = CscValidationButtonDBLookup,
     cscButtonDBLookupButton = CscValidationButtonDBLookup,
-    ValidationButtonTypeImage = 2,
-    Multiple = 3,
-    cvbDBReset = 4
+    ValidationButtonTypeImage = CscValidationButtonDBLookup,
+    Multiple = CscValidationButtonDBLookup,
+    cvbDBReset = CscValidationButtonDBLookup
   }
 
   /// <summary>

@@ -152,7 +152,7 @@ namespace Galtarix.Cascade.Project
         Disabled = CscNotShown,
         Standard = CscConfirm,
         DoubleKeyingShowingValues = CscDoubleKeying,
-        DoubleKeyingHiddenValues = CscDoubleKeyingBlind,
+        DoubleKeyingHiddenValues = CscOnlyShown,
         ConfirmWithoutChange = CscConfirmWithoutChange,
         CscVM_Undefined = CscNotShown,
         CscVM_Confirm = CscConfirm,
@@ -169,10 +169,10 @@ namespace Galtarix.Cascade.Project
         vmConfirmNoChanges = CscConfirmWithoutChange,
         vmDoubleKeying = CscDoubleKeying,
         vmBlindDoubleKeying = CscDoubleKeyingBlind,
-        DoubleKeyingWithLTConfirmedValues = 5,
-        CSC_VM_CONFIRM_FROM_IMAGE = 6,
-        CSC_VM_CONFIRM_FROM_RESULT = 7,
-        CSC_VM_DICTIONARY_LOOKUP = 8,
+        DoubleKeyingWithLTConfirmedValues = CscDoubleKeyingBlind,
+        CSC_VM_CONFIRM_FROM_IMAGE = CscConfirmWithoutChange,
+        CSC_VM_CONFIRM_FROM_RESULT = CscConfirm,
+        CSC_VM_DICTIONARY_LOOKUP = CscOnlyShown,
         CscVerificationModeInvalidOrEmptyFields = 9,
         // Further names that callers use.
         vmNone = CscNotShown

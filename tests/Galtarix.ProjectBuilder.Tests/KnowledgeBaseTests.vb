@@ -63,6 +63,8 @@ Public Class KnowledgeBaseTests
                 Dim listed = knowledgeBases.Controls.Find("lvKnowledgeBases", True).OfType(Of ListView)().Single().Items.Cast(Of ListViewItem)().Single()
                 Assert.Equal("knowledgebase1.kb", listed.Text)
                 Assert.Equal("2", listed.SubItems(3).Text)
+                ' Created with the dialog's default algorithm, General.
+                Assert.Equal("General", listed.SubItems(listed.SubItems.Count - 2).Text)
                 fieldDefinitions.HideCurrentPropDlg()
             End Using
         Finally

@@ -45,8 +45,9 @@ Public Class ListsAndValidationDialogTests
         Assert.Equal("1>l", errorChar & ">" & replaceChar)
     End Sub
 
-    ''' <summary>A new local fuzzy database on a text file (its caption line "Name;City"): the columns listed, the
-    ''' name searched, a substitution pair added; OK takes it, and its settings show the columns and the pair again.</summary>
+    ''' <summary>A new local fuzzy database on a text file (its caption line "Name;City"): the columns listed, all
+    ''' searched, the city taken out of the search, a substitution pair added; OK takes it, and its settings show the
+    ''' columns and the pair again.</summary>
     <Fact>
     Public Sub NewLocalFuzzyDatabase_FromATextFile_ListsItsColumns_AndKeepsItsSubstitutionPair()
         Dim importFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "i46-" & Guid.NewGuid().ToString("N") & ".txt")
@@ -65,7 +66,7 @@ Public Class ListsAndValidationDialogTests
                 Host.Find(Of UltraTextEditor)(dialog, "txtFieldDelimiter").Text = ";"
                 Dim configuration As DataGridView = Host.Find(Of DataGridView)(dialog, "DataGridViewColumnConfiguration")
                 columns = Rows(configuration)
-                configuration.Rows(0).Cells("Search").Value = True
+                configuration.Rows(1).Cells("Search").Value = False
                 Host.Find(Of UltraTextEditor)(dialog, "txtSearch").Text = "Corp."
                 Host.Find(Of UltraTextEditor)(dialog, "txtReplace").Text = "Corporation"
                 Host.Find(Of UltraButton)(dialog, "btnAddSub").PerformClick()
@@ -76,8 +77,8 @@ Public Class ListsAndValidationDialogTests
             End Function)
 
         Assert.True(accepted)
-        Assert.Equal({"Name>False", "City>False"}, columns)
-        Assert.Equal(CscDatabaseFieldType.cscDBFieldTypeAddress, database.FieldType(0))
+        Assert.Equal({"Name>True", "City>True"}, columns)
+        Assert.Equal(CscDatabaseFieldType.cscDBFieldTypeIgnore, database.FieldType(1))
         Dim shownAgain As String() = Nothing
         Dim mustReimport As Boolean
         Dim again As New dlgDatabaseSettingsLocalFuzzy()

@@ -4,8 +4,8 @@ Imports Galtarix.ProjectExtension
 ' A class's document review rules (ctlDocumentReviewRules, as the designer shows it for the class chosen): a rule added
 ' opens in its dialog (dlgDocReviewRule) as a page count rule; the count set there is the rule's after the project is
 ' saved and opened again. A rule switched to Script in its dialog stays a script rule with the method chosen there, for
-' a class as for a folder (ctlDocReviewFolderRules, dlgFolderStructRule, whose Project settings button then opens the
-' designer's settings).
+' a class as for a folder (ctlDocReviewFolderRules, dlgFolderStructRule, which offers the methods made folder methods in
+' dlgStructureMethod, and whose Project settings button then opens the designer's settings).
 Public Class ReviewRuleTests
 
     Public Sub New()
@@ -76,7 +76,16 @@ Public Class ReviewRuleTests
     Public Sub FolderReviewRule_SwitchedToScript_IsKept()
         Dim invoice As CscClass = Nothing
         Dim project As CscProject = Host.ProjectWithFields(invoice)
-        project.StructureMethods.Add(New CscStructureMethod() With {.Name = "SplitFolder", .ScriptEventType = CscScriptStructureMethodEventType.cssmeDetermineNewFolderStructure})
+        project.StructureMethods.Add(New CscStructureMethod() With {.Name = "SplitFolder"})
+        ' Made a folder method in its dialog (dlgStructureMethod, as the structure methods page opens it).
+        Host.Run(Function() dlgStructureMethod.Display(project.StructureMethods.ItemByName("SplitFolder"), project, Nothing),
+            Function()
+                Dim dialog As dlgStructureMethod = Host.Shown(Of dlgStructureMethod)()
+                If dialog Is Nothing Then Return False
+                Host.Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "cmbEventType").SelectedIndex = 1
+                Host.Find(Of Infragistics.Win.Misc.UltraButton)(dialog, "btnOK").PerformClick()
+                Return True
+            End Function)
 
         AddedAsScript(Of dlgFolderStructRule, ctlDocReviewFolderRules)(New ctlDocReviewFolderRules(),
             Sub(rules)
