@@ -86,6 +86,8 @@ Public Class ReviewRuleTests
                 Host.Find(Of Infragistics.Win.Misc.UltraButton)(dialog, "btnOK").PerformClick()
                 Return True
             End Function)
+        ' The kind of method that dlgFolderStructRule lists (a failure there would hang on its "select a method" box).
+        Assert.Equal(CscScriptStructureMethodEventType.cssmeDetermineNewFolderStructure, project.StructureMethods.ItemByName("SplitFolder").ScriptEventType)
 
         AddedAsScript(Of dlgFolderStructRule, ctlDocReviewFolderRules)(New ctlDocReviewFolderRules(),
             Sub(rules)
