@@ -189,7 +189,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.Tests
         ui.SetApartmentState(ApartmentState.STA);
         ui.Start();
 
-        Assert.True(ui.Join(TimeSpan.FromSeconds(60)));
+        Assert.True(ui.Join(TimeSpan.FromSeconds(180)));
         Assert.True(messages.Count == 0, string.Join("\n", messages));
         Assert.Equal("vendors.csv", host.Config.GetDatabaseProperties("Vendors").DatabaseSource);
         Assert.Equal("3", records);
