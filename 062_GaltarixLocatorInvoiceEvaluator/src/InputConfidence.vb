@@ -153,7 +153,7 @@ Public Class InputConfidence
         If _ignoreEvents = True Then
             Exit Sub
         End If
-        Me.Threshold = nudThreshold.Value
+        _condition.InputThreshold = CDbl(nudThreshold.Value) / 100
     End Sub
 
     ' enable / disable controls according to checked state (UseCondition)
@@ -188,7 +188,7 @@ Public Class InputConfidence
         If _ignoreEvents = True Then
             Exit Sub
         End If
-        Me.UseCondition = chkUseCondition.Checked
+        _condition.Check = chkUseCondition.Checked
         ' ConditionChanged is raised before the controls are re-enabled, Modified after.
         RaiseEvent ConditionChanged()
         EnableControls()

@@ -92,6 +92,13 @@ Public Class CscInvEvalEvalStepClass
 
     Friend Owner As CscInvEvalEvalStepsClass
 
+    ''' <summary>A new step holds one condition for each of the sub-field's three input locators, none checked.</summary>
+    Public Sub New()
+        For nInput As Integer = 1 To 3
+            Locators.Add("Input" & nInput)
+        Next
+    End Sub
+
     Public Overridable ReadOnly Property Index As Integer Implements ICscInvEvalEvalStep.Index
         Get
             Return If(Owner Is Nothing, -1, Owner.IndexOf(Me))

@@ -77,6 +77,19 @@ Public Class InvoiceEvaluatorDialogTests
     End Sub
 
     <Fact>
+    Public Sub AStepAddedOnTheSettingsPage_WithItsFirstInputAsCondition_IsKeptAfterClose()
+        Dim evaluator As CscInvoiceEvaluatorClass = Nothing
+        Using dialog = Started(evaluator)
+            Dim page = Find(Of SubFieldSettings)(dialog, "SubFieldSettings")
+            Find(Of Button)(page, "btnAdd").PerformClick()
+            Find(Of CheckBox)(Find(Of InputConfidence)(page, "Input0"), "chkUseCondition").Checked = True
+            CloseAndSave(dialog)
+        End Using
+        Dim added = evaluator.SubFields.ItemByName("InvoiceNumber").EvalSteps.ItemByIndex(0)
+        Assert.Equal({True, False, False}, Enumerable.Range(0, added.Locators.Count).Select(Function(i) added.Locators.ItemByIndex(i).Check).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub ANewSubfieldNamedWithAPeriod_IsRefusedWithTheDialogsMessage()
         Dim evaluator As CscInvoiceEvaluatorClass = Nothing
         Using dialog = Started(evaluator)
