@@ -1,7 +1,8 @@
 // Stand-in for the native document engine: a database takes its fields from the first line of its import file, split
 // at the field delimiters: their count, and their names where that line is the caption (else Field0, Field1, ...);
-// with no import file there is nothing to count. An associative search database takes its columns so from its CSV
-// import file (fields delimited by commas, semicolons or tabs).
+// with no import file there is nothing to count. A database imported from a text file names that file as its text file.
+// An associative search database takes its columns so from its CSV import file (fields delimited by commas, semicolons
+// or tabs).
 // (Its lines are read and split by the text reader and record filter of TextImport.cs.)
 using System.IO;
 using System.Linq;
@@ -16,6 +17,12 @@ namespace Galtarix.Cascade.Engine
             FieldCount = fields.Length;
             for (int i = 0; i < fields.Length; i++) set_FieldName(i, fields[i]);
             return fields.Length;
+        }
+
+        public override void ImportDatabase(bool ForceUpdate)
+        {
+            base.ImportDatabase(ForceUpdate);
+            if (File.Exists(ImportFilename)) Values["TextFilename"] = ImportFilename;
         }
 
         /// <summary>The names of the fields of a file's first line, split at the delimiters: the line's own where it is

@@ -26,6 +26,7 @@ Public Class SettingsAndFolderFieldsTests
         WithNewProject(
             Sub(window)
                 Assert.False(window.Text.EndsWith("*"), window.Text)
+                Dim before As Integer = window.Project.CountrySettings.Count
                 Dim addCountry As Action(Of Form) =
                     Sub(dialog)
                         Dim countries As TabPage = dialog.Controls.OfType(Of TabControl)().Single().SelectedTab
@@ -35,7 +36,7 @@ Public Class SettingsAndFolderFieldsTests
                 ' As a locator dialog asks for the country settings; the first country offered taken with OK.
                 Dim shown = Answering(Sub() window.ShowCountrySettingsDialog(), addCountry, DialogResult.OK)
                 Assert.True(shown.SequenceEqual({"dlgProjectSettings", "frmCountrySelect"}), String.Join(" | ", shown))
-                Assert.Equal(1, window.Project.CountrySettings.Count)
+                Assert.Equal(before + 1, window.Project.CountrySettings.Count)
                 Assert.EndsWith("*", window.Text)
             End Sub)
     End Sub

@@ -22,7 +22,7 @@ Public Class InvoiceSetupTests
         Dim invoice As CscClass = Nothing
         Dim project As CscProject = Host.ProjectWithFields(invoice)
         For Each country As KeyValuePair(Of Integer, CscTaxModel) In {New KeyValuePair(Of Integer, CscTaxModel)(vatCountry, CscTaxModel.ctmVAT), New KeyValuePair(Of Integer, CscTaxModel)(salesTaxCountry, CscTaxModel.ctmSalesTax)}
-            Dim setting As CscCountrySetting = project.CountrySettings.Create()
+            Dim setting As CscCountrySetting = If(project.CountrySettings.ItemByGeoID(country.Key), project.CountrySettings.Create())
             setting.GeoID = country.Key
             setting.TaxModel = country.Value
         Next
