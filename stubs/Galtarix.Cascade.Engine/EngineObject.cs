@@ -124,7 +124,8 @@ namespace Galtarix.Cascade.Engine
 
         protected void SetIndexed(string name, object[] index, object value) => SetIndexedValue(name, index, value);
 
-        /// <summary>A method of the engine. Clone() copies the object, Copy(other) copies another one into it; get_X/set_X keep indexed values; AddX, InsertX, SetXByIndex, RemoveX,
+        /// <summary>A method of the engine. Clone() (GetClone() of localizations) copies the object, Copy(other) copies another one into it; SetXLocalizations(l) sets
+        /// the localizations that XLocalizations gives; get_X/set_X keep indexed values; AddX, InsertX, SetXByIndex, RemoveX,
         /// DeleteX, MoveX, ClearX(s), GetXByIndex, GetX(index), X(index), GetXCount, XUsed and XExists keep a list of
         /// values X (AddCurrency, Currency(i), CurrencyCount); any other call is the engine's own work, which the
         /// stand-in does not do: it gives no result.</summary>
@@ -132,7 +133,7 @@ namespace Galtarix.Cascade.Engine
         {
             object result;
             // Clone() gives a copy of the object and of all that it holds; Copy(other) takes another one's content.
-            if (name == "Clone" && args.Length == 0)
+            if ((name == "Clone" || name == "GetClone") && args.Length == 0)
             {
                 var copy = (EngineObject)Activator.CreateInstance(GetType(), true);
                 EngineFile.LoadFromString(copy, EngineFile.SaveToString(this));
@@ -141,6 +142,11 @@ namespace Galtarix.Cascade.Engine
             if (name == "Copy" && args.Length == 1 && Unwrap(args[0]) is EngineObject other && other.GetType() == GetType())
             {
                 EngineFile.LoadFromString(this, EngineFile.SaveToString(other));
+                return null;
+            }
+            if (name.StartsWith("Set", StringComparison.Ordinal) && name.EndsWith("Localizations", StringComparison.Ordinal) && args.Length == 1)
+            {
+                Set(name.Substring(3), args[0]);
                 return null;
             }
             if (name.StartsWith("get_", StringComparison.Ordinal))

@@ -43,4 +43,41 @@ Public Class HotkeysTests
         Assert.Empty(outside)
     End Sub
 
+    ' The settings opened again read the saved custom menu back (its localizations cloned) into Customize Hotkeys, and
+    ' its OK writes it to the project again.
+    <Fact>
+    Public Sub HotkeysButton_OpenedAgain_KeepsTheAddedCustomCommand()
+        Dim invoice As CscClass = Nothing
+        Dim project As CscProject = Host.ProjectWithFields(invoice)
+        Dim added As String = Nothing
+        For Each time As Integer In {1, 2}
+            Host.OnPage(Of ctlStructureMethods)(project,
+                Function(page, settings)
+                    Host.Later(page, Sub() Host.Find(Of Infragistics.Win.Misc.UltraButton)(page, "btnHotkeys").PerformClick())
+                    Return True
+                End Function,
+                Function(page, settings)
+                    Dim dialog As frmCustomizeHotkeys = Host.Shown(Of frmCustomizeHotkeys)()
+                    If dialog Is Nothing Then Return False
+                    If time = 1 Then
+                        Host.Find(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(dialog, "chkCustomMenu").Checked = True
+                        Host.Find(Of Infragistics.Win.Misc.UltraButton)(dialog, "btnAdd").PerformClick()
+                        added = Host.Find(Of Galtarix.Shared.ctlCustomizeHotkeysGrid)(dialog, "CtlCustomizeHotkeysGrid1").SelectedItem.ToolName
+                    Else
+                        Host.Screenshot("frmCustomizeHotkeys-again")
+                    End If
+                    Host.Find(Of Button)(dialog, "OK_Button").PerformClick()
+                    Return True
+                End Function,
+                Function(page, settings)
+                    If Host.TopFormOtherThan(settings) IsNot Nothing Then Return False
+                    settings.DialogResult = DialogResult.OK
+                    Return True
+                End Function)
+        Next
+
+        Dim subMenus As CscSubMenus = project.DocumentReviewMainMenus.ItemByIndex(0).SubMenus
+        Assert.Contains(added, Enumerable.Range(0, subMenus.Count).Select(Function(i) subMenus.ItemByIndex(i).Key))
+    End Sub
+
 End Class
