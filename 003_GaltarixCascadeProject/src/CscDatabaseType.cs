@@ -22,7 +22,7 @@ namespace Galtarix.Cascade.Project
 		CscREMOTEFUZZY = CscFUZZYRemoteType,
 		cscDatabaseTypeRemoteFuzzy = CscFUZZYRemoteType,
 		cdbTypeRemoteFuzzySearch = CscFUZZYRemoteType,
-		CscDatabaseCsv = CscFUZZYLocalType,
+		CscDatabaseCsv = CscAssociativeSearchType,
 		cscUseTextFile = CscFUZZYLocalType,
 		cscDatabaseFlat = CscFUZZYLocalType,
 		cscDbTypeAcc = CscFUZZYLocalType,

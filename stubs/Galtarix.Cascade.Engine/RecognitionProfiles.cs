@@ -3,7 +3,8 @@
 // Memphis interfaces work on the same items (found by id and name, appended, removed, renamed, default profile ids
 // kept as set). A profile is exported to a file of its own (kept as a project keeps it) and imported from one as a
 // new profile (of the next free ID and a name that no profile has). A FineReader zone profile is an OCR zone profile,
-// and it is also one of the project's recognition profiles.
+// and it is also one of the project's recognition profiles. A new project holds a FineReader page profile (ID 0) and a
+// FineReader zone profile (ID 1), its default page and zone OCR profiles.
 using System;
 using System.IO;
 using System.Linq;
@@ -23,6 +24,11 @@ namespace Galtarix.Cascade.Engine
             page.Name = page.Displayname;
             profiles.AddItem(page, -1);
             ((MemphisForms.IMpsRecogProfiles)profiles).DefaultProfileIdPr = page.ID;
+            var zone = (MemphisFR.IMpsRecogProfile)new MpsZoneRecogProfileFRClass();
+            zone.ID = 1;
+            zone.Name = zone.Displayname + " Zone";
+            profiles.AddItem(zone, -1);
+            ((MemphisForms.IMpsRecogProfiles)profiles).DefaultProfileIdZrOcr = zone.ID;
             return profiles;
         });
     }

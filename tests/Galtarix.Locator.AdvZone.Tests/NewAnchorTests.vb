@@ -66,16 +66,18 @@ Partial Public Class ZoneLocatorDialogTests
         Assert.Equal({100, 40}, {anchor.AnchorWidth, anchor.AnchorHeight})
     End Sub
 
-    <Fact>
-    Public Sub ASolidHorizontalLineAnchor_OpensItsStructurePageAsALineAnchor()
+    <Theory>
+    <InlineData(CscAdvZoneLocAnchorType.ALAT_HorizontalLine, "Horizontal line ctlStructureAnchorType rbStructuralType")>
+    <InlineData(CscAdvZoneLocAnchorType.ALAT_Text, "Text ctlTextAnchorType rbTextType")>
+    Public Sub AnAnchor_OpensThePageOfItsType(ByVal type As CscAdvZoneLocAnchorType, ByVal expected As String)
         Dim formClass As CscClass = Nothing
         Dim project As CscProject = NewProject(formClass)
         Dim zoneLocator As CscAdvZoneLocator = AddZoneLocator(formClass)
-        Dim line As New CscAdvZoneLocAnchorZoneClass()
-        line.Id = 0
-        line.Name = "Line"
-        line.AnchorType = CscAdvZoneLocAnchorType.ALAT_HorizontalLine
-        zoneLocator.AnchorZones.Append(line)
+        Dim anchor As New CscAdvZoneLocAnchorZoneClass()
+        anchor.Id = 0
+        anchor.Name = "Anchor"
+        anchor.AnchorType = type
+        zoneLocator.AnchorZones.Append(anchor)
         Dim viewer As Mock(Of IDocumentViewer) = Nothing
         StartHost(viewer)
         Dim seen As String = Nothing
@@ -88,21 +90,21 @@ Partial Public Class ZoneLocatorDialogTests
             Dim grid = DirectCast(anchors.Controls.Find("TreeGrid", True)(0), Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)
             grid.ListIndex = 0
             grid.Selected(0) = True
-            ' The anchor's settings open its properties on the structure page.
+            ' The anchor's settings open its properties on the page of its type.
             Run(Sub() DirectCast(anchors.Controls.Find("btnSettings", True)(0), Infragistics.Win.Misc.UltraButton).PerformClick(),
                 Function()
                     Dim properties = Shown(Of dlgAnchorProperties)()
                     If properties Is Nothing Then Return False
                     seen = grid.CellText(0, 1) & " " & properties.Controls.Find("PanelType", True)(0).Controls(0).GetType().Name &
-                           " " & DirectCast(properties.Controls.Find("rbStructuralType", True)(0), RadioButton).Checked
+                           " " & properties.Controls.Find("Panel1", True)(0).Controls.OfType(Of RadioButton)().Single(Function(r) r.Checked).Name
                     DirectCast(properties.Controls.Find("Cancel_Button", True)(0), Button).PerformClick()
                     Return True
                 End Function)
             dialog.Close()
         End Using
 
-        Assert.Equal("Horizontal line ctlStructureAnchorType True", seen)
-        Assert.Equal(CscAdvZoneLocAnchorType.ALAT_HorizontalLine, line.AnchorType)
+        Assert.Equal(expected, seen)
+        Assert.Equal(type, anchor.AnchorType)
     End Sub
 
 End Class

@@ -43,15 +43,14 @@ Public Class ZoneLocatorDialogTests
         Dim project = DirectCast(Galtarix.Cascade.Engine.EngineFactory.Create(GetType(CscProjectClass).GUID), CscProject)
         project.Save(Path.Combine(folder, "Project.fpr"))
         formClass = project.AddClass("Form", "")
-        ' The project's default zone OCR and OMR profiles (beside its default page profile, ID 0).
+        ' The project's default zone OMR profile (beside its default page and zone OCR profiles, IDs 0 and 1).
         Dim profiles = DirectCast(project.RecogProfiles, Galtarix.Memphis.Forms.MpsRecogProfiles)
-        For Each name As String In {"Zone OCR", "Zone OMR"}
+        For Each name As String In {"Zone OMR"}
             Dim profile As New Galtarix.Memphis.FR.MpsZoneRecogProfileFRClass()
             profile.ID = profiles.Count
             profile.Name = name
             profiles.Append(profile)
         Next
-        profiles.DefaultProfileIdZrOcr = 1
         profiles.DefaultProfileIdZrOmr = 2
         Dim page As String = Path.Combine(folder, "page.png")
         Using image As New Bitmap(850, 1100)

@@ -7,11 +7,14 @@ Imports Infragistics.Win.UltraWinGrid
 Public Class DatabaseEvaluatorDialogTests
 
     ''' <summary>A class with the format locators "Numbers" and "Names" and the database evaluator "VendorCheck" after
-    ''' them, on the project database "Vendors" whose vendor ID is filled by the numbers.</summary>
-    Private Shared Function Started(ByRef evaluator As CscDatabaseEvaluatorClass) As dlgEvalDatabase
+    ''' them, on the project database "Vendors" (of this type) whose vendor ID is filled by the numbers, beside the CSV
+    ''' (associative search) database "Addresses".</summary>
+    Private Shared Function Started(ByRef evaluator As CscDatabaseEvaluatorClass, Optional ByVal databaseType As CscDatabaseType = CscDatabaseType.CscSQLType) As dlgEvalDatabase
         evaluator = New CscDatabaseEvaluatorClass() With {.DatabaseName = "Vendors", .FieldNames = {"VendorID", "Name"}, .LocatorNames = {"Numbers", ""},
             .EvaluationType = {CscDBEvalType.DBEvalExact, CscDBEvalType.DBEvalExact}, .ReconstructionType = {CscDBReconstructionType.DBReconstAlways, CscDBReconstructionType.DBReconstAlways}}
         Dim project As CscProject = ProjectWithFields("Vendors", 2)
+        project.Databases.Item(0).DatabaseType = databaseType
+        project.Databases.Add(New CscDatabase() With {.Name = "Addresses", .DatabaseType = CscDatabaseType.CscAssociativeSearch})
         Dim invoice As CscClass = Nothing
         Dim locator = LocatorsOf(project, invoice, Named("Numbers", Formats("\d{5}")), Named("Names", Formats("[A-Z][a-z]+")), Named("VendorCheck", evaluator))
         Dim dialog As New dlgEvalDatabase()
@@ -36,6 +39,18 @@ Public Class DatabaseEvaluatorDialogTests
             Find(Of Button)(dialog, "btnClose").PerformClick()
             Assert.Equal({"Numbers", "Names"}, evaluator.LocatorNames)
             Assert.Equal({CscDBEvalType.DBEvalExact, CscDBEvalType.DBEvalPartial}, evaluator.EvaluationType)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Start_ListsALocalFuzzyDatabaseButNoCsvDatabase_AndShowsItsMapping()
+        Dim evaluator As CscDatabaseEvaluatorClass = Nothing
+        Using dialog = Started(evaluator, CscDatabaseType.CscLocalFUZZY)
+            Dim databases = Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "cmbDatabase")
+            Assert.Equal({"<No database>", "Vendors"}, databases.Items.Cast(Of Infragistics.Win.ValueListItem)().Select(Function(i) i.DisplayText))
+            Assert.Equal("Vendors", databases.Text)
+            Dim grid = Find(Of UltraGrid)(dialog, "DatabaseEvalGrid")
+            Assert.Equal({"VendorID", "Numbers"}, {grid.Rows(0).Cells(0).Value, grid.Rows(0).Cells(1).Value})
         End Using
     End Sub
 

@@ -23,18 +23,17 @@ Friend Module Host
         Galtarix.Locator.modInfo.pApplicationWindow = window.Object
     End Sub
 
-    ''' <summary>A project with its default page profile (ID 0, the engine's), zone OCR and OMR profiles and a class
-    ''' "Invoice" that holds these simple fields.</summary>
+    ''' <summary>A project with its default page and zone OCR profiles (IDs 0 and 1, the engine's), a zone OMR profile
+    ''' and a class "Invoice" that holds these simple fields.</summary>
     Friend Function ProjectWithFields(ByRef invoice As CscClass, ParamArray ByVal fields As String()) As CscProject
         Dim project As CscProject = New CscProjectClass()
         Dim profiles = DirectCast(project.RecogProfiles, Galtarix.Memphis.Forms.MpsRecogProfiles)
-        For Each name As String In {"Zone OCR", "Zone OMR"}
+        For Each name As String In {"Zone OMR"}
             Dim profile As New Galtarix.Memphis.FR.MpsZoneRecogProfileFRClass()
             profile.ID = profiles.Count
             profile.Name = name
             profiles.Append(profile)
         Next
-        profiles.DefaultProfileIdZrOcr = 1
         profiles.DefaultProfileIdZrOmr = 2
         invoice = project.AddClass("Invoice", "")
         For Each name As String In fields
