@@ -6,7 +6,8 @@
 // of a form are found by their field name. A folder has a validation panel of its own once one is created, whose
 // default layout places the folder's fields in the same way; its background is white unless set. The fields, buttons, tables and groups of a tab, group or folder
 // panel share one tab order: an item added with none comes last, and ItemByTabIndex(i) is the i-th item of its
-// collection in that order. Items are anchored at the top left unless set otherwise.
+// collection in that order. Items are anchored at the top left unless set otherwise. A button's mapping is read back
+// by its position, as AddMapping stored it.
 using System;
 using System.Linq;
 using Galtarix.Cascade.Project;
@@ -196,6 +197,15 @@ namespace Galtarix.Cascade.Engine
     internal partial class CscValidationButtonClass
     {
         public override int Anchoring { get => Values.ContainsKey("Anchoring") ? base.Anchoring : 5; set => base.Anchoring = value; }
+
+        /// <summary>The mapping at pos, as AddMapping stored it.</summary>
+        public override void GetMapping(int pos, out string ssource, out string sdestination, out bool bIQVal)
+        {
+            var mapping = Call<object[]>("GetMapping", new object[] { pos });
+            ssource = Out<string>(mapping[0]);
+            sdestination = Out<string>(mapping[1]);
+            bIQVal = Out<bool>(mapping[2]);
+        }
     }
 
     internal partial class CscValidationTableClass
