@@ -192,6 +192,52 @@ Public Class DesignerTests
         Assert.True(_invoice.LocalValidationForm(0).Initialized)
     End Sub
 
+    ''' <summary>
+    ''' The Mappings of a stored DB lookup button, opened from the property grid as the user opens them, show the
+    ''' class's fields with the database column that the button maps to each.
+    ''' </summary>
+    <Fact>
+    Public Sub TheFieldsEditor_OfADbLookupButton_ShowsItsStoredMapping()
+        Dim vendors As New CscDatabase With {.Name = "Vendors", .DatabaseType = CscDatabaseType.CscLocalFUZZY, .FieldCount = 2}
+        vendors.set_FieldName(0, "Number")
+        vendors.set_FieldName(1, "Total")
+        _project.Databases.Add(vendors)
+        _invoice.CreateValidationForm(0)
+        _invoice.LocalValidationForm(0).CreateDefaultLayout()
+        Dim lookup As New CscValidationButton With {.Name = "Lookup", .Type = CscValidationButtonType.CscValidationButtonTypeDBLookup, .Top = 100, .Width = 120, .Height = 24,
+                                                    .ConnType = CscDBLookupConnectionType.CscDBLookupConnectionFuzzydb, .DataSource = "Vendors"}
+        lookup.AddMapping("Total", "Amount", False)
+        _invoice.ValidationForm(0).ValidationTabs.ItemByIndex(0).ValidationButtons.Add(lookup)
+        Dim rows As String() = Nothing
+        Dim flagsHidden As Boolean
+        WhenShown(Sub() Call Designer().ShowValDesign(_project, _invoice, Nothing, 0),
+                  Sub(f)
+                      Dim button As ValButton = FindAll(Of ValButton)(f).Single()
+                      Mouse(button, "Down", 2, 2)
+                      Mouse(button, "Up", 2, 2)
+                      Dim item As GridItem = FindAll(Of PropertyGrid)(f).Single().SelectedGridItem
+                      Do Until item.Parent Is Nothing
+                          item = item.Parent
+                      Loop
+                      item = Items(item).Single(Function(i) i.PropertyDescriptor IsNot Nothing AndAlso i.PropertyDescriptor.Name = "Mappings")
+                      Dim editor = DirectCast(item.PropertyDescriptor.GetEditor(GetType(Drawing.Design.UITypeEditor)), Drawing.Design.UITypeEditor)
+                      WhenShown(Sub() editor.EditValue(DirectCast(item, ComponentModel.ITypeDescriptorContext), DirectCast(item, IServiceProvider), item.Value),
+                                Sub(dlg)
+                                    Dim grid As Infragistics.Win.UltraWinGrid.UltraGrid = Find(Of Infragistics.Win.UltraWinGrid.UltraGrid)(dlg, "MappingGrid")
+                                    rows = grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) r.Cells(0).Text & "=" & r.Cells(1).Text).ToArray()
+                                    ' A fuzzy database's lookup offers no immediate search.
+                                    flagsHidden = grid.DisplayLayout.Bands(0).Columns(2).Hidden
+                                End Sub)
+                  End Sub)
+
+        Assert.Equal({"InvoiceNumber=", "Amount=Total"}, rows)
+        Assert.True(flagsHidden)
+    End Sub
+
+    Private Shared Function Items(ByVal item As GridItem) As IEnumerable(Of GridItem)
+        Return item.GridItems.Cast(Of GridItem)().SelectMany(Function(i) {i}.Concat(Items(i)))
+    End Function
+
     <Fact>
     Public Sub TheFolderDesigner_OpensOnTheFolderDefaultLayout()
         Dim folder As CscFolderDef = _project.get_FolderByLevel(0)

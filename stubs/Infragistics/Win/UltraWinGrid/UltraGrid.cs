@@ -2,8 +2,9 @@
 // DataGridView. The grid keeps its own layout (bands, columns), rows and cells as callers use them.
 // Setting DataSource (any IList or IListSource) lays out band 0 with a bound column per property of
 // the items (designer columns of the same key take the property), raises InitializeLayout, makes a
-// row per item and raises InitializeRow for each. The shown columns and rows, the cell texts, value
-// lists, activation and selection are mirrored into the DataGridView; what the user edits there goes
+// row per item and raises InitializeRow for each; a data source set by the designer (between BeginInit
+// and EndInit) is bound so when the grid comes to be shown or its rows are asked for. The shown columns and
+// rows, the cell texts, value lists, activation and selection are mirrored into the DataGridView; what the user edits there goes
 // back into the cells (and so into the bound items). Clicking, moving and editing raise the grid's
 // events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
 // BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode, KeyDown and KeyPress (also
@@ -53,7 +54,7 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGrid()
         {
             DisplayLayout = new UltraGridLayout(this);
-            Rows = new RowsCollection(this);
+            rows = new RowsCollection(this);
             Selected = new Selected(this);
             view = new GridView(this)
             {
@@ -150,7 +151,21 @@ namespace Infragistics.Win.UltraWinGrid
             set { view.MultiSelect = value; }
         }
 
-        public RowsCollection Rows { get; }
+        /// <summary>The rows; asking for them binds the data source that the designer set, where the grid was not yet shown.</summary>
+        public RowsCollection Rows
+        {
+            get
+            {
+                if (pendingBind)
+                {
+                    Bind(true);
+                }
+
+                return rows;
+            }
+        }
+
+        private readonly RowsCollection rows;
 
         public Selected Selected { get; }
 
@@ -289,6 +304,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         private void Bind(bool newLayout)
         {
+            pendingBind = false;
             suspended++;
             try
             {
@@ -457,7 +473,7 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Shows the layout, rows and cells anew in the DataGridView.</summary>
         internal void RefreshView()
         {
-            if (suspended > 0)
+            if (suspended > 0 || pendingBind)
             {
                 viewOutdated = true;
                 return;
@@ -1034,6 +1050,8 @@ namespace Infragistics.Win.UltraWinGrid
                 {
                     editor.DropDown += EditorDropDown;
                     editor.DropDownClosed += EditorDropDownClosed;
+                    // An entry picked from a drop-down list changes the cell's text, which Mono's list does not tell by TextChanged.
+                    editor.SelectionChangeCommitted += (control, args) => { if (((ComboBox)control).DropDownStyle == ComboBoxStyle.DropDownList) EditorTextChanged(control, args); };
                 }
             }
 
@@ -1113,8 +1131,11 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
-        /// <summary>Between BeginInit and EndInit a data source is kept and bound at EndInit, once the designer has laid out the bands.</summary>
+        /// <summary>Between BeginInit and EndInit a data source is kept, and bound once the designer has laid out the bands:
+        /// when the grid comes to be shown or its rows are asked for (at EndInit, if it is shown already).</summary>
         private bool initializing;
+
+        private bool pendingBind;
 
         void ISupportInitialize.BeginInit()
         {
@@ -1124,12 +1145,22 @@ namespace Infragistics.Win.UltraWinGrid
         void ISupportInitialize.EndInit()
         {
             initializing = false;
-            if (dataSource != null)
+            pendingBind = dataSource != null;
+            if (pendingBind && Created)
             {
                 Bind(true);
             }
 
             RefreshView();
+        }
+
+        protected override void OnCreateControl()
+        {
+            base.OnCreateControl();
+            if (pendingBind)
+            {
+                Bind(true);
+            }
         }
         /// <summary>The row shown at a point of the grid, or Nothing.</summary>
         internal UltraGridRow RowAt(Point point)
