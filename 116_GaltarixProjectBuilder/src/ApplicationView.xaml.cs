@@ -173,8 +173,9 @@ namespace Galtarix.ProjectBuilder
         {
             var project = ServiceLocator.GetService<IProjectViewModel>().Project.CscProject;
             var allowUpdateDocuments = false;
+            object menuCustomization = null;
             return new dlgProjectSettings().ShowOptionsDialog(project, new Microsoft.VisualBasic.Collection(), new MetaWindowWPF(this),
-                tab, null, null, ref allowUpdateDocuments) == System.Windows.Forms.DialogResult.OK;
+                tab, null, ref menuCustomization, ref allowUpdateDocuments) == System.Windows.Forms.DialogResult.OK;
         }
     }
 }

@@ -39,10 +39,12 @@ Public Class dlgProjectSettings
     ''' Shows the settings of the project, starting on the tab of the name given; OK saves them. The pages change the
     ''' project itself, so documents need no update here (bAllowUpdateDocuments stays False).
     ''' </summary>
-    Public Function ShowOptionsDialog(ByVal oProject As CscProject, ByVal ViewOptions As Collection, ByVal oParent As Object, ByVal nStartTab As String, ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByVal oMenuCustomization As Object, ByRef bAllowUpdateDocuments As Boolean) As DialogResult
+    Public Function ShowOptionsDialog(ByVal oProject As CscProject, ByVal ViewOptions As Collection, ByVal oParent As Object, ByVal nStartTab As String, ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByRef oMenuCustomization As Object, ByRef bAllowUpdateDocuments As Boolean) As DialogResult
         AddPage("General", My.Resources.dlgProjectSettings_lng.TabGeneral, New ctlProjectGeneral, oProject)
         AddPage("DocumentSeparation", My.Resources.dlgProjectSettings_lng.TabDocumentSeparation, New ctlDocumentSeparation, oProject)
-        AddPage("DocReview", My.Resources.dlgProjectSettings_lng.TabClassification, New ctlStructureMethods, oProject)
+        ' The document review page edits the main window's hotkeys and custom menus; OK hands them back for the project's save.
+        Dim oDocReview As New ctlStructureMethods With {.MenuCustomisation = oMenuCustomization}
+        AddPage("DocReview", My.Resources.dlgProjectSettings_lng.TabClassification, oDocReview, oProject)
         AddPage("CleanupProfiles", My.Resources.dlgProjectSettings_lng.TabCleanupProfiles, New ctlImageCleanupProfiles, oProject)
         AddPage("RecogProfiles", My.Resources.dlgProjectSettings_lng.TabRecogProfiles, New ctlProfiles, oProject)
         AddPage("CountrySettings", My.Resources.dlgProjectSettings_lng.TabCountrySettings, New ctlCountrySpecificSettings, oProject)
@@ -60,6 +62,7 @@ Public Class dlgProjectSettings
             For Each oPage As IProjectSettingsTabViewModel In Pages
                 oPage.Save()
             Next
+            oMenuCustomization = oDocReview.MenuCustomisation
         End If
         Return eResult
     End Function

@@ -58,6 +58,42 @@ Public Class SettingsAndFolderFieldsTests
     End Sub
 
     <Fact>
+    Public Sub ProjectSettingsHotkeys_OpenedAgain_ShowTheAddedCustomCommand()
+        WithNewProject(
+            Sub(window)
+                Dim added As String = Nothing
+                Dim commands As New List(Of String)
+                ' Project Settings > Document Review > Hotkeys: the custom menu ticked and a command added, OK and OK; then again.
+                For Each time As Integer In {1, 2}
+                    Dim hotkeys As Action(Of Form) =
+                        Sub(dialog)
+                            Dim pages As TabControl = dialog.Controls.OfType(Of TabControl)().Single()
+                            pages.SelectedTab = pages.TabPages("DocReview")
+                            DirectCast(pages.SelectedTab.Controls.Find("btnHotkeys", True).Single(), Object).PerformClick()
+                            dialog.AcceptButton.PerformClick()
+                        End Sub
+                    Dim customize As Action(Of Form) =
+                        Sub(dialog)
+                            Dim grid As Object = dialog.Controls.Find("CtlCustomizeHotkeysGrid1", True).Single()
+                            If time = 1 Then
+                                DirectCast(dialog.Controls.Find("chkCustomMenu", True).Single(), Object).Checked = True
+                                DirectCast(dialog.Controls.Find("btnAdd", True).Single(), Object).PerformClick()
+                                added = grid.SelectedItem.ToolName
+                            Else
+                                For Each row As Object In grid.DataSource
+                                    commands.Add(row.ToolName)
+                                Next
+                            End If
+                            DirectCast(dialog.Controls.Find("OK_Button", True).Single(), Button).PerformClick()
+                        End Sub
+                    Dim shown = Answering(Sub() MainWindowTests.Click(window, "ProjectSettings"), hotkeys, customize)
+                    Assert.True(shown.SequenceEqual({"dlgProjectSettings", "frmCustomizeHotkeys"}), String.Join(" | ", shown))
+                Next
+                Assert.Contains(added, commands)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RenameFieldTool_OfTheFolderFieldPane_RenamesTheRowsField()
         WithNewProject(
             Sub(window)
