@@ -131,11 +131,9 @@ namespace Galtarix.Database.Wizard {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to OBDC connection failed: {0} .
+        ///   Looks up a localized string similar to ODBC connection failed.
         /// </summary>
         internal static string ODBCServerConnectionFailed {
-            // The text holds a {0} placeholder and is meant for string.Format with the provider's
-            // error detail. Passing it unformatted shows the braces literally.
             get {
                 return ResourceManager.GetString("ODBCServerConnectionFailed", resourceCulture);
             }
@@ -151,20 +149,18 @@ namespace Galtarix.Database.Wizard {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to Oracle Connection failed: {0} .
+        ///   Looks up a localized string similar to Oracle connection failed.
         /// </summary>
         internal static string ORACLEServerConnectionFailed {
-            // Expects one format argument for {0}, like the other connection-failure messages.
             get {
                 return ResourceManager.GetString("ORACLEServerConnectionFailed", resourceCulture);
             }
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to SQL Server Connection failed: {0} .
+        ///   Looks up a localized string similar to SQL Server connection failed.
         /// </summary>
         internal static string SQLServerConnectionFailed {
-            // Expects one format argument for {0}, like the other connection-failure messages.
             get {
                 return ResourceManager.GetString("SQLServerConnectionFailed", resourceCulture);
             }
