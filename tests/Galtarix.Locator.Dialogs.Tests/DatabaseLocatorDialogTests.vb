@@ -38,6 +38,40 @@ Public Class DatabaseLocatorDialogTests
     End Sub
 
     <Fact>
+    Public Sub ADatabaseTypedInItsCombo_IsKeptAfterClose_AndShownWhenTheSavedProjectIsReopened()
+        Dim project As CscProject = ProjectWithDatabase("Vendors")
+        Dim locator As CscLocatorDef = AddLocator(project.AddClass("Invoice", ""), "VendorRecord", New CscDatabaseLocatorClass())
+        Host()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "i69-" & Guid.NewGuid().ToString("N") & ".fpr")
+        Try
+            Using dialog As New dlgLocDatabase()
+                dialog.Start(project, project.ClassByName("Invoice"), New List(Of String)(), locator, Viewer().Object, Nothing)
+                ' The name typed into the combo's edit box, key by key, then the dialog's Close button.
+                Dim databases = Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "comboboxDatabaseForLocator")
+                Dim edit = DirectCast(GetType(ComboBox).GetField("textbox_ctrl", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(databases), Control)
+                For Each c As Char In "Vendors"
+                    GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(edit, {Message.Create(edit.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+                Next
+                Find(Of Button)(dialog, "btnClose").PerformClick()
+            End Using
+            Assert.Equal("Vendors", DirectCast(locator.LocatorMethod, CscDatabaseLocator).DatabaseName)
+            project.Save(file)
+
+            Dim reopened As CscProject = New CscProjectClass()
+            reopened.Load(file)
+            Dim invoice As CscClass = reopened.ClassByName("Invoice")
+            Using dialog As New dlgLocDatabase()
+                dialog.Start(reopened, invoice, New List(Of String)(), invoice.Locators.ItemByName("VendorRecord"), Viewer().Object, Nothing)
+                Dim databases = Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "comboboxDatabaseForLocator")
+                Assert.Equal(1, databases.SelectedIndex)
+                Assert.Equal("Vendors", databases.Text)
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Test_LocatesAndShowsTheResults()
         Dim locator As CscLocatorDef = Nothing
         Using dialog = Started(locator)

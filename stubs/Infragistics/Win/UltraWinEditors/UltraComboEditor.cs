@@ -1,8 +1,9 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraComboEditor: a drop-down editor on the plain
 // WinForms ComboBox whose entries are the items of its ValueList (a data value each, shown by its
 // text). The ComboBox's own list mirrors the ValueList in its order; SelectedItem is the ValueListItem
-// chosen, and ValueChanged is raised when the choice or the typed text changes, SelectionChanged when
-// the choice does. Value is the chosen entry's data value (setting it chooses the entry that has it).
+// chosen (typed text that is an entry's text chooses that entry), and ValueChanged is raised when the
+// choice or the typed text changes, SelectionChanged when the choice does. Value is the chosen entry's
+// data value (setting it chooses the entry that has it).
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -177,6 +178,16 @@ namespace Infragistics.Win.UltraWinEditors
             base.OnTextChanged(e);
             if (!mirroring && base.DropDownStyle != ComboBoxStyle.DropDownList && SelectedIndex < 0)
             {
+                // Typed text that is an entry's text chooses that entry, as the editor matches its text to its list.
+                int typed = FindStringExact(Text);
+                if (typed >= 0)
+                {
+                    int caret = SelectionStart;
+                    SelectedIndex = typed;
+                    SelectionStart = caret;
+                    return;
+                }
+
                 ValueChanged?.Invoke(this, EventArgs.Empty);
             }
         }
