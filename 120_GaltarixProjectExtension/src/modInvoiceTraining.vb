@@ -77,7 +77,7 @@ Public Module modInvoiceTraining
         Dim MonthDictAvailable As Boolean
         Dim MonthDictName As String = "Months"
         Dim assemblyDirectory As String = System.Reflection.Assembly.GetEntryAssembly().Location
-        assemblyDirectory = assemblyDirectory.Substring(0, assemblyDirectory.LastIndexOf("\"))
+        assemblyDirectory = IO.Path.GetDirectoryName(assemblyDirectory)
         Dim fullpath = assemblyDirectory + "\Dict\Months.txt"
 
         'insert Month Dictionary
@@ -162,7 +162,7 @@ Public Module modInvoiceTraining
         Dim AGLWeakKeywordDictName = "AGL_WeakKeywords"
         Dim AGLWeakKeywordDictImported As Boolean
         Dim assemblyDirectory As String = System.Reflection.Assembly.GetEntryAssembly().Location
-        assemblyDirectory = assemblyDirectory.Substring(0, assemblyDirectory.LastIndexOf("\"))
+        assemblyDirectory = IO.Path.GetDirectoryName(assemblyDirectory)
         Dim fullpath As String
 
         Dim j As Integer

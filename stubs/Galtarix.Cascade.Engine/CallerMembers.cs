@@ -21,6 +21,20 @@ namespace Galtarix.Cascade.Engine
 {
     internal partial class CscProjectClass
     {
+        /// <summary>A new project holds an amount formatter and a date formatter, its default formatters (which a new
+        /// invoice project sets up, and which the formatting settings page offers as the defaults); so does a cleared one.</summary>
+        public CscProjectClass() => AddDefaultFormatters();
+
+        private void AddDefaultFormatters()
+        {
+            var amount = new CscAmountFormatterClass { Name = "DefaultAmountFormatter" };
+            var date = new CscDateFormatterClass { Name = "DefaultDateFormatter" };
+            FieldFormatters.Add(amount);
+            FieldFormatters.Add(date);
+            DefaultAmountFormatter = amount.Name;
+            DefaultDateFormatter = date.Name;
+        }
+
         /// <summary>A project has one validation step until another number is set, and its folders are validated in the
         /// first (the fewest that the validation settings page offers).</summary>
         public override int ValidationInstances

@@ -145,6 +145,7 @@ namespace Galtarix.Cascade.Engine
         {
             Values.Clear();
             IndexedValues.Clear();
+            AddDefaultFormatters();
         }
 
         /// <summary>Saves the project with the application's node, which the OnSave handlers fill anew.</summary>

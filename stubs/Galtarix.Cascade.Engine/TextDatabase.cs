@@ -1,6 +1,7 @@
 // Stand-in for the native document engine: a database takes its fields from the first line of its import file, split
 // at the field delimiters: their count, and their names where that line is the caption (else Field0, Field1, ...);
-// with no import file there is nothing to count. A database imported from a text file names that file as its text file.
+// with no import file there is nothing to count. A database or dictionary imported from a text file names that file as
+// its text file.
 // An associative search database takes its columns so from its CSV import file (fields delimited by commas, semicolons
 // or tabs).
 // (Its lines are read and split by the text reader and record filter of TextImport.cs.)
@@ -32,6 +33,15 @@ namespace Galtarix.Cascade.Engine
             string first = string.IsNullOrEmpty(fileName) ? null : File.ReadLines(fileName).FirstOrDefault();
             string[] fields = first == null ? new string[0] : first.Split((delimiters ?? string.Empty).ToCharArray());
             return fields.Select((field, i) => firstLineIsCaption ? field : "Field" + i).ToArray();
+        }
+    }
+
+    internal partial class CscDictionaryClass
+    {
+        public override void ImportDictionary()
+        {
+            base.ImportDictionary();
+            if (File.Exists(ImportFilename)) Values["TextFilename"] = ImportFilename;
         }
     }
 

@@ -41,7 +41,7 @@ namespace Galtarix.Cascade.Engine.Tests
             invoice.Locators.Add(locator);
             total.Locator = "AmountLocator";
             project.FieldFormatters.Add(new CscDateFormatterClass());
-            ((ICscDateFormatter)project.FieldFormatters[0]).AddAmbiguousDateFormat(CscAmbiguousDateFormats.as_YYYY_DD_MM);
+            ((ICscDateFormatter)project.FieldFormatters[project.FieldFormatters.Count - 1]).AddAmbiguousDateFormat(CscAmbiguousDateFormats.as_YYYY_DD_MM);
             string file = Path.Combine(folder, "Invoices.fpr");
             project.Save(file);
 
@@ -52,7 +52,7 @@ namespace Galtarix.Cascade.Engine.Tests
             Assert.Equal("AmountLocator", found.Fields.ItemByName("Total").Locator);
             Assert.Equal("AmountLocator", found.Locators.ItemByName("AmountLocator").Name);
             Assert.Equal("Invoice", loaded.get_ClassByName("InvoiceDE").ParentClass.Name);
-            Assert.True(((ICscDateFormatter)loaded.FieldFormatters[0]).AmbiguousDateFormatUsed(CscAmbiguousDateFormats.as_YYYY_DD_MM));
+            Assert.True(((ICscDateFormatter)loaded.FieldFormatters[loaded.FieldFormatters.Count - 1]).AmbiguousDateFormatUsed(CscAmbiguousDateFormats.as_YYYY_DD_MM));
         }
 
         [Fact]
