@@ -1,8 +1,8 @@
 ' Stand-in for the native engine's database locator type library wrapper (Galtarix.Cascade.DBLoc), which no file
 ' of the suite holds: the database locator, its per-field and per-group settings and its subsets, with only the
-' members that callers use. The settings are kept as set; the field list comes from the project's fuzzy database
-' in the native engine, which is not here, so the locator has no fields of its own. Searching the database is the
-' native engine's work.
+' members that callers use. The settings are kept as set; the locator's fields, and the sub-fields that a locator
+' definition takes from it, are those of its database (the columns of an associative search) in the definition's
+' project, none where that has no such database. Searching the database is the native engine's work.
 
 Public Enum CscDBLocFieldImportance
     cscDBLocImportanceVeryLow = 0
@@ -48,7 +48,6 @@ Public Class CscDatabaseLocatorClass
     Inherits ExtractionMethod
     Implements CscDatabaseLocator
 
-    Private ReadOnly _fieldNames As New List(Of String)
     Private ReadOnly _fieldGroups As New Dictionary(Of Integer, Integer)
     Private ReadOnly _fieldDistances As New Dictionary(Of Integer, CscDBLocHitDistance)
     Private ReadOnly _fieldImportances As New Dictionary(Of Integer, CscDBLocFieldImportance)
@@ -68,15 +67,26 @@ Public Class CscDatabaseLocatorClass
     Public Overridable Property OptimizeForPrecision As Boolean Implements ICscDatabaseLocator.OptimizeForPrecision
     Public Overridable ReadOnly Property Subsets As CscDBLocSubsets = New CscDBLocSubsetsClass() Implements ICscDatabaseLocator.Subsets
 
+    Public Overrides ReadOnly Property SubFieldNames As IList(Of String)
+        Get
+            If Project Is Nothing OrElse DatabaseName = "" OrElse Not Project.Databases.ItemExists(DatabaseName) Then Return New List(Of String)
+            Dim database = Project.Databases.ItemByName(DatabaseName)
+            If database.DatabaseType = CscDatabaseType.cscDbTypeAss Then
+                Return Enumerable.Range(0, database.AssociativeSearch.ColumnCount).Select(Function(i) database.AssociativeSearch.ColumnName(i)).ToList()
+            End If
+            Return Enumerable.Range(0, database.FieldCount).Select(Function(i) database.FieldName(i)).ToList()
+        End Get
+    End Property
+
     Public Overridable ReadOnly Property FieldCount As Integer Implements ICscDatabaseLocator.FieldCount
         Get
-            Return _fieldNames.Count
+            Return SubFieldNames.Count
         End Get
     End Property
 
     Public Overridable ReadOnly Property FieldName(Index As Integer) As String Implements ICscDatabaseLocator.FieldName
         Get
-            Return _fieldNames(Index)
+            Return SubFieldNames(Index)
         End Get
     End Property
 

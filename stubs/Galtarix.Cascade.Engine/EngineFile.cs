@@ -3,8 +3,8 @@
 // read from a plain XML file of the stand-in's own, not the engine's format: each engine object as an <object> with
 // the values set on it, its indexed values and its items; an object held twice is written once and referred to. A
 // locator method (a locator stand-in's object), and a document node's representation of another library (the image
-// classifier's TIFF one), are kept with their settings: the values of their fields, and of the objects, lists and
-// dictionaries that they hold.
+// classifier's TIFF one), are kept with their settings: the values of their fields (not the NonSerialized ones), and
+// of the objects, lists and dictionaries that they hold.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -204,7 +204,7 @@ namespace Galtarix.Cascade.Engine
         {
             for (var t = type; t != null && t != typeof(object) && t != typeof(ValueType); t = t.BaseType)
                 foreach (var field in t.GetFields(BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.DeclaredOnly))
-                    yield return field;
+                    if (!field.IsNotSerialized) yield return field;
         }
 
         // The kinds of plain values that are kept: text, numbers, flags, dates, enums, bytes and arrays of them.

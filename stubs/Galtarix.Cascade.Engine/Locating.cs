@@ -1,5 +1,5 @@
 // Stand-in for the native document engine: locating with a locator definition. A definition keeps the locator method
-// assigned to it (and takes the method's own sub-fields where it names them), and its field type is the one that method requires. A class locates with its definition at an index: the document gets the definition's locator field
+// assigned to it (hands it its project, and takes the method's own sub-fields where it names them), and its field type is the one that method requires. A class locates with its definition at an index: the document gets the definition's locator field
 // (made where it has none), and the field's alternatives are the values that the locator finds, where its method is
 // one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
 // the word's text, place and page; where it is an evaluator stand-in, the alternatives it takes from its input locators'
@@ -29,8 +29,16 @@ namespace Galtarix.Cascade.Engine
 {
     internal partial class CscLocatorDefClass
     {
-        /// <summary>The method assigned to the definition; null where it has none.</summary>
-        public override ICscExtractionMethod LocatorMethod => Values.TryGetValue("LocatorMethod", out var method) ? (ICscExtractionMethod)method : null;
+        /// <summary>The method assigned to the definition, handed the definition's project; null where it has none.</summary>
+        public override ICscExtractionMethod LocatorMethod => Values.TryGetValue("LocatorMethod", out var method) ? InProject(method) : null;
+
+        /// <summary>The method, a locator stand-in's one given the definition's project (where a database locator finds
+        /// its database).</summary>
+        private ICscExtractionMethod InProject(object method)
+        {
+            if (Unwrap(method) is Galtarix.Cascade.StandIn.ExtractionMethod standIn) standIn.Project = Find<CscProjectClass>();
+            return (ICscExtractionMethod)method;
+        }
 
         public override void RemoveLocatorMethod() => Values.Remove("LocatorMethod");
 
@@ -44,7 +52,7 @@ namespace Galtarix.Cascade.Engine
         private void Assign(ICscExtractionMethod method)
         {
             Set("LocatorMethod", method);
-            var names = (Unwrap(method) as Galtarix.Cascade.StandIn.ExtractionMethod)?.SubFieldNames;
+            var names = (Unwrap(InProject(method)) as Galtarix.Cascade.StandIn.ExtractionMethod)?.SubFieldNames;
             if (names == null) return;
             SubFieldCount = names.Count;
             for (int i = 0; i < names.Count; i++) this[i] = names[i];

@@ -83,6 +83,11 @@ namespace Galtarix.Cascade.StandIn
         /// <summary>The alternatives that the evaluator takes from its input locators' fields of the document, best first.</summary>
         public virtual IEnumerable<CscXDocFieldAlternative> Evaluate(CscXDocument document) => Enumerable.Empty<CscXDocFieldAlternative>();
 
+        /// <summary>The project of the locator definition that holds the method, which the engine stand-in hands on with
+        /// the method; not kept with the method's settings.</summary>
+        [field: NonSerialized]
+        public virtual CscProject Project { get; set; }
+
         /// <summary>The names of the method's own sub-fields, which a locator definition takes when the method is assigned
         /// to it; null where the definition keeps its own.</summary>
         public virtual IList<string> SubFieldNames => null;

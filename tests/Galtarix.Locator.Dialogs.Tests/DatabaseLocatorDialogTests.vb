@@ -38,8 +38,12 @@ Public Class DatabaseLocatorDialogTests
     End Sub
 
     <Fact>
-    Public Sub ADatabaseTypedInItsCombo_IsKeptAfterClose_AndShownWhenTheSavedProjectIsReopened()
+    Public Sub ADatabaseTypedInItsCombo_IsKeptAfterClose_WithItsFieldsAsSubFields_AndShownWhenTheSavedProjectIsReopened()
         Dim project As CscProject = ProjectWithDatabase("Vendors")
+        Dim vendors As CscDatabase = project.Databases.ItemByName("Vendors")
+        vendors.FieldCount = 2
+        vendors.set_FieldName(0, "Name")
+        vendors.set_FieldName(1, "City")
         Dim locator As CscLocatorDef = AddLocator(project.AddClass("Invoice", ""), "VendorRecord", New CscDatabaseLocatorClass())
         Host()
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "i69-" & Guid.NewGuid().ToString("N") & ".fpr")
@@ -52,16 +56,19 @@ Public Class DatabaseLocatorDialogTests
                 For Each c As Char In "Vendors"
                     GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(edit, {Message.Create(edit.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
                 Next
+                Assert.Equal(2, Find(Of Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)(dialog, "Tree_Fields").ListCount)
                 Find(Of Button)(dialog, "btnClose").PerformClick()
             End Using
             Assert.Equal("Vendors", DirectCast(locator.LocatorMethod, CscDatabaseLocator).DatabaseName)
+            Assert.Equal({"Name", "City"}, Enumerable.Range(0, locator.SubFieldCount).Select(Function(i) locator.SubFieldName(i)).ToArray())
             project.Save(file)
 
             Dim reopened As CscProject = New CscProjectClass()
             reopened.Load(file)
             Dim invoice As CscClass = reopened.ClassByName("Invoice")
             Using dialog As New dlgLocDatabase()
-                dialog.Start(reopened, invoice, New List(Of String)(), invoice.Locators.ItemByName("VendorRecord"), Viewer().Object, Nothing)
+                ' No message that the database's fields have changed.
+                Assert.Empty(Answering(Sub() dialog.Start(reopened, invoice, New List(Of String)(), invoice.Locators.ItemByName("VendorRecord"), Viewer().Object, Nothing)))
                 Dim databases = Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "comboboxDatabaseForLocator")
                 Assert.Equal(1, databases.SelectedIndex)
                 Assert.Equal("Vendors", databases.Text)
