@@ -1,9 +1,10 @@
 // Stand-in for the native engine's database evaluator type library wrapper (Galtarix.Cascade.DBEvaluator), which no
 // file of the suite holds: the evaluator that checks its input locators' values against a project database, with only
 // the members that callers use. The database, the field mapping (a database field, the input locator that fills it,
-// how it is evaluated and reconstructed) and the thresholds are kept as set. Searching the database is the native
-// engine's work: the evaluator gives one alternative whose sub-fields are the database fields, each holding the best
-// alternative of the input locator mapped to it (a field mapped to none stays empty).
+// how it is evaluated and reconstructed) and the thresholds are kept as set; setting the database gives the mapping
+// that database's fields in the project of the locator definition that holds the evaluator. Searching the database is
+// the native engine's work: the evaluator gives one alternative whose sub-fields are the database fields, each holding
+// the best alternative of the input locator mapped to it (a field mapped to none stays empty).
 namespace Galtarix.Cascade.DBEvaluator
 {
     using System.Collections.Generic;
@@ -52,7 +53,24 @@ namespace Galtarix.Cascade.DBEvaluator
         {
         }
 
-        public virtual string DatabaseName { get; set; } = string.Empty;
+        private string databaseName = string.Empty;
+
+        /// <summary>Setting it gives the evaluator the fields of that database in its project (none without one), each
+        /// mapped to no locator, evaluated exactly and always reconstructed.</summary>
+        public virtual string DatabaseName
+        {
+            get => databaseName;
+            set
+            {
+                databaseName = value;
+                var database = Project != null && Project.Databases.ItemExists(value) ? Project.Databases.ItemByName(value) : null;
+                FieldNames = Enumerable.Range(0, database?.FieldCount ?? 0).Select(i => database.FieldName(i)).ToArray();
+                LocatorNames = FieldNames.Select(n => string.Empty).ToArray();
+                EvaluationType = FieldNames.Select(n => CscDBEvalType.DBEvalExact).ToArray();
+                ReconstructionType = FieldNames.Select(n => CscDBReconstructionType.DBReconstAlways).ToArray();
+            }
+        }
+
         public virtual int FieldCount => FieldNames.Length;
         public virtual string[] FieldNames { get; set; } = new string[0];
         public virtual string[] LocatorNames { get; set; } = new string[0];

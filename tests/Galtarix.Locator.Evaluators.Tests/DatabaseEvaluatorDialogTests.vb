@@ -8,12 +8,14 @@ Public Class DatabaseEvaluatorDialogTests
 
     ''' <summary>A class with the format locators "Numbers" and "Names" and the database evaluator "VendorCheck" after
     ''' them, on the project database "Vendors" (of this type) whose vendor ID is filled by the numbers, beside the CSV
-    ''' (associative search) database "Addresses".</summary>
+    ''' (associative search) database "Addresses". A given evaluator is taken as it is.</summary>
     Private Shared Function Started(ByRef evaluator As CscDatabaseEvaluatorClass, Optional ByVal databaseType As CscDatabaseType = CscDatabaseType.CscSQLType) As dlgEvalDatabase
-        evaluator = New CscDatabaseEvaluatorClass() With {.DatabaseName = "Vendors", .FieldNames = {"VendorID", "Name"}, .LocatorNames = {"Numbers", ""},
+        If evaluator Is Nothing Then evaluator = New CscDatabaseEvaluatorClass() With {.DatabaseName = "Vendors", .FieldNames = {"VendorID", "Name"}, .LocatorNames = {"Numbers", ""},
             .EvaluationType = {CscDBEvalType.DBEvalExact, CscDBEvalType.DBEvalExact}, .ReconstructionType = {CscDBReconstructionType.DBReconstAlways, CscDBReconstructionType.DBReconstAlways}}
         Dim project As CscProject = ProjectWithFields("Vendors", 2)
         project.Databases.Item(0).DatabaseType = databaseType
+        project.Databases.Item(0).set_FieldName(0, "VendorID")
+        project.Databases.Item(0).set_FieldName(1, "Name")
         project.Databases.Add(New CscDatabase() With {.Name = "Addresses", .DatabaseType = CscDatabaseType.CscAssociativeSearch})
         Dim invoice As CscClass = Nothing
         Dim locator = LocatorsOf(project, invoice, Named("Numbers", Formats("\d{5}")), Named("Names", Formats("[A-Z][a-z]+")), Named("VendorCheck", evaluator))
@@ -51,6 +53,21 @@ Public Class DatabaseEvaluatorDialogTests
             Assert.Equal("Vendors", databases.Text)
             Dim grid = Find(Of UltraGrid)(dialog, "DatabaseEvalGrid")
             Assert.Equal({"VendorID", "Numbers"}, {grid.Rows(0).Cells(0).Value, grid.Rows(0).Cells(1).Value})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ADatabasePickedForANewEvaluator_FillsTheMappingWithItsFields_KeptWhenTheDialogCloses()
+        Dim evaluator As New CscDatabaseEvaluatorClass()
+        Using dialog = Started(evaluator, CscDatabaseType.CscLocalFUZZY)
+            Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "cmbDatabase").SelectedIndex = 1
+            Dim grid = Find(Of UltraGrid)(dialog, "DatabaseEvalGrid")
+            Assert.Equal({"VendorID", "Name"}, {grid.Rows(0).Cells(0).Value, grid.Rows(1).Cells(0).Value})
+            Assert.Equal({"<No locator>", "<No locator>"}, {grid.Rows(0).Cells(1).Value, grid.Rows(1).Cells(1).Value})
+
+            Find(Of Button)(dialog, "btnClose").PerformClick()
+            Assert.Equal({"VendorID", "Name"}, evaluator.FieldNames)
+            Assert.Equal({"", ""}, evaluator.LocatorNames)
         End Using
     End Sub
 
