@@ -163,6 +163,14 @@ namespace Infragistics.Win.UltraWinEditors
             AfterCloseUp?.Invoke(this, EventArgs.Empty);
         }
 
+        protected override void OnKeyPress(KeyPressEventArgs e)
+        {
+            base.OnKeyPress(e);
+            // Return and Escape (which close the list) add no text; the ComboBox's edit box drops the choice on
+            // each key it takes, so they stay out of it and the entry whose text is shown stays chosen.
+            if (e.KeyChar == '\r' || e.KeyChar == '\u001b') e.Handled = true;
+        }
+
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
             base.OnSelectedIndexChanged(e);
