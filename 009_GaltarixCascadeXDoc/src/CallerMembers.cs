@@ -1416,7 +1416,7 @@ namespace Galtarix.Cascade.XDoc
         CscXDocFieldTrackedProperties TrackedProperties { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(0)]
-        CscXDocField this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
+        CscXDocField this[[In, MarshalAs(UnmanagedType.Struct)] object Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(14)]
         [return: MarshalAs(UnmanagedType.Interface)]
@@ -1432,7 +1432,7 @@ namespace Galtarix.Cascade.XDoc
         public virtual extern CscXDocFieldTrackedProperties TrackedProperties { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(0)]
-        public virtual extern CscXDocField this[[In] int Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        public virtual extern CscXDocField this[[In, MarshalAs(UnmanagedType.Struct)] object Index] { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
 
         [DispId(14), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]

@@ -4125,7 +4125,7 @@ namespace Galtarix.Cascade.Engine
         protected override object NewItem() => new CscXDocFieldClass();
         public virtual int Count { get { return Get<int>("Count"); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocFieldTrackedProperties TrackedProperties { get { return Child<global::Galtarix.Cascade.XDoc.CscXDocFieldTrackedProperties>("TrackedProperties", () => new CscXDocFieldTrackedPropertiesClass()); } }
-        public virtual global::Galtarix.Cascade.XDoc.CscXDocField this[int Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocField>("Item", new object[] { Index }); } }
+        public virtual global::Galtarix.Cascade.XDoc.CscXDocField this[object Index] { get { return GetIndexed<global::Galtarix.Cascade.XDoc.CscXDocField>("Item", new object[] { Index }); } }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocField get_ItemByIndex(int Index) { var args = new object[] { Index }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocField>("get_ItemByIndex", args); return result; }
         public virtual bool Exists(string Name) { var args = new object[] { Name }; var result = Call<bool>("Exists", args); return result; }
         public virtual global::Galtarix.Cascade.XDoc.CscXDocField ItemByName(string Name) { var args = new object[] { Name }; var result = Call<global::Galtarix.Cascade.XDoc.CscXDocField>("ItemByName", args); return result; }
