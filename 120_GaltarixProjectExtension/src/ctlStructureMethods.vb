@@ -417,9 +417,9 @@ Public Class ctlStructureMethods
             If d.ShowDialog() = System.Windows.Forms.DialogResult.OK Or d.CtlCustomizeHotkeys1.ChangedIrreversible Then
                 m_MenuCustomisation = d.MenuCustomization
                 ' The last custom menu is the one marked as upgraded, and only when it is of the
-                ' Normal type.
+                ' custom type.
                 Dim mainmenu = m_MenuCustomisation.CustomMenues(m_MenuCustomisation.CustomMenues.Count - 1)
-                If mainmenu.Type = Galtarix.Shared.MainMenu.eToolType.eRegular Then
+                If mainmenu.Type = Galtarix.Shared.MainMenu.eToolType.eCustom Then
                     mainmenu.Upgraded = True
                 End If
                 m_AllowCustomKeycodes = d.AllowCustomKeycodes

@@ -93,6 +93,52 @@ Public Class SettingsAndFolderFieldsTests
             End Sub)
     End Sub
 
+    ' Saved after Customize Hotkeys added a custom command and opened again as the start opens it (its hotkeys file read
+    ' back through the upgrade of old custom menus), the project keeps its custom menu with its captions.
+    <Fact>
+    Public Sub ProjectSettingsHotkeys_SavedAndOpenedAgain_KeepTheCustomMenuWithItsCaptions()
+        Dim root As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
+        Dim window As New frmMain()
+        Dim menus As Func(Of String()) =
+            Function()
+                Dim menu As CscMainMenu = window.Project.DocumentReviewMainMenus.ItemByIndex(0)
+                Return {menu.CaptionLocalizations.Default}.Concat(Enumerable.Range(0, menu.SubMenus.Count).Select(Function(i) menu.SubMenus.ItemByIndex(i).CaptionLocalizations.Default)).ToArray()
+            End Function
+        Try
+            MainWindowTests.NothingShown(MainWindowTests.OpenMainWindow(window))
+            FolderAndThresholdTests.NewProject(window, root)
+            Dim projectFile As String = window.ProjectFilename
+            Dim added As String = Nothing
+            Dim hotkeys As Action(Of Form) =
+                Sub(dialog)
+                    Dim pages As TabControl = dialog.Controls.OfType(Of TabControl)().Single()
+                    pages.SelectedTab = pages.TabPages("DocReview")
+                    DirectCast(pages.SelectedTab.Controls.Find("btnHotkeys", True).Single(), Object).PerformClick()
+                    dialog.AcceptButton.PerformClick()
+                End Sub
+            Dim customize As Action(Of Form) =
+                Sub(dialog)
+                    DirectCast(dialog.Controls.Find("chkCustomMenu", True).Single(), Object).Checked = True
+                    DirectCast(dialog.Controls.Find("btnAdd", True).Single(), Object).PerformClick()
+                    added = DirectCast(dialog.Controls.Find("CtlCustomizeHotkeysGrid1", True).Single(), Object).SelectedItem.ToolName
+                    DirectCast(dialog.Controls.Find("OK_Button", True).Single(), Button).PerformClick()
+                End Sub
+            Answering(Sub() MainWindowTests.Click(window, "ProjectSettings"), hotkeys, customize)
+            MainWindowTests.NothingShown(Answering(Sub() MainWindowTests.Click(window, "SaveProject")))
+            Dim saved As String() = menus()
+            MainWindowTests.NothingShown(MainWindowTests.CloseMainWindow(window))
+
+            window = New frmMain()
+            window.ProjectFilename = projectFile
+            MainWindowTests.NothingShown(MainWindowTests.OpenMainWindow(window))
+            Assert.Contains(added, saved)
+            Assert.Equal(saved, menus())
+        Finally
+            MainWindowTests.CloseMainWindow(window, DialogResult.No, DialogResult.No)
+            If IO.Directory.Exists(root) Then IO.Directory.Delete(root, True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub RenameFieldTool_OfTheFolderFieldPane_RenamesTheRowsField()
         WithNewProject(
