@@ -99,7 +99,7 @@ Public Class ctlDisambiguate
     End Sub
 
     Private Sub ctlDisambiguate_Layout(sender As System.Object, e As System.Windows.Forms.LayoutEventArgs) Handles Me.Layout
-        Dim gridHeight As Integer = Me.Height - gridDisambiguation.Left - 15
+        Dim gridHeight As Integer = Me.Height - gridDisambiguation.Top - 15
         ' Sizes that are zero or less are skipped, so the grid keeps its last size.
         If gridHeight > 0 Then
             gridDisambiguation.Height = gridHeight
