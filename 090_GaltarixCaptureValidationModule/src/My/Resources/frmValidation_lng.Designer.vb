@@ -1735,7 +1735,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  Looks up a localized string similar to Page number.
+        '''  Looks up a localized string similar to Document number.
         '''</summary>
         Friend Shared ReadOnly Property Number() As String
             Get
