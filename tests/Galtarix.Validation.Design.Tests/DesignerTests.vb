@@ -194,10 +194,11 @@ Public Class DesignerTests
 
     ''' <summary>
     ''' The Mappings of a stored DB lookup button, opened from the property grid as the user opens them, show the
-    ''' class's fields with the database column that the button maps to each.
+    ''' class's fields with the database column that the button maps to each; a source taken back with the cell list's
+    ''' empty entry is saved unmapped on OK.
     ''' </summary>
     <Fact>
-    Public Sub TheFieldsEditor_OfADbLookupButton_ShowsItsStoredMapping()
+    Public Sub TheFieldsEditor_OfADbLookupButton_ShowsItsStoredMapping_AndClearsOne()
         Dim vendors As New CscDatabase With {.Name = "Vendors", .DatabaseType = CscDatabaseType.CscLocalFUZZY, .FieldCount = 2}
         vendors.set_FieldName(0, "Number")
         vendors.set_FieldName(1, "Total")
@@ -227,11 +228,21 @@ Public Class DesignerTests
                                     rows = grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) r.Cells(0).Text & "=" & r.Cells(1).Text).ToArray()
                                     ' A fuzzy database's lookup offers no immediate search.
                                     flagsHidden = grid.DisplayLayout.Bands(0).Columns(2).Hidden
-                                End Sub)
+                                    ' The user takes Amount's source back with the cell list's empty entry, and OK saves it unmapped.
+                                    grid.Rows(1).Cells(1).Activate()
+                                    grid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode, False, False)
+                                    Dim list As ComboBox = FindAll(Of ComboBox)(grid).Single()
+                                    list.SelectedIndex = list.Items.IndexOf("")
+                                    GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(list, {EventArgs.Empty})
+                                    ' The click on OK ends the cell's edit.
+                                    grid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.ExitEditMode, False, False)
+                                    Find(Of Button)(dlg, "OK_Button").PerformClick()
+                                End Sub, close:=False)
                   End Sub)
 
         Assert.Equal({"InvoiceNumber=", "Amount=Total"}, rows)
         Assert.True(flagsHidden)
+        Assert.Equal(0, lookup.MappingCount())
     End Sub
 
     Private Shared Function Items(ByVal item As GridItem) As IEnumerable(Of GridItem)

@@ -584,7 +584,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
-        private void ShowRow(UltraGridRow row)
+        private void ShowRow(UltraGridRow row, UltraGridCell changedCell = null)
         {
             DataGridViewRow viewRow = ViewRow(row);
             if (viewRow == null)
@@ -597,7 +597,7 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 foreach (DataGridViewColumn viewColumn in view.Columns)
                 {
-                    ShowCell(row.Cells[(UltraGridColumn)viewColumn.Tag], viewRow.Cells[viewColumn.Index]);
+                    ShowCell(row.Cells[(UltraGridColumn)viewColumn.Tag], viewRow.Cells[viewColumn.Index], changedCell);
                 }
             }
             finally
@@ -606,10 +606,11 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
-        private void ShowCell(UltraGridCell cell, DataGridViewCell viewCell)
+        /// <summary>Shows a cell; a cell in edit keeps what its editor holds unless it is the cell whose value changed.</summary>
+        private void ShowCell(UltraGridCell cell, DataGridViewCell viewCell, UltraGridCell changedCell)
         {
-            string text = cell.DisplayText;
             bool editing = view.IsCurrentCellInEditMode && view.CurrentCell == viewCell;
+            string text = editing && cell != changedCell ? EditorText(cell) ?? cell.DisplayText : cell.DisplayText;
             if (editing)
             {
                 ShowInEditor(cell, text);
@@ -730,10 +731,10 @@ namespace Infragistics.Win.UltraWinGrid
 
         internal void OnCellChanged(UltraGridCell cell)
         {
-            OnRowChanged(cell.Row);
+            OnRowChanged(cell.Row, cell);
         }
 
-        internal void OnRowChanged(UltraGridRow row)
+        internal void OnRowChanged(UltraGridRow row, UltraGridCell changedCell = null)
         {
             if (suspended > 0)
             {
@@ -741,7 +742,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
             else
             {
-                ShowRow(row);
+                ShowRow(row, changedCell);
             }
         }
 
