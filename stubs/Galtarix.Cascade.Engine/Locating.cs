@@ -6,7 +6,9 @@
 // fields, or the one alternative whose sub-fields it fills from them. What the native engine's own locators compute
 // is not computed: those find nothing. The locators that a definition depends on are its source locator and the input
 // locators of its method. A document that a class locates gets the class's locator fields in the class's order, as the
-// engine gives them. A class extracts a document (not classified: the document becomes one of that class) by
+// engine gives them. A document made one of a class gets the class's fields, a table field with the columns of the
+// table model that its definition names (each named as its global column).
+// A class extracts a document (not classified: the document becomes one of that class) by
 // locating with each of its locators, each field taking the best alternative of the locator that it names (valid where
 // its confidence reaches its definition's locator threshold, or where the definition is always valid).
 // A definition's method is exported to a file of its own (kept as a project keeps it) and imported from one.
@@ -214,7 +216,7 @@ namespace Galtarix.Cascade.Engine
 
         /// <summary>Makes the document one of the class: its extraction class, and a field for each of the class's
         /// fields in the class's order, of the field's type (without a value; InitializeXDocFieldsPreserve keeps the
-        /// values of the fields that the document has).</summary>
+        /// values of the fields that the document has); a new table field's table has its table model's columns.</summary>
         public override void InitializeXDocFields(CscXDocument pXDoc) => InitializeFields(pXDoc, false);
 
         public override void InitializeXDocFieldsPreserve(CscXDocument pXDoc) => InitializeFields(pXDoc, true);
@@ -230,7 +232,24 @@ namespace Galtarix.Cascade.Engine
             {
                 var kept = preserve ? had.FirstOrDefault(f => string.Equals(f.Name, definition.Name, StringComparison.OrdinalIgnoreCase)) : null;
                 if (kept != null) fields.AddItem(kept, -1);
-                ((EngineObject)Unwrap(kept ?? fields.Create(definition.Name))).Values["FieldType"] = definition.FieldType;
+                var field = (CscXDocFieldClass)Unwrap(kept ?? fields.Create(definition.Name));
+                field.Values["FieldType"] = definition.FieldType;
+                if (kept == null && !string.IsNullOrEmpty(definition.TableModelName)) AddColumns(field, definition.TableModelName);
+            }
+        }
+
+        /// <summary>The table of a new table field gets a column for each column of the table model that its definition
+        /// names, named as the column's global column (its default display name).</summary>
+        private void AddColumns(CscXDocFieldClass field, string tableModelName)
+        {
+            var project = Find<CscProjectClass>();
+            var model = project?.TableModels.ItemByName(tableModelName);
+            var columns = (CscXDocTableColumnsClass)Unwrap(field.Table.Columns);
+            for (int i = 0; model != null && i < model.ModelColumns.Count; i++)
+            {
+                var column = new CscXDocTableColumnClass();
+                column.Values["Name"] = project.GlobalColumns.ItemByID((int)model.ModelColumns.ItemByIndex(i).GlobalColumnID)?.DisplayNameLocalizations.Default;
+                columns.AddItem(column, -1);
             }
         }
 

@@ -175,26 +175,30 @@ Public Class DbLookupTests
 
     <Fact>
     Public Sub FoundRow_FillsOneNewRowOfAMappedTable()
-        ' The document's table field as the host hands it in, with its columns (a mock: the stand-in's table fields have none).
-        Dim cells As New Dictionary(Of String, Mock(Of XDoc.CscXDocTableCell))
-        Dim row As New Mock(Of XDoc.CscXDocTableRow)
-        For Each column In {"Name", "Price"}
-            Dim cell As New Mock(Of XDoc.CscXDocTableCell)
-            cell.SetupAllProperties()
-            Dim name As String = column
-            row.Setup(Function(r) r.Cells(name)).Returns(cell.Object)
-            cells.Add(column, cell)
+        ' A document made one of a class whose table field Items has the table model Items (columns Name and Price).
+        Dim made = Function(coClass As Type) Galtarix.Cascade.Engine.EngineFactory.Create(coClass.GUID)
+        Dim project = DirectCast(made(GetType(CscProjectClass)), CscProject)
+        Dim model = DirectCast(made(GetType(CscTableModelClass)), CscTableModel)
+        model.Name = "Items"
+        project.TableModels.Add(model)
+        For Each name In {"Name", "Price"}
+            Dim column As CscGlobalColumn = project.GlobalColumns.Create()
+            column.DisplayNameLocalizations.Default = name
+            Dim modelColumn = DirectCast(made(GetType(CscModelColumnClass)), CscModelColumn)
+            modelColumn.GlobalColumnID = CType(column.ID, CscGlobalColumnIDs)
+            model.ModelColumns.Add(modelColumn)
         Next
-        Dim table As New Mock(Of XDoc.CscXDocField) With {.DefaultValue = DefaultValue.Mock}
-        table.Setup(Function(f) f.Table.Rows.Append()).Returns(row.Object)
-        Dim fields As New Mock(Of XDoc.CscXDocFields)
-        fields.Setup(Function(f) f("Items")).Returns(table.Object)
+        Dim invoice As CscClass = project.AddClass("Invoice", "")
+        invoice.Fields.AddByName("Items", XDoc.CscExtractionFieldType.CscFieldTypeTable, Nothing).TableModelName = "Items"
+        Dim document = DirectCast(made(GetType(XDoc.CscXDocumentClass)), XDoc.CscXDocument)
+        invoice.InitializeXDocFields(document)
 
-        LookupFindingRow("Doe", "12.5", "").UpdateXDocFields(fields.Object, Mappings("Name", "Items:Name", "Amount", "Items:Price"))
+        LookupFindingRow("Doe", "12.5", "").UpdateXDocFields(document.Fields, Mappings("Name", "Items:Name", "Amount", "Items:Price"))
 
-        table.Verify(Function(f) f.Table.Rows.Append(), Times.Once())
-        Assert.Equal("Doe", cells("Name").Object.Text)
-        Assert.Equal("12.5", cells("Price").Object.Text)
+        Dim table As XDoc.CscXDocTable = document.Fields.ItemByName("Items").Table
+        Assert.Equal(1, table.Rows.Count)
+        Assert.Equal("Doe", table.Rows(0).Cells("Name").Text)
+        Assert.Equal("12.5", table.Rows(0).Cells("Price").Text)
     End Sub
 
 End Class
