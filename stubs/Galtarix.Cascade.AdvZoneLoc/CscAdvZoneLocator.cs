@@ -178,7 +178,6 @@ namespace Galtarix.Cascade.AdvZoneLoc
         }
 
         public virtual string GUID { get; } = Guid.NewGuid().ToString("B").ToUpperInvariant();
-        public virtual int ClassId { get; set; }
         public virtual CscAdvZoneLocZones Zones { get; } = new CscAdvZoneLocZonesClass();
         public virtual CscAdvZoneLocSubfields Subfields { get; } = new CscAdvZoneLocSubfieldsClass();
         public virtual CscAdvZoneLocMappings Mappings { get; } = new CscAdvZoneLocMappingsClass();

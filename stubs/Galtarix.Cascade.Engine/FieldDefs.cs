@@ -5,7 +5,7 @@
 // that sub-field (for table output, a method with a table model), else those behind the input locators that the method
 // reads the sub-field from. It maps each of those to the field of the class that the locator's sub-field fills, as
 // "Locator.SubField.Field" (the first such field where several are). A locator definition initializes a field as
-// its training data: a sub-field for each of its own.
+// its training data: a sub-field for each of its own. A locator's display name is its name unless one is set.
 using System.Collections.Generic;
 using Galtarix.Cascade.Project;
 using Galtarix.Cascade.XDoc;
@@ -36,6 +36,8 @@ namespace Galtarix.Cascade.Engine
         private CscClassClass HoldingClass => Owner?.Owner as CscClassClass;
 
         public override int ClassID => HoldingClass?.ClassID ?? 0;
+
+        public override string DisplayName => Values.ContainsKey("DisplayName") ? base.DisplayName : Name;
 
         public override CscLocatorDef GetDefinition()
         {

@@ -13,6 +13,8 @@
 // The extraction method registry knows the extraction methods of the locator stand-ins that are present beside the
 // engine stand-in (the Galtarix.Cascade.*.dll files that hold Galtarix.Cascade.StandIn.ExtractionMethod classes), by
 // their names, with their display names, descriptions and abilities, and creates them by name.
+// A locator alternatives finder gives the alternatives of a document's locator field within a rectangle of a page, placed
+// in the rectangle.
 // A document made from a text file has the words of that text (one page; a word per run of non-blanks, placed by its
 // line and column). A table locator's field holds its table in one alternative (empty: locating tables is the native
 // engine's work).
@@ -29,14 +31,18 @@ namespace Galtarix.Cascade.Engine
 {
     internal partial class CscLocatorDefClass
     {
-        /// <summary>The method assigned to the definition, handed the definition's project; null where it has none.</summary>
+        /// <summary>The method assigned to the definition, handed the definition's project and class; null where it has none.</summary>
         public override ICscExtractionMethod LocatorMethod => Values.TryGetValue("LocatorMethod", out var method) ? InProject(method) : null;
 
         /// <summary>The method, a locator stand-in's one given the definition's project (where a database locator finds
-        /// its database).</summary>
+        /// its database) and the ID of the class that holds the definition.</summary>
         private ICscExtractionMethod InProject(object method)
         {
-            if (Unwrap(method) is Galtarix.Cascade.StandIn.ExtractionMethod standIn) standIn.Project = Find<CscProjectClass>();
+            if (Unwrap(method) is Galtarix.Cascade.StandIn.ExtractionMethod standIn)
+            {
+                standIn.Project = Find<CscProjectClass>();
+                if (HoldingClass != null) standIn.ClassId = ClassID;
+            }
             return (ICscExtractionMethod)method;
         }
 
@@ -279,6 +285,33 @@ namespace Galtarix.Cascade.Engine
             }
 
             return Enumerable.Range(0, Locators.Count).Select(i => Locators.ItemByIndex(i).Name).Where(n => !string.IsNullOrEmpty(n) && inputs.Contains(n)).ToArray();
+        }
+    }
+
+    internal partial class CscLocatorAlternativesFinderClass
+    {
+        /// <summary>Finds the alternatives of the document's locator field LocatorName that lie within the rectangle on the
+        /// page and whose confidence reaches Threshold (a percentage), placed in the rectangle.</summary>
+        public override void Locate(int Left, int Top, int Width, int Height, int PageIndex, CscXDocument document)
+        {
+            var found = new List<object>();
+            var locators = ((CscXDocument)Unwrap(document)).Locators;
+            var alternatives = locators.get_Exists(LocatorName) ? locators.get_ItemByName(LocatorName).Alternatives : null;
+            for (int i = 0; alternatives != null && i < alternatives.Count; i++)
+            {
+                var a = alternatives.ItemByIndex(i);
+                if (a.PageIndex != PageIndex || a.Left < Left || a.Top < Top || a.Left + a.Width > Left + Width || a.Top + a.Height > Top + Height || a.Confidence * 100 < Threshold) continue;
+                var alternative = new CscLocatorAlternativeClass();
+                alternative.Values["Confidence"] = a.Confidence;
+                alternative.Values["Left"] = a.Left - Left;
+                alternative.Values["Top"] = a.Top - Top;
+                alternative.Values["Width"] = a.Width;
+                alternative.Values["Height"] = a.Height;
+                found.Add(alternative);
+            }
+
+            // AlternativeCount and GetAlternative(i) read this list.
+            Values["AlternativeList"] = found.ToArray();
         }
     }
 

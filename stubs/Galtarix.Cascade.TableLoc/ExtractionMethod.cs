@@ -88,6 +88,10 @@ namespace Galtarix.Cascade.StandIn
         [field: NonSerialized]
         public virtual CscProject Project { get; set; }
 
+        /// <summary>The ID of the class whose locator definition holds the method, which the engine stand-in hands on with
+        /// the method (the zone locator's ClassId).</summary>
+        public virtual int ClassId { get; set; }
+
         /// <summary>The names of the method's own sub-fields, which a locator definition takes when the method is assigned
         /// to it; null where the definition keeps its own.</summary>
         public virtual IList<string> SubFieldNames => null;

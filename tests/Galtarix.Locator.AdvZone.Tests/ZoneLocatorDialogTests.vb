@@ -65,8 +65,6 @@ Public Class ZoneLocatorDialogTests
     ''' <summary>The locator definition "Zones" of the class with an advanced zone locator of the class.</summary>
     Private Shared Function AddZoneLocator(formClass As CscClass) As CscAdvZoneLocator
         Dim zoneLocator As New CscAdvZoneLocatorClass()
-        ' The engine gives a class's locator its class id.
-        zoneLocator.ClassId = formClass.ClassID
         Dim definition As New CscLocatorDefClass()
         definition.Name = "Zones"
         definition.AssignLocatorMethod(zoneLocator, Type.Missing)
