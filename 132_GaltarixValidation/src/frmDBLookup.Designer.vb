@@ -129,7 +129,7 @@ Partial Class frmDBLookup
         Me.Name = "frmDBLookup"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.GroupBox.ResumeLayout(False)
+        Me.GroupBox.ResumeLayout(True)
         Me.ResumeLayout(False)
 
     End Sub

@@ -122,7 +122,7 @@ Partial Class frmDBLookupSQL
         Me.Name = "frmDBLookupSQL"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.GroupBox.ResumeLayout(False)
+        Me.GroupBox.ResumeLayout(True)
         Me.ResumeLayout(False)
 
     End Sub

@@ -87,7 +87,7 @@ Partial Class frmLocAlternatives
         Me.Name = "frmLocAlternatives"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.GroupBox.ResumeLayout(False)
+        Me.GroupBox.ResumeLayout(True)
         Me.ResumeLayout(False)
 
     End Sub
