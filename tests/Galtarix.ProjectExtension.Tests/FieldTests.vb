@@ -4,7 +4,7 @@ Imports Infragistics.Win.Misc
 Imports Infragistics.Win.UltraWinEditors
 
 ' A field of a class gets a date formatter in its field options (dlgFieldOptions, as the designer opens it on the
-' fields selected), and a regular-expression validation the formats a value must have (dlgRegExpValidation with its
+' fields selected; a setting mixed among them, clicked, is saved on each), and a regular-expression validation the formats a value must have (dlgRegExpValidation with its
 ' format definitions, ctlLocFormatDef): a format is added, one with an empty expression is refused.
 Public Class FieldTests
 
@@ -43,6 +43,35 @@ Public Class FieldTests
         Assert.True(changed)
         Assert.Equal("Dates", field.FieldFormatter)
         Assert.Equal("", invoice.Fields.ItemByName("Total").FieldFormatter)
+    End Sub
+
+    <Fact>
+    Public Sub FieldOptions_MixedSettingClicked_IsSavedOnEveryField()
+        Dim invoice As CscClass = Nothing
+        Dim project As CscProject = Host.ProjectWithFields(invoice, "InvoiceNumber", "Total")
+        invoice.Fields.ItemByName("Total").ForceCapital = True
+        Dim changed, defaultChanged, trainingChanged As Boolean
+        Dim mixed As CheckState
+        Dim clicked As Boolean
+
+        Dim dialog As New dlgFieldOptions()
+        Host.Run(
+            Function() dialog.Start(Nothing, {invoice.Fields.ItemByName("InvoiceNumber"), invoice.Fields.ItemByName("Total")}, invoice, project, changed, defaultChanged, trainingChanged),
+            Function()
+                If Host.Shown(Of dlgFieldOptions)() Is Nothing Then Return False
+                ' The user clicks the mixed check box once: it takes one setting for both fields.
+                Dim capital As UltraCheckEditor = Host.Find(Of UltraCheckEditor)(dialog, "chkForceCapital")
+                mixed = capital.CheckState
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(capital, {EventArgs.Empty})
+                clicked = capital.Checked
+                Host.Find(Of UltraButton)(dialog, "btnOK").PerformClick()
+                Return True
+            End Function)
+
+        Assert.Equal(CheckState.Indeterminate, mixed)
+        Assert.True(changed)
+        Assert.Equal(clicked, invoice.Fields.ItemByName("InvoiceNumber").ForceCapital)
+        Assert.Equal(clicked, invoice.Fields.ItemByName("Total").ForceCapital)
     End Sub
 
     <Fact>

@@ -1,6 +1,6 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraCheckEditor: a check box on the plain WinForms CheckBox
-// (Checked, CheckedChanged); BackColorInternal is the back colour the designer sets, Style draws it as a check box or a
-// toggle button.
+// (Checked, CheckedChanged, also when a click takes a mixed box out of mixed); BackColorInternal is the back colour the
+// designer sets, Style draws it as a check box or a toggle button.
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
@@ -16,7 +16,11 @@ namespace Infragistics.Win.UltraWinEditors
         {
             var before = new CancelEventArgs();
             BeforeCheckStateChanged?.Invoke(this, before);
+            bool mixed = CheckState == CheckState.Indeterminate;
             if (!before.Cancel) base.OnClick(e);
+            // The plain check box counts mixed as checked, so a click from mixed to checked changes no Checked there;
+            // the control's Checked changes when it leaves mixed.
+            if (mixed && CheckState == CheckState.Checked) OnCheckedChanged(e);
         }
 
         public UltraCheckEditor()
