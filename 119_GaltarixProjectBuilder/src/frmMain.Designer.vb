@@ -309,7 +309,8 @@ Partial Class frmMain
         Me.StatusBarPanel2.Width = 200
         Me.StatusBarPanel3.Width = 300
 
-        ' Left: the explorer bar (project and invoice groups) over the class and folder trees.
+        ' Left: the explorer bar (project and invoice groups, invoice mode) and the class and folder trees (mailroom
+        ' mode) take the pane in turn.
         Me.UltraExplorerBarContainerControl1.Controls.Add(Me.CtlProjectExBar)
         Me.UltraExplorerBarContainerControl2.Controls.Add(Me.CtlInvoiceExBar)
         Me.CtlProjectExBar.Dock = System.Windows.Forms.DockStyle.Fill
@@ -322,8 +323,7 @@ Partial Class frmMain
         Me.UltraExplorerBar1.Controls.Add(Me.UltraExplorerBarContainerControl2)
         Me.UltraExplorerBar1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel_ExplorerBar.Controls.Add(Me.UltraExplorerBar1)
-        Me.Panel_ExplorerBar.Dock = System.Windows.Forms.DockStyle.Top
-        Me.Panel_ExplorerBar.Height = 160
+        Me.Panel_ExplorerBar.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblHeaderClasses.Dock = System.Windows.Forms.DockStyle.Top
         Me.lblHeaderClasses.Height = 20
         Me.ClassTree.Dock = System.Windows.Forms.DockStyle.Fill
