@@ -24,6 +24,12 @@ namespace Infragistics.Win.Misc
             set { BackColor = value; }
         }
 
+        /// <summary>
+        /// The caption has the button's height less its border, as in the editor's button: Mono's button keeps 4 px
+        /// round its caption and draws none that does not fit (a button 21 px high shows none).
+        /// </summary>
+        protected override Padding DefaultPadding => new Padding(0, -2, 0, -2);
+
         /// <summary>Whether the focused button draws its focus outline; the plain button always draws it.</summary>
         public bool ShowOutline { get; set; } = true;
 
