@@ -41,6 +41,7 @@ namespace Infragistics.Win.UltraWinGrid
         private int writingView;
         private bool viewOutdated;
         private bool exitingEditMode;
+        private int committingView;
         private IBindingList boundList;
         private UltraGridRow activeRow;
         /// <summary>A click on an editable cell starts its editing once the time of a double click has passed (unless
@@ -233,10 +234,11 @@ namespace Infragistics.Win.UltraWinGrid
             Resume();
         }
 
-        /// <summary>Writes the edited cell's text to the data source.</summary>
+        /// <summary>Writes the edited cell's text to the data source; nothing while it is being written (an
+        /// AfterCellUpdate handler's call), as the view would commit it again.</summary>
         public void UpdateData()
         {
-            if (view.IsCurrentCellInEditMode)
+            if (view.IsCurrentCellInEditMode && committingView == 0)
             {
                 view.EndEdit();
             }
@@ -1017,7 +1019,15 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             DataGridViewCell viewCell = view.Rows[e.RowIndex].Cells[e.ColumnIndex];
-            ModelCell(viewCell)?.SetValueFromText(Convert.ToString(viewCell.Value));
+            committingView++;
+            try
+            {
+                ModelCell(viewCell)?.SetValueFromText(Convert.ToString(viewCell.Value));
+            }
+            finally
+            {
+                committingView--;
+            }
         }
 
         private void ViewCellBeginEdit(object sender, DataGridViewCellCancelEventArgs e)
