@@ -634,9 +634,9 @@ Public Class ctlLocEvalDef
                 End If
             Else
                 ' ValueIsIcon has to match the kind of resource assigned, so it is set together
-                ' with each value.
-                DirectCast(row.Cells("Dictionary"), DataGridViewImageCell).ValueIsIcon = True
-                DirectCast(row.Cells("Dictionary"), DataGridViewImageCell).Value = My.Resources.Empty
+                ' with each value. The empty icon goes in as a bitmap: Mono's image cell draws no icon.
+                DirectCast(row.Cells("Dictionary"), DataGridViewImageCell).ValueIsIcon = False
+                DirectCast(row.Cells("Dictionary"), DataGridViewImageCell).Value = My.Resources.Empty.ToBitmap()
             End If
         Next
 

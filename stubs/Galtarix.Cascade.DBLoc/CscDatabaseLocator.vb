@@ -58,6 +58,13 @@ Public Class CscDatabaseLocatorClass
         MyBase.New("CscDatabaseLocator")
     End Sub
 
+    ''' <summary>A field group: a sub-field for each field of its database.</summary>
+    Public Overrides ReadOnly Property RequiredFieldType As CscExtractionFieldType
+        Get
+            Return CscExtractionFieldType.CscFieldTypeFieldGroup
+        End Get
+    End Property
+
     Public Overridable Property DatabaseName As String = String.Empty Implements ICscDatabaseLocator.DatabaseName
     Public Overridable Property OwnRecordsDBName As String = String.Empty Implements ICscDatabaseLocator.OwnRecordsDBName
     Public Overridable Property MinConfidence As Double Implements ICscDatabaseLocator.MinConfidence

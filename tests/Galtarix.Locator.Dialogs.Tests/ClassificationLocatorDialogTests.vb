@@ -40,6 +40,18 @@ Public Class ClassificationLocatorDialogTests
     End Sub
 
     <Fact>
+    Public Sub EveryModeIsShownWithinItsGroup()
+        Dim locator As CscLocatorDef = Nothing
+        Dim invoice As CscClass = Nothing
+        Using dialog = Started(New CscClassificationLocatorClass(), locator, invoice)
+            For Each name In {"optClassificationMode", "optResultMode"}
+                Dim modes = Find(Of Control)(dialog, name)
+                Assert.All(modes.Controls.Cast(Of Control)(), Sub(mode) Assert.True(mode.Bottom <= modes.ClientSize.Height, mode.Text))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Test_LocatesWithTheClassifierProjectOnly_AndShowsTheResults()
         Dim classifier As String = IO.Path.Combine(IO.Path.GetTempPath(), "i17-" & Guid.NewGuid().ToString("N") & ".fpr")
         Dim method As New CscClassificationLocatorClass() With {.ProjectImportFilename = classifier}

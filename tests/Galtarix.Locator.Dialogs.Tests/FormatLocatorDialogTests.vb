@@ -95,7 +95,7 @@ Public Class FormatLocatorDialogTests
     End Sub
 
     <Fact>
-    Public Sub AddKeyword_RefusesAnEmptyKeywordAndKeepsAGivenOneInTheLocator()
+    Public Sub AddKeyword_RefusesAnEmptyKeywordAndKeepsAndShowsAGivenOneInTheLocator()
         Dim method As New CscFormatLocatorClass()
         Dim locator As CscLocatorDef = Nothing
         Using dialog = Started(method, locator, Viewer().Object)
@@ -109,6 +109,9 @@ Public Class FormatLocatorDialogTests
             Dim kept = DirectCast(locator.LocatorMethod, CscFormatLocator).Keywords
             Assert.Equal(1, kept.Count)
             Assert.Equal("Invoice", kept.ItemByIndex(0).Keyword)
+            ' The keyword's row, without a dictionary, is drawn.
+            Dim keywords = Find(Of DataGridView)(dialog, "Grid")
+            keywords.DrawToBitmap(New Drawing.Bitmap(keywords.Width, keywords.Height), New Drawing.Rectangle(0, 0, keywords.Width, keywords.Height))
         End Using
     End Sub
 

@@ -41,6 +41,23 @@ Public Class VendorLocatorDialogTests
     End Sub
 
     <Fact>
+    Public Sub ADatabaseLocatorBeforeIt_IsOfferedAsTheVendorDatabase_AndKeptWhenChosen()
+        Dim project As CscProject = ProjectWithDatabase("Vendors")
+        Dim invoice As CscClass = project.AddClass("Invoice", "")
+        AddLocator(invoice, "VendorRecord", New Galtarix.Cascade.DBLoc.CscDatabaseLocatorClass() With {.DatabaseName = "Vendors"})
+        Dim locator As CscLocatorDef = AddLocator(invoice, "Vendor", New CscVendorLocatorClass())
+        Host()
+        Using dialog As New dlgVendorLoc()
+            dialog.Start(project, invoice, New List(Of String) From {"VendorRecord"}, locator, Viewer().Object, Nothing)
+            Dim databaseLocators = Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "cmbDBL_Vendor")
+            Assert.Equal({"<none>", "VendorRecord"}, databaseLocators.Items.Cast(Of Infragistics.Win.ValueListItem)().Select(Function(i) i.DisplayText).ToArray())
+            databaseLocators.SelectedIndex = 1
+            dialog.SaveChanges()
+            Assert.Equal("VendorRecord", DirectCast(locator.LocatorMethod, CscVendorLocator).DBL_Vendor)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Test_RunsTheInputLocatorsBeforeTheVendorLocator()
         Dim locator As CscLocatorDef = Nothing
         Using dialog = Started(New CscVendorLocatorClass() With {.InLoc_FL_TaxId = "TaxId"}, locator)

@@ -149,6 +149,8 @@ namespace Infragistics.Win.UltraWinEditors
             int top = 0;
             foreach (Control button in Controls)
             {
+                // Shrunk to its text as an auto-sized option button is (Mono's only grows it).
+                button.Size = button.PreferredSize;
                 button.Location = new Point(0, top);
                 top += button.Height + itemSpacingVertical;
             }
