@@ -233,6 +233,8 @@ Public Class ctlValidation
         m_PageIndex = -1
         m_nCurrentField = -1
         m_Editors.Clear()
+        ' The focus leaves an editor before it goes, so that the next document's field can take it.
+        If m_Fields.ContainsFocus Then m_cboClass.Focus()
         For Each oControl As Control In m_Fields.Controls.Cast(Of Control)().ToList()
             oControl.Dispose()
         Next

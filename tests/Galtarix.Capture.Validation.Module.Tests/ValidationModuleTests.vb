@@ -239,6 +239,7 @@ Public Class ValidationModuleTests
 
                 Assert.Equal(1, Tree(window).XDocInfo.GlobalIndex)
                 Assert.Equal("", window.Controls.Find("InvoiceDate", True).Single().Text)
+                Assert.True(window.Controls.Find("InvoiceNumber", True).Single().Focused)
             Finally
                 window.Close()
             End Try
