@@ -713,7 +713,7 @@ Partial Public Class ctlVerification
         End If
     End Sub
 
-    Private Sub m_oXDoc_FieldVerifiedChanged(ByVal FieldIndex As Integer)
+    Private Sub m_oXDoc_FieldVerifiedChanged(ByVal FieldIndex As Integer) Handles m_oXDoc.FieldVerifiedChanged
         Dim oVerItem As ICscXDocVerificationItem
         oVerItem = DirectCast(m_oXDoc.Fields.ItemByIndex(FieldIndex), ICscXDocVerificationItem)
         HandleFieldVerifiedChanged(oVerItem)

@@ -1,6 +1,7 @@
 // Stand-in for the engine's verification: a document's fields and a folder's fields are the verification items that
 // the verification form shows (ICscXDocVerificationItem); a class (a folder definition) marks the field it is told is
-// verified (FieldVerified), and a document is verified when all its fields are; a document fits a project whose class
+// verified (FieldVerified), a document raises FieldVerifiedChanged when a field's verified state changes, and a
+// document is verified when all its fields are; a document fits a project whose class
 // it has. A document info is verified as its document is while that is loaded (else as it last was), and keeps the
 // state its document had when it was loaded; it answers its document's class likewise; a folder is verified when its
 // documents and sub-folders are.
@@ -23,7 +24,14 @@ namespace Galtarix.Cascade.Engine
         bool ICscXDocVerificationItem.Verified
         {
             get { return Verified; }
-            set { Set("Verified", value); }
+            set { bool changed = Verified != value; Set("Verified", value); if (changed) VerifiedChanged(); }
+        }
+
+        /// <summary>The document raises FieldVerifiedChanged for the field.</summary>
+        internal void VerifiedChanged()
+        {
+            var fields = Owner as CscXDocFieldsClass;
+            (fields?.Owner as CscXDocumentClass)?.FieldVerifiedChanged(fields.Items.IndexOf(this));
         }
     }
 
@@ -42,6 +50,13 @@ namespace Galtarix.Cascade.Engine
     {
         /// <summary>Whether a field's text or state changed since the document was loaded or made (not written to its file).</summary>
         internal bool Changed;
+
+        /// <summary>Raises the document's event for a change of the verified state of the field at an index.</summary>
+        internal void FieldVerifiedChanged(int fieldIndex)
+        {
+            Changed = true;
+            Handler<_ICscXDocumentEvents_FieldVerifiedChangedEventHandler>("FieldVerifiedChanged")?.Invoke(fieldIndex);
+        }
 
         /// <summary>Verified when every field of the document is (a document without fields: as set).</summary>
         public override bool Verified
@@ -147,8 +162,10 @@ namespace Galtarix.Cascade.Engine
         public override void FieldVerified(CscXDocument pXDoc, int FieldIndex)
         {
             var field = As<CscXDocFieldClass>(As<CscXDocumentClass>(pXDoc).Fields.get_ItemByIndex(FieldIndex));
+            bool changed = !field.Verified;
             field.Values["Verified"] = true;
             As<CscXDocumentClass>(pXDoc).Changed = true;
+            if (changed) field.VerifiedChanged();
         }
     }
 

@@ -93,6 +93,7 @@ Public Class VerificationTests
 
             Key(Box(ctl, "InvoiceNumber"), "4711")
             Assert.True(doc.Fields.ItemByName("InvoiceNumber").Verified)
+            Assert.Equal(ctl.TextColorVerified, Box(ctl, "InvoiceNumber").ForeColor)
             Assert.False(doc.Verified)
             Assert.Equal(0, verified)
 
