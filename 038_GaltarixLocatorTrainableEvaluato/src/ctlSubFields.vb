@@ -156,7 +156,7 @@ Public Class ctlSubFields
 
         Dim rowindex = e.Cell.Row.Index
         If e.Cell.Column.Key = COLKEY_MICROLAYOUT Then
-            Dim microLayout As CscMicrolayout = CType(gridSubfields.ActiveCell.Value, CscMicrolayout)
+            Dim microLayout As CscMicrolayout = CType(e.Cell.Value, CscMicrolayout)
             If _cscTrainableEvaluator.MicroLayout(rowindex) <> microLayout Then
                 _cscTrainableEvaluator.MicroLayout(rowindex) = microLayout
             End If

@@ -3,7 +3,8 @@
 // (made where it has none), and the field's alternatives are the values that the locator finds, where its method is
 // one of the locator stand-ins (Galtarix.Cascade.StandIn.ExtractionMethod): one alternative per word it takes, with
 // the word's text, place and page; where it is an evaluator stand-in, the alternatives it takes from its input locators'
-// fields, or the one alternative whose sub-fields it fills from them. What the native engine's own locators compute
+// fields, or the one alternative whose sub-fields it fills from them (each with the characters of its text, at its
+// confidence, and the tag of the alternative it takes). What the native engine's own locators compute
 // is not computed: those find nothing. The locators that a definition depends on are its source locator and the input
 // locators of its method. A document that a class locates gets the class's locator fields in the class's order, as the
 // engine gives them. A document made one of a class gets the class's fields, a table field with the columns of the
@@ -207,6 +208,9 @@ namespace Galtarix.Cascade.Engine
                 subField.Width = pair.Value.Width;
                 subField.Height = pair.Value.Height;
                 subField.PageIndex = pair.Value.PageIndex;
+                ((EngineObject)Unwrap(subField)).Values["StringTag"] = pair.Value.StringTag;
+                foreach (char c in subField.Text ?? string.Empty)
+                    ((CscXDocCharsClass)Unwrap(subField.Chars)).Items.Add(CscXDocCharsClass.NewChar(c.ToString(), subField.Confidence));
             }
             made.Values["Text"] = string.Join(" ", subFields.Where(p => p.Value != null).Select(p => p.Value.Text));
             alternatives.AddItem(made, -1);
@@ -292,16 +296,18 @@ namespace Galtarix.Cascade.Engine
         public override string[] AllLocatorsBeforeIndex(int Index) =>
             Enumerable.Range(0, Math.Min(Index, Locators.Count)).Select(i => Locators.ItemByIndex(i).Name).ToArray();
 
-        /// <summary>The class's locators whose results the definition evaluates: its source locator and its method's input locators.</summary>
+        /// <summary>The class's locators whose results the definition evaluates: its source locator and its method's input
+        /// locators, those of each of its sub-fields.</summary>
         public override string[] DependentLocators(CscLocatorDef CscLocatorDef)
         {
             var inputs = new List<string> { CscLocatorDef.SourceLocator };
             var method = CscLocatorDef.LocatorMethod;
-            for (int i = 0; method != null && i < method.GetInputLocatorCount(0); i++)
-            {
-                string subField = string.Empty;
-                inputs.Add(method.GetInputLocator(0, i, ref subField));
-            }
+            for (int s = 0; method != null && s < Math.Max(1, CscLocatorDef.SubFieldCount); s++)
+                for (int i = 0; i < method.GetInputLocatorCount(s); i++)
+                {
+                    string subField = string.Empty;
+                    inputs.Add(method.GetInputLocator(s, i, ref subField));
+                }
 
             return Enumerable.Range(0, Locators.Count).Select(i => Locators.ItemByIndex(i).Name).Where(n => !string.IsNullOrEmpty(n) && inputs.Contains(n)).ToArray();
         }

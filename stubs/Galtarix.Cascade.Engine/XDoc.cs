@@ -5,7 +5,8 @@
 // documents and folders are saved to and loaded from the stand-in's own XML file (EngineFile), a folder's documents
 // each in its own file; a folder's documents are made from the image, text and PDF files of a directory. OCR is the
 // engine's work: a page's text is the document's words on it, which only a text file gives (Locating.cs). A document
-// info's fields to correct are its document's fields that hold a rejected character.
+// info's fields to correct are its document's fields that hold a rejected character. A chars collection reads its
+// characters from a chars element (a Char element each, with its Text and Conf).
 using System;
 using System.Drawing;
 using System.Drawing.Imaging;
@@ -13,6 +14,7 @@ using System.IO;
 using System.Linq;
 using System.Runtime.InteropServices;
 using System.Text.RegularExpressions;
+using System.Xml.Linq;
 using Galtarix.Cascade.XDoc;
 
 namespace Galtarix.Cascade.Engine
@@ -657,6 +659,26 @@ namespace Galtarix.Cascade.Engine
             var first = Items[Index1];
             Items[Index1] = Items[Index2];
             Items[Index2] = first;
+        }
+    }
+
+    internal partial class CscXDocCharsClass
+    {
+        public override void ParseXml(string xmlText)
+        {
+            Items.Clear();
+            foreach (var element in XElement.Parse(xmlText).Elements("Char"))
+                Items.Add(NewChar((string)element.Attribute("Text"), (double?)element.Attribute("Conf") ?? 0));
+        }
+
+        public override string Text => string.Concat(Items.Cast<CscXDocCharClass>().Select(c => c.Text));
+
+        internal static CscXDocCharClass NewChar(string text, double confidence)
+        {
+            var added = new CscXDocCharClass();
+            added.Values["Text"] = text;
+            added.Values["Conf"] = confidence;
+            return added;
         }
     }
 }

@@ -3,12 +3,14 @@
 // field each, with only the members that callers use. The voters (two input locators and the result field's name),
 // their minimum confidences and evaluation types are kept as set. Voting character by character is the native
 // engine's work: each result field takes the better of the two input locators' best alternatives, of those that reach
-// their minimum confidence (the first on a tie; empty where neither does).
+// their minimum confidence (the first on a tie; empty where neither does), tagged with the voting's details as the
+// result view reads them: one segment, the characters that each input locator read, then the voted characters.
 namespace Galtarix.Cascade.OCRVotingEvaluator
 {
     using System.Collections.Generic;
     using System.Linq;
     using System.Runtime.InteropServices;
+    using System.Xml.Linq;
     using Galtarix.Cascade.Project;
     using Galtarix.Cascade.StandIn;
 
@@ -81,8 +83,41 @@ namespace Galtarix.Cascade.OCRVotingEvaluator
                 var first = Reading(document, locators1, MinConfidenceForLocators1, i);
                 var second = Reading(document, locators2, MinConfidenceForLocators2, i);
                 var better = first == null || second != null && second.Confidence > first.Confidence ? second : first;
-                yield return new KeyValuePair<string, XDoc.CscXDocFieldAlternative>(fieldNames[i], better);
+                yield return new KeyValuePair<string, XDoc.CscXDocFieldAlternative>(fieldNames[i], better == null ? null : new Voted(better, Tag(first, second, better)));
             }
+        }
+
+        /// <summary>The voting's details: a chars element (a Char element each, with its text and confidence) for each reading.</summary>
+        private static string Tag(params XDoc.CscXDocFieldAlternative[] readings) =>
+            new XElement("Voting", new XAttribute("Count", 1), readings.Select(r => new XElement("Chars", (r?.Text ?? string.Empty)
+                .Select(c => new XElement("Char", new XAttribute("Text", c), new XAttribute("Conf", r.Confidence)))))).ToString(SaveOptions.DisableFormatting);
+
+        /// <summary>The alternative that a voter takes: the better reading, with the voting's details as its tag.</summary>
+        private sealed class Voted : XDoc.CscXDocFieldAlternative
+        {
+            private readonly XDoc.CscXDocFieldAlternative reading;
+
+            internal Voted(XDoc.CscXDocFieldAlternative reading, string tag)
+            {
+                this.reading = reading;
+                StringTag = tag;
+            }
+
+            public string StringTag { get; }
+            public string BarcodeSource => reading.BarcodeSource;
+            public double Confidence { get => reading.Confidence; set => reading.Confidence = value; }
+            public int Height { get => reading.Height; set => reading.Height = value; }
+            public int KBDocumentIndex => reading.KBDocumentIndex;
+            public string KBName => reading.KBName;
+            public int Left { get => reading.Left; set => reading.Left = value; }
+            public int PageIndex { get => reading.PageIndex; set => reading.PageIndex = value; }
+            public XDoc.CscXDocFieldStateLog StateLogs(int Index) => reading.StateLogs(Index);
+            public XDoc.CscXDocSubFields SubFields => reading.SubFields;
+            public XDoc.CscXDocTable Table => reading.Table;
+            public string Text => reading.Text;
+            public int Top { get => reading.Top; set => reading.Top = value; }
+            public string TrainingFileName => reading.TrainingFileName;
+            public int Width { get => reading.Width; set => reading.Width = value; }
         }
 
         /// <summary>A voter's best alternative from one of its input locators, where it reaches the minimum confidence.</summary>

@@ -72,4 +72,42 @@ Public Class TrainableEvaluatorDialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub MovingUp_KeepsEachRowWithItsSubField_WhileACellOfAnotherColumnIsActive()
+        Dim evaluator As CscTrainableEvaluatorClass = Nothing
+        Dim locator As CscLocatorDef = Nothing
+        Using dialog = Started(evaluator, locator)
+            Dim grid = Find(Of UltraGrid)(dialog, "gridSubfields")
+            Find(Of Button)(dialog, "btnAdd").PerformClick()
+            grid.Rows(1).Cells(1).Activate()
+            Assert.Empty(Answering(Sub() Find(Of Button)(dialog, "btnMoveUp").PerformClick(), DialogResult.OK))
+            Assert.Equal({"SubField1", "Total"}, {evaluator.SubFieldName(0), evaluator.SubFieldName(1)})
+            Assert.Equal({"SubField1", "Total", "Numbers"}, {CStr(grid.Rows(0).Cells(0).Value), CStr(grid.Rows(1).Cells(0).Value), CStr(grid.Rows(1).Cells(1).Value)})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Test_RunsTheInputLocatorOfEachSubField_AndShowsTheSubFieldNamesFromTheSubFieldsTab()
+        Dim evaluator As New CscTrainableEvaluatorClass()
+        evaluator.AddSubField("Total")
+        evaluator.InputLocatorName(0) = "Numbers"
+        evaluator.AddSubField("Year")
+        evaluator.InputLocatorName(1) = "Years"
+        Dim numbers As New ImageOnlyLocator()
+        numbers.FormatDefinitions.Add("\d{5}")
+        Dim years As New ImageOnlyLocator()
+        years.FormatDefinitions.Add("\d{4}")
+        Dim project As CscProject = Nothing
+        Dim invoice As CscClass = Nothing
+        Dim locator = LocatorsOf(project, invoice, Named("Numbers", numbers), Named("Years", years), Named("Trainable", evaluator))
+        Using dialog As New dlgTrainableEvaluator()
+            dialog.Start(project, invoice, New List(Of String), locator, Viewer().Object, Nothing)
+            dialog.SetDocNode(NodeOf(TextDocument("Invoice 12345 of 2024")), False)
+            RunTest(dialog, ILocatorDialog.eTestExecutionMode.Dependent)
+            Dim results = Find(Of Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)(dialog, "Tree_Alternatives")
+            Assert.Equal({"Total", "12345", "Year", "2024"}, {results.CellText(1, 0), results.CellText(1, 2), results.CellText(3, 0), results.CellText(3, 2)})
+            Assert.True(results.ColumnWidth(0) > 0)
+        End Using
+    End Sub
+
 End Class

@@ -92,7 +92,9 @@ namespace Infragistics.Win
         {
             for (int i = 0; i < ValueListItems.Count; i++)
             {
-                if (Equals(ValueListItems[i].DataValue, dataValue))
+                // An enumeration's item shows for the number it stands for (an integer column's value).
+                object itemValue = ValueListItems[i].DataValue;
+                if (Equals(itemValue, dataValue) || itemValue is Enum && dataValue is int && Convert.ToInt32(itemValue) == (int)dataValue)
                 {
                     index = i;
                     return ValueListItems[i].DisplayText;

@@ -804,6 +804,7 @@ namespace Infragistics.Win.UltraWinGrid
                 try
                 {
                     view.CurrentCell = viewRow.Cells[view.CurrentCell?.ColumnIndex ?? 0];
+                    ShowSelection();
                 }
                 finally
                 {
@@ -887,6 +888,7 @@ namespace Infragistics.Win.UltraWinGrid
                 try
                 {
                     view.CurrentCell = viewRow.Cells[viewColumn.Index];
+                    ShowSelection();
                 }
                 finally
                 {

@@ -1,6 +1,6 @@
 // Stand-in for Infragistics.Win.UltraWinTabControl.UltraTabControl: tabs shown as a row of plain WinForms
 // buttons along the top, one per visible tab, above a page area where the selected tab's page fills the
-// rest; the other pages are hidden. Clicking a tab's button, or setting SelectedTab, selects it and raises
+// rest; the other pages are hidden in its place, laid out as they show. Clicking a tab's button, or setting SelectedTab, selects it and raises
 // SelectedTabChanged, unless a handler of SelectedTabChanging cancels. The first visible tab is selected when none is (or the selected one is hidden or
 // removed).
 using System.ComponentModel;
@@ -197,6 +197,19 @@ namespace Infragistics.Win.UltraWinTabControl
         {
             base.OnCreateControl();
             PerformLayout();
+        }
+
+        /// <summary>The hidden pages take the shown page's place, so that their controls are laid out as they show.</summary>
+        protected override void OnLayout(LayoutEventArgs levent)
+        {
+            base.OnLayout(levent);
+            Control shown = selectedTab?.TabPage;
+            foreach (UltraTab tab in Tabs)
+                if (shown != null && tab.TabPage != null && tab.TabPage != shown)
+                {
+                    tab.TabPage.Bounds = shown.Bounds;
+                    tab.TabPage.PerformLayout();
+                }
         }
 
         void ISupportInitialize.BeginInit()
