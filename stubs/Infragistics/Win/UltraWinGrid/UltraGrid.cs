@@ -806,6 +806,7 @@ namespace Infragistics.Win.UltraWinGrid
                 try
                 {
                     view.CurrentCell = viewRow.Cells[view.CurrentCell?.ColumnIndex ?? 0];
+                    ShowSelection();
                 }
                 finally
                 {
@@ -889,6 +890,7 @@ namespace Infragistics.Win.UltraWinGrid
                 try
                 {
                     view.CurrentCell = viewRow.Cells[viewColumn.Index];
+                    ShowSelection();
                 }
                 finally
                 {
