@@ -1,8 +1,9 @@
 // Stand-in for the native engine's advanced zone locator type library wrapper (Galtarix.Cascade.AdvZoneLoc),
 // which no file of the suite holds: the advanced zone locator with its zones, sub-fields, mappings, anchor zones
 // and blank-out regions, with only the members that callers use. Positions are in millimetres. The definition
-// is kept as set; registering zones on a document, reading them and caching their images is the native
-// engine's work, so the test calls read and register nothing and the finders and cached images are Nothing.
+// is kept as set; registering zones on a document, recognizing them and caching their images is the native
+// engine's work, so the test calls read and register nothing and the finders and cached images are Nothing. Locating
+// gives each sub-field the document's words in its zones, at the zones' place (see EvaluateSubFields).
 namespace Galtarix.Cascade.AdvZoneLoc
 {
     using System;
@@ -197,6 +198,9 @@ namespace Galtarix.Cascade.AdvZoneLoc
         public virtual double RegLocalImageMaxErrors { get; set; }
         public override int GetInputLocatorCount(int SubFieldIndex) => 0;
 
+        /// <summary>The sub-fields' names, which the locator definition takes when the dialog assigns the locator again.</summary>
+        public override IList<string> SubFieldNames => Enumerable.Range(0, Subfields.Count).Select(i => Subfields[i].Name).ToList();
+
         /// <summary>The locator type's icon, which its dialog shows: the system's application icon here.</summary>
         public override nint this[bool Valid] => System.Drawing.SystemIcons.Application.Handle;
 
@@ -225,6 +229,69 @@ namespace Galtarix.Cascade.AdvZoneLoc
 
         public virtual void GetRegistrationResult(int ZoneId, ref int pLeft, ref int pTop, ref int pWidth, ref int pHeight)
         {
+        }
+
+        /// <summary>Each sub-field with the text of the document's words that lie whole in a zone mapped to it (the zone at
+        /// its place on its page, unregistered), a zone's words joined by blanks; with several zones, the first zone's text
+        /// that is not empty (Best) or all zones' texts joined by the sub-field's delimiter (All). A sub-field with no zone
+        /// has none.</summary>
+        public override IEnumerable<KeyValuePair<string, XDoc.CscXDocFieldAlternative>> EvaluateSubFields(XDoc.CscXDocument document)
+        {
+            for (int i = 0; i < Subfields.Count; i++)
+            {
+                var subfield = Subfields[i];
+                var readings = Enumerable.Range(0, Mappings.Count).Select(m => Mappings[m]).Where(m => m.SubfieldId == subfield.Id && Zones.ItemExistsById(m.ZoneId))
+                    .Select(m => Read(document, Zones.ItemById(m.ZoneId))).Where(r => r != null).ToList();
+                var best = readings.FirstOrDefault(r => r.Text.Length > 0) ?? readings.FirstOrDefault();
+                if (best != null && subfield.ResultType == CscAdvZoneLocSubfieldResultType.cscResultTypeAll)
+                    best = new ZoneReading(string.Join(subfield.Delimiter, readings.Where(r => r.Text.Length > 0).Select(r => r.Text)), readings[0]);
+                yield return new KeyValuePair<string, XDoc.CscXDocFieldAlternative>(subfield.Name, best);
+            }
+        }
+
+        /// <summary>The words of the document that lie whole in the zone on its page (in pixels at the page's resolution);
+        /// null where the document has no such page.</summary>
+        private static ZoneReading Read(XDoc.CscXDocument document, CscAdvZoneLocZone zone)
+        {
+            if (zone.PageNr >= document.CDoc.Pages.Count) return null;
+            double dpmm = document.CDoc.Pages.ItemByIndex(zone.PageNr).XRes / 25.4;
+            var place = new ZoneReading(string.Empty, null) { PageIndex = zone.PageNr, Left = (int)(zone.Left * dpmm), Top = (int)(zone.Top * dpmm), Width = (int)(zone.Width * dpmm), Height = (int)(zone.Height * dpmm) };
+            var words = document.GetWordsInRect(place.PageIndex, place.Left, place.Top, place.Width, place.Height);
+            var text = string.Join(" ", Enumerable.Range(0, words.Count).Select(w => words.ItemByIndex(w).Text));
+            return new ZoneReading(text, place);
+        }
+
+        /// <summary>A sub-field's reading: its text and the place of its zone in pixels.</summary>
+        private sealed class ZoneReading : XDoc.CscXDocFieldAlternative
+        {
+            /// <summary>The text at the place of the reading given (none: at no place).</summary>
+            internal ZoneReading(string text, ZoneReading place)
+            {
+                Text = text;
+                Confidence = text.Length > 0 ? 1 : 0;
+                if (place == null) return;
+                PageIndex = place.PageIndex;
+                Left = place.Left;
+                Top = place.Top;
+                Width = place.Width;
+                Height = place.Height;
+            }
+
+            public string Text { get; }
+            public double Confidence { get; set; }
+            public int Left { get; set; }
+            public int Top { get; set; }
+            public int Width { get; set; }
+            public int Height { get; set; }
+            public int PageIndex { get; set; }
+            public string BarcodeSource => string.Empty;
+            public int KBDocumentIndex => -1;
+            public string KBName => string.Empty;
+            public string StringTag => string.Empty;
+            public string TrainingFileName => string.Empty;
+            public XDoc.CscXDocSubFields SubFields => null;
+            public XDoc.CscXDocTable Table => null;
+            public XDoc.CscXDocFieldStateLog StateLogs(int Index) => null;
         }
 
         public virtual object GetCachedImage(int ZoneId, CscCacheImageType ImageType) => null;
