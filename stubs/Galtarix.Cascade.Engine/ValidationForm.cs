@@ -6,7 +6,7 @@
 // of a form are found by their field name. A folder has a validation panel of its own once one is created, whose
 // default layout places the folder's fields in the same way; its background is white unless set. The fields, buttons, tables and groups of a tab, group or folder
 // panel share one tab order: an item added with none comes last, and ItemByTabIndex(i) is the i-th item of its
-// collection in that order. Items are anchored at the top left unless set otherwise. A button's mapping is read back
+// collection in that order. A tab knows its position on its form. Items are anchored at the top left unless set otherwise. A button's mapping is read back
 // by its position, as AddMapping stored it.
 using System;
 using System.Linq;
@@ -90,6 +90,12 @@ namespace Galtarix.Cascade.Engine
             }
             Values["Initialized"] = true;
         }
+    }
+
+    internal partial class CscValidationTabClass
+    {
+        /// <summary>The tab's position among its form's tabs.</summary>
+        public override object IndexOnValidationForm => Owner is EngineCollection tabs ? tabs.IndexOf(this) : 0;
     }
 
     internal partial class CscFolderDefClass

@@ -145,15 +145,19 @@ Public Class DesignerTests
         Assert.Equal({1, 2}, {tab.ValidationFields.ItemByIndex(0).TabIndex, amount.TabIndex})
 
         Dim result As DialogResult
+        Dim under As Control = Nothing, up As Infragistics.Win.Misc.UltraButton = Nothing
         Using dlg As New frmTabOrder()
             WhenShown(Sub() result = dlg.Start(Nothing, tab),
                       Sub(f)
-                          ' The last item is selected when the dialog opens; Up moves it before the other.
-                          Find(Of Infragistics.Win.Misc.UltraButton)(f, "btnUp").PerformClick()
+                          ' The last item is selected when the dialog opens; Up, which the list leaves in view, moves it before the other.
+                          up = Find(Of Infragistics.Win.Misc.UltraButton)(f, "btnUp")
+                          under = f.GetChildAtPoint(New Point(up.Left + up.Width \ 2, up.Top + up.Height \ 2))
+                          up.PerformClick()
                           Find(Of Infragistics.Win.Misc.UltraButton)(f, "btnOK").PerformClick()
                       End Sub, close:=False)
         End Using
 
+        Assert.Same(up, under)
         Assert.Equal(DialogResult.OK, result)
         Assert.Equal({2, 1}, {tab.ValidationFields.ItemByIndex(0).TabIndex, amount.TabIndex})
         Assert.Equal("Amount", tab.ValidationFields.ItemByTabIndex(0).FieldName)
@@ -163,7 +167,7 @@ Public Class DesignerTests
     Public Sub TheScriptWizard_WritesTheSkeletonOfAnEventForTheSelectedFields()
         _invoice.CreateValidationForm(0)
         _invoice.LocalValidationForm(0).CreateDefaultLayout()
-        Dim code As String = Nothing
+        Dim code As String = Nothing, shown As Boolean
         WhenShown(Sub() dlgValidationScriptWizard.DisplayScriptWizardDialog(Nothing, _invoice, 0),
                   Sub(f)
                       Dim events As Infragistics.Win.UltraWinEditors.UltraComboEditor = Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "uceEventType")
@@ -172,8 +176,13 @@ Public Class DesignerTests
                       Dim items As ListBox = Find(Of ListBox)(f, "lbEventItems")
                       items.ClearSelected()
                       items.SetSelected(items.Items.IndexOf("Amount"), True)
-                      code = Find(Of RichTextBox)(f, "txtScriptCode").Text
+                      Dim box As RichTextBox = Find(Of RichTextBox)(f, "txtScriptCode")
+                      code = box.Text
+                      ' The code is shown whole in its frame.
+                      shown = box.Parent.ClientRectangle.Contains(box.Bounds) AndAlso f.ClientRectangle.Contains(box.Parent.Bounds)
                   End Sub)
+
+        Assert.True(shown)
 
         Assert.Equal("Private Sub ValidationForm_AfterFieldChanged(ByVal pXDoc As CASCADELib.CscXDocument, ByVal pField As CASCADELib.CscXDocField)" & vbLf &
                      vbTab & "select case pField.Name" & vbLf &
