@@ -176,7 +176,7 @@ namespace Galtarix.Cascade.Engine
                 string tail = new[] { "Count", "Used", "Exists" }.FirstOrDefault(t => list.EndsWith(t, StringComparison.Ordinal) && list.Length > t.Length);
                 if (tail != null && (verb == "Get" || verb == "") && !byIndex) list = list.Substring(0, list.Length - tail.Length);
                 else tail = null;
-                if (verb == "Clear" && !Values.ContainsKey(list + "List") && list.EndsWith("s", StringComparison.Ordinal)) list = list.Substring(0, list.Length - 1);
+                if (verb == "Clear" && !Values.ContainsKey(list + "List") && list.EndsWith("s", StringComparison.Ordinal)) list = list.EndsWith("ies", StringComparison.Ordinal) ? list.Substring(0, list.Length - 3) + "y" : list.Substring(0, list.Length - 1);
                 bool known = Values.ContainsKey(list + "List");
                 var items = known ? ((object[])Values[list + "List"]).ToList() : new List<object>();
                 Func<int, int> at = i => { if (i < 0 || i >= items.Count) throw new ArgumentOutOfRangeException("Index", i, list + " has " + items.Count + " items"); return i; };

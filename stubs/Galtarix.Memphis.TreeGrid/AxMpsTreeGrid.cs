@@ -557,8 +557,10 @@ namespace Galtarix.Memphis.TreeGrid
             if (accept)
             {
                 var e = new _IMpsTreeGridEvents_AfterEditEvent(editRow, editCol, control.Text, false);
+                var edited = editRow < rows.Count ? rows[editRow] : null;
                 AfterEdit?.Invoke(this, e);
-                if (!e.cancel && editRow < rows.Count)
+                // A handler that rebuilt or re-sorted the list has shown the new text itself.
+                if (!e.cancel && editRow < rows.Count && rows[editRow] == edited)
                 {
                     CellText[editRow, editCol] = e.newString;
                     accepted = true;

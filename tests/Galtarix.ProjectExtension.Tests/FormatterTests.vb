@@ -55,4 +55,31 @@ Public Class FormatterTests
         Assert.Equal(value, Convert.ChangeType(CallByName(kept, setting, CallType.Get), value.GetType()))
     End Sub
 
+    ''' <summary>An amount formatter changed and tried with Format before OK (each writes the dialog's values to the
+    ''' formatter) keeps its currencies once each.</summary>
+    <Fact>
+    Public Sub AmountFormatter_FormatThenOK_KeepsEachCurrencyOnce()
+        Dim invoice As CscClass = Nothing
+        Dim project As CscProject = Host.ProjectWithFields(invoice)
+        Dim amounts As CscAmountFormatter = project.FieldFormatters.ItemByName("DefaultAmountFormatter")
+        amounts.AddCurrency("EUR")
+        amounts.AddCurrency("USD")
+
+        Dim saved As Boolean = Host.Run(
+            Function() dlgAmountFormatter.DisplayFormatterDlg(amounts, project, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Nothing)),
+            Function()
+                Dim dialog = Host.Shown(Of dlgAmountFormatter)()
+                If dialog Is Nothing Then Return False
+                Host.Find(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(dialog, "chkAllowNegativeAmounts").Checked = True
+                Host.Find(Of Infragistics.Win.UltraWinEditors.UltraTextEditor)(dialog, "txtInput").Text = "-1,234.50"
+                Host.Find(Of Infragistics.Win.Misc.UltraButton)(dialog, "btnFormat").PerformClick()
+                Host.Find(Of Infragistics.Win.Misc.UltraButton)(dialog, "btnOK").PerformClick()
+                Return True
+            End Function)
+
+        Assert.True(saved)
+        Dim kept As CscAmountFormatter = Host.Reopened(project).FieldFormatters.ItemByName("DefaultAmountFormatter")
+        Assert.Equal({"EUR", "USD"}, Enumerable.Range(0, kept.CurrencyCount).Select(Function(i) kept.Currency(i)).ToArray())
+    End Sub
+
 End Class
