@@ -559,10 +559,10 @@ namespace Galtarix.Memphis.TreeGrid
                 var e = new _IMpsTreeGridEvents_AfterEditEvent(editRow, editCol, control.Text, false);
                 var edited = editRow < rows.Count ? rows[editRow] : null;
                 AfterEdit?.Invoke(this, e);
-                // A handler that rebuilt or re-sorted the list has shown the new text itself.
-                if (!e.cancel && editRow < rows.Count && rows[editRow] == edited)
+                if (!e.cancel && editRow < rows.Count)
                 {
-                    CellText[editRow, editCol] = e.newString;
+                    // A handler that rebuilt or re-sorted the list has shown the new text itself.
+                    if (rows[editRow] == edited) CellText[editRow, editCol] = e.newString;
                     accepted = true;
                 }
             }
