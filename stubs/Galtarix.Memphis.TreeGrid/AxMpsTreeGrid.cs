@@ -55,6 +55,7 @@ namespace Galtarix.Memphis.TreeGrid
         private int listIndex = -1, topIndex, horizontalOffset, dropHighlight = -1;
         private bool bulkUpdate, reDraw = true;
         private Control editor;
+        private Point? editSelection;
         private int editRow;
         private short editCol;
         private (int row, short col) toolTipCell = (-1, -1);
@@ -509,7 +510,10 @@ namespace Galtarix.Memphis.TreeGrid
         public void StartEdit(int index, short col = 0)
         {
             if (index < 0 || index >= rows.Count) return;
-            StartEditor(new TextBox { Text = CellText[index, col], BorderStyle = BorderStyle.FixedSingle }, index, col);
+            var box = new TextBox { Text = CellText[index, col], BorderStyle = BorderStyle.FixedSingle };
+            StartEditor(box, index, col);
+            if (editSelection is Point at) box.Select(Math.Min(at.X, box.TextLength), at.Y);
+            editSelection = null;
         }
 
         /// <summary>Opens a list of the choices (items split at delimiter) over the cell, as StartEdit does.</summary>
@@ -522,10 +526,11 @@ namespace Galtarix.Memphis.TreeGrid
             StartEditor(combo, index, col);
         }
 
-        /// <summary>Places the caret of the open text box (from start, length characters selected).</summary>
+        /// <summary>Places the caret of the open text box, or of the next one StartEdit opens (from start, length characters selected).</summary>
         public void SetCellEditSelection(int start, int length)
         {
             if (editor is TextBox box) box.Select(Math.Min(start, box.TextLength), length);
+            else editSelection = new Point(start, length);
         }
 
         private void StartEditor(Control control, int index, short col)
@@ -805,6 +810,11 @@ namespace Galtarix.Memphis.TreeGrid
             int at = Math.Max(0, visible.IndexOf(topIndex)) - Math.Sign(e.Delta) * 3;
             if (visible.Count > 0) TopIndex = visible[Math.Max(0, Math.Min(at, visible.Count - 1))];
         }
+
+        // The native control's keys, its edit box's too, go to its own events only, not to a form's KeyPreview.
+        protected override bool ProcessKeyMessage(ref Message m) => ProcessKeyEventArgs(ref m);
+
+        protected override bool ProcessKeyPreview(ref Message m) => false;
 
         protected override bool IsInputKey(Keys keyData) =>
             (keyData & Keys.KeyCode) is Keys.Up or Keys.Down or Keys.Left or Keys.Right or Keys.Home or Keys.End or Keys.PageUp or Keys.PageDown || base.IsInputKey(keyData);
