@@ -244,55 +244,33 @@ namespace Galtarix.Cascade.AdvZoneLoc
                     .Select(m => Read(document, Zones.ItemById(m.ZoneId))).Where(r => r != null).ToList();
                 var best = readings.FirstOrDefault(r => r.Text.Length > 0) ?? readings.FirstOrDefault();
                 if (best != null && subfield.ResultType == CscAdvZoneLocSubfieldResultType.cscResultTypeAll)
-                    best = new ZoneReading(string.Join(subfield.Delimiter, readings.Where(r => r.Text.Length > 0).Select(r => r.Text)), readings[0]);
+                    best = Reading(string.Join(subfield.Delimiter, readings.Where(r => r.Text.Length > 0).Select(r => r.Text)), readings[0]);
                 yield return new KeyValuePair<string, XDoc.CscXDocFieldAlternative>(subfield.Name, best);
             }
         }
 
         /// <summary>The words of the document that lie whole in the zone on its page (in pixels at the page's resolution);
         /// null where the document has no such page.</summary>
-        private static ZoneReading Read(XDoc.CscXDocument document, CscAdvZoneLocZone zone)
+        private static SubFieldAlternative Read(XDoc.CscXDocument document, CscAdvZoneLocZone zone)
         {
             if (zone.PageNr >= document.CDoc.Pages.Count) return null;
             double dpmm = document.CDoc.Pages.ItemByIndex(zone.PageNr).XRes / 25.4;
-            var place = new ZoneReading(string.Empty, null) { PageIndex = zone.PageNr, Left = (int)(zone.Left * dpmm), Top = (int)(zone.Top * dpmm), Width = (int)(zone.Width * dpmm), Height = (int)(zone.Height * dpmm) };
+            var place = new SubFieldAlternative { PageIndex = zone.PageNr, Left = (int)(zone.Left * dpmm), Top = (int)(zone.Top * dpmm), Width = (int)(zone.Width * dpmm), Height = (int)(zone.Height * dpmm) };
             var words = document.GetWordsInRect(place.PageIndex, place.Left, place.Top, place.Width, place.Height);
-            var text = string.Join(" ", Enumerable.Range(0, words.Count).Select(w => words.ItemByIndex(w).Text));
-            return new ZoneReading(text, place);
+            return Reading(string.Join(" ", Enumerable.Range(0, words.Count).Select(w => words.ItemByIndex(w).Text)), place);
         }
 
-        /// <summary>A sub-field's reading: its text and the place of its zone in pixels.</summary>
-        private sealed class ZoneReading : XDoc.CscXDocFieldAlternative
+        /// <summary>A sub-field's reading: the text at the place of a zone, certain where there is text.</summary>
+        private static SubFieldAlternative Reading(string text, SubFieldAlternative place) => new SubFieldAlternative
         {
-            /// <summary>The text at the place of the reading given (none: at no place).</summary>
-            internal ZoneReading(string text, ZoneReading place)
-            {
-                Text = text;
-                Confidence = text.Length > 0 ? 1 : 0;
-                if (place == null) return;
-                PageIndex = place.PageIndex;
-                Left = place.Left;
-                Top = place.Top;
-                Width = place.Width;
-                Height = place.Height;
-            }
-
-            public string Text { get; }
-            public double Confidence { get; set; }
-            public int Left { get; set; }
-            public int Top { get; set; }
-            public int Width { get; set; }
-            public int Height { get; set; }
-            public int PageIndex { get; set; }
-            public string BarcodeSource => string.Empty;
-            public int KBDocumentIndex => -1;
-            public string KBName => string.Empty;
-            public string StringTag => string.Empty;
-            public string TrainingFileName => string.Empty;
-            public XDoc.CscXDocSubFields SubFields => null;
-            public XDoc.CscXDocTable Table => null;
-            public XDoc.CscXDocFieldStateLog StateLogs(int Index) => null;
-        }
+            Text = text,
+            Confidence = text.Length > 0 ? 1 : 0,
+            PageIndex = place.PageIndex,
+            Left = place.Left,
+            Top = place.Top,
+            Width = place.Width,
+            Height = place.Height,
+        };
 
         public virtual object GetCachedImage(int ZoneId, CscCacheImageType ImageType) => null;
         public virtual object GetAutoRegistrationMatchResult(Image.CscImage pImage, XDoc.CscXDocument pXDoc, int PageIndex) => null;

@@ -162,10 +162,8 @@ namespace Galtarix.Cascade.Engine
         public override void FieldVerified(CscXDocument pXDoc, int FieldIndex)
         {
             var field = As<CscXDocFieldClass>(As<CscXDocumentClass>(pXDoc).Fields.get_ItemByIndex(FieldIndex));
-            bool changed = !field.Verified;
-            field.Values["Verified"] = true;
+            ((ICscXDocVerificationItem)field).Verified = true;
             As<CscXDocumentClass>(pXDoc).Changed = true;
-            if (changed) field.VerifiedChanged();
         }
     }
 

@@ -83,7 +83,7 @@ namespace Galtarix.Cascade.OCRVotingEvaluator
                 var first = Reading(document, locators1, MinConfidenceForLocators1, i);
                 var second = Reading(document, locators2, MinConfidenceForLocators2, i);
                 var better = first == null || second != null && second.Confidence > first.Confidence ? second : first;
-                yield return new KeyValuePair<string, XDoc.CscXDocFieldAlternative>(fieldNames[i], better == null ? null : new Voted(better, Tag(first, second, better)));
+                yield return new KeyValuePair<string, XDoc.CscXDocFieldAlternative>(fieldNames[i], better == null ? null : Voted(better, Tag(first, second, better)));
             }
         }
 
@@ -93,32 +93,17 @@ namespace Galtarix.Cascade.OCRVotingEvaluator
                 .Select(c => new XElement("Char", new XAttribute("Text", c), new XAttribute("Conf", r.Confidence)))))).ToString(SaveOptions.DisableFormatting);
 
         /// <summary>The alternative that a voter takes: the better reading, with the voting's details as its tag.</summary>
-        private sealed class Voted : XDoc.CscXDocFieldAlternative
+        private static SubFieldAlternative Voted(XDoc.CscXDocFieldAlternative reading, string tag) => new SubFieldAlternative
         {
-            private readonly XDoc.CscXDocFieldAlternative reading;
-
-            internal Voted(XDoc.CscXDocFieldAlternative reading, string tag)
-            {
-                this.reading = reading;
-                StringTag = tag;
-            }
-
-            public string StringTag { get; }
-            public string BarcodeSource => reading.BarcodeSource;
-            public double Confidence { get => reading.Confidence; set => reading.Confidence = value; }
-            public int Height { get => reading.Height; set => reading.Height = value; }
-            public int KBDocumentIndex => reading.KBDocumentIndex;
-            public string KBName => reading.KBName;
-            public int Left { get => reading.Left; set => reading.Left = value; }
-            public int PageIndex { get => reading.PageIndex; set => reading.PageIndex = value; }
-            public XDoc.CscXDocFieldStateLog StateLogs(int Index) => reading.StateLogs(Index);
-            public XDoc.CscXDocSubFields SubFields => reading.SubFields;
-            public XDoc.CscXDocTable Table => reading.Table;
-            public string Text => reading.Text;
-            public int Top { get => reading.Top; set => reading.Top = value; }
-            public string TrainingFileName => reading.TrainingFileName;
-            public int Width { get => reading.Width; set => reading.Width = value; }
-        }
+            Text = reading.Text,
+            Confidence = reading.Confidence,
+            PageIndex = reading.PageIndex,
+            Left = reading.Left,
+            Top = reading.Top,
+            Width = reading.Width,
+            Height = reading.Height,
+            StringTag = tag,
+        };
 
         /// <summary>A voter's best alternative from one of its input locators, where it reaches the minimum confidence.</summary>
         private static XDoc.CscXDocFieldAlternative Reading(XDoc.CscXDocument document, string[] locators, double[] minimum, int index)

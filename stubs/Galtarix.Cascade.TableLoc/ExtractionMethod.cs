@@ -108,4 +108,25 @@ namespace Galtarix.Cascade.StandIn
             for (int i = 0; i < alternatives.Count; i++) yield return alternatives.ItemByIndex(i);
         }
     }
+
+    /// <summary>An alternative that a locator stand-in makes of its own for a sub-field (EvaluateSubFields): its text,
+    /// confidence, place and tag, as set.</summary>
+    public sealed class SubFieldAlternative : CscXDocFieldAlternative
+    {
+        public string Text { get; set; } = string.Empty;
+        public double Confidence { get; set; }
+        public int Left { get; set; }
+        public int Top { get; set; }
+        public int Width { get; set; }
+        public int Height { get; set; }
+        public int PageIndex { get; set; }
+        public string StringTag { get; set; } = string.Empty;
+        public string BarcodeSource => string.Empty;
+        public int KBDocumentIndex => -1;
+        public string KBName => string.Empty;
+        public string TrainingFileName => string.Empty;
+        public CscXDocSubFields SubFields => null;
+        public CscXDocTable Table => null;
+        public CscXDocFieldStateLog StateLogs(int Index) => null;
+    }
 }
