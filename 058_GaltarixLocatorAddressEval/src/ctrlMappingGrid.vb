@@ -382,9 +382,10 @@ Public Class ctrlMappingGrid
     End Function
 
     ''' <summary>
-    ''' Writes the grid into the evaluator: the type of each database column, and the locators of the other-text and
-    ''' numeric columns in column order; with bAll (before an import) also the column names. With bAll a database without
-    ''' a zip code and a city column is refused (False, nothing written): the import needs both.
+    ''' Writes the grid into the evaluator: the type of each database column, the locators of the zip code, city and
+    ''' street columns, and those of the other-text and numeric columns in column order; with bAll (before an import)
+    ''' also the column names. With bAll a database without a zip code and a city column is refused (False, nothing
+    ''' written): the import needs both.
     ''' </summary>
     Private Function SaveChanges(ByVal bAll As Boolean) As Boolean
         Dim count As Integer = AddressEvalGrid.Rows.Count
@@ -396,9 +397,13 @@ Public Class ctrlMappingGrid
 
         Dim textFields As New List(Of String)
         Dim numericFields As New List(Of String)
+        Dim zip As String = "", city As String = "", street As String = ""
         For i As Integer = 0 To count - 1
             Dim locator As String = CStr(AddressEvalGrid.Rows(i).Cells(1).Value)
             If locator = m_oResMgr.GetString("NoLocator") Then locator = ""
+            If types(i) = CSCDBFieldFormat.ZIP Then zip = locator
+            If types(i) = CSCDBFieldFormat.CITY Then city = locator
+            If types(i) = CSCDBFieldFormat.STREET Then street = locator
             If types(i) = CSCDBFieldFormat.TEXT Then textFields.Add(locator)
             If types(i) = CSCDBFieldFormat.NUMERIC Then numericFields.Add(locator)
             m_oAddressEvaluator.MapColumn(CType(types(i), CSCDBFieldFormat), i)
@@ -407,6 +412,9 @@ Public Class ctrlMappingGrid
         Dim numbers() As String = numericFields.ToArray()
         m_oAddressEvaluator.set_TextFields(texts)
         m_oAddressEvaluator.set_NumericFields(numbers)
+        m_oAddressEvaluator.ZipCode = zip
+        m_oAddressEvaluator.CityName = city
+        m_oAddressEvaluator.StreetNumber = street
         If bAll Then m_oAddressEvaluator.set_FieldNames(m_strFieldNames)
         m_bChanged = False
         Return True

@@ -1,9 +1,9 @@
 // Stand-in for the native engine's address evaluator, the object behind 056's wrapper (Galtarix.Cascade.AddrEvaluator,
 // whose CscAddressEvaluatorClass the native engine creates), with only the members that callers use. The database
-// settings (file, delimiters, caption line, case), the column names and types, the locators of the text and numeric
-// columns, the thresholds and the substitution pairs are kept as set; importing the database reads its file line by
-// line and reports each line (OnImportDatabase, which may cancel). Searching the imported addresses is the native
-// engine's work.
+// settings (file, delimiters, caption line, case), the column names and types, the locators of the zip code, city,
+// street, text and numeric columns, the thresholds and the substitution pairs are kept as set; importing the database
+// reads its file line by line and reports each line (OnImportDatabase, which may cancel). Searching the imported
+// addresses is the native engine's work.
 namespace Galtarix.Cascade.AddressEvaluator
 {
     using System;
@@ -36,9 +36,9 @@ namespace Galtarix.Cascade.AddressEvaluator
         public virtual double MinimumThresholdForNumericField { get; set; } = 0.8;
         public virtual double MinimumThresholdForOtherTextField { get; set; } = 0.8;
 
-        public virtual string ZipCode => string.Empty;
-        public virtual string CityName => string.Empty;
-        public virtual string StreetNumber => string.Empty;
+        public virtual string ZipCode { get; set; } = string.Empty;
+        public virtual string CityName { get; set; } = string.Empty;
+        public virtual string StreetNumber { get; set; } = string.Empty;
         public virtual int NumberOfDBFields => fieldNames.Length;
         public virtual string[] TextFields => textFields;
         public virtual string[] NumericFields => numericFields;

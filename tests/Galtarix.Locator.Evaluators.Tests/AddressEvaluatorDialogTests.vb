@@ -7,8 +7,8 @@ Imports Infragistics.Win.UltraWinGrid
 Public Class AddressEvaluatorDialogTests
 
     ''' <summary>An address evaluator on a database file of zip codes, cities and streets (a caption line first), mapped as
-    ''' such, in a class with a format locator before it.</summary>
-    Private Shared Function Started(ByRef evaluator As CscAddressEvaluatorStandIn) As dlgEvalAddress
+    ''' such, in a class with a format locator before it (of the project given back).</summary>
+    Private Shared Function Started(ByRef evaluator As CscAddressEvaluatorStandIn, Optional ByRef project As CscProject = Nothing) As dlgEvalAddress
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "i17c-" & Guid.NewGuid().ToString("N") & ".txt")
         IO.File.WriteAllLines(file, {"Zip;City;Street", "12345;Springfield;Main Street", "67890;Shelbyville;Oak Road"})
         evaluator = New CscAddressEvaluatorStandIn() With {.DatabaseName = file, .DelimiterChars = ";", .FirstLineIsCaption = True}
@@ -18,7 +18,6 @@ Public Class AddressEvaluatorDialogTests
         evaluator.set_TextFields(texts)
         evaluator.MapColumn(CSCDBFieldFormat.ZIP, 0)
         evaluator.MapColumn(CSCDBFieldFormat.CITY, 1)
-        Dim project As CscProject = Nothing
         Dim invoice As CscClass = Nothing
         Dim locator = LocatorsOf(project, invoice, Named("Numbers", Formats("\d{5}")), Named("Address", evaluator))
         Dim dialog As New dlgEvalAddress()
@@ -58,6 +57,31 @@ Public Class AddressEvaluatorDialogTests
         Assert.True(evaluator.IgnoreCase)
         Assert.Equal({"Zip", "City", "Street"}, evaluator.FieldNames)
         Assert.Equal({CSCDBFieldFormat.ZIP, CSCDBFieldFormat.CITY, CSCDBFieldFormat.TEXT}, {MappedType(evaluator, 0), MappedType(evaluator, 1), MappedType(evaluator, 2)})
+    End Sub
+
+    <Fact>
+    Public Sub ZipCityAndStreetLocators_AreKeptAfterClose_AlsoInTheProjectSavedAndReadBack()
+        Dim evaluator As CscAddressEvaluatorStandIn = Nothing
+        Dim project As CscProject = Nothing
+        Dim dialog = Started(evaluator, project)
+        Dim mapping = Find(Of UltraGrid)(dialog, "AddressEvalGrid")
+        mapping.Rows(2).Cells(2).Value = "Street"
+        For Each row In mapping.Rows
+            row.Cells(1).Value = "Numbers"
+        Next
+        Answering(Sub() Find(Of Button)(dialog, "btnClose").PerformClick(), DialogResult.Yes)
+        Assert.True(dialog.IsDisposed)
+
+        Dim readBack As CscProject = New CscProjectClass()
+        readBack.LoadFromString(project.SaveToString())
+        For Each reopened In {project, readBack}
+            Dim invoice As CscClass = reopened.ClassByName("Invoice")
+            Using again As New dlgEvalAddress()
+                again.Start(reopened, invoice, New List(Of String) From {"Numbers"}, invoice.Locators.ItemByName("Address"), Viewer().Object, Nothing)
+                Assert.Equal({"Numbers", "Numbers", "Numbers"}, Find(Of UltraGrid)(again, "AddressEvalGrid").Rows.Select(Function(r) CStr(r.Cells(1).Value)).ToArray())
+                Assert.Equal({"Zip code", "City", "Street"}, Find(Of UltraGrid)(again, "AddressEvalGrid").Rows.Select(Function(r) CStr(r.Cells(2).Value)).ToArray())
+            End Using
+        Next
     End Sub
 
     <Fact>
