@@ -48,6 +48,17 @@ Public Class OCRVotingEvaluatorDialogTests
     End Sub
 
     <Fact>
+    Public Sub Closing_KeepsANameTypedInTheDataSetsFieldColumn()
+        Dim evaluator As CscOCRVotingEvaluatorClass = Nothing
+        Dim dialog = Started(evaluator)
+        Dim grid = Find(Of UltraGrid)(dialog, "OCRMappingGrid")
+        Dim fieldColumn = DirectCast(grid.DataSource, Data.DataSet).Tables(0).Columns(2).ColumnName
+        grid.Rows(1).Cells(fieldColumn).Value = "Date"
+        Find(Of Button)(dialog, "btnClose").PerformClick()
+        Assert.Equal({"Reader1|Reader2|Number", "|Reader2|Date"}, Voters(evaluator))
+    End Sub
+
+    <Fact>
     Public Sub Test_RunsTheInputLocatorsAndShowsWhatEachVoterTakes()
         Dim evaluator As CscOCRVotingEvaluatorClass = Nothing
         Using dialog = Started(evaluator)

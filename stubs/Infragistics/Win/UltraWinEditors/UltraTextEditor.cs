@@ -1,7 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinEditors.UltraTextEditor: a text editor on the plain WinForms
 // TextBox (Text, PasswordChar, Enabled are the TextBox's own). Leaving it raises BeforeExitEditMode;
 // a handler that cancels keeps the focus in the editor. Value is the text (set from any value), and
-// ValueChanged is raised when the text changes.
+// ValueChanged is raised when the text changes. Scrollbars are the TextBox's ScrollBars.
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -37,6 +37,12 @@ namespace Infragistics.Win.UltraWinEditors
         {
             get { return Text; }
             set { Text = Convert.ToString(value); }
+        }
+
+        public ScrollBars Scrollbars
+        {
+            get { return ScrollBars; }
+            set { ScrollBars = value; }
         }
 
         protected override void OnTextChanged(EventArgs e)
