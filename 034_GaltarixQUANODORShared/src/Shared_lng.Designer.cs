@@ -333,7 +333,7 @@ namespace Galtarix.QUANODOR.Shared {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to Undefined delimiter when parsing the command line key value pairs. &apos;{0}&apos;.
+        ///   Looks up a localized string similar to Undefined delimiter when parsing the command line key value pairs..
         /// </summary>
         internal static string UndefinedDelimiter {
             get {
@@ -342,7 +342,7 @@ namespace Galtarix.QUANODOR.Shared {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to Undefine protection item in value {0}.
+        ///   Looks up a localized string similar to Undefined protection item..
         /// </summary>
         internal static string UndefinedProtectionItem {
             get {
