@@ -79,17 +79,21 @@ Public Class DatabaseLocatorDialogTests
     End Sub
 
     <Fact>
-    Public Sub ADatabaseTakenFromTheOpenListWithTheKeys_IsKeptAfterClose()
+    Public Sub ADatabaseTakenFromTheOpenListWithTheKeys_IsKeptAfterClose_AndAfterEscapeInTheOpenList()
         Dim locator As CscLocatorDef = Nothing
         Using dialog = Started(locator)
-            ' The combo's list opened, Down to "Vendors" and Return, as the keys reach the combo; then Close.
+            ' The combo's list opened, Down to "Vendors" and Return, as the keys reach the combo; opened again, Up to
+            ' "<none>" and Escape; then Close.
             Dim databases = Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "comboboxDatabaseForLocator")
-            databases.DroppedDown = True
-            For Each key In {New Message() With {.Msg = &H100, .WParam = New IntPtr(Keys.Down)}, New Message() With {.Msg = &H100, .WParam = New IntPtr(Keys.Return)}, New Message() With {.Msg = &H102, .WParam = New IntPtr(13)}}
-                key.HWnd = databases.Handle
-                GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(databases, {key})
+            For Each pair In {New Keys() {Keys.Down, Keys.Return}, New Keys() {Keys.Up, Keys.Escape}}
+                databases.DroppedDown = True
+                For Each key In {New Message() With {.Msg = &H100, .WParam = New IntPtr(pair(0))}, New Message() With {.Msg = &H100, .WParam = New IntPtr(pair(1))}, New Message() With {.Msg = &H102, .WParam = New IntPtr(pair(1))}}
+                    key.HWnd = databases.Handle
+                    GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(databases, {key})
+                Next
+                Assert.False(databases.DroppedDown)
             Next
-            Assert.False(databases.DroppedDown)
+            Assert.Equal("Vendors", databases.Text)
             Find(Of Button)(dialog, "btnClose").PerformClick()
         End Using
         Assert.Equal("Vendors", DirectCast(locator.LocatorMethod, CscDatabaseLocator).DatabaseName)

@@ -2,8 +2,9 @@
 // WinForms ComboBox whose entries are the items of its ValueList (a data value each, shown by its
 // text). The ComboBox's own list mirrors the ValueList in its order; SelectedItem is the ValueListItem
 // chosen (typed text that is an entry's text chooses that entry), and ValueChanged is raised when the
-// choice or the typed text changes, SelectionChanged when the choice does. Value is the chosen entry's
-// data value (setting it chooses the entry that has it).
+// choice or the typed text changes, SelectionChanged when the choice does. In the open list the arrow keys
+// move a highlight, chosen when the list closes; Escape closes it on the entry chosen when it opened. Value
+// is the chosen entry's data value (setting it chooses the entry that has it).
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -157,9 +158,29 @@ namespace Infragistics.Win.UltraWinEditors
         /// <summary>Raised when the drop-down list has closed.</summary>
         public event EventHandler AfterCloseUp;
 
+        /// <summary>The entry chosen when the list opened; -2 while it is closed.</summary>
+        private int chosenOnOpen = -2;
+
+        protected override void OnDropDown(EventArgs e)
+        {
+            chosenOnOpen = SelectedIndex;
+            base.OnDropDown(e);
+        }
+
+        protected override void OnKeyDown(KeyEventArgs e)
+        {
+            // Escape closes the open list on the entry chosen when it opened.
+            if (e.KeyCode == Keys.Escape && DroppedDown) SelectedIndex = chosenOnOpen;
+            base.OnKeyDown(e);
+        }
+
         protected override void OnDropDownClosed(EventArgs e)
         {
+            int opened = chosenOnOpen;
+            chosenOnOpen = -2;
             base.OnDropDownClosed(e);
+            // Closed by Return, a click on an entry or leaving it, the list's highlighted entry is chosen.
+            if (SelectedIndex != opened) RaiseSelectionChanged();
             AfterCloseUp?.Invoke(this, EventArgs.Empty);
         }
 
@@ -174,11 +195,14 @@ namespace Infragistics.Win.UltraWinEditors
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
             base.OnSelectedIndexChanged(e);
-            if (!mirroring)
-            {
-                ValueChanged?.Invoke(this, EventArgs.Empty);
-                SelectionChanged?.Invoke(this, EventArgs.Empty);
-            }
+            // In the open list the arrow keys move a highlight; the entry is chosen when the list closes.
+            if (!mirroring && chosenOnOpen == -2) RaiseSelectionChanged();
+        }
+
+        private void RaiseSelectionChanged()
+        {
+            ValueChanged?.Invoke(this, EventArgs.Empty);
+            SelectionChanged?.Invoke(this, EventArgs.Empty);
         }
 
         protected override void OnTextChanged(EventArgs e)
