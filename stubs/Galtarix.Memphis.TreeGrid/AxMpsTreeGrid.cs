@@ -693,7 +693,7 @@ namespace Galtarix.Memphis.TreeGrid
         }
 
         private static ButtonConstants ButtonOf(MouseButtons button) =>
-            (button & MouseButtons.Right) != 0 ? ButtonConstants.eButtonRight : (button & MouseButtons.Middle) != 0 ? ButtonConstants.mpsTGDownButton : ButtonConstants.LeftButton;
+            (button & MouseButtons.Right) != 0 ? ButtonConstants.eButtonRight : (button & MouseButtons.Middle) != 0 ? (ButtonConstants)4 : ButtonConstants.LeftButton;
 
         private static short ShiftOf(Keys modifiers) =>
             (short)(((modifiers & Keys.Shift) != 0 ? 1 : 0) | ((modifiers & Keys.Control) != 0 ? 2 : 0) | ((modifiers & Keys.Alt) != 0 ? 4 : 0));

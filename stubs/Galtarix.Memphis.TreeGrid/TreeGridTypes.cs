@@ -39,9 +39,11 @@ namespace Galtarix.Memphis.TreeGrid
         mpsButtonLeft = 1,
         mpsLeftButton = 1,
         tgLeftButton = 1,
+        // The button that works a cell's drop-down list (103 opens its zone field mapping list for it, its twin 102 for
+        // button 1): the left button. Which cells show a drop-down button was the native grid's designer state.
+        mpsTGDownButton = 1,
         eButtonRight = 2,
         mpsRightButton = 2,
-        mpsTGDownButton = 4,
     }
 
     public enum ButtonStyleConstants

@@ -166,6 +166,38 @@ Public Class ZoneLocatorDialogTests
     End Sub
 
     <Fact>
+    Public Sub AZoneFieldMappingPickedFromTheListThatALeftClickOpens_IsKeptInTheLocator()
+        Dim formClass As CscClass = Nothing
+        Dim project As CscProject = NewProject(formClass)
+        Dim zoneLocator As CscAdvZoneLocator = AddZoneLocator(formClass)
+        Dim total As New CscAdvZoneLocZoneClass()
+        total.Id = 0
+        total.Name = "Total"
+        total.RecogProfileId = RecogProfilesConst.RECOG_PROFILE_ID_USE_ZRVR_OCR
+        zoneLocator.Zones.Append(total)
+        Dim amount As New CscAdvZoneLocSubfieldClass()
+        amount.Id = 7
+        amount.Name = "Amount"
+        zoneLocator.Subfields.Append(amount)
+        Dim viewer As Mock(Of IDocumentViewer) = Nothing
+        StartHost(viewer)
+
+        Using dialog As New dlgLocZone()
+            dialog.Start(project, formClass, New List(Of String)(), formClass.Locators.ItemByName("Zones"), viewer.Object, Nothing)
+            ' A left click in the zone's "Zone field mapping" cell opens its list; "Amount" picked, Enter.
+            Dim map = DirectCast(dialog.Controls.Find("TreeGridMap", True)(0), Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)
+            GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(map, {New MouseEventArgs(MouseButtons.Left, 1, CInt(map.get_ColumnWidth(0)) + 5, map.Font.Height + 14, 0)})
+            Dim list = map.Controls.OfType(Of ComboBox)().Single()
+            list.SelectedItem = "Amount"
+            map.EndEdit(True)
+            dialog.SaveChanges()
+            dialog.Close()
+        End Using
+
+        Assert.Equal(7, zoneLocator.Mappings.ItemByZoneId(0).SubfieldId)
+    End Sub
+
+    <Fact>
     Public Sub Test_ShowsEachSubfieldWithTheWordsInItsZone()
         Dim formClass As CscClass = Nothing
         Dim project As CscProject = NewProject(formClass)
