@@ -60,6 +60,24 @@ Public Class AddressEvaluatorDialogTests
         Assert.Equal({CSCDBFieldFormat.ZIP, CSCDBFieldFormat.CITY, CSCDBFieldFormat.TEXT}, {MappedType(evaluator, 0), MappedType(evaluator, 1), MappedType(evaluator, 2)})
     End Sub
 
+    ''' <summary>A field type picked with the keys in the mapping grid's open list (Mono's list takes each entry the arrow
+    ''' keys reach, Return closes it) is checked as a click is: City, mapped already, is refused and the row keeps its type.</summary>
+    <Fact>
+    Public Sub AFieldTypePickedWithTheKeys_MappedAlready_IsRefused()
+        Dim evaluator As CscAddressEvaluatorStandIn = Nothing
+        Using dialog = Started(evaluator)
+            dialog.Show()
+            Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(dialog, "UltraTabControl1").Tabs(1).Selected = True
+            Dim mapping = Find(Of UltraGrid)(dialog, "AddressEvalGrid")
+            Dim street As UltraGridCell = mapping.Rows(2).Cells(2)
+            street.DroppedDown = True
+            Dim list = DirectCast(DirectCast(mapping.Controls(0), DataGridView).EditingControl, ComboBox)
+            list.SelectedIndex = list.Items.IndexOf("City")
+            Assert.Equal({"This field type is mapped already: select another one."}, Answering(Sub() list.DroppedDown = False, DialogResult.OK).ToArray())
+            Assert.Equal("Other text", street.Text)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Test_LocatesWithTheEvaluatorAndShowsItsResults()
         Dim evaluator As CscAddressEvaluatorStandIn = Nothing

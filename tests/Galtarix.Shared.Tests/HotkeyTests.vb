@@ -45,6 +45,37 @@ Public Class HotkeyTests
         End Using
     End Sub
 
+    ''' <summary>A hotkey that another command holds, picked for a command and refused when asked, leaves the command's
+    ''' own hotkey shown and stored.</summary>
+    <Fact>
+    Public Sub ARefusedHotkeyLeavesTheKeptOneShown()
+        InitAppInfo("Document Review")
+        Dim rows As List(Of CustomKeyCodeUIRow) = ctlCustomizeHotkeysGrid.GetUIRowDefaultDataList()
+        Dim shown As New List(Of String)
+        Using host As New Form(), hotkeys As New ctlCustomizeHotkeysGrid With {.Dock = DockStyle.Fill}
+            host.Controls.Add(hotkeys)
+            hotkeys.DataSource = rows
+            Dim grid = Find(Of Infragistics.Win.UltraWinGrid.UltraGrid)(hotkeys, "grid")
+            Dim sortBatch = grid.Rows(2).Cells("C4")
+            WhenShown(Function() host.ShowDialog(),
+                      Sub(f)
+                          ' Backspace, the hotkey of Previous Document Problem, picked from Sort Batch's list.
+                          sortBatch.DroppedDown = True
+                          Dim list = DirectCast(DirectCast(grid.Controls(0), DataGridView).EditingControl, ComboBox)
+                          list.SelectedIndex = list.Items.IndexOf("Backspace")
+                          list.DroppedDown = False
+                          shown.Add(sortBatch.Text)
+                          grid.Rows(3).Activate()
+                          shown.Add(sortBatch.Text)
+                          f.Close()
+                      End Sub,
+                      Sub(box) box.DialogResult = DialogResult.No)
+        End Using
+
+        Assert.Equal({"(None)", "(None)"}, shown)
+        Assert.Equal({"SortBatch", "0"}, {rows(2).ToolName, CStr(rows(2).HotkeyKeyCode)})
+    End Sub
+
     <Fact>
     Public Sub EveryDefaultKeyIsOfferedAndKeypadPlusStandsForPlus()
         Dim shortcuts As CustomKeyCodeUI() = CustomShortcut.GetShortcutItemList()

@@ -204,7 +204,7 @@ Public Class DesignerTests
     ''' <summary>
     ''' The Mappings of a stored DB lookup button, opened from the property grid as the user opens them, show the
     ''' class's fields with the database column that the button maps to each; a source taken back with the cell list's
-    ''' empty entry is saved unmapped on OK.
+    ''' empty entry is saved unmapped on OK, also one picked and taken back within one edit.
     ''' </summary>
     <Fact>
     Public Sub TheFieldsEditor_OfADbLookupButton_ShowsItsStoredMapping_AndClearsOne()
@@ -237,12 +237,21 @@ Public Class DesignerTests
                                     rows = grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) r.Cells(0).Text & "=" & r.Cells(1).Text).ToArray()
                                     ' A fuzzy database's lookup offers no immediate search.
                                     flagsHidden = grid.DisplayLayout.Bands(0).Columns(2).Hidden
-                                    ' The user takes Amount's source back with the cell list's empty entry, and OK saves it unmapped.
+                                    ' The user picks a source for InvoiceNumber and takes it back in the same edit, then takes Amount's
+                                    ' source back, each with the cell list's empty entry; OK saves both unmapped.
+                                    Dim pick As Action(Of String) = Sub(source)
+                                                                        Dim list As ComboBox = FindAll(Of ComboBox)(grid).Single()
+                                                                        list.DroppedDown = True
+                                                                        list.SelectedIndex = list.Items.IndexOf(source)
+                                                                        list.DroppedDown = False
+                                                                    End Sub
+                                    grid.Rows(0).Cells(1).Activate()
+                                    grid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode, False, False)
+                                    pick("Number")
+                                    pick("")
                                     grid.Rows(1).Cells(1).Activate()
                                     grid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode, False, False)
-                                    Dim list As ComboBox = FindAll(Of ComboBox)(grid).Single()
-                                    list.SelectedIndex = list.Items.IndexOf("")
-                                    GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(list, {EventArgs.Empty})
+                                    pick("")
                                     ' The click on OK ends the cell's edit.
                                     grid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.ExitEditMode, False, False)
                                     Find(Of Button)(dlg, "OK_Button").PerformClick()

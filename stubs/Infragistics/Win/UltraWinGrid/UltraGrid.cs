@@ -9,8 +9,8 @@
 // events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
 // BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode, KeyDown and KeyPress (also
 // for the keys typed into a cell's editor), MouseDown;
-// CellChange as the edited text changes, CellDataError for text the column's type or range does not take (the cell
-// keeps its value; the edit stays unless the handler ends it), AfterRowUpdate when an edit reached the row's item, and
+// CellChange as the edited text changes (an entry picked in a cell's open list, by mouse or keys, as the list closes),
+// CellDataError for text the column's type or range does not take (the cell keeps its value; the edit stays unless the handler ends it), AfterRowUpdate when an edit reached the row's item, and
 // ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows
 // (Ctrl+click and Shift+click select several, unless SelectTypeRow is Single or None, and start no edit);
 // DoubleClick for a double click in the grid (a click on an editable cell starts its editing, its editor focused, only
@@ -32,6 +32,7 @@ namespace Infragistics.Win.UltraWinGrid
         private readonly GridView view;
         private readonly HashSet<Control> hookedEditors = new HashSet<Control>();
         private readonly HashSet<UltraGridRow> changedRows = new HashSet<UltraGridRow>();
+        private readonly HashSet<UltraGridCell> changedCells = new HashSet<UltraGridCell>();
         private object dataSource;
         private object laidOutSource;
         private UltraGridBand designedBand;
@@ -470,6 +471,8 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 ShowRow(row);
             }
+
+            changedCells.Clear();
         }
 
         /// <summary>Shows the layout, rows and cells anew in the DataGridView.</summary>
@@ -483,6 +486,7 @@ namespace Infragistics.Win.UltraWinGrid
 
             viewOutdated = false;
             changedRows.Clear();
+            changedCells.Clear();
             writingView++;
             try
             {
@@ -608,16 +612,19 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
-        /// <summary>Shows a cell; a cell in edit keeps what its editor holds unless it is the cell whose value changed.</summary>
+        /// <summary>Shows a cell; a cell in edit keeps what its editor holds unless its value changed in code (also while the grid
+        /// held back showing): then its editor and its view cell show the new value, so that the edit's end tells a change from it.</summary>
         private void ShowCell(UltraGridCell cell, DataGridViewCell viewCell, UltraGridCell changedCell)
         {
             bool editing = view.IsCurrentCellInEditMode && view.CurrentCell == viewCell;
-            string text = editing && cell != changedCell ? EditorText(cell) ?? cell.DisplayText : cell.DisplayText;
+            bool changed = cell == changedCell || changedCells.Contains(cell);
+            string text = editing && !changed ? EditorText(cell) ?? cell.DisplayText : cell.DisplayText;
             if (editing)
             {
                 ShowInEditor(cell, text);
             }
-            else
+
+            if (!editing || changed)
             {
                 var comboCell = viewCell as DataGridViewComboBoxCell;
                 if (comboCell != null)
@@ -741,6 +748,10 @@ namespace Infragistics.Win.UltraWinGrid
             if (suspended > 0)
             {
                 changedRows.Add(row);
+                if (changedCell != null)
+                {
+                    changedCells.Add(changedCell);
+                }
             }
             else
             {
@@ -1063,8 +1074,9 @@ namespace Infragistics.Win.UltraWinGrid
                 {
                     editor.DropDown += EditorDropDown;
                     editor.DropDownClosed += EditorDropDownClosed;
-                    // An entry picked from a drop-down list changes the cell's text, which Mono's list does not tell by TextChanged.
-                    editor.SelectionChangeCommitted += (control, args) => { if (((ComboBox)control).DropDownStyle == ComboBoxStyle.DropDownList) EditorTextChanged(control, args); };
+                    // An entry that the keys choose in a closed drop-down list changes the cell's text, which Mono's list does not
+                    // tell by TextChanged; one picked in the open list (by mouse or keys) is told as the list closes.
+                    editor.SelectedIndexChanged += (control, args) => { var list = (ComboBox)control; if (list.DropDownStyle == ComboBoxStyle.DropDownList && list.Focused && !list.DroppedDown) EditorTextChanged(control, args); };
                 }
             }
 
@@ -1094,20 +1106,39 @@ namespace Infragistics.Win.UltraWinGrid
 
             var dropDown = new CancelableCellEventArgs(cell);
             BeforeCellListDropDown?.Invoke(this, dropDown);
+            listOpenedOn = ((ComboBox)sender).SelectedIndex;
             if (dropDown.Cancel)
             {
                 ((ComboBox)sender).DroppedDown = false;
                 return;
             }
 
-            ShowInEditor(cell, cell.DisplayText);
+            writingView++;
+            try
+            {
+                ShowInEditor(cell, cell.Text);
+                listOpenedOn = ((ComboBox)sender).SelectedIndex;
+            }
+            finally
+            {
+                writingView--;
+            }
         }
+
+        /// <summary>The entry of the open list's editor when the list opened.</summary>
+        private int listOpenedOn;
 
         private void EditorDropDownClosed(object sender, EventArgs e)
         {
             UltraGridCell cell = ModelCell(view.CurrentCell);
             if (cell != null && view.IsCurrentCellInEditMode)
             {
+                if (((ComboBox)sender).SelectedIndex != listOpenedOn)
+                {
+                    // The entry picked in the list, with the mouse or the keys.
+                    EditorTextChanged(sender, e);
+                }
+
                 AfterCellListCloseUp?.Invoke(this, new CellEventArgs(cell));
             }
         }
