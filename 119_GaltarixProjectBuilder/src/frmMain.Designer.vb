@@ -318,6 +318,8 @@ Partial Class frmMain
         Dim ProjectGroup As New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup With {.Key = "Project", .Text = "Project", .Container = Me.UltraExplorerBarContainerControl1}
         Dim InvoiceGroup As New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup With {.Key = "Invoice", .Text = "Invoice", .Container = Me.UltraExplorerBarContainerControl2}
         Dim TemplatesGroup As New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup With {.Key = "Templates", .Text = "Templates"}
+        ' A template is chosen by its check, one at a time (ItemCheckStateChanged selects its class).
+        TemplatesGroup.ItemSettings.Style = Infragistics.Win.UltraWinExplorerBar.ItemStyle.StateButton
         Me.UltraExplorerBar1.Groups.AddRange(New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup() {ProjectGroup, InvoiceGroup, TemplatesGroup})
         Me.UltraExplorerBar1.Controls.Add(Me.UltraExplorerBarContainerControl1)
         Me.UltraExplorerBar1.Controls.Add(Me.UltraExplorerBarContainerControl2)

@@ -113,13 +113,14 @@ Public Class FieldPropertiesAndMenusTests
         Next
     End Sub
 
-    ''' <summary>Clicks the entry of a tool in the shown popup menu of the main window.</summary>
+    ''' <summary>Clicks the entry of a tool in the shown popup menu of the main window (its caption, with the accelerator key
+    ''' that the program marks in it).</summary>
     Private Shared Sub ClickEntry(ByVal window As frmMain, ByVal menuKey As String, ByVal toolKey As String)
         Dim menu = DirectCast(GetType(Infragistics.Win.UltraWinToolbars.PopupMenuTool).GetField("menu", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
             .GetValue(window.utmMain.Tools(menuKey)), ToolStripDropDown)
         Assert.True(menu.Visible, menuKey)
-        Dim caption As String = window.utmMain.Tools(toolKey).SharedProps.Caption
-        menu.Items.OfType(Of ToolStripMenuItem)().Single(Function(entry) entry.Text = caption).PerformClick()
+        Dim caption As String = window.utmMain.Tools(toolKey).SharedProps.Caption.Replace("&", "")
+        menu.Items.OfType(Of ToolStripMenuItem)().Single(Function(entry) entry.Text.Replace("&", "") = caption).PerformClick()
     End Sub
 
     <Fact>

@@ -259,10 +259,10 @@ Public Class MainWindowTests
         ClickEntry(window, menuKey, toolKey)
     End Sub
 
-    ''' <summary>Clicks the entry of a tool in a shown menu.</summary>
+    ''' <summary>Clicks the entry of a tool in a shown menu (its caption, with the accelerator key that the program marks in it).</summary>
     Private Shared Sub ClickEntry(ByVal window As frmMain, ByVal menuKey As String, ByVal toolKey As String)
-        Dim caption As String = window.utmMain.Tools(toolKey).SharedProps.Caption
-        ShownMenu(window, menuKey).Items.OfType(Of ToolStripMenuItem)().Single(Function(entry) entry.Text = caption).PerformClick()
+        Dim caption As String = window.utmMain.Tools(toolKey).SharedProps.Caption.Replace("&", "")
+        ShownMenu(window, menuKey).Items.OfType(Of ToolStripMenuItem)().Single(Function(entry) entry.Text.Replace("&", "") = caption).PerformClick()
     End Sub
 
     Private Shared Function NewFolder() As String

@@ -2,7 +2,7 @@ Imports Galtarix.Cascade.Project
 Imports Galtarix.ProjectBuilder
 
 ' The templates of an invoice project in frmMain's explorer bar: added and renamed from the menus that a right click on
-' the bar opens, their names typed in the bar.
+' the bar opens, their names typed in the bar; chosen by a click.
 Public Class TemplateBarTests
 
     Private Const Hidden As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
@@ -24,18 +24,34 @@ Public Class TemplateBarTests
         GetType(Control).GetMethod("OnKeyDown", Hidden).Invoke(editor, {New KeyEventArgs(Keys.Enter)})
     End Sub
 
-    <Fact>
-    Public Sub ATemplateAddedAndRenamedFromTheExplorerBar_MakesAndRenamesItsClass()
+    ''' <summary>The main window of a new invoice project (its base class Invoice) with these templates.</summary>
+    Private Shared Function InvoiceProjectWindow(ByVal folder As String, ParamArray ByVal templates As String()) As frmMain
         Product()
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
         Dim project As CscProject = New CscProjectClass()
         project.AddClass("Invoice", "")
+        For Each template As String In templates
+            project.AddClass(template, "Invoice")
+        Next
         project.IsInvoiceProject = True
         Dim file As String = IO.Path.Combine(folder, "Invoices.fpr")
         project.Save(file)
         Dim window As New frmMain()
         window.ProjectFilename = file.Replace("/", "\")
+        Return window
+    End Function
+
+    Private Shared Sub CloseInvoiceProject(ByVal window As frmMain, ByVal folder As String)
+        MainWindowTests.CloseMainWindow(window, DialogResult.No, DialogResult.No)
+        IO.Directory.Delete(folder, True)
+        ' The designer starts in the mode of its last project (invoice here): the other tests start without a project.
+        Galtarix.Shared.Registry.Instance.SaveUserSettings(modMain.ROOT_KEY, "Settings", "ApplicationMode", "0")
+    End Sub
+
+    <Fact>
+    Public Sub ATemplateAddedAndRenamedFromTheExplorerBar_MakesAndRenamesItsClass()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
+        Dim window As frmMain = InvoiceProjectWindow(folder)
         Try
             MainWindowTests.NothingShown(MainWindowTests.OpenMainWindow(window))
             Dim opened As frmMain = window
@@ -64,10 +80,27 @@ Public Class TemplateBarTests
             Assert.Equal("Acme Corp", window.Project.BaseClasses(1).SubClasses(1).Name)
             Assert.Equal("Acme Corp", window.UltraExplorerBar1.Groups("Templates").Items(0).Key)
         Finally
-            MainWindowTests.CloseMainWindow(window, DialogResult.No, DialogResult.No)
-            IO.Directory.Delete(folder, True)
-            ' The designer starts in the mode of its last project (invoice here): the other tests start without a project.
-            Galtarix.Shared.Registry.Instance.SaveUserSettings(modMain.ROOT_KEY, "Settings", "ApplicationMode", "0")
+            CloseInvoiceProject(window, folder)
+        End Try
+    End Sub
+
+    ''' <summary>A left click on a template's link checks it, unchecks the template checked before and selects its class.</summary>
+    <Fact>
+    Public Sub ATemplateClicked_IsTheOneCheckedAndItsClassSelected()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectBuilder.Tests-" & Guid.NewGuid().ToString("N"))
+        Dim window As frmMain = InvoiceProjectWindow(folder, "Reminder", "CreditNote")
+        Try
+            MainWindowTests.NothingShown(MainWindowTests.OpenMainWindow(window))
+            Dim templates = window.UltraExplorerBar1.Groups("Templates")
+            Parts(window.UltraExplorerBar1).OfType(Of Button)().Single(Function(b) b.Text = templates.Text).PerformClick()
+            Assert.Equal("Reminder", window.GetSelectedClass().Name)
+            Dim link As Control = Parts(window.UltraExplorerBar1).Single(Function(c) c.Visible AndAlso c.Text = "CreditNote")
+            GetType(Control).GetMethod("OnMouseDown", Hidden).Invoke(link, {New MouseEventArgs(MouseButtons.Left, 1, 4, 4, 0)})
+            GetType(Control).GetMethod("OnMouseUp", Hidden).Invoke(link, {New MouseEventArgs(MouseButtons.Left, 1, 4, 4, 0)})
+            Assert.Equal({"CreditNote"}, templates.Items.Where(Function(item) item.Checked).Select(Function(item) item.Key).ToArray())
+            Assert.Equal("CreditNote", window.GetSelectedClass().Name)
+        Finally
+            CloseInvoiceProject(window, folder)
         End Try
     End Sub
 

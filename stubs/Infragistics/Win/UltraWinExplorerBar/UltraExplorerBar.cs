@@ -1,10 +1,13 @@
 // Stand-in for Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar: a bar of groups, each with the container
 // control of its page. Here the groups are a row of buttons over the selected group's container; clicking one
 // selects its group and raises SelectedGroupChanged. The buttons wrap into rows; mouse events of the buttons and links
-// reach the bar with their point, as on the maker's bar, which draws them itself. Styles and settings are kept as set.
+// reach the bar with their point, as on the maker's bar, which draws them itself. A click on a link checks its item where
+// the item's style, else its group's or the bar's item style, is a state button, then raises ItemClick. Other styles and
+// settings are kept as set.
 using System;
 using System.ComponentModel;
 using System.Drawing;
+using System.Linq;
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinExplorerBar
@@ -139,7 +142,11 @@ namespace Infragistics.Win.UltraWinExplorerBar
                 var link = new LinkLabel { Text = item.Text, AutoSize = true, Tag = item, Enabled = item.Settings.Enabled != DefaultableBoolean.False };
                 if (item.Checked) link.Font = new Font(link.Font, FontStyle.Bold);
                 var clicked = item;
-                link.LinkClicked += (sender, e) => ItemClick?.Invoke(this, new ItemEventArgs(clicked));
+                link.LinkClicked += (sender, e) =>
+                {
+                    if (new[] { clicked.Settings.Style, clicked.Group.ItemSettings.Style, ItemSettings.Style }.FirstOrDefault(style => style != ItemStyle.Default) == ItemStyle.StateButton) clicked.Checked = true;
+                    ItemClick?.Invoke(this, new ItemEventArgs(clicked));
+                };
                 ForwardMouse(link);
                 itemsPage.Controls.Add(link);
             }

@@ -102,7 +102,7 @@ namespace Infragistics.Win.UltraWinTabControl
 
                 UltraTab previous = selectedTab;
                 selectedTab = value;
-                ShowTabs();
+                ShowSelection();
                 SelectedTabChanged?.Invoke(this, new SelectedTabChangedEventArgs(selectedTab, previous));
                 if (selectedTab != null) ActiveTabChanged?.Invoke(this, new ActiveTabChangedEventArgs(selectedTab, previous));
             }
@@ -148,19 +148,45 @@ namespace Infragistics.Win.UltraWinTabControl
                     if (tab.Visible)
                     {
                         SelectedTab = tab;
-                        return;
+                        break;
                     }
                 }
             }
 
-            // A clicked tab's button goes with the others: the focus moves to the tab control first, as a click on a
-            // tab gives it, so that it does not stay with a removed button and the page's controls can take it.
+            ShowSelection();
+            header.Controls.Clear();
+            foreach (UltraTab tab in Tabs)
+            {
+                if (!tab.Visible)
+                {
+                    continue;
+                }
+
+                UltraTab shown = tab;
+                // A tab without text still shows a header to click.
+                var button = new Button { Text = tab.Text, AutoSize = true, MinimumSize = new Size(40, 0), Enabled = tab.Enabled, FlatStyle = FlatStyle.Flat, Tag = tab };
+                button.FlatAppearance.BorderSize = tab == selectedTab ? 2 : 1;
+                button.Click += (sender, e) => SelectedTab = shown;
+                // The pointer over a tab's header is over its tab item element; a click there is the tab control's.
+                button.MouseEnter += (sender, e) => MouseEnterElement?.Invoke(this, new UIElementEventArgs(new UltraWinTabs.TabItemUIElement(shown)));
+                button.MouseLeave += (sender, e) => MouseLeaveElement?.Invoke(this, new UIElementEventArgs(new UltraWinTabs.TabItemUIElement(shown)));
+                button.MouseUp += (sender, e) => OnMouseClick(e);
+                header.Controls.Add(button);
+            }
+
+            header.SendToBack();
+        }
+
+        /// <summary>Shows the selected tab's page and marks its button; the buttons stay, so that a clicked one stays under
+        /// the pointer. The focus moves from a button to the tab control, as a click on a tab gives it, so that it does not
+        /// stay with a removed button and the page's controls can take it.</summary>
+        private void ShowSelection()
+        {
             if (header.ContainsFocus)
             {
                 Focus();
             }
 
-            header.Controls.Clear();
             foreach (UltraTab tab in Tabs)
             {
                 if (tab.TabPage != null)
@@ -171,24 +197,12 @@ namespace Infragistics.Win.UltraWinTabControl
                         tab.TabPage.BringToFront();
                     }
                 }
-
-                if (!tab.Visible)
-                {
-                    continue;
-                }
-
-                UltraTab shown = tab;
-                var button = new Button { Text = tab.Text, AutoSize = true, Enabled = tab.Enabled, FlatStyle = FlatStyle.Flat };
-                button.FlatAppearance.BorderSize = tab == selectedTab ? 2 : 0;
-                button.Click += (sender, e) => SelectedTab = shown;
-                // The pointer over a tab's header is over its tab item element; a click there is the tab control's.
-                button.MouseEnter += (sender, e) => MouseEnterElement?.Invoke(this, new UIElementEventArgs(new UltraWinTabs.TabItemUIElement(shown)));
-                button.MouseLeave += (sender, e) => MouseLeaveElement?.Invoke(this, new UIElementEventArgs(new UltraWinTabs.TabItemUIElement(shown)));
-                button.MouseUp += (sender, e) => OnMouseClick(e);
-                header.Controls.Add(button);
             }
 
-            header.SendToBack();
+            foreach (Button button in header.Controls)
+            {
+                button.FlatAppearance.BorderSize = button.Tag == selectedTab ? 2 : 1;
+            }
         }
 
         /// <summary>The selected page fills the rest once the control is shown, also where the designer resumed its

@@ -1,6 +1,7 @@
 // Stand-in for Infragistics.Win.UltraWinToolbars.PopupMenuTool: a tool that opens a menu of tools,
 // shown as a plain ContextMenuStrip at the mouse; its items are the manager's tools of the keys it
-// holds (a popup menu among them opens as a sub-menu), and a click on one raises the manager's ToolClick.
+// holds, each with its own caption where it has one (a popup menu among them opens as a sub-menu), and a
+// click on one raises the manager's ToolClick.
 // The manager's BeforeToolDropdown is raised first, so that a handler can fill the menu.
 using System.Drawing;
 using System.Windows.Forms;
@@ -43,7 +44,7 @@ namespace Infragistics.Win.UltraWinToolbars
             {
                 ToolBase tool = (Manager == null ? null : Manager.RootTool(item.Key)) ?? item;
                 if (item.InstanceProps.IsFirstInGroup && items.Count > 0) items.Add(new ToolStripSeparator());
-                var menuItem = new ToolStripMenuItem(tool.SharedProps.Caption, tool.SharedProps.AppearancesSmall.Appearance.Image as Image)
+                var menuItem = new ToolStripMenuItem(string.IsNullOrEmpty(item.InstanceProps.Caption) ? tool.SharedProps.Caption : item.InstanceProps.Caption, tool.SharedProps.AppearancesSmall.Appearance.Image as Image)
                 {
                     Enabled = tool.SharedProps.Enabled,
                     Visible = tool.SharedProps.Visible
