@@ -1,8 +1,8 @@
 // Stand-in for the native document engine: the common part of its collections (fields, pages, classes, locator
 // definitions, ...). Items are added, created, inserted, removed, moved, renamed, found by index, name or ID, and
 // enumerated, as the wrapper's member names say (Add, Append, Create, Insert, Remove, Delete, Clear, Move, Rename,
-// Replace, Item, ItemByName, ItemByIndex, ItemExists, ItemIndex, GetEnumerator, Count); a rename to an empty name or to the
-// name of another item is refused with an error, as the engine refuses it.
+// Replace, Item, ItemByName, ItemByIndex, ItemExists, ItemExistsByName (ByID, ...), ItemIndex, GetEnumerator, Count); a
+// rename to an empty name or to the name of another item is refused with an error, as the engine refuses it.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -37,14 +37,15 @@ namespace Galtarix.Cascade.Engine
             return base.GetIndexedValue(name, index);
         }
 
-        /// <summary>What a member of a collection does, from its name: Item (find an item), Exists, Index (of an
-        /// item), Name (of the item at an index), Clear, Remove, Move, Rename, Replace, Add, or null for another member.</summary>
+        /// <summary>What a member of a collection does, from its name: Item (find an item), Exists (also ItemExistsByName,
+        /// ...ByID: is there an item of that value), Index (of an item), Name (of the item at an index), Clear, Remove, Move,
+        /// Rename, Replace, Add, or null for another member.</summary>
         private static string Verb(string name)
         {
             Func<string, bool> starts = p => name.StartsWith(p, StringComparison.OrdinalIgnoreCase);
             if (name.Equals("Rename", StringComparison.OrdinalIgnoreCase)) return "Rename";
             if (name.Equals("Replace", StringComparison.OrdinalIgnoreCase)) return "Replace";
-            if (name.EndsWith("Exists", StringComparison.OrdinalIgnoreCase) || starts("Contains")) return "Exists";
+            if (name.EndsWith("Exists", StringComparison.OrdinalIgnoreCase) || starts("Contains") || starts("ItemExistsBy")) return "Exists";
             if (name.Equals("ItemIndex", StringComparison.OrdinalIgnoreCase) || starts("IndexOf") || starts("IndexBy")) return "Index";
             if (name.Equals("ItemName", StringComparison.OrdinalIgnoreCase)) return "Name";
             if (starts("Item")) return "Item";
@@ -108,6 +109,7 @@ namespace Galtarix.Cascade.Engine
             switch (verb)
             {
                 case "Exists":
+                    if (member.StartsWith("ItemExistsBy", StringComparison.OrdinalIgnoreCase)) return Item("ItemBy" + member.Substring(12), first) != null;
                     return IndexOf(first) >= IndexBase;
                 case "Index":
                     return IndexOf(first);

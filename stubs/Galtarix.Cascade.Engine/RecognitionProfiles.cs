@@ -1,10 +1,11 @@
 // Stand-in for the native document engine (see EngineObject.cs): the project's recognition and image cleanup profile
 // collections are one engine object each, which both the project's and the Memphis forms type libraries describe: the
-// Memphis interfaces work on the same items (found by id and name, appended, removed, renamed, default profile ids
-// kept as set). A profile is exported to a file of its own (kept as a project keeps it) and imported from one as a
-// new profile (of the next free ID and a name that no profile has). A FineReader zone profile is an OCR zone profile,
-// and it is also one of the project's recognition profiles. A new project holds a FineReader page profile (ID 0) and a
-// FineReader zone profile (ID 1), its default page and zone OCR profiles.
+// Memphis interfaces work on the same items (found by id and name, appended, removed, renamed, default profile ids kept
+// as set; the next free id is one above the highest). A profile is exported to a file of its own (kept as a project
+// keeps it) and imported from one as a new profile (of the next free ID and a name that no profile has). A cleanup
+// profile without cleanup methods leaves an image as it is. A FineReader zone profile is an OCR zone profile, and it is
+// also one of the project's recognition profiles. A new project holds a FineReader page profile (ID 0) and a FineReader
+// zone profile (ID 1), its default page and zone OCR profiles.
 using System;
 using System.IO;
 using System.Linq;
@@ -70,6 +71,9 @@ namespace Galtarix.Cascade.Engine
             return profile.ID;
         }
 
+        /// <summary>The next free id; Arg1 is kept as the engine's flag.</summary>
+        public override int GetNextId(bool Arg1) => Items.OfType<MemphisFR.IMpsRecogProfile>().Select(p => p.ID + 1).DefaultIfEmpty(0).Max();
+
         /// <summary>The name, or the name with the lowest number appended that no item has.</summary>
         private string UniqueName(string name)
         {
@@ -118,6 +122,13 @@ namespace Galtarix.Cascade.Engine
 
         /// <summary>The next free id; Arg1 is kept as the engine's flag.</summary>
         public override int GetNextId(bool Arg1) => Items.OfType<MemphisForms.IMpsImageCleanupProfile>().Select(p => p.ID + 1).DefaultIfEmpty(0).Max();
+    }
+
+    internal partial class MpsImagePreprocessingClass
+    {
+        /// <summary>A cleanup profile's preprocessing: without methods it leaves the image as it is; applying its methods
+        /// is the engine's work, which gives no result.</summary>
+        public override Galtarix.Cascade.Image.ICscImage Preprocess(Galtarix.Cascade.Image.ICscImage pOrigImage) => GetPrepMethodCount() == 0 ? pOrigImage : null;
     }
 
     /// <summary>A profile exported to a file of its own and imported from one.</summary>

@@ -2,8 +2,8 @@
 // settings open to edit a page or a zone recognition profile. Each names the profile and its recognizer and lets the
 // profile's name be changed; a page profile's settings are shown on the settings control that its recognizer names
 // (GetControlInfo: an assembly beside the program and a class implementing IPageRecogProfileControl, such as
-// FineReader's), which writes them to the profile on OK. The profile is edited in place (callers keep a copy to
-// restore on Cancel). F1 asks the caller for help.
+// FineReader's; a recognizer that names none has only the name), which writes them to the profile on OK. The profile is
+// edited in place (callers keep a copy to restore on Cancel). F1 asks the caller for help.
 namespace Galtarix.Recognizer.View
 {
     using System;
@@ -50,10 +50,11 @@ namespace Galtarix.Recognizer.View
         private IPageRecogProfileControl page;
         private bool pageModified;
 
-        /// <summary>Shows the settings control of the page profile's recognizer below its name.</summary>
+        /// <summary>Shows the settings control of the page profile's recognizer below its name, where it names one.</summary>
         protected void ShowPage(IMpsPageRecogProfile profile, MpsRecogProfiles profiles, string productName)
         {
             profile.GetControlInfo(out string dllName, out string className);
+            if (string.IsNullOrEmpty(className)) return;
             page = (IPageRecogProfileControl)Assembly.Load(Path.GetFileNameWithoutExtension(dllName)).CreateInstance(className, false);
             var control = (Control)page;
             Width = Math.Max(Width, control.Width + 20);
