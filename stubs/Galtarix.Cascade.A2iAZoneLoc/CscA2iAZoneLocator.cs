@@ -49,15 +49,15 @@ namespace Galtarix.Cascade.A2iAZoneLoc
         A2IAZL_ROTATION_270 = 3
     }
 
-    /// <summary>What a sub-field is: mapped from zones, one of the check reader's, one the reader predefines, or a custom
-    /// one filled from the A2iA output by its output paths.</summary>
+    /// <summary>What a sub-field is: a custom one that zones are mapped to (a new sub-field's class: the Subfields page
+    /// adds these and lists them for mapping), one of the check reader's, one the reader predefines, or a classic one
+    /// filled from the A2iA output by its output paths (the Custom Subfields page's).</summary>
     public enum CscA2iAZoneLocSubfieldClass
     {
-        CscA2iAZoneLocSubfieldClassMapped = 0,
+        CscA2iAZoneLocSubfieldClassCustom = 0,
         CscA2iAZoneLocSubfieldClassCheck = 1,
         CscA2iAZoneLocSubfieldClassPredefined = 2,
-        CscA2iAZoneLocSubfieldClassCustom = 3,
-        CscA2iAZoneLocSubfieldClassic = CscA2iAZoneLocSubfieldClassCustom
+        CscA2iAZoneLocSubfieldClassic = 3
     }
 
     public enum CscA2iAZoneLocSubfieldResultType

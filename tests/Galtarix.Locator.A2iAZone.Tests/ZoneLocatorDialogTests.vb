@@ -159,4 +159,41 @@ Public Class ZoneLocatorDialogTests
         Assert.Equal("Amount", zoneLocator.Zones(0).Name)
     End Sub
 
+    <Fact>
+    Public Sub ASubfieldInsertedOnTheSubfieldsPage_IsOfferedForAZoneAndItsMappingKept()
+        Dim checkClass As CscClass = Nothing
+        Dim zoneLocator As CscA2iAZoneLocator = Nothing
+        Dim project As CscProject = NewProject(checkClass, zoneLocator)
+        Dim amount As New CscA2iAZoneLocZoneClass()
+        amount.Id = zoneLocator.Zones.GetNextId()
+        amount.Name = "Amount"
+        zoneLocator.Zones.Append(amount)
+        Dim dateField As New CscA2iAZoneLocSubfield()
+        dateField.Id = zoneLocator.Subfields.GetNextId()
+        dateField.Name = "Date"
+        dateField.Class = CscA2iAZoneLocSubfieldClass.CscA2iAZoneLocSubfieldClassPredefined
+        zoneLocator.Subfields.Append(dateField)
+        Dim viewer = StartHost()
+
+        Using dialog As New dlgLocZone()
+            dialog.Start(project, checkClass, New List(Of String)(), checkClass.Locators.ItemByName("Zones"), viewer.Object, Nothing)
+            Dim tabs = DirectCast(dialog.Controls.Find("tabLocZone", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl)
+            tabs.SelectedTab = tabs.Tabs(2)
+            Dim page As Control = dialog.Controls.Find("CtlSubfields", True)(0)
+            ' Insert opens the new sub-field's name in its editor; "Total" typed, Enter.
+            DirectCast(page.Controls.Find("btnInsert", True)(0), Infragistics.Win.Misc.UltraButton).PerformClick()
+            Dim subfields = DirectCast(page.Controls.Find("TreeGridSF", True)(0), Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)
+            subfields.Controls.OfType(Of TextBox)().Single().Text = "Total"
+            subfields.EndEdit(True)
+            ' A click in the zone's mapping cell opens the list of sub-fields; "Total" picked, Enter.
+            Dim map = DirectCast(page.Controls.Find("TreeGridMap", True)(0), Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)
+            Mouse(map, "OnMouseDown", CInt(map.get_ColumnWidth(0)) + 5, RowTop(map, 0) + 4)
+            map.Controls.OfType(Of ComboBox)().Single().SelectedItem = "Total"
+            map.EndEdit(True)
+            dialog.Close()
+        End Using
+
+        Assert.Equal("Total", zoneLocator.Subfields.ItemById(zoneLocator.Mappings.ItemByZoneId(amount.Id).SubfieldId).Name)
+    End Sub
+
 End Class
