@@ -77,6 +77,41 @@ Public Class AddressEvaluatorDialogTests
         End Using
     End Sub
 
+    ''' <summary>Escape in a row's open type list closes it on the type the row had (Mono's open list took the entry that
+    ''' the arrow keys reached) and the edit goes on; a second Escape ends it, and a click on another type then edits that
+    ''' cell, as the mapping grid keeps the keyboard.</summary>
+    <Fact>
+    Public Sub EscapeInTheOpenList_KeepsTheType_AndAClickEditsAgain()
+        Dim evaluator As CscAddressEvaluatorStandIn = Nothing
+        Using dialog = Started(evaluator)
+            dialog.Show()
+            Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(dialog, "UltraTabControl1").Tabs(1).Selected = True
+            Dim mapping = Find(Of UltraGrid)(dialog, "AddressEvalGrid")
+            Dim view = DirectCast(mapping.Controls(0), DataGridView)
+            Dim clickType = Function(row As Integer) As UltraGridCell
+                                Dim cell As Drawing.Rectangle = view.GetCellDisplayRectangle(1, row, False)
+                                For Each button In {&H201, &H202}
+                                    GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(view, {Message.Create(view.Handle, button, New IntPtr(&H202 - button), New IntPtr((cell.Y + 5) << 16 Or (cell.X + 5)))})
+                                Next
+                                Dim until As DateTime = DateTime.Now.AddMilliseconds(SystemInformation.DoubleClickTime + 300)
+                                While DateTime.Now < until
+                                    Application.DoEvents()
+                                End While
+                                Return mapping.Rows(row).Cells(2)
+                            End Function
+            Dim street As UltraGridCell = clickType(2)
+            street.DroppedDown = True
+            Dim list = DirectCast(view.EditingControl, ComboBox)
+            list.SelectedIndex = list.Items.IndexOf("Numeric")
+            For Each editing In {True, False}
+                list.PreProcessMessage(Message.Create(list.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero))
+                Assert.Equal(editing, street.IsInEditMode)
+            Next
+            Assert.Equal("Other text", street.Text)
+            Assert.True(clickType(1).IsInEditMode)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ZipCityAndStreetLocators_AreKeptAfterClose_AlsoInTheProjectSavedAndReadBack()
         Dim evaluator As CscAddressEvaluatorStandIn = Nothing

@@ -1,6 +1,7 @@
 // Part of the Infragistics stand-in (no counterpart in the library): the DataGridView that shows an
 // UltraGrid. It tells the grid when Escape is about to drop an edit, so that BeforeExitEditMode is
-// raised first, closes a cell's dropped-down list on Enter as a click on its item does, and hands other Enter
+// raised first, and keeps the focus when the edit is dropped; closes a cell's dropped-down list on Enter as a click on
+// its item does, and on Escape on the item chosen when it opened (the edit goes on); and hands other Enter
 // typed in a cell's editor to the grid's KeyPress first.
 using System.Windows.Forms;
 
@@ -34,6 +35,14 @@ namespace Infragistics.Win.UltraWinGrid
 
         protected override bool ProcessDialogKey(Keys keyData)
         {
+            if ((keyData & Keys.KeyCode) == Keys.Escape && IsCurrentCellInEditMode && EditingControl is ComboBox open && open.DroppedDown)
+            {
+                // Escape closes a dropped-down list on the item chosen when it opened: the edit goes on.
+                open.SelectedIndex = grid.ListOpenedOn;
+                open.DroppedDown = false;
+                return true;
+            }
+
             if ((keyData & Keys.KeyCode) == Keys.Escape && IsCurrentCellInEditMode && grid.RaiseBeforeExitEditMode(true))
             {
                 return true;
@@ -48,6 +57,13 @@ namespace Infragistics.Win.UltraWinGrid
 
             if ((keyData & Keys.KeyCode) == Keys.Enter && IsCurrentCellInEditMode && grid.RaiseEnterKeyPress())
             {
+                return true;
+            }
+
+            if ((keyData & Keys.KeyCode) == Keys.Escape && IsCurrentCellInEditMode && ProcessEscapeKey(keyData))
+            {
+                // Mono's CancelEdit leaves the focus in the editor that it hides: the grid takes it back, as after EndEdit.
+                Focus();
                 return true;
             }
 

@@ -9,7 +9,8 @@
 // events: AfterRowActivate, AfterCellActivate, AfterCellListCloseUp (a cell's drop-down closed),
 // BeforeEnterEditMode (a cancel keeps the cell out of edit mode), BeforeExitEditMode, KeyDown and KeyPress (also
 // for the keys typed into a cell's editor), MouseDown;
-// CellChange as the edited text changes (an entry picked in a cell's open list, by mouse or keys, as the list closes),
+// CellChange as the edited text changes (an entry picked in a cell's list, by mouse or keys, raises CellListSelect and then
+// CellChange, in an open list as the list closes),
 // CellDataError for text the column's type or range does not take (the cell keeps its value; the edit stays unless the handler ends it), AfterRowUpdate when an edit reached the row's item, and
 // ClickCellButton for a click on a cell of an EditButton column; AfterSelectChange when the user selected other rows
 // (Ctrl+click and Shift+click select several, unless SelectTypeRow is Single or None, and start no edit);
@@ -1076,7 +1077,7 @@ namespace Infragistics.Win.UltraWinGrid
                     editor.DropDownClosed += EditorDropDownClosed;
                     // An entry that the keys choose in a closed drop-down list changes the cell's text, which Mono's list does not
                     // tell by TextChanged; one picked in the open list (by mouse or keys) is told as the list closes.
-                    editor.SelectedIndexChanged += (control, args) => { var list = (ComboBox)control; if (list.DropDownStyle == ComboBoxStyle.DropDownList && list.Focused && !list.DroppedDown) EditorTextChanged(control, args); };
+                    editor.SelectedIndexChanged += (control, args) => { var list = (ComboBox)control; if (list.DropDownStyle == ComboBoxStyle.DropDownList && list.Focused && !list.DroppedDown) EditorListSelect(control, args); };
                 }
             }
 
@@ -1094,6 +1095,18 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 CellChange?.Invoke(this, new CellEventArgs(cell));
             }
+        }
+
+        /// <summary>An entry picked from a cell's list raises CellListSelect, then CellChange.</summary>
+        private void EditorListSelect(object sender, EventArgs e)
+        {
+            UltraGridCell cell = ModelCell(view.CurrentCell);
+            if (cell != null && view.IsCurrentCellInEditMode && writingView == 0)
+            {
+                CellListSelect?.Invoke(this, new CellEventArgs(cell));
+            }
+
+            EditorTextChanged(sender, e);
         }
 
         private void EditorDropDown(object sender, EventArgs e)
@@ -1126,6 +1139,8 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         /// <summary>The entry of the open list's editor when the list opened.</summary>
+        internal int ListOpenedOn => listOpenedOn;
+
         private int listOpenedOn;
 
         private void EditorDropDownClosed(object sender, EventArgs e)
@@ -1136,7 +1151,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (((ComboBox)sender).SelectedIndex != listOpenedOn)
                 {
                     // The entry picked in the list, with the mouse or the keys.
-                    EditorTextChanged(sender, e);
+                    EditorListSelect(sender, e);
                 }
 
                 AfterCellListCloseUp?.Invoke(this, new CellEventArgs(cell));

@@ -1,0 +1,52 @@
+Imports Galtarix.Cascade.Project
+Imports Galtarix.ProjectExtension
+Imports Infragistics.Win.UltraWinGrid
+
+' The names of a menu entry and of a global column by language (dlgGlobalMenuSettings, dlgGlobalColumnSettings): a
+' language picked from a row's list is the language of that row's name when the dialog is closed with OK.
+Public Class LocalizedNamesTests
+
+    Public Sub New()
+        Host.Start()
+    End Sub
+
+    ''' <summary>The user opens the language list of the row, picks the language (Mono's open list takes the entry that
+    ''' the keys reach), closes the list and clicks OK.</summary>
+    Private Shared Function PickingLanguage(ByVal row As Integer, ByVal language As String) As Func(Of Boolean)
+        Return Function()
+                   Dim dialog As Form = Host.TopFormOtherThan()
+                   If dialog Is Nothing Then Return False
+                   Dim grid = Host.Find(Of UltraGrid)(dialog, "Grid")
+                   grid.Rows(row).Cells(0).DroppedDown = True
+                   Dim list = DirectCast(DirectCast(grid.Controls(0), DataGridView).EditingControl, ComboBox)
+                   list.SelectedIndex = list.Items.IndexOf(language)
+                   list.DroppedDown = False
+                   Host.Find(Of Infragistics.Win.Misc.UltraButton)(dialog, "btnOK").PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub MenuSettings_ALanguagePickedForAName_IsKept()
+        Dim names As New List(Of Galtarix.Shared.Localization) From {
+            New Galtarix.Shared.Localization() With {.Language = "en-US", .Name = "File"},
+            New Galtarix.Shared.Localization() With {.Language = "de-DE", .Name = "Datei"}}
+        Dim dialog As New dlgGlobalMenuSettings()
+        Host.Run(Function() dialog.Start(Nothing, names, dlgGlobalMenuSettings.ItemType.menu), PickingLanguage(1, "English (United Kingdom)"))
+
+        Assert.Equal({"en-US/File", "en-GB/Datei"}, dialog.LocalizationItemsList.Select(Function(l) l.Language & "/" & l.Name).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ColumnSettings_ALanguagePickedForAName_IsKept()
+        Dim invoice As CscClass = Nothing
+        Dim column As CscGlobalColumn = Host.ProjectWithFields(invoice).GlobalColumns.Create()
+        column.LocalizableNames.Add(New CscLocalizableNameClass() With {.LanguageID = "en-US", .Name = "Total"})
+        column.LocalizableNames.Add(New CscLocalizableNameClass() With {.LanguageID = "de-DE", .Name = "Summe"})
+        Host.Run(Function() New dlgGlobalColumnSettings().Start(Nothing, column), PickingLanguage(1, "English (United Kingdom)"))
+
+        Dim names As CscLocalizableNames = column.LocalizableNames
+        Assert.Equal({"en-US/Total", "en-GB/Summe"}, Enumerable.Range(0, names.Count).Select(Function(i) names.ItemByIndex(i).LanguageID & "/" & names.ItemByIndex(i).Name).ToArray())
+    End Sub
+
+End Class
