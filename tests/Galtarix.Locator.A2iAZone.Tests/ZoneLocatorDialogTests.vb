@@ -196,4 +196,33 @@ Public Class ZoneLocatorDialogTests
         Assert.Equal("Total", zoneLocator.Subfields.ItemById(zoneLocator.Mappings.ItemByZoneId(amount.Id).SubfieldId).Name)
     End Sub
 
+    <Fact>
+    Public Sub SwitchingToTheFieldReader_AsksForTheDocumentTypeOnce()
+        Dim checkClass As CscClass = Nothing
+        Dim zoneLocator As CscA2iAZoneLocator = Nothing
+        Dim project As CscProject = NewProject(checkClass, zoneLocator)
+        Dim viewer = StartHost()
+        Dim questions As New List(Of Form)()
+
+        Using dialog As New dlgLocZone()
+            dialog.Start(project, checkClass, New List(Of String)(), checkClass.Locators.ItemByName("Zones"), viewer.Object, Nothing)
+            Dim reader = dialog.Controls.Find("optReader", True)(0).Controls.OfType(Of RadioButton)().Single(Function(r) r.Text = "FieldReader")
+            ' Each question that comes is answered No.
+            Run(Sub() reader.Checked = True,
+                Function()
+                    Dim message = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso TypeOf f IsNot dlgLocZone AndAlso TypeOf f IsNot frmZoneView)
+                    If message IsNot Nothing AndAlso Not questions.Contains(message) Then
+                        questions.Add(message)
+                        message.Controls.OfType(Of Button)().Single(Function(b) b.Text = "No").PerformClick()
+                    End If
+                    Return False
+                End Function)
+            dialog.Close()
+        End Using
+
+        Assert.Single(questions)
+        Assert.Equal(CscA2iAZoneLocReader.eA2iAZoneLocReaderNamed, zoneLocator.Reader)
+        Assert.Equal(CscA2iAZoneLocDocType.eA2iAZoneLocSingleNumbers, zoneLocator.A2iADocumentType)
+    End Sub
+
 End Class

@@ -4,7 +4,8 @@
 // chosen (typed text that is an entry's text chooses that entry), and ValueChanged is raised when the
 // choice or the typed text changes, SelectionChanged when the choice does. In the open list the arrow keys
 // move a highlight, chosen when the list closes; Escape closes it on the entry chosen when it opened. Value
-// is the chosen entry's data value (setting it chooses the entry that has it).
+// is the chosen entry's data value (setting it chooses the entry that has it); as the editor's own, it outlives the
+// entries: a list rebuilt in code chooses the entry that has it again, raising nothing.
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -14,6 +15,9 @@ namespace Infragistics.Win.UltraWinEditors
     public class UltraComboEditor : ComboBox, ISupportInitialize
     {
         private bool mirroring;
+
+        /// <summary>The value of the last choice raised (a rebuild of the list raises none).</summary>
+        private object chosenValue;
 
         private ValueList valueList;
 
@@ -201,6 +205,7 @@ namespace Infragistics.Win.UltraWinEditors
 
         private void RaiseSelectionChanged()
         {
+            chosenValue = Value;
             ValueChanged?.Invoke(this, EventArgs.Empty);
             SelectionChanged?.Invoke(this, EventArgs.Empty);
         }
@@ -247,6 +252,10 @@ namespace Infragistics.Win.UltraWinEditors
                 if (selected != null && base.Items.Contains(selected))
                 {
                     base.SelectedItem = selected;
+                }
+                else if (chosenValue != null && ValueList.FindByDataValue(chosenValue) != null)
+                {
+                    base.SelectedItem = ValueList.FindByDataValue(chosenValue);
                 }
                 else if (base.DropDownStyle != ComboBoxStyle.DropDownList && base.Text != text)
                 {
