@@ -111,7 +111,9 @@ namespace Galtarix.QUANODOR.AdministrationUI.Tests
       ui.SetApartmentState(ApartmentState.STA);
       ui.Start();
       bool ended = ui.Join(TimeSpan.FromSeconds(60));
-      host.Abort();
+      // Close, not Abort: Mono's Abort stops the listener while it is still open, and its pending accept, begun again
+      // on the stopped listener, throws on a pool thread, which ends the test host
+      host.Close();
 
       Assert.True(ended);
       Assert.Empty(otherWindows);
