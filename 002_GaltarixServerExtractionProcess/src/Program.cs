@@ -33,6 +33,7 @@ namespace Galtarix.Server.ExtractionProcess
 				binding.ReceiveTimeout = TimeSpan.MaxValue;
 				serviceHost.AddServiceEndpoint(typeof(IExtractionProcess), binding, baseAddress);
 				serviceHost.Open();
+				WorkerChannel.KeepNoSessionList(serviceHost);
 				// The optional second argument names an event that the starter waits on. It is set
 				// only after the host is open, to signal that the process is ready for calls.
 				if (args.Length == 2)

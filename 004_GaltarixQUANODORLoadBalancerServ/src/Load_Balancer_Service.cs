@@ -87,6 +87,7 @@ namespace Galtarix.QUANODOR.LoadBalancerService {
                 // opened, changes to the description are not applied.
                 _loadBalancerHost.Description.Behaviors.Add(ServiceThrottling.CreateServiceThrottlingBehavior(GlobalSettings.DefaultLoadBalancerInstanceName, 2048));
                 _loadBalancerHost.Open();
+                Galtarix.QUANODOR.ConfigInterface.ConnectionHelper.KeepNoSessionList(_loadBalancerHost);
                 retVal = true;
             }
             catch (Exception exp)

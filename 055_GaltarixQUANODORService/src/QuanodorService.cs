@@ -1,10 +1,7 @@
 namespace Galtarix.QUANODOR.Service {
   using System;
-  using System.Collections.Generic;
   using System.Diagnostics;
-  using System.Reflection;
   using System.ServiceModel;
-  using System.ServiceModel.Channels;
   using System.ServiceModel.Description;
   using System.ServiceProcess;
   using ClientInterface;
@@ -113,12 +110,7 @@ namespace Galtarix.QUANODOR.Service {
         // Open binds the port and is where a port already in use surfaces, so it lies inside the
         // try and ends in the logged failure path.
         _searchAndMatchingServerHost.Open();
-        if (Type.GetType("Mono.Runtime") != null) {
-          foreach (var dispatcher in _searchAndMatchingServerHost.ChannelDispatchers) {
-            KeepNoSessionList(dispatcher.Listener);
-          }
-        }
-
+        ConfigInterface.ConnectionHelper.KeepNoSessionList(_searchAndMatchingServerHost);
         success = true;
       } catch (Exception error) {
         // Only the outer and the first inner exception message go into the log; deeper inner
@@ -137,27 +129,6 @@ namespace Galtarix.QUANODOR.Service {
       }
 
       return success;
-    }
-
-    /// <summary>
-    /// Mono's net.tcp listener keeps a list of the sessions it accepted and compares each new connection with them by
-    /// their remote end points; one of them being closed at that moment throws there, and the new connection is lost
-    /// unanswered (its client waits for ever for the answer to its preamble). Nothing else reads that list: here it
-    /// stays empty (the listener is found under the layers that wrap it).
-    /// </summary>
-    private static void KeepNoSessionList(object listener) {
-      const BindingFlags Private = BindingFlags.Instance | BindingFlags.NonPublic;
-      for (; listener != null; listener = listener.GetType().GetField("inner_listener", Private)?.GetValue(listener)) {
-        listener.GetType().GetField("accepted_channels", Private)?.SetValue(listener, new NoSessions());
-      }
-    }
-
-    /// <summary>
-    /// A session list that keeps none.
-    /// </summary>
-    private sealed class NoSessions : SynchronizedCollection<IDuplexSessionChannel> {
-      protected override void InsertItem(int index, IDuplexSessionChannel item) {
-      }
     }
 
     /// <summary>

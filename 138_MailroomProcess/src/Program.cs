@@ -38,6 +38,7 @@ namespace MailroomProcess
                 // Opened before readiness is signalled, so the scheduler never connects before the
                 // endpoint listens.
                 host.Open();
+                WorkerChannel.KeepNoSessionList(host);
 
                 try
                 {

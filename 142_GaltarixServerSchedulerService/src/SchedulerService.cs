@@ -106,6 +106,7 @@ namespace Galtarix.Server.SchedulerService
                 SchedulerServiceHost.Description.Behaviors.Add(st);
 
                 SchedulerServiceHost.Open();
+                WorkerChannel.KeepNoSessionList(SchedulerServiceHost);
             }
             catch (Exception eException)
             {

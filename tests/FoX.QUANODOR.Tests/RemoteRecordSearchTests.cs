@@ -91,14 +91,16 @@ namespace FoX.QUANODOR.Tests
           search.AddHost("localhost", fastPort, eDBExecutionMode.eBoth, "Default");
 
           Assert.Equal("fast", search.SearchForRecord("Vendors", new Galtarix.QUANODOR.SearchQuery()).ProcessedBy);
-          fast.Abort();
+          // Close, not Abort: Mono's Abort stops the listener while it is still open, and its pending accept, begun
+          // again on the stopped listener, throws on a pool thread, which ends the test host
+          fast.Close();
           Assert.Equal("slow", search.SearchForRecord("Vendors", new Galtarix.QUANODOR.SearchQuery()).ProcessedBy);
         }
       }
       finally
       {
-        slow.Abort();
-        fast.Abort();
+        slow.Close();
+        fast.Close();
       }
     }
 
@@ -123,7 +125,7 @@ namespace FoX.QUANODOR.Tests
       }
       finally
       {
-        host.Abort();
+        host.Close();
       }
     }
 

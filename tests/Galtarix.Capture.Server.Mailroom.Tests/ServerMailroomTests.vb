@@ -83,7 +83,9 @@ Public Class ServerMailroomTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        m_SchedulerHost.Abort()
+        ' Close, not Abort: Mono's Abort stops the listener while it is still open, and its pending accept, begun again on
+        ' the stopped listener, throws on a pool thread, which ends the test host
+        m_SchedulerHost.Close()
         Directory.Delete(m_ServerPath, True)
     End Sub
 

@@ -125,8 +125,10 @@ namespace Galtarix.QUANODOR.LoadBalancer.Tests
       finally
       {
         service.CloseServiceHost();
+        // Close, not Abort: Mono's Abort stops the listener while it is still open, and its pending accept, begun again
+        // on the stopped listener, throws on a pool thread, which ends the test host
         foreach (ServiceHost node in nodes.Values)
-          node.Abort();
+          node.Close();
       }
     }
 
