@@ -1,8 +1,5 @@
 using System;
-using System.Collections.Generic;
-using System.Reflection;
 using System.ServiceModel;
-using System.ServiceModel.Channels;
 using System.ServiceModel.Description;
 using Galtarix.QUANODOR.Global;
 
@@ -226,33 +223,11 @@ namespace Galtarix.QUANODOR.ConfigInterface
     }
 
     /// <summary>
-    /// Called after a host opens. Mono's net.tcp listener keeps a list of the sessions it accepted and compares each new
-    /// connection with them by their remote end points; one of them being closed at that moment throws there, and the
-    /// new connection is lost unanswered (its client waits for ever for the answer to its preamble). Nothing else reads
-    /// that list: under Mono it stays empty (the listener is found under the layers that wrap it).
+    /// Called after a host opens: under Mono its listeners keep no session list (125's MonoSessionList, compiled in here).
     /// </summary>
     public static void KeepNoSessionList(ServiceHost host)
     {
-      if (Type.GetType("Mono.Runtime") == null)
-        return;
-      const BindingFlags Private = BindingFlags.Instance | BindingFlags.NonPublic;
-      foreach (var dispatcher in host.ChannelDispatchers)
-        for (object listener = dispatcher.Listener; listener != null; listener = listener.GetType().GetField("inner_listener", Private)?.GetValue(listener))
-        {
-          FieldInfo sessions = listener.GetType().GetField("accepted_channels", Private);
-          if (sessions != null && sessions.FieldType.IsAssignableFrom(typeof(NoSessions)))
-            sessions.SetValue(listener, new NoSessions());
-        }
-    }
-
-    /// <summary>
-    /// A session list that keeps none.
-    /// </summary>
-    private sealed class NoSessions : SynchronizedCollection<IDuplexSessionChannel>
-    {
-      protected override void InsertItem(int index, IDuplexSessionChannel item)
-      {
-      }
+      Galtarix.Server.Scheduler.Interface.MonoSessionList.KeepNone(host);
     }
   }
 }
