@@ -253,9 +253,9 @@ namespace Infragistics.Win.UltraWinEditors
                 {
                     base.SelectedItem = selected;
                 }
-                else if (chosenValue != null && ValueList.FindByDataValue(chosenValue) != null)
+                else if (chosenValue != null && ValueList.FindByDataValue(chosenValue) is ValueListItem chosen)
                 {
-                    base.SelectedItem = ValueList.FindByDataValue(chosenValue);
+                    base.SelectedItem = chosen;
                 }
                 else if (base.DropDownStyle != ComboBoxStyle.DropDownList && base.Text != text)
                 {
