@@ -1,7 +1,7 @@
 // Part of the Infragistics stand-in (no counterpart in the library): the DataGridView that shows an
 // UltraGrid. It tells the grid when Escape is about to drop an edit, so that BeforeExitEditMode is
 // raised first, and keeps the focus when the edit is dropped; closes a cell's dropped-down list on Enter as a click on
-// its item does, and on Escape on the item chosen when it opened (the edit goes on); and hands other Enter
+// its item does, and on Escape on the item chosen when it opened (the edit goes on; with none chosen, it is dropped); and hands other Enter
 // typed in a cell's editor to the grid's KeyPress first.
 using System.Windows.Forms;
 
@@ -37,10 +37,14 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if ((keyData & Keys.KeyCode) == Keys.Escape && IsCurrentCellInEditMode && EditingControl is ComboBox open && open.DroppedDown)
             {
-                // Escape closes a dropped-down list on the item chosen when it opened: the edit goes on.
+                // Escape closes a dropped-down list on the item chosen when it opened: the edit goes on. Where the list has no
+                // entry for the cell's value, none was chosen: the edit is dropped as well, so that the cell shows the value it held.
                 open.SelectedIndex = grid.ListOpenedOn;
                 open.DroppedDown = false;
-                return true;
+                if (grid.ListOpenedOn >= 0)
+                {
+                    return true;
+                }
             }
 
             if ((keyData & Keys.KeyCode) == Keys.Escape && IsCurrentCellInEditMode && grid.RaiseBeforeExitEditMode(true))

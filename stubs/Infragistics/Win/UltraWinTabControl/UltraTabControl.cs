@@ -165,7 +165,7 @@ namespace Infragistics.Win.UltraWinTabControl
                 UltraTab shown = tab;
                 // A tab without text still shows a header to click.
                 var button = new Button { Text = tab.Text, AutoSize = true, MinimumSize = new Size(40, 0), Enabled = tab.Enabled, FlatStyle = FlatStyle.Flat, Tag = tab };
-                button.FlatAppearance.BorderSize = tab == selectedTab ? 2 : 1;
+                Mark(button);
                 button.Click += (sender, e) => SelectedTab = shown;
                 // The pointer over a tab's header is over its tab item element; a click there is the tab control's.
                 button.MouseEnter += (sender, e) => MouseEnterElement?.Invoke(this, new UIElementEventArgs(new UltraWinTabs.TabItemUIElement(shown)));
@@ -201,8 +201,17 @@ namespace Infragistics.Win.UltraWinTabControl
 
             foreach (Button button in header.Controls)
             {
-                button.FlatAppearance.BorderSize = button.Tag == selectedTab ? 2 : 1;
+                Mark(button);
             }
+        }
+
+        /// <summary>The selected tab's header stands out by its border's colour and its background (Mono draws a flat
+        /// button's border 1 px wide whatever its size).</summary>
+        private void Mark(Button button)
+        {
+            bool selected = button.Tag == selectedTab;
+            button.FlatAppearance.BorderColor = selected ? SystemColors.Highlight : SystemColors.ControlDark;
+            button.BackColor = selected ? SystemColors.Window : SystemColors.Control;
         }
 
         /// <summary>The selected page fills the rest once the control is shown, also where the designer resumed its
