@@ -32,6 +32,7 @@ Public Class DatabaseEvaluatorDialogTests
             Dim grid = Find(Of UltraGrid)(dialog, "DatabaseEvalGrid")
             Assert.Equal({"VendorID", "Name"}, {grid.Rows(0).Cells(0).Value, grid.Rows(1).Cells(0).Value})
             Assert.Equal({"Numbers", "<No locator>"}, {grid.Rows(0).Cells(1).Value, grid.Rows(1).Cells(1).Value})
+            Assert.Equal({"<No locator>", "Numbers", "Names"}, DirectCast(grid.Rows(0).Cells(1).ValueList, Infragistics.Win.ValueList).ValueListItems.Cast(Of Infragistics.Win.ValueListItem)().Select(Function(i) i.DisplayText))
 
             grid.Rows(1).Cells(1).Value = "Names"
             grid.Rows(1).Selected = True

@@ -2,7 +2,8 @@
 // DataGridView. The grid keeps its own layout (bands, columns), rows and cells as callers use them.
 // Setting DataSource (any IList or IListSource) lays out band 0 with a bound column per property of
 // the items (designer columns of the same key take the property), raises InitializeLayout, makes a
-// row per item and raises InitializeRow for each; a data source set by the designer (between BeginInit
+// row per item and raises InitializeRow for each (the list shown, set again, keeps its rows and cells and
+// reads the list again); a data source set by the designer (between BeginInit
 // and EndInit) is bound so when the grid comes to be shown or its rows are asked for. The shown columns and
 // rows, the cell texts, value lists, activation and selection are mirrored into the DataGridView; what the user edits there goes
 // back into the cells (and so into the bound items). Clicking, moving and editing raise the grid's
@@ -202,7 +203,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         public DefaultableBoolean UseFlatMode { get; set; }
 
-        /// <summary>The list shown; setting it lays the grid out anew for the list's items.</summary>
+        /// <summary>The list shown; setting another list lays the grid out anew for its items, setting the list shown again
+        /// reads its rows again (its rows and cells keep what code gave them, as DataBind).</summary>
         public object DataSource
         {
             get { return dataSource; }
@@ -211,7 +213,7 @@ namespace Infragistics.Win.UltraWinGrid
                 dataSource = value;
                 if (!initializing)
                 {
-                    Bind(true);
+                    DataBind();
                 }
             }
         }
