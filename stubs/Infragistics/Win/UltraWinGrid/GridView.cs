@@ -75,14 +75,12 @@ namespace Infragistics.Win.UltraWinGrid
 
             if ((keyData & Keys.KeyCode) == Keys.Tab && IsCurrentCellInEditMode)
             {
-                // Tab takes the edit before it moves on: from the last cell Mono's DataGridView would hand the window's next
-                // control the focus with the edit still open, its hidden editor keeping the focus.
+                // Tab takes the edit (EndEdit focuses the grid) before it moves on: from the last cell Mono's DataGridView would
+                // hand the window's next control the focus with the edit still open, its hidden editor keeping the focus.
                 if (!EndEdit())
                 {
                     return true;
                 }
-
-                Focus();
             }
 
             return base.ProcessDialogKey(keyData);
