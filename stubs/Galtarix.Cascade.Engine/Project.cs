@@ -173,6 +173,9 @@ namespace Galtarix.Cascade.Engine
         /// <summary>The folders' validation instance, which FolderValidationInstance reads back.</summary>
         public override void SetFolderValidationInstance(int InstanceID) => Values["FolderValidationInstance"] = InstanceID;
 
+        /// <summary>The number of the languages that AddLanguage keeps and GetLanguage(i) gives.</summary>
+        public override int LanguagesCount => Call<int>("GetLanguageCount", new object[0]);
+
         /// <summary>
         /// A class's sample documents are the files Sample0.xdc, Sample1.xdc, ... in Samples\(class path) beside the
         /// project file, named as the locator dialogs name them (path separator "\"; MONO_IOMAP finds them).

@@ -3,7 +3,9 @@ Imports Galtarix.ProjectExtension
 Imports Infragistics.Win.UltraWinGrid
 
 ' The names of a menu entry and of a global column by language (dlgGlobalMenuSettings, dlgGlobalColumnSettings): a
-' language picked from a row's list is the language of that row's name when the dialog is closed with OK.
+' language picked from a row's list is the language of that row's name when the dialog is closed with OK. The
+' project's languages added on the Localization page (ctlLocalization) are listed there after the project is saved
+' and opened again.
 Public Class LocalizedNamesTests
 
     Public Sub New()
@@ -47,6 +49,40 @@ Public Class LocalizedNamesTests
 
         Dim names As CscLocalizableNames = column.LocalizableNames
         Assert.Equal({"en-US/Total", "en-GB/Summe"}, Enumerable.Range(0, names.Count).Select(Function(i) names.ItemByIndex(i).LanguageID & "/" & names.ItemByIndex(i).Name).ToArray())
+    End Sub
+
+    ''' <summary>The user clicks Add, picks the language in the new row's list and leaves the cell.</summary>
+    Private Shared Function AddingLanguage(ByVal row As Integer, ByVal language As String) As Func(Of ctlLocalization, Form, Boolean)
+        Return Function(page, settings)
+                   Dim grid = Host.Find(Of UltraGrid)(page, "gridProjectLanguages")
+                   Host.Find(Of Button)(page, "btnAdd").PerformClick()
+                   grid.Rows(row).Cells(0).DroppedDown = True
+                   Dim list = DirectCast(DirectCast(grid.Controls(0), DataGridView).EditingControl, ComboBox)
+                   list.SelectedIndex = list.Items.IndexOf(language)
+                   list.DroppedDown = False
+                   grid.PerformAction(UltraGridAction.ExitEditMode)
+                   Return True
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub LocalizationPage_TwoLanguagesAdded_AreListedAfterTheProjectIsOpenedAgain()
+        Dim invoice As CscClass = Nothing
+        Dim project As CscProject = Host.ProjectWithFields(invoice)
+        Host.OnPage(Of ctlLocalization)(project, AddingLanguage(0, "Oromo"), AddingLanguage(1, "Pashto"),
+            Function(page, settings)
+                settings.DialogResult = DialogResult.OK
+                Return True
+            End Function)
+
+        Dim listed As String() = Nothing
+        Host.OnPage(Of ctlLocalization)(Host.Reopened(project),
+            Function(page, settings)
+                listed = Host.Find(Of UltraGrid)(page, "gridProjectLanguages").Rows.Cast(Of UltraGridRow)().Select(Function(r) r.Cells(0).Text & "/" & r.Cells(1).Text).ToArray()
+                settings.DialogResult = DialogResult.Cancel
+                Return True
+            End Function)
+        Assert.Equal({"Oromo/om", "Pashto/ps"}, listed)
     End Sub
 
 End Class
