@@ -12,7 +12,7 @@ Public Class dlgExportLocalization
     Private ReadOnly lblFile As New Label() With {.Name = "lblFile", .Location = New Drawing.Point(12, 15), .AutoSize = True}
     Private ReadOnly txtFile As New TextBox() With {.Name = "txtFile", .Location = New Drawing.Point(12, 36), .Size = New Drawing.Size(330, 20)}
     Private ReadOnly btnBrowse As New Button() With {.Name = "btnBrowse", .Text = "...", .Location = New Drawing.Point(348, 34), .Size = New Drawing.Size(30, 23)}
-    Private ReadOnly btnOK As New Button() With {.Name = "btnOK", .Text = "OK", .DialogResult = DialogResult.OK, .Location = New Drawing.Point(222, 72)}
+    Private ReadOnly btnOK As New Button() With {.Name = "btnOK", .Text = "OK", .Location = New Drawing.Point(222, 72)}
     Private ReadOnly btnCancel As New Button() With {.Name = "btnCancel", .Text = "Cancel", .DialogResult = DialogResult.Cancel, .Location = New Drawing.Point(303, 72)}
     Private m_sMsgBoxTitle As String = String.Empty
 
@@ -56,7 +56,8 @@ Public Class dlgExportLocalization
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs)
         If txtFile.Text.Trim().Length = 0 Then
             MessageBox.Show(dlgExportLocalization_lng.NoFile, m_sMsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
-            DialogResult = DialogResult.None
+        Else
+            DialogResult = DialogResult.OK
         End If
     End Sub
 
