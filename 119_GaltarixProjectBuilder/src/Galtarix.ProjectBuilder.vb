@@ -472,7 +472,7 @@ Partial Class frmMain
 
     Private Sub m_Project_AskForReadPassword( _
         ByRef strReadPassword As String, _
-        ByRef bCancel As Boolean)
+        ByRef bCancel As Boolean) Handles m_Project.AskForReadPassword
 
         ' The flag is reset before prompting, so a cancel from an earlier prompt is not carried
         ' over. The write password prompt keeps no such flag.
@@ -484,7 +484,7 @@ Partial Class frmMain
 
     Private Sub m_Project_AskForWritePassword( _
                ByRef strWritePassword As String, _
-               ByRef bCancel As Boolean)
+               ByRef bCancel As Boolean) Handles m_Project.AskForWritePassword
 
         strWritePassword = Galtarix.ProjectExtension.ProjectExt.GetWritePassword(bCancel)
     End Sub

@@ -1,7 +1,7 @@
 // Stand-in for the native document engine: the project (Galtarix.Cascade.Project.CscProjectClass) with its class
 // tree, and the classes and class collections. A project holds a root class whose sub-classes are the base classes;
 // classes are found by name, ID and index, added, renamed, moved and deleted; the project is saved to and loaded from
-// the stand-in's own XML file (EngineFile), with a read password where one is set; a class's sample documents are
+// the stand-in's own XML file (EngineFile), with its read and write passwords; a class's sample documents are
 // the Sample<n>.xdc files of its folder under Samples beside the project file. A class's fields are added and inserted
 // with their type, and a name is taken (ItemExistsRec) where the class or a class below it has a field of that name;
 // a class below another lists that class's fields and locators first, marked Derived, which are renamed only there;
@@ -164,6 +164,7 @@ namespace Galtarix.Cascade.Engine
             EngineFile.Load(this, FileName);
             Values["FileName"] = FileName;
             CheckReadPassword();
+            AskWritePassword();
             Handler<_ICscProjectEvents_OnLoadEventHandler>("OnLoad")?.Invoke(Child<CscXmlNode>("AppNode", () => new CscXmlNodeClass()));
         }
 
@@ -207,6 +208,7 @@ namespace Galtarix.Cascade.Engine
         {
             EngineFile.LoadFromString(this, projectXml);
             CheckReadPassword();
+            AskWritePassword();
         }
 
         public override void Copy(string DestinationPath) => EngineFile.Save(this, DestinationPath);
@@ -229,6 +231,26 @@ namespace Galtarix.Cascade.Engine
                 throw new UnauthorizedAccessException("The old write password is wrong");
             if (string.IsNullOrEmpty(NewPassword)) Values.Remove("WritePassword");
             else Values["WritePassword"] = Hash(NewPassword);
+            writePasswordEntered = true;
+        }
+
+        public override bool HasWritePassword => Values.ContainsKey("WritePassword");
+
+        /// <summary>Whether the write password was given: on opening, or in setting it.</summary>
+        public override bool WritePasswordEntered => writePasswordEntered;
+
+        private bool writePasswordEntered;
+
+        /// <summary>A project with a write password asks for it through AskForWritePassword; it opens whatever the answer.</summary>
+        private void AskWritePassword()
+        {
+            object expected;
+            writePasswordEntered = false;
+            if (!Values.TryGetValue("WritePassword", out expected)) return;
+            string password = "";
+            bool cancel = false;
+            Handler<_ICscProjectEvents_AskForWritePasswordEventHandler>("AskForWritePassword")?.Invoke(ref password, ref cancel);
+            writePasswordEntered = !cancel && Hash(password) == (string)expected;
         }
 
         /// <summary>A project with a read password opens only when AskForReadPassword gives it.</summary>
