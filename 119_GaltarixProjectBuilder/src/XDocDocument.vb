@@ -11,7 +11,6 @@ Friend Class XDocDocument
 
     Private ReadOnly m_XDoc As CscXDocument
     Private m_Modified As Boolean
-    Private m_XDocModified As Boolean
     Private m_TrainingFiles As Galtarix.Transformation.ExtractionTrainingFiles
 
     Public Sub New(ByVal XDoc As CscXDocument)
@@ -86,9 +85,10 @@ Friend Class XDocDocument
         End Get
     End Property
 
+    ''' <summary>The XDoc's changes are the document's: one flag, as a document of a set has while its XDoc is loaded (the designer's lists keep it loaded).</summary>
     Public ReadOnly Property XDocModified As Boolean Implements IDocument.XDocModified
         Get
-            Return m_XDocModified
+            Return m_Modified
         End Get
     End Property
 
@@ -119,7 +119,7 @@ Friend Class XDocDocument
     End Sub
 
     Public Sub SetXDocModified(ByVal newVal As Boolean) Implements IDocument.SetXDocModified
-        m_XDocModified = newVal
+        SetModified(newVal)
     End Sub
 
     ''' <summary>The designer's lists keep the XDoc; its page images are let go.</summary>

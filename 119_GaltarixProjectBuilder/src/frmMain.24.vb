@@ -187,6 +187,11 @@ Partial Friend Class frmMain
     Private Sub m_oDlgEditDocument_OnShowAbout() Handles m_oDlgEditDocument.OnShowAbout
         m_IOEM.ShowAbout(Me)
     End Sub
+    ''' <summary>The document editor saves the edited document: its XDoc is written to its file and no longer marked modified.</summary>
+    Private Sub m_oDlgEditDocument_OnSaveEditedDocument(ByVal oSelectedClass As CscClass, ByVal oDocument As Galtarix.Transformation.Interfaces.IDocument) Handles m_oDlgEditDocument.OnSaveEditedDocument
+        oDocument.XDocument.Save()
+        oDocument.SetXDocModified(False)
+    End Sub
     ''' <summary>The document editor asks for a field's options: the field definitions' dialog on that field.</summary>
     Private Sub m_oDlgEditDocument_OnDisplayFieldProperties(ByVal cscFieldDef As CscFieldDef) Handles m_oDlgEditDocument.OnDisplayFieldProperties
         If Not CtlFieldDef.DisplayFieldProperties(New CscFieldDef() {cscFieldDef}, m_oDlgEditDocument) Then Exit Sub

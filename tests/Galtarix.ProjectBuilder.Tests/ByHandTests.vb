@@ -222,7 +222,7 @@ Public Class ByHandTests
     End Sub
 
     ''' <summary>The class shown in the field definitions, chosen by a click on its row of the class tree.</summary>
-    Private Shared Sub ChooseClass(ByVal window As frmMain, ByVal name As String)
+    Friend Shared Sub ChooseClass(ByVal window As frmMain, ByVal name As String)
         Dim tree As Control = window.ClassTree
         Dim row As Integer = window.ClassTree.FindStringExact(0, 0S, name)
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic

@@ -136,30 +136,96 @@ Public Class DocumentsTests
     Public Sub TrainForExtraction_ValueTypedIntoTheField_IsAddedByTheFirstClick()
         WithTestFolder(
             Sub(window, root)
-                ' The field found by a trainable locator, so that the editor shows it; the typed value marks the document
-                ' modified (its status panel's image) as the click takes it.
-                Dim invoice As CscClass = window.Project.ClassByName("Invoice")
-                Dim locator As New CscLocatorDefClass()
-                locator.Name = "OrderLocator"
-                invoice.Locators.Add(locator)
-                invoice.Locators.ItemByName("OrderLocator").AssignLocatorMethod(New Galtarix.Cascade.InvoiceLoc.CscGerOrderExtractionClass())
-                invoice.Fields.ItemByName("InvoiceNumber").Locator = "OrderLocator"
-                Dim typeAndAdd As Action(Of Form) =
-                    Sub(editor)
-                        Dim value As Control = editor.Controls.Find("txtFieldVal", True).Single()
-                        Assert.True(value.Visible)
-                        GetType(Control).GetMethod("OnEnter", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(value, {EventArgs.Empty})
-                        value.Text = "INV-4711"
-                        ClickToolOf(DirectCast(editor.GetType().GetProperty("utmEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(editor), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager), "AddToTrainingFolder")
-                        ' An editor left open by a failed add is closed, so that the test ends.
-                        If editor.Visible Then editor.Hide()
-                    End Sub
-                Dim shown = Answering(Sub()
-                                          window.CtlFileLists.BatchView.GotoDocument(1)
-                                          ClickFileLists(window, "Train for Extraction")
-                                      End Sub, typeAndAdd)
-                Assert.Equal({"dlgEditDocument"}, shown)
+                Assert.Equal({"dlgEditDocument"}, TrainWithTypedValue(window))
                 Assert.True(IO.File.Exists(IO.Path.Combine(root, "Letters", "Training", "Invoice", "b.xdc")))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The text document trained for extraction with INV-4711 typed into its field, which a trainable locator finds so
+    ''' that the editor shows it (the typed value marks the document modified, its status panel's image, as the click
+    ''' takes it); gives what the training showed.
+    ''' </summary>
+    Private Shared Function TrainWithTypedValue(ByVal window As frmMain) As List(Of String)
+        Dim invoice As CscClass = window.Project.ClassByName("Invoice")
+        Dim locator As New CscLocatorDefClass()
+        locator.Name = "OrderLocator"
+        invoice.Locators.Add(locator)
+        invoice.Locators.ItemByName("OrderLocator").AssignLocatorMethod(New Galtarix.Cascade.InvoiceLoc.CscGerOrderExtractionClass())
+        invoice.Fields.ItemByName("InvoiceNumber").Locator = "OrderLocator"
+        Dim typeAndAdd As Action(Of Form) =
+            Sub(editor)
+                Dim value As Control = editor.Controls.Find("txtFieldVal", True).Single()
+                Assert.True(value.Visible)
+                GetType(Control).GetMethod("OnEnter", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(value, {EventArgs.Empty})
+                value.Text = "INV-4711"
+                ClickEditor(editor, "AddToTrainingFolder")
+                ' An editor left open by a failed add is closed, so that the test ends.
+                If editor.Visible Then editor.Hide()
+            End Sub
+        Return Answering(Sub()
+                             window.CtlFileLists.BatchView.GotoDocument(1)
+                             ClickFileLists(window, "Train for Extraction")
+                         End Sub, typeAndAdd)
+    End Function
+
+    ''' <summary>A command of the document editor's menus, clicked as the user does.</summary>
+    Private Shared Sub ClickEditor(ByVal editor As Form, ByVal key As String)
+        ClickToolOf(DirectCast(editor.GetType().GetProperty("utmEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(editor), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager), key)
+    End Sub
+
+    ''' <summary>
+    ''' The trained document opened from the extraction training set and edited as the user does (an editor left open,
+    ''' as by a cancelled question, is then closed so that the test ends); gives what the opening showed.
+    ''' </summary>
+    Private Shared Function EditTrainedDocument(ByVal window As frmMain, ByVal edit As Action(Of Form), ParamArray ByVal answers As Object()) As List(Of String)
+        Assert.Equal({"dlgEditDocument"}, TrainWithTypedValue(window))
+        ' Another class chosen, then the invoice class again, as the user does: the editor that trained is let go.
+        ByHandTests.ChooseClass(window, "Letter")
+        ByHandTests.ChooseClass(window, "Invoice")
+        MainWindowTests.NothingShown(Answering(Sub() MainWindowTests.Click(window, "Training Set (Extraction)")))
+        window.CtlFileLists.Tree_Extraction.ListIndex = 0
+        Dim editAndEnd As Action(Of Form) =
+            Sub(editor)
+                edit(editor)
+                If editor.Visible Then editor.Hide()
+            End Sub
+        Return Answering(Sub() ClickFileLists(window, "OpenFile"), {CObj(editAndEnd)}.Concat(answers).ToArray())
+    End Function
+
+    ''' <summary>The invoice number that the trained document's file holds.</summary>
+    Private Shared Function NumberInFile(ByVal root As String) As String
+        Dim saved As New Galtarix.Cascade.XDoc.CscXDocumentClass()
+        saved.Load(IO.Path.Combine(root, "Letters", "Training", "Invoice", "b.xdc"))
+        Return saved.Fields.ItemByName("InvoiceNumber").Text
+    End Function
+
+    ''' <summary>Its fields cleared and File > Save clicked: the editor closes without a question, and the document's
+    ''' file, which the list reads again, holds the field empty.</summary>
+    <Fact>
+    Public Sub TrainingDocumentEdited_FileSave_WritesItsFile()
+        WithTestFolder(
+            Sub(window, root)
+                Dim shown = EditTrainedDocument(window, Sub(editor)
+                                                           ClickEditor(editor, "Clear all fields")
+                                                           ClickEditor(editor, "SaveAndExit")
+                                                       End Sub)
+                Assert.Equal({"dlgEditDocument"}, shown)
+                Assert.Equal("", NumberInFile(root))
+            End Sub)
+    End Sub
+
+    ''' <summary>Its fields cleared and File > Close clicked: the save question comes once, and No keeps the file as it was.</summary>
+    <Fact>
+    Public Sub TrainingDocumentEdited_ClosedAnsweringNo_AsksOnce_AndKeepsItsFile()
+        WithTestFolder(
+            Sub(window, root)
+                Dim shown = EditTrainedDocument(window, Sub(editor)
+                                                           ClickEditor(editor, "Clear all fields")
+                                                           ClickEditor(editor, "Close")
+                                                       End Sub, DialogResult.No)
+                Assert.Equal(2, shown.Count)
+                Assert.Equal("INV-4711", NumberInFile(root))
             End Sub)
     End Sub
 
