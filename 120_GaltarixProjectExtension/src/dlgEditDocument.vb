@@ -1130,6 +1130,8 @@ Partial Public Class dlgEditDocument
             e.Cancel = True
             Exit Sub
         End If
+        ' Under Mono, hiding ends ShowDialog here, and only a result lets it enable the windows that ShowDialog disabled.
+        If Modal AndAlso Not Visible Then DialogResult = DialogResult.Cancel
 
         If Not _dlgLocTable Is Nothing Then
             RemoveOwnedForm(_dlgLocTable)

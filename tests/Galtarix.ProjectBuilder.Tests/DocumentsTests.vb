@@ -200,8 +200,8 @@ Public Class DocumentsTests
         Return saved.Fields.ItemByName("InvoiceNumber").Text
     End Function
 
-    ''' <summary>Its fields cleared and File > Save clicked: the editor closes without a question, and the document's
-    ''' file, which the list reads again, holds the field empty.</summary>
+    ''' <summary>Its fields cleared and File > Save clicked: the editor closes without a question, the document's
+    ''' file, which the list reads again, holds the field empty, and the main window takes input again.</summary>
     <Fact>
     Public Sub TrainingDocumentEdited_FileSave_WritesItsFile()
         WithTestFolder(
@@ -212,6 +212,7 @@ Public Class DocumentsTests
                                                        End Sub)
                 Assert.Equal({"dlgEditDocument"}, shown)
                 Assert.Equal("", NumberInFile(root))
+                Assert.True(window.Enabled)
             End Sub)
     End Sub
 
