@@ -82,6 +82,13 @@ Public Class ColumnHeaders
         Next
     End Sub
 
+    ''' <summary>
+    ''' A copy read again from the button, for an editor: its edits stay off this object until Save.
+    ''' </summary>
+    Public Function GetClone() As ColumnHeaders
+        Return New ColumnHeaders(_lookupSettings, CscProject, SourceName, _button)
+    End Function
+
     Public Function Save() As ColumnHeaders
         ' The button's headers are cleared and rewritten in full, so any header not in the
         ' dictionary is dropped.

@@ -58,7 +58,7 @@ Public Class frmColumnHeaders
         Dim frm As New frmColumnHeaders
         Dim bsave As Boolean
 
-        frm.ColumnHeadersObject = inputObject
+        frm.ColumnHeadersObject = inputObject.GetClone()
         bsave = (frm.ShowDialog = Windows.Forms.DialogResult.OK) AndAlso frm.Modified
         If bsave Then
             inputObject = frm.ColumnHeadersObject.Save()

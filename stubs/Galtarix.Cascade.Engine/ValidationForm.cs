@@ -7,7 +7,8 @@
 // default layout places the folder's fields in the same way; its background is white unless set. The fields, buttons, tables and groups of a tab, group or folder
 // panel share one tab order: an item added with none comes last, and ItemByTabIndex(i) is the i-th item of its
 // collection in that order. A tab knows its position on its form. Items are anchored at the top left unless set otherwise. A button's mapping is read back
-// by its position, as AddMapping stored it.
+// by its position, as AddMapping stored it; a column header by its column's name, as AddColumnHeader stored it, and a
+// localization by its language, as AddLocalization stored it.
 using System;
 using System.Linq;
 using Galtarix.Cascade.Project;
@@ -212,6 +213,21 @@ namespace Galtarix.Cascade.Engine
             sdestination = Out<string>(mapping[1]);
             bIQVal = Out<bool>(mapping[2]);
         }
+
+        /// <summary>The display name and localizations of a column header, as AddColumnHeader stored them (none for another column).</summary>
+        public override string GetColHeaderDisplayName(string ColHeaderName) => Out<string>(ColumnHeader(ColHeaderName)?[1]);
+
+        public override CscLocalizations GetColHeaderLocalizations(string ColHeaderName) => (CscLocalizations)ColumnHeader(ColHeaderName)?[2];
+
+        private object[] ColumnHeader(string name) =>
+            Values.TryGetValue("ColumnHeaderList", out var headers) ? ((object[])headers).Cast<object[]>().FirstOrDefault(header => (string)header[0] == name) : null;
+    }
+
+    internal partial class CscLocalizationsClass
+    {
+        /// <summary>The text last added for the language; else the default, where the caller falls back to it.</summary>
+        public override string GetLocalization(string LangID, bool bUseFallBack) =>
+            (Get<object[]>("LocalizationList") ?? new object[0]).Cast<object[]>().LastOrDefault(added => (string)added[1] == LangID)?[0] as string ?? (bUseFallBack ? Default : string.Empty);
     }
 
     internal partial class CscValidationTableClass

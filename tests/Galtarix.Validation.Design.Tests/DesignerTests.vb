@@ -263,6 +263,67 @@ Public Class DesignerTests
         Assert.Equal(0, lookup.MappingCount())
     End Sub
 
+    ''' <summary>
+    ''' The ColumnHeaders of a stored DB lookup button, opened from the property grid as the user opens them, show the
+    ''' database's columns with their stored display names; a name typed for a column is kept on OK, in the property,
+    ''' on the button and in the saved project; one typed and cancelled is not.
+    ''' </summary>
+    <Fact>
+    Public Sub TheColumnHeadersEditor_OfADbLookupButton_KeepsADisplayNameTypedForAColumn()
+        Dim vendors As New CscDatabase With {.Name = "Vendors", .DatabaseType = CscDatabaseType.CscLocalFUZZY, .FieldCount = 2}
+        vendors.set_FieldName(0, "Number")
+        vendors.set_FieldName(1, "Total")
+        _project.Databases.Add(vendors)
+        _invoice.CreateValidationForm(0)
+        _invoice.LocalValidationForm(0).CreateDefaultLayout()
+        Dim lookup As New CscValidationButton With {.Name = "Lookup", .Type = CscValidationButtonType.CscValidationButtonTypeDBLookup, .Top = 100, .Width = 120, .Height = 24,
+                                                    .ConnType = CscDBLookupConnectionType.CscDBLookupConnectionFuzzydb, .DataSource = "Vendors"}
+        lookup.AddColumnHeader("Total", "Amount due", New CscLocalizations())
+        _invoice.ValidationForm(0).ValidationTabs.ItemByIndex(0).ValidationButtons.Add(lookup)
+        Dim rows As String() = Nothing, shown As String = Nothing
+        WhenShown(Sub() Call Designer().ShowValDesign(_project, _invoice, Nothing, 0),
+                  Sub(f)
+                      Dim button As ValButton = FindAll(Of ValButton)(f).Single()
+                      Mouse(button, "Down", 2, 2)
+                      Mouse(button, "Up", 2, 2)
+                      Dim item As GridItem = FindAll(Of PropertyGrid)(f).Single().SelectedGridItem
+                      Do Until item.Parent Is Nothing
+                          item = item.Parent
+                      Loop
+                      item = Items(item).Single(Function(i) i.PropertyDescriptor IsNot Nothing AndAlso i.PropertyDescriptor.Name = "ColumnHeaders")
+                      Dim editor = DirectCast(item.PropertyDescriptor.GetEditor(GetType(Drawing.Design.UITypeEditor)), Drawing.Design.UITypeEditor)
+                      WhenShown(Sub() editor.EditValue(DirectCast(item, ComponentModel.ITypeDescriptorContext), DirectCast(item, IServiceProvider), item.Value),
+                                Sub(dlg)
+                                    Dim grid As Infragistics.Win.UltraWinGrid.UltraGrid = Find(Of Infragistics.Win.UltraWinGrid.UltraGrid)(dlg, "Grid")
+                                    rows = grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) r.Cells(0).Text & "=" & r.Cells(1).Text).ToArray()
+                                    ' The user types a display name for Number; the click on OK ends the cell's edit.
+                                    grid.Rows(0).Cells(1).Activate()
+                                    grid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode, False, False)
+                                    DirectCast(grid.Controls(0), DataGridView).EditingControl.Text = "Vendor no."
+                                    Find(Of Infragistics.Win.Misc.UltraButton)(dlg, "btnOk").PerformClick()
+                                End Sub, close:=False)
+                      ' Opened again, a name typed for Total and Cancel, whose question is answered with OK, keep the old one.
+                      WhenShown(Sub() editor.EditValue(DirectCast(item, ComponentModel.ITypeDescriptorContext), DirectCast(item, IServiceProvider), item.Value),
+                                Sub(dlg)
+                                    Dim grid As Infragistics.Win.UltraWinGrid.UltraGrid = Find(Of Infragistics.Win.UltraWinGrid.UltraGrid)(dlg, "Grid")
+                                    grid.Rows(1).Cells(1).Activate()
+                                    grid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode, False, False)
+                                    DirectCast(grid.Controls(0), DataGridView).EditingControl.Text = "Sum"
+                                    WhenShown(Sub() Find(Of Infragistics.Win.Misc.UltraButton)(dlg, "btnCancel").PerformClick(),
+                                              Sub(question) FindAll(Of Button)(question).Single(Function(b) b.Text = "OK").PerformClick(), close:=False)
+                                End Sub, close:=False)
+                      Dim headers As ColumnHeaders = DirectCast(DirectCast(item, ComponentModel.ITypeDescriptorContext).Instance, LookupSettings).ColumnHeaders
+                      shown = headers.ColumnHeaders("Number").DisplayName & "|" & headers.ColumnHeaders("Total").DisplayName
+                  End Sub)
+
+        Assert.Equal({"Number=", "Total=Amount due"}, rows)
+        Assert.Equal("Vendor no.|Amount due", shown)
+        Dim reloaded As New CscProjectClass()
+        reloaded.LoadFromString(_project.SaveToString())
+        Dim saved As CscValidationButton = reloaded.get_ClassByName("Invoice").ValidationForm(0).ValidationTabs.ItemByIndex(0).ValidationButtons.ItemByIndex(0)
+        Assert.Equal({"Vendor no.", "Amount due"}, {saved.GetColHeaderDisplayName("Number"), saved.GetColHeaderDisplayName("Total")})
+    End Sub
+
     Private Shared Function Items(ByVal item As GridItem) As IEnumerable(Of GridItem)
         Return item.GridItems.Cast(Of GridItem)().SelectMany(Function(i) {i}.Concat(Items(i)))
     End Function

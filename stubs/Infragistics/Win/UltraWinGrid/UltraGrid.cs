@@ -1,7 +1,8 @@
 // Stand-in for Infragistics.Win.UltraWinGrid.UltraGrid: a data grid shown through a plain WinForms
 // DataGridView. The grid keeps its own layout (bands, columns), rows and cells as callers use them.
 // Setting DataSource (any IList or IListSource) lays out band 0 with a bound column per property of
-// the items (designer columns of the same key take the property), raises InitializeLayout, makes a
+// the items (designer columns of the same key take the property; where none has a property's key, the list's columns
+// replace them), raises InitializeLayout, makes a
 // row per item and raises InitializeRow for each (the list shown, set again, keeps its rows and cells and
 // reads the list again); a data source set by the designer (between BeginInit
 // and EndInit) is bound so when the grid comes to be shown or its rows are asked for. The shown columns and
@@ -406,8 +407,10 @@ namespace Infragistics.Win.UltraWinGrid
             }
 
             UltraGridBand band = designedBand ?? new UltraGridBand(ListBindingHelper.GetListName(BoundSource, null), -1);
-            band.Columns.Reset(designedColumns);
-            foreach (PropertyDescriptor property in ListBindingHelper.GetListItemProperties(BoundSource))
+            // Designer columns none of which is a property of the list were laid out for another list: the list's own take their place.
+            PropertyDescriptorCollection properties = ListBindingHelper.GetListItemProperties(BoundSource);
+            band.Columns.Reset(properties.Count == 0 || designedColumns.Any(column => properties.Find(column.Key, true) != null) ? designedColumns : new List<UltraGridColumn>());
+            foreach (PropertyDescriptor property in properties)
             {
                 UltraGridColumn column = band.Columns.Find(property.Name);
                 if (column == null)
