@@ -76,6 +76,36 @@ Public Class HotkeyTests
         Assert.Equal({"SortBatch", "0"}, {rows(2).ToolName, CStr(rows(2).HotkeyKeyCode)})
     End Sub
 
+    ''' <summary>A free hotkey picked in a command's open list and taken with Tab is stored, the Tab handed on as
+    ''' Application.Run does (to PreProcessMessage first, where the dialog keys go) and as Application.DoEvents does (to the
+    ''' window procedure only).</summary>
+    <Fact>
+    Public Sub AHotkeyPickedInTheOpenListAndTabbedIsStored()
+        Dim rows As List(Of CustomKeyCodeUIRow) = ctlCustomizeHotkeysGrid.GetUIRowDefaultDataList()
+        Using host As New Form(), hotkeys As New ctlCustomizeHotkeysGrid With {.Dock = DockStyle.Fill}
+            host.Controls.Add(hotkeys)
+            hotkeys.DataSource = rows
+            Dim grid = Find(Of Infragistics.Win.UltraWinGrid.UltraGrid)(hotkeys, "grid")
+            WhenShown(Function() host.ShowDialog(),
+                      Sub(f)
+                          For Each preprocessed As Boolean In {True, False}
+                              ' Sort Batch gets F12, Rotate Batch Left F11.
+                              grid.Rows(If(preprocessed, 2, 4)).Cells("C4").DroppedDown = True
+                              Dim list = DirectCast(DirectCast(grid.Controls(0), DataGridView).EditingControl, ComboBox)
+                              list.SelectedIndex = list.Items.IndexOf(If(preprocessed, "F12", "F11"))
+                              Dim tab As Message = Message.Create(list.Handle, &H100, New IntPtr(Keys.Tab), IntPtr.Zero)
+                              If Not (preprocessed AndAlso list.PreProcessMessage(tab)) Then
+                                  GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(list, {tab})
+                              End If
+                          Next
+                          f.Close()
+                      End Sub)
+        End Using
+
+        Assert.Equal({"SortBatch", CStr(CInt(Keys.F12)), "BatchRotateLeft", CStr(CInt(Keys.F11))},
+                     {rows(2).ToolName, CStr(rows(2).HotkeyKeyCode), rows(4).ToolName, CStr(rows(4).HotkeyKeyCode)})
+    End Sub
+
     <Fact>
     Public Sub EveryDefaultKeyIsOfferedAndKeypadPlusStandsForPlus()
         Dim shortcuts As CustomKeyCodeUI() = CustomShortcut.GetShortcutItemList()

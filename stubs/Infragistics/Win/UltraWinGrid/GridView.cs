@@ -2,9 +2,9 @@
 // UltraGrid. It tells the grid when Escape is about to drop an edit, so that BeforeExitEditMode is
 // raised first, and keeps the focus when the edit is dropped; closes a cell's dropped-down list on Enter as a click on
 // its item does, and on Escape on the item chosen when it opened (the edit goes on; with none chosen, it is dropped); and hands other Enter
-// typed in a cell's editor to the grid's KeyPress first; Tab ends an edit before it moves on. Keys that Mono hands on without that dialog key processing (as
-// Application.DoEvents does) and that its DataGridView would cancel an edit with or leave to a text editor (Escape, and
-// Tab and Return in a text editor) are processed so too.
+// typed in a cell's editor to the grid's KeyPress first; Tab closes such a list and ends an edit before it moves on. Keys that Mono hands on without that dialog key processing (as
+// Application.DoEvents does) and that its DataGridView would cancel an edit with, take without closing a dropped-down list or
+// leave to a text editor (Escape, Tab on such a list, and Tab and Return in a text editor) are processed so too.
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinGrid
@@ -75,8 +75,14 @@ namespace Infragistics.Win.UltraWinGrid
 
             if ((keyData & Keys.KeyCode) == Keys.Tab && IsCurrentCellInEditMode)
             {
-                // Tab takes the edit (EndEdit focuses the grid) before it moves on: from the last cell Mono's DataGridView would
-                // hand the window's next control the focus with the edit still open, its hidden editor keeping the focus.
+                // Tab closes a dropped-down list as Return does, then takes the edit (EndEdit focuses the grid) before it moves on:
+                // from the last cell Mono's DataGridView would hand the window's next control the focus with the edit still open,
+                // its hidden editor keeping the focus.
+                if (EditingControl is ComboBox tabbed && tabbed.DroppedDown)
+                {
+                    tabbed.DroppedDown = false;
+                }
+
                 if (!EndEdit())
                 {
                     return true;
@@ -91,7 +97,8 @@ namespace Infragistics.Win.UltraWinGrid
             const int WM_KEYDOWN = 0x100;
             Keys keyData = (Keys)(int)m.WParam | ModifierKeys;
             Keys key = keyData & Keys.KeyCode;
-            if (m.Msg == WM_KEYDOWN && IsCurrentCellInEditMode && (key == Keys.Escape || (EditingControl is TextBox && (key == Keys.Tab || key == Keys.Enter))))
+            if (m.Msg == WM_KEYDOWN && IsCurrentCellInEditMode && (key == Keys.Escape || (key == Keys.Tab && EditingControl is ComboBox list && list.DroppedDown)
+                || (EditingControl is TextBox && (key == Keys.Tab || key == Keys.Enter))))
             {
                 return ProcessDialogKey(keyData);
             }
