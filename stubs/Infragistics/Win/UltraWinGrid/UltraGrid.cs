@@ -57,6 +57,9 @@ namespace Infragistics.Win.UltraWinGrid
 
         public UltraGrid()
         {
+            // The view takes the focus and the keys: a container that selects its first control (as a form made active
+            // again after a message box does) selects the view, not the grid around it.
+            SetStyle(ControlStyles.Selectable, false);
             DisplayLayout = new UltraGridLayout(this);
             rows = new RowsCollection(this);
             Selected = new Selected(this);
