@@ -3,7 +3,7 @@
 // the user creates takes the next ID above those that the engine fixes for its default columns (CscGlobalColumnIDs)
 // and above those in use. A table model's column refers to a global column by its ID, is shown until it is hidden,
 // and can be pointed at another global column (SwapGCID). A table model is added under a name of its own: Add refuses a
-// name that another model has, as the engine refuses it.
+// name that another model has, as the engine refuses it. A global column shows the default of its names by language.
 using System;
 using System.Linq;
 using Galtarix.Cascade.Project;
@@ -35,6 +35,11 @@ namespace Galtarix.Cascade.Engine
             var column = ByID(ID) ?? throw new ArgumentException("The project has no global column " + ID, "ID");
             Items.Remove(column);
         }
+    }
+
+    internal partial class CscGlobalColumnClass
+    {
+        public override string DisplayName => DisplayNameLocalizations.Default;
     }
 
     internal partial class CscTableModelsClass

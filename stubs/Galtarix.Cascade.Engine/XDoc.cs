@@ -4,9 +4,9 @@
 // page objects), and a page gives its image; fields keep their values and raise the document's change events;
 // documents and folders are saved to and loaded from the stand-in's own XML file (EngineFile), a folder's documents
 // each in its own file; a folder's documents are made from the image, text and PDF files of a directory. OCR is the
-// engine's work: a page's text is the document's words on it, which only a text file gives (Locating.cs). A document
-// info's fields to correct are its document's fields that hold a rejected character. A chars collection reads its
-// characters from a chars element (a Char element each, with its Text and Conf).
+// engine's work: a page's text (and text lines) is the document's words on it, which only a text file gives
+// (Locating.cs). A document info's fields to correct are its document's fields that hold a rejected character. A chars
+// collection reads its characters from a chars element (a Char element each, with its Text and Conf).
 using System;
 using System.Drawing;
 using System.Drawing.Imaging;
@@ -105,6 +105,20 @@ namespace Galtarix.Cascade.Engine
 
     internal partial class CscXDocPageClass
     {
+        /// <summary>The document's text lines on the page.</summary>
+        public override CscXDocTextLines TextLines
+        {
+            get
+            {
+                var document = Find<CscXDocumentClass>();
+                int page = (Owner as CscXDocPagesClass)?.Items.IndexOf(this) ?? -1;
+                if (document == null || page < 0) return base.TextLines;
+                var lines = new CscXDocTextLinesClass();
+                lines.Items.AddRange(((CscXDocTextLinesClass)document.TextLines).Items.Cast<CscXDocTextLineClass>().Where(l => l.PageIndex == page));
+                return lines;
+            }
+        }
+
         /// <summary>The page's text: where none is set, the document's words on the page, a line for each of their lines.</summary>
         public override string Text
         {
@@ -154,7 +168,8 @@ namespace Galtarix.Cascade.Engine
             return found;
         }
 
-        /// <summary>The document's text lines, by their index: each with its words in their order.</summary>
+        /// <summary>The document's text lines, by their index: each with its words in their order, their text and the
+        /// rectangle around them on their page.</summary>
         public override CscXDocTextLines TextLines => Child<CscXDocTextLines>("TextLines", () =>
         {
             var lines = new CscXDocTextLinesClass();
@@ -163,7 +178,18 @@ namespace Galtarix.Cascade.Engine
             for (int i = 0; i <= lastLine; i++)
             {
                 var line = new CscXDocTextLineClass();
-                ((CscXDocWordsClass)line.Words).Items.AddRange(words.Where(w => w.LineIndex == i).OrderBy(w => w.IndexInTextLine));
+                var inLine = words.Where(w => w.LineIndex == i).OrderBy(w => w.IndexInTextLine).ToList();
+                ((CscXDocWordsClass)line.Words).Items.AddRange(inLine);
+                line.Values["IndexOnDocument"] = i;
+                if (inLine.Count > 0)
+                {
+                    line.Values["Text"] = string.Join(" ", inLine.Select(w => w.Text));
+                    line.Values["PageIndex"] = inLine[0].PageIndex;
+                    line.Values["Left"] = inLine.Min(w => w.Left);
+                    line.Values["Top"] = inLine.Min(w => w.Top);
+                    line.Values["Width"] = inLine.Max(w => w.Left + w.Width) - inLine.Min(w => w.Left);
+                    line.Values["Height"] = inLine.Max(w => w.Top + w.Height) - inLine.Min(w => w.Top);
+                }
                 lines.AddItem(line, -1);
             }
             return lines;

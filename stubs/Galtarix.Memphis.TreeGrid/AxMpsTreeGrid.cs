@@ -1,8 +1,9 @@
 // Stand-in for AxMpsTreeGrid, the ActiveX wrapper of the native tree grid control, which no file holds: a plain
 // WinForms control, since an AxHost cannot open under Mono. It keeps rows of cells in columns, with a tree given by
 // each row's level (a row's dependents are the rows after it with a higher level), draws them, and raises the
-// control's events on the user's mouse, key, edit and drag actions. The data tag of no row (index -1) is Nothing. Only
-// what callers use.
+// control's events on the user's mouse, key, edit and drag actions. The data tag of no row (index -1) is Nothing. A
+// click on the selected row is a click again once the double-click time passes without a second click, so that a double
+// click there is a double click alone. Only what callers use.
 namespace Galtarix.Memphis.TreeGrid
 {
     using System;
@@ -52,6 +53,7 @@ namespace Galtarix.Memphis.TreeGrid
         private readonly List<Column> columns = new List<Column> { new Column() };
         private readonly List<short> displayOrder = new List<short> { 0 };
         private readonly ToolTip toolTip = new ToolTip();
+        private readonly Timer clickAgain = new Timer();
         private int listIndex = -1, topIndex, horizontalOffset, dropHighlight = -1;
         private bool bulkUpdate, reDraw = true;
         private Control editor;
@@ -93,6 +95,7 @@ namespace Galtarix.Memphis.TreeGrid
             ColumnPictureAlign = new TreeGridColumns<AlignConstants>(c => columns[c].PictureAlign, (c, v) => { columns[c].PictureAlign = v; Redraw(); });
             ColumnButtonRemainUp = new TreeGridColumns<bool>(c => columns[c].ButtonRemainUp, (c, v) => columns[c].ButtonRemainUp = v);
             DisplayColumn = new TreeGridColumns<short>(p => displayOrder[p]);
+            clickAgain.Tick += (s, e) => { clickAgain.Stop(); ItemClickAgain?.Invoke(this, (_IMpsTreeGridEvents_ItemClickAgainEvent)clickAgain.Tag); };
         }
 
         public event _IMpsTreeGridEvents_AfterEditEventHandler AfterEdit;
@@ -721,6 +724,7 @@ namespace Galtarix.Memphis.TreeGrid
         {
             base.OnMouseDown(e);
             Focus();
+            clickAgain.Stop();
             var (row, col) = HitTest(e.Location);
             dragStart = null;
             if (row < 0 && e.Y < HeaderHeight)
@@ -753,13 +757,19 @@ namespace Galtarix.Memphis.TreeGrid
             MoveCaret(row, (ModifierKeys & (Keys.Control | Keys.Shift)) != 0);
             if (col < 0) return;
             ItemClick?.Invoke(this, new _IMpsTreeGridEvents_ItemClickEvent(row, col, ButtonOf(e.Button), area));
-            if (again) ItemClickAgain?.Invoke(this, new _IMpsTreeGridEvents_ItemClickAgainEvent(row, col, ButtonOf(e.Button)));
+            if (again && e.Clicks == 1)
+            {
+                clickAgain.Tag = new _IMpsTreeGridEvents_ItemClickAgainEvent(row, col, ButtonOf(e.Button));
+                clickAgain.Interval = SystemInformation.DoubleClickTime;
+                clickAgain.Start();
+            }
             if (e.Button == MouseButtons.Left && DragMethod != 0) dragStart = e.Location;
         }
 
         protected override void OnMouseDoubleClick(MouseEventArgs e)
         {
             base.OnMouseDoubleClick(e);
+            clickAgain.Stop();
             var (row, col) = HitTest(e.Location);
             if (row >= 0) ItemDblClick?.Invoke(this, new _IMpsTreeGridEvents_ItemDblClickEvent(row, col, ButtonOf(e.Button)));
         }
@@ -901,7 +911,11 @@ namespace Galtarix.Memphis.TreeGrid
 
         protected override void Dispose(bool disposing)
         {
-            if (disposing) toolTip.Dispose();
+            if (disposing)
+            {
+                toolTip.Dispose();
+                clickAgain.Dispose();
+            }
             base.Dispose(disposing);
         }
     }
