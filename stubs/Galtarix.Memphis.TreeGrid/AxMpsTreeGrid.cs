@@ -815,6 +815,15 @@ namespace Galtarix.Memphis.TreeGrid
             MouseUpEvent?.Invoke(this, new _IMpsTreeGridEvents_MouseUpEvent((short)ButtonOf(e.Button), ShiftOf(ModifierKeys), e.X, e.Y));
         }
 
+        // Grown so that rows scrolled out above would leave room below the last row, the list scrolls back to fill it.
+        protected override void OnResize(EventArgs e)
+        {
+            base.OnResize(e);
+            var visible = VisibleRows();
+            int first = visible.IndexOf(topIndex), count = Math.Max(1, (ClientSize.Height - HeaderHeight) / RowHeight);
+            if (first > 0 && visible.Count - first < count) topIndex = visible[Math.Max(0, visible.Count - count)];
+        }
+
         protected override void OnMouseWheel(MouseEventArgs e)
         {
             base.OnMouseWheel(e);
