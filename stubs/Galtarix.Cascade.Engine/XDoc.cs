@@ -105,13 +105,16 @@ namespace Galtarix.Cascade.Engine
 
     internal partial class CscXDocPageClass
     {
+        /// <summary>The page's position among its document's pages; -1 where it is in none.</summary>
+        private int PageIndex => (Owner as CscXDocPagesClass)?.Items.IndexOf(this) ?? -1;
+
         /// <summary>The document's text lines on the page.</summary>
         public override CscXDocTextLines TextLines
         {
             get
             {
                 var document = Find<CscXDocumentClass>();
-                int page = (Owner as CscXDocPagesClass)?.Items.IndexOf(this) ?? -1;
+                int page = PageIndex;
                 if (document == null || page < 0) return base.TextLines;
                 var lines = new CscXDocTextLinesClass();
                 lines.Items.AddRange(((CscXDocTextLinesClass)document.TextLines).Items.Cast<CscXDocTextLineClass>().Where(l => l.PageIndex == page));
@@ -125,7 +128,7 @@ namespace Galtarix.Cascade.Engine
             get
             {
                 var document = Find<CscXDocumentClass>();
-                int page = (Owner as CscXDocPagesClass)?.Items.IndexOf(this) ?? -1;
+                int page = PageIndex;
                 if (Values.ContainsKey("Text") || document == null || page < 0) return base.Text;
                 var words = ((CscXDocWordsClass)document.Words).Items.Cast<CscXDocWordClass>().Where(w => w.PageIndex == page);
                 return string.Join("\r\n", words.GroupBy(w => w.LineIndex).Select(line => string.Join(" ", line.Select(w => w.Text))));

@@ -35,9 +35,13 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        /// <summary>The list of the cell in edit, while it is dropped down; else null.</summary>
+        private ComboBox OpenList => IsCurrentCellInEditMode && EditingControl is ComboBox list && list.DroppedDown ? list : null;
+
         protected override bool ProcessDialogKey(Keys keyData)
         {
-            if ((keyData & Keys.KeyCode) == Keys.Escape && IsCurrentCellInEditMode && EditingControl is ComboBox open && open.DroppedDown)
+            ComboBox open = OpenList;
+            if ((keyData & Keys.KeyCode) == Keys.Escape && open != null)
             {
                 // Escape closes a dropped-down list on the item chosen when it opened: the edit goes on. Where the list has no
                 // entry for the cell's value, none was chosen: the edit is dropped as well, so that the cell shows the value it held.
@@ -54,10 +58,10 @@ namespace Infragistics.Win.UltraWinGrid
                 return true;
             }
 
-            if ((keyData & Keys.KeyCode) == Keys.Enter && IsCurrentCellInEditMode && EditingControl is ComboBox list && list.DroppedDown)
+            if ((keyData & Keys.KeyCode) == Keys.Enter && open != null)
             {
                 // Return takes the item of a dropped-down list as a click on it does: the list closes, the edit goes on.
-                list.DroppedDown = false;
+                open.DroppedDown = false;
                 return true;
             }
 
@@ -78,9 +82,9 @@ namespace Infragistics.Win.UltraWinGrid
                 // Tab closes a dropped-down list as Return does, then takes the edit (EndEdit focuses the grid) before it moves on:
                 // from the last cell Mono's DataGridView would hand the window's next control the focus with the edit still open,
                 // its hidden editor keeping the focus.
-                if (EditingControl is ComboBox tabbed && tabbed.DroppedDown)
+                if (open != null)
                 {
-                    tabbed.DroppedDown = false;
+                    open.DroppedDown = false;
                 }
 
                 if (!EndEdit())
@@ -97,7 +101,7 @@ namespace Infragistics.Win.UltraWinGrid
             const int WM_KEYDOWN = 0x100;
             Keys keyData = (Keys)(int)m.WParam | ModifierKeys;
             Keys key = keyData & Keys.KeyCode;
-            if (m.Msg == WM_KEYDOWN && IsCurrentCellInEditMode && (key == Keys.Escape || (key == Keys.Tab && EditingControl is ComboBox list && list.DroppedDown)
+            if (m.Msg == WM_KEYDOWN && IsCurrentCellInEditMode && (key == Keys.Escape || (key == Keys.Tab && OpenList != null)
                 || (EditingControl is TextBox && (key == Keys.Tab || key == Keys.Enter))))
             {
                 return ProcessDialogKey(keyData);
