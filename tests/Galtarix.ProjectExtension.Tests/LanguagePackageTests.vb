@@ -2,9 +2,41 @@ Imports Galtarix.Cascade.Project
 Imports Galtarix.ProjectExtension
 
 ' The tables page's language packages (ctlTableSettings): Add opens the training viewer (frmLPDocView) in the host's
-' viewer place on the document selected there; header words typed for a global column in its grid, and its notes, are
-' the package's after the project is saved and opened again.
+' viewer place, at the host viewer's size, on the document selected there; header words typed for a global column in its
+' grid, and its notes, are the package's after the project is saved and opened again.
 Public Class LanguagePackageTests
+
+    Private Const WM_KEYDOWN As Integer = &H100, WM_CHAR As Integer = &H102, WM_LBUTTONDOWN As Integer = &H201, WM_LBUTTONUP As Integer = &H202
+
+    ''' <summary>A window message handed on as the message loop does: a key first to PreProcessMessage, then to the
+    ''' control's window procedure.</summary>
+    Private Shared Sub Send(ByVal control As Control, ByVal msg As Integer, ByVal wParam As Integer, Optional ByVal point As Point = Nothing)
+        Dim m As Message = Message.Create(control.Handle, msg, New IntPtr(wParam), New IntPtr((point.Y << 16) Or (point.X And &HFFFF)))
+        If (msg = WM_KEYDOWN OrElse msg = WM_CHAR) AndAlso control.PreProcessMessage(m) Then Return
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(control, {m})
+    End Sub
+
+    ''' <summary>The user's click in a part of a control that the window shows: the part must lie inside its client area.</summary>
+    Private Shared Sub Click(ByVal window As Form, ByVal control As Control, ByVal part As Rectangle)
+        Assert.True(window.RectangleToScreen(window.ClientRectangle).Contains(control.RectangleToScreen(part)), String.Join(" ", control.Name, control.Text, part) & " lies outside the window")
+        Dim point As New Point(part.X + part.Width \ 2, part.Y + part.Height \ 2)
+        Send(control, WM_LBUTTONDOWN, 1, point)
+        Send(control, WM_LBUTTONUP, 0, point)
+    End Sub
+
+    ''' <summary>A tab's button clicked as the user does.</summary>
+    Private Shared Sub ClickTab(ByVal window As Form, ByVal key As String)
+        Dim tabs = Host.Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(window, "UltraTabControl1")
+        Dim button As Button = Host.FindAll(Of Button)(tabs).Single(Function(b) b.Text = tabs.Tabs(key).Text)
+        Click(window, button, button.ClientRectangle)
+    End Sub
+
+    ''' <summary>Text typed into the control that has the keyboard.</summary>
+    Private Shared Sub Type(ByVal control As Control, ByVal text As String)
+        For Each c As Char In text
+            Send(control, WM_CHAR, AscW(c))
+        Next
+    End Sub
 
     Public Sub New()
         Host.Start()
@@ -33,6 +65,8 @@ Public Class LanguagePackageTests
         Dim oldViewer As New Moq.Mock(Of Galtarix.Locator.IViewerControl)()
         oldViewer.As(Of Galtarix.Locator.IDocumentViewer)()
         window.Setup(Function(w) w.GetViewerControl()).Returns(oldViewer.Object)
+        window.Setup(Function(w) w.GetViewerProps().GetWindowWidth()).Returns(514)
+        window.Setup(Function(w) w.GetViewerProps().GetWindowHeight()).Returns(515)
         Galtarix.Locator.modInfo.pApplicationWindow = window.Object
         Dim viewer As frmLPDocView = Nothing, columns As String() = Nothing
 
@@ -54,18 +88,19 @@ Public Class LanguagePackageTests
                 Function(page, settings)
                     viewer = Host.Shown(Of frmLPDocView)()
                     If viewer Is Nothing Then Return False
-                    Dim tabs = Host.Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(viewer, "UltraTabControl1")
-                    tabs.SelectedTab = tabs.Tabs("HEADERS")
+                    ClickTab(viewer, "HEADERS")
                     Return True
                 End Function,
                 Function(page, settings)
                     Dim view As DataGridView = Host.FindAll(Of DataGridView)(Host.Find(Of Infragistics.Win.UltraWinGrid.UltraGrid)(viewer, "Grid")).Single()
                     columns = view.Rows.Cast(Of DataGridViewRow)().Select(Function(row) CStr(row.Cells(0).Value)).ToArray()
-                    view.CurrentCell = view.Rows(0).Cells(1)
-                    view.BeginEdit(True)
-                    view.EditingControl.Text = "Qty;Quantity"
-                    view.EndEdit()
-                    Host.Find(Of RichTextBox)(viewer, "rtbNotes").Text = "From the March invoices"
+                    Click(viewer, view, view.GetCellDisplayRectangle(1, 0, False))
+                    Type(view, "Qty;Quantity")
+                    Send(view.EditingControl, WM_KEYDOWN, Keys.Return)
+                    ClickTab(viewer, "NOTES")
+                    Dim notes As RichTextBox = Host.Find(Of RichTextBox)(viewer, "rtbNotes")
+                    Click(viewer, notes, notes.ClientRectangle)
+                    Type(notes, "From the March invoices")
                     viewer.Close()
                     Return True
                 End Function,
