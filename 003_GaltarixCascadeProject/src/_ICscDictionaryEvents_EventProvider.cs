@@ -146,9 +146,23 @@ namespace Galtarix.Cascade.Project
 
 		public void Dispose()
 		{
-			// Finalize is called directly here and then suppressed, so finalization does not run a
-			// second time.
-			this.Finalize();
+			// The connection points are released here and finalization is then suppressed, so it
+			// does not run a second time.
+			lock (this)
+			{
+				if (this.m_ConnectionPoint != null)
+				{
+					int tmpCount = this.m_aEventSinkHelpers.Count;
+					for (int tmpIndex = 0; tmpIndex < tmpCount; tmpIndex++)
+					{
+						_ICscDictionaryEvents_SinkHelper tmpEventSinkHelper = (_ICscDictionaryEvents_SinkHelper)this.m_aEventSinkHelpers[tmpIndex];
+						this.m_ConnectionPoint.Unadvise(tmpEventSinkHelper.m_dwCookie);
+					}
+					Marshal.ReleaseComObject(this.m_ConnectionPoint);
+					this.m_ConnectionPoint = null;
+					this.m_aEventSinkHelpers = null;
+				}
+			}
 			GC.SuppressFinalize(this);
 		}
 	}
