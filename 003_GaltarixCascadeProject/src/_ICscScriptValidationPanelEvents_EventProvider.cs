@@ -516,10 +516,29 @@ namespace Galtarix.Cascade.Project
 
 		public void Dispose()
 		{
-			// Finalize runs explicitly and then finalization is suppressed, keeping the cleanup
+			// The sinks are unadvised here and then finalization is suppressed, keeping the cleanup
 			// from running twice.
-			this.Finalize();
+			this.ReleaseEventSinks();
 			GC.SuppressFinalize(this);
+		}
+
+		private void ReleaseEventSinks()
+		{
+			lock (this)
+			{
+				if (this.m_ConnectionPoint != null)
+				{
+					int tmpCount = this.m_aEventSinkHelpers.Count;
+					for (int tmpIndex = 0; tmpIndex < tmpCount; tmpIndex++)
+					{
+						_ICscScriptValidationPanelEvents_SinkHelper tmpEventSinkHelper = (_ICscScriptValidationPanelEvents_SinkHelper)this.m_aEventSinkHelpers[tmpIndex];
+						this.m_ConnectionPoint.Unadvise(tmpEventSinkHelper.m_dwCookie);
+					}
+					Marshal.ReleaseComObject(this.m_ConnectionPoint);
+					this.m_ConnectionPoint = null;
+					this.m_aEventSinkHelpers = null;
+				}
+			}
 		}
 	}
 }
