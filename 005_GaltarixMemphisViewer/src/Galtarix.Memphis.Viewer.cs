@@ -1617,12 +1617,36 @@ namespace Galtarix.Memphis.Viewer {
         }
         
         /// <summary>
-        /// Calls Finalize directly, then suppresses finalization so the runtime does not run the
-        /// finalizer a second time for this instance.
+        /// Withdraws every subscription and releases the connection point, then suppresses
+        /// finalization for this instance.
         /// </summary>
         public void Dispose() {
-            this.Finalize();
+            this.ReleaseSinks();
             System.GC.SuppressFinalize(this);
+        }
+        
+        /// <summary>
+        /// Unadvises every helper and releases the connection point under the provider's lock,
+        /// returning the provider to its never-subscribed state.
+        /// </summary>
+        private void ReleaseSinks() {
+            object obj2 = this;
+            System.Threading.Monitor.Enter(obj2);
+            try {
+                if ((this.m_ConnectionPoint != null)) {
+                    int tmpEventSinkCount = this.m_aEventSinkHelpers.Count;
+                    for (int tmpCommon = 0; tmpCommon < tmpEventSinkCount; tmpCommon++) {
+                        _IMpsViewerEvents_SinkHelper sinkHelper = ((_IMpsViewerEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpCommon]));
+                        this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                System.Threading.Monitor.Exit(obj2);
+            }
         }
     }
 }
