@@ -63,10 +63,17 @@ namespace Galtarix.NLP.Salience.Server
                     }
                     catch (System.IO.IOException e)
                     {
-                        // If the pipe itself failed, this send can throw again, and the process
-                        // then exits without logging or calling Exit.
-                        SendErrorResponse(e.Message);
+                        // If the pipe itself failed, this send can throw again; that failure is
+                        // logged and the process still exits.
                         Logger.LogError("I/O Exception: " + e.Message);
+                        try
+                        {
+                            SendErrorResponse(e.Message);
+                        }
+                        catch (Exception sendException)
+                        {
+                            Logger.LogError("Unable to send error response: " + sendException.Message);
+                        }
                         Environment.Exit(1);
                     }
                     catch (Exception e)
