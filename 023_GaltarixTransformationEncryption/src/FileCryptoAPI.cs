@@ -175,8 +175,8 @@ namespace Galtarix.Transformation.Encryption
         {
             string readFileText;
             // this encoding is only used if there is no BOM.  There is no way to pass into this method, because it returns 
-            // a valid encoding type (UTF8 or ASCII) discovered in the detect method below.
-            Encoding defaultEncoding = Encoding.ASCII;
+            // a valid encoding type (the one its BOM shows, else UTF8) discovered in the detect method below.
+            Encoding defaultEncoding = new UTF8Encoding(false);
 
             using (FileStream inputstream = new FileStream(inputFile, FileMode.Open, FileAccess.Read))
             using (StreamReader currentStreamReader = new StreamReader(inputstream, defaultEncoding, true))

@@ -33,6 +33,17 @@ namespace Galtarix.Transformation.Encryption.Tests
         }
 
         [Fact]
+        public void Utf8TextFileWithoutByteOrderMarkKeepsItsLetters()
+        {
+            File.WriteAllText(PathOf("plain.txt"), "Rechnung Nr. 4711 – Müller", new UTF8Encoding(false));
+
+            FileCryptoAPI.EncryptTextFile(PathOf("plain.txt"), PathOf("cipher.txt"), _key, Iv);
+            FileCryptoAPI.DecryptTextFile(PathOf("cipher.txt"), PathOf("back.txt"), _key, Iv);
+
+            Assert.Equal(File.ReadAllBytes(PathOf("plain.txt")), File.ReadAllBytes(PathOf("back.txt")));
+        }
+
+        [Fact]
         public void BinaryFileEncryptedToFileDecryptsToSameBytes()
         {
             byte[] data = new byte[1000];
