@@ -943,6 +943,15 @@ namespace Galtarix.QUANODOR.Server
                         m_DatabaseRessourceMutex.ReleaseMutex();
                     }
 
+                    try
+                    {
+                        HighAvailabilitySettings highAvailability = new HighAvailabilitySettings(true, new TimeSpan(0, 0, 10));
+                        FileOperation.DeleteFolder(newDbSubDirectory, highAvailability);
+                    }
+                    catch
+                    { // try do delete...
+                    }
+
                     return (SearchSqlServerJobs);
                 }
 
@@ -2173,7 +2182,7 @@ namespace Galtarix.QUANODOR.Server
             }
             finally
             {
-                Interlocked.Decrement(ref m_DatabaseCurrent.RefCount);
+                Interlocked.Decrement(ref tmpDatabaseCurrent.RefCount);
             }
 
             return tmpResult;
