@@ -143,7 +143,7 @@ namespace Galtarix.QUANODOR.Server
                         {
                             if (databaseNames != null)
                             {
-                                activeDatabases.AddRange(databaseNames.Select(databaseName => this._databasesMap[databaseName]));
+                                activeDatabases.AddRange(databaseNames.Where(databaseName => this._databasesMap.ContainsKey(databaseName)).Select(databaseName => this._databasesMap[databaseName]));
                             }
                         }
                     }
@@ -158,7 +158,18 @@ namespace Galtarix.QUANODOR.Server
                     // be updated once.
                     foreach (Database activeDatabase in activeDatabases)
                     {
-                        activeDatabase.CheckAndExecuteAutomaticUpdate();
+                        try
+                        {
+                            activeDatabase.CheckAndExecuteAutomaticUpdate();
+                        }
+                        catch (ThreadInterruptedException)
+                        {
+                            throw;
+                        }
+                        catch (Exception ex)
+                        {
+                            ServerLogging.LogError(ex.Message, this._log);
+                        }
                     }
 
                     // Force the garbage collection to clean up any unused native code resources.
@@ -395,7 +406,7 @@ namespace Galtarix.QUANODOR.Server
                     db.DeleteDabase(forceDeletion);
                     this._databasesMap.Remove(dbName);
                 }
-                else if (this._log != null)
+                else
                 {
                     string error = string.Format(ServerMessages_lng.DatabaseNotFound, dbName);
                     throw new Exception(error);
@@ -764,6 +775,10 @@ namespace Galtarix.QUANODOR.Server
                         {
                             dbName = GetNextAvailableDatabaseNameStartingWith(dbName);
                         }
+                        else
+                        {
+                            dbName = this._databasesMap.Keys.First(key => key.ToLower() == dbName.ToLower());
+                        }
                     }
 
                     realImportSetting.DatabaseName = dbName;
@@ -846,9 +861,22 @@ namespace Galtarix.QUANODOR.Server
         private Thread ImportDatabaseFromFolderAsynch(DatabaseImportExportSettings databaseSetting)
         {
             Database db;
-            // The map is read here without the lock. The entry is expected to have been created or
+            bool isDatabaseFound;
+            // The map is read here under the lock. The entry is expected to have been created or
             // found just before.
-            if (!this._databasesMap.TryGetValue(databaseSetting.DatabaseName, out db))
+            ServerLogging.LogGetMutex("DBManager Ressource Mutex", this._log, "ImportDatabaseFromFolderAsynch()", null);
+            this._databaseManagerResourceMutex.WaitOne();
+            try
+            {
+                isDatabaseFound = this._databasesMap.TryGetValue(databaseSetting.DatabaseName, out db);
+            }
+            finally
+            {
+                ServerLogging.LogReleaseMutex("DBManager Ressource Mutex", this._log, "ImportDatabaseFromFolderAsynch()", null);
+                this._databaseManagerResourceMutex.ReleaseMutex();
+            }
+
+            if (!isDatabaseFound)
             {
                 throw new QUANODORInternalPurposeException(string.Format(ServerMessages_lng.DatabaseNotFound, databaseSetting.DatabaseName));
             }
@@ -943,37 +971,47 @@ namespace Galtarix.QUANODOR.Server
             var xmlWriter = StartWriteContentFile(memoryStream);
             int counter = 0;
 
-            foreach (ExportDatabaseOptions setting in settings)
+            ServerLogging.LogGetMutex("DBManager Ressource Mutex", this._log, "CreateZipItemsFromExportDatabaseOptions()", null);
+            this._databaseManagerResourceMutex.WaitOne();
+            try
             {
-                Database db;
-                // Unknown names are skipped silently and use no folder number.
-                if (this._databasesMap.TryGetValue(setting.DatabaseName, out db))
+                foreach (ExportDatabaseOptions setting in settings)
                 {
-                    var newFolder = "Database_" + counter;
-                    counter++;
-
-                    // Add Database File to zip
-                    var databaseFile = Path.Combine(db.DatabaseDirectory, Database.DefaultFilename);
-                    result.Add(new ZipItem { SourceFilePath = databaseFile, FolderPathInZip = newFolder });
-                    // Without a full export, only the configuration file is packed. A full export
-                    // adds the current data subfolder under the same archive folder.
-                    if (setting.FullExport)
+                    Database db;
+                    // Unknown names are skipped silently and use no folder number.
+                    if (this._databasesMap.TryGetValue(setting.DatabaseName, out db))
                     {
-                        var directoryName = Path.Combine(db.DatabaseDirectory, db.GetCurrentSubdirectory());
-                        var sourceDir = Path.Combine(newFolder, db.GetCurrentSubdirectory());
-                        result.Add(new ZipItem { SourceFolderPath = directoryName, FolderPathInZip = sourceDir });
+                        var newFolder = "Database_" + counter;
+                        counter++;
+
+                        // Add Database File to zip
+                        var databaseFile = Path.Combine(db.DatabaseDirectory, Database.DefaultFilename);
+                        result.Add(new ZipItem { SourceFilePath = databaseFile, FolderPathInZip = newFolder });
+                        // Without a full export, only the configuration file is packed. A full export
+                        // adds the current data subfolder under the same archive folder.
+                        if (setting.FullExport)
+                        {
+                            var directoryName = Path.Combine(db.DatabaseDirectory, db.GetCurrentSubdirectory());
+                            var sourceDir = Path.Combine(newFolder, db.GetCurrentSubdirectory());
+                            result.Add(new ZipItem { SourceFolderPath = directoryName, FolderPathInZip = sourceDir });
+                        }
+
+                        var databaseSettings = new DatabaseImportExportSettings()
+                        {
+                            DatabaseName = setting.DatabaseName,
+                            Folder = newFolder,
+                            FullExport = setting.FullExport,
+                            DatabaseType = db.DBType
+                        };
+
+                        AddDatabaseToContentFile(databaseSettings, ref xmlWriter);
                     }
-
-                    var databaseSettings = new DatabaseImportExportSettings()
-                    {
-                        DatabaseName = setting.DatabaseName,
-                        Folder = newFolder,
-                        FullExport = setting.FullExport,
-                        DatabaseType = db.DBType
-                    };
-
-                    AddDatabaseToContentFile(databaseSettings, ref xmlWriter);
                 }
+            }
+            finally
+            {
+                ServerLogging.LogReleaseMutex("DBManager Ressource Mutex", this._log, "CreateZipItemsFromExportDatabaseOptions()", null);
+                this._databaseManagerResourceMutex.ReleaseMutex();
             }
 
             // The XML has to be closed and flushed before the memory stream is handed on as a zip
