@@ -391,7 +391,7 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
 
                 // The node is the master
                 ServerLogging.LogDebug("IsMaster() -> Master node get the list from the slave nodes", _log);
-                nodes = _clusterNodeListForMaster;
+                nodes = _clusterNodeListForMaster != null ? new List<ClusterNode>(_clusterNodeListForMaster) : null;
             }
             finally
             {
@@ -2692,7 +2692,10 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
                 {
                     // The incoming list becomes the node list as it is; the merge above carries
                     // the proxies over to it and finds the new nodes.
-                    _clusterNodeListForMaster = refreshNodesList;
+                    if (refreshNodesList != null)
+                    {
+                        _clusterNodeListForMaster = refreshNodesList;
+                    }
 
                     try
                     {
@@ -3074,7 +3077,7 @@ namespace Galtarix.QUANODOR.Server.InterfaceImpl
             {
                 // The node list and the master identifier are read under the mutex; the remote
                 // calls run after it is released.
-                nodes = _clusterNodeListForMaster;
+                nodes = _clusterNodeListForMaster != null ? new List<ClusterNode>(_clusterNodeListForMaster) : null;
 
                 // if the intance is not a master -> must stop (not possible because import runs in separate thread)
                 if (_clusterNodeInformation != null && _clusterNodeInformation.IsMaster())
