@@ -55,17 +55,21 @@ namespace Galtarix.QUANODOR.Server
         {
             int inputVersion = 0;
             bool bDone = false;
-            while (reader.Read() && !bDone)
+            bool bSkipRead = false;
+            while (!bDone && (bSkipRead || reader.Read()))
             {
+                bSkipRead = false;
                 switch (reader.Name)
                 {
                     
                     case "Version":
                         inputVersion = reader.ReadElementContentAsInt();
+                        bSkipRead = true;
                         break;
                     // Case names must match the element names written by Save.
                     case "ConvertToLowerCase":
                         this.bConvertToLowerCase = reader.ReadElementContentAsBoolean();
+                        bSkipRead = true;
                         break;
                     case "TextReaderSettings":
                         bDone = true;
