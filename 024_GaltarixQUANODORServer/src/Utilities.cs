@@ -43,8 +43,11 @@ namespace Galtarix.QUANODOR.Server.Helper
                 // Encoding.Unicode is UTF-16, so the same text always gives the same bytes and
                 // hash; a null input throws and is rethrown as QUANODORInternalPurposeException.
                 var text = Encoding.Unicode.GetBytes(input);
-                var sha1 = SHA1.Create();
-                var hash = sha1.ComputeHash(text);
+                byte[] hash;
+                using (var sha1 = SHA1.Create())
+                {
+                    hash = sha1.ComputeHash(text);
+                }
                 var sb = new StringBuilder();
                 foreach (var b in hash)
                 {
