@@ -367,7 +367,7 @@ namespace Galtarix.QUANODOR.Shared
             {
                 foreach (SelectableSubstitutionPair selectableSubstitutionPair in selectableSubstitutionPairs)
                 {
-                    if(selectableSubstitutionPair.IsSelected)
+                    if(selectableSubstitutionPair.IsSelected && !string.IsNullOrEmpty(selectableSubstitutionPair.Pair.SearchText))
                         tmpString.Replace(selectableSubstitutionPair.Pair.SearchText, selectableSubstitutionPair.Pair.ReplaceText);
                 }
             }

@@ -37,6 +37,15 @@ namespace Galtarix.QUANODOR.Shared.Tests
         }
 
         [Fact]
+        public void SubstitutionWhoseSearchTextIsRemovedEntirelyIsLeftOut()
+        {
+            RecordFilter filter = VendorFilter();
+            filter.AddSubstitutionString(new SubstitutionPair("..", "dot"));
+
+            Assert.Equal(new List<string> { "haupt-strasse 5", "köln" }, filter.SplitLine("Haupt-Str. 5;Köln"));
+        }
+
+        [Fact]
         public void DatabaseFileReadInChunksAndLinesFetchedAgainByPosition()
         {
             string file = Path.GetTempFileName();
