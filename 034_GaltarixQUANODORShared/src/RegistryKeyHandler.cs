@@ -104,7 +104,10 @@ namespace Galtarix.QUANODOR.Shared
                 throw new Exception(string.Format(Shared_lng.RegistryKeyNotFound, subKeyPath));
             }
 
-            return ReadRegistry(subkey, keyName);
+            using (subkey)
+            {
+                return ReadRegistry(subkey, keyName);
+            }
         }
 
         public static string ReadCurrentUserRegistry(string subKeyPath, string keyName)
@@ -115,7 +118,10 @@ namespace Galtarix.QUANODOR.Shared
                 throw new Exception(string.Format(Shared_lng.RegistryKeyNotFound, subKeyPath));
             }
 
-            return ReadRegistry(subkey, keyName);
+            using (subkey)
+            {
+                return ReadRegistry(subkey, keyName);
+            }
         }
 
         /// <summary>
@@ -130,7 +136,10 @@ namespace Galtarix.QUANODOR.Shared
                 throw new Exception(string.Format(Shared_lng.RegistryKeyNotFound, Path.Combine(subKeyPath, keyName)));
             }
 
-            subkey.SetValue(keyName, value, RegistryValueKind.String);
+            using (subkey)
+            {
+                subkey.SetValue(keyName, value, RegistryValueKind.String);
+            }
         }
     }
 }
