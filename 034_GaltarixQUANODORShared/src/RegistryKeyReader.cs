@@ -79,20 +79,22 @@ namespace Galtarix.QUANODOR.Shared
         /// </summary>
         public static string ReadRegistry(string subKeyPath, string keyName)
         {
-            var baseQuanodorRegistryKey = Registry.LocalMachine.OpenSubKey(subKeyPath);
-            if (baseQuanodorRegistryKey == null)
+            using (var baseQuanodorRegistryKey = Registry.LocalMachine.OpenSubKey(subKeyPath))
             {
-                throw new Exception(String.Format(Shared_lng.RegistryKeyNotFound, subKeyPath));
+                if (baseQuanodorRegistryKey == null)
+                {
+                    throw new Exception(String.Format(Shared_lng.RegistryKeyNotFound, subKeyPath));
+                }
+                // An empty string value is returned as "". The typed readers above reject it.
+                if (baseQuanodorRegistryKey.GetValue(keyName) != null)
+                {
+                    var retval = baseQuanodorRegistryKey.GetValue(keyName).ToString();
+                    return retval;
+                }
+                
+                throw new Exception(String.Format(Shared_lng.RegistryKeyNotFound,
+                        Path.Combine(subKeyPath, keyName)));
             }
-            // An empty string value is returned as "". The typed readers above reject it.
-            if (baseQuanodorRegistryKey.GetValue(keyName) != null)
-            {
-                var retval = baseQuanodorRegistryKey.GetValue(keyName).ToString();
-                return retval;
-            }
-            
-            throw new Exception(String.Format(Shared_lng.RegistryKeyNotFound,
-                    Path.Combine(subKeyPath, keyName)));
         }
 
       
