@@ -61,8 +61,8 @@ namespace Galtarix.QUANODOR.Shared
             _logThreadIdInfo = logThreadIdInfo;
             _logMutexInfo = logMutexInfo;
 
-            // A failure here is written to the event log and not rethrown, which leaves _log4Net
-            // null, so later calls on this instance throw NullReferenceException.
+            // A failure here is written to the event log and not rethrown; the logger is still
+            // obtained, possibly unconfigured, so later calls on this instance keep working.
             try
             {
                 string outPut;
@@ -91,6 +91,7 @@ namespace Galtarix.QUANODOR.Shared
             }
             catch (Exception e)
             {
+                _log4Net = LogManager.GetLogger(typeof (ServerLogging));
                 EventLog.WriteEntry(eventLogSourceName, e.Message, EventLogEntryType.Error, 222);
             }
         }
@@ -328,10 +329,17 @@ namespace Galtarix.QUANODOR.Shared
             this._loggerMutex.WaitOne();
             try
             {
-                // This add skips the 100-item trim, so each reset can make each list one entry
-                // longer than the cap until the next StoreRecentMessage call.
+                // Each add is followed by the 100-item trim, so the lists stay within the cap.
                 this._recentErrorLogs.Add(message);
+                while (this._recentErrorLogs.Count > this._maxRecentErrorLogItems)
+                {
+                    this._recentErrorLogs.RemoveAt(0);
+                }
                 this._recentLogs.Add(message);
+                while (this._recentLogs.Count > this._maxRecentLogItems)
+                {
+                    this._recentLogs.RemoveAt(0);
+                }
             }
             finally
             {
@@ -576,9 +584,9 @@ namespace Galtarix.QUANODOR.Shared
                     {
                         message = string.Format("{0}\nInner Exception: {1}.", message, ex.InnerException);
                     }
-                    // StackTrace is null for an exception that was never thrown, so Trim would
-                    // throw here in that case.
-                    message = string.Format("{0}\nStack Trace: {1}.", message, ex.StackTrace.Trim());
+                    // StackTrace is null for an exception that was never thrown, so an empty
+                    // string is used in that case.
+                    message = string.Format("{0}\nStack Trace: {1}.", message, (ex.StackTrace ?? string.Empty).Trim());
                 }
                 else
                 {
