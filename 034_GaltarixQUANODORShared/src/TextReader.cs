@@ -204,9 +204,9 @@ namespace Galtarix.QUANODOR.Shared
             timer.Start();
 
 
-            // Start offset of the first line returned. Only this value skips the BOM; the stream
-            // itself is still positioned at filePosition, and the reader removes the BOM when it
-            // starts from zero.
+            // Start offset of the first line returned. The stream itself is still positioned at
+            // filePosition; the reader removes the BOM on its first read from zero, and a BOM
+            // character returned by a later read is skipped below.
             long curPosition = filePosition;
             if (filePosition == 0)
             {
@@ -233,6 +233,9 @@ namespace Galtarix.QUANODOR.Shared
             var endOfLineIsLineSeparatorR = false;
             var block = new char[BufferSize];
             int blockSize;
+            var skipBomCharacter = curPosition != filePosition;
+            Encoder characterEncoder = null;
+            byte[] characterBytes = null;
             // Running byte offset of the next character. curPosition stays at the start of the
             // line being built.
             var newFilePosition = curPosition;
@@ -244,6 +247,12 @@ namespace Galtarix.QUANODOR.Shared
                 ioTimeSpan += t2 - t1;
 
                 if (blockSize == 0) break;
+                if (characterEncoder == null)
+                {
+                    // Created after the first read, which may change CurrentEncoding.
+                    characterEncoder = streamReader.CurrentEncoding.GetEncoder();
+                    characterBytes = new byte[streamReader.CurrentEncoding.GetMaxByteCount(2)];
+                }
 
                 int blockPosition;
                 // A "\r" ended the previous block, so a leading "\n" belongs to the same
@@ -258,9 +267,11 @@ namespace Galtarix.QUANODOR.Shared
                 }
                 else
                 {
-                    blockPosition = 0;
+                    // A reader that has already read once returns the BOM as a character.
+                    blockPosition = skipBomCharacter && block[0] == '\uFEFF' ? 1 : 0;
                 }
                 endOfLineIsLineSeparatorR = false;
+                skipBomCharacter = false;
 
                 for (; blockPosition < blockSize && fileLines.Count < count; blockPosition++)
                 {
@@ -300,7 +311,7 @@ namespace Galtarix.QUANODOR.Shared
                         // Byte offsets are rebuilt one character at a time from the encoding, so
                         // they stay correct for multi-byte encodings. For example, "é" adds 2
                         // bytes in UTF-8 and 1 in windows-1252.
-                        newFilePosition += streamReader.CurrentEncoding.GetByteCount(new[] { block[blockPosition] });
+                        newFilePosition += characterEncoder.GetBytes(block, blockPosition, 1, characterBytes, 0, false);
                         line.Append(convertToLowerCase ? char.ToLower(block[blockPosition]) : block[blockPosition]);
                     }
                 }
@@ -372,15 +383,15 @@ namespace Galtarix.QUANODOR.Shared
         /// <returns>The file BOM size.</returns>
         public static int GetFileBomSize(Stream stream)
         {
-            // Entries are checked in order and the first match wins. Because FF FE comes before FF
-            // FE 00 00, a UTF-32 LE file is reported as having a 2-byte BOM.
+            // Entries are checked in order and the first match wins, so FF FE 00 00 comes before
+            // FF FE.
             var fileBoms = new List<byte[]>
                        {
                            new byte[] { 0xEF, 0xBB, 0xBF }, // UTF8
                            new byte[] { 0xFE, 0xFF }, // UTF-16 BE
+                           new byte[] { 0xFF, 0xFE, 0x00, 0x00 }, // UTF-32 LE
                            new byte[] { 0xFF, 0xFE }, // UTF-16 LE
                            new byte[] { 0x00, 0x00, 0xFE, 0xFF }, // UTF-32 BE (an unusual encoding)
-                           new byte[] { 0xFF, 0xFE, 0x00, 0x00 }, // UTF-32 LE
                            new byte[] { 0x2B, 0x2F, 0x76, 0x38 }, // UTF-7
                            new byte[] { 0x2B, 0x2F, 0x76, 0x39 }, // UTF-7
                            new byte[] { 0x2B, 0x2F, 0x76, 0x2B }, // UTF-7
@@ -441,15 +452,15 @@ namespace Galtarix.QUANODOR.Shared
             var timer = new System.Diagnostics.Stopwatch();
             timer.Start();
 
-            // Dictionary order is not guaranteed, so when BOMs overlap, such as UTF-16 LE and
-            // UTF-32 LE, the encoding picked depends on enumeration order.
+            // Dictionary order is not guaranteed by contract, but entries enumerate in insertion
+            // order here, so the UTF-32 LE BOM is listed before the UTF-16 LE BOM it starts with.
             var fileEncodings = new Dictionary<byte[], Encoding>
                                 {
                                     {                                        new byte[] {0xEF, 0xBB, 0xBF}, Encoding.UTF8                                                                        },
                                     {                                        new byte[] {0xFE, 0xFF}, new UnicodeEncoding(true, true)                                                                        },
+                                    {                                        new byte[] {0xFF, 0xFE, 0x00, 0x00}, new UTF32Encoding(false, true)                                                                        },
                                     {                                        new byte[] {0xFF, 0xFE}, new UnicodeEncoding(false, true)                                                                        },
                                     {                                        new byte[] {0x00, 0x00, 0xFE, 0xFF}, new UTF32Encoding(true, true)                                                                        },
-                                    {                                        new byte[] {0xFF, 0xFE, 0x00, 0x00}, new UTF32Encoding(false, true)                                                                        },
                                     {                                        new byte[] {0x2B, 0x2F, 0x76, 0x38}, Encoding.UTF7                                                                        },
                                     {                                        new byte[] {0x2B, 0x2F, 0x76, 0x39}, Encoding.UTF7                                                                        },
                                     {                                        new byte[] {0x2B, 0x2F, 0x76, 0x2B}, Encoding.UTF7                                                                        },

@@ -67,5 +67,33 @@ namespace Galtarix.QUANODOR.Shared.Tests
                 File.Delete(file);
             }
         }
+
+        [Fact]
+        public void LinePositionsRightForCharactersOutsideTheBasicPlaneAndForUtf32()
+        {
+            string file = Path.GetTempFileName();
+            try
+            {
+                File.WriteAllText(file, "Name\U0001F600;City\r\nMüller;Köln\r\n", new UTF8Encoding(true));
+                using (var reader = new TextReader())
+                {
+                    reader.Open(file);
+                    List<TextFileLine> lines = reader.GetLines(10, 0);
+
+                    Assert.Equal(3 + Encoding.UTF8.GetByteCount("Name\U0001F600;City\r\n"), lines[1].FilePosition);
+                    Assert.Equal("Müller;Köln", TextReader.GetLine(file, lines[1].FilePosition));
+                    // read again from the start, the BOM is skipped again
+                    Assert.Equal("Name\U0001F600;City", reader.GetLines(10, 0)[0].Line);
+                }
+
+                File.WriteAllText(file, "Name;City\r\nMüller;Köln\r\n", new UTF32Encoding(false, true));
+                Assert.Equal(4, TextReader.GetFileBomSize(file));
+                Assert.Equal("Müller;Köln", TextReader.GetLines(file, 10, 4, false)[1].Line);
+            }
+            finally
+            {
+                File.Delete(file);
+            }
+        }
     }
 }
