@@ -541,8 +541,10 @@ namespace Galtarix.QUANODOR.LoadBalancer
             bool retVal;
 
             QUANODORConfigProxy configProxy = null;
+            bool configProxyCreated = false;
             QUANODORQueryProxy queryProxy = null;
             QUANODORStreamingProxy streamingProxy = null;
+            bool streamingProxyCreated = false;
 
             // check config interface proxy
             ServerLogging.LogGetMutex("LB Cluster Node Mutex", _logger, "SetupProxies() - 1");
@@ -644,6 +646,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                     {
                         configProxy = Galtarix.QUANODOR.ConfigInterface.ConnectionHelper.Connect( serverName, instanceName, port, false, NodeSettings.Domain, userName, encryptedPassword, true );
                     }
+                    configProxyCreated = true;
                     ServerLogging.LogDebug( NodeSettings + " - Create configuration proxy.", _logger );
                 }
 
@@ -657,6 +660,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                     {
                         streamingProxy = Galtarix.QUANODOR.ConfigInterface.ConnectionHelper.ConnectToStream( serverName, instanceName, port, false, NodeSettings.Domain, userName, encryptedPassword );
                     }
+                    streamingProxyCreated = true;
                     ServerLogging.LogDebug( NodeSettings + " - Create streaming proxy.", _logger );
                 }
 
@@ -692,11 +696,19 @@ namespace Galtarix.QUANODOR.LoadBalancer
                 // SetupProxies calls skip connecting. Other exceptions leave the flag unchanged.
                 _nodeCommunicationBrokenFlag = true;
                 ServerLogging.LogDebug("Setup proxies CommunicationException: " + exc.Message, _logger);
+                if (configProxyCreated && configProxy != null)
+                    configProxy.Abort();
+                if (streamingProxyCreated && streamingProxy != null)
+                    streamingProxy.Abort();
                 throw;
             }
             catch (Exception exc)
             {
                 ServerLogging.LogDebug("Setup proxies exception: " + exc.Message, _logger);
+                if (configProxyCreated && configProxy != null)
+                    configProxy.Abort();
+                if (streamingProxyCreated && streamingProxy != null)
+                    streamingProxy.Abort();
                 throw;
             }
 
