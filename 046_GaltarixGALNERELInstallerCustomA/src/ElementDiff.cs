@@ -60,7 +60,7 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
 
         private ElementDiff()
         {
-            // Starts as a difference so that elements with different names, or an ElemCompared
+            // Starts as a difference so that elements with different names, or two elements
             // with no attributes, are reported as differing without being examined.
             IsDiff = true;
             AttributesAdded = new List<XAttribute>();
@@ -122,10 +122,10 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
             diff.ElemCompared = elemCompared;
             diff.ElemComparedTo = elemComparedTo;
 
-            // With a name mismatch or no attributes on ElemCompared, all lists stay empty and the
-            // gap stays 0, so such an element can look like a perfect closest match.
+            // With a name mismatch all lists stay empty and the gap is infinite, so such an
+            // element is never taken as the closest match.
             if (elemCompared.Name.Equals(elemComparedTo.Name) &&
-                elemCompared.Attributes().Count() > 0)
+                (elemCompared.Attributes().Count() > 0 || elemComparedTo.Attributes().Count() > 0))
             {
                 int count = 0;
                 int length = elemCompared.Attributes().Count();
@@ -169,6 +169,10 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
 
                 // Update diff based on whether we found differences or not
                 diff.IsDiff = diff.NumDiffAttributes() > 0;
+            }
+            else if (!elemCompared.Name.Equals(elemComparedTo.Name))
+            {
+                diff.AttributeDiffGap = double.PositiveInfinity;
             }
 
             return diff;
