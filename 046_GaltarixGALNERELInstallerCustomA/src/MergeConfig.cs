@@ -436,7 +436,7 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
                                 newConfigInnerElem.Remove();
                             }
                         }
-                        else
+                        else if (!curConfigInnerElem.Value.Equals(oldConfigInnerElem.Value))
                         {
                             logConflict(newConfigInnerElem,
                                         oldConfigInnerElem,
@@ -533,9 +533,19 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
             // So we might need to modify the new config element to resolve any possible merge conflicts???
             XElement newElem = curNewConfigDiff.ElemComparedTo;
             // Called only with a non-null newElem; if the old parent has no child of this name,
-            // this returns null and the next line throws.
+            // this returns null and the element is logged as a conflict.
             ElementDiff curOldConfigDiff = findClosestMatchingElement(newElem,
                                                                       oldConfigElems);
+            if (curOldConfigDiff == null)
+            {
+                logConflict(newElem,
+                            null,
+                            curElem,
+                            "Cannot add or replace new element from " +
+                            CONFIG_ID_CUR + ". Using " +
+                            CONFIG_ID_NEW + " version.");
+                return;
+            }
             // Proceeds when the new sibling equals its old counterpart by attributes while the
             // user's copy differs, or when the user changed no attribute values. Otherwise both
             // sides changed values and it is a conflict.
@@ -679,8 +689,17 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
             XElement newElem = curNewConfigDiff.ElemComparedTo;
             ElementDiff curOldConfigDiff = findClosestMatchingElement(newElem, 
                                                                       oldConfigElems);
-            // The same condition as in mergeAddedElements; curOldConfigDiff would be null, and
-            // this line would throw, if the old parent had no child of this name.
+            if (curOldConfigDiff == null)
+            {
+                logConflict(newElem,
+                            null,
+                            curElem,
+                            "Cannot add or replace new element from " +
+                            CONFIG_ID_CUR + ". Using " +
+                            CONFIG_ID_NEW + " version.");
+                return;
+            }
+            // The same condition as in mergeAddedElements.
             if ((curOldConfigDiff.NumDiffAttributes() == 0 &&
                 curNewConfigDiff.NumDiffAttributes() > 0) ||
                 curNewConfigDiff.AttributesChanged.Count() == 0)
