@@ -203,8 +203,8 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
         }
 
         /// <summary>
-        /// This runs with CustomActionData, not session properties. Every exception is caught and
-        /// logged here, so the Session overload above returns Success even when merging fails.
+        /// This runs with CustomActionData, not session properties. Every exception is logged here
+        /// and rethrown, so the Session overload above returns Failure when merging fails.
         /// </summary>
         public static void MergeConfigsOnPatchInstall(ISession session)
         {
@@ -274,6 +274,7 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
             catch (Exception e)
             {
                 session.Log("MergeConfigCustomAction.MergeConfigsOnPatchInstall(ISession) EXCEPTION: " + e.ToString());
+                throw;
             }
             finally
             {
@@ -578,10 +579,9 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
                 }
 
                 string cachePath = customActionData[CONFIGCACHE];
-                // This logs File.Exists for a directory path, so it reports false even when the
-                // cache folder exists.
+                // This logs whether the cache folder exists.
                 session.Log("MergeConfigCustomAction.RemoveAllConfigs: " + cachePath + " exists = " +
-                  File.Exists(cachePath));
+                  Directory.Exists(cachePath));
 
                 //Remove all the cached config files:
                 session.Log(METHOD_PREFIX + "Remove all cached config files.");
@@ -700,10 +700,9 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
             }
 
             var parentDirPath = Path.GetDirectoryName(cachePath);
-            // GetFileSystemEntries on the parent runs before the Exists check, so a missing parent
-            // throws to the caller.
+            // Entries of the parent are counted only when the parent exists.
             session.Log(parentDirPath + " exists = " + Directory.Exists(parentDirPath) + " : numEntries = "
-                + Directory.GetFileSystemEntries(parentDirPath).Count());
+                + (Directory.Exists(parentDirPath) ? Directory.GetFileSystemEntries(parentDirPath).Count() : 0));
 
             if (Directory.Exists(parentDirPath) && Directory.GetFileSystemEntries(parentDirPath).Count() == 0)
             {
