@@ -133,20 +133,20 @@ namespace PatchInstaller
 			_commandLineArgs = new Dictionary<string, string>();
 			_commandLineArgs = returnCommandLineArgs(_rawArgs);
 			
-			// Both keys are read here without a check, so "OEM" and "upgradetype" must be on the
-			// command line; otherwise the constructor throws KeyNotFoundException before
-			// CheckCommandLineArgs can report the help text.
-			IsThinClient = _commandLineArgs[CMD_OEM].EndsWith(OEM_THINCLIENT);
-			IsQUANODOR = _commandLineArgs[CMD_OEM].Equals(OEM_QUANODOR);
-			IsQUANODORAdmin = _commandLineArgs[CMD_OEM].Equals(OEM_QUANODORAdmin);
-			IsKTT = _commandLineArgs[CMD_OEM].StartsWith(OEM_KTT);
-			IsKTM = _commandLineArgs[CMD_OEM].StartsWith(OEM_KTM);
-			IsDOXiS = _commandLineArgs[CMD_OEM].StartsWith(OEM_DOXIS);
+			// A missing "OEM" or "upgradetype" argument leaves the flags false, so
+			// CheckCommandLineArgs can report the help text later.
+			string oem = GetCmdLineArgs(CMD_OEM) ?? string.Empty;
+			IsThinClient = oem.EndsWith(OEM_THINCLIENT);
+			IsQUANODOR = oem.Equals(OEM_QUANODOR);
+			IsQUANODORAdmin = oem.Equals(OEM_QUANODORAdmin);
+			IsKTT = oem.StartsWith(OEM_KTT);
+			IsKTM = oem.StartsWith(OEM_KTM);
+			IsDOXiS = oem.StartsWith(OEM_DOXIS);
 
 			// Matching is case sensitive, so "sp" sets none of the three upgrade flags.
-			IsServicePack = _commandLineArgs[CMD_UPGRADETYPE] == "SP";
-			IsFixPack = _commandLineArgs[CMD_UPGRADETYPE] == "P";
-			IsLanguagePack = _commandLineArgs[CMD_UPGRADETYPE] == "LP";
+			IsServicePack = GetCmdLineArgs(CMD_UPGRADETYPE) == "SP";
+			IsFixPack = GetCmdLineArgs(CMD_UPGRADETYPE) == "P";
+			IsLanguagePack = GetCmdLineArgs(CMD_UPGRADETYPE) == "LP";
 			#endregion OEM flavor
 		}
 		#endregion constructor
@@ -173,14 +173,17 @@ namespace PatchInstaller
 				//2.1 read registry
 				try
 				{
-					// Throws when the product's CurrentVersion is missing ("0.0"). Every exception
-					// here becomes the "cannot be found" message.
+					// Throws when the product's CurrentVersion is missing ("0.0"), before any value
+					// is kept. The text of any later exception is passed on in the error message.
 					ReadRegistryValues();
 				}
-				catch(Exception)
+				catch(Exception ex)
 				{
-					//registry entries could not be found, or were empty
-					ErrorMessage = string.Format("Error reading registry, the target product '{0}' cannot be found.", CMD_ProductName);
+					//registry entries could not be found, or were empty; any other failure is passed on
+					ErrorMessage = _registryData.Count == 0
+						? string.Format("Error reading registry, the target product '{0}' cannot be found.", CMD_ProductName)
+						: string.Format("Error reading registry for the target product '{0}': {1}", CMD_ProductName, ex.Message);
+					ErrorMessageBoxTitle = DEFAULT_TITLE;
 					return false;
 				}
 
@@ -713,6 +716,7 @@ namespace PatchInstaller
 				if (cmdlineArgs[CMD_UPGRADETYPE] == "LP")
 				{
 					if (cmdlineArgs.Keys.Contains(CMD_LANGUAGE) &&
+						_languageNameByKey.ContainsKey(cmdlineArgs[CMD_LANGUAGE]) &&
 						cmdlineArgs.Keys.Contains(CMD_TARGETMAJORMINOR))
 					{
 						CMD_Language = cmdlineArgs[CMD_LANGUAGE];
@@ -846,7 +850,10 @@ namespace PatchInstaller
 			}
 			else
 			{
-				returnValue = galtarixKey.GetValue(hk_keyname, hk_default).ToString();
+				using (galtarixKey)
+				{
+					returnValue = galtarixKey.GetValue(hk_keyname, hk_default).ToString();
+				}
 			}
 			return returnValue;
 		}
@@ -913,8 +920,7 @@ namespace PatchInstaller
 			}
 			else if (cmdlineArgs[CMD_UPGRADETYPE] == "LP")
 			{
-				// Throws KeyNotFoundException for a language code that is not in
-				// _languageNameByKey.
+				// CheckCommandLineArgs has refused a language code that is not in _languageNameByKey.
 				_textVariables.Add(TV_VERSIONANDCOMPLEMENT, _installedGaltarixVersion.MajorMinor + " " + _languageNameByKey[cmdlineArgs[CMD_LANGUAGE]] + " Language Pack");
 				_textVariables.Add(TV_LPALREADYINSTALLED, "The language pack is already installed");
 			}

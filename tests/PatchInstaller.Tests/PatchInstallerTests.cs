@@ -44,7 +44,10 @@ namespace PatchInstaller.Tests
             var start = new ProcessStartInfo("mono", "\"" + Path.Combine(Dir, "PatchInstaller.exe") + "\" /quiet /productname KTM /mspfile fix.msp " + arguments + @" /log ""logs\patch.log""")
             { UseShellExecute = false, WorkingDirectory = Dir };
             using (Process p = Process.Start(start))
-                p.WaitForExit();
+            {
+                // A crash shows a message box even in quiet mode: it would wait for a click.
+                if (!p.WaitForExit(60000)) p.Kill();
+            }
             return File.ReadAllText(log);
         }
 
@@ -61,6 +64,8 @@ namespace PatchInstaller.Tests
 
         [Theory]
         [InlineData("/OEM KTM /upgradetype P", "The name of the Windows Patch file (.msp) is not initialized.")]
+        [InlineData("/upgradetype P /kofaxversion 6.0.1.2.0.100", "The name of the Windows Patch file (.msp) is not initialized.")]
+        [InlineData("/OEM KTM /upgradetype LP /language de /targetmajorminor 6.0", "The name of the Windows Patch file (.msp) is not initialized.")]
         [InlineData("/OEM KTT /upgradetype P /kofaxversion 6.0.1.2.0.100", "Error reading registry, the target product 'KTM' cannot be found.")]
         [InlineData("/OEM DOXiS /upgradetype P /kofaxversion 6.0.1.2.0.100", "The target product KTM is not installed.")]
         [InlineData("/OEM QUANODORAdmin /upgradetype P /kofaxversion 5.5.0.1.0.1", "KTM must be installed on a 32-bit operating system.")]
