@@ -86,12 +86,14 @@ namespace PatchInstaller
                 psi.Arguments = VC90VS2008_Arguments_UI;
 
             psi.FileName = VC90VS2008_Installer;
-            Process process = Process.Start(psi);
-            if (!process.HasExited)
+            using (Process process = Process.Start(psi))
             {
-                process.WaitForExit();
+                if (!process.HasExited)
+                {
+                    process.WaitForExit();
+                }
+                return process.ExitCode;
             }
-            return process.ExitCode;
         }
     }
 }
