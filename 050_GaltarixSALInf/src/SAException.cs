@@ -101,15 +101,14 @@ namespace Galtarix.SAL.Inf
 
         /// <summary>
         /// The base message is the inner exception's formatted Message, and it already carries the
-        /// inner module prefix. The arguments are also copied, so Message formats the text a second
-        /// time and adds this module's prefix in front. With a non-null argument array, literal
-        /// braces left in the formatted text can make that second format throw.
+        /// inner module prefix. The arguments are not copied, so Message only adds this module's
+        /// prefix in front and does not format the text a second time.
         /// </summary>
         public SAException(string strModuleID, SAException oExc): base(oExc.Message, oExc) 
         {
             m_strModuleID        = strModuleID;
             m_nError             = oExc.Error;
-            m_oaMessageArguments = oExc.MessageArguments;
+            m_oaMessageArguments = null;
         }
 
         public SAException(string strModuleID, System.Exception oExc): base(oExc.Message, oExc) 
