@@ -88,7 +88,7 @@ namespace Galtarix.SAL.Inf
                     // The match must start after index 0, so a manifest name equal to the
                     // requested name plus the suffix does not match. Only names with a namespace
                     // prefix do, and the first one found wins.
-                    if (strTmp.IndexOf(str) > 0)
+                    if (strTmp.EndsWith("." + str, StringComparison.Ordinal))
                     {
                         string strToReturn = strTmp.Replace(cm_strResSuffix, "");
                         return strToReturn;
@@ -144,7 +144,7 @@ namespace Galtarix.SAL.Inf
             string str = GetString(nResId);
             // When the parameters are null, the string is returned unformatted. Braces in it are
             // then not treated as placeholders.
-            if (null == oaParameters)
+            if (null == oaParameters || null == str)
             {
                 return str;
             }
