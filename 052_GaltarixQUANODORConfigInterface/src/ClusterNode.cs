@@ -229,11 +229,13 @@ namespace Galtarix.QUANODOR.ConfigInterface
     {
       int readVersionNumber = 0;
       bool exit = false;
+      bool advance = true;
 
       // Stops at the next node named "ClusterNode", which is the end tag after a normal Save.
       // Names that are not recognized are skipped.
-      while (reader.Read() && !exit)
+      while (!exit && (!advance || reader.Read()))
       {
+        advance = false;
         switch (reader.Name)
         {
           case "Version":
@@ -296,6 +298,10 @@ namespace Galtarix.QUANODOR.ConfigInterface
 
           case "ClusterNode":
             exit = true;
+            break;
+
+          default:
+            advance = true;
             break;
         }
       }

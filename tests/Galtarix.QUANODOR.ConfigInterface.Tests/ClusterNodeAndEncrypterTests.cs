@@ -30,6 +30,27 @@ namespace Galtarix.QUANODOR.ConfigInterface.Tests
     }
 
     [Fact]
+    public void ClusterNodeSavedWithoutIndentLoadsEveryFieldAndStopsAtItsEndTag()
+    {
+      var node = new ClusterNode("node1", "inst", 22001, false, "dom", "admin", "s3cret");
+      var text = new StringWriter();
+      XmlWriter writer = XmlWriter.Create(text, new XmlWriterSettings { OmitXmlDeclaration = true });
+      writer.WriteStartElement("Nodes");
+      node.Save(ref writer);
+      writer.WriteElementString("Next", "1");
+      writer.WriteEndElement();
+      writer.Flush();
+
+      XmlReader reader = XmlReader.Create(new StringReader(text.ToString()));
+      reader.ReadToFollowing("ClusterNode");
+      var loaded = new ClusterNode();
+      loaded.Load(ref reader);
+
+      Assert.Equal(new object[] { "node1", "inst", 22001, "dom", "admin" }, new object[] { loaded.ServerName, loaded.InstanceName, loaded.Port, loaded.Domain, loaded.UserName });
+      Assert.Equal(new object[] { XmlNodeType.EndElement, "ClusterNode" }, new object[] { reader.NodeType, reader.Name });
+    }
+
+    [Fact]
     public void StoredSqlPasswordIsEncryptedAndDecryptsBack()
     {
       string password = "sql-pass";
