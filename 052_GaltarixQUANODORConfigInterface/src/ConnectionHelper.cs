@@ -28,7 +28,17 @@ namespace Galtarix.QUANODOR.ConfigInterface
         // Makes a round trip so that a wrong address or bad credentials fail here, with the
         // messages below, rather than on first use.
         if (pingWithCredentials)
-          proxy.PingWithCredentials();
+        {
+          try
+          {
+            proxy.PingWithCredentials();
+          }
+          catch
+          {
+            proxy.Abort();
+            throw;
+          }
+        }
       }
       catch (EndpointNotFoundException ex)
       {
