@@ -57,7 +57,8 @@ namespace Galtarix.QUANODOR.ConfigInterface
 			bool FullExport = false;
 			DatabaseImportExportSettings elem = null;
 	
-			while (reader.Read())
+			reader.Read();
+			while (!reader.EOF)
 			{
 				switch (reader.Name)
 				{
@@ -69,7 +70,8 @@ namespace Galtarix.QUANODOR.ConfigInterface
 						FullExport = false;
 
 						bool exit = false;
-						while (reader.Read() && exit == false)
+						reader.Read();
+						while (exit == false && !reader.EOF)
 						{
 							switch (reader.Name)
 							{
@@ -97,6 +99,10 @@ namespace Galtarix.QUANODOR.ConfigInterface
 								case "Database":
                   exit = true;
 									break;
+
+								default:
+									reader.Read();
+									break;
 							}
 						}
 						elem.DatabaseName = DatabaseName;
@@ -105,10 +111,15 @@ namespace Galtarix.QUANODOR.ConfigInterface
 						elem.DatabaseType = DatabaseType;
 
 						settings.Add(elem);
+						reader.Read();
 						break;
 
 						case "Version":
 							readVersionNumber = reader.ReadElementContentAsInt();
+							break;
+
+						default:
+							reader.Read();
 							break;
 					}
 				}

@@ -52,6 +52,22 @@ namespace Galtarix.QUANODOR.ConfigInterface.Tests
     }
 
     [Fact]
+    public void ManifestWrittenWithoutWhitespaceKeepsEveryDatabaseAndField()
+    {
+      File.WriteAllText(Path.Combine(_folder, "Content.xml"),
+        "<DatabaseSettings><Version>1</Version><Database><DatabaseName>Vendors</DatabaseName><DatabaseFolder>Vendors</DatabaseFolder>" +
+        "<FullExport>true</FullExport><DatabaseType>1</DatabaseType></Database><Database><DatabaseName>Customers</DatabaseName>" +
+        "<DatabaseFolder>Customers</DatabaseFolder><FullExport>false</FullExport></Database></DatabaseSettings>");
+
+      var read = DatabaseImportExportSettings.ReadContentFileAndSettings(_folder, null, 1);
+
+      Assert.Equal(new[] { "Vendors", "Customers" }, read.ConvertAll(s => s.DatabaseName));
+      Assert.Equal(Path.Combine(_folder, "Customers"), read[1].Folder);
+      Assert.True(read[0].FullExport);
+      Assert.Equal(eDatabaseType.RelationalDBServer, read[0].DatabaseType);
+    }
+
+    [Fact]
     public void MissingManifestUnknownDatabaseAndEscapingFolderAreRefused()
     {
       var missing = Assert.Throws<Exception>(() => DatabaseImportExportSettings.ReadContentFileAndSettings(_folder, null, 1));
