@@ -30,7 +30,7 @@ internal partial class Module1
 	[DllImport("ResSearch_Interface.dll", EntryPoint = "?InsertFilter@CareQuery@FoX@@QEAAIPEBD0MW4_eStrType@Care2@3@GG@Z", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public unsafe static extern uint AddQueryTerm(FoX.CareQuery* p0, NativeBuffer* p1, float p2, FoX.Care2._eStrType p3, ushort p4, ushort p5);
+	public unsafe static extern uint AddQueryTerm(FoX.CareQuery* p0, NativeBuffer* p1, NativeBuffer* p2, float p3, FoX.Care2._eStrType p4, ushort p5, ushort p6);
 
 	/// <summary>
 	/// Call this once per CreateCareQuery result. After it returns, any pointer from
@@ -74,7 +74,7 @@ internal partial class Module1
 	[DllImport("ResSearch_Interface.dll", EntryPoint = "?GetValue@RecordFilter@FoX@@UEAA?AV?$basic_string@DU?$char_traits@D@std@@V?$allocator@D@2@@std@@PEBD1@Z", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NativeBuffer* GetFilterField(FoX.RecordFilter* p0, NativeBuffer* p1, NativeBuffer* p2);
+	public unsafe static extern NativeBuffer* GetFilterField(FoX.RecordFilter* p0, NativeBuffer* p1, NativeBuffer* p2, NativeBuffer* p3);
 
 	/// <summary>
 	/// p1 is passed as a 64-bit value where the export takes a pointer. This only lines up on a
@@ -132,12 +132,12 @@ internal partial class Module1
 	[DllImport("ResSearch_Interface.dll", EntryPoint = "?SetDataSetLabel@RecordSearch@Care2@FoX@@QEAAIPEAVBackRecordCollection@23@I@Z", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public unsafe static extern uint GetSearchOption(FoX.Care2.RecordSearch* p0, uint p1);
+	public unsafe static extern uint GetSearchOption(FoX.Care2.RecordSearch* p0, ulong p1, uint p2);
 
 	[DllImport("ResSearch_Interface.dll", EntryPoint = "?AddDataSet@RecordSearch@Care2@FoX@@QEAAIPEAVBackRecordCollection@23@I@Z", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public unsafe static extern uint GetSearchLimit(FoX.Care2.RecordSearch* p0, uint p1);
+	public unsafe static extern uint GetSearchLimit(FoX.Care2.RecordSearch* p0, ulong p1, uint p2);
 
 	[DllImport("ResSearch_Interface.dll", EntryPoint = "?Setup@RecordSearch@Care2@FoX@@QEAAIW4SearchTypeVersion@23@@Z", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
@@ -219,12 +219,12 @@ internal partial class Module1
 	[DllImport("ResSearch_Interface.dll", EntryPoint = "?GetField@TextReader@FoX@@QEAA?AV?$basic_string@DU?$char_traits@D@std@@V?$allocator@D@2@@std@@H@Z", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NativeBuffer* ReadLine(FoX.TextReader* p0, NativeBuffer* p1);
+	public unsafe static extern NativeBuffer* ReadLine(FoX.TextReader* p0, NativeBuffer* p1, int p2);
 
 	[DllImport("ResSearch_Interface.dll", EntryPoint = "?GetField@TextReader@FoX@@QEAAXAEAV?$basic_string@DU?$char_traits@D@std@@V?$allocator@D@2@@std@@H@Z", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public unsafe static extern void OpenTextFile(FoX.TextReader* p0, NativeBuffer* p1);
+	public unsafe static extern void OpenTextFile(FoX.TextReader* p0, NativeBuffer* p1, int p2);
 
 	[DllImport("ResSearch_Interface.dll", EntryPoint = "?MoveToEndOfRecord@TextReader@FoX@@QEAAXXZ", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
