@@ -79,9 +79,12 @@ namespace Galtarix.QUANODOR.Service
         /// <param name="args">arguments</param>
         protected override void OnStart(string[] args)
         {
-            // A failed host start is reported only through the event log; the return value is
-            // discarded here, so OnStart still returns normally.
-            this.CreateServiceHost(GlobalSettings.CurrentInstanceName);
+            // A failed host start is written to the event log; OnStart then throws so the
+            // service is not reported as running.
+            if (!this.CreateServiceHost(GlobalSettings.CurrentInstanceName))
+            {
+                throw new InvalidOperationException("The service host could not be opened.");
+            }
         }
 
         /// <summary>
@@ -102,7 +105,7 @@ namespace Galtarix.QUANODOR.Service
         /// <returns>Returns true if the service host was opened</returns>
         public bool CreateServiceHost(string InstanceName)
         {
-            RegistryKeyReader registryReader = new RegistryKeyReader(GlobalSettings.CurrentInstanceName);
+            RegistryKeyReader registryReader = new RegistryKeyReader(InstanceName);
             bool bStart = false;
 
 
