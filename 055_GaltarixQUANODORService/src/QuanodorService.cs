@@ -36,8 +36,11 @@ namespace Galtarix.QUANODOR.Service {
     protected override void OnStart(string[] args) {
       // Passing null makes CreateServiceHost read every setting from the config file; only
       // self-hosted and test callers pass their own settings. A failed start is logged and returns
-      // false, so OnStart itself never throws.
-      CreateServiceHost(null);
+      // false; OnStart then releases the host and throws so the service does not report itself running.
+      if (!CreateServiceHost(null)) {
+        CloseServiceHost();
+        throw new InvalidOperationException("The service host could not be started.");
+      }
     }
 
     /// <summary>
@@ -168,10 +171,6 @@ namespace Galtarix.QUANODOR.Service {
         // The host is closed before the instance is disposed so no call is still dispatched to an
         // object being torn down.
         _searchAndMatchingServerHost.Close();
-        var searchAndMatchingServerImpl = _searchAndMatchingServerHost.SingletonInstance as SearchAndMatchingServerImpl;
-        if (searchAndMatchingServerImpl != null) {
-          searchAndMatchingServerImpl.Dispose();
-        }
       } catch (Exception exception) {
         Console.WriteLine(exception.Message);
       } finally {
@@ -179,6 +178,15 @@ namespace Galtarix.QUANODOR.Service {
         // the port for an immediate restart.
         if (_searchAndMatchingServerHost != null && _searchAndMatchingServerHost.State == CommunicationState.Faulted) {
           _searchAndMatchingServerHost.Abort();
+        }
+
+        try {
+          var searchAndMatchingServerImpl = _searchAndMatchingServerHost.SingletonInstance as SearchAndMatchingServerImpl;
+          if (searchAndMatchingServerImpl != null) {
+            searchAndMatchingServerImpl.Dispose();
+          }
+        } catch (Exception exception) {
+          Console.WriteLine(exception.Message);
         }
 
         // Cleared even when Close or Dispose threw, so a later call never touches the old host
