@@ -70,9 +70,12 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
                 // Directories are listed as well as files, recursively, so empty subfolders reach
                 // the archiver too.
                 List<string> filesToOpen = Directory.GetFileSystemEntries(path, "*", SearchOption.AllDirectories).ToList();
-                // Returns null when the folder is empty, so the Length read below would then throw
-                // a NullReferenceException.
+                // Returns null when the folder is empty, which is reported as an invalid folder.
                 benchmarkSetFileInfo = ZipBenchmarkSet(filesToOpen, path);
+                if (benchmarkSetFileInfo == null)
+                {
+                    throw new ArgumentException("The folder contains nothing to upload.", "folder");
+                }
                 long benchmarkSetFileInfoLength = benchmarkSetFileInfo.Length;
                 // The check uses the compressed zip length, not the uncompressed data size.
                 if (benchmarkSetFileInfoLength > MaximumAssetSizeInBytes)
@@ -134,7 +137,15 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
             // them.
             archiver.FileNotReadableEvent += OnFileReadError;
             archiver.ProgressChangedEvent += OnProgressChangedProxy;
-            archiver.CompressFiles(benchmarkSetFile.FullName, fileList, directoryName);
+            try
+            {
+                archiver.CompressFiles(benchmarkSetFile.FullName, fileList, directoryName);
+            }
+            catch
+            {
+                FileDeletion.TryToDeleteFile(benchmarkSetFile);
+                throw;
+            }
 
             return benchmarkSetFile;
         }
