@@ -67,7 +67,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
       RepositoryException repositoryException = new RepositoryException(errorCode, errorString, innerException);
       // Placeholder {0} is the newline separator, so the three values appear on separate lines.
       // The stack trace is the current call stack, not the inner exception's.
-      ErrorHandler.Log.LogError("Throwing RepositoryException: ErrorCode: {1}{0}Message: {2}{0}StackTrace: {3}", (object) Environment.NewLine, (object) repositoryException.ToString(), (object) errorString, (object) Environment.StackTrace);
+      ErrorHandler.Log.LogError("Throwing RepositoryException: ErrorCode: {1}{0}Message: {2}{0}StackTrace: {3}", (object) Environment.NewLine, (object) errorCode.ToString(), (object) errorString, (object) Environment.StackTrace);
       ErrorHandler.LogInnerExceptions(innerException);
       return repositoryException;
     }
