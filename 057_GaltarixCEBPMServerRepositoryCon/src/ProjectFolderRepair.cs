@@ -33,6 +33,10 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
             }
 
             // The project file is loaded only to read its classes and training-set paths.
+            if (projectFile == null)
+            {
+                return; // No project given, nothing should be updated
+            }
             var projectManager = KttProjectManager.CreateFromFpr(projectFile, null);
 
             // When the classes on disk already match the project, nothing is updated and the diff
