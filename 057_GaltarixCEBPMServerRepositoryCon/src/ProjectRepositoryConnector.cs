@@ -252,11 +252,12 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
         /// </summary>
         public void Connect(bool overwriteSession, string username, string password)
         {
-            // Each call with the setting on adds another subscription to the process-wide
+            // With the setting on, a single subscription is kept on the process-wide
             // ServicePointManager callback. The callback returns true only when the platform found
             // no policy errors.
             if (AcceptAllCertificatesIsSet())
             {
+                ServicePointManager.ServerCertificateValidationCallback -= ServerCertificateValidationCallback;
                 ServicePointManager.ServerCertificateValidationCallback += ServerCertificateValidationCallback;
             }
 
@@ -549,7 +550,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
         /// <param name="chain">not important</param>
         /// <param name="sslPolicyErrors">the errors found by the platform's certificate validation.</param>
         /// <returns>true if the platform's certificate validation reported no errors.</returns>
-        private bool ServerCertificateValidationCallback(object sender, X509Certificate certificate, X509Chain chain, SslPolicyErrors sslPolicyErrors)
+        private static bool ServerCertificateValidationCallback(object sender, X509Certificate certificate, X509Chain chain, SslPolicyErrors sslPolicyErrors)
         {
             // Returns true only when the platform's own certificate validation reported no errors.
             return sslPolicyErrors == SslPolicyErrors.None;
