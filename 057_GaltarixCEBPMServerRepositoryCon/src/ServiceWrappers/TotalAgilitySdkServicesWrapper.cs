@@ -1,5 +1,6 @@
 using System;
 using System.Configuration;
+using System.Threading;
 using System.ServiceModel.Channels;
 using Agility.Sdk.Model.Categories;
 using Agility.Sdk.Model.Resources;
@@ -96,11 +97,12 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.ServiceWrappers
 
     /// <summary>
     /// Swaps the process-wide "SdkServicesLocation" app setting for the lifetime of the instance
-    /// and puts the previous value back on dispose. The setting is shared by every thread, so calls
-    /// running at the same time can see each other's location.
+    /// and puts the previous value back on dispose. The setting is shared by every thread, so a lock
+    /// is held from construction until dispose and other threads wait for their turn.
     /// </summary>
     internal sealed class TotalAgilitySdkEndpointReplacer : IDisposable
     {
+        private static readonly object SyncRoot = new object();
         private readonly string _oldLocation;
         private bool _disposed;
 
@@ -108,8 +110,17 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.ServiceWrappers
         {
             // Captured before overwriting so Dispose can restore it. If the key was absent, null
             // is restored.
-            _oldLocation = ConfigurationManager.AppSettings["SdkServicesLocation"];
-            ConfigurationManager.AppSettings["SdkServicesLocation"] = newLocation;
+            Monitor.Enter(SyncRoot);
+            try
+            {
+                _oldLocation = ConfigurationManager.AppSettings["SdkServicesLocation"];
+                ConfigurationManager.AppSettings["SdkServicesLocation"] = newLocation;
+            }
+            catch
+            {
+                Monitor.Exit(SyncRoot);
+                throw;
+            }
         }
 
         public static TotalAgilitySdkEndpointReplacer Use(string newLocation)
@@ -133,7 +144,14 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.ServiceWrappers
 
             if (disposing)
             {
-                ConfigurationManager.AppSettings["SdkServicesLocation"] = _oldLocation;
+                try
+                {
+                    ConfigurationManager.AppSettings["SdkServicesLocation"] = _oldLocation;
+                }
+                finally
+                {
+                    Monitor.Exit(SyncRoot);
+                }
             }
 
             _disposed = true;
