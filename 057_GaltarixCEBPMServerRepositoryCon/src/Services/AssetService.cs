@@ -52,8 +52,8 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
 
         private AssetSummary GetAssetSummary(string assetName, CategoryIdentity categoryIdentity)
         {
-            // Only the first 5 summaries of a category are searched, so an asset beyond them is
-            // reported as not found.
+            // The third argument is the asset type, not a count: the summaries of asset type 5 in
+            // the category are searched for the asset name.
             return _assetService.GetAssetSummaries(_sessionId, categoryIdentity, 5).FirstOrDefault(a => a.Identity.Name == assetName);
         }
     }
