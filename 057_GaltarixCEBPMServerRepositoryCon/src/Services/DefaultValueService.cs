@@ -60,6 +60,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
             }
             catch(System.ServiceModel.ActionNotSupportedException)
             {
+                return new Dictionary<string, string>();
             }
 
             return ParseDocumentTypeXml(xmlDefinition);
