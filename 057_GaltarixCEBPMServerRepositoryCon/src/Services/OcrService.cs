@@ -131,8 +131,9 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
             {
                 var displayExpiryWarning = false;
                 // The fault code name is parsed as a number and truncated to int to compare with
-                // the negative codes. A non-numeric name throws here.
-                var errorCode = (int) Convert.ToInt64(ex.Code.Name, CultureInfo.InvariantCulture);
+                // the negative codes. A non-numeric name is treated as an unrecognised code.
+                long.TryParse(ex.Code.Name, NumberStyles.Integer, CultureInfo.InvariantCulture, out var parsedCode);
+                var errorCode = (int) parsedCode;
                 if(errorCode == AiProxyIntegrationErrorCode)
                 {
                     // On the integration error, the expiry warning is shown only while licence
