@@ -117,6 +117,16 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Tests
         }
 
         [Fact]
+        public void LockStateWithoutASessionIsReportedLikeTheLock()
+        {
+            IProjectLockerService locker = RepositoryConnectorFactory.CreateRepositoryConnector(new Uri(_server).AbsoluteUri).GetProjectLockerService();
+            var project = new ProjectIdentity("P3", 0.001m, "Orders");
+
+            Assert.Equal(RepositoryError.ProjectARBACRevoked, Assert.Throws<RepositoryException>(() => locker.Lock(project)).Error);
+            Assert.Equal(RepositoryError.ProjectARBACRevoked, Assert.Throws<RepositoryException>(() => locker.IsLocked(project)).Error);
+        }
+
+        [Fact]
         public void ProjectIsCheckedOutOnceAndCheckedInByItsUser()
         {
             IRepositoryConnector alice = Connect("alice", "secret");

@@ -18,8 +18,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
    class ProjectLockerService : IProjectLockerService
    {
       /// <summary>
-      /// May be null; Lock, Unlock and ForceUnlock check for this, while IsLocked does not and
-      /// would throw inside its try block.
+      /// May be null; Lock, Unlock, ForceUnlock and IsLocked check for this.
       /// </summary>
       private readonly Session _projectBuilderSession;
       private readonly TotalAgilityEndpointConfiguration _endpointConfig;
@@ -44,6 +43,10 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
       {
          // A null projectIdentity or a null result from the service raises NullReferenceException,
          // which HandleExceptions rethrows as is.
+         if (null == _projectBuilderSession)
+         {
+            throw ErrorHandler.CreateRepositoryException(RepositoryError.ProjectARBACRevoked);
+         }
          try
          {
             var captureProject = _captureProjectService.GetProjectInformation(_projectBuilderSession.SessionId, new Agility.Sdk.Model.Capture.ProjectIdentity()
@@ -227,14 +230,17 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
          }
 
          // A typed fault with CustomExceptionDetail is checked separately because the exact-type
-         // test above does not match it; only the illegal-delete code is mapped here, and
-         // session-invalid becomes General.
+         // test above does not match it; the illegal-delete and session-invalid codes are mapped here.
          if (exception.GetType() == typeof(System.ServiceModel.FaultException<CustomExceptionDetail>))
          {
             var fews = exception as System.ServiceModel.FaultException<CustomExceptionDetail>;
             if (ErrorHandler.Compare(fews, ErrorCode.CEVO_ERROR_ILLEGAL_DELETE))
             {
                throw ErrorHandler.CreateRepositoryException(RepositoryError.ProjectDataInUse, fews);
+            }
+            if (ErrorHandler.Compare(fews, ErrorCode.CEVO_SESSION_INVALID))
+            {
+               throw ErrorHandler.CreateRepositoryException(RepositoryError.SessionTimeout, fews);
             }
 
             throw ErrorHandler.CreateRepositoryException(RepositoryError.General, fews);
