@@ -246,8 +246,8 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Services
                 1,
                 "ProjectRepositoryConnector:Save project {0} ({1}/{2})",
                 projectInfo.Name,
-                projectInfo.Identity.Id,
-                projectInfo.Identity.Version);
+                projectInfo.Identity != null ? projectInfo.Identity.Id : null,
+                projectInfo.Identity != null ? (object)projectInfo.Identity.Version : null);
 
             if (_projectBuilderSession == null)
             {
