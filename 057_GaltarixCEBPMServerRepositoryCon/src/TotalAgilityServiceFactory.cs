@@ -247,7 +247,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
       TotalAgilityEndpointType installationType)
     {
       BasicHttpBinding defaultHttpBinding = CreateDefaultHttpBinding();
-      if (installationType == TotalAgilityEndpointType.Local)
+      if (installationType == TotalAgilityEndpointType.OnPremise)
         defaultHttpBinding.Security.Transport.ClientCredentialType = HttpClientCredentialType.Windows;
       return (Binding) defaultHttpBinding;
     }
