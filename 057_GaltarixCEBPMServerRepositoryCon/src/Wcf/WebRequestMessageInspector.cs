@@ -30,9 +30,12 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Wcf
                 request.Headers.Add(new CaptureContextDataHeader());
                 // Each stored token is used once, newest first. Without one, the request goes out
                 // with no RequestToken header.
-                if (_csrftokens.ContainsKey(_endpointAddress) && _csrftokens[_endpointAddress].Count > 0)
+                lock (_csrftokens)
                 {
-                    request.Headers.Add(MessageHeader.CreateHeader("RequestToken", string.Empty, _csrftokens[_endpointAddress].Pop()));
+                    if (_csrftokens.ContainsKey(_endpointAddress) && _csrftokens[_endpointAddress].Count > 0)
+                    {
+                        request.Headers.Add(MessageHeader.CreateHeader("RequestToken", string.Empty, _csrftokens[_endpointAddress].Pop()));
+                    }
                 }
             }
             return null;
@@ -54,15 +57,18 @@ namespace Galtarix.CEBPM.Server.Repository.Connector.Wcf
 
         private void AddToken(string tokenValue)
         {
-            if (_csrftokens.ContainsKey(_endpointAddress))
+            lock (_csrftokens)
             {
-                _csrftokens[_endpointAddress].Push(tokenValue);
-            }
-            else
-            {
-                var stack = new Stack<string>();
-                stack.Push(tokenValue);
-                _csrftokens.Add(_endpointAddress, stack);
+                if (_csrftokens.ContainsKey(_endpointAddress))
+                {
+                    _csrftokens[_endpointAddress].Push(tokenValue);
+                }
+                else
+                {
+                    var stack = new Stack<string>();
+                    stack.Push(tokenValue);
+                    _csrftokens.Add(_endpointAddress, stack);
+                }
             }
         }
     }
