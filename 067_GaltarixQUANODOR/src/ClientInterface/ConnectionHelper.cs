@@ -53,6 +53,7 @@ namespace Galtarix.QUANODOR.ClientInterface
                 EndpointIdentity identity = EndpointIdentity.CreateSpnIdentity("GaltarixSearchAndMatchingServer");
                 EndpointAddress address = new EndpointAddress(uri, identity, new AddressHeader[0]);
                 QUANODORQueryProxy proxy = new QUANODORQueryProxy(binding, address);
+                AdjustFactorySettings(ref proxy);
 
                 try
                 {                    
@@ -60,9 +61,11 @@ namespace Galtarix.QUANODOR.ClientInterface
                 }
                 catch (Exception)
                 { // retry without security if the secure connection fails
+                    proxy.Abort();
                     proxy = null;
                     binding = CreateTcpBinding(); // No security
                     proxy = new QUANODORQueryProxy(binding, address);
+                    AdjustFactorySettings(ref proxy);
                 }
 
                 // Try to establish a connection, otherwise return an exception
@@ -72,6 +75,7 @@ namespace Galtarix.QUANODOR.ClientInterface
                 }
                 catch (Exception e)
                 {
+                    proxy.Abort();
                     throw e;
                 }
 
