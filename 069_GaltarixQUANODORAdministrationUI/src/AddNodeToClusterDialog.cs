@@ -521,6 +521,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             this.cmbServerName.FormattingEnabled = true;
             resources.ApplyResources(this.cmbServerName, "cmbServerName");
             this.cmbServerName.Name = "cmbServerName";
+            this.cmbServerName.SelectedIndexChanged += new EventHandler(this.cmbServerName_SelectedIndexChanged);
             // 
             // label_ServerName
             // 
@@ -591,7 +592,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             this.button_Help.Name = "button_Help";
             this.button_Help.UseVisualStyleBackColor = true;
             this.button_Help.Click += new EventHandler(this.button_Help_Click);
-            this.button_Help.HelpRequested += new HelpEventHandler(this.AddNodeToClusterDialog_HelpRequested);
+            this.HelpRequested += new HelpEventHandler(this.AddNodeToClusterDialog_HelpRequested);
             // 
             // AddNodeToClusterDialog
             // 

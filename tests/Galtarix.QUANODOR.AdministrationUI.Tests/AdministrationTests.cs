@@ -122,6 +122,28 @@ namespace Galtarix.QUANODOR.AdministrationUI.Tests
     }
 
     [Fact]
+    public void ARecentServerPickedInTheAddNodeDialogBringsItsPort()
+    {
+      // the cluster dialog's own list of recent servers
+      Galtarix.QUANODOR.Shared.QuanodorRegistryKeyHandler.SetRecentServersNode("alpha:22001:|beta:22002:");
+
+      string port = null;
+      var ui = new Thread(() =>
+      {
+        using (var dialog = new AddNodeToClusterDialog(new LoginCredentials("gamma", "", 22000, true, "", "", ""), true))
+        {
+          Find<ComboBox>(dialog, "cmbServerName").SelectedIndex = 1;
+          port = Find<TextBox>(dialog, "textBox_ServerPort").Text;
+        }
+      });
+      ui.SetApartmentState(ApartmentState.STA);
+      ui.Start();
+
+      Assert.True(ui.Join(TimeSpan.FromSeconds(60)));
+      Assert.Equal("22002", port);
+    }
+
+    [Fact]
     public void ATextFileUploadedInTheImportDialogIsImportedListedWithItsRecordsAndItsSettingsReopen()
     {
       using (var host = new ServerHost())
