@@ -135,7 +135,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 			// 
 			// saveZipFileDialog
 			// 
-			this.saveZipFileDialog.DefaultExt = "*.zip";
+			this.saveZipFileDialog.DefaultExt = "zip";
 			this.saveZipFileDialog.FileName = "QUANODORExportDatabases";
 			resources.ApplyResources(this.saveZipFileDialog, "saveZipFileDialog");
 			// 
