@@ -130,10 +130,10 @@ namespace Galtarix.QUANODOR.AdministrationUI
 		private bool ExportDatabases(string password)
 		{
 			bool exportDatabasesSuccess = true;
-			// With nothing selected, this returns success without starting a thread, so the caller
-			// still shows the success message.
+			// With nothing selected, this returns failure without starting a thread, so the caller
+			// shows no success message.
 			if (m_ExportSettings.Count == 0)
-				return true;
+				return false;
 
 			m_exportThread = new Components.ExportThread(txt_SaveFileName.Text, m_StreamingClient, m_LoginCredentials, m_ExportSettings, password);
 			m_tExportDatabases = new Thread(m_exportThread.ExportFunction);
@@ -167,8 +167,8 @@ namespace Galtarix.QUANODOR.AdministrationUI
 		}
 
 		/// <summary>
-		/// Export is enabled from here rather than from ItemCheck because CheckedItems already
-		/// shows the new state at this point.
+		/// Export is rechecked here because CheckedItems already shows the new state at this
+		/// point. ItemCheck also updates it, since toggling a check need not change the selection.
 		/// </summary>
 		private void chLibo_SelectedIndexChanged(object sender, EventArgs e)
 		{
@@ -264,6 +264,9 @@ namespace Galtarix.QUANODOR.AdministrationUI
 						rb_OnlySettings.Enabled = true;
 					}
 				}
+
+				// CheckedItems still shows the old state here, so the pending change is applied to the count.
+				btn_Export.Enabled = !string.IsNullOrEmpty(txt_SaveFileName.Text) && (e.NewValue != CheckState.Unchecked || chLibo.CheckedItems.Count > (e.CurrentValue != CheckState.Unchecked ? 1 : 0));
 			}
 			catch (Exception ex) { ShowErrorMessage(ex.Message); }
 		}
