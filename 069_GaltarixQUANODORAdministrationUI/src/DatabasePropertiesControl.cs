@@ -1135,6 +1135,11 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
                 this.button_Add.Focus();
 
+                if (quanodorConfig != null)
+                {
+                    quanodorConfig.CloseProxy();
+                }
+
                 if (this.DatabaseIsSelectedChanged != null)
                 {
                     this.DatabaseIsSelectedChanged(false, false, false);
@@ -1578,7 +1583,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                             item.StateImageIndex = this.imageList_DB_State.Images.IndexOfKey("Icon_Available_Not.png");
                             break;
                         case Galtarix.QUANODOR.AdministrationUI.Utilities.eDBStateForIcon.Error:
-                            item.StateImageIndex = this.imageList_DB_State.Images.IndexOfKey("Warnings.ico");
+                            item.StateImageIndex = this.imageList_DB_State.Images.IndexOfKey("Warning.ico");
                             break;
                         case Galtarix.QUANODOR.AdministrationUI.Utilities.eDBStateForIcon.Busy:
                             item.StateImageIndex = this.imageList_DB_State.Images.IndexOfKey("Hourglass.ico");
@@ -1900,6 +1905,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             }
             catch (Exception exp)
             {
+                listDBs = null;
                 MessageBox.Show(exp.Message, MainAdministrationDialog_lng.QUANODOR_Administration, MessageBoxButtons.OK, MessageBoxIcon.Error);
             }
             finally
