@@ -523,6 +523,8 @@ namespace Galtarix.QUANODOR.AdministrationUI
 			// false at once, so the list is rebuilt only once per change.
 			m_bDisallowEvent = true;
 
+			try
+			{
 			if (!String.IsNullOrEmpty(s))
 			{
 				splitted = s.Split(TimeDelimiter);
@@ -596,7 +598,11 @@ namespace Galtarix.QUANODOR.AdministrationUI
 			}
 
 			FillTimeComboBox(ref hour, ref minute, timeItem, maxHoursAllowed);
-			m_bDisallowEvent = false;
+			}
+			finally
+			{
+				m_bDisallowEvent = false;
+			}
 
 			return bRetVal;
 		}
@@ -731,7 +737,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
 					m_bUseUploadFile = dbProps.UseUploadedFile;
 					checkBoxLoadOnDemand.Checked = dbProps.LoadDatabaseOnDemand;
-					int hour = dbProps.LoadOnDemandTimer.Hours;
+					int hour = (int)dbProps.LoadOnDemandTimer.TotalHours;
 					int min = dbProps.LoadOnDemandTimer.Minutes;
 
 					string strHour = hour.ToString() + TimeDelimiter;
