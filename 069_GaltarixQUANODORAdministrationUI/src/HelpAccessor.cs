@@ -144,11 +144,13 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                                     msgBoxTitle, MessageBoxButtons.OKCancel);
             if (dlgresult == DialogResult.OK)
             {
-                OpenFileDialog dlg = new OpenFileDialog() { Filter = ModHelp_lng.HelpFiles + HtmlFilterMask,
+                using (OpenFileDialog dlg = new OpenFileDialog() { Filter = ModHelp_lng.HelpFiles + HtmlFilterMask,
                                                             InitialDirectory = rootPath,
-                                                            FileName = HtmlHelpFileName };
-                if (dlg.ShowDialog() == DialogResult.OK)
-                    return dlg.FileName;
+                                                            FileName = HtmlHelpFileName })
+                {
+                    if (dlg.ShowDialog() == DialogResult.OK)
+                        return dlg.FileName;
+                }
             }
 
             // An empty string tells ShowWebHelp to stop without showing the browser.
