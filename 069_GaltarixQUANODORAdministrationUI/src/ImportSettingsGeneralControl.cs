@@ -142,6 +142,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             _useUploadFile = false;
 
             ReloadDatabaseSettingsAtStart(connectionObject);
+            UpdateGUI(connectionObject, tablePreview, false, true);
         }
 
         /// <summary>
@@ -225,9 +226,14 @@ namespace Galtarix.QUANODOR.AdministrationUI
             {
                 try
                 {
+                    if (char.IsControl(e.KeyChar))
+                    {
+                        return;
+                    }
                     string val = textBox_CharIgnore.Text + e.KeyChar;
                     Utilities.RemoveSpaceAndTabFromString(ref val);
                     textBox_CharIgnore.Text = val;
+                    e.Handled = true;
                 }
                 catch (Exception ex)
                 {
@@ -735,11 +741,6 @@ namespace Galtarix.QUANODOR.AdministrationUI
                 }
                 string fileName = openFileDialog_ImportSubStrings.FileName;
 
-                if (replaceCurrentSubstitutes == DialogResult.Yes)
-                {
-                    GridView_StringSubstitution.Rows.Clear();
-                }
-
                 List<SubstitutionPair> substitutionPairs;
                 try
                 {
@@ -752,6 +753,11 @@ namespace Galtarix.QUANODOR.AdministrationUI
                 {
                     MessageBox.Show(ex1.Message, MainAdministrationDialog_lng.QUANODOR_Administration, MessageBoxButtons.OK, MessageBoxIcon.Error);
                     return;
+                }
+
+                if (replaceCurrentSubstitutes == DialogResult.Yes)
+                {
+                    GridView_StringSubstitution.Rows.Clear();
                 }
 
                 SetAndSelectSubstitutionPairsToUi(substitutionPairs);
@@ -1365,7 +1371,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
                 // Keeping the names copies text and checked state from the list as it is; the list
                 // itself is not refilled on this path.
-                if (dialogResult == DialogResult.Yes || (reuseColumnsName && !sourceAsChanged))
+                if (dialogResult == DialogResult.Yes || (reuseColumnsName && !sourceAsChanged && lengthxC == firstLines[0].Count))
                 {
                     columnsName = new List<string>();
                     for (int i = 0; i < lengthxC; i++)
@@ -1577,7 +1583,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 
             for (int i = 0; i < listView_ColumnsToUse.Items.Count; i++)
             {
-                listDBs.Add(listView_ColumnsToUse.Items[i].ToString());
+                listDBs.Add(listView_ColumnsToUse.Items[i].Text);
                 listDBsSelection.Add(listView_ColumnsToUse.Items[i].Checked);
             }
         }
