@@ -808,6 +808,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
             catch (ExceptionTimeOut)
             {
                 // Timeouts are passed up to the button handler, which ignores them.
+                this.Cursor = Cursors.Default;
                 throw;
             }
             catch (Exception ex)
