@@ -426,12 +426,12 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
 
                 if (ConnectionObject.Database != obj.Database && !string.IsNullOrEmpty(obj.Database))
                 {
-                    ConnectionObject.Database = obj.Database;
+                    // A copy takes the new database, so the stored object stays as loaded.
+                    return new RelationalConnectionObject(ConnectionObject) { Database = obj.Database };
                 }
 
-                // When the user name and server still match, the stored object is returned instead
-                // of the new one. Its password bytes and other settings are kept as loaded, with
-                // only the database copied in above.
+                // When the user name, server and database still match, the stored object is returned
+                // instead of the new one. Its password bytes and other settings are kept as loaded.
                 obj = ConnectionObject;
             }
 
