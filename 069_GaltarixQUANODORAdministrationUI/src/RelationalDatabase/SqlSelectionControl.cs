@@ -564,7 +564,7 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
                                 // data.
                                 if (firstRow == false)
                                 {
-                                    preview.Rows.Add(new object[] { list });
+                                    preview.Rows.Add(list.ToArray());
                                 }
                                 else
                                 {
@@ -588,6 +588,10 @@ namespace Galtarix.QUANODOR.AdministrationUI.RelationalDatabase
                 }
                 else
 				{
+                    if (_relationalConnectionObject != null)
+                    {
+                        _relationalConnectionObject.ViewOrTable = null;
+                    }
                     RaiseOnViewOrTableSelectedEvent(false);
                 }
             }
