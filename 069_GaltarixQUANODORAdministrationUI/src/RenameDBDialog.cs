@@ -72,6 +72,8 @@ namespace Galtarix.QUANODOR.AdministrationUI
             }
             catch (ExceptionTimeOut)
             {
+                CloseQuanodorConnection();
+                throw;
             }
             catch (Exception ex)
             {
@@ -80,6 +82,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
                                         MessageBoxButtons.OK,
                                         MessageBoxIcon.Error);
                 this.DialogResult = DialogResult.Abort;
+                CloseQuanodorConnection();
                 this.Close();
             }
         }
