@@ -317,7 +317,7 @@ namespace FoX.QUANODOR
                 }
             }
 
-            if ((rfEx != null) && (rfEx.GetType() == typeof(System.ServiceModel.FaultException)))
+            if ((rfEx != null) && (rfEx is System.ServiceModel.FaultException))
             {
                 // Data.Add throws if the key is already present, so an exception tagged once
                 // cannot be passed through this path again.
