@@ -4,6 +4,7 @@ using System.Linq;
 using System.ServiceModel;
 using System.Threading;
 using Galtarix.QUANODOR.ClientInterface;
+using Galtarix.QUANODOR.Global;
 using Xunit;
 
 namespace FoX.QUANODOR.Tests
@@ -15,7 +16,7 @@ namespace FoX.QUANODOR.Tests
     [OperationContract] Version GetServerClientInterfaceVersion();
     [OperationContract] bool Ping();
     [OperationContract] List<string> GetAvailableDatabases();
-    [OperationContract] SearchResult Search(string DatabaseName, Galtarix.QUANODOR.SearchQuery Query);
+    [OperationContract, FaultContract(typeof(ServerExceptions))] SearchResult Search(string DatabaseName, Galtarix.QUANODOR.SearchQuery Query);
     [OperationContract] List<string> GetLinesToRecordIDs(string DatabaseName, List<ulong> RecordIDs, int RevisionNumber);
     [OperationContract] string GetLineToRecordID(string DatabaseName, ulong RecordID, int RevisionNumber);
   }
@@ -65,6 +66,16 @@ namespace FoX.QUANODOR.Tests
         return host;
       }
     }
+  }
+
+  // A server that answers every search, and the second ping (the probe's own, after the host list's), with a fault.
+  [ServiceBehavior(InstanceContextMode = InstanceContextMode.Single)]
+  public class FaultingServer : Server, IServerQuery
+  {
+    private int _pings;
+    public FaultingServer() : base("faulting", 0) { }
+    public new bool Ping() { if (_pings++ == 1) throw new FaultException("ping refused"); return true; }
+    public new SearchResult Search(string DatabaseName, Galtarix.QUANODOR.SearchQuery Query) { throw new FaultException<ServerExceptions>(new ServerExceptions(eExceptionType.expected), "no such database"); }
   }
 
   public class RemoteRecordSearchTests
@@ -138,6 +149,29 @@ namespace FoX.QUANODOR.Tests
         search.AddHost("localhost", 1, eDBExecutionMode.ePrimary, "Default");
 
         Assert.Equal(eProbeResult.ePROBE_NO_SERVERCONNECTION, search.ProbeForDatabase("Vendors"));
+      }
+    }
+
+    [Fact]
+    public void ServerFaultsAreReportedAsFaults()
+    {
+      int port;
+      ServiceHost host = Server.Start(new FaultingServer(), out port);
+      try
+      {
+        using (var search = new mRemoteRecordSearch(100, 1))
+        {
+          search.SetScriptExecutionMode(eScriptExecutionMode.Primary);
+          search.AddHost("localhost", port, eDBExecutionMode.ePrimary, "Default");
+
+          Assert.Equal(eProbeResult.ePROBE_EXCEPTION, search.ProbeForDatabase("Vendors"));
+          search.ResetHosts();
+          Assert.Equal(eExceptionType.expected, Assert.Throws<FaultException<ServerExceptions>>(() => search.SearchForRecord("Vendors", new Galtarix.QUANODOR.SearchQuery())).Detail.m_ExceptionType);
+        }
+      }
+      finally
+      {
+        host.Close();
       }
     }
   }

@@ -1054,8 +1054,8 @@ namespace FoX.QUANODOR
                                ? eProbeResult.ePROBE_HOST_NOTFOUND
                                : eProbeResult.ePROBE_EXCEPTION;
                 }
-                // Any other final exception is reported as a successful probe.
-                return eProbeResult.ePROBE_FOUND_OK;
+                // Any other final exception is reported as a general probe failure.
+                return eProbeResult.ePROBE_EXCEPTION;
             }
             // Reached only when the loop ended without an exception having been recorded.
             throw pException;
