@@ -345,7 +345,7 @@ internal partial class Module1
     [SuppressUnmanagedCodeSecurity]
     internal static extern void Sleep(uint p0);
 
-    [DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "_exit", CharSet = CharSet.None, ExactSpelling = false, SetLastError = true)]
+    [DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "_cexit", CharSet = CharSet.None, ExactSpelling = false, SetLastError = true)]
     [MethodImpl(MethodImplOptions.Unmanaged)]
     [SuppressUnmanagedCodeSecurity]
     internal static extern void _cexit();
