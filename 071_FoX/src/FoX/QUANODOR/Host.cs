@@ -40,14 +40,16 @@ namespace FoX.QUANODOR
 			{
 				throw new Exception("No port defined.");
 			}
+            CloseProxy();
             m_pCachedProxy = ConnectionHelper.Connect(m_sHostname, m_sInstanceName, nPort, mCredentials);
             var CurrentDateTime = DateTime.Now;
             Debug.WriteLine(String.Format("{0} - {1} - Created proxy", CurrentDateTime, AppDomain.GetCurrentThreadId()));
             var ServerInterfaceVersion = ((IKSMSQuery)m_pCachedProxy).GetServerClientInterfaceVersion();
             // Requires the same major interface version as the client and at least server version
-            // 1.2; otherwise the created proxy stays cached but the caller gets an exception.
+            // 1.2; otherwise the created proxy is closed and the caller gets an exception.
             if (ClientInterfaceVersion.Value.Major != ServerInterfaceVersion.Major || ServerInterfaceVersion < new Version(1, 2))
 			{
+                CloseProxy();
                 throw new Exception(String.Format("The Galtarix Search and Matching Server '{0}' version is not compatible with the current version of the product.", GetAddress()));
 			}
 		}
