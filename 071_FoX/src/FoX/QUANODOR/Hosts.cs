@@ -170,7 +170,11 @@ namespace FoX.QUANODOR
                     //
                     // give back a specific message, if we have one.
                     //
-                    String sMessage = m_plHosts[0].GetErrorMessage();
+                    String sMessage = null;
+                    for (int i = 0; i < m_plHosts.Count && sMessage == null; i++)
+                    {
+                        if (((int) m_plHosts[i].GetDBExecutionMode() & (int) eMode) > 0) sMessage = m_plHosts[i].GetErrorMessage();
+                    }
                     if (sMessage != null) throw new Exception(sMessage);
 
                     //
