@@ -182,6 +182,24 @@ namespace Galtarix.Bootstrapper.Ux.Tests
         }
 
         [Fact]
+        public void ServicePackIsNotUninstalledWhileItsFixPackIsInstalled()
+        {
+            WriteManifest("true");
+            burn.Variables["WixBundleVersion"] = "12.0.2.0";
+            burn.BundleInstalled = true;
+            const string servicePackCode = "{7C8D9E0F-1A2B-4C3D-8E4F-5A6B7C8D9E0F}";
+            RegisterInstalledBundle("{0E8B4C6D-1F2A-4B3C-8D9E-0F1A2B3C4D5E}", "12.0.0.0", RtmUpgradeCode);
+            RegisterInstalledBundle("{2D3E4F50-6172-4839-A4B5-C6D7E8F90A1B}", "12.0.2.0", servicePackCode, RtmUpgradeCode);
+            RegisterInstalledBundle("{4F506172-8394-4A5B-86D7-E8F90A1B2C3D}", "12.0.2.1", "{9E0F1A2B-3C4D-4E5F-8061-7C8D9E0F1A2B}", servicePackCode);
+
+            Run(LaunchAction.Uninstall);
+
+            Assert.Equal((int)Result.Error, burn.ExitCode);
+            Assert.False(burn.Applied);
+            Assert.Contains(burn.Messages, m => m.Contains("Error during planning phase") && m.Contains("12.0.2.1"));
+        }
+
+        [Fact]
         public void CommandLineSetsBurnVariablesAndOptionalPackagesAndCanIgnoreTheBlocks()
         {
             var engine = new UxEngine(burn.CreateEngine());

@@ -117,9 +117,9 @@ namespace Galtarix.Bootstrapper.Ux.Blockers
             // The version is for a service pack, but it is not the highest installed version.
             if (IsServicePackVersion(_bundleInfo.Version) && !_model.IsRunAsRelatedBundleWithRelation(RelationType.Patch))
             {
-                // Only Build is compared, so a higher Major or Minor installed is not considered
-                // here.
-                return GetServicePackLevel(_bundleInfo.Version) >= GetServicePackLevel(_highestInstalledVersion);
+                // The full version is compared, so a fix pack or a later release installed blocks
+                // the uninstall.
+                return _bundleInfo.Version >= _highestInstalledVersion;
             }
 
             return true;
