@@ -32,28 +32,31 @@ namespace Galtarix.Bootstrapper.Ux.Registry
 
         public T GetValue<T>(string subKeyName, string valueName) where T : class
         {
-            RegistryKey subKey = _baseKey.OpenSubKey(subKeyName);
-
-            if (subKey == null)
+            using (RegistryKey subKey = _baseKey.OpenSubKey(subKeyName))
             {
-                return null;
+                if (subKey == null)
+                {
+                    return null;
+                }
+
+                var objectValue = subKey.GetValue(valueName);
+
+                // A value of another registry type comes back as null rather than throwing.
+                return objectValue as T;
             }
-
-            var objectValue = subKey.GetValue(valueName);
-
-            // A value of another registry type comes back as null rather than throwing.
-            return objectValue as T;
         }
 
         public bool HasValueEntry(string subKeyName, string valueName)
         {
-            var registryKey = _baseKey.OpenSubKey(subKeyName);
-            if (registryKey == null)
+            using (var registryKey = _baseKey.OpenSubKey(subKeyName))
             {
-                return false;
-            }
+                if (registryKey == null)
+                {
+                    return false;
+                }
 
-            return registryKey.GetValue(valueName) != null;
+                return registryKey.GetValue(valueName) != null;
+            }
         }
     }
 }
