@@ -25,6 +25,7 @@ namespace Galtarix.Bootstrapper.Ux
             _burnRunComplete = new ManualResetEvent(false);
             SilentInstallation.StartupBurnEngineWorkflow(_burnRunComplete);
              _burnRunComplete.WaitOne();
+            _burnRunComplete.Dispose();
         }
     }
 }
