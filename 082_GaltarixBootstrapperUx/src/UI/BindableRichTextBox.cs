@@ -15,6 +15,7 @@ namespace Galtarix.Bootstrapper.Ux.UI
 
         public BindableRichTextBox()
         {
+            Content = RTB;
         }
 
         /// <summary>
