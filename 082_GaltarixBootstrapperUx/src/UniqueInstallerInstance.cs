@@ -58,6 +58,9 @@ namespace Galtarix.Bootstrapper.Ux
             if (null != this._singleton && this._thisIsTheUniqueInstance)
             {
                 this._singleton.ReleaseMutex();
+            }
+            if (null != this._singleton)
+            {
                 this._singleton.Close();
             }
         }
