@@ -139,9 +139,9 @@ public class InstallationConfirmationViewModel : PropertyNotifyBase
 
 	public void ShowWarningConditions()
 	{
-		// Replaces the backing field without OnPropertyChanged, so a view already bound to
-		// WarningConditions keeps the old list and does not see these messages.
-		_warningConditions = [];
+		// Replaces the collection through the property, so a view already bound to
+		// WarningConditions is notified and sees these messages.
+		WarningConditions = [];
 
 		foreach (var conditionMessage in _uxRootViewModel.InstallerWarningMessages)
 		{
