@@ -111,7 +111,7 @@ namespace Galtarix.Bootstrapper.Ux.ViewModels
         /// <param name="e">Eventargs to support bundle UX engine</param>
         void ResolvePackageSource(object sender, ResolveSourceEventArgs e)
         {
-            if (string.IsNullOrEmpty(e.LocalSource) || !File.Exists(e.LocalSource))
+            if (!string.IsNullOrEmpty(e.LocalSource) && File.Exists(e.LocalSource))
             {
                 e.Result = Result.None;
             }
@@ -396,7 +396,7 @@ namespace Galtarix.Bootstrapper.Ux.ViewModels
         /// <param name="detectRelatedBundleEventArgs">Event Args passed from the bundle UX engine</param>
         protected virtual void DetectRelatedBundle(object sender, DetectRelatedBundleEventArgs detectRelatedBundleEventArgs)
         {
-            Model.Logger.Log(LogLevel.Verbose, String.Format(String.Format("DetectRelatedBundle() - BundleTag={0}, ProductCode={1}, Operation={2}, PerMachine={3}, RelationType={4}, Version={5}", detectRelatedBundleEventArgs.BundleTag, detectRelatedBundleEventArgs.ProductCode, detectRelatedBundleEventArgs.Operation, detectRelatedBundleEventArgs.PerMachine, detectRelatedBundleEventArgs.RelationType, detectRelatedBundleEventArgs.Version)));
+            Model.Logger.Log(LogLevel.Verbose, String.Format("DetectRelatedBundle() - BundleTag={0}, ProductCode={1}, Operation={2}, PerMachine={3}, RelationType={4}, Version={5}", detectRelatedBundleEventArgs.BundleTag, detectRelatedBundleEventArgs.ProductCode, detectRelatedBundleEventArgs.Operation, detectRelatedBundleEventArgs.PerMachine, detectRelatedBundleEventArgs.RelationType, detectRelatedBundleEventArgs.Version));
             var RelatedBundle = new RelatedBundle
                                     {
                                         BundleTag = detectRelatedBundleEventArgs.BundleTag,
@@ -418,7 +418,7 @@ namespace Galtarix.Bootstrapper.Ux.ViewModels
         /// <param name="detectRelatedMsiPackageEventArgs">Event Args passed from the bundle UX engine</param>
         protected virtual void DetectRelatedMsiPackage(object sender, DetectRelatedMsiPackageEventArgs detectRelatedMsiPackageEventArgs)
         {
-            Model.Logger.Log(LogLevel.Verbose, String.Format(String.Format("DetectRelatedMsiPackage() - Operation={0}, PackageId={1}, PerMachine={2}, ProductCode={3}, Version={4}", detectRelatedMsiPackageEventArgs.Operation, detectRelatedMsiPackageEventArgs.PackageId, detectRelatedMsiPackageEventArgs.PerMachine, detectRelatedMsiPackageEventArgs.ProductCode, detectRelatedMsiPackageEventArgs.Version)));
+            Model.Logger.Log(LogLevel.Verbose, String.Format("DetectRelatedMsiPackage() - Operation={0}, PackageId={1}, PerMachine={2}, ProductCode={3}, Version={4}", detectRelatedMsiPackageEventArgs.Operation, detectRelatedMsiPackageEventArgs.PackageId, detectRelatedMsiPackageEventArgs.PerMachine, detectRelatedMsiPackageEventArgs.ProductCode, detectRelatedMsiPackageEventArgs.Version));
             var RelatedPackage = new RelatedPackage
                                      {
                                          Operation = detectRelatedMsiPackageEventArgs.Operation,
