@@ -148,7 +148,7 @@ namespace Galtarix.Capture.Backend
 
                     // If the version is higher than the default version, set it.
                     // ReSharper disable once InvertIf
-                    if (possibleVersion > productVersion)
+                    if (possibleVersion > kcVersion)
                     {
                         kcVersion = possibleVersion;
                     }
