@@ -99,10 +99,10 @@ namespace Galtarix.Capture.Backend
         /// <inheritdoc />
         public void Clear()
         {
+            var defaultValue = _baseDictionary[this._defaultKey];
             _baseDictionary.Clear();
-            // Clear re-adds the default key with default(TValue), not the value passed to the
-            // constructor, so a custom default is lost.
-            _baseDictionary.Add(this._defaultKey, default);
+            // Clear re-adds the default key with its current value, so a custom default is kept.
+            _baseDictionary.Add(this._defaultKey, defaultValue);
         }
 
         /// <inheritdoc />
