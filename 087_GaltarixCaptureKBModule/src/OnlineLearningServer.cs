@@ -429,7 +429,10 @@ namespace Galtarix.Capture.KBModule
                     CloseBatchWithError(exc.Message, partialBatchRelease);
                 }
 
-                Batch.Dispose();
+                if (Batch != null)
+                {
+                    Batch.Dispose();
+                }
             }
         }
 
@@ -547,7 +550,7 @@ namespace Galtarix.Capture.KBModule
             {
                 // Terminate is passed so a host can tell a stop request from a normal end after
                 // the batch is closed.
-                BatchClosed(Terminate, Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosed);
+                BatchClosed(Terminate, string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosed, batchName, batchClassName));
             }
 
             Batch.Dispose();
@@ -567,6 +570,8 @@ namespace Galtarix.Capture.KBModule
                 // 0 documents the loop body never runs, but InitBatch and DeinitBatch still run.
                 for (int docId = 1; docId <= documentCount; docId++)
                 {
+                    acDocument = null;
+
                     // Checked before each document, so a stop request takes effect between
                     // documents and never in the middle of one.
                     if (Terminate)
@@ -596,6 +601,8 @@ namespace Galtarix.Capture.KBModule
                     acDocument.SetCompleted();
                 }
 
+                acDocument = null;
+
                 // The final 100% progress is only reported when the loop ran to the end.
                 if (!Terminate && NumberOfDocuments != null)
                 {
@@ -604,7 +611,7 @@ namespace Galtarix.Capture.KBModule
             }
             catch (Exception exc)
             {
-                // acDocument holds the last document fetched. The exception is attributed to it
+                // acDocument holds the document being processed, if any. The exception is attributed to it
                 // and it is rejected both in the batch and in reporting before the error reaches
                 // ProcessBatch, which closes the batch with an error.
                 if (acDocument != null)

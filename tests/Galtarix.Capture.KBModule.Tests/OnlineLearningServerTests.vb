@@ -110,6 +110,27 @@ Public Class OnlineLearningServerTests
     End Sub
 
     <Fact>
+    Public Sub AnErrorAfterADocumentWasLearnedDoesNotRejectThatDocument()
+        Dim batchId As Integer = _host.QueueCorrectedBatch("Invoices", "Thursday")
+        Dim server As OnlineLearningServer = LoggedInServer()
+        ' The progress display fails before the second document, once the first one is learned and completed.
+        AddHandler server.NumberOfDocuments, Sub(count, done) If done = 1 Then Throw New InvalidOperationException("progress display failed")
+        Try
+            server.ProcessBatch(batchId)
+        Finally
+            server.Logout()
+            server.Dispose()
+        End Try
+
+        Using qualityControl As New ACBatchManager("LCI.QC", "Tests", "1.0")
+            qualityControl.LoginToRuntimeSession(False, "", "")
+            Assert.True(qualityControl.BatchOpenById(batchId))
+            Dim first = qualityControl.ActiveBatch.ExtractRuntimeACDataElement(0).FindChildElementByName("Batch").FindChildElementByName("Documents").FindChildElementsByName("Document")(1)
+            Assert.NotEqual("1", CStr(first.AttributeValue(ACDocument.ATTRIBVAL_REJECTED)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WithoutAnOemTheServerLoadsTheLicenceAndStopsWhereThereIsNone()
         Dim failure = Assert.Throws(Of Exception)(Function() New OnlineLearningServer())
         Assert.Equal("OEM initialization failed!", failure.Message)
