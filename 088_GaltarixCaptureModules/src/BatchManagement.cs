@@ -447,6 +447,7 @@ namespace Galtarix.Capture.Modules
 
       if (bOpenedNextBatch)
       {
+        _timerPolling.Stop();
         InitBatch();
       }
       else
