@@ -297,9 +297,8 @@ namespace Galtarix.Cascade.Extensions
 
         public static void SaveScript(this ICscClass current, string path)
         {
-            // Negative class IDs map to source type 0 and all others, including the root, map to
-            // 1.
-            var sourceLevel = current.ClassID < 0 ? "0" : "1";
+            // The project (root) class maps to source type 0 and all other classes map to 1.
+            var sourceLevel = current.IsProjectClass() ? "0" : "1";
             var projectSourceType = (eProjectSourceType)int.Parse(sourceLevel);
             ScriptTools.SaveScript(current.ScriptCode, current.Name, projectSourceType, path, () => current.HasScriptCode);
         }
