@@ -34,13 +34,13 @@ namespace Galtarix.Cascade.Extensions
             }
 
             LocatorNameInfo locatorNameInfo = cscFieldDef.GetLocatorNameInfo(cscProject);
-            if (locatorNameInfo == null)
+            if (locatorNameInfo == null || cscProject == null)
             {
                 return false;
             }
 
-            // When locatorNameInfo is not null, cscProject is not null either, because
-            // GetLocatorNameInfo only returns null for derived fields when no project is given.
+            // Without a project the owning class cannot be resolved, so the field is treated as
+            // not trainable above.
             var owningClass = cscProject.get_ClassByID(cscFieldDef.ClassID);
             var cscLocatorDef = owningClass.Locators.get_ItemByName(locatorNameInfo.Name);
 
