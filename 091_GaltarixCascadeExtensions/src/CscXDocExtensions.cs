@@ -101,9 +101,12 @@ namespace Galtarix.Cascade.Extensions
         {
             // A new Bitmap and a new converted image are made on every call, so callers never
             // share one instance.
-            var image = new Bitmap(Resources.protectedFile_icon);
-            var converter = new BitmapToCscImageConverter();
-            return converter.GetCscImageFromBitmap(image);
+            using (var resourceImage = Resources.protectedFile_icon)
+            using (var image = new Bitmap(resourceImage))
+            {
+                var converter = new BitmapToCscImageConverter();
+                return converter.GetCscImageFromBitmap(image);
+            }
         }
 
         /// <summary>
