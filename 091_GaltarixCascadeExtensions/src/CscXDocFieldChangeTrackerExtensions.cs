@@ -13,10 +13,15 @@ namespace Galtarix.Cascade.Extensions
             // The cast requires the passed fields to be a CscXDocFields instance; any other
             // implementation throws InvalidCastException before tracking starts.
             current.Start(settings, (CscXDocFields)fields);
-            executeAction();
-            // Stop is not in a finally block, so an exception from the action leaves tracking
-            // started.
-            current.Stop();
+            try
+            {
+                executeAction();
+            }
+            finally
+            {
+                // Stop is in a finally block, so tracking ends even when the action throws.
+                current.Stop();
+            }
         }
     }
 }
