@@ -38,10 +38,10 @@ namespace Galtarix.Cascade.Extensions
             }
 
 
-            // The class is looked up by name and is not checked for null before it is used.
+            // The class is looked up by name; an unknown class excludes the document.
             CscClass cscClass = cscProject.get_ClassByName(oXDocInfo.ExtractionClass);
 
-            if (!cscClass.MonitorClassificationEnabled())
+            if (cscClass == null || !cscClass.MonitorClassificationEnabled())
                 return false;
 
             // When this line is reached the force flag is already false, so the result depends
@@ -76,8 +76,9 @@ namespace Galtarix.Cascade.Extensions
 
             CscClass cscClass = cscProject.get_ClassByName(xDocInfo.ExtractionClass);
             // The node's default class comes from the extraction class. An empty or unknown class
-            // name gives no null check here.
-            imageDocNode.DefClassID = cscClass.ClassID;
+            // name leaves the default class unset.
+            if (cscClass != null)
+                imageDocNode.DefClassID = cscClass.ClassID;
             return imageDocNode;
         }
         /// <summary>
