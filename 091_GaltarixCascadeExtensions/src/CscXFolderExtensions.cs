@@ -45,7 +45,7 @@ namespace Galtarix.Cascade.Extensions
 
                 var extractionClass = project.get_ClassByName(extractionClassName);
 
-                if (!extractionClass.TrainForLayoutClassification)
+                if (extractionClass == null || !extractionClass.TrainForLayoutClassification)
                     continue;
 
                 yield return xDocInfo;

@@ -90,5 +90,26 @@ namespace Galtarix.Cascade.Extensions.Tests
 
             Assert.Equal(new ICscXDocTableRow[] { first, second }, rows.Object.AsEnumerable());
         }
+
+        [Fact]
+        public void GetXDocInfosForLayoutClassificationTraining_SkipsADocumentOfAClassTheProjectLacks()
+        {
+            var removed = new Mock<CscXDocInfo>();
+            removed.Setup(d => d.ExtractionClass).Returns("Credit");
+            var invoice = new Mock<CscXDocInfo>();
+            invoice.Setup(d => d.ExtractionClass).Returns("Invoice");
+            var docInfos = new Mock<CscXDocInfos>();
+            docInfos.Setup(d => d.Count).Returns(2);
+            docInfos.Setup(d => d[0]).Returns(removed.Object);
+            docInfos.Setup(d => d[1]).Returns(invoice.Object);
+            var folder = new Mock<CscXFolder>();
+            folder.Setup(f => f.DocInfos).Returns(docInfos.Object);
+            var invoiceClass = new Mock<Project.CscClass>();
+            invoiceClass.Setup(c => c.TrainForLayoutClassification).Returns(true);
+            var project = new Mock<Project.ICscProject>();
+            project.Setup(p => p.get_ClassByName("Invoice")).Returns(invoiceClass.Object);
+
+            Assert.Equal(new[] { invoice.Object }, folder.Object.GetXDocInfosForLayoutClassificationTraining(project.Object, (d, p) => true));
+        }
     }
 }
