@@ -264,8 +264,10 @@ namespace Galtarix.Cascade.Extensions
                 {
                     copied = new List<string>();
                     // The storage filter is opened once for all page loads and closed with FINISH
-                    // afterwards; an exception on a page leaves it open.
+                    // afterwards, also when a page throws.
                     image.StgFilterControl(image.FileFormat, CscStgControlOptions.CISTGC_OPEN, source, 0, 0);
+                    try
+                    {
                     for (var i = 0; i < numberOfPages; i++)
                     {
                         if (i == 0)
@@ -285,8 +287,11 @@ namespace Galtarix.Cascade.Extensions
                             copied.Add(pageDestination);
                         }
                     }
-
+                    }
+                    finally
+                    {
                     image.StgFilterControl(image.FileFormat, CscStgControlOptions.CISTGC_FINISH, source, 0, 0);
+                    }
                 }
                 else
                 {
@@ -305,9 +310,9 @@ namespace Galtarix.Cascade.Extensions
                 if (!File.Exists(filename)) return filename;
 
                 var path = Path.GetDirectoryName(filename);
-                // GetDirectoryName returns an empty string for a bare file name, which gives a
-                // leading separator and a root-relative path.
-                var prefix = path + Path.DirectorySeparatorChar + Path.GetFileNameWithoutExtension(filename);
+                // GetDirectoryName returns an empty string for a bare file name, which Path.Combine
+                // leaves as a name relative to the current directory.
+                var prefix = Path.Combine(path, Path.GetFileNameWithoutExtension(filename));
                 var suffix = Path.GetExtension(filename);
                 var num = 0;
                 string newFilename;
