@@ -15,6 +15,7 @@ namespace Galtarix.Cascade.Extensions
         private readonly TCollection _cDocPages;
         private Func<int> _countFunc;
         private Func<int, TElemnt> _itembyIndexFunc;
+        private bool _disposed;
 
 
         /// <summary>
@@ -44,9 +45,10 @@ namespace Galtarix.Cascade.Extensions
         /// <param name="disposing">Indicates if unmanaged and managed resources are disposed or only managed</param>
         protected virtual void Dispose(bool disposing)
         {
-            if (disposing)
+            if (disposing && !_disposed)
             {
-                if (_cDocPages != null)
+                _disposed = true;
+                if (_cDocPages != null && Marshal.IsComObject(_cDocPages))
                 {
                     // Releases the wrapped COM container on dispose, unlike the enumerator, so the
                     // collection owns it. After disposal, any enumerator still in use refers to a

@@ -92,6 +92,18 @@ namespace Galtarix.Cascade.Extensions.Tests
         }
 
         [Fact]
+        public void IndexedCollection_OverAManagedContainer_IsDisposedWithoutReleasingIt()
+        {
+            var numbers = new[] { 4, 5 };
+            var rows = new IndexedCollection<int[], int>(numbers, () => numbers.Length, i => numbers[i]);
+
+            rows.Dispose();
+            rows.Dispose();
+
+            Assert.Equal(numbers, rows);
+        }
+
+        [Fact]
         public void GetXDocInfosForLayoutClassificationTraining_SkipsADocumentOfAClassTheProjectLacks()
         {
             var removed = new Mock<CscXDocInfo>();
