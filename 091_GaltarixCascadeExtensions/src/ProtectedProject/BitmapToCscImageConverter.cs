@@ -25,7 +25,7 @@ namespace Galtarix.Cascade.Extensions.ProtectedProject
 
             // Allocate the memoryfor the bitmap info header.
             int headerSize= Marshal.SizeOf(typeof(BitmapInfoHeader));
-            // This unmanaged block is never freed here, so every call leaves it allocated.
+            // This unmanaged block is freed once the bitmap has been imported.
             IntPtr bitmapInfoHeaderIntPtr = Marshal.AllocHGlobal(headerSize);
             Marshal.StructureToPtr(bitmapInfoHeader, bitmapInfoHeaderIntPtr, false);
 
@@ -41,6 +41,7 @@ namespace Galtarix.Cascade.Extensions.ProtectedProject
             bitmap.ImportBitmap((int)bitmapInfoHeaderIntPtr, (int)imageDataIntPtr);
 
             bmpImage.UnlockBits(bmpData);
+            Marshal.FreeHGlobal(bitmapInfoHeaderIntPtr);
             return image;
         }
 
