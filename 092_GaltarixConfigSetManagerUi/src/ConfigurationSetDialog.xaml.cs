@@ -220,7 +220,7 @@ namespace Galtarix.ConfigSetManager.Ui {
                     // The cell may not be generated yet, so the row is scrolled into view at that
                     // column before retrying. The result can still be null.
                     if (cell == null) {
-                        dataGrid.ScrollIntoView(rowContainer, dataGrid.Columns[column]);
+                        dataGrid.ScrollIntoView(rowContainer.Item, dataGrid.Columns[column]);
                         cell = presenter.ItemContainerGenerator.ContainerFromIndex(column) as DataGridCell;
                     }
 
