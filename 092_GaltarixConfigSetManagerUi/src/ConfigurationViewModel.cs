@@ -27,8 +27,8 @@ namespace Galtarix.ConfigSetManager.Ui
       {
          _configurationSetListManager = configurationSetListManager;
          _activeConfigSet = activeConfigSet;
-         // Subscribing after the initial fill keeps IsDirty false after construction. Only sets
-         // added later get the Validating handler.
+         // Subscribing after the initial fill keeps IsDirty false after construction. Initially
+         // loaded sets get the Validating handler in InitConfigurations.
          InitConfigurations();
          Configurations.CollectionChanged += ConfigurationsCollectionChanged;
       }
@@ -42,6 +42,7 @@ namespace Galtarix.ConfigSetManager.Ui
             if (configCopy.Name == _activeConfigSet)
                configCopy.IsActive = true;
 
+            configCopy.Validating += ValidateConfig;
             Configurations.Add(configCopy);
          }
       }
