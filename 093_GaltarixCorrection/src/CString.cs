@@ -123,11 +123,19 @@ namespace Galtarix.Correction
                     avgHeightDenominator += weight;
                 }
 
-                // Divides by zero if every box in the line has zero area, for example all
-                // characters clipped to zero width.
-                top = (int)(avgTopNumerator / avgDenominator);
-                bottom = (int)(avgBottomNumerator / avgDenominator);
-                m_avgHeight = (int)(avgHeightNumerator / avgHeightDenominator);
+                // If every box in the line has zero area, for example all characters clipped to
+                // zero width, the character's own box is used instead.
+                if (avgDenominator == 0)
+                {
+                    top = chars[index].Top;
+                    bottom = chars[index].Top + chars[index].Height;
+                }
+                else
+                {
+                    top = (int)(avgTopNumerator / avgDenominator);
+                    bottom = (int)(avgBottomNumerator / avgDenominator);
+                }
+                m_avgHeight = avgHeightDenominator == 0 ? chars[index].Height : (int)(avgHeightNumerator / avgHeightDenominator);
 
                 chars[index].LineTop = top;
                 chars[index].LineBottom = bottom;
@@ -324,10 +332,12 @@ namespace Galtarix.Correction
                 // selected normal character keeps the brush left over from the previous character.
                 if (index == selpos && chars[index].Rejected)
                 {
+                    this.brush.Dispose();
                     this.brush = new SolidBrush(this.selectionbordercolor);
                 }
                 else if (index != selpos)
                 {
+                    this.brush.Dispose();
                     this.brush = new SolidBrush(Color.Black);
                 }
                 if (c.Rejected)
@@ -336,11 +346,13 @@ namespace Galtarix.Correction
 
                     if (index == selpos)
                     {
-                        g.FillRectangle(new SolidBrush(this.selectioncolor), new Rectangle((int)offset - scroll + 1, (int)pos.Y + 1, (int)charsize.Width - 2, (int)charsize.Height - 2));
+                        using (SolidBrush fill = new SolidBrush(this.selectioncolor))
+                            g.FillRectangle(fill, new Rectangle((int)offset - scroll + 1, (int)pos.Y + 1, (int)charsize.Width - 2, (int)charsize.Height - 2));
                     }
                     else
                     {
-                        g.FillRectangle(new SolidBrush(this.snippetcolor), new Rectangle((int)offset - scroll + 1, (int)pos.Y + 1, (int)charsize.Width - 2, (int)charsize.Height - 2));
+                        using (SolidBrush fill = new SolidBrush(this.snippetcolor))
+                            g.FillRectangle(fill, new Rectangle((int)offset - scroll + 1, (int)pos.Y + 1, (int)charsize.Width - 2, (int)charsize.Height - 2));
                     }
 
                     g.DrawImage(snippet,
@@ -351,7 +363,8 @@ namespace Galtarix.Correction
 
                     if (showOCR > 0)
                     {
-                        g.FillRectangle(new SolidBrush(ocrColor), new Rectangle((int)(pos.X) + 1, 1, showOCR + 3, showOCR + 5));
+                        using (SolidBrush fill = new SolidBrush(ocrColor))
+                            g.FillRectangle(fill, new Rectangle((int)(pos.X) + 1, 1, showOCR + 3, showOCR + 5));
                         g.DrawString(c.Value.ToString(), ocrfont, this.brush, pos.X + 1, 1, StringFormat.GenericDefault);
                     }
                 }
@@ -362,8 +375,8 @@ namespace Galtarix.Correction
 
                 if (index == selpos && chars[index].Rejected)
                 {
-                    System.Drawing.Pen p = new Pen(this.brush, this.selectionborderwidth);
-                    g.DrawRectangle(p, new Rectangle((int)offset - scroll, (int)pos.Y, (int)(charsize.Width), (int)(charsize.Height)));
+                    using (System.Drawing.Pen p = new Pen(this.brush, this.selectionborderwidth))
+                        g.DrawRectangle(p, new Rectangle((int)offset - scroll, (int)pos.Y, (int)(charsize.Width), (int)(charsize.Height)));
                 }
                 c.Offset = offset;
                 c.DrawWidth = charsize.Width;
@@ -378,6 +391,9 @@ namespace Galtarix.Correction
                 index++;
             }
             width = (int)offset;
+            myImageAttributes.Dispose();
+            if (ocrfont != null)
+                ocrfont.Dispose();
         }
 
         private SizeF CharSize(CChar c, ref Graphics g)

@@ -208,6 +208,27 @@ namespace Galtarix.Correction.Tests
         }
 
         [Fact]
+        public void DrawingALine_WhoseRejectedCharacterHasAZeroWidthBox_DrawsIt()
+        {
+            var field = new CscXDocumentClass().Fields.Create("Total");
+            foreach (char c in "12")
+            {
+                var character = new CscXDocCharClass { Text = c.ToString(), Left = 20, Top = 20, Width = 0, Height = 16, IsRejected = c == '2' };
+                field.Chars.Append(character);
+            }
+            using (var page = new Bitmap(100, 60))
+            using (var font = new Font("Verdana", 10))
+            using (var line = new Bitmap(200, 40))
+            using (var g = Graphics.FromImage(line))
+            {
+                var graphics = g;
+                int width;
+                new CString(field.Chars, page, font).Draw(ref graphics, 1, out width, 0, new Rectangle(0, 0, 100, 60));
+                Assert.True(width > 0);
+            }
+        }
+
+        [Fact]
         public void LoadingByField_OrdersTheFieldsByName()
         {
             project.CorrectionSettings.LoadingOrder = CscCorrectionLoadOrder.csc_Instinct;
