@@ -35,6 +35,24 @@ namespace Galtarix.Correction.Tests
         }
 
         [Fact]
+        public void LoadingTheBatchSettings_MarksNothingModified_AndTheIntervalNeedsAutoOpen()
+        {
+            var settings = new BatchSettings(Root, false) { OpenNextBatchAutomatically = true, PollToOpenBatch = true };
+            using (var control = new ctlCorrectionSettings())
+            {
+                int modified = 0;
+                control.Modified += (s, e) => modified++;
+                control.Start(settings);
+                Assert.Equal(0, modified);
+
+                ((CheckBox)control.Controls.Find("chkAutoOpenNextBatch", true)[0]).Checked = false;
+
+                Assert.Equal(1, modified);
+                Assert.False(control.Controls.Find("unePollIntervall", true)[0].Enabled);
+            }
+        }
+
+        [Fact]
         public void UserSettings_EditedInTheUserSettingsControl_AreSavedAndReadBack()
         {
             var settings = new UserSettings(Root);

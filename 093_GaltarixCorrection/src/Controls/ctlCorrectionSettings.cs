@@ -26,7 +26,7 @@ namespace Galtarix.Correction.Controls
 
         private void raiseModifiedEvent()
         {
-            if (!_duringLoad)
+            if (_duringLoad)
             {
                 return;
             }
@@ -70,7 +70,7 @@ namespace Galtarix.Correction.Controls
                 chkIncludeSuspended.Checked = false;
                 chkIncludeSuspended.Visible = false;
             }
-            _duringLoad = true;
+            _duringLoad = false;
         }
 
         public void Save()
@@ -84,7 +84,7 @@ namespace Galtarix.Correction.Controls
                 chkIncludeSuspended.Enabled = false;
                 unePollIntervall.Enabled = false;
             }
-            if (!_batchSettings.PollToOpenBatch)
+            if (!chkPollForNextBatch.Checked)
             {
                 unePollIntervall.Enabled = false;
             }
@@ -113,14 +113,14 @@ namespace Galtarix.Correction.Controls
 
             chkPollForNextBatch.Enabled = chkAutoOpenNextBatch.Checked;
             chkIncludeSuspended.Enabled = chkAutoOpenNextBatch.Checked;
-            unePollIntervall.Enabled = chkPollForNextBatch.Checked;
+            unePollIntervall.Enabled = chkAutoOpenNextBatch.Checked && chkPollForNextBatch.Checked;
         }
 
         private void chkPollForNextBatch_CheckedChanged(object sender, EventArgs e)
         {
             raiseModifiedEvent();
 
-            unePollIntervall.Enabled = chkPollForNextBatch.Checked;
+            unePollIntervall.Enabled = chkAutoOpenNextBatch.Checked && chkPollForNextBatch.Checked;
         }
 
         /// <summary>
