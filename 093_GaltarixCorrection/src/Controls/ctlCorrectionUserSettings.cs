@@ -71,7 +71,13 @@ namespace Galtarix.Correction.Controls
 				}
 				// Typed input is one digit, because MaxLength is 1 and KeyPress admits only
 				// digits. It is clamped to the slider's range of 0 to 5, so typing 8 gives 5.
-				int aValue = short.Parse(uteTickness.Text);
+				short parsed;
+				if (!short.TryParse(uteTickness.Text, out parsed))
+				{
+					uteTickness.Text = utbTickness.Value.ToString();
+					return;
+				}
+				int aValue = parsed;
 				if (aValue < 0)
 				{
 					aValue = 0;
