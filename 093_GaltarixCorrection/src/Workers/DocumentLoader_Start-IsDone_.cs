@@ -274,7 +274,20 @@ namespace Galtarix.Correction.Workers
                                 if (comex.ErrorCode == -2147479544)
                                 {
                                     // Happens if XDoc is somehow gone: stop loading this folder.
-                                    break;
+                                    // The remaining loadable documents are removed from Total.
+                                    lock (in_info)
+                                    {
+                                        for (int k = doc_position + 1; k < infos.Count; k++)
+                                        {
+                                            CscXDocInfo rest = infos[k];
+                                            using (ComReleaser cr_rest = new ComReleaser(rest))
+                                            {
+                                                if (rest.CorrectionFieldsCount > 0)
+                                                    in_info.Total--;
+                                            }
+                                        }
+                                    }
+                                    doc_position = infos.Count - 1;
                                 }
                             }
                             catch
@@ -300,6 +313,7 @@ namespace Galtarix.Correction.Workers
                                 xdocs.Add(actual_doc);
                             }
 
+                            bool dropped = false;
                             #region #2
                             var fields = actual_doc.Fields;
                             using (ComReleaser cr_fields = new ComReleaser(fields))
@@ -367,6 +381,7 @@ namespace Galtarix.Correction.Workers
                                         {
                                             in_info.Total--; //adjust info for alarm
                                         }
+                                        dropped = true;
                                     }
                                 }
                             }
@@ -376,7 +391,8 @@ namespace Galtarix.Correction.Workers
                             // shares the lock with the Total adjustments.
                             lock (info)
                             {
-                                in_info.Loaded += 1;
+                                if (!dropped)
+                                    in_info.Loaded += 1;
                             }
                         }
                         #endregion
