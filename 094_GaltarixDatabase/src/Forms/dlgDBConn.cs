@@ -119,7 +119,7 @@ namespace Galtarix.Database.Forms
             }
             catch (Exception)
             {
-                _cscDatabase.ConnectionState = CscDatabaseConnectionState.CscDatabaseConnectionNotConfigured;
+                _connectionState = CscDatabaseConnectionState.CscDatabaseConnectionNotConfigured;
                 MessageBox.Show(string.Format(m_oResMgr.GetString("WrongUser"), this.txtName.Text.Trim()), this.msgboxtitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
         }
