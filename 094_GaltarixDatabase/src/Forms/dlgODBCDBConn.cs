@@ -210,7 +210,10 @@ namespace Galtarix.Database.Forms
 				// FillODBC clears the items, so the current choice is saved here and restored
 				// after the list is refilled.
 				this._OdbcName = this.cboDataSrc.Text;
-				FillODBC();
+			}
+			FillODBC();
+			if (this.cboDataSrc.Items.Count > 0)
+			{
 				try
 				{
 					cboDataSrc.Text = this._OdbcName;
