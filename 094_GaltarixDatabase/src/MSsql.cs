@@ -592,6 +592,7 @@ namespace Galtarix.Database
                     }
                 }
                 catch {}
+                conn.Dispose();
             }
 
         }
@@ -729,6 +730,7 @@ namespace Galtarix.Database
             }
             catch
             {
+                conn.Dispose();
                 return null;
             }
         }
