@@ -282,6 +282,10 @@ namespace Galtarix.Database
                 if (!isEqualConnectionString(ConnectionString))
                 {
                     CloseConnection();
+                    if (_odbcConnection != null)
+                    {
+                        _odbcConnection.Dispose();
+                    }
                     _odbcConnection = new OdbcConnection(ConnectionString);
                     _tablesViews = null;
                 }
