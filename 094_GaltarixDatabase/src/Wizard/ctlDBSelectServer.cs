@@ -296,6 +296,7 @@ namespace Galtarix.Database.Wizard
                     //If no server is found select the first one
                     if (listServerList.Items.Count > 0)
                     {
+                        listServerList.SelectedItems.Add(listServerList.Items[0]);
                         listServerList.Items[0].Activate();
                     }
                     listServerList.Focus();
