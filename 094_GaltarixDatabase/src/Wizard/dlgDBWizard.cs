@@ -404,9 +404,9 @@ namespace Galtarix.Database.Wizard
 						showSelectServer();
 						wizzSelectServer.InitMe(ref btnNext, msgboxtitle);
 						wizzSelectServer.SqlServerName = SqlServerName;
-						// The page control starts with -1. A value of 1 is used then, and the
-						// stored AuthenticationType on later visits.
-						if (wizzSelectServer.AuthenticationType == -1)
+						// The stored AuthenticationType is -1 when none was parsed or chosen. A
+						// value of 1 is used then, and the stored AuthenticationType otherwise.
+						if (AuthenticationType == -1)
 						{
 							wizzSelectServer.AuthenticationType = 1;
 						}
