@@ -107,6 +107,12 @@ namespace Galtarix.DocumentReview.Tests
             Assert.Equal("letter2.png", Path.GetFileName(batch.DocInfos[0].GetImageFilename(1)));
             Assert.Equal("1", Statistic("PagesDeleted"));
         }
+
+        [Fact]
+        public void TheClipboard_HoldsNothingToPaste_BeforeAnyCopy()
+        {
+            Assert.False(Classes.DRClipboard.ContainsData());
+        }
     }
 
     internal static class Extensions

@@ -126,7 +126,7 @@ namespace Galtarix.DocumentReview.Classes
 
     public class DRClipboard
     {
-        private static int m_DocumentID;
+        private static int m_DocumentID = -1;
         public static int DocumentID
         {
             get { return m_DocumentID; }
