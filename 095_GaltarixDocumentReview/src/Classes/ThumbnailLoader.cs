@@ -159,6 +159,8 @@ namespace Galtarix.DocumentReview.Classes
             finally
             {
                 currentImpersonationContext.Undo();
+                currentImpersonationContext.Dispose();
+                parentWindowsIdentity.Dispose();
             }
         }
 
@@ -271,6 +273,8 @@ namespace Galtarix.DocumentReview.Classes
             finally
             {
                 currentImpersonationContext.Undo();
+                currentImpersonationContext.Dispose();
+                parentWindowsIdentity.Dispose();
             }
 
         }
@@ -569,8 +573,9 @@ namespace Galtarix.DocumentReview.Classes
             {
                 // If we were not able to determine an appropriate node, grab the node after the last one that's visible.
                 int last = -1;
-                // visNodes is read here outside its lock, so it may change between the count and
+                // visNodes is read here under its lock, so it cannot change between the count and
                 // the index.
+                lock (visNodes)
                 if (visNodes.Count > 0)
                 {
                     // This picks the first unloaded node whose GlobalIndex is past the last
