@@ -419,7 +419,10 @@ namespace Galtarix.DocumentReview
                 // A class named in ExtractionClass is looked up by name. Without one, the default
                 // class name and ID -1 are used.
                 var cscClass = ((CscProject)this._cscProject).get_ClassByName(defaultClassName);
-                classId = cscClass.ClassID;
+                if (cscClass != null)
+                {
+                    classId = cscClass.ClassID;
+                }
             }
 
             var node = new DocReviewNode(oNewXDocInfo, defaultClassName, classId, false, false, this.IsDeletable, this.IsDeletable, docImages, this.IsRestructureEnabled, this.IsForcingAllowed(),
