@@ -44,6 +44,7 @@ namespace Galtarix.DocumentReview
                 // A failure inside a subscriber is shown in a message box instead of being
                 // rethrown, so no second unhandled exception comes from the handler itself.
                 System.Windows.Forms.MessageBox.Show(string.Format(System.Globalization.CultureInfo.InvariantCulture, "Exception in UnhandledExceptionCatcher - Exception: {0}", ex.ToString()));
+                e.Handled = true;
             }
         }
     }
