@@ -329,7 +329,9 @@ namespace Galtarix.DocumentReview
             var selectedNodes = GetSelectedNodes().ToList();
             if (!selectedNodes.Any())
                 return;
-            var firstNode = selectedNodes.Cast<DocReviewNode>().First();
+            var firstNode = selectedNodes.OfType<DocReviewNode>().FirstOrDefault();
+            if (firstNode == null)
+                return;
             // A PageNumberToCopy of -1 means no page is chosen, so the whole document is copied.
             if (firstNode.PageNumberToCopy != -1)
             {
