@@ -180,6 +180,7 @@ namespace Galtarix.DocumentReview
                 var result = dlg.ShowNotAgain(this, _msgBoxTitle,
                     Galtarix.DocumentReview.Properties.Resources.Info_RotatingManyPagesTakesLong,
                     ref doNotShowMessageAgain);
+                dlg.Dispose();
 
                 // The checkbox starts ticked and means "stop warning", so its inverse is stored.
                 // It is stored even when the user cancels.
@@ -511,8 +512,8 @@ namespace Galtarix.DocumentReview
             if (destNode == null)
                 return;
 
-            var srcDocInfo = startNode.XDocInfo.ParentFolder.DocInfos.get_ItemByIndex(startNode.GlobalIndex);
-            var destDocInfo = destNode.XDocInfo.ParentFolder.DocInfos.get_ItemByIndex(destNode.GlobalIndex);
+            var srcDocInfo = startNode.XDocInfo.ParentFolder.DocInfos.get_ItemByIndex(startNode.XDocInfo.IndexInFolder);
+            var destDocInfo = destNode.XDocInfo.ParentFolder.DocInfos.get_ItemByIndex(destNode.XDocInfo.IndexInFolder);
 
             MoveDocument(srcDocInfo, destDocInfo);
             docReviewTree1.ScrollToNode(srcDocInfo.GlobalIndex);
