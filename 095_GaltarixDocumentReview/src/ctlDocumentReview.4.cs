@@ -646,6 +646,7 @@ namespace Galtarix.DocumentReview
 				SuggestedClassName = suggestedClassName
 			};
 			BeforeClassConfirmed(this, e);
+			bCancel = e.Cancel;
 		}
 
 		private void OnAfterClassConfirmed(CscXDocInfo pXDocInfo)
