@@ -466,7 +466,7 @@ namespace Galtarix.DocumentReview
 				// rejected, with their undo actions already recorded.
 				if (args.Cancel)
 				{
-					return;
+					break;
 				}
 
 				_treeModel.RejectDocument(node);
