@@ -53,16 +53,26 @@ namespace Galtarix.DocumentReview
             // The font restarts at 15 each time, so text that became shorter can grow again. It
             // then shrinks 1 point at a time, remeasured with word wrap, until the text fits or
             // the size falls below 8.
-            lblProblem.Font = new Font(lblProblem.Font.FontFamily, 15, lblProblem.Font.Style, lblProblem.Font.Unit);
+            ReplaceProblemFont(new Font(lblProblem.Font.FontFamily, 15, lblProblem.Font.Style, lblProblem.Font.Unit));
             Size proposedSize = TextRenderer.MeasureText(lblProblem.Text, lblProblem.Font, lblProblem.Size, TextFormatFlags.WordBreak);
             
             if (lblProblem.Font.Size > 8)
             {
                 while ((proposedSize.Width > lblProblem.Width || proposedSize.Height > lblProblem.Height) && lblProblem.Font.Size >= 8 )
                 {
-                    lblProblem.Font = new Font(lblProblem.Font.FontFamily, (lblProblem.Font.Size - 1), lblProblem.Font.Style, lblProblem.Font.Unit);
+                    ReplaceProblemFont(new Font(lblProblem.Font.FontFamily, (lblProblem.Font.Size - 1), lblProblem.Font.Style, lblProblem.Font.Unit));
                     proposedSize = TextRenderer.MeasureText(lblProblem.Text, lblProblem.Font, lblProblem.Size, TextFormatFlags.WordBreak);
                 }
+            }
+        }
+
+        private void ReplaceProblemFont(Font font)
+        {
+            var oldFont = lblProblem.Font;
+            lblProblem.Font = font;
+            if (!ReferenceEquals(oldFont, Control.DefaultFont) && (lblProblem.Parent == null || !ReferenceEquals(oldFont, lblProblem.Parent.Font)))
+            {
+                oldFont.Dispose();
             }
         }
 
@@ -620,6 +630,7 @@ namespace Galtarix.DocumentReview
             // This records the problem state of the selection so the handler after the update can
             // tell whether a problem was resolved. With several documents selected, the flag is
             // set when any selected document is a problem.
+            _problemBeforeUpdate = false;
             if (docReviewTree1.SelectedCount == 1)
             {
                 _problemBeforeUpdate = docReviewTree1.SelectedItem.IsProblem;
@@ -672,9 +683,8 @@ namespace Galtarix.DocumentReview
 
         private void RefreshSelectedDocument(DocReviewNode node)
         {
-            // The document info is looked up by the node's global index, which is used here as its
-            // position in the folder.
-            var xDocInfo = XFolder.DocInfos.get_ItemByIndex(node.GlobalIndex);
+            // The document info is looked up by the node's global index.
+            var xDocInfo = XFolder.GetDocInfoByGlobalIndex(node.GlobalIndex);
             DocReviewTreeModel.RefreshPages(node);
             _treeModel.RefreshDoc(xDocInfo, node);
             // Refreshing forces single selection and expands the node, so the refreshed document
