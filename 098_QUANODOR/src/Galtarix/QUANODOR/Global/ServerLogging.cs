@@ -84,10 +84,9 @@ namespace Galtarix.QUANODOR.Global
             }
             else
             {
-                // Here EventLogEntryType.Warning and 100 are passed as format arguments, not as
-                // the entry type and event id, so the entry is written with the default type.
+                // The entry is written as a warning with event id 100.
                 EventLog.WriteEntry(GetLoggingSource,
-                    String.Format(Global_lng.LogFindNoLoggingPath, EventLogEntryType.Warning, 100));
+                    Global_lng.LogFindNoLoggingPath, EventLogEntryType.Warning, 100);
             }
 
             #endregion
@@ -370,7 +369,7 @@ namespace Galtarix.QUANODOR.Global
 
                 // The XML is built by string concatenation without escaping, so a path or level
                 // that contains quotes or angle brackets breaks the configuration.
-                MemoryStream ms = new MemoryStream(Encoding.Default.GetBytes(LogSettings));
+                MemoryStream ms = new MemoryStream(Encoding.UTF8.GetBytes(LogSettings));
 
                 // This configures the global log4net repository, so the most recently constructed
                 // ServerLogging decides the appenders for every instance in the process.
@@ -380,6 +379,7 @@ namespace Galtarix.QUANODOR.Global
             catch (Exception ex)
             {
                 EventLog.WriteEntry(GetLoggingSource, ex.Message, EventLogEntryType.Error, 222);
+                m_log4netLogger = LogManager.GetLogger(typeof(ServerLogging));
             }
         }
         private string ReadLogLevel(ref RegistryKeyReader reader)
