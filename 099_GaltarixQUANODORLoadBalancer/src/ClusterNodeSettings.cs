@@ -77,6 +77,9 @@ namespace Galtarix.QUANODOR.LoadBalancer
                     // A failed registration leaves the node in Error and rethrows, so the caller
                     // never gets a half-registered instance without knowing.
                     NodeSettings.ClusterNodeStatus = eClusterNodeStatus.Error;
+                    if (NodeSettings.ConfigProxy != null) NodeSettings.ConfigProxy.Abort();
+                    if (NodeSettings.StreamingProxy != null) NodeSettings.StreamingProxy.Abort();
+                    if (QueryProxy != null) QueryProxy.Abort();
                     ServerLogging.LogWarn(string.Format(LoadBalancerMessages_lng.CannotCreateClusterNodeSetting, e.Message), m_Logger);
                     throw;
                 }
@@ -468,6 +471,8 @@ namespace Galtarix.QUANODOR.LoadBalancer
             QUANODORConfigProxy localConfigProxy = null;
             QUANODORQueryProxy localQueryProxy = null;
             QUANODORStreamingProxy localStreamingProxy = null;
+            QUANODORConfigProxy newConfigProxy = null;
+            QUANODORStreamingProxy newStreamingProxy = null;
             
             string serverName = String.Empty;
             string instanceName = String.Empty;
@@ -550,11 +555,11 @@ namespace Galtarix.QUANODOR.LoadBalancer
                 // Only proxies that were dropped or never created are connected. Proxies kept from
                 // the snapshot are reused as they are.
                 if (localConfigProxy == null)
-                    localConfigProxy = ConfigInterface.ConnectionHelper.Connect(serverName, instanceName, port, true, 
+                    localConfigProxy = newConfigProxy = ConfigInterface.ConnectionHelper.Connect(serverName, instanceName, port, true, 
                         string.Empty, string.Empty, string.Empty, true);
 
                 if (localStreamingProxy == null)
-                    localStreamingProxy = ConfigInterface.ConnectionHelper.ConnectToStream(serverName, instanceName, port, true, 
+                    localStreamingProxy = newStreamingProxy = ConfigInterface.ConnectionHelper.ConnectToStream(serverName, instanceName, port, true, 
                         string.Empty, string.Empty, string.Empty);
 
                 if (localQueryProxy == null)
@@ -563,12 +568,16 @@ namespace Galtarix.QUANODOR.LoadBalancer
             catch (CommunicationException e)
             {
                 ServerLogging.LogDebug("Setup proxies CommunicationException: " + e.Message, m_Logger);
+                if (newConfigProxy != null) newConfigProxy.Abort();
+                if (newStreamingProxy != null) newStreamingProxy.Abort();
                 m_NodeCommunicationBrokenFlag = true;
                 throw;
             }
             catch (Exception e)
             {
                 ServerLogging.LogDebug("Setup proxies exception: " + e.Message, m_Logger);
+                if (newConfigProxy != null) newConfigProxy.Abort();
+                if (newStreamingProxy != null) newStreamingProxy.Abort();
                 throw;
             }
             finally
@@ -622,13 +631,16 @@ namespace Galtarix.QUANODOR.LoadBalancer
             bool endfound = false;
             // Reads until a node named ClusterNodeSetting is reached, which is expected to be the
             // closing tag written by Save. Elements with other names are skipped.
-            while (reader.Read() && !endfound)
+            bool advanced = false;
+            while ((advanced || reader.Read()) && !endfound)
             {
+                advanced = false;
                 string Name = reader.Name;
                 switch (Name)
                 {
                     case "Version":
                         version = reader.ReadElementContentAsInt();
+                        advanced = true;
                         break;
 
                     case "ClusterNode":
