@@ -275,7 +275,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                pingThreads[index].Abort();
                timeoutTransaction = 0;
             }
-            timeoutTransaction -= (Math.Abs(  (int)(DateTime.Now.Subtract(start).TotalMilliseconds)  ));
+            timeoutTransaction = 5000 - (Math.Abs(  (int)(DateTime.Now.Subtract(start).TotalMilliseconds)  ));
             if (timeoutTransaction < 0)
             {
                timeoutTransaction = 0;
@@ -305,7 +305,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
                currentLoadBalancer.m_LbImplResourceMutex.WaitOne();
                try
                {
-                  tempClusterNodes = currentLoadBalancer.m_ClusterNodes;
+                  tempClusterNodes = new List<ClusterNodeSettings>(currentLoadBalancer.m_ClusterNodes);
                }
                finally
                {
@@ -686,6 +686,10 @@ namespace Galtarix.QUANODOR.LoadBalancer
                         string kindOfNode = eInstanceTypeToString.GetInstanceTypeDescription(existingNode.GetClusterNodeType());
                         ServerLogging.LogInfo(string.Format(LoadBalancerMessages_lng.AddNode, node.ServerName, kindOfNode), _logger);
                      }
+                  }
+                  else
+                  {
+                     retVal = Guid.Empty;
                   }
                   Save();
                }
@@ -1598,6 +1602,7 @@ namespace Galtarix.QUANODOR.LoadBalancer
          m_LbImplResourceMutex.WaitOne();
          try
          {
+            WindowsRole.CheckPrincipalPermission(GlobalSettings.QuanodorGroupName);
             ClusterNodeSettings newMasterNode = GetExistingClusterNode(newMasterGuid);
             if (newMasterNode != null)
             {
