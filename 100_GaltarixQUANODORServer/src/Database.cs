@@ -933,7 +933,7 @@ namespace Galtarix.QUANODOR.Server
                 // clear SubDirectoryName
                 try
                 {
-                    System.IO.Directory.Delete(csvInDB);
+                    System.IO.Directory.Delete(csvInDB, true);
                 }
                 catch { }
             }
@@ -944,7 +944,7 @@ namespace Galtarix.QUANODOR.Server
         /// <summary>
         /// Builds the fuzzy index for a staged revision and, on success, swaps it in and saves. The
         /// revision number is current+1, or 1 for the first import. If the mutex cannot be had
-        /// within 100 ms, only a warning is logged.
+        /// within 100 ms, a warning is logged and false is returned.
         /// </summary>
         private bool ImportDB(DatabaseRepresentation newDatabase, string csvLocalCopyFile)
         {
@@ -1018,6 +1018,7 @@ namespace Galtarix.QUANODOR.Server
             {
                 string error = string.Format(ServerLog_lng.DBImportBusy, DatabaseName);
                 ServerLogging.LogWarn(error, m_Log);
+                return false;
             }
 
             return true;
@@ -1209,6 +1210,7 @@ namespace Galtarix.QUANODOR.Server
         /// </summary>
         internal void ImportExportedDatabaseThread(object importExportDatabaseSettings)
         {
+            eDatabaseConfigurationStatus statusBeforeImport = GetDatabaseStatus();
             this.ChangeDatabaseStatus(eDatabaseConfigurationStatus.IMPORT_IN_PROGRESS, true);
 
             DatabaseImportExportSettings settings = importExportDatabaseSettings as DatabaseImportExportSettings;
@@ -1301,6 +1303,7 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (System.UnauthorizedAccessException)
             {
+                ChangeDatabaseStatus(statusBeforeImport, true);
                 // If one failes the working DB becomes in error state
                 if ((m_bGoInErrorState == true) || (m_DatabaseCurrent == null))
                 {
@@ -1318,6 +1321,7 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (System.Exception e)
             {
+                ChangeDatabaseStatus(statusBeforeImport, true);
                 // If something failes the working DB becomes in error state
                 if ((m_bGoInErrorState == true) || (m_DatabaseCurrent == null))
                 {
@@ -1362,6 +1366,10 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (System.Exception e)
             {
+                if (GetDatabaseStatus() == eDatabaseConfigurationStatus.IMPORT_IN_PROGRESS)
+                {
+                    ChangeDatabaseStatus(statusBeforeImport, true);
+                }
                 if (goInErrorState == true)
                 {
                     // If something failes the working DB becomes in error state
@@ -1409,6 +1417,10 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (System.Exception e)
             {
+                if (GetDatabaseStatus() == eDatabaseConfigurationStatus.IMPORT_IN_PROGRESS)
+                {
+                    ChangeDatabaseStatus(statusBeforeImport, true);
+                }
                 bool go = false;
                 DatabaseRepresentation db = null;
                 Galtarix.QUANODOR.Global.ServerLogging.LogGetMutex("DB Ressource Mutex", m_Log, "ImportExportedDatabaseThread() - 3");
@@ -1442,6 +1454,10 @@ namespace Galtarix.QUANODOR.Server
                 string error = string.Format(ServerLog_lng.ImportDatabaseSuccessfull, settings.DatabaseName, timer.Elapsed);
                 ServerLogging.LogInfo(error, m_Log);
                 ChangeDatabaseStatus(eDatabaseConfigurationStatus.DATABASE_AVAILABLE, false);
+            }
+            else if (GetDatabaseStatus() == eDatabaseConfigurationStatus.IMPORT_IN_PROGRESS)
+            {
+                ChangeDatabaseStatus(statusBeforeImport, true);
             }
         }
 
@@ -2041,6 +2057,7 @@ namespace Galtarix.QUANODOR.Server
         /// </summary>
         internal DatabaseProperties GetDatabaseProperties()
         {
+            DatabaseRepresentation heldDatabase = null;
             Galtarix.QUANODOR.Global.ServerLogging.LogGetMutex("DB Ressource Mutex", m_Log, "GetDatabaseProperties() - 1");
             m_DatabaseRessourceMutex.WaitOne();
             try
@@ -2057,6 +2074,7 @@ namespace Galtarix.QUANODOR.Server
                     // Holds a reference across both mutex sections, so the revision cannot be
                     // swapped out between them.
                     System.Threading.Interlocked.Increment(ref m_DatabaseCurrent.RefCount);
+                    heldDatabase = m_DatabaseCurrent;
                 }
             }
             catch (System.Exception e)
@@ -2104,9 +2122,9 @@ namespace Galtarix.QUANODOR.Server
             }
             finally
             {
-                if (m_DatabaseCurrent != null)
+                if (heldDatabase != null)
                 {
-                    System.Threading.Interlocked.Decrement(ref m_DatabaseCurrent.RefCount);
+                    System.Threading.Interlocked.Decrement(ref heldDatabase.RefCount);
                 }
                 Galtarix.QUANODOR.Global.ServerLogging.LogReleaseMutex("DB Ressource Mutex", m_Log, "GetDatabaseProperties() - 2");
                 m_DatabaseRessourceMutex.ReleaseMutex();
