@@ -111,7 +111,10 @@ namespace Galtarix.QUANODOR.Server
                         Database db = null;
                         foreach (String DBName in listDBs)
                         {
-                            db = m_MapDatabases[DBName];
+                            if (!m_MapDatabases.TryGetValue(DBName, out db))
+                            {
+                                continue;
+                            }
                             // A Slave queues its databases only while IsMaster() reports true. A
                             // Master always queues them. StandAlone and unknown types never run
                             // automatic updates.
@@ -761,7 +764,7 @@ namespace Galtarix.QUANODOR.Server
                                 if (m_MapDatabases.ContainsKey(newDBName) == false)
                                     break;
 
-                                newDBName = newDBName.Remove(newDBName.Length - 1, 1);
+                                newDBName = newDBName.Remove(newDBName.LastIndexOf('_') + 1);
                                 newDBName = newDBName + counter;
                                 counter++;
                             }
@@ -826,7 +829,17 @@ namespace Galtarix.QUANODOR.Server
                                                 DeleteZipFileSettings zipFileSettings)
         {
             Database db = null;
-            m_MapDatabases.TryGetValue(databaseSetting.DatabaseName, out db);
+            ServerLogging.LogGetMutex("DBManager Ressource Mutex", m_Log, "ImportDatabaseFromFolder()");
+            m_DatabaseManagerResourceMutex.WaitOne();
+            try
+            {
+                m_MapDatabases.TryGetValue(databaseSetting.DatabaseName, out db);
+            }
+            finally
+            {
+                ServerLogging.LogReleaseMutex("DBManager Ressource Mutex", m_Log, "ImportDatabaseFromFolder()");
+                m_DatabaseManagerResourceMutex.ReleaseMutex();
+            }
             if (db != null)
             {
                 int currentRevisionNumber = db.GetCurrentRevisionNumber();
@@ -886,7 +899,19 @@ namespace Galtarix.QUANODOR.Server
 
                     foreach (ExportDatabaseOptions lExportDatabaseOptions in settings)
                     {
-                        if (m_MapDatabases.TryGetValue(lExportDatabaseOptions.DatabaseName, out db))
+                        bool lFound;
+                        ServerLogging.LogGetMutex("DBManager Ressource Mutex", m_Log, "ExportDatabases()");
+                        m_DatabaseManagerResourceMutex.WaitOne();
+                        try
+                        {
+                            lFound = m_MapDatabases.TryGetValue(lExportDatabaseOptions.DatabaseName, out db);
+                        }
+                        finally
+                        {
+                            ServerLogging.LogReleaseMutex("DBManager Ressource Mutex", m_Log, "ExportDatabases()");
+                            m_DatabaseManagerResourceMutex.ReleaseMutex();
+                        }
+                        if (lFound)
                         {
                             actualDirectoryName = dbDirectoryName + exportCount.ToString();
 
@@ -1070,6 +1095,7 @@ namespace Galtarix.QUANODOR.Server
             {
                 ServerLogging.LogReleaseMutex("DBManager Ressource Mutex", m_Log, "Dispose()");
                 m_DatabaseManagerResourceMutex.ReleaseMutex();
+                m_DatabaseManagerResourceMutex.Close();
             }
         }       
 
