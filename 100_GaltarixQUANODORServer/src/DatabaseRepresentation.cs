@@ -119,6 +119,9 @@ namespace Galtarix.QUANODOR.Server
 			bFirstLineIsCaption = source.FirstLineContainsCaption;
 			RecordFilterSettings.FieldsDelimiterChars = source.FieldDelimiter;
 
+			FieldsRecordFilter = new Care2.RecordFilter();
+			FieldsRecordFilter.SetHandleQuotes(true);
+			FieldsRecordFilter.SetKeepEmptyFields(true);
 			FieldsRecordFilter.SetDelimiterChars(source.FieldDelimiter);
 			RecordFilterSettings.SubFieldsDelimiterChars = source.SubfieldDelimiter;
 			SubFieldsRecordFilter.SetDelimiterChars(source.SubfieldDelimiter);
@@ -133,8 +136,7 @@ namespace Galtarix.QUANODOR.Server
 			TextReader.SetConvertToLowerCase(false);
 			RecordFilterSettings.SubstitutionStrings.Clear();
 			RecordFilterSettings.SubstitutionStrings.AddRange(source.SubstitutionPairs);
-			// Pairs are appended to the field filter without clearing it first, so calling this
-			// more than once adds duplicate pairs.
+			// Pairs are added to a freshly built field filter, so earlier pairs do not remain.
 			for (int i = 0; i < source.SubstitutionPairs.Count; i++)
 				FieldsRecordFilter.AddSubstitutionPair(source.SubstitutionPairs[i].SearchText, source.SubstitutionPairs[i].ReplaceText);
 
