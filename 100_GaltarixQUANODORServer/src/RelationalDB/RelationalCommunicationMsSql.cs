@@ -434,7 +434,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                 {
                     // The index usage stats hold no row until the object has been updated since
                     // the server started, so the query can return nothing.
-                    SqlTemp = "SELECT last_user_update from sys.dm_db_index_usage_stats where database_id = DB_ID(@DATABASE) " +
+                    SqlTemp = "SELECT MAX(last_user_update) from sys.dm_db_index_usage_stats where database_id = DB_ID(@DATABASE) " +
                               "and OBJECT_ID = object_id(@TABLEORVIEW)";
 
                     using (SqlCommand sqlCommand = new SqlCommand(SqlTemp, sqlConn))
