@@ -19,7 +19,7 @@ namespace Galtarix.QUANODOR.Service.Tests
                 {
                     "DROP TABLE IF EXISTS " + Table,
                     "CREATE TABLE " + Table + " (name varchar(40), city varchar(40))",
-                    "INSERT INTO " + Table + " VALUES ('Smith Ltd', 'Springfield'), ('Jones Inc', 'Shelbyville')"
+                    "INSERT INTO " + Table + " VALUES ('Smith Ltd', 'Springfield'), ('Jones Inc', 'Shelbyville'), ('Miller Co', 'North' || chr(10) || 'Haverbrook')"
                 })
                 {
                     using (var command = new OdbcCommand(sql, connection))
@@ -60,6 +60,12 @@ namespace Galtarix.QUANODOR.Service.Tests
                 ClientInterface.SearchResult hits = host.Query.Search("OdbcVendors", query);
 
                 Assert.Equal(new[] { "Jones Inc\tShelbyville" }, hits.Results.Select(result => host.Query.GetLineToRecordID("OdbcVendors", result.RecordId, hits.RevisionNumber)));
+
+                // A line break inside a value stays in its record.
+                query = new SearchQuery();
+                query.AddWord("haverbrook");
+                hits = host.Query.Search("OdbcVendors", query);
+                Assert.Equal(new[] { "Miller Co\tNorth Haverbrook" }, hits.Results.Select(result => host.Query.GetLineToRecordID("OdbcVendors", result.RecordId, hits.RevisionNumber)));
             }
         }
     }

@@ -254,7 +254,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                     {
                         string valueToInsert = dataTable.Rows[j][sColumn].ToString();
                         if (!string.IsNullOrEmpty(valueToInsert))
-                            sb.Append(valueToInsert.Replace("\t", " "));
+                            sb.Append(valueToInsert.Replace("\t", " ").Replace("\r\n", " ").Replace("\r", " ").Replace("\n", " "));
                         sb.Append("\t");
                     }
                     sb.Remove(sb.Length - 1, 1);
