@@ -88,10 +88,9 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                 connect.Open();
 
                 DataTable currentTables = new DataTable();
-                // AND binds tighter than OR, so the type filter applies only to the view branch;
-                // any user object whose name matches a table can also appear. Tables sort before
+                // The type filter applies to both the table and the view branch. Tables sort before
                 // views because of ORDER BY OBJECT_TYPE.
-                string sql = "SELECT * FROM USER_OBJECTS WHERE OBJECT_NAME IN (SELECT t.TABLE_NAME FROM USER_TABLES t) OR OBJECT_NAME IN (SELECT v.VIEW_NAME FROM USER_VIEWS v) AND OBJECT_TYPE IN ('TABLE','VIEW') ORDER BY OBJECT_TYPE, OBJECT_NAME";
+                string sql = "SELECT * FROM USER_OBJECTS WHERE (OBJECT_NAME IN (SELECT t.TABLE_NAME FROM USER_TABLES t) OR OBJECT_NAME IN (SELECT v.VIEW_NAME FROM USER_VIEWS v)) AND OBJECT_TYPE IN ('TABLE','VIEW') ORDER BY OBJECT_TYPE, OBJECT_NAME";
                 OracleCommand cmd = new OracleCommand();
                 cmd.Connection = connect;
                 cmd.CommandText = sql;
@@ -175,7 +174,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                 connect.Open();
 
                 DataTable dataTable = new DataTable();
-                // For a table or view, the command itself limits rows with rownum <
+                // For a table or view, the command itself limits rows with rownum <=
                 // LinesAsPreview. For a procedure, every row is fetched and the Math.Min below
                 // does the cutting.
                 OracleCommand cmd = CreateCommand(connectionObject, connect, true, false);
@@ -502,9 +501,9 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                         // for preview, just load the x lines first
                         if (useLinesAsPreview)
                         {
-                            // rownum < N returns N-1 rows, so LinesAsPreview = 10 gives 9 rows. A
-                            // value of 0 or 1 gives none.
-                            cmd.CommandText += " WHERE rownum < " + connectionObject.LinesAsPreview;
+                            // rownum <= N returns at most N rows, so LinesAsPreview = 10 gives 10
+                            // rows. A value of 0 gives none.
+                            cmd.CommandText += " WHERE rownum <= " + connectionObject.LinesAsPreview;
                         }
                         break;
                     }
@@ -555,11 +554,11 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
             {
                 return;
             }
-            else if (ex.Message.Contains("ORA-1017"))
+            else if (ex.Message.Contains("ORA-01017"))
             {
                 exceptionMessage = RelationalDatabaseMessages_lng.PasswordRequired;
             }
-            else if (ex.Message.Contains("ORA-1005"))
+            else if (ex.Message.Contains("ORA-01005"))
             {
                 exceptionMessage = RelationalDatabaseMessages_lng.PasswordRequired;
             }
