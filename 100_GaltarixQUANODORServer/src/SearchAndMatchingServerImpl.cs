@@ -554,7 +554,7 @@ namespace Galtarix.QUANODOR.Server
 
         var retVal = new DatabaseProperties(dbpro);
 
-        return dbpro;
+        return retVal;
       }
       catch (Exception ex)
       {
