@@ -52,11 +52,13 @@ namespace Galtarix.QUANODOR.Server
         {
             int textReaderSettingsVersion = 0;
             bool bFinished = false;
+            bool bAlreadyAdvanced = false;
             // The loop ends on the first node with a name it does not handle, or on the
             // TextReaderSettings node. Elements written after ConvertToLowerCase in a newer layout
             // would stop loading early.
-            while (reader.Read() && (bFinished == false))
+            while ((bAlreadyAdvanced || reader.Read()) && (bFinished == false))
             {
+                bAlreadyAdvanced = false;
                 switch (reader.Name)
                 {
                     // Whitespace and text nodes have an empty name.
@@ -64,10 +66,12 @@ namespace Galtarix.QUANODOR.Server
                         break;
                     case "ConvertToLowerCase":
                         bConvertToLowerCase = reader.ReadElementContentAsBoolean();
+                        bAlreadyAdvanced = true;
                         break;
                     case "Version":
                         // The version is read but not used to change the parsing.
                         textReaderSettingsVersion = reader.ReadElementContentAsInt();
+                        bAlreadyAdvanced = true;
                         break;
                     case "TextReaderSettings":
                         bFinished = true;
