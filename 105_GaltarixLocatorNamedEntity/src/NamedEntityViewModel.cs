@@ -153,11 +153,14 @@ namespace Galtarix.Locator.NamedEntity
 								if (settingsViewModel.SelectedConfidenceColumnId >= 0 &&
 									cell.GCID == settingsViewModel.SelectedConfidenceColumnId)
 								{
-									// This throws FormatException if the cell text is not an
+									// The confidence keeps its default if the cell text is not an
 									// invariant-culture number, for example "0,5".
-									result.Confidence = double.Parse(
+									if (double.TryParse(
 										cell.Text,
-										CultureInfo.InvariantCulture);
+										NumberStyles.Float | NumberStyles.AllowThousands,
+										CultureInfo.InvariantCulture,
+										out var confidence))
+										result.Confidence = confidence;
 								}
 
 								if (settingsViewModel.SelectedEntityTypeColumnId >= 0 &&
@@ -169,9 +172,12 @@ namespace Galtarix.Locator.NamedEntity
 								if (settingsViewModel.SelectedSentimentColumnId >= 0 &&
 									cell.GCID == settingsViewModel.SelectedSentimentColumnId)
 								{
-									result.Sentiment = double.Parse(
+									if (double.TryParse(
 										cell.Text,
-										CultureInfo.InvariantCulture);
+										NumberStyles.Float | NumberStyles.AllowThousands,
+										CultureInfo.InvariantCulture,
+										out var sentiment))
+										result.Sentiment = sentiment;
 								}
 							}
 
