@@ -47,7 +47,7 @@ namespace Galtarix.Locator.ZoneWizard
       DependencyPropertyChangedEventArgs e)
     {
       // Only a change to true acts; false serves to rearm the property.
-      if (!(bool)e.NewValue)
+      if ((e.NewValue as bool?) != true)
       {
         return;
       }
