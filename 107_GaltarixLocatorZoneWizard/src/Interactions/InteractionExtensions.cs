@@ -4,15 +4,18 @@ namespace Galtarix.Locator.ZoneWizard.Interactions
     {
         /// <summary>
         /// Turns an event-based interaction into a return value. This only works if Execute raises
-        /// OnResult synchronously; otherwise default(TResult) comes back. Every call adds one more
-        /// handler that is never removed.
+        /// OnResult synchronously; otherwise default(TResult) comes back. The handler is removed
+        /// again once Execute returns.
         /// </summary>
         public static TResult Call<TResult>(this IInteraction<TResult> interaction)
         {
             var result = default(TResult);
 
-            interaction.OnResult += answer => result = answer;
+            void Handler(TResult answer) => result = answer;
+
+            interaction.OnResult += Handler;
             interaction.Execute();
+            interaction.OnResult -= Handler;
 
             return result;
         }
@@ -24,8 +27,11 @@ namespace Galtarix.Locator.ZoneWizard.Interactions
         {
             var result = default(TResult);
 
-            interaction.OnResult += answer => result = answer;
+            void Handler(TResult answer) => result = answer;
+
+            interaction.OnResult += Handler;
             interaction.Execute(input);
+            interaction.OnResult -= Handler;
 
             return result;
         }
