@@ -159,6 +159,10 @@ namespace Galtarix.Locator.ZoneWizard
     {
       // Save persists every setting, including the cleared UpgradeRequired flag.
       Properties.Settings.Default.WindowState = WindowState;
+      Properties.Settings.Default.Left = Left;
+      Properties.Settings.Default.Top = Top;
+      Properties.Settings.Default.Width = Width;
+      Properties.Settings.Default.Height = Height;
       Properties.Settings.Default.Save();
     }
   }
