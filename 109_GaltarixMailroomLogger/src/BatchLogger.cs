@@ -44,11 +44,12 @@ namespace Galtarix.Mailroom.Logger
             // no batch log file is open.
             RaiseLogEvent(LogLevels.Error, className, methodName, errorMessage, startStop, bRaiseLogUI);
 
-            if (_logger == null)
+            var logger = _logger;
+            if (logger == null)
             {
                 return;
             }
-            _logger.LogError(className, methodName, errorMessage, startStop);
+            logger.LogError(className, methodName, errorMessage, startStop);
         }
 
         /// <summary>
@@ -65,11 +66,12 @@ namespace Galtarix.Mailroom.Logger
             // Same order as LogError: event first, file write only when initialized.
             RaiseLogEvent(LogLevels.Warning, className, methodName, errorMessage, startStop, bRaiseLogUI);
 
-            if (_logger == null)
+            var logger = _logger;
+            if (logger == null)
             {
                 return;
             }
-            _logger.LogWarning(className, methodName, errorMessage, startStop);
+            logger.LogWarning(className, methodName, errorMessage, startStop);
         }
 
         /// <summary>
@@ -86,11 +88,12 @@ namespace Galtarix.Mailroom.Logger
             // Same order as LogError: event first, file write only when initialized.
             RaiseLogEvent(LogLevels.Info, className, methodName, errorMessage, startStop, bRaiseLogUI);
 
-            if (_logger == null)
+            var logger = _logger;
+            if (logger == null)
             {
                 return;
             }
-            _logger.LogInformation(className, methodName, errorMessage, startStop);
+            logger.LogInformation(className, methodName, errorMessage, startStop);
         }
 
         /// <summary>
@@ -107,11 +110,12 @@ namespace Galtarix.Mailroom.Logger
             // Same order as LogError: event first, file write only when initialized.
             RaiseLogEvent(LogLevels.Debug, className, methodName, errorMessage, startStop, bRaiseLogUI);
 
-            if (_logger == null)
+            var logger = _logger;
+            if (logger == null)
             {
                 return;
             }
-            _logger.LogDebug(className, methodName, errorMessage, startStop);
+            logger.LogDebug(className, methodName, errorMessage, startStop);
         }
 
         /// <summary>
@@ -130,11 +134,12 @@ namespace Galtarix.Mailroom.Logger
             // levels to debug.
             RaiseLogEvent(eType, strClass, strMethodName, strLogMessage, startEnd, bRaiseLogUI);
 
-            if (_logger == null)
+            var logger = _logger;
+            if (logger == null)
             {
                 return;
             }
-            _logger.Message(eType, strClass, strMethodName, strLogMessage, startEnd);
+            logger.Message(eType, strClass, strMethodName, strLogMessage, startEnd);
         }
 
         /// <summary>
