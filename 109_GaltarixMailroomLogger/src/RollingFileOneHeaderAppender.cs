@@ -11,9 +11,16 @@ namespace Galtarix.Mailroom.Logger
         protected override void WriteHeader()
         {
             // AcquireLock returns the stream; its length zero means a new or empty file.
-            if (LockingModel.AcquireLock().Length == 0)
+            try
             {
-                base.WriteHeader();
+                if (LockingModel.AcquireLock().Length == 0)
+                {
+                    base.WriteHeader();
+                }
+            }
+            finally
+            {
+                LockingModel.ReleaseLock();
             }
         }
     }

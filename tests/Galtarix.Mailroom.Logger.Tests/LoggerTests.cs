@@ -31,6 +31,8 @@ namespace Galtarix.Mailroom.Logger.Tests
             BatchLogger.LogError("Reader", "Load", "first");
             BatchLogger.DeInit("Validation");
             BatchLogger.Init(_dir, "Batch42", "Validation");
+            // Reopening the file for its header check leaves it free for other writers.
+            using (File.Open(Path.Combine(_dir, "Batch42.txt"), FileMode.Append, FileAccess.Write, FileShare.Read)) { }
             BatchLogger.LogWarning("Reader", "Load", "second", MethodStartEnd.End);
             BatchLogger.DeInit("Validation");
 
