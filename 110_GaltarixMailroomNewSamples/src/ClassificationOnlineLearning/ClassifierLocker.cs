@@ -93,10 +93,14 @@ namespace Galtarix.Mailroom.NewSamples.ClassificationOnlineLearning
         private void ReleaseLock(Func<Locker, bool> hasLockFunc, Action<Locker> releaseAction)
         {
             // Only lockers that still report holding the lock type are released.
-            var lockers = _lockers.Where(hasLockFunc);
+            var lockers = _lockers.Where(hasLockFunc).ToList();
             foreach (var locker in lockers)
             {
                 releaseAction(locker);
+                if (!locker.HasReadLock() && !locker.HasWriteLock())
+                {
+                    _lockers.Remove(locker);
+                }
             }
         }
     }
