@@ -99,11 +99,10 @@ namespace Galtarix.Mailroom.NewSamples.ClassificationOnlineLearning
                 return true;
             }
 
-            // The class is not null-checked here, so an extraction class missing from the project
-            // ends in an exception.
+            // An extraction class missing from the project is not used for learning.
             var cscClass = cscProject.get_ClassByName(oXDocInfo.ExtractionClass);
 
-            if (!cscClass.MonitorClassificationEnabled())
+            if (cscClass == null || !cscClass.MonitorClassificationEnabled())
             {
                 return false;
             }
