@@ -34,6 +34,8 @@ namespace Galtarix.Mailroom.NewSamples.ClassificationOnlineLearning.Layout
                 // is still reported missing, the whole set fails with DirectoryNotFoundException.
                 if (HighAvailability.TryFileOperation(() => File.Exists(page.ImageFilePath)) == false)
                 {
+                    Marshal.ReleaseComObject(trainingDocument);
+                    Marshal.ReleaseComObject(trainingSet);
                     throw new DirectoryNotFoundException();
                 }
 
