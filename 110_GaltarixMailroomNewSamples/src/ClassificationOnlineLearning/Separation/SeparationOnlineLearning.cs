@@ -154,10 +154,8 @@ namespace Galtarix.Mailroom.NewSamples.ClassificationOnlineLearning.Separation
                 // folder do not see half-written files.
                 _classifierLocker.RequestLock();
                 TdsPageClassifierPersister.LogEvent += RaiseLogEvent;
-                Save(_project);
-                // This returns true even when the persister returns false, because that result is
-                // ignored; only an exception reports failure.
-                return true;
+                // The persister's result is passed on; an exception also reports failure.
+                return Save(_project);
             }
             catch (Exception e)
             {
