@@ -40,7 +40,9 @@ namespace Galtarix.Mailroom.NewSamples.ClassificationOnlineLearning.Separation
                             var errorMessage = string.Format(SeparationOnlineLearning_lng.LogTdsPageClassifierNotSaved, tdsPageClassifier.Name);
                             RaiseLogEvent(MailroomLogger.LogLevels.ERROR, MethodBase.GetCurrentMethod().Name, errorMessage);
                             // On the first failed save the method returns at once, so the
-                            // remaining classifiers are neither saved nor released.
+                            // remaining classifiers are not saved.
+                            Marshal.ReleaseComObject(tdsPageClassifier);
+                            Marshal.ReleaseComObject(allTdsPageClassifiers);
                             return false;
                         }
 
