@@ -322,7 +322,7 @@ public class NewSamplesDatabase : INewSamplesDatabase
         
         /// <summary>
         /// Creates a new database file and its tables. A failure during table creation or the
-        /// version read is swallowed, leaving the connection open on a possibly incomplete schema.
+        /// version read is passed on to the caller.
         /// </summary>
         public void Create(string filename)
         {
@@ -334,6 +334,7 @@ public class NewSamplesDatabase : INewSamplesDatabase
             }
             catch (Exception)
             {
+                throw;
             }
         }
         
@@ -594,9 +595,9 @@ public class NewSamplesDatabase : INewSamplesDatabase
 
             // Check if the file is read-only
             oFile = new FileInfo(Filename);
-            // Strict equality only matches a file whose sole attribute is ReadOnly. A read-only
-            // file with Archive also set, for example, passes this check.
-            if (oFile.Attributes == FileAttributes.ReadOnly)
+            // Any file with the ReadOnly attribute set fails this check, whatever other
+            // attributes it has.
+            if ((oFile.Attributes & FileAttributes.ReadOnly) == FileAttributes.ReadOnly)
                 throw new Exception(string.Format(NewSamplesDatabase_lng.ErrorDatabaseIsReadOnly,
                                                   Filename));
 
@@ -616,9 +617,8 @@ public class NewSamplesDatabase : INewSamplesDatabase
 
             Galtarix.Cascade.Project.CscHighAvailability theHighAvailabilityClass = new Galtarix.Cascade.Project.CscHighAvailabilityClass();
             Boolean blnHighAvailabilityIsActive = theHighAvailabilityClass.IsActive;
-            // Retries only when high availability is active. The elapsed-time check runs after
-            // every pass, including a successful one, so a slow final success past MaxRetrySeconds
-            // still throws Timeout.
+            // Retries only when high availability is active. The elapsed-time check runs only
+            // after a failed pass that is about to be retried.
             while (blnContinue)
             {
                 try
@@ -651,7 +651,7 @@ public class NewSamplesDatabase : INewSamplesDatabase
                 }
                 TimeSpan thespan = DateTime.Now.Subtract(StartTime);
                 Double timepassed = thespan.TotalSeconds;
-                if (timepassed > theHighAvailabilityClass.MaxRetrySeconds)
+                if (blnContinue && timepassed > theHighAvailabilityClass.MaxRetrySeconds)
                 {
                     throw new Exception(NewSamplesDatabase_lng.Timeout);
                 }
