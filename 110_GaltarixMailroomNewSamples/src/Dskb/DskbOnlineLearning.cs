@@ -331,7 +331,7 @@ namespace Galtarix.Mailroom.NewSamples.Dskb
           {
             File.Delete(fullName);
             _logAction(LogLevels.logWARNING, "LoadDSKB2", string.Format(OnlineLearningManager_lng.CorruptKB, fullName));
-            dskb = new CscKnowledgeBaseInfoClass();
+            dskb = new CscKnowledgeBaseInfoClass {ExtractionMethod = extractionMethod};
             InitDSKB(dskb, filename, fullName);
           }
         }
