@@ -248,10 +248,10 @@ namespace Galtarix.Mailroom.NewSamples.Neptune
             string sBaseName = _project.get_UATBaseName(neptuneProcessingInfo.ClassID, neptuneProcessingInfo.LocatorIndex);
 
             string sModelFilename = string.Format("{0}.mod", sBaseName);
-            sModelFilename = System.IO.Path.Combine(_project.UATPath, sModelFilename);
+            sModelFilename = System.IO.Path.Combine(System.IO.Path.Combine(_project.UATPath, "PM"), sModelFilename);
 
             string sDictFilename = string.Format("{0}.dct", sBaseName);
-            sDictFilename = System.IO.Path.Combine(_project.UATPath, sDictFilename);
+            sDictFilename = System.IO.Path.Combine(System.IO.Path.Combine(_project.UATPath, "PM"), sDictFilename);
 
             // The model and dictionary are copied only as a pair. If either one is missing,
             // training starts from an empty model folder.
@@ -300,7 +300,7 @@ namespace Galtarix.Mailroom.NewSamples.Neptune
             if (System.IO.File.Exists(sModelFilename) & System.IO.File.Exists(sDictFilename))
             {
                 // The read lock is held only while the live model files are overwritten. A copy
-                // error is logged, not thrown, so the lock is still released.
+                // error is logged and rethrown, and the lock is still released.
                 _locker.GetReadLock(_project.OLPath);
                 if (!_locker.HasReadLock())
                 {
@@ -317,8 +317,14 @@ namespace Galtarix.Mailroom.NewSamples.Neptune
                 catch (Exception ex)
                 {
                     _logFunc(LogLevels.logERROR, "CopyNewModelToUat", string.Format(OnlineLearningManager_lng.ErrorCopyingModelFile, ex.Message));
+                    // As on the lock failure above, the write lock is given up before the throw.
+                    _locker.ReleaseWriteLock();
+                    throw;
                 }
-                _locker.ReleaseReadLock();
+                finally
+                {
+                    _locker.ReleaseReadLock();
+                }
             }
         }
 
