@@ -76,6 +76,29 @@ namespace Galtarix.Mailroom.NewSamples.Tests
             Assert.Equal(4, manager.GetRemainingAllowedDocumentsForClassification());
             manager.DeinitBatch();
         }
+
+        [Fact]
+        public void NewSample_KeepsAGregorianInsertDate_UnderACultureWithAnotherCalendar()
+        {
+            var culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("th-TH");
+            try
+            {
+                var manager = new NewSamplesManager(new TerminateWaitingSignal());
+                manager.InitBatch(Project(1, 5).Object, "Batch 7", "Invoices");
+                manager.AddGenericExtractionSample(XDoc("first"), new OnlineLearningInfoDto { OlExtraction = true }, new OnlineLearningProcessingResult());
+                manager.DeinitBatch();
+            }
+            finally
+            {
+                System.Threading.Thread.CurrentThread.CurrentCulture = culture;
+            }
+
+            var store = new NewSamplesDocSet(new TerminateWaitingSignal());
+            store.Open(OlPath);
+            Assert.Equal(DateTime.Now.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture), store.GetGenericSubSet().GetDocumentByGlobalIndex(0).KeyValuePairs[NewSamplesDocSet.COL_INSERTDATE]);
+            store.Clear();
+        }
     
         /// <summary>A folder of the batch with its documents, as the module opens it.</summary>
         private CscXFolder Batch(params string[] names)

@@ -354,7 +354,7 @@ namespace Galtarix.Mailroom.NewSamples.NewSamples
         /// </summary>
         internal static string GetInsertDateString(DateTime dt)
         {
-            return dt.ToString("yyyy-MM-dd");
+            return dt.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture);
         }
 
 
