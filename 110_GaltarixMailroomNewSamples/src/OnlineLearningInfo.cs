@@ -515,10 +515,15 @@ namespace Galtarix.Mailroom.NewSamples
                 RaiseLogEvent(LogLevels.INFO, "OnlineLearningInfo.CreateOLFile", "Deleting old Online Learning file");
                 
                 File.Delete(this.m_sOLFilename);
-                // Waits until the file is really gone before creating the new one. This busy wait
-                // never times out, so a file that cannot be deleted keeps it spinning.
+                // Waits until the file is really gone before creating the new one. The wait is
+                // bounded, so a file that cannot be deleted raises an IOException.
+                int nWaits = 0;
                 while (File.Exists(this.m_sOLFilename))
                 {
+                    if (++nWaits > 500)
+                    {
+                        throw new IOException(string.Format("Online Learning file could not be deleted: {0}", this.m_sOLFilename));
+                    }
                     System.Threading.Thread.Sleep(10);
                 }
             }
