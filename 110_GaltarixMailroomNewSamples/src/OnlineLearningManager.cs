@@ -97,8 +97,15 @@ namespace Galtarix.Mailroom.NewSamples
         {
             // Runs on the finalizer thread, so LogAction and Dispose may reach event handlers and
             // learners whose own state is already finalized.
-            LogAction(LogLevels.logINFO, "OnlineLearningManager.DTOR", "Disposing Online Learning Manager");
-            Dispose();
+            try
+            {
+                LogAction(LogLevels.logINFO, "OnlineLearningManager.DTOR", "Disposing Online Learning Manager");
+                Dispose();
+            }
+            catch (Exception)
+            {
+                // An exception escaping the finalizer thread would end the process.
+            }
         }
 
         /// <summary>
@@ -119,6 +126,7 @@ namespace Galtarix.Mailroom.NewSamples
             ResetLockFiles();
 
             _project = null;
+            GC.SuppressFinalize(this);
         }
 
         /// <summary>
