@@ -180,7 +180,7 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < xDoc.Fields.Count; i++)
             {
                 CscXDocField xField = xDoc.Fields.get_ItemByIndex(i);
-                if (!_suppressedFields.Contains(xField.Name))
+                if (_suppressedFields == null || !_suppressedFields.Contains(xField.Name))
                 {
                     if (xField.FieldType != CscExtractionFieldType.cscEFTpTable)
                     {
@@ -334,7 +334,7 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < xDoc.Fields.Count; i++)
             {
                 CscXDocField xField = xDoc.Fields.get_ItemByIndex(i);
-                if (!_suppressedFields.Contains(xField.Name))
+                if (_suppressedFields == null || !_suppressedFields.Contains(xField.Name))
                 {
                     if (xField.FieldType != CscExtractionFieldType.cscEFTpTable)
                     {
@@ -584,7 +584,7 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < xDoc.Fields.Count; i++)
             {
                 CscXDocField xField = xDoc.Fields.get_ItemByIndex(i);
-                if (xField.ShowInCorrection && !_suppressedFields.Contains(xField.Name))
+                if (xField.ShowInCorrection && (_suppressedFields == null || !_suppressedFields.Contains(xField.Name)))
                 {
                     fieldNameMatch.FieldName = xField.Name;
                     IField field = ReportingDocument.Fields.ToList().Find(fieldNameMatch.Match);
@@ -693,12 +693,16 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < pageGUIDs.Length; i++)
             {
                 pageGUIDs[i] = Batch.GetGUID(pageGUIDs[i]);
-                ReportingDocument.Pages.Remove(ReportingDocument.Pages.FirstOrDefault(page => page.Id == pageGUIDs[i]));
+                foreach (var page in ReportingDocument.Pages.Where(p => p.Id == pageGUIDs[i]).ToList())
+                {
+                    ReportingDocument.Pages.Remove(page);
+                }
                 for (int j = 0; j < _pages.Count; j++)
                 {
                     if (_pages[j].GUID == pageGUIDs[i])
                     {
                         _pages.RemoveAt(j);
+                        j--;
                     }
                 }
                 if (Batch.Logger.IsDebugEnabled)
