@@ -15,10 +15,10 @@ namespace Galtarix.Mailroom.Reporting
     {
         private readonly IEdit _iEdit;
         /// <summary>
-        /// Static but assigned by the instance constructor, so every Edit instance logs through the
-        /// logger passed to the most recently constructed one.
+        /// Assigned by the instance constructor, so each Edit instance logs through the
+        /// logger passed to it.
         /// </summary>
-        private static ILog _logger;
+        private readonly ILog _logger;
 
         #region events
 
