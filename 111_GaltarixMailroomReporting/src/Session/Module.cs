@@ -255,6 +255,12 @@ namespace Galtarix.Mailroom.Reporting.Session
         {
             try
             {
+                if (!m_isDisabled)
+                {
+                    Galtarix.Reporting.Integration.Reporting.DatabaseError -= new DatabaseErrorEventHandler(Reporting_DatabaseError);
+                    Galtarix.Reporting.Integration.Reporting.DatabaseError += new DatabaseErrorEventHandler(Reporting_DatabaseError);
+                }
+
                 // Reporting runs when the AppId is registered, has a non-empty target URL and the
                 // module is not globally disabled; a non-empty ForceReporting environment variable
                 // enables it regardless of all three.
@@ -302,10 +308,11 @@ namespace Galtarix.Mailroom.Reporting.Session
         /// </summary>
         public void Stop()
         {
-            // Stop does nothing when reporting is disabled, which also leaves the database-error
-            // subscription from the constructor in place.
+            // When reporting is disabled, Stop only removes the database-error subscription from
+            // the constructor.
             if (!IsEnabled)
             {
+                Galtarix.Reporting.Integration.Reporting.DatabaseError -= new DatabaseErrorEventHandler(Reporting_DatabaseError);
                 return;
             }
 
@@ -495,16 +502,21 @@ namespace Galtarix.Mailroom.Reporting.Session
                 m_childBatchSession.Close(batchState, pages, documents, batchFields);
 
                 WriteLogCloseBatch(m_childBatch.Documents, batchFields, batchState);
-
-                // Unlike CloseBatch this cleanup is not in finally, so if Close or logging throws,
-                // m_childBatch is kept and its reference stays set.
-                m_childBatch.Close();
-                m_childBatch = null;
             }
             catch (Exception ex)
             {
                 if (Logger != null)
                     Logger.Error("Error in CloseBatch", ex);
+            }
+            finally
+            {
+                // Like CloseBatch this cleanup is in finally, so the child batch is released and
+                // cleared even if Close or logging throws.
+                if (m_childBatch != null)
+                {
+                    m_childBatch.Close();
+                    m_childBatch = null;
+                }
             }
         }
 
