@@ -97,7 +97,7 @@ namespace Galtarix.ProjectBuilder.Dialogs
             if (saveDialog.ShowDialog() == false) return; //dialog canceled -> abort
 
             // Open the file for writing
-            var file = new StreamWriter(saveDialog.FileName, false, Encoding.ASCII);
+            var file = new StreamWriter(saveDialog.FileName, false, Encoding.UTF8);
             // Write the text
             file.Write(text);
 
