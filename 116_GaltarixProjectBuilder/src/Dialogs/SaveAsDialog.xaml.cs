@@ -120,7 +120,7 @@ namespace Galtarix.ProjectBuilder.Dialogs
             // These out values are only defaults; they are overwritten only when the dialog ends
             // with true.
             newName = oldName;
-            newLocation = newName;
+            newLocation = oldLocation;
 
             // Hidden, not Collapsed, keeps the grid row at its height when the convert option is
             // not offered.
@@ -161,7 +161,16 @@ namespace Galtarix.ProjectBuilder.Dialogs
             {
                 // The root folder is created before the unchanged check below, so it can exist on
                 // disk even when the save is then rejected or cancelled.
-                Directory.CreateDirectory(this.txtProjRoot.Text);
+                try
+                {
+                    Directory.CreateDirectory(this.txtProjRoot.Text);
+                }
+                catch (Exception ex)
+                {
+                    MessageBox.Show(ex.Message, modMain.m_IOEM.MsgBoxTitle,
+                        MessageBoxButton.OK, MessageBoxImage.Exclamation);
+                    return false;
+                }
             }
 
             // The comparison is ordinal and case-sensitive, so a change only in letter case counts
@@ -179,6 +188,14 @@ namespace Galtarix.ProjectBuilder.Dialogs
             
             if (Directory.Exists(path))
             {
+                if (string.Equals(this.txtProjRoot.Text, this._oldLocation, StringComparison.OrdinalIgnoreCase)
+                    && string.Equals(this.txtProjName.Text, this._oldName, StringComparison.OrdinalIgnoreCase))
+                {
+                    MessageBox.Show(SaveAsDialog_lng.Same, modMain.m_IOEM.MsgBoxTitle,
+                        MessageBoxButton.OK, MessageBoxImage.Exclamation);
+                    return false;
+                }
+
                 MessageBoxResult r = MessageBox.Show(SaveAsDialog_lng.Exists, modMain.m_IOEM.MsgBoxTitle,
                     MessageBoxButton.YesNo, MessageBoxImage.Exclamation);
                 if (r == MessageBoxResult.No)
@@ -237,13 +254,13 @@ namespace Galtarix.ProjectBuilder.Dialogs
                     var removedInvalidChars = NameChecker.InvalidFilenameCharacters.Aggregate(txtProjName.Text,
                         (current, invalidFilenameCharacter) => current.Replace(invalidFilenameCharacter.ToString(), string.Empty));
                     
+                    // The caret steps back one place for the removed character; a paste that
+                    // removed several characters puts it further right.
+                    var textSelectionStart = Math.Max(0, txtProjName.SelectionStart-1);
+
                     // Setting Text re-enters this handler; the cleaned text is valid, so the
                     // nested call only updates the full path.
                     txtProjName.Text = removedInvalidChars;
-
-                    // The caret steps back one place for the removed character; a paste that
-                    // removed several characters puts it further right.
-                    var textSelectionStart = txtProjName.SelectionStart-1;
 
                     if (textSelectionStart > txtProjName.Text.Length)
                     {
@@ -271,9 +288,9 @@ namespace Galtarix.ProjectBuilder.Dialogs
                     var removedInvalidChars = NameChecker.InvalidPathCharacters.Aggregate(txtProjRoot.Text,
                         (current, invalidPathCharacter) => current.Replace(invalidPathCharacter.ToString(), string.Empty));
                     
-                    txtProjRoot.Text = removedInvalidChars;
+                    var textSelectionStart = Math.Max(0, txtProjRoot.SelectionStart-1);
 
-                    var textSelectionStart = txtProjRoot.SelectionStart-1;
+                    txtProjRoot.Text = removedInvalidChars;
 
                     if (textSelectionStart > txtProjRoot.Text.Length)
                     {
