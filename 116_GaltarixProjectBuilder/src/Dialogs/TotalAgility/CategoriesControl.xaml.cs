@@ -94,6 +94,7 @@ namespace Galtarix.ProjectBuilder.Dialogs.TotalAgility
             // TreeViewProjects. The selection is then restored by project name, not by item
             // reference.
             var projectName = GetProjectName(selectedProject);
+            SelectedCategory = null;
             UpdateProjects(TreeViewCategories);
 
             if (string.IsNullOrEmpty(projectName))
@@ -318,10 +319,14 @@ namespace Galtarix.ProjectBuilder.Dialogs.TotalAgility
             }
             catch (RepositoryException repoExc)
             {
-                // Repository errors other than a missing project are not shown here.
+                // A missing project shows a fixed text; other repository errors show the repository's message.
                 if (repoExc.Error == RepositoryError.ErrorProjectDoesNotExist)
                 {
                     ServiceLocator.GetService<IProjectBuilderDialogService>().ShowMessageBox(CategoryNameDialog_lng.ErrorProjectDoesNotExist, MessageBoxButton.OK, MessageBoxImage.Error);
+                }
+                else
+                {
+                    ServiceLocator.GetService<IProjectBuilderDialogService>().ShowMessageBox(repoExc.Message, MessageBoxButton.OK, MessageBoxImage.Error);
                 }
             }
             // The tree is refreshed whether or not the unlock succeeded, so lock state can be
@@ -388,11 +393,10 @@ namespace Galtarix.ProjectBuilder.Dialogs.TotalAgility
 
             var categoryIdentity = categoryTreeViewItem.Tag as CategoryIdentity;
             // Category identities are compared by reference, so reselecting the same node does not
-            // reload the project list. AddProjectsByCategory sets SelectedCategory again once
+            // reload the project list. AddProjectsByCategory sets SelectedCategory once
             // loading succeeds.
             if (categoryIdentity is CategoryIdentity && categoryIdentity != SelectedCategory)
             {
-                SelectedCategory = categoryIdentity;
                 AddProjectsByCategory(categoryIdentity);
             }
         }
