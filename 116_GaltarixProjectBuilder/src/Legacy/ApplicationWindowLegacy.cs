@@ -208,8 +208,9 @@ namespace Galtarix.ProjectBuilder.Legacy
                     WindowsFormsHost host = new WindowsFormsHost { Child = form };
 
                     _applicationView.ViewerHost.Content = host;
-                    // Key forwarding is attached each time a form is embedded and detached only
+                    // Key forwarding is attached once while forms are embedded and detached only
                     // when the default content is restored.
+                    _applicationView.ViewerHost.PreviewKeyDown -= ViewerHost_PreviewKeyDown;
                     _applicationView.ViewerHost.PreviewKeyDown += ViewerHost_PreviewKeyDown;
                 }
             }
