@@ -508,9 +508,9 @@ namespace Galtarix.ProjectBuilder.Legacy
                 return;
             }
 
-            // Only the upper bound is checked here. A negative CurrentLocatorIndex is not screened
-            // out by this method.
-            if (CurrentLocatorIndex >= _viewModel.Document.XDocument.Locators.Count)
+            // A CurrentLocatorIndex outside the locator list, including a negative one, draws no
+            // keywords.
+            if (CurrentLocatorIndex < 0 || CurrentLocatorIndex >= _viewModel.Document.XDocument.Locators.Count)
             {
                 return;
             }
@@ -653,7 +653,7 @@ namespace Galtarix.ProjectBuilder.Legacy
                         {
                             CreateAlternativeWithSubFieldsSelections(alternative, subfieldsColor, subfieldsSelectedColor);
                         }
-                        else
+                        else if (CurrentAlternativeSubFieldIndex >= 0)
                         {
                             CreateSubfieldAlternativeSelection(alternative.SubFields.get_ItemByIndex(CurrentAlternativeSubFieldIndex));
                         }
@@ -809,7 +809,7 @@ namespace Galtarix.ProjectBuilder.Legacy
 
         private void CreateSubfieldSelections(CscXDocField locatorField)
         {
-            if (ShowAllAlternatives)
+            if (ShowAllAlternatives && CurrentAlternativeSubFieldIndex >= 0)
             {
                 for (var i = 0; i <= (locatorField.Alternatives.Count - 1); i++)
                 {
@@ -837,7 +837,7 @@ namespace Galtarix.ProjectBuilder.Legacy
                     AddSelection(sel);
                 }
             }
-            else
+            else if (CurrentAlternativeIndex >= 0 && CurrentAlternativeSubFieldIndex >= 0)
             {
                 CreateSubfieldAlternativeSelection(locatorField.Alternatives.get_ItemByIndex(CurrentAlternativeIndex).SubFields.get_ItemByIndex(CurrentAlternativeSubFieldIndex));
             }
