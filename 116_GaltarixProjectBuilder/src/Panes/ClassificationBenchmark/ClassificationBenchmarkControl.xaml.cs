@@ -64,10 +64,13 @@ namespace Galtarix.ProjectBuilder.Panes.ClassificationBenchmark {
             if (null != textbox) {
                 textbox.Text = cb.Tag == null ? "" : cb.Tag.ToString();
                 var c = textbox.Foreground;
+                if (c == SystemColors.GrayTextBrush) return;
                 textbox.Foreground = SystemColors.GrayTextBrush;
                 // The gray hint color is dropped once the list opens, restoring the brush saved
                 // before it was replaced.
-                cb.DropDownOpened += (o, args) => { textbox.Foreground = c; };
+                EventHandler restore = null;
+                restore = (o, args) => { textbox.Foreground = c; cb.DropDownOpened -= restore; };
+                cb.DropDownOpened += restore;
             }
         }
 
