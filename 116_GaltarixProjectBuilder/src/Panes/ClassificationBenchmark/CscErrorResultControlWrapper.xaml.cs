@@ -41,7 +41,7 @@ namespace Galtarix.ProjectBuilder.Panes.ClassificationBenchmark
     /// </summary>
     public static readonly DependencyProperty ZoomFactorProperty =
       DependencyProperty.Register("ZoomFactor", typeof(double), typeof(CscErrorResultControlWrapper),
-                                  new UIPropertyMetadata(1.0d, new PropertyChangedCallback((o, args) => {
+                                  new UIPropertyMetadata(100.0d, new PropertyChangedCallback((o, args) => {
                                     try {
                                       var control = ((CscErrorResultControlWrapper) o);
                                       if (control.Project == null || control.RootDocNode == null) {
@@ -441,12 +441,14 @@ namespace Galtarix.ProjectBuilder.Panes.ClassificationBenchmark
 
     public void ShowExceptions()
     {
-      var form = new dlgClassExceptions(Project);
-      form.CreateControl();
-      new MetaWindowWPF(ServiceLocator.GetService<IMainView>().GetWindow() as Window).SetOwnerForm(form);
-      if (form.ShowDialog() == System.Windows.Forms.DialogResult.Yes)
+      using (var form = new dlgClassExceptions(Project))
       {
-        Messenger.Default.Send(new ProjectModifiedMessage());
+        form.CreateControl();
+        new MetaWindowWPF(ServiceLocator.GetService<IMainView>().GetWindow() as Window).SetOwnerForm(form);
+        if (form.ShowDialog() == System.Windows.Forms.DialogResult.Yes)
+        {
+          Messenger.Default.Send(new ProjectModifiedMessage());
+        }
       }
     }
 
@@ -531,9 +533,11 @@ namespace Galtarix.ProjectBuilder.Panes.ClassificationBenchmark
       // caller has to handle that.
       if (benchmarkCommon.BenchmarksCount() > 1)
       {
-        var compareForm = new dlgCompareClassBenchmarks(comparePath);
-        compareForm.BenchmarkDeleted += new dlgCompareClassBenchmarks.BenchmarkDeletedEventHandler(OnBenchmarkDeleted);
-        compareForm.ShowDialog();
+        using (var compareForm = new dlgCompareClassBenchmarks(comparePath))
+        {
+          compareForm.BenchmarkDeleted += new dlgCompareClassBenchmarks.BenchmarkDeletedEventHandler(OnBenchmarkDeleted);
+          compareForm.ShowDialog();
+        }
       }
       else
       {
@@ -696,9 +700,14 @@ namespace Galtarix.ProjectBuilder.Panes.ClassificationBenchmark
           {
             canvas.Children.Clear();
           }
-          var capWidth = e.GetPosition(null).X - _mouseX;
-          var capHeight = e.GetPosition(null).Y - _mouseY;
-          CaptureScreen(_mouseX, _mouseY, capWidth, capHeight);
+          var capWidth = Math.Abs(e.GetPosition(null).X - _mouseX);
+          var capHeight = Math.Abs(e.GetPosition(null).Y - _mouseY);
+          if (dip2pxX(capWidth) <= 0 || dip2pxY(capHeight) <= 0)
+          {
+            FinishCapturing(true);
+            return;
+          }
+          CaptureScreen(Math.Min(_mouseX, e.GetPosition(null).X), Math.Min(_mouseY, e.GetPosition(null).Y), capWidth, capHeight);
           FinishCapturing(false);
         }
       }
@@ -745,13 +754,15 @@ namespace Galtarix.ProjectBuilder.Panes.ClassificationBenchmark
       var posy = dip2pxY(y);
       var tw = dip2pxX(width);
       var th = dip2pxY(height);
-      var bmp = new Bitmap(tw, th, System.Drawing.Imaging.PixelFormat.Format32bppArgb);
-      var graphics = Graphics.FromImage(bmp);
-      graphics.CopyFromScreen(posx, posy, 0, 0, new System.Drawing.Size(tw, th));
+      using (var bmp = new Bitmap(tw, th, System.Drawing.Imaging.PixelFormat.Format32bppArgb))
+      using (var graphics = Graphics.FromImage(bmp))
+      {
+        graphics.CopyFromScreen(posx, posy, 0, 0, new System.Drawing.Size(tw, th));
       
-      // The image is always saved as PNG, whatever the method name or file extension says. The
-      // scale and quality arguments of SaveAsJpgImage are not used here.
-      bmp.Save(_captureSavePath, System.Drawing.Imaging.ImageFormat.Png);
+        // The image is always saved as PNG, whatever the method name or file extension says. The
+        // scale and quality arguments of SaveAsJpgImage are not used here.
+        bmp.Save(_captureSavePath, System.Drawing.Imaging.ImageFormat.Png);
+      }
     }
 
     private int dip2pxX(double dip)
