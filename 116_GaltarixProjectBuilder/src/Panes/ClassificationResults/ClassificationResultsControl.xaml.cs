@@ -29,6 +29,7 @@ namespace Galtarix.ProjectBuilder.Panes.ClassificationResults
             }
 
             ServiceLocator.AddService<IClassificationResultsService>(this);
+            this.registrationId = ++lastRegistrationId;
 
             // Registered with handledEventsToo so header gripper drags are seen even after the
             // GridView has handled them.
@@ -39,9 +40,23 @@ namespace Galtarix.ProjectBuilder.Panes.ClassificationResults
 
         ~ClassificationResultsControl()
         {
-            // Runs on the finalizer thread at an unpredictable time and removes whatever service
-            // is registered then, which may be a newer control.
-            ServiceLocator.RemoveService<IClassificationResultsService>();
+            // Runs on the finalizer thread at an unpredictable time; the service is only removed
+            // when no newer control has registered since this one.
+            if (lastRegistrationId == this.registrationId)
+                ServiceLocator.RemoveService<IClassificationResultsService>();
+        }
+
+        private static volatile int lastRegistrationId;
+
+        private readonly int registrationId;
+
+        private static DataTemplate CreateResultCellTemplate(int index, DataTemplate resultTemplate)
+        {
+            var presenter = new FrameworkElementFactory(typeof(ContentPresenter));
+            presenter.SetBinding(ContentPresenter.ContentProperty,
+                new Binding {Converter = new IndexToPageConfidenceObjectConverter(), ConverterParameter = index});
+            presenter.SetValue(ContentPresenter.ContentTemplateProperty, resultTemplate);
+            return new DataTemplate {VisualTree = presenter};
         }
 
         private void Thumb_DragDelta(object sender, System.Windows.Controls.Primitives.DragDeltaEventArgs e)
@@ -103,9 +118,8 @@ namespace Galtarix.ProjectBuilder.Panes.ClassificationResults
                         CommandParameter = propname,
                         Name = propname
                     },
-                    DisplayMemberBinding =
-                        new Binding {Converter = new IndexToPageConfidenceObjectConverter(), ConverterParameter = i},
-                    CellTemplate = (DataTemplate) this.PageConfidencesList.TryFindResource("ResultColumnTemplate")
+                    CellTemplate = CreateResultCellTemplate(i,
+                        (DataTemplate) this.PageConfidencesList.TryFindResource("ResultColumnTemplate"))
                 };
                 switch (pageconfidence.Type)
                 {
