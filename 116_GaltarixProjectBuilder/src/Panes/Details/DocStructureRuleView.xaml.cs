@@ -81,6 +81,11 @@ namespace Galtarix.ProjectBuilder.Panes.Details
       // Event handler for mouse event onto button
       private void ButtonClick(object sender, RoutedEventArgs e)
       {
+         if (!(DataContext is IDocStructureRule))
+         {
+            return;
+         }
+
          // The method list is refreshed only for script rules.
          IDocStructureRule docStructureRule = (IDocStructureRule)DataContext;
 
