@@ -498,7 +498,7 @@ namespace Galtarix.ProjectBuilder.Panes.Documents
 			double offset = 0.0;
 			for (int i = 0; i < index; i++)
 			{
-				offset += GetListViewItem(listView, index).ActualHeight;
+				offset += GetListViewItem(listView, i)?.ActualHeight ?? lvItem.ActualHeight;
 			}
 
 			var point = new Point(0, offset);
