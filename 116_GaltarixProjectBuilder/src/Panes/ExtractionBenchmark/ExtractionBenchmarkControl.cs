@@ -227,10 +227,10 @@ namespace Galtarix.ProjectBuilder.Panes.ExtractionBenchmark
                     foreach (var node in docNodes)
                     {
                         // Node LongTag values are document IDs within the subset the benchmark ran
-                        // on; an ID that is not found puts null into docList, and the later loop
-                        // would then fail on document.Classname.
+                        // on; an ID that is not found is skipped and not added to docList.
                         var doc = lastRunDocSet.DocumentSubSet.GetDocumentById(node.LongTag);
-                        docList.Add(doc);
+                        if (doc != null)
+                            docList.Add(doc);
                     }
 
 
