@@ -71,14 +71,22 @@ namespace Galtarix.ProjectBuilder.Panes.ExtractionResults
 
         private void ResultsGrid_DataContextChanged(object sender, DependencyPropertyChangedEventArgs e)
         {
+            var oldViewModel = e.OldValue as ExtractionResultsViewModel;
+            if (oldViewModel != null)
+            {
+                oldViewModel.Fields.CollectionChanged -= Fields_CollectionChanged;
+                oldViewModel.ShowTableViewEvent -= this.ShowTableView;
+                oldViewModel.CloseTableViewEvent -= this.CloseTableView;
+            }
+
             var extractionViewModel = this.DataContext as ExtractionResultsViewModel;
             if (extractionViewModel == null)
             {
                 return;
             }
  
-            // Handlers are added on every DataContext change and never removed, so reassigning the
-            // same view model subscribes them again.
+            // Handlers are removed from the previous view model and added to the current one on
+            // every DataContext change.
             extractionViewModel.Fields.CollectionChanged += Fields_CollectionChanged;
 
             extractionViewModel.ShowTableViewEvent += this.ShowTableView;
@@ -124,9 +132,10 @@ namespace Galtarix.ProjectBuilder.Panes.ExtractionResults
                 _dlgTableView.Hide();
             }
 
-            // The form is hidden, not closed, so FormClosed would not fire; the reference is
-            // dropped here so a new form is created next time.
+            // The handler is unhooked before the form is disposed, so FormClosed does not report
+            // back; the reference is dropped here so a new form is created next time.
             _dlgTableView.FormClosed -= DlgTableView_FormClosed;
+            _dlgTableView.Dispose();
             _dlgTableView = null;
         }
 
