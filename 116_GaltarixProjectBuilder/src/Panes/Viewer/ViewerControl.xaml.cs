@@ -267,7 +267,7 @@ namespace Galtarix.ProjectBuilder.Panes.Viewer {
             rtx.Selection.ClearAllProperties();
             
             // the maping is needed as the TextPointers includes more then character Positions.
-            IList<TextPointer> letterPostion = GetTextPositionToPointerMapping(originalSelectionStart, originalSelectionEnd);
+            IList<TextPointer> letterPostion = GetTextPositionToPointerMapping(rtx.Document.ContentStart, rtx.Document.ContentEnd);
 
             // Find the extremes of Score
             int maxItemRelevance = 0;
@@ -323,11 +323,11 @@ namespace Galtarix.ProjectBuilder.Panes.Viewer {
                 // highlighting can now be done for the current section
                 if (!discardOldLength) {
                     // Item offsets index the mapping list, so an offset must be below its count.
-                    // The end index may reach or pass the count, and then the original selection
-                    // end is used.
+                    // The end index may reach or pass the count, and then the document's end is
+                    // used.
                     var selStart = letterPostion[itemOffset];
                     var selEndIndex = itemOffset + itemLength;
-                    var selEnd = selEndIndex < letterPostion.Count ? letterPostion[selEndIndex] : originalSelectionEnd;
+                    var selEnd = selEndIndex < letterPostion.Count ? letterPostion[selEndIndex] : rtx.Document.ContentEnd;
 
                     rtx.Selection.Select(selStart, selEnd);
 
@@ -507,9 +507,7 @@ namespace Galtarix.ProjectBuilder.Panes.Viewer {
                 c.DocumentViewer.ZoomMode = mode;
             }
 
-            if (old) {
-                c._changingImage = false;
-            }
+            c._changingImage = old;
         }
 
         public static void ZoomLevelChanged(DependencyObject d, DependencyPropertyChangedEventArgs e) {
