@@ -66,7 +66,7 @@ namespace Galtarix.ProjectBuilder.Ribbon
 						UIElement element = ribbonGroupBox;
 						if(element.Visibility != Visibility.Visible)
 						{
-							return;
+							continue;
 						}
                         // Group boxes get no hint of their own; their items share the enclosing
                         // tab's scope.
