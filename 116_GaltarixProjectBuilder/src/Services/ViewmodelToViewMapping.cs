@@ -178,9 +178,8 @@ namespace Galtarix.ProjectBuilder.Services
                 }
                 catch
                 {
-                    // An unparsable mode returns null, and SetBinding is then called with a null
-                    // binding.
-                    return null;
+                    // An unparsable mode falls back to the default mode.
+                    mode = BindingMode.Default;
                 }
             }
 
