@@ -220,7 +220,17 @@ namespace Galtarix.Cascade.Project {
 
         public void Dispose()
         {
-            Finalize();
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICscScriptFormatterEvents_SinkHelper helper in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             // The cleanup has already run, so the finalizer is suppressed to keep it from running
             // a second time.
             GC.SuppressFinalize(this);
@@ -383,7 +393,17 @@ namespace Galtarix.Cascade.Project {
 
         public void Dispose()
         {
-            Finalize();
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICscSingleFieldScriptValidationEvents_SinkHelper helper in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             // The cleanup has already run, so the finalizer is suppressed to keep it from running
             // a second time.
             GC.SuppressFinalize(this);

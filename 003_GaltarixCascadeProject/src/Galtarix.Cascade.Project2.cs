@@ -952,9 +952,19 @@ namespace Galtarix.Cascade.Project
         /// </summary>
         public void Dispose()
         {
-            // Cleanup runs through Finalize. Suppressing finalization afterwards keeps the garbage
+            // Cleanup unadvises the sinks and releases the connection point. Suppressing finalization afterwards keeps the garbage
             // collector from running the same cleanup a second time.
-            Finalize();
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICscScriptProjectEvents_SinkHelper helper in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             System.GC.SuppressFinalize(this);
         }
     }

@@ -33,12 +33,22 @@ namespace Galtarix.Cascade.Project
 		#region IDisposable Members - User Defined
 
 			/// <summary>
-			/// Runs the class's Finalize cleanup at once instead of waiting for the garbage
+			/// Unadvises the sinks and releases the connection point at once instead of waiting for the garbage
 			/// collector.
 			/// </summary>
 			public void Dispose()	
 			{
-				this.Finalize();	
+				lock (this)
+				{
+					if (m_ConnectionPoint != null)
+					{
+						foreach (_ICscFolderValidationPanelEvents_SinkHelper helper in m_aEventSinkHelpers)
+							m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+						System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+						m_ConnectionPoint = null;
+						m_aEventSinkHelpers = null;
+					}
+				}
 				// Called after the cleanup has run, so the finalizer is not run a second time for
 				// this object.
 				System.GC.SuppressFinalize(this);	

@@ -1510,12 +1510,22 @@ namespace Galtarix.Cascade.Project
         }
 
         /// <summary>
-        /// Teardown runs through Finalize. The finalizer is then suppressed so the runtime does not
-        /// run it later for this instance.
+        /// Teardown unadvises every sink and releases the connection point. The finalizer is then
+        /// suppressed so the runtime does not run it later for this instance.
         /// </summary>
         public void Dispose()
         {
-            Finalize();
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICscScriptValidationFormEvents_SinkHelper helper in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             System.GC.SuppressFinalize(this);
         }
     }

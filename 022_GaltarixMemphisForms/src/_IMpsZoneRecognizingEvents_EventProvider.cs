@@ -156,7 +156,17 @@ namespace Galtarix.Memphis.Forms {
 
         public void Dispose()
         {
-            Finalize();
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_IMpsZoneRecognizingEvents_SinkHelper helper in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             // Suppressing finalization keeps the same cleanup from running a second time.
             GC.SuppressFinalize(this);
         }
