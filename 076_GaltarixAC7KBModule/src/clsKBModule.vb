@@ -591,6 +591,7 @@ Public Class clsKBModule
 
                 ' Walk through all documents
                     For lDocID = 1 To lDocuments
+                        oDoc = Nothing
 
                         If m_Terminate Then
                             Exit For
@@ -627,11 +628,12 @@ Public Class clsKBModule
                         End If
 
                     Next lDocID
+                oDoc = Nothing
                 If Not (m_Terminate) Then
                     RaiseEvent NumberOfDocuments(lDocuments, lDocuments)
                 End If
             Catch ex As Exception
-                ' On failure the last fetched document is rejected, the OL queues are released and
+                ' On failure the document being processed, if any, is rejected, the OL queues are released and
                 ' the batch is disposed. The exception is then rethrown, and ProcessBatch closes
                 ' the batch with DorvolinDbScanError.
                 If (Not (oDoc Is Nothing)) Then
@@ -681,7 +683,7 @@ Public Class clsKBModule
             End If
         End If
 
-        RaiseEvent BatchClosed(m_Terminate, My.Resources.clsKBModule_lng.BatchClosed)
+        RaiseEvent BatchClosed(m_Terminate, String.Format(My.Resources.clsKBModule_lng.BatchClosed, strBatchName, strBatchClassName))
 
         m_oBatch.Dispose()
 
