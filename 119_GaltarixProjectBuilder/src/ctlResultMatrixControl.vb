@@ -504,6 +504,7 @@ Public Class ctlResultMatrixControl
         If clsX.BenchmarksCount > 1 Then
             dlg = New dlgCompareClassBenchmarks(comparePath)
             dlg.ShowDialog()
+            dlg.Dispose()
         Else
             MessageBox.Show(m_oResMgr.GetString("Message_BenchmarkFilesNotExist"), m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
@@ -522,6 +523,7 @@ Public Class ctlResultMatrixControl
             pfrmMain.ProjectModified()
             RefreshRM()
         End If
+        fClsExceptions.Dispose()
 
     End Sub
 
