@@ -139,10 +139,8 @@ namespace Galtarix.Mailroom.NewSamples.ClassificationOnlineLearning.Content
             {
                 _classifierLocker.RequestLock();
                 ContentClassifierPersister.LogEvent += RaiseLogEvent;
-                // The persister's return value is ignored; only an exception makes this method
-                // return false.
-                Save(_project);
-                return true;
+                // The persister's result is passed on; an exception also reports failure.
+                return Save(_project);
             }
             catch (Exception e)
             {
