@@ -457,8 +457,7 @@ Public Class NewSamplesDatabase
     End Function
 
     ''' <summary>
-    ''' Errors while creating the tables are swallowed. The connection then stays open and
-    ''' m_DBFilename stays set.
+    ''' Errors while creating the tables or reading the version are passed on to the caller.
     ''' </summary>
     Public Sub Create(ByVal filename As String) Implements INewSamplesDatabase.Create
         m_Connection = CreateDatabaseFile(filename)
@@ -466,6 +465,7 @@ Public Class NewSamplesDatabase
             CreateDBTables(m_Connection)
             m_DBVersion = New Version(Me)
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -720,7 +720,7 @@ Public Class NewSamplesDatabase
         End If
 
         oFileInfo = New FileInfo(Filename)
-        If (oFileInfo.Attributes = FileAttributes.ReadOnly) Then
+        If (oFileInfo.Attributes And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
             Throw New Exception(String.Format(m_oResMgr.GetString("ErrorDatabaseIsReadOnly"), Filename))
         End If
 
@@ -754,8 +754,9 @@ Public Class NewSamplesDatabase
             oCurrentTime = Now()
             oElapsedTime = oCurrentTime.Subtract(oStartTime)
             dblElapsedTime = oElapsedTime.TotalSeconds
-            ' The retry budget counts from the first attempt, not from the last retry.
-            If dblElapsedTime > oHighAvailability.MaxRetrySeconds Then
+            ' The retry budget counts from the first attempt, not from the last retry; it is
+            ' checked only after a failed attempt that is about to be retried.
+            If blnContinue AndAlso dblElapsedTime > oHighAvailability.MaxRetrySeconds Then
                 Throw New Exception(m_oResMgr.GetString("Timeout"))
             End If
         Loop
