@@ -163,7 +163,7 @@ Namespace Galtarix.Mailroom.NewSamples
         ''' InvariantCulture.
         ''' </summary>
         Friend Shared Function GetInsertDateString(ByVal dt As DateTime) As String
-            Return dt.ToString("yyyy-MM-dd")
+            Return dt.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
         End Function
 
         Private Sub AddKeyValuePairIfNotEmpty(ByVal doc As IDocument, ByVal sKey As String, ByVal sValue As String)
