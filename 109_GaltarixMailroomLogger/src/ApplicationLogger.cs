@@ -37,51 +37,56 @@ namespace Galtarix.Mailroom.Logger
             MethodStartEnd startStop = MethodStartEnd.None)
         {
             // Logging before initialization is a no-op rather than an error.
-            if (_logger == null)
+            var logger = _logger;
+            if (logger == null)
             {
                 return;
             }
-            _logger.LogError(className, methodName, errorMessage, startStop);
+            logger.LogError(className, methodName, errorMessage, startStop);
         }
 
         public static void LogWarning(string className, string methodName, string errorMessage,
             MethodStartEnd startStop = MethodStartEnd.None)
         {
-            if (_logger == null)
+            var logger = _logger;
+            if (logger == null)
             {
                 return;
             }
-            _logger.LogWarning(className, methodName, errorMessage, startStop);
+            logger.LogWarning(className, methodName, errorMessage, startStop);
         }
 
         public static void LogInformation(string className, string methodName, string errorMessage, 
             MethodStartEnd startStop = MethodStartEnd.None)
         {
-            if (_logger == null)
+            var logger = _logger;
+            if (logger == null)
             {
                 return;
             }
-            _logger.LogInformation(className, methodName, errorMessage, startStop);
+            logger.LogInformation(className, methodName, errorMessage, startStop);
         }
 
         public static void LogDebug(string className, string methodName, string errorMessage,
             MethodStartEnd startStop = MethodStartEnd.None)
         {
-            if (_logger == null)
+            var logger = _logger;
+            if (logger == null)
             {
                 return;
             }
-            _logger.LogDebug(className, methodName, errorMessage, startStop);
+            logger.LogDebug(className, methodName, errorMessage, startStop);
         }
 
         public static void Message(LogLevels eType, string strClass, string strMethodName, 
             string strLogMessage, MethodStartEnd startEnd)
         {
-            if (_logger == null)
+            var logger = _logger;
+            if (logger == null)
             {
                 return;
             }
-            _logger.Message(eType, strClass, strMethodName, strLogMessage, startEnd);
+            logger.Message(eType, strClass, strMethodName, strLogMessage, startEnd);
         }
 
         public static void DeInitLogger(string moduleName)
