@@ -648,6 +648,8 @@ Public Class clsKBModule
                 ' Documents are indexed from 1. The event gets i - 1, the number handled before
                 ' this one.
                 For i = 1 To l_iNumberOfDocuments
+                    oDoc2 = Nothing
+
                     If (m_Terminate = True) Then
                         Exit For
                     End If
@@ -679,12 +681,14 @@ Public Class clsKBModule
 
                 Next i
 
+                oDoc2 = Nothing
+
                 ' The full count is reported only when the loop ran to the end.
                 If (m_Terminate = False) Then
                     RaiseEvent NumberOfDocuments(l_iNumberOfDocuments, l_iNumberOfDocuments)
                 End If
             Catch e As Exception
-                ' oDoc2 is the document most recently fetched. It is rejected in both the batch
+                ' oDoc2 is the document being processed, if any. It is rejected in both the batch
                 ' and reporting, then the batch object is disposed and the exception goes up to
                 ' ProcessBatch, which closes the batch with an error.
                 If Not oDoc2 Is Nothing Then
@@ -752,7 +756,7 @@ Public Class clsKBModule
             End If
         End If
 
-        RaiseEvent BatchClosed(m_Terminate, My.Resources.clsKBModule_lng.BatchClosed)
+        RaiseEvent BatchClosed(m_Terminate, String.Format(My.Resources.clsKBModule_lng.BatchClosed, m_sBatchName, m_sBatchClass))
 
         m_oBatch.Dispose()
     End Sub
