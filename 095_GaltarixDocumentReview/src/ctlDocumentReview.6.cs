@@ -139,7 +139,7 @@ namespace Galtarix.DocumentReview
 			// The documentPropertiesDialog expects the source docs in an array sorted in the order of actual merged document,
 			// i.e. the order they appear from the treeview.
 
-			var selectedNodes = GetSelectedNodes().Cast<DocReviewNode>().ToList();
+			var selectedNodes = GetSelectedNodes().OfType<DocReviewNode>().ToList();
 			// A merge needs at least two selected documents.
 			if (selectedNodes.Count <= 1)
 				return;
