@@ -342,7 +342,7 @@ namespace PatchInstaller
                 try
                 {
                     // run the process
-                    Process p = Process.Start(processStartInfo);
+                    using Process p = Process.Start(processStartInfo);
 
                     // Now we have to get the results
                     if (!p.HasExited)
