@@ -268,6 +268,8 @@ namespace Galtarix.Transformation.Shared
           // destination followed by two generated names.
           copied = new System.Collections.Generic.List<string>();
           image.StgFilterControl(image.FileFormat, CscStgControlOptions.cscStgControlOpen, source, 0, 0);
+          try
+          {
           for (var i = 0; i < pageCount; i++)
           {
             // Page 0 reuses the image already loaded and goes to destination itself; each later
@@ -285,9 +287,12 @@ namespace Galtarix.Transformation.Shared
               copied.Add(uniqueDestination);
             }
           }
-
-          // This closes the storage opened before the page loop, once every page has been saved.
+          }
+          finally
+          {
+          // This closes the storage opened before the page loop, also when a page throws.
           image.StgFilterControl(image.FileFormat, CscStgControlOptions.cscStgControlClose, source, 0, 0);
+          }
         }
         else
         {
