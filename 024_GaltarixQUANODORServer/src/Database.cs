@@ -1004,7 +1004,7 @@ namespace Galtarix.QUANODOR.Server
         /// <summary>
         /// Builds the search file next to the source copy and makes it the current revision, then
         /// saves the settings. If the mutex is still busy after 100 ms, nothing is imported, a
-        /// warning is logged and true is still returned.
+        /// warning is logged and false is returned.
         /// </summary>
         private bool ImportDB(DatabaseRepresentation newDatabase, string csvLocalCopyFile)
         {
@@ -1113,6 +1113,7 @@ namespace Galtarix.QUANODOR.Server
             {
                 string message = string.Format(ServerLog_lng.DBImportBusy, DatabaseName);
                 ServerLogging.LogWarn(message, m_Log);
+                return false;
             }
             return true;
         }
@@ -1381,6 +1382,7 @@ namespace Galtarix.QUANODOR.Server
         /// </summary>
         internal void ImportExportedDatabaseThread(object importExportDatabaseSettings)
         {
+            eDatabaseConfigurationStatus statusBeforeImport = GetDatabaseStatus();
             ChangeDatabaseStatus(eDatabaseConfigurationStatus.Importing, true);
 
             DatabaseImportExportSettings settings = importExportDatabaseSettings as DatabaseImportExportSettings;
@@ -1471,6 +1473,7 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (System.UnauthorizedAccessException)
             {
+                ChangeDatabaseStatus(statusBeforeImport, true);
                 if (m_bGoInErrorState || m_DatabaseCurrent == null)
                 {
                     ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
@@ -1485,6 +1488,7 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (Exception exc)
             {
+                ChangeDatabaseStatus(statusBeforeImport, true);
                 if (m_bGoInErrorState || m_DatabaseCurrent == null)
                 {
                     ChangeDatabaseStatus(eDatabaseConfigurationStatus.Error, false);
@@ -1538,6 +1542,10 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (Exception Exception)
             {
+                if (GetDatabaseStatus() == eDatabaseConfigurationStatus.Importing)
+                {
+                    ChangeDatabaseStatus(statusBeforeImport, true);
+                }
                 if (setErrorState)
                 {
                     if (m_bGoInErrorState || m_DatabaseCurrent == null)
@@ -1590,6 +1598,10 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (Exception exc)
             {
+                if (GetDatabaseStatus() == eDatabaseConfigurationStatus.Importing)
+                {
+                    ChangeDatabaseStatus(statusBeforeImport, true);
+                }
                 ServerLogging.LogGetMutex("DB Ressource Mutex", m_Log, "ImportExportedDatabaseThread() - 3");
                 m_DatabaseRessourceMutex.WaitOne();
                 // Values are copied under the mutex and then used outside it, because
@@ -1622,6 +1634,10 @@ namespace Galtarix.QUANODOR.Server
                 string message = string.Format(ServerLog_lng.ImportDatabaseSuccessfull, settings.DatabaseName, someTimer.Elapsed);
                 ServerLogging.LogInfo(message, m_Log);
                 ChangeDatabaseStatus(eDatabaseConfigurationStatus.Ready, false);
+            }
+            else if (GetDatabaseStatus() == eDatabaseConfigurationStatus.Importing)
+            {
+                ChangeDatabaseStatus(statusBeforeImport, true);
             }
         }
 
@@ -2281,6 +2297,7 @@ namespace Galtarix.QUANODOR.Server
         /// </summary>
         internal DatabaseProperties GetDatabaseProperties()
         {
+            DatabaseRepresentation heldDatabase = null;
             ServerLogging.LogGetMutex("DB Ressource Mutex", m_Log, "GetDatabaseProperties() - 1");
             m_DatabaseRessourceMutex.WaitOne();
             try
@@ -2296,6 +2313,7 @@ namespace Galtarix.QUANODOR.Server
                     // The reference keeps the revision from being swapped between the two locked
                     // blocks.
                     Interlocked.Increment(ref m_DatabaseCurrent.RefCount);
+                    heldDatabase = m_DatabaseCurrent;
                 }
             }
             catch (Exception exc)
@@ -2340,9 +2358,9 @@ namespace Galtarix.QUANODOR.Server
             }
             finally
             {
-                if (m_DatabaseCurrent != null)
+                if (heldDatabase != null)
                 {
-                    Interlocked.Decrement(ref m_DatabaseCurrent.RefCount);
+                    Interlocked.Decrement(ref heldDatabase.RefCount);
                 }
                 ServerLogging.LogReleaseMutex("DB Ressource Mutex", m_Log, "GetDatabaseProperties() - 2");
                 m_DatabaseRessourceMutex.ReleaseMutex();
