@@ -898,6 +898,11 @@ namespace Galtarix.QUANODOR.Server
                         Galtarix.QUANODOR.Global.ServerLogging.LogReleaseMutex("DB Ressource Mutex", m_Log, "ImportDB() - 2");
                         m_DatabaseRessourceMutex.ReleaseMutex();
                     }
+                    try
+                    {
+                        System.IO.Directory.Delete(csvInDB, true);
+                    }
+                    catch { }
                     return exportOk;
                 }
                 // here the function is waiting till the job is done
@@ -1967,9 +1972,9 @@ namespace Galtarix.QUANODOR.Server
             }
             finally
             {
-                // Decrements whatever m_DatabaseCurrent is at this point, which is the same object
-                // that was incremented, because swaps wait for RefCount to reach zero first.
-                Interlocked.Decrement(ref m_DatabaseCurrent.RefCount);
+                // Decrements the revision that was incremented, even if m_DatabaseCurrent was
+                // cleared or replaced meanwhile.
+                Interlocked.Decrement(ref tempDatabaseRepresentation.RefCount);
             }
             return SearchResult;
         }
