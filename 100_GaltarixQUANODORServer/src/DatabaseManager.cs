@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using System.Text;
 using System.Xml;
 using System.IO;
@@ -145,7 +146,18 @@ namespace Galtarix.QUANODOR.Server
                     // only one DB will be update at the same time
                     foreach (Database db in listOfDBsToUpdate)
                     {
-                        db.CheckAndExecuteAutomaticUpdate();
+                        try
+                        {
+                            db.CheckAndExecuteAutomaticUpdate();
+                        }
+                        catch (ThreadInterruptedException)
+                        {
+                            throw;
+                        }
+                        catch (Exception e)
+                        {
+                            ServerLogging.LogError(e.Message, m_Log);
+                        }
                     }
                     GC.Collect();
                 }
@@ -350,7 +362,7 @@ namespace Galtarix.QUANODOR.Server
                     db.DeleteDB(forceDeletion);
                     m_MapDatabases.Remove(sName);
                 }
-                else if (m_Log != null)
+                else
                 {
                     String sMessage = String.Format(ServerMessages_lng.DatabaseNotFound, sName);
                     throw new Exception(sMessage);
@@ -748,6 +760,7 @@ namespace Galtarix.QUANODOR.Server
                         if (setting.OverwriteExisting == true)
                         {
                             overwriteExisting = true;
+                            newDBName = m_MapDatabases.Keys.First(key => key.ToLower() == newDBName.ToLower());
                         }
                         else
                         {
