@@ -1139,6 +1139,7 @@ namespace Galtarix.QUANODOR.Server
             {
                 ServerLogging.LogReleaseMutex("DBManager Ressource Mutex", this._log, "Dispose()", null);
                 this._databaseManagerResourceMutex.ReleaseMutex();
+                this._databaseManagerResourceMutex.Close();
             }
         }
         
