@@ -326,7 +326,7 @@ namespace Galtarix.QUANODOR.Server
         // if there is no list, only the master is the only node in the cluster, because
         //                          in standalone mode there isnt no list, in Node-mode Master gets a list from SetMasterConfiguration
         ServerLogging.LogDebug(@"IsMaster() -> Master node get the list from the slave nodes", m_Log);
-        nodes = m_ClusterNodeListForMaster;
+        nodes = m_ClusterNodeListForMaster != null ? new List<ClusterNode>(m_ClusterNodeListForMaster) : null;
       }
       finally
       {
@@ -2005,7 +2005,10 @@ namespace Galtarix.QUANODOR.Server
         try
         {
           // Set current configuration
-          m_ClusterNodeListForMaster = refreshNodesList;
+          if (refreshNodesList != null)
+          {
+            m_ClusterNodeListForMaster = refreshNodesList;
+          }
 
           // create proxies and populate nodes to replicate
           try
@@ -2421,7 +2424,7 @@ namespace Galtarix.QUANODOR.Server
       m_ClusterMasterMutex.WaitOne();
       try
       {
-        nodes = m_ClusterNodeListForMaster;
+        nodes = m_ClusterNodeListForMaster != null ? new List<ClusterNode>(m_ClusterNodeListForMaster) : null;
 
         if (m_ClusterNodeInformation != null && m_ClusterNodeInformation.IsMaster())
         {
