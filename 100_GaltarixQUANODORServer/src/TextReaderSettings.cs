@@ -56,7 +56,7 @@ namespace Galtarix.QUANODOR.Server
             // The loop ends on the first node with a name it does not handle, or on the
             // TextReaderSettings node. Elements written after ConvertToLowerCase in a newer layout
             // would stop loading early.
-            while ((bAlreadyAdvanced || reader.Read()) && (bFinished == false))
+            while ((bFinished == false) && (bAlreadyAdvanced || reader.Read()))
             {
                 bAlreadyAdvanced = false;
                 switch (reader.Name)
