@@ -112,6 +112,7 @@ namespace Galtarix.QUANODOR.ClientInterface
 
         // Pass as parameters to the constructor the binding and the endpoint address
         var clientService = new QUANODORQueryProxy(binding, address);
+        AdjustFactorySettings(ref clientService);
         if (credentials != null && clientService.ClientCredentials != null)
         {
           clientService.ClientCredentials.Windows.ClientCredential = credentials;
@@ -128,22 +129,28 @@ namespace Galtarix.QUANODOR.ClientInterface
           knownWindowsException = true;
           clientService.CloseProxy();
         }
+        catch (Exception)
+        {
+          clientService.Abort();
+          throw;
+        }
 
         if (knownWindowsException)
         {
           binding = CreateTcpBinding(optionalTcpBindingTimeouts);
           clientService = new QUANODORQueryProxy(binding, address);
+          AdjustFactorySettings(ref clientService);
           try
           {
             clientService.Open();
           }
           catch (Exception)
           {
+            clientService.Abort();
             throw; //throw again
           }
         }
 
-        AdjustFactorySettings(ref clientService);
         // Create the proxy channel
         return clientService;
       }
