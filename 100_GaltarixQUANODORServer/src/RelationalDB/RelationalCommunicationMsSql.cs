@@ -354,9 +354,9 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
 
                             if (!string.IsNullOrEmpty(NewValue))
                             {
-                                // Embedded tabs become spaces so each value stays in one column.
-                                // Embedded line breaks are not changed.
-                                outputLine.Append(NewValue.Replace("\t", " "));
+                                // Embedded tabs and line breaks become spaces so each value stays
+                                // in one column and each row on one line.
+                                outputLine.Append(NewValue.Replace("\t", " ").Replace("\r\n", " ").Replace("\r", " ").Replace("\n", " "));
                             }
                             outputLine.Append("\t");
                         }
