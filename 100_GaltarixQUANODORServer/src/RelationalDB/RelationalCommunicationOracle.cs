@@ -298,7 +298,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                                 {
                                     // Tabs inside values become spaces so the column alignment
                                     // holds.
-                                    sb.Append(valueToInsert.Replace("\t", " "));
+                                    sb.Append(valueToInsert.Replace("\t", " ").Replace("\r\n", " ").Replace("\r", " ").Replace("\n", " "));
                                 }
                                 sb.Append("\t");
                             }
