@@ -107,6 +107,9 @@ namespace Galtarix.QUANODOR.LoadBalancer
                     // The node is marked NotAvailable before the exception is rethrown, so the
                     // caller sees both the status and the error.
                     NodeSettings.ClusterNodeStatus = eClusterNodeStatus.Error;
+                    if (NodeSettings.ConfigProxy != null) NodeSettings.ConfigProxy.Abort();
+                    if (NodeSettings.StreamingProxy != null) NodeSettings.StreamingProxy.Abort();
+                    if (QueryProxy != null) QueryProxy.Abort();
                     ServerLogging.LogWarn(String.Format(LoadBalancerMessages_lng.CannotCreateClusterNodeSetting, ex.Message), _logger);
                     throw;
                 }
@@ -771,14 +774,18 @@ namespace Galtarix.QUANODOR.LoadBalancer
             bool endFound = false;
             // Read runs before endFound is tested, so one more node is consumed after the
             // ClusterNodeSetting name is met. The loop stops at the first node named
-            // ClusterNodeSetting, start or end.
-            while (reader.Read() && endFound == false)
+            // ClusterNodeSetting, start or end. Reading the version already moves to the next
+            // node, so no Read follows it.
+            bool advanced = false;
+            while ((advanced || reader.Read()) && endFound == false)
             {
+                advanced = false;
                 string name = reader.Name;
                 switch (name)
                 {
                     case "Version":
                         loadedVersion = reader.ReadElementContentAsInt();
+                        advanced = true;
                         break;
                     case "ClusterNode":
                         ClusterNode node = new ClusterNode();
