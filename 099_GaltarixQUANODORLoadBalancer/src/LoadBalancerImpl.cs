@@ -2266,18 +2266,22 @@ namespace Galtarix.QUANODOR.LoadBalancer
 
             reader = new XmlTextReader(sPath);
             int version = 0;
+            bool advanced = false;
 
-            while (reader.Read())
+            while (advanced || reader.Read())
             {               
+               advanced = false;
                switch (reader.Name)
                {
                   case "Version":
                      version = reader.ReadElementContentAsInt();
+                     advanced = true;
                      break;
                   case "Identifier":
                      {
                         string identifierString = reader.ReadElementContentAsString();
                         m_LoadBalancerIdentifier = new Guid(identifierString);
+                        advanced = true;
                         break;
                      }
                   case "ClusterNodeSetting":
