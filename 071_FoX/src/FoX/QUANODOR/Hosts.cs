@@ -270,7 +270,7 @@ namespace FoX.QUANODOR
 
             // if an exception message exists, give this back
             //
-            if (rfEx != null && rfEx.GetType() == typeof(System.ServiceModel.FaultException))
+            if (rfEx != null && rfEx is System.ServiceModel.FaultException)
             {
                 if (rfEx.Data.Contains("QUANODOR_eExceptionType") == false)
                 {
