@@ -96,7 +96,7 @@ namespace Galtarix.QUANODOR.Shared
         public static List<KeyValuePair<string, int>> RegistryKeyPorts()
         {
             var lstInstanceNamePorts = new List<KeyValuePair<string, int>>();
-            var baseQuanodorRegistryKey = Registry.LocalMachine.OpenSubKey(HklmRegRootServerWithVersion);
+            using var baseQuanodorRegistryKey = Registry.LocalMachine.OpenSubKey(HklmRegRootServerWithVersion);
             // With no root key there are no instances, so the result is an empty list instead of
             // an exception.
             if (baseQuanodorRegistryKey == null)
@@ -109,7 +109,7 @@ namespace Galtarix.QUANODOR.Shared
             // instances are not filtered.
             foreach (string InstanceName in lstInstanceNames)
             {
-                var instanceKey = Registry.LocalMachine.OpenSubKey(HklmRegRootServerWithVersion + InstanceName);
+                using var instanceKey = Registry.LocalMachine.OpenSubKey(HklmRegRootServerWithVersion + InstanceName);
                 // The subkey can be removed between enumeration and opening, so a null key is
                 // skipped.
                 if (instanceKey == null)
@@ -221,7 +221,7 @@ namespace Galtarix.QUANODOR.Shared
         /// </summary>
         public static ServiceMode ServiceRunningMode()
         {
-            var key = Registry.LocalMachine.OpenSubKey(SubKeyPath(true, ""));
+            using var key = Registry.LocalMachine.OpenSubKey(SubKeyPath(true, ""));
             object value = (key != null) ? key.GetValue(ServiceRunningModeRegistryKeyName) : null;
             if (value == null)
             {
@@ -276,7 +276,7 @@ namespace Galtarix.QUANODOR.Shared
         /// </summary>
         public static int PingTimeOut()
         {
-            var key = Registry.LocalMachine.OpenSubKey(SubKeyPath(true, ""));
+            using var key = Registry.LocalMachine.OpenSubKey(SubKeyPath(true, ""));
             object value = (key != null) ? key.GetValue("PingTimeOut") : null;
             return (value != null) ? int.Parse(value.ToString()) : 1000;
         }
