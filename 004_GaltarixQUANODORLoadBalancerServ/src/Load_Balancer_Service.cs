@@ -38,7 +38,12 @@ namespace Galtarix.QUANODOR.LoadBalancerService {
 
         protected override void OnStart(string[] args)
         {
-            CreateServiceHost(GlobalSettings.CurrentInstanceName);
+            // A failed start releases the host and throws, so the service does not report itself running.
+            if (!CreateServiceHost(GlobalSettings.CurrentInstanceName))
+            {
+                CloseServiceHost();
+                throw new InvalidOperationException("The service host could not be started.");
+            }
         }
 
         protected override void OnStop()
