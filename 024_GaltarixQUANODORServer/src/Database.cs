@@ -1383,6 +1383,15 @@ namespace Galtarix.QUANODOR.Server
         internal void ImportExportedDatabaseThread(object importExportDatabaseSettings)
         {
             eDatabaseConfigurationStatus statusBeforeImport = GetDatabaseStatus();
+            // A failed import puts back the status from before it, unless the status was changed since.
+            void RestoreStatusIfStillImporting()
+            {
+                if (GetDatabaseStatus() == eDatabaseConfigurationStatus.Importing)
+                {
+                    ChangeDatabaseStatus(statusBeforeImport, true);
+                }
+            }
+
             ChangeDatabaseStatus(eDatabaseConfigurationStatus.Importing, true);
 
             DatabaseImportExportSettings settings = importExportDatabaseSettings as DatabaseImportExportSettings;
@@ -1542,10 +1551,7 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (Exception Exception)
             {
-                if (GetDatabaseStatus() == eDatabaseConfigurationStatus.Importing)
-                {
-                    ChangeDatabaseStatus(statusBeforeImport, true);
-                }
+                RestoreStatusIfStillImporting();
                 if (setErrorState)
                 {
                     if (m_bGoInErrorState || m_DatabaseCurrent == null)
@@ -1598,10 +1604,7 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (Exception exc)
             {
-                if (GetDatabaseStatus() == eDatabaseConfigurationStatus.Importing)
-                {
-                    ChangeDatabaseStatus(statusBeforeImport, true);
-                }
+                RestoreStatusIfStillImporting();
                 ServerLogging.LogGetMutex("DB Ressource Mutex", m_Log, "ImportExportedDatabaseThread() - 3");
                 m_DatabaseRessourceMutex.WaitOne();
                 // Values are copied under the mutex and then used outside it, because
@@ -1635,9 +1638,9 @@ namespace Galtarix.QUANODOR.Server
                 ServerLogging.LogInfo(message, m_Log);
                 ChangeDatabaseStatus(eDatabaseConfigurationStatus.Ready, false);
             }
-            else if (GetDatabaseStatus() == eDatabaseConfigurationStatus.Importing)
+            else
             {
-                ChangeDatabaseStatus(statusBeforeImport, true);
+                RestoreStatusIfStillImporting();
             }
         }
 

@@ -177,6 +177,19 @@ namespace Galtarix.QUANODOR.Shared
         }
 
         /// <summary>
+        /// Adding one and removing at index 0 keeps the count at the cap (100): the 101st add
+        /// drops the oldest entry. Called with the logger mutex held.
+        /// </summary>
+        private static void AddRecentMessage(List<string> recentMessages, int maxItems, string message)
+        {
+            recentMessages.Add(message);
+            if (recentMessages.Count > maxItems)
+            {
+                recentMessages.RemoveAt(0);
+            }
+        }
+
+        /// <summary>
         /// Appends one timestamped line to the recent list, and also to the issue list for WARN,
         /// ERROR, FATAL or an unknown level. Each list keeps at most 100 entries, the oldest
         /// dropped first.
@@ -226,21 +239,11 @@ namespace Galtarix.QUANODOR.Shared
 
             try
             {
-                _recentLogs.Add(logNewMessage);
-                // Adding one and removing at index 0 keeps the count at 100: the 101st add drops
-                // the oldest entry.
-                if (_recentLogs.Count > _maxRecentLogItems)
-                {
-                    _recentLogs.RemoveAt(0);
-                }
+                AddRecentMessage(_recentLogs, _maxRecentLogItems, logNewMessage);
 
                 if (isAnIssue)
                 {
-                    _recentErrorLogs.Add(logNewMessage);
-                    if (_recentErrorLogs.Count > _maxRecentErrorLogItems)
-                    {
-                        _recentErrorLogs.RemoveAt(0);
-                    }
+                    AddRecentMessage(_recentErrorLogs, _maxRecentErrorLogItems, logNewMessage);
                 }
             }
             catch (Exception e)
@@ -330,16 +333,8 @@ namespace Galtarix.QUANODOR.Shared
             try
             {
                 // Each add is followed by the 100-item trim, so the lists stay within the cap.
-                this._recentErrorLogs.Add(message);
-                while (this._recentErrorLogs.Count > this._maxRecentErrorLogItems)
-                {
-                    this._recentErrorLogs.RemoveAt(0);
-                }
-                this._recentLogs.Add(message);
-                while (this._recentLogs.Count > this._maxRecentLogItems)
-                {
-                    this._recentLogs.RemoveAt(0);
-                }
+                AddRecentMessage(this._recentErrorLogs, this._maxRecentErrorLogItems, message);
+                AddRecentMessage(this._recentLogs, this._maxRecentLogItems, message);
             }
             finally
             {

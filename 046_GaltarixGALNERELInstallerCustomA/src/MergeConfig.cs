@@ -534,16 +534,9 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
             XElement newElem = curNewConfigDiff.ElemComparedTo;
             // Called only with a non-null newElem; if the old parent has no child of this name,
             // this returns null and the element is logged as a conflict.
-            ElementDiff curOldConfigDiff = findClosestMatchingElement(newElem,
-                                                                      oldConfigElems);
+            ElementDiff curOldConfigDiff = findOldCounterpart(newElem, curElem, oldConfigElems);
             if (curOldConfigDiff == null)
             {
-                logConflict(newElem,
-                            null,
-                            curElem,
-                            "Cannot add or replace new element from " +
-                            CONFIG_ID_CUR + ". Using " +
-                            CONFIG_ID_NEW + " version.");
                 return;
             }
             // Proceeds when the new sibling equals its old counterpart by attributes while the
@@ -674,6 +667,28 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
         }
 
         /// <summary>
+        /// The old config's element closest to the installer's new element, for mergeAddedElements
+        /// and mergeChangedElements. Where the old parent has no child of this name, null is
+        /// returned and the user's element is logged as a conflict.
+        /// </summary>
+        private ElementDiff findOldCounterpart(XElement newElem,
+                                               XElement curElem,
+                                               IEnumerable<XElement> oldConfigElems)
+        {
+            ElementDiff curOldConfigDiff = findClosestMatchingElement(newElem, oldConfigElems);
+            if (curOldConfigDiff == null)
+            {
+                logConflict(newElem,
+                            null,
+                            curElem,
+                            "Cannot add or replace new element from " +
+                            CONFIG_ID_CUR + ". Using " +
+                            CONFIG_ID_NEW + " version.");
+            }
+            return curOldConfigDiff;
+        }
+
+        /// <summary>
         /// Same decision table as mergeAddedElements, used for elements that existed in the old
         /// config. Here recursion runs after every attribute case, including the conflict-free one
         /// where nothing changed.
@@ -687,16 +702,9 @@ namespace Galtarix.GALNEREL.Installer.CustomAction.MergeConfigNS
             // Now, check the old config file, is there the same element in the old config file (also has some changes, perhaps more and different)
             // So we might need to modify the new config element to resolve any possible merge conflicts???
             XElement newElem = curNewConfigDiff.ElemComparedTo;
-            ElementDiff curOldConfigDiff = findClosestMatchingElement(newElem, 
-                                                                      oldConfigElems);
+            ElementDiff curOldConfigDiff = findOldCounterpart(newElem, curElem, oldConfigElems);
             if (curOldConfigDiff == null)
             {
-                logConflict(newElem,
-                            null,
-                            curElem,
-                            "Cannot add or replace new element from " +
-                            CONFIG_ID_CUR + ". Using " +
-                            CONFIG_ID_NEW + " version.");
                 return;
             }
             // The same condition as in mergeAddedElements.

@@ -266,7 +266,7 @@ namespace Galtarix.QUANODOR.AdministrationUI
 				}
 
 				// CheckedItems still shows the old state here, so the pending change is applied to the count.
-				btn_Export.Enabled = !string.IsNullOrEmpty(txt_SaveFileName.Text) && (e.NewValue != CheckState.Unchecked || chLibo.CheckedItems.Count > (e.CurrentValue != CheckState.Unchecked ? 1 : 0));
+				CheckIfExportIsPossible((e.NewValue != CheckState.Unchecked ? 1 : 0) - (e.CurrentValue != CheckState.Unchecked ? 1 : 0));
 			}
 			catch (Exception ex) { ShowErrorMessage(ex.Message); }
 		}
@@ -279,10 +279,10 @@ namespace Galtarix.QUANODOR.AdministrationUI
 			catch (Exception ex) { ShowErrorMessage(ex.Message); }
 		}
 
-		private void CheckIfExportIsPossible()
+		private void CheckIfExportIsPossible(int pendingCheckChange = 0)
 		{
 			// Export needs at least one checked database and a chosen file path.
-			if (chLibo.CheckedItems.Count == 0 || string.IsNullOrEmpty(txt_SaveFileName.Text))
+			if (chLibo.CheckedItems.Count + pendingCheckChange == 0 || string.IsNullOrEmpty(txt_SaveFileName.Text))
 			{
 				btn_Export.Enabled = false;
 			}

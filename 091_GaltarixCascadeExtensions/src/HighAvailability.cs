@@ -268,29 +268,29 @@ namespace Galtarix.Cascade.Extensions
                     image.StgFilterControl(image.FileFormat, CscStgControlOptions.CISTGC_OPEN, source, 0, 0);
                     try
                     {
-                    for (var i = 0; i < numberOfPages; i++)
-                    {
-                        if (i == 0)
+                        for (var i = 0; i < numberOfPages; i++)
                         {
-                            // Page 0 is already loaded by the first Load, so it is saved directly
-                            // under the requested name.
-                            image.Save(destination, CscImageFileFormat.CICF_AUTO_DETECT);
-                            copied.Add(destination);
+                            if (i == 0)
+                            {
+                                // Page 0 is already loaded by the first Load, so it is saved directly
+                                // under the requested name.
+                                image.Save(destination, CscImageFileFormat.CICF_AUTO_DETECT);
+                                copied.Add(destination);
+                            }
+                            else
+                            {
+                                // Later pages get a _0, _1, … suffix; for example, a.tif gives a_0.tif
+                                // and a_1.tif once a.tif exists.
+                                var pageDestination = CreateUniqueFilename(destination);
+                                image.Load(source, i);
+                                image.Save(pageDestination, CscImageFileFormat.CICF_AUTO_DETECT);
+                                copied.Add(pageDestination);
+                            }
                         }
-                        else
-                        {
-                            // Later pages get a _0, _1, … suffix; for example, a.tif gives a_0.tif
-                            // and a_1.tif once a.tif exists.
-                            var pageDestination = CreateUniqueFilename(destination);
-                            image.Load(source, i);
-                            image.Save(pageDestination, CscImageFileFormat.CICF_AUTO_DETECT);
-                            copied.Add(pageDestination);
-                        }
-                    }
                     }
                     finally
                     {
-                    image.StgFilterControl(image.FileFormat, CscStgControlOptions.CISTGC_FINISH, source, 0, 0);
+                        image.StgFilterControl(image.FileFormat, CscStgControlOptions.CISTGC_FINISH, source, 0, 0);
                     }
                 }
                 else

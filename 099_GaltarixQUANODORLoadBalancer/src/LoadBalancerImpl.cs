@@ -265,7 +265,8 @@ namespace Galtarix.QUANODOR.LoadBalancer
             pingThread.Start(clusterNode);
          }
 
-         int timeoutTransaction = 5000;
+         const int probeTimeout = 5000;
+         int timeoutTransaction = probeTimeout;
          DateTime start = DateTime.Now;
 
          for (int index = 0; index < pingThreads.Count; index++)
@@ -273,9 +274,8 @@ namespace Galtarix.QUANODOR.LoadBalancer
             if (!pingThreads[index].Join(timeoutTransaction))
             {
                pingThreads[index].Abort();
-               timeoutTransaction = 0;
             }
-            timeoutTransaction = 5000 - (Math.Abs(  (int)(DateTime.Now.Subtract(start).TotalMilliseconds)  ));
+            timeoutTransaction = probeTimeout - (Math.Abs(  (int)(DateTime.Now.Subtract(start).TotalMilliseconds)  ));
             if (timeoutTransaction < 0)
             {
                timeoutTransaction = 0;

@@ -1216,6 +1216,15 @@ namespace Galtarix.QUANODOR.Server
         internal void ImportExportedDatabaseThread(object importExportDatabaseSettings)
         {
             eDatabaseConfigurationStatus statusBeforeImport = GetDatabaseStatus();
+            // A failed import puts back the status from before it, unless the status was changed since.
+            void RestoreStatusIfStillImporting()
+            {
+                if (GetDatabaseStatus() == eDatabaseConfigurationStatus.IMPORT_IN_PROGRESS)
+                {
+                    ChangeDatabaseStatus(statusBeforeImport, true);
+                }
+            }
+
             this.ChangeDatabaseStatus(eDatabaseConfigurationStatus.IMPORT_IN_PROGRESS, true);
 
             DatabaseImportExportSettings settings = importExportDatabaseSettings as DatabaseImportExportSettings;
@@ -1371,10 +1380,7 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (System.Exception e)
             {
-                if (GetDatabaseStatus() == eDatabaseConfigurationStatus.IMPORT_IN_PROGRESS)
-                {
-                    ChangeDatabaseStatus(statusBeforeImport, true);
-                }
+                RestoreStatusIfStillImporting();
                 if (goInErrorState == true)
                 {
                     // If something failes the working DB becomes in error state
@@ -1422,10 +1428,7 @@ namespace Galtarix.QUANODOR.Server
             }
             catch (System.Exception e)
             {
-                if (GetDatabaseStatus() == eDatabaseConfigurationStatus.IMPORT_IN_PROGRESS)
-                {
-                    ChangeDatabaseStatus(statusBeforeImport, true);
-                }
+                RestoreStatusIfStillImporting();
                 bool go = false;
                 DatabaseRepresentation db = null;
                 Galtarix.QUANODOR.Global.ServerLogging.LogGetMutex("DB Ressource Mutex", m_Log, "ImportExportedDatabaseThread() - 3");
@@ -1460,9 +1463,9 @@ namespace Galtarix.QUANODOR.Server
                 ServerLogging.LogInfo(error, m_Log);
                 ChangeDatabaseStatus(eDatabaseConfigurationStatus.DATABASE_AVAILABLE, false);
             }
-            else if (GetDatabaseStatus() == eDatabaseConfigurationStatus.IMPORT_IN_PROGRESS)
+            else
             {
-                ChangeDatabaseStatus(statusBeforeImport, true);
+                RestoreStatusIfStillImporting();
             }
         }
 

@@ -180,7 +180,7 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < xDoc.Fields.Count; i++)
             {
                 CscXDocField xField = xDoc.Fields.get_ItemByIndex(i);
-                if (_suppressedFields == null || !_suppressedFields.Contains(xField.Name))
+                if (!IsSuppressed(xField.Name))
                 {
                     if (xField.FieldType != CscExtractionFieldType.cscEFTpTable)
                     {
@@ -232,6 +232,15 @@ namespace Galtarix.Mailroom.Reporting
             IsFieldsInitalized = true;
             suppressedFieldsString += CreateLogStringForDocWithFields();
             return suppressedFieldsString;
+        }
+
+        /// <summary>
+        /// Whether a field is left out of the statistics. While no project has built
+        /// _suppressedFields it is null, and no field is left out.
+        /// </summary>
+        private bool IsSuppressed(string fieldName)
+        {
+            return _suppressedFields != null && _suppressedFields.Contains(fieldName);
         }
 
         /// <summary>
@@ -334,7 +343,7 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < xDoc.Fields.Count; i++)
             {
                 CscXDocField xField = xDoc.Fields.get_ItemByIndex(i);
-                if (_suppressedFields == null || !_suppressedFields.Contains(xField.Name))
+                if (!IsSuppressed(xField.Name))
                 {
                     if (xField.FieldType != CscExtractionFieldType.cscEFTpTable)
                     {
@@ -584,7 +593,7 @@ namespace Galtarix.Mailroom.Reporting
             for (int i = 0; i < xDoc.Fields.Count; i++)
             {
                 CscXDocField xField = xDoc.Fields.get_ItemByIndex(i);
-                if (xField.ShowInCorrection && (_suppressedFields == null || !_suppressedFields.Contains(xField.Name)))
+                if (xField.ShowInCorrection && !IsSuppressed(xField.Name))
                 {
                     fieldNameMatch.FieldName = xField.Name;
                     IField field = ReportingDocument.Fields.ToList().Find(fieldNameMatch.Match);

@@ -270,28 +270,28 @@ namespace Galtarix.Transformation.Shared
           image.StgFilterControl(image.FileFormat, CscStgControlOptions.cscStgControlOpen, source, 0, 0);
           try
           {
-          for (var i = 0; i < pageCount; i++)
-          {
-            // Page 0 reuses the image already loaded and goes to destination itself; each later
-            // page is reloaded by index.
-            if (i == 0)
+            for (var i = 0; i < pageCount; i++)
             {
-              image.Save(destination);
-              copied.Add(destination);
+              // Page 0 reuses the image already loaded and goes to destination itself; each later
+              // page is reloaded by index.
+              if (i == 0)
+              {
+                image.Save(destination);
+                copied.Add(destination);
+              }
+              else
+              {
+                var uniqueDestination = FileFunctions.CreateUniqueFilename(destination);
+                image.Load(source, i);
+                image.Save(uniqueDestination);
+                copied.Add(uniqueDestination);
+              }
             }
-            else
-            {
-              var uniqueDestination = FileFunctions.CreateUniqueFilename(destination);
-              image.Load(source, i);
-              image.Save(uniqueDestination);
-              copied.Add(uniqueDestination);
-            }
-          }
           }
           finally
           {
-          // This closes the storage opened before the page loop, also when a page throws.
-          image.StgFilterControl(image.FileFormat, CscStgControlOptions.cscStgControlClose, source, 0, 0);
+            // This closes the storage opened before the page loop, also when a page throws.
+            image.StgFilterControl(image.FileFormat, CscStgControlOptions.cscStgControlClose, source, 0, 0);
           }
         }
         else

@@ -175,13 +175,5 @@ namespace Galtarix.Bootstrapper.Ux.Blockers
         {
             return version.Revision == 0 && version.Build > 0;
         }
-
-        /// <summary>
-        /// The Build component holds the service pack level, e.g. 3 for 2.1.3.0.
-        /// </summary>
-        private int GetServicePackLevel(Version version)
-        {
-            return version.Build;
-        }
     }
 }

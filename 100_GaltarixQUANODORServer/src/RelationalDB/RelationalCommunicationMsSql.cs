@@ -356,7 +356,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                             {
                                 // Embedded tabs and line breaks become spaces so each value stays
                                 // in one column and each row on one line.
-                                outputLine.Append(NewValue.Replace("\t", " ").Replace("\r\n", " ").Replace("\r", " ").Replace("\n", " "));
+                                outputLine.Append(RelationalCommunicationOdbc.ValueOnOneLine(NewValue));
                             }
                             outputLine.Append("\t");
                         }

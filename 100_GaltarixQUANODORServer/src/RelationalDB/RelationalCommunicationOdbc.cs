@@ -254,7 +254,7 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                     {
                         string valueToInsert = dataTable.Rows[j][sColumn].ToString();
                         if (!string.IsNullOrEmpty(valueToInsert))
-                            sb.Append(valueToInsert.Replace("\t", " ").Replace("\r\n", " ").Replace("\r", " ").Replace("\n", " "));
+                            sb.Append(ValueOnOneLine(valueToInsert));
                         sb.Append("\t");
                     }
                     sb.Remove(sb.Length - 1, 1);
@@ -397,6 +397,15 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                 odbcConn.Close();
             }
             return dataTable;
+        }
+
+        /// <summary>
+        /// A value as the dumps of ODBC, SQL Server and Oracle write it: tabs and line breaks
+        /// become spaces, so the value stays in its column and the row on one line.
+        /// </summary>
+        internal static string ValueOnOneLine(string value)
+        {
+            return value.Replace("\t", " ").Replace("\r\n", " ").Replace("\r", " ").Replace("\n", " ");
         }
 
         /// <summary>

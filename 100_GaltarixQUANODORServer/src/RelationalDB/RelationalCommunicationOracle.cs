@@ -296,9 +296,9 @@ namespace Galtarix.QUANODOR.Server.RelationalDB
                                 string valueToInsert = currentRecords.Rows[i][j].ToString();
                                 if (!string.IsNullOrEmpty(valueToInsert))
                                 {
-                                    // Tabs inside values become spaces so the column alignment
-                                    // holds.
-                                    sb.Append(valueToInsert.Replace("\t", " ").Replace("\r\n", " ").Replace("\r", " ").Replace("\n", " "));
+                                    // Tabs and line breaks inside values become spaces so the
+                                    // column alignment holds and the row stays on one line.
+                                    sb.Append(RelationalCommunicationOdbc.ValueOnOneLine(valueToInsert));
                                 }
                                 sb.Append("\t");
                             }

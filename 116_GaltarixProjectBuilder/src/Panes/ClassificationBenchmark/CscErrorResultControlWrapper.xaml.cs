@@ -700,14 +700,13 @@ namespace Galtarix.ProjectBuilder.Panes.ClassificationBenchmark
           {
             canvas.Children.Clear();
           }
-          var capWidth = Math.Abs(e.GetPosition(null).X - _mouseX);
-          var capHeight = Math.Abs(e.GetPosition(null).Y - _mouseY);
-          if (dip2pxX(capWidth) <= 0 || dip2pxY(capHeight) <= 0)
+          // The dragged area is captured in any drag direction, from its upper left corner.
+          if (dip2pxX(selector.Width) <= 0 || dip2pxY(selector.Height) <= 0)
           {
             FinishCapturing(true);
             return;
           }
-          CaptureScreen(Math.Min(_mouseX, e.GetPosition(null).X), Math.Min(_mouseY, e.GetPosition(null).Y), capWidth, capHeight);
+          CaptureScreen(Math.Min(_mouseX, widht), Math.Min(_mouseY, height), selector.Width, selector.Height);
           FinishCapturing(false);
         }
       }
