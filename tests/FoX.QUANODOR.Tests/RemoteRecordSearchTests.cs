@@ -34,12 +34,16 @@ namespace FoX.QUANODOR.Tests
     public bool Ping() { Thread.Sleep(_pingMs); return true; }
     public List<string> GetAvailableDatabases() { return new List<string> { "Vendors" }; }
 
-    // three hits, the first piggybacked
+    // three hits, as many of them piggybacked as the query asks
     public SearchResult Search(string DatabaseName, Galtarix.QUANODOR.SearchQuery Query)
     {
-      var result = new SearchResult { ProcessedBy = _name, RevisionNumber = 1, PiggybackRecords = new List<string> { _name + " line 1" } };
+      var result = new SearchResult { ProcessedBy = _name, RevisionNumber = 1, PiggybackRecords = new List<string>() };
       foreach (ulong id in new ulong[] { 1, 2, 3 })
+      {
         result.Results.Add(new ResultItem { RecordId = id });
+        if ((int)id <= Query.NumberOfPiggybackRecords)
+          result.PiggybackRecords.Add(_name + " line " + id);
+      }
       return result;
     }
 
@@ -95,7 +99,9 @@ namespace FoX.QUANODOR.Tests
       ServiceHost fast = Server.Start(new Server("fast", 0), out fastPort);
       try
       {
-        using (var search = new mRemoteRecordSearch(100, 1))
+        // every line piggybacked, so that no prefetch runs on when the fast host closes: under Mono its failover, at the
+        // same time as the search's, can fail on the slow host's channel too and mark that host dead
+        using (var search = new mRemoteRecordSearch(100, 3))
         {
           search.SetScriptExecutionMode(eScriptExecutionMode.Primary);
           search.AddHost("localhost", slowPort, eDBExecutionMode.ePrimary, "Default");
