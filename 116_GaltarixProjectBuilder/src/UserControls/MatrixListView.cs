@@ -124,12 +124,12 @@ namespace Galtarix.ProjectBuilder.UserControls
 
 			// Headers are searched in the visual tree on first use, since they exist only after
 			// the header row is rendered; the map is keyed by header text.
-			if ( _headers == null )
+			if ( _headers == null || !_headers.ContainsKey(header) )
 			{
 				FindTheHeaders();
 			}
 
-			if ( _headers == null )
+			if ( _headers == null || !_headers.ContainsKey(header) )
 			{
 				return;
 			}
@@ -408,6 +408,23 @@ namespace Galtarix.ProjectBuilder.UserControls
 			if ( d is MatrixListView listView )
 			{
 				UpdateGridView(listView, listView.MatrixSource);
+				if ( listView.View is GridView view && listView.MatrixSource != null )
+				{
+					foreach ( GridViewColumn column in view.Columns )
+					{
+						string name = column.Header as string;
+						if ( listView.CellTemplateSelector != null )
+						{
+							column.DisplayMemberBinding = null;
+							column.CellTemplateSelector = new DataMatrixCellTemplateSelectorWrapper(listView.CellTemplateSelector, name);
+						}
+						else
+						{
+							column.CellTemplateSelector = null;
+							column.DisplayMemberBinding = new Binding($"[{name}]");
+						}
+					}
+				}
 			}
 		}
 
@@ -562,9 +579,9 @@ namespace Galtarix.ProjectBuilder.UserControls
 		{
 			if ( e.PropertyName == "ActualWidth" )
 			{
-				// The first ActualWidth change on the last column marks the generation as done,
-				// and this fires only once per rebuild.
-				if ( View is GridView view && view.Columns.Count > 0 && ReferenceEquals(view.Columns[view.Columns.Count - 1], sender) && !_columnsGenerationNotified )
+				// The first ActualWidth change on the last column not given width zero marks the
+				// generation as done, and this fires only once per rebuild.
+				if ( View is GridView view && view.Columns.Count > 0 && ReferenceEquals(view.Columns.LastOrDefault(c => c.Width != 0), sender) && !_columnsGenerationNotified )
 				{
 					_columnsGenerationNotified = true;
 					ColumnsGenerated?.Invoke(this, new EventArgs());
