@@ -179,6 +179,10 @@ namespace Galtarix.ProjectBuilder.UserControls
 
       var context = this.DataContext as DontAskAgainMessageBoxViewModel;
       context.Result = MessageBoxResult.None;
+      context.DontAskAgain = dontAsk.IsChecked == true;
+      context.OnClosing();
+      this.TryFindParent<Window>().DialogResult = true;
+      this.TryFindParent<Window>().Close();
     }
 
     private void Retry_Click(object sender, RoutedEventArgs e)
@@ -190,6 +194,10 @@ namespace Galtarix.ProjectBuilder.UserControls
 
       var context = this.DataContext as DontAskAgainMessageBoxViewModel;
       context.Result = MessageBoxResult.None;
+      context.DontAskAgain = dontAsk.IsChecked == true;
+      context.OnClosing();
+      this.TryFindParent<Window>().DialogResult = true;
+      this.TryFindParent<Window>().Close();
     }
 
     private void Abort_Click(object sender, RoutedEventArgs e)
