@@ -99,6 +99,7 @@ namespace Galtarix.ProjectBuilder.UserControls
         var graphics = Graphics.FromHwnd(hWnd);
         float dpiX = graphics.DpiX;
         float dpiY = graphics.DpiY;
+        graphics.Dispose();
 
         var m = new VISTA_WINDOW.MARGINS();
         // DWM margins are in device pixels while WPF sizes are in 1/96-inch units, hence the
