@@ -98,7 +98,7 @@ namespace Galtarix.ProjectBuilder.UserControls
 
 					// Right needs a selected page with an owner document; the bound is the
 					// document's page count, not Items.Count.
-					if ( doc != null && listBox.SelectedIndex < doc.PageCount )
+					if ( doc != null && listBox.SelectedIndex < doc.PageCount - 1 )
 					{
 						++listBox.SelectedIndex;
 					}
