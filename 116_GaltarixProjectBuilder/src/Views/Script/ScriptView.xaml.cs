@@ -191,7 +191,7 @@ namespace Galtarix.ProjectBuilder.Views.Script
                 return;
             }
 
-            if (!Equals(_lastMenuItem, sender))
+            if (!Equals(_lastMenuItem, sender) && !(Equals(sender, miView) && Equals(_lastMenuItem, miViewTabWidth)))
             {
                 return;
             }
@@ -609,8 +609,8 @@ namespace Galtarix.ProjectBuilder.Views.Script
         #region private methods
 
         /// <summary>
-        /// Each value is read from the ScriptEditor registry section. When a TryParse fails its out
-        /// value becomes 0 or false, not the default set just before. For example, an unreadable
+        /// Each value is read from the ScriptEditor registry section. When a numeric or style TryParse
+        /// fails its out value becomes 0, not the default set just before. For example, an unreadable
         /// Size gives a 0-point size, and an unreadable TabWidth gives 0, which SelectTabWidth
         /// turns into width 4.
         /// </summary>
@@ -629,22 +629,36 @@ namespace Galtarix.ProjectBuilder.Views.Script
             int.TryParse(RegistryService.GetValue(eRegistrySection.ScriptEditor, "TabWidth", DFLT_TABWIDTH.ToString()), out m_nTabWidth);
             SelectTabWidth(m_nTabWidth);
             m_bViewToolbar = DFLT_VIEWTOOLBAR;
-            // bool.TryParse accepts only "True" or "False". Save writes "1" or "0", so after one
-            // save these flags read back as false unless another writer stores the word form.
-            bool.TryParse(RegistryService.GetValue(eRegistrySection.ScriptEditor, "Toolbar", DFLT_VIEWTOOLBAR.ToString()), out m_bViewToolbar);
+            // Flags accept both the "1"/"0" form written by Save and the "True"/"False" word form.
+            m_bViewToolbar = ParseFlag(RegistryService.GetValue(eRegistrySection.ScriptEditor, "Toolbar", DFLT_VIEWTOOLBAR.ToString()), DFLT_VIEWTOOLBAR);
             miViewToolbar.IsChecked = m_bViewToolbar;
             m_bViewStatusbar = DFLT_VIEWSTATUSBAR;
-            bool.TryParse(RegistryService.GetValue(eRegistrySection.ScriptEditor, "Statusbar", DFLT_VIEWSTATUSBAR.ToString()), out m_bViewStatusbar);
+            m_bViewStatusbar = ParseFlag(RegistryService.GetValue(eRegistrySection.ScriptEditor, "Statusbar", DFLT_VIEWSTATUSBAR.ToString()), DFLT_VIEWSTATUSBAR);
             miViewStatusbar.IsChecked = m_bViewStatusbar;
             m_bViewEditButtons = DFLT_VIEWEDITBUTTONS;
-            bool.TryParse(RegistryService.GetValue(eRegistrySection.ScriptEditor, "EditButtons", DFLT_VIEWEDITBUTTONS.ToString()), out m_bViewEditButtons);
+            m_bViewEditButtons = ParseFlag(RegistryService.GetValue(eRegistrySection.ScriptEditor, "EditButtons", DFLT_VIEWEDITBUTTONS.ToString()), DFLT_VIEWEDITBUTTONS);
             miViewEditButtons.IsChecked = m_bViewEditButtons;
             m_bViewAlwaysSplit = DFLT_VIEWALWAYSSPLIT;
-            bool.TryParse(RegistryService.GetValue(eRegistrySection.ScriptEditor, "AlwaysSplit", DFLT_VIEWALWAYSSPLIT.ToString()), out m_bViewAlwaysSplit);
+            m_bViewAlwaysSplit = ParseFlag(RegistryService.GetValue(eRegistrySection.ScriptEditor, "AlwaysSplit", DFLT_VIEWALWAYSSPLIT.ToString()), DFLT_VIEWALWAYSSPLIT);
             miViewAlwaysSplit.IsChecked = m_bViewAlwaysSplit;
             m_bEditTabAsSpaces = DFLT_EDITTABASSPACES;
-            bool.TryParse(RegistryService.GetValue(eRegistrySection.ScriptEditor, "TabAsSpaces", DFLT_EDITTABASSPACES.ToString()), out m_bEditTabAsSpaces);
+            m_bEditTabAsSpaces = ParseFlag(RegistryService.GetValue(eRegistrySection.ScriptEditor, "TabAsSpaces", DFLT_EDITTABASSPACES.ToString()), DFLT_EDITTABASSPACES);
             miEditTabAsSpaces.IsChecked = m_bEditTabAsSpaces;
+        }
+
+        private static bool ParseFlag(string value, bool dflt)
+        {
+            bool b;
+            if (bool.TryParse(value, out b))
+            {
+                return b;
+            }
+            int n;
+            if (int.TryParse(value, out n))
+            {
+                return n != 0;
+            }
+            return dflt;
         }
 
         /// <summary>
