@@ -129,6 +129,29 @@ namespace Galtarix.ProjectBuilder.Core.Tests
         }
 
         [Fact]
+        public void MoveValRuleInClasses_MovesTheRuleAndMarksTheProjectModified()
+        {
+            BuildTree(ProjectType.StandardKtmProject);
+            foreach (var c in new[] { invoice, invoiceDe })
+            {
+                var rules = new ValRules("ValRules");
+                c.SubNodes.Add(rules);
+                foreach (var name in new[] { "R1", "R2" })
+                {
+                    var rule = new CscValidationRuleClass();
+                    rule.Name = name;
+                    c.CscClass.ValidationRules.Add(rule);
+                    rules.SubNodes.Add(new SingleFieldValRule(c.CscClass.ValidationRules.ItemByName(name)));
+                }
+            }
+
+            invoice.MoveValRuleInClasses("R2", 1, 0);
+
+            Assert.Equal("R2,R1", Names((Container)invoiceDe.SubNodes.First(n => n is ValRules)));
+            Assert.True(project.Modified);
+        }
+
+        [Fact]
         public void CanUpDownElement_SingleField_FollowsItsPlaceInTheClassDefinition()
         {
             BuildTree(ProjectType.StandardKtmProject);

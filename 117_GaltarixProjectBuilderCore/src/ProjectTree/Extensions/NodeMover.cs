@@ -43,7 +43,7 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree.Extensions
         }
 
         /// <summary>
-        /// Unlike the field and locator moves, this one does not set Project.Modified.
+        /// Like the field and locator moves, this one sets Project.Modified.
         /// </summary>
         public static void MoveValRuleInClasses(this Class c, string name, int oldIndex, int newIndex)
         {
@@ -54,6 +54,7 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree.Extensions
                 GetProjectViewModel().Project.CscProject.SuppressOnCollectionChangedEvents = false;
 
                 MoveNodeInClasses<ValRule, ValRules>(c, name, newIndex);
+                GetProjectViewModel().Project.Modified = true;
             }
         }
 
