@@ -36,7 +36,7 @@ namespace Galtarix.ProjectBuilder.Core.ProjectTree {
 
 			// Top-level classes directly under the project are never movable, and a mixed
 			// selection (different types or parents) cannot be reordered as one block.
-			if (prjViewModel.Project == null || prjTreeSel.SelectedItems == null || prjTreeSel.SelectedItems.Count == 0 || !prjTreeSel.SelectedHaveSameType || !prjTreeSel.SelectedHaveSameParent || (prjTreeSel.SelectedItem is Class && prjTreeSel.SelectedItem.Parent is Project)) {
+			if (prjViewModel.Project == null || prjViewModel.Project.ReadOnly || prjTreeSel.SelectedItems == null || prjTreeSel.SelectedItems.Count == 0 || !prjTreeSel.SelectedHaveSameType || !prjTreeSel.SelectedHaveSameParent || (prjTreeSel.SelectedItem is Class && prjTreeSel.SelectedItem.Parent is Project)) {
 				return false;
 			}
 
