@@ -242,7 +242,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
             {
                 // A move is handled as a removal followed by an insert at the item's new index
                 // among the parent's children.
-                Nodes.Remove(curNode);
+                RemoveBatchTreeNode(curObj, curNode, parentNode);
                 AddBatchTreeNode(curObj, parentNode);
             }
 
@@ -256,13 +256,29 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
 
             if (exArgs.ListChangedType == ListChangedType.ItemDeleted)
             {
-                Nodes.Remove(curNode);
+                RemoveBatchTreeNode(curObj, curNode, parentNode);
             }
 
             // Both rows are refreshed so counts or labels that depend on their children follow the
             // change; curNode is null for an added item, hence the null check.
             parentNode.UpdateItem();
             curNode?.UpdateItem();
+        }
+
+        private void RemoveBatchTreeNode(IBatchTreeItem curObj, BatchTreeNode? curNode, BatchTreeNode parentNode)
+        {
+            if (curNode != null)
+            {
+                if (curNode.IsExpanded)
+                    Nodes.RemoveRange(curNode, curNode.AllVisibleChildren.Count());
+                Nodes.Remove(curNode);
+            }
+
+            var cachedNode = parentNode.Children.Cast<BatchTreeNode>().FirstOrDefault(c => c.BatchTreeItem == curObj);
+            if (cachedNode != null)
+            {
+                parentNode.Children.Remove(cachedNode);
+            }
         }
 
         private void AddBatchTreeNode(IBatchTreeItem curObj, BatchTreeNode parentNode)
@@ -284,6 +300,9 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
                     break;
                 }
             }
+
+            // Under a collapsed parent only the cached children are placed; rows come on expand.
+            if (!parentNode.IsExpanded) return;
 
             isExistingSubNode =
                 Nodes.Cast<BatchTreeNode>().FirstOrDefault(curNode => curNode.BatchTreeItem == curObj) != null;
@@ -394,7 +413,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
         private void OnNodeExpand(object sender, EventArgs eventArgs)
         {
             var node = sender as BatchTreeNode;
-            if (node != null)
+            if (node != null && Nodes.Contains(node))
             {
                 var childrens = node.AllVisibleChildren;
                 // Child nodes are built on first expand only; later expands reuse the cached
@@ -420,7 +439,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
         private void OnNodeCollapse(object sender, EventArgs eventArgs)
         {
             var node = sender as BatchTreeNode;
-            if (node != null)
+            if (node != null && Nodes.Contains(node))
             {
                 // Removing rows deselects hidden items; selection events are suppressed during
                 // removal and then processed once, so the bound collections are synced in one
