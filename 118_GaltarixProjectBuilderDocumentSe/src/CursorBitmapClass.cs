@@ -75,9 +75,9 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
         {
             int rx = 0;
             bool found = false;
-            for (int x = 0; x < this.PixelArraySize.Width; x++)
+            for (int x = 0; x < this.PixelArraySize.Height; x++)
             {
-                for (int y = 0; y < this.PixelArraySize.Height; y++)
+                for (int y = 0; y < this.PixelArraySize.Width; y++)
                 {
                     // A pixel counts as drawn if fully opaque or if any colour channel is
                     // non-zero.
@@ -95,6 +95,8 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
                 if (found)
                     break;
             }
+            if (!found)
+                return;
             int tx = 0;
             int ty = 0;
             for (int y = (int)this.VisibleOffset.X; y < this.PixelArraySize.Width; y++)
