@@ -148,7 +148,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
                     if (listBoxItem != null && !listBoxItem.IsFocused)
                     {
                         listBoxItem.Focus();
-                        ScrollIntoView(listBoxItem);
+                        ScrollIntoView(item);
                     }
                 }
             }
