@@ -21,6 +21,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
         {
             Point p = e.GetPosition(this);
             bool HasParentButton = false;
+            _mouseWasDownAndSelected = false;
 
             // A press inside a Button, such as a page button, keeps the normal behaviour so the
             // button still gets the click.
@@ -67,7 +68,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
                 // clean.
                 IsSelected = _mouseWasDownAndSelected = false;
             }
-            base.OnMouseLeftButtonUp(e);
+            base.OnPreviewMouseLeftButtonUp(e);
         }
     }
 }
