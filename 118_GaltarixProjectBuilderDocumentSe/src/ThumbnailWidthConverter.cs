@@ -10,7 +10,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
 	{
 		public object Convert(object[] values, Type targetType, object parameter, CultureInfo culture)
 		{
-			// Only the first three values are checked; the angle is cast without this guard, and a
+			// Only the first three values get this guard; an unset angle also returns UnsetValue, and a
 			// zero or NaN size returns UnsetValue to avoid dividing by zero.
 			if (values.Take(3).Any(v => v == DependencyProperty.UnsetValue || double.IsNaN((double)v) || (double)v == 0.0))
 				return DependencyProperty.UnsetValue;
@@ -18,6 +18,8 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
 			var maxwidth = (double)values[0];
 			var width = (double)values[1];
 			var height = (double)values[2];
+			if (values[3] == DependencyProperty.UnsetValue)
+				return DependencyProperty.UnsetValue;
 			var angle = (double)values[3];
 			var ralpha = (angle * System.Math.PI / 180);
 
