@@ -356,7 +356,16 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
             }
             if (exArgs.ListChangedType == ListChangedType.ItemDeleted)
             {
+                if (existingSelectedNode != null && existingSelectedNode.IsExpanded)
+                {
+                    Nodes.RemoveRange(existingSelectedNode, existingSelectedNode.AllVisibleChildren.Count());
+                }
                 this.Nodes.Remove(existingSelectedNode);
+                BatchTreeNode cachedNode = parentNode.Children.Cast<BatchTreeNode>().FirstOrDefault(c => c.BatchTreeItem == curObj);
+                if (cachedNode != null)
+                {
+                    parentNode.Children.Remove(cachedNode);
+                }
             }
 
             // The parent is refreshed after every change type so that its display, such as whether
@@ -370,10 +379,10 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
 
         private void AddBatchTreeNode(IBatchTreeItem curObj, BatchTreeNode parentNode)
         {
-            BatchTreeNode childNode = null;
+            BatchTreeNode childNode = parentNode.Children.Cast<BatchTreeNode>().FirstOrDefault(c => c.BatchTreeItem == curObj);
 
             var childItemsTopDown = parentNode.BatchTreeItem.GetChildNodes().ToList();
-            bool isAlreadyChild = parentNode.Children.Cast<BatchTreeNode>().Any(c => c.BatchTreeItem == curObj);
+            bool isAlreadyChild = childNode != null;
 
             if (!isAlreadyChild)
             {
@@ -390,6 +399,16 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
                     }
                 }
             }
+            else
+            {
+                // An existing child node is kept and placed at the item's current position.
+                parentNode.Children.Remove(childNode);
+                parentNode.Children.Insert(childItemsTopDown.IndexOf(curObj), childNode);
+            }
+
+            // Under a collapsed parent only the cached children are placed; rows come on expand.
+            if (!parentNode.IsExpanded)
+                return;
 
             isAlreadyChild = Nodes.Cast<BatchTreeNode>().FirstOrDefault(curNode => curNode.BatchTreeItem == curObj) != null;
             if (!isAlreadyChild)
@@ -533,7 +552,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
         private void OnNodeExpand(object sender, EventArgs eventArgs)
         {
             BatchTreeNode node = sender as BatchTreeNode;
-            if (node != null)
+            if (node != null && Nodes.Contains(node))
             {
                 IList<TreeNode> allNodes = node.AllVisibleChildren;
                 // Children are built from the model only the first time a node is expanded; later
@@ -567,7 +586,7 @@ namespace Galtarix.ProjectBuilder.DocumentSetUI
         private void OnNodeCollapse(object sender, EventArgs eventArgs)
         {
             BatchTreeNode node = sender as BatchTreeNode;
-            if (node != null)
+            if (node != null && Nodes.Contains(node))
             {
                 // Removing visible rows can change the tree selection. Those events are held back,
                 // and then one sync runs so hidden items drop out of the bound collections.
