@@ -185,10 +185,14 @@ namespace Galtarix.Reporting.Configuration.Server
         /// </summary>
         public string PathCompactPath(string path, int pixel)
         {
-            Graphics g = this.CreateGraphics();
-            System.Text.StringBuilder sb = new System.Text.StringBuilder(path);
-            PathCompactPath(g.GetHdc(), sb, pixel);
-            return sb.ToString();
+            using (Graphics g = this.CreateGraphics())
+            {
+                System.Text.StringBuilder sb = new System.Text.StringBuilder(path);
+                IntPtr hdc = g.GetHdc();
+                PathCompactPath(hdc, sb, pixel);
+                g.ReleaseHdc(hdc);
+                return sb.ToString();
+            }
         }
 
         /// <summary>
@@ -554,6 +558,7 @@ namespace Galtarix.Reporting.Configuration.Server
             if (nodeKR.GetValue((int)0) is clsConfiguration)
             {
                 clsConfiguration config = nodeKR.GetValue((int)0) as clsConfiguration;
+                bool saved = false;
 
                 try
                 {
@@ -582,7 +587,7 @@ namespace Galtarix.Reporting.Configuration.Server
                         // Only a successful save puts the configuration's location at the top of
                         // the MRU list.
                         refreshRecentlyOpenedConfiguration(config.Location);
-                        barStatus.Caption = String.Format(AppResources.ConfigurationStatusBarSaved, (nodeKR.GetValue((int)0) as clsConfiguration).Name);
+                        saved = true;
                     }
 
                     // This runs after a failed validation too, not only after a save.
@@ -602,6 +607,8 @@ namespace Galtarix.Reporting.Configuration.Server
                     // The right pane is rebuilt for the focused node so its editor and buttons
                     // reflect the saved or failed state. The ribbon page is not changed.
                     this.refreshObjectData(treeList1.FocusedNode, false);
+                    if (saved)
+                        barStatus.Caption = String.Format(AppResources.ConfigurationStatusBarSaved, (nodeKR.GetValue((int)0) as clsConfiguration).Name);
                 }
             }
         }
@@ -1153,7 +1160,9 @@ namespace Galtarix.Reporting.Configuration.Server
                 }
 
                 // Only one editor is hosted at a time, so removing index 0 empties the group box.
+                Control removed = splitContainerControl1.Panel2.Controls[0].Controls[0];
                 splitContainerControl1.Panel2.Controls[0].Controls.RemoveAt(0);
+                removed.Dispose();
             }
 
             // Any status message, such as "saved" or "reloaded", is cleared with the pane.
@@ -1684,9 +1693,10 @@ namespace Galtarix.Reporting.Configuration.Server
         private void btnDeleteConfiguration_ItemClick(object sender, ItemClickEventArgs e)        
         {
             // sr stays Cancel unless the user answered Yes. The finally block uses it to decide
-            // whether to rebuild the tree and report the deletion.
+            // whether to rebuild the tree, and reports the deletion only when it succeeded.
             DialogResult sr = DialogResult.Cancel;
             string s = "";
+            bool deleted = false;
             TreeListNode nodeKR = this.getConfigurationNode(treeList1.FocusedNode);
 
             if (nodeKR.GetValue((int)0) is clsConfiguration)
@@ -1700,6 +1710,7 @@ namespace Galtarix.Reporting.Configuration.Server
                     if (sr == DialogResult.Yes)
                     {
                         galtarixReporting.Configurations[0].DeleteConfiguration((nodeKR.GetValue((int)0) as clsConfiguration));
+                        deleted = true;
                     }
                 }
                 catch (Exception ex)
@@ -1712,6 +1723,7 @@ namespace Galtarix.Reporting.Configuration.Server
                     if (sr == DialogResult.Yes)
                     {
                         treeList1.RefreshDataSource();
+                        if (deleted)
                         XtraMessageBox.Show(String.Format(AppResources.ConfigurationSuccessfullyDeleted, s), AppResources.DeleteConfigurationCaption,
                                MessageBoxButtons.OK, MessageBoxIcon.Information);
                     }
