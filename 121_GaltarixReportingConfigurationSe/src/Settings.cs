@@ -67,6 +67,7 @@ namespace Galtarix.Reporting.Configuration.Server
 			}
 
 			xeConfig.Save(historyXml.FullName);
+			saveWorked = true;
 			return saveWorked;
 		}
 
@@ -138,6 +139,7 @@ namespace Galtarix.Reporting.Configuration.Server
 			}
 
 			xeConfig.Save(historyXml.FullName);
+			saveWorked = true;
 			return saveWorked;
 		}
 
