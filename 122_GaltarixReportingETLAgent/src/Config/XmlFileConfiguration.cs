@@ -53,10 +53,12 @@ namespace Galtarix.Reporting.ETLAgent.Config
         // Read the config file, and convert the XML to a Configuration object graph
         private void ReadConfig(String filePath)
         {
-            // The reader is never closed, so the file stays open until the reader is collected.
-            TextReader tr = new StreamReader(filePath);
-            XmlSerializer s = new XmlSerializer(typeof(Configuration));
-            _config = (Configuration)s.Deserialize(tr);
+            // The reader is closed as soon as the file has been read.
+            using (TextReader tr = new StreamReader(filePath))
+            {
+                XmlSerializer s = new XmlSerializer(typeof(Configuration));
+                _config = (Configuration)s.Deserialize(tr);
+            }
         }
 
         // Helper method to turn null strings into empty strings.
