@@ -186,21 +186,20 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
 
         public IDataParameter CreateParameter(string name, string value)
         {
-            // A null string value is passed as-is and not turned into DBNull. SqlClient does not
-            // send a parameter whose value is null, so the command fails.
+            // A null string value is turned into DBNull, so SQL NULL is sent.
             IDataParameter param = new SqlParameter(name, SqlDbType.NVarChar)
             {
-                Value = value
+                Value = (object)value ?? DBNull.Value
             };
             return param;
         }
        
         public IDataParameter CreateParameter(string name, int? value)
         {
-            // Same rule as above: a null int? becomes a null Value, not DBNull.
+            // Same rule as above: a null int? becomes DBNull.
             IDataParameter param = new SqlParameter(name, SqlDbType.Int)
             {
-                Value = value
+                Value = (object)value ?? DBNull.Value
             };
             return param;
         }
@@ -397,10 +396,9 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
 
         public IAsyncResult BeginExecuteSP(string sql, IDataParameter[] paramList, AsyncCallback callback, int timeout)
         {
-            // The field _tx is cleared here, but the transaction is neither committed nor rolled
-            // back. The command is left undisposed and is passed as the async state.
-            this._tx = null;
-            SqlCommand cmd = new SqlCommand(sql, _connection);
+            // The command joins the active transaction, if any. The command is left undisposed
+            // and is passed as the async state.
+            SqlCommand cmd = new SqlCommand(sql, _connection, _tx);
             cmd.CommandType = CommandType.StoredProcedure;
             cmd.CommandTimeout = timeout;
 
@@ -409,7 +407,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
                 cmd.Parameters.Add(param);
             }
 
-            return cmd.BeginExecuteNonQuery(null, cmd);
+            return cmd.BeginExecuteNonQuery(callback, cmd);
         }
 
         public int ExecuteSP(string sql, params IDataParameter[] paramList)
@@ -600,11 +598,11 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
                     {
                         // A size of -1 means the column has no MaxLength set, and it is mapped to
                         // 255. Example: MaxLength -1 gives NVARCHAR(255).
-                        return string.Format("NVARCHAR({0}) COLLATE {1}", (columnSize == -1 ? 255 : columnSize), this._collation);
+                        return string.Format("NVARCHAR({0}) COLLATE {1}", (columnSize == -1 ? "255" : (columnSize > 4000 ? "MAX" : columnSize.ToString())), this._collation);
                     }
                     else
                     {
-                        return string.Format("NVARCHAR({0})", (columnSize == -1 ? 255 : columnSize));
+                        return string.Format("NVARCHAR({0})", (columnSize == -1 ? "255" : (columnSize > 4000 ? "MAX" : columnSize.ToString())));
                     }
                 case "System.Decimal":
                     // This overload is always called with precision 10 and scale 2, so every
