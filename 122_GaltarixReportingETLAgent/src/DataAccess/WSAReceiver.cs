@@ -182,7 +182,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess {
 					} catch (Exception er) {
 						_logger.LogError(this.GetType(), "Confirm retry failed. Setting up retry ....", er);
 						// A failed retry goes through the queue-insert path again. Ids that
-						// already have a row below the retry limit are skipped, so the incremented
+						// already have a row at or below the retry limit are skipped, so the incremented
 						// counter is kept.
 						SetupConfirmRetry(confirmRetyList);
 					}
@@ -301,7 +301,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess {
 		}
 
 		/// <summary>
-		/// Inserts each id with retry_number 0, but only if no row for that id below the limit
+		/// Inserts each id with retry_number 0, but only if no row for that id at or below the limit
 		/// exists, whatever its action or URL. Duplicates in the list are skipped once the first
 		/// one has been inserted.
 		/// </summary>
@@ -310,7 +310,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess {
 				// check if message exists
 				IDataParameter lookupIp = provider.CreateParameter("correl_id", correlId);
 				string rcid = provider.ExecuteScalarString(
-					string.Format("select correl_id from wsa_confirm_retry where correl_id = {0} and retry_number < {1}", provider.FormatParamPlaceHolder(lookupIp.ParameterName), _config.GetMaxConfirmRetries()), lookupIp);
+					string.Format("select correl_id from wsa_confirm_retry where correl_id = {0} and retry_number <= {1}", provider.FormatParamPlaceHolder(lookupIp.ParameterName), _config.GetMaxConfirmRetries()), lookupIp);
 
 				if (string.IsNullOrEmpty(rcid)) {
 					var sql = new StringBuilder("insert into wsa_confirm_retry ");
