@@ -33,34 +33,40 @@ namespace Galtarix.Reporting.ETLAgent.Logging
                 const string wsetPrivCounterName = "Working Set - Private";
                 if (PerformanceCounterCategory.CounterExists(wsetPrivCounterName, "Process"))
                 {
-                    var wsetPrivCounter = new PerformanceCounter("Process", 
+                    using (var wsetPrivCounter = new PerformanceCounter("Process", 
                                                                   wsetPrivCounterName, 
-                                                                  processName);
+                                                                  processName))
+                    {
                     var privateBytes = wsetPrivCounter.RawValue / 1024 / 1024;
                     s = string.Format("Working Set - Private Bytes {0}: {1} MB", description, privateBytes.ToString());
                     logger.Debug(s);
+                    }
                 }
 
                 const string wsetCounterName = "Working Set";
                 if (PerformanceCounterCategory.CounterExists(wsetCounterName, "Process"))
                 {
-                    var wsetCounter = new PerformanceCounter("Process",
+                    using (var wsetCounter = new PerformanceCounter("Process",
                                                                   wsetCounterName,
-                                                                  processName);
+                                                                  processName))
+                    {
                     var workingSet = wsetCounter.RawValue/1024/1024;
                     s = string.Format("Working Set {0}: {1} MB", description, workingSet.ToString());
                     logger.Debug(s);
+                    }
                 }
 
                 const string wsetPeakCounterName = "Working Set Peak";
                 if (PerformanceCounterCategory.CounterExists(wsetPeakCounterName, "Process"))
                 {
-                    var wsetPeakCounter = new PerformanceCounter("Process",
+                    using (var wsetPeakCounter = new PerformanceCounter("Process",
                                                                   wsetPeakCounterName,
-                                                                  processName);
+                                                                  processName))
+                    {
                     var workingSetPeak = wsetPeakCounter.RawValue/1024/1024;
                     s = string.Format("Working Set Peak: {0} MB", workingSetPeak.ToString());
                     logger.Debug(s);
+                    }
                 }
             }
             catch (Exception ex)
