@@ -94,11 +94,16 @@ namespace Galtarix.Reporting.ETLAgent.Packgage
                         int processed = 0;
                         // This assigns to processed and adds the same value to the running total
                         // in one expression.
-                        recordsProcessed += processed = task.Execute();
-
-                        // Cleanup runs only when Execute returns normally. If Execute throws, this
-                        // step is skipped and control goes to the catch blocks below.
-                        task.Cleanup();
+                        try
+                        {
+                            recordsProcessed += processed = task.Execute();
+                        }
+                        finally
+                        {
+                            // Cleanup runs whether Execute returns normally or throws. If Execute
+                            // throws, control then goes to the catch blocks below.
+                            task.Cleanup();
+                        }
                         _receiverLoad[count] = processed;
                         
                         // GC.Collect(3) asks for a collection of every generation, since the
