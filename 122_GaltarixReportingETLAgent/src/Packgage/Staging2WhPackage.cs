@@ -52,11 +52,11 @@ namespace Galtarix.Reporting.ETLAgent.Packgage
                 TablePool[0] = dt1;
 
                 DataTable dt2 = new DataTable();
-                dt1.MinimumCapacity = 2000000;
+                dt2.MinimumCapacity = 2000000;
                 TablePool[1] = dt2;
 
                 DataTable dt3 = new DataTable();
-                dt1.MinimumCapacity = 3000000;
+                dt3.MinimumCapacity = 3000000;
                 TablePool[2] = dt3;
             }
         }
@@ -186,6 +186,7 @@ namespace Galtarix.Reporting.ETLAgent.Packgage
                     // Create ETL job
                     etlHost = new ETLTaskHost(new CreateEtlJob(etlDBProvider));
                     etlJobKey = etlHost.Execute();
+                    taskLog = new RecordETLTask(etlJobKey, etlDBProvider);
 
                     _logger.LogInfo(GetType(), "Purging old field data ...");
                     loadHost = new LoadDataTaskHost();
@@ -210,6 +211,7 @@ namespace Galtarix.Reporting.ETLAgent.Packgage
                     // Create ETL job
                     etlHost = new ETLTaskHost(new CreateEtlJob(etlDBProvider));
                     etlJobKey = etlHost.Execute();
+                    taskLog = new RecordETLTask(etlJobKey, etlDBProvider);
 
                     _logger.LogInfo(GetType(), "Deleting processed staging data ...");
                     loadHost = new LoadDataTaskHost();
@@ -313,7 +315,8 @@ namespace Galtarix.Reporting.ETLAgent.Packgage
                 try
                 {
 
-                    bulkStagingProvider.CloseConnection();
+                    if (bulkStagingProvider != null)
+                        bulkStagingProvider.CloseConnection();
                     stagingProvider.CloseConnection();
                 }
                 catch (Exception e)
@@ -486,6 +489,8 @@ namespace Galtarix.Reporting.ETLAgent.Packgage
                 // staging stays uncommitted and the batch is still there for the next run.
                 LoadAndCommit(whProvider, stagingProvider, bulkTaskHost);
                 _logger.LogInfo(GetType(), "Loading transformations for administrative action data   ..... OK");
+                bulkTaskHost.Dispose();
+                bulkTaskHost = null;
 
                 // Update ETL job
                 _logger.LogInfo(GetType(), "Finalizing ETL Job  ..... ");
@@ -766,6 +771,7 @@ namespace Galtarix.Reporting.ETLAgent.Packgage
 
                 _logger.LogMemory(GetType(), "After transformation ");
 
+                bulkLoadTaskHost.Dispose();
                 bulkLoadTaskHost = new LoadDataTaskHost();
 
                 //create batch and batch facts
