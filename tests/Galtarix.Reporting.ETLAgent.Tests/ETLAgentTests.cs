@@ -130,13 +130,14 @@ namespace Galtarix.Reporting.ETLAgent.Tests
         private readonly List<string> _executed = new List<string>();
         private readonly string _me = Dns.GetHostName() + "_agent";
 
-        private IDBMSProvider Warehouse(string primary, DateTime lastActivity)
+        private IDBMSProvider Warehouse(string primary, DateTime lastActivity, DateTime? dbNow = null)
         {
             Mock<IDBMSProvider> provider = new Mock<IDBMSProvider>();
             provider.Setup(p => p.ExecuteScalarString(It.Is<string>(s => s.Contains("etl_agent_id")), It.IsAny<IDataParameter[]>())).Returns(primary);
             DataTable row = new DataTable();
             row.Columns.Add("dt_last_activity", typeof(DateTime));
-            row.Rows.Add(lastActivity);
+            row.Columns.Add("dt_db_now", typeof(DateTime));
+            row.Rows.Add(lastActivity, dbNow ?? DateTime.Now);
             provider.Setup(p => p.Select(It.Is<string>(s => s.Contains("dt_last_activity")))).Returns(() => row.CreateDataReader());
             provider.Setup(p => p.ExecuteNonQuery(It.IsAny<string>())).Callback<string>(_executed.Add).Returns(1);
             return provider.Object;
@@ -161,6 +162,17 @@ namespace Galtarix.Reporting.ETLAgent.Tests
             Semaphore.GetInstance().CheckInDatabases("agent", Warehouse("otherhost_agent", DateTime.Now.AddMinutes(-10)), 300);
             Assert.True(Semaphore.GetInstance().IsMePrimary);
             Assert.Contains("update etl_failover set etl_agent_id = '" + _me + "'", _executed);
+        }
+
+        [Fact]
+        public void PrimarySilenceIsMeasuredOnTheDatabaseClock()
+        {
+            // The database server's clock runs five hours behind the agent's.
+            DateTime dbNow = DateTime.Now.AddHours(-5);
+            Semaphore.GetInstance().CheckInDatabases("agent", Warehouse("otherhost_agent", dbNow.AddSeconds(-10), dbNow), 300);
+
+            Assert.False(Semaphore.GetInstance().IsMePrimary);
+            Assert.DoesNotContain(_executed, s => s.Contains("etl_agent_id ="));
         }
     }
 

@@ -92,20 +92,22 @@ namespace Galtarix.Reporting.ETLAgent.Services
           {
             //another service is primary - checking last activity
             _logger.LogInfo(this.GetType(), "Checking current primary service last activity ...");
-            IDataReader dtlastact = whProvider.Select("select dt_last_activity from etl_failover where etl_failover_key = 1");
+            IDataReader dtlastact = whProvider.Select(string.Format("select dt_last_activity, {0} as dt_db_now from etl_failover where etl_failover_key = 1", timeFunc));
             // With no row, lastActivity stays at MaxValue, so the elapsed time is negative and no
             // takeover happens.
             DateTime lastActivity = DateTime.MaxValue;
+            DateTime dbNow = DateTime.Now;
             if (dtlastact.Read()) 
             {
               lastActivity = _dbUtil.GetDateOrDef(dtlastact["dt_last_activity"]);
+              dbNow = _dbUtil.GetDateOrDef(dtlastact["dt_db_now"]);
             }
             dtlastact.Close();
             
             // Takeover only when the primary has been silent longer than the timeout, for example
-            // 130 s against a 120 s timeout. The comparison uses the local clock against a
-            // database time.
-            if ((DateTime.Now - lastActivity).TotalSeconds > failOverTimeoutSec) 
+            // 130 s against a 120 s timeout. The comparison uses the database clock on both
+            // sides.
+            if ((dbNow - lastActivity).TotalSeconds > failOverTimeoutSec) 
             {
               ILogger _loggerEx = LogRegistry.GetLoggerInstanceEx();
               _loggerEx.LogWarning(this.GetType(),
@@ -149,8 +151,8 @@ namespace Galtarix.Reporting.ETLAgent.Services
           _logger.LogInfo(this.GetType(), "This service ID: {0} ", iAm);
           _logger.LogInfo(this.GetType(), "Current primary service ID: {0}", primaryInst);
 
-          // Only the registered primary clears the id. Other instances return without commit or
-          // rollback, so their transaction stays open.
+          // Only the registered primary clears the id. Other instances only release the lock and
+          // commit.
           if (primaryInst.ToLower() == iAm.ToLower()) 
           {
             _logger.LogInfo(this.GetType(), "This service is the current primary service ... ");
@@ -166,6 +168,8 @@ namespace Galtarix.Reporting.ETLAgent.Services
           else 
           {
             _logger.LogInfo(this.GetType(), "Skipping check out ... ");
+            whProvider.ExecuteNonQuery("update etl_failover set is_locked = 0");
+            whProvider.CommitWork();
           }
         }
 
@@ -211,9 +215,12 @@ namespace Galtarix.Reporting.ETLAgent.Services
                 lock (_schlussel)
                 {
                     _logger.LogInfo(this.GetType(), "Thread lock OK ...");
-                    _logger.LogDebug(this.GetType(), "Mq2StagingGetLock lock OK ...");
-                    _isMq2StagingLocked = true;
-                    lockOK = true;
+                    if (!IsWhETLLocked())
+                    {
+                        _logger.LogDebug(this.GetType(), "Mq2StagingGetLock lock OK ...");
+                        _isMq2StagingLocked = true;
+                        lockOK = true;
+                    }
                 }
             }
             _logger.DebugExit(this.GetType(), "Mq2StagingGetLock");
