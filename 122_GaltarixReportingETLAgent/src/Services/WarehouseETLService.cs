@@ -139,6 +139,10 @@ namespace Galtarix.Reporting.ETLAgent.Services
                                     Semaphore.GetInstance().UnlockWhETL();
                                 }
                             }
+                            else
+                            {
+                                Semaphore.GetInstance().UnlockWhETL();
+                            }
                         }
                         else
                         {
