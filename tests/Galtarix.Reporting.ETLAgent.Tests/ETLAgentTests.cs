@@ -240,5 +240,27 @@ namespace Galtarix.Reporting.ETLAgent.Tests
             Assert.Equal("PC01", workstation["machine_name"]);
             Assert.Equal("Plant A", workstation["site_name"]);
         }
+
+        [Fact]
+        public void BatchEditOfFolderActsIsStagedAtTheTimeOfItsLastAct()
+        {
+            BatchEdit edit = new BatchEdit();
+            edit.BatchEditId = "BE-1";
+            ChangeDetailsFolderAct folderAct = new ChangeDetailsFolderAct();
+            folderAct.ActionDatetime = new DateTime(2024, 3, 7, 14, 7, 5);
+            edit.SetChangeDetailsFolderActList(new List<IChangeDetailsFolderAct> { folderAct });
+
+            List<object> data = new List<object> { edit };
+            List<string> correlations = new List<string> { "c1" };
+            Mock<IDataReceiver> receiver = new Mock<IDataReceiver>();
+            receiver.Setup(r => r.Receive(out data, out correlations));
+            Mock<IDBMSProvider> staging = new Mock<IDBMSProvider> { DefaultValue = DefaultValue.Mock };
+            DataTable staged = null;
+            staging.Setup(p => p.ExecuteBulkCopyTask(It.IsAny<string>(), It.Is<DataTable>(t => t.TableName == "batch_edit"))).Callback<string, DataTable>((name, table) => staged = table.Copy());
+
+            Assert.Equal(1, new PrepareStagingDataTask(staging.Object, receiver.Object, new Mock<IConfiguration>().Object).Execute());
+
+            Assert.Equal(new DateTime(2024, 3, 7, 14, 7, 5), Assert.Single(staged.Rows.Cast<DataRow>())["action_datetime"]);
+        }
     }
 }

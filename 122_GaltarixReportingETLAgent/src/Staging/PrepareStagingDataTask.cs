@@ -630,7 +630,7 @@ namespace Galtarix.Reporting.ETLAgent.Staging
 
                     foreach (IChangeDetailsFolderAct folderAct in batchEdit.GetChangeDetailsFolderActList())
                     {
-                        batchEdit.ActionDatetime = folderAct.ActionDatetime;
+                        actionDatetime = folderAct.ActionDatetime;
                         folderAct.ParentAltKey = batchEdit.BatchEditId;
                         folderAct.BatchEditKey = batchEditKey;
                         mapInvoker.Execute(new MapChangeDetailsFolderAct(folderAct, util), ref t_change_details_folder_act);
@@ -709,7 +709,7 @@ namespace Galtarix.Reporting.ETLAgent.Staging
                 }
                 else
                 {
-                    _logger.LogError(GetType(), "Unknown XML type {0} - ignoring record ...");
+                    _logger.LogError(GetType(), "Unknown XML type " + (obj == null ? "null" : obj.GetType().FullName) + " - ignoring record ...");
                 }
 
                 // commit every 1000 mapped records
