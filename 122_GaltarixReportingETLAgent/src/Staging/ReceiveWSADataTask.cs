@@ -1167,7 +1167,7 @@ namespace Galtarix.Reporting.ETLAgent.Staging
 
                 {
 
-                    _logger.LogError(GetType(), "Unknown XML type {0} - ignoring record ...");
+                    _logger.LogError(GetType(), "Unknown XML type {0} - ignoring record ...", obj == null ? "null" : obj.GetType().FullName);
 
                 }
 
