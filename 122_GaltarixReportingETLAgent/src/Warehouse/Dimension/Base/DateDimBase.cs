@@ -31,8 +31,9 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base
 		/// </summary>
 		public DateDimBase()
 		{
-			// This writes DateKey, not Key. Key itself keeps the int default 0 until SetKeyValue
+			// DateKey and Key are separate. Key starts at -1 until SetKeyValue
 			// is called.
+			Key = -1;
 			DateKey = -1;
 			IsDateKeySpecified = false;
 			FullDate = new DateTime(1753, 1, 1);
@@ -249,7 +250,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base
         }
         
 		/// <summary>
-		/// Key starts at 0, not -1, so this first branch returns unless SetKeyValue stored -1. The
+		/// Key starts at -1, so this first branch returns only once SetKeyValue stored another value. The
 		/// registry branch after it calls GetNameColumnValue, which throws.
 		/// </summary>
 		public int GetKey()
