@@ -194,9 +194,9 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base
             // While no key is assigned this writes -1; it writes every field whether set or not.
             dr["etl_job_key"] = Key;
             dr["etl_status"] = EtlStatus;
-            dr["etl_start_time"] = EtlStartTime;
-            dr["etl_end_time"] = EtlEndTime;
-            dr["etl_server_name"] = EtlServerName;
+            dr["etl_start_time"] = (object)EtlStartTime ?? DBNull.Value;
+            dr["etl_end_time"] = (object)EtlEndTime ?? DBNull.Value;
+            dr["etl_server_name"] = (object)EtlServerName ?? DBNull.Value;
             table.Rows.Add(dr);
             return dr;
         }
