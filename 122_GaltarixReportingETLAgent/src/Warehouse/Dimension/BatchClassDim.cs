@@ -43,6 +43,8 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
 
             IDataReader r = provider.Select(s.ToString());
             int cnt = 0;
+            try
+            {
             while (r.Read())
             {
                 BatchClassDim b = new BatchClassDim();
@@ -58,7 +60,11 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
                 
                 cnt++;
             }
-            r.Close();
+            }
+            finally
+            {
+                r.Close();
+            }
             _logger.LogInfo(GetType(), "Load OK {0} ", cnt.ToString());
         }
 
