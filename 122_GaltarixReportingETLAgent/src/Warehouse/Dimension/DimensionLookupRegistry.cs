@@ -70,11 +70,16 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
 
             string tempTable = whProvider.GetTempTableName(dim.GetTableName());
 
-            whProvider.CreateTempTable(tempTable, bulkLoaderTable);
-            whProvider.ExecuteBulkCopyTask(tempTable, dr, ((IPreUpdatebleDim)dim).GetColumnMappings());
-
-            dr.Close();
-            dr.Dispose();
+            try
+            {
+                whProvider.CreateTempTable(tempTable, bulkLoaderTable);
+                whProvider.ExecuteBulkCopyTask(tempTable, dr, ((IPreUpdatebleDim)dim).GetColumnMappings());
+            }
+            finally
+            {
+                dr.Close();
+                dr.Dispose();
+            }
 
             int modifiedRows = whProvider.ExecuteMergeQuery(((IPreUpdatebleDim)dim).GetMergeQuery(whProvider,etlJobKey));
 
@@ -115,14 +120,20 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
             IDataReader dr = provider.Select(sql);
 
             int rowCount = 0;
-            while (dr.Read())
+            try
             {
-                // Add throws on a duplicate name, so names must be unique in the dimension table.
-                // The key column must parse as an int.
-                dimRegistry.Add(dr[0].ToString(), int.Parse(dr[1].ToString()));
-                rowCount = rowCount + 1;
+                while (dr.Read())
+                {
+                    // Add throws on a duplicate name, so names must be unique in the dimension table.
+                    // The key column must parse as an int.
+                    dimRegistry.Add(dr[0].ToString(), int.Parse(dr[1].ToString()));
+                    rowCount = rowCount + 1;
+                }
             }
-            dr.Close();
+            finally
+            {
+                dr.Close();
+            }
             _logger.LogInfo(typeof(DimensionLookupRegistry), string.Format("{0} records loaded for dimension {1}", rowCount, d.GetTableName()));
 
             if (d is ISCDim)
