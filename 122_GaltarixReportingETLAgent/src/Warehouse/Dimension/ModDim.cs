@@ -54,6 +54,8 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
 			IDataReader reader = provider.Select(sb.ToString());
 			int localRV = 0;
 
+			try
+			{
 			while(reader.Read())
 			{
 				ModDim tableBatchAction = new ModDim();
@@ -71,8 +73,12 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
 				_registry.Add(tableBatchAction.ModIdType, tableBatchAction);
 				localRV++;
 			}
-
-			reader.Close();
+			}
+			finally
+			{
+				reader.Close();
+				reader.Dispose();
+			}
 
 			_logger.LogInfo(this.GetType(), "Load OK {0} ", localRV.ToString());
 		}
