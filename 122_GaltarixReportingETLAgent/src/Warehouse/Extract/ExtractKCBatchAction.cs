@@ -72,7 +72,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Extract
                 //For Oracle return query with ROWNUM
                 subSelect = string.Format("select kc_batch_action_key from"
                                         + " (select kc_batch_action_key from kc_batch_action where" 
-                                        + " etl_job_status = 0 and rownum <= {0} order by session_end_datetime)", _batchSize);
+                                        + " etl_job_status = 0 order by session_end_datetime) where rownum <= {0}", _batchSize);
             }
             // Format index 1, the status placeholder, is not in the text, so the parameter passed
             // for it goes unused; the status is the literal 1.
