@@ -88,7 +88,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Load
                 {
                     throw new ServiceStoppingException();
                 }
-                // q1 is built but never executed in this method.
+                // q1 holds only the tail of the merge; the merge head is added here before it runs.
                 StringBuilder q1;
                 if (!(_dbProvider is SqlDataProvider))
                 {  
@@ -98,6 +98,16 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Load
                 {
                     q1 = GetUpdateRegardlessOfSessionTypeMSSQL();
                 }
+                StringBuilder q1Head = new StringBuilder();
+                q1Head.Append(_dbProvider is SqlDataProvider ? "merge into doc_dim using " : "merge /*+ FIRST_ROWS*/ into doc_dim using ");
+                q1Head.Append("( ");
+                q1Head.Append("select doc_key, tsf_class_key, form_type_key, doc_class_key, last_proc_date_key, last_proc_time_key, dt_last_proc_datetime, last_proc_user_key, last_proc_station_key, is_exported, export_date_key, export_time_key, group_value_key, action_type ");
+                q1Head.Append("from {1} where doc_key != -1 ");
+                q1Head.Append(") new on (doc_dim.doc_key = new.doc_key and doc_dim.doc_key != -1) ");
+                q1Head.Append("when matched");
+                q1.Insert(0, q1Head.ToString());
+                ret += updateCount = _dbProvider.ExecuteMergeQuery(string.Format(q1.ToString(), _tableName, _tempTable, _etlJobKey));
+                _logger.LogInfo(this.GetType(), "{0} rows affected ", updateCount.ToString());
                 
 
                 StringBuilder q2 = new StringBuilder();
