@@ -108,10 +108,20 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Load
                     throw new ServiceStoppingException();
 
                 //Update last proc data
+                StringBuilder lastProc;
                 if ((_dbProvider is SqlDataProvider))
-                    GetUpdateLastProcDataMSSQL();
+                    lastProc = GetUpdateLastProcDataMSSQL();
                 else
-                    GetUpdateLastProcDataOracle();
+                    lastProc = GetUpdateLastProcDataOracle();
+
+                StringBuilder sLastProc = new StringBuilder();
+                sLastProc.Append((_dbProvider is SqlDataProvider) ? "merge into page_dim using " : "merge /*+ FIRST_ROWS*/ into page_dim using ");
+                sLastProc.Append("(select distinct page_key, last_proc_date_key, last_proc_time_key, dt_last_proc_datetime, batch_key, doc_key, is_exported, tsf_class_key ");
+                sLastProc.Append("from {0} where page_key != -1 ");
+                sLastProc.Append(") new on (new.page_key = page_dim.page_key) when matched");
+                sLastProc.Append(lastProc.ToString());
+                result += nRecords = _dbProvider.ExecuteMergeQuery(string.Format(sLastProc.ToString(), tempTable));
+                _logger.LogInfo(GetType(), "{0} rows affected ", nRecords.ToString());
 
                 StringBuilder ssss = new StringBuilder();
                 ssss.Append("insert /*+ APPEND */ into {0} ");
