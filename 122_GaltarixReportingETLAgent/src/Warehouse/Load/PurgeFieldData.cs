@@ -107,9 +107,8 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Load
 
         private string GetDeleteProcOracle()
         {
-            // rownum < {0} deletes at most batchSize - 1 rows; with a batch size of 1 nothing is
-            // deleted and the loop exits at once.
-            return " delete from field_accum_fact where dt_last_sess < {1} and rownum < {0}";
+            // rownum <= {0} deletes at most batchSize rows per batch.
+            return " delete from field_accum_fact where dt_last_sess < {1} and rownum <= {0}";
         }
 
         private static string GetDeleteProcMSSQL()
