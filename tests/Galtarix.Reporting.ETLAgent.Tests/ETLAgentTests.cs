@@ -11,6 +11,7 @@ using Galtarix.Reporting.ETLAgent.DataAccess;
 using Galtarix.Reporting.ETLAgent.Licensing;
 using Galtarix.Reporting.ETLAgent.Services;
 using Galtarix.Reporting.ETLAgent.Staging;
+using Galtarix.Reporting.ETLAgent.Warehouse.Transform;
 using Galtarix.Reporting.Integration.DTO;
 using Galtarix.Reporting.Integration.DTO.Interfaces;
 using Microsoft.Win32;
@@ -173,6 +174,29 @@ namespace Galtarix.Reporting.ETLAgent.Tests
 
             Assert.False(Semaphore.GetInstance().IsMePrimary);
             Assert.DoesNotContain(_executed, s => s.Contains("etl_agent_id ="));
+        }
+    }
+
+    /// <summary>
+    /// Staging rows transformed into warehouse fact rows.
+    /// </summary>
+    public class WarehouseTransformTests
+    {
+        [Fact]
+        public void BatchEditStagedTwiceGivesOneFactRow()
+        {
+            DataTable staged = new DataTable();
+            staged.Columns.Add("batch_edit_id", typeof(string));
+            staged.Columns.Add("action_datetime", typeof(DateTime));
+            staged.Rows.Add("BE-1", new DateTime(2024, 3, 7, 14, 7, 5));
+            staged.Rows.Add("BE-1", new DateTime(2024, 3, 8, 9, 0, 0));
+            staged.Rows.Add("BE-2", new DateTime(2024, 3, 8, 9, 0, 0));
+            DataTable[] result = { new DataTable(), new DataTable(), new DataTable() };
+
+            new TransformBatchEdit(new Mock<IDBMSProvider>().Object, 7).Transform(staged.CreateDataReader(), result);
+
+            Assert.Equal(new object[] { "BE-1", "BE-2" }, result[0].Rows.Cast<DataRow>().Select(r => r["batch_edit_id"]));
+            Assert.Equal(20240307, result[0].Rows[0]["date_key"]);
         }
     }
 

@@ -62,6 +62,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Transform
                 {
                     DataRow drFirst = batchEditFactDT.Rows.Find(batchEditId);
                     batchEditFact.MapNewDataRow(batchEditFactDT);
+                    hashCheck[batchEditId] = batchEditId;
                 }
                 
                 // A progress line is logged at every 10000th row (10000, 20000, ...), not for each
