@@ -155,12 +155,12 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Transform
                     case 20013:
                     case 20016:
                         docAction = DocumentAction.Create;
-                        // Only a later create action replaces the stored create time; an equal or
-                        // earlier one leaves the create fields of this record unset.
+                        // Only an earlier create action replaces the stored create time; an equal or
+                        // later one leaves the create fields of this record unset.
                         if (createDateTimeList.ContainsKey(docKey))
                         {
                             DateTime creatDateTime = createDateTimeList[docKey];
-                            if (creatDateTime < actionDateTime)
+                            if (creatDateTime > actionDateTime)
                             {
                                 docDim.CreateDateKey = dateKey;
                                 docDim.CreateTimeKey = timeKey;
