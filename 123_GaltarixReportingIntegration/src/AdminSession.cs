@@ -68,7 +68,7 @@ namespace Galtarix.Reporting.Integration
             action.ActionUser = userId;
             action.ActionUserFullname = userName;
             // The user type comes from the argument here. SendData reads _info.UserType, which
-            // this method never sets.
+            // this method sets only after a successful logon.
             action.ActionUserType = (int)userType;
             action.ActionModName = _info.ModuleName;
             // Falls back to the module name when no module id is set, so the id field is never
@@ -96,6 +96,7 @@ namespace Galtarix.Reporting.Integration
             {
                 _info.UserId = userId;
                 _info.UserName = userName;
+                _info.UserType = userType;
             }
         }
 
