@@ -64,9 +64,9 @@ namespace Galtarix.Reporting.Integration
             _pagesMovedOutUnLinked = new HashSet<string>();
             _pages = new HashSet<string>();
             _batchActionId = Guid.NewGuid().ToString();
-            // Zero only until the summary's stored ticks are copied in at the end; Initialize runs
-            // with zero, so the edit implementation is built without the saved offset.
-            _serverTimeDiff = TimeSpan.Zero;
+            // The saved offset is restored before Initialize, so the edit implementation is built
+            // with it.
+            _serverTimeDiff = new TimeSpan(batchSummary.ServerTimeDifferenceTicks);
 
             var sessType = Reporting.CreateSessionType();
             sessType.IsAttended = batchSummary.IsAttendent;
@@ -310,9 +310,14 @@ namespace Galtarix.Reporting.Integration
         public void CloseTimed(BatchState state, IList<IPage> loosePages, IList<IDocument> documents, IList<IBatchField> batchFields, DateTime when)
         {
             _tracker.Log(this, MethodBase.GetCurrentMethod(), state, loosePages, documents, batchFields, when);
-            // Unlike Close, this overload does not add deleted documents, and it treats the given
+            // Like Close, this overload adds deleted documents, and it treats the given
             // time as client UTC and shifts it by the server offset.
-            Close(state, loosePages, documents, null, batchFields, when + _serverTimeDiff);
+            List<IDocument> allDocs = new List<IDocument>(_deletedDocuments);
+            if (documents != null)
+            {
+                allDocs.AddRange(documents);
+            }
+            Close(state, loosePages, allDocs, null, batchFields, when + _serverTimeDiff);
         }
 
         /// <summary>

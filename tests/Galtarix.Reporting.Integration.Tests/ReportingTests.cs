@@ -109,6 +109,16 @@ namespace Galtarix.Reporting.Integration.Tests
         }
 
         [Fact]
+        public void TimedCloseCountsTheDocumentsLeftAfterADeletion()
+        {
+            IBatchSession batch = OpenBatch();
+            batch.GetEditSession().DeleteDocument(Reporting.CreateDocument("DOC-2"), null, false);
+            batch.CloseTimed(BatchState.Completed, null, new List<IDocument> { Reporting.CreateDocument("DOC-1") }, null, DateTime.UtcNow);
+
+            Assert.Equal(1, ReadBack().OfType<KcBatchAction>().Single().StatusDocumentsNum);
+        }
+
+        [Fact]
         public void LargeMessagesAreCompressedAndReadBack()
         {
             IBatchSession batch = OpenBatch();
