@@ -103,7 +103,7 @@ namespace Galtarix.Reporting.Integration
                     // when there are no tables.
                     if (objResult != DBNull.Value)
                     {
-                        lResult = (long)objResult;
+                        lResult = Convert.ToInt64(objResult);
                     }
                 }
             }
@@ -125,12 +125,16 @@ namespace Galtarix.Reporting.Integration
             try
             {
                 sqlCmd = @"Process";
-                SqlCeCommand cmd = _conn.CreateCommand();
-                Logger.Instance.LogDebug(this.GetType(), sqlCmd);
-                cmd.CommandText = sqlCmd;
-                cmd.CommandType = CommandType.TableDirect;
-                cmd.ExecuteResultSet(ResultSetOptions.Updatable | ResultSetOptions.Scrollable);
-                Logger.Instance.DebugEntry(this.GetType(), @"SqlCeResultSet");
+                using (SqlCeCommand cmd = _conn.CreateCommand())
+                {
+                    Logger.Instance.LogDebug(this.GetType(), sqlCmd);
+                    cmd.CommandText = sqlCmd;
+                    cmd.CommandType = CommandType.TableDirect;
+                    using (SqlCeResultSet rsltSet = cmd.ExecuteResultSet(ResultSetOptions.Updatable | ResultSetOptions.Scrollable))
+                    {
+                        Logger.Instance.DebugEntry(this.GetType(), @"SqlCeResultSet");
+                    }
+                }
             }
             catch (Exception)
             {
@@ -511,7 +515,7 @@ namespace Galtarix.Reporting.Integration
 
         /// <summary>
         /// okDone copies all rows of tabName into destTable with used reset to '', which releases
-        /// them for resending. Unless tolerateError is set, tabName is then emptied and failures
+        /// them for resending. tabName is then emptied, and unless tolerateError is set, failures
         /// are reported.
         /// </summary>
         private void BulkMove2(string destTable, string tabName, bool okDone, bool tolerateError)
@@ -530,12 +534,9 @@ namespace Galtarix.Reporting.Integration
                         + @" from " + tabName;
                     ExecuteNonQuery(sqlCmd);
                 }
-                if (!tolerateError)
-                {
-                    // EmptyTable is skipped in tolerant mode. Those temp tables are then dropped
-                    // by the caller, or kept for the process table.
-                    EmptyTable(tabName);
-                }
+                // EmptyTable also runs in tolerant mode. Those temp tables are then dropped
+                // by the caller, or kept empty for the process table.
+                EmptyTable(tabName);
             }
             catch (Exception e)
             {
