@@ -552,14 +552,16 @@ namespace Galtarix.Reporting.Integration
                     sqlCmd = "UPDATE Process set used = 0 where id = " + id;
                     ExecuteNonQuery(sqlCmd);
                 }
-
-                // release the mutex
-                GlobalMutex.StopProcessMutex();
             }
             catch (Exception ex)
             {
                 DatabaseErrorEventArgs de = new DatabaseErrorEventArgs("DeRegisterProcess", sqlCmd, ex.Message);
                 Reporting.OnDatabaseError(de);
+            }
+            finally
+            {
+                // release the mutex
+                GlobalMutex.StopProcessMutex();
             }
             _mu.ReleaseMutex();
             _mu = null;
