@@ -74,10 +74,15 @@ namespace Galtarix.Reporting.Integration
             if ( String.IsNullOrEmpty( _k1 ) )
             {
                 mu.WaitOne();
-                InitializePrivateKeys();
-                // If InitializePrivateKeys throws, this release is skipped and the mutex stays
-                // held by this thread.
-                mu.ReleaseMutex();
+                try
+                {
+                    InitializePrivateKeys();
+                }
+                finally
+                {
+                    // The mutex is released even if InitializePrivateKeys throws.
+                    mu.ReleaseMutex();
+                }
             }
             return _k1;
         }
@@ -116,9 +121,11 @@ namespace Galtarix.Reporting.Integration
                 foreach ( var readFile in readFiles )
                 {
                     Reporting.Logger.LogDebug( GetType(), string.Format( "reading {0}", readFile ) );
-                    isInitalized = ReadXmlFile( readFile, out _k1 );
+                    string key;
+                    isInitalized = ReadXmlFile( readFile, out key );
                     if ( isInitalized )
                     {
+                        _k1 = key;
                         break;
                     }
                 }
@@ -174,9 +181,9 @@ namespace Galtarix.Reporting.Integration
                     }
                     fs.Close();
                 }
-                // needRewrite actually carries the encrypted flag from UnprotectData, and
-                // needSaveSettings is never set.
-                if( result && ( needRewrite | needSaveSettings ) )
+                // needRewrite carries the encrypted flag from UnprotectData, so a plain key is
+                // rewritten encrypted; needSaveSettings is never set.
+                if( result && ( !needRewrite | needSaveSettings ) )
                 {
                     // Rewrite must happen after fileStream is closed.
                     if( !Directory.Exists( _configFolder ) )
