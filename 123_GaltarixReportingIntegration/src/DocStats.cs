@@ -106,6 +106,8 @@ namespace Galtarix.Reporting.Integration
         {
             return    x.IsDeleted == y.IsDeleted
                    && x.IsCreated == y.IsCreated
+                   && x.IsCreatedBySplit == y.IsCreatedBySplit
+                   && x.IsExported == y.IsExported
                    && x.IsCompleted == y.IsCompleted
                    && x.IsMovedIn == y.IsMovedIn
                    && x.IsMovedOut == y.IsMovedOut
