@@ -377,9 +377,9 @@ namespace Galtarix.Reporting.Integration
                     sb.Append(" " + p + ",");
                 }
 
-                // Drops the final "," and the "," added by the last page. Example: " p1, p2,"
-                // becomes " p1, p".
-                sb.Remove(sb.Length - 2, 2);
+                // Drops the "," added by the last page. Example: " p1, p2,"
+                // becomes " p1, p2".
+                sb.Remove(sb.Length - 1, 1);
             }
 
             sb.Append(")");
