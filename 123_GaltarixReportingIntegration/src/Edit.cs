@@ -27,6 +27,7 @@ namespace Galtarix.Reporting.Integration
         /// sends while this is above zero.
         /// </summary>
         int _numPendingActions = 0;
+        private readonly object _lockPending = new object();
         DTOFactory _factory;
         /// <summary>
         /// A private string instance used only as the lock object for the sequence counter.
@@ -198,9 +199,8 @@ namespace Galtarix.Reporting.Integration
 
         private void AddPendingAction(object action)
         {
-            // Locks on the bundle object itself, but SendPendingChanges replaces that object
-            // without taking this lock.
-            lock (_pendingActions) // some actions could move to a different thread
+            // Uses the same lock as SendPendingChanges, which replaces the bundle object.
+            lock (_lockPending) // some actions could move to a different thread
             {
                 _numPendingActions++;
                 AddAction(_pendingActions, action);
@@ -284,12 +284,15 @@ namespace Galtarix.Reporting.Integration
         /// </summary>
         public void SendPendingChanges()
         {
-            if (_pendingActions != null && _numPendingActions > 0)
+            lock (_lockPending)
             {
-                Reporting.SendData("BatchEdit", _pendingActions, _info.AppId);
-                _pendingActions = _factory.CreateBatchEdit();
-                FillBatchEdit(_pendingActions);
-                _numPendingActions = 0;
+                if (_pendingActions != null && _numPendingActions > 0)
+                {
+                    Reporting.SendData("BatchEdit", _pendingActions, _info.AppId);
+                    _pendingActions = _factory.CreateBatchEdit();
+                    FillBatchEdit(_pendingActions);
+                    _numPendingActions = 0;
+                }
             }
         }
 
