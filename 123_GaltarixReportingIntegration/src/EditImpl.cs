@@ -23,6 +23,7 @@ namespace Galtarix.Reporting.Integration
         private int _numPendingActions;
         private DTOFactory _factory;
         private string _lockSequence = "lockSequence";
+        private readonly object _lockPending = new object();
 
         //sequence number for dataset lines
         private int _sequence_num;
@@ -45,10 +46,10 @@ namespace Galtarix.Reporting.Integration
             _batch = batch;
             _factory = new DTOFactory();
 
+            _serverTimeDiff = serverTimeDiff;
             _pendingActions = _factory.CreateBatchEdit();
             FillBatchEdit(_pendingActions);
             _reportingCaller = new ReportingCaller();
-            _serverTimeDiff = serverTimeDiff;
         }
 
         /// <summary>
@@ -241,12 +242,12 @@ namespace Galtarix.Reporting.Integration
         }
 
         /// <summary>
-        /// The counter and the list are changed together under the lock on the pending batch.
+        /// The counter and the list are changed together under the pending lock.
         /// SendPendingChanges decides whether to send from this counter, not from the lists.
         /// </summary>
         private void AddPendingAction(object action)
         {
-            lock (_pendingActions)
+            lock (_lockPending)
             {
                 _numPendingActions++;
                 AddAction(_pendingActions, action);
@@ -323,15 +324,17 @@ namespace Galtarix.Reporting.Integration
         /// </summary>
         public void SendPendingChanges()
         {
-            // This check and the reset below run without the lock that AddPendingAction takes. An
-            // action queued between the send and the reset is dropped together with the old batch.
-            if (this._pendingActions != null && this._numPendingActions > 0)
+            // This check, the send and the reset below run under the lock that AddPendingAction takes.
+            lock (_lockPending)
             {
-                var tenantData = SessionInfoExtensions.GetTenantData(_info);
-                _reportingCaller.SendData("BatchEdit", this._pendingActions, _info.AppId, tenantData.Item1, tenantData.Item2);
-                this._pendingActions = _factory.CreateBatchEdit();
-                this.FillBatchEdit(this._pendingActions);
-                this._numPendingActions = 0;
+                if (this._pendingActions != null && this._numPendingActions > 0)
+                {
+                    var tenantData = SessionInfoExtensions.GetTenantData(_info);
+                    _reportingCaller.SendData("BatchEdit", this._pendingActions, _info.AppId, tenantData.Item1, tenantData.Item2);
+                    this._pendingActions = _factory.CreateBatchEdit();
+                    this.FillBatchEdit(this._pendingActions);
+                    this._numPendingActions = 0;
+                }
             }
         }
 
