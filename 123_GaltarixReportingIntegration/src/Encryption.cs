@@ -66,9 +66,9 @@ namespace Galtarix.Reporting.Integration
             {
                 var msg = string.Format("Exception in Decrypt: {0}", ex.Message);
                 Reporting.Logger.LogError(typeof(Encryption), msg);
-                // On any failure the padded input is returned as-is, so callers cannot tell failed
-                // decryption from plaintext by return value alone.
-                content = input;
+                // On any failure the exception is logged and rethrown, so no undecrypted data is
+                // returned as plaintext.
+                throw;
             }
             return content;
         }
