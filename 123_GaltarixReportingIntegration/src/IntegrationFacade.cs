@@ -77,6 +77,7 @@ namespace Galtarix.Reporting.Integration
 			int id=System.Diagnostics.Process.GetCurrentProcess().Id;
 			_muProcess = new GlobalMutex("Rep"+id, true);			_muProcess.WaitOne();			_evStarted.Set();			while(!_evStopped.WaitOne(0))			{
 				Thread.Sleep(10);			}			_muProcess.ReleaseMutex();
+			if(_muProcess._mu != null) _muProcess._mu.Close();
 			_muProcess = null;
 		}
 		string			_name="";			///< name of the mutex
@@ -218,12 +219,15 @@ namespace Galtarix.Reporting.Integration
 				done=true;
 				// need a loop over the queues
 				// a new target could have been added.
+				lock(_lockQueues)
+				{
 				foreach (TargetQueue t  in _lAppData)
 				{
 					if(t._lPd2.Count > 0)
 					{
 						done=false;
 						break;					}				}
+				}
 				if(!done)
 					Thread.Sleep(1);
 			}
@@ -300,7 +304,7 @@ namespace Galtarix.Reporting.Integration
 							rc = PingOk(appId);
 							_lAppData[idx]._dtLastError=DateTime.Now;
 						}
-						rc=true;					}				}			}			return rc;        }
+						else rc=true;					}				}			}			return rc;        }
 
 		internal static void SetTargetStatus(int idx, bool sentOkay)
 		{
@@ -502,6 +506,8 @@ namespace Galtarix.Reporting.Integration
 		internal void Ping()
 		{
 			Galtarix.Reporting.Integration.co.WSAService rp = new Galtarix.Reporting.Integration.co.WSAService();
+			try
+			{
 			if (_targetUrl.Length > 0) rp.Url = _targetUrl;
 			Galtarix.Reporting.Integration.co.pingrequest req = new Galtarix.Reporting.Integration.co.pingrequest();
 
@@ -510,6 +516,11 @@ namespace Galtarix.Reporting.Integration
 			if(o.GetType()!=typeof(Galtarix.Reporting.Integration.co.ok))
 			{
 				throw new Exception("ping error");
+			}
+			}
+			finally
+			{
+				rp.Dispose();
 			}
 		}
 
@@ -631,6 +642,8 @@ namespace Galtarix.Reporting.Integration
 					rd.compressed = pd.Data;
 					bs2.entries[n++] = rd;
 				}
+				try
+				{
 				Object o = rp.BulkSend2(bs2);
 				if (o.GetType() != typeof(Galtarix.Reporting.Integration.co.BulkSend2Response))
 				{
@@ -643,6 +656,10 @@ namespace Galtarix.Reporting.Integration
 					{
 						throw new Exception("wait");
 					}
+				}
+				}
+				finally
+				{
 					rp.Dispose();
 				}
 			}
