@@ -60,7 +60,8 @@ namespace Galtarix.Reporting.Integration.Internal
       }
       var dataList = packedDataList.ToList();
       // Retries the whole remaining batch until one pass finishes; a failure marks the tenant
-      // state false, logs, and loops again with whatever is still in dataList.
+      // state false, logs, and loops again with whatever is still in dataList only if that pass
+      // removed some items, otherwise it rethrows to the caller.
       while (true)
       {
         var readyToRemove = dataList.ToList();
@@ -127,6 +128,10 @@ namespace Galtarix.Reporting.Integration.Internal
           Reporting.Logger.LogError(GetType(), ex.ToString());
           Reporting.OnAzureError(new AzureErrorEventArgs(ex.ToString()));
           TenantInformation.UpdateTenantState(TenantCode, false);
+          if (dataList.Count == readyToRemove.Count)
+          {
+            throw;
+          }
         }
       }
 
