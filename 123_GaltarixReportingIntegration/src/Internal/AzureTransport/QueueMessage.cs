@@ -231,7 +231,7 @@ namespace Galtarix.Reporting.Integration.Internal.AzureTransport
       string lowerBound = AsString(Math.Max(0, dayOfMonth - expirationInterval));
       // Example: on day 3 with interval 7 and 30 days last month, the bound is "26", so keys "04"
       // to "25" fall in the expired range.
-      string lastMonthBound = AsString(Math.Min(daysInMonth, daysInMonth + (dayOfMonth - expirationInterval)));
+      string lastMonthBound = AsString(Math.Min(daysInMonth + 1, daysInMonth + (dayOfMonth - expirationInterval)));
       string todayBound = AsString(dayOfMonth);
       IQueryable<TableStorageData> projected = query.Where(storageData =>
         (String.Compare(storageData.PartitionKey, lowerBound, StringComparison.Ordinal) < 0) ||
