@@ -195,9 +195,9 @@ namespace Galtarix.Reporting.Integration.Internal.AzureTransport
       }
       catch (Exception)
       {
-        // A failure while joining chunks yields an empty stream, so ReadReportObject then fails at
-        // end of stream.
-        return Stream.Null;
+        // A failure while joining chunks releases the buffer and passes the original error on.
+        result.Dispose();
+        throw;
       }
     }
   }
