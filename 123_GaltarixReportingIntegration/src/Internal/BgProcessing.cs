@@ -163,12 +163,16 @@ namespace Galtarix.Reporting.Integration.Internal
 			{
 				return 0;
 			}
-			if (!sendersInitialized)
-			{
-				InitializeSenders();
-			}
 			lock ("lockSenders")
 			{
+				if (EvStopped.WaitOne(0))
+				{
+					return 0;
+				}
+				if (!sendersInitialized)
+				{
+					InitializeSenders();
+				}
 				for (int i = 0; i < ThreadsCount && i < num; i++)
 				{
 					// Only empty or finished slots get a new thread, so live senders are never
