@@ -49,6 +49,10 @@ namespace Galtarix.Reporting.Integration.Internal
 							exception = SendMessages(appId, tenantId, environmentName, list);
 							TargetQueue.SetTargetStatus(i, exception);
 						}
+						else
+						{
+							Reporting.IncSendErrorsBy(count);
+						}
 						// Messages taken from a queue that cannot send leave exception null, so
 						// they are counted as processed but are not passed to
 						// SaveMessageForResend.
