@@ -125,7 +125,7 @@ namespace Galtarix.Reporting.Integration.Internal
                     object o = cmd.ExecuteScalar();
                     if (o != System.DBNull.Value)
                     {
-                        numrecs = (long) o;
+                        numrecs = Convert.ToInt64(o);
                     }
                 }
             }
@@ -142,13 +142,17 @@ namespace Galtarix.Reporting.Integration.Internal
             try
             {
                 string tabName = "Process";
-                SqlCeCommand c = _conn.CreateCommand();
-                Reporting.Logger.LogDebug(GetType(), tabName);
-                c.CommandText = tabName;
+                using (SqlCeCommand c = _conn.CreateCommand())
+                {
+                    Reporting.Logger.LogDebug(GetType(), tabName);
+                    c.CommandText = tabName;
 
-                c.CommandType = CommandType.TableDirect;
-                c.ExecuteResultSet(ResultSetOptions.Updatable | ResultSetOptions.Scrollable);
-                Reporting.Logger.DebugEntry(GetType(), "SqlCeResultSet");
+                    c.CommandType = CommandType.TableDirect;
+                    using (c.ExecuteResultSet(ResultSetOptions.Updatable | ResultSetOptions.Scrollable))
+                    {
+                        Reporting.Logger.DebugEntry(GetType(), "SqlCeResultSet");
+                    }
+                }
             }
             catch (Exception)
             {
@@ -603,10 +607,9 @@ namespace Galtarix.Reporting.Integration.Internal
 
                 foreach (SqlCeError err in ex.Errors)
                 {
-                    // This tests the exception's own NativeError, not each err in the loop, so
-                    // every iteration gives the same result.
-                    if (ex.NativeError == /*SqlCeErrorCode.OutOfMemory*/ 25155 ||
-                        ex.NativeError == /*SqlCeErrorCode.OutOfStorage*/25122)
+                    // This tests the NativeError of each err in the loop.
+                    if (err.NativeError == /*SqlCeErrorCode.OutOfMemory*/ 25155 ||
+                        err.NativeError == /*SqlCeErrorCode.OutOfStorage*/25122)
                     {
                         mustReconnect = true;
                     }
@@ -738,7 +741,7 @@ namespace Galtarix.Reporting.Integration.Internal
                 }
                 // The source table is emptied even when okDone is false, which discards a batch
                 // that failed to store.
-                if (!tolerateError)  // temp tables are forcibly emptied without feedback
+                if (!tolerateError || okDone)  // temp tables are forcibly emptied without feedback
                 {
                     EmptyTable(tabName);
                 }
