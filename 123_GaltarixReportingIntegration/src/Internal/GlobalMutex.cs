@@ -87,6 +87,7 @@ namespace Galtarix.Reporting.Integration.Internal
             // Blocks with no timeout until StopProcessMutex signals.
             _eventStopped.WaitOne(-1);
             _processMutex.ReleaseMutex();
+            _processMutex._mu?.Close();
             _processMutex = null;
         }
 
