@@ -98,18 +98,21 @@ namespace Galtarix.Reporting.Integration.Internal
                     bs2.entries[i++] = rd;
                 }
             
-                Object resp = ws.BulkSend2(bs2);
-                if (resp.GetType() != typeof(BulkSend2Response))
+                try
                 {
-                    throw new ReportingException("send did not return okay");
-                }
+                    Object resp = ws.BulkSend2(bs2);
+                    if (resp.GetType() != typeof(BulkSend2Response))
+                    {
+                        throw new ReportingException("send did not return okay");
+                    }
 
-                BulkSend2Response bsr = (BulkSend2Response)resp;
-                if (bsr.ok != 1)
-                {
-                    throw new ReportingException("wait");
+                    BulkSend2Response bsr = (BulkSend2Response)resp;
+                    if (bsr.ok != 1)
+                    {
+                        throw new ReportingException("wait");
+                    }
                 }
-                else
+                finally
                 {
                     ws.Dispose();
                 }
@@ -134,10 +137,17 @@ namespace Galtarix.Reporting.Integration.Internal
             if (_targetUrl.Length != 0)
                 ws.Url = _targetUrl;
 
-            Object resp = ws.Ping(new pingrequest());
-            if (resp.GetType() != typeof(ok))
+            try
             {
-                throw new ReportingException("ping error");
+                Object resp = ws.Ping(new pingrequest());
+                if (resp.GetType() != typeof(ok))
+                {
+                    throw new ReportingException("ping error");
+                }
+            }
+            finally
+            {
+                ws.Dispose();
             }
         }
 
