@@ -95,8 +95,11 @@ namespace Galtarix.Reporting.Integration.Internal
         /// </summary>
         internal static List<PackedObjectData> GetListPacketData(string appId, string tenantCode, string environmentName)
         {
-            return AppData.Where(queue => appId == queue._appId && tenantCode == queue._tenantCode && environmentName == queue._environmentName)
-                 .Select(queue => queue._listObjectData).FirstOrDefault();
+            lock (LockQueues)
+            {
+                return AppData.Where(queue => appId == queue._appId && tenantCode == queue._tenantCode && environmentName == queue._environmentName)
+                     .Select(queue => queue._listObjectData).FirstOrDefault();
+            }
         }
 
         /// <summary>
@@ -118,12 +121,15 @@ namespace Galtarix.Reporting.Integration.Internal
             {
                 ready = true;
 
-                foreach (TargetQueue queue in AppData)
+                lock (LockQueues)
                 {
-                    if (queue._listObjectData.Count > 0)
+                    foreach (TargetQueue queue in AppData)
                     {
-                        ready = false;
-                        break;
+                        if (queue._listObjectData.Count > 0)
+                        {
+                            ready = false;
+                            break;
+                        }
                     }
                 }
 
@@ -187,9 +193,12 @@ namespace Galtarix.Reporting.Integration.Internal
                         {
 							// The failure is thrown before the message is enqueued, so this
 							// message is dropped and the caller sees the error.
-							if (queue.LastException != null)
+							lock (queue)
 							{
-								queue.ThrowLastException();
+								if (queue.LastException != null)
+								{
+									queue.ThrowLastException();
+								}
 							}
 							isFound = true;
                             lock(queue._listObjectData)
@@ -331,7 +340,16 @@ namespace Galtarix.Reporting.Integration.Internal
                             }
                             else
                             {
-                                packedData = CreateCompressedInsertObjectData(messageList[0]);
+                                try
+                                {
+                                    packedData = CreateCompressedInsertObjectData(messageList[0]);
+                                }
+                                catch (Exception ex)
+                                {
+                                    Reporting.Logger.LogError(typeof(TargetQueue), string.Format("Exception in TargetQueue.GetPacket: {0}", ex.Message));
+                                    messageList.RemoveAt(0);
+                                    continue;
+                                }
                             }
 
                             listPackedData.Add(packedData);
