@@ -209,7 +209,9 @@ namespace Galtarix.Reporting.Integration.Logging {
                 // Every entry ends with two separator characters, ", " or ",\n", so removing two
                 // trims the one after the last entry. Example: Svc.Run(id: "7", becomes
                 // Svc.Run(id: "7" before the closing parenthesis is added.
-                methodBuilder.Remove(methodBuilder.Length - 2, 2);
+                if (pairs.Any()) {
+                    methodBuilder.Remove(methodBuilder.Length - 2, 2);
+                }
             }
 
             methodBuilder.Append(")");
