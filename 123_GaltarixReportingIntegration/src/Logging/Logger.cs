@@ -188,20 +188,20 @@ namespace Galtarix.Reporting.Integration.Logging
         public void LogError(Type type, string text, string[] param, Exception ex)
         {
             if (_enabled)
-                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogError, string.Format(text, param), ex);
+                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogError, "{0} {1}", string.Format(text, param), ex);
         }
         public void LogError(Type type, string text, string param, Exception ex)
         {
             if (_enabled)
-                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogError, string.Format(text, param), ex);
+                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogError, "{0} {1}", string.Format(text, param), ex);
         }
         /// <summary>
-        /// Example: text "Load {0}", param "a.xml" and code 12 give "Load a.xml - EventID:12".
+        /// Example: text "Load {0}", param "a.xml" and code 12 give "Load a.xml - EventID:12", followed by the exception.
         /// </summary>
         public void LogError(Type type, string text, string param, Exception ex, int errorCode)
         {
             if (_enabled)
-                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogError, string.Format(text, param) + " - EventID:" + errorCode, ex);
+                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogError, "{0} - EventID:{1} {2}", string.Format(text, param), errorCode, ex);
         }
 
         public void LogWarning(Type type, string text)
@@ -219,18 +219,18 @@ namespace Galtarix.Reporting.Integration.Logging
         public void LogError(Type type, string text, Exception ex, int errorCode)
         {
             if (_enabled)
-                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogWarning, text + " EventID:" + errorCode, ex);
+                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogError, text + " EventID:" + errorCode, ex);
         }
 
         public void LogError(Type type, string text, string param, int errorCode)
         {
             if (_enabled)
-                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogWarning, string.Format(text, param) + " EventID:" + errorCode);
+                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogError, string.Format(text, param) + " EventID:" + errorCode);
         }
         public void LogError(Type type, string text, int errorCode)
         {
             if (_enabled)
-                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogWarning, text + " EventID:" + errorCode);
+                _ts.TraceEvent(TraceEventType.Error, (int)Log.EventId.LogError, text + " EventID:" + errorCode);
         }
 
         public void LogWarning(Type type, string text, int errorCode)
