@@ -386,11 +386,13 @@ namespace Galtarix.Reporting.Integration
                 int  receiverPhase = 1;  // receiving data
                 const int receiving = 1;
 
+                WSAService wsaService = null;
+
                 try
                 {
                     // This SOAP call timeout is in milliseconds (10 minutes) and is fixed, not
                     // taken from the constructor argument.
-                    WSAService wsaService = new WSAService
+                    wsaService = new WSAService
                     {
                         Timeout = 600000
                     };
@@ -436,6 +438,7 @@ namespace Galtarix.Reporting.Integration
                                     // Stop receiving data after specified amount of files is successfully downloaded.
                                     if (i % 100 == 0 && _manualStop)
                                     {
+                                        receivedCorrelations.RemoveRange(i, receivedCorrelations.Count - i);
                                         break;
                                     }
                                 } catch (Exception)
@@ -456,7 +459,6 @@ namespace Galtarix.Reporting.Integration
                     }
 
                     success = true;
-                    wsaService.Dispose();
                 } catch (Exception ex)
                 {
                     // A failure before the response arrives is raised to the caller. A failure
@@ -472,6 +474,9 @@ namespace Galtarix.Reporting.Integration
                         receivedCorrelations.Clear();
                         receivedData.Clear();
                     }
+                } finally
+                {
+                    wsaService?.Dispose();
                 }
 
                 return success;

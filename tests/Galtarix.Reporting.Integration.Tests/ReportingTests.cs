@@ -205,6 +205,34 @@ namespace Galtarix.Reporting.Integration.Tests
         }
 
         [Fact]
+        public void ManualStopReturnsOnlyTheKeysOfExtractedMessages()
+        {
+            string entries = string.Concat(Enumerable.Range(0, 150).Select(i => "<Corr>k" + i + "</Corr>"))
+                + string.Concat(Enumerable.Repeat("<Data><function>Other</function><data><x/></data></Data>", 150));
+            var listener = new HttpListener();
+            listener.Prefixes.Add("http://127.0.0.1:" + _wsa.Port + "/soap/wsa/");
+            listener.Start();
+            _wsa.Dispose();
+            listener.BeginGetContext(result =>
+            {
+                HttpListenerContext context = listener.EndGetContext(result);
+                byte[] reply = System.Text.Encoding.UTF8.GetBytes("<soap:Envelope xmlns:soap=\"http://schemas.xmlsoap.org/soap/envelope/\"><soap:Body>"
+                    + "<Messages2 xmlns=\"http://www.vendor.example/2011/Coho\">" + entries + "</Messages2></soap:Body></soap:Envelope>");
+                context.Response.ContentType = "text/xml; charset=utf-8";
+                context.Response.OutputStream.Write(reply, 0, reply.Length);
+                context.Response.Close();
+            }, null);
+            Receiver.SetManualStopRequest();
+
+            Receiver.CreateWsaReceiver("http://127.0.0.1:" + _wsa.Port + "/soap/wsa/", Path.GetTempPath(), 60)
+                .ReceiveBulkData(150, out List<object> data, out List<string> keys, out List<string> failed);
+            listener.Close();
+
+            Assert.Equal(100, data.Count);
+            Assert.Equal(Enumerable.Range(0, 100).Select(i => "k" + i), keys);
+        }
+
+        [Fact]
         public void ChangedDocumentCannotAlsoBeUnchanged()
         {
             IBatchSession batch = OpenBatch();
