@@ -592,7 +592,7 @@ namespace Galtarix.Reporting.Integration.DTO
 		/// Gets or sets the action user type.
 		/// </summary>
 		/// <value>The action user type.</value>
-		[ColumnAttributes("action_user_type", true, typeof(string), "int")]
+		[ColumnAttributes("action_user_type", true, typeof(int), "int")]
 		[XmlIgnore]
 		public int ActionUserType
 		{
