@@ -273,7 +273,7 @@ namespace Galtarix.Reporting.Integration.DTO
                 bool bit;
                 if (Boolean.TryParse(value, out bit))
                 {
-                    bit = XmlConvert.ToBoolean(value);
+                    bit = Boolean.Parse(value);
                     this.__IsSystemExtracted = (byte)(bit ? 1 : 0);
                 }
                 else
@@ -390,7 +390,7 @@ namespace Galtarix.Reporting.Integration.DTO
                 bool bit;
                 if (Boolean.TryParse(value, out bit))
                 {
-                    bit = XmlConvert.ToBoolean(value);
+                    bit = Boolean.Parse(value);
                     this.__TsfIsOrigValid = (byte)(bit ? 1 : 0);
                 }
                 else
