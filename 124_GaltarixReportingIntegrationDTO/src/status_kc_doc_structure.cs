@@ -848,7 +848,7 @@ namespace Galtarix.Reporting.Integration.DTO
         // parse.
         if (bool.TryParse(value, out tmp))
         {
-          var temp = System.Xml.XmlConvert.ToBoolean(value);
+          var temp = tmp;
           __IsSystemClassifiedFilled = temp == true ? (byte)1 : (byte)0;
           return;
         }
