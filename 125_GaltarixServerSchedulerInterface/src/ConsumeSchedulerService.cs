@@ -188,6 +188,7 @@ namespace Galtarix.Server.Scheduler.Interface
       }
       catch(FaultException e)
       {
+        this._factory.Abort();
         throw new Exception(e.Message, e);
       }
     }
@@ -383,6 +384,7 @@ namespace Galtarix.Server.Scheduler.Interface
       if(this._mAsyncWaitThread.IsAlive) 
       {
         this._mAsyncWaitThread.Abort();
+        this._mAsyncWaitThread.Join();
       }
 
       // These must be closed after the thread is done
@@ -415,7 +417,7 @@ namespace Galtarix.Server.Scheduler.Interface
 
       do
       {
-        this._mTaskQueueMutex.WaitOne(milliseconds);
+        this._mTaskQueueMutex.WaitOne();
 
         // Is an item in the queue, then deliver it
         if(this._mTaskQueue.Count > 0) 
@@ -481,17 +483,19 @@ namespace Galtarix.Server.Scheduler.Interface
       while(true)
       {
         SchedulerTask _task;
+        bool bFailed = false;
         try
         {
           this._mBThreadIsReceiving = true;
           _task = this._myScheduler.WaitForTaskCompletion(this._sessionId);
           this._mBThreadIsReceiving = false;
         }
-        catch(FaultException e)
+        catch(Exception e)
         {
           this._mBThreadIsReceiving = false;
-          // Faults are queued as SchedulerError tasks, so the loop keeps polling instead of ending
-          // the thread.
+          bFailed = true;
+          // Faults are queued as SchedulerError tasks and then end the loop, so a failing service
+          // is not polled again.
           _task = new SchedulerTask { ErrorCode = eReturnCode.SchedulerError, ErrorMessage = e.Message };
         }
 
@@ -531,16 +535,22 @@ namespace Galtarix.Server.Scheduler.Interface
           this._mTaskQueueMutex.ReleaseMutex();
 
           // Only wait for an single task to complete
-          if(this._mBWaitForSingleTaskOnly)
+          if(this._mBWaitForSingleTaskOnly || bFailed)
           {
-            // After a break the end flag is set without the mutex and without waking a sleeper;
-            // readers see it on their next check.
+            // After a break the end flag is set under the mutex and a sleeping reader is woken.
             break;
           }
         }
       }
 
+      this._mTaskQueueMutex.WaitOne();
       this._mBNoMoreTasks = true;
+      if(this._mThreadSleepCounter > 0)
+      {
+        this._mThreadSleepCounter--;
+        this._mWaitSemaphore.Release(1);
+      }
+      this._mTaskQueueMutex.ReleaseMutex();
     }
     #endregion
   }

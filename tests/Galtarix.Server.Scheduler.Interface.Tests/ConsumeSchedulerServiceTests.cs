@@ -16,6 +16,7 @@ namespace Galtarix.Server.Scheduler.Interface.Tests
         {
             public readonly Queue<SchedulerTask> Results = new Queue<SchedulerTask>();
             public string Project;
+            public bool Fails;
             public int CreateSession(string projectName, int processId, int clientId) { Project = projectName; return 3; }
             public void CancelSession(int sessionId) { }
             public void CloseSession(int sessionId) { }
@@ -26,7 +27,7 @@ namespace Galtarix.Server.Scheduler.Interface.Tests
             public void SetBatchInfo(BatchStructureInfo batchStructureInfo, int sessionId) { }
             public PartitionInfo[] GetPartitionInfos() => new PartitionInfo[0];
             public void ProcessTask(SchedulerTask schedulerTask, int sessionId) { }
-            public SchedulerTask WaitForTaskCompletion(int sessionId) { lock (Results) return Results.Count > 0 ? Results.Dequeue() : null; }
+            public SchedulerTask WaitForTaskCompletion(int sessionId) { if (Fails) throw new FaultException("Session cancelled"); lock (Results) return Results.Count > 0 ? Results.Dequeue() : null; }
             public int MaxUsedCores { get; set; }
         }
 
@@ -72,6 +73,20 @@ namespace Galtarix.Server.Scheduler.Interface.Tests
 
             Assert.True(_client.AsyncWaitForTaskCompletion(10000, ref task));
             Assert.Equal(4, task.GlobalDocumentID);
+            Assert.True(_client.AsyncWaitForTaskCompletion(10000, ref task));
+            Assert.Null(task);
+            _client.StopAsyncWaitThread();
+        }
+
+        [Fact]
+        public void AsyncWaitThreadEndsAfterAFault()
+        {
+            SchedulerTask task = null;
+            _scheduler.Fails = true;
+            _client.StartAsyncWaitThread(false);
+
+            Assert.True(_client.AsyncWaitForTaskCompletion(10000, ref task));
+            Assert.Equal(eReturnCode.SchedulerError, task.ErrorCode);
             Assert.True(_client.AsyncWaitForTaskCompletion(10000, ref task));
             Assert.Null(task);
             _client.StopAsyncWaitThread();
