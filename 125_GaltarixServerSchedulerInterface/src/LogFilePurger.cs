@@ -16,8 +16,11 @@ namespace Galtarix.Server.Scheduler.Interface
         /// The named mutex is global and open to everyone, so purgers in other processes and
         /// sessions exclude each other.
         /// </summary>
+        [ThreadStatic]
         static Mutex _mutex;
+        [ThreadStatic]
         static string _logPath;
+        [ThreadStatic]
         static int _purgeDays;
 
         /// <summary>
@@ -27,9 +30,12 @@ namespace Galtarix.Server.Scheduler.Interface
         /// <param name="purgeDays">Setting indicating purge threshold.</param>
         public static void PurgeLogs(string logPath, int purgeDays)
         {
-            _logPath = logPath;
-            _purgeDays = purgeDays;
-            Thread thread = new Thread(PurgeLogsExclusive);
+            Thread thread = new Thread(() =>
+            {
+                _logPath = logPath;
+                _purgeDays = purgeDays;
+                PurgeLogsExclusive();
+            });
             thread.Start();
         }
 
