@@ -22,10 +22,11 @@ namespace Galtarix.Server.Scheduler.Interface
         private readonly LogLevel _logLevel = LogLevel.Error;
         private readonly ILog _log4NetLogger;
         /// <summary>
-        /// Lazily created singleton. GetInstance has no lock, so two threads calling it at once
-        /// could each construct a logger.
+        /// Lazily created singleton. GetInstance creates it under a lock, so only one logger is
+        /// constructed.
         /// </summary>
         private static SchedulerLogger _logger;
+        private static readonly object _syncRoot = new object();
         private const string LOG_CLIENT = "Galtarix Server Scheduler";
         private const string SOURCE_NAME = "ServerSchedulerService";
         /// <summary>
@@ -80,11 +81,20 @@ namespace Galtarix.Server.Scheduler.Interface
             }
             catch (Exception ex)
             {
+                _bUseEventLogAsLoggingSource = true;
+
                 // The event source is created only on this failure path, and creating one normally
                 // needs administrative rights.
-                if (!EventLog.Exists(SOURCE_NAME))
+                try
                 {
-                    EventLog.CreateEventSource(SOURCE_NAME, LOG_CLIENT);
+                    if (!EventLog.SourceExists(SOURCE_NAME))
+                    {
+                        EventLog.CreateEventSource(SOURCE_NAME, LOG_CLIENT);
+                    }
+                }
+                catch (Exception sourceEx)
+                {
+                    Console.WriteLine(sourceEx.Message);
                 }
 
                 WriteEventLogEntry(SOURCE_NAME, ex.Message, EventLogEntryType.Error, 222);
@@ -172,6 +182,7 @@ namespace Galtarix.Server.Scheduler.Interface
 
         public static SchedulerLogger GetInstance()
         {
+            lock (_syncRoot)
             if (_logger == null)
             {
                 // The first logger chooses the sink. The application path wins, and the registry
@@ -299,16 +310,15 @@ namespace Galtarix.Server.Scheduler.Interface
 
             switch (level)
             {
-                // The logger's level is lowered to All only around this single write and then
-                // restored, so it bypasses the configured threshold. This is not thread-safe
-                // against concurrent calls.
+                // The event is handed straight to the repository's appenders, so it bypasses the
+                // configured threshold without changing the shared logger level.
                 case LogLevel.All:
                     if(!_bUseEventLogAsLoggingSource)
                     {
-                        log4net.Core.Level curr = ((Logger)_log4NetLogger.Logger).Level;
-                        ((Logger)_log4NetLogger.Logger).Level = log4net.Core.Level.All;
-                        _log4NetLogger.Info(message);
-                        ((Logger)_log4NetLogger.Logger).Level = curr;
+                        ILoggerRepository repository = _log4NetLogger.Logger.Repository;
+                        log4net.Core.LoggingEvent loggingEvent = new log4net.Core.LoggingEvent(typeof(SchedulerLogger), repository, _log4NetLogger.Logger.Name, log4net.Core.Level.Info, message, null);
+                        foreach (log4net.Appender.IAppender appender in repository.GetAppenders())
+                            appender.DoAppend(loggingEvent);
                     }
                     else
                         WriteEventLogEntry(SOURCE_NAME, message, EventLogEntryType.Information, 0);
