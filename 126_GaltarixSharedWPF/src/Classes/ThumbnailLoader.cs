@@ -740,6 +740,12 @@ namespace Galtarix.Shared.WPF.Classes
                             }
                             catch (Exception e)
                             {
+                                if (thumbnailImageCsc != null)
+                                {
+                                    Marshal.ReleaseComObject(thumbnailImageCsc);
+                                    thumbnailImageCsc = null;
+                                }
+
                                 // These two messages are retried up to 10 more times 300 ms apart,
                                 // about 3 s in all; any other error goes straight to the error
                                 // image.
@@ -839,10 +845,15 @@ namespace Galtarix.Shared.WPF.Classes
             try
             {
                 CscPDFDocument pdfDocument = GetPdfDocument(request);
-                thumbnailImageCsc = (ICscImage)pdfDocument.GetImageAsThumbnail(request.IndexInFile, maxWidth, maxHeight);
-                // If GetImageAsThumbnail throws, this release is skipped and the document is left
-                // to the COM runtime.
-                ReleasePdfDocument(pdfDocument);
+                try
+                {
+                    thumbnailImageCsc = (ICscImage)pdfDocument.GetImageAsThumbnail(request.IndexInFile, maxWidth, maxHeight);
+                }
+                finally
+                {
+                    // The document is released even if GetImageAsThumbnail throws.
+                    ReleasePdfDocument(pdfDocument);
+                }
 
                 hThumbnail = thumbnailImageCsc.GetHbitmap();
                 thumbnail = Imaging.CreateBitmapSourceFromHBitmap(hThumbnail, IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions());
