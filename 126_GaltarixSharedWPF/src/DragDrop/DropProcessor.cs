@@ -73,7 +73,7 @@ namespace Galtarix.Shared.WPF.DragDrop
 
     public virtual void Drop(IDropData data)
     {
-      if (!data.IsTargetAnItemsControl)
+      if (!data.IsTargetAnItemsControl || data.TargetItemsSource == null)
       {
         return;
       }
@@ -123,10 +123,11 @@ namespace Galtarix.Shared.WPF.DragDrop
         {
           // A removal result of -1 counts as nothing removed, and the index below is left alone.
           removeIndex = Utilities.RemoveItemsFromItemsControl(data.SourceItemsSource, data.DraggedData);
-          if (data.DraggedData is System.Collections.ICollection)
+          if (data.DraggedData is System.Collections.ICollection && removeIndex != -1 && data.IsTargetControlEqualToSourceControl && removeIndex < targetIndex)
           {
-            // The index moves back by the dragged count minus one, even across controls. For
-            // example, 3 items at index 7 give 5, and the step below can take it to 4.
+            // Within one control, when removed items lay above the target, the index moves back by
+            // the dragged count minus one. For example, 3 items at index 7 give 5, and the step
+            // below can take it to 4.
             targetIndex = targetIndex - (((System.Collections.ICollection)data.DraggedData).Count - 1);
           }
         }
