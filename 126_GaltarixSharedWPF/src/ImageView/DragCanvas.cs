@@ -87,6 +87,8 @@ namespace Galtarix.Shared.WPF.ImageView
         {
             var ret = DragStart(draggedElements, new Point(0, 0));
             DragDelta(offset);
+            ElementsBeingDragged = null;
+            _isDragInProgress = false;
             return ret;
         }
 
@@ -238,7 +240,7 @@ namespace Galtarix.Shared.WPF.ImageView
 
             ElementsBeingDragged = dragList;
 
-            if (dragList.Any())
+            if (_elementsBeingDragged != null)
             {
                 _isDragInProgress = true;
             }
