@@ -324,7 +324,7 @@ namespace Galtarix.Shared.WPF
 				return;
 			}
 
-			if (!_ignoreFormat)
+			if (!_ignoreFormat && _numericTextBox != null)
 			{
 				_numericTextBox.Text = ConvertValueToText();
 			}
