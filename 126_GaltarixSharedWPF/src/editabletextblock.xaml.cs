@@ -289,6 +289,7 @@ namespace Galtarix.Shared.WPF
                 MessageBox.Show(ex.Message);
                 txt.Text = _oldText;
                 IsInEditMode = false;
+                _ignoreLostFocus = false;
             }
 
             // Also reached when Enter is pressed on an empty box. Nothing is pushed and edit mode
