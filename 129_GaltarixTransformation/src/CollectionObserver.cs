@@ -133,8 +133,11 @@ namespace Galtarix.Transformation
                     break;
 
                 case NotifyCollectionChangedAction.Reset:
-                    // Only the id set is cleared. Table rows stay, so later Adds of the same ids
-                    // insert further rows.
+                    // All mapping rows of this subset are deleted and the id set is cleared.
+                    foreach (DataRow mappingRow in _destinationTable.Select($"{Constants.Col_SubSetMapping_SubSetId} = {Escape(_subSetId)}"))
+                    {
+                        mappingRow.Delete();
+                    }
                     _globalIdSet.Clear();
                     break;
 
