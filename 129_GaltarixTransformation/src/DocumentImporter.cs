@@ -107,7 +107,7 @@ namespace Galtarix.Transformation
 			// Whatever this list holds when adding the rows fails is deleted in the catch below.
 			// When copyDocument is true, the list is replaced by the files that
 			// CopyXDocToDocumentSet created.
-			IEnumerable<string> copiedFiles = new List<string> { newXDoc.FileName }; //save all filenames here, in case we need to delete after an abort
+			IEnumerable<string> copiedFiles = new List<string>(); //save all filenames here, in case we need to delete after an abort
 
 			if( copyDocument )
 			{
