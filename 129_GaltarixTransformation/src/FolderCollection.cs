@@ -108,7 +108,7 @@ using Interfaces;
         }
         else
         {
-          long regularSequenceNumber = (long)_subFolderDataRows[_subFolderDataRows.Count - 1][Constants.Col_Document_SequenceNumber];
+          long regularSequenceNumber = (long)_subFolderDataRows[_subFolderDataRows.Count - 1][Constants.Col_Folder_SequenceNumber];
           newSequenceNumber = regularSequenceNumber + Constants.SequenceStepSize;
         }
       }
@@ -214,6 +214,12 @@ using Interfaces;
         throw new DocumentSetException("fromIndex must be inside collection");
       }
 
+      // Count moves the folder to the end, which is the last index once it has left its place.
+      if (newIndex == _subFolderDataRows.Count)
+      {
+        newIndex--;
+      }
+
       if (fromIndex == newIndex)
       {
         return;
@@ -221,8 +227,12 @@ using Interfaces;
 
       FolderInfo movedFolderInfo = this[fromIndex];
       // Computed while the moved row is still at fromIndex, so the neighbours are read from the
-      // list in its pre-move order.
-      long newSequenceNumber = FindSequenceNumberBefore(newIndex);
+      // list in its pre-move order. A folder moving toward the end lands behind the folder at
+      // newIndex.
+      int insertIndex = fromIndex < newIndex ? newIndex + 1 : newIndex;
+      long newSequenceNumber = insertIndex == _subFolderDataRows.Count
+        ? (long)((long)_subFolderDataRows[_subFolderDataRows.Count - 1][Constants.Col_Folder_SequenceNumber] + Constants.SequenceStepSize)
+        : FindSequenceNumberBefore(insertIndex);
 
       // Taken before the list is changed. This is the folder that sat at newIndex before the move.
       FolderInfo beforeMovedFolderInfo = this[newIndex];

@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
+using System.Linq;
 using Galtarix.Cascade.Project;
 using Galtarix.Cascade.XDoc;
 using Xunit;
@@ -91,6 +92,25 @@ namespace Galtarix.Transformation.Tests
             Assert.Equal(2, RuntimeDocumentSet.GetDocumentCount(dir, eDocumentSetType.SQLite, null));
             Assert.True(File.Exists(Path.Combine(dir, "invoice.xdc")));
             Assert.Throws<DocumentSetException>(() => new DocumentSetMerge().MergeDocumentsets(destination, destination));
+        }
+
+        [Fact]
+        public void FolderInfo_FolderMovedToTheEnd_KeepsItsPlaceWhenLoaded()
+        {
+            var set = TrainingSet("folders", "Invoice");
+            var folders = set.DataSet.Tables[Constants.TableName_Folder];
+            for (long i = 0; i < 3; i++)
+                folders.Rows.Add(i + 1, Constants.RootFolderID, i * Constants.SequenceStepSize, "ABC".Substring((int)i, 1), null);
+            var root = set.GetDocumentSubSet("Training").RootFolder;
+            root.MoveSubfolderToEndOfFolder(root.SubFolders[0]);
+            Assert.Equal(new[] { "B", "C", "A" }, root.SubFolders.Select(f => f.DisplayName));
+            set.Save();
+            set.Dispose();
+
+            var loaded = new DocumentSet();
+            loaded.Load(set.BaseDir, eDocumentSetType.SQLite);
+
+            Assert.Equal(new[] { "B", "C", "A" }, loaded.GetDocumentSubSet("Training").RootFolder.SubFolders.Select(f => f.DisplayName));
         }
 
         /// <summary>A training set file (Invoices.lst) of text documents of the project's class Invoice, one node per
