@@ -63,15 +63,27 @@ namespace Galtarix.Transformation
             // The target's handler is detached while the change is applied, so the write does not
             // echo back into the source and loop.
             DocumentsCollection.CollectionChanged -= FolderDocumentsSourceChanged;
-            HandleEvents(e, DocumentsCollection);
-            DocumentsCollection.CollectionChanged += FolderDocumentsSourceChanged;
+            try
+            {
+                HandleEvents(e, DocumentsCollection);
+            }
+            finally
+            {
+                DocumentsCollection.CollectionChanged += FolderDocumentsSourceChanged;
+            }
         }
 
         private void FolderDocumentsSourceChanged(object sender, NotifyCollectionChangedEventArgs e)
         {
             SubSetDocumentsCollection.CollectionChanged -= SubSetDocumentsSourceChanged;
-            HandleEvents(e, SubSetDocumentsCollection);
-            SubSetDocumentsCollection.CollectionChanged += SubSetDocumentsSourceChanged;
+            try
+            {
+                HandleEvents(e, SubSetDocumentsCollection);
+            }
+            finally
+            {
+                SubSetDocumentsCollection.CollectionChanged += SubSetDocumentsSourceChanged;
+            }
         }
         
         // applies changes of documents that belong to the selected folder to the target collection
@@ -115,7 +127,7 @@ namespace Galtarix.Transformation
                         var oldIndex = indexedPair.Item1;
                         var newIndex = indexedPair.Item2;
                         // A shift that would land outside the target list is skipped.
-                        if (newIndex >= 0 && newIndex < targetList.Count)
+                        if (oldIndex >= 0 && newIndex >= 0 && newIndex < targetList.Count)
                         {
                             targetList.Move(oldIndex, newIndex);
                         }
@@ -126,8 +138,19 @@ namespace Galtarix.Transformation
                     // A reset of either list is not mirrored to the other.
                     break;
                 
+                case NotifyCollectionChangedAction.Replace:
+                    foreach (var doc in oldDocs)
+                    {
+                        targetList.Remove(doc);
+                    }
+                    foreach (var doc in newDocs)
+                    {
+                        targetList.Add(doc);
+                    }
+                    break;
+                
                 default:
-                    // Replace lands here and throws.
+                    // Any other action lands here and throws.
                     throw new InvalidOperationException();
             }
         }
