@@ -15,7 +15,12 @@ namespace Galtarix.Transformation
 		public event EventHandler<EventArgs.ItemMovedEventArgs<IDocument>> DocumentMoved;
 		public event EventHandler<EventArgs.ItemMovedEventArgs<FolderInfo>> FolderMoved;
 		public event System.EventHandler NewDocumentCollection;
-		public event DocumentCollection.BeforeDocumentRemovedDelegate DocumentsBeforeDocumentRemoved;
+		DocumentCollection.BeforeDocumentRemovedDelegate _documentsBeforeDocumentRemoved;
+		public event DocumentCollection.BeforeDocumentRemovedDelegate DocumentsBeforeDocumentRemoved
+		{
+			add { _documentsBeforeDocumentRemoved += value; _folderDocuments.BeforeDocumentRemoved += value; }
+			remove { _documentsBeforeDocumentRemoved -= value; _folderDocuments.BeforeDocumentRemoved -= value; }
+		}
 
 		#region Folder data fields
 		long _folderId = Constants.RootFolderID;
@@ -246,7 +251,7 @@ namespace Galtarix.Transformation
 			OnPropertyChanged(() => Documents);
 			if (NewDocumentCollection != null)
 				NewDocumentCollection(this, new System.EventArgs());
-			_folderDocuments.BeforeDocumentRemoved += DocumentsBeforeDocumentRemoved;
+			_folderDocuments.BeforeDocumentRemoved += _documentsBeforeDocumentRemoved;
 			_folderDocuments.ListChanged += OnListChanged;
 		}
 
@@ -631,7 +636,7 @@ namespace Galtarix.Transformation
 			newSubfolder.CopyDocumentsIntoFolder(folderToCopy.Documents, null);
 			foreach (var subfolder in subfoldersToCopy)
 			{
-				newSubfolder.CopySubfolderIntoFolder(subfolder, targetIndex);
+				newSubfolder.CopySubfolderToEndOfFolder(subfolder);
 			}
 			MoveSubfolder(SubFolders.IndexOf(newSubfolder), targetIndex);
 
@@ -685,6 +690,7 @@ namespace Galtarix.Transformation
 			var newDoc = _parentDocumentSubSet.ParentDocumentSet.Add(docToCopy.XDocument, docToCopy.Classname, docToCopy.IsConfirmed);
 			newDoc.ParentFolderID = FolderID;
 			_parentDocumentSubSet.AddReference(newDoc);
+			MoveDocumentToIndex(newDoc, targetIndex);
 			if (!isDocumentLoaded)
 			{
 				docToCopy.UnloadDocument();
@@ -1148,7 +1154,7 @@ namespace Galtarix.Transformation
 			}
 			if (_folderDocuments != null)
 			{
-				_folderDocuments.BeforeDocumentRemoved -= DocumentsBeforeDocumentRemoved;
+				_folderDocuments.BeforeDocumentRemoved -= _documentsBeforeDocumentRemoved;
 				_folderDocuments.ListChanged -= OnListChanged;
 				_folderDocuments.Dispose();
 			}

@@ -113,6 +113,22 @@ namespace Galtarix.Transformation.Tests
             Assert.Equal(new[] { "B", "C", "A" }, loaded.GetDocumentSubSet("Training").RootFolder.SubFolders.Select(f => f.DisplayName));
         }
 
+        [Fact]
+        public void FolderInfo_DocumentCopiedBeforeAnother_StandsBeforeItWhenLoaded()
+        {
+            var set = TrainingSet("copy", "Invoice", "a", "b");
+            var root = set.GetDocumentSubSet("Training").RootFolder;
+
+            root.CopyDocumentIntoFolder(root.Documents[0], root.Documents[1]);
+            set.Save();
+            set.Dispose();
+
+            var loaded = new DocumentSet();
+            loaded.Load(set.BaseDir, eDocumentSetType.SQLite);
+            var names = loaded.GetDocumentSubSet("Training").RootFolder.Documents.Select(d => Path.GetFileName(d.Filename));
+            Assert.Equal(new[] { "a.xdc", "a_1.xdc", "b.xdc" }, names);
+        }
+
         /// <summary>A training set file (Invoices.lst) of text documents of the project's class Invoice, one node per
         /// file name, saved by the engine; gives the project.</summary>
         private CscProject TextTrainingSet(string lst, params string[] files)
