@@ -215,6 +215,8 @@ namespace Galtarix.Transformation
         /// </summary>
         public void Clear()
         {
+            foreach (MetadataItem md in _innerDic.Values)
+                DetachValueChangedHandler(md);
             _innerDic.Clear();
             OnCollectionChanged(new NotifyCollectionChangedEventArgs(NotifyCollectionChangedAction.Reset));
         }
@@ -227,7 +229,7 @@ namespace Galtarix.Transformation
         /// <returns></returns>
         public bool Contains(KeyValuePair<string, MetadataItem> item)
         {
-            return _innerDic.ContainsKey(item.Key) && _innerDic.ContainsValue(item.Value);
+            return _innerDic.TryGetValue(item.Key, out MetadataItem value) && EqualityComparer<MetadataItem>.Default.Equals(value, item.Value);
         }
         public void CopyTo(KeyValuePair<string, MetadataItem>[] array, int arrayIndex)
         {
@@ -265,6 +267,7 @@ namespace Galtarix.Transformation
         {
             if (!_innerDic.ContainsKey(item.Key)) return false;
             MetadataItem md = _innerDic[item.Key];
+            if (!EqualityComparer<MetadataItem>.Default.Equals(md, item.Value)) return false;
             bool ret = _innerDic.Remove(item.Key);
             OnCollectionChanged(new NotifyCollectionChangedEventArgs(NotifyCollectionChangedAction.Remove, md));
             return ret;
@@ -332,16 +335,16 @@ namespace Galtarix.Transformation
                 }
                 case NotifyCollectionChangedAction.Replace:
                 {
-                    if (ea.NewItems != null)
-                    {
-                        foreach (object ni in ea.NewItems)
-                            AttachValueChangedHandler(ni as MetadataItem);
-                    }
-
                     if (ea.OldItems != null)
                     {
                         foreach (object ni in ea.OldItems)
                             DetachValueChangedHandler(ni as MetadataItem);
+                    }
+
+                    if (ea.NewItems != null)
+                    {
+                        foreach (object ni in ea.NewItems)
+                            AttachValueChangedHandler(ni as MetadataItem);
                     }
                     break;
                 }
