@@ -127,6 +127,7 @@ namespace Galtarix.Transformation.SQLite
             {
                 foreach (var row in rowsToUpdate)
                 {
+                    updateCommand.Parameters.Clear();
                     updateCommand.Parameters.AddWithValue("@Filename", row[Constants.Col_Document_Filename]);
                     updateCommand.Parameters.AddWithValue("@ClassID", row[Constants.Col_Document_ClassID]);
                     updateCommand.Parameters.AddWithValue("@PageCount", row[Constants.Col_Document_PageCount]);
