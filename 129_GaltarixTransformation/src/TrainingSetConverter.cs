@@ -96,7 +96,7 @@ namespace Galtarix.Transformation {
                 // A false return means cancel or abort. Documents added since the last periodic
                 // save are not saved by this method.
                 if (!ConvertTextFileDocNode(docNodeList[i], docSet, classifierSet, project,
-                    ref bIgnoreAllErrors, ref currentTextDocCount, documentsCount, lastRefreshTriggered, dictClassSettings))
+                    ref bIgnoreAllErrors, ref currentTextDocCount, documentsCount, ref lastRefreshTriggered, dictClassSettings))
                 { 
                     return; 
                 }
@@ -186,7 +186,7 @@ namespace Galtarix.Transformation {
         /// Tries to open the text representation of doc and copies the representation file into docSet.
         /// </summary>
         private static bool ConvertTextFileDocNode(CscDocNode docNode, IDocumentSet docSet, IDocumentSubSet classifierSubSet, CscProject project,
-            ref bool ignoreAllErrors, ref int progressCount, int documentsCount, DateTime lastRefreshTriggered, Dictionary<string, Tuple<bool, bool>> dictClassSettings)
+            ref bool ignoreAllErrors, ref int progressCount, int documentsCount, ref DateTime lastRefreshTriggered, Dictionary<string, Tuple<bool, bool>> dictClassSettings)
         {
             #region Add each representation of doc into classifierSet
 
