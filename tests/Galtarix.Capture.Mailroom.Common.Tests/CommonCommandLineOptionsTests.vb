@@ -31,7 +31,7 @@ Public Class CommonCommandLineOptionsTests
 
     <Fact>
     Public Sub OptionWithoutItsValueIsRefused()
-        Assert.ThrowsAny(Of ArgumentOutOfRangeException)(Function() Parse("-U", "anna", "-B"))
+        Assert.Throws(Of ArgumentException)(Function() Parse("-U", "anna", "-B"))
     End Sub
 
 End Class

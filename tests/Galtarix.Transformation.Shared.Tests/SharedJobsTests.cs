@@ -30,6 +30,25 @@ namespace Galtarix.Transformation.Shared.Tests
             Assert.Equal("Invoices.fpr", options.Project);
         }
 
+        public class TwoValues
+        {
+            [ValueParameter(Index = 0)]
+            public string Project { get; set; }
+
+            [ValueParameter(Index = 1)]
+            public string Batch { get; set; }
+        }
+
+        [Fact]
+        public void SecondValueIsTheSecondPlainArgument_WithBothPrefixes()
+        {
+            var parser = new CommandLineParser(new CommandLineParserSettings { AllowHyphenParameter = true });
+            var options = parser.ParseArguments<TwoValues>(new[] { "Verification.exe", "Invoices.fpr", "Batch1" });
+
+            Assert.Equal("Invoices.fpr", options.Project);
+            Assert.Equal("Batch1", options.Batch);
+        }
+
         [Fact]
         public void FieldnamesAreMadeAcceptableAndUnique()
         {

@@ -61,6 +61,11 @@ namespace Galtarix.Transformation.Shared.CommandLine
                     else
                     {
                         // Found something like "/o /m"
+                        if (index + 1 >= args.Count)
+                        {
+                            throw new ArgumentException("Missing value for switch '" + args[index] + "'.");
+                        }
+
                         yield return new Token(name, args[index + 1]);
                     }
                 }
@@ -153,9 +158,7 @@ namespace Galtarix.Transformation.Shared.CommandLine
         internal static string GetArgumentValue(IEnumerable<string> args, ValueParameterAttribute valueParameters, CommandLineParserSettings settings)
         {
             var arg = args
-                .SelectMany(source => settings.ParameterPrefixes, (source, parameterPrefix) => new { source, parameterPrefix })
-                .Where(t => !t.source.StartsWith(t.parameterPrefix))
-                .Select(t => t.source)
+                .Where(source => !settings.ParameterPrefixes.Any(parameterPrefix => source.StartsWith(parameterPrefix)))
                 .ElementAtOrDefault(valueParameters.Index);
 
             // ElementAtOrDefault yields null past the end, which is returned as empty.
