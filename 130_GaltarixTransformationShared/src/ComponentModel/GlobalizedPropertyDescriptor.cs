@@ -90,7 +90,7 @@ namespace Galtarix.Transformation.Shared.ComponentModel
                                     BindingFlags.Static);
                                 if (propertyInfo != null)
                                 {
-                                    description = description.Replace(match, propertyInfo.GetValue(_component, null).ToString());
+                                    description = description.Replace(match, Convert.ToString(propertyInfo.GetValue(_component, null)));
                                     break;
                                 }
                             }
