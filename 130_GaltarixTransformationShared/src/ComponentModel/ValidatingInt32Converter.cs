@@ -13,7 +13,7 @@ namespace Galtarix.Transformation.Shared.ComponentModel
       {
          // Validation only runs when the owning object implements IValidatableObject; otherwise
          // this is plain Int32 parsing.
-         var validatableInstance = context.Instance as IValidatableObject;
+         var validatableInstance = context != null ? context.Instance as IValidatableObject : null;
          if (validatableInstance != null)
          {
             var items = new Dictionary<object, object>();
