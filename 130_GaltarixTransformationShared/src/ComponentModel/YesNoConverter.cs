@@ -16,6 +16,11 @@ namespace Galtarix.Transformation.Shared.ComponentModel
       {
          InitializeValues(context);
 
+         if (_values == null)
+         {
+            return base.ConvertTo(context, culture, value, destinationType);
+         }
+
          if (value is bool && destinationType == typeof(string))
          {
             return _values[(bool)value ? 1 : 0];
@@ -33,6 +38,11 @@ namespace Galtarix.Transformation.Shared.ComponentModel
       public override object ConvertFrom(ITypeDescriptorContext context, CultureInfo culture, object value)
       {
          InitializeValues(context);
+
+         if (_values == null || context == null)
+         {
+            return base.ConvertFrom(context, culture, value);
+         }
          
          var valueString = value as string;
 
