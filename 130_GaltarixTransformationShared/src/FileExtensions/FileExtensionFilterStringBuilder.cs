@@ -113,14 +113,15 @@ namespace Galtarix.Transformation.Shared.FileExtensions
       var extensions = string.Empty;
       var pureExtensions = string.Empty;
       var last = _filterEntries.Last();
-      foreach (var extension in _filterEntries)
+      for (var i = 0; i < _filterEntries.Count; i++)
       {
+        var extension = _filterEntries[i];
         extensions += GetFileExtensionsString(extension, ", ");
         pureExtensions += GetFileExtensionsString(extension, ";");
 
         // As in the single entry, no separator follows the last appended extension. Tiff and Png
         // give "*.tif;*.tiff;*.png".
-        if (!ReferenceEquals(extension, last))
+        if (i < _filterEntries.Count - 1)
         {
           extensions += ", ";
           pureExtensions += ";";
