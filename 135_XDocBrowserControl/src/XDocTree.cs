@@ -448,7 +448,7 @@ namespace XDocBrowserControl
         private static XDocNode GetNodeByBox(CscXDocBox oBox, int index)
         {
             // Boxes have no text, so LongTag serves as both the tooltip and the highlight caption.
-            var boxNode = new XDocNode("Box " + oBox.IndexOnDocument, oBox, Highlighting.Rectangle) { ScriptString = "Box(" + index + ")", ToolTipText = "LongTag=" + oBox.LongTag };
+            var boxNode = new XDocNode("Box " + oBox.IndexOnDocument, oBox, Highlighting.Rectangle) { ScriptString = "Boxes(" + index + ")", ToolTipText = "LongTag=" + oBox.LongTag };
 
             var highlightInfo = new HighlightInfo(oBox.Left, oBox.Top, oBox.Width, oBox.Height, oBox.LongTag.ToString(), oBox.PageIndex);
             boxNode.AddHighlightingSet(highlightInfo);
@@ -457,7 +457,7 @@ namespace XDocBrowserControl
 
         private static XDocNode GetNodeByBarcode(CscXDocBarcode oBarcode, int index)
         {
-            var barcodeNode = new XDocNode("Barcode " + oBarcode.IndexOnDocument, oBarcode, Highlighting.Rectangle) { ScriptString = "Barcode(" + index + ")", ToolTipText = oBarcode.Text };
+            var barcodeNode = new XDocNode("Barcode " + oBarcode.IndexOnDocument, oBarcode, Highlighting.Rectangle) { ScriptString = "Barcodes(" + index + ")", ToolTipText = oBarcode.Text };
 
             var highlightInfo = new HighlightInfo(oBarcode.Left, oBarcode.Top, oBarcode.Width, oBarcode.Height, oBarcode.Text, oBarcode.PageIndex);
             barcodeNode.AddHighlightingSet(highlightInfo);
