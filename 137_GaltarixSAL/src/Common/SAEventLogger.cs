@@ -26,9 +26,11 @@ namespace Galtarix.SAL.Common
 				{
 					EventLog.CreateEventSource(StringDecryptor.Decrypt("ᒴᒸᒯᒪᓁᒖᒼᒪᒵ"), StringDecryptor.Decrypt("ᒪᓙᓙᓕᓒᓌᓊᓝᓒᓘᓗ"));
 				}
-				EventLog oLog = new EventLog();
-				oLog.Source = StringDecryptor.Decrypt("ᒴᒸᒯᒪᓁᒖᒼᒪᒵ");
-				oLog.WriteEntry(msg, type);
+				using (EventLog oLog = new EventLog())
+				{
+					oLog.Source = StringDecryptor.Decrypt("ᒴᒸᒯᒪᓁᒖᒼᒪᒵ");
+					oLog.WriteEntry(msg, type);
+				}
 			}
 			catch { }
 		}
