@@ -196,6 +196,10 @@ namespace Galtarix.SAL.Common
 				catch (Exception)
 				{
 				}
+				if (oMutex != null)
+				{
+					oMutex.Close();
+				}
 			}
 
 		}
