@@ -137,14 +137,13 @@ namespace Galtarix.SAL.Common
 		}
 
 		/// <summary>
-		/// A null parameter array returns the raw text; otherwise a null text from GetString makes
-		/// AppendFormat throw ArgumentNullException.
+		/// A null parameter array or a null text from GetString returns the raw text unformatted.
 		/// </summary>
 		public string GetFormattedString(int nResId, params Object[] oaParameters)
 		{
 			String strMsg = GetString(nResId);
 
-			if( oaParameters == null )
+			if( oaParameters == null || strMsg == null )
 				return strMsg;
 			return new StringBuilder().AppendFormat(strMsg, oaParameters).ToString();
 		}
