@@ -1,4 +1,6 @@
+using System;
 using System.Configuration;
+using System.Data.Common;
 using System.Linq;
 using System.Text;
 
@@ -73,7 +75,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.Migration
         public override string ToString()
         {
             var sb = new StringBuilder();
-            sb.AppendLine("DbConnectionString: " + this.DbConnectionString);
+            sb.AppendLine("DbConnectionString: " + MaskCredentials(this.DbConnectionString));
             sb.AppendLine($"DoAutomaticBalancing: {this.DoAutomaticBalancing}");
             sb.AppendLine($"RootFoldersToReadPerChunk: {this.RootFoldersToReadPerChunk}");
             sb.AppendLine($"ChunkCountPerWrite: {this.ChunkCountPerWrite}");
@@ -83,6 +85,32 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.Migration
             sb.AppendLine($"SqlCommandTimeout: {this.SqlCommandTimeout}");
             sb.AppendLine($"PreserveOriginalData: {this.PreserveOriginalData}");
             return sb.ToString();
+        }
+
+        private static string MaskCredentials(string connectionString)
+        {
+            if (string.IsNullOrEmpty(connectionString))
+            {
+                return connectionString;
+            }
+
+            try
+            {
+                var builder = new DbConnectionStringBuilder { ConnectionString = connectionString };
+                foreach (var key in new[] { "Password", "Pwd", "User ID", "UID", "User" })
+                {
+                    if (builder.ContainsKey(key))
+                    {
+                        builder[key] = "*****";
+                    }
+                }
+
+                return builder.ToString();
+            }
+            catch (ArgumentException)
+            {
+                return "*****";
+            }
         }
 
         /// <summary>
