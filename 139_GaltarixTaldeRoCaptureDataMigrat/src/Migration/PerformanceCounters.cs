@@ -65,19 +65,12 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.Migration
         }
 
         /// <summary>
-        /// The read and the write are separate steps, so two threads counting the same name at once
-        /// can lose an increment.
+        /// The count is updated atomically, so two threads counting the same name at once are both
+        /// counted.
         /// </summary>
         public void LogFolderTypeUsage(string name)
         {
-            if (MigratedFolderTypes.TryGetValue(name, out var usageCount))
-            {
-                MigratedFolderTypes[name] = usageCount + 1;
-            }
-            else
-            {
-                MigratedFolderTypes[name] = 1;
-            }
+            MigratedFolderTypes.AddOrUpdate(name, 1, (key, usageCount) => usageCount + 1);
         }
 
         public void HierarchyReadTime(TimeSpan time)
