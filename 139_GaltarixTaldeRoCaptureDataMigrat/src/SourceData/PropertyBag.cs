@@ -111,8 +111,8 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
     {
       if (bag == null) return false;
 
-      return _activityVariantValidityStates.SequenceEqual(bag._activityVariantValidityStates)
-             && _activityVariantVerificationStates.SequenceEqual(bag._activityVariantVerificationStates);
+      return ActivityVariantValidityStates.SequenceEqual(bag.ActivityVariantValidityStates)
+             && ActivityVariantVerificationStates.SequenceEqual(bag.ActivityVariantVerificationStates);
     }
 
     private void EnsureLoaded()
