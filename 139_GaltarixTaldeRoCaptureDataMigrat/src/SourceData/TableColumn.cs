@@ -182,9 +182,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
         public bool AllFieldChanges { get; set; }
 
         /// <summary>
-        /// Ignored and AllFieldChanges are not copied, and the cloned rectangles are collected in a
-        /// local list that is never attached to the clone, so the clone always has no page
-        /// rectangles.
+        /// Creates a copy of the column, including its settings and cloned page rectangles.
         /// </summary>
         internal TableColumn Clone()
         {
@@ -202,13 +200,14 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
                 TableColumnIndex = TableColumnIndex,
                 Tag = Tag,
                 ExcludeFromAnalytics = ExcludeFromAnalytics,
-                MaskValueInAnalytics = MaskValueInAnalytics
+                MaskValueInAnalytics = MaskValueInAnalytics,
+                Ignored = Ignored,
+                AllFieldChanges = AllFieldChanges
             };
 
-            var pageRectangles = new System.Collections.Generic.List<IPageRectangle>();
             foreach (var rect in _pageRectangles)
             {
-                pageRectangles.Add(rect.Clone());
+                instance._pageRectangles.Add((PageRectangle)rect.Clone());
             }
             return instance;
         }
