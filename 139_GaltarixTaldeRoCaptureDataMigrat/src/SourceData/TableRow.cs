@@ -22,6 +22,8 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
 
         private IList<IPageRectangle> _pageRectangles = new List<IPageRectangle>();
 
+        private readonly System.Collections.ObjectModel.Collection<TableCell> _cellsList = new System.Collections.ObjectModel.Collection<TableCell>();
+
         /// <summary>
         /// Initializes a new instance of <see cref="TableRow"/> class.
         /// </summary>
@@ -59,9 +61,9 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
         [ObjectTypeMember]
         public System.Collections.ObjectModel.Collection<TableCell> CellsList
         {
-            // Each read returns a new empty collection, so cells added through this property are
-            // not kept on the row.
-            get { return new System.Collections.ObjectModel.Collection<TableCell>(); }
+            // Each read returns the row's own collection, so cells added through this property are
+            // kept on the row.
+            get { return _cellsList; }
         }
 
         /// <summary>
