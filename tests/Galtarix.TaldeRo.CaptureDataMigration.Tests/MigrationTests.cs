@@ -5,6 +5,7 @@ using System.Configuration;
 using System.Data;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Threading;
 using System.Threading.Tasks;
 using Galtarix.CEBPM.DataLayer.Implementation.Model;
@@ -252,6 +253,23 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.Tests
             var stored = Utils.DeserializeFromBytes<FolderPlainPropertiesData>(Utils.SerializeToBytes(properties));
             Assert.Equal("Batch 1", stored.DisplayName);
             Assert.Equal(new[] { "Customer" }, stored.TextExtensions.Keys);
+        }
+
+        [Fact]
+        public void AFileReferencedByADocumentAndByItsPageIsStoredOnceUnderOneId()
+        {
+            var hierarchy = new Hierarchy();
+            DestinationBinaryData.Row row = DestinationBinaryData.GetNewRow();
+            row.ContentReference = @"batch\1.tif";
+            MethodInfo process = typeof(BinaryDataReader).GetMethod("ProcessBinaryRow", BindingFlags.NonPublic | BindingFlags.Static);
+            object[] arguments = { Activator.CreateInstance(typeof(IdentityProvider), true), hierarchy, row };
+
+            var asDocumentSource = (BinaryData)process.Invoke(null, arguments);
+            var asPageSource = (BinaryData)process.Invoke(null, arguments);
+
+            Assert.Same(row, Assert.Single(hierarchy.BinaryDataObjects));
+            Assert.Equal(row.Id, asDocumentSource.InternalId.Value);
+            Assert.Equal(row.Id, asPageSource.InternalId.Value);
         }
 
         private class SyncProgress : IProgress<MigrationProgressStatus>

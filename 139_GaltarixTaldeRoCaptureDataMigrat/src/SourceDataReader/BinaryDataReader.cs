@@ -7,6 +7,7 @@ using Galtarix.TaldeRo.CaptureDataMigration.DestinationDataModel;
 using System;
 using System.Collections.Generic;
 using System.Data.SqlClient;
+using System.Runtime.CompilerServices;
 using System.Threading.Tasks;
 using DataLayerDb = Galtarix.CEBPM.DataLayer.Implementation.Database;
 
@@ -177,13 +178,17 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
 		}
 
 		/// <summary>
-		/// Gives the row a new id and registers it with the hierarchy. A file referenced twice has
-		/// its id replaced and is added again, so earlier references keep the old id.
+		/// Gives the row a new id and registers it with the hierarchy. A file referenced twice keeps
+		/// the id it got first and is registered only once.
 		/// </summary>
 		private static BinaryData ProcessBinaryRow(IdentityProvider idProvider, Hierarchy hierarchy, DestinationBinaryData.Row sourceBinary)
 		{
-			sourceBinary.Id = idProvider.GenerateBinaryDataIdentity();
-			hierarchy.AddBinaryRow(sourceBinary);
+			if (!ProcessedRows.TryGetValue(sourceBinary, out object processed))
+			{
+				sourceBinary.Id = idProvider.GenerateBinaryDataIdentity();
+				hierarchy.AddBinaryRow(sourceBinary);
+				ProcessedRows.Add(sourceBinary, new object());
+			}
 			return ConvertRowToBinaryObj(sourceBinary);
 		}
 
@@ -233,5 +238,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
 		}
 
 		static readonly Logger Logger = Logger.GetAssemblyLogger();
+
+		private static readonly ConditionalWeakTable<DestinationBinaryData.Row, object> ProcessedRows = new ConditionalWeakTable<DestinationBinaryData.Row, object>();
 	}
 }
