@@ -169,8 +169,8 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
           binaryRefs[doc.OriginalId] = docBinaries;
         }
 
-        // Add throws if the same page id appears twice for one document.
-        docBinaries.PagesBinaries.Add(pageId, pageBinaries);
+        // A page id seen again for one document replaces its earlier entry.
+        docBinaries.PagesBinaries[pageId] = pageBinaries;
       }
 
       if (extensions.TryGetValue(pageId, out List<Extension> pageExt))
