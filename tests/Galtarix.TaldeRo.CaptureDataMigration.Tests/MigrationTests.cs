@@ -272,6 +272,17 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.Tests
             Assert.Equal(row.Id, asPageSource.InternalId.Value);
         }
 
+        [Fact]
+        public void StoredClassificationResultsOfTheDefaultsLengthAreMigrated()
+        {
+            string defaults = (string)typeof(Utils).GetField("EmptyClassResults", BindingFlags.NonPublic | BindingFlags.Static).GetRawConstantValue();
+            Assert.Empty(Utils.ConvertClassificationResults(defaults));
+
+            var converted = Utils.ConvertClassificationResults(defaults.Replace("<Confidence>0</Confidence><ResultType>2051<", "<Confidence>1</Confidence><ResultType>2051<"));
+            Assert.Equal(5, converted.Count);
+            Assert.Equal(1, converted[0].Confidence);
+        }
+
         private class SyncProgress : IProgress<MigrationProgressStatus>
         {
             private readonly Action<MigrationProgressStatus> _report;

@@ -17,7 +17,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
   internal static class Utils
   {
     /// <summary>
-    /// XML of the default classification results. Input of exactly this length converts to an empty
+    /// XML of the default classification results. Input equal to this text converts to an empty
     /// list instead of being parsed.
     /// </summary>
     private const string EmptyClassResults =
@@ -60,12 +60,11 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
     }
 
     /// <summary>
-    /// Treats any input with the same length as emptyConstant as an empty list. It does not compare
-    /// the content.
+    /// Treats any input equal to emptyConstant as an empty list.
     /// </summary>
     internal static IList<T> DeserializeXml<T>(string xml, string emptyConstant)
     {
-      return xml.Length == emptyConstant.Length 
+      return string.Equals(xml, emptyConstant, StringComparison.Ordinal) 
         ? new List<T>() 
         : ListSerializer.Deserialize<T>(xml);
     }
