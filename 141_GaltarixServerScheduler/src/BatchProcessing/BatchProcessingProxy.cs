@@ -106,6 +106,10 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                     // The child receives the pipe and event names and is expected to signal the
                     // event once its endpoint is ready. Until then the channel below cannot
                     // connect.
+                    if (_process != null)
+                    {
+                        _process.Dispose();
+                    }
                     _process = CreateProcess(BatchProcessingProcessPath, pipeName, mutexName);
 
                     // This waits up to 300 seconds. Whether the child exited early or timed out,
@@ -175,6 +179,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                     catch (Exception)
                     {
                     }
+                    _process.Dispose();
                     _process = null;
                 }
                 throw;
@@ -279,7 +284,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
             finally
             {
                 //just to be on the save side, make sure the process finishes
-                if (!_process.HasExited)
+                if (_process != null && !_process.HasExited)
                 {
                     _process.Kill();
                 }
@@ -401,6 +406,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                             // starts with the next task.
                             _batchProcessingProcess.CancelActiveBatch();
                             cancelSend = true;
+                            _forceStoppingBatchProcessingProxy = false;
                         }
                         else
                         {
@@ -469,7 +475,14 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
                         { 
                         }
 
-                        Restart();
+                        try
+                        {
+                            Restart();
+                        }
+                        catch (Exception restartEx)
+                        {
+                            _logger.LogBatchProcessingProxy(LogLevel.Warning, _id, restartEx.Message);
+                        }
                     }
                     else
                     {
@@ -484,7 +497,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
             // running. If the process is not running BPPCount will be adjusted.
             if (!mustKillBPP)
             {
-                _batchProcessingManager.MustStopProxy(_id, _process.HasExited);
+                _batchProcessingManager.MustStopProxy(_id, _process == null || _process.HasExited);
             }
 
             _logger.LogBatchProcessingProxy(LogLevel.Debug, _id, "End BatchLoop");
