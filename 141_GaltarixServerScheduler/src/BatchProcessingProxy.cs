@@ -132,6 +132,10 @@ namespace Galtarix.Server.Scheduler
         {
             try
             {
+                if (m_Process != null)
+                {
+                    m_Process.Dispose();
+                }
                 m_Process = new Process();
                 m_Process.StartInfo.FileName = this.m_BatchProcessingProcessPath;
                 // The pipe address is the only argument given to the child process, which is
@@ -413,7 +417,14 @@ namespace Galtarix.Server.Scheduler
                         catch
                         {
                         }
-                        Restart();
+                        try
+                        {
+                            Restart();
+                        }
+                        catch (Exception exRestart)
+                        {
+                            m_Logger.LogBatchProcessingProxy(LogLevel.ERROR, m_Id, exRestart.Message);
+                        }
                     }
                     else
                     {
