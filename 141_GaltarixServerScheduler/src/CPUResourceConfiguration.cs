@@ -94,7 +94,7 @@ namespace Galtarix.Server.Scheduler
         /// </summary>
         public override bool Equals(object obj)
         {
-            return this == ((CPUResourceConfiguration)obj);
+            return this == (obj as CPUResourceConfiguration);
         }
 
         /// <summary>
@@ -113,6 +113,9 @@ namespace Galtarix.Server.Scheduler
                 return true;
             if (ReferenceEquals(Conf1, null) || ReferenceEquals(Conf2, null))
                 return false;
+
+            if (Conf1.RecognitionProcessCounters == null || Conf2.RecognitionProcessCounters == null)
+                return Conf1.RecognitionProcessCounters == Conf2.RecognitionProcessCounters;
 
             if (Conf1.RecognitionProcessCounters.Count != Conf2.RecognitionProcessCounters.Count)
                 return false;
