@@ -403,6 +403,8 @@ namespace Galtarix.Server.Scheduler
                         m_Process.Kill();
                     }
 
+                    m_Process.Dispose();
+
                     // A null m_Process makes TaskLoop call Start again and makes a repeat Stop
                     // only log a warning.
                     m_Process = null;
@@ -585,7 +587,8 @@ namespace Galtarix.Server.Scheduler
                         // -------------------------------------------------------------------------
                     
                         // Evaluate logging, update counters:
-                        if (oTask.TaskState == eTask.Error)
+                        m_PerformanceTimerMutex.WaitOne( );
+                        if (oTask.TaskState != eTask.Error)
                         {
                             if (oTask.ServerInstance == 0)
                             {
@@ -599,6 +602,7 @@ namespace Galtarix.Server.Scheduler
 
                             m_PageCounter += oTask.PageCount;
                         }
+                        m_PerformanceTimerMutex.ReleaseMutex( );
 
                         // Evaluation of error results: --------------------
                         if ( Task.ErrorCode != eReturnCode.NoError )
@@ -694,8 +698,8 @@ namespace Galtarix.Server.Scheduler
                     if (m_bNumberOfOCRProcessesChanged)
                     {
                         m_Logger.LogExtractionProxy(Interface.LogLevel.INFO, m_Id, string.Format("Changing Recognition Processes to {0}", m_NumberOfOCRProcesses));
-                        m_ExtractionProcess.SetNumberOfOCRProcesses(m_NumberOfOCRProcesses);
                         m_bNumberOfOCRProcessesChanged = false;
+                        m_ExtractionProcess.SetNumberOfOCRProcesses(m_NumberOfOCRProcesses);
                     }
 
                     NewTask = m_ExtractionProcess.ProcessTask(Task, bEmptyActivationCodes);
