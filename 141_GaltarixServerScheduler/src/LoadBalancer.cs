@@ -170,7 +170,8 @@ namespace Galtarix.Server.Scheduler
             TimeSpan tsMinimumTimespan = new TimeSpan(0, 1, 0);
 
             m_CalculateMutex.WaitOne();
-
+            try
+            {
             if (!m_StopLoadBalancer)
             {
                 Int32 NewBPPCount;
@@ -253,8 +254,12 @@ namespace Galtarix.Server.Scheduler
                 m_Logger.LogLoadBalancer(LogLevel.LOGLEVEL_TRACE, "Stop CalculateTargetConfiguration");
             }
 
-            // This release is not in a finally block, so an exception above leaves the mutex held.
-            m_CalculateMutex.ReleaseMutex();
+            }
+            finally
+            {
+                // The release runs in a finally block, so an exception above still frees the mutex.
+                m_CalculateMutex.ReleaseMutex();
+            }
         }
 
         /// <summary>
@@ -366,9 +371,9 @@ namespace Galtarix.Server.Scheduler
                 {
                     if (bSystemIsIdle)
                     {
-                        // TimeSpan.Minutes is only the minutes part (0-59), not the total. A
-                        // partition unused for exactly one hour looks recently used again.
-                        if (oPartition.GetLastUsed().Minutes < m_TimeBeforeTerminatingEPs)
+                        // TotalMinutes covers the whole idle time, so a partition unused for an
+                        // hour or more is not seen as recently used.
+                        if (oPartition.GetLastUsed().TotalMinutes < m_TimeBeforeTerminatingEPs)
                         {
                             info.KeepTargetConfiguration = true;
                             return;
@@ -448,18 +453,26 @@ namespace Galtarix.Server.Scheduler
 
             oConfigInfos.Add(info);
 
+            // A target different from the previous entry starts a new log, containing only the
+            // latest entry.
+            if ((oConfigInfos.Count > 1) && (oConfigInfos[oConfigInfos.Count - 2].TargetEPCount != TargetEPCount))
+            {
+                oConfigInfos.RemoveRange(0, oConfigInfos.Count - 1);
+            }
+
             Int32 FinalEPCount;
             double DiffArea = 0.0;
 
-            // Start is never advanced, so every interval measures from the first entry and is
-            // weighted by that entry's mismatch. Example: with a mismatch of 2, entries at 0, 2
-            // and 5 seconds give 2*2 + 2*5 = 14.
+            // Start advances with each entry, so every interval is weighted by the mismatch at
+            // its start. Example: with a mismatch of 2, entries at 0, 2 and 5 seconds give
+            // 2*2 + 2*3 = 10.
             PartitionConfigurationInfo start = oConfigInfos[0];
             for (Int32 i = 1; i < oConfigInfos.Count; i++)
             {
                 PartitionConfigurationInfo end = oConfigInfos[i];
                 double DiffTime = (end.Time - start.Time).TotalSeconds;
                 DiffArea += Math.Abs(start.CurrentEPCount - start.TargetEPCount) * DiffTime;
+                start = end;
             }
 
             if (bImmediateSwitchRequired)
