@@ -143,7 +143,7 @@ namespace Galtarix.Server.Scheduler
                 if (m_ExtractionProcesses.Count > 0)
                 {
                     bool isSemaphoreSignalled = m_EmptyWait.WaitOne(100);
-                    if (!isSemaphoreSignalled)
+                    if (!isSemaphoreSignalled || m_ExtractionProcesses.Count > 0)
                     {
                         isTimeout = true;
                     }
@@ -238,7 +238,9 @@ namespace Galtarix.Server.Scheduler
             m_ExtractionProcesses.Add(CPUResource);
             // Plugging a process in or out clears the collected processed-page figures, because
             // they were gathered under the old process set.
+            m_ProcessedInfoMutex.WaitOne();
             m_ProcessedInfoCollector.Clear();
+            m_ProcessedInfoMutex.ReleaseMutex();
             CPUResource.Partition = this;
             // Limits are reapplied after adding the process, so the new process receives its
             // recognition limit before it starts running.
@@ -250,7 +252,9 @@ namespace Galtarix.Server.Scheduler
         {
             m_Logger.LogPartition(LogLevel.LOGLEVEL_TRACE, m_Id, String.Format("PlugOut: {0}, WithError={1}", CPUResource.Id, bWithError));
             CPUResource.Partition = null;
+            m_ProcessedInfoMutex.WaitOne();
             m_ProcessedInfoCollector.Clear();
+            m_ProcessedInfoMutex.ReleaseMutex();
             m_ExtractionProcesses.Remove(CPUResource);
             m_ResourceManager.ReleaseCPUResource(CPUResource, bWithError);
 
