@@ -109,6 +109,11 @@ namespace Galtarix.Server.Scheduler
 
             m_ResourceManager.StopAll();
 
+            if (TimerPC != null)
+            {
+                TimerPC.Dispose();
+            }
+
             // The stop flag is set before signalling so the woken loop sees it and returns without
             // running another balancing pass.
             m_bStopLoadBalancing = true;
@@ -421,10 +426,10 @@ namespace Galtarix.Server.Scheduler
             }
             finally
             {
-                m_PartitionMutex.ReleaseMutex();
-
                 // Cleared only when the session manager reports no remaining sessions.
                 m_Loadbalancer.HasPendingBatches = m_BatchSessionManager.HasSesssions;
+
+                m_PartitionMutex.ReleaseMutex();
             }
         }
 
@@ -580,6 +585,10 @@ namespace Galtarix.Server.Scheduler
         private void InitTimer()
         {
             // Fires every 1000 ms to refresh the performance counters.
+            if (TimerPC != null)
+            {
+                TimerPC.Dispose();
+            }
             TimerPC = new Timer(m_ElapsedTime);
             // Hook up the Elapsed event for the timer. 
             TimerPC.Elapsed += OnTimedEvent;
