@@ -21,6 +21,7 @@ namespace Galtarix.Server.Scheduler.Partitions
         private readonly Queue<InternalSchedulerTask> _taskDoneQueue;
         private readonly SchedulerLogger _logger;
         private readonly int _sessionId;
+        private readonly Process _process;
 
         /// <summary>
         /// Raised from the process Exited event, so it runs on a thread-pool thread, not the
@@ -43,7 +44,7 @@ namespace Galtarix.Server.Scheduler.Partitions
             _logger = SchedulerLogger.GetInstance();
             _sessionId = sessionId;
             _mutex = new Mutex();
-            _semaphore = new Semaphore(0, 1);
+            _semaphore = new Semaphore(0, int.MaxValue);
             _taskList = new List<InternalSchedulerTask>();
             _taskDoneQueue = new Queue<InternalSchedulerTask>();
             _logger.LogSessionProxy(LogLevel.Debug, _sessionId, "Create BatchSession: ProcessID " + processId.ToString(CultureInfo.InvariantCulture) + " SessionID " + sessionId.ToString(CultureInfo.InvariantCulture));
@@ -52,6 +53,7 @@ namespace Galtarix.Server.Scheduler.Partitions
                 Process proc = Process.GetProcessById(processId);
                 proc.EnableRaisingEvents = true;
                 proc.Exited += SessionProcessExited;
+                _process = proc;
             }
             catch (Exception ex)
             {
@@ -82,7 +84,7 @@ namespace Galtarix.Server.Scheduler.Partitions
             oTask.Data = null;
             _taskDoneQueue.Enqueue(oTask);
             // The semaphore is released only when a waiter has registered itself, which keeps its
-            // count within its maximum of one.
+            // count within the number of waiters.
             if (_threadSleepCounter > 0)
             {
                 _threadSleepCounter--;
@@ -144,8 +146,8 @@ namespace Galtarix.Server.Scheduler.Partitions
         }
 
         /// <summary>
-        /// Only drops tasks from the pending list; tasks already in the done queue are still
-        /// returned by WaitForTaskCompleted.
+        /// Drops tasks from the pending list and wakes waiters once none remain; tasks already in
+        /// the done queue are still returned by WaitForTaskCompleted.
         /// </summary>
         public void CancelSession(IEnumerable<InternalSchedulerTask> removedTasks)
         {
@@ -156,6 +158,11 @@ namespace Galtarix.Server.Scheduler.Partitions
                 foreach (var task in removedTasks)
                 {
                     _taskList.Remove(task);
+                }
+                if (_taskList.Count == 0 && _threadSleepCounter > 0)
+                {
+                    _semaphore.Release(_threadSleepCounter);
+                    _threadSleepCounter = 0;
                 }
             }
             catch (Exception ex)
@@ -186,6 +193,8 @@ namespace Galtarix.Server.Scheduler.Partitions
                 if (disposing)
                 {
                     // dispose managed resources
+                    _process.Exited -= SessionProcessExited;
+                    _process.Dispose();
                     _semaphore.Dispose();
                     _mutex.Dispose();
                 }
