@@ -23,9 +23,8 @@ namespace Galtarix.Server.Scheduler.Partitions
       _mutex.WaitOne();
       try
       {
-        // The indexer throws for an unknown id rather than returning null. That means
-        // IsValidSessionId throws instead of returning false, and the null checks in callers are
-        // never reached.
+        // The indexer throws for an unknown id rather than returning null, so the null checks in
+        // callers are never reached.
         session = _batchSessions[sessionId];
       }
       catch (Exception ex)
@@ -206,7 +205,15 @@ namespace Galtarix.Server.Scheduler.Partitions
 
     public bool IsValidSessionId(int sessionId)
     {
-      return InternalGetSessionById(sessionId) != null;
+      _mutex.WaitOne();
+      try
+      {
+        return _batchSessions.ContainsKey(sessionId);
+      }
+      finally
+      {
+        _mutex.ReleaseMutex();
+      }
     }
 
     public int SessionCount()
