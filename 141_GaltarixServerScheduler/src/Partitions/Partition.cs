@@ -111,10 +111,10 @@ namespace Galtarix.Server.Scheduler.Partitions
                 if (_extractionProcessProxies.Count > 0)
                 {
                     // Polls in 100 ms slices because processes leave on their own threads through
-                    // MustTerminate. The loop ends once the list is empty, or when the empty
-                    // signal arrives within a slice.
+                    // MustTerminate. The loop ends once the list is empty; an empty signal left
+                    // over from earlier does not end it while processes remain.
                     bool signaled = _emptyWait.WaitOne(100);
-                    if (signaled == false)
+                    if (signaled == false || _extractionProcessProxies.Count > 0)
                     {
                         bAgainWait = true;
                     }
