@@ -102,6 +102,7 @@ namespace Galtarix.Server.Scheduler.Partitions
             _logger.LogPartitionManager(LogLevel.Debug, "StopAll");
 
             _resourceManager.StopAll();
+            StopTimer();
 
             _stopLoadBalancing = true;
             if (_mreLoadBalancer != null)
@@ -136,6 +137,10 @@ namespace Galtarix.Server.Scheduler.Partitions
                 if (_stopLoadBalancing)
                     return;
 
+                // Reset before the calculation, so a Set that arrives during the calculation
+                // triggers another pass right away.
+                _mreLoadBalancer.Reset();
+
                 try
                 {
                     // Inside the try, so the finally releases the mutex. If WaitOne throws, for
@@ -150,9 +155,6 @@ namespace Galtarix.Server.Scheduler.Partitions
                 }
                 finally
                 {
-                    // Reset after the calculation, so a Set that arrives during the calculation is
-                    // lost; that change waits for the next interval.
-                    _mreLoadBalancer.Reset();
                     _partitionMutex.ReleaseMutex();
                 }
             }
@@ -295,15 +297,13 @@ namespace Galtarix.Server.Scheduler.Partitions
                 session.BatchSessionProxyExited += OnBatchSessionProxyExited;
                 _sessionPartitionMapping[sessionId] = partition;
                 _logger.LogPartitionManager(LogLevel.Info, string.Format("CreateSession: {0}, ProjectName={1}, ProcessID={2}", sessionId, projectName, processId));
+                // Set inside the mutex, so it stays ordered with the update in CloseSession.
+                _loadbalancer.HasPendingBatches = true;
             }
             finally
             {
                 _partitionMutex.ReleaseMutex();
             }
-
-            // Set outside the mutex, so a concurrent CloseSession can reset it to its own view of
-            // HasSessions.
-            _loadbalancer.HasPendingBatches = true;
 
             return sessionId;
         }
@@ -368,9 +368,9 @@ namespace Galtarix.Server.Scheduler.Partitions
             }
             finally
             {
-                _partitionMutex.ReleaseMutex();
                 // Cleared only when the session manager has no sessions left at all.
-                _loadbalancer.HasPendingBatches = _batchSessionManager.HasSessions;             
+                _loadbalancer.HasPendingBatches = _batchSessionManager.HasSessions;
+                _partitionMutex.ReleaseMutex();
             }
         }
 
@@ -477,8 +477,18 @@ namespace Galtarix.Server.Scheduler.Partitions
             }
         }
 
+        private void StopTimer()
+        {
+            if (_timerPc != null)
+            {
+                _timerPc.Elapsed -= OnTimedEvent;
+                _timerPc.Dispose();
+            }
+        }
+
         private void InitTimer()
         {
+            StopTimer();
             _timerPc = new Timer(ELAPSED_TIME);
             _timerPc.Elapsed += OnTimedEvent;
             _timerPc.Enabled = true;
