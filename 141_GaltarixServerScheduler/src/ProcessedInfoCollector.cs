@@ -36,6 +36,10 @@ namespace Galtarix.Server.Scheduler
           ProcessedPageCount += processedInfo.ProcessedPageCount;
         }
 
+        // With no pages in the samples the average is 1.0, as with no samples.
+        if (TotalPageCount == 0)
+          return 1.0;
+
         // Ratio over the retained samples, e.g. 80 of 100 pages and 20 of 100 gives 100/200 = 0.5.
         return (double)ProcessedPageCount / (double)TotalPageCount;
       }
