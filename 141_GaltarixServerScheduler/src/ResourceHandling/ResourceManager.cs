@@ -83,11 +83,11 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
             _resourceMutex.WaitOne();
 
             _run = false;
-            while (_available.Count > 0)
+            foreach (int id in _available.ToArray())
             {
                 // Only idle proxies are stopped here. Proxies still in use are stopped when they
                 // come back through ReleaseCPUResource, because _run is now false.
-                StopAndRemoveResource(_resourcePool[_available[0]]);
+                StopAndRemoveResource(_resourcePool[id]);
             }
 
             _resourceMutex.ReleaseMutex();
@@ -197,9 +197,11 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
 
         private void ControlPool()
         {
+            bool bLocked = false;
             try
             {
                 _resourceMutex.WaitOne();
+                bLocked = true;
 
                 int delta = 0;
 
@@ -239,6 +241,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                 }
 
                 _resourceMutex.ReleaseMutex();
+                bLocked = false;
 
                 // Read after releasing the mutex, so the count may already be stale. Subscribers
                 // have to tolerate finding nothing to fetch.
@@ -258,6 +261,10 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
             catch (Exception ex)
             {
                 _logger.LogScheduler(LogLevel.Error, string.Format("Exception in ControlPool, {0}", ex.ToString()));
+                if (bLocked)
+                {
+                    _resourceMutex.ReleaseMutex();
+                }
             }
         }
 
@@ -272,7 +279,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
             try
             {
                 // Stop runs before the maps are cleared. If it throws, the proxy stays in both
-                // _available and _resourcePool, and StopAll's loop would hit the same proxy again.
+                // _available and _resourcePool.
                 resource.Stop(false);   // Release any fetched tasks and stop processing.
                 _available.Remove(resource.Id);
                 _resourcePool.Remove(resource.Id);
