@@ -74,8 +74,8 @@ namespace Galtarix.Server.SchedulerService
         /// The context information associated with this installer is invalid. </exception>
         public override void Install(IDictionary stateSaver)
         {
-            RegistryKey objHklmSystem, objHklmCCSet, objCtrlSvc;
-            RegistryKey objResult;
+            RegistryKey objHklmSystem = null, objHklmCCSet = null, objCtrlSvc = null;
+            RegistryKey objResult = null;
             String sAgentAccountUsername = "";
             String sAgentAccountPassword = "";
             String sAgentDisplayName = "";
@@ -212,6 +212,14 @@ namespace Galtarix.Server.SchedulerService
             catch (Exception ex)
             {
                 Console.WriteLine("An exception was thrown during service installation:\n" + ex.ToString());
+                throw;
+            }
+            finally
+            {
+                if (objResult != null) objResult.Close();
+                if (objCtrlSvc != null) objCtrlSvc.Close();
+                if (objHklmCCSet != null) objHklmCCSet.Close();
+                if (objHklmSystem != null) objHklmSystem.Close();
             }
         }
 
