@@ -122,6 +122,7 @@ namespace Galtarix.Server.SchedulerService
 
                 EventLog.WriteEntry(SchedulerService.sSource, sLogEntry,
                   EventLogEntryType.Error, 120);                
+                throw;
             }
         }
 
