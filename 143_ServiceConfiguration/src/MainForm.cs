@@ -109,8 +109,10 @@ namespace ServiceConfiguration
 			{
 				InitializeLogonAcControls();
 			}
-			catch (Exception)
+			catch (Exception ex)
 			{
+				MessageBox.Show(ex.Message, Oemization.Instance.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				gpbLogonAC.Enabled = false;
 			}
 			finally
 			{
