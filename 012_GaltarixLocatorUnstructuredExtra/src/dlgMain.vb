@@ -105,7 +105,7 @@ Public Class dlgMain
         End If
 
         _iDocumentViewer = iDocumentViewer
-        _iDocumentViewer.ZoneInformation = IDocumentViewer.eZoneInformation.eInputAndLocated
+        If _iDocumentViewer IsNot Nothing Then _iDocumentViewer.ZoneInformation = IDocumentViewer.eZoneInformation.eInputAndLocated
 
         If _iDocumentViewer Is Nothing Then
             EnableTestResults(False)

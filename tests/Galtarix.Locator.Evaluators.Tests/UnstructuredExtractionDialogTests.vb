@@ -51,4 +51,18 @@ Public Class UnstructuredExtractionDialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Start_WithoutAViewer_OpensWithTheSubFieldsAndNoTest()
+        Dim method As New CscUnstructuredExtractionLocatorClass()
+        method.AddSubField("Date")
+        Dim project As CscProject = Nothing
+        Dim invoice As CscClass = Nothing
+        Dim locator = LocatorsOf(project, invoice, Named("Extraction", method))
+        Using dialog As New dlgMain()
+            dialog.Start(project, invoice, New List(Of String), locator, Nothing, Nothing)
+            Assert.Equal({"Date"}, Find(Of UltraGrid)(dialog, "ugSubFieldGrid").Rows.Select(Function(r) CStr(r.Cells(0).Value)).ToArray())
+            Assert.False(Find(Of Control)(dialog, "_testDropDownButton").Enabled)
+        End Using
+    End Sub
+
 End Class
