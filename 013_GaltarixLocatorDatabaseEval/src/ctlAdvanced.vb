@@ -97,7 +97,7 @@ Public Class ctlAdvanced
 
     Private Sub OnEditKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles editRecordDistance.KeyPress, editRecordThreshold.KeyPress, editSingleFieldDistance.KeyPress, editSingleFieldThreshold.KeyPress
         'Make TextBox accept only number
-        If Not Char.IsNumber(e.KeyChar) Then
+        If Not Char.IsNumber(e.KeyChar) AndAlso e.KeyChar <> ControlChars.Back Then
             e.Handled = True
         End If
     End Sub
@@ -133,7 +133,7 @@ Public Class ctlAdvanced
         End If
     End Sub
     Private Sub editSingleFieldThreshold_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles editSingleFieldThreshold.TextChanged
-        If Not m_UpdateData Then
+        If Not m_UpdateData AndAlso editSingleFieldThreshold.Text <> "" Then
             ' Only digits get through OnEditKeyPress, so the text holds a whole percent, e.g. "45"
             ' becomes 0.45.
             m_SingleFieldThreshold = Convert.ToInt32(editSingleFieldThreshold.Text) / 100
@@ -144,21 +144,21 @@ Public Class ctlAdvanced
         End If
     End Sub
     Private Sub editSingleFieldDistance_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles editSingleFieldDistance.TextChanged
-        If Not m_UpdateData Then
+        If Not m_UpdateData AndAlso editSingleFieldDistance.Text <> "" Then
             m_SingleFieldDistance = Convert.ToInt32(editSingleFieldDistance.Text) / 100
             Modified = True
             UpdateData(False)
         End If
     End Sub
     Private Sub editRecordThreshold_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles editRecordThreshold.TextChanged
-        If Not m_UpdateData Then
+        If Not m_UpdateData AndAlso editRecordThreshold.Text <> "" Then
             m_RecordThreshold = Convert.ToInt32(editRecordThreshold.Text) / 100
             Modified = True
             UpdateData(False)
         End If
     End Sub
     Private Sub editRecordDistance_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles editRecordDistance.TextChanged
-        If Not m_UpdateData Then
+        If Not m_UpdateData AndAlso editRecordDistance.Text <> "" Then
             m_RecordDistance = Convert.ToInt32(editRecordDistance.Text) / 100
             Modified = True
             UpdateData(False)

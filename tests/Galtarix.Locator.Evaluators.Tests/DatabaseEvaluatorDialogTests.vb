@@ -89,4 +89,16 @@ Public Class DatabaseEvaluatorDialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AThresholdClearedAndTypedAnew_IsKeptInTheEvaluatorWhenTheDialogCloses()
+        Dim evaluator As CscDatabaseEvaluatorClass = Nothing
+        Using dialog = Started(evaluator)
+            Dim threshold = Find(Of Infragistics.Win.UltraWinEditors.UltraTextEditor)(dialog, "editSingleFieldThreshold")
+            threshold.Text = ""
+            threshold.Text = "75"
+            Find(Of Button)(dialog, "btnClose").PerformClick()
+            Assert.Equal(0.75, evaluator.SingleFieldThreshold)
+        End Using
+    End Sub
+
 End Class
