@@ -117,7 +117,9 @@ Partial Public Class ctlMappingGrid
 				End If
 			Next i
 
-			DatabaseEvalGrid.Rows(0).Selected = True
+			If DatabaseEvalGrid.Rows.Count > 0 Then
+				DatabaseEvalGrid.Rows(0).Selected = True
+			End If
 
 			DatabaseEvalGrid.Update()
 			DatabaseEvalGrid.UpdateData()
@@ -176,6 +178,9 @@ Partial Public Class ctlMappingGrid
 				End If
 			Next i
 
+		Else
+			ReDim m_strLocFields(0)
+			m_strLocFields(0) = My.Resources.ctlMappingGrid_lng.NoLocator
 		End If
 
 		' The row count here comes from the evaluator's field count, while FillGrid uses the
