@@ -22,7 +22,11 @@ Public Class ctlTestResult
 
         If oLocatorDef Is Nothing = False Then
             ' Only the field's first alternative is shown.
-            InitGrid(arrFieldNames, oField.Alternatives.ItemByIndex(0))
+            If oField.Alternatives.Count > 0 Then
+                InitGrid(arrFieldNames, oField.Alternatives.ItemByIndex(0))
+            Else
+                ClearResultGrid()
+            End If
         End If
     End Sub
 
