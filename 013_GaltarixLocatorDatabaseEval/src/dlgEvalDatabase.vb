@@ -143,7 +143,7 @@ Public Class dlgEvalDatabase
 
         pApplicationWindow.ShowDatabaseDialog()
         FillDatabaseCombo()
-        EnableTestResults(True)
+        EnableTestResults(Not (m_oXDoc Is Nothing))
 
         CtlMappingGrid1.CheckFieldTypes()
 
@@ -164,7 +164,7 @@ Public Class dlgEvalDatabase
             ' The combo text is passed as shown, including the placeholder text.
             CtlMappingGrid1.FillGrid(m_oProject, cmbDatabase.Text)
 
-            EnableTestResults(True)
+            EnableTestResults(Not (m_oXDoc Is Nothing))
             RaiseEvent Modified()
         End If
     End Sub
