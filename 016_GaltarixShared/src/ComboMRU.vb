@@ -38,7 +38,10 @@ Public Class ComboMRU
         value = 100
       End If
       m_Capacity = value
-      ReDim m_MRU(m_Capacity)
+      ReDim Preserve m_MRU(m_Capacity)
+      If m_CapacityUsed > m_Capacity Then
+        m_CapacityUsed = m_Capacity
+      End If
     End Set
   End Property
 

@@ -107,6 +107,18 @@ Public Class MenuAndDialogTests
     End Sub
 
     <Fact>
+    Public Sub RecentEntriesStayWhenTheCapacityShrinks()
+        Using mru As New ComboMRU()
+            For Each entry In {"a", "b", "c", "d"}
+                mru.Text = entry
+            Next
+            mru.Capacity = 2
+            mru.Text = "e"
+            Assert.Equal({"e", "d"}, mru.ValueList.ValueListItems.Cast(Of Infragistics.Win.ValueListItem)().Select(Function(i) i.DisplayText).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NotAgainIsTakenOnlyWithOK()
         Dim notAgain As Boolean
         Dim shownText As String = Nothing
