@@ -146,6 +146,7 @@ Public Module Culture
                     li = New LanguageItem(strName, strValue)
                     m_InstalledLanguages.Add(li)
                 Next
+                languageKey.Close()
             End If
         Catch ex As Exception
             ' Errors are shown to the user and swallowed. Entries added before the failure
