@@ -105,9 +105,12 @@ Public Class KBConflict
         End If
 
         Dim Reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New IO.StringReader(Xml))
-        Dim NewList As KBConflict = DirectCast(m_Serializer.Deserialize(Reader), KBConflict)
-        Reader.Close()
-        Return NewList
+        Try
+            Dim NewList As KBConflict = DirectCast(m_Serializer.Deserialize(Reader), KBConflict)
+            Return NewList
+        Finally
+            Reader.Close()
+        End Try
     End Function
 
     Public Shared Function GetFilePath(ByVal DirectoryName As String, _
