@@ -61,9 +61,13 @@ Public Class KBConflictList
         End If
 
         Dim Reader As System.IO.TextReader = New System.IO.StreamReader(Path)
-        Dim NewList As KBConflictList = DirectCast(m_Serializer.Deserialize(Reader), KBConflictList)
-        Reader.Close()
-        Reader.Dispose()
+        Dim NewList As KBConflictList = Nothing
+        Try
+            NewList = DirectCast(m_Serializer.Deserialize(Reader), KBConflictList)
+        Finally
+            Reader.Close()
+            Reader.Dispose()
+        End Try
         Return NewList
     End Function
 
