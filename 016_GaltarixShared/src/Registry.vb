@@ -5,11 +5,11 @@ Imports Microsoft.Win32
 Public Class Registry : Implements IRegistry
 
     Private Structure GUID
-        Public Bytes() As Byte
+        <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=16)> Public Bytes() As Byte
     End Structure
 
-    Private Declare Function CoCreateGuid Lib "OLE32.dll" (ByVal tGUID As GUID) As Int32
-    Private Declare Function StringFromGUID2 Lib "OLE32.dll" (ByVal tGUID As GUID, ByVal lpszString As String, ByVal lMax As Int32) As Int32
+    Private Declare Function CoCreateGuid Lib "OLE32.dll" (ByRef tGUID As GUID) As Int32
+    Private Declare Function StringFromGUID2 Lib "OLE32.dll" (ByRef tGUID As GUID, ByVal lpszString As String, ByVal lMax As Int32) As Int32
 
     ''' <summary>
     ''' Root Keys of System-Registry
