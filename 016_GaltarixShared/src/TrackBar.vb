@@ -485,6 +485,9 @@ Public Property Orientation() As System.Windows.Forms.Orientation
                     End If
             End Select
         End If
+
+        pn.Dispose()
+        ia.Dispose()
     End Sub
 
 #End Region
@@ -691,7 +694,11 @@ Public Property Orientation() As System.Windows.Forms.Orientation
         ' is 78 and the range 0..10 gives 77 / 10 = 7.7. The handle's left edge is then start +
         ' CInt(offset * step) - 5, which centres the 11-pixel handle on its tick. For example,
         ' value 3 gives 13 + 23 - 5 = 31, and value 10 gives 85, centred on 90.
-        m_TickStep = (m_TickWidth - 1) / (m_ValueWidth - 1)
+        If m_ValueWidth > 1 Then
+            m_TickStep = (m_TickWidth - 1) / (m_ValueWidth - 1)
+        Else
+            m_TickStep = 0
+        End If
 
         ' Based on the current value, calculate the position of the handle
         m_HandlePos = m_TickStart + CInt((m_Value - Me.m_Minimum) * m_TickStep) - 5
