@@ -108,9 +108,11 @@ Public Class ctlCustomizeHotkeysGrid
                 ' they only select rows, and every row is disabled.
                 Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.OnCellActivate
                 Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).CellClickAction = CellClickAction.Edit
+                Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).CellActivation = Activation.AllowEdit
                 Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).Header.ToolTipText = CType(resMgr.GetString("ColumnShortcutTooltip"), String)
                 Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.OnCellActivate
                 Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).CellClickAction = CellClickAction.Edit
+                Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).CellActivation = Activation.AllowEdit
                 Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).Header.ToolTipText = CType(resMgr.GetString("ColumnHotkeyTooltip"), String)
                 Me.grid.DisplayLayout.Override.AllowUpdate = DefaultableBoolean.True
 
@@ -143,7 +145,7 @@ Public Class ctlCustomizeHotkeysGrid
             If (Not Me.grid.DisplayLayout.Override.AllowUpdate = DefaultableBoolean.False) Then
                 ' True while a shortcut or hotkey cell of the active row is activated and the grid
                 ' accepts updates.
-                If (Me.grid.ActiveRow.Cells(colShortcutKey).Activated Or Me.grid.ActiveRow.Cells(colHotkeyKey).Activated) Then
+                If (Me.grid.ActiveRow IsNot Nothing AndAlso (Me.grid.ActiveRow.Cells(colShortcutKey).Activated Or Me.grid.ActiveRow.Cells(colHotkeyKey).Activated)) Then
                     bSuppress = True
                 End If
             End If
