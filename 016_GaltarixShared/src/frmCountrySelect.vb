@@ -75,6 +75,7 @@ Public Class frmCountrySelect
 
     Private Sub UltraComboEditor1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles UltraComboEditor1.KeyPress
         If e.KeyChar = ChrW(Keys.Enter) Then
+            Me.DialogResult = DialogResult.OK
             Me.Close()
             Return
         End If

@@ -107,6 +107,21 @@ Public Class MenuAndDialogTests
     End Sub
 
     <Fact>
+    Public Sub CountryIsTakenWithEnterInTheList()
+        Dim germany As New RegionInfo("de-DE")
+
+        Dim geoId As Integer = WhenShown(
+            Function() New frmCountrySelect().Start(New ArrayList()),
+            Sub(dlg)
+                Dim combo As UltraComboEditor = Find(Of UltraComboEditor)(dlg, "UltraComboEditor1")
+                combo.SelectedItem = combo.Items.First(Function(i) i.DisplayText = germany.DisplayName)
+                GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(combo, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            End Sub)
+
+        Assert.Equal(germany.GeoId, geoId)
+    End Sub
+
+    <Fact>
     Public Sub RecentEntriesStayWhenTheCapacityShrinks()
         Using mru As New ComboMRU()
             For Each entry In {"a", "b", "c", "d"}
