@@ -155,6 +155,8 @@ Public Module modHelp
                End If
             End If
          Catch ex As Exception
+            MessageBox.Show(ex.Message, msgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
          End Try
       Else
          hR = 0
@@ -172,7 +174,7 @@ Public Module modHelp
                                MessageBoxButtons.YesNo, _
                                MessageBoxIcon.Question)
          If sResult = Windows.Forms.DialogResult.Yes Then
-            Dim dlgHelpFile As New OpenFileDialog
+            Using dlgHelpFile As New OpenFileDialog
             With dlgHelpFile
                .Filter = Resources.modHelp_lng.Help_Files & " (*.chm)|*.chm"
                .InitialDirectory = sPath
@@ -186,15 +188,18 @@ Public Module modHelp
                   End If
                End If
             End With
+            End Using
          End If
       End If
    End Sub
 
    Private _helpFileName As String = String.Empty
+   Private _helpAppName As String = String.Empty
    Private Property HelpFileName(ByVal sAppName As String) As String
       Get
-         If String.IsNullOrEmpty(_helpFileName) Then
+         If String.IsNullOrEmpty(_helpFileName) OrElse Not String.Equals(_helpAppName, sAppName) Then
             _helpFileName = sAppName.Remove(sAppName.Length - 3, 3) & "chm"
+            _helpAppName = sAppName
          End If
          Return _helpFileName
       End Get
