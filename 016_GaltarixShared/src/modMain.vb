@@ -67,6 +67,7 @@ Public Module modMain
             maxWidth = Width
          End If
       Next
+      g.Dispose()
 
       maxWidth += 16 ' Add some extra width to accommodate margin and scrollbar thumb 
       cbo.DropDownWidth = Math.Max(maxWidth, cbo.Width)
@@ -82,8 +83,8 @@ Public Module modMain
       Dim rect As Rectangle
       If oForm.WindowState = FormWindowState.Maximized Then
          rect = Windows.Forms.SystemInformation.VirtualScreen
-         If rect.Contains(oForm.Location.X + 4, oForm.Location.Y + 4) = False And _
-         rect.Contains(oForm.Location.X + oForm.Size.Width - 8, oForm.Location.Y - 8) = False Then
+         If rect.Contains(oForm.Location.X + oForm.Size.Width \ 2, oForm.Location.Y + oForm.Size.Height \ 2) = False And _
+         rect.Contains(oForm.Location.X + oForm.Size.Width - 8, oForm.Location.Y + 8) = False Then
             Return False
          End If
       Else
