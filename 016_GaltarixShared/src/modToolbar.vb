@@ -34,7 +34,7 @@ Public Module modToolbar
       For i As Integer = 0 To utm.Tools.Count - 1
          If utm.Tools(i).GetType().Name = "PopupMenuTool" Then
             Dim m As PopupMenuTool = DirectCast(utm.Tools(i), PopupMenuTool)
-            If utm.Tools(i).Tag IsNot "NoAccelerator" Then
+            If Not "NoAccelerator".Equals(utm.Tools(i).Tag) Then
                SetAccelerators(m.Tools)
             End If
          End If
@@ -98,21 +98,21 @@ Public Module modToolbar
       Dim toolIndex As Integer
 
       For toolIndex = 0 To tools.Count - 1
-         If tools(toolIndex).Tag IsNot "NoAccelerator" Then
+         If Not "NoAccelerator".Equals(tools(toolIndex).Tag) Then
             tools(toolIndex).InstanceProps.Caption = tools(toolIndex).SharedProps.Caption
          End If
       Next
 
       ' substitute caption double ampersands with a symbol
       For toolIndex = 0 To tools.Count - 1
-         If tools(toolIndex).Tag IsNot "NoAccelerator" Then
+         If Not "NoAccelerator".Equals(tools(toolIndex).Tag) Then
             tools(toolIndex).InstanceProps.Caption = Replace(tools(toolIndex).InstanceProps.Caption, "&&", "||")
          End If
       Next
 
       ' remove all ampersands from caption
       For toolIndex = 0 To tools.Count - 1
-         If tools(toolIndex).Tag IsNot "NoAccelerator" Then
+         If Not "NoAccelerator".Equals(tools(toolIndex).Tag) Then
             tools(toolIndex).InstanceProps.Caption = Replace(tools(toolIndex).InstanceProps.Caption, "&", "")
          End If
       Next
@@ -124,7 +124,7 @@ Public Module modToolbar
       Dim nAcceleratorCharacterPosition As Integer
 
       For toolIndex = 0 To tools.Count - 1
-         If tools(toolIndex).Tag IsNot "NoAccelerator" Then
+         If Not "NoAccelerator".Equals(tools(toolIndex).Tag) Then
             nAcceleratorCharacterPosition = -1
             For lAcceleratorCharIndex = 0 To Len(tools(toolIndex).InstanceProps.Caption) - 1
                sAcceleratorCharacter = tools(toolIndex).InstanceProps.Caption.Chars(lAcceleratorCharIndex)
@@ -156,7 +156,7 @@ Public Module modToolbar
 
       ' put caption double ampersands
       For toolIndex = 0 To tools.Count - 1
-         If tools(toolIndex).Tag IsNot "NoAccelerator" Then
+         If Not "NoAccelerator".Equals(tools(toolIndex).Tag) Then
             tools(toolIndex).InstanceProps.Caption = Replace(tools(toolIndex).InstanceProps.Caption, "||", "&&")
          End If
       Next
