@@ -23,11 +23,12 @@ Namespace Common
     ''' returns them in string representation.</summary>
     ''' <returns>String representation of the dialog.</returns>
     Public Function FromDialog(dialog As Form) As String
-      Location = dialog.Location
-      Width = dialog.Width
-      Height = dialog.Height
-      ' Location and size are read as they are now, so for a maximized dialog they are its
-      ' maximized bounds.
+      Dim bounds As Rectangle = If(dialog.WindowState = FormWindowState.Maximized, dialog.RestoreBounds, dialog.Bounds)
+      Location = bounds.Location
+      Width = bounds.Width
+      Height = bounds.Height
+      ' For a maximized dialog its restore bounds are read, so the normal location and size
+      ' are kept.
       WindowMaximized = dialog.WindowState = FormWindowState.Maximized
 
       Return ToString()
@@ -68,7 +69,7 @@ Namespace Common
       Else
         ' Only the top-left corner is checked. If it lies off every screen, the dialog keeps the
         ' position it already has.
-        If IsDialogVisible(dialog) AndAlso dialog.Location <> Location Then
+        If Screen.FromPoint(Location).Bounds.Contains(Location) AndAlso dialog.Location <> Location Then
           ' Location has changed and is visible. The dialog has to be moved.
           dialog.Location = Location
         End If
