@@ -206,7 +206,7 @@ Partial Public Class TestLocatorButton
     End Function
 
     ''' <summary>
-    ''' This only sets the flag to True and hides the Dependent entry. Nothing in this class
+    ''' This sets the flag to True, hides the Dependent entry and moves a Dependent mode to Local. Nothing in this class
     ''' reverses it.
     ''' </summary>
     Public Sub SetIsScriptLocator()
@@ -214,6 +214,9 @@ Partial Public Class TestLocatorButton
         _isScriptLocator = True
         Me._toolBarsManager.Tools("TestDependent").SharedProps.Enabled = False
         Me._toolBarsManager.Tools("TestDependent").SharedProps.Visible = False
+        If _testMode = ILocatorDialog.eTestExecutionMode.Dependent Then
+            SetTestExecutionMode(ILocatorDialog.eTestExecutionMode.Local)
+        End If
 
     End Sub
 #End Region
