@@ -128,6 +128,7 @@ Public Class ctlFieldTypeLocScript
                             If (MsgBox(My.Resources.ctlFieldTypeLocScript_lng.Delete_all_, _
                             MsgBoxStyle.YesNo, AppTitle) = MsgBoxResult.Yes) Then
                                 m_oLocatorDef.SubFieldCount = 0
+                                pApplicationWindow.SetProjectModified()
                                 InitSubFieldTree()
                                 grpSubFields.Enabled = False
                                 TreeSubFields.Enabled = False
