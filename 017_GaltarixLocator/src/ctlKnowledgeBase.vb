@@ -117,7 +117,7 @@ Public Class ctlKnowledgeBase
                 oItem = Nothing
                 ' A file whose info cannot be loaded still gets a row, with "?" as sample count
                 ' and the error text. If the failure comes after the row was added, that row is
-                ' kept as it is.
+                ' kept and, if it has no tag yet, is tagged with the error text.
                 Try
                     'Try to load the info of this KB
 
@@ -135,8 +135,8 @@ Public Class ctlKnowledgeBase
 
                     If oKBInfo.KnowledgeBaseType = m_trainableExtractionMethod.Name Then
                         oItem.ImageIndex = 2
-                        oItem.SubItems.Add(oKBInfo.KnowledgeBaseTypeDisplayName)
                     End If
+                    oItem.SubItems.Add(oKBInfo.KnowledgeBaseTypeDisplayName)
 
                     If oKBInfo.KnowledgeBaseAlgo = CscKnowledgeBaseAlgo.cscKnowledgeBaseAlgoStatistical Then
                         oItem.SubItems.Add(My.Resources.ctlKnowledgeBase_lng.AlgoGeneral)
@@ -175,6 +175,8 @@ Public Class ctlKnowledgeBase
                         oItem.SubItems.Add(Exc.Message)
                         ' Error rows carry the message and no KBInfo. Handlers test KBInfo for
                         ' Nothing to tell them apart.
+                        oItem.Tag = New ListViewItemTag(oKBFile, Exc.Message)
+                    ElseIf oItem.Tag Is Nothing Then
                         oItem.Tag = New ListViewItemTag(oKBFile, Exc.Message)
                     End If
 
@@ -235,7 +237,7 @@ Public Class ctlKnowledgeBase
     Private Sub UpdateACButtonState(ByVal AllowDelete As Boolean, _
                                     ByVal AllowLicensing As Boolean, _
                                     ByVal AllowInsertDisplay As Boolean)
-        btnDelete.Enabled = AllowDelete
+        btnDelete.Enabled = AllowDelete AndAlso Not m_oProject.ReadOnly
         btnDisplayLicense.Enabled = AllowInsertDisplay
         btnInsertLicense.Enabled = AllowInsertDisplay
         btnGenerateLicense.Enabled = AllowLicensing
