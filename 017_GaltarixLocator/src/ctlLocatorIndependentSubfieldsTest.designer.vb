@@ -23,7 +23,7 @@ Partial Class ctlLocatorIndependentSubfieldsTest
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ctlLocatorTest))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ctlLocatorIndependentSubfieldsTest))
         Me.Tree_Alternatives = New Galtarix.Memphis.TreeGrid.AxMpsTreeGrid()
         Me.Tree_Alternatives_Panel = New System.Windows.Forms.Panel()
         Me.grpAlternatives = New Infragistics.Win.Misc.UltraGroupBox()
