@@ -238,7 +238,7 @@ Partial Public Class ctlLocatorIndependentSubfieldsTest
                 ' An alternative row takes the subfield index from its parent subfield row.
                 index = Tree_Alternatives.ItemData(Tree_Alternatives.ParentItem(ListIndex))
             Case LEVEL_INFO
-                index = Tree_Alternatives.ItemData(Tree_Alternatives.TopParent(ListIndex))
+                index = Tree_Alternatives.ItemData(Tree_Alternatives.ParentItem(Tree_Alternatives.ParentItem(ListIndex)))
         End Select
         Return index
     End Function
