@@ -804,6 +804,9 @@ Public Class ctlLocatorRegions
                                 LocatorRegion.Width = PixelToMm(MpsSelectionZone.Width, True)
                             End If
                         End If
+                        If LocatorRegion.Left < 0 Then
+                            MpsSelectionZone.Left = MmOrPercentToPixelLT(LocatorRegion.Left, True, LocatorRegion.UnitPercent(CscLocatorRegionUnitPercent.CSC_LOC_REGION_UNIT_PERCENTX), MpsSelectionZone.Width)
+                        End If
                     End If
                     If bIsPercent Then
                         e.Cell.Value = LocatorRegion.Width.ToString("0.00%")
