@@ -30,6 +30,8 @@ Partial Public Class ctlLocatorTest
   Private m_sortUpImage As Image = Nothing
   ' Index of the last highlighted item
   Private _handledIndex As Integer = -1
+  ' Subfield columns are displayed
+  Private m_bSubFields As Boolean
 
   Public Sub New()
 
@@ -123,14 +125,20 @@ Partial Public Class ctlLocatorTest
     Tree_Alternatives.Clear()
     Dim imageStream As System.IO.Stream
     Dim nIndex As Integer
-    ' Sort down image for probably load
-    imageStream = Me.GetType().Module.Assembly.GetManifestResourceStream(Me.GetType(), "Sort.Down.png")
-    m_sortDownImage = Image.FromStream(imageStream)
-    ' Sort up image for probably load
-    imageStream = Me.GetType().Module.Assembly.GetManifestResourceStream(Me.GetType(), "Sort.Up.png")
-    m_sortUpImage = Image.FromStream(imageStream)
+    ' Sort images are loaded once and kept for the lifetime of the control
+    If m_sortDownImage Is Nothing Then
+      ' Sort down image for probably load
+      imageStream = Me.GetType().Module.Assembly.GetManifestResourceStream(Me.GetType(), "Sort.Down.png")
+      m_sortDownImage = Image.FromStream(imageStream)
+    End If
+    If m_sortUpImage Is Nothing Then
+      ' Sort up image for probably load
+      imageStream = Me.GetType().Module.Assembly.GetManifestResourceStream(Me.GetType(), "Sort.Up.png")
+      m_sortUpImage = Image.FromStream(imageStream)
+    End If
 
     m_bHaveResults = False
+    _handledIndex = -1
 
     ' We don't want to see the little caret at the start of each row:
     Tree_Alternatives.RowColText = " "
@@ -155,6 +163,7 @@ Partial Public Class ctlLocatorTest
     ' Sorting is allowed only when every alternative has a page index. A single alternative with
     ' PageIndex -1 turns off both the page column and sorting.
     m_sortable = m_showPageNumber
+    m_bSubFields = (LocatorDef.SubFieldCount > 0)
     m_sortColumnIndex = 0
     m_sortType = SortTypeConstants.SortTypeAscending
     Tree_Alternatives.NoFocusStyle = NoFocusStyleConstants.SolidGrayNoFocusStyle
@@ -237,6 +246,7 @@ Partial Public Class ctlLocatorTest
         Dim row As Integer = Tree_Alternatives.AddItem(alternative.Table.Rows.Count.ToString())
         ' The first state log's info text goes into the locator name column.
         Tree_Alternatives.CellText(row, 1) = CType(alternative.StateLogs(0), CscXDocFieldStateLog).InfoText
+        Tree_Alternatives.ItemData(row) = index
       Next index
       ' Each element of the AlternativeCollection corresponds to an alternative that
       ' was found by the locator. Render those alternatives on a subfield by subfield
@@ -256,9 +266,6 @@ Partial Public Class ctlLocatorTest
           Else
             Tree_Alternatives.CellText(rowIndex, 1) = alternative.Text
           End If
-          ' Store the row's original position in the alternatives collection. DoHighlight reads it
-          ' back to find the right alternative once sorting has moved the rows.
-          Tree_Alternatives.ItemData(rowIndex) = rowIndex
         Else
           ' Never write more subfields than there are columns. Extra subfields on an alternative
           ' are dropped.
@@ -269,6 +276,9 @@ Partial Public Class ctlLocatorTest
             Tree_Alternatives.CellText(rowIndex, CShort(1 + i)) = alternative.SubFields.ItemByIndex(i).Text
           Next
         End If
+        ' Store the row's original position in the alternatives collection. DoHighlight reads it
+        ' back to find the right alternative once sorting has moved the rows.
+        Tree_Alternatives.ItemData(rowIndex) = rowIndex
         ' The source is matched without regard to case. Any other source gives no tooltip.
         If Not String.IsNullOrEmpty(alternative.BarcodeSource) Then
           If alternative.BarcodeSource.ToLowerInvariant().Equals("finereader") Then
@@ -484,11 +494,14 @@ Partial Public Class ctlLocatorTest
     ' Set ToolTip as barcode source
     e.text = Tree_Alternatives.ItemDataString(e.itemIndex)
 
+    ' When sorting is on, map the displayed row to the alternative's index through ItemData.
+    Dim alternativeIndex As Integer = If(m_sortable, Tree_Alternatives.ItemData(e.itemIndex), e.itemIndex)
+
     ' Set ToolTip as confidence
-    If e.column > 0 AndAlso m_oField.Alternatives.ItemByIndex(e.itemIndex).SubFields.Count > 0 Then
+    If e.column > 0 AndAlso m_oField.Alternatives.ItemByIndex(alternativeIndex).SubFields.Count > 0 Then
 
       ' Column 0 is confidence, so cell column n maps to subfield n - 1.
-      Dim subField As CscXDocSubField = m_oField.Alternatives.ItemByIndex(e.itemIndex).SubFields.ItemByIndex(e.column - 1)
+      Dim subField As CscXDocSubField = m_oField.Alternatives.ItemByIndex(alternativeIndex).SubFields.ItemByIndex(e.column - 1)
       Dim confidence As Double
       ' Database locators report the subfield's own confidence, not the combined one.
       If m_oField.LocatorType.ToLower() = "database" Then
@@ -515,7 +528,8 @@ Partial Public Class ctlLocatorTest
     ' PG-1537
     e.retVal = 0
 
-    Select Case m_sortColumnIndex
+    ' Column 1 holds page numbers only when neither subfields nor tables are displayed.
+    Select Case If(m_sortColumnIndex = 1 AndAlso (m_bTables OrElse m_bSubFields), -1S, m_sortColumnIndex)
       Case 0
         ' First column, confidence
         Dim confidence1, confidence2 As Single
