@@ -76,6 +76,7 @@ Public Class ctlLocatorTestMultiLine
         Tree_Alternatives.Clear()
 
         m_bHaveResults = False
+        _handledIndex = -1
 
         Tree_Alternatives.RowColText = " "
         Tree_Alternatives.ItemStyle = ItemStyleConstants.MPS_HOTTREKKING
@@ -340,11 +341,11 @@ Public Class ctlLocatorTestMultiLine
 
         If e.column > 0 Then
 
-            If m_oField.Alternatives.ItemByIndex(e.itemIndex).SubFields.Count > 0 Then
+            If m_oField.Alternatives.ItemByIndex(e.itemIndex).SubFields.Count >= e.column Then
 
                 Dim sTmp As String
-                ' Column 0 holds confidence, so column n shows sub-field n-1. Only a non-empty
-                ' sub-field list is checked here.
+                ' Column 0 holds confidence, so column n shows sub-field n-1. Columns past the
+                ' alternative's sub-fields are skipped above.
                 Dim oSub As XDoc.CscXDocSubField = m_oField.Alternatives.ItemByIndex(e.itemIndex).SubFields.ItemByIndex(e.column - 1)
                 Dim nVal As Double
 
