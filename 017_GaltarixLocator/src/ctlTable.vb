@@ -81,11 +81,11 @@ Public Class ctlTable
 		lblExtractionInfo.Visible = Me.m_bShowExtractionInfo
 		If oField.Alternatives.Count > 0 Then
 			FillTable(oField.Alternatives.ItemByIndex(0).Table)
+			' -1 sends no packed selection range, the same value the toolbar handler uses.
+			DoHighlight(-1, 0)
 		End If
-		' -1 sends no packed selection range, the same value the toolbar handler uses.
-		DoHighlight(-1, 0)
 		If m_bAutomatic = True Then
-			lblExtractionInfo.Text = oField.Alternatives.ItemByIndex(0).Table.ExtractionInfo
+			lblExtractionInfo.Text = If(oField.Alternatives.Count > 0, oField.Alternatives.ItemByIndex(0).Table.ExtractionInfo, "")
 		Else
 			lblExtractionInfo.Text = My.Resources.ctlTable_lng.INFOManual
 		End If
@@ -99,8 +99,8 @@ Public Class ctlTable
 		Me.m_oDocViewer = oDocViewer
 
 		lblExtractionInfo.Visible = Me.m_bShowExtractionInfo
-		FillTable(oTable)
 		If Not Me.m_oTable Is Nothing Then
+			FillTable(oTable)
 			DisplayTable(oTable, 0, 0, eHighlightMode.hmRows)
 			lblExtractionInfo.Text = oTable.ExtractionInfo
 		End If
@@ -173,7 +173,7 @@ Public Class ctlTable
 		If m_bDebug = True Then
 			For i = 0 To Grid.Rows.Count - 1
 				Dim j As Integer
-				For j = 0 To Grid.Rows(i).Cells.Count - 1
+				For j = 0 To Math.Min(Grid.Rows(i).Cells.Count, oTable.Rows.ItemByIndex(i).Cells.Count) - 1
 					Dim oUltraCell As UltraGridCell = Grid.Rows(i).Cells(j)
 					Dim oCell As CscXDocTableCell = oTable.Rows.ItemByIndex(i).Cells.ItemByIndex(j)
 					' The DoubleTag colours are applied after this one, so they override the
@@ -199,8 +199,9 @@ Public Class ctlTable
 		For i = 0 To Grid.DisplayLayout.Bands(0).Columns.Count - 1
 			Dim oUltraColumn As UltraGridColumn = Grid.DisplayLayout.Bands(0).Columns(i)
 			oUltraColumn.CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
-			' Manual columns keep their default header and colour.
-			If oTable.Columns.ItemByIndex(i).Type <> CscXDocInvoiceColumns.ICManual Then
+			' Manual columns, and model columns beyond the extracted ones, keep their default
+			' header and colour.
+			If i < oTable.Columns.Count AndAlso oTable.Columns.ItemByIndex(i).Type <> CscXDocInvoiceColumns.ICManual Then
 				' The extracted column's Name holds the global column ID as text. A
 				' non-numeric name makes CType throw.
 				If Me.ColumnIsMapped(CType(oTable.Columns.ItemByIndex(i).Name, Integer)) Then

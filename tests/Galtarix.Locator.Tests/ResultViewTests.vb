@@ -67,4 +67,18 @@ Public Class ResultViewTests
         Assert.Equal(1, viewer.Object.CurrentAlternativeIndex)
     End Sub
 
+    <Fact>
+    Public Sub TableDisplay_OfAFieldWithoutAlternatives_ShowsNoTable()
+        Dim alternatives As New Mock(Of CscXDocFieldAlternatives)()
+        Dim field As New Mock(Of CscXDocField)()
+        field.SetupGet(Function(f) f.Alternatives).Returns(alternatives.Object)
+        Dim viewer As New Mock(Of IDocumentViewer)()
+
+        Using table As New ctlTable()
+            table.Display(viewer.Object, field.Object, New CscProjectClass())
+            Assert.Null(DirectCast(table.Controls.Find("Grid", True)(0), Infragistics.Win.UltraWinGrid.UltraGrid).DataSource)
+        End Using
+        viewer.Verify(Sub(v) v.DisplayXDocPage(It.IsAny(Of Integer)(), It.IsAny(Of Boolean)()), Times.Never())
+    End Sub
+
 End Class
