@@ -171,8 +171,8 @@ Public Class dlgCreateKnowledgeBase
 		'/// set trainNeeded to lt if KB-file cannot be found
 		trainNeeded = False
 
-		Dim directoryKB As New DirectoryInfo(txtPath.Text)
-		If Not directoryKB.Exists Then
+		Dim directoryKB As DirectoryInfo = If(Len(txtPath.Text) = 0, Nothing, New DirectoryInfo(txtPath.Text))
+		If directoryKB Is Nothing OrElse Not directoryKB.Exists Then
 			trainNeeded = True
 		End If
 
@@ -186,7 +186,7 @@ Public Class dlgCreateKnowledgeBase
 		If trainNeeded Then
 
 			'/// create the directory path if needed
-			If Not Directory.Exists(txtPath.Text) Then
+			If Len(txtPath.Text) > 0 AndAlso Not Directory.Exists(txtPath.Text) Then
 				Directory.CreateDirectory(txtPath.Text)
 			End If
 
