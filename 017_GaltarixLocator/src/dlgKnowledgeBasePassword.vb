@@ -31,7 +31,7 @@ Public Class dlgKnowledgeBasePassword
             m_bCancelClosing = False
         Else
             MsgBox(My.Resources.dlgKnowledgeBasePassword_lng.PasswordNotEqual, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, AppTitle)
-            m_bCancelClosing = True
+            m_bCancelClosing = (DialogResult <> System.Windows.Forms.DialogResult.None)
         End If
     End Sub
 
