@@ -103,7 +103,7 @@ Public Class dlgLocScript
             oXDocNode = oDocNode.GetRepresentation("XDoc")
             If oXDocNode IsNot Nothing Then
                 _xDoc = oXDocNode.XDoc
-                EnableTestResults(True)
+                EnableTestResults(_viewer IsNot Nothing)
             Else
                 EnableTestResults(False)
             End If
