@@ -274,7 +274,7 @@ namespace Galtarix.Transformation.UI.Controls
             if (rangeBase == null)
                 return;
 
-            if (!_ignoreFormat)
+            if (!_ignoreFormat && _numericTextBox != null)
             {
                 _numericTextBox.Text = ConvertValueToText();
             }
