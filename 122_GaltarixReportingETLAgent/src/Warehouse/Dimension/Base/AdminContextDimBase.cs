@@ -16,7 +16,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base
     abstract class AdminContextDimBase : IDimension
     {
         /// <summary>
-        /// Key is never set in the constructor, so it starts at 0, not -1, and GetKey returns 0
+        /// Key starts at -1 in the constructor, so GetKey uses the registry lookup
         /// until SetKeyValue is called.
         /// </summary>
         private int _AdminContextKey;
@@ -44,6 +44,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base
         /// </summary>
         public AdminContextDimBase()
         {
+            Key = -1;
             AdminContextKey = -1;
             IsAdminContextKeySpecified = false;
 
