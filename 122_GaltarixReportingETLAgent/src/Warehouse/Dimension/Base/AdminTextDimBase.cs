@@ -16,11 +16,11 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base
 
 
         /// <summary>
-        /// Key is not set here, so it starts at 0, not -1, and GetKey returns 0 instead of
-        /// consulting the registry unless SetKeyValue is called.
+        /// Key starts at -1 here, so GetKey consults the registry unless SetKeyValue is called.
         /// </summary>
         public AdminTextDimBase()
         {
+            Key = -1;
             AdminTextKey = -1;
             IsAdminTextKeySpecified = false;
             ActionText = "Not set";
