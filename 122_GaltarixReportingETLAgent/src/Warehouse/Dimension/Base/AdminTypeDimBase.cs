@@ -18,6 +18,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension.Base
         public AdminTypeDimBase()
         {
             //Suppress default logic on IsSpecified
+            Key = -1;
             AdminTypeKey = -1;
             // Clears the flag set by the AdminTypeKey setter so the defaults count as unassigned.
             // The same applies to the next two pairs.
