@@ -66,11 +66,11 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Extract
         /// </summary>
         public int ExecuteInt()
         {
-            // SQL Server takes TOP; otherwise ROWNUM is used, which is applied before ORDER BY, so
-            // that branch takes any batchSize pending rows rather than the oldest.
+            // SQL Server takes TOP; otherwise ROWNUM is used, applied after ORDER BY, so both
+            // branches take the oldest batchSize pending rows.
             string subselect = (_stagingProvider is SqlDataProvider ?
                 string.Format("select top {0} batch_edit_key from batch_edit where  etl_job_status = 0 order by action_datetime", _batchSize) :
-                string.Format("select batch_edit_key from (select batch_edit_key from batch_edit where etl_job_status = 0 and rownum <= {0} order by action_datetime)", _batchSize));
+                string.Format("select batch_edit_key from (select batch_edit_key from batch_edit where etl_job_status = 0 order by action_datetime) where rownum <= {0}", _batchSize));
 
             // ret counts rows moved from status 0 to 1; with a batch size of 500 it is at most
             // 500.
