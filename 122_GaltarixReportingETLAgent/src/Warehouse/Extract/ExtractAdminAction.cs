@@ -60,7 +60,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Extract
             // SQL Server takes TOP; otherwise ROWNUM is used.
             string subselect = (_stagingProvider is SqlDataProvider ?
                 string.Format("select top {0} admin_action_key from admin_action where etl_job_status = 0 order by action_datetime", _batchSize) :
-                string.Format("select admin_action_key from (select admin_action_key from admin_action where etl_job_status = 0 and rownum <= {0} order by action_datetime)", _batchSize));
+                string.Format("select admin_action_key from (select admin_action_key from admin_action where etl_job_status = 0 order by action_datetime) where rownum <= {0}", _batchSize));
 
             int ret = _stagingProvider.ExecuteNonQuery(
                 string.Format("update admin_action set etl_job_status = {0} where admin_action_key in ({1})",
