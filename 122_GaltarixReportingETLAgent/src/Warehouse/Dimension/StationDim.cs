@@ -41,6 +41,8 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
 
             int recCount = 0;
 
+            try
+            {
             while (reader.Read())
             {
                 StationDim sDim = new StationDim();
@@ -56,8 +58,11 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
 
                 recCount++;
             }
-
-            reader.Close();
+            }
+            finally
+            {
+                reader.Close();
+            }
 
             _logger.LogInfo(this.GetType(), "Load OK {0} ", recCount.ToString());
 
