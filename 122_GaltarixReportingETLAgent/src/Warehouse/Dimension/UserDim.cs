@@ -47,6 +47,8 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
 
             Int32 count = 0;
 
+            try
+            {
             while (reader.Read())
             {
                 UserDim d = new UserDim();
@@ -61,8 +63,11 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
                 _registry.Add(d.UserLogonName, d);
                 count++;
             }
-
-            reader.Close();
+            }
+            finally
+            {
+                reader.Close();
+            }
 
             _logger.LogInfo(this.GetType(), "Load OK {0} ", count.ToString());
         }
