@@ -89,6 +89,8 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.ETLTask
 
             int recordsMigrated = 0;
             tStagingExistingBatches.BeginLoadData();
+            try
+            {
             while (reader.Read())
             {
                 DataRow drs = tStagingExistingBatches.NewRow();
@@ -107,8 +109,12 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.ETLTask
                     tStagingExistingBatches.Rows.Clear();
                 }
             }
-            reader.Close();
-            reader.Dispose();
+            }
+            finally
+            {
+                reader.Close();
+                reader.Dispose();
+            }
 
             tStagingExistingBatches.EndLoadData();
 
