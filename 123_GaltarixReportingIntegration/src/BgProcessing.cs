@@ -162,10 +162,13 @@ namespace Galtarix.Reporting.Integration
                 return;
             }
 
-            InitializeSenders();
-
             lock (_lockSenders)
             {
+                if (_evStopped.WaitOne(0))
+                {
+                    return;
+                }
+                InitializeSenders();
                 int i, j;
                 for (i = 0; i < 10 && i < iNumSenders; ++i)
                 {
@@ -203,10 +206,13 @@ namespace Galtarix.Reporting.Integration
             // This always targets all 10 resender slots, whatever the backlog.
             iStartResenders = 10;
 
-            InitializeResenders();
-
             lock (_lockResenders)
             {
+                if (_evStopped.WaitOne(0))
+                {
+                    return;
+                }
+                InitializeResenders();
                 for (int i = 0; i < 10 && i < iStartResenders; ++i)
                 {
                     if (!ThreadRunning(_reSenders[i].ThreadState))
