@@ -357,9 +357,7 @@ namespace Galtarix.Reporting.Integration
             {
                 foreach (SqlCeError err in e.Errors)
                 {
-                    // This tests e.NativeError rather than err.NativeError, so the result is the
-                    // same on every pass of the loop.
-                    if (e.NativeError == 25155 || e.NativeError == 25122)
+                    if (err.NativeError == 25155 || err.NativeError == 25122)
                     {
                         bReconnect = true;
                     }
