@@ -698,8 +698,6 @@ namespace Galtarix.Reporting.Integration.Internal
                     cmd = "UPDATE Process set used = 0 where id = " + id;
                     ExecuteNonQuery(cmd);
                 }
-
-                GlobalMutex.StopProcessMutex();
             }
             catch (Exception e)
             {
@@ -707,6 +705,10 @@ namespace Galtarix.Reporting.Integration.Internal
                         new DatabaseErrorEventArgs("DeRegisterProcess", cmd, e.Message);
                     Reporting.OnDatabaseError(ea);
             }                    
+            finally
+            {
+                GlobalMutex.StopProcessMutex();
+            }
             _mu.ReleaseMutex();
             _mu = null;
         }
