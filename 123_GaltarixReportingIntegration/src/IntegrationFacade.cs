@@ -351,13 +351,13 @@ namespace Galtarix.Reporting.Integration
 							pd.FunctionName=lPd2[0].FunctionName;
 							step="lPd2 appid";
 							pd.AppId=lPd2[0].AppId;
-							step="serializestring";
-
-							data2Str = Sender.SerializeString(lPd2[0].Obj, lPd2[0].Obj.GetType());
-	
+							Object obj = lPd2[0].Obj;
 							step="remove from list";
 							lPd2.RemoveAt(0);
 							len++;
+
+							step="serializestring";
+							data2Str = Sender.SerializeString(obj, obj.GetType());
 
 							step="GetBytes";
 							data = System.Text.Encoding.UTF8.GetBytes (data2Str);
