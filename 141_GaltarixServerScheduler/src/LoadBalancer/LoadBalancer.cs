@@ -139,10 +139,11 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 		{
 			var offsetTimeSpan = new TimeSpan(0, TIME_BEFORE_TERMINATING_E_PS, 0);
 
-			// The mutex serializes this whole round against external partition-remove commands, so
-			// every exit path must reach ReleaseMutex; an exception thrown before the release
-			// leaves the mutex held.
+			// The mutex serializes this whole round against external partition-remove commands;
+			// the release is in a finally block, so an exception still frees it.
 			_calculateMutex.WaitOne();
+			try
+			{
 			if (!_stopLoadBalancer)
 			{
 				// Pending sessions count toward the core split only when fewer sessions run than
@@ -215,8 +216,11 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 					
 				_logger.LogLoadBalancer(LogLevel.Debug, "Stop CalculateTargetConfiguration");
 			}
-
+			}
+			finally
+			{
 			_calculateMutex.ReleaseMutex();
+			}
 		}
 
 		/// <summary>
@@ -335,7 +339,7 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 				{
 					if (systemIsIdle)
 					{
-						if (partition.GetLastUsed().Minutes < TIME_BEFORE_TERMINATING_E_PS)							
+						if (partition.GetLastUsed().TotalMinutes < TIME_BEFORE_TERMINATING_E_PS)							
 						{
 							// give partition time and don't touch it
 							info.KeepTargetConfiguration = true;
@@ -397,6 +401,11 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
             partitionConfigurationInfo.CurrentEpCount = epCount;
             partitionConfigurationInfo.Time = DateTime.Now;
             infos.Add(partitionConfigurationInfo);
+			// A new target starts a new history with only the latest entry.
+			if (infos.Count > 1 && infos[infos.Count - 2].TargetEpCount != targetEpCount)
+			{
+				infos.RemoveRange(0, infos.Count - 1);
+			}
 
 			double areaOfDifference = 0;
 			PartitionConfigurationInfo last = infos[0];
@@ -406,6 +415,7 @@ namespace Galtarix.Server.Scheduler.LoadBalancer
 				double timeDiff = (info.Time - last.Time).TotalSeconds;
 
 			    areaOfDifference += Math.Abs(last.CurrentEpCount - last.TargetEpCount) * timeDiff;
+			    last = info;
 			}
 
             // The new count is applied either immediately or once the area of difference exceeds
