@@ -127,7 +127,9 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
 
             if (hasNull)
                 return false;
-            // Throws when either instance has a null counter list.
+            if (conf1.RecognitionProcessCounters == null || conf2.RecognitionProcessCounters == null)
+                return conf1.RecognitionProcessCounters == conf2.RecognitionProcessCounters;
+
             if (conf1.RecognitionProcessCounters.Count != conf2.RecognitionProcessCounters.Count)
                 return false;
 
