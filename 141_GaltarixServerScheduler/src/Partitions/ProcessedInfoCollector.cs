@@ -33,8 +33,12 @@ namespace Galtarix.Server.Scheduler.Partitions
                     progressed += processInfo.ProcessedPageCount;
                 }
 
-                // A zero page total with entries present gives NaN or infinity rather than an
-                // exception, because this is floating-point division.
+                // With no pages in the entries the average is 1.0, as with no entries.
+                if (total == 0)
+                {
+                    return 1.0;
+                }
+
                 return ((double) progressed)/((double) total);
             }
         }
