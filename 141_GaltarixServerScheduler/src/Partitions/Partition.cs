@@ -213,7 +213,9 @@ namespace Galtarix.Server.Scheduler.Partitions
 
             // Throughput samples collected under the old process count no longer describe the new
             // one, so they are discarded on every plug change.
+            _processedInfoMutex.WaitOne();
             _processedInfoCollector.Clear();
+            _processedInfoMutex.ReleaseMutex();
             extractionProcessProxy.Partition = this;
             // Called before Run so the new process starts with its recognition limit already set,
             // when its index is inside the target counters.
@@ -225,7 +227,9 @@ namespace Galtarix.Server.Scheduler.Partitions
         {
             _logger.LogPartition(LogLevel.Debug, _id, String.Format("PlugOut: {0}, WithError={1}", extractionProcessProxy.Id, bWithError));
             extractionProcessProxy.Partition = null;
+            _processedInfoMutex.WaitOne();
             _processedInfoCollector.Clear();
+            _processedInfoMutex.ReleaseMutex();
             _extractionProcessProxies.Remove(extractionProcessProxy);
 
             // Release happens after removal from the list, so the resource manager never sees a
