@@ -222,6 +222,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                     {
                         // if the process has been already killed -> ignore it.
                     }
+                    _process.Dispose();
                     _process = null;
                 }
                 throw;
@@ -341,6 +342,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                             _logger.LogExtractionProxy(LogLevel.Debug, _id, "Stop: Killing process.");
                             _process.Kill();
                         }
+                        _process.Dispose();
                         _process = null;
                     }
                 }
@@ -467,6 +469,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                         // back on success, or the error.
                         SchedulerTask taskCopy = new SchedulerTask(task);
                         result = DoTask(taskCopy, task.EmptyActivationCodes);
+                        _performanceTimerMutex.WaitOne();
                         if (taskCopy.TaskState == eTask.ProcessDocument)
                         {
                             if (taskCopy.ServerInstance == 0)
@@ -479,6 +482,7 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                             }
                             _pageCounter += taskCopy.PageCount;
                         }
+                        _performanceTimerMutex.ReleaseMutex();
                         if (result.ErrorCode != eReturnCode.NoError)
                         {
                             logger.LogExtractionProxy(LogLevel.Error, _id, "Error in TaskLoop: Thread " + System.Threading.Thread.CurrentThread.ManagedThreadId.ToString(CultureInfo.InvariantCulture) + "Message: " + result.ErrorMessage);
@@ -559,8 +563,8 @@ namespace Galtarix.Server.Scheduler.ResourceHandling
                     if (_numberOfOcrProcessesChanged)
                     {
                         _logger.LogExtractionProxy(LogLevel.Debug, _id, string.Format("Changing Recognition Processes to {0}", _numberOfOcrProcesses));
-                        _extractionProcess.SetNumberOfOCRProcesses(_numberOfOcrProcesses);
                         _numberOfOcrProcessesChanged = false;
+                        _extractionProcess.SetNumberOfOCRProcesses(_numberOfOcrProcesses);
                     }
                     result = _extractionProcess.ProcessTask(task, emptyActivationCodes);
                     if (result.ErrorCode != eReturnCode.NoError)
