@@ -167,6 +167,9 @@ namespace Galtarix.Server.Scheduler
                     return;
                 }
 
+                // The event is manual-reset, so without Reset every later WaitOne would return
+                // immediately; it is reset before the pass, so a signal during the pass is kept.
+                m_MRELoadBalancer.Reset();
                 try 
                 {
                     // WaitOne sits inside try, so the finally releases the mutex even if
@@ -181,9 +184,6 @@ namespace Galtarix.Server.Scheduler
                 }
                 finally 
                 {
-                    // The event is manual-reset, so without Reset every later WaitOne would return
-                    // immediately and the loop would spin.
-                    m_MRELoadBalancer.Reset();
                     m_PartitionMutex.ReleaseMutex();
                 }
             }
