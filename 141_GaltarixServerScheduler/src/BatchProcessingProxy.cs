@@ -361,6 +361,7 @@ namespace Galtarix.Server.Scheduler
                                 // Step 3.2.2) Cancel current batch, but wait for retrun!
                                 m_BatchProcessingProcess.CancelActiveBatch();
                                 bAbortSend = true;
+                                _forceStoppingBatchProcessingProxy = false;
                             }
                             else if ((waitResult != eBatchCompletionState.BatchInProcess)
                                 && m_BatchProcessingManager.MustStopProxy(m_Id, false))
