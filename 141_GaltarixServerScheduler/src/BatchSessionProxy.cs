@@ -52,9 +52,8 @@ namespace Galtarix.Server.Scheduler
 
       m_SessionId = SessionID;
       m_Mutex = new Mutex();
-      // Starts unsignalled with a maximum count of 1, so one completion wakes at most one waiting
-      // caller.
-      m_Semaphore = new Semaphore(0, 1);
+      // Starts unsignalled; each release wakes one counted waiting caller.
+      m_Semaphore = new Semaphore(0, int.MaxValue);
 
       m_vTaskList = new List<InternalSchedulerTask>();
       m_vTaskDoneQueue = new Queue<InternalSchedulerTask>();
@@ -100,8 +99,8 @@ namespace Galtarix.Server.Scheduler
       oTask.Data = null;
       m_vTaskDoneQueue.Enqueue(oTask);
 
-      // Releasing while nobody waits would exceed the semaphore's maximum of 1, so a waiter is
-      // counted off before each release.
+      // A release is made only for a counted waiter, so a waiter is counted off before each
+      // release.
       if (m_ThreadSleepCounter > 0)
       {
         m_ThreadSleepCounter--;
@@ -167,6 +166,11 @@ namespace Galtarix.Server.Scheduler
 
         foreach (InternalSchedulerTask task in removedTasks)
           m_vTaskList.Remove(task);
+        if (m_vTaskList.Count == 0 && m_ThreadSleepCounter > 0)
+        {
+          m_Semaphore.Release(m_ThreadSleepCounter);
+          m_ThreadSleepCounter = 0;
+        }
       }
       catch (System.Exception ex)
       {
