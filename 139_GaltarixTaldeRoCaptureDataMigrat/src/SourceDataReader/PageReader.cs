@@ -259,9 +259,9 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
       page.SetTdsClassificationResults(Utils.ConvertClassificationResults(fieldData));
 
       string annotations = reader.ReadString(PageTable.Columns.Annotations);
-      // The empty-list XML is detected by length only, so any other string of exactly that length
-      // is also skipped. A null column value would throw here.
-      if (annotations.Length != EmptyAnnotations.Length)
+      // Only the empty-list XML itself is skipped. A null column value would throw in the
+      // deserializer.
+      if (annotations != EmptyAnnotations)
       {
         foreach (Annotation annotation in ListSerializer.Deserialize<Annotation>(annotations))
         {
@@ -277,10 +277,9 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
       }
 
       string barcodes = reader.ReadString(PageTable.Columns.Barcodes);
-      // Same length-only check as for annotations. This constant holds literal
-      // backslash-n-backslash-r characters, so its length is two more than the annotation
-      // constant.
-      if (barcodes.Length != EmptyBarcodes.Length)
+      // Same check as for annotations. This constant holds literal backslash-n-backslash-r
+      // characters, so stored XML with real line breaks is parsed.
+      if (barcodes != EmptyBarcodes)
       {
         foreach (SourceData.Barcode barcode in ListSerializer.Deserialize<SourceData.Barcode>(barcodes))
         {
