@@ -16,8 +16,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
     public class FieldReader
     {
         /// <summary>
-        /// Any stored alternatives string with exactly this length is treated as having no
-        /// alternatives, because the check before deserializing compares lengths only.
+        /// A stored alternatives string equal to this text is treated as having no alternatives.
         /// </summary>
         private const string EmptyAlternatives =
             "<?xml version=\"1.0\" encoding=\"utf-16\"?>" +
@@ -394,10 +393,9 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
                 ForcedValidDescription =
                     reader.ReadString(FieldTable.Columns.ForcedValidDescription)
             };
-            // This column is read unconditionally. Length is taken from it, so the value is
-            // expected to be non-null.
+            // This column is read unconditionally, so the value is expected to be non-null.
             var alternativesXml = reader.ReadString(FieldTable.Columns.AlternativesXml);
-            if (alternativesXml.Length != EmptyAlternatives.Length)
+            if (alternativesXml != EmptyAlternatives)
             {
                 // EmptyAlternatives is passed along as the empty form for the deserializer.
                 var alternatives = Utils.DeserializeXml<SourceData.Alternative>(alternativesXml, EmptyAlternatives);
