@@ -155,12 +155,12 @@ Friend Class Registry
     End Function
 
 
-    Private Declare Function CoCreateGuid Lib "OLE32.dll" (ByVal tGUID As GUID) As Integer
+    Private Declare Function CoCreateGuid Lib "OLE32.dll" (ByRef tGUID As GUID) As Integer
 
-    Private Declare Function StringFromGUID2 Lib "OLE32.dll" (ByVal tGUID As GUID, ByVal lpszString As String, ByVal lMax As Integer) As Integer
+    Private Declare Function StringFromGUID2 Lib "OLE32.dll" (ByRef tGUID As GUID, ByVal lpszString As String, ByVal lMax As Integer) As Integer
 
     Private Structure GUID
-        Friend Bytes() As Byte
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=16)> Friend Bytes() As Byte
     End Structure
 
 #End Region
