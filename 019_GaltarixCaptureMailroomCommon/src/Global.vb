@@ -281,12 +281,12 @@ Public Module [Global]
 
     'GUID
     Private Structure GUID
-        Public Bytes() As Byte
+        <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=16)> Public Bytes() As Byte
     End Structure
 
     'Delcaration for GUID
-    Private Declare Function CoCreateGuid Lib "OLE32.dll" (ByVal tGUID As GUID) As Integer
-    Private Declare Function StringFromGUID2 Lib "OLE32.dll" (ByVal tGUID As GUID, ByVal lpszString As String, ByVal lMax As Integer) As Integer
+    Private Declare Function CoCreateGuid Lib "OLE32.dll" (ByRef tGUID As GUID) As Integer
+    Private Declare Function StringFromGUID2 Lib "OLE32.dll" (ByRef tGUID As GUID, ByVal lpszString As String, ByVal lMax As Integer) As Integer
 
     ''' <summary>
     ''' Members take the values 0, 1 and 2 from their order. Reordering them changes any stored or
