@@ -28,8 +28,6 @@ Public Module modHelp
         Dim Res As DialogResult
 
         If (sHelpfile.Length > 0) Then
-            ' Any exception leaves lReturn at 0, which is treated as failure and leads to the
-            ' prompt to locate the file.
             Try
                 If lHelpID = 0 Then
                     lReturn = HtmlHelp(lhWnd, sHelpfile + Chr(0), HH_DISPLAY_TOPIC, 0)
@@ -42,7 +40,8 @@ Public Module modHelp
                     End If
                 End If
             Catch ex As Exception
-                'do nothing
+                MessageBox.Show(ex.Message, sMsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End Try
         Else
             lReturn = 0
@@ -71,6 +70,7 @@ Public Module modHelp
                     End If
 
                 End If
+                Dlg.Dispose()
 
             End If
         End If
@@ -118,19 +118,21 @@ Public Module modHelp
     End Sub
 
     Private m_HelpFilePath As String
+    Private m_HelpAppName As String
 
     Public Property HelpFileName(ByVal sAppName As String) As String
         Get
-            If m_HelpFilePath Is Nothing OrElse m_HelpFilePath.Length = 0 Then
+            If m_HelpFilePath Is Nothing OrElse m_HelpFilePath.Length = 0 OrElse m_HelpAppName <> sAppName Then
                 ' Replaces the last three characters, e.g. "Locator.exe" becomes
-                ' "Locator.chm". The result is cached in the module, so later calls ignore
-                ' sAppName until the setter clears or replaces it.
+                ' "Locator.chm". The result is cached in the module for the same sAppName.
                 m_HelpFilePath = sAppName.Remove(sAppName.Length - 3, 3) + "chm"
+                m_HelpAppName = sAppName
             End If
             Return m_HelpFilePath
         End Get
         Set(ByVal Value As String)
             m_HelpFilePath = Value
+            m_HelpAppName = sAppName
         End Set
     End Property
 End Module
