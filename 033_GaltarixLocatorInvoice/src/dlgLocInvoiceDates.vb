@@ -110,7 +110,7 @@ Public Class dlgLocInvoiceDates
         End If
 
         m_oViewer = oDocView
-        m_oViewer.ZoneInformation = IDocumentViewer.eZoneInformation.Enable
+        If m_oViewer IsNot Nothing Then m_oViewer.ZoneInformation = IDocumentViewer.eZoneInformation.Enable
         CtlLocatorRegions1.Init(m_oViewer, m_oLocatorDef.LocatorRegions)
 
         ' Grey out the "Test" tab if there isn't a viewer object
