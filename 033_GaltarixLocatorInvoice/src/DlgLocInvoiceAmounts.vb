@@ -128,7 +128,7 @@ Public Class dlgLocInvoiceAmounts
 
       m_oAmountLoc = oLocDef.LocatorMethod
       m_oViewer = oDocView
-      m_oViewer.ZoneInformation = IDocumentViewer.eZoneInformation.All
+      If m_oViewer IsNot Nothing Then m_oViewer.ZoneInformation = IDocumentViewer.eZoneInformation.All
 
       CtlLocatorRegions1.Init(m_oViewer, oLocDef.LocatorRegions)
 
