@@ -498,7 +498,7 @@ Partial Public Class ctlLocatorTest
     Dim alternativeIndex As Integer = If(m_sortable, Tree_Alternatives.ItemData(e.itemIndex), e.itemIndex)
 
     ' Set ToolTip as confidence
-    If e.column > 0 AndAlso m_oField.Alternatives.ItemByIndex(alternativeIndex).SubFields.Count > 0 Then
+    If e.column > 0 AndAlso m_oField.Alternatives.ItemByIndex(alternativeIndex).SubFields.Count >= e.column Then
 
       ' Column 0 is confidence, so cell column n maps to subfield n - 1.
       Dim subField As CscXDocSubField = m_oField.Alternatives.ItemByIndex(alternativeIndex).SubFields.ItemByIndex(e.column - 1)
