@@ -248,10 +248,10 @@ Public Class dlgCreateKnowledgeBase
 
         End If
 
-        Dim oKBFolder As New DirectoryInfo(txtPath.Text)
+        Dim oKBFolder As DirectoryInfo = If(Len(txtPath.Text) = 0, Nothing, New DirectoryInfo(txtPath.Text))
         Dim bSaveNewKB As Boolean = False
 
-        If Not oKBFolder.Exists() Then
+        If oKBFolder Is Nothing OrElse Not oKBFolder.Exists() Then
             bSaveNewKB = True
         End If
 
