@@ -619,7 +619,7 @@ Public Class dlgInvEval
             Case LEVEL_ALTERNATIVE
                 nSub = Tree_Alternatives.get_ItemData(Tree_Alternatives.get_ParentItem(nIndex))
             Case LEVEL_INFO
-                nSub = Tree_Alternatives.get_ItemData(Tree_Alternatives.get_TopParent(nIndex))
+                nSub = Tree_Alternatives.get_ItemData(Tree_Alternatives.get_ParentItem(Tree_Alternatives.get_ParentItem(nIndex)))
         End Select
         Return nSub
     End Function
