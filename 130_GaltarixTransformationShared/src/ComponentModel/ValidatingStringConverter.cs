@@ -13,7 +13,7 @@ namespace Galtarix.Transformation.Shared.ComponentModel
       {
          // Same sequence as the Int32 converter: validate the candidate through the object's own
          // rules first, then convert.
-         var validatableInstance = context.Instance as IValidatableObject;
+         var validatableInstance = context != null ? context.Instance as IValidatableObject : null;
          if (validatableInstance != null)
          {
             var items = new Dictionary<object, object>();
