@@ -99,6 +99,7 @@ namespace Galtarix.Transformation.SQLite
             {
                 foreach (var row in rowsToUpdate)
                 {
+                    cmd.Parameters.Clear();
                     cmd.Parameters.AddWithValue(
                         "@DocID",
                         row[Constants.Col_PageInfo_GlobalDocID]);
