@@ -104,6 +104,7 @@ namespace Galtarix.Transformation.SQLite
                     // The original version holds the subset id from before the edit, which finds
                     // the stored mapping. The current version is the new subset.
                     var oldDocSetID = row.Field<long>(Constants.Col_SubSetMapping_SubSetId, DataRowVersion.Original);
+                    updateCommand.Parameters.Clear();
                     updateCommand.Parameters.AddWithValue("@newDocumentSubSetID", docSetID);
                     updateCommand.Parameters.AddWithValue("@oldDocumentSubSetID", oldDocSetID);
                     updateCommand.Parameters.AddWithValue("@DocID", docID);
