@@ -89,7 +89,7 @@ namespace Galtarix.Transformation
 
         public static DataTable CreateEmptyFolderTable()
         {
-            return CreateTable(Constants.TableName_Folder, Constants.Col_Folder_FolderID, false,
+            return CreateTable(Constants.TableName_Folder, Constants.Col_Folder_FolderID, true,
                 (Constants.Col_Folder_FolderID, typeof(long)), (Constants.Col_Folder_ParentFolderID, typeof(long)),
                 (Constants.Col_Folder_SequenceNumber, typeof(long)), (Constants.Col_Folder_DisplayName, typeof(string)),
                 (Constants.Col_Folder_XmlRepr, typeof(string)));

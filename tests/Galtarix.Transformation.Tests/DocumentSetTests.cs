@@ -98,10 +98,9 @@ namespace Galtarix.Transformation.Tests
         public void FolderInfo_FolderMovedToTheEnd_KeepsItsPlaceWhenLoaded()
         {
             var set = TrainingSet("folders", "Invoice");
-            var folders = set.DataSet.Tables[Constants.TableName_Folder];
-            for (long i = 0; i < 3; i++)
-                folders.Rows.Add(i + 1, Constants.RootFolderID, i * Constants.SequenceStepSize, "ABC".Substring((int)i, 1), null);
             var root = set.GetDocumentSubSet("Training").RootFolder;
+            foreach (var name in new[] { "A", "B", "C" })
+                root.SubFolders.AppendNewFolder().DisplayName = name;
             root.MoveSubfolderToEndOfFolder(root.SubFolders[0]);
             Assert.Equal(new[] { "B", "C", "A" }, root.SubFolders.Select(f => f.DisplayName));
             set.Save();
