@@ -273,7 +273,6 @@ namespace Galtarix.Reporting.Integration.DTO
                 bool bit;
                 if (Boolean.TryParse(value, out bit))
                 {
-                    bit = Boolean.Parse(value);
                     this.__IsSystemExtracted = (byte)(bit ? 1 : 0);
                 }
                 else
@@ -390,7 +389,6 @@ namespace Galtarix.Reporting.Integration.DTO
                 bool bit;
                 if (Boolean.TryParse(value, out bit))
                 {
-                    bit = Boolean.Parse(value);
                     this.__TsfIsOrigValid = (byte)(bit ? 1 : 0);
                 }
                 else

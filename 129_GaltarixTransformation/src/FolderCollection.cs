@@ -147,8 +147,9 @@ using Interfaces;
 
 
     /// <summary>
-    /// Returns a sequence number strictly between the rows at insertIndex-1 and insertIndex, or
-    /// below row 0. No row is inserted here, but the numbers of existing rows may be rewritten.
+    /// Returns a sequence number strictly between the rows at insertIndex-1 and insertIndex, below
+    /// row 0, or past the last row at Count. No row is inserted here, but the numbers of existing
+    /// rows may be rewritten.
     /// </summary>
     private long FindSequenceNumberBefore(int insertIndex)
     {
@@ -165,6 +166,11 @@ using Interfaces;
         }
         //There are no folders. New sequence number is 0
         return 0;
+      }
+      if (insertIndex == _subFolderDataRows.Count)
+      {
+        //Insertion at the end of the list, one step past the last folder
+        return (long)_subFolderDataRows[insertIndex - 1][Constants.Col_Folder_SequenceNumber] + Constants.SequenceStepSize;
       }
       int upperNeighborIndex;
       int lowerNeighborIndex;
@@ -229,10 +235,7 @@ using Interfaces;
       // Computed while the moved row is still at fromIndex, so the neighbours are read from the
       // list in its pre-move order. A folder moving toward the end lands behind the folder at
       // newIndex.
-      int insertIndex = fromIndex < newIndex ? newIndex + 1 : newIndex;
-      long newSequenceNumber = insertIndex == _subFolderDataRows.Count
-        ? (long)((long)_subFolderDataRows[_subFolderDataRows.Count - 1][Constants.Col_Folder_SequenceNumber] + Constants.SequenceStepSize)
-        : FindSequenceNumberBefore(insertIndex);
+      long newSequenceNumber = FindSequenceNumberBefore(fromIndex < newIndex ? newIndex + 1 : newIndex);
 
       // Taken before the list is changed. This is the folder that sat at newIndex before the move.
       FolderInfo beforeMovedFolderInfo = this[newIndex];

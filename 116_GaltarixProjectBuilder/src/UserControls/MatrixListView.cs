@@ -412,17 +412,7 @@ namespace Galtarix.ProjectBuilder.UserControls
 				{
 					foreach ( GridViewColumn column in view.Columns )
 					{
-						string name = column.Header as string;
-						if ( listView.CellTemplateSelector != null )
-						{
-							column.DisplayMemberBinding = null;
-							column.CellTemplateSelector = new DataMatrixCellTemplateSelectorWrapper(listView.CellTemplateSelector, name);
-						}
-						else
-						{
-							column.CellTemplateSelector = null;
-							column.DisplayMemberBinding = new Binding($"[{name}]");
-						}
+						SetCellTemplate(listView, column, column.Header as string);
 					}
 				}
 			}
@@ -514,15 +504,7 @@ namespace Galtarix.ProjectBuilder.UserControls
 
 				((INotifyPropertyChanged)column).PropertyChanged += listView.OnColumnPropertyChanged;
 
-				if ( listView.CellTemplateSelector != null )
-				{
-					column.CellTemplateSelector = new DataMatrixCellTemplateSelectorWrapper(listView.CellTemplateSelector, matrixColumn.Name);
-				}
-				else
-				{
-					//! Default binding on the column name
-					column.DisplayMemberBinding = new Binding($"[{matrixColumn.Name}]");
-				}
+				SetCellTemplate(listView, column, matrixColumn.Name);
 
 				view.Columns.Add(column);
 			}
@@ -531,6 +513,25 @@ namespace Galtarix.ProjectBuilder.UserControls
 			if ( dataMatrix.Count == 1 )
 			{
 				listView.SelectedIndex = 0;
+			}
+		}
+
+		/// <summary>
+		/// Shows the column's cells through the list's template selector, or, without one, binds
+		/// them to the matrix column of that name.
+		/// </summary>
+		private static void SetCellTemplate(MatrixListView listView, GridViewColumn column, string name)
+		{
+			if ( listView.CellTemplateSelector != null )
+			{
+				column.DisplayMemberBinding = null;
+				column.CellTemplateSelector = new DataMatrixCellTemplateSelectorWrapper(listView.CellTemplateSelector, name);
+			}
+			else
+			{
+				column.CellTemplateSelector = null;
+				//! Default binding on the column name
+				column.DisplayMemberBinding = new Binding($"[{name}]");
 			}
 		}
 		

@@ -594,15 +594,16 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
             switch (type.ToString())
             {
                 case "System.String":
+                    // A size of -1 means the column has no MaxLength set, and it is mapped to
+                    // 255. Example: MaxLength -1 gives NVARCHAR(255).
+                    string size = columnSize == -1 ? "255" : (columnSize > 4000 ? "MAX" : columnSize.ToString());
                     if (!string.IsNullOrEmpty(_collation))
                     {
-                        // A size of -1 means the column has no MaxLength set, and it is mapped to
-                        // 255. Example: MaxLength -1 gives NVARCHAR(255).
-                        return string.Format("NVARCHAR({0}) COLLATE {1}", (columnSize == -1 ? "255" : (columnSize > 4000 ? "MAX" : columnSize.ToString())), this._collation);
+                        return string.Format("NVARCHAR({0}) COLLATE {1}", size, this._collation);
                     }
                     else
                     {
-                        return string.Format("NVARCHAR({0})", (columnSize == -1 ? "255" : (columnSize > 4000 ? "MAX" : columnSize.ToString())));
+                        return string.Format("NVARCHAR({0})", size);
                     }
                 case "System.Decimal":
                     // This overload is always called with precision 10 and scale 2, so every

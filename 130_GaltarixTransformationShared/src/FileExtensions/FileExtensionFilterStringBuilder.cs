@@ -112,7 +112,6 @@ namespace Galtarix.Transformation.Shared.FileExtensions
     {
       var extensions = string.Empty;
       var pureExtensions = string.Empty;
-      var last = _filterEntries.Last();
       for (var i = 0; i < _filterEntries.Count; i++)
       {
         var extension = _filterEntries[i];

@@ -628,20 +628,15 @@ namespace Galtarix.ProjectBuilder.Views.Script
             m_nTabWidth = DFLT_TABWIDTH;
             int.TryParse(RegistryService.GetValue(eRegistrySection.ScriptEditor, "TabWidth", DFLT_TABWIDTH.ToString()), out m_nTabWidth);
             SelectTabWidth(m_nTabWidth);
-            m_bViewToolbar = DFLT_VIEWTOOLBAR;
             // Flags accept both the "1"/"0" form written by Save and the "True"/"False" word form.
             m_bViewToolbar = ParseFlag(RegistryService.GetValue(eRegistrySection.ScriptEditor, "Toolbar", DFLT_VIEWTOOLBAR.ToString()), DFLT_VIEWTOOLBAR);
             miViewToolbar.IsChecked = m_bViewToolbar;
-            m_bViewStatusbar = DFLT_VIEWSTATUSBAR;
             m_bViewStatusbar = ParseFlag(RegistryService.GetValue(eRegistrySection.ScriptEditor, "Statusbar", DFLT_VIEWSTATUSBAR.ToString()), DFLT_VIEWSTATUSBAR);
             miViewStatusbar.IsChecked = m_bViewStatusbar;
-            m_bViewEditButtons = DFLT_VIEWEDITBUTTONS;
             m_bViewEditButtons = ParseFlag(RegistryService.GetValue(eRegistrySection.ScriptEditor, "EditButtons", DFLT_VIEWEDITBUTTONS.ToString()), DFLT_VIEWEDITBUTTONS);
             miViewEditButtons.IsChecked = m_bViewEditButtons;
-            m_bViewAlwaysSplit = DFLT_VIEWALWAYSSPLIT;
             m_bViewAlwaysSplit = ParseFlag(RegistryService.GetValue(eRegistrySection.ScriptEditor, "AlwaysSplit", DFLT_VIEWALWAYSSPLIT.ToString()), DFLT_VIEWALWAYSSPLIT);
             miViewAlwaysSplit.IsChecked = m_bViewAlwaysSplit;
-            m_bEditTabAsSpaces = DFLT_EDITTABASSPACES;
             m_bEditTabAsSpaces = ParseFlag(RegistryService.GetValue(eRegistrySection.ScriptEditor, "TabAsSpaces", DFLT_EDITTABASSPACES.ToString()), DFLT_EDITTABASSPACES);
             miEditTabAsSpaces.IsChecked = m_bEditTabAsSpaces;
         }
