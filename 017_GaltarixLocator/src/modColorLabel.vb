@@ -161,10 +161,16 @@ Public Module modColorLabel
 
             RefreshLabelColors()
             ' The gradient runs top to bottom across the label height.
+            Dim oldBrush As System.Drawing.Drawing2D.LinearGradientBrush = BRUSH_GRADIENT
             BRUSH_GRADIENT = New System.Drawing.Drawing2D.LinearGradientBrush(New System.Drawing.Point(0, 0), New System.Drawing.Point(0, Label.Height), BIG_LABEL_COL_BG_1, BIG_LABEL_COL_BG_2)
+            If oldBrush IsNot Nothing Then oldBrush.Dispose()
             Dim bmp As System.Drawing.Bitmap = New System.Drawing.Bitmap(Label.Width, Label.Height, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
-            System.Drawing.Graphics.FromImage(bmp).FillRectangle(BRUSH_GRADIENT, New System.Drawing.Rectangle(0, 0, Label.Width, Label.Height))
+            Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bmp)
+                g.FillRectangle(BRUSH_GRADIENT, New System.Drawing.Rectangle(0, 0, Label.Width, Label.Height))
+            End Using
+            Dim oldImage As System.Drawing.Image = Label.Image
             Label.Image = bmp
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Catch ex As Exception
         End Try
     End Sub
