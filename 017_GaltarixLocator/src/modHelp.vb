@@ -10,7 +10,7 @@ Imports System.Reflection
 
 Public Module modHelp
     Private Declare Function HtmlHelp Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hwndCaller As Integer, _
-                                        ByVal pszFile As String, ByVal uCommand As Integer, ByVal dwData As Long) As Integer
+                                        ByVal pszFile As String, ByVal uCommand As Integer, ByVal dwData As IntPtr) As Integer
     Private Const HH_DISPLAY_TOPIC As Long = &H0
     Private Const HH_HELP_CONTEXT As Long = &HF
 
@@ -30,13 +30,13 @@ Public Module modHelp
         If (sHelpfile.Length > 0) Then
             Try
                 If lHelpID = 0 Then
-                    lReturn = HtmlHelp(lhWnd, sHelpfile + Chr(0), HH_DISPLAY_TOPIC, 0)
+                    lReturn = HtmlHelp(lhWnd, sHelpfile + Chr(0), HH_DISPLAY_TOPIC, IntPtr.Zero)
                 Else
-                    lReturn = HtmlHelp(lhWnd, sHelpfile + Chr(0), HH_HELP_CONTEXT, lHelpID)
+                    lReturn = HtmlHelp(lhWnd, sHelpfile + Chr(0), HH_HELP_CONTEXT, New IntPtr(lHelpID))
                     ' A context ID with no matching topic returns 0, so the file is reopened
                     ' at its default topic rather than reported as missing.
                     If lReturn = 0 Then
-                        lReturn = HtmlHelp(lhWnd, sHelpfile + Chr(0), HH_DISPLAY_TOPIC, 0)
+                        lReturn = HtmlHelp(lhWnd, sHelpfile + Chr(0), HH_DISPLAY_TOPIC, IntPtr.Zero)
                     End If
                 End If
             Catch ex As Exception
@@ -63,7 +63,7 @@ Public Module modHelp
                 Dlg.InitialDirectory = sDir
                 Dlg.FileName = sHelpfile
                 If Dlg.ShowDialog() = DialogResult.OK Then
-                    lReturn = HtmlHelp(lhWnd, Dlg.FileName + Chr(0), HH_DISPLAY_TOPIC, 0)
+                    lReturn = HtmlHelp(lhWnd, Dlg.FileName + Chr(0), HH_DISPLAY_TOPIC, IntPtr.Zero)
                     If lReturn = 0 Then
                         sMess = String.Format(m_oResMgr.GetString("Invalid help file"), Dlg.FileName)
                         MessageBox.Show(sMess, sMsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
