@@ -178,10 +178,9 @@ Public Class ACDocClassFieldMapping
 
             For n As Integer = 0 To m_oFieldMappings.Count - 1
                 If m_oFieldMappings.Values(n).UseAsDisplayField Then
-                    ' The delimiter is left off only when n is the last index of the whole list,
-                    ' not the last display field.
-                    If n < m_oFieldMappings.Count - 1 Then
-                        sResult &= m_oFieldMappings.Values(n).ACFieldName & ACBatchMapping.CSSDelimiter212
+                    ' The delimiter is put before every display field but the first.
+                    If sResult.Length > 0 Then
+                        sResult &= ACBatchMapping.CSSDelimiter212 & m_oFieldMappings.Values(n).ACFieldName
                     Else
                         sResult &= m_oFieldMappings.Values(n).ACFieldName
                     End If
@@ -594,10 +593,10 @@ Public Class ACFolderMapping
 
             For n As Integer = 0 To m_vFolderFieldMappings.Count - 1
                 If m_vFolderFieldMappings.Values(n).UseAsDisplayField Then
-                    ' As in the doc class version, the delimiter is left off only at the last
-                    ' index of the whole list.
-                    If n < m_vFolderFieldMappings.Count - 1 Then
-                        sResult &= m_vFolderFieldMappings.Values(n).ACFolderFieldName & ACBatchMapping.CSSDelimiter212
+                    ' As in the doc class version, the delimiter is put before every display
+                    ' field but the first.
+                    If sResult.Length > 0 Then
+                        sResult &= ACBatchMapping.CSSDelimiter212 & m_vFolderFieldMappings.Values(n).ACFolderFieldName
                     Else
                         sResult &= m_vFolderFieldMappings.Values(n).ACFolderFieldName
                     End If
@@ -632,9 +631,9 @@ Public Class ACFolderMapping
                 If Len(oFieldMapping.XFolderFieldName) > 0 Then
                     Dim sSingleField As String = oFieldMapping.ACFolderFieldName & ACBatchMapping.CSSDelimiter212 & oFieldMapping.XFolderFieldName
                     ' Entries are ACFolderField, 212, XFolderField, joined by 211. Unmapped fields
-                    ' are skipped, but the last-index check still decides whether 211 is appended.
-                    If nFld < m_vFolderFieldMappings.Count - 1 Then
-                        sFields &= sSingleField & ACBatchMapping.CSSDelimiter211
+                    ' are skipped, and 211 is put before every entry but the first.
+                    If sFields.Length > 0 Then
+                        sFields &= ACBatchMapping.CSSDelimiter211 & sSingleField
                     Else
                         sFields &= sSingleField
                     End If
