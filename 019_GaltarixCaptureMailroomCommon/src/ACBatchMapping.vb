@@ -632,7 +632,8 @@ Public Class ACBatchMapping
     ' class as synchronized for the first time.
     m_oBatchClassSetup.CustomStorageString("TM.SyncTimeStamp") = Now.ToFileTime().ToString()
     ' Any non-empty TM.DELVER makes the next InitBatchMapping select delimiter version 1.
-    m_oBatchClassSetup.CustomStorageString("TM.DELVER") = "1"
+    ' The stored version matches the delimiters that the lists below are joined with.
+    m_oBatchClassSetup.CustomStorageString("TM.DELVER") = If(CSSDelimiterVersion = 0, "", "1")
 
     'save mapping information
     m_oBatchClassSetup.CustomStorageString("TM.MaxFolderLevel") = m_MaxFolderLevel

@@ -38,4 +38,26 @@ Public Class ACBatchMappingTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FolderLevelsSynchronizedOnABatchClassWithoutDelimiterVersionAreReadBack()
+        Dim project As New Mock(Of CscProject)
+        project.Setup(Function(p) p.FileName).Returns(GetType(ACBatchMappingTests).Assembly.Location)
+
+        ' A batch class that no setup has synchronized yet stores no delimiter version.
+        Dim batchClass = CaptureHost.GetBatchClass("Invoices")
+        batchClass.CustomStorageString("TM.DELVER") = ""
+        Using setup As New ACBatchMapping(batchClass)
+            setup.ResetFolderInfo(1)
+            setup.AssignedACFolderClass(0) = "Customer"
+            setup.AssignedACFolderClass(1) = "Order"
+            AddHandler setup.GetProjectForSync, Sub(ByRef synchronized As CscProject) synchronized = project.Object
+            setup.Synchronize()
+        End Using
+
+        Using mapping As New ACBatchMapping(CaptureHost.GetBatchClass("Invoices"))
+            Assert.Equal({"Customer", "Order"}, mapping.GetAssignedFolderClasses)
+            Assert.Equal(2, mapping.MaxFolderLevel)
+        End Using
+    End Sub
+
 End Class
