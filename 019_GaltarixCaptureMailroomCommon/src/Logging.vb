@@ -43,6 +43,7 @@ Public Module Logging
         ' This flag is never reset to False in this module, including by EndBatchLogging.
         m_bLoggingInitialized = True
 
+        m_bExtendedLogging = False
         If TypeOf iOem Is IOEM_Server Or TypeOf iOem Is IOEM_Server2 Then
             ' Only the presence of the variable counts; its value is ignored, so even an empty
             ' value enables extended logging.
