@@ -27,7 +27,7 @@ Public Module BatchLogging
    Public Sub StartBatchLogging(logPath As String, batchId As String, logFilePrefix As String, instance As Integer, iOem As IOEM_Base)
       Dim moduleName = GetModuleName(iOem)
       ' DOXIS, alternate stream of galtarix
-      Dim prefix = If(iOem.IntegratorName = "SER", iOem.LogFilePrefix.Replace("KTM", "DOXiS"), iOem.LogFilePrefix)
+      Dim prefix = If(iOem.IntegratorName = "SER", logFilePrefix.Replace("KTM", "DOXiS"), logFilePrefix)
 
       ' Only a validation module with an instance above 0 gets the instance in the name. For
       ' example, prefix "VAL", instance 2 and batch "B17" give "VAL#2_B17", otherwise "VAL_B17".
