@@ -211,7 +211,7 @@ Public Class ServerLogger
          Else
             _errorNumber = 0
          End If
-         If Not Directory.Exists(LocalPath()) Then
+         If Not Directory.Exists(LogFilePath()) Then
             Directory.CreateDirectory(LogFilePath())
          End If
       End If
@@ -230,23 +230,27 @@ Public Class ServerLogger
          MutexLock()
          ' The mutex is held while reading so no other process writes to the file at the same
          ' time.
-         Dim objStreamReader As StreamReader
-         objStreamReader = File.OpenText(_dailyLogfile)
-         Dim sText As String
-         sLastLine = ""
-         ' The loop keeps the line before the one just read. VB treats Nothing and "" as equal, so
-         ' it stops at end of file or at the first empty line.
-         Do
-            sText = sLastLine
-            sLastLine = objStreamReader.ReadLine()
-            If sLastLine = vbNullString Then Exit Do
-         Loop
-         ' With spaces removed, the eight digits must directly follow the first "]", the end of
-         ' the level caption.
-         sText = Replace(sText, " ", "")
-         Dim nPos As Integer = InStr(sText, "]")
-         objStreamReader.Close()
-         MutexUnlock()
+         Dim objStreamReader As StreamReader = Nothing
+         Dim sText As String = ""
+         Dim nPos As Integer
+         Try
+            objStreamReader = File.OpenText(_dailyLogfile)
+            sLastLine = ""
+            ' The loop keeps the line before the one just read. VB treats Nothing and "" as equal, so
+            ' it stops at end of file or at the first empty line.
+            Do
+               sText = sLastLine
+               sLastLine = objStreamReader.ReadLine()
+               If sLastLine = vbNullString Then Exit Do
+            Loop
+            ' With spaces removed, the eight digits must directly follow the first "]", the end of
+            ' the level caption.
+            sText = Replace(sText, " ", "")
+            nPos = InStr(sText, "]")
+         Finally
+            If objStreamReader IsNot Nothing Then objStreamReader.Close()
+            MutexUnlock()
+         End Try
          ' An empty or non-numeric last line restarts numbering at 0.
          If Not IsNumeric(Mid$(sText, nPos + 1, 8)) Or String.IsNullOrEmpty(sText) Then
             GetCurrentErrorNumber = 0
