@@ -50,9 +50,10 @@ Public Class dlgRejectNote
 
         ' Reject dialog creator    
 
-        Dim oDlgRejectNote As New dlgRejectNote
-        DisplayRejectDialog = oDlgRejectNote.ShowRejectDialog( _
-            oParent, sRejectNotes, RejectNote, RegistryRoot, sMsgBoxTitle, sPrivateFolder, nHelpContextID, sModuleName, sWebhelpRegKey, sWebHelpRegValueName)
+        Using oDlgRejectNote As New dlgRejectNote
+            DisplayRejectDialog = oDlgRejectNote.ShowRejectDialog( _
+                oParent, sRejectNotes, RejectNote, RegistryRoot, sMsgBoxTitle, sPrivateFolder, nHelpContextID, sModuleName, sWebhelpRegKey, sWebHelpRegValueName)
+        End Using
 
     End Function
 
@@ -234,7 +235,7 @@ Public Class dlgRejectNote
         Dim i As Integer
 
         ' Push before writing, so the registry gets the reordered list.
-        PushRejectNote(NewNote)
+        If Len(NewNote) > 0 Then PushRejectNote(NewNote)
         Registry.RegistryAccessor.Instance.SetValue(sRegistryRoot & "\" & REJECT_SEC, "LastNote", NewNote)
         ' Empty slots are skipped, so RecentNote values are only created or overwritten here,
         ' never removed.

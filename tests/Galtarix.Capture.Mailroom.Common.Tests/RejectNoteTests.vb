@@ -47,4 +47,17 @@ Public Class RejectNoteTests
         Assert.Equal(predefined.Concat({"Torn page", "Stapled pages", "last: Torn page"}), offered)
     End Sub
 
+    <Fact>
+    Public Sub EmptyNoteLeavesTheRecentNotesAsTheyWere()
+        Dim note As String = ""
+        Dim offered As List(Of String) = Nothing
+        Reject("Stapled pages", note, offered)
+        Reject("Torn page", note, offered)
+
+        Assert.True(Reject("", note, offered))
+
+        Reject("Torn page", note, offered)
+        Assert.Equal(DefaultRejectionNotes.GetRejectionNotes("LCI.Validation").Concat({"Torn page", "Stapled pages", "last: "}), offered)
+    End Sub
+
 End Class
