@@ -227,11 +227,14 @@ Public Class ctlFormatLocators
                 cmbInvoiceNumberLoc.Items.Add(s(i))
                 If s(i) = m_oInvHeaderLoc.AmountsLocatorName Then
                     cmbAmountsLoc.SelectedIndex = cmbAmountsLoc.Items.Count - 1
-                ElseIf s(i) = m_oInvHeaderLoc.NumbersLocatorName Then
+                End If
+                If s(i) = m_oInvHeaderLoc.NumbersLocatorName Then
                     cmbInvoiceNumberLoc.SelectedIndex = cmbInvoiceNumberLoc.Items.Count - 1
-                ElseIf s(i) = m_oInvHeaderLoc.OrderNumbersLocatorName Then
+                End If
+                If s(i) = m_oInvHeaderLoc.OrderNumbersLocatorName Then
                     cmbOrderNumberLoc.SelectedIndex = cmbOrderNumberLoc.Items.Count - 1
-                ElseIf s(i) = m_oInvHeaderLoc.DatesLocatorName Then
+                End If
+                If s(i) = m_oInvHeaderLoc.DatesLocatorName Then
                     cmbDateLoc.SelectedIndex = cmbDateLoc.Items.Count - 1
                 End If
             Next
