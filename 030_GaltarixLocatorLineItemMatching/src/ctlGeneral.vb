@@ -721,7 +721,7 @@ Public Class ctlGeneral
       sCountryName = Galtarix.Shared.Culture.GeoID2CountryName(m_oProject.CountrySettings.ItemByIndex(iIdx).GeoID)
       If sCountryName.Length > 0 Then
         clbCountries.Items.Add(sCountryName)
-        clbCountries.SetItemChecked(iIdx, False)
+        clbCountries.SetItemChecked(clbCountries.Items.Count - 1, False)
       End If
     Next
 

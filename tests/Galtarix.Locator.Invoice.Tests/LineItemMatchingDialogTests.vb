@@ -64,6 +64,28 @@ Public Class LineItemMatchingDialogTests
     End Sub
 
     <Fact>
+    Public Sub ACountryWithoutAName_IsLeftOut_TheProjectsCountriesAfterItAreListedAndChecked()
+        Dim project As CscProject = Nothing
+        Dim invoice As CscClass = Nothing
+        Dim method As New CscLineItemMatchingLocatorClass()
+        Dim locator As CscLocatorDef = LocatorOf("LineItems", method, project, invoice)
+        While project.CountrySettings.Count > 0
+            project.CountrySettings.RemoveByIndex(0)
+        End While
+        project.CountrySettings.Create().GeoID = 999999
+        Dim germany As Integer = New Globalization.RegionInfo("de-DE").GeoId
+        project.CountrySettings.Create().GeoID = germany
+        method.AddGeoID(germany)
+        Host()
+        Using dialog As New dlgLineItemMatchingLoc()
+            Assert.Empty(Answering(Sub() dialog.Start(project, invoice, New List(Of String)(), locator, Viewer(), Nothing)))
+            Dim countries = Find(Of CheckedListBox)(dialog, "clbCountries")
+            Assert.Equal({Galtarix.Shared.Culture.GeoID2CountryName(germany)}, countries.Items.Cast(Of String)().ToArray())
+            Assert.Equal({Galtarix.Shared.Culture.GeoID2CountryName(germany)}, countries.CheckedItems.Cast(Of String)().ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnOrderDatabaseThatTheProjectHasNot_IsMarkedWithTheTabsMessage()
         Dim method As New CscLineItemMatchingLocatorClass() With {.DatabaseName = "Orders"}
         Using dialog = Started(method)
