@@ -362,8 +362,8 @@ Public Class dlgLineItemMatchingLoc
         ' Call SaveChanges independent of DialogResult
         SaveChanges()
 
-        RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", "" & Me.Height)
-        RegistryAccessor.Instance.GetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", "" & Me.Width)
+        RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Height", "" & Me.Height)
+        RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, REG_LOCNAME & ".Width", "" & Me.Width)
     End Sub
 
     ''' <summary>
