@@ -445,7 +445,7 @@ Partial Public Class MailroomBatch
                     End If
 
                     ' Deleted documents are skipped for page alignment.
-                    If oMailDoc.IsDeleted Then
+                    If Not oMailDoc Is Nothing AndAlso oMailDoc.IsDeleted Then
                         oMailDoc = Nothing
                     End If
                 End If
@@ -576,10 +576,11 @@ Partial Public Class MailroomBatch
             ' Each XDoc file must be named after its first page image. A rename whose target name
             ' still exists is retried in a further pass. Example: A needs name X, which B holds; B
             ' moves to Y in this pass, and A moves to X in the next. Passes repeat until no rename
-            ' is blocked.
+            ' is blocked or a pass renames nothing.
             Dim bDeepScan As Boolean = True
             While bDeepScan = True
                 bDeepScan = False
+                Dim bRenamed As Boolean = False
                 For i As Integer = 0 To m_oXRootFolder.GetTotalDocumentCount - 1
                     Dim oDocInfo As CscXDocInfo = m_oXRootFolder.GetDocInfoByGlobalIndex(i)
                     Dim sFirstImage As String = Me.GetXDocFilename(oDocInfo.ImageFilename(0))
@@ -598,6 +599,7 @@ Partial Public Class MailroomBatch
                             Dim sOllInfoFilenameOld As String = Galtarix.Mailroom.NewSamples.OnlineLearningInfo.GetOllInfoFilenameFromXDocFilename(oDocInfo.FileName)
 
                             bDeletedPageRefreshRequired = True
+                            bRenamed = True
                             HighAvailability.Custom.TrySaveXDocumentToFile(oDocInfo, sFirstImage)
                             HighAvailability.TryFileOperation(Sub() File.Delete(sFileName))
 
@@ -614,6 +616,9 @@ Partial Public Class MailroomBatch
                         End If
                     End If
                 Next
+                If Not bRenamed Then
+                    bDeepScan = False
+                End If
             End While
         End If
 

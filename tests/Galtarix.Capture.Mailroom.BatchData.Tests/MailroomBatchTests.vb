@@ -53,6 +53,70 @@ Public Class MailroomBatchTests
     End Function
 
     <Fact>
+    Public Sub SyncEndsWhenTwoXDocsEachHoldTheFileNameTheOtherNeeds()
+        CaptureHost.CreateBatch("Invoices", "Friday", "Invoice Form", "Invoice Form")
+
+        Using validation = LoggedIn("LCI.Validation")
+            Assert.True(validation.BatchOpenNext())
+            Dim batchElement As IACDataElement = validation.ActiveBatch.ExtractRuntimeACDataElement(0).FindChildElementByName("Batch")
+            ' The files are named as the batch names its image path (a Windows path).
+            Dim imagePath As String = batchElement.AttributeValue("ImageDirectory") & "\" & CInt(batchElement.AttributeValue("ExternalBatchID")).ToString("X8")
+            Directory.CreateDirectory(imagePath)
+            ' The first pages were swapped between the documents: each XDoc file is named after the other's page.
+            Dim rootFolder As New CscXFolderClass()
+            Dim documents = batchElement.FindChildElementByName("Documents").FindChildElementsByName("Document")
+            For i As Integer = 1 To 2
+                Dim pageFile As String = Path.Combine(imagePath, "0000000" & i & ".tif")
+                Using page As New Bitmap(120, 80)
+                    ' GDI+ here takes no Windows path.
+                    page.Save(pageFile.Replace("\", "/"), ImageFormat.Tiff)
+                End Using
+                documents(i).FindChildElementByName("Pages").CreateChildElement("Page").AttributeValue("ImageFile") = pageFile
+                Dim document As New CscXDocumentClass()
+                document.Import(pageFile, "TIFF")
+                document.FileName = Path.Combine(imagePath, "0000000" & (3 - i) & ".xdc")
+                rootFolder.DocInfos.AddByXDoc(document)
+            Next
+            rootFolder.FileName = Path.Combine(imagePath, "Folder.xfd")
+            rootFolder.Save()
+            Dim batch As New MailroomBatch(Nothing, validation.ActiveBatch, MailroomBatch.eModuleType.Validation, False, Nothing)
+            batch.InitProject(New Galtarix.Cascade.Project.CscProjectClass())
+            Dim message As String = ""
+            Assert.True(batch.InitializeRootFolder(message), message)
+
+            Dim modifiedInfo As New ModifiedInfo()
+            modifiedInfo.SetDocumentStructureModified()
+            Dim sync = Threading.Tasks.Task.Run(Function() batch.ReloadRootFolder(modifiedInfo, False, False))
+            Assert.True(sync.Wait(TimeSpan.FromSeconds(60)), "The synchronisation does not end.")
+            Assert.True(File.Exists(Path.Combine(imagePath, "00000001.xdc")) AndAlso File.Exists(Path.Combine(imagePath, "00000002.xdc")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SyncWithoutReportingPassesOverTheXDocOfADeletedDocument()
+        CaptureHost.CreateBatch("Invoices", "Saturday", "Invoice Form")
+
+        Using validation = LoggedIn("LCI.Validation")
+            Assert.True(validation.BatchOpenNext())
+            ' A batch that the host gave no GUID is not reported.
+            validation.ActiveBatch.ExtractRuntimeACDataElement(0).FindChildElementByName("Batch").AttributeValue("BatchGUID") = ""
+            Dim batch As MailroomBatch = ScannedAndExtracted(validation)
+            Dim message As String = ""
+            Assert.True(batch.InitializeRootFolder(message), message)
+            Assert.False(batch.UseReportingForBatch)
+
+            ' The document goes; its XDoc is still in the root folder.
+            CType(batch.GetIndexedACDocument(1), MailroomDocument).Delete()
+            batch.SaveXRootFolder(batch.XRootFolder)
+            Dim modifiedInfo As New ModifiedInfo()
+            modifiedInfo.SetDocumentStructureModified()
+            batch.ReloadRootFolder(modifiedInfo, False, False)
+
+            Assert.True(batch.GetIndexedACDocument(1).IsDeleted)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RejectionMadeInTheReloadedRootFolderReachesTheHostBatchAndSendsItToTheExceptionQueue()
         Dim batchId As Integer = CaptureHost.CreateBatch("Invoices", "Thursday", "Invoice Form")
 
