@@ -54,9 +54,9 @@ Namespace Galtarix.Capture.Mailroom.BatchData
         ''' other objects. Only unmanaged resources can be disposed.
         ''' </summary>
         Private Overloads Sub Dispose(ByVal disposing As Boolean)
-            m_oValBatch.InternalLog(Galtarix.Mailroom.Logger.LogLevels.MR_LOG_DIAGNOSTIC_INFO, "MailroomPage.Dispose", "Disposing all managed and unmanaged resources", False)
-            ' The flag only guards clearing the references. The log call above and the base
-            ' Dispose below run on every call.
+            If Not m_oValBatch Is Nothing Then m_oValBatch.InternalLog(Galtarix.Mailroom.Logger.LogLevels.MR_LOG_DIAGNOSTIC_INFO, "MailroomPage.Dispose", "Disposing all managed and unmanaged resources", False)
+            ' The flag only guards clearing the references. The log call above runs while the
+            ' batch is still set, and the base Dispose below runs on every call.
             If Not Me._disposed Then
                 m_oValBatch = Nothing
                 m_oMailDoc = Nothing
