@@ -936,6 +936,7 @@ Public Class clsMailroom
         Catch ex As Exception
             'This section handles exceptions at project level.
             m_ServerLogger.Log(LogLevels.Error, "clsMailroom", "ProcessBatch", String.Format("Exception in ProcessBatch {0}", ex.ToString()), MethodStartEnd.None, False)
+            Return False
         End Try
 
         Return True
@@ -1227,6 +1228,7 @@ Public Class clsMailroom
                     Else
                         bPartialBatchReleaseReject = InternalPerformFolderProcessing(False)
                     End If
+                    If m_oBatch Is Nothing Then Return False
                 Else
                     ' No Foldering for this project: clear the "marked for update" flags:
                     m_oBatch.CascadeProject.get_FolderByLevel(0).ValidateAll(m_oBatch.XRootFolder)
