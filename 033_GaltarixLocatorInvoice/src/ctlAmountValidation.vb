@@ -174,6 +174,7 @@ Public Class ctlAmountValidation
             For iRowIdx = 0 To 17
                 If iRowIdx <> e.Cell.Row.Index Then
                     If FieldGrid.Rows(iRowIdx).Cells(1).Text = sNewFieldName Then
+                        m_oAmountLoc.ValidationField(iRowIdx) = ""
                         FieldGrid.Rows(iRowIdx).Cells(1).Value = ""
                         FieldGrid.Rows(iRowIdx).Update()
                     End If
