@@ -234,6 +234,7 @@ Public Class ctlAmountsGeneral
         m_bInitializing = True
 
         InitCountryList()
+        InitErrorProvider(0)
         InitializeAmountFormatterCombo()
         InitializePercentageFormatterCombo()
 
