@@ -175,7 +175,7 @@ Public Class ctlInvoiceType
         grpResultTexts.Enabled = chkEnabled.Checked
         GridKeywords.Enabled = chkEnabled.Checked
         btnAdd.Enabled = chkEnabled.Checked
-        btnDel.Enabled = chkEnabled.Checked
+        btnDel.Enabled = chkEnabled.Checked AndAlso GridKeywords.Rows.Count > 0
     End Sub
 
     Private Sub RefreshColor()
@@ -325,7 +325,7 @@ Public Class ctlInvoiceType
                 If bIsOk = True Then
                     Me.ErrorProvider1.SetError(Me.txtConfMin, "")
                     ' Convert.ToInt32 rounds halves to even, so 42.5 becomes 42.
-                    txtConfMin.Value = Convert.ToInt32(nConf)
+                    trkConfMin.Value = Convert.ToInt32(nConf)
                     RaiseEvent Modified()
                 End If
             Catch ex As Exception
@@ -393,7 +393,7 @@ Public Class ctlInvoiceType
         Try
             nWeight = CInt(oCell.Text)
         Catch ex As Exception
-            If bEndEdit Or oCell.Text <> "-" Then
+            If bEndEdit Or (oCell.Text <> "-" And oCell.Text <> "") Then
                 MessageBox.Show(m_ResMgr.GetString("Error_InvalidWeight"), AppTitle, MessageBoxButtons.OK)
                 oCell.Value = oCell.Value
             End If

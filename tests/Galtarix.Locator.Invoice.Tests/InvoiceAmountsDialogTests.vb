@@ -35,6 +35,19 @@ Public Class InvoiceAmountsDialogTests
     End Sub
 
     <Fact>
+    Public Sub DocumentTypePage_ATypedMinimumConfidence_IsKeptOnClose()
+        Dim method As New CscGerAmountExtractionClass() With {.ITA_ConfMin = 0.4}
+        Dim locator As CscLocatorDef = Nothing
+        Using dialog = Started(method, locator)
+            Dim tabs = Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(dialog, "tabInvoiceAmounts")
+            tabs.SelectedTab = tabs.Tabs("Type")
+            Find(Of Control)(dialog, "txtConfMin").Text = "60"
+            CloseAndSave(dialog)
+        End Using
+        Assert.Equal(0.6, DirectCast(locator.LocatorMethod, CscGerAmountExtraction).ITA_ConfMin, 6)
+    End Sub
+
+    <Fact>
     Public Sub Test_LocatesOnTheDocumentAndShowsTheLocatorsResults()
         Dim locator As CscLocatorDef = Nothing
         Using dialog = Started(New CscGerAmountExtractionClass(), locator)
