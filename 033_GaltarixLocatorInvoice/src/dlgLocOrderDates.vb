@@ -77,7 +77,7 @@ Public Class dlgLocOrderDates
             Dim oXDocNode As CscXDocNode = oDocNode.GetRepresentation("XDoc")
             If oXDocNode IsNot Nothing Then
                 m_oXDoc = oXDocNode.XDoc
-                EnableTestResults(True)
+                EnableTestResults(m_oViewer IsNot Nothing)
             Else
                 EnableTestResults(False)
             End If
@@ -178,13 +178,13 @@ Public Class dlgLocOrderDates
         'enable / disable if xdoc exists
         Me.TestButtons1.EnableTest(bFlag)
 
-        tabLocOrderDates.Tabs("Test").Visible = bFlag
         ' Hiding the Test tab while it is selected would leave nothing visible selected, so
-        ' selection moves to General by index.
-        If Not bFlag Then
+        ' selection moves to General by index first.
+        If Not bFlag AndAlso Me.tabLocOrderDates.SelectedTab Is tabLocOrderDates.Tabs("Test") Then
             'force switch to general if on test
             Me.tabLocOrderDates.Tabs(TAB_GENERAL).Selected = True
         End If
+        tabLocOrderDates.Tabs("Test").Visible = bFlag
     End Sub
 
 
