@@ -219,7 +219,7 @@ Public Module Main
             ' handler is removed again only on these login-failure paths.
             ApplicationLogger.LogDebug("Main", "StartDocumentReview", "Remove handlers and dispose objects", MethodStartEnd.None)
             RemoveHandler System.Windows.Forms.Application.ThreadException, AddressOf oCustomExceptionHandler.OnThreadException
-            _batchManager.Dispose()
+            If _batchManager IsNot Nothing Then _batchManager.Dispose()
 
             _frmDocReview.Dispose()
             Exit Sub
@@ -229,7 +229,7 @@ Public Module Main
 
             ApplicationLogger.LogDebug("Main", "StartDocumentReview", "Remove handlers and dispose objects", MethodStartEnd.None)
             RemoveHandler System.Windows.Forms.Application.ThreadException, AddressOf oCustomExceptionHandler.OnThreadException
-            _batchManager.Dispose()
+            If _batchManager IsNot Nothing Then _batchManager.Dispose()
 
             _frmDocReview.Dispose()
             Exit Sub
