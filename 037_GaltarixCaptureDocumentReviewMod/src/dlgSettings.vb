@@ -175,7 +175,7 @@ Public Class dlgSettings
     Private Sub RemoveCustomMenuHotkeys(ByRef rowList As List(Of CustomKeyCodeUIRow))
         Dim not_found As Boolean = False
 
-        While (Not not_found)
+        While (Not not_found) AndAlso rowList.Count > 0
             If rowList.Item(rowList.Count - 1).IsCustom Then
                 rowList.RemoveAt(rowList.Count - 1)
             Else
