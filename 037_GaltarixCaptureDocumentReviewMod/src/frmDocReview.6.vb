@@ -33,7 +33,7 @@ Partial Public Class frmDocReview
     Dim oFld As MailroomFolder = Nothing
     ' The new batch document goes into the batch root or into the folder found by the target
     ' folder's __FLDGUID value.
-    If oSrcDocInfo.ParentFolder.IsRootFolder Then
+    If oTargetDocInfo.ParentFolder.IsRootFolder Then
       Dim oDocElement As Galtarix.Capture.SDK.Data.IACDataElement = _batchManagement.ActiveBatch.CreateDocumentElement(oTargetDocInfo.GUID)
       oDoc = _batchManagement.ActiveBatch.AddDocumentElement(oDocElement)
     Else
@@ -142,9 +142,9 @@ Partial Public Class frmDocReview
 
     Dim oDoc As MailroomDocument
     Dim oFld As MailroomFolder = Nothing
-    ' This branch tests the source's parent folder, while the move below tests the new
+    ' The new batch document goes into the batch root or into the folder found by the new
     ' document's parent folder.
-    If oSrcDocInfo.ParentFolder.IsRootFolder Then
+    If oNewDocInfo.ParentFolder.IsRootFolder Then
       Dim oDocElement As Galtarix.Capture.SDK.Data.IACDataElement = _batchManagement.ActiveBatch.CreateDocumentElement(oNewDocInfo.GUID)
       oDoc = _batchManagement.ActiveBatch.AddDocumentElement(oDocElement)
     Else
