@@ -208,10 +208,6 @@ Partial Public Class frmDocReview
         ' Nothing here, as the log call above allows.
         Dim sourceDoc As MailroomDocument = Me._batchManagement.ActiveBatch.GetMailroomDocByGUID(Me._movedPageFromDocGUID)
 
-        ' Refresh the datarecords of both source and target documents after the page move.
-        Me.ForceExtraction(targetDoc)
-        Me.ForceExtraction(sourceDoc)
-
         ' A move inside one document only reorders its pages. Otherwise the page is taken from
         ' sourceDoc.
         If docGuid = Me._movedPageFromDocGUID Then
@@ -220,6 +216,10 @@ Partial Public Class frmDocReview
         Else
             targetDoc.MovePage(sourceDoc, sourcePage + 1, targetPage + 1)
         End If
+
+        ' Refresh the datarecords of both source and target documents after the page move.
+        Me.ForceExtraction(targetDoc)
+        Me.ForceExtraction(sourceDoc)
 
         ' This check must follow the move, because only then has sourceDoc lost its pages.
         If sourceDoc.PageCount = 0 Then
