@@ -122,7 +122,7 @@ Partial Public Class frmDocReview
             .SetCustomizedString("CustomizeDlgKbdCat", ResourcesLib.INF_CustomizeDlgKbdCat)
             .SetCustomizedString("CustomizeDlgKbdCmd", ResourcesLib.INF_CustomizeDlgKbdCmd)
             .SetCustomizedString("CustomizeDlgKbdDesc", ResourcesLib.INF_CustomizeDlgKbdDesc)
-            .SetCustomizedString("CustomizeDlgKbdRemove&Remove", ResourcesLib.INF_CustomizeDlgKbdRemove)
+            .SetCustomizedString("CustomizeDlgKbdRemove", ResourcesLib.INF_CustomizeDlgKbdRemove)
             .SetCustomizedString("CustomizeDlgKbdResetAll", ResourcesLib.INF_CustomizeDlgKbdResetAll)
             .SetCustomizedString("CustomizeDlgKbdSpecCmd", ResourcesLib.INF_CustomizeDlgKbdSpecCmd)
             .SetCustomizedString("CustomizeDlgKbdSpecShrtcut", ResourcesLib.INF_CustomizeDlgKbdSpecShrtcut)
