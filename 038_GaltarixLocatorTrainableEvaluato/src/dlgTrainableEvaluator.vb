@@ -203,11 +203,11 @@ Public Class dlgTrainableEvaluator
 
 #End Region
 #Region "Methods that pass keyboard focus back to the LET main window"
-    Private Sub dlgDalsanoGroupLocator_DialogGotFocus() Handles Me.DialogGotFocus
+    Private Sub dlgDalsanoGroupLocator_DialogGotFocus() Handles Me.Activated
         RaiseEvent DialogGotFocus()
     End Sub
 
-    Private Sub dlgDalsanoGroupLocator_DialogLostFocus() Handles Me.DialogLostFocus
+    Private Sub dlgDalsanoGroupLocator_DialogLostFocus() Handles Me.Deactivate
         RaiseEvent DialogLostFocus()
     End Sub
 #End Region
