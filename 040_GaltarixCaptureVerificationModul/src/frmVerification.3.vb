@@ -286,10 +286,11 @@ Partial Public Class frmVerification
             sFilename = sImagePath & "\Background.jpg"
             If System.IO.File.Exists(sFilename) Then
                 Try
-                    ' A jpg that fails to load leaves the panel without a background, and no log
-                    ' entry is written.
+                    ' A jpg that fails to load leaves the panel without a background, and a
+                    ' warning is logged.
                     oBitmap = New Bitmap(sFilename)
                 Catch ex As Exception
+                    ApplicationLogger.LogWarning("frmVerification", "LoadBackgroundImage", String.Format("Load background image warning: {0}", ex.Message), MethodStartEnd.None)
                 End Try
             End If
         End If
