@@ -102,8 +102,7 @@ Partial Public Class frmVerification
             bRejectDocument = True
             strRejectReason = lng.Info_PagesChanged
           Case MailroomDocument.eDocChangeState.PAGES_MODIFICATIONDATE_CHANGED
-            MessageBox.Show(lng.Msg_Error_PagesModificationDateChanged, _oem.MsgBoxTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-            bRejectDocument = True
+            bRejectDocument = (MessageBox.Show(lng.Msg_Error_PagesModificationDateChanged, _oem.MsgBoxTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK)
             strRejectReason = lng.Info_PagesModificationDateChanged
         End Select
         ' The document, the reporting session and the batch are all rejected before any next batch
