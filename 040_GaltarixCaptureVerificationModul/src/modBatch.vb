@@ -648,9 +648,10 @@ Friend Module modBatch
                         ' reset and the code either starts polling or shows the message once.
                         If Not m_bOpenNextBatch Then
                             m_bOpenNextBatch = True
-                            If InternalOpenNextBatch() = False Then
+                            Dim bRetryOpened As Boolean = InternalOpenNextBatch()
+                            m_bOpenNextBatch = False
+                            If bRetryOpened = False Then
 
-                                m_bOpenNextBatch = False
                                 If Main.m_ofrmVerification.BatchSettings.PollToOpenBatch Then
                                     RemainingSeconds = Main.m_ofrmVerification.BatchSettings.PollIntervall
                                     ' Polling ticks every 1000 ms. RemainingSeconds starts at
