@@ -178,12 +178,14 @@ Public Class KBModuleService
             regkey2 = regkey1.OpenSubKey("SOFTWARE\Galtarix\Transformation\4.0\Server")
             ' A missing key leaves the caller's values untouched.
             If Not regkey2 Is Nothing Then
-
-                ' Get data from registry
-                username = regkey2.GetValue("Username", "").ToString
-                password = regkey2.GetValue("PasswordAC", "").ToString
-                modEncryption.Decrypt(password, SECKEY, "Password decryption failed")
-
+                Try
+                    ' Get data from registry
+                    username = regkey2.GetValue("Username", "").ToString
+                    password = regkey2.GetValue("PasswordAC", "").ToString
+                    modEncryption.Decrypt(password, SECKEY, "Password decryption failed")
+                Finally
+                    regkey2.Close()
+                End Try
             End If
 
         Catch ex As Exception
