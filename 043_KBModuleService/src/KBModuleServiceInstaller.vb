@@ -106,6 +106,7 @@ Public Class KBModuleServiceInstaller
             serviceStartMode = CType(serviceType, ServiceStartMode)
         End If
 
+        Dim baseInstalled As Boolean = False
         Try
             _serviceInstaller.StartType = serviceStartMode
             _serviceProcessInstaller.Account = serviceAccount
@@ -117,6 +118,7 @@ Public Class KBModuleServiceInstaller
 
             'Now do the actual installation.
             MyBase.Install(stateSaver)
+            baseInstalled = True
 
             ' Additional service installation instructions
             ' change description in registry
@@ -131,6 +133,9 @@ Public Class KBModuleServiceInstaller
             subKey = regKey.OpenSubKey("CurrentControlSet")
             servicesKey = subKey.OpenSubKey("Services")
             curKey = servicesKey.OpenSubKey(_serviceInstaller.ServiceName, True)
+            servicesKey.Close()
+            subKey.Close()
+            regKey.Close()
 
             curKey.SetValue("Description", description)
             If _servicenumber > 1 Then
@@ -145,11 +150,15 @@ Public Class KBModuleServiceInstaller
                     End If
                 End If
             End If
+            curKey.Close()
         Catch ex As Exception
-            ' Errors are shown but not rethrown, so the install still returns normally even if
-            ' these settings were not applied.
+            ' Errors after the base install are shown but not rethrown, so the install still
+            ' returns normally even if these settings were not applied.
             Console.WriteLine("An exception was thrown during service installation:" & vbCrLf & ex.ToString())
             MsgBox("An exception was thrown during service installation:" & vbCrLf & ex.ToString())
+            If Not baseInstalled Then
+                Throw
+            End If
         End Try
 
     End Sub
