@@ -321,9 +321,9 @@ Public Class ctlGeneral
                 If Me.IsDatabaseLocator(oClass, s(i)) Then
 
                     comboBox.Items.Add(s(i))
-                End If
-                If s(i) = initalName Then
-                    comboBox.SelectedIndex = comboBox.Items.Count - 1
+                    If s(i) = initalName Then
+                        comboBox.SelectedIndex = comboBox.Items.Count - 1
+                    End If
                 End If
             Next
         End If
@@ -362,9 +362,9 @@ Public Class ctlGeneral
                 If IsIGL(oClass, s(i)) Then
 
                     comboBox.Items.Add(s(i))
-                End If
-                If s(i) = initalName Then
-                    comboBox.SelectedIndex = comboBox.Items.Count - 1
+                    If s(i) = initalName Then
+                        comboBox.SelectedIndex = comboBox.Items.Count - 1
+                    End If
                 End If
             Next
         End If

@@ -76,4 +76,22 @@ Public Class VendorLocatorDialogTests
         End Using
     End Sub
 
+    ''' <summary>A stored vendor database locator that is no longer a database locator is not offered: none is chosen, and
+    ''' saving does not store the database locator listed before it.</summary>
+    <Fact>
+    Public Sub AStoredVendorDatabaseThatIsNoDatabaseLocator_ChoosesNone()
+        Dim project As CscProject = ProjectWithDatabase("Vendors")
+        Dim invoice As CscClass = project.AddClass("Invoice", "")
+        AddLocator(invoice, "VendorRecord", New Galtarix.Cascade.DBLoc.CscDatabaseLocatorClass() With {.DatabaseName = "Vendors"})
+        AddLocator(invoice, "TaxId", New CscFormatLocatorClass())
+        Dim locator As CscLocatorDef = AddLocator(invoice, "Vendor", New CscVendorLocatorClass() With {.DBL_Vendor = "TaxId"})
+        Host()
+        Using dialog As New dlgVendorLoc()
+            dialog.Start(project, invoice, New List(Of String) From {"VendorRecord", "TaxId"}, locator, Viewer().Object, Nothing)
+            Assert.Equal(0, Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "cmbDBL_Vendor").SelectedIndex)
+            dialog.SaveChanges()
+            Assert.Equal("", DirectCast(locator.LocatorMethod, CscVendorLocator).DBL_Vendor)
+        End Using
+    End Sub
+
 End Class
