@@ -21,7 +21,7 @@ Public Class ctlInputThreshold
             Return dTemp
         End Get
         Set(ByVal newValue As Double)
-            NumInputThreshold.Value = newValue
+            NumInputThreshold.Value = CInt(newValue * 100)
         End Set
     End Property
 
