@@ -401,10 +401,10 @@ Partial Public Class ctlPODatabase
                 FillDB_PO_Col_Names(m_oVenLoc.DBL_Vendor, cmb_PO_DB.Text)
                 If IsValidDatabase(cmb_PO_DB.Text, Me.m_oProj) Then
                     cmb_PO_FL.Enabled = True
-                    cmbFormatter.Enabled = True
-                    numThreshold_PO_Number.Enabled = True
-                    numConfReward_PO_Number.Enabled = True
-                    numConfPenalty_PO_Number.Enabled = True
+                    cmbFormatter.Enabled = IsValidLocator(cmb_PO_FL.Text, m_oClass)
+                    numThreshold_PO_Number.Enabled = cmbFormatter.Enabled
+                    numConfReward_PO_Number.Enabled = cmbFormatter.Enabled
+                    numConfPenalty_PO_Number.Enabled = cmbFormatter.Enabled
                 Else
                     cmb_PO_FL.Enabled = False
                     cmbFormatter.Enabled = False
