@@ -109,7 +109,7 @@ Public Class dlgLocClassification
             If Not xdocnode Is Nothing Then
                 m_oXDoc = xdocnode.XDoc
                 ' A protected document is not used for testing, so the test tab is hidden.
-                If Not m_oXDoc.IsProtected Then
+                If Not m_oXDoc.IsProtected AndAlso Not m_oViewer Is Nothing Then
                     EnableTestResults(True)
                 Else
                     EnableTestResults(False)
@@ -355,6 +355,7 @@ Public Class dlgLocClassification
                     ' Text that does not parse, or a value outside 0 to 100, is dropped silently
                     ' and ConfMin keeps its old value. For example, 85 is stored as 0.85.
                     m_oClassLoc.ConfMin = (dValue / 100.0)
+                    RaiseEvent Modified()
                 End If
             Catch exc As Exception
                 'do nothing
