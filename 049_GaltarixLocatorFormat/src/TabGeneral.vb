@@ -158,8 +158,8 @@ Public Class TabGeneral
 
         ' Compare before assigning, or the change would never be seen. Reselecting the same name
         ' raises only Modified.
-        If _locatorDef.SourceLocator <> cmbLocators.Text Then RaiseEvent InputLocatorChanged()
-        _locatorDef.SourceLocator = cmbLocators.Text
+        If _locatorDef.SourceLocator <> cmbLocators.GetItemText(cmbLocators.SelectedItem) Then RaiseEvent InputLocatorChanged()
+        _locatorDef.SourceLocator = cmbLocators.GetItemText(cmbLocators.SelectedItem)
         RaiseEvent Modified()
 
     End Sub
