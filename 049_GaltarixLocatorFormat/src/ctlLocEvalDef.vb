@@ -366,7 +366,7 @@ Public Class ctlLocEvalDef
         For i As Integer = 0 To _formatLocator.Keywords.Count - 1
             Dim keyword As Cascade.FormatLoc.CscKeyword = _formatLocator.Keywords.ItemByIndex(i)
             Dim dWeight As Double
-            If (Not Double.TryParse(txtWeight.Text, dWeight) Or keywordWeight.Length = 0) _
+            If (Double.TryParse(keywordWeight, dWeight) And keywordWeight.Length > 0) _
                 AndAlso (keyword.Distance = DistanceComboToEnum(keywordDistance) And keyword.Keyword.ToLower = keywordText.ToLower _
                 And keyword.Relation = keywordRelation _
                 And keyword.Weight * 100 = dWeight _
