@@ -563,6 +563,8 @@ Public Class ctlLocFormatDef
         formatDef.IgnoreBlanks = formatDefinition.IgnoreBlanks
         formatDef.IgnoreCase = formatDefinition.IgnoreCase
         formatDef.IgnoreChars = formatDefinition.IgnoreChars
+        formatDef.WholeWord = formatDefinition.WholeWord
+        formatDef.SearchExact = formatDefinition.SearchExact
 
         Tree.BeginUpdate()
 
@@ -742,17 +744,18 @@ Public Class ctlLocFormatDef
     End Function
 
     Private Function GetTextWidth(ByVal textEdit As String, ByVal fontSizeInPoints As Single) As Integer
-        Dim myGraphics As Graphics
-        myGraphics = Editor.CreateGraphics()
+        Using myGraphics As Graphics = Editor.CreateGraphics(), _
+            measureFont As New Font(Me.Editor.Font.FontFamily, fontSizeInPoints, Me.Editor.Font.Style)
 
-        ' An unbounded proposed size measures the text as one line.
-        Dim proposedSize As System.Drawing.Size = New System.Drawing.Size(Integer.MaxValue, Integer.MaxValue)
+            ' An unbounded proposed size measures the text as one line.
+            Dim proposedSize As System.Drawing.Size = New System.Drawing.Size(Integer.MaxValue, Integer.MaxValue)
 
-        Dim size As System.Drawing.Size = TextRenderer.MeasureText(myGraphics, textEdit, _
-            New Font(Me.Editor.Font.FontFamily, fontSizeInPoints, Me.Editor.Font.Style), proposedSize, _
-            TextFormatFlags.NoPadding)
+            Dim size As System.Drawing.Size = TextRenderer.MeasureText(myGraphics, textEdit, _
+                measureFont, proposedSize, _
+                TextFormatFlags.NoPadding)
 
-        Return size.Width
+            Return size.Width
+        End Using
     End Function
 
     ''' <summary>

@@ -115,4 +115,20 @@ Public Class FormatLocatorDialogTests
         End Using
     End Sub
 
+    ''' <summary>A date template picked in the menu of new regular expressions is added as a format of whole words, as
+    ''' its template sets.</summary>
+    <Fact>
+    Public Sub ADateTemplate_IsAddedAsAWholeWordFormat()
+        Dim method As New CscFormatLocatorClass()
+        Dim locator As CscLocatorDef = Nothing
+        Using dialog = Started(method, locator, Viewer().Object)
+            Dim formats = Find(Of Control)(dialog, "CtlLocFormatDef1")
+            Dim manager = DirectCast(formats.GetType().GetProperty("UltraToolbarsManager1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(formats), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
+            GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(manager, {manager.Tools("Numerical Date1")})
+            Dim kept = DirectCast(locator.LocatorMethod, CscFormatLocator).FormatDefinitions
+            Assert.Equal(1, kept.Count)
+            Assert.True(kept(0).WholeWord)
+        End Using
+    End Sub
+
 End Class
