@@ -158,6 +158,7 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
             _xDocument = New Galtarix.Cascade.XDoc.CscXDocument
             Try
               _xDocument.Load(System.IO.Path.ChangeExtension(oTiffRep.FileName, "xdc"))
+              CtlLocEvalDef1.SetXDoc(_xDocument)
               EnableTestResults(True)
             Catch ex As Exception
               EnableTestResults(False)
@@ -166,6 +167,7 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
 
           End If
         End If
+        If _xDocument Is Nothing Then EnableTestResults(False)
       End If
     Else
       EnableTestResults(False)
