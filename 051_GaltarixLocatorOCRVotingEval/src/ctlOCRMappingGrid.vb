@@ -134,9 +134,18 @@ Public Class ctlOCRMappingGrid
         OCRMappingGrid.Rows(dt.Tables(0).Rows.Count - 1).Cells(1).ValueList = list
         OCRMappingGrid.Rows(dt.Tables(0).Rows.Count - 1).Cells(1).Value = m_oResMgr.GetString("NoLocator")
         OCRMappingGrid.Rows(dt.Tables(0).Rows.Count - 1).Cells(0).Value = m_oResMgr.GetString("NoLocator")
-        ' The suffix is the new row's index, so adding to a grid of two rows gives the "FieldName"
-        ' resource text followed by 2.
-        OCRMappingGrid.Rows(dt.Tables(0).Rows.Count - 1).Cells(2).Value = m_oResMgr.GetString("FieldName") & (dt.Tables(0).Rows.Count - 1).ToString
+        ' The suffix starts at the new row's index, so adding to a grid of two rows gives the "FieldName"
+        ' resource text followed by 2, and is raised while another row already uses that name.
+        Dim nSuffix As Integer = dt.Tables(0).Rows.Count - 1
+        Dim bUsed As Boolean = True
+        While bUsed
+            bUsed = False
+            For k As Integer = 0 To dt.Tables(0).Rows.Count - 2
+                If OCRMappingGrid.Rows(k).Cells(2).Text = m_oResMgr.GetString("FieldName") & nSuffix.ToString Then bUsed = True
+            Next
+            If bUsed Then nSuffix = nSuffix + 1
+        End While
+        OCRMappingGrid.Rows(dt.Tables(0).Rows.Count - 1).Cells(2).Value = m_oResMgr.GetString("FieldName") & nSuffix.ToString
         Dim confidence As Double = CDbl(0.5)
         m_Locs1Confidence.Add(confidence)
         m_Locs2Confidence.Add(confidence)
@@ -391,6 +400,10 @@ Public Class ctlOCRMappingGrid
         End If
 
 
+        Dim bWasLoading As Boolean = m_bDuringLoad
+        Dim bWasUpdating As Boolean = m_UpdateData
+        m_bDuringLoad = True
+        m_UpdateData = True
         confidence = CDbl(m_Locs1Confidence(OCRMappingGrid.Selected.Rows(0).Index))
         tbMinConfLoc1.Value = CInt(confidence * 100)
         txtMinConfLoc1.Text = (confidence * 100).ToString
@@ -398,15 +411,17 @@ Public Class ctlOCRMappingGrid
         tbMinConfLoc2.Value = CInt(confidence * 100)
         txtMinConfLoc2.Text = (confidence * 100).ToString
         optEvaluationType.CheckedIndex = CInt(m_EvaluationTypes(OCRMappingGrid.Selected.Rows(0).Index))
+        m_bDuringLoad = bWasLoading
+        m_UpdateData = bWasUpdating
     End Sub
 
     Private Sub txtMinConfLoc1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMinConfLoc1.KeyPress
-        ' Only keys whose character is numeric reach the text.
-        If Not IsNumeric(e.KeyChar) Then e.Handled = True
+        ' Only numeric keys, Backspace and the decimal separator reach the text.
+        If Not IsNumeric(e.KeyChar) AndAlso e.KeyChar <> ControlChars.Back AndAlso e.KeyChar.ToString <> System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator Then e.Handled = True
     End Sub
 
     Private Sub txtMinConfLoc2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMinConfLoc2.KeyPress
-        If Not IsNumeric(e.KeyChar) Then e.Handled = True
+        If Not IsNumeric(e.KeyChar) AndAlso e.KeyChar <> ControlChars.Back AndAlso e.KeyChar.ToString <> System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator Then e.Handled = True
     End Sub
 
     ''' <summary>
@@ -512,6 +527,7 @@ Public Class ctlOCRMappingGrid
 
     Private Sub OCRMappingGrid_BeforeExitEditMode(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.BeforeExitEditModeEventArgs) Handles OCRMappingGrid.BeforeExitEditMode
         ' -- Field Names -- ensure we don't have duplicates
+        If OCRMappingGrid.ActiveCell.Column.Index <> 2 Then Exit Sub
         If (OCRMappingGrid.ActiveCell.Text = "") Then
             MessageBox.Show(m_oResMgr.GetString("FieldNameEmpty"), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
             ' An empty name is reported, but editing still ends.

@@ -95,4 +95,21 @@ Public Class OCRVotingEvaluatorDialogTests
         End Using
     End Sub
 
+    ''' <summary>A voter added after the first of two voters is deleted gets a field name that no other voter has.</summary>
+    <Fact>
+    Public Sub AVoterAddedAfterTheFirstIsDeleted_GetsAFieldNameOfItsOwn()
+        Dim project As CscProject = Nothing
+        Dim invoice As CscClass = Nothing
+        Dim locator = LocatorsOf(project, invoice, Named("Reader1", Formats("\d{5}")), Named("Voting", New CscOCRVotingEvaluatorClass()))
+        Using dialog As New dlgEvalOCRVoting()
+            dialog.Start(project, invoice, New List(Of String) From {"Reader1"}, locator, Viewer().Object, Nothing)
+            Dim grid = Find(Of UltraGrid)(dialog, "OCRMappingGrid")
+            Find(Of Button)(dialog, "btnAddVoter").PerformClick()
+            grid.Rows(0).Selected = True
+            Find(Of Button)(dialog, "btnDeleteVoter").PerformClick()
+            Find(Of Button)(dialog, "btnAddVoter").PerformClick()
+            Assert.Equal({"Field1", "Field2"}, grid.Rows.Select(Function(r) CStr(r.Cells(2).Value)).ToArray())
+        End Using
+    End Sub
+
 End Class
