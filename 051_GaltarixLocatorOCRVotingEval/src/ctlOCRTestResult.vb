@@ -42,7 +42,7 @@ Public Class ctlOCRTestResult
                 InitGrid(arrFieldNames, oAlternative)
                 ShowDetailedResults()
             Catch exc As Exception
-
+                Galtarix.Shared.dlgErrorMessage.ShowErrorEx(exc, Me, Galtarix.Shared.modMain.AppTitle, "")
             End Try
         End If
     End Sub
@@ -104,9 +104,11 @@ Public Class ctlOCRTestResult
             Next
         End If
         ' The first row becomes the current row so that ShowDetailedResults has a row to show.
-        ' With no rows, the previous selection is kept.
+        ' With no rows, no row is current.
         If grdResult.Rows.Count > 0 Then
             m_SelectedRow = grdResult.Rows(0)
+        Else
+            m_SelectedRow = Nothing
         End If
         grdResult.UpdateData()
 
@@ -178,6 +180,11 @@ Public Class ctlOCRTestResult
     Private Sub ShowDetailedResults()
 
         Dim strVotingResult As String
+
+        If m_SelectedRow Is Nothing Then
+            grdDetailResult.DataSource = Nothing
+            Return
+        End If
 
         strVotingResult = m_SelectedRow.Cells(1).Value
         grpDetailResults.Text = m_oResMgr.GetString("Details For") & " " & m_arrFieldNames(m_SelectedRow.Index)
