@@ -51,7 +51,12 @@ Partial Public Class frmCorrection
                 End Try
             Loop
         Else
-            oCscImage.Load(sFilename, 0)
+            Try
+                oCscImage.Load(sFilename, 0)
+            Catch
+                Me.Cursor = hourglass
+                Throw
+            End Try
         End If
 
         Me.Cursor = hourglass
