@@ -204,8 +204,20 @@ Public Class ctrlEvaluatorDatabase1
         Exit Sub
       End If
 
+      ' Search texts in column 0 stay unique. Another row with the same search text is removed
+      ' after the user confirms.
+      Dim nIdx As Integer = MpsSubPairList.FindStringExact(0, 0, txtSearch.Text)
+      If nIdx > -1 AndAlso nIdx <> MpsSubPairList.ListIndex Then
+        If MessageBox.Show(m_oResMgr.GetString("Do you want to replace the existing entry?"), AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+          Exit Sub
+        End If
+      Else
+        nIdx = -1
+      End If
+
       MpsSubPairList.CellText(MpsSubPairList.ListIndex, 0) = txtSearch.Text
       MpsSubPairList.CellText(MpsSubPairList.ListIndex, 1) = txtReplace.Text
+      If nIdx > -1 Then MpsSubPairList.RemoveItem(nIdx)
       m_bSubPairsChanged = True
       m_bChanged = True
 
