@@ -252,9 +252,9 @@ Public Class ctrlMappingGrid
         ' Init sets up the type and locator lists and then loads the grid from the evaluator.
         ' m_bDuringLoad stays True until the end of this method.
         ReDim m_strFieldNames(0)
-        ' Only the first call takes the evaluator from oLocDef, because m_oLocatorDef is set just
-        ' below. Later calls keep that first evaluator.
-        If m_oLocatorDef Is Nothing Then
+        ' The evaluator is taken from oLocDef on the first call and whenever a different
+        ' definition is passed. m_oLocatorDef is set just below.
+        If m_oLocatorDef Is Nothing OrElse Not m_oLocatorDef Is oLocDef Then
             m_oAddressEvaluator = CType(oLocDef.LocatorMethod, CscAddressEvaluator)
         End If
 
@@ -459,6 +459,7 @@ Public Class ctrlMappingGrid
         ' Changing the extraction field marks the panel modified but does not raise
         ' DatabaseChanged.
         If nColumn = 1 Then
+            m_LocatorNamesInGrid(nRow) = temp
             SetModified()
             Exit Sub
         End If
@@ -508,7 +509,8 @@ Public Class ctrlMappingGrid
                 Next
             End If
 
-            ' Reached only when no duplicate was found. m_nFieldTypes is not updated here.
+            ' Reached only when no duplicate was found. m_nFieldTypes is updated here.
+            m_nFieldTypes(nRow) = Array.IndexOf(m_strFieldTypes, temp)
             RaiseEvent DatabaseChanged()
 
         End If

@@ -149,4 +149,27 @@ Public Class AddressEvaluatorDialogTests
         End Using
     End Sub
 
+    ''' <summary>A locator and a field type picked in the mapping grid stay when the database's fields are detected again
+    ''' (here after "convert to lower case" is ticked).</summary>
+    <Fact>
+    Public Sub ALocatorAndATypePicked_StayWhenTheFieldsAreDetectedAgain()
+        Dim evaluator As CscAddressEvaluatorStandIn = Nothing
+        Using dialog = Started(evaluator)
+            dialog.Show()
+            Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(dialog, "UltraTabControl1").Tabs(1).Selected = True
+            Dim mapping = Find(Of UltraGrid)(dialog, "AddressEvalGrid")
+            For Each pick In {Tuple.Create(0, 1, "Numbers"), Tuple.Create(2, 2, "Numeric")}
+                Dim cell As UltraGridCell = mapping.Rows(pick.Item1).Cells(pick.Item2)
+                cell.DroppedDown = True
+                Dim list = DirectCast(DirectCast(mapping.Controls(0), DataGridView).EditingControl, ComboBox)
+                list.SelectedIndex = list.Items.IndexOf(pick.Item3)
+                list.DroppedDown = False
+            Next
+
+            Find(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(dialog, "chkConvToLCase").Checked = True
+            Assert.Equal({"Numbers", "<No locator>", "<No locator>"}, mapping.Rows.Select(Function(r) CStr(r.Cells(1).Value)).ToArray())
+            Assert.Equal({"Zip code", "City", "Numeric"}, mapping.Rows.Select(Function(r) CStr(r.Cells(2).Value)).ToArray())
+        End Using
+    End Sub
+
 End Class
