@@ -237,6 +237,7 @@ Public Class dlgEvalAddress
                 oTextReader.Open(txtImportFile.Text)
             Catch ex As Exception
                 Me.Cursor = System.Windows.Forms.Cursors.Default
+                oTextReader = Nothing
                 Exit Sub
             End Try
 
@@ -287,6 +288,10 @@ Public Class dlgEvalAddress
             Next
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default
+        Finally
+            If Not oTextReader Is Nothing Then
+                oTextReader.Close()
+            End If
         End Try
     End Sub
 
@@ -344,6 +349,7 @@ Public Class dlgEvalAddress
 
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default
+            dlgErrorMessage.ShowErrorEx(ex, Me, AppTitle, "")
         End Try
     End Sub
 
