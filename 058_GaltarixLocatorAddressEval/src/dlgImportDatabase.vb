@@ -14,7 +14,7 @@ Public Class dlgImportDatabase
         m_bCancel = False
         m_oAddressEval = oAddressEval
         Me.ShowDialog(Owner)
-        ' True means the user cancelled.
+        ' True means the user cancelled or the import failed.
         Return m_bCancel
 
     End Function
@@ -41,6 +41,8 @@ Public Class dlgImportDatabase
                     m_oAddressEval.ImportDatabase(m_oAddressEval.DatabaseName)
                 Catch ex As Exception
                     Cursor = Cursors.Default
+                    m_bCancel = True
+                    Galtarix.Shared.dlgErrorMessage.ShowErrorEx(ex, Me, Galtarix.Shared.modMain.AppTitle, "")
                 End Try
             End If
             Me.Close()
