@@ -106,6 +106,7 @@ Public Class frmMain
             m_nInterval = CInt(sTemp)
         End If
         sTemp = rgKey.GetValue("DisplayImage", "")
+        rgKey.Close()
         ' Only the exact string "0" hides the viewer; a missing or any other value shows it.
         If sTemp = "0" Then
             m_bDisplayDoc = False
@@ -254,20 +255,6 @@ Public Class frmMain
             m_IOEM.HideSplash()
         End If
     End Sub
-    ''' <summary>
-    ''' Splits off 8 or 16 hours so the seconds argument stays smaller. Example: 30000 s gives
-    ''' TimeSerial(8, 0, 1200), i.e. 08:20:00.
-    ''' </summary>
-    Private Function MyTimeSerial(ByVal secs As Integer) As Date
-        'Converts secs. into time even over 24 hours
-        If secs > 57600 Then 'is it over 16 hrs
-            Return TimeSerial(16, 0, secs - 57600)
-        ElseIf secs > 28800 Then 'is it over 8 hrs
-            Return TimeSerial(8, 0, secs - 28800)
-        End If
-
-        Return TimeSerial(0, 0, secs)
-    End Function
     Private Sub InternalShowHelp()
         Galtarix.Shared.modHelp.ShowWebHelp(1, "Server", Galtarix.Mailroom.Common.modMain.GetWebHelpRegistryPath(m_IOEM.RegSection), "HelpRootPath", m_IOEM.MsgBoxTitle)
     End Sub
@@ -535,10 +522,10 @@ Public Class frmMain
                     If retval2 > 0 And retval2 < 86401 Then 'is it within a day
                         m_nInterval = retval2
                         m_nNextPoll = m_nInterval
-                        ' Intervals of an hour or more are shown through MyTimeSerial as hh:mm:ss,
+                        ' Intervals of an hour or more are shown as hh:mm:ss with hours not capped,
                         ' shorter ones as mm:ss by SetTimer.
                         If m_nNextPoll >= 3600 Then 'is it within a hour
-                            stbMain.Panels.Item(2).Text = Format(MyTimeSerial(m_nNextPoll), "hh:mm:ss")
+                            stbMain.Panels.Item(2).Text = String.Format("{0}:{1}:{2}", (m_nNextPoll \ 3600).ToString("00"), ((m_nNextPoll \ 60) Mod 60).ToString("00"), (m_nNextPoll Mod 60).ToString("00"))
                         Else
                             SetTimer(m_nNextPoll)
                         End If
