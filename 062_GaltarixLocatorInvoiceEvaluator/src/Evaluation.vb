@@ -48,12 +48,12 @@ Public Class Evaluation
         UpdateControls()
         ' Replaces the ShowEqual set in the loop with the state that matches the actual checks.
         Input_ConditionChanged()
-        m_bIgnoreEvents = False
 
-        ' This is set after the handlers are re-enabled. The designer default is checked, so a
-        ' stored Use of False fires CheckStateChanged, which writes the value back and raises
+        ' This is set before the handlers are re-enabled. The designer default is checked, so a
+        ' stored Use of False fires CheckStateChanged, which is ignored here and does not raise
         ' Modified.
         chkUseEval.Checked = m_oEvaluation.Use
+        m_bIgnoreEvents = False
 
     End Sub
 
@@ -232,6 +232,7 @@ Public Class Evaluation
         If m_bIgnoreEvents Then Exit Sub
         ' 70 percent becomes 0.7.
         m_oEvaluation.OutputConf = CDbl(nudOutConf.Value) / 100
+        RaiseEvent Modified()
     End Sub
 
     ''' <summary>
