@@ -412,9 +412,12 @@ Public Class SubFieldSettings
         For i As Integer = m_EvaluationControls.Count - 1 To 0 Step -1
             If m_EvaluationControls.Item(i).IsSelected Then
                 If MessageBox.Show(My.Resources.ctlSubFieldSettings_lng.MsgDelete, AppTitle, MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.OK Then
-                    PanelEvaluation.Controls.Remove(m_EvaluationControls.Item(i))
+                    Dim oRemovedEvaluation As Evaluation = m_EvaluationControls.Item(i)
+                    RemoveHandlerEvaluation(oRemovedEvaluation)
+                    PanelEvaluation.Controls.Remove(oRemovedEvaluation)
                     m_EvaluationControls.RemoveAt(i)
                     m_oSubField.EvalSteps.Remove(i)
+                    oRemovedEvaluation.Dispose()
                     nSelectedEvaluationIndex = i
                 End If
             End If
