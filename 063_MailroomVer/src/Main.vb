@@ -33,10 +33,10 @@ Module Main
     End Sub
 
     Private Function CurrentDomain_AssemblyResolve(sender As Object, args As ResolveEventArgs) As [Assembly]
-        ' Only the reporting assembly is redirected. Its full name starts with the simple name, so
+        ' Only the reporting assembly is redirected. Its simple name is compared on its own, so
         ' any version matches. Returning Nothing for other names lets the normal load failure
         ' stand.
-        If args.Name.StartsWith(GaltarixReportingIntegration) Then
+        If String.Equals(New AssemblyName(args.Name).Name, GaltarixReportingIntegration, StringComparison.OrdinalIgnoreCase) Then
             Dim executingAssemblyPath As String = [Assembly].GetExecutingAssembly().Location
             ' This handler runs only after normal probing fails, so the file is loaded from the
             ' Transformation subfolder beside this executable.
