@@ -215,7 +215,7 @@ Public Class ctlDBLocSubsets
 
         For i = 0 To _cscDatabaseLoc.FieldCount - 1
             tgSubsets.ColumnText(CShort(i + 1)) = _cscDatabaseLoc.FieldName(i)
-            tgSubsets.MakeColumnOptimal(CShort(i)) 'By default, make the column wide enough to display the full name
+            tgSubsets.MakeColumnOptimal(CShort(i + 1)) 'By default, make the column wide enough to display the full name
         Next
 
         'Add the items for the current list of subsets
