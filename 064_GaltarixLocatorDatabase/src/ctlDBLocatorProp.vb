@@ -245,6 +245,7 @@ Public Class ctlDBLocatorProp
       ' When the stored own-records name is not in the list, the combo shows "no database" and the
       ' panel counts as changed.
       If Len(OwnRecordsDBName) > 0 Then
+        _cscDatabaseLoc.OwnRecordsDBName = ""
         SetModified()
       End If
     End If

@@ -100,6 +100,20 @@ Public Class DatabaseLocatorDialogTests
     End Sub
 
     <Fact>
+    Public Sub AnOwnRecordsDatabaseThatTheProjectHasNot_IsShownAsNone_AndNotKeptWhenSaved()
+        Dim project As CscProject = ProjectWithDatabase("Vendors")
+        Dim invoice As CscClass = project.AddClass("Invoice", "")
+        Dim locator As CscLocatorDef = AddLocator(invoice, "VendorRecord", New CscDatabaseLocatorClass() With {.OwnRecordsDBName = "Removed"})
+        Host()
+        Using dialog As New dlgLocDatabase()
+            dialog.Start(project, invoice, New List(Of String)(), locator, Viewer().Object, Nothing)
+            Assert.Equal(0, Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(dialog, "cmbOwnRecords").SelectedIndex)
+            dialog.SaveChanges()
+        End Using
+        Assert.Equal("", DirectCast(locator.LocatorMethod, CscDatabaseLocator).OwnRecordsDBName)
+    End Sub
+
+    <Fact>
     Public Sub Test_LocatesAndShowsTheResults()
         Dim locator As CscLocatorDef = Nothing
         Using dialog = Started(locator)
