@@ -317,6 +317,7 @@ Public Class dlgLocDatabase
             If tabDatabaseLocator.SelectedTab.Index = TAB_REGIONS Then
                 CtlLocatorRegions1.Activate()
             ElseIf tabDatabaseLocator.SelectedTab.Index = TAB_TEST Then
+                CtlLocatorRegions1.Deactivate()
                 ' Earlier results are shown only if this document already holds a locator of this
                 ' name. No locate is run here.
                 If Not _cscXDocument Is Nothing AndAlso _
