@@ -147,18 +147,19 @@ Public Class DBLookupODBC
         m_DBConnectionString = DBConnectionString
 
         Try
-            ' Defaults are written back into the fields, so they stay in place. A later call with
-            ' another TableName keeps the group caption built for the first table.
+            ' The default dialog caption is written back into its field, so it stays in place. The
+            ' default group caption is built for each call from the TableName passed in.
             If (Len(m_sDialogCaption) = 0) Then
                 m_sDialogCaption = My.Resources.clsDBLookupODBC_lng.DefaultCaption
             End If
 
-            If (Len(m_sGroupBoxCaption) = 0) Then
-                m_sGroupBoxCaption = String.Format(My.Resources.clsDBLookupODBC_lng.DefaultGroupCaption, TableName)
+            Dim groupBoxCaption As String = m_sGroupBoxCaption
+            If (Len(groupBoxCaption) = 0) Then
+                groupBoxCaption = String.Format(My.Resources.clsDBLookupODBC_lng.DefaultGroupCaption, TableName)
             End If
 
             dialog.Caption = m_sDialogCaption
-            dialog.CaptionGroupBox = m_sGroupBoxCaption
+            dialog.CaptionGroupBox = groupBoxCaption
             dialog.TableName = TableName
             If (Not m_sFieldValues Is Nothing) Then
                 dialog.FieldValues = m_sFieldValues
@@ -220,11 +221,10 @@ Public Class DBLookupODBC
         'Connection schließen
         CloseConnection()
 
-        ' IsSqlServer is passed ByRef as a property. VB writes the result back through its setter,
-        ' which also sets m_IsSqlServerUserChanged, so detection runs only for the first
-        ' connection.
+        ' The field is passed ByRef, so m_IsSqlServerUserChanged stays unset and detection runs
+        ' for every connection until a caller sets IsSqlServer.
         If m_IsSqlServerUserChanged = False Then
-            Dim odbcDetected = IsOdbcConnection(m_DBConnectionString, IsSqlServer)
+            Dim odbcDetected = IsOdbcConnection(m_DBConnectionString, m_IsSqlServer)
             If Not odbcDetected Then
                 m_IsSqlServer = IsSqlConnection(m_DBConnectionString)
             End If
@@ -295,10 +295,10 @@ Public Class DBLookupODBC
                 ' Server};Server=s;UID=u;pwd=p;". A matching part without "=" throws, and that is
                 ' caught and reported as not ODBC.
                 If toCheck.Contains("user id") Then
-                    Dim uid As String = connectionStringParts(i).Split(New Char(0) {"="c})(1).Trim()
+                    Dim uid As String = connectionStringParts(i).Split(New Char(0) {"="c}, 2)(1).Trim()
                     shortConnect += "UID=" + uid + ";"
                 ElseIf toCheck.Contains("password") Then
-                    Dim pwd As String = connectionStringParts(i).Split(New Char(0) {"="c})(1).Trim()
+                    Dim pwd As String = connectionStringParts(i).Split(New Char(0) {"="c}, 2)(1).Trim()
                     shortConnect += "pwd=" + pwd + ";"
                 Else
                     shortConnect += connectionStringParts(i) + ";"
