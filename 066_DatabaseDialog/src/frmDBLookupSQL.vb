@@ -272,11 +272,6 @@ Friend Class frmDBLookupSQL
         Dim nInsert As Integer
         Try
             oRecordset = m_DBConnection.Execute(sSql)
-            If Not oRecordset Is Nothing Then
-                If oRecordset.State = 1 Then ' 1 = ADODB.ObjectStateEnum.adStateOpen Then
-                    oRecordset.Close()
-                End If
-            End If
         Catch exError As Exception
             UltraStatusBar1.Text = ""
             MsgBox(String.Format(m_oResMgr.GetString("WrongTableNameOrDatabaseType"), m_TableName), vbExclamation, MyBase.Text)
@@ -299,6 +294,11 @@ Friend Class frmDBLookupSQL
             Tree_Alternatives.ColumnText(nCounter) = oRecordset.Fields(nCounter).Name
             Tree_Alternatives.CellBackColor(nInsert, nCounter) = RGB(195, 220, 240)
         Next
+        If Not oRecordset Is Nothing Then
+            If oRecordset.State = 1 Then ' 1 = ADODB.ObjectStateEnum.adStateOpen Then
+                oRecordset.Close()
+            End If
+        End If
         ' This must follow setting Columns, because it sizes its array from the column count.
         SetVisibleColumnsBool()
 
@@ -1002,12 +1002,12 @@ Friend Class frmDBLookupSQL
 
         ElseIf (eventArgs.KeyCode = System.Windows.Forms.Keys.Enter) Then
 
-            If (eventArgs.Shift And 2) > 0 Then
+            If eventArgs.Control Then
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Me.Close()
             End If
 
-            If (eventArgs.Shift And 3) = 0 Then
+            If Not eventArgs.Shift And Not eventArgs.Control Then
                 If (Tree_Alternatives.Selected(0)) Then
                     Search()
                 End If
@@ -1051,7 +1051,7 @@ Friend Class frmDBLookupSQL
                 If (bColumnFound = True) Then
                     SetCellSelection(m_StartColumn - i)
                     ' Unlike the form handler, this also scrolls the new cell into view.
-                    Tree_Alternatives.MakeCellVisible(0, m_StartColumn - i)
+                    Tree_Alternatives.MakeCellVisible(0, m_StartColumn)
                 End If
 
             End If
@@ -1070,7 +1070,7 @@ Friend Class frmDBLookupSQL
 
                 If (bColumnFound = True) Then
                     SetCellSelection(m_StartColumn + i)
-                    Tree_Alternatives.MakeCellVisible(0, m_StartColumn + i)
+                    Tree_Alternatives.MakeCellVisible(0, m_StartColumn)
                 End If
 
             End If
@@ -1186,6 +1186,8 @@ Friend Class frmDBLookupSQL
                 UltraStatusBar1.Text = ""
                 MsgBox(m_oResMgr.GetString("InvalidQuery") & vbNewLine & exSql.Message & vbNewLine & vbNewLine & m_oResMgr.GetString("SQLStatement") & vbNewLine & sSql, MsgBoxStyle.Exclamation, Me.Caption)
                 UltraStatusBar1.Text = m_oResMgr.GetString("EnterQuery")
+                Cursor = Cursors.Default
+                Me.Text = m_Caption
                 Exit Sub
             End Try
 
