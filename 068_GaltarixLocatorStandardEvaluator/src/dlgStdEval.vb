@@ -423,7 +423,7 @@ Public Class dlgStdEval
 
                 strNewTableModelName = eLocatorAdding.TableModelName
 
-                If m_oClass.Locators.ItemByName(LocName).LocatorMethod.TableModelName = strNewTableModelName Then
+                If m_oClass.Locators.ItemByName(GetLocName(ListPicked.Items(0).Key)).LocatorMethod.TableModelName = strNewTableModelName Then
                     '--All using same model
                     bConsistent = True
                 Else
@@ -450,10 +450,9 @@ Public Class dlgStdEval
         Dim LocName As String
         Dim eLocatorInPicked As Galtarix.Cascade.Project.ICscExtractionMethod
 
-        ' Rows are read by position from the evaluator, so row i is taken to be evaluator locator
-        ' i.
+        ' Each row's key is its evaluator entry; stored entries left out of the list are not read.
         For i As Integer = 0 To ListPicked.Items.Count - 1
-            LocName = m_oStdEval.GetLocator(i)
+            LocName = ListPicked.Items(i).Key
             LocName = GetLocName(LocName)
 
             eLocatorInPicked = m_oClass.Locators.ItemByName(LocName).LocatorMethod
@@ -465,6 +464,17 @@ Public Class dlgStdEval
         Return (False)
     End Function
 
+    ''' <summary>
+    ''' The evaluator's index of a picked row's key. Stored entries that the picked list leaves out
+    ''' keep their places, so a row's position is not its index in the evaluator.
+    ''' </summary>
+    Private Function EvalIndex(ByVal strKey As String) As Integer
+        For i As Integer = 0 To m_oStdEval.LocatorCount - 1
+            If m_oStdEval.GetLocator(i) = strKey Then Return i
+        Next
+        Return -1
+    End Function
+
     Private Sub RemoveLoc()
         'Remove a picked Locator from the list
 
@@ -474,7 +484,7 @@ Public Class dlgStdEval
 
         Index = ListPicked.SelectedItems(0).Index
 
-        m_oStdEval.DeleteLocator(Index)
+        m_oStdEval.DeleteLocator(EvalIndex(ListPicked.SelectedItems(0).Key))
 
         Initavailablelocators()
         InitPickedLocators()
@@ -550,7 +560,7 @@ Public Class dlgStdEval
         If ListPicked.SelectedItems(0).Index < 1 Then Exit Sub
         If ListPicked.Items.Count <= 1 Then exit sub
 
-        m_oStdEval.SwapLocators(ListPicked.SelectedItems(0).Index, ListPicked.SelectedItems(0).Index - 1)
+        m_oStdEval.SwapLocators(EvalIndex(ListPicked.SelectedItems(0).Key), EvalIndex(ListPicked.Items(ListPicked.SelectedItems(0).Index - 1).Key))
 
         Initavailablelocators()
         ' The selection follows the moved item to its new position.
@@ -565,7 +575,7 @@ Public Class dlgStdEval
         If ListPicked.SelectedItems(0).Index >= ListPicked.Items.Count - 1 Then Exit Sub
         If ListPicked.Items.Count <= 1 Then Exit Sub
 
-        m_oStdEval.SwapLocators(ListPicked.SelectedItems(0).Index, ListPicked.SelectedItems(0).Index + 1)
+        m_oStdEval.SwapLocators(EvalIndex(ListPicked.SelectedItems(0).Key), EvalIndex(ListPicked.Items(ListPicked.SelectedItems(0).Index + 1).Key))
 
         Initavailablelocators()
         InitPickedLocators(ListPicked.SelectedItems(0).Index + 1)
@@ -584,6 +594,7 @@ Public Class dlgStdEval
     Private Sub chkIgnoreEmptyAlternatives_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkIgnoreEmptyAlternatives.CheckedChanged
         If Not m_bDuringLoad Then
             m_oStdEval.IgnoreEmptyAlternatives = Me.chkIgnoreEmptyAlternatives.Checked
+            RaiseEvent Modified()
         End If
     End Sub
 

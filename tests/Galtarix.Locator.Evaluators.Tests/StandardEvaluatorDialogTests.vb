@@ -87,4 +87,26 @@ Public Class StandardEvaluatorDialogTests
         End Using
     End Sub
 
+    ''' <summary>An entry whose locator the class no longer has stays stored but out of the picked list: moving and
+    ''' removing a picked row move and remove that row's own entry.</summary>
+    <Fact>
+    Public Sub UpAndDontUse_BesideAStoredEntryLeftOutOfTheList_MoveAndRemoveThePickedRow()
+        Dim evaluator As New CscStandardEvaluatorClass()
+        evaluator.AddLocator("Gone")
+        evaluator.AddLocator("Numbers")
+        evaluator.AddLocator("Dates")
+        Dim locator As CscLocatorDef = Nothing
+        Using dialog = Started(evaluator, locator)
+            Dim picked = Find(Of UltraListView)(dialog, "ListPicked")
+            Assert.Equal({"Numbers", "Dates"}, Texts(picked))
+
+            picked.SelectedItems.Add(picked.Items(1))
+            Find(Of Button)(dialog, "btnUp").PerformClick()
+            Assert.Equal({"Dates", "Numbers"}, Texts(picked))
+            picked.SelectedItems.Add(picked.Items(1))
+            Find(Of Button)(dialog, "btnDontUse").PerformClick()
+            Assert.Equal({"Gone", "Dates"}, Enumerable.Range(0, evaluator.LocatorCount).Select(Function(i) evaluator.GetLocator(i)).ToArray())
+        End Using
+    End Sub
+
 End Class
