@@ -4,6 +4,7 @@ Imports System.ComponentModel
 Imports System.Threading
 Imports System.Xml
 Imports System.IO
+Imports System.Linq
 Imports System.Windows.Forms
 Imports Galtarix.AC7.BatchDef
 Imports ACDB
@@ -129,7 +130,7 @@ Partial Public Class ACBatchManager
         'Select node where filter is not enabled
         Dim xmlNodelist As XmlNodeList = xmlDoc.SelectNodes("/FilterCriteriaList/FilterCriteria[Enabled='false']")
         Dim xmlParentNode As XmlNode = xmlDoc.SelectSingleNode("/FilterCriteriaList")
-        For Each node As XmlNode In xmlNodelist
+        For Each node As XmlNode In xmlNodelist.Cast(Of XmlNode)().ToList()
             xmlParentNode.RemoveChild(node)
         Next
 
@@ -257,6 +258,10 @@ Partial Public Class ACBatchManager
                         Exit For
                     End If
                 Next
+                If lBatchNum > .Count Then
+                    CustomStorageString = ""
+                    Exit Property
+                End If
             End With
             ' From here on errors are no longer routed to error_handler. A failure reading the
             ' custom storage string reaches the caller instead of yielding an empty string.
@@ -277,6 +282,7 @@ error_handler:
         Dim i As Integer
         Try
             m_bmOpenMode = OpenMode
+            m_oActiveBatch = Nothing
             ' Every batch is fetched and searched by ExternalBatchID, so the cost grows with the
             ' queue size.
             oBatchCollection = m_oRuntimeSession.BatchCollection(CType(1, DorvolinDbFilter), m_lProcessID, CType(0, DorvolinDbState), True)
