@@ -321,9 +321,12 @@ Public MustInherit Class ACDocument
   ''' </param>
   ''' ==========================================================================
   Public Sub MovePage(oACPage As ACPage, oBeforeACPage As ACPage)
-    ' IndexOf is 0-based, so adding 1 turns it into the 1-based index that MovePage(ACPage,
-    ' Integer) expects.
-    Dim nToPageIndex As Integer = m_vPages.IndexOf(oBeforeACPage) + 1
+    ' With oACPage out of the list, IndexOf is 0-based, so adding 2 gives the 1-based index of the
+    ' page after oBeforeACPage, as MovePage(ACPage, Integer) expects.
+    If m_vPages.Contains(oACPage) Then
+      m_vPages.Remove(oACPage)
+    End If
+    Dim nToPageIndex As Integer = m_vPages.IndexOf(oBeforeACPage) + 2
     MovePage(oACPage, nToPageIndex)
   End Sub
 
@@ -497,7 +500,7 @@ Public MustInherit Class ACDocument
 
     ' Instead of being adjusted in place, the page list is rebuilt by LoadPages from the reordered
     ' data.
-    m_vPages = Nothing
+    UninitializePages()
     LoadPages(m_oACBatch, Me)
 
   End Sub
