@@ -59,6 +59,7 @@ Public Class frmFilter
         ' These resource texts replace the designer captions at load, so changing the button texts
         ' in the designer has no effect at run time.
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.KeyPreview = True
 
         Me.Text = My.Resources.BatchFilterDialogTitle
         Me.btnClose.Text = My.Resources.ButtonOK
