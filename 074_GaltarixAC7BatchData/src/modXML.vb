@@ -368,7 +368,7 @@ Public Module modXML
     End Sub
 
     ''' <summary>
-    ''' cssFolderClass has no case here, so for that type the caller's strings come back unchanged.
+    ''' Sets the runtime collection and single element names for the given element type.
     ''' </summary>
     Private Sub GetRuntimeElementCSSXMLStrings(ByVal ElementType As modXML.CSSType, ByRef sCSSCollection As String, ByRef sCSSSingleObject As String)
         Select Case ElementType
@@ -384,6 +384,9 @@ Public Module modXML
             Case modXML.CSSType.cssDocumentClass
                 sCSSCollection = "DocumentClassCustomStorageStrings"
                 sCSSSingleObject = "DocumentClassCustomStorageString"
+            Case modXML.CSSType.cssFolderClass
+                sCSSCollection = "FolderClassCustomStorageStrings"
+                sCSSSingleObject = "FolderClassCustomStorageString"
         End Select
     End Sub
 
