@@ -15,8 +15,9 @@ Public Class dlgRejectNote
 
     Public Shared Function DisplayRejectDialog(ByVal oParent As Windows.Forms.IWin32Window, ByRef RejectNote As String) As Boolean
 
-        Dim dlg As New dlgRejectNote
-        Return dlg.ShowRejectDialog(oParent, RejectNote)
+        Using dlg As New dlgRejectNote
+            Return dlg.ShowRejectDialog(oParent, RejectNote)
+        End Using
 
     End Function
     Public Function ShowRejectDialog(ByVal oParent As Windows.Forms.IWin32Window, ByRef RejectNote As String) As Boolean
