@@ -14,6 +14,7 @@ Public Class dlgSelectFolderClass
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        Me.KeyPreview = True
     End Sub
 
     ''' <summary>
@@ -78,6 +79,7 @@ Public Class dlgSelectFolderClass
         ' The Cancel button and closing the window both give Cancel; any other result, including a
         ' double-click, counts as a choice.
         If Me.ShowDialog(pOwnerForm) = Windows.Forms.DialogResult.Cancel Then bCanceled = True
+        If trvFolderClasses.SelectedNode Is Nothing Then bCanceled = True
 
         If bCanceled Then
             ' Callers should test bCanceled rather than an empty return.
