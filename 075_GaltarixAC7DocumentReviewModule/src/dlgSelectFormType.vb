@@ -47,7 +47,7 @@ Public Class dlgSelectFormType
 
     End Function
 
-    Private Sub utrFormTypes_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub utrFormTypes_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles trvFormTypes.MouseDown
         If e.Clicks = 2 And e.Button = MouseButtons.Left Then
             DialogResult = DialogResult.OK
             Me.Close()
