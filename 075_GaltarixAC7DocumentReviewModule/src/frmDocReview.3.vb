@@ -80,7 +80,7 @@ Partial Public Class frmDocReview
         CtlDocumentReview1.DeleteDocument(True)
         SetStatusbarInfoMessage(String.Empty)
       Case "BestFit", "BestFit2"
-        CtlDocumentReview1.ViewerZoomMode(MpsZoomMode.NO_SCALING)
+        CtlDocumentReview1.ViewerZoomMode(MpsZoomMode.BEST_FIT)
       Case "About"
         BlockTimers()
         m_IOEM.ShowAbout(Me, FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly().Location).FileVersion)
