@@ -117,9 +117,9 @@ Partial Public Class frmDocReview
         oNewDoc = Nothing
         oFolder = Nothing
 
-        ' Which branch is taken depends on the source document's folder. The target folder,
-        ' though, is looked up from the new document's parent.
-        If pSrcXDocInfo.ParentFolder.IsRootFolder Then
+        ' Which branch is taken depends on the new document's folder, and the target folder
+        ' is looked up from the new document's parent.
+        If pNewXDocInfo.ParentFolder.IsRootFolder Then
             oElement = modBatch.MailroomBatch.CreateDocumentElement()
             oNewDoc = CType(modBatch.MailroomBatch.AddDocumentElement(oElement, Nothing, -1), MailroomDocument)
         Else
