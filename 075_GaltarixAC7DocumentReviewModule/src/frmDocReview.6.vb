@@ -146,7 +146,7 @@ Partial Public Class frmDocReview
             .SetCustomizedString("CustomizeDlgKbdCat", m_oResMgr.GetString("INF_CustomizeDlgKbdCat"))
             .SetCustomizedString("CustomizeDlgKbdCmd", m_oResMgr.GetString("INF_CustomizeDlgKbdCmd"))
             .SetCustomizedString("CustomizeDlgKbdDesc", m_oResMgr.GetString("INF_CustomizeDlgKbdDesc"))
-            .SetCustomizedString("CustomizeDlgKbdRemove&Remove", m_oResMgr.GetString("INF_CustomizeDlgKbdRemove"))
+            .SetCustomizedString("CustomizeDlgKbdRemove", m_oResMgr.GetString("INF_CustomizeDlgKbdRemove"))
             .SetCustomizedString("CustomizeDlgKbdResetAll", m_oResMgr.GetString("INF_CustomizeDlgKbdResetAll"))
             .SetCustomizedString("CustomizeDlgKbdSpecCmd", m_oResMgr.GetString("INF_CustomizeDlgKbdSpecCmd"))
             .SetCustomizedString("CustomizeDlgKbdSpecShrtcut", m_oResMgr.GetString("INF_CustomizeDlgKbdSpecShrtcut"))
