@@ -310,6 +310,9 @@ Partial Public Class MailroomBatch
                 If oDoc.IsPageStructureReadOnly Then
                     iCntPages = 1
                 End If
+                If oMailDoc Is Nothing Then
+                    iCntPages = 0
+                End If
                 ' Page order must end up matching the XDoc: capture page k+1 (1-based) must
                 ' hold the same image file as XDoc page k (0-based). The page is looked for in
                 ' this document, then in another document, then among loose pages. Only if all
@@ -429,14 +432,16 @@ Partial Public Class MailroomBatch
 
             'Rename XDocs
             Dim bNewLoop As Boolean
+            Dim bRenamed As Boolean
             ' Each XDoc file is renamed after its first image file. When the target name
             ' already exists, it may still belong to another XDoc that has not been renamed
-            ' yet, so that XDoc is skipped and the whole pass repeats. The loop ends only once
-            ' a pass meets no existing target.
+            ' yet, so that XDoc is skipped and the whole pass repeats. The loop ends once
+            ' a pass meets no existing target or renames nothing.
             bNewLoop = True
 
             While bNewLoop = True
                 bNewLoop = False
+                bRenamed = False
                 For iCount = 0 To m_oXRootFolder.GetTotalDocumentCount() - 1 Step 1
                     oXDocInfo = Nothing
                     oXDocInfo = m_oXRootFolder.GetDocInfoByGlobalIndex(iCount)
@@ -452,6 +457,7 @@ Partial Public Class MailroomBatch
                     If Not (sDocFilename.ToLower = sNewXDocFilename.ToLower) Then
                         'check if we can rename or if we need a new loop
                         If Not File.Exists(sNewXDocFilename) Then
+                            bRenamed = True
                             sOllFilename = GetOllInfoFilenameFromXDocFilename(oXDocInfo.FileName)
                             SynchronizeXRootFolderToKCBatch = True
                             ' The XDoc is saved under the new name before the old file is
@@ -472,6 +478,9 @@ Partial Public Class MailroomBatch
                         End If
                     End If
                 Next iCount
+                If Not bRenamed Then
+                    bNewLoop = False
+                End If
             End While
 
             'Move and copy documents
