@@ -488,7 +488,7 @@ Partial Public Class MailroomBatch
                         modMain.RaiseEventApplicationInitializeBatch(Me.CascadeProject, NewXRootFolder)
 
                         'raise CascadeProject validate batch so that settings in cascade client and webservices are same
-                        Me.CascadeProject.ValidateBatch(m_oXRootFolder)
+                        Me.CascadeProject.ValidateBatch(NewXRootFolder)
                     End If
                 End If
 
@@ -581,8 +581,10 @@ Partial Public Class MailroomBatch
                         oChildKCBatch.BatchClose(ACDB.DorvolinDbState.DORVOLIN_DBSTATE_ERROR, ACDB.DorvolinDbQueue.DORVOLIN_DBQUEUE_NEXT, 0, sCloseErrors)
                     Catch ex As System.Exception
                         sErrors = sErrors + sCloseErrors + vbNewLine + ex.Message
-                        InternalLog(ErrorTypes.KCL_ERROR_WRITE_TO_LOG, "PerformDocumentRouting - BatchCloseChildBatchError", sCloseErrors)
+                        InternalLog(ErrorTypes.KCL_ERROR_WRITE_TO_LOG, "PerformDocumentRouting - BatchCloseChildBatchError", ex.Message)
                     End Try
+                    oMBChildBatch.Dispose()
+                    oChildKCBatch = Nothing
                     ' We need not check the next case if this one is true
                     Continue For
                 End If
