@@ -36,11 +36,14 @@ Partial Public Class MailroomBatch
                 ' this branch.
                 sPDFImageSource = oMailDoc.Page(1).ImageFilename
                 pdfDocument = New Galtarix.Cascade.Image.PDFDocument.CscPDFDocumentClass()
-                pdfDocument.Load(sPDFImageSource)
-                nCount = pdfDocument.GetPageCount()
-                ' The COM PDF object is released as soon as the count is read, so the file is
-                ' not held open for the rest of the check.
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(pdfDocument)
+                Try
+                    pdfDocument.Load(sPDFImageSource)
+                    nCount = pdfDocument.GetPageCount()
+                Finally
+                    ' The COM PDF object is released as soon as the count is read, so the file is
+                    ' not held open for the rest of the check.
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(pdfDocument)
+                End Try
             Else
                 strError = String.Format(My.Resources.clsMailroomBatch_lng.Error_ImagesChanged, CaptureAppTitle)
                 ' In Document Review the document is also marked as failed there; every module
