@@ -457,6 +457,10 @@ Partial Public Class MailroomBatch
 
             End If
 
+            If oXDoc Is Nothing Then
+                oXDoc = oMailDoc.CreateXDoc(oMailDoc.DefaultXDocFilename, False)
+            End If
+
             ' The structure changed, so any online learning info file for this XDoc is deleted and
             ' a warning is logged.
             sXDocFilename = oXDoc.FileName
