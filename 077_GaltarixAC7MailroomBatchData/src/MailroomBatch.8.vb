@@ -288,6 +288,7 @@ Partial Public Class MailroomBatch
             Dim totalCount As Integer = Me.TotalACDocumentCount()
             For i As Integer = 1 To totalCount
                 Dim doc As MailroomDocument = DirectCast(Me.GetIndexedACDocument(i), MailroomDocument)
+                If doc.IsDeleted Then Continue For
                 If (bPartialBatchRelease) Then
                     If (doc.XDocInfo.Verified = False AndAlso doc.IsRejected() = False AndAlso doc.HasRejectedPages = False) Then
                         nNotVerifiedCount = nNotVerifiedCount + 1
@@ -608,7 +609,7 @@ Partial Public Class MailroomBatch
                 If docsroot Is Nothing Then
                     ' In some cases, the "Documents" element is missing, but there are documents in the root (mark-up splitting)
                     ' Create this missing element
-                    BatchElement.CreateChildElement("Document")
+                    BatchElement.CreateChildElement("Documents")
                     docsroot = BatchElement.FindChildElementByName("Documents")
                 End If
                 docs = docsroot.FindChildElementsByName("Document")
@@ -710,7 +711,7 @@ Partial Public Class MailroomBatch
                     If Not GetBatchFlag("BatchSeparated.Flag") Then
                         docsroot = BatchElement.FindChildElementByName("Documents")
                         If docsroot Is Nothing Then
-                            BatchElement.CreateChildElement("Document")
+                            BatchElement.CreateChildElement("Documents")
                             docsroot = BatchElement.FindChildElementByName("Documents")
                         End If
                         docs = docsroot.FindChildElementsByName("Document")
