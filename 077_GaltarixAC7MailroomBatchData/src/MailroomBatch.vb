@@ -354,6 +354,10 @@ Partial Public Class MailroomBatch
         Dim sDisplayName As String = ""
         Dim sValue As String = String.Empty
 
+        If (oXRootFolder Is Nothing) Then
+            Return (False)
+        End If
+
         '1. Get document display text for the folder
         dAC7SortedList = BatchMapping.GetDisplayTextTemplatesPerFolder
         ' Templates are keyed by folder level as a string, for example "0". With no template for
@@ -485,13 +489,13 @@ Partial Public Class MailroomBatch
     End Function
 
     Private Function IsChildPathOf(rootPath As String, pathToCheck As String) As Boolean
-        ' The root is reduced to its parent directory, and the check compares directory prefixes
+        ' The root is ended with a directory separator, and the check compares path prefixes
         ' case-insensitively. For root "D:\Data\Batch" and path "D:\Data\Other\f.xfd",
-        ' "D:\Data\Other" starts with "D:\Data", so the result is True.
-        Dim fullRoot = Path.GetDirectoryName(Path.GetFullPath(rootPath))
+        ' the path does not start with "D:\Data\Batch\", so the result is False.
+        Dim fullRoot = Path.GetFullPath(rootPath).TrimEnd(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar) & Path.DirectorySeparatorChar
         Dim fullChild = Path.GetFullPath(pathToCheck)
 
-        Return Path.GetDirectoryName(fullChild).StartsWith(fullRoot, System.StringComparison.CurrentCultureIgnoreCase)
+        Return fullChild.StartsWith(fullRoot, System.StringComparison.CurrentCultureIgnoreCase)
     End Function
 
 End Class
