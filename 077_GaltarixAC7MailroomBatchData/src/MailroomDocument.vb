@@ -737,6 +737,9 @@ Public Class MailroomDocument
         If XDocInfo.IsDocumentLoaded Then
             m_oMailroomBatch.InternalLogDebug(ErrorLevelDebug, context, context & ": Capture - XDocument")
             Dim mapping As ACResultMapping = Me.GetResultMapping
+            If mapping Is Nothing Then
+                Return
+            End If
             For fieldIndex As Integer = 0 To XDocInfo.XDocument.Fields.Count - 1
                 Dim field As CscXDocField = XDocInfo.XDocument.Fields.ItemByIndex(fieldIndex)
                 Dim fieldMapping As ACFieldMapping = mapping.FieldMapping(field.Name)
