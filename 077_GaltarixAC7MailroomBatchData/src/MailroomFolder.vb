@@ -106,6 +106,9 @@ Public Class MailroomFolder
     End Property
 
     Public Function SetDisplayText(ByVal oXFolder As CscXFolder) As Boolean
+        If oXFolder Is Nothing Then
+            Return False
+        End If
         Dim sDisplayText As String = ""
         Dim displayTextTemplate As String = String.Empty
 
