@@ -315,6 +315,8 @@ Public Class clsMailroom
                         bStartCalled = True
                     ElseIf oSC.Status = ServiceControllerStatus.Running Then
                         Return True
+                    Else
+                        bStartCalled = True
                     End If
                 End If
                 If bStartCalled Then
@@ -363,6 +365,7 @@ Public Class clsMailroom
         Catch ex As Exception
             'Ignore?
         End Try
+        oSC.Dispose()
 
         If bIsSchedulerStopped Then
             Log(ErrorTypes.Info, "ProcessBatch", m_oResMgr.GetString("Info_StartingServices"))
@@ -536,12 +539,15 @@ Public Class clsMailroom
                 ' buffered lines are kept. This needs m_oActiveBatMan and m_IOEM to be set.
                 If i >= lMaxLogCount Then
                     'Problem was not resolved with the retries
-                    m_oActiveBatMan.WriteErrorLog(0, 0, 0, "LogToFile", 0, exc.Message, False)
-                    Dim oEventLog As New System.Diagnostics.EventLog
-                    oEventLog.Log = "Application"
-                    oEventLog.Source = m_IOEM.MsgBoxTitle
-                    oEventLog.WriteEntry(exc.Message, EventLogEntryType.Warning)
-                    oEventLog.WriteEntry(strLog, EventLogEntryType.Information)
+                    Try
+                        m_oActiveBatMan.WriteErrorLog(0, 0, 0, "LogToFile", 0, exc.Message, False)
+                        Dim oEventLog As New System.Diagnostics.EventLog
+                        oEventLog.Log = "Application"
+                        oEventLog.Source = m_IOEM.MsgBoxTitle
+                        oEventLog.WriteEntry(exc.Message, EventLogEntryType.Warning)
+                        oEventLog.WriteEntry(strLog, EventLogEntryType.Information)
+                    Catch
+                    End Try
                 End If
             End Try
         End While
@@ -1078,6 +1084,7 @@ Public Class clsMailroom
                         Else
                             bDoFoldering = InternalPerformFolderProcessing(False)
                         End If
+                        If m_oBatch Is Nothing Then Return False
                     Else
                         'Perform validation of no folders are configured.
                         m_oBatch.CascadeProject.get_FolderByLevel(0).ValidateAll(m_oBatch.XRootFolder)
@@ -1672,7 +1679,7 @@ Public Class clsMailroom
                     RejectBatchWithError("InternalPerformFolderProcessing", sError)
                     m_oBatch.Dispose()
                     m_oBatch = Nothing
-                    Return False
+                    Return True
                 End If
             Else
                 'Raising this event for well defined unit tests
