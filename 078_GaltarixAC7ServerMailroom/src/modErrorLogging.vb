@@ -86,34 +86,37 @@ Friend Module modErrorLogging
             ' lock mutex
             MutexLock()
 
-            With File.OpenText(m_strDailyLogfile)
-                sTemp = ""
-                Do
-                    'Remember the last line written earlier
-                    sLast = sTemp
-                    'Read the next line
-                    sTemp = .ReadLine()
-                Loop Until sTemp Is Nothing
+            Try
+                With File.OpenText(m_strDailyLogfile)
+                    Try
+                        sTemp = ""
+                        Do
+                            'Remember the last line written earlier
+                            sLast = sTemp
+                            'Read the next line
+                            sTemp = .ReadLine()
+                        Loop Until sTemp Is Nothing
 
-                'Strip out all blanks
-                sLast = Replace(sLast, " ", "")
+                        'Strip out all blanks
+                        sLast = Replace(sLast, " ", "")
 
-                'Search for the closing square bracket
-                iPos = InStr(sLast, "]")
-
-                ' close textfile
-                .Close()
-
+                        'Search for the closing square bracket
+                        iPos = InStr(sLast, "]")
+                    Finally
+                        ' close textfile
+                        .Close()
+                    End Try
+                End With
+            Finally
                 MutexUnlock()
+            End Try
 
-                'If the string after the closing bracket isn't numeric, than the errornumber will be set to 0
-                If Not (IsNumeric(Mid(sLast, iPos + 1, 8))) Or sLast = vbNullString Then
-                    Return (0)
-                Else
-                    Return (CType(Mid(sLast, iPos + 1, 8), Integer))
-                End If
-
-            End With
+            'If the string after the closing bracket isn't numeric, than the errornumber will be set to 0
+            If Not (IsNumeric(Mid(sLast, iPos + 1, 8))) Or sLast = vbNullString Then
+                Return (0)
+            Else
+                Return (CType(Mid(sLast, iPos + 1, 8), Integer))
+            End If
         Else
             ' file does not exist
             Return 0
