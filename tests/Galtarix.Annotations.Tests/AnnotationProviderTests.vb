@@ -95,4 +95,14 @@ Public Class AnnotationProviderTests
         Assert.Equal(1, _viewer.GetAnnotationAt(55, 55))
     End Sub
 
+    <Fact>
+    Public Sub MovingFromAGivenNote_OnAPageWithoutNotes_FindsNone()
+        Dim doc As CscXDocument = Document()
+        _provider.SyncXDocToViewer(doc, 0, True)
+        _viewer.Annotations.Remove(0)
+
+        Assert.Equal(-1, _provider.MoveToPreviousAnnotation(0))
+        Assert.Equal(-1, _provider.MoveToNextAnnotation(0))
+    End Sub
+
 End Class

@@ -176,6 +176,9 @@ Public Class AnnotationProvider
             End If
 
             'Otherwise set the viewer and proceed
+            If Not m_Viewer Is Nothing Then
+                unBindViewer()
+            End If
             m_Viewer = value
 
             ' These flags need a created handle. Otherwise they are applied by
@@ -299,7 +302,9 @@ Public Class AnnotationProvider
                 Dim hbmp As IntPtr
                 ' Transparent pixels of the icon are drawn onto black. The handle is kept as an
                 ' Int32 for SetCustomAnnotationIcon.
-                hbmp = m_Icon.ToBitmap.GetHbitmap(Color.Black)
+                Using bmp As Bitmap = m_Icon.ToBitmap()
+                    hbmp = bmp.GetHbitmap(Color.Black)
+                End Using
                 m_IconPointer = hbmp.ToInt32()
                 ' If the viewer has no handle yet, the icon is applied later by
                 ' _viewerInitProperties when HandleCreated fires.
@@ -679,11 +684,11 @@ Public Class AnnotationProvider
         If m_LastAnnotationIndex < Me.m_Viewer.Annotations.Count - 1 Then
             Me.m_LastAnnotationIndex += 1
         Else
-            Me.m_LastAnnotationIndex = 0
+            Me.m_LastAnnotationIndex = If(Me.m_Viewer.Annotations.Count > 0, 0, -1)
         End If
         iNext = Me.m_LastAnnotationIndex
 
-        If iNext >= -1 Then
+        If iNext >= 0 Then
             Dim drawBaloon As Boolean = Me.m_IsAnnOpen
             Me.m_Viewer.Annotations.DeselectAnnotations()
             m_Viewer.Annotations.Item(iNext).Selected() = True
@@ -751,7 +756,7 @@ Public Class AnnotationProvider
         End If
         iNext = Me.m_LastAnnotationIndex
 
-        If iNext >= -1 Then
+        If iNext >= 0 Then
             Dim drawBaloon As Boolean = Me.m_IsAnnOpen
             Me.m_Viewer.Annotations.DeselectAnnotations()
             m_Viewer.Annotations.Item(iNext).Selected() = True
@@ -870,7 +875,7 @@ Public Class AnnotationProvider
 
         hideTooltip()
 
-        ContextMenuStrip1.ShowPopup()
+        ContextMenuStrip1.ShowPopup(m_Viewer.PointToScreen(New Point(x, y)))
     End Sub
 
 
@@ -989,6 +994,7 @@ Public Class AnnotationProvider
         ' not raise AnnotationAdded or AnnotationDeleted, and do not open empty notes. It must be
         ' reset at the end.
         m_bSync = True
+        Try
 
         m_XDoc = xdc
         m_PageIndex = pageIndex
@@ -1039,7 +1045,9 @@ Public Class AnnotationProvider
             End If
         Next
 
-        m_bSync = False
+        Finally
+            m_bSync = False
+        End Try
 
 
     End Sub

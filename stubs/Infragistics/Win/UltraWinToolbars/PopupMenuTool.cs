@@ -29,7 +29,7 @@ namespace Infragistics.Win.UltraWinToolbars
             ShowPopup(Control.MousePosition);
         }
 
-        internal void ShowPopup(Point location)
+        public void ShowPopup(Point location)
         {
             ClosePopup();
             Manager?.OnBeforeToolDropdown(this);
