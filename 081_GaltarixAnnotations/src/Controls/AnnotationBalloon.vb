@@ -175,6 +175,7 @@ Public Class AnnotationBalloon
 
         'draw background of the pointer
         graphics.FillRectangle(linearGradientBrush, New Rectangle(pointStart, sizePointer))
+        linearGradientBrush.Dispose()
 
         ' create region of baloon and inner box -> visible region
         path.AddLine(ElementHost1.Left + 10, ElementHost1.Top, ElementHost1.Left + ElementHost1.Width - 10, ElementHost1.Top)
@@ -209,7 +210,11 @@ Public Class AnnotationBalloon
         path.AddPath(pointerPath, False)
 
         'add the resulting region to the baloon
+        Dim oldRegion As Region = Me.Region
         Me.Region = New Region(path)
+        If oldRegion IsNot Nothing Then oldRegion.Dispose()
+        pointerPath.Dispose()
+        path.Dispose()
     End Sub
 
     ''' <summary>
@@ -381,7 +386,7 @@ Public Class AnnotationBalloon
         NotifyBalloon1.Width = ElementHost1.Width
         NotifyBalloon1.Height = ElementHost1.Height
         NotifyBalloon1.MinWidth = ElementHost1.Width
-        NotifyBalloon1.MaxWidth = Me.MaximumSize.Width
+        NotifyBalloon1.MaxWidth = Me.MaximumSize.Width - mPointerSize
 
         'set color in the inner box
         Dim mF As New System.Windows.Media.Color
