@@ -16,7 +16,7 @@ Public Class clsStringUtil
         Dim line As String = String.Empty
         Dim tootlip As New List(Of String)
         Dim sum As Integer = 0
-        text = text.Replace(Microsoft.VisualBasic.vbLf, "").Replace(Microsoft.VisualBasic.vbTab, "")
+        text = text.Replace(Microsoft.VisualBasic.vbLf, " ").Replace(Microsoft.VisualBasic.vbTab, " ")
         Dim reg As New System.Text.RegularExpressions.Regex("\s+")
         ' Every run of whitespace, carriage returns included, becomes one space, so Split
         ' returns words alternating with single " " chunks.
