@@ -47,6 +47,8 @@ Public Class ACBatchField
 
         m_sValue = oBatchFieldElement.AttributeValue(ATTRIBVAL_Value)
 
+        m_Valid = (oBatchFieldElement.AttributeValue(ATTRIBVAL_Valid) = BoolConverter.ConvertBack(True))
+
         ' Only the first construction probes the element. The attribute must exist and hold a
         ' value for user-changed writes to be enabled for all later fields.
         If Not sm_UserChangedSupported.HasValue Then
@@ -98,7 +100,7 @@ Public Class ACBatchField
     ''' </summary>
     Public WriteOnly Property Valid() As Boolean
         Set(value As Boolean)
-            ' The cached state starts as False and is compared before writing, so only a
+            ' The cached state is read from the element and compared before writing, so only a
             ' change from the last value set through this instance reaches the element.
             If m_Valid <> value Then
                 m_oBatchFieldElement.AttributeValue(ATTRIBVAL_Valid) = BoolConverter.ConvertBack(value)

@@ -61,4 +61,20 @@ Public Class ACBatchManagerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub BatchFieldSetInvalidOverAStoredValidStateIsStoredInvalid()
+        Dim batchId As Integer = CaptureHost.CreateBatch("Invoices", "Thursday", "Invoice Form")
+
+        Using validation = LoggedIn("LCI.Validation")
+            Assert.True(validation.BatchOpenById(batchId))
+            Dim element As IACDataElement = validation.ActiveBatch.ExtractRuntimeACDataElement(0).FindChildElementByName("Batch").FindChildElementByName("BatchFields").CreateChildElement("BatchField")
+            element.AttributeValue("Name") = "Vendor"
+            element.AttributeValue("Valid") = "1"
+            Dim vendor As New ACBatchField(element)
+            vendor.Valid = False
+            Assert.Equal("0", element.AttributeValue("Valid"))
+            validation.BatchClose(False)
+        End Using
+    End Sub
+
 End Class
