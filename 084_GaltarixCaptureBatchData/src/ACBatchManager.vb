@@ -123,6 +123,9 @@ Public Class ACBatchManager
         ApplicationLogger.LogDebug(THIS_FILE, "LoginToRuntimeSession", "Validate User")
         _login.ValidateUser(_trUniqueId, showDialog, userName, password)
 
+        If _runtimeSession IsNot Nothing Then
+            RemoveHandler _runtimeSession.BatchAvailable, AddressOf _RuntimeSession_BatchAvailable
+        End If
         _runtimeSession = _login.RuntimeSession
 
         RaiseEvent Log(My.Resources.clsACBatchManager_lng.Info_BatchNotificationActive, "LoginToRuntimeSession", LogLevels.Info)
@@ -330,6 +333,7 @@ Public Class ACBatchManager
             ' first batch whose ExternalBatchID matches is taken.
             Dim batchCollection As IBatchCollection = _runtimeSession.BatchCollection(DorvolinDbFilter.DORVOLIN_DB_FILTER_PROCESS, _processId, DorvolinDbState.DORVOLIN_DB_BATCH_NONE, True)
             ApplicationLogger.LogInformation(THIS_FILE, "BatchOpen", $"Get collection of batches in queue, Count: {batchCollection.Count.ToString()}", MethodStartEnd.End)
+            _activeBatch = Nothing
             For i As Integer = 1 To batchCollection.Count
                 Dim batch As IBatch = batchCollection.Item(i)
                 If batch.ExternalBatchID = batchId Then
@@ -482,7 +486,9 @@ Public Class ACBatchManager
         Try
             ' Reapplies the stored filter XML so the session's filter matches the saved state
             ' before batches are listed.
-            SetBatchFilter(_batchFilterXml)
+            If Not String.IsNullOrEmpty(_batchFilterXml) Then
+                SetBatchFilter(_batchFilterXml)
+            End If
 
             Dim filteringEnabled As Boolean = False
             If Not IsNothing(_filterData) Then

@@ -62,6 +62,31 @@ Public Class ACBatchManagerTests
     End Sub
 
     <Fact>
+    Public Sub OpenByIdOfABatchNotInTheQueueLeavesNoBatchOpenedAndTheChosenOneIsOpenedWithoutSharedCredentials()
+        Dim batchId As Integer = CaptureHost.CreateBatch("Invoices", "Wednesday", "Invoice Form")
+
+        Using validation = LoggedIn("LCI.Validation")
+            Assert.True(validation.BatchOpenById(batchId))
+            Assert.False(validation.BatchOpenById(batchId + 1000))
+            Assert.Null(validation.ActiveBatch)
+            Assert.True(validation.BatchOpenById(batchId))
+            validation.BatchClose(False, DorvolinDbState.DORVOLIN_DB_BATCH_AVAILABLE)
+        End Using
+
+        Using validation As New ACBatchManager("LCI.Validation", "Tests", "1.0")
+            validation.LoginToRuntimeSession(False, "", "", False)
+            AddHandler validation.ShowSelectBatchWindow, AddressOf ChooseWednesday
+            Assert.True(validation.BatchSelect("Tests"))
+            Assert.Equal(batchId, validation.ActiveBatch.ExternalBatchID)
+            validation.BatchClose(False)
+        End Using
+    End Sub
+
+    Private Shared Sub ChooseWednesday(ByRef batches As BatchCollectionInfo, filterData As BatchFilteringData, batchFields As List(Of String), batchClasses As List(Of String), moduleId As String, ByRef selectedBatchKey As String)
+        selectedBatchKey = "Wednesday"
+    End Sub
+
+    <Fact>
     Public Sub BatchFieldSetInvalidOverAStoredValidStateIsStoredInvalid()
         Dim batchId As Integer = CaptureHost.CreateBatch("Invoices", "Thursday", "Invoice Form")
 
