@@ -338,6 +338,9 @@ Public MustInherit Class ACDocument
         ' IndexOf is 0-based, so adding 1 turns it into the 1-based position the overload below
         ' expects.
         Dim nIndex = m_vPages.IndexOf(oBeforeACPage) + 1
+        ' A page placed earlier in this list is removed first, which shifts the target down by one.
+        Dim nOwnIndex = m_vPages.IndexOf(oACPage)
+        If nOwnIndex >= 0 AndAlso nOwnIndex < nIndex - 1 Then nIndex -= 1
         MovePage(oACPage, nIndex)
     End Sub
 
