@@ -270,6 +270,11 @@ Public MustInherit Class ACFolder
         ' Its 0-based index plus one is the 1-based position of oBeforeACDocument. The moved
         ' document takes that slot and pushes it one place back.
         Dim nInputDocAbsoluteIdx As Integer = Me.m_DocumentList.IndexOf(oBeforeACDocument) + 1
+        ' A document above it in this list ends one slot earlier, as its own removal shifts
+        ' oBeforeACDocument up by one.
+        If Me.m_DocumentList.Contains(oACDocument) AndAlso Me.m_DocumentList.IndexOf(oACDocument) < nInputDocAbsoluteIdx - 1 Then
+            nInputDocAbsoluteIdx -= 1
+        End If
         Me.MoveDocument(oACDocument, nInputDocAbsoluteIdx)
     End Sub
 
@@ -280,6 +285,9 @@ Public MustInherit Class ACFolder
         ' Same conversion as for documents. oBeforeACFolder must be a child of this folder;
         ' otherwise the computed position is 0.
         Dim nToIndex As Integer = Me.m_FolderList.IndexOf(oBeforeACFolder) + 1
+        If Me.m_FolderList.Contains(oACFolder) AndAlso Me.m_FolderList.IndexOf(oACFolder) < nToIndex - 1 Then
+            nToIndex -= 1
+        End If
         Me.MoveFolder(oACFolder, nToIndex)
     End Sub
 
