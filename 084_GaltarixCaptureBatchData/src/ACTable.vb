@@ -134,7 +134,10 @@ Public Class ACTable
     Public Sub Clear()
         BatchLogger.LogDebug("ACTable", "Clear", "Clear row elements", MethodStartEnd.Start)
 
-        Dim cElements As IACDataElementCollection = m_oTableRowsElement.FindChildElementsByName(XML_Name_TableRow)
+        Dim cElements As IACDataElementCollection = Nothing
+        If m_oTableRowsElement IsNot Nothing Then
+            cElements = m_oTableRowsElement.FindChildElementsByName(XML_Name_TableRow)
+        End If
 
         If cElements IsNot Nothing Then
 
