@@ -104,6 +104,8 @@ Public Class BatchFilter
 
     Private _canFilterByBatchField As Boolean = False
 
+    Private _valueTextEditor As UltraTextEditor
+
 
 #End Region
 
@@ -285,6 +287,7 @@ Public Class BatchFilter
 
         If e.Cell.Column.Key = COL_CRITERIA Then
             If _criteriaChanged Then
+                grid.UpdateData()
                 grid.Rows.Refresh(RefreshRow.FireInitializeRow)
                 ' The first operator of the new list becomes the default. For example, Batch name
                 ' gets Contains and Status gets Equal to.
@@ -613,10 +616,13 @@ Public Class BatchFilter
         If (e.Row.ListObject Is Nothing) Then
             Exit Sub
         End If
-        ' One text editor is created per call. It limits typed values to 256 characters for the
+        ' One text editor is shared by all rows. It limits typed values to 256 characters for the
         ' text criteria of this row.
-        Dim tb As New UltraTextEditor()
-        tb.MaxLength = 256
+        If _valueTextEditor Is Nothing Then
+            _valueTextEditor = New UltraTextEditor()
+            _valueTextEditor.MaxLength = 256
+        End If
+        Dim tb As UltraTextEditor = _valueTextEditor
         Dim fc As FilterCriteria = TryCast(e.Row.ListObject, FilterCriteria)
         e.Row.Cells(COL_CRITERIA).ValueList = GetCriteriaValueList(fc.Name)
 
@@ -910,6 +916,7 @@ Public Class BatchFilter
 
         If _inErrorState Then
             grid.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.UndoRowChanges, False, False)
+            _inErrorState = False
             Exit Sub
         End If
         Dim newItem As FilterCriteria
