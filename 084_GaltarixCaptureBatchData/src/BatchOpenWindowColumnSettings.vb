@@ -136,8 +136,7 @@ Public Class BatchOpenWindowColumnSettings
     End Sub
 
     ''' <summary>
-    ''' Writes go through RegistryAccessor.Instance, not through the accessor passed to the
-    ''' constructor that Load reads from.
+    ''' Writes go through the accessor passed to the constructor, the same one Load reads from.
     ''' </summary>
     Public Sub Save(listView As ListView)
         ' save column reorder
@@ -163,7 +162,7 @@ Public Class BatchOpenWindowColumnSettings
         ' length -1 and throws ArgumentOutOfRangeException.
         displayString = displayString.Substring(0, displayString.Length - 1)
 
-        RegistryAccessor.Instance.SetValue(_regRoot, REGISTRY_KEY_WIDTHS, displayString)
+        _registryAccessor.SetValue(_regRoot, REGISTRY_KEY_WIDTHS, displayString)
     End Sub
 
     Private Sub SaveColumnReorderSetting(listView As ListView)
@@ -181,7 +180,7 @@ Public Class BatchOpenWindowColumnSettings
         Next
         displayString = displayString.Substring(0, displayString.Length - 1)
 
-        RegistryAccessor.Instance.SetValue(_regRoot, REGISTRY_KEY_DISPLAYORDER, displayString)
+        _registryAccessor.SetValue(_regRoot, REGISTRY_KEY_DISPLAYORDER, displayString)
     End Sub
 
     ''' <summary>
@@ -209,7 +208,7 @@ Public Class BatchOpenWindowColumnSettings
             Dim theId As Integer = CType([Enum].Parse(GetType(BatchColumnNames), name),
                                                   BatchColumnNames)
 
-            If _defaultColumns.Any(Function(dto) dto.Name = theId.ToString) Then
+            If _defaultColumns.Any(Function(dto) dto.Name = CType(theId, BatchColumnNames).ToString) Then
                 ' Indexes the default list by the enum's numeric value, so this relies on the
                 ' enum order matching the constructor's list order.
                 sortedColumnWidths.Add(_defaultColumns(theId).Width)
