@@ -484,7 +484,8 @@ Partial Friend Class FrmBatchSelect
             ListItem.Text = oBatch.Name
 
             ' Stays Nothing below KC10. The columns that read it are removed for those
-            ' versions by RemoveUnsupportedColumns.
+            ' versions by RemoveUnsupportedColumns, except the error status column, which
+            ' stays empty.
             Dim oBatchFiltered As ACDB10.Batch = Nothing
             If AscentInfo.KC10OrGreater Then
                 Dim batchCollection10 = CType(batchCollection, ACDB10.BatchCollection)
@@ -538,7 +539,7 @@ Partial Friend Class FrmBatchSelect
                 itemText = oBatch.DocumentCount
             Case BatchColumnNames.ColErrorStatus
                 ' A cell shows "!" only when the batch has an error; otherwise it is empty.
-                itemText = CStr(IIf(oBatchFiltered.HasError, ERROR_STATUS_VALUE, String.Empty))
+                itemText = CStr(IIf(oBatchFiltered IsNot Nothing AndAlso oBatchFiltered.HasError, ERROR_STATUS_VALUE, String.Empty))
             Case BatchColumnNames.ColExternalBatchID
                 itemText = oBatch.ExternalBatchID
             Case BatchColumnNames.ColPageCount
