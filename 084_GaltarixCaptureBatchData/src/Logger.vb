@@ -92,7 +92,7 @@ Public Class Logger
                 ' All three markers are 10 characters wide so the columns after them line up.
                 strType = " [Error]  "
 
-                If strError <> "" Then
+                If strError = "" Then
                     strError = String.Join("", "Error #", Err().Number, " occurred in ", Err().Source, " in line ", Erl(), ": ", Err().Description)
                 Else
 
