@@ -480,6 +480,11 @@ Friend Class frmBatchSelect
                 Else
                     lstBatches.Columns(11).Text = String.Format(My.Resources.ColBatchFieldValueWithName, columnName)
                 End If
+                ' The placeholder column was created with zero width when filtering on a batch
+                ' field was not possible, so give it the default width now.
+                If lstBatches.Columns(11).Width = 0 Then
+                    lstBatches.Columns(11).Width = 100
+                End If
             End If
         End If
     End Sub
@@ -553,9 +558,12 @@ Friend Class frmBatchSelect
                             End If
                             ' If either date cannot be parsed, the pair compares as equal.
                             Return 0
-                        Case 1, 3, 4, 5, 6
+                        Case 1, 3, 5, 6
                             ' Send the strings to the comparision function based on the column clicked
                             Return String.Compare(sub1.Text, sub2.Text)
+                        Case 4
+                            ' Priority is compared as a number
+                            Return Convert.ToInt32(sub1.Text).CompareTo(Convert.ToInt32(sub2.Text))
                         ' External batch ID sits at column 7 when there is no error column.
                         Case 7
                             ' Send the ID to the comparision function based on the column clicked
@@ -585,10 +593,13 @@ Friend Class frmBatchSelect
                                 return CompareDateValues(dateTime1, dateTime2)
                             End If
                             Return 0
-                        Case 1, 3, 4, 5, 6, _
+                        Case 1, 3, 5, 6, _
                              7, 9, 10, 11
                                 ' Send the strings to the comparision function based on the column clicked
                                 Return String.Compare(sub1.Text, sub2.Text)
+                        Case 4
+                            ' Priority is compared as a number
+                            Return Convert.ToInt32(sub1.Text).CompareTo(Convert.ToInt32(sub2.Text))
                         ' External batch ID moves to column 8 because the error column is
                         ' inserted at 6.
                         Case 8
