@@ -131,7 +131,7 @@ Public Class ACNotes
                                 ' Module are not read.
                                 For k = 0 To oMod.ChildNodes.Count - 1
                                     oColGroupArray = oMod.ChildNodes
-                                    For l = 0 To oColGroupArray.Count - 1
+                                    For l = k To k
                                         oColGroup = oColGroupArray.Item(l)
                                         For m = 0 To oColGroup.ChildNodes.Count - 1
                                             oNode1 = oColGroup.ChildNodes(m)
