@@ -356,13 +356,14 @@ Partial Public Class frmCorrection
 		Try
 			If Len(Main.UserSettingsPath) > 0 Then
 				Dim sToolbarPath As String = Main.UserSettingsPath + "\" + GetToolbarFilename()
-				If System.IO.File.Exists(sToolbarPath) Then
+				If System.IO.File.Exists(sToolbarPath) And (_resetToolbarSettings Or m_bToolbarChanged) Then
 					System.IO.File.Delete(sToolbarPath)
 				End If
 
-				' The existing layout file is always deleted first; it is written back only
-				' when the layout changed this session and no toolbar reset was requested,
-				' otherwise the next start uses the default toolbar.
+				' The existing layout file is deleted first when a toolbar reset was requested
+				' or the layout changed this session; it is written back only when the layout
+				' changed and no reset was requested, so after a reset the next start uses the
+				' default toolbar.
 				If Not (_resetToolbarSettings) And (m_bToolbarChanged = True) Then
 					utmCor.SaveAsXml(sToolbarPath, True)
 					m_bToolbarChanged = False

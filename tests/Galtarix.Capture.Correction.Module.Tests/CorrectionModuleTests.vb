@@ -443,6 +443,9 @@ Public Class CorrectionModuleTests
             Dim window As frmCorrection = ShowWindow(manager)
             WaitFor(Function() window.Visible)
             window.Width = 880
+            ' The layout that an earlier session saved, left unchanged in this one.
+            Dim layout As String = Path.Combine(CStr(StartModule.GetField("UserSettingsPath", Hidden).GetValue(Nothing)), "CorrectionToolbar1.xml")
+            Member(Of UltraToolbarsManager)(window, "utmCor").SaveAsXml(layout, True)
 
             Click(window, "Exit")
 
@@ -451,6 +454,7 @@ Public Class CorrectionModuleTests
             Using key = Registry.CurrentUser.OpenSubKey("SOFTWARE\Galtarix\Transformation\4.0\Correction\Settings")
                 Assert.Equal("880", CStr(key.GetValue("Width")))
             End Using
+            Assert.True(File.Exists(layout))
         End Using
     End Sub
 
