@@ -397,7 +397,9 @@ Module modBatch
         BatchLogging.Log(Galtarix.Mailroom.Logger.LogLevels.Trace, "modBatch.CloseBatch",
                 String.Format("END   CloseBatch; closeMode: {0}", closeMode.ToString()), 0, False)
 
-        BatchLogging.EndBatchLogging(_oem.OemCorrection)
+        If closeMode <> BatchCloseMode.Cancel AndAlso Not bAutoOpenNext Then
+            BatchLogging.EndBatchLogging(_oem.OemCorrection)
+        End If
         Return closeMode
     End Function
 
@@ -442,6 +444,8 @@ Module modBatch
         If Not autoOpenNextBatch Then
             InitBatch(Nothing)
         Else
+            ' The closed batch's log ends before the next batch starts its own.
+            BatchLogging.EndBatchLogging(_oem.OemCorrection)
             InternalOpenNextBatch()
         End If
 
@@ -593,7 +597,10 @@ Module modBatch
 
                     m_bOpenNextBatch = True
 
-                    If Not InternalOpenNextBatch() Then
+                    Dim bNextOpened As Boolean = InternalOpenNextBatch()
+                    m_bOpenNextBatch = False
+
+                    If Not bNextOpened Then
 
                         m_bOpenNextBatch = False
 

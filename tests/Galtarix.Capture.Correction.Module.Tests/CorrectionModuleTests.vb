@@ -277,6 +277,37 @@ Public Class CorrectionModuleTests
     End Sub
 
     <Fact>
+    Public Sub ABatchOpenedOnTheCloseOfTheOneBefore_KeepsItsBatchLog()
+        ScannedBatch("Spring")
+        Dim nextBatchId As Integer = ScannedBatch("Summer")
+        Using manager As ACBatchManager = LoggedIn()
+            Dim window As frmCorrection = ShowWindow(manager)
+            Dim shown As New List(Of String)
+            Try
+                Dim control As ctlCorrection = Correcting(window)
+                control.CurrentFieldText = "4711"
+                control.Confirm()
+                control.CurrentFieldText = "0815"
+                control.Confirm()
+                Dim answers As Timer = Answering(DialogResult.Yes, shown)
+                Click(window, "CloseBatch")
+                Assert.StartsWith("Summer", window.Text)
+                Click(window, "SuspendBatch")
+                answers.Stop()
+
+                Dim batchLog As String = Directory.GetFiles(_host.ServerPath, "*_" & nextBatchId.ToString("X8") & ".txt", SearchOption.AllDirectories).Single()
+                Using reader As New StreamReader(New FileStream(batchLog, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                    Assert.Contains("InternalSuspendBatch", reader.ReadToEnd())
+                End Using
+            Finally
+                Dim closing As Timer = Answering(DialogResult.Cancel, shown)
+                window.Dispose()
+                closing.Stop()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ABatchSuspended_GoesBackToTheQueueOfCorrection()
         Dim batchId As Integer = ScannedBatch("Thursday")
         Using manager As ACBatchManager = LoggedIn()
