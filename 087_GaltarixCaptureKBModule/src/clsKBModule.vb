@@ -250,7 +250,9 @@ Public Class clsKBModule
                 sWriter.Close()
             End If
 
-            m_BatMan.WriteErrorLog(0, 0, 0, "LogToFile", 0, ex.Message, False)
+            If (m_BatMan IsNot Nothing) Then
+                m_BatMan.WriteErrorLog(0, 0, 0, "LogToFile", 0, ex.Message, False)
+            End If
         End Try
 
         MutexUnlock()
@@ -293,7 +295,7 @@ Public Class clsKBModule
     Private Function GetCurrentErrorNumber() As Integer
         Dim S As String
         Dim smaller As String
-        Dim sReader As StreamReader
+        Dim sReader As StreamReader = Nothing
         Dim pos As Integer
 
         S = ""
@@ -301,20 +303,25 @@ Public Class clsKBModule
         If (System.IO.File.Exists(m_DailyLogfile)) Then
             MutexLock()
 
-            sReader = System.IO.File.OpenText(m_DailyLogfile)
+            Try
+                sReader = System.IO.File.OpenText(m_DailyLogfile)
 
-            ' Each pass keeps the line read before, so when ReadLine returns Nothing, smaller
-            ' holds the last line of the file.
-            Do
-                smaller = S
-                S = sReader.ReadLine()
-            Loop While (S IsNot Nothing)
+                ' Each pass keeps the line read before, so when ReadLine returns Nothing, smaller
+                ' holds the last line of the file.
+                Do
+                    smaller = S
+                    S = sReader.ReadLine()
+                Loop While (S IsNot Nothing)
 
-            smaller = Replace(smaller, " ", "")
-            pos = InStr(smaller, "]")
-            sReader.Close()
+                smaller = Replace(smaller, " ", "")
+                pos = InStr(smaller, "]")
+            Finally
+                If (sReader IsNot Nothing) Then
+                    sReader.Close()
+                End If
 
-            MutexUnlock()
+                MutexUnlock()
+            End Try
 
             ' The last line decides where numbering resumes. Spaces are removed first, so "01234
             ' 12:34:56 [Info]    00000042 text" becomes "0123412:34:56[Info]00000042text". The 8
@@ -608,6 +615,7 @@ Public Class clsKBModule
         ' The project is loaded only when the path differs from the previous batch's. Batches of
         ' the same project reuse the loaded instance and its state.
         If Not sProjectPath = m_CurrentProjectPath Then
+            m_CurrentProjectPath = ""
             m_CurrentProject = New CscProject
             m_CurrentProject.LoadOptions = CscLoadOptions.CscLoadOptionsProjectFile
             m_CurrentProject.Load(sProjectPath)
