@@ -83,7 +83,7 @@ Public Class BatchOpenWindowColumnSettings
       ' Drops the trailing separator. The list view must have at least one column, or Substring
       ' receives a length of -1 and throws.
       columnWidths = columnWidths.Substring(0, columnWidths.Length - 1)
-      RegistryAccessor.Instance.SetValue(_regRoot, REGISTRY_KEY_WIDTHS, columnWidths)
+      _registryAccessor.SetValue(_regRoot, REGISTRY_KEY_WIDTHS, columnWidths)
    End Sub
 
    Private Sub SaveColumnReorderSetting(listView As ListView)
@@ -98,7 +98,7 @@ Public Class BatchOpenWindowColumnSettings
          displayStringIndex &= column.Value & SEPARATOR
       Next
       displayStringIndex = displayStringIndex.Substring(0, displayStringIndex.Length - 1)
-      RegistryAccessor.Instance.SetValue(_regRoot, REGISTRY_KEY_DISPLAYORDER, displayStringIndex)
+      _registryAccessor.SetValue(_regRoot, REGISTRY_KEY_DISPLAYORDER, displayStringIndex)
    End Sub
 
    ''' <summary>
