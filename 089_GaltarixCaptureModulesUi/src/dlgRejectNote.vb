@@ -25,9 +25,10 @@ Public Class dlgRejectNote
    ''' RejectNote holds the typed or picked text.
    ''' </summary>
    Public Shared Function DisplayRejectDialog(ByVal oParent As IWin32Window, ByVal sRejectNotes As List(Of String), ByRef RejectNote As String, ByVal RegistryRoot As String, ByVal sMsgBoxTitle As String, ByVal sPrivateFolder As String, ByVal nHelpContextID As Integer) As Boolean
-       Dim dlgReject As New dlgRejectNote
        Dim bReturn As Boolean
-       bReturn = dlgReject.ShowRejectDialog(oParent, sRejectNotes, RejectNote, RegistryRoot, sMsgBoxTitle, sPrivateFolder, nHelpContextID)
+       Using dlgReject As New dlgRejectNote
+           bReturn = dlgReject.ShowRejectDialog(oParent, sRejectNotes, RejectNote, RegistryRoot, sMsgBoxTitle, sPrivateFolder, nHelpContextID)
+       End Using
        Return bReturn
    End Function
 
@@ -157,6 +158,10 @@ Public Class dlgRejectNote
 
    Private Sub PushRejectNote(ByVal NewNote As String)
        Dim i As Integer, nReject As Integer
+
+       If Len(NewNote) = 0 Then
+           Exit Sub
+       End If
 
        ' If the new note is a predefined note, then we don't want to add it
        If Not m_vPredefinedNotes Is Nothing Then
