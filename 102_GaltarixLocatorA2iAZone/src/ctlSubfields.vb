@@ -179,8 +179,10 @@ Public Class ctlSubfields
 
                 ' After the refill, the selection stays on the row that moved into the deleted
                 ' place, or goes to the new last row when the last row was deleted.
-                TreeGridSF.ListIndex = Math.Min(Index, TreeGridSF.ListCount - 1)
-                TreeGridSF.Selected(Math.Min(Index, TreeGridSF.ListCount - 1)) = True
+                If (TreeGridSF.ListCount > 0) Then
+                    TreeGridSF.ListIndex = Math.Min(Index, TreeGridSF.ListCount - 1)
+                    TreeGridSF.Selected(Math.Min(Index, TreeGridSF.ListCount - 1)) = True
+                End If
                 RaiseEvent Modified()
             End If
         End If
@@ -441,7 +443,9 @@ EndFunction00:
         If TreeGridSF.ListIndex > -1 Then
             Select Case e.keyCode
                 Case System.Windows.Forms.Keys.Delete
-                    DeleteSubfield(TreeGridSF.ListIndex)
+                    If btnDelete.Enabled Then
+                        DeleteSubfield(TreeGridSF.ListIndex)
+                    End If
                 Case System.Windows.Forms.Keys.F2
                     TreeGridSF.StartEdit(TreeGridSF.ListIndex, 0)
             End Select

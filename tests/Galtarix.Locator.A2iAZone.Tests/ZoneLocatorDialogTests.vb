@@ -225,4 +225,35 @@ Public Class ZoneLocatorDialogTests
         Assert.Equal(CscA2iAZoneLocDocType.eA2iAZoneLocSingleNumbers, zoneLocator.A2iADocumentType)
     End Sub
 
+    <Fact>
+    Public Sub TheDeleteKeyOnAPredefinedSubfield_KeepsIt()
+        Dim checkClass As CscClass = Nothing
+        Dim zoneLocator As CscA2iAZoneLocator = Nothing
+        Dim project As CscProject = NewProject(checkClass, zoneLocator)
+        For Each name As String In {"Date", "Total"}
+            Dim subfield As New CscA2iAZoneLocSubfield()
+            subfield.Id = zoneLocator.Subfields.GetNextId()
+            subfield.Name = name
+            If name = "Date" Then subfield.Class = CscA2iAZoneLocSubfieldClass.CscA2iAZoneLocSubfieldClassPredefined
+            zoneLocator.Subfields.Append(subfield)
+        Next
+        Dim viewer = StartHost()
+
+        Using dialog As New dlgLocZone()
+            dialog.Start(project, checkClass, New List(Of String)(), checkClass.Locators.ItemByName("Zones"), viewer.Object, Nothing)
+            Dim tabs = DirectCast(dialog.Controls.Find("tabLocZone", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl)
+            tabs.SelectedTab = tabs.Tabs(2)
+            Dim page As Control = dialog.Controls.Find("CtlSubfields", True)(0)
+            Dim subfields = DirectCast(page.Controls.Find("TreeGridSF", True)(0), Galtarix.Memphis.TreeGrid.AxMpsTreeGrid)
+            ' The user clicks the row of "Date" and presses Delete.
+            Dim row As Integer = Enumerable.Range(0, subfields.ListCount).Single(Function(i) subfields.CellText(i, 0) = "Date")
+            Mouse(subfields, "OnMouseDown", 20, RowTop(subfields, row) + 4)
+            Mouse(subfields, "OnMouseUp", 20, RowTop(subfields, row) + 4)
+            GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(subfields, {New KeyEventArgs(Keys.Delete)})
+            dialog.Close()
+        End Using
+
+        Assert.True(zoneLocator.Subfields.ItemExistsByName("Date"))
+    End Sub
+
 End Class
