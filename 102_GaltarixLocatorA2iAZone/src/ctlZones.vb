@@ -344,12 +344,12 @@ Public Class ctlZones
         strArguments = System.IO.Path.Combine(strArguments, Pwd)
         strArguments = System.IO.Path.Combine(strArguments, "Parms")
 
-        ' The import below runs only when the table file's last write time after the dialog is
-        ' later than this value.
-        Dim TimeStart As Date = File.GetLastWriteTime(m_ZoneLoc.A2iATableFileName)
         ' The table is written to disk before the tool starts, so the tool edits the current
         ' zones.
         m_ZoneLoc.A2iAFlush()
+        ' The import below runs only when the table file's last write time after the dialog is
+        ' later than this value.
+        Dim TimeStart As Date = File.GetLastWriteTime(m_ZoneLoc.A2iATableFileName)
 
         '   Start the A2iA process
         Dim strWorkDir As String = strProcess
@@ -364,6 +364,8 @@ Public Class ctlZones
         End With
         Dim dlgA2iAConfiguration As New dlgA2iAConfiguration(CmdProcess)
         dlgA2iAConfiguration.ShowDialog()
+        dlgA2iAConfiguration.Dispose()
+        CmdProcess.Dispose()
         Dim TimeEnd As Date = File.GetLastWriteTime(m_ZoneLoc.A2iATableFileName)
         If TimeEnd > TimeStart Then
             Me.Cursor = Cursors.WaitCursor

@@ -256,4 +256,41 @@ Public Class ZoneLocatorDialogTests
         Assert.True(zoneLocator.Subfields.ItemExistsByName("Date"))
     End Sub
 
+    <Fact>
+    Public Sub TheConfigurationToolClosedWithoutAChange_LeavesTheZonesUnmodified()
+        Dim checkClass As CscClass = Nothing
+        Dim zoneLocator As CscA2iAZoneLocator = Nothing
+        Dim project As CscProject = NewProject(checkClass, zoneLocator)
+        Dim amount As New CscA2iAZoneLocZoneClass()
+        amount.Id = zoneLocator.Zones.GetNextId()
+        amount.Name = "Amount"
+        zoneLocator.Zones.Append(amount)
+        Dim viewer = StartHost()
+        Dim modified As Integer = 0
+        Dim toolShown As Boolean = False
+
+        Using dialog As New dlgLocZone()
+            dialog.Start(project, checkClass, New List(Of String)(), checkClass.Locators.ItemByName("Zones"), viewer.Object, Nothing)
+            Dim samples = dialog.Controls.Find("TreeSamples", True)(0)
+            Mouse(samples, "OnMouseDoubleClick", 20, RowTop(samples, 0) + 4)
+            AddHandler dialog.Modified, Sub() modified += 1
+            Dim tabs = DirectCast(dialog.Controls.Find("tabLocZone", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl)
+            tabs.SelectedTab = tabs.Tabs(1)
+            ' The tool cannot start here: its error is shown and closed, as the user closes the tool.
+            Run(Sub() DirectCast(dialog.Controls.Find("btnConfig", True)(0), Infragistics.Win.Misc.UltraButton).PerformClick(),
+                Function()
+                    Dim message = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso TypeOf f IsNot dlgLocZone AndAlso TypeOf f IsNot frmZoneView AndAlso TypeOf f IsNot dlgA2iAConfiguration)
+                    If message Is Nothing Then Return False
+                    toolShown = True
+                    message.Close()
+                    Return True
+                End Function)
+            dialog.Close()
+        End Using
+
+        Assert.True(toolShown)
+        Assert.Equal(0, modified)
+        Assert.Equal("Amount", zoneLocator.Zones(0).Name)
+    End Sub
+
 End Class
