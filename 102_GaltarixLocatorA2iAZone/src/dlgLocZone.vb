@@ -730,6 +730,11 @@ Public Class dlgLocZone
 
         ' Set viewer to nothing
         pApplicationWindow.SetViewerControl(Nothing)
+
+        If Not (m_ZoneViewer Is Nothing) Then
+            m_ZoneViewer.Dispose()
+            m_ZoneViewer = Nothing
+        End If
     End Sub
 
     Public ReadOnly Property Project() As CscProject
