@@ -492,7 +492,9 @@ Public Class dlgZoneSettings
             ' The hashtable turns the combo index back into the zone page number; for example,
             ' index 0 gives -1.
             m_ZoneParent.PageNr = CInt(m_HashComboPage(cmbPage.SelectedIndex))
+            LoadBR()
             UpdateImage()
+            CheckBRControls()
             CheckMinMax()
         End If
         m_Modified = True
@@ -651,13 +653,14 @@ Public Class dlgZoneSettings
     Private Sub SaveBR()
         UpdateBR()
         ' Without a sample folder the setup stays in memory only. The file is BR_<locator
-        ' GUID>_<page>.mfd, and save errors are ignored.
+        ' GUID>_<page>.mfd, and save errors are shown to the user.
         If Me.m_SamplePath = "" Then Exit Sub
         If Not m_FDBR Is Nothing Then
             Try
                 m_FDBR.FileName = m_SamplePath & "\BR_" & m_ZoneLoc.GUID.ToString & "_" & m_dlgLocZone.PageToString(m_ZoneParent.PageNr) & ".mfd"
                 m_FDBR.Save()
             Catch ex As Exception
+                MessageBox.Show(ex.Message, AppTitle)
             End Try
         End If
     End Sub
