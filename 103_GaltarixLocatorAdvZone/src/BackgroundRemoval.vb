@@ -4,6 +4,7 @@ Imports Galtarix.Cascade.AdvZoneLoc
 Imports Galtarix.Cascade.XDoc
 Imports Galtarix.Memphis.Forms
 Imports Galtarix.Transformation
+Imports Galtarix.Shared.modMain
 
 #Region " Background Removal Helper class "
 
@@ -126,10 +127,11 @@ Partial Public Class BackgroundRemoval
 
 		If System.IO.File.Exists(FileName) = True Then
 			Try
-				' Delete failures are ignored. The old file then stays and Process may still
-				' apply it.
+				' Delete failures are shown to the user, since the old file then stays and
+				' Process may still apply it.
 				System.IO.File.Delete(FileName)
 			Catch ex As Exception
+				MessageBox.Show(ex.Message, AppTitle)
 			End Try
 		End If
 
@@ -185,11 +187,12 @@ Partial Public Class BackgroundRemoval
 
 			FD.Registration = FD_Old.Registration
 
-			' Save failures are ignored. The page then has no BR file.
+			' Save failures are shown to the user. The page then has no BR file.
 			Try
 				FD.FileName = SamplePath & "\BR_" & m_ZoneLoc.GUID & "_" & PageString & ".mfd"
 				FD.Save()
 			Catch ex As Exception
+				MessageBox.Show(ex.Message, AppTitle)
 			End Try
 
 		End If
