@@ -13,10 +13,10 @@ Namespace Globals
         Private Const DEFAULT_FORMAT = "<{0}>"
 
         ''' <summary>
-        ''' This field is Shared but set by the constructor, so every instance reads the collection
-        ''' passed to the most recently constructed wrapper.
+        ''' This field is set by the constructor, so each instance reads the collection passed to
+        ''' its own constructor.
         ''' </summary>
-        Private Shared _mpsRecognitionProfiles As IMpsRecogProfiles
+        Private _mpsRecognitionProfiles As IMpsRecogProfiles
 
         ''' <summary>
         ''' Formatted once, when the class is first used, from the resource text current at that
