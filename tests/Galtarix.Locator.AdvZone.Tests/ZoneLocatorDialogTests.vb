@@ -252,4 +252,32 @@ Public Class ZoneLocatorDialogTests
         Assert.Equal({"SF_Number 100.00 % 12345", "SF_Date 0.00 % "}, seen)
     End Sub
 
+    <Fact>
+    Public Sub ATextZoneCopiedTogetherWithItsChildZone_IsPastedOnceWithItsChild()
+        Dim formClass As CscClass = Nothing
+        Dim project As CscProject = NewProject(formClass)
+        Dim zoneLocator As CscAdvZoneLocator = AddZoneLocator(formClass)
+        ' The text zone "Address" (its own parent) and its child zone "Street", both selected in the zone viewer.
+        For Each id As Integer In {0, 1}
+            Dim zone As New CscAdvZoneLocZoneClass()
+            zone.Id = id
+            zone.Name = If(id = 0, "Address", "Street")
+            zone.ParentId = 0
+            zone.Left = 10 + 5 * id
+            zone.Width = 60
+            zone.Height = 20
+            zone.RecogProfileId = RecogProfilesConst.RECOG_PROFILE_ID_USE_ZRVR_OCR
+            zoneLocator.Zones.Append(zone)
+        Next
+        Dim document As New Galtarix.Cascade.XDoc.CscXDocumentClass()
+        document.Import(Path.Combine(Path.GetDirectoryName(project.FileName), "page.png"), "PNG")
+        Dim clipboard As New Zones.ZoneClipboard(project.RecogProfiles, project.ImageCleanupProfiles, zoneLocator)
+
+        Assert.True(clipboard.CopyZones(document, 0, New List(Of Integer) From {0, 1}))
+        Assert.True(clipboard.PasteZones(document, 0, New List(Of Integer)))
+
+        Assert.Equal(4, zoneLocator.Zones.Count)
+        Assert.Equal(zoneLocator.Zones(2).Id, zoneLocator.Zones(3).ParentId)
+    End Sub
+
 End Class

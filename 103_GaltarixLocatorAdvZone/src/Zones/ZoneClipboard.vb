@@ -128,7 +128,7 @@ Namespace Zones
             If Not _positionsForNextPastedZones.Keys.Contains(currentPageIndex) Then
                 'next page was created in the page list while _positionsForNextPastedZones was filling so the positon for the new page will be set
                 _positionsForNextPastedZones.Add(currentPageIndex, New Dictionary(Of Integer, ZonePosition))
-                _positionsForNextPastedZones(currentPageIndex) = _positionsForNextPastedZones.Values.First()
+                _positionsForNextPastedZones(currentPageIndex) = New Dictionary(Of Integer, ZonePosition)(_positionsForNextPastedZones.Values.First())
             End If
             ' Maps each template zone id, parent or child, to its pasted id, so mappings can be
             ' pointed at the new zones afterwards.
@@ -136,6 +136,10 @@ Namespace Zones
             Dim cscZones = _zoneLocator.Zones
             For Each zoneTemplate In _zoneTemplates.Values
                 Dim copiedZone = zoneTemplate.CopiedZone
+                ' A selected child of a selected parent is pasted together with that parent.
+                If _childZoneIds.Contains(copiedZone.Id) Then
+                    Continue For
+                End If
                 Dim pastedZone = copiedZone.Copy
                 pastedZone.Id = cscZones.GetNextId
                 zoneIdsConversion.Add(copiedZone.Id, pastedZone.Id)
