@@ -11,6 +11,7 @@ Imports AFP = Galtarix.Cascade.AutoFormsPreProc
 Imports MpsForms = Galtarix.Memphis.Forms
 Imports MpsFR = Galtarix.Memphis.FR
 Imports System.IO
+Imports Galtarix.Shared.modMain
 
 Public Class clsBR
 
@@ -132,12 +133,13 @@ Public Class clsBR
         Page = m_dlgLocZone.PageToInt(XDoc, MP)
 
         ' The old BR file is removed first. If no AutoFormsPrep method is found below, no file is
-        ' written and none remains for this page. A failed delete is ignored.
+        ' written and none remains for this page. A failed delete is shown to the user.
         Sfile = SamplePath & "\BR_" & m_ZoneLoc.GUID & "_" & TXTMP & ".mfd"
         If File.Exists(Sfile) Then
             Try
                 File.Delete(Sfile)
             Catch ex As Exception
+                MessageBox.Show(ex.Message, AppTitle)
             End Try
         End If
 
@@ -199,6 +201,7 @@ Public Class clsBR
                 FDBR.FileName = SamplePath & "\BR_" & m_ZoneLoc.GUID & "_" & TXTMP & ".mfd"
                 FDBR.Save()
             Catch ex As Exception
+                MessageBox.Show(ex.Message, AppTitle)
             End Try
         End If
     End Sub
