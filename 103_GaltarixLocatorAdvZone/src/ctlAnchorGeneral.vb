@@ -239,10 +239,12 @@ Public Class ctlAnchorGeneral
 			UpdateControls()
 
 			' Correct wrong width or height values (TFS #2410).
-			If (_anchorZoneProxy.Width < Convert.ToDouble(numWidth.Minimum) Or _anchorZoneProxy.Height < Convert.ToDouble(numHeight.Minimum)) Then
-				' If either size is below its minimum, both are reset to the minimum. This goes
+			If (_anchorZoneProxy.Width < Convert.ToDouble(numWidth.Minimum)) Then
+				' Each size below its minimum is reset to the minimum. This goes
 				' straight to the proxy without going through the handlers.
 				_anchorZoneProxy.Width = Convert.ToDouble(numWidth.Minimum)
+			End If
+			If (_anchorZoneProxy.Height < Convert.ToDouble(numHeight.Minimum)) Then
 				_anchorZoneProxy.Height = Convert.ToDouble(numHeight.Minimum)
 			End If
 
@@ -432,6 +434,8 @@ Public Class ctlAnchorGeneral
 			Dim profileId As Integer
 			If _anchorZoneProxy.CleanupProfileId <> -1 Then
 				profileId = _anchorZoneProxy.CleanupProfileId
+			Else
+				profileId = CInt(cmbCleanupProfiles.Value)
 			End If
         Dim profile As Memphis.Forms.IMpsImageCleanupProfile = _imageCleanupProfilesWrapper.ImageCleanupProfiles.ItemById(profileId)
 			' The dialog edits profile.IPP in place. This snapshot is written back when the dialog
@@ -464,6 +468,8 @@ Public Class ctlAnchorGeneral
 			' Inform the dialog which hold this contol.
 			RaiseEvent CleanupProfileChanged()
 			InitCleanupProfilesCombo(True)
+			' Keep the edited profile selected and assigned to the zone.
+			cmbCleanupProfiles.SelectedIndex = cmbCleanupProfiles.Items.IndexOf(cmbCleanupProfiles.Items.ValueList.FindByDataValue(profileId))
 		End Sub
 
 		''' <summary>
