@@ -72,7 +72,7 @@ Public Class ctlGraphicAnchorType
             ' page this gives Left 450, Top 375, Width 100 and Height 50.
             Dim anchorRect As New Rectangle(CInt(document.Width / 2), CInt(document.Height / 2), 0, 0)
             Dim halfWidth As Integer = Math.Min(50, CInt(document.Width / 2))
-            Dim halfHeight As Integer = Math.Min(25, CInt(document.Width / 2))
+            Dim halfHeight As Integer = Math.Min(25, CInt(document.Height / 2))
             anchorRect.Inflate(halfWidth, halfHeight)
 
             _anchorTypeProxy.AnchorLeft = anchorRect.Left
