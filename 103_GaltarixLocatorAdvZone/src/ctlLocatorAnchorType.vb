@@ -275,7 +275,7 @@ Public Class ctlLocatorAnchorType
             If (count <= 0) Then
                 strText = My.Resources.ctlLocatorAnchorType_lng.WARNING_NoAlternative
             ElseIf (count > 1) Then
-                strText = System.String.Format(My.Resources.ctlLocatorAnchorType_lng.WARNING_MultipleAlternatives, count, _locatorsCombo.SelectedItem.DisplayText)
+                strText = System.String.Format(My.Resources.ctlLocatorAnchorType_lng.WARNING_MultipleAlternatives, count, If(_locatorsCombo.SelectedItem IsNot Nothing, _locatorsCombo.SelectedItem.DisplayText, _anchorTypeProxy.LocatorName))
             End If
         End If
 
