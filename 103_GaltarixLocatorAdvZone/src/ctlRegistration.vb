@@ -226,6 +226,10 @@ Partial Public Class ctlRegistration
         HandleNumericUpDownLeave()
     End Sub
 
+    Private Sub nudMinRegConfAnchors_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudMinRegConfAnchors.Leave
+        HandleNumericUpDownLeave()
+    End Sub
+
     ''' <summary>
     ''' The flag is cleared before refreshing, so one Leave handles all edits made since the last
     ''' refresh.
@@ -419,6 +423,10 @@ Partial Public Class ctlRegistration
             ' Flipped on every call, so the next tick shows the other frame.
             _toggleImageDisplayState = Not _toggleImageDisplayState
             TimerBlinkingWarning.Start()
+        Else
+            PictureBox_WarningMissingAnchors.Visible = False
+            PictureBox_WarningMissingAnchors.Image = _transparentImage
+            TimerBlinkingWarning.Stop()
         End If
     End Sub
 
