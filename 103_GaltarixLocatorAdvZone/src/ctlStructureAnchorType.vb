@@ -112,7 +112,7 @@ Public Class ctlStructureAnchorType
 
         cmbNumericBoxMinWidth.Value = _anchorTypeProxy.MinAnchorWidth
         cmbNumericBoxMinHeight.Value = _anchorTypeProxy.MinAnchorHeight
-        numThreshold.Value = _anchorZoneGeneralProxy.Threshold
+        numThreshold.Value = _anchorTypeProxy.Threshold
         CBCanTouchBorder.Checked = _anchorTypeProxy.CanTouchBorder
         _viewer.Zones.Clear()
 
