@@ -118,6 +118,7 @@ Public Class ctlTest
 	End Sub
 
 	Private Sub FillAlternative(ByVal Field As CscXDocField, ByVal LocDef As CscLocatorDef)
+		If LocDef Is Nothing Then Exit Sub
 		Dim Alternatives As Integer = Field.Alternatives.Count
 		' Only the first alternative is listed.
 		If Alternatives > 1 Then Alternatives = 1
