@@ -258,9 +258,11 @@ Public Class ctlTextAnchorType
 
         For i As Integer = 0 To _recognitionXDocChars.Count - 1
             ' A space closes the word collected so far only when it holds characters.
-            If _recognitionXDocChars(i).Text = " " AndAlso helperXDocChars.Count > 0 Then
-                AddRecognitionWord(helperXDocChars)
-                helperXDocChars = New CscXDocChars()
+            If _recognitionXDocChars(i).Text = " " Then
+                If helperXDocChars.Count > 0 Then
+                    AddRecognitionWord(helperXDocChars)
+                    helperXDocChars = New CscXDocChars()
+                End If
             Else
                 helperXDocChars.Append(_recognitionXDocChars(i))
             End If
@@ -303,7 +305,9 @@ Public Class ctlTextAnchorType
         End If
 
         If _recognitionXDocChars.Count = 0 Then
+            _isInvalid = True
             lblErrorText.Text = My.Resources.Anchoring_lng.ERROR_NoRecognitionResults
+            lblErrorText.Visible = True
             lblErrorIcon.Visible = True
             Exit Sub
         End If
