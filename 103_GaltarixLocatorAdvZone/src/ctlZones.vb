@@ -670,6 +670,10 @@ Public Class ctlZones
             End If
         Next i
 
+        If deleteList.Count = 0 Then
+            Return
+        End If
+
         Dim deleteZoneController = New DeleteZoneController()
 
         ' Several zones get one Yes/No/Cancel question. Yes and No both go to the controller and
