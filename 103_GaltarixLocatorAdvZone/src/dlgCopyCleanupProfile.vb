@@ -46,7 +46,7 @@ Public Class dlgCopyCleanupProfile
 
         Next
         ' Preselects the first entry, which is a shared profile whenever one exists.
-        cmbCleanupProfiles.SelectedIndex = 0
+        If cmbCleanupProfiles.Items.Count > 0 Then cmbCleanupProfiles.SelectedIndex = 0
     End Sub
 
     ''' <summary>
@@ -76,7 +76,7 @@ Public Class dlgCopyCleanupProfile
             End If
 
         Next
-        cmbCleanupProfiles.SelectedIndex = 0
+        If cmbCleanupProfiles.Items.Count > 0 Then cmbCleanupProfiles.SelectedIndex = 0
     End Sub
 
     Private Sub AddGlobalCleanupProfilesToCombobox(ByVal mpsCleanupProfiles As MpsImageCleanupProfiles, _
