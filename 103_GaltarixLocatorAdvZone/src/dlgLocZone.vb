@@ -805,7 +805,9 @@ Partial Public Class dlgLocZone
         ' testing is disabled.
         If _xDoc Is Nothing OrElse _xDoc.IsProtected Then
             ' clear viewer
-            _zoneViewer.ClearZonesAndAnchors()
+            If Not _zoneViewer Is Nothing Then
+                _zoneViewer.ClearZonesAndAnchors()
+            End If
 
             EnableTestResult(False)
         End If
