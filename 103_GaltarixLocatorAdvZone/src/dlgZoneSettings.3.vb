@@ -51,14 +51,13 @@ Partial Public Class dlgZoneSettings
             End Select
         Next
 
-        ' The combo stays enabled only when exactly one of the four flags is set, which means all
-        ' selected zones share one recognition type. The group member case sets two flags, so a
-        ' selection that contains a group member never passes this test. An empty selection sets
-        ' no flag, so it also disables the combo and grpRecog.
+        ' The combo stays enabled only when all selected zones share one recognition type. The
+        ' group member case also sets the OMR zone flag, so the last test ignores that flag. An
+        ' empty selection sets no flag, so it also disables the combo and grpRecog.
         If (bDisabledInvalidTextZoneControls And Not bDisabledInvalidOMRZoneControls And Not bDisabledInvalidGroupControls And Not bDisabledInvalidOMRGroupControls) _
                 Or Not bDisabledInvalidTextZoneControls And bDisabledInvalidOMRZoneControls And Not bDisabledInvalidGroupControls And Not bDisabledInvalidOMRGroupControls _
                 Or Not bDisabledInvalidTextZoneControls And Not bDisabledInvalidOMRZoneControls And bDisabledInvalidGroupControls And Not bDisabledInvalidOMRGroupControls _
-                Or Not bDisabledInvalidTextZoneControls And Not bDisabledInvalidOMRZoneControls And Not bDisabledInvalidGroupControls And bDisabledInvalidOMRGroupControls Then
+                Or Not bDisabledInvalidTextZoneControls And Not bDisabledInvalidGroupControls And bDisabledInvalidOMRGroupControls Then
             cmbRecogProfiles.Enabled = True
         Else
             cmbRecogProfiles.Enabled = False
@@ -524,17 +523,26 @@ Partial Public Class dlgZoneSettings
         If Not Viewer.Document Is Nothing Then
             Dim viewerZone As MpsSelectionZone
             Dim blankoutRegion As CscAdvZoneLocBlankoutRegion
+            Dim X As Integer
+            Dim Y As Integer
+            Dim W As Integer
+            Dim H As Integer
 
             viewerZone = (GetViewerZone(blankoutRegionIndex))
             If Not viewerZone Is Nothing Then
                 blankoutRegion = m_BlankoutRegions(blankoutRegionIndex)
 
                 If Not viewerZone Is Nothing Then
-                    ' Translate image coordinates to viewer coordinates
-                    viewerZone.Left = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Left, Viewer.DocProps.XRes)
-                    viewerZone.Top = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Top, Viewer.DocProps.YRes)
-                    viewerZone.Width = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Width, Viewer.DocProps.XRes)
-                    viewerZone.Height = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Height, Viewer.DocProps.YRes)
+                    ' Translate image coordinates to viewer coordinates and rotate them
+                    X = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Left, Viewer.DocProps.XRes)
+                    Y = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Top, Viewer.DocProps.YRes)
+                    W = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Width, Viewer.DocProps.XRes)
+                    H = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Height, Viewer.DocProps.YRes)
+                    RotateCoords(True, X, Y, W, H)
+                    viewerZone.Left = X
+                    viewerZone.Top = Y
+                    viewerZone.Width = W
+                    viewerZone.Height = H
                 End If
                 ' Modified and CancelTestMode run only when a viewer zone exists for the region.
                 Modified = True
