@@ -29,9 +29,10 @@ Partial Public Class dlgZoneSettings
   End Sub
 
   ''' <summary>
-  ''' The edited value is pushed to the viewer zone, then read back from it and shown rounded to one
-  ''' decimal, for example 12.345 becomes 12.3. Exceptions are swallowed, and Finally marks the
-  ''' dialog modified whether or not the edit took.
+  ''' The edited value is pushed to the viewer zone, then the region is read back from it (rotated back
+  ''' like a zone moved in the viewer) and shown rounded to one decimal, for example 12.345 becomes
+  ''' 12.3. Exceptions are swallowed, and Finally marks the dialog modified whether or not the edit
+  ''' took.
   ''' </summary>
   Private Sub GridBOR_PostEdit(sender As Object, e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_PostEditEvent) Handles GridBOR.PostEdit
     If e.accepted Then
@@ -40,39 +41,35 @@ Partial Public Class dlgZoneSettings
         Select Case e.colNum
           Case 0 'Left
             If GridBOR.CellText(e.index, 0) <> zone.Left.ToString Then
+              zone.Left = ConvertToDouble(GridBOR.CellText(e.index, 0))
               m_Prog = True
               RepositionViewerZone(e.index)
               m_Prog = False
-              zone.Left = UnitOfMeasurementConverter.ToMillimeter(Viewer.Zones(e.index).Left, GetXResolution)
-              GridBOR.CellText(e.index, 0) = zone.Left.ToString("0.0")
-              zone.Left = ConvertToDouble(GridBOR.CellText(e.index, 0))
+              RepositionZone(GetViewerZoneIndex(e.index))
             End If
           Case 1 'Top
-            If GridBOR.CellText(e.index, 0) <> zone.Top.ToString Then
+            If GridBOR.CellText(e.index, 1) <> zone.Top.ToString Then
               zone.Top = ConvertToDouble(GridBOR.CellText(e.index, 1))
               m_Prog = True
               RepositionViewerZone(e.index)
               m_Prog = False
-              zone.Top = UnitOfMeasurementConverter.ToMillimeter(Viewer.Zones(e.index).Top, GetYResolution)
-              GridBOR.CellText(e.index, 1) = zone.Top.ToString("0.0")
+              RepositionZone(GetViewerZoneIndex(e.index))
             End If
           Case 2 'Width
-            If GridBOR.CellText(e.index, 0) = zone.Width.ToString Then
+            If GridBOR.CellText(e.index, 2) <> zone.Width.ToString Then
               zone.Width = ConvertToDouble(GridBOR.CellText(e.index, 2))
               m_Prog = True
               RepositionViewerZone(e.index)
               m_Prog = False
-              zone.Width = UnitOfMeasurementConverter.ToMillimeter(Viewer.Zones(e.index).Width, GetXResolution)
-              GridBOR.CellText(e.index, 2) = zone.Width.ToString("0.0")
+              RepositionZone(GetViewerZoneIndex(e.index))
             End If
           Case 3 'Height
-            If GridBOR.CellText(e.index, 0) = zone.Height.ToString Then
+            If GridBOR.CellText(e.index, 3) <> zone.Height.ToString Then
               zone.Height = ConvertToDouble(GridBOR.CellText(e.index, 3))
               m_Prog = True
               RepositionViewerZone(e.index)
               m_Prog = False
-              zone.Height = UnitOfMeasurementConverter.ToMillimeter(Viewer.Zones(e.index).Height, GetYResolution)
-              GridBOR.CellText(e.index, 3) = zone.Height.ToString("0.0")
+              RepositionZone(GetViewerZoneIndex(e.index))
             End If
         End Select
       Catch ex As Exception
@@ -380,11 +377,11 @@ Partial Public Class dlgZoneSettings
         Viewer.Zones(i).Text = "Index=" & i.ToString & " BOR=" & Viewer.Zones(i).LongTag.ToString
       Next i
       ' The viewer has already removed its zone here, so only the grid selection is moved. It goes
-      ' to the previous row when the deleted index was at or past the new last row.
+      ' to the previous row when the deleted index was past the new last row.
       If (calledFromZoneDeletedEvent) Then
         'The zone has already been deleted. No need to delete it through VB.
         If m_BlankoutRegions.Count > 0 Then
-          If blankOutRegionIndex + 1 >= m_BlankoutRegions.Count Then
+          If blankOutRegionIndex >= m_BlankoutRegions.Count Then
             'deleted zone was in the end of the list - adjusting ListIndex
             GridBOR.ListIndex = blankOutRegionIndex - 1
             GridBOR.Selected(blankOutRegionIndex - 1) = True
