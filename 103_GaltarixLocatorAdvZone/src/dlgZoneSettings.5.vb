@@ -451,7 +451,7 @@ Partial Public Class dlgZoneSettings
             Return
         End If
 
-        If Convert.ToDouble(nudLeft.Value) < 0 Then
+        If nudLeft.Value.Equals(DBNull.Value) OrElse Convert.ToDouble(nudLeft.Value) < 0 Then
             nudLeft.Value = 0
         ElseIf Convert.ToDouble(nudLeft.Value) > GetMaxLeft() Then
             nudLeft.Value = GetMaxLeft()
@@ -502,7 +502,7 @@ Partial Public Class dlgZoneSettings
         End If
 
 
-        If Convert.ToDouble(nudTop.Value) <= 0 Then
+        If nudTop.Value.Equals(DBNull.Value) OrElse Convert.ToDouble(nudTop.Value) <= 0 Then
             nudTop.Value = 0
         ElseIf Convert.ToDouble(nudTop.Value) > GetMaxTop() Then
             nudTop.Value = GetMaxTop()
@@ -676,7 +676,7 @@ Partial Public Class dlgZoneSettings
 
             btnEditCleanupProfile.Enabled = True
             ' Choosing a cleanup profile clears the combo's error entry and re-enables editing.
-            ErrorProvider.Container.Remove(cmbCleanupProfiles)
+            ErrorProvider.SetError(cmbCleanupProfiles, String.Empty)
             Modified = True
         End If
 
