@@ -61,6 +61,7 @@ Partial Public Class dlgZoneSettings
             m_AFPPBR.DelBDZ(m_BRZoneId)
         End If
         BackgroundRemoval.AddDeletionZone(m_AFPPBR, m_AFPPSeg, inputImage.Width, inputImage.Height, left, top, width, height, m_ZoneParent.ABFLeft, m_ZoneParent.ABFTop, m_ZoneParent.ABFRight, m_ZoneParent.ABFBottom)
+        m_BRZoneId = m_AFPPBR.GetBDZCount() - 1
     End Sub
 
     Private Sub SaveBackgroundRemoval()
@@ -454,7 +455,7 @@ Partial Public Class dlgZoneSettings
         ResultText = ""
         Dim ResultExplain As String = ""
         Try
-            m_ZoneLoc.TestSingleZone(m_XDoc, m_XDoc.CDoc.Pages.ItemByIndex(0).GetImage, m_ZoneChild, ResultText, ResultConfidence, ResultExplain)
+            m_ZoneLoc.TestSingleZone(m_XDoc, m_XDoc.CDoc.Pages.ItemByIndex(m_dlgLocZone.PageToInt(m_XDoc, m_ZoneParent.PageNr)).GetImage, m_ZoneChild, ResultText, ResultConfidence, ResultExplain)
         Catch ex As Exception
             MessageBox.Show(String.Format(ErrorLocateTest, ex.Message), AppTitle)
         End Try
