@@ -282,11 +282,11 @@ Partial Public Class frmZoneView
                     Dim iDocument As Integer = m_CurrentXDoc.CDoc.Pages.ItemByIndex(PageNr).IndexOfSourceFile
 
                     ' For a PDF source the viewer gets the whole source PDF and picks the page
-                    ' through DisplayPage, given the document page index. PDF pages are always
-                    ' treated as color.
+                    ' through DisplayPage, given the page index within that source file. PDF pages
+                    ' are always treated as color.
                     If m_CurrentXDoc.CDoc.SourceFiles.ItemByIndex(iDocument).FileType.ToUpper = "PDF" Then
                         m_Viewer.Document = m_CurrentXDoc.CDoc.SourceFiles.ItemByIndex(iDocument).PDFDocument
-                        m_Viewer.DisplayPage = PageNr
+                        m_Viewer.DisplayPage = m_CurrentXDoc.CDoc.Pages.ItemByIndex(PageNr).PageIndexInSourceFile
                         m_bCurrentImageIsColor = True
                     Else
                         m_Viewer.Document = m_CurrentXDoc.CDoc.Pages.ItemByIndex(PageNr).GetImage()
