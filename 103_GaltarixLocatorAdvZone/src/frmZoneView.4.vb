@@ -240,6 +240,7 @@ Partial Public Class frmZoneView
                     Dim zone As CscAdvZoneLocZone
 
                     index = m_Viewer.Zones.SelectedZonesIndex(i)
+                    If CType(m_Viewer.Zones(index), MpsSelectionZone).ZoneType <> MpsZoneType.mpsZoneTypeSelection Then Continue For
                     foreignId = CType(m_Viewer.Zones(index), MpsSelectionZone).ForeignId
                     zone = m_ZoneLoc.Zones.ItemById(foreignId)
                     subfields.Add(zone)
