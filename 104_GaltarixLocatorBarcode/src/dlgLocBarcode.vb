@@ -473,7 +473,7 @@ Public Class dlgLocBarcode
             ' Mirror of the minimum handler. With gap 0 and stored min 5, entering 3 resets the
             ' maximum to 5.
             If CInt(nudResultMax.Value) < (m_oBarLoc.BarcodeLengthMin + m_ChefVariable) Then
-                m_OnInit = False
+                m_OnInit = True
                 nudResultMax.Value = m_oBarLoc.BarcodeLengthMin + m_ChefVariable
                 m_OnInit = False
             End If
