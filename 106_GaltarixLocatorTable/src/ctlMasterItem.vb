@@ -104,7 +104,9 @@ Partial Public Class ctlMasterItem
         txtLines.Clear()
         LineViewer.Zones.Clear()
         LineViewer.Clear()
+        RemoveHandler chkManyComments.CheckedChanged, AddressOf chkManyComments_CheckedChanged
         chkManyComments.Checked = False
+        AddHandler chkManyComments.CheckedChanged, AddressOf chkManyComments_CheckedChanged
         lblHint.Visible = True
 
         m_bUpdating = False

@@ -38,4 +38,26 @@ Public Class TableLocatorTests
         Assert.Equal(CscTableMode.eSemiAutomatic, DirectCast(locator.LocatorMethod, CscTableLocator).TableDefSettings.Mode)
     End Sub
 
+    ''' <summary>The master item page cleared, as the table locator dialog clears it when the item is deselected in the
+    ''' table view, keeps the item's "many comments" setting.</summary>
+    <Fact>
+    Public Sub MasterItemPage_Cleared_KeepsTheItemsManyCommentsSetting()
+        Dim invoice As CscClass = Nothing
+        Dim project As CscProject = Host.ProjectWithFields(invoice, "Positions")
+        Dim table As New CscTableLocatorClass()
+        Dim item As Galtarix.Cascade.XDoc.CscXDocTableLineItemTemplate = New Galtarix.Cascade.XDoc.CscXDocTableLineItemTemplateClass()
+        table.TableDefSettings.DesignTable.MasterItem = item
+        item.Width = 400
+        item.Height = 60
+        item.ManyComments = True
+        Using page As New Galtarix.Locator.Table.ctlMasterItem()
+            page.SetProject(project)
+            page.SetClass(invoice)
+            page.Init(table, item)
+            Assert.True(Host.Find(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(page, "chkManyComments").Checked)
+            page.Clear()
+        End Using
+        Assert.True(CBool(item.ManyComments))
+    End Sub
+
 End Class
