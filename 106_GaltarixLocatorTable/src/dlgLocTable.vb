@@ -703,6 +703,13 @@ Partial Public Class dlgLocTable
 
     End Sub
 
+    Private Sub dlgLocTable_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If m_TableViewer IsNot Nothing Then
+            m_TableViewer.Dispose()
+            m_TableViewer = Nothing
+        End If
+    End Sub
+
     Private Sub dlgLocTable_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
             InternalShowHelp()
@@ -755,9 +762,9 @@ Partial Public Class dlgLocTable
         Else
             Select Case m_oTableLoc.TableDefSettings.Mode
                 Case CscTableMode.eAutomatic
-                    tabLocTable.Tabs(TAB_MASTERITEM).Enabled = False
-                Case Else
                     tabLocTable.Tabs(TAB_MASTERITEM).Enabled = True
+                Case Else
+                    tabLocTable.Tabs(TAB_MASTERITEM).Enabled = False
             End Select
 
             EnableTestResults(True)
