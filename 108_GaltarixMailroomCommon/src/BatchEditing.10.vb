@@ -16,8 +16,8 @@ Partial Public Class BatchEditing
 
     ''' <summary>
     ''' This method is Shared, so it takes the project and both flags as arguments instead of
-    ''' reading the instance fields. Unlike the instance helpers it writes no log entries, so a
-    ''' swallowed script error leaves no trace.
+    ''' reading the instance fields. Unlike the instance helpers it writes script errors to the
+    ''' application log instead of the instance log.
     ''' </summary>
     Private Shared Sub RaiseEventAfterRotatePage(ByVal oProject As CscProject, ByVal pXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo,
                                                  ByVal pageIndex As Integer, ByVal rot As CscXDocRotationTypeEnum,
@@ -28,9 +28,10 @@ Partial Public Class BatchEditing
         Try
             oProject.RaiseEventAfterRotatePage(pXDocInfo, pageIndex, rot)
         Catch ex As Exception
+            ApplicationLogger.LogError("BatchEditing", "RaiseEventAfterRotatePage", String.Format("Error: {0}", ex.Message))
             If bThrowScriptErrors Then
-                ' When bThrowScriptErrors is False, the exception is dropped here without being
-                ' logged anywhere.
+                ' When bThrowScriptErrors is False, the exception is dropped here after being
+                ' written to the application log.
                 Throw ex
             End If
         End Try
