@@ -223,7 +223,7 @@ Partial Public Class BatchEditing
 
         ' Get document
         InternalLog(LogLevels.Debug, "BatchEditing.CanDocumentEdited", "START Get document information by global index.")
-        Dim oXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo = m_oRootXFolder.GetDocInfoByGlobalIndex(0)
+        Dim oXDocInfo As Galtarix.Cascade.XDoc.CscXDocInfo = m_oRootXFolder.GetDocInfoByGlobalIndex(nGlobalDocumentIndex)
         InternalLog(LogLevels.Debug, "BatchEditing.CanDocumentEdited", "END   Get document information by global index.")
 
         ' Check document read only flag
@@ -292,6 +292,7 @@ Partial Public Class BatchEditing
                 ' Throw AfterRotatePage event
                 RaiseEventAfterRotatePage(oProject, oXDocInfo, nPageIndex, eRotationType,
                                            bFireScriptEvents, bThrowScriptErrors)
+                Return True
             End If
 
         Catch ex As Exception

@@ -112,6 +112,20 @@ Public Class BatchEditingTests
     End Sub
 
     <Fact>
+    Public Sub CanDocumentEdited_LooksAtTheGivenDocument()
+        _document.Setup(Function(d) d.IsPageStructureReadOnly).Returns(True)
+
+        Assert.False(_editing.CanDocumentEdited(2, ""))
+    End Sub
+
+    <Fact>
+    Public Sub RotatePage_TheSharedCallReportsTheRotation()
+        Assert.True(BatchEditing.RotatePage(_project.Object, _document.Object, 1, CscXDocRotationTypeEnum.Csc_RT_Clockwise, False, False, False))
+
+        _xDocument.Verify(Sub(d) d.SetFolderAccessPermissions(7UI), Times.Once())
+    End Sub
+
+    <Fact>
     Public Sub AnEditBeforeInit_IsRefused()
         Dim editing As New BatchEditing()
 
