@@ -281,9 +281,9 @@ Optional ByVal bValidate As Boolean = False) As Boolean
             'set the xdocument filename
             'First of all, generate the xdoc filename because that will be also the batch id
             Dim sFileName As String = srcXDocInfo.ImageFilename(copiedPageIndex) 'filepath
-            ' The last three characters of the image path are swapped for "xdc", e.g. "scan01.tif"
-            ' gives "scan01.xdc". Only a three-character extension maps cleanly this way.
-            sFileName = sFileName.Substring(0, sFileName.Length - 3) & "xdc"
+            ' The extension of the image path is swapped for "xdc", e.g. "scan01.tif"
+            ' gives "scan01.xdc", whatever the length of the original extension.
+            sFileName = System.IO.Path.ChangeExtension(sFileName, "xdc")
             InternalLog(LogLevels.Debug, "BatchEditing.CopyPageToNewDocument", String.Format("Create new XDocument with filename: {0}", sFileName))
             'raise the event when this generated
             'this is important to be additionally raised here where the batchid is generated.
