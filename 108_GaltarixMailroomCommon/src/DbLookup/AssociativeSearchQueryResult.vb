@@ -27,7 +27,7 @@ Public Class AssociativeSearchQueryResult
    ''' Sub-field texts, in sub-field index order.
    ''' </summary>
    Public Function GetResultString() As String() Implements IQueryResult.GetResultString
-      Dim result As String() = New String(Me.ResultItem.SubFields.Count) {}
+      Dim result As String() = New String(Me.ResultItem.SubFields.Count - 1) {}
 
       For index As Integer = 0 To Me.ResultItem.SubFields.Count - 1
          result(index) = Me.ResultItem.SubFields.ItemByIndex(index).Text
