@@ -116,7 +116,7 @@ Public Class QueryRelational
         Select Case operatorName
 
             Case CscOperatorType.kCscOpEqual
-                isOk = searchValue = value
+                isOk = val1 = val2
             Case CscOperatorType.kCscOpGreaterOrEqual
                 isOk = val1 >= val2
             Case CscOperatorType.kCscOpGreater
@@ -124,7 +124,7 @@ Public Class QueryRelational
             Case CscOperatorType.kCscOpLessOrEqual
                 isOk = val1 <= val2
             Case CscOperatorType.kCscOpNotEqual
-                isOk = searchValue <> value AndAlso searchValue <> value
+                isOk = val1 <> val2
             Case CscOperatorType.kCscOpLess
                 isOk = searchValue <> value AndAlso val1 < val2
         End Select
