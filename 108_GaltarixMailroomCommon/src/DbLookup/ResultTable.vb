@@ -86,8 +86,8 @@ Namespace DbLookup
                 Return
             End If
 
-            ' Columns come from the first alternative's subfields only. Every later alternative
-            ' must have at least as many subfields, or indexing fails.
+            ' Columns come from the first alternative's subfields only. A later alternative with
+            ' fewer subfields gets empty cells for the missing columns.
             Dim maxCount As Integer = locatorField.Alternatives(0).SubFields.Count
             If maxCount > 0 Then
                 For i As Integer = 0 To maxCount - 1 Step 1
@@ -108,8 +108,8 @@ Namespace DbLookup
                 Dim resultRow As ResultRow = New ResultRow()
                 resultRow.Confidence = altItem.Confidence
                 If maxCount > 0 Then
-                    If maxCount > locatorField.Alternatives(0).SubFields.Count Then maxCount = locatorField.Alternatives(0).SubFields.Count
-                    For colIndex As Integer = 0 To maxCount - 1 Step 1
+                    Dim subFieldCount As Integer = Math.Min(maxCount, altItem.SubFields.Count)
+                    For colIndex As Integer = 0 To subFieldCount - 1 Step 1
                         Dim subField As CscXDocSubField = altItem.SubFields(colIndex)
                         Dim resultCell As ResultCell = New ResultCell()
                         resultCell.ColumnName = subField.Name
@@ -121,6 +121,13 @@ Namespace DbLookup
                         resultCell.Height = subField.Height
                         resultCell.PageIndex = subField.PageIndex
                         resultRow.Cells.Add(resultCell)
+                    Next
+                    For colIndex As Integer = subFieldCount To maxCount - 1 Step 1
+                        Dim emptyCell As ResultCell = New ResultCell()
+                        emptyCell.ColumnName = _columns(colIndex).Name
+                        emptyCell.Text = String.Empty
+                        emptyCell.ParsedValue = String.Empty
+                        resultRow.Cells.Add(emptyCell)
                     Next
                 Else
                     ' This branch sets no ParsedValue and no position, so those keep their
@@ -416,8 +423,10 @@ Namespace DbLookup
 
                     Dim parsed As SqlCellTextParser.ParseResult = SqlCellTextParser.Execute(GetCell(columnIndex, rowIndex).Text)
                     ' Scanning stops at the first cell that parses as none of date, boolean or
-                    ' number.
+                    ' number. A text there keeps the column a string column; an empty cell (a
+                    ' null value) keeps the type of the rows before it.
                     If Not parsed.IsDate AndAlso Not parsed.IsBoolean AndAlso Not parsed.IsNumeric Then
+                        If Len(GetCell(columnIndex, rowIndex).Text) > 0 Then result = New SqlCellTextParser.ParseResult()
                         Exit For
                     End If
                     result.Combine(parsed)
