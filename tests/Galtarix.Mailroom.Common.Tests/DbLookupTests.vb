@@ -156,6 +156,35 @@ Public Class DbLookupTests
     End Function
 
     <Fact>
+    Public Sub MappedFieldMissingFromTheDocument_GivesAnEmptySearchText()
+        Dim button = DirectCast(Galtarix.Cascade.Engine.EngineFactory.Create(GetType(CscValidationButtonClass).GUID), CscValidationButton)
+        button.AddMapping("Name", "Vendor", True)
+        button.InitialColumnForSearchAllColumns = "Vendor"
+        Dim settings As New SettingsRelational()
+        settings.Init(button)
+        Dim document = DirectCast(Galtarix.Cascade.Engine.EngineFactory.Create(GetType(XDoc.CscXDocumentClass).GUID), XDoc.CscXDocument)
+        document.Fields.Create("Total")
+
+        Assert.Equal("", settings.GetSearchText(document.Fields))
+    End Sub
+
+    <Fact>
+    Public Sub LocatorAlternatives_ALaterOneWithFewerSubfieldsGetsEmptyCellsAndTextKeepsAColumnText()
+        Dim document = DirectCast(Galtarix.Cascade.Engine.EngineFactory.Create(GetType(XDoc.CscXDocumentClass).GUID), XDoc.CscXDocument)
+        Dim field As XDoc.CscXDocField = document.Fields.Create("Address")
+        Dim first As XDoc.CscXDocFieldAlternative = field.Alternatives.Create()
+        first.SubFields.Create("Number").Text = "12"
+        first.SubFields.Create("City").Text = "Springfield"
+        field.Alternatives.Create().SubFields.Create("Number").Text = "Elm Street"
+        Dim table As New ResultTable()
+
+        table.InitFromLocatorAlternatives(field)
+
+        Assert.Equal(New List(Of String) From {"Elm Street", ""}, table.GetRowValues(1))
+        Assert.Equal(ColumnType.ColumnTypeString, table.GetColumn(0).Type)
+    End Sub
+
+    <Fact>
     Public Sub FoundRow_FillsTheMappedFieldsOfTheDocument()
         Dim document = DirectCast(Galtarix.Cascade.Engine.EngineFactory.Create(GetType(XDoc.CscXDocumentClass).GUID), XDoc.CscXDocument)
         document.Fields.Create("Vendor")

@@ -162,7 +162,9 @@ Namespace DbLookup
         Private Shared Function GetSimpleFieldQueryVal(ByVal fieldName As String, ByVal xDocFields As CscXDocFields) As String
             ' An unmapped field gives an empty value instead of a lookup.
             If String.IsNullOrEmpty(fieldName) Then Return String.Empty
-            Return xDocFields.ItemByName(fieldName).Text.Trim()
+            Dim f As CscXDocField = xDocFields.ItemByName(fieldName)
+            If f Is Nothing Then Return String.Empty
+            Return f.Text.Trim()
         End Function
 
         ' Gets display column name
