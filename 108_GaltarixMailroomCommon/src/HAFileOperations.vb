@@ -507,6 +507,7 @@ Public Class HAFileOperations
             ' Open and close bracket the page loop. Pages after the first are loaded by index
             ' through HA_LoadImagePage.
             oImage.StgFilterControl(oImage.FileFormat, CscStgControlOptions.CSC_STGCTRL_OPEN, sSourceTIF)
+            Try
 
             For nPage = 0 To nPageCount - 1
                 If nPage = 0 Then
@@ -520,7 +521,9 @@ Public Class HAFileOperations
                     sCopiedTIF(nPage) = sOutputFilename
                 End If
             Next
-            oImage.StgFilterControl(oImage.FileFormat, CscStgControlOptions.CSC_STGCTRL_CLOSE, sSourceTIF)
+            Finally
+                oImage.StgFilterControl(oImage.FileFormat, CscStgControlOptions.CSC_STGCTRL_CLOSE, sSourceTIF)
+            End Try
         Else
             HA_CopyFile(sSourceTIF, sDestinationTIF)
         End If
