@@ -29,7 +29,7 @@ Public Class HelperFunctions
             ' still counts once through its main key.
             If e.KeyCode <> Keys.Menu And e.KeyCode <> Keys.RMenu And _
                 e.KeyCode <> Keys.LMenu And e.KeyCode <> Keys.Alt And _
-                e.KeyCode <> Keys.Control And e.KeyCode <> Keys.LControlKey And _
+                e.KeyCode <> Keys.Control And e.KeyCode <> Keys.ControlKey And e.KeyCode <> Keys.LControlKey And _
                 e.KeyCode <> Keys.RControlKey And e.KeyCode <> Keys.Shift And _
                 e.KeyCode <> Keys.ShiftKey And e.KeyCode <> Keys.LShiftKey And _
                 e.KeyCode <> Keys.RShiftKey Then
