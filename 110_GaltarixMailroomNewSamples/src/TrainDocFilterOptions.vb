@@ -82,8 +82,8 @@ Namespace Galtarix.Mailroom.NewSamples
                 ' saved with its column, type and Active flag only.
                 Select Case FOption.DBFieldType
                     Case FilterOption.FieldType.DBDateTime
-                        row.DateValueFrom = FOption.Value1
-                        row.DateValueTo = FOption.Value2
+                        If FOption.Value1 IsNot Nothing Then row.DateValueFrom = FOption.Value1
+                        If FOption.Value2 IsNot Nothing Then row.DateValueTo = FOption.Value2
                     Case FilterOption.FieldType.DBInteger
                         row.IntValue = FOption.Value1
                     Case FilterOption.FieldType.DBLogical

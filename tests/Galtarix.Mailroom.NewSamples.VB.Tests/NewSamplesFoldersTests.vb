@@ -55,6 +55,7 @@ Public Class NewSamplesFoldersTests
         Assert.Equal({FilterOption.FilterOptionType.CompletedBoolean, FilterOption.FilterOptionType.BatchName, FilterOption.FilterOptionType.BetweenValue_DateValue}, loaded.Select(Function(o) o.Type).ToArray())
         Assert.Equal(New Object() {False, "Batch 7", New Date(2024, 3, 1)}, loaded.Select(Function(o) o.Value1).ToArray())
         Assert.Equal("[InsertDate]", loaded(2).ColName)
+        Assert.Null(loaded(2).Value2)
         Assert.Null(New TrainDocFilterOptions(Path.Combine(_folder, "none")).GetByType(FilterOption.FilterOptionType.BatchName).Value1)
     End Sub
 End Class
