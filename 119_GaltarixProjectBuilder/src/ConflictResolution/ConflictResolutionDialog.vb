@@ -624,11 +624,12 @@ Public Class ConflictResolutionDialog
             lblLeft2.Text = FieldLabel
             lblRight2.Text = FieldLabel
 
-            ' For conflicts resolved by deletion, no pages are loaded, but UpdateView still
-            ' refreshes navigation, statistics and the completion prompt.
+            ' For conflicts resolved by deletion, no pages are loaded. UpdateView clears the
+            ' viewers' documents and still refreshes navigation, statistics and the completion
+            ' prompt.
             If _currentFieldConflict.ResolvedByDeletion Then
+                UpdateView(True, True, True, False)
                 HideViewers(dlgConflictResolution_lng.HideViewersBecauseResolvedByDeletion)
-                UpdateView(True, True, False, False)
             Else
                 ' ShowViewers must run before FindPagesForCurrentConflict. It enables every
                 ' button, and UpdateView then disables the buttons that do not apply to protected
