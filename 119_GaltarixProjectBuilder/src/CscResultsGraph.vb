@@ -52,6 +52,7 @@ Imports Galtarix.Cascade.Project
                 .ValidGraphColor = Me.m_ValidGraphColor
                 .ValidUnconfidentGraphColor = Me.m_ValidUnconfidentGraphColor
                 .InvalidGraphColor = Me.m_InvalidGraphColor
+                .ConfidenceThreshold = Me.m_ConfidenceThreshold
                 .ParentCtrl = Me.m_MyParentCtl
                 If bSetDefaults Then
                     .ClassName = m_oResMgr.GetString("Class") & CStr(r)
@@ -143,8 +144,8 @@ Imports Galtarix.Cascade.Project
             Me.m_CscProject = Value
 
             If Not Me.m_CscProject Is Nothing Then
-                ' Stored scaled by 100, so a MinConfidence of 0.7 becomes 70. Only bars that
-                ' already exist receive it.
+                ' Stored scaled by 100, so a MinConfidence of 0.7 becomes 70. Existing bars
+                ' receive it here and new bars when they are created.
                 Me.m_ConfidenceThreshold = CDbl(Me.m_CscProject.MinConfidence) * 100.0
 
                 If Not m_vResGraph Is Nothing Then
@@ -176,10 +177,12 @@ Imports Galtarix.Cascade.Project
 
     Public Sub ClearControl()
         Dim i As Integer
-        For i = LBound(Me.m_vResGraph) To UBound(Me.m_vResGraph)
-            Me.Controls.Remove(Me.m_vResGraph(i))
-            m_vResGraph(i).Dispose()
-        Next i
+        If Not Me.m_vResGraph Is Nothing Then
+            For i = LBound(Me.m_vResGraph) To UBound(Me.m_vResGraph)
+                Me.Controls.Remove(Me.m_vResGraph(i))
+                m_vResGraph(i).Dispose()
+            Next i
+        End If
         ' The bars are left as an empty array, not Nothing, and the count is reset so the next
         ' result rebuilds them.
         ReDim m_vResGraph(-1)
@@ -272,7 +275,9 @@ Imports Galtarix.Cascade.Project
 
     Private Sub CscResultsGraph_HandleCreated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.HandleCreated
         ' Shows DFLT_CLASSCOUNT placeholder bars until the first result arrives.
-        CreateResultGraphs(DFLT_CLASSCOUNT)
+        If m_vResGraph Is Nothing Then
+            CreateResultGraphs(DFLT_CLASSCOUNT)
+        End If
     End Sub
 
     Private Sub CscResultsGraph_ParentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.ParentChanged
