@@ -103,9 +103,9 @@ Public Class FieldChooser
             chooser = New FieldChooser()
             chooser.AddFixFields()
         Else
-            Dim textReader As TextReader = New StreamReader(filePath)
-            chooser = DirectCast(_serializer.Deserialize(textReader), FieldChooser)
-            textReader.Close()
+            Using textReader As TextReader = New StreamReader(filePath)
+                chooser = DirectCast(_serializer.Deserialize(textReader), FieldChooser)
+            End Using
 
             ' A file without a Version attribute or from another format is replaced by the default
             ' fields.
@@ -170,6 +170,8 @@ Public Class FieldChooser
         Else
             ShowDialog = False
         End If
+
+        dialog.Dispose()
     End Function
 
     Public Sub Save()
