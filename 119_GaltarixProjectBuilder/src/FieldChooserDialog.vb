@@ -151,8 +151,10 @@ Public Class FieldChooserDialog
 
   Private Sub FieldsList_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FieldsList.SelectedIndexChanged
     If m_bSwap Then Exit Sub
+    Dim wasModified As Boolean = m_Modified
     WidthEditor.Value = CType(FieldsList.Items(FieldsList.SelectedIndex), FieldItem).FieldRenderer.Width
     SortTypeCombo.Value = CType(FieldsList.Items(FieldsList.SelectedIndex), FieldItem).FieldRenderer.Type
+    m_Modified = wasModified
 
     UpdateControls()
 
