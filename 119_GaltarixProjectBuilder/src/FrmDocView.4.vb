@@ -113,8 +113,8 @@ Partial Public Class frmDocView
                 Next
 
             Case Galtarix.Locator.eHighlightMode.eColumn
-                ' The loop starts at 1, so column index 0 never gets a zone in this mode.
-                For Y = 1 To oTable.Columns.Count - 1
+                ' The loop starts at 0, so every column, including index 0, gets a zone in this mode.
+                For Y = 0 To oTable.Columns.Count - 1
                     Col = oTable.Columns.ItemByIndex(Y)
                     ZoneRect = Me.MpsViewer1.Zones.Append(Col.Left(m_CurrentDisplayPage), Col.Top(m_CurrentDisplayPage), Col.Width(m_CurrentDisplayPage), Col.Height(m_CurrentDisplayPage), "")
                     If Y = SelectedCol Then
