@@ -217,6 +217,9 @@ Partial Friend Class frmMain
             ' The viewer is shown only when DocSep returned a document. Either way the field is
             ' cleared afterwards.
             m_SepViewer.Display(m_Project, xDoc, Me)
+        Else
+            RemoveOwnedForm(m_SepViewer)
+            m_SepViewer.Dispose()
         End If
         m_SepViewer = Nothing
     End Sub
@@ -323,8 +326,8 @@ Partial Friend Class frmMain
                     Try
                         ' While the modal dialog is open, the toolbar is disabled and tool events
                         ' are ignored. Scripts run in verification mode and go back to testing
-                        ' mode afterwards. If anything in this block throws, only the toolbar and
-                        ' the tool-event flag are restored, and the exception goes no further.
+                        ' mode afterwards. If anything in this block throws, the same cleanup runs
+                        ' and the error message is shown.
                         utmMain.Enabled = False
                         m_bIgnoreToolEvents = True
                         m_Project.ScriptExecutionMode = CscScriptExecutionMode.eclScriptVerification
@@ -339,8 +342,15 @@ Partial Friend Class frmMain
                         utmMain.Enabled = True
                         m_bIgnoreToolEvents = False
                     Catch ex As Exception
+                        m_Project.ScriptExecutionMode = CscScriptExecutionMode.eclScriptTesting
+                        If Not m_VerifyFolder Is Nothing Then
+                            RemoveOwnedForm(m_VerifyFolder)
+                            m_VerifyFolder.Dispose()
+                            m_VerifyFolder = Nothing
+                        End If
                         utmMain.Enabled = True
                         m_bIgnoreToolEvents = False
+                        MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
                     CtlFileLists.BatchView.XRootFolder.InteractiveMode = CscInteractiveMode.eclXInteractiveOff
                 End If
@@ -429,10 +439,11 @@ Partial Friend Class frmMain
                         Try
                             ' CheckValidateAll runs only when a page or document is selected. On
                             ' failure its message is shown and the method returns before the
-                            ' dialog, with InteractiveMode still set to validation.
+                            ' dialog, with InteractiveMode set back to Off.
                             CheckValidateAll()
                         Catch ex As Exception
                             MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            CtlFileLists.BatchView.XRootFolder.InteractiveMode = CscInteractiveMode.eclXInteractiveOff
                             Exit Sub
                         End Try
                     ElseIf Not CtlFileLists.BatchView.XDocInfo Is Nothing Then
@@ -442,6 +453,7 @@ Partial Friend Class frmMain
                             CheckValidateAll()
                         Catch ex As Exception
                             MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            CtlFileLists.BatchView.XRootFolder.InteractiveMode = CscInteractiveMode.eclXInteractiveOff
                             Exit Sub
                         End Try
                     ElseIf Not CtlFileLists.BatchView.XFolder Is Nothing Then
@@ -473,8 +485,15 @@ Partial Friend Class frmMain
                             utmMain.Enabled = True
                             m_bIgnoreToolEvents = False
                         Catch ex As Exception
+                            m_Project.ScriptExecutionMode = CscScriptExecutionMode.eclScriptTesting
+                            If Not m_ValidateFolder Is Nothing Then
+                                RemoveOwnedForm(m_ValidateFolder)
+                                m_ValidateFolder.Dispose()
+                                m_ValidateFolder = Nothing
+                            End If
                             utmMain.Enabled = True
                             m_bIgnoreToolEvents = False
+                            MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
                         CtlFileLists.BatchView.XRootFolder.InteractiveMode = CscInteractiveMode.eclXInteractiveOff
                     End If
