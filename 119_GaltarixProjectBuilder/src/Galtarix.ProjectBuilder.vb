@@ -442,6 +442,9 @@ Partial Class frmMain
             ProjectModified()
         End If
 
+        ProjectProperties.Dispose()
+        ProjectProperties = Nothing
+
     End Sub
 
 #End Region
