@@ -36,6 +36,10 @@ Public Class dlgSelectFormType
         If Me.ShowDialog(pOwnerForm) = DialogResult.Cancel Then
             bCanceled = True
         End If
+        If trvFormTypes.SelectedNode Is Nothing Then
+            bCanceled = True
+            Return Nothing
+        End If
 
         ' The selection is read even when the dialog was cancelled, so callers must check
         ' bCanceled before using the result. The "none" choice gives Nothing.

@@ -99,4 +99,23 @@ Public Class PickerTests
         Assert.False(canceled)
     End Sub
 
+    ''' <summary>A name that matches no class of the batch leaves nothing selected: OK then gives no choice, as Cancel does.</summary>
+    <Fact>
+    Public Sub PickersGivenANameThatMatchesNone_GiveNoChoiceOnOK()
+        Dim folderCanceled As Boolean = False
+        Dim formCanceled As Boolean = False
+
+        Dim folder As String = DialogDriver.WhenShown(
+            Function() New dlgSelectFolderClass().SelectFolderClass(BatchSetup(), folderCanceled, Nothing, "Archive"),
+            Sub(dialog) dialog.DialogResult = DialogResult.OK)
+        Dim form As String = DialogDriver.WhenShown(
+            Function() New dlgSelectFormType().SelectFormType(BatchSetup(), formCanceled, Nothing, "Receipt"),
+            Sub(dialog) dialog.DialogResult = DialogResult.OK)
+
+        Assert.True(folderCanceled)
+        Assert.Equal("", folder)
+        Assert.True(formCanceled)
+        Assert.Null(form)
+    End Sub
+
 End Class
