@@ -209,10 +209,9 @@ Public Class dlgSettings
     'Remove menu shortcut and hotkey from list (if any)
     Private Sub RemoveCustomMenuHotkeys(ByRef rowList As List(Of CustomKeyCodeUIRow))
         ' Strips custom rows from the end only and stops at the last non-custom row. Custom rows
-        ' must therefore be trailing. Any exception here is caught in SetLocalFileHotkeys and
-        ' reported as an unusable local file.
+        ' must therefore be trailing. A list that holds only custom rows ends empty.
         Dim bFound As Boolean = False
-        While bFound = False
+        While bFound = False AndAlso rowList.Count > 0
             If rowList(rowList.Count - 1).IsCustom Then
                 rowList.RemoveAt(rowList.Count - 1)
             Else
