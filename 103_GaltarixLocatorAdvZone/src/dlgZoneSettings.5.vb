@@ -339,7 +339,9 @@ Partial Public Class dlgZoneSettings
 
             m_ZoneParent.PageNr = CInt(m_HashComboPage(cmbPage.SelectedIndex))
 
+            LoadBackgroundRemoval()
             UpdateImage()
+            CheckBackgroundRemovalControls()
         End If
 
         Modified = True
