@@ -68,11 +68,12 @@ Partial Public Class dlgZoneSettings
         UpdateBackgroundRemoval()
         If m_SamplePath = "" Then Return
         If m_FDBR Is Nothing Then Return
-        ' Save errors are swallowed, and the preview still runs on the in-memory definition.
+        ' Save errors are shown to the user, and the preview still runs on the in-memory definition.
         Try
             m_FDBR.FileName = m_SamplePath & "\BR_" & m_ZoneLoc.GUID & "_" & m_dlgLocZone.PageToString(m_ZoneParent.PageNr) & ".mfd"
             m_FDBR.Save()
         Catch ex As Exception
+            MessageBox.Show(ex.Message, AppTitle)
         End Try
     End Sub
 
