@@ -94,6 +94,7 @@ Public Class ctlTest
     End Sub
 
     Private Sub FillAlternative(ByVal Field As CscXDocField, ByVal LocDef As CscLocatorDef)
+        If LocDef Is Nothing Then Exit Sub
         Dim nAltCount As Integer = Field.Alternatives.Count
         ' Only the first (best) alternative is listed, so alternative 0 is always the one shown.
         If nAltCount > 1 Then nAltCount = 1
