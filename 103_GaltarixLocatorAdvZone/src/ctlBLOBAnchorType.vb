@@ -93,7 +93,7 @@ Public Class ctlBLOBAnchorType
             rec = New Rectangle(CInt(img.Width / 2), CInt(img.Height / 2), 0, 0)
 
             minSizeX = CInt(Math.Min(50, CInt(img.Width / 2))) 'width
-            minSizeY = CInt(Math.Min(25, CInt(img.Width / 2))) 'height
+            minSizeY = CInt(Math.Min(25, CInt(img.Height / 2))) 'height
             ' Inflate grows each side, so the frame is twice the offsets. On a 2000 x 3000 page it
             ' becomes left 950, top 1475, width 100, height 50.
             rec.Inflate(minSizeX, minSizeY)
