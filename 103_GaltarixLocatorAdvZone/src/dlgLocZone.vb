@@ -768,6 +768,11 @@ Partial Public Class dlgLocZone
 
         ' The viewer control is detached from the application window when the dialog closes.
         pApplicationWindow.SetViewerControl(Nothing)
+
+        If Not _zoneViewer Is Nothing Then
+            _zoneViewer.Dispose()
+            _zoneViewer = Nothing
+        End If
     End Sub
 
     Private Sub dlgLocZone_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
