@@ -8,6 +8,7 @@ Imports Project = Galtarix.Cascade.Project
 Imports AFP = Galtarix.Cascade.AutoFormsPreProc
 Imports MpsForms = Galtarix.Memphis.Forms
 Imports System.IO
+Imports Galtarix.Shared.modMain
 
 ''' <summary>
 ''' The background removal of the A2iA zone locator: for each page of the class's reference sample it writes the
@@ -59,6 +60,7 @@ Public Class clsBR
             Try
                 File.Delete(Sfile)
             Catch ex As Exception
+                MessageBox.Show(ex.Message, AppTitle)
             End Try
         End If
 
@@ -112,6 +114,7 @@ Public Class clsBR
             FDBR.FileName = Sfile
             FDBR.Save()
         Catch ex As Exception
+            MessageBox.Show(ex.Message, AppTitle)
         End Try
     End Sub
 
