@@ -154,8 +154,10 @@ Partial Public Class ctlSubfields
                 m_Subfields.RemoveById(cLocSubfield.Id)
                 UpdateControls()
                 'Neuen ListIndex ein- und auswählen
-                TreeGridSF.ListIndex = Math.Min(Index, TreeGridSF.ListCount - 1)
-                TreeGridSF.set_Selected(Math.Min(Index, TreeGridSF.ListCount - 1), True)
+                If (TreeGridSF.ListCount > 0) Then
+                    TreeGridSF.ListIndex = Math.Min(Index, TreeGridSF.ListCount - 1)
+                    TreeGridSF.set_Selected(Math.Min(Index, TreeGridSF.ListCount - 1), True)
+                End If
 
                 RaiseEvent Modified()
             End If
