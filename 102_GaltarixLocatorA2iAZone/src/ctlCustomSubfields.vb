@@ -112,8 +112,10 @@ Partial Public Class ctlCustomSubfields
                     UpdateControls()
                     ' Selects the row that took the deleted one's place, or the new last row.
                     ' Deleting index 2 of 3 selects index 1.
-                    TreeGridSF.ListIndex = Math.Min(Index, TreeGridSF.ListCount - 1)
-                    TreeGridSF.Selected(Math.Min(Index, TreeGridSF.ListCount - 1)) = True
+                    If (TreeGridSF.ListCount > 0) Then
+                        TreeGridSF.ListIndex = Math.Min(Index, TreeGridSF.ListCount - 1)
+                        TreeGridSF.Selected(Math.Min(Index, TreeGridSF.ListCount - 1)) = True
+                    End If
 
                     RaiseEvent Modified()
                 End If
@@ -573,8 +575,10 @@ Partial Public Class ctlCustomSubfields
                 UpdateTextMappings()
 
                 ' Keeps a neighbouring row selected after the removal.
-                gridTextMappings.ListIndex = Math.Min(index, gridTextMappings.ListCount - 1)
-                gridTextMappings.Selected(Math.Min(index, gridTextMappings.ListCount - 1)) = True
+                If (gridTextMappings.ListCount > 0) Then
+                    gridTextMappings.ListIndex = Math.Min(index, gridTextMappings.ListCount - 1)
+                    gridTextMappings.Selected(Math.Min(index, gridTextMappings.ListCount - 1)) = True
+                End If
 
                 RaiseEvent Modified()
             End If
