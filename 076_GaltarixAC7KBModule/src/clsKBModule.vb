@@ -237,10 +237,11 @@ Public Class clsKBModule
             End If
 
             ' If the log file cannot be written, the error goes to the batch manager's error log
-            ' instead. The mutex is released only after this call returns.
+            ' instead. The mutex is released even when this call throws.
             m_BatMan.WriteErrorLog(Nothing, Nothing, Nothing, "LogToFile", Nothing, ex.Message, False)
+        Finally
+            MutexUnlock()
         End Try
-        MutexUnlock()
     End Sub
 
 
@@ -282,7 +283,7 @@ Public Class clsKBModule
         Dim strTemp As String
         Dim lStart As Integer
         Dim strLogfile As String
-        Dim objFile As IO.StreamReader
+        Dim objFile As IO.StreamReader = Nothing
 
         strTemp = ""
         strLogfile = m_DailyLogfile
@@ -292,18 +293,23 @@ Public Class clsKBModule
             ' while the last line is being located.
             MutexLock()
 
-            objFile = System.IO.File.OpenText(strLogfile)
-            Do
-                strErrorNumber = strTemp
-                strTemp = objFile.ReadLine
-            Loop Until strTemp Is Nothing
-            ' With Start = 1 and the default Count, every space is removed. For example "01234
-            ' 10:15:30 [Info]    00000042 text" becomes "0123410:15:30[Info]00000042text", and the
-            ' 8 characters after the first "]" give 42.
-            strErrorNumber = Replace(strErrorNumber, " ", "", 1)
-            lStart = InStr(strErrorNumber, "]")
-            objFile.Close()
-            MutexUnlock()
+            Try
+                objFile = System.IO.File.OpenText(strLogfile)
+                Do
+                    strErrorNumber = strTemp
+                    strTemp = objFile.ReadLine
+                Loop Until strTemp Is Nothing
+                ' With Start = 1 and the default Count, every space is removed. For example "01234
+                ' 10:15:30 [Info]    00000042 text" becomes "0123410:15:30[Info]00000042text", and the
+                ' 8 characters after the first "]" give 42.
+                strErrorNumber = Replace(strErrorNumber, " ", "", 1)
+                lStart = InStr(strErrorNumber, "]")
+            Finally
+                If Not objFile Is Nothing Then
+                    objFile.Close()
+                End If
+                MutexUnlock()
+            End Try
             ' Returns 0 when the file is empty or its last line does not have this layout, for
             ' example the stack-trace lines written on a failed login. Numbering then starts again
             ' from 1.
@@ -545,17 +551,22 @@ Public Class clsKBModule
                 xLearningObjectFolderParent = ""
             End If
         End If
-        sCurrentProjectPath = m_oBatch.ProjectPath(xLearningObjectFolderParent)
-        ' The project is loaded only when the path differs from the last batch's path, so
-        ' consecutive batches of the same project reuse the loaded instance.
-        If (Not (m_CurrentProjectPath = sCurrentProjectPath)) Then
-            m_CurrentProject = New CscProjectClass
-            m_CurrentProject.LoadOptions = CscLoadOptions.CscLoadOptionRuntimeSettings
-            m_CurrentProject.Load(sCurrentProjectPath)
-            m_CurrentProjectPath = sCurrentProjectPath
-        End If
+        Try
+            sCurrentProjectPath = m_oBatch.ProjectPath(xLearningObjectFolderParent)
+            ' The project is loaded only when the path differs from the last batch's path, so
+            ' consecutive batches of the same project reuse the loaded instance.
+            If (Not (m_CurrentProjectPath = sCurrentProjectPath)) Then
+                m_CurrentProject = New CscProjectClass
+                m_CurrentProject.LoadOptions = CscLoadOptions.CscLoadOptionRuntimeSettings
+                m_CurrentProject.Load(sCurrentProjectPath)
+                m_CurrentProjectPath = sCurrentProjectPath
+            End If
 
-        m_oBatch.InitProject(m_CurrentProject)
+            m_oBatch.InitProject(m_CurrentProject)
+        Catch
+            m_oBatch.Dispose()
+            Throw
+        End Try
 
         ' Create batch folder here (Save... function does not create anything on calling with first param = nothing
         If Not (m_oBatch.InitializeRootFolder(strError)) Then
@@ -639,7 +650,9 @@ Public Class clsKBModule
                 If (Not (oDoc Is Nothing)) Then
                     oDoc.Reject(ex.Message)
                 End If
-                m_OnlineLearningManager.DeinitBatch()
+                If Not (m_OnlineLearningManager Is Nothing) Then
+                    m_OnlineLearningManager.DeinitBatch()
+                End If
                 m_OnlineLearningManager = Nothing
                 m_oBatch.Dispose()
                 Throw ex
@@ -683,7 +696,7 @@ Public Class clsKBModule
             End If
         End If
 
-        RaiseEvent BatchClosed(m_Terminate, String.Format(My.Resources.clsKBModule_lng.BatchClosed, strBatchName, strBatchClassName))
+        RaiseEvent BatchClosed(m_Terminate, String.Format(If(m_Terminate, My.Resources.clsKBModule_lng.BatchSuspended, My.Resources.clsKBModule_lng.BatchClosed), strBatchName, strBatchClassName))
 
         m_oBatch.Dispose()
 
