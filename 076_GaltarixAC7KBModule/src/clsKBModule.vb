@@ -556,6 +556,7 @@ Public Class clsKBModule
             ' The project is loaded only when the path differs from the last batch's path, so
             ' consecutive batches of the same project reuse the loaded instance.
             If (Not (m_CurrentProjectPath = sCurrentProjectPath)) Then
+                m_CurrentProjectPath = ""
                 m_CurrentProject = New CscProjectClass
                 m_CurrentProject.LoadOptions = CscLoadOptions.CscLoadOptionRuntimeSettings
                 m_CurrentProject.Load(sCurrentProjectPath)
