@@ -232,8 +232,7 @@ Public Class clsKBModule
     Private Sub LogToFile(ByVal strLog As String)
         Dim sWriter As StreamWriter = Nothing
 
-        ' The mutex is released only after the Catch. Any exception from the write must stay
-        ' inside the Try, or the lock stays held.
+        ' The mutex is released in Finally, also when the error-log call below throws.
         MutexLock()
 
         Try
@@ -253,9 +252,9 @@ Public Class clsKBModule
             If (m_BatMan IsNot Nothing) Then
                 m_BatMan.WriteErrorLog(0, 0, 0, "LogToFile", 0, ex.Message, False)
             End If
+        Finally
+            MutexUnlock()
         End Try
-
-        MutexUnlock()
     End Sub
 
     Private Sub LogMessage(ByVal type As Galtarix.Mailroom.Common.modMain.eLogType, ByVal S As String)
@@ -614,15 +613,20 @@ Public Class clsKBModule
         Dim sProjectPath As String = m_oBatch.ProjectPath(sPublishedDataFolder)
         ' The project is loaded only when the path differs from the previous batch's. Batches of
         ' the same project reuse the loaded instance and its state.
-        If Not sProjectPath = m_CurrentProjectPath Then
-            m_CurrentProjectPath = ""
-            m_CurrentProject = New CscProject
-            m_CurrentProject.LoadOptions = CscLoadOptions.CscLoadOptionsProjectFile
-            m_CurrentProject.Load(sProjectPath)
-            m_CurrentProjectPath = sProjectPath
-        End If
+        Try
+            If Not sProjectPath = m_CurrentProjectPath Then
+                m_CurrentProjectPath = ""
+                m_CurrentProject = New CscProject
+                m_CurrentProject.LoadOptions = CscLoadOptions.CscLoadOptionsProjectFile
+                m_CurrentProject.Load(sProjectPath)
+                m_CurrentProjectPath = sProjectPath
+            End If
 
-        m_oBatch.InitProject(m_CurrentProject)
+            m_oBatch.InitProject(m_CurrentProject)
+        Catch
+            m_oBatch.Dispose()
+            Throw
+        End Try
 
         If Not m_oBatch.InitializeRootFolder(sError) Then
             m_oBatch.Dispose()
@@ -704,7 +708,9 @@ Public Class clsKBModule
                     Me.m_oReportingSession.RejectDocument(oDoc2.XDocInfo.GUID, e.Message, False)
                 End If
 
-                m_OnlineLearningManager.DeinitBatch()
+                If m_OnlineLearningManager IsNot Nothing Then
+                    m_OnlineLearningManager.DeinitBatch()
+                End If
                 m_OnlineLearningManager = Nothing
 
                 m_oBatch.Dispose()
@@ -764,7 +770,7 @@ Public Class clsKBModule
             End If
         End If
 
-        RaiseEvent BatchClosed(m_Terminate, String.Format(My.Resources.clsKBModule_lng.BatchClosed, m_sBatchName, m_sBatchClass))
+        RaiseEvent BatchClosed(m_Terminate, String.Format(If(m_Terminate, My.Resources.clsKBModule_lng.BatchSuspended, My.Resources.clsKBModule_lng.BatchClosed), m_sBatchName, m_sBatchClass))
 
         m_oBatch.Dispose()
     End Sub
