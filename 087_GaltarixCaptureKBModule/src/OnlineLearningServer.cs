@@ -687,6 +687,7 @@ namespace Galtarix.Capture.KBModule
             if (_currentProjectPath != sProjectPath)
             {
                 var activeConfigurationSet = Batch.ACBatchSetup.ACConfig.ActiveConfigurationSet;
+                _currentProjectPath = "";
 
                 if (_currentProject == null)
                 {

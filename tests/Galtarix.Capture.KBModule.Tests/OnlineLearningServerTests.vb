@@ -92,6 +92,26 @@ Public Class OnlineLearningServerTests
     End Sub
 
     <Fact>
+    Public Sub ABatchOfTheProjectLearnedBeforeABatchWhoseProjectFailedIsLearnedAgain()
+        Dim samples As New NewSamplesDocSet(New TerminateWaitingSignal())
+        Dim learned As Integer = samples.CountAllGenericSamples(_host.OnlineLearningPath)
+        _host.QueueCorrectedBatch("Invoices", "Friday")
+        _host.QueueCorrectedBatch("Orders", "Saturday")
+        _host.QueueCorrectedBatch("Invoices", "Sunday")
+        Dim server As OnlineLearningServer = LoggedInServer()
+        Try
+            ' The first run learns Friday and stops at Saturday's project; the second takes Sunday.
+            server.ProcessBatch(0)
+            server.ProcessBatch(0)
+        Finally
+            server.Logout()
+            server.Dispose()
+        End Try
+
+        Assert.Equal(learned + 4, samples.CountAllGenericSamples(_host.OnlineLearningPath))
+    End Sub
+
+    <Fact>
     Public Sub StopDuringLearningSuspendsTheBatchAfterTheCurrentDocument()
         Dim batchId As Integer = _host.QueueCorrectedBatch("Invoices", "Wednesday")
         Dim server As OnlineLearningServer = LoggedInServer()
