@@ -550,7 +550,7 @@ namespace Galtarix.Capture.KBModule
             {
                 // Terminate is passed so a host can tell a stop request from a normal end after
                 // the batch is closed.
-                BatchClosed(Terminate, string.Format(Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosed, batchName, batchClassName));
+                BatchClosed(Terminate, string.Format(Terminate ? Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchSuspended : Galtarix.Capture.KBModule.My.Resources.OnlineLearningServer_lng.BatchClosed, batchName, batchClassName));
             }
 
             Batch.Dispose();
