@@ -237,7 +237,12 @@ Partial Public Class frmValidation
                 End Try
             Loop
         Else
-            oImage.Load(sFilename, Galtarix.Cascade.Image.CscImageGaltarixColorMode.CSC_IMG_DORVOLIN_KNOWN)
+            Try
+                oImage.Load(sFilename, Galtarix.Cascade.Image.CscImageGaltarixColorMode.CSC_IMG_DORVOLIN_KNOWN)
+            Catch
+                Cursor = oldCursor
+                Throw
+            End Try
         End If
         Cursor = oldCursor
         ' Loaded with the known colour mode so IsColor reflects the file's real colour depth.
