@@ -346,6 +346,7 @@ Public Class clsMailroom
                             If .Status = ServiceProcess.ServiceControllerStatus.Running Then
                                 Return True
                             End If
+                            bServiceStartCalled = True
                         End If
                     End If
                     If bServiceStartCalled Then
