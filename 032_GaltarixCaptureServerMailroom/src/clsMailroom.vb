@@ -405,6 +405,7 @@ Public Class clsMailroom
             End If
         Catch ex As Exception
         End Try
+        oConsoleLoaderSC.Dispose()
         If bSchedulerNotRunning Then
             m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "StartSchedulerServices", My.Resources.clsMailroom_lng.Info_StartingServices, MethodStartEnd.None, True)
             If Not StartServiceByName(sServiceName, sServiceDisplayName) Then
