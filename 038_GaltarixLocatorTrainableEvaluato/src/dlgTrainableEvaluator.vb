@@ -98,6 +98,7 @@ Public Class dlgTrainableEvaluator
                         _xDocument = Nothing
                     End Try
                 End If
+                If _xDocument Is Nothing Then EnableTestResults(False)
             End If
         Else
             EnableTestResults(False)
