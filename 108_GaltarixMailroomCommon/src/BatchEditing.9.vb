@@ -306,9 +306,9 @@ Partial Public Class BatchEditing
 
         InternalLog(LogLevels.Debug, "BatchEditing.InternalRenameXDoc", String.Format("START Internal rename Xdoc"))
 
-        ' Exactly three characters are dropped from the end of the first image filename and
-        ' replaced with "xdc". For example, "0001.tif" becomes "0001.xdc".
-        sNewFilename = oXDocInfo.ImageFilename(0).Substring(0, oXDocInfo.ImageFilename(0).Length - 3) + "xdc"
+        ' The extension of the first image filename is replaced with "xdc", whatever its length.
+        ' For example, "0001.tif" becomes "0001.xdc".
+        sNewFilename = System.IO.Path.ChangeExtension(oXDocInfo.ImageFilename(0), "xdc")
 
         ' The comparison ignores case, so a name that differs only in letter case is not
         ' renamed.
