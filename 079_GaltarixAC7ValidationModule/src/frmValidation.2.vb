@@ -316,10 +316,10 @@ Partial Public Class frmValidation
     Private Sub InternalRenameXDoc(ByVal oXDocInfo As Cascade.XDoc.CscXDocInfo)
 
         Dim sNewDocName As String = ""
-        ' The document file is named after its first image, with the last three characters swapped
-        ' for "xdc": "scan.tif" gives "scan.xdc". The check is case-insensitive, so a name that
-        ' differs only in case is not renamed.
-        sNewDocName = oXDocInfo.get_ImageFilename(0).Substring(0, oXDocInfo.get_ImageFilename(0).Length - 3) & "xdc"
+        ' The document file is named after its first image, with its extension swapped for "xdc"
+        ' whatever its length: "scan.tif" gives "scan.xdc". The check is case-insensitive, so a
+        ' name that differs only in case is not renamed.
+        sNewDocName = System.IO.Path.ChangeExtension(oXDocInfo.get_ImageFilename(0), "xdc")
         If oXDocInfo.FileName.ToLower <> sNewDocName.ToLower Then
             Dim sOldFileName As String = oXDocInfo.FileName
             BatchView1_RenameXDocument(oXDocInfo, sNewDocName)
