@@ -690,11 +690,11 @@ Public Class ACBatchMapping
       Dim sDisplayFields As String = ""
       For i As Integer = 0 To m_ACBatchFieldMappings.Count - 1
         If m_ACBatchFieldMappings.Values.Item(i).UseAsDisplayField Then
-          ' The delimiter is skipped only for the last mapping overall, so when that one is not a
-          ' display field the result ends with a delimiter. Example: a shown and b not shown give
-          ' "a<212>". The setter only acts on pieces that match a mapping.
-          If i < m_ACBatchFieldMappings.Count - 1 Then
-            sDisplayFields = sDisplayFields & m_ACBatchFieldMappings.Values.Item(i).ACFolderFieldName & CSSDelimiter212
+          ' The delimiter is put before every display field but the first. Example: a shown, b
+          ' not shown and c shown give "a<212>c". The setter only acts on pieces that match a
+          ' mapping.
+          If Len(sDisplayFields) > 0 Then
+            sDisplayFields = sDisplayFields & CSSDelimiter212 & m_ACBatchFieldMappings.Values.Item(i).ACFolderFieldName
           Else
             sDisplayFields = sDisplayFields & m_ACBatchFieldMappings.Values.Item(i).ACFolderFieldName
           End If
