@@ -326,21 +326,27 @@ Public Module [Global]
     ''' </summary>
     Public Function ServerPath() As String
         If Len(_serverPath) = 0 Then
-            _serverPath = Registry.LocalMachine.OpenSubKey(HKLM_REG_ROOT_ASCENT).GetValue("ServerPath")
+            Using key As RegistryKey = Registry.LocalMachine.OpenSubKey(HKLM_REG_ROOT_ASCENT)
+                _serverPath = key.GetValue("ServerPath")
+            End Using
         End If
         ServerPath = _serverPath
     End Function
 
     Public Function LocalPath() As String
         If Len(_localPath) = 0 Then
-            _localPath = Registry.LocalMachine.OpenSubKey(HKLM_REG_ROOT_ASCENT).GetValue("LocalPath")
+            Using key As RegistryKey = Registry.LocalMachine.OpenSubKey(HKLM_REG_ROOT_ASCENT)
+                _localPath = key.GetValue("LocalPath")
+            End Using
         End If
         LocalPath = _localPath
     End Function
 
     Public Function ExePath() As String
         If Len(_exePath) = 0 Then
-            _exePath = Registry.LocalMachine.OpenSubKey(HKLM_REG_ROOT_ASCENT).GetValue("ExePath")
+            Using key As RegistryKey = Registry.LocalMachine.OpenSubKey(HKLM_REG_ROOT_ASCENT)
+                _exePath = key.GetValue("ExePath")
+            End Using
         End If
         ExePath = _exePath
     End Function
@@ -398,10 +404,12 @@ Public Module [Global]
                 If .ShowDialog() = DialogResult.OK Then
                     sProjectFilename = .FileName
                 Else
+                    fd.Dispose()
                     Return Nothing
                 End If
             End With
         End If
+        fd.Dispose()
 
         Try
             Dim project As New CscProjectClass
