@@ -90,7 +90,7 @@ Public Class dlgRejectNote
         Dim i As Integer
 
         ' The note is pushed first so slot 0 is saved as the newest entry.
-        PushRejectNote(NewNote)
+        If Len(NewNote) > 0 Then PushRejectNote(NewNote)
 
         Galtarix.Shared.Registry.SaveUserSettings("SOFTWARE\Galtarix\Transformation\4.0\DocumentReview", REJECT_SEC, "LastNote", NewNote)
 
