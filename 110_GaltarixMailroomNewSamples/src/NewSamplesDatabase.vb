@@ -340,7 +340,7 @@ Public Class NewSamplesDatabase
                                       "[TrainClassification]", "[TrainExtraction]", "[Comment]", "[InsertDate]", _
                                       "[PageCount]", "[TrainSpecific]") & " FROM [T_TrainDoc]"
 
-        If oFilterOptions IsNot Nothing Then
+        If oFilterOptions IsNot Nothing AndAlso oFilterOptions.Count > 0 Then
             sSQL = sSQL & " WHERE "
             For Each oFilterOption As FilterOption In oFilterOptions
                 ' Each condition appends its parameters to oOleDbparams. OleDb parameters are
@@ -442,8 +442,8 @@ Public Class NewSamplesDatabase
 
             nIndex = 0
             Do While oReader.Read
-                ReDim Preserve asFilter(nIndex)
                 If Not oReader.IsDBNull(0) Then
+                    ReDim Preserve asFilter(nIndex)
                     asFilter(nIndex) = oReader.GetString(0)
                     nIndex += 1
                 End If
