@@ -299,10 +299,10 @@ Partial Public Class frmMain
                         ' If within one hour, change timer
                         m_nNextPoll = m_nInterval
 
-                        ' Intervals of an hour or more are shown as hh:mm:ss in the Time panel
-                        ' (index 2). Shorter ones use the mm:ss form.
+                        ' Intervals of an hour or more are shown as hh:mm:ss with hours not capped
+                        ' in the Time panel (index 2). Shorter ones use the mm:ss form.
                         If m_nNextPoll >= 3600 Then
-                            Me.stbMain.Panels(2).Text = Format(MyTimeSerial(m_nNextPoll), "hh:mm:ss")
+                            Me.stbMain.Panels(2).Text = String.Format("{0}:{1}:{2}", (m_nNextPoll \ 3600).ToString("00"), ((m_nNextPoll \ 60) Mod 60).ToString("00"), (m_nNextPoll Mod 60).ToString("00"))
                         Else
                             SetTimer(m_nNextPoll)
                         End If
@@ -322,20 +322,6 @@ Partial Public Class frmMain
         End Select
 
     End Sub
-
-    ''' <summary>
-    ''' Splits long spans into 8-hour steps. For example, 30000 gives TimeSerial(8, 0, 1200), which
-    ''' is 08:20:00.
-    ''' </summary>
-    Private Function MyTimeSerial(ByVal secs As Integer) As Date
-        If secs > 57600 Then
-            Return TimeSerial(16, 0, secs - 57600)
-        ElseIf secs > 28800 Then
-            Return TimeSerial(8, 0, secs - 28800)
-        Else
-            Return TimeSerial(0, 0, secs)
-        End If
-    End Function
 
     Private Sub tmrPolling_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer.Tick
 
