@@ -807,9 +807,10 @@ namespace Galtarix.Capture.KBModule
 
         private static Assembly CurrentDomain_AssemblyResolve(object sender, ResolveEventArgs args)
         {
-            // Only requests for the reporting integration assembly are redirected to the file next
-            // to this assembly. Every other name returns null so the default resolution continues.
-            if (args.Name.StartsWith("Galtarix.Reporting.Integration"))
+            // Only requests for the reporting integration assembly, by its simple name, are
+            // redirected to the file next to this assembly. Every other name (its satellite
+            // resources among them) returns null so the default resolution continues.
+            if (string.Equals(new AssemblyName(args.Name).Name, "Galtarix.Reporting.Integration", StringComparison.OrdinalIgnoreCase))
             {
                 string sSourceFolder = Assembly.GetExecutingAssembly().Location;
                 sSourceFolder = sSourceFolder.Substring(0, sSourceFolder.LastIndexOf('\\'));
