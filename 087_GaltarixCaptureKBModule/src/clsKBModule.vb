@@ -839,9 +839,9 @@ Public Class clsKBModule
     End Sub
 
     Private Shared Function CurrentDomain_AssemblyResolve(ByVal sender As Object, ByVal args As ResolveEventArgs) As System.Reflection.Assembly
-        ' Matches the full assembly name, for example "Galtarix.Reporting.Integration, Version=…".
-        ' The file in the module folder is loaded whatever version was asked for.
-        If args.Name.StartsWith("Galtarix.Reporting.Integration") Then
+        ' Matches the simple assembly name, so satellite resources are left alone. The file in the
+        ' module folder is loaded whatever version was asked for.
+        If String.Equals(New System.Reflection.AssemblyName(args.Name).Name, "Galtarix.Reporting.Integration", StringComparison.OrdinalIgnoreCase) Then
             Dim sModulePath As String = System.Reflection.Assembly.GetExecutingAssembly.Location
             Dim sModuleFolder As String = sModulePath.Substring(0, sModulePath.LastIndexOf("\"c))
 
