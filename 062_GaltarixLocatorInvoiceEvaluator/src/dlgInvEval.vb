@@ -212,6 +212,9 @@ Public Class dlgInvEval
     Public Sub RemoveSubFieldTab(ByVal sSubField As String)
         ' A name without a tab is ignored.
         Try
+            Dim oSettings As SubFieldSettings = CType(tabSubFields.Tabs.Item(sSubField).TabPage.Controls.Item(0), SubFieldSettings)
+            RemoveHandlerSubFieldSettings(oSettings)
+            m_SubFieldSettings.Remove(oSettings)
             tabSubFields.Tabs.RemoveAt(tabSubFields.Tabs.Item(sSubField).Index)
         Catch ex As Exception
 
@@ -237,6 +240,10 @@ Public Class dlgInvEval
 
         ' Rebuilds all tabs in the current m_oInvEval order. AddSubFieldTab appends, so this is
         ' how a new order is applied.
+        For Each oSettings As SubFieldSettings In m_SubFieldSettings
+            RemoveHandlerSubFieldSettings(oSettings)
+        Next
+        m_SubFieldSettings.Clear()
         tabSubFields.Tabs.Clear()
 
         Dim subField As CscInvEvalSubField
