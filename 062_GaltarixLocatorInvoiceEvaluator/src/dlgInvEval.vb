@@ -276,6 +276,7 @@ Public Class dlgInvEval
 
         ' Reset first, so a node without a usable XDoc never leaves the previous document behind.
         m_oXDoc = Nothing
+        m_oField = Nothing
         m_oDocNode = oDocNode
 
         InitTreeAlternatives()
