@@ -700,7 +700,7 @@ Public Class dlgInvEval
     ''' </summary>
     Private Sub SelectItem()
 
-        If Not Tree_Alternatives.ListIndex = -1 Then
+        If Not Tree_Alternatives.ListIndex = -1 AndAlso Not m_oViewer Is Nothing Then
 
             ' All alternatives are shown only for root and subfield rows. Alternative and info
             ' rows restrict the view to the selected one.

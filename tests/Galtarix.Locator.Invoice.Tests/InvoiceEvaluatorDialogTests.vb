@@ -9,7 +9,7 @@ Public Class InvoiceEvaluatorDialogTests
 
     ''' <summary>A class with a format locator "NumberLoc" (five digits) and, after it, the evaluator "InvoiceEval"
     ''' whose sub-field "InvoiceNumber" takes NumberLoc as its input locator.</summary>
-    Private Shared Function Started(ByRef evaluator As CscInvoiceEvaluatorClass) As dlgInvEval
+    Private Shared Function Started(ByRef evaluator As CscInvoiceEvaluatorClass, Optional ByVal withViewer As Boolean = True) As dlgInvEval
         Dim project As CscProject = Nothing
         Dim invoice As CscClass = Nothing
         Dim number As New CscFormatLocatorClass()
@@ -26,13 +26,25 @@ Public Class InvoiceEvaluatorDialogTests
         locator.AssignLocatorMethod(evaluator)
         Host()
         Dim dialog As New dlgInvEval()
-        dialog.Start(project, invoice, New List(Of String) From {"NumberLoc"}, locator, Viewer(), Nothing)
+        dialog.Start(project, invoice, New List(Of String) From {"NumberLoc"}, locator, If(withViewer, Viewer(), Nothing), Nothing)
         Return dialog
     End Function
 
     Private Shared Sub ShowSubfieldsTab(ByVal dialog As dlgInvEval)
         Dim tabs = Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(dialog, "tabInvEval")
         tabs.SelectedTab = tabs.Tabs("TAB_SUBFIELDS")
+    End Sub
+
+    <Fact>
+    Public Sub Start_WithoutADocumentViewer_ShowsTheDialogWithASettingsPagePerSubfield()
+        Dim evaluator As CscInvoiceEvaluatorClass = Nothing
+        Dim dialog As dlgInvEval = Nothing
+        Answering(Sub() dialog = Started(evaluator, False))
+        Using dialog
+            Assert.True(dialog.Visible)
+            Dim pages = Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(dialog, "tabSubFields")
+            Assert.Equal({"InvoiceNumber"}, pages.Tabs.Cast(Of Infragistics.Win.UltraWinTabControl.UltraTab)().Select(Function(t) t.Key).ToArray())
+        End Using
     End Sub
 
     <Fact>
