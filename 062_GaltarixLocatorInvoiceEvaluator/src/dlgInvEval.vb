@@ -819,11 +819,11 @@ Public Class dlgInvEval
         Me.UltraToolTipManager1.SetUltraToolTip(btnMoveDown, GetToolTipInfo(Nothing, lng.ToolTip_MoveDown))
     End Sub
 
-    Private Sub dlgInvEval_DialogGotFocus() Handles Me.DialogGotFocus
+    Private Sub dlgInvEval_DialogGotFocus() Handles Me.Activated
         RaiseEvent DialogGotFocus()
     End Sub
 
-    Private Sub dlgInvEval_DialogLostFocus() Handles Me.DialogLostFocus
+    Private Sub dlgInvEval_DialogLostFocus() Handles Me.Deactivate
         RaiseEvent DialogLostFocus()
     End Sub
 
