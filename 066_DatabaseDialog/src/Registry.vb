@@ -31,7 +31,7 @@ Friend Class Registry
         GUIDStr = Space(GuidStrLength)
         Result = CoCreateGuid(GUID)
         Result = StringFromGUID2(GUID, GUIDStr, Len(GUIDStr))
-        CreateGUIDStr = Left(StrConv(GUIDStr, VbStrConv.Wide), Result - 1)
+        CreateGUIDStr = Left(GUIDStr, Result - 1)
     End Function
 
 
@@ -157,7 +157,7 @@ Friend Class Registry
 
     Private Declare Function CoCreateGuid Lib "OLE32.dll" (ByRef tGUID As GUID) As Integer
 
-    Private Declare Function StringFromGUID2 Lib "OLE32.dll" (ByRef tGUID As GUID, ByVal lpszString As String, ByVal lMax As Integer) As Integer
+    Private Declare Unicode Function StringFromGUID2 Lib "OLE32.dll" (ByRef tGUID As GUID, ByVal lpszString As String, ByVal lMax As Integer) As Integer
 
     Private Structure GUID
         <MarshalAs(UnmanagedType.ByValArray, SizeConst:=16)> Friend Bytes() As Byte
