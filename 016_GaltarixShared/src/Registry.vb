@@ -9,7 +9,7 @@ Public Class Registry : Implements IRegistry
     End Structure
 
     Private Declare Function CoCreateGuid Lib "OLE32.dll" (ByRef tGUID As GUID) As Int32
-    Private Declare Function StringFromGUID2 Lib "OLE32.dll" (ByRef tGUID As GUID, ByVal lpszString As String, ByVal lMax As Int32) As Int32
+    Private Declare Unicode Function StringFromGUID2 Lib "OLE32.dll" (ByRef tGUID As GUID, ByVal lpszString As String, ByVal lMax As Int32) As Int32
 
     ''' <summary>
     ''' Root Keys of System-Registry
@@ -59,7 +59,7 @@ Public Class Registry : Implements IRegistry
         L = StringFromGUID2(x, GuidLng, Len(GuidLng))
 
         ' StringFromGUID2 counts the terminating null in its result, so L - 1 drops it.
-        GuidStr = Left$(StrConv(GuidLng, VbStrConv.Wide), L - 1)
+        GuidStr = Left$(GuidLng, L - 1)
         Return GuidStr
     End Function
 
