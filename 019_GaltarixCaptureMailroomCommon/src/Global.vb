@@ -286,7 +286,7 @@ Public Module [Global]
 
     'Delcaration for GUID
     Private Declare Function CoCreateGuid Lib "OLE32.dll" (ByRef tGUID As GUID) As Integer
-    Private Declare Function StringFromGUID2 Lib "OLE32.dll" (ByRef tGUID As GUID, ByVal lpszString As String, ByVal lMax As Integer) As Integer
+    Private Declare Unicode Function StringFromGUID2 Lib "OLE32.dll" (ByRef tGUID As GUID, ByVal lpszString As String, ByVal lMax As Integer) As Integer
 
     ''' <summary>
     ''' Members take the values 0, 1 and 2 from their order. Reordering them changes any stored or
@@ -315,7 +315,7 @@ Public Module [Global]
         ' StringFromGUID2 returns the character count including the terminating null, so one is
         ' subtracted. The braced form has 38 characters, the call returns 39, and 38 are kept. A
         ' return of 0 would make Left$ raise an ArgumentException.
-        CreateGUIDStr = Left$(StrConv(sGUID, vbWide), ucLength - 1)
+        CreateGUIDStr = Left$(sGUID, ucLength - 1)
 
     End Function
 
