@@ -343,11 +343,11 @@ Public Class dlgLineItemMatchingLoc
 
     End Sub
 
-    Private Sub dlgInvEval_DialogGotFocus() Handles Me.DialogGotFocus
+    Private Sub dlgInvEval_DialogGotFocus() Handles Me.Activated
         RaiseEvent DialogGotFocus()
     End Sub
 
-    Private Sub dlgInvEval_DialogLostFocus() Handles Me.DialogLostFocus
+    Private Sub dlgInvEval_DialogLostFocus() Handles Me.Deactivate
         RaiseEvent DialogLostFocus()
     End Sub
 
