@@ -83,7 +83,7 @@ Public Class dlgLocInvoiceAmounts
          oXDocNode = oDocNode.GetRepresentation("XDoc")
          If oXDocNode Is Nothing = False Then
             m_oXDoc = oXDocNode.XDoc
-            EnableTestResults(True)
+            EnableTestResults(m_oViewer IsNot Nothing)
          Else
             EnableTestResults(False)
          End If
@@ -171,11 +171,11 @@ Public Class dlgLocInvoiceAmounts
 
    Private Sub EnableTestResults(ByVal bFlag As Boolean)
       TestButtons1.EnableTest(bFlag)
-      tabInvoiceAmounts.Tabs("Test").Visible = bFlag
       ' Selects General so a hidden Test tab is not left selected.
-      If bFlag = False Then
+      If bFlag = False AndAlso tabInvoiceAmounts.SelectedTab Is tabInvoiceAmounts.Tabs("Test") Then
          tabInvoiceAmounts.Tabs(TAB_GENERAL).Selected = True
       End If
+      tabInvoiceAmounts.Tabs("Test").Visible = bFlag
    End Sub
 
    Private Sub dlgLocInvoiceAmounts_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
