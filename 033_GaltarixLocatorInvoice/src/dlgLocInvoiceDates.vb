@@ -68,7 +68,7 @@ Public Class dlgLocInvoiceDates
             Dim xDocNode As CscXDocNode = oDocNode.GetRepresentation("XDoc")
             If Not xDocNode Is Nothing Then
                 m_oXDoc = xDocNode.XDoc
-                EnableTestResults(True)
+                EnableTestResults(m_oViewer IsNot Nothing)
             Else
                 EnableTestResults(False)
             End If
@@ -159,12 +159,12 @@ Public Class dlgLocInvoiceDates
 
     Private Sub EnableTestResults(ByVal bFlag As Boolean)
         Me.TestButtons1.EnableTest(bFlag)
-        tabLocInvoiceDates.Tabs.Item("Test").Visible = bFlag
-        If Not bFlag Then
+        If Not bFlag AndAlso tabLocInvoiceDates.SelectedTab Is tabLocInvoiceDates.Tabs.Item("Test") Then
             ' The Test tab may be the selected one when it is hidden, so selection is moved to
             ' General to avoid showing a hidden page.
             tabLocInvoiceDates.Tabs.Item(TAB_GENERAL).Selected = True
         End If
+        tabLocInvoiceDates.Tabs.Item("Test").Visible = bFlag
     End Sub
 
     Private Sub CtlInvoiceDateGeneral1_Modified() Handles CtlInvoiceDateGeneral1.Modified
