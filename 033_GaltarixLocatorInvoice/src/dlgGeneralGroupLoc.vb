@@ -91,7 +91,7 @@ Public Class dlgGeneralGroupLoc
             xDocNode = oDocNode.GetRepresentation("XDoc")
             If xDocNode Is Nothing = False Then
                 _xDoc = xDocNode.XDoc
-                Call EnableTestResults(True)
+                Call EnableTestResults(_viewer IsNot Nothing)
             Else
                 Call EnableTestResults(False)
             End If
@@ -167,8 +167,8 @@ Public Class dlgGeneralGroupLoc
         ' Initialize each tab
         ' Locator regions control
         CtlLocatorRegions1.Init(_viewer, oLocDef.LocatorRegions)
-        ' Visibility of the test tab depends on the viewer here. A later SetDocNode call overrides
-        ' this based on whether the node has an XDoc representation.
+        ' Visibility of the test tab depends on the viewer here. A later SetDocNode call also
+        ' hides it when the node has no XDoc representation.
         If _viewer Is Nothing Then
             EnableTestResults(False)
         Else
@@ -224,11 +224,11 @@ Public Class dlgGeneralGroupLoc
     '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
     Private Sub EnableTestResults(ByVal bFlag As Boolean)
         TestButtons1.EnableTest(bFlag)
-        tabConfigGroupLoc.Tabs("Test").Visible = bFlag
-        If bFlag = False Then
+        If bFlag = False AndAlso tabConfigGroupLoc.SelectedTab Is tabConfigGroupLoc.Tabs("Test") Then
             ' Falls back to the first tab, General, so the hidden Test tab is not left selected.
             tabConfigGroupLoc.Tabs(0).Selected = True
         End If
+        tabConfigGroupLoc.Tabs("Test").Visible = bFlag
     End Sub 'EnableTestResults
 
     '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
