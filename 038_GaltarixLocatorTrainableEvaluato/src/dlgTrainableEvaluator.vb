@@ -82,7 +82,7 @@ Public Class dlgTrainableEvaluator
             Dim oXDocNode = CType(_cscDocNode.GetRepresentation("XDoc"), CscXDocNode)
             If Not oXDocNode Is Nothing Then
                 _xDocument = oXDocNode.XDoc
-                EnableTestResults(True)
+                EnableTestResults(_viewer IsNot Nothing)
             Else
                 Dim oTiffRepresentation As CscTiffRepresentation = CType(_cscDocNode.GetRepresentation("Tiff"), CscTiffRepresentation)
                 If Not oTiffRepresentation Is Nothing AndAlso Not oTiffRepresentation.FileName Is Nothing Then
@@ -92,7 +92,7 @@ Public Class dlgTrainableEvaluator
                         ' becomes "page.xdc". If the load fails, testing is disabled and the
                         ' half-built document is dropped.
                         _xDocument.Load(System.IO.Path.ChangeExtension(oTiffRepresentation.FileName, "xdc"))
-                        EnableTestResults(True)
+                        EnableTestResults(_viewer IsNot Nothing)
                     Catch ex As Exception
                         EnableTestResults(False)
                         _xDocument = Nothing
@@ -112,13 +112,13 @@ Public Class dlgTrainableEvaluator
     Private Sub EnableTestResults(ByVal enable As Boolean)
         testBar.EnableTest(enable)
 
-        tabLocator.Tabs(KEY_TAB_TEST).Visible = enable
-
-        If enable = False Then
+        If enable = False AndAlso tabLocator.SelectedTab Is tabLocator.Tabs(KEY_TAB_TEST) Then
             ' Tabs(0) is TAB_GENERAL, the first tab added. Selecting it keeps a hidden test tab
             ' from staying selected.
             tabLocator.Tabs(0).Selected = True
         End If
+
+        tabLocator.Tabs(KEY_TAB_TEST).Visible = enable
     End Sub
 
 
