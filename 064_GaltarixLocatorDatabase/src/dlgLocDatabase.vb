@@ -213,7 +213,7 @@ Public Class dlgLocDatabase
             If Not xDocNode Is Nothing Then
                 _cscXDocument = xDocNode.XDoc
 
-                EnableTestResults(True)
+                EnableTestResults(_documentViewer IsNot Nothing)
             Else
                 EnableTestResults(False)
             End If
@@ -248,10 +248,10 @@ Public Class dlgLocDatabase
     ''' </summary>
     Private Sub EnableTestResults(ByVal bFlag As Boolean)
         TestButtons1.EnableTest(bFlag)
-        tabDatabaseLocator.Tabs(TAB_TEST).Visible = bFlag
-        If Not bFlag Then
+        If Not bFlag AndAlso tabDatabaseLocator.SelectedTab Is tabDatabaseLocator.Tabs(TAB_TEST) Then
             tabDatabaseLocator.Tabs(TAB_DATABASE).Selected = True
         End If
+        tabDatabaseLocator.Tabs(TAB_TEST).Visible = bFlag
     End Sub
 
 #End Region
