@@ -182,7 +182,7 @@ Public Class dlgLineItemMatchingLoc
             ' The in-memory XDoc representation is used before falling back to the file.
             If Not oXDocRep Is Nothing Then
                 m_oXDoc = oXDocRep.XDoc
-                EnableTestResults(True)
+                EnableTestResults(Not m_oViewer Is Nothing)
             Else
                 ' Try and grab the xdoc from the repository; NOT the representation as these may
                 ' have changed. The user expects to Test from the last save
@@ -193,7 +193,7 @@ Public Class dlgLineItemMatchingLoc
                         ' Replaces the last three characters of the image file name. "page.tif"
                         ' becomes "page.xdc", so this relies on a three-letter extension.
                         m_oXDoc.Load(Strings.Left(oRep.FileName, oRep.FileName.Length - 3) & "xdc")
-                        EnableTestResults(True)
+                        EnableTestResults(Not m_oViewer Is Nothing)
                     Catch ex As Exception
                         ' A load failure clears m_oXDoc, so Test returns False without running.
                         EnableTestResults(False)
@@ -210,12 +210,12 @@ Public Class dlgLineItemMatchingLoc
 
     Private Sub EnableTestResults(ByVal bFlag As Boolean)
         TestButtons1.EnableTest(bFlag)
-        tabLocator.Tabs.Item("TAB_TEST").Visible = bFlag
-        If bFlag = False Then
-            ' The Test tab may now be hidden, so the first tab in AddRange order, TAB_SETTINGS, is
-            ' selected instead.
+        If bFlag = False AndAlso tabLocator.SelectedTab Is tabLocator.Tabs.Item("TAB_TEST") Then
+            ' The Test tab is about to be hidden, so the first tab in AddRange order, TAB_SETTINGS,
+            ' is selected instead.
             tabLocator.Tabs(0).Selected = True
         End If
+        tabLocator.Tabs.Item("TAB_TEST").Visible = bFlag
     End Sub
 
     'Returns True if the test was successsful
