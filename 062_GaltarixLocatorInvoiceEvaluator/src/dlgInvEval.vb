@@ -288,7 +288,7 @@ Public Class dlgInvEval
             If Not rep Is Nothing Then
                 m_oXDoc = rep.XDoc
                 UpdateTreeAlternatives(Nothing)
-                EnableTestResults(True)
+                EnableTestResults(Not m_oViewer Is Nothing)
             Else
                 Dim tifRep As CscTiffRepresentation
                 tifRep = CType(m_oDocNode.GetRepresentation("Tiff"), CscTiffRepresentation)
@@ -299,7 +299,7 @@ Public Class dlgInvEval
                         ' Only the last three characters of the TIFF file name are replaced. For
                         ' example, "scan.tif" becomes "scan.xdc".
                         m_oXDoc.Load(Strings.Left(tifRep.FileName, tifRep.FileName.Length - 3) & "xdc")
-                        EnableTestResults(True)
+                        EnableTestResults(Not m_oViewer Is Nothing)
                     Catch ex As Exception
                         ' A load failure shows no message. It drops the document and hides the
                         ' test tab.
@@ -371,11 +371,11 @@ Public Class dlgInvEval
     Private Sub EnableTestResults(ByVal bFlag As Boolean)
         TestButtons1.EnableTest(bFlag)
         ' If the test tab is hidden, the first tab is selected so a hidden tab never stays active.
-        tabInvEval.Tabs.Item("TAB_TEST").Visible = bFlag
-
-        If bFlag = False Then
+        If bFlag = False AndAlso tabInvEval.SelectedTab Is tabInvEval.Tabs.Item("TAB_TEST") Then
             tabInvEval.Tabs.Item(0).Selected = True
         End If
+
+        tabInvEval.Tabs.Item("TAB_TEST").Visible = bFlag
     End Sub
 
     ''' <summary>
