@@ -152,14 +152,19 @@ Public Module modColorLabel
             ' The brush runs from the top edge to the bottom edge, so the blend is vertical. A
             ' zero width or height makes the brush or bitmap constructor throw, and the label
             ' is left unchanged.
+            Dim oldBrush As LinearGradientBrush = BRUSH_GRADIENT
             BRUSH_GRADIENT = New LinearGradientBrush(New Point(0, 0), New Point(0, Label.Height), BIG_LABEL_COL_BG_1, BIG_LABEL_COL_BG_2)
+            If oldBrush IsNot Nothing Then oldBrush.Dispose()
             ' Premultiplied ARGB is the pixel format GDI+ draws fastest.
             Dim newBitmap As New System.Drawing.Bitmap(Label.Width, Label.Height, Imaging.PixelFormat.Format32bppPArgb)
             Dim newGraphics As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(newBitmap)
             newGraphics.FillRectangle(BRUSH_GRADIENT, New Rectangle(0, 0, Label.Width, Label.Height))
+            newGraphics.Dispose()
 
             ' The label now holds this bitmap as its image, drawn over its background.
+            Dim oldImage As System.Drawing.Image = Label.Image
             Label.Image = newBitmap
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Catch ex As Exception
 
         End Try
