@@ -66,7 +66,7 @@ Public Class dlgMain
 
             If oXDocNode IsNot Nothing Then
                 _cscXDocument = oXDocNode.XDoc
-                EnableTestResults(True)
+                EnableTestResults(_iDocumentViewer IsNot Nothing)
             Else
                 EnableTestResults(False)
             End If
@@ -329,10 +329,10 @@ Public Class dlgMain
 
         ' When the test tab is hidden, the General tab is selected so the hidden tab cannot stay
         ' in view.
-        tabLoc.Tabs(TabTestresults).Visible = bFlag
-        If Not bFlag Then
+        If Not bFlag AndAlso tabLoc.SelectedTab Is tabLoc.Tabs(TabTestresults) Then
             tabLoc.Tabs(TabGeneral).Selected = True
         End If
+        tabLoc.Tabs(TabTestresults).Visible = bFlag
     End Sub
 
     Private Sub LocalizeControls()
