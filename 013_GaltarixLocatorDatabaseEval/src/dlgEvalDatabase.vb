@@ -47,12 +47,12 @@ Public Class dlgEvalDatabase
     Private Sub EnableTestResults(ByVal bFlag As Boolean)
         ' Test is enabled only when the results tab is shown and a database is selected.
         TestButtons1.EnableTest(bFlag And (m_oDatabaseEval.DatabaseName <> ""))
-        UltraTabControl1.Tabs.Item("Test Results").Visible = bFlag
         ' Hiding the results tab while it is selected would leave no visible page, so the first
         ' tab is selected instead.
-        If Not bFlag Then
+        If Not bFlag AndAlso UltraTabControl1.SelectedTab Is UltraTabControl1.Tabs.Item("Test Results") Then
             UltraTabControl1.Tabs.Item(0).Selected = True
         End If
+        UltraTabControl1.Tabs.Item("Test Results").Visible = bFlag
     End Sub
 
     Private Sub FillDatabaseCombo()
