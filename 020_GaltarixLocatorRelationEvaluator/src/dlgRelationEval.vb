@@ -76,9 +76,9 @@ Public Class dlgRelationEval
         TestBar.Enabled = bFlag
         ' When the test tab is hidden, the settings tab is selected, so no hidden tab stays
         ' active.
-        Me.tabStdEval.Tabs(TAB_TEST).Visible = bFlag
-        If (Not bFlag) Then _
+        If (Not bFlag) AndAlso Me.tabStdEval.SelectedTab Is Me.tabStdEval.Tabs(TAB_TEST) Then _
            Me.tabStdEval.Tabs(TAB_SETTINGS).Selected = True
+        Me.tabStdEval.Tabs(TAB_TEST).Visible = bFlag
     End Sub
     Public Sub Start(oProj As CscProject,
                      oClass As CscClass,
