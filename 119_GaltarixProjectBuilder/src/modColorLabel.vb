@@ -158,15 +158,20 @@ Public Module modColorLabel
             Dim endPoint As Point = New Point(0, Label.Height)
             ' A new brush is built on every call and kept in the module field, replacing the
             ' previous one.
+            Dim oOldBrush As System.Drawing.Drawing2D.LinearGradientBrush = BRUSH_GRADIENT
             BRUSH_GRADIENT = New System.Drawing.Drawing2D.LinearGradientBrush(startPoint, endPoint, BIG_LABEL_COL_BG_1, BIG_LABEL_COL_BG_2)
+            If oOldBrush IsNot Nothing Then oOldBrush.Dispose()
 
             'Using deep dark color
             oBitmap = New Bitmap(Label.Width, Label.Height, Imaging.PixelFormat.Format32bppPArgb)
 
             oGraphics = Graphics.FromImage(oBitmap)
             oGraphics.FillRectangle(BRUSH_GRADIENT, New Rectangle(0, 0, Label.Width, Label.Height))
+            oGraphics.Dispose()
             ' The gradient is shown as the label's Image, not as its background colour.
+            Dim oOldImage As Image = Label.Image
             Label.Image = oBitmap
+            If oOldImage IsNot Nothing Then oOldImage.Dispose()
 
         Catch ex As Exception
 
