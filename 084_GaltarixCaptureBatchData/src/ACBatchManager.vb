@@ -238,7 +238,7 @@ Public Class ACBatchManager
         doc.LoadXml(allFilterXml)
         Dim list = doc.SelectNodes("/FilterCriteriaList/FilterCriteria[Enabled='false']")
         Dim parent = doc.SelectSingleNode("/FilterCriteriaList")
-        For Each node As XmlNode In list
+        For Each node As XmlNode In list.Cast(Of XmlNode)().ToList()
             parent.RemoveChild(node)
         Next
         Return doc.OuterXml
