@@ -1571,6 +1571,11 @@ Public MustInherit Class ACBatch
     Public Sub MoveDocument(ByVal oACDocument As ACDocument, ByVal oBeforeACDocument As ACDocument)
 
         Dim nInsertIndex As Integer = m_DocumentList.IndexOf(oBeforeACDocument) + 1
+        ' A document above it in this list ends one slot earlier, as its own removal shifts
+        ' oBeforeACDocument up by one.
+        If m_DocumentList.Contains(oACDocument) AndAlso m_DocumentList.IndexOf(oACDocument) < nInsertIndex - 1 Then
+            nInsertIndex -= 1
+        End If
         MoveDocument(oACDocument, nInsertIndex)
 
     End Sub
