@@ -229,12 +229,20 @@ Public MustInherit Class ACFolder
     Public Sub MoveDocument(ByVal oACDocument As ACDocument, ByVal oBeforeACDocument As ACDocument)
         Dim nToIndex As Integer
         nToIndex = m_DocumentList.IndexOf(oBeforeACDocument) + 1
+        ' A document above it in this list ends one slot earlier, as its own removal shifts
+        ' oBeforeACDocument up by one.
+        If m_DocumentList.Contains(oACDocument) AndAlso m_DocumentList.IndexOf(oACDocument) < nToIndex - 1 Then
+            nToIndex -= 1
+        End If
         MoveDocument(oACDocument, nToIndex)
     End Sub
 
     Public Sub MoveFolder(ByVal oACFolder As ACFolder, ByVal oBeforeACFolder As ACFolder)
         Dim nToIndex As Integer
         nToIndex = m_FolderList.IndexOf(oBeforeACFolder) + 1
+        If m_FolderList.Contains(oACFolder) AndAlso m_FolderList.IndexOf(oACFolder) < nToIndex - 1 Then
+            nToIndex -= 1
+        End If
         MoveFolder(oACFolder, nToIndex)
     End Sub
 
