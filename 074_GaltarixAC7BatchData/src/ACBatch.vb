@@ -1257,6 +1257,11 @@ Public MustInherit Class ACBatch
 
         '* ACBatch level "index" of the document right before which ACDocument must be inserted
         nTargetIndex = m_DocumentList.IndexOf(oBeforeACDocument) + 1
+        '* A document above it in this list ends one slot earlier, as its own removal shifts
+        '* oBeforeACDocument up by one.
+        If m_DocumentList.Contains(oACDocument) AndAlso m_DocumentList.IndexOf(oACDocument) < nTargetIndex - 1 Then
+            nTargetIndex -= 1
+        End If
         MoveDocument(oACDocument, nTargetIndex)
 
     End Sub
