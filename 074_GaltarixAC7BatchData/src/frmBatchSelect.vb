@@ -76,8 +76,10 @@ Friend Class frmBatchSelect
                                 Return CompareDateValues(inDate, outDate)
                             End If
                             Return 0
-                        Case 1, 3, 4, 5, 6 'Batch class, status, priority, queue, station
+                        Case 1, 3, 5, 6 'Batch class, status, queue, station
                             Return String.Compare(itemLB1.Text, itemLB2.Text)
+                        Case 4 ' Priority is compared as a number
+                            Return Convert.ToInt32(itemLB1.Text).CompareTo(Convert.ToInt32(itemLB2.Text))
                         Case 7 ' External Batch ID is a number
                             ' Text that is not an integer makes Convert.ToInt32 throw.
                             Return CompareNumValues(Convert.ToInt32(itemLB1.Text), Convert.ToInt32(itemLB2.Text))
@@ -88,8 +90,10 @@ Friend Class frmBatchSelect
                             Return String.Compare(lb1.SubItems(col).Text, lb2.SubItems(col).Text)
                         Case 2   'Date
                             Return CompareDateValues(DateTime.Parse(lb1.SubItems(col).Text), DateTime.Parse(lb2.SubItems(col).Text))
-                        Case 1, 3, 4, 5, 6, 7, 9, 10, 11 'Batch class, status, priority, queue, error status, station, scan station, scan user, batch field value
+                        Case 1, 3, 5, 6, 7, 9, 10, 11 'Batch class, status, queue, error status, station, scan station, scan user, batch field value
                             Return String.Compare(itemLB1.Text, itemLB2.Text)
+                        Case 4 ' Priority is compared as a number
+                            Return Convert.ToInt32(itemLB1.Text).CompareTo(Convert.ToInt32(itemLB2.Text))
                         Case 8 ' External Batch ID is number
                             Return CompareNumValues(Convert.ToInt32(lb1.SubItems(col).Text), Convert.ToInt32(lb2.SubItems(col).Text))
                     End Select
@@ -590,6 +594,11 @@ Friend Class frmBatchSelect
                 lstBatches.Columns(11).Text = My.Resources.ColBatchFieldValue
             Else
                 lstBatches.Columns(11).Text = String.Format(My.Resources.ColBatchFieldValueWithName, batchFieldName)
+            End If
+            ' The placeholder column was created with zero width when filtering on a batch
+            ' field was not possible, so give it the default width now.
+            If lstBatches.Columns(11).Width = 0 Then
+                lstBatches.Columns(11).Width = 100
             End If
         End If
     End Sub
