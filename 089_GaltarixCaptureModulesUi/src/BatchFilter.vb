@@ -46,6 +46,7 @@ Public Class BatchFilter
     Private _batchFieldList As New ValueList
     Private _batchClasses As List(Of String) 'Batch Classes as list
     Private _batchFieldValues As List(Of String) 'Batch Field values as list
+    Private _textEditor As Infragistics.Win.UltraWinEditors.UltraTextEditor 'Value editor shared by the text criteria rows
 
     Private Const COL_CRITERIA As String = "Name"
     Private Const COL_BATCH_FIELD As String = "BatchField"
@@ -489,10 +490,13 @@ Public Class BatchFilter
     Private Sub InitializeGridRow(ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs)
         If Not e.Row.ListObject Is Nothing Then
 
-            Dim textEditor As New Infragistics.Win.UltraWinEditors.UltraTextEditor
-            ' Free-text values are limited to 256 characters. The same editor instance is used
-            ' only by the text-style criteria.
-            textEditor.MaxLength = 256
+            ' Free-text values are limited to 256 characters. One editor instance is shared by
+            ' the text-style criteria of all rows.
+            If _textEditor Is Nothing Then
+                _textEditor = New Infragistics.Win.UltraWinEditors.UltraTextEditor
+                _textEditor.MaxLength = 256
+            End If
+            Dim textEditor As Infragistics.Win.UltraWinEditors.UltraTextEditor = _textEditor
 
             Dim filterItem As FilterCriteria = TryCast(e.Row.ListObject, FilterCriteria)
 
