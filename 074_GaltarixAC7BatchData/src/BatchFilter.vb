@@ -73,6 +73,7 @@ Public Class BatchFilter
     Private _batchFieldList As New Infragistics.Win.ValueList
     Private _batchClasses As List(Of String)
     Private _batchFieldValues As List(Of String)
+    Private _valueTextEditor As Infragistics.Win.UltraWinEditors.UltraTextEditor
     Private _MsgBoxTitle As String = ""
     Private _PrivateFolder As String = ""
     Private m_colorInvalidCell As Color = Color.FromArgb(255, 192, 192)
@@ -225,6 +226,7 @@ Public Class BatchFilter
             ' When the criterion changed, the operator, batch field and value cells are reset to
             ' defaults. The operator takes the first entry of the row's operator list, so for
             ' string criteria it is Contains and for dates Greater than.
+            Me.grid.UpdateData()
             Me.grid.Rows.Refresh(RefreshRow.RefreshDisplay)
 
             Dim operatorValue As Object = DirectCast(e.Cell.Row.Cells(COL_OPERATOR).ValueList, ValueList).ValueListItems(0).DataValue
@@ -496,9 +498,13 @@ Public Class BatchFilter
 
         If e.Row.ListObject Is Nothing Then Exit Sub
 
-        Dim editor As New Infragistics.Win.UltraWinEditors.UltraTextEditor
-        ' Caps typed text at 256 characters for the free-text criteria that use this editor.
-        editor.MaxLength = 256
+        ' One editor is shared by all rows. It caps typed text at 256 characters for the
+        ' free-text criteria that use it.
+        If _valueTextEditor Is Nothing Then
+            _valueTextEditor = New Infragistics.Win.UltraWinEditors.UltraTextEditor
+            _valueTextEditor.MaxLength = 256
+        End If
+        Dim editor As Infragistics.Win.UltraWinEditors.UltraTextEditor = _valueTextEditor
 
         Dim filterItem As FilterCriteria = TryCast(e.Row.ListObject, FilterCriteria)
         e.Row.Cells(COL_CRITERIA).ValueList = GetCriteriaValueList(filterItem.Name)
@@ -722,6 +728,7 @@ Public Class BatchFilter
         ' discarded instead of adding a row.
         If _inErrorState Then
             grid.PerformAction(UltraGridAction.CancelRowUpdate, False, False)
+            _inErrorState = False
             Exit Sub
         End If
 
