@@ -454,7 +454,9 @@ error_handler:
             If AscentInfo.KC10OrGreater Then  'step 2; For Sapphire, we do not want to see batch fields.          
                 m_ofrmBatchSelect.ProcessID = m_lProcessID
                 'Refresh user interface from state (when the user pushes "Show All Batches" button, the previous state must be used 
-                SetBatchFilter(m_batchFilterXML)
+                If Not String.IsNullOrEmpty(m_batchFilterXML) Then
+                    SetBatchFilter(m_batchFilterXML)
+                End If
                 oFFilter = New frmFilter(m_FilterData, GetBatchFieldNamesCollection(), Me.GetPublishedBatchClassCollection(False), m_MsgBoxTitle, m_PrivateFolder, m_oRuntimeSessionKC10.CanFilterOnBatchField())
                 m_ofrmBatchSelect.FilterDialog = oFFilter
                 'KIC427 - Adding support for filtering for BatchFields between Galtarix Capture 8.0 and Capture 10.
