@@ -211,7 +211,9 @@ Public Class BatchFilter
         If e.Cell.Column.Key = COL_CRITERIA AndAlso _criteriaChanged Then
 
             ' Reloading makes InitializeRow install the operator and value lists for the newly
-            ' picked criterion before their first items are read below.
+            ' picked criterion before their first items are read below. The pick is committed
+            ' first, as InitializeRow reads the criterion from the bound item.
+            grid.UpdateData()
             grid.Rows.Refresh(RefreshRow.ReloadData)
 
             ' Takes the first operator of the new list as the default. Every criterion is assumed
