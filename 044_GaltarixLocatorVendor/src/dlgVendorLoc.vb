@@ -87,15 +87,15 @@ Public Class dlgVendorLoc
 
     ''' <summary>
     ''' Showing a hidden tab as selected would leave the page blank, so the general tab is selected
-    ''' whenever test results are disabled.
+    ''' when test results are disabled while the test tab is selected.
     ''' </summary>
     Private Sub EnableTestResults(ByVal bFlag As Boolean)
         'disable Test Results-Tab, Test-Panel and display General/FC page
         TestBar.Enabled = bFlag
-        tabVendor.Tabs(TAB_TEST).Visible = bFlag
-        If Not bFlag Then
+        If Not bFlag AndAlso tabVendor.SelectedTab Is tabVendor.Tabs(TAB_TEST) Then
             tabVendor.Tabs(TAB_GENERAL).Selected = True
         End If
+        tabVendor.Tabs(TAB_TEST).Visible = bFlag
     End Sub
 
 
