@@ -154,12 +154,12 @@ Public Class dlgLocClassification
         Me.TestButtons1.EnableTest(bFlag)
         ' Looked up by the designer's tab Key, not by index. Renaming a Key in the designer breaks
         ' this lookup.
-        Me.tabClassificationLocator.Tabs("Test Results").Visible = bFlag
-
-        If Not bFlag Then
-            ' Moves the selection off a tab that may have just been hidden.
+        If Not bFlag AndAlso Me.tabClassificationLocator.SelectedTab Is Me.tabClassificationLocator.Tabs("Test Results") Then
+            ' Moves the selection off the test tab before it is hidden.
             Me.tabClassificationLocator.Tabs(TAB_CLASSIFICATION).Selected = True
         End If
+
+        Me.tabClassificationLocator.Tabs("Test Results").Visible = bFlag
     End Sub
 
     Private Sub EnableRegions(ByVal bflag As Boolean)
