@@ -147,7 +147,7 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
         _xDocument = oRep.XDoc
 
         CtlLocEvalDef1.SetXDoc(_xDocument)
-        EnableTestResults(True)
+        EnableTestResults(_viewer IsNot Nothing)
       Else
         ' Without an XDoc representation, the document is read from the file next to the image,
         ' e.g. "scan.tif" gives "scan.xdc". If loading fails, the test tab is hidden and
@@ -159,7 +159,7 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
             Try
               _xDocument.Load(System.IO.Path.ChangeExtension(oTiffRep.FileName, "xdc"))
               CtlLocEvalDef1.SetXDoc(_xDocument)
-              EnableTestResults(True)
+              EnableTestResults(_viewer IsNot Nothing)
             Catch ex As Exception
               EnableTestResults(False)
               _xDocument = Nothing
@@ -195,16 +195,16 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
 
   Private Sub EnableTestResults(ByVal bFlag As Boolean)
     Me.TestBar.EnableTest(bFlag)
-    Me.tabFormatLoc.Tabs(TAB_TEST).Visible = bFlag
 
     'Use this to avoid flicker
-    If Not bFlag Then
+    If Not bFlag AndAlso tabFormatLoc.SelectedTab Is tabFormatLoc.Tabs(TAB_TEST) Then
       If TestBar.GetSupportInputLocator() Then
         tabFormatLoc.Tabs(TAB_EVALUATIONSETTINGS).Selected = True
       Else
         tabFormatLoc.Tabs(TAB_FORMATS).Selected = True
       End If
     End If
+    Me.tabFormatLoc.Tabs(TAB_TEST).Visible = bFlag
 
   End Sub
 
