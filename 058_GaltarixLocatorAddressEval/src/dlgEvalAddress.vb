@@ -195,12 +195,12 @@ Public Class dlgEvalAddress
     Private Sub EnableTestResults(ByVal bFlag As Boolean)
         TestButtons1.EnableTest(bFlag)
 
-        UltraTabControl1.Tabs(TAB_TEST).Visible = bFlag
-
         ' Hiding the Test tab would otherwise leave a hidden tab selected.
-        If Not bFlag Then
+        If Not bFlag AndAlso UltraTabControl1.SelectedTab Is UltraTabControl1.Tabs(TAB_TEST) Then
             UltraTabControl1.Tabs(TAB_DATABASE).Selected = True
         End If
+
+        UltraTabControl1.Tabs(TAB_TEST).Visible = bFlag
     End Sub
 
     Private Sub btnTest_Click(ByVal sender As Object, ByVal e As System.EventArgs)
