@@ -56,7 +56,7 @@ Public Class dlgStdEval
             oXDocNode = m_oDocNode.GetRepresentation("XDoc")
             If Not oXDocNode Is Nothing Then
                 m_oXDoc = oXDocNode.XDoc
-                EnableTestResults(True)
+                EnableTestResults(Not m_oViewer Is Nothing)
             Else
                 EnableTestResults(False)
             End If
