@@ -109,7 +109,7 @@ Partial Public Class dlgLocTable
 
                 ' Protected documents cannot be tested.
                 If m_oXDoc.IsProtected = False Then
-                    EnableTestResults(True)
+                    EnableTestResults(m_oViewer IsNot Nothing)
                 Else
                     EnableTestResults(False)
                 End If
@@ -128,14 +128,14 @@ Partial Public Class dlgLocTable
 
     ''' <summary>
     ''' Test is allowed only when a table model name is set, whatever bFlag says. Requires
-    ''' m_oTableLoc to be assigned. Hiding Test Results moves selection to the first tab so no
-    ''' hidden tab stays selected.
+    ''' m_oTableLoc to be assigned. Hiding a selected Test Results tab moves selection to the first
+    ''' tab so no hidden tab stays selected.
     ''' </summary>
     Public Sub EnableTestResults(ByVal bFlag As Boolean)
         bFlag = bFlag And m_oTableLoc.TableDefSettings.TableModelName.Length > 0
         TestButtons.EnableTest(bFlag)
+        If bFlag = False AndAlso tabLocTable.SelectedTab Is tabLocTable.Tabs.Item("Test Results") Then tabLocTable.Tabs(0).Selected = True
         tabLocTable.Tabs.Item("Test Results").Visible = bFlag
-        If bFlag = False Then tabLocTable.Tabs(0).Selected = True
     End Sub
 
     ''' <summary>
