@@ -231,7 +231,7 @@ Public Class dlgLocBarcode
             Dim oXDocNode As CscXDocNode = CType(m_oDocNode.GetRepresentation("XDoc"), CscXDocNode)
             If Not oXDocNode Is Nothing Then
                 m_oXDoc = oXDocNode.XDoc
-                EnableTestResults(True)
+                EnableTestResults(Me.m_oViewer IsNot Nothing)
             Else
                 EnableTestResults(False)
             End If
@@ -246,12 +246,12 @@ Public Class dlgLocBarcode
 
     Private Sub EnableTestResults(ByVal bFlag As Boolean)
         TestButtons1.EnableTest(bFlag)
-        Me.tabBarcodeLocator.Tabs(TAB_TEST).Visible = bFlag
-        If Not bFlag Then
+        If Not bFlag AndAlso Me.tabBarcodeLocator.SelectedTab Is Me.tabBarcodeLocator.Tabs(TAB_TEST) Then
             ' Hiding the Test Results tab while it is selected would leave the selection on a
             ' hidden tab, so General is selected instead.
             Me.tabBarcodeLocator.Tabs(TAB_GENERAL).Selected = True
         End If
+        Me.tabBarcodeLocator.Tabs(TAB_TEST).Visible = bFlag
     End Sub
 
     Private Sub InitControls()
