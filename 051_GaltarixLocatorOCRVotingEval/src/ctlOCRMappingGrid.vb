@@ -136,16 +136,16 @@ Public Class ctlOCRMappingGrid
         OCRMappingGrid.Rows(dt.Tables(0).Rows.Count - 1).Cells(0).Value = m_oResMgr.GetString("NoLocator")
         ' The suffix starts at the new row's index, so adding to a grid of two rows gives the "FieldName"
         ' resource text followed by 2, and is raised while another row already uses that name.
+        Dim sFieldName As String = m_oResMgr.GetString("FieldName")
+        Dim usedNames As New List(Of String)
+        For k As Integer = 0 To dt.Tables(0).Rows.Count - 2
+            usedNames.Add(OCRMappingGrid.Rows(k).Cells(2).Text)
+        Next
         Dim nSuffix As Integer = dt.Tables(0).Rows.Count - 1
-        Dim bUsed As Boolean = True
-        While bUsed
-            bUsed = False
-            For k As Integer = 0 To dt.Tables(0).Rows.Count - 2
-                If OCRMappingGrid.Rows(k).Cells(2).Text = m_oResMgr.GetString("FieldName") & nSuffix.ToString Then bUsed = True
-            Next
-            If bUsed Then nSuffix = nSuffix + 1
+        While usedNames.Contains(sFieldName & nSuffix.ToString)
+            nSuffix = nSuffix + 1
         End While
-        OCRMappingGrid.Rows(dt.Tables(0).Rows.Count - 1).Cells(2).Value = m_oResMgr.GetString("FieldName") & nSuffix.ToString
+        OCRMappingGrid.Rows(dt.Tables(0).Rows.Count - 1).Cells(2).Value = sFieldName & nSuffix.ToString
         Dim confidence As Double = CDbl(0.5)
         m_Locs1Confidence.Add(confidence)
         m_Locs2Confidence.Add(confidence)

@@ -397,9 +397,6 @@ Module modBatch
         BatchLogging.Log(Galtarix.Mailroom.Logger.LogLevels.Trace, "modBatch.CloseBatch",
                 String.Format("END   CloseBatch; closeMode: {0}", closeMode.ToString()), 0, False)
 
-        If closeMode <> BatchCloseMode.Cancel AndAlso Not bAutoOpenNext Then
-            BatchLogging.EndBatchLogging(_oem.OemCorrection)
-        End If
         Return closeMode
     End Function
 

@@ -463,6 +463,19 @@ Partial Public Class dlgZoneSettings
     End Sub
 
     ''' <summary>
+    ''' Translate a blankout region's image coordinates to viewer coordinates. They are converted
+    ''' to pixels first and then rotated into the viewer orientation, which is the reverse of
+    ''' AddZone.
+    ''' </summary>
+    Private Sub ToViewerCoords(ByVal blankoutRegion As CscAdvZoneLocBlankoutRegion, ByRef X As Integer, ByRef Y As Integer, ByRef W As Integer, ByRef H As Integer)
+        X = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Left, Viewer.DocProps.XRes)
+        Y = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Top, Viewer.DocProps.YRes)
+        W = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Width, Viewer.DocProps.XRes)
+        H = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Height, Viewer.DocProps.YRes)
+        RotateCoords(True, X, Y, W, H)
+    End Sub
+
+    ''' <summary>
     ''' Add a viewer zone
     ''' </summary>
     ''' <param name="blankoutRegionIndex"></param>
@@ -477,14 +490,7 @@ Partial Public Class dlgZoneSettings
         If Not Viewer.Document Is Nothing Then
             blankoutRegion = m_BlankoutRegions(blankoutRegionIndex)
 
-            ' Translate image coordinates to viewer coordinates and rotate them
-            X = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Left, Viewer.DocProps.XRes)
-            Y = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Top, Viewer.DocProps.YRes)
-            W = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Width, Viewer.DocProps.XRes)
-            H = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Height, Viewer.DocProps.YRes)
-            ' The coordinates are converted to pixels first and then rotated into the viewer
-            ' orientation, which is the reverse of AddZone.
-            RotateCoords(True, X, Y, W, H)
+            ToViewerCoords(blankoutRegion, X, Y, W, H)
 
             ' Create a new viewer zone
             viewerZone = Viewer.Zones.Append(X, Y, W, H, "")
@@ -533,12 +539,7 @@ Partial Public Class dlgZoneSettings
                 blankoutRegion = m_BlankoutRegions(blankoutRegionIndex)
 
                 If Not viewerZone Is Nothing Then
-                    ' Translate image coordinates to viewer coordinates and rotate them
-                    X = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Left, Viewer.DocProps.XRes)
-                    Y = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Top, Viewer.DocProps.YRes)
-                    W = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Width, Viewer.DocProps.XRes)
-                    H = UnitOfMeasurementConverter.ToPixel(blankoutRegion.Height, Viewer.DocProps.YRes)
-                    RotateCoords(True, X, Y, W, H)
+                    ToViewerCoords(blankoutRegion, X, Y, W, H)
                     viewerZone.Left = X
                     viewerZone.Top = Y
                     viewerZone.Width = W

@@ -326,12 +326,15 @@ Partial Friend Class frmMain
                     Try
                         ' While the modal dialog is open, the toolbar is disabled and tool events
                         ' are ignored. Scripts run in verification mode and go back to testing
-                        ' mode afterwards. If anything in this block throws, the same cleanup runs
-                        ' and the error message is shown.
+                        ' mode afterwards. If anything in this block throws, the error message is
+                        ' shown and the same cleanup runs.
                         utmMain.Enabled = False
                         m_bIgnoreToolEvents = True
                         m_Project.ScriptExecutionMode = CscScriptExecutionMode.eclScriptVerification
                         m_VerifyFolder.ShowDialog(Me)
+                    Catch ex As Exception
+                        MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Finally
                         m_Project.ScriptExecutionMode = CscScriptExecutionMode.eclScriptTesting
                         ' The form is removed from the owned forms, disposed and cleared. The next
                         ' test run therefore builds a new form and reads the saved placement
@@ -341,16 +344,6 @@ Partial Friend Class frmMain
                         m_VerifyFolder = Nothing
                         utmMain.Enabled = True
                         m_bIgnoreToolEvents = False
-                    Catch ex As Exception
-                        m_Project.ScriptExecutionMode = CscScriptExecutionMode.eclScriptTesting
-                        If Not m_VerifyFolder Is Nothing Then
-                            RemoveOwnedForm(m_VerifyFolder)
-                            m_VerifyFolder.Dispose()
-                            m_VerifyFolder = Nothing
-                        End If
-                        utmMain.Enabled = True
-                        m_bIgnoreToolEvents = False
-                        MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
                     CtlFileLists.BatchView.XRootFolder.InteractiveMode = CscInteractiveMode.eclXInteractiveOff
                 End If
@@ -478,22 +471,15 @@ Partial Friend Class frmMain
                             ' This call blocks until the user closes validation. The cleanup below
                             ' runs only after that.
                             m_ValidateFolder.ShowDialog(Me)
+                        Catch ex As Exception
+                            MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Finally
                             m_Project.ScriptExecutionMode = CscScriptExecutionMode.eclScriptTesting
                             RemoveOwnedForm(m_ValidateFolder)
                             m_ValidateFolder.Dispose()
                             m_ValidateFolder = Nothing
                             utmMain.Enabled = True
                             m_bIgnoreToolEvents = False
-                        Catch ex As Exception
-                            m_Project.ScriptExecutionMode = CscScriptExecutionMode.eclScriptTesting
-                            If Not m_ValidateFolder Is Nothing Then
-                                RemoveOwnedForm(m_ValidateFolder)
-                                m_ValidateFolder.Dispose()
-                                m_ValidateFolder = Nothing
-                            End If
-                            utmMain.Enabled = True
-                            m_bIgnoreToolEvents = False
-                            MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
                         CtlFileLists.BatchView.XRootFolder.InteractiveMode = CscInteractiveMode.eclXInteractiveOff
                     End If
