@@ -273,9 +273,8 @@ Partial Public Class clsBenchmarkExtraction
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Shared Function GetSumCompGridDt(ByVal benchmark1 As clsBenchmarkExtraction, ByVal benchmark2 As clsBenchmarkExtraction) As DataTable
-        ' Both benchmarks must contain the same summary names: GetSummary returns Nothing for
-        ' a missing one and it is dereferenced right away. Rows follow benchmark2's summary
-        ' order.
+        ' A summary missing from benchmark1 gets a row without compared values. Rows follow
+        ' benchmark2's summary order.
         Dim dt As DataTable = Nothing
         Dim dr As DataRow = Nothing
         Dim currentSummaryOp1 As BenchmarkSummary = Nothing
@@ -295,11 +294,13 @@ Partial Public Class clsBenchmarkExtraction
 
                 ' Column 0 ("C1") is not filled here. Column 1 holds the all-fields
                 ' percentage.
-                dr.Item(1) = GetFormattedNumberCellValue(currentSummaryOp1.AllPercentage, currentSummaryOp2.AllPercentage)
+                If (Not currentSummaryOp1 Is Nothing) Then
+                    dr.Item(1) = GetFormattedNumberCellValue(currentSummaryOp1.AllPercentage, currentSummaryOp2.AllPercentage)
+                End If
 
                 For Each currentSummaryFieldOp2 In currentSummaryOp2.SummaryFields
                     AddCompareGridDtColumn(dt, currentSummaryFieldOp2.Name)
-                    currentSummaryFieldOp1 = currentSummaryOp1.GetField(currentSummaryFieldOp2.Name)
+                    If (Not currentSummaryOp1 Is Nothing) Then currentSummaryFieldOp1 = currentSummaryOp1.GetField(currentSummaryFieldOp2.Name) Else currentSummaryFieldOp1 = Nothing
 
                     If (Not currentSummaryFieldOp1 Is Nothing) Then
                         dr.Item(currentSummaryFieldOp2.Name) = GetFormattedNumberCellValue(currentSummaryFieldOp1.Percentage, currentSummaryFieldOp2.Percentage)
@@ -613,6 +614,7 @@ Partial Public Class clsBenchmarkExtraction
 
         Private m_headerButtonElement As ButtonUIElement = Nothing
         Private m_backgroundImage As Bitmap = Nothing
+        Private m_buttonAppearance As Infragistics.Win.Appearance = Nothing
 
         Friend ReadOnly Property HeaderButtonElement() As ButtonUIElement
             Get
@@ -623,17 +625,22 @@ Partial Public Class clsBenchmarkExtraction
         Friend WriteOnly Property BackgroundImage() As Bitmap
             Set(ByVal value As Bitmap)
                 m_backgroundImage = value
+                m_buttonAppearance = Nothing
             End Set
         End Property
 
         Friend Overridable Sub AfterCreateChildElements(ByVal parent As UIElement) Implements IUIElementCreationFilter.AfterCreateChildElements
             Dim buttonElement As ButtonUIElement
-            Dim buttonAppearance As New Infragistics.Win.Appearance
+            Dim buttonAppearance As Infragistics.Win.Appearance = m_buttonAppearance
             ' BackgroundImage must be set before the grid creates its elements, since it is
-            ' copied into a new Bitmap on every pass.
-            buttonAppearance.ImageBackground = New Bitmap(m_backgroundImage)
-            buttonAppearance.ImageBackgroundStyle = ImageBackgroundStyle.Stretched
-            buttonAppearance.Cursor = Cursors.Hand
+            ' copied into a new Bitmap on the first pass after it is set.
+            If buttonAppearance Is Nothing Then
+                buttonAppearance = New Infragistics.Win.Appearance
+                buttonAppearance.ImageBackground = New Bitmap(m_backgroundImage)
+                buttonAppearance.ImageBackgroundStyle = ImageBackgroundStyle.Stretched
+                buttonAppearance.Cursor = Cursors.Hand
+                m_buttonAppearance = buttonAppearance
+            End If
 
             ' An existing button element under the header is reused, so repeated layout passes
             ' do not create further buttons.
@@ -644,6 +651,7 @@ Partial Public Class clsBenchmarkExtraction
             parent.ChildElements.Add(buttonElement)
             buttonElement.Rect = parent.RectInsideBorders
             buttonElement.Appearance = buttonAppearance
+            RemoveHandler buttonElement.ElementClick, AddressOf ButtonUIElement_ElementClick
             AddHandler buttonElement.ElementClick, AddressOf ButtonUIElement_ElementClick
         End Sub
 
