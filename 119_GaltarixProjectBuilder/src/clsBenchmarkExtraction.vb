@@ -279,7 +279,6 @@ Imports Galtarix.TransConf.Repository.Interface
                 If m_bCancel Then
                     ' Cancel is only seen between documents, after the DoEvents call further
                     ' down has let the UI process the click.
-                    RaiseEvent BenchmarkFinished()
                     Exit For
                 End If
 
@@ -568,6 +567,7 @@ Imports Galtarix.TransConf.Repository.Interface
             Else
                 FieldNewValue = String.Empty
                 FieldNewConfidence = String.Empty
+                FieldNewLocatorThreshold = String.Empty
                 NewValueFieldExists = False
             End If
 
