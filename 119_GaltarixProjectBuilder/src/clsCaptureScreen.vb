@@ -22,12 +22,13 @@ Public Class clsCaptureScreen
 
         Try
             Dim sourceSize As Size = New Size(sourceWidth - 9, sourceHeight - 8)
+            Dim previous As Bitmap = _capturedScreen
             _capturedScreen = New Bitmap(sourceSize.Width, sourceSize.Height)
+            If previous IsNot Nothing Then previous.Dispose()
 
-            Dim graph As Graphics
-            graph = Graphics.FromImage(_capturedScreen)
-
-            graph.CopyFromScreen(New Point(sourceLeft + 5, sourceTop + 4), New Point(0, 0), sourceSize)
+            Using graph As Graphics = Graphics.FromImage(_capturedScreen)
+                graph.CopyFromScreen(New Point(sourceLeft + 5, sourceTop + 4), New Point(0, 0), sourceSize)
+            End Using
             Return True
 
         Catch ex As Exception
