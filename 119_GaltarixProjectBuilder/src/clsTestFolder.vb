@@ -212,7 +212,7 @@ Public Class clsTestFolder
             Dim i As Integer = sReg.IndexOf("|")
             Dim s As String = sReg.Substring(0, i + 1)
             Dim ext As String = sReg.Substring(i + 1)
-            sReg = s & ext.Replace(";", "|")
+            sReg = s & ext.Replace(";*.", ",").Replace(";", ",")
         End If
 
         Dim aParts As String() = sReg.Split("|"c)

@@ -69,6 +69,21 @@ Public Class MainWindowTests
         End Try
     End Sub
 
+    ''' <summary>A recent test folder as an older version stored it, with two extensions: the window opens on it.</summary>
+    <Fact>
+    Public Sub MainWindow_WithARecentTestFolderOfTwoExtensionsInTheOldForm_Opens()
+        Dim settings As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(modMain.ROOT_KEY & "\Settings")
+        settings.SetValue("RecentFolder0", "C:\Docs\*.tif;*.xdc")
+        Dim window As frmMain = Nothing
+        Try
+            NothingShown(OpenMainWindow(window))
+            Assert.True(window.Visible)
+        Finally
+            settings.DeleteValue("RecentFolder0", False)
+            If window IsNot Nothing Then CloseMainWindow(window)
+        End Try
+    End Sub
+
     ''' <summary>A command of the window's menus and toolbars, clicked as the user does.</summary>
     Friend Shared Sub Click(ByVal window As frmMain, ByVal key As String)
         ClickToolOf(window.utmMain, key)
