@@ -49,9 +49,9 @@ Public Class clsViewOptions
         ClassifierDocType = GetValue(XmlNode, "ClassifierDocType", "")
         ExistingLearnsetPath = GetValue(XmlNode, "ExLSPath", "")
         ExistingLearnsetFilemask = GetValue(XmlNode, "ExLSFilemask", "")
-        ' An absent LSManagement node yields "", which CInt cannot convert, so saved views must
-        ' contain this key.
-        LearnsetManagement = CInt(GetValue(XmlNode, "LSManagement", ""))
+        ' An absent LSManagement node keeps the current value, which is the constructor's
+        ' default.
+        LearnsetManagement = CInt(GetValue(XmlNode, "LSManagement", CStr(CInt(LearnsetManagement))))
         LearnsetSharedView = GetValue(XmlNode, "LearnsetSharedView")
         ' Missing flags fall back to the constructor's defaults: learnset support on ("-1") and
         ' instructions off ("0").
