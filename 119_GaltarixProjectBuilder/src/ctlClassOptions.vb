@@ -508,6 +508,7 @@ Public Class ctlClassOptions
     End Sub
     '**
     Private Sub cmbOcrProfiles_SelectionChanged(sender As System.Object, e As System.EventArgs) Handles cmbOcrProfiles.SelectionChanged
+        If m_bDuringLoad OrElse cmbOcrProfiles.SelectedItem Is Nothing Then Exit Sub
         ' Unlike the other settings, this is written to the class at once, not in SaveChanges.
         m_DocClass.PageRecogProfileId = CInt(cmbOcrProfiles.SelectedItem.DataValue)
         RaiseEvent SettingsChanged()
@@ -594,6 +595,7 @@ Public Class ctlClassOptions
             InitOcrProfilesCombo()
             RaiseEvent SettingsChanged()
         End If
+        profilePage.Dispose()
     End Sub
 
     Private Sub cmbSubtreeParentClass_SelectionChanged(sender As System.Object, e As EventArgs) Handles cmbSubtreeParentClass.SelectionChanged
