@@ -600,15 +600,15 @@ Public Class ctlClassificationResults
         Dim valB As Double = 0.0
         Try
             If Len(e.stringVal1) > 3 Then
-                sValue = e.stringVal1.Substring(0, e.stringVal1.Length - 2)
+                sValue = e.stringVal1.Substring(0, e.stringVal1.Length - 1)
                 valA = Double.Parse(sValue)
             End If
             If Len(e.stringVal2) > 3 Then
-                sValue = e.stringVal2.Substring(0, e.stringVal2.Length - 2)
+                sValue = e.stringVal2.Substring(0, e.stringVal2.Length - 1)
                 valB = Double.Parse(sValue)
             End If
-            ' The strings come from ToString("0.0%"), and the last two characters are cut before
-            ' parsing. So "12.3%" becomes "12." and parses as 12, and "12.7%" also parses as 12.
+            ' The strings come from ToString("0.0%"), and the last character is cut before
+            ' parsing. So "12.3%" becomes "12.3" and parses as 12.3, and "12.7%" parses as 12.7.
             ' Strings of three characters or fewer, such as "-" or "", count as 0. An exception
             ' leaves retVal unset.
             If Me.m_LastSortDirectionAscending Then
