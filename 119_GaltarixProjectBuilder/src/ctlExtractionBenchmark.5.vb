@@ -81,7 +81,7 @@ Partial Public Class ctlExtractionBenchmark
              sortedColumn.Header.VisiblePosition <> 2 AndAlso sortedColumn.Header.VisiblePosition <> 3 AndAlso
              sortedColumn.Header.VisiblePosition <> 4 AndAlso sortedColumn.Header.VisiblePosition <> 5 Then
 
-            gridFieldsSortedColumn = grid.DisplayLayout.Bands(0).Columns(sortedColumn.Header.VisiblePosition)
+            gridFieldsSortedColumn = sortedColumn
 
             If m_clsBenchmarkExt.CurrentSortFieldsMode = clsBenchmarkExtraction.SortFieldsMode.STATUS Then
 
