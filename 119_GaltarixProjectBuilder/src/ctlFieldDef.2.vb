@@ -179,11 +179,10 @@ Partial Public Class ctlFieldDef
         While oRows.MoveNext
             oRow = oRows.Current
             oCells = oRow.Cells(2)
-            ' A row matches on the exact locator name, or on any text that contains the name
-            ' followed by a dot, as in a subfield reference "Amount.Currency". Because InStr
-            ' searches the whole text, a name ending in the same letters, such as "NetAmount.",
-            ' also matches.
-            If oCells.Value.Equals(sLocatorName) Or InStr(oCells.Value.ToString, sLocatorName & ".") > 0 Then
+            ' A row matches on the exact locator name, or on text that starts with the name
+            ' followed by a dot, as in a subfield reference "Amount.Currency". A name ending
+            ' in the same letters, such as "NetAmount.", does not match.
+            If oCells.Value.Equals(sLocatorName) Or InStr(oCells.Value.ToString, sLocatorName & ".") = 1 Then
                 If Not bFound Then
                     bFound = True
                     ' Activate the first row that was found in order to scroll to it
