@@ -346,7 +346,7 @@ Public Class ctlFieldView
     Private Sub Tree_Results_ToolTipCell(ByVal sender As System.Object, ByVal e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_ToolTipCellEvent) Handles Tree_Results.ToolTipCell
         ' A tooltip is shown only in the content column of table fields, and it gives the row
         ' count.
-        If e.column <> 1 Then
+        If e.column <> 1 Or m_Mode = eMode.modeFolder Then
             e.text = ""
             Exit Sub
         End If
@@ -360,6 +360,7 @@ Public Class ctlFieldView
     End Sub
 
     Private Sub Tree_Results_ItemDblClick(ByVal sender As System.Object, ByVal e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_ItemDblClickEvent) Handles Tree_Results.ItemDblClick
+        If m_Mode = eMode.modeFolder Then Exit Sub
         If m_oXDoc.Fields.ItemByIndex(e.index).FieldType <> CscExtractionFieldType.cscFTTable Then Exit Sub
 
         ' The dialog is created once and reused. It is owned by the parent form so it stays with
