@@ -875,7 +875,7 @@ Partial Friend Class ctlFileLists
             ' for a caret move by the user.
             Me.Tree_Extraction_CaretChange(Me.Tree_Extraction, New Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_CaretChangeEvent(DocListIndex))
             Me.Tree_Extraction.ListIndex = DocListIndex
-        Else
+        ElseIf Me.Tree_Extraction.ListCount > 0 Then
             Me.Tree_Extraction.set_Selected(0, False)
             Me.Tree_Extraction.set_Selected(Me.Tree_Extraction.ListCount - 1, True)
             Me.Tree_Extraction_CaretChange(Me.Tree_Extraction, New Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_CaretChangeEvent(Me.Tree_Extraction.ListCount - 1))
