@@ -424,6 +424,10 @@ Partial Friend Class ctlFileLists
             Exit Sub
         End Try
 
+        If IsTrainFolderDefault(m_SelectedFolderName) Then
+            m_oClass.DefaultTrainingFolder = NewFolderName
+            RaiseEvent ProjectChanged()
+        End If
         InitialzeFolderList(True, NewFolderName)
 
     End Sub
@@ -621,7 +625,7 @@ Partial Friend Class ctlFileLists
 
         Dim ClassDefaultTrainFolder As String = m_oClass.DefaultTrainingFolder
         ' A default folder that no longer exists on disk falls back to the class root, both here
-        ' and on the class. This also happens after the default folder has been renamed.
+        ' and on the class.
         If Len(ClassDefaultTrainFolder) > 0 AndAlso Not TrainingFolderExists(ClassDefaultTrainFolder) Then
             ClassDefaultTrainFolder = ""
             m_oClass.DefaultTrainingFolder = ""
