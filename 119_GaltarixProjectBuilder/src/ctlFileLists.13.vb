@@ -219,6 +219,9 @@ Partial Friend Class ctlFileLists
 
             Dim classFolder As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(sClassFolderName)
             If Not classFolder.Exists Then
+                pfrmMain.RemoveOwnedForm(dlgProgress)
+                dlgProgress.Dispose()
+                dlgResolve.Dispose()
                 Exit Sub
             End If
 
@@ -295,6 +298,9 @@ Partial Friend Class ctlFileLists
                     End If
                     If bMessageResult Then OnResolveConflicts(True)
                 End If
+                pfrmMain.RemoveOwnedForm(dlgProgress)
+                dlgProgress.Dispose()
+                dlgResolve.Dispose()
             Else
 
                 ' Initialize the resolve dlg
@@ -762,7 +768,11 @@ Partial Friend Class ctlFileLists
 
         ' Only the generic option set is edited here. The specific set is never changed by this
         ' dialog.
-        If m_oFilterOptionsGeneric Is Nothing Then Exit Sub
+        If m_oFilterOptionsGeneric Is Nothing Then
+            m_oDlgFilterOptions.Dispose()
+            m_oDlgFilterOptions = Nothing
+            Exit Sub
+        End If
 
         ' Periods are removed from the resource text before it is passed to the dialog.
         If m_oDlgFilterOptions.GetFilterOptions(m_oFilterOptionsGeneric, m_oNewSamplesDB, m_IOEM.MsgBoxTitle, "", m_oResMgr.GetString("UTM_FilterOption").Replace(".", ""), "ProjectBuilder", Galtarix.Mailroom.Common.modMain.GetWebHelpRegistryPath(m_IOEM.RegSection), "HelpRootPath") Then
@@ -783,6 +793,7 @@ Partial Friend Class ctlFileLists
                 oCscXDocNode = New CscXDocNodeClass
                 oCscDocNode = New CscDocNodeClass
                 oCscXDocNode.SetFileName(oTrainDoc.XDCFilePath, CscXDocNodeFileType.CscXDocNodeFileTypeXDC)
+                oCscXDocNode.DeleteFieldsOnLoad = False
                 oCscDocNode.Representations.Append(oCscXDocNode)
                 m_oTrainDocNodes.Add(oCscDocNode)
             Next nCurrTrainDocIdx
