@@ -70,6 +70,7 @@ Partial Friend Class ctlFileLists
                         Try
                             XFolder.GetDocInfoByGlobalIndex(i).XDocument.Save()
                         Catch ex As System.Exception
+                            dlgErrorMessage.ShowErrorEx(ex, "", "", False)
                         End Try
                     Else
                         Dim NewDoc As New Galtarix.Cascade.XDoc.CscXDocument
@@ -80,6 +81,7 @@ Partial Friend Class ctlFileLists
                     Try
                         XFolder.GetDocInfoByGlobalIndex(i).XDocument.Save()
                     Catch ex As System.Exception
+                        dlgErrorMessage.ShowErrorEx(ex, "", "", False)
                     End Try
                 End If
                 ' Each document is unloaded before the next index is processed, and a collection
@@ -107,9 +109,9 @@ Partial Friend Class ctlFileLists
     End Sub
 
     Private Sub MakeUniqueFileNamesWithoutExtension(ByVal oXFolder As Galtarix.Cascade.XDoc.CscXFolder)
-        ' Keys are compared case-sensitively, so names differing only in case are not treated as
+        ' Keys are compared case-insensitively, so names differing only in case are treated as
         ' duplicates.
-        Dim oFileLookup As Dictionary(Of String, String) = New Dictionary(Of String, String)()
+        Dim oFileLookup As Dictionary(Of String, String) = New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
         For i As Int32 = 0 To oXFolder.GetTotalDocumentCount - 1
             Dim DocInfo As Galtarix.Cascade.XDoc.CscXDocInfo = oXFolder.GetDocInfoByGlobalIndex(i)
             Dim fileName As String = DocInfo.FileName
