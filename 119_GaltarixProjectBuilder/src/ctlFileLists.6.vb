@@ -207,6 +207,7 @@ Partial Friend Class ctlFileLists
             Dim TmpFile As String
             Dim filelist As New Collection
             iNoFiles = fdlg.FileNames.GetLength(0)
+            Try
             For iFile = 0 To iNoFiles - 1
                 ' Colour TIFF or PDF files may be swapped for bitonal temporary files. TmpFiles
                 ' collects those temporary names so they can be removed afterwards.
@@ -216,12 +217,14 @@ Partial Friend Class ctlFileLists
             Call AddFilenamesToTrainingSet(filelist)
             EnableTools()
 
+            Finally
             ' Temporary conversions are deleted only after AddFilenamesToTrainingSet has run.
             ' Deleting them earlier would hand it missing files. Collection indexes start at 1.
             ColorTmpFilenamesCount = TmpFiles.Count
             For iTmp = 1 To ColorTmpFilenamesCount
                 File.Delete(CType(TmpFiles(iTmp), String))
             Next iTmp
+            End Try
 
         End If
 
