@@ -305,8 +305,9 @@ Partial Class ctlFileLists
         Tree_NewSamples_Show(e.index)
     End Sub
 
-    ' The sort order of the new-samples list.
-    Private v As SortTypeConstants
+    ' The sort order of the new-samples list. It starts descending, so the first header click
+    ' sorts ascending.
+    Private v As SortTypeConstants = SortTypeConstants.MPSSortDescending
 
     Private Sub Tree_NewSamples_ItemClick(ByVal sender As Object, ByVal e As _IMpsTreeGridEvents_ItemClickEvent) Handles Tree_NewSamples.ItemClick
 
@@ -318,7 +319,6 @@ Partial Class ctlFileLists
             Else
                 v = SortTypeConstants.MPSSortAscending
             End If
-            v = SortTypeConstants.MPSSortAscending
             Tree_NewSamples.SortDependents(-1, e.colNum, v)
         End If
     End Sub
