@@ -33,7 +33,7 @@ Partial Friend Class ctlFileLists
 
         hInstance = Tree_NewSamples.ItemData(TreeIndex)
         ' The row's ItemData is used as the index into m_oTrainDocs. InsertNewSampleFiles sets
-        ' it to the row's own list position.
+        ' it to the document's index in m_oTrainDocs.
         oTrainDoc = CType(m_oTrainDocs.Item(Tree_NewSamples.ItemData(TreeIndex)), TrainDoc)
         ' The handler receives a new document object loaded from the sample's XDC file.
         oTmpXDoc = New Galtarix.Cascade.XDoc.CscXDocument
@@ -59,10 +59,10 @@ Partial Friend Class ctlFileLists
                     If oTrainDoc.IsDeleted = False Then
                         'Display amount files
                         nListIdx = .AddItem(oTrainDoc.XDCFilename)
-                        ' ItemData stores the row's list position, not the loop index i.
+                        ' ItemData stores the loop index i, not the row's list position.
                         ' Deleted documents get no row, so from the first deleted one onward
                         ' the two no longer match.
-                        .ItemData(nListIdx) = nListIdx
+                        .ItemData(nListIdx) = i
                         .ItemDataTag(nListIdx) = oTrainDoc.XDCFilePath
                         If oTrainDoc.Completed Then .ItemPicture(nListIdx) = picTrained.Image
                         .CellText(nListIdx, 7) = oTrainDoc.BatchName
@@ -324,6 +324,8 @@ Partial Friend Class ctlFileLists
                     Dim oSampleRoot As CscDocNode
                     oSampleRoot = .Learnset.RootDoc
                     If oSampleRoot Is Nothing Then
+                        Tree_Trainset.BulkUpdate = False
+                        m_bTrainsetLoaded = True
                         Exit Sub
                     End If
                     Dim oSampleClass As CscClass
@@ -355,6 +357,13 @@ Partial Friend Class ctlFileLists
                             ' the list. Every entry in m_TrainList therefore has a visible
                             ' row.
                             If Len(sPath) > 0 Then
+                                Err.Clear()
+                                Dim fi As FileInfo
+                                fi = New FileInfo(sPath)
+                                If Err.Number = 0 Then sFilename = fi.Name
+                                If Err.Number = 0 Then nListIdx = Tree_Trainset.AddItem(sFilename)
+                                If Err.Number <> 0 Then Continue For
+
                                 ' 4.1.0 add sample document node to 'm_TrainList'
                                 m_TrainList.Add(oFileNode)
                                 Dim nGlobalIndex As Integer
@@ -362,12 +371,6 @@ Partial Friend Class ctlFileLists
                                 ' example, the third sample kept gets 2, whatever its subnode
                                 ' index was.
                                 nGlobalIndex = m_TrainList.Count - 1
-
-                                Dim fi As FileInfo
-                                fi = New FileInfo(sPath)
-                                sFilename = fi.Name
-
-                                nListIdx = Tree_Trainset.AddItem(sFilename)
 
                                 Tree_Trainset.ItemDataString(nListIdx) = fi.DirectoryName
                                 Tree_Trainset.ItemDataTag(nListIdx) = sPath
