@@ -789,7 +789,9 @@ Public Class ctlResultMatrixControl
             Case "CalculateTestSet"
                 ' Clicking the popup only prepares the save path. The calculation itself starts
                 ' from the two submenu entries.
-                SetReferenceSetBenchmarksPath(m_BenchmarksSavePath)
+                If m_currentCalculationMode <> CalculationMode.Training Then
+                    SetReferenceSetBenchmarksPath(m_BenchmarksSavePath)
+                End If
             Case "CalcTestSetWithHierarchicalRules"
                 LoadTestSet(True)
             Case "CalcTestSetIgnoringHierarchicalRules"
