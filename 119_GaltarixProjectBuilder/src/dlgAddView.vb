@@ -197,7 +197,7 @@ Friend Class dlgAddView
         chkUseExLearnset.Enabled = True
         optCopyDocs0.Enabled = True
         optCopyDocs1.Enabled = True
-        optCopyDocs2.Enabled = True
+        optCopyDocs2.Enabled = m_Project.Views.Count > 0
     End Sub
 
     Private Sub OKButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OKButton.Click
