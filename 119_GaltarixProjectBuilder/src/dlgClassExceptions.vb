@@ -456,9 +456,10 @@ Public Class dlgClassExceptions
     End Function
 
     Private Sub AddRow()
-        ' A new exception starts with every field unset (-1). Refreshing all rows creates its grid
+        ' A new exception starts with every field unset (-1). Reloading the rows creates its grid
         ' row, and then its destination list is opened.
         m_ResultMatrixExceptionsList.Add(New ResultMatrixException(-1, -1, -1, String.Empty))
+        grid.Rows.Refresh(RefreshRow.ReloadData)
         grid.Rows.Refresh(RefreshRow.FireInitializeRow)
 
         If grid.Rows.Count > 0 Then
@@ -470,9 +471,10 @@ Public Class dlgClassExceptions
     Private Sub DeleteRow(ByVal rowIndex As Integer)
         If MessageBox.Show(dlgClassExceptions_lng.Message_ConfirmDeleteException, m_IOEM.MsgBoxTitle, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
             If grid.ActiveRow IsNot Nothing Then
-                ' The bound list is changed first, and the refresh then rebuilds the grid rows
+                ' The bound list is changed first, and the reload then rebuilds the grid rows
                 ' from it. Afterwards the last remaining row becomes active.
                 m_ResultMatrixExceptionsList.RemoveAt(rowIndex)
+                grid.Rows.Refresh(RefreshRow.ReloadData)
                 grid.Rows.Refresh(RefreshRow.FireInitializeRow)
 
                 If grid.Rows.Count > 0 Then
@@ -809,7 +811,9 @@ Public Class dlgClassExceptions
     End Sub
 
     Private Sub DeleteExceptionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteExceptionToolStripMenuItem.Click
-        DeleteRow(grid.ActiveRow().Index)
+        If grid.ActiveRow IsNot Nothing Then
+            DeleteRow(grid.ActiveRow().Index)
+        End If
     End Sub
 
     Private Sub grid_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles grid.GotFocus
