@@ -471,6 +471,7 @@ Public Class dlgClassLevelThresholds
             ' Re-runs InitializeGridRow, so the check box shows the new value and the threshold
             ' cells are enabled or disabled to match it.
             grid.ActiveRow.Refresh(RefreshRow.FireInitializeRow)
+            RaiseEvent ClassThresholdsChanged()
         End If
     End Sub
 
@@ -551,7 +552,7 @@ Public Class dlgClassLevelThresholds
 
     Private Sub grid_GotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles grid.GotFocus
         ' Skipped during load, and when the first row's class cell is disabled.
-        If Not m_bLoading AndAlso grid.Rows(0).Cells.Item(COL_CLASS).Activation <> Activation.Disabled Then
+        If Not m_bLoading AndAlso grid.Rows.Count > 0 AndAlso grid.Rows(0).Cells.Item(COL_CLASS).Activation <> Activation.Disabled Then
             grid.Rows(0).Cells.Item(COL_CLASS).Activated = True
         End If
     End Sub
