@@ -44,7 +44,7 @@ Public Class dlgClassOptions
 
         ' Changes are saved only when the user closes with OK after at least one edit. Cancel, or
         ' OK with nothing changed, leaves the class untouched and the project unmarked.
-        If ShowDialog() = System.Windows.Forms.DialogResult.OK And m_bModified Then
+        If ShowDialog(owner) = System.Windows.Forms.DialogResult.OK And m_bModified Then
             Me.CtlClassOptions1.SaveChanges()
             Me.CtlClassAdvancedOptions1.SaveChanges()
 
