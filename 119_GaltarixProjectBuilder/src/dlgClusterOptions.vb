@@ -92,6 +92,11 @@ Public Class dlgClusterOptions
             Return False
         End If
 
+        If Len(ErrorProvider1.GetError(txtClusterThreshold)) > 0 Then
+            MessageBox.Show(m_oResMgr.GetString("InvalidConfidence"), m_IOEM.MsgBoxTitle)
+            Return False
+        End If
+
         m_oClusterOptions.SourcePath = txtTestFolder.Text
         m_oClusterOptions.UseFirstPageOnly = chkFirstPagesOnly.Checked
         m_oClusterOptions.UseSkewTolerance = chkEnableSkewTolerance.Checked
