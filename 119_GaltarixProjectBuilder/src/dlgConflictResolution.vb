@@ -154,7 +154,7 @@ Public Class dlgConflictResolution
 
         mLeft = Registry.Instance.GetUserSettings(oIApplication.RegRoot, REG_SECTION, "Left", Left)
         mTop = Registry.Instance.GetUserSettings(oIApplication.RegRoot, REG_SECTION, "Top", Top)
-        mWidth = Registry.Instance.GetUserSettings(modInfo.REG_ROOT, REG_SECTION, "Width", Size.Width)
+        mWidth = Registry.Instance.GetUserSettings(oIApplication.RegRoot, REG_SECTION, "Width", Size.Width)
         mHeight = Registry.Instance.GetUserSettings(oIApplication.RegRoot, REG_SECTION, "Height", Size.Height)
         mWindowState = Registry.Instance.GetUserSettings(oIApplication.RegRoot, REG_SECTION, "Startup", WindowState)
 
@@ -307,15 +307,15 @@ Public Class dlgConflictResolution
         If e.Control Then
             ' KeyData includes the modifier, so it must be part of the compared value.
             If e.KeyData = (Keys.F9 Or Keys.Control) Then
-                btnDeleteLeft_Click(sender, e)
+                If btnDeleteLeft.Enabled Then btnDeleteLeft_Click(sender, e)
             ElseIf e.KeyData = (Keys.F10 Or Keys.Control) Then
-                btnDeleteRight_Click(sender, e)
+                If btnDeleteRight.Enabled Then btnDeleteRight_Click(sender, e)
             End If
         ElseIf e.Shift Then
             If e.KeyData = (Keys.F9 Or Keys.Shift) Then
-                btnUntrainLeft_Click(sender, e)
+                If btnUntrainLeft.Enabled Then btnUntrainLeft_Click(sender, e)
             ElseIf e.KeyData = (Keys.F10 Or Keys.Shift) Then
-                btnUntrainRight_Click(sender, e)
+                If btnUntrainRight.Enabled Then btnUntrainRight_Click(sender, e)
             End If
         Else
             If e.KeyCode = Keys.F1 Then
@@ -549,21 +549,6 @@ Public Class dlgConflictResolution
                 MsgBox(String.Format(m_oResMgr.GetString("FileNotFoundPleaseRetrain"), mFilename2), MsgBoxStyle.OkOnly, m_IOEM.MsgBoxTitle)
             End If
 
-            ' A conflict whose field name has no entry in mFieldMapping is counted as resolved by
-            ' deletion, since its field cannot be shown.
-            If Not oConflict.ResolvedByDeletion AndAlso Not mFieldMapping.ContainsKey(oConflict.FieldName) Then
-                oConflict.Resolved = True
-                mConflictsResolvedCount += 1
-                oConflict.ResolvedByDeletion = True
-                mConflictsResolvedByDeletionCount += 1
-                RaiseEvent ConflictResolveChanged(True, oConflict.ConflictFileName, oConflict.Id, oConflict.FieldName)
-                ' forget document because field does not exist anymore
-                lblLeft.Text = ""
-                lblLeft2.Text = ""
-                lblRight.Text = ""
-                lblRight2.Text = ""
-            End If
-
             If oConflict.Subfolder1.Length > 0 Then
                 lblLeft.Text = oConflict.Subfolder1 & " - " & oConflict.FileName1
             Else
@@ -575,6 +560,21 @@ Public Class dlgConflictResolution
             Else
                 lblRight.Text = oConflict.FileName2
             End If
+        End If
+
+        ' A conflict whose field name has no entry in mFieldMapping is counted as resolved by
+        ' deletion, since its field cannot be shown.
+        If Not oConflict.ResolvedByDeletion AndAlso Not mFieldMapping.ContainsKey(oConflict.FieldName) Then
+            oConflict.Resolved = True
+            mConflictsResolvedCount += 1
+            oConflict.ResolvedByDeletion = True
+            mConflictsResolvedByDeletionCount += 1
+            RaiseEvent ConflictResolveChanged(True, oConflict.ConflictFileName, oConflict.Id, oConflict.FieldName)
+            ' forget document because field does not exist anymore
+            lblLeft.Text = ""
+            lblLeft2.Text = ""
+            lblRight.Text = ""
+            lblRight2.Text = ""
         End If
 
         ' Load documents if not resolved by deletion and if not resolved indirect
