@@ -32,7 +32,9 @@ Public Class dlgDisplayResultMatrixImage
                     sourceImg = New Bitmap(streamImg)
                 End Using
             End Using
+            Dim oldImg As Image = PictureBox1.Image
             PictureBox1.Image = sourceImg
+            If oldImg IsNot Nothing Then oldImg.Dispose()
             PictureBox1.SizeMode = PictureBoxSizeMode.Zoom
             lblFileName.Text = Path.GetFileName(imgPath)
         Catch ex As Exception
@@ -42,7 +44,9 @@ Public Class dlgDisplayResultMatrixImage
     End Sub
 
     Friend Sub Clear()
+        Dim oldImg As Image = PictureBox1.Image
         PictureBox1.Image = Nothing
+        If oldImg IsNot Nothing Then oldImg.Dispose()
         lblFileName.Text = String.Empty
     End Sub
 
