@@ -20,7 +20,7 @@ Public Class dlgFolderOptions
         m_bLoading = False
         m_bModified = False
         ' Cancel, or OK with no edits, saves nothing and leaves the project unmodified.
-        If Me.ShowDialog = Windows.Forms.DialogResult.OK And m_bModified Then
+        If Me.ShowDialog(owner) = Windows.Forms.DialogResult.OK And m_bModified Then
             CtlFolderOptions1.SaveChanges()
             pfrmMain.ProjectModified()
         End If
