@@ -164,7 +164,7 @@ Public Class dlgGetFolder
             ret = New clsTestFolder(chkReadRecursive.Checked, chkReadRecursiveAsFolders.Checked)
             ret.Path = CStr(cboFolder.Text)
             ' Removes a single trailing backslash, so "D:\Tests\" becomes "D:\Tests".
-            If ret.Path.EndsWith("\") Then ret.Path = ret.Path.Substring(0, ret.Path.Length - 1)
+            If ret.Path.EndsWith("\") AndAlso Not ret.Path.EndsWith(":\") Then ret.Path = ret.Path.Substring(0, ret.Path.Length - 1)
             ret.DocType = CType(optFileExt.CheckedItem.DataValue, clsTestFolder.eFileType)
             ' The Source choice is expanded into a flags value built from the checked types,
             ' starting from ftNone. For example, image plus PDF gives ftTIF Or ftPDF.
@@ -235,6 +235,7 @@ Public Class dlgGetFolder
     ''' Double-clicking an option accepts the dialog the same way as OK.
     ''' </summary>
     Private Sub optFileExt_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles optFileExt.DoubleClick
+        If Not btnOK.Enabled Then Exit Sub
         DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
