@@ -38,7 +38,7 @@ Public Class dlgInstruction
         m_bOKPressed = False
         'PDTS No.528:Catch message for empty instruction change dlgInstruction -end
         m_Instruction = Instruction
-        Me.sldRelevance.Value = Instruction.Relevance
+        Me.sldRelevance.Value = Math.Max(-100, Math.Min(100, Instruction.Relevance))
         Me.txtRelevance.Text = CStr(Instruction.Relevance)
         DisplayProperties()
         'PDTS No.528:Catch message for empty instruction change dlgInstruction -start
@@ -243,21 +243,18 @@ Public Class dlgInstruction
     End Sub
     Private Sub MpsPhrases_OLEDragDrop(ByVal eventSender As System.Object, ByVal eventArgs As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_OLEDragDropEvent) Handles MpsPhrases.OLEDragDrop
         Dim phrase As String
-        Dim newPhrase As Galtarix.Cascade.AFC.CscInstructionPhrase
 
 
         ' Only plain text is accepted, and the drag-over handler shows the same copy or none
-        ' effect. The dropped phrase is appended to the instruction's list and the grid is rebuilt
-        ' from that list.
+        ' effect. The dropped phrase is appended to the grid as a new row.
         If eventArgs.pData.GetFormat(Galtarix.Memphis.TreeGrid.VBRUN.ClipBoardConstants.vbCFText) Then
             eventArgs.effect = Galtarix.Memphis.TreeGrid.VBRUN.DragDropEffectConstants.vbDropEffectCopy
             phrase = CStr(eventArgs.pData.GetData(vbCFText))
             ' Text after the first CRLF is dropped, so a multi-line drop adds one phrase.
-            If InStr(1, phrase, vbCrLf) > 0 Then phrase = Strings.Left(phrase, InStr(1, phrase, vbCrLf))
-            newPhrase = New Galtarix.Cascade.AFC.CscInstructionPhraseClass
-            m_Instruction.Phrases.Append(newPhrase)
-            newPhrase.Phrase = phrase
-            DisplayPhrases()
+            If InStr(1, phrase, vbCrLf) > 0 Then phrase = Strings.Left(phrase, InStr(1, phrase, vbCrLf) - 1)
+            Me.MpsPhrases.ItemData(Me.MpsPhrases.AddItem(phrase)) = 0
+            Me.MpsPhrases.MakeColumnOptimal(0)
+            Me.MpsPhrases.HorizontalExtent = Me.MpsPhrases.CalcOptimalColumnWidth(0)
             m_bModified = True 'PDTS No.528 & No.710
         Else
             eventArgs.effect = Galtarix.Memphis.TreeGrid.VBRUN.DragDropEffectConstants.vbDropEffectNone
@@ -325,6 +322,7 @@ Public Class dlgInstruction
         ' Clearing a row's text during edit removes the row instead of keeping an empty phrase.
         If Len(e.newString) = 0 Then
             Me.MpsPhrases.RemoveItem(e.index)
+            m_bModified = True 'PDTS No.528 & No.710
             Exit Sub
         End If
         m_bModified = True 'PDTS No.528 & No.710
