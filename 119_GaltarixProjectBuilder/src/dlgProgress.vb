@@ -514,6 +514,7 @@ Friend Class dlgProgress
         ' Trains each class of the project in turn. InternalTrainExtractionClass returns early for
         ' a class without a training folder.
         For iClassCtr = 0 To iClasses - 1
+            If m_bCancel Then Exit For
             oClass = m_Project.ClassByIndex(iClassCtr)
             InternalTrainExtractionClass(oClass)
         Next
@@ -613,8 +614,8 @@ Friend Class dlgProgress
             oXDoc.CDoc.UnloadImages()
             oXDoc = Nothing
 
-            Me.ProgressBar1.Value = iCurFileIndex
-            lblCount.Text = CStr(iCurFileIndex) & " / " & CStr(iFiles)
+            Me.ProgressBar1.Value = iCurFileIndex + 1
+            lblCount.Text = CStr(iCurFileIndex + 1) & " / " & CStr(iFiles)
             Application.DoEvents()
             If m_bCancel Then Exit Sub
         Next
