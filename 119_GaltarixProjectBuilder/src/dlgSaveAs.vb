@@ -145,7 +145,7 @@ Public Class dlgSaveAs
             End If
 
             ' Saving under the unchanged name and location is refused.
-            If txtProjRoot.Text = m_OldPath And m_OldName = txtProjName.Text Then
+            If String.Equals(txtProjRoot.Text.TrimEnd("\"c, "/"c), (m_OldPath & "").TrimEnd("\"c, "/"c), StringComparison.OrdinalIgnoreCase) And String.Equals(m_OldName & "", txtProjName.Text, StringComparison.OrdinalIgnoreCase) Then
                 MsgBox(m_oResMgr.GetString("Same"), CType(CType(MsgBoxStyle.OKOnly, Integer) + CType(MsgBoxStyle.Exclamation, Integer), MsgBoxStyle), m_IOEM.MsgBoxTitle)
                 e.Cancel = True
             ElseIf IO.Directory.Exists(txtProjRoot.Text & "\" & txtProjName.Text) Then

@@ -415,6 +415,41 @@ Public Class MainWindowTests
         End Try
     End Sub
 
+    ''' <summary>Save Project As into the project's own folder, its root typed with a separator at the end: refused as
+    ''' the same project (OK, then Cancel), and the project's folder is kept.</summary>
+    <Fact>
+    Public Sub SaveProjectAs_IntoItsOwnFolderWithASeparatorAtTheEnd_IsRefusedAndKeepsTheFolder()
+        Dim root As String = NewFolder()
+        Dim window As frmMain = Nothing
+        Try
+            NewProjectOpen(window, root)
+            Dim opened As frmMain = window
+            Dim notes As String = IO.Path.Combine(root, "Letters", "Notes.txt")
+            IO.File.WriteAllText(notes, "kept")
+            Dim saveAs As Action(Of Form) = Sub(dialog)
+                                                DirectCast(dialog, dlgSaveAs).txtProjRoot.Text = root & IO.Path.DirectorySeparatorChar
+                                                DirectCast(dialog, dlgSaveAs).btnOK.PerformClick()
+                                            End Sub
+            ' Yes (to an overwrite question), then Cancel on the save dialog once the message is gone.
+            Dim answer As Action(Of Form) = Sub(box)
+                                                Dim saveDialog As dlgSaveAs = Application.OpenForms.OfType(Of dlgSaveAs)().Single()
+                                                Dim cancel As EventHandler = Nothing
+                                                cancel = Sub(sender, e)
+                                                             If box.Visible Then Return
+                                                             RemoveHandler Application.Idle, cancel
+                                                             If saveDialog.Visible Then saveDialog.DialogResult = DialogResult.Cancel
+                                                         End Sub
+                                                AddHandler Application.Idle, cancel
+                                                box.DialogResult = DialogResult.Yes
+                                            End Sub
+            Dim shown = Answering(Sub() ClickInMenu(opened, "File", "Save Project As..."), saveAs, answer)
+            Assert.Equal({"dlgSaveAs", "The project already has this name and root folder. Enter another name or folder."}, shown)
+            Assert.True(IO.File.Exists(notes))
+        Finally
+            CloseAndDelete(window, root)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub NewInvoiceProject_ListsTheCountries_RefusesOneOfAnotherTaxModel_AndFinishCreatesTheInvoiceProject()
         Dim root As String = NewFolder()
