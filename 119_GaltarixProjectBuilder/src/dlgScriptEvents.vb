@@ -266,7 +266,7 @@ Public Class dlgScriptEvents
             rbRich.Enabled = True
             rbThin.Enabled = True
             Dim sModuleType As String = RegistryAccessor.Instance.GetValue(RegRoot & "\\Settings", "ScriptPropModuleType", "Rich")
-            If _scriptPropModuleType = "Rich" Then
+            If sModuleType = "Rich" Then
                 rbRich.Checked = True
             Else
                 rbThin.Checked = True
@@ -339,7 +339,7 @@ Public Class dlgScriptEvents
 
         If selectedItem IsNot Nothing AndAlso lstCloseMode.Items.Contains(selectedItem) Then
             lstCloseMode.SelectedItem = selectedItem
-        Else
+        ElseIf selectedItem IsNot Nothing Then
             ' Falls back to Final when the previous close mode is no longer listed.
             lstCloseMode.SelectedItem = sFINAL
         End If
