@@ -291,6 +291,7 @@ Partial Class dlgSetupInvoiceProject
 		Me.tabOptions.Controls.Add(Me.UltraTabPageControl1)
 		Me.tabOptions.Controls.Add(Me.UltraTabPageControl2)
 		Me.tabOptions.Controls.Add(Me.UltraTabPageControl3)
+		Me.tabOptions.ImageList = Me.ImageList1
 		Me.tabOptions.Name = "tabOptions"
 		Me.tabOptions.SharedControlsPage = Me.UltraTabSharedControlsPage1
 		Me.tabOptions.ShowTabListButton = Infragistics.Win.DefaultableBoolean.[False]
