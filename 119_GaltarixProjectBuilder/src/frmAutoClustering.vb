@@ -32,7 +32,9 @@ Public Class frmAutoClustering
 
         If ShowDialog(owner) = DialogResult.OK Then
             SaveResults(NodeList)
+            Return True
         End If
+        Return False
     End Function
 
     Private Sub SaveResults(ByVal NodeList As List(Of Galtarix.Cascade.Project.CscDocNode))
@@ -175,6 +177,7 @@ Public Class frmAutoClustering
             oProject.Retrain(oFirstDocNode, Nothing, "")
         Catch ex As Exception
             MsgBox(ex.Message, , m_IOEM.MsgBoxTitle)
+            DeleteTempFile(strTempFile)
             Exit Sub
         End Try
         DeleteTempFile(strTempFile)
@@ -239,7 +242,6 @@ Public Class frmAutoClustering
                     Catch ex As Exception
                         bSuccess = False
                     End Try
-                    DeleteTempFile(strTempFile)
 
                     If bSuccess Then
                         oResult = oNewDocNode.GetResult(oProject.ClsResultRepTag)
@@ -282,6 +284,12 @@ Public Class frmAutoClustering
                             strClusterClass = CStr(iClusterCount)
                             oProject.AddClass(strClusterClass, "")
 
+                            ' add the result to new list
+                            oClass = New clsAutoClusterClassItem
+                            oClass.ClassId = iClusterCount
+                            oClass.vFilenames.Add(strCurFilename)
+                            m_vClusterResults.Add(oClass)
+
                             ' add it to the class samples
                             oSecondDocNode.DefClassID = iClusterCount
                             oNewDocNode.DefClassID = iClusterCount
@@ -289,20 +297,15 @@ Public Class frmAutoClustering
                             ' retrain the classifier
                             oProject.Retrain(oFirstDocNode, Nothing, "")
                             lCurClassId = iClusterCount
-
-                            ' add the result to new list
-                            oClass = New clsAutoClusterClassItem
-                            oClass.ClassId = iClusterCount
-                            oClass.vFilenames.Add(strCurFilename)
-                            m_vClusterResults.Add(oClass)
                         End If
                     End If
                 Catch ex As Exception
                 End Try
+                DeleteTempFile(strTempFile)
             End If
 
-            ProgressBar1.Value = i
-            lblFileCount.Text = String.Format("{0} / {1}", i, vFilelist.Count)
+            ProgressBar1.Value = i + 1
+            lblFileCount.Text = String.Format("{0} / {1}", i + 1, vFilelist.Count)
 
             oResult = Nothing
             ' DoEvents lets a Cancel click register, and it is checked right after.
@@ -333,8 +336,11 @@ Public Class frmAutoClustering
         If fileName.EndsWith(".pdf", True, Globalization.CultureInfo.InvariantCulture) Then
             Dim oPDF As Galtarix.Cascade.Image.PDFDocument.CscPDFDocument = New Galtarix.Cascade.Image.PDFDocument.CscPDFDocumentClass
             oPDF.Load(fileName)
-            oImg = oPDF.GetImage(0, 300, 300)
-            oPDF.Unload()
+            Try
+                oImg = oPDF.GetImage(0, 300, 300)
+            Finally
+                oPDF.Unload()
+            End Try
         Else
             oImg = New Galtarix.Cascade.Image.CscImageClass
             oImg.Load(fileName, 0)
