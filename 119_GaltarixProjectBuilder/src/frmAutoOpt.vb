@@ -431,10 +431,15 @@ Partial Public Class frmAutoOpt
             m_bStopPressed = True
             If Ret = DialogResult.Yes Then
                 ApplyParamsToClassifier(m_BestParams)
+                IsModified = True
             End If
             If Ret = DialogResult.No Then
                 ApplyParamsToClassifier(m_StartParams)
             End If
+        ElseIf Not IsModified Then
+            ' The tests leave their settings in the classifier, so the start settings go back
+            ' unless Close already applied the best ones.
+            ApplyParamsToClassifier(m_StartParams)
         End If
 
         m_AFClassifier = Nothing
@@ -556,6 +561,9 @@ ExitEarly:
         Try
             StatusBar1.Panels(1).Text = frmAutoOpt_lng.TestOrgSettings
             TestWithParams(m_StartParams)
+            If m_bStopPressed Then
+                GoTo ExitEarly
+            End If
 
             ' The original settings set the bar to beat. Only strictly higher precision counts, so
             ' on a tie the earlier value is kept.
