@@ -86,6 +86,11 @@ Partial Friend Class frmAutoOptSettings
 
     Private Sub btnOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnOk.Click
 
+        If Not RangeTextIsValid() Then
+            MsgBox("Please enter a valid number in every range field.", , m_IOEM.MsgBoxTitle)
+            Exit Sub
+        End If
+
         If (chkMaxFeatures.CheckState = System.Windows.Forms.CheckState.Checked) Then
             m_AFClsParamRange.m_bTestMaxFeatures = True
         Else
@@ -122,9 +127,8 @@ Partial Friend Class frmAutoOptSettings
             m_AFClsParamRange.m_bTestFuzzyStringMatch = False
         End If
 
-        ' CInt throws on empty or non-numeric text. The check flags and every value above the
-        ' failing one are already written by then, and Close is not reached, so the object can be
-        ' left half updated. CInt also rounds to even, so "2.5" gives 2 and "3.5" gives 4.
+        ' RangeTextIsValid has already checked that every field converts, so nothing is written
+        ' unless all values do. CInt also rounds to even, so "2.5" gives 2 and "3.5" gives 4.
         m_AFClsParamRange.m_MaxFeaturesStart = CInt(txtMaxFeaturesStart.Text)
         m_AFClsParamRange.m_MaxFeaturesEnd = CInt(txtMaxFeaturesEnd.Text)
         m_AFClsParamRange.m_MaxFeaturesStep = CInt(txtMaxFeaturesStep.Text)
@@ -150,6 +154,22 @@ Partial Friend Class frmAutoOptSettings
         Close()
 
     End Sub
+
+    Private Function RangeTextIsValid() As Boolean
+        Try
+            For Each ctl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {txtMaxFeaturesStart, txtMaxFeaturesEnd, txtMaxFeaturesStep, txtMinFeatureLenStart, txtMinFeatureLenEnd, txtMinFeatureLenStep, txtMaxFeatureLenStart, txtMaxFeatureLenEnd, txtMaxFeatureLenStep, txtMinFeatureFreqStart, txtMinFeatureFreqEnd, txtMinFeatureFreqStep}
+                Dim i As Integer = CInt(ctl.Text)
+            Next
+            For Each ctl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {txtMinClassEntrStart, txtMinClassEntrEnd, txtMinClassEntrStep}
+                Dim d As Double = CDbl(ctl.Text)
+            Next
+            Return True
+        Catch ex As InvalidCastException
+            Return False
+        Catch ex As OverflowException
+            Return False
+        End Try
+    End Function
 
     ''' <summary>
     ''' This closes without writing anything back, so m_AFClsParamRange keeps the values shown on
