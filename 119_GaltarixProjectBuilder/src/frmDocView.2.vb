@@ -477,6 +477,11 @@ Partial Public Class frmDocView
         Else
             Dim sText As String = RichTextBox1.Text
             Try
+                ' The file is opened only if Cancel is still False after
+                ' OnSaveCurrentDocument has been raised.
+                Dim Cancel As Boolean
+                RaiseEvent OnSaveCurrentDocument(Cancel)
+                If Cancel Then Exit Sub
                 ' The file is written back in the encoding it was read with, taken from the text
                 ' representation in DisplayTextFile. With an unknown encoding no writer is
                 ' created, so nothing is written.
@@ -502,18 +507,14 @@ Partial Public Class frmDocView
             ' sw is Nothing when the encoding was unknown or the writer could not be opened.
             If Not sw Is Nothing Then
                 Try
-                    Dim Cancel As Boolean
-                    RaiseEvent OnSaveCurrentDocument(Cancel)
-                    ' The text is written only if Cancel is still False after
-                    ' OnSaveCurrentDocument has been raised.
-                    If Not Cancel Then
-                        sw.Write(sText)
-                        sw.Close()
-                        TextModified = False
-                    End If
+                    sw.Write(sText)
+                    sw.Close()
+                    TextModified = False
                 Catch ex As Exception
                     Cursor = Cursors.Default
                     dlgErrorMessage.ShowErrorEx(ex, String.Empty, String.Empty)
+                Finally
+                    sw.Dispose()
                 End Try
             End If
         End If
