@@ -72,6 +72,7 @@ Partial Public Class frmDocView
             DisplayXDocPage(0, True)
         Else
             MpsViewer1.Document = Nothing
+            m_CurrentDisplayPage = -1
             SetText("")
             UltraToolbarsManager1.Tools("PrevPage").SharedProps.Enabled = False
             UltraToolbarsManager1.Tools("NextPage").SharedProps.Enabled = False
