@@ -43,14 +43,20 @@ Partial Public Class frmDocView
                     ' MakeImageVisible run, so they can tell a toolbar click from a keyboard
                     ' change.
                     Me.m_ToolbarWasClicked = True
-                    RaiseEvent NextDocPressed()
-                    Me.MakeImageVisible()
-                    Me.m_ToolbarWasClicked = False
+                    Try
+                        RaiseEvent NextDocPressed()
+                        Me.MakeImageVisible()
+                    Finally
+                        Me.m_ToolbarWasClicked = False
+                    End Try
                 Case "PrevDoc"
                     Me.m_ToolbarWasClicked = True
-                    RaiseEvent PrevDocPressed()
-                    Me.MakeImageVisible()
-                    Me.m_ToolbarWasClicked = False
+                    Try
+                        RaiseEvent PrevDocPressed()
+                        Me.MakeImageVisible()
+                    Finally
+                        Me.m_ToolbarWasClicked = False
+                    End Try
                 Case "ZoomIn"
                     OnZoomIn()
                 Case "ZoomOut"
@@ -90,12 +96,18 @@ Partial Public Class frmDocView
                     ' The toolbar is disabled while the handlers run, so no other tool can be
                     ' clicked during processing.
                     UltraToolbarsManager1.Enabled = False
-                    RaiseEvent OnProcessCurrentDocument(False, True)
-                    UltraToolbarsManager1.Enabled = True
+                    Try
+                        RaiseEvent OnProcessCurrentDocument(False, True)
+                    Finally
+                        UltraToolbarsManager1.Enabled = True
+                    End Try
                 Case "ProcessCurrentDocument"
                     UltraToolbarsManager1.Enabled = False
-                    RaiseEvent OnProcessCurrentDocument(True, True)
-                    UltraToolbarsManager1.Enabled = True
+                    Try
+                        RaiseEvent OnProcessCurrentDocument(True, True)
+                    Finally
+                        UltraToolbarsManager1.Enabled = True
+                    End Try
                 Case "Save"
                     SaveText()
                 Case "Rotate Left"
@@ -190,7 +202,7 @@ Partial Public Class frmDocView
         ' There is no tooltip without class ids or when the tooltip mode is TTMNothing.
         If (m_ClassIdsByLine Is Nothing) Or (m_TooltipMode = TooltipMode.TTMNothing) Then
             Exit Sub
-        ElseIf UBound(m_ClassIdsByLine) > 0 Then '<>-1 Sonst ist der RangeCheck kaputt
+        ElseIf UBound(m_ClassIdsByLine) >= 0 Then '<>-1 Sonst ist der RangeCheck kaputt
             clngChar = RichTextBox1.GetCharIndexFromPosition(New Point(e.X, e.Y))
             csngLine = CType(RichTextBox1.GetLineFromCharIndex(clngChar), Int32)
             ' Lines past the end of m_ClassIdsByLine keep an empty tooltip, and that empty text is
