@@ -392,10 +392,11 @@ Partial Friend Class frmMain
             className = ClassTree.CellText(ClassTree.ListIndex, 0)
             If MessageBox.Show(String.Format(frmMain_lng.MESSAGE_DeleteClass, className), m_IOEM.MsgBoxTitle, MessageBoxButtons.YesNo) = DialogResult.Yes Then
                 DeleteClass(className)
-                ' The cut name is cleared whenever the delete is confirmed, even if DeleteClass
-                ' left early.
-                m_CurrentCutClass = "" 'is deleted
-                utmMain.Tools("PasteClass").SharedProps.Enabled = False
+                ' The cut name is cleared only when the cut class no longer exists in the project.
+                If Len(m_CurrentCutClass) > 0 AndAlso m_Project.ClassByName(m_CurrentCutClass) Is Nothing Then
+                    m_CurrentCutClass = "" 'is deleted
+                    utmMain.Tools("PasteClass").SharedProps.Enabled = False
+                End If
             End If
         End If
     End Sub
