@@ -336,8 +336,11 @@ Partial Friend Class frmMain
         If Len(sProjFilename) > 0 Then
             Me.ProjectFilename = sProjFilename
             DisplayNoIcon()
-            ' Unlike OnNewProject, the result of the save is not checked here.
-            OnSaveProject(True, sProjFilename)
+            ' As in OnNewProject, the project is not shown as loaded without a lock.
+            If Not OnSaveProject(True, sProjFilename) Then
+                oNewProject.Dispose()
+                Exit Sub
+            End If
             DisplayAppTitle(sProjFilename, False)
             CtlFileLists.Project = m_Project
             If CtlFileLists.ReloadTestFolder Then
@@ -381,6 +384,7 @@ Partial Friend Class frmMain
             If Not OnSaveProject(True, sProjFilename) Then
                 ' Without a lock the project is not shown as loaded. The title, lists and controls
                 ' keep their previous state.
+                oNewProject.Dispose()
                 Exit Sub
             End If
             DisplayAppTitle(sProjFilename, False)
@@ -466,9 +470,9 @@ Partial Friend Class frmMain
             Me.Cursor = Cursors.Default
             Exit Sub
         Else
-            ' EndsWith is case-sensitive. A name ending in upper-case XPR goes to LoadProject
-            ' instead of being converted.
-            If (modMain.m_IOEM.SupportInvoiceEdition) AndAlso OpenFileDialog.FileName.EndsWith("xpr") Then
+            ' The extension is compared without regard to case, so a name ending in XPR is
+            ' converted too.
+            If (modMain.m_IOEM.SupportInvoiceEdition) AndAlso OpenFileDialog.FileName.EndsWith("xpr", System.StringComparison.OrdinalIgnoreCase) Then
                 ConvertOldBerninaProject(OpenFileDialog.FileName)
                 Exit Sub
             Else
