@@ -139,6 +139,7 @@ _LoadProject:
          DisplayStatusMessage("")
          DisplayNoIcon()
          DisplayAppTitle("", False)
+         m_bOnLoadProject = False
 
          Exit Sub
 		End Try
@@ -579,6 +580,7 @@ _LoadProject:
 
 		Me.Cursor = Cursors.WaitCursor
 		If Not SaveProject(sProjectFilename) Then
+			Me.Cursor = Cursors.Default
 			Return False
 		End If
 
