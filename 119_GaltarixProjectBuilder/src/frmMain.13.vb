@@ -88,9 +88,13 @@ Partial Class frmMain
                     x.LearnsetManagement = clsViewOptions.eLSManagement.eLSMReference Then
                     cDocset = x.Learnset
                     Try
-                        ' Always written as ViewName.xml under the base path. A failure is
+                        ' Written to the same XML path the view is loaded from. A failure is
                         ' reported and the loop continues with the next view.
-                        cDocset.Save(m_ProjOptions.ProjBasePath & "\" & x.ViewName & ".xml")
+                        If Len(m_Project.ViewFDSXmlPath(xL - 1)) = 0 Then
+                            cDocset.Save(m_ProjOptions.ProjBasePath & "\" & x.ViewName & ".xml")
+                        Else
+                            cDocset.Save(m_ProjOptions.ProjBasePath & "\" & m_Project.ViewFDSXmlPath(xL - 1))
+                        End If
                     Catch ex As Exception
                         MsgBox(ex.Message, MsgBoxStyle.Exclamation, m_IOEM.MsgBoxTitle)
                     End Try
@@ -173,6 +177,7 @@ Partial Class frmMain
                         MessageBox.Show(String.Format(WARNING_LoadLearnset, c.ViewName, sPath), m_IOEM.MsgBoxTitle)
                     End If
                 Catch ex
+                    MessageBox.Show(String.Format(WARNING_LoadLearnset, c.ViewName, sPath), m_IOEM.MsgBoxTitle)
                 End Try
             End If
             If c.LearnsetManagement = clsViewOptions.eLSManagement.eLSMReference Then
@@ -199,6 +204,7 @@ Partial Class frmMain
                         MessageBox.Show(String.Format(WARNING_LoadLearnset, c.ViewName, sPath), m_IOEM.MsgBoxTitle)
                     End If
                 Catch ex2
+                    MessageBox.Show(String.Format(WARNING_LoadLearnset, c.ViewName, sPath), m_IOEM.MsgBoxTitle)
                 End Try
             End If
             If c.bSupportInstructions Then
@@ -217,6 +223,7 @@ Partial Class frmMain
                         MessageBox.Show(String.Format(WARNING_SharedTrainset, c.ViewName, c.LearnsetSharedView), m_IOEM.MsgBoxTitle)
                     End If
                 Catch ex3
+                    MessageBox.Show(String.Format(WARNING_SharedTrainset, c.ViewName, c.LearnsetSharedView), m_IOEM.MsgBoxTitle)
                 End Try
             End If
         Next
@@ -361,6 +368,7 @@ Partial Class frmMain
             ' The project is marked modified only when the dialog returns Yes.
             ProjectModified()
         End If
+        dialog.Dispose()
     End Sub
 #End Region
 
@@ -413,6 +421,7 @@ Partial Class frmMain
 
         bAllowUpdateDocuments = False
         dlgResult = dialog.ShowOptionsDialog(m_Project, m_ViewOptions, New MetaWindowWinForms(Me), nStartTab, cXDoc, m_DRMenuCustomization, bAllowUpdateDocuments)
+        dialog.Dispose()
         ' Cancel returns False before any UI is refreshed.
         If dlgResult = DialogResult.Cancel Then
             Return False
