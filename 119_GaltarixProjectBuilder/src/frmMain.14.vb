@@ -370,7 +370,7 @@ Partial Friend Class frmMain
     Private Sub FolderTree_KeyDownEvent(ByVal eventSender As Object, ByVal eventArgs As _IMpsTreeGridEvents_KeyDownEvent) Handles FolderTree.KeyDownEvent
         Select Case eventArgs.keyCode
             Case System.Windows.Forms.Keys.F2
-                If FolderTree.ListIndex >= 0 Then
+                If FolderTree.ListIndex > 0 Then
                     ' --- Change class name
                     FolderTree.StartEdit(FolderTree.ListIndex, 0S)
                 End If
