@@ -168,7 +168,7 @@ Partial Friend Class frmMain
         m_Cols(10) = ColorTranslator.FromOle(&H808000)
 
         ' initialize random colors for remaining classes
-        For i As Integer = 11 To ClassTree.ListCount
+        For i As Integer = 11 To UBound(m_Cols)
             ' Each channel lies between 80 and 208, keeping random colours away from black and
             ' white.
             m_Cols(i) = ColorTranslator.FromOle(RGB(128 * Rnd() + 80, 128 * Rnd() + 80, 128 * Rnd() + 80))
@@ -210,7 +210,7 @@ Partial Friend Class frmMain
 
         InitColors() 'create or retrieve class colors
 
-        ReDim ClassIds(m_Project.ClassCount) 'remember classes of paragraphs
+        ReDim ClassIds(m_Project.MaxClassId) 'remember classes of paragraphs
 
         For CharIndex = 1 To NumCharsTotal - 1
             ' A paragraph ends where the next line starts with a space or tab, or where a line was
@@ -250,7 +250,7 @@ Partial Friend Class frmMain
         ' and is never ranked. Strict comparisons keep the lower class ID on ties. For example,
         ' counts 3, 5, 5 for classes 1 to 3 give best 2 and second 3, and the function then
         ' returns 0.
-        For LineIndex = 1 To m_Project.ClassCount
+        For LineIndex = 1 To UBound(ClassIds)
             If ClassIds(LineIndex) > BestConf Then
                 OptConf = BestConf
                 OptClassId = BestClassId
