@@ -141,6 +141,7 @@ Partial Friend Class frmMain
                 FillSelectionListFromClustering() ' create training/learnset with help of clustering results
             End If
         Catch ex As System.Exception
+            MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
