@@ -638,11 +638,14 @@ Partial Friend Class frmMain
                                 End If
                             End If
                             '' load any layout classes that are needed for this document
-                            Dim LayoutSequence As CscXDocSequence = oXDoc.DocSequences.ItemByIndex(0)
-                            LayoutSequence.MergeDocument(xpagesequence, 1, 1)
+                            If Not DocSeq Is Nothing Then
+                                Dim LayoutSequence As CscXDocSequence = oXDoc.DocSequences.ItemByIndex(0)
+                                LayoutSequence.MergeDocument(xpagesequence, 1, 1)
+                            End If
 
                             Try
                                 DocRef = oSampleSet.AddByDocNode(oDocNode, False, DocSeq)
+                                IsToBeSaved = True
                             Catch 'If the DocNode does not fit in the PageSequence, adding it to the SampleSet will fail.
                             End Try
                         End If
