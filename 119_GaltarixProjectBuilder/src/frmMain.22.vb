@@ -100,7 +100,11 @@ Partial Friend Class frmMain
         Else
             ' Classification inconsistent when running BP vs Cascade IPTR 367189
             If oDocNode.ClsClassID > 0 Then
-                sClassname = m_Project.ClassByID(oDocNode.ClsClassID).Name
+                If m_Project.ClassByID(oDocNode.ClsClassID) Is Nothing Then
+                    sClassname = "<" & MESSAGE_ClassDeleted & ">"
+                Else
+                    sClassname = m_Project.ClassByID(oDocNode.ClsClassID).Name
+                End If
             Else
                 sClassname = ""
             End If
@@ -395,8 +399,11 @@ Partial Friend Class frmMain
                     CtlFileLists.XRootFolder.SetFolderAccessPermissions(Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.XferAccess_None)
                     ' Single-document mode is switched on only around the InitializeBatch event.
                     CtlFileLists.XRootFolder.SetSingleDocumentMode(True)
-                    m_Project.RaiseEventApplicationInitializeBatch(CtlFileLists.XRootFolder)
-                    CtlFileLists.XRootFolder.SetSingleDocumentMode(False)
+                    Try
+                        m_Project.RaiseEventApplicationInitializeBatch(CtlFileLists.XRootFolder)
+                    Finally
+                        CtlFileLists.XRootFolder.SetSingleDocumentMode(False)
+                    End Try
                 Case "Batch_Open"
                     CtlFileLists.XRootFolder.SetFolderAccessPermissions(Galtarix.Cascade.XDoc.CscXFolderAccessPermissions.XferAccess_Full)
                     m_Project.RaiseEventBatchOpen(CtlFileLists.XRootFolder)
