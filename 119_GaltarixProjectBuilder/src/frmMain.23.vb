@@ -242,7 +242,7 @@ Partial Friend Class frmMain
                     Next
                 Else
                     For iPage = 0 To XDoc.Pages.Count - 1
-                        If (XDoc.CDoc.Pages.ItemByIndex(iPage).LongTag = 1) And Not XDoc.Pages.ItemByIndex(0).OCRPerformed Then    'OCR necessary for this page?
+                        If (XDoc.CDoc.Pages.ItemByIndex(iPage).LongTag = 1) And Not XDoc.Pages.ItemByIndex(iPage).OCRPerformed Then    'OCR necessary for this page?
                             If (Not XDoc.CDoc.SourceFiles.ItemByIndex(XDoc.CDoc.Pages.ItemByIndex(iPage).IndexOfSourceFile).FileType = "PDF") Then
                                 m_bOCRRequired = True
                             End If
