@@ -46,6 +46,7 @@ Partial Friend Class frmMain
             Dim lFolderAccessPermissions As UInteger
 
             oXDoc = oXDocNode.XDoc
+            If oXDoc Is Nothing = False Then
             Dim rootFolder As CscXFolder = HelperFunctions.GetRootFolder(oXDoc)
             ' The current permissions are saved here and written back in the Finally block, so the
             ' 0 set below holds only while classification and extraction run. Without a root
@@ -57,7 +58,6 @@ Partial Friend Class frmMain
                 lFolderAccessPermissions = rootFolder.GetFolderAccessPermissions
                 rootFolder.SetFolderAccessPermissions(0)
             End If
-            If oXDoc Is Nothing = False Then
 
                 'disable control manager for classification progress bar 
                 'in extraction designer mode (viewer)
