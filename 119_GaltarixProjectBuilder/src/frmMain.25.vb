@@ -188,7 +188,8 @@ Partial Friend Class frmMain
         Dim oOldTrainingDir As System.IO.DirectoryInfo
         oOldTrainingDir = New System.IO.DirectoryInfo(oOldProjFolder & "\Training")
         Dim oOldDir As System.IO.DirectoryInfo
-        ' This throws if the old project has no Training folder.
+        ' Training data is copied only if the old project has a Training folder.
+        If oOldTrainingDir.Exists Then
         For Each oOldDir In oOldTrainingDir.GetDirectories
             ' Data in "Default" goes straight into the base class training path. Any other folder
             ' keeps its name as a subfolder there.
@@ -198,6 +199,7 @@ Partial Friend Class frmMain
                 CopyDirectory(oOldDir.FullName, sLearning & "\" & oOldDir.Name)
             End If
         Next
+        End If
 
         DisplayStatusMessage(FrmMainResources.frmMain_lng.STATUS_SavingProject)
         ' Saving comes last so the converted project holds the deleted views, new samples and
