@@ -269,6 +269,8 @@ Partial Friend Class frmMain
                     ' PDF folders are not classified here. The function returns False without a
                     ' message.
                     Case clsTestFolder.eFileType.ftPDF
+                        m_FDSEvent = Nothing
+                        Cursor = Cursors.Default
                         OnRefSetResultMatrix = False
                         Exit Function
                     Case clsTestFolder.eFileType.ftXFD
@@ -322,6 +324,8 @@ Partial Friend Class frmMain
             utmMain.Enabled = True
             m_bIgnoreToolEvents = False
             DisplayStatusMessage()
+            m_FDSEvent = Nothing
+            Cursor = Cursors.Default
             ' These two error numbers end silently with False. Any other error shows a warning
             ' box.
             If Err.Number = -2147479532 Or Err.Number = -2147479530 Then
