@@ -58,10 +58,10 @@ Partial Friend Class frmNewProject
             txtProjRoot.Text = Galtarix.Shared.Registry.Instance.GetUserSettings(REG_ROOT, REG_SEC_SETTINGS, "ProjBasePath", "C:\")
         End If
         ' Import learnsets for Layout
-        txtLayoutExt.Text = "tif"
+        txtLayoutExt.Text = Galtarix.Shared.Registry.Instance.GetUserSettings(REG_ROOT, REG_SEC_SETTINGS, "LayoutClsExt", "tif")
         txtLayoutPath.Text = Galtarix.Shared.Registry.Instance.GetUserSettings(REG_ROOT, REG_SEC_SETTINGS, "LayoutCLSPath", "C:\")
         ' Import learnsets for Content
-        txtContentExt.Text = "txt"
+        txtContentExt.Text = Galtarix.Shared.Registry.Instance.GetUserSettings(REG_ROOT, REG_SEC_SETTINGS, "ContentClsExt", "txt")
         txtContentPath.Text = Galtarix.Shared.Registry.Instance.GetUserSettings(REG_ROOT, REG_SEC_SETTINGS, "ContentCLSPath", "C:\")
 
         ' The stored text must parse as an integer. The value written on Finish is the numeric
@@ -105,7 +105,7 @@ Partial Friend Class frmNewProject
 
     Private Sub btnFinish_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnFinish.Click
         Dim bSyncViews As Boolean = False
-        If txtProjName.Text.Length = 0 Then
+        If GetProjName().Length = 0 Then
             MsgBox(m_oResMgr.GetString("EmptyProjectName"), MsgBoxStyle.Exclamation, m_IOEM.MsgBoxTitle)
             Return
         End If
@@ -155,7 +155,8 @@ Partial Friend Class frmNewProject
                 MsgBox(m_oResMgr.GetString("RecursivePath"), MsgBoxStyle.Exclamation, m_IOEM.MsgBoxTitle)
                 Return
             End If
-        ElseIf chkImportForLayoutCLS.Checked AndAlso (InStr(txtProjRoot.Text, txtLayoutPath.Text) > 0) Then
+        End If
+        If chkImportForLayoutCLS.Checked AndAlso (InStr(txtProjRoot.Text, txtLayoutPath.Text) > 0) Then
             MsgBox(m_oResMgr.GetString("RecursivePath"), MsgBoxStyle.Exclamation, m_IOEM.MsgBoxTitle)
             Return
         End If
