@@ -231,7 +231,7 @@ Public Class frmPrecisionRecall
 		Dim s As String
 
         Dim Delimiter As String
-		Dim ts As System.IO.StreamWriter
+		Dim ts As System.IO.StreamWriter = Nothing
 
         Try
             With SaveFileDialog1
@@ -290,6 +290,7 @@ Public Class frmPrecisionRecall
             ' The cursor is reset before the error dialog is shown.
             Cursor = Cursors.Default
             Galtarix.Shared.dlgErrorMessage.ShowErrorEx(Ex, "", "")
+            If ts IsNot Nothing Then ts.Dispose()
         End Try
 
 	End Sub
@@ -299,7 +300,7 @@ Public Class frmPrecisionRecall
 	End Sub
 
     Public Sub mnSaveDetails_Click(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles mnSaveDetails.Click
-        Dim ts As System.IO.StreamWriter
+        Dim ts As System.IO.StreamWriter = Nothing
 
         Dim Delimiter As String
 
@@ -337,6 +338,7 @@ Public Class frmPrecisionRecall
         Catch Ex As Exception
             Cursor = Cursors.Default
             Galtarix.Shared.dlgErrorMessage.ShowErrorEx(Ex, "", "")
+            If ts IsNot Nothing Then ts.Dispose()
         End Try
     End Sub
 
