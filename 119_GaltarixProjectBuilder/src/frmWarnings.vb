@@ -17,6 +17,7 @@ Public Class frmWarnings
         ' Multiline lets long messages and hints wrap instead of being cut off.
         Me.TreeUpgrade.Override.Multiline = Infragistics.Win.DefaultableBoolean.True
         Me.TreeMisc.Override.Multiline = Infragistics.Win.DefaultableBoolean.True
+        Me.KeyPreview = True
 
         Dim i As Integer
         Dim oWarn As Galtarix.Cascade.Project.CscProjectWarning
@@ -55,6 +56,7 @@ Public Class frmWarnings
     Private Sub frmWarnings_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Labels wrap at the tree width minus 90 pixels, e.g. a 400-pixel tree gives 310.
         Me.TreeUpgrade.Override.MaxLabelWidth = Me.TreeUpgrade.Width - 90
+        Me.TreeMisc.Override.MaxLabelWidth = Me.TreeMisc.Width - 90
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
