@@ -59,6 +59,7 @@ Public Class dlgDictionarySettings
             If m_bMustReimport Or m_bChanged Then
                 bReturn = True
                 m_bChanged = False
+                m_bMustReimport = False
             End If
         End If
 
