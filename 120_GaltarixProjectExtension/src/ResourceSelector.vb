@@ -48,6 +48,9 @@ Public Class ResourceSelector
             End If
             Me.Cursor = oldCursor
 
+        Else
+            'No resource is set, so clear any errors that were set previously.
+            ep1.SetError(importFileTextBox, String.Empty)
         End If
     End Sub
 
