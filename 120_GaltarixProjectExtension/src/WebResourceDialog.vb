@@ -22,9 +22,8 @@ Public Class WebResourceDialog
                 ' accepts relative text, including an empty string. The catch turns that into a
                 ' rejection.
                 Try
-                    ' This is stricter than btnOk_Click, which does not require a well-formed
-                    ' original string. Text that passes there can still yield Nothing here, and
-                    ' closing is then refused.
+                    ' This matches the check in btnOk_Click, which also requires a well-formed
+                    ' original string, so text that passes there yields a Uri here.
                     hasCorrectScheme = (result.IsWellFormedOriginalString() _
                                         AndAlso (result.Scheme = Uri.UriSchemeHttp _
                                                  Or result.Scheme = Uri.UriSchemeHttps _
@@ -122,7 +121,8 @@ Public Class WebResourceDialog
         If UseSpecificUserCredentials() _
         AndAlso TextBoxUser.TextLength = 0 _
         AndAlso MessageBox.Show(text:=WebResourceDialog_lng.QuestionNoUserSet, caption:=WebResourceDialog_lng.TitleNoUserSet, buttons:=MessageBoxButtons.YesNo, icon:=MessageBoxIcon.Question) = DialogResult.No Then
-            ShowResultIcon(greenTest:=True, message:=String.Empty)
+            ErrorProvider1.SetError(UriInputText, String.Empty)
+            pictureGreenTick.Visible = False
             Return
         End If
 
@@ -169,6 +169,7 @@ Public Class WebResourceDialog
             isValid = Uri.TryCreate(UriInputText.Text, UriKind.RelativeOrAbsolute, result)
 
             isValid = (isValid _
+                       AndAlso result.IsWellFormedOriginalString() _
                        AndAlso (result.Scheme = Uri.UriSchemeHttp _
                                 Or result.Scheme = Uri.UriSchemeHttps _
                                 Or result.Scheme = Uri.UriSchemeFtp))
