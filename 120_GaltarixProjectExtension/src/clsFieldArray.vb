@@ -208,6 +208,14 @@ Public Class clsFieldArray
     End Sub
 
     Public Sub ClearFieldsArray()
+        Dim nIdx As Integer
+        Dim objField As ctlField
+        For nIdx = List.Count - 1 To 0 Step -1
+            objField = CType(List(nIdx), ctlField)
+            CType(objField.Tag, Field).ControlIndex = -1
+            HostForm.Controls.Remove(objField)
+            objField.Dispose()
+        Next nIdx
         List.Clear()
     End Sub
 
@@ -448,7 +456,8 @@ Public Class clsFieldArray
 
         For nIdx = 1 To m_Fields.Count
             oField = m_Fields.ItemByIndex(nIdx)
-            ' Needs each Field in m_Fields to have a control at its ControlIndex.
+            ' Fields without a control have a negative ControlIndex and are skipped.
+            If (oField.ControlIndex < 0) Then Continue For
             CType(List(oField.ControlIndex), ctlField).RefreshTableLabel()
         Next nIdx
     End Sub
@@ -468,6 +477,7 @@ Public Class clsFieldArray
 
         For nIdx = 1 To m_Fields.Count
             oField = CType(m_Fields.ItemByIndex(nIdx), Field)
+            If (oField.ControlIndex < 0) Then Continue For
             objField = CType(List(oField.ControlIndex), ctlField)
 
             If (objField.Enabled = True And objField.Trainable = True And objField.FieldDef.ShowInTrainingDialog = True) Then
@@ -564,6 +574,7 @@ Public Class clsFieldArray
             AddHandler objField.DisplayContextMenu, AddressOf Field_DisplayContextMenu
             Return objField
         Else
+            oField.ControlIndex = -1
             Return Nothing
         End If
 
