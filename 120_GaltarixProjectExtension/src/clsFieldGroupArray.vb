@@ -76,14 +76,17 @@ Public Class clsFieldGroupArray
                 AddHandler oFieldGroupCtl.FieldLeave, AddressOf FieldGroup_FieldLeave
                 AddHandler oFieldGroupCtl.FieldSuppressTrainingChanged, AddressOf FieldGroup_SuppressTrainingChanged
                 AddHandler oFieldGroupCtl.FieldExtractionEnter, AddressOf FieldGroup_ExtractionFieldEnter
+                AddHandler oFieldGroupCtl.FieldExtractionLeave, AddressOf FieldGroup_ExtractionFieldLeave
                 AddHandler oFieldGroupCtl.DisplayContextMenu, AddressOf FieldGroup_DisplayContextMenu
             Else
+                oFieldGroup.ControlIndex = -1
                 nControlOffset = nControlOffset + 1
             End If
 
             ' The stored setting is applied here so that new controls match what the
             ' AllowFieldEditing property last set.
             oFieldGroupCtl.AllowFieldEditing(m_bAllowFieldEditing)
+            If oFieldGroup.ControlIndex < 0 Then oFieldGroupCtl.Dispose()
 
 
         Next
@@ -208,12 +211,12 @@ Public Class clsFieldGroupArray
         Next
 
         ' If no later group took a field, the first group in list order that can select its
-        ' last field gets the focus.
+        ' first field gets the focus.
         If Not bSelected Then
             For i As Integer = 0 To List.Count - 1
                 Dim oFGCtl As ctlFieldGroup = CType(List(i), ctlFieldGroup)
 
-                If oFGCtl.SelectLastField Then
+                If oFGCtl.SelectFirstField Then
                     Exit For
                 End If
             Next
@@ -544,6 +547,7 @@ Public Class clsFieldGroupArray
 
         For i = 1 To m_oFieldGroups.v.Count
             oFieldGroup = CType(m_oFieldGroups.v.ItemByIndex(i), FieldGroup)
+            If oFieldGroup.ControlIndex < 0 Then Continue For
             ' This depends on ControlIndex matching the list position. DeleteFieldGroup
             ' renumbers the indexes to keep that true.
             oFieldGroupCtl = CType(List(oFieldGroup.ControlIndex), ctlFieldGroup)
