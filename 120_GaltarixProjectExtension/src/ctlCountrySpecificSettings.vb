@@ -187,7 +187,7 @@ Public Class ctlCountrySpecificSettings
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub uneRounding_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uneRounding.ValueChanged
-        If m_bInitializing = False Then
+        If m_bInitializing = False AndAlso lstCountries.SelectedIndex >= 0 Then
             ' The editor limits the value to 0.01 through 0.99.
             CType(m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex), CscCountrySetting).MaxRoundingError = CType(uneRounding.Value, Double)
             RaiseEvent Modified()
@@ -201,7 +201,7 @@ Public Class ctlCountrySpecificSettings
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub cmbRoundingMode_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbRoundingMode.ValueChanged
-        If m_bInitializing = False Then
+        If m_bInitializing = False AndAlso lstCountries.SelectedIndex >= 0 Then
             ' The combo position is cast straight to the enum, so item i must be the rounding mode
             ' whose value is i.
             CType(m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex), CscCountrySetting).RoundingMode = CType(cmbRoundingMode.SelectedIndex, CscRoundingMode)
@@ -360,7 +360,7 @@ Public Class ctlCountrySpecificSettings
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub optTaxModel_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optTaxModel.ValueChanged
-        If m_bInitializing = False Then
+        If m_bInitializing = False AndAlso lstCountries.SelectedIndex >= 0 Then
             Dim oCS As CscCountrySetting = CType(m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex), CscCountrySetting)
 
             If optTaxModel.CheckedIndex = 0 Then

@@ -7,7 +7,8 @@ Imports Infragistics.Win.UltraWinListView
 
 ' The invoice project's dialogs as the designer's invoice setup (dlgSetupInvoiceProject) opens them: the amount
 ' validation (dlgInvoiceValidation) with its countries and the fields of its tax model in the grid, and the import of
-' knowledge bases (dlgOldImportKnowledgeBase).
+' knowledge bases (dlgOldImportKnowledgeBase). The country-specific settings page (ctlCountrySpecificSettings) with
+' its last country removed.
 Public Class InvoiceSetupTests
 
     Private ReadOnly vatCountry As Integer = New Globalization.RegionInfo("DE").GeoId
@@ -131,6 +132,30 @@ Public Class InvoiceSetupTests
 
         Assert.Equal(0, listed)
         Assert.False(imported)
+    End Sub
+
+    <Fact>
+    Public Sub CountrySettingsPage_LastCountryRemoved_RoundingAndTaxModelStillEditable()
+        Dim invoice As CscClass = Nothing
+        Dim project As CscProject = Host.ProjectWithFields(invoice)
+
+        Dim result As DialogResult = Host.OnPage(Of ctlCountrySpecificSettings)(project,
+            Function(page, settings)
+                Do While Host.Find(Of ListBox)(page, "lstCountries").Items.Count > 0
+                    Host.Find(Of UltraButton)(page, "btnRemove").PerformClick()
+                Loop
+                ' No country is left, and the user edits the rounding and the tax model that stay shown.
+                Host.Find(Of UltraNumericEditor)(page, "uneRounding").Value = 0.37
+                Dim mode As UltraComboEditor = Host.Find(Of UltraComboEditor)(page, "cmbRoundingMode")
+                mode.SelectedIndex = mode.Items.Count - 1
+                Dim taxModel As UltraOptionSet = Host.Find(Of UltraOptionSet)(page, "optTaxModel")
+                taxModel.CheckedIndex = 1 - taxModel.CheckedIndex
+                settings.DialogResult = DialogResult.OK
+                Return True
+            End Function)
+
+        Assert.Equal(DialogResult.OK, result)
+        Assert.Equal(0, project.CountrySettings.Count)
     End Sub
 
 End Class
