@@ -1058,7 +1058,12 @@ Public Class ctlDatabaseOptions
             ' updated below.
             MessageBox.Show(actConnection.GetLastError, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
-        SetStateImage(actConnection.State, MpsConnections.ListIndex, MpsConnections)
+        Dim connRow As Integer
+        For connRow = 0 To MpsConnections.ListCount - 1
+            If MpsConnections.ItemDataString(connRow) = connectionName Then
+                SetStateImage(actConnection.State, connRow, MpsConnections)
+            End If
+        Next
         RefreshDbStateByConnection(actConnection)
     End Sub
 
