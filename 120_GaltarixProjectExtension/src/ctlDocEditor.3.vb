@@ -520,7 +520,7 @@ Partial Public Class ctlDocEditor
                                     oXDocWord2 = oXDocTextLine.Words.ItemByIndex(iTextIndex)
 
                                     ' Create one string composed of this word and the following words
-                                    sWordText &= oXDocWord2.Text
+                                    sWordText &= " " & oXDocWord2.Text
                                     If oXDocField.Text = sWordText Then
                                         oXDocFieldAlternative = oXDocField.Alternatives.Create()
                                         oXDocFieldAlternative.Left = oXDocWord.Left
