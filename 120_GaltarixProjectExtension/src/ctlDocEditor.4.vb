@@ -204,6 +204,7 @@ Partial Public Class ctlDocEditor
 
             ' A document without representations shows no word zones.
             If m_oXDoc.Representations.Count = 0 Then
+                m_bIgnoreViewerEvents = False
                 Return
             End If
 
