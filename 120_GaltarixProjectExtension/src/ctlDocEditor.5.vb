@@ -291,7 +291,7 @@ Partial Public Class ctlDocEditor
         Else
             m_CurrentFieldName = Nothing
         End If
-        If sFieldName.Length = 0 Then
+        If sFieldName Is Nothing OrElse sFieldName.Length = 0 Then
             m_InternalField = Nothing
         ElseIf Me.m_oExtrFields Is Nothing Then
             m_InternalField = Nothing
@@ -320,7 +320,7 @@ Partial Public Class ctlDocEditor
         End If
         If m_oXDoc Is Nothing Then
             m_InternalField = Nothing
-        ElseIf sFieldName.Length = 0 Then
+        ElseIf sFieldName Is Nothing OrElse sFieldName.Length = 0 Then
             m_InternalField = Nothing
         ElseIf Me.m_oXDocFields Is Nothing Then
             m_InternalField = Nothing
@@ -433,7 +433,7 @@ Partial Public Class ctlDocEditor
 
     Private Function GetZoneByWordIndex(ByVal nWIdx As Integer) As MpsSelectionZone
         Dim oZone As MpsSelectionZone, i As Integer
-        For i = 0 To MpsViewer1.Zones.SelectedZonesCount - 1
+        For i = 0 To MpsViewer1.Zones.Count - 1
             oZone = MpsViewer1.Zones.Item(i)
             If nWIdx = oZone.Longtag Then
                 Return oZone
@@ -623,7 +623,7 @@ Partial Public Class ctlDocEditor
         MpsViewer1.Zones.Clear()
         For c0 = 0 To Me.m_oTable.Rows.Count - 1
             oRow = Me.m_oTable.Rows.ItemByIndex(c0)
-            If oRow.StartPage <= 0 AndAlso oRow.Width(oRow.StartPage) > 0 Then
+            If oRow.StartPage <= Me.m_CurrentDisplayPage AndAlso oRow.Width(Me.m_CurrentDisplayPage) > 0 Then
                 oZone = MpsViewer1.Zones.Append(oRow.Left(Me.m_CurrentDisplayPage), oRow.Top(Me.m_CurrentDisplayPage), oRow.Width(Me.m_CurrentDisplayPage), oRow.Height(Me.m_CurrentDisplayPage))
                 ' For better readability at zoom factors above 100 percent, only highlight the tables `rows and/or columns
                 If c0 Mod 2 = 1 Then
