@@ -173,7 +173,7 @@ Public Class ctlDocReviewFolderRules
             If e.RowArea = Infragistics.Win.UltraWinGrid.RowArea.Cell Then
                 ' A double-click on the name cell is left to in-place editing and does not open
                 ' the properties dialog.
-                If DocReviewRulesGrid.ActiveCell.Column.Index = 0 Then Exit Sub
+                If DocReviewRulesGrid.ActiveCell IsNot Nothing AndAlso DocReviewRulesGrid.ActiveCell.Column.Index = 0 Then Exit Sub
             End If
             Call OnFolderStructureRuleProperties()
         End If
