@@ -293,7 +293,7 @@ Public Class ctlDocumentReviewRules
             Me.DocReviewRulesGrid.Rows(iRuleIndex).Cells(0).Tag = oDocReviewRule
         Next
 
-        ChangeToolbarButtonState(False, True)
+        ChangeToolbarButtonState(True, True)
     End Sub
 
     'FUNCTION:      InitDocReviewRulesGridRow
