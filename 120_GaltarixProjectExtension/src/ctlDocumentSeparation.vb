@@ -536,27 +536,33 @@ Public Class ctlDocumentSeparation
     Private Sub InternalImportTextClsModel(strTextClsModelImportPath As String, TargetPath As String)
         Dim targetFilePath As String = String.Empty
         Dim extension As String = Path.GetExtension(strTextClsModelImportPath)
-        ' The extension check is case-sensitive. Files ending in anything other than lower-case
-        ' .mod or .afc are skipped silently. An .afc file is extracted as an archive like the
+        ' The extension check ignores case. Files ending in anything other than .mod or .afc
+        ' are skipped silently. An .afc file is extracted as an archive like the
         ' layout model.
-        If extension.Equals(".mod") Then
+        If extension.Equals(".mod", StringComparison.OrdinalIgnoreCase) Then
             targetFilePath = TargetPath + "\TextClassifier.mod"
             File.Copy(strTextClsModelImportPath, targetFilePath)
-        ElseIf extension.Equals(".afc") Then
+        ElseIf extension.Equals(".afc", StringComparison.OrdinalIgnoreCase) Then
             InternalImportLayoutClsModel(strTextClsModelImportPath, TargetPath)
         End If
     End Sub
 
     Private Sub InternalImportDocSepModel(strDocSepModelImportPath As String, TargetPath As String)
         Dim zip As ZipFile = New ZipFile(strDocSepModelImportPath)
-        zip.ExtractAll(TargetPath, True)
-        zip.Dispose()
+        Try
+            zip.ExtractAll(TargetPath, True)
+        Finally
+            zip.Dispose()
+        End Try
     End Sub
 
     Private Sub InternalImportLayoutClsModel(strLayoutClsModelImportPath As String, TargetPath As String)
         Dim zip As ZipFile = New ZipFile(strLayoutClsModelImportPath)
-        zip.ExtractAll(TargetPath, True)
-        zip.Dispose()
+        Try
+            zip.ExtractAll(TargetPath, True)
+        Finally
+            zip.Dispose()
+        End Try
     End Sub
 
     Private Function FindTextClsModel(SrcPath As String, ByRef bCancelImport As Boolean) As String
