@@ -228,11 +228,12 @@ Public Class ctlField
         If m_Selected Then
             ' A 2-pixel pen drawn 1 pixel in from each edge fills the SELECTION_OFFSET margin
             ' without covering child controls.
-            Dim oPen As New Pen(ULTRAWINGRID_BACKCOLOR, SELECTION_OFFSET)
+            Using oPen As New Pen(ULTRAWINGRID_BACKCOLOR, SELECTION_OFFSET)
             oGraphics.DrawLine(oPen, 1, 1, Me.Width - 1, 1)
             oGraphics.DrawLine(oPen, 1, 1, 1, Me.Height - 1)
             oGraphics.DrawLine(oPen, 1, Me.Height - 1, Me.Width - 1, Me.Height - 1)
             oGraphics.DrawLine(oPen, Me.Width - 1, 1, Me.Width - 1, Me.Height - 1)
+            End Using
         End If
     End Sub
 
@@ -261,12 +262,12 @@ Public Class ctlField
         ' Also disables the label, so Deactivated reports True after FieldReadOnly(True).
         lblFieldName.Enabled = Not bVal
         txtFieldVal.ReadOnly = bVal
-        txtFieldVal.Appearance.BackColor = SystemColors.ControlLight
+        txtFieldVal.Appearance.BackColor = If(bVal, SystemColors.ControlLight, Color.White)
     End Sub
 
     Private Sub InternalShowConfidence()
         Dim nIntervalLength As Integer
-        Dim nThreshold As Integer
+        Dim nThreshold As Integer = -1
 
         ' The bar is laid out only for a non-table field. It sits on the bottom edge of the value
         ' row: txtValid is the full-width track, and txtPercent is the filled part drawn over it.
@@ -525,7 +526,7 @@ Public Class ctlField
             RaiseEvent SelectNext(lblFieldName.Text)
         ElseIf e.KeyCode = Keys.Escape Then
             ' Restore field value
-            txtFieldVal.Text = m_FieldVal.Text
+            txtFieldVal.Text = If(m_FieldVal Is Nothing, "", m_FieldVal.Text)
         End If
     End Sub
 
