@@ -45,6 +45,7 @@ Partial Public Class ctlFieldFormatter
         ' Select the first row so Rename, Remove and Properties act on an item straight after
         ' load.
         If MpsFormatterList.ListCount > 0 Then
+            MpsFormatterList.ListIndex = 0
             MpsFormatterList.Selected(0) = True
         End If
 
