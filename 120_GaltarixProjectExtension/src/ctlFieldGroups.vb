@@ -147,10 +147,9 @@ Public Class ctlFieldGroups
             Return m_bAllowFieldEditing
         End Get
         Set(ByVal Value As Boolean)
-            ' Before the first DisplayFields call the value is dropped, so the getter keeps
-            ' returning the previous value.
+            ' Before the first DisplayFields call the value is kept and applied by DisplayFields.
+            m_bAllowFieldEditing = Value
             If m_oFieldGroups IsNot Nothing Then
-                m_bAllowFieldEditing = Value
                 m_oFieldGroups.AllowFieldEditing = Value
             End If
         End Set
@@ -180,6 +179,7 @@ Public Class ctlFieldGroups
         ' again for each field.
         Me.SuspendLayout()
         m_oFieldGroups.DisplayFieldGroups(oFieldGroups, oXDoc, oProj, oClass, bShowExtractionFields, bShowXDocFields, oParent)
+        m_oFieldGroups.AllowFieldEditing = m_bAllowFieldEditing
         Me.ResumeLayout(False)
         m_bOnInit = False
 
