@@ -545,7 +545,7 @@ Public Class ctlFolderValidationRules
                 dataRow = DataSet.Tables(VALRULES).Rows.Add(rowVals)
             End If
         Else
-            oValRule = HaveSingleFieldValidationRule(gridItm.m_GlobalColumnID, True, m_oFolder)
+            oValRule = HaveSingleFieldValidationRule(m_oProject.GlobalColumns.ItemByID(gridItm.m_GlobalColumnID).DisplayNameLocalizations.Default, True, m_oFolder, gridItm.m_FieldName)
             If oValRule Is Nothing Then
                 oValRule = New CscValidationRule
                 oValRule.SingleFieldRule = True
@@ -718,9 +718,9 @@ Public Class ctlFolderValidationRules
 
     ''' <summary>
     ''' Returns the first single-field rule whose only dependent field is FieldName and whose table
-    ''' flag matches, or Nothing if there is none.
+    ''' flag (and, for a table rule, table name) matches, or Nothing if there is none.
     ''' </summary>
-    Private Function HaveSingleFieldValidationRule(ByVal FieldName As String, ByVal bIsTableRule As Boolean, ByVal oDocFolder As CscFolderDef) As CscValidationRule
+    Private Function HaveSingleFieldValidationRule(ByVal FieldName As String, ByVal bIsTableRule As Boolean, ByVal oDocFolder As CscFolderDef, Optional ByVal TableName As String = Nothing) As CscValidationRule
         Dim i As Integer
         Dim oFldDef As CscFolderFieldDef
         Dim oValRule As CscValidationRule
@@ -734,7 +734,7 @@ Public Class ctlFolderValidationRules
                     Continue For
                 End If
                 If oValRule.DependentFieldName(0) = FieldName Then
-                    If oValRule.IsTableRule = bIsTableRule Then
+                    If oValRule.IsTableRule = bIsTableRule AndAlso (Not bIsTableRule OrElse oValRule.TableName = TableName) Then
                         Return oValRule
                     End If
                 End If
