@@ -423,14 +423,14 @@ Partial Public Class ctlImageCleanupProfiles
                 MsgBox(String.Format(ctlImageCleanupProfiles_lng.ProfileExists, oldName), _
                         MsgBoxStyle.OkOnly, MsgBoxTitle)
             Else
-                ' The rename goes into the working copy only. The refresh reselects by row
-                ' position, not by ID.
+                ' The rename goes into the working copy only. The refresh reselects by ID,
+                ' not by row position.
                 profile.Name = newName
 
                 'Cause something to be saved
                 RaiseEvent SettingsChanged()
 
-                ProfileList_Update(-1, e.index)
+                ProfileList_Update(profileId, -1)
             End If
 
         Catch oExp As Exception
