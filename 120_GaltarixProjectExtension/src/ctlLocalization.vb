@@ -201,7 +201,7 @@ Public Class ctlLocalization
 
         If gridProjectLanguages.Selected.Rows.Count = 1 Then
             Dim dlg As New dlgExportLocalization
-            sLangId = gridProjectLanguages.ActiveRow.Cells(nCOLLANGUAGEID).Text
+            sLangId = gridProjectLanguages.Selected.Rows(0).Cells(nCOLLANGUAGEID).Text
             ' One selected row exports to a file chosen in the dialog. Several rows export through
             ' ExportLocalizations2 without asking for a file.
             sFileName = dlg.ShowExportLocalizationDialog(m_oProject, MsgBoxTitle, sLangId, Me)
@@ -397,6 +397,9 @@ Public Class ctlLocalization
         For i As Integer = 0 To e.Rows.Length - 1
             nRowIndexes.Add(e.Rows(i).Index)
         Next
+        ' InternalDeleteLanguage removes the rows from UltraDataSource1 itself, so the grid's own
+        ' deletion does not go ahead.
+        e.Cancel = True
         InternalDeleteLanguage(nRowIndexes)
     End Sub
 

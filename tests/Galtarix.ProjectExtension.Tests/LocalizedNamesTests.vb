@@ -5,7 +5,7 @@ Imports Infragistics.Win.UltraWinGrid
 ' The names of a menu entry and of a global column by language (dlgGlobalMenuSettings, dlgGlobalColumnSettings): a
 ' language picked from a row's list is the language of that row's name when the dialog is closed with OK. The
 ' project's languages added on the Localization page (ctlLocalization) are listed there after the project is saved
-' and opened again.
+' and opened again; a language whose deletion is cancelled stays listed.
 Public Class LocalizedNamesTests
 
     Public Sub New()
@@ -83,6 +83,32 @@ Public Class LocalizedNamesTests
                 Return True
             End Function)
         Assert.Equal({"Oromo/om", "Pashto/ps"}, listed)
+    End Sub
+
+    <Fact>
+    Public Sub LocalizationPage_DeletionCancelled_LanguageStaysListed()
+        Dim invoice As CscClass = Nothing
+        Dim project As CscProject = Host.ProjectWithFields(invoice)
+        Dim listed As String() = Nothing
+        Host.OnPage(Of ctlLocalization)(project, AddingLanguage(0, "Oromo"),
+            Function(page, settings)
+                Host.Later(page, Sub() Host.Find(Of UltraGrid)(page, "gridProjectLanguages").Rows(0).Delete())
+                Return True
+            End Function,
+            Function(page, settings)
+                ' Asked whether to delete the language, the user cancels.
+                Dim question As Form = Host.TopFormOtherThan(settings)
+                If question Is Nothing Then Return False
+                question.DialogResult = DialogResult.Cancel
+                Return True
+            End Function,
+            Function(page, settings)
+                If Host.TopFormOtherThan(settings) IsNot Nothing Then Return False
+                listed = Host.Find(Of UltraGrid)(page, "gridProjectLanguages").Rows.Cast(Of UltraGridRow)().Select(Function(r) r.Cells(0).Text & "/" & r.Cells(1).Text).ToArray()
+                settings.DialogResult = DialogResult.Cancel
+                Return True
+            End Function)
+        Assert.Equal({"Oromo/om"}, listed)
     End Sub
 
 End Class
