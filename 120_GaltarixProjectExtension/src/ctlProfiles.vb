@@ -212,11 +212,11 @@ Public Class ctlProfiles
             DoProperties(ProfileList.ItemData(ProfileList.ListIndex), False)
         End If
 
-        If (e.keyCode = 38 Or e.keyCode = 33) Then
+        If (e.keyCode = 38 Or e.keyCode = 33) AndAlso ProfileList.ListIndex > 0 Then
             CheckReadOnlyProfileStatus(ProfileList.ItemData(ProfileList.ListIndex - 1))
         End If
 
-        If (e.keyCode = 40 Or e.keyCode = 34) Then
+        If (e.keyCode = 40 Or e.keyCode = 34) AndAlso ProfileList.ListIndex < ProfileList.ListCount - 1 Then
             CheckReadOnlyProfileStatus(ProfileList.ItemData(ProfileList.ListIndex + 1))
         End If
     End Sub
@@ -234,7 +234,7 @@ Public Class ctlProfiles
             _mpsRecogProfiles.Append(profile)
         End If
 
-        If (DoProperties(profile.ID, True) <> DialogResult.OK) Then
+        If profile IsNot Nothing AndAlso DoProperties(profile.ID, True) <> DialogResult.OK Then
             _mpsRecogProfiles.RemoveById(profile.ID)
         End If
     End Sub
@@ -658,7 +658,7 @@ Public Class ctlProfiles
             _mpsRecogProfiles.Append(profile)
         End If
 
-        If (DoProperties(profile.ID, True) <> DialogResult.OK) Then
+        If profile IsNot Nothing AndAlso DoProperties(profile.ID, True) <> DialogResult.OK Then
             _mpsRecogProfiles.RemoveById(profile.ID)
         End If
 
