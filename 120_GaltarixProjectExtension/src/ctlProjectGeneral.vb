@@ -565,7 +565,7 @@ Public Class ctlProjectGeneral
 
         ' The dialog works on the current project, but its check boxes are filled from the cached
         ' fields below, not from the project.
-        Dim dialog As New dlgAdvancedOnlineLearning(m_Project, useDocumentSeparation, Galtarix.Transformation.Product.ConfigurationProvider.GetConfigurationType() = 65535)     'Barracuda
+        Using dialog As New dlgAdvancedOnlineLearning(m_Project, useDocumentSeparation, Galtarix.Transformation.Product.ConfigurationProvider.GetConfigurationType() = 65535)     'Barracuda
 
         dialog.chkEnableProblemReporting.Checked = m_ProblemReporting
         dialog.chkEnableExtractionOnlineLearning.Checked = m_ExtractionOnlineLearning
@@ -659,7 +659,7 @@ Public Class ctlProjectGeneral
             Try
                 m_ClassificationOnlineLearningMaxDocCount = Convert.ToInt32(dialog.nudClsMaxDocCount.Value)
             Catch ex As Exception
-                m_ExtractionOnlineLearningMaxDocCount = 2000
+                m_ClassificationOnlineLearningMaxDocCount = 2000
             End Try
 
             Try
@@ -672,6 +672,7 @@ Public Class ctlProjectGeneral
             RaiseEvent SettingsChanged2()
 
         End If
+        End Using
     End Sub
 
     Private Sub RemoveControlsNotRequiredByCaptureGroupType(ByVal dlg As dlgAdvancedOnlineLearning)
