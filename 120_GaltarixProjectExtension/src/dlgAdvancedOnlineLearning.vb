@@ -117,6 +117,7 @@ Public Class dlgAdvancedOnlineLearning
         End If
 
         'Delete multiple rows
+        If gridComments.Selected.Rows.Count > 0 Then
         While gridComments.Selected.Rows.Count > 0
 
             ' Delete Localization from the existing list
@@ -130,7 +131,7 @@ Public Class dlgAdvancedOnlineLearning
         End While
 
         'Delete single row
-        If gridComments.Selected.Rows.Count = 0 And (Not gridComments.ActiveRow Is Nothing) Then
+        ElseIf Not gridComments.ActiveRow Is Nothing Then
             ' Same order as above: remove the localization by index first, then remove the row.
             _commentsList.RemoveAt(gridComments.ActiveRow.Index)
 
