@@ -122,12 +122,36 @@ Public Class dlgAmountFormatter
         Dim lsOutput As String = ""
         Dim lsError As String = ""
         Dim bSuccess As Boolean
+        Dim i As Integer
 
         ' Writes the current dialog values into the formatter so the test uses what is on screen,
-        ' even before OK is pressed.
+        ' even before OK is pressed, and puts the stored values back afterwards.
+        Dim nOldPlaces As Integer = m_oAmountFormatter.NumberDecimalPlaces
+        Dim eOldFormat As Cascade.Project.CscAmountFormatType = m_oAmountFormatter.AmountFormat
+        Dim bOldRequire As Boolean = m_oAmountFormatter.RequireDecimalPoint()
+        Dim bOld3DP As Boolean = m_oAmountFormatter.Allow3DecimalPlaces()
+        Dim bOldNegative As Boolean = m_oAmountFormatter.AllowNegativeAmounts()
+        Dim bOldEmpty As Boolean = m_oAmountFormatter.AllowEmptyField()
+        Dim oOldCurrencies As New System.Collections.Generic.List(Of String)
+        For i = 0 To m_oAmountFormatter.CurrencyCount() - 1
+            oOldCurrencies.Add(m_oAmountFormatter.Currency(i).ToString())
+        Next i
         Save()
-        lsInput = Me.txtInput.Text
-        bSuccess = m_oAmountFormatter.FormatFieldText(lsInput, lsOutput, lsError)
+        Try
+            lsInput = Me.txtInput.Text
+            bSuccess = m_oAmountFormatter.FormatFieldText(lsInput, lsOutput, lsError)
+        Finally
+            m_oAmountFormatter.NumberDecimalPlaces() = nOldPlaces
+            m_oAmountFormatter.AmountFormat() = eOldFormat
+            m_oAmountFormatter.RequireDecimalPoint() = bOldRequire
+            m_oAmountFormatter.Allow3DecimalPlaces() = bOld3DP
+            m_oAmountFormatter.AllowNegativeAmounts() = bOldNegative
+            m_oAmountFormatter.AllowEmptyField() = bOldEmpty
+            m_oAmountFormatter.ClearCurrencies()
+            For i = 0 To oOldCurrencies.Count - 1
+                m_oAmountFormatter.AddCurrency(oOldCurrencies(i))
+            Next i
+        End Try
         Me.txtOutput.Text = lsOutput
         Me.lblErrMessage.Text = lsError
         If (bSuccess = True) Then

@@ -82,4 +82,27 @@ Public Class FormatterTests
         Assert.Equal({"EUR", "USD"}, Enumerable.Range(0, kept.CurrencyCount).Select(Function(i) kept.Currency(i)).ToArray())
     End Sub
 
+    ''' <summary>An amount formatter changed and tried with Format, then cancelled, keeps its stored settings.</summary>
+    <Fact>
+    Public Sub AmountFormatter_FormatThenCancel_KeepsItsSettings()
+        Dim invoice As CscClass = Nothing
+        Dim project As CscProject = Host.ProjectWithFields(invoice)
+        Dim amounts As CscAmountFormatter = project.FieldFormatters.ItemByName("DefaultAmountFormatter")
+        Dim negative As Boolean = amounts.AllowNegativeAmounts
+
+        Dim saved As Boolean = Host.Run(
+            Function() dlgAmountFormatter.DisplayFormatterDlg(amounts, project, New Galtarix.Shared.WPF.Dialogs.MetaWindowWinForms(Nothing)),
+            Function()
+                Dim dialog = Host.Shown(Of dlgAmountFormatter)()
+                If dialog Is Nothing Then Return False
+                Host.Find(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(dialog, "chkAllowNegativeAmounts").Checked = Not negative
+                Host.Find(Of Infragistics.Win.Misc.UltraButton)(dialog, "btnFormat").PerformClick()
+                Host.Find(Of Infragistics.Win.Misc.UltraButton)(dialog, "btnCancel").PerformClick()
+                Return True
+            End Function)
+
+        Assert.False(saved)
+        Assert.Equal(negative, CBool(amounts.AllowNegativeAmounts))
+    End Sub
+
 End Class
