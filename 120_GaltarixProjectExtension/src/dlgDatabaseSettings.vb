@@ -129,9 +129,7 @@ Public Class dlgDatabaseSettings
         ' its inverse.
         m_oDatabase.KeepPreviousFuzzyDatabaseVersion = rbAlgorithmVersion50.Checked
 
-        If m_bFieldCountChanged Or m_bFieldNameChanged Then
-
-            If m_FieldTypes.Length = 0 Then Return
+        If (m_bFieldCountChanged Or m_bFieldNameChanged) AndAlso m_FieldTypes.Length > 0 Then
 
             'The 'field count' is equal to the number of columns in the treegrid
             m_oDatabase.FieldCount = MpsFieldList.Columns
@@ -486,7 +484,7 @@ Public Class dlgDatabaseSettings
 
         If MsgBox(My.Resources.dlgDatabaseSettings_lng.Do_you_want_to_delete_the_selected_search_text_, MsgBoxStyle.YesNo, oIApplication.MsgBoxTitle) = MsgBoxResult.Yes Then
             MpsSubPairList.RemoveItem(MpsSubPairList.ListIndex)
-            If Not MpsSubPairList.ListCount < 0 Then
+            If MpsSubPairList.ListCount > 0 AndAlso MpsSubPairList.ListIndex >= 0 Then
                 MpsSubPairList.Selected(MpsSubPairList.ListIndex) = True
             End If
 
