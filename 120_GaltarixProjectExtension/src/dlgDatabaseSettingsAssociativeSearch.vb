@@ -130,8 +130,11 @@ Public Class dlgDatabaseSettingsAssociativeSearch
         End If
 
         ' Suppresses the change handlers while ImportColumnNames rewrites the column data; the
-        ' Finally block sets _onInit back to False in every case.
+        ' Finally block restores the previous _onInit value in every case.
+        Dim bOldOnInit As Boolean = _onInit
         _onInit = True
+        Dim cscBackup As CscDatabase = New CscDatabaseClass()
+        cscBackup.CopyFrom(_cscCopiedDatabase)
 
         Dim oldCursor As Cursor = Me.Cursor
         Me.Cursor = Cursors.WaitCursor
@@ -145,13 +148,15 @@ Public Class dlgDatabaseSettingsAssociativeSearch
             Return False
         Finally
             Me.Cursor = oldCursor
-            _onInit = False
+            _onInit = bOldOnInit
         End Try
 
         ' Duplicate captions count as a failed reload, so callers revert the file name or caption
         ' setting just as on an import error.
         If (Not CheckColumnNames()) Then
             MessageBox.Show(String.Format(dlgDatabaseSettingsAssociativeSearch_lng.CsvImportFileContainsDuplicateCaptions, _cscDatabase.Name), MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _cscCopiedDatabase.CopyFrom(cscBackup)
+            _cscCopiedAssociativeDatabase = _cscCopiedDatabase.AssociativeSearch
             Return False
         End If
 
