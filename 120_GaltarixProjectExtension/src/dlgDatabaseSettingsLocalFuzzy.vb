@@ -1090,14 +1090,14 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
             End With
 
             ' read the source file
-            Dim SdlFile As StreamReader = File.OpenText(OpenFileDialog1.FileName)
+            Using SdlFile As StreamReader = File.OpenText(OpenFileDialog1.FileName)
 
             ' remove existing substitution strings
             Me.DataGridViewSubstitutionPairs.Rows.Clear()
             For i = 0 To _cscCurrentDatabase.SubstitutionPairCount - 1
                 ' Pairs are removed from the last index down so the remaining indexes stay valid.
                 ' With 3 pairs, this removes 2, then 1, then 0.
-                _cscCurrentDatabase.RemoveSubstitutionPair(_cscCurrentDatabase.SubstitutionPairCount - 1 - i)
+                _cscCurrentDatabase.RemoveSubstitutionPair(_cscCurrentDatabase.SubstitutionPairCount - 1)
             Next
 
             ' File.OpenText reads UTF-8, matching File.CreateText in btnExport_Click, so the
@@ -1112,6 +1112,9 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
                 If Not s.Contains(SdlFileSeparator) Then
                     MessageBox.Show(dlgDatabaseSettingsLocalFuzzy_lng.InvalidSDLFile, ProjectExtension.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     DataGridViewSubstitutionPairs.Rows.Clear()
+                    While _cscCurrentDatabase.SubstitutionPairCount > 0
+                        _cscCurrentDatabase.RemoveSubstitutionPair(_cscCurrentDatabase.SubstitutionPairCount - 1)
+                    End While
                     SdlFile.Close()
                     Return
                 End If
@@ -1122,6 +1125,7 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
                 s = SdlFile.ReadLine
             End While
             SdlFile.Close()
+            End Using
             UpdatePreviewRecords()
         Catch ex As Exception
             MessageBox.Show(ex.Message, ProjectExtension.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1418,7 +1422,8 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
     ''' click at once.
     ''' </summary>
     Private Sub DataGridViewColumnConfiguration_CellMouseUp(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridViewColumnConfiguration.CellMouseUp
-        If DataGridViewColumnConfiguration.Columns(e.ColumnIndex).GetType() = GetType(DataGridViewCheckBoxColumn) AndAlso _
+        If e.ColumnIndex >= 0 AndAlso _
+           DataGridViewColumnConfiguration.Columns(e.ColumnIndex).GetType() = GetType(DataGridViewCheckBoxColumn) AndAlso _
            e.RowIndex <> -1 Then
             DataGridViewColumnConfiguration.EndEdit()
         End If
