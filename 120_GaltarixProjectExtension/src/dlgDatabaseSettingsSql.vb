@@ -281,6 +281,7 @@ Public Class dlgDatabaseSettingsSql
                 cbTableViewName.Items.AddRange(oValueListItems.ToArray)
 
                 'buscar el elemento seleccionado
+                m_lSelectedIndex = -1
                 For i As Integer = 0 To cbTableViewName.Items.Count - 1
                     If cbTableViewName.Items.Item(i).DisplayText = sTableName Then
                         m_lSelectedIndex = i
