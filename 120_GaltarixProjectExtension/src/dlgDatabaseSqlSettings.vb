@@ -217,12 +217,14 @@ Public Class dlgDatabaseSqlSettings
                 ElseIf Result = MsgBoxResult.Yes Then
                     If Me.TryToSaveChanges Then
                         Me.DialogResult = Windows.Forms.DialogResult.OK
+                        Return
                     Else
                         e.Cancel = True
                         Return
                     End If
                 End If
             End If
+            m_oDatabase.ConnectionState = _initialDatabaseConnectionState
         End If
     End Sub
 
