@@ -313,11 +313,28 @@ Public Class dlgDateFormatter
         Dim sOutput As String = ""
         Dim sError As String = ""
 
+        Dim sOldDictName As String = Me.m_oDateFormatter.MonthDictionaryName
+        Dim OldFormatType As CscDateFormatType = Me.m_oDateFormatter.DateFormatType
+        Dim OldDelimiter As CscDateFormatDelimiter = Me.m_oDateFormatter.DateFormatDelimiter
+        Dim bOldAllowEmpty As Boolean = Me.m_oDateFormatter.AllowEmptyField
+        Dim iOldMinYear As Integer = Me.m_oDateFormatter.MinAcceptableYear
+        Dim iOldMaxYear As Integer = Me.m_oDateFormatter.MaxAcceptableYear
+        Dim iOldSwitchYear As Integer = Me.m_oDateFormatter.TwoDigitSwitchYear
+        Dim OldDetection As CscAmbiguousDateDetection = Me.m_oDateFormatter.AmbiguousDateDetection
+
         ' Save writes every control value into the formatter so FormatFieldText tests what is on
-        ' screen. This writes to the formatter before OK is pressed.
+        ' screen. The earlier values are put back after the test, so nothing is kept before OK.
         Me.Save()
         sInput = Me.txtInput.Text
         Dim bRet As Boolean = Me.m_oDateFormatter.FormatFieldText(sInput, sOutput, sError)
+        Me.m_oDateFormatter.MonthDictionaryName = sOldDictName
+        Me.m_oDateFormatter.DateFormatType = OldFormatType
+        Me.m_oDateFormatter.DateFormatDelimiter = OldDelimiter
+        Me.m_oDateFormatter.AllowEmptyField = bOldAllowEmpty
+        Me.m_oDateFormatter.MinAcceptableYear = iOldMinYear
+        Me.m_oDateFormatter.MaxAcceptableYear = iOldMaxYear
+        Me.m_oDateFormatter.TwoDigitSwitchYear = iOldSwitchYear
+        Me.m_oDateFormatter.AmbiguousDateDetection = OldDetection
         Me.txtOutput.Text = sOutput
         Me.lblErrMessage.Text = sError
         If bRet Then
