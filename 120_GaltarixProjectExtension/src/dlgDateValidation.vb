@@ -68,11 +68,11 @@ Public Class dlgDateValidation
         uneDaysAfter.Enabled = uceCheckDateAfter.Checked
 
         ' dtmRefDate starts at the default date 1 January 0001, so the stored parts are added as
-        ' offsets. For day 15, month 3, year 2024, adding 14 days, then 2 months, then 2023 years
+        ' offsets. For day 15, month 3, year 2024, adding 2023 years, then 2 months, then 14 days
         ' gives 15 March 2024.
-        dtmRefDate = dtmRefDate.AddDays(m_oDateValidation.RefDateDay - 1)
-        dtmRefDate = dtmRefDate.AddMonths(m_oDateValidation.RefDateMonth - 1)
         dtmRefDate = dtmRefDate.AddYears(m_oDateValidation.RefDateYear - 1)
+        dtmRefDate = dtmRefDate.AddMonths(m_oDateValidation.RefDateMonth - 1)
+        dtmRefDate = dtmRefDate.AddDays(m_oDateValidation.RefDateDay - 1)
 
         udteRefDate.Value = dtmRefDate
 
@@ -257,6 +257,10 @@ Public Class dlgDateValidation
             Catch exc As Exception
                 errInvalid.SetError(cmbDateFormatters, dlgDateValidation_lng.NoValidDateFormatter)
             End Try
+        End If
+
+        If Not m_bInitializing Then
+            m_bModified = True
         End If
     End Sub
 
