@@ -48,6 +48,7 @@ Public Class dlgDocReviewRule
         m_bDuringLoad = False
         ShowDialog(oParent)
 
+        oDocRule = m_oDocRule
         DisplayDocReviewRule = m_bModified
     End Function
 
