@@ -603,8 +603,8 @@ Partial Public Class dlgEditDocument
                 Return False
             End If
             If oXDocFields.ItemByIndex(i).Table IsNot Nothing _
-                AndAlso oXDocFields.ItemByIndex(i).Table.Rows.Count > 0 _
-                Or oXDocFields.ItemByIndex(i).Table.LineItemTemplate.Initialized = True Then
+                AndAlso (oXDocFields.ItemByIndex(i).Table.Rows.Count > 0 _
+                OrElse oXDocFields.ItemByIndex(i).Table.LineItemTemplate.Initialized = True) Then
                 Return False
             End If
         Next
@@ -821,7 +821,7 @@ Partial Public Class dlgEditDocument
         ' answer but Yes aborts, and Yes marks the result Canceled.
         If _editMode = EditMode.AddExtractionTraining Then
             Dim res As DialogResult
-            If Not allowCancel Then
+            If allowCancel Then
                 res = MessageBox.Show(dlgEditDocument_lng.AskCancelTrainingDoc, MsgBoxTitle, MessageBoxButtons.YesNoCancel)
             Else
                 res = MessageBox.Show(dlgEditDocument_lng.AskCancelTrainingDoc, MsgBoxTitle, MessageBoxButtons.YesNo)
