@@ -80,11 +80,15 @@ Partial Public Class dlgFieldOptions
         InitControlsFromFieldDef()
         m_bDuringLoad = False
 
-        If Me.ShowDialog(Owner) = System.Windows.Forms.DialogResult.OK Then
-            ' This is only written when the user confirms with OK. On cancel the caller's value is
-            ' left as it was.
+        Dim dlgResult As System.Windows.Forms.DialogResult = Me.ShowDialog(Owner)
+        If dlgResult = System.Windows.Forms.DialogResult.OK Then
+            ' These are only written when the user confirms with OK. On cancel the caller's values
+            ' are left as they were.
             bSettingsChanged = m_bChanged
+            bDefaultChanged = m_bDefaultValueChanged Or m_bUseDefaultValueChanged
+            bTrainingPropsChanged = m_bShowInTrainingDialogChanged Or m_bMonitorForAutoTrainingChanged
         End If
+        Return dlgResult
 
     End Function
 

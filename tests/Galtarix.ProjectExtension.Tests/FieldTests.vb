@@ -24,7 +24,7 @@ Public Class FieldTests
         Dim offered As New List(Of String)
 
         Dim dialog As New dlgFieldOptions()
-        ' Start gives back no result of its own (it reports a change in its argument).
+        ' Start reports a change in its argument.
         Host.Run(
             Function() dialog.Start(Nothing, {field}, invoice, project, changed, defaultChanged, trainingChanged),
             Function()
