@@ -140,8 +140,13 @@ Partial Public Class dlgFieldOptions
     End Sub
 
     Private Sub btnDefineFormats_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefineFormats.Click
+        Dim sSelectedFormatter As String = Me.uceFieldFormatting.Text
         modInfo.pApplicationWindow.ShowFormatterDialog()
         Me.FillFormatterCombo()
+        Dim nSelectedIndex As Integer = Me.uceFieldFormatting.FindStringExact(sSelectedFormatter)
+        If nSelectedIndex >= 0 Then
+            Me.uceFieldFormatting.SelectedIndex = nSelectedIndex
+        End If
     End Sub
 
     Private Sub FillGroupNameCombo()
@@ -521,6 +526,8 @@ Partial Public Class dlgFieldOptions
 
         End If
 
+        newZoneRecogDlg.Dispose()
+
     End Sub
 
     Private Sub tbRereadMinConf_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbRereadMinConf.Scroll
@@ -552,13 +559,16 @@ Partial Public Class dlgFieldOptions
 
             m_bDuringLoad = True
 
-            m_RereadMinConf = nRereadMinConf
-            tbRereadMinConf.Value = m_RereadMinConf
+            Try
+                tbRereadMinConf.Value = nRereadMinConf
+                m_RereadMinConf = nRereadMinConf
 
-            m_bRereadMinConfChanged = True
-            m_bChanged = True
-
-            m_bDuringLoad = False
+                m_bRereadMinConfChanged = True
+                m_bChanged = True
+            Catch ex As Exception
+            Finally
+                m_bDuringLoad = False
+            End Try
 
         End If
 
