@@ -57,9 +57,11 @@ Public Class dlgFieldOptionsTable
         ' Controls are filled while m_bDuringLoad is still True.
         InitControlsFromFieldDef(Models, bReadOnly)
         m_bDuringLoad = False
-        If Me.ShowDialog(Owner) = DialogResult.OK Then
+        Dim result As DialogResult = Me.ShowDialog(Owner)
+        If result = DialogResult.OK Then
             bSettingsChanged = m_bChanged
         End If
+        Return result
     End Function
 
     ''' <summary>
@@ -584,7 +586,7 @@ Public Class dlgFieldOptionsTable
     End Sub
 
     Private Sub dlgFieldOptionsTable_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Me.DialogResult = DialogResult.OK
+        If Me.DialogResult <> DialogResult.OK Then Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub tbMinRereadConf_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbRereadMinConf.Scroll
@@ -613,7 +615,7 @@ Public Class dlgFieldOptionsTable
         ' Text that does not parse, such as an empty box, leaves the trackbar as it was, and the
         ' trackbar value is what gets saved.
         If Integer.TryParse(txtRereadMinConf.Text, nValue) Then
-            tbRereadMinConf.Value = nValue
+            tbRereadMinConf.Value = Math.Min(Math.Max(nValue, tbRereadMinConf.Minimum), tbRereadMinConf.Maximum)
         End If
         m_bDuringLoad = False
         m_bChanged = True
