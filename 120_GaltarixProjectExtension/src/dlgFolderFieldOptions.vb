@@ -63,8 +63,10 @@ Public Class dlgFolderFieldOptions
 
         m_bDuringLoad = False
 
-        If Me.ShowDialog([Owner]) = Windows.Forms.DialogResult.OK Then
+        Start = Me.ShowDialog([Owner])
+        If Start = Windows.Forms.DialogResult.OK Then
             bSettingsChanged = m_bChanged
+            bDefaultChanged = m_bDefaultValueChanged Or m_bUseDefaultValueChanged
         End If
 
     End Function
