@@ -100,6 +100,8 @@ Public Class dlgFolderStructRule
 
         Me.ShowDialog(oParent)
 
+        oFolderRule = m_oFolderRule
+
         ' This reports whether anything was edited, not whether the user confirmed, because
         ' closing always writes back.
         DisplayDocReviewRule = m_bModified
@@ -450,7 +452,7 @@ Public Class dlgFolderStructRule
     Private Function ValidateProperties(ByRef sMessage As String) As Boolean
         Dim nIndex As FolderRuleType
 
-        If uceMethods.SelectedItem Is Nothing Then
+        If uceSelectRule.SelectedItem Is Nothing Then
             Return True
         End If
 
@@ -466,7 +468,7 @@ Public Class dlgFolderStructRule
                     sMessage = m_oResMgr.GetString("MSG_NoComp")
                     Return False
                 End If
-                If nIndex = FolderRuleType.ClassFolderRule Then
+                If nIndex = FolderRuleType.ClassFolderRule AndAlso uceDocumentClass.SelectedItem Is Nothing Then
                     sMessage = m_oResMgr.GetString("MSG_NoClass")
                     Return False
                 End If
