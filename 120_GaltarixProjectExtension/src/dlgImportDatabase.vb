@@ -71,8 +71,8 @@ Public Class dlgImportDatabase
                 Cursor = System.Windows.Forms.Cursors.Default
 
                 sMsg = String.Format(dlgImportDatabase_lng.DatabaseImportError___0_, Ex.Message)
-                ' Falls back to the general error text when the formatted message is empty.
-                If sMsg = Nothing OrElse sMsg = String.Empty Then
+                ' Falls back to the general error text when the exception message is empty.
+                If String.IsNullOrEmpty(Ex.Message) Then
                     sMsg = String.Format(dlgImportDatabase_lng.DatabaseImportError___0_, dlgImportDatabase_lng.DatabaseGeneralException)
                 End If
                 System.Windows.Forms.MessageBox.Show(sMsg, AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
