@@ -161,9 +161,8 @@ Public Class dlgImportSKB
             'lock folder, and be sure that all other computer not do DSKB Learn on PB computer
             lck_file1 = FileFunctions.GetLockFileWithRetry(m_OLRoot, LOCK_FILENAME_DSKB_WRITE, LOCK_SLEEP, LOCK_RETRIES, Nothing, Result)
             If lck_file1 IsNot Nothing Then
-                ' Only the DSKB write lock is kept for the import, and every exit path below
-                ' releases it.
-                FileFunctions.ReleaseLockFile(lck_file2)
+                ' Both locks are kept for the import, and every exit path below
+                ' releases them.
                 Exit Do
             End If
             FileFunctions.ReleaseLockFile(lck_file2)
@@ -207,6 +206,8 @@ Public Class dlgImportSKB
             FileFunctions.ReleaseLockFile(lck_file1)
             MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
+        Finally
+            FileFunctions.ReleaseLockFile(lck_file2)
         End Try
 
         Cursor = Cursors.Default
@@ -461,8 +462,7 @@ Public Class dlgImportSKB
     End Function
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        ' Cancel always clears the flag, including one set by an earlier attempt.
-        Me.m_bModified = False
+        ' Cancel keeps the flag, so changes made by an earlier attempt are still reported.
     End Sub
 
     Private Function IsValidFolderName(ByVal FolderName As String) As Boolean
