@@ -6,6 +6,7 @@ Imports Galtarix.Cascade.Extensions
 Imports Galtarix.Shared
 Imports Galtarix.Shared.WPF.Services
 Imports System.ComponentModel
+Imports System.Collections.Generic
 
 Public Class dlgInvoiceValidation
     Private m_oInvoiceValidation As CscInvoiceValidation
@@ -386,11 +387,27 @@ Public Class dlgInvoiceValidation
     Private Sub ButtonValidateClicked()
         Dim oField As CscXDocField
         Dim sErrMessage As String = ""
+        Dim bRestore As Boolean = False
+        Dim iRounding As Integer
+        Dim bReduced, bReconstruct, bFillEmpty, bTotalOnly As Boolean
+        Dim lGeoIDs As New List(Of Integer)
 
         Try
             If m_bModified Then
                 ' Pending dialog settings are written to the validation object before the test
-                ' run, so the test uses what is currently shown.
+                ' run, so the test uses what is currently shown. The previous settings are put
+                ' back afterwards, so only OK keeps them.
+                With m_oInvoiceValidation
+                    iRounding = .RoundingMode
+                    bReduced = .AllowTaxesOnReducedAmounts
+                    bReconstruct = .AllowFieldReconstruction
+                    bFillEmpty = .FillEmptyFields
+                    bTotalOnly = .AllowTotalOnly
+                    For j As Integer = 0 To .GetGeoIDCount - 1
+                        lGeoIDs.Add(.GetGeoID(j))
+                    Next
+                End With
+                bRestore = True
                 Save()
             End If
 
@@ -435,6 +452,20 @@ Public Class dlgInvoiceValidation
 
         Catch ex As Exception
             MsgBox(ex.Message, , MsgBoxTitle)
+        Finally
+            If bRestore Then
+                With m_oInvoiceValidation
+                    .RoundingMode = iRounding
+                    .AllowTaxesOnReducedAmounts = bReduced
+                    .AllowFieldReconstruction = bReconstruct
+                    .FillEmptyFields = bFillEmpty
+                    .AllowTotalOnly = bTotalOnly
+                    .ClearGeoIDs()
+                    For Each iGeo As Integer In lGeoIDs
+                        .AddGeoID(iGeo)
+                    Next
+                End With
+            End If
         End Try
     End Sub
 
