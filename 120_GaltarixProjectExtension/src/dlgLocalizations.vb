@@ -267,6 +267,8 @@ Public Class dlgLocalizations
 
         If Grid.ActiveCell.Column.Index = 2 Then
             Dim sLang As String = Grid.ActiveRow.Cells(1).Text
+            Dim bWasDefined As Boolean = m_oLocalizations.IsDefined(sLang)
+            Dim sOldText As String = m_oLocalizations.GetLocalization(sLang, True)
 
             Try
                 ' only add changes to localizations object if edit operation is not cancelled
@@ -292,9 +294,9 @@ Public Class dlgLocalizations
 
                 ' Once True, m_bChanged stays True; a later cancelled edit must not clear it.
                 If Not m_bChanged Then
-                    ' Set m_bChanged if edit operation is not cancelled,
-                    ' i.e. if user changed text
-                    m_bChanged = Not e.CancellingEditOperation
+                    ' Set m_bChanged if edit operation is not cancelled
+                    ' and the localization really differs afterwards
+                    m_bChanged = Not e.CancellingEditOperation AndAlso (bWasDefined <> m_oLocalizations.IsDefined(sLang) OrElse sOldText <> m_oLocalizations.GetLocalization(sLang, True))
                 End If
             Catch
                 MessageBox.Show(Err.Description, m_sMsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
