@@ -52,7 +52,7 @@ Public Class dlgMoveTrainingDoc
             Return False
         End If
 
-        If Me.ShowDialog(oParent) = Windows.Forms.DialogResult.OK Then
+        If Me.ShowDialog(oParent) = Windows.Forms.DialogResult.OK AndAlso cmbTrainingFolder.SelectedItem IsNot Nothing Then
             'return the selected item
             m_LastFolder = CType(cmbTrainingFolder.SelectedItem.DataValue, String)
             TargetFolder = CType(cmbTrainingFolder.SelectedItem.DataValue, String)
@@ -77,7 +77,7 @@ Public Class dlgMoveTrainingDoc
             Return False
         End If
 
-        If Me.ShowDialog(oParent) = Windows.Forms.DialogResult.OK Then
+        If Me.ShowDialog(oParent) = Windows.Forms.DialogResult.OK AndAlso cmbTrainingFolder.SelectedItem IsNot Nothing Then
             'return the selected item
             m_LastFolder = cmbTrainingFolder.SelectedItem.DisplayText
             TargetClass = cmbTrainingFolder.SelectedItem.DisplayText
