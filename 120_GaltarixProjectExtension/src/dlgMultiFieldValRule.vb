@@ -570,6 +570,7 @@ Public Class dlgMultiFieldValRule
         If Len(sValue) = 0 Then
             Me.m_oValRule.ChangeDependentField(e.Cell.Row.Index, "")
             Me.m_oValRule.IsTableSumField(e.Cell.Row.Index) = False
+            Me.m_oValRule.IsTableColumn(e.Cell.Row.Index) = False
         ElseIf Me.chkTableRule.Checked Then
             ' Uses the current combo text. With table "Items", the value "Items.Amount" stores
             ' "Amount" flagged as a column.
@@ -725,7 +726,9 @@ Public Class dlgMultiFieldValRule
         modInfo.pApplicationWindow.ShowValidationMethodsDialog()
         ' Refills the list because the configuration dialog may have changed the project's
         ' methods.
+        Me.m_bDuringLoad = True
         FillValMethodList()
+        Me.m_bDuringLoad = False
     End Sub
 
     Private Sub dlgMultiFieldValRule_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
