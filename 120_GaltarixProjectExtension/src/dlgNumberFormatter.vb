@@ -66,12 +66,27 @@ Public Class dlgNumberFormatter
         Dim sErrorMessage As String = Nothing
         Dim bValid As Boolean
 
+        Dim oNumFmt As ICscNumberFormatter = CType(m_oNumberFormatter, ICscNumberFormatter)
+        Dim sOldAllowed As String = oNumFmt.AllowedDelimiter
+        Dim sOldNotAllowed As String = oNumFmt.NotAllowedDelimiter
+        Dim iOldMaxNumberLen As Integer = oNumFmt.MaxAllowedNumberLen
+        Dim iOldMinNumberLen As Integer = oNumFmt.MinRequiredNumberLen
+        Dim iOldMaxPrefixLen As Integer = oNumFmt.MaxPrefixLength
+
         ' Writes the on-screen values into the formatter first, so the test runs against what the
         ' user has typed rather than the last saved settings.
         Save()
 
         sFieldText = txtInput.Text
-        bValid = CType(m_oNumberFormatter, ICscNumberFormatter).FormatFieldText(sFieldText, sTestResult, sErrorMessage)
+        Try
+            bValid = oNumFmt.FormatFieldText(sFieldText, sTestResult, sErrorMessage)
+        Finally
+            oNumFmt.AllowedDelimiter = sOldAllowed
+            oNumFmt.NotAllowedDelimiter = sOldNotAllowed
+            oNumFmt.MaxAllowedNumberLen = iOldMaxNumberLen
+            oNumFmt.MinRequiredNumberLen = iOldMinNumberLen
+            oNumFmt.MaxPrefixLength = iOldMaxPrefixLen
+        End Try
         txtOutput.Text = sTestResult
         lblErrMessage.Text = sErrorMessage
         If bValid Then
