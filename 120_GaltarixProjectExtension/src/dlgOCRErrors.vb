@@ -66,11 +66,11 @@ Public Class dlgOCRErrors
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
             m_oProject.AddOCRError(txtErrorChar.Text, txtReplaceChar.Text)
+            m_bChanged = True
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, MsgBoxTitle)
         End Try
         InitGrid()
-        m_bChanged = True
     End Sub
 
     ''' <summary>
@@ -85,14 +85,32 @@ Public Class dlgOCRErrors
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim i As Integer
+        Dim sErr As String = ""
+        Dim sRepl As String = ""
+        Dim aOld As New System.Collections.Generic.List(Of String())
+        For i = 0 To m_oProject.GetOCRErrorCount() - 1
+            m_oProject.GetOCRError(sErr, sRepl, i)
+            aOld.Add(New String() {sErr, sRepl})
+        Next
         ' Deletes from the end so the remaining indexes stay valid while removing.
         For i = m_oProject.GetOCRErrorCount() - 1 To 0 Step -1
             m_oProject.DeleteOCRError(i)
         Next
         ' Writes the grid back, so text edited directly in cells is saved.
-        For i = 0 To UltraGrid1.Rows.Count - 1
-            m_oProject.AddOCRError(UltraGrid1.Rows(i).Cells(0).Text, UltraGrid1.Rows(i).Cells(1).Text)
-        Next
+        Try
+            For i = 0 To UltraGrid1.Rows.Count - 1
+                m_oProject.AddOCRError(UltraGrid1.Rows(i).Cells(0).Text, UltraGrid1.Rows(i).Cells(1).Text)
+            Next
+        Catch ex As Exception
+            For i = m_oProject.GetOCRErrorCount() - 1 To 0 Step -1
+                m_oProject.DeleteOCRError(i)
+            Next
+            For Each aPair As String() In aOld
+                m_oProject.AddOCRError(aPair(0), aPair(1))
+            Next
+            MsgBox(ex.Message, MsgBoxStyle.Critical, MsgBoxTitle)
+            Exit Sub
+        End Try
         Me.Close()
     End Sub
 
