@@ -62,6 +62,7 @@ Public Class dlgOldImportKnowledgeBase
 
         Public Sub New(ByVal column As Integer)
             col = column
+            Sorting = SortOrder.Ascending
         End Sub
 
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
@@ -77,8 +78,10 @@ Public Class dlgOldImportKnowledgeBase
             End If
 
             Select Case col
-                Case 0, 1
+                Case 0
                     Return String.Compare(X2.Text, Y2.Text)
+                Case 1
+                    Return String.Compare(SubItemText(X2), SubItemText(Y2))
                 Case 2
                     Dim KBInfoX As ListViewItemTag = CType(X2.Tag, ListViewItemTag)
                     Dim KBInfoY As ListViewItemTag = CType(Y2.Tag, ListViewItemTag)
@@ -111,8 +114,13 @@ Public Class dlgOldImportKnowledgeBase
                         Return 0
                     End If
                 Case 4, 5
-                    Return String.Compare(X2.SubItems.Item(col).Text, Y2.SubItems.Item(col).Text)
+                    Return String.Compare(SubItemText(X2), SubItemText(Y2))
             End Select
+        End Function
+
+        Private Function SubItemText(ByVal item As ListViewItem) As String
+            If col < item.SubItems.Count Then Return item.SubItems.Item(col).Text
+            Return String.Empty
         End Function
 
     End Class
@@ -516,7 +524,7 @@ Public Class dlgOldImportKnowledgeBase
         If lviewKnowledgeBases.SelectedItems.Count = 1 Then
             Dim oItemTag As ListViewItemTag
             oItemTag = CType(lviewKnowledgeBases.SelectedItems(0).Tag, ListViewItemTag)
-            AddItemToSelectedList(oItemTag.FileInfo, oItemTag.KBInfo)
+            If Not oItemTag.KBInfo Is Nothing Then AddItemToSelectedList(oItemTag.FileInfo, oItemTag.KBInfo)
         End If
         btnSelect.Enabled = False
     End Sub
