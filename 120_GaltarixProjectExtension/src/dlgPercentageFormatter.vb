@@ -90,13 +90,24 @@ Public Class dlgPercentageFormatter
         Dim sText As String
         Dim sFormattedString As String = Nothing
         Dim sErrMsg As String = Nothing
+        Dim iOldDecimalPlaces As Integer = m_oPercentageFormatter.NumberDecimalPlaces
+        Dim eOldFormat As CscAmountFormatType = m_oPercentageFormatter.PercentageFormat
+        Dim bOldAllowEmpty As Boolean = m_oPercentageFormatter.AllowEmptyField
+        Dim bFormatted As Boolean
 
-        ' This writes the current selections into the formatter so the sample is formatted with
-        ' them, not with the settings the dialog opened with.
+        ' This writes the current selections into the formatter for the duration of the sample,
+        ' so it is formatted with them; the previous settings are put back afterwards.
         Save()
 
         sText = txtInput.Text
-        If m_oPercentageFormatter.FormatFieldText(sText, sFormattedString, sErrMsg) Then
+        Try
+            bFormatted = m_oPercentageFormatter.FormatFieldText(sText, sFormattedString, sErrMsg)
+        Finally
+            m_oPercentageFormatter.NumberDecimalPlaces = iOldDecimalPlaces
+            m_oPercentageFormatter.PercentageFormat = eOldFormat
+            m_oPercentageFormatter.AllowEmptyField = bOldAllowEmpty
+        End Try
+        If bFormatted Then
             txtOutput.Text = sFormattedString
             lblErrMessage.Text = sErrMsg
             ' An empty string clears the error icon left by an earlier failed preview.
