@@ -51,7 +51,8 @@ Public NotInheritable Class dlgRemoteFuzzyDBSettings
             Next nDatabaseIndex
         Catch
             ' On a server error the list keeps the placeholder plus whatever was added, and the
-            ' selection is left unchanged.
+            ' placeholder is selected.
+            cbDatabaseName.SelectedItem = cbDatabaseName.Items(0)
             Exit Sub
         End Try
 
@@ -628,9 +629,9 @@ Public NotInheritable Class dlgRemoteFuzzyDBSettings
             ftmp.ADBSResetHosts()
             ftmp = Nothing
 
-            ' A probe counts as successful whenever creating and probing the temporary host raises
-            ' no exception. Any exception comes back as a failed result carrying it.
-            Return New RemoteDatabaseProbeResult(True, Nothing)
+            ' A probe counts as successful when probing the temporary host returns True without an
+            ' exception. Any exception comes back as a failed result carrying it.
+            Return New RemoteDatabaseProbeResult(bHostRet, Nothing)
         Catch ex As Exception
             Return New RemoteDatabaseProbeResult(False, ex)
         Finally
