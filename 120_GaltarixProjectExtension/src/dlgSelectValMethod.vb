@@ -4,8 +4,8 @@ Imports Galtarix.Cascade
 Public Class dlgSelectValMethod
 
     ''' <summary>
-    ''' Shared, so the value outlives each dialog and is reported by every later call; only
-    ''' btnConfig_Click assigns it, and each click replaces the previous result.
+    ''' Shared; ShowSelectDialog clears it before each dialog, and btnConfig_Click sets it
+    ''' when any visit to the configuration modifies the project.
     ''' </summary>
     Private Shared m_bProjectModified As Boolean = False
     Private m_oProject As Galtarix.Cascade.Project.CscProject
@@ -22,6 +22,7 @@ Public Class dlgSelectValMethod
 
     Public Shared Function ShowSelectDialog(ByVal oProject As Galtarix.Cascade.Project.CscProject, ByVal oParent As Galtarix.Shared.WPF.Services.IMetaWindow, ByRef bModified As Boolean) As String
         Dim dlg As New dlgSelectValMethod
+        m_bProjectModified = False
         Dim sRes As String = dlg.DisplaySelectDialog(oProject, oParent)
 
         bModified = m_bProjectModified
@@ -69,7 +70,7 @@ Public Class dlgSelectValMethod
     End Sub
 
     Private Sub btnConfig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConfig.Click
-        m_bProjectModified = Galtarix.Locator.modInfo.pApplicationWindow.ShowValidationMethodsDialog()
+        m_bProjectModified = Galtarix.Locator.modInfo.pApplicationWindow.ShowValidationMethodsDialog() OrElse m_bProjectModified
 
         '-- Save the method name before updating items --'
         Dim sMethodName As String
