@@ -159,6 +159,16 @@ Public Class dlgStandardValidation
 
 
         oField.Text = Me.txtInput.Text
+        ' The stored values are put back after the test, so only OK keeps the on-screen settings.
+        Dim bCheckMinLength As Boolean = m_oStdValidation.CheckMinLength
+        Dim bCheckMaxLength As Boolean = m_oStdValidation.CheckMaxLength
+        Dim bCheckAllowedChars As Boolean = m_oStdValidation.CheckAllowedCharacters
+        Dim bCheckDisallowedChars As Boolean = m_oStdValidation.CheckDisallowedCharacters
+        Dim iMinLength As Integer = m_oStdValidation.MinLength
+        Dim iMaxLength As Integer = m_oStdValidation.MaxLength
+        Dim sAllowedChars As String = m_oStdValidation.AllowedCharacters
+        Dim sDisallowedChars As String = m_oStdValidation.DisallowedCharacters
+        Dim bAllowEmptyField As Boolean = m_oStdValidation.AllowEmptyField
         Try
             ' Copies the current, unconfirmed control values into the validation object so the
             ' test uses what is on screen.
@@ -181,6 +191,18 @@ Public Class dlgStandardValidation
             ' Errors from saving or validating are shown in a message box and the dialog stays
             ' open.
             MsgBox(ex.Message, , MsgBoxTitle)
+        Finally
+            With m_oStdValidation
+                .CheckMinLength = bCheckMinLength
+                .CheckMaxLength = bCheckMaxLength
+                .CheckAllowedCharacters = bCheckAllowedChars
+                .CheckDisallowedCharacters = bCheckDisallowedChars
+                .MinLength = iMinLength
+                .MaxLength = iMaxLength
+                .AllowedCharacters = sAllowedChars
+                .DisallowedCharacters = sDisallowedChars
+                .AllowEmptyField = bAllowEmptyField
+            End With
         End Try
     End Sub
 
