@@ -36,6 +36,7 @@ Public Class dlgStructureMethod
     Public Function ShowDlg(ByVal oStructureMethod As CscStructureMethod, _
                             ByVal oProject As CscProject, ByVal oParent As IWin32Window) As Boolean
 
+        Dim eOldEventType As CscScriptStructureMethodEventType = oStructureMethod.ScriptEventType
         ' While this flag is set, the selection handlers neither write back to the structure
         ' method nor mark the dialog as modified.
         m_bInitializing = True
@@ -62,6 +63,7 @@ Public Class dlgStructureMethod
             End If
         Else
             ShowDlg = False
+            m_oStructureMethod.ScriptEventType = eOldEventType
         End If
 
     End Function
