@@ -159,7 +159,7 @@ Public Class dlgTableModelSettings
         treeTableModel.MakeColumnOptimal(COL_COL)
         ' The visibility column is kept at zero width for TotalAgility, and making it optimal
         ' would widen it again.
-        If Not m_IOEM.IsTotalAgility Then
+        If m_IOEM Is Nothing OrElse Not m_IOEM.IsTotalAgility Then
             treeTableModel.MakeColumnOptimal(COL_VIS)
         End If
         treeTableModel.MakeColumnOptimal(COL_DEF)
@@ -296,7 +296,6 @@ Public Class dlgTableModelSettings
     Private Sub btnRemove_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRemove.Click
         If treeTableModel.ListIndex >= 0 Then
             Remove(treeTableModel.ListIndex)
-            m_bChanged = True
         End If
     End Sub
 
@@ -377,7 +376,7 @@ Public Class dlgTableModelSettings
                 Itm.DefaultValue = ""
                 ' The visibility column cannot be toggled in TotalAgility, so this column is
                 ' hidden only where the user can show it again.
-                If Not m_IOEM.IsTotalAgility Then
+                If m_IOEM Is Nothing OrElse Not m_IOEM.IsTotalAgility Then
                     Itm.Visible = False
                 End If
             Case Else
@@ -437,7 +436,6 @@ Public Class dlgTableModelSettings
         ' Is called by EVENT_ITEM_DBL_CLICK
         If e.button = Galtarix.Memphis.TreeGrid.ButtonConstants.tgLeftButton Then
             Remove(e.index)
-            m_bChanged = True
         End If
     End Sub
 
