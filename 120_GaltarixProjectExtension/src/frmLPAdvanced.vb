@@ -37,6 +37,7 @@ Public Class frmLPAdvanced
             rtbTemp = rtbNonHeaders
             rtbTemp.Text += oLP.GetNonHeaderLine(i)
         Next i
+        m_bChanged = False
         If Me.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Dim nLine As Integer
             ' On OK, header and non-header lines are replaced wholesale from the boxes' Lines;
