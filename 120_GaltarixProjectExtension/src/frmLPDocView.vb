@@ -251,6 +251,7 @@ Public Class frmLPDocView
         If Not (m_CurrentDisplayPage = pageNr) Or bLoadImage Then
             MpsViewer1.ShowPageImage(m_CurrentXDoc, pageNr)
         End If
+        m_CurrentDisplayPage = pageNr
         UpdatePageStatusInformation()
         If m_ViewerObserver IsNot Nothing Then
             m_ViewerObserver.ViewerImageChanged()
