@@ -127,9 +127,10 @@ Public Module modClsTrainSet
             Dim targetfile As String = CreateNewFilename(ClsPath, "Doc", DefExtension)
 
             ' Written as UTF-16 with UnicodeEncoding.Unicode, which adds a byte-order mark.
-            Dim SW As New StreamWriter(targetfile, False, UnicodeEncoding.Unicode)
-            SW.Write(newText)
-            SW.Close()
+            Using SW As New StreamWriter(targetfile, False, UnicodeEncoding.Unicode)
+                SW.Write(newText)
+                SW.Close()
+            End Using
 
             InsertFile2FileDocSet(targetfile, ClassId, "Asci", RootNode, Proj)
 
