@@ -23,7 +23,7 @@ Public Module modFiles
         ' password.
         If credentials IsNot Nothing AndAlso credentials.UseWindowsAuthentication Then
             networkCredential=CredentialCache.DefaultNetworkCredentials
-        Else
+        ElseIf credentials IsNot Nothing Then
             networkCredential=credentials.ToNetworkCredential()
         End If
 
@@ -117,6 +117,7 @@ Public Module modFiles
         Dim filePath As String= If(destination Is Nothing, Path.GetTempFileName(), destination)
         ' When destination is Nothing, GetTempFileName has already created an empty file, and the
         ' download or copy overwrites it.
+        Try
         If uri.IsWeb() Then
             'if uri is web then download file
 
@@ -135,6 +136,10 @@ Public Module modFiles
             ' Schemes other than web and file are rejected.
             Throw New NotImplementedException()
         End If
+        Catch
+            If destination Is Nothing Then DeleteFile(filePath)
+            Throw
+        End Try
 
         ' The caller owns the returned file and must delete it, for example with DeleteFile.
         Return filePath
