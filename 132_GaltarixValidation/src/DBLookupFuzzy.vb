@@ -186,6 +186,7 @@ Public Class DBLookupFuzzy
             frm.MinQuerySizeToSearch = MinQuerySizeToSearch
             frm.QueryEvalMode = m_QueryEvalMode
             frm.StartColumn = m_StartColumn
+            frm.VisibleColumns = m_VisibleColumns
 
             ' Stays Nothing when any step above throws, so callers must check for Nothing before
             ' using the result.

@@ -27,6 +27,8 @@ Friend Class frmDBLookup
     Public Property QueryEvalMode As CscQueryEvalMode
     ''' <summary>The result column that is shown first.</summary>
     Public Property StartColumn As Integer
+    ''' <summary>The database columns that are shown, as indexes separated by ";" (for example "0;2"); empty shows all.</summary>
+    Public Property VisibleColumns As String
 
     Private m_DB As CscDatabase
     Private m_Settings As SettingsFuzzy
@@ -41,6 +43,10 @@ Friend Class frmDBLookup
             .MaxDisplayResults = MaxDisplayResults, .MaxResults = MaxResults, .SearchAsYouType = SearchAsYouType,
             .MinQuerySizeToAllowSearch = MinQuerySizeToSearch, .ImmediateSearch = SearchImmediately, .DialogCaption = Caption, .ListCaption = CaptionGroupBox}
         m_Settings.VisibleColumns = SettingsFuzzy.GetVisibleColumns(DB, Nothing)
+        If Not String.IsNullOrEmpty(VisibleColumns) Then
+            Dim shown As String() = VisibleColumns.Split(";"c)
+            m_Settings.VisibleColumns = m_Settings.VisibleColumns.Where(Function(c) shown.Contains(CStr(c.Value.IndexInDatabase))).ToDictionary(Function(c) c.Key, Function(c) c.Value)
+        End If
         m_Settings.DbColumnInfo = SettingsFuzzy.SetupColumnInfo(DB, Nothing)
 
         Me.Text = Caption

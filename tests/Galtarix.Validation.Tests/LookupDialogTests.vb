@@ -48,6 +48,28 @@ Public Class LookupDialogTests
     End Sub
 
     <Fact>
+    Public Sub FuzzyLookup_ShowsOnlyTheVisibleColumns()
+        Dim db As New CscDatabaseClass()
+        db.Name = "Vendors"
+        db.FieldCount = 3
+        db.set_FieldName(0, "Id")
+        db.set_FieldName(1, "Name")
+        db.set_FieldName(2, "City")
+        DBLookupFuzzy.VisibleColumns = "1;2"
+        Dim headers As String = Nothing
+
+        WhenShown(
+            Function() DBLookupFuzzy.ShowDialog(db, 10),
+            Sub(dlg)
+                headers = String.Join("|", Find(Of DataGridView)(dlg, "gridResults").Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText))
+                Find(Of Button)(dlg, "btnCancel").PerformClick()
+            End Sub)
+        DBLookupFuzzy.VisibleColumns = ""
+
+        Assert.Equal("Name|City", headers)
+    End Sub
+
+    <Fact>
     Public Sub SqlLookup_WithoutADatabase_SaysSoAndGivesNothing_WithOne_CancelGivesNoRecord()
         Dim messages As New List(Of String)
         DBLookupSQL.Database = Nothing
