@@ -185,12 +185,13 @@ Public Class DBLookupSQL
                 m_sDialogCaption = My.Resources.clsDBLookupODBC_lng.DefaultCaption
             End If
 
-            If (Len(m_sGroupBoxCaption) = 0) Then
-                m_sGroupBoxCaption = String.Format(My.Resources.clsDBLookupODBC_lng.DefaultGroupCaption, Database.Name)
+            Dim sGroupBoxCaption As String = m_sGroupBoxCaption
+            If (Len(sGroupBoxCaption) = 0) Then
+                sGroupBoxCaption = String.Format(My.Resources.clsDBLookupODBC_lng.DefaultGroupCaption, Database.Name)
             End If
 
             frm.Caption = m_sDialogCaption
-            frm.CaptionGroupBox = m_sGroupBoxCaption
+            frm.CaptionGroupBox = sGroupBoxCaption
             frm.TableName = Database.Name
 
             ' When no initial values are set, the form's own FieldValues are left as they are.
