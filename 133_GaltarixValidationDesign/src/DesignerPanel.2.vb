@@ -94,7 +94,11 @@ Partial Public Class DesignerPanel
         If Not oDP Is Nothing Then
             ' Measured in this panel's displayed coordinates, which is why iScrollPos is added
             ' to each stored Top below.
-            iMinTop = GetMinTopOfSelectedItems()
+            If bMoveSelectedItemsOnly Then
+                iMinTop = GetMinTopOfSelectedItems()
+            Else
+                iMinTop = GetMinTopOfAllItems()
+            End If
         Else
             iMinTop = 0
         End If
@@ -409,6 +413,20 @@ Partial Public Class DesignerPanel
     End Function
 
     ''' <summary>
+    ''' Smallest displayed Top among all items, measured like GetMinTopOfSelectedItems.
+    ''' </summary>
+    Private Function GetMinTopOfAllItems() As Integer
+
+        Dim iTop As Integer = 99999999
+        For Each oControl As Control In Me.Controls
+            If IsItem(oControl) AndAlso oControl.Top < iTop Then iTop = oControl.Top
+        Next
+
+        Return iTop
+
+    End Function
+
+    ''' <summary>
     ''' Removes every field label named FieldName here and in each group's inner panel; walking
     ''' backwards keeps indices valid as controls are removed.
     ''' </summary>
@@ -515,7 +533,7 @@ Partial Public Class DesignerPanel
 
             ElseIf IsGroup(oControl) Then
                 oValGroup = DirectCast(oControl, ValGroup)
-
+                RemoveFieldFromMappings(oValGroup.PanelFields, fieldName, False)
             End If
 
 
