@@ -401,10 +401,10 @@ Partial Public Class DesignerPanel
 					End If
 					' If scroll position left of scroll zero, then move positions accordingly.
 					If (o.Left - Me.AutoScrollPosition.X) <= -o.Width + 10 Then
-						o.Left = -o.Width + 10
+						o.Left = -o.Width + 10 + Me.AutoScrollPosition.X
 					End If
 					If (o.Top - Me.AutoScrollPosition.Y) <= -o.Height + 10 Then
-						o.Top = -o.Height + 10
+						o.Top = -o.Height + 10 + Me.AutoScrollPosition.Y
 					End If
 				End If
 			Next
