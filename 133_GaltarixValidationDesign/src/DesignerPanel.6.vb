@@ -293,6 +293,7 @@ Partial Public Class DesignerPanel
         ' shown.
         oTabOrder = New frmTabOrder()
         oTabOrder.SortGroup(oGroup.GetValidationGroup())
+        oTabOrder.Dispose()
         oTabOrder = Nothing
 
         RaiseEvent Modified()
