@@ -73,10 +73,11 @@ Partial Public Class DesignerPanel
     Public Sub ShowTabLabels()
         Call ClearSelection(Nothing)
 
-        ' The upper bound is evaluated once, so labels added inside this loop are not visited
-        ' again.
-        For i As Integer = 0 To Me.Controls.Count - 1
-            Dim ctl As System.Windows.Forms.Control = Me.Controls(i)
+        ' The items are taken before the loop: each label added below comes to the front, which
+        ' shifts the indices of the panel's controls, and the labels are not visited.
+        Dim items As Control() = Me.Controls.Cast(Of Control)().ToArray()
+        For i As Integer = 0 To items.Length - 1
+            Dim ctl As System.Windows.Forms.Control = items(i)
 
             If IsGroup(ctl) Or IsField(ctl) Or IsTable(ctl) Or IsButton(ctl) Then
                 Dim lbl As New UltraLabel()
@@ -88,7 +89,6 @@ Partial Public Class DesignerPanel
                 ' 28).
                 lbl.Left = ctl.Left + ctl.Width - 4
                 lbl.Top = ctl.Top - 12
-                lbl.BringToFront()
 
                 lbl.BorderStyleOuter = Infragistics.Win.UIElementBorderStyle.Solid
 
@@ -130,6 +130,7 @@ Partial Public Class DesignerPanel
 
 
                 Me.Controls.Add(lbl)
+                lbl.BringToFront()
             End If
         Next i
 
@@ -166,6 +167,7 @@ Partial Public Class DesignerPanel
             If ctl.GetType().Name = "UltraLabel" Then
                 If InStr(ctl.Name, "FIELD") > 0 Or InStr(ctl.Name, "GROUP") > 0 Or InStr(ctl.Name, "TABLE") > 0 Or InStr(ctl.Name, "BUTTON") > 0 Then
                     Me.Controls.Remove(ctl)
+                    ctl.Dispose()
                 End If
             ElseIf IsGroup(ctl) Then
                 Dim oGroup As ValGroup = CType(ctl, ValGroup)
@@ -185,11 +187,12 @@ Partial Public Class DesignerPanel
             Dim ctl As System.Windows.Forms.Control = Me.Controls(i)
 
             ' This check runs on the first control and leaves the method at once. For members of a
-            ' group, all tags in that group are refreshed and Modified is not raised. If the panel
+            ' group, all tags in that group are refreshed and Modified is raised. If the panel
             ' has no controls, nothing happens.
             If Type1 = "GROUPFIELD" Or Type1 = "GROUPBUTTON" Then
                 Dim iGroupIndex As Integer = CInt(Index1 / 10000)
                 UpdateTabIndeces(iGroupIndex)
+                RaiseEvent Modified()
                 Exit Sub
             End If
 
