@@ -212,19 +212,19 @@ Public Class Mapping
         ' Mappings are rebuilt from the button on every call, so any edits not yet saved are
         ' replaced.
         Mappings.Clear()
-        Try
-            For i = 0 To _button.GetValidationButton().MappingCount() - 1
+        For i = 0 To _button.GetValidationButton().MappingCount() - 1
+            Try
                 Dim oMapping = New DbLookup.Mapping
                 Dim sDest As String = String.Empty
                 _button.GetValidationButton().GetMapping(i, oMapping.Source, sDest, oMapping.EnabledForImmediateSearch)
                 oMapping.Destination.Init(sDest)
-                ' Add throws on a duplicate destination. The loop then stops, and only the
-                ' mappings read before it stay in the list.
+                ' Add throws on a duplicate destination. Only that mapping is left out; the loop
+                ' goes on with the next one.
                 Mappings.Add(sDest, oMapping)
-            Next
-        Catch ex As Exception
+            Catch ex As Exception
 
-        End Try
+            End Try
+        Next
         ExecuteImmediateSearch = _button.GetValidationButton().ImmediateSearch
         InitialColumnForSearchAllColumns = _button.GetValidationButton().InitialColumnForSearchAllColumns
 
