@@ -285,6 +285,7 @@ Public Class TableColumnCollectionEditor
 
    Private Sub Listbox_SelectedIndexChanged(sender As Object, e As EventArgs)
       Dim lbx As ListBox = sender
+      If lbx.SelectedItem Is Nothing Then Return
       lbx.Parent.Controls("propertiesLabel").Text = String.Format(My.Resources.clsTableSettings_lng.properties, lbx.SelectedItem.ToString())
    End Sub
 
