@@ -103,7 +103,7 @@ Partial Class ValGrid
         Appearance17.BackColor = System.Drawing.Color.FromArgb(CType(CType(89, Byte), Integer), CType(CType(135, Byte), Integer), CType(CType(214, Byte), Integer))
         Appearance17.BackColor2 = System.Drawing.Color.FromArgb(CType(CType(7, Byte), Integer), CType(CType(59, Byte), Integer), CType(CType(150, Byte), Integer))
         Appearance17.BackGradientStyle = Infragistics.Win.GradientStyle.Vertical
-        Me.UltraGrid1.DisplayLayout.Override.RowSelectorAppearance = Appearance16
+        Me.UltraGrid1.DisplayLayout.Override.RowSelectorAppearance = Appearance17
         Me.UltraGrid1.DisplayLayout.Override.RowSelectors = Infragistics.Win.DefaultableBoolean.[True]
         Me.UltraGrid1.DisplayLayout.Override.RowSizing = Infragistics.Win.UltraWinGrid.RowSizing.Fixed
         Appearance18.BackColor = System.Drawing.Color.FromArgb(CType(CType(251, Byte), Integer), CType(CType(230, Byte), Integer), CType(CType(148, Byte), Integer))
