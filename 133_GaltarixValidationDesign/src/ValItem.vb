@@ -41,10 +41,11 @@ Public Class ValItem
 #End Region
 #Region "Constructors"
     ''' <summary>
-    ''' GUID is assigned only by the parameterless constructor.
+    ''' GUID is assigned by both constructors.
     ''' </summary>
     Public Sub New(ByVal gridSize As Integer)
         _gridSize = gridSize
+        _guid = System.Guid.NewGuid.ToString
     End Sub
 
 #End Region
@@ -228,6 +229,8 @@ Public Class ValItem
         Dim Pen1 As New Drawing.Pen(Color.FromKnownColor(KnownColor.Control))
 
         gr.DrawRectangle(Pen1, 0, 0, Width - 1, Height - 1)
+        Pen1.Dispose()
+        gr.Dispose()
 
         ShowGrabHandles(False)
         Freeze(False)
@@ -272,8 +275,8 @@ Public Class ValItem
     Private Sub ValItem_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         _mouseDown = True
         If Galtarix.Shared.Keyboard.CtrlKeyPressed() Then
-            ' Bitwise Not on the TriState value maps True to False and False to True.
-            SetSelected(CType(Not _selected, TriState), False)
+            ' Toggles the selection: True goes to False, anything else goes to True.
+            SetSelected(If(_selected = TriState.True, TriState.False, TriState.True), False)
         Else
             If _selected <> TriState.True Then SetSelected(TriState.True, False)
         End If
@@ -354,7 +357,7 @@ Public Class ValItem
                     Width = _oldWidth + _oldLeft - Left
                     Top = GetBestGridValue(_oldTop + dy)
                     Height = _oldTop + _oldHeight - Top
-                    DimsChanged(Left - _oldLeft, 0, Width - _oldWidth, Height - _oldHeight)
+                    DimsChanged(Left - _oldLeft, Top - _oldTop, Width - _oldWidth, Height - _oldHeight)
                 Case SizableWindowObjects.TOP
                     'top
                     Top = GetBestGridValue(_oldTop + dy)
@@ -532,7 +535,7 @@ Public Class ValItem
         ' Only the Left arrow key is handled. It moves the item one grid step.
         If e.KeyCode = Keys.Left Then
             Left -= _gridSize
-            DimsChanged(Left, Top, 0, 0)
+            DimsChanged(-_gridSize, 0, 0, 0)
             Exit Sub
         End If
 
