@@ -63,10 +63,10 @@ Public Class ValLabel
 
         ' Add any initialization after the InitializeComponent() call.
         CreateGrabHandles()
-        ' Calls the base SetSelected, so a label created selected keeps its dotted border until
-        ' SetSelected is called on it again.
+        ' Calls this class's SetSelected, so a label created selected shows its selected border
+        ' at once.
         If bSelected <> TriState.UseDefault Then
-            MyBase.SetSelected(bSelected, True)
+            Me.SetSelected(bSelected, True)
         End If
     End Sub
 
