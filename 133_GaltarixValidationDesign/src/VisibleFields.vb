@@ -22,8 +22,8 @@ Public Class VisibleFields
     ''' Loads the table fields, the hidden fields and the first query field
     ''' </summary>
     Public Sub FillSources()
-        ' An empty or Nothing source name leaves TableFlds as Nothing and both strings empty.
-        If _sourceName = String.Empty Then Exit Sub
+        ' An empty or Nothing source name leaves TableFlds as Nothing.
+        If _sourceName <> String.Empty Then
         'Retreive the list of table fields
         Try
             Select Case _dbLookupSourceType
@@ -37,6 +37,7 @@ Public Class VisibleFields
         Catch
             TableFlds = New String() {}
         End Try
+        End If
 
 
         ' Loaded even when the field lookup failed.
