@@ -27,14 +27,14 @@ Public Class clsLocalizations
 
         Dim dlgLocalizations As New dlgLocalizations
         Dim objGridItem As GridItem
-        ' Stays Nothing when the dialog is cancelled. The caller receives this as the edited
-        ' value.
-        Dim startValue As Object = Nothing
+        ' Keeps the incoming value when the dialog is cancelled. The caller receives this as the
+        ' edited value.
+        Dim startValue As Object = value
         Dim label As String = String.Empty
         Dim instance As String
 
         ' Matching is by simple type name, so a renamed class or a subclass falls through every
-        ' case and the caller receives Nothing.
+        ' case and the caller receives the incoming value.
         instance = context.Instance.GetType().Name
         ' The property grid passes the GridItem as provider. Any other provider throws
         ' InvalidCastException here.
@@ -112,7 +112,7 @@ Public Class clsLocalizations
                 Dim fieldSettings As clsFieldLabelSettings = DirectCast(context.Instance, clsFieldLabelSettings)
                 label = String.Format(My.Resources.clsLocalization_lng.CAPTION_DlgLocalizations_DisplayName, fieldSettings.FieldName)
                 ' Uses a fixed property name instead of the grid label. On acceptance the label
-                ' settings are notified of the change, but startValue is never set.
+                ' settings are notified of the change, and the incoming value is returned.
                 If dlgLocalizations.Start(Nothing, g_oProject, fieldSettings.DisplayNamesLocalizations, m_sMsgBoxTitle, label, My.Resources.clsLocalization_lng.PROPERTY_DisplayName) Then
                     fieldSettings.TranslationsModified(fieldSettings.FieldName)
                     g_bModified = True
@@ -140,7 +140,7 @@ Public Class clsLocalizations
                 End If
 
             ' With several objects selected the instance is an array; only a notice is shown and
-            ' Nothing is returned.
+            ' the incoming value is returned.
             Case "Object[]"
                 Windows.Forms.MessageBox.Show(My.Resources.clsLocalization_lng.Info_MultipleSelectionNotSupported, m_sMsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
         End Select

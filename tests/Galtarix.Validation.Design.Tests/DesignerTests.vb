@@ -324,6 +324,31 @@ Public Class DesignerTests
         Assert.Equal({"Vendor no.", "Amount due"}, {saved.GetColHeaderDisplayName("Number"), saved.GetColHeaderDisplayName("Total")})
     End Sub
 
+    ''' <summary>The translations of a button's text, opened from the property grid and cancelled, give the text back.</summary>
+    <Fact>
+    Public Sub TheTranslationsOfAButtonText_Cancelled_GiveTheTextBack()
+        _invoice.CreateValidationForm(0)
+        _invoice.LocalValidationForm(0).CreateDefaultLayout()
+        _invoice.ValidationForm(0).ValidationTabs.ItemByIndex(0).ValidationButtons.Add(New CscValidationButton With {.Name = "Check", .Text = "Check", .Top = 100, .Width = 120, .Height = 24})
+        Dim edited As Object = Nothing
+        WhenShown(Sub() Call Designer().ShowValDesign(_project, _invoice, Nothing, 0),
+                  Sub(f)
+                      Dim button As ValButton = FindAll(Of ValButton)(f).Single()
+                      Mouse(button, "Down", 2, 2)
+                      Mouse(button, "Up", 2, 2)
+                      Dim item As GridItem = FindAll(Of PropertyGrid)(f).Single().SelectedGridItem
+                      Do Until item.Parent Is Nothing
+                          item = item.Parent
+                      Loop
+                      item = Items(item).Single(Function(i) i.PropertyDescriptor IsNot Nothing AndAlso i.PropertyDescriptor.Name = "Text")
+                      Dim editor = DirectCast(item.PropertyDescriptor.GetEditor(GetType(Drawing.Design.UITypeEditor)), Drawing.Design.UITypeEditor)
+                      WhenShown(Sub() edited = editor.EditValue(DirectCast(item, ComponentModel.ITypeDescriptorContext), DirectCast(item, IServiceProvider), item.Value),
+                                Sub(dlg) Find(Of Infragistics.Win.Misc.UltraButton)(dlg, "btnCancel").PerformClick(), close:=False)
+                  End Sub)
+
+        Assert.Equal("Check", edited)
+    End Sub
+
     Private Shared Function Items(ByVal item As GridItem) As IEnumerable(Of GridItem)
         Return item.GridItems.Cast(Of GridItem)().SelectMany(Function(i) {i}.Concat(Items(i)))
     End Function
