@@ -240,9 +240,8 @@ Public Class ctlFolderPanelDesigner
         newsettings.EndInit()
         newsettings.PropertyCommands.ItemByName("Anchoring").Visible = False
         Dim b As ValButton = c
-        ' The multi-selection flag here is based on the objects the grid showed before this call,
-        ' not on _selectedItems.
-        newsettings.Init(b, Nothing, _cscFolderDef.FolderValidationPanel, Props.SelectedObjects.Length > 1)
+        ' The multi-selection flag here is based on the current selection in _selectedItems.
+        newsettings.Init(b, Nothing, _cscFolderDef.FolderValidationPanel, _selectedItems.Count > 1)
         Return newsettings
 
     End Function
