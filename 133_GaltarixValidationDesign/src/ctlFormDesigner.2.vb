@@ -252,7 +252,7 @@ Partial Public Class ctlFormDesigner
             Case (ePaneDocking.Right)
                 If pane.DockAreaPane.DockedLocation <> DockedLocation.DockedRight Then
                     pane.DockAreaPane.Dock(DockedSide.Right)
-                    pane.Control.Parent.Parent.Height = 200
+                    pane.Control.Parent.Parent.Width = 200
                     DocViewer.ZoomMode = MpsZoomMode.mpsZoomHeight
                 End If
             Case (ePaneDocking.Bottom)
