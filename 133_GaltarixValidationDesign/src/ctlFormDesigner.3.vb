@@ -94,6 +94,7 @@ Partial Public Class ctlFormDesigner
                         sToolTitle &= " " & My.Resources.ctlFormDesigner_lng.TOOL_InstanceNotDefined
                     End If
                     popFromInst.Tools(tool.Key).SharedProps.Caption = sToolTitle
+                    popFromInst.Tools(tool.Key).SharedProps.Enabled = bInitialized
                 End If
             Next
         End If
@@ -143,6 +144,7 @@ Partial Public Class ctlFormDesigner
         ' ordered A, B, C.
         pop.Tools.InsertTool(0, tool.Key)
         pop.Tools(tool.Key).SharedProps.Caption = sName
+        pop.Tools(tool.Key).SharedProps.Enabled = bInitialized
         pop.Tools(tool.Key).InstanceProps.AppearancesSmall.Appearance.Image = My.Resources.ClassNode_Normal_16_256.ToBitmap()
 
         AddClassToMenuRecursive(pop, oClass.ParentClass)
