@@ -55,6 +55,7 @@ Partial Public Class ctlFormDesigner
                 RaiseEvent Modified()
             Case "Insert Tab"
                 Me.InsertTab(_cscClass.ValidationForm(_instanceId).ActiveTabIndex)
+                RaiseEvent Modified()
             Case "Move Tab To Left"
 
             Case "Move Tab To Right"
@@ -134,7 +135,7 @@ Partial Public Class ctlFormDesigner
             Case "Tab Mode"
                 Dim btn As ButtonTool = DirectCast(e.Tool, ButtonTool)
                 For i As Int32 = 0 To UltraToolbarsManager1.Tools.Count - 1
-                    If btn.Key <> "Tab Mode" Then
+                    If UltraToolbarsManager1.Tools.Item(i).Key <> btn.Key Then
                         UltraToolbarsManager1.Tools.Item(i).SharedProps.Enabled = False
                     End If
                 Next

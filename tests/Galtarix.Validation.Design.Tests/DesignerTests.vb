@@ -137,6 +137,21 @@ Public Class DesignerTests
     End Sub
 
     <Fact>
+    Public Sub InsertTab_OfTheToolbar_AddsATab_AndTheDesignerReportsTheChange()
+        _invoice.CreateValidationForm(0)
+        _invoice.LocalValidationForm(0).CreateDefaultLayout()
+        Dim modified As Boolean = False
+        WhenShown(Sub() modified = Designer().ShowValDesign(_project, _invoice, Nothing, 0),
+                  Sub(f)
+                      Dim toolbar = FindAll(Of Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea)(f).Single(Function(area) area.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Left AndAlso area.Width > 0)
+                      toolbar.Controls.OfType(Of ToolStrip)().SelectMany(Function(strip) strip.Items.Cast(Of ToolStripItem)()).Single(Function(tool) TypeOf tool.Tag Is Infragistics.Win.UltraWinToolbars.ToolBase AndAlso DirectCast(tool.Tag, Infragistics.Win.UltraWinToolbars.ToolBase).Key = "Insert Tab").PerformClick()
+                  End Sub)
+
+        Assert.Equal(2, _invoice.ValidationForm(0).ValidationTabs.Count)
+        Assert.True(modified)
+    End Sub
+
+    <Fact>
     Public Sub TheTabOrder_MovesTheLastFieldUp()
         _invoice.CreateValidationForm(0)
         _invoice.LocalValidationForm(0).CreateDefaultLayout()
