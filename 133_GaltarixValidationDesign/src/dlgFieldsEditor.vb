@@ -314,7 +314,7 @@ Public Class dlgFieldsEditor
     If (e.Cell.Column.Index = COL_SOURCE) Then
       'Since immediate search is selected by default if user clears de Source of the mapping then immediate search field should be cleared too.
       If e.Cell.Text.ToString = String.Empty Then
-        udsMapping.Rows(e.Cell.Row.Index).Item(COL_IMMEDIATE_SEARCH) = False
+        udsMapping.Rows(e.Cell.Row.ListIndex).Item(COL_IMMEDIATE_SEARCH) = False
       End If
     ElseIf (e.Cell.Column.Index = COL_IMMEDIATE_SEARCH) Then
       ' Immediate search needs a mapped source; without one the tick is reverted.
