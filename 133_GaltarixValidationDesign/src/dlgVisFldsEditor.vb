@@ -19,6 +19,7 @@ Public Class dlgVisFldsEditor
             myEditor.VisFieldObject = oExistingClone
             'Save to table
             myEditor.VisFieldObject.Save()
+            Execute = True
         End If
         ' Closing a form shown with ShowDialog does not dispose it, so it is disposed here.
         myEditor.Dispose()
