@@ -19,7 +19,7 @@ Public Class frmColumnHeaders
         COLVALUE
     End Enum
 
-    Private Sub UltraGridLMDBTablesAndViews_InitializeLayout(sender As Object, e As InitializeLayoutEventArgs)
+    Private Sub UltraGridLMDBTablesAndViews_InitializeLayout(sender As Object, e As InitializeLayoutEventArgs) Handles UltraGridColumnHeaders.InitializeLayout
         With UltraGridColumnHeaders.DisplayLayout.Bands(0)
             .Columns("Name").Width = 320
             .Columns("Value").Width = 446
@@ -44,7 +44,7 @@ Public Class frmColumnHeaders
 
         For Each columnHeader As DBLinkingColumnHeader In m_objColumnHeaderList
             Dim objRecord As Array
-            objRecord = New String(columnHeader.LanguageItems.Length) {}
+            objRecord = New String(COLHEADERS.COLVALUE) {}
 
             objRecord(COLHEADERS.COLNAME) = columnHeader.Name
             objRecord(COLHEADERS.COLVALUE) = columnHeader.Value
