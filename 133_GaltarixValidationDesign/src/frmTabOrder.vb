@@ -64,7 +64,7 @@ Public Class frmTabOrder
 			Me.Width = origWidth
 		End If
 
-		Return ShowDialog(Owner)
+		Return ShowDialog(ownerWindow)
 	End Function
 
 	''' <summary>
@@ -92,7 +92,7 @@ Public Class frmTabOrder
             Me.Width = origWidth
         End If
 
-        Return ShowDialog(Owner)
+        Return ShowDialog(ownerWindow)
     End Function
     ''' <summary>
     ''' These accessors return the collections of whichever owner Start was given.
