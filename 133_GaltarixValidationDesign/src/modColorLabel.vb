@@ -6,9 +6,10 @@ Imports System.Drawing.Drawing2D
 ''' </summary>
 Public Module modColorLabel
     ''' <summary>
-    ''' All three start at zero, so a first call while the caption is pure black (0,0,0) returns
-    ''' early and leaves the theme colours unset.
+    ''' All three start at zero; they are only compared once _colorsInitialized is set, so a first
+    ''' call while the caption is pure black (0,0,0) still sets the theme colours.
     ''' </summary>
+    Private _colorsInitialized As Boolean
     Private _lastActiveCaptionColorRed As Byte
     Private _lastActiveCaptionColorBlue As Byte
     Private _lastActiveCaptionColorGreen As Byte
@@ -20,7 +21,8 @@ Public Module modColorLabel
     Public Sub RefreshLabelColors()
 
         ' And here does not short-circuit, so all three channels are read and compared.
-        If _lastActiveCaptionColorRed = SystemColors.ActiveCaption.R And _
+        If _colorsInitialized And _
+           _lastActiveCaptionColorRed = SystemColors.ActiveCaption.R And _
            _lastActiveCaptionColorGreen = SystemColors.ActiveCaption.G And _
            _lastActiveCaptionColorBlue = SystemColors.ActiveCaption.B Then Exit Sub
 
@@ -89,6 +91,7 @@ Public Module modColorLabel
         _lastActiveCaptionColorRed = SystemColors.ActiveCaption.R
         _lastActiveCaptionColorGreen = SystemColors.ActiveCaption.G
         _lastActiveCaptionColorBlue = SystemColors.ActiveCaption.B
+        _colorsInitialized = True
 
     End Sub
 
