@@ -220,7 +220,7 @@ Friend Class UndoStack
 
     Private Sub ApplyRedo(ByVal oUI As UndoItem)
         Dim nLengthDifference As Integer
-        nLengthDifference = oUI.UndoText.Length - oUI.VerificationItem.Text.Length
+        nLengthDifference = oUI.RedoText.Length - oUI.VerificationItem.Text.Length
 
         oUI.VerificationItem.Text = oUI.RedoText
         oUI.VerificationItem.Verified = oUI.Verified
