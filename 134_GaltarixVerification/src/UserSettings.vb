@@ -99,9 +99,8 @@ Public Class VerificationUserSettings
 		RegistryAccessor.Instance.SetValue(eRegistryRoot.ROOT_CURRENT_USER, m_RegistryPath, REGKEY_VIEWERTOP, m_ViewerTop.ToString())
 		RegistryAccessor.Instance.SetValue(eRegistryRoot.ROOT_CURRENT_USER, m_RegistryPath, REGKEY_VIEWERWIDTH, m_ViewerWidth.ToString())
 		RegistryAccessor.Instance.SetValue(eRegistryRoot.ROOT_CURRENT_USER, m_RegistryPath, REGKEY_VIEWERHEIGHT, m_ViewerHeight.ToString())
-		' CInt rounds to a whole number with banker's rounding: a zoom of 1.5 is stored as 2, and
-		' 2.5 is also stored as 2. Fractional zoom does not survive a save.
-		RegistryAccessor.Instance.SetValue(eRegistryRoot.ROOT_CURRENT_USER, m_RegistryPath, REGKEY_VIEWERZOOMVALUE, CInt(m_ViewerZoomValue).ToString())
+		' The zoom value is written as its full number, so fractional zoom survives a save.
+		RegistryAccessor.Instance.SetValue(eRegistryRoot.ROOT_CURRENT_USER, m_RegistryPath, REGKEY_VIEWERZOOMVALUE, m_ViewerZoomValue.ToString())
 		' The zoom mode is written as its enum integer value.
 		RegistryAccessor.Instance.SetValue(eRegistryRoot.ROOT_CURRENT_USER, m_RegistryPath, REGKEY_VIEWERZOOMMODE, CInt(m_ViewerZoomMode).ToString())
 	End Sub
