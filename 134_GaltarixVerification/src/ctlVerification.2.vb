@@ -344,6 +344,12 @@ Partial Public Class ctlVerification
                     m_oFolderDef.ActivateVerificationPanel()
                 End If
             End If
+        Else
+            m_oXFolder = Nothing
+            m_oXRootFolder = Nothing
+            m_oFolderDef = Nothing
+            m_oFolderPanel = Nothing
+            m_bShowFolderPanel = False
         End If
 
         ' -2 also marks "no folder panel". A change of panel level forces the form to be rebuilt,
@@ -518,7 +524,7 @@ Partial Public Class ctlVerification
         m_oDocumentWindow.Top = nDocTop
         m_oDocumentWindow.Left = nDocLeft
 
-        m_oDocumentWindow.Viewer.AllowInsert = m_DocViewer.AllowInsert
+        m_oDocumentWindow.Viewer.AllowInsert = Viewer.AllowInsert
 
         ' Document, zoom and scroll position are copied from the docked viewer, so the floating
         ' one shows the same view.
@@ -537,8 +543,8 @@ Partial Public Class ctlVerification
             m_oDocumentWindow.BringToFront()
         End If
 
-        m_oDocumentWindow.Left = m_oSettings.ViewerLeft
-        m_oDocumentWindow.Top = m_oSettings.ViewerTop
+        m_oDocumentWindow.Left = nDocLeft
+        m_oDocumentWindow.Top = nDocTop
         m_oSettings.ViewerDocked = False
 
         'load first annotation!
