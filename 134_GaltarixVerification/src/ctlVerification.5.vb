@@ -237,7 +237,7 @@ Partial Public Class ctlVerification
 
             m_bEvalEnter = False ' Do not try again
 
-            ' The prior text and verified state are kept so m_bDocModified reflects only what this
+            ' The prior text and verified state are kept so m_bDocModified also reflects what this
             ' confirmation changed.
             iLeft = oVerItem.Left
             iTop = oVerItem.Top
@@ -291,7 +291,7 @@ Partial Public Class ctlVerification
                 CheckAllFieldsVerified(oVerItem)
             End If
 
-            m_bDocModified = (sText <> oVerItem.Text) Or (bVerified <> oVerItem.Verified)
+            m_bDocModified = m_bDocModified OrElse (sText <> oVerItem.Text) OrElse (bVerified <> oVerItem.Verified)
 
             If True Then
                 Dim oVT As VerificationTextBox = DirectCast(m_CurrentControl, VerificationTextBox)

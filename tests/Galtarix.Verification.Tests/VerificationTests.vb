@@ -123,6 +123,20 @@ Public Class VerificationTests
     End Sub
 
     <Fact>
+    Public Sub DoubleKeying_AFailedEntry_KeepsTheDocumentModifiedByAnEarlierOne()
+        Dim doc As CscXDocument = Document("4711", "12.50")
+        Using ctl As New ctlVerification(), frm As Form = Host(ctl)
+            ctl.VerifyDocument(_invoice, doc)
+            Key(Box(ctl, "InvoiceNumber"), "4711")
+            Box(ctl, "Total").Focus()
+            Key(Box(ctl, "Total"), "12.60")
+
+            Assert.False(doc.Fields.ItemByName("Total").Verified)
+            Assert.True(ctl.Modified)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub VerifyDocument_WithoutAValidationLicence_SaysSoAndLoadsNothing()
         Dim doc As CscXDocument = Document("4711", "12.50")
         Dim message As String = Nothing
