@@ -102,7 +102,7 @@ Partial Public Class ctlVerification
         m_bProcessingBeforeFieldGetFocusEvent = True
 
         Try
-            Dim sName As String = oNextFocusField.Name
+            Dim sName As String = If(oNextFocusField Is Nothing, "", oNextFocusField.Name)
             If oLastFocusField Is Nothing Then
                 ' With no previous field, the script fires only for a document-level next field. A
                 ' folder field leaves oNextFocusField unchanged.
@@ -299,15 +299,20 @@ Partial Public Class ctlVerification
                         ' scrolled content. For example, height 120 scrolled by 50 fills 74
                         ' pixels, which includes the 4-pixel separator.
                         g.FillRectangle(br, 0, 0, PanelFields.Width, m_FolderPanelHeight + 4 + PanelFields.AutoScrollPosition.Y)
+                        br.Dispose()
                     Else
-                        g.FillRectangle(New SolidBrush(oColor), 0, 0, PanelFields.Width, m_FolderPanelHeight + 4 + PanelFields.AutoScrollPosition.Y)
+                        Using sb As New SolidBrush(oColor)
+                            g.FillRectangle(sb, 0, 0, PanelFields.Width, m_FolderPanelHeight + 4 + PanelFields.AutoScrollPosition.Y)
+                        End Using
                     End If
 
                 Case CscFolderFieldsValidationSeparatorStyle.CscFFVSeparatorStyleSingle
                     g.Clear(Color.White)
                     ' A 4-pixel bar drawn just below the folder fields. For example, height 120
                     ' scrolled by 50 draws it at y = 70.
-                    g.FillRectangle(New SolidBrush(oColor), 0, m_FolderPanelHeight + PanelFields.AutoScrollPosition.Y, PanelFields.Width, 4)
+                    Using sb As New SolidBrush(oColor)
+                        g.FillRectangle(sb, 0, m_FolderPanelHeight + PanelFields.AutoScrollPosition.Y, PanelFields.Width, 4)
+                    End Using
 
                 Case CscFolderFieldsValidationSeparatorStyle.CscFFVSeparatorStyleNone
             End Select
@@ -324,7 +329,7 @@ Partial Public Class ctlVerification
     ' Remarks: EventHandler for PanelFields.Paint.
     '--------------------------------------------------------------------------
     Private Sub PanelFields_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PanelFields.Paint
-        DrawFolderBackground(PanelFields.CreateGraphics)
+        DrawFolderBackground(e.Graphics)
     End Sub
 
     '--------------------------------------------------------------------------
@@ -336,7 +341,9 @@ Partial Public Class ctlVerification
     '   it calls drawfolderbackground sub to change the background color
     '--------------------------------------------------------------------------
     Private Sub PanelFields_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PanelFields.SizeChanged
-        DrawFolderBackground(PanelFields.CreateGraphics)
+        Using g As Graphics = PanelFields.CreateGraphics
+            DrawFolderBackground(g)
+        End Using
     End Sub
 
     '--------------------------------------------------------------------------
