@@ -165,17 +165,16 @@ Public Class DBLookupFuzzy
                 m_sDialogCaption = My.Resources.clsDBLookupFuzzy_lng.DefaultCaption
             End If
 
-            ' The group caption is built from the database name only while it is empty. After the
-            ' first call it keeps that name, even for a different database, until GroupBoxCaption
-            ' is set back to "".
-            If (Len(m_sGroupBoxCaption) = 0) Then
+            ' While GroupBoxCaption is empty, the group caption is built from this database's name.
+            Dim sGroupBoxCaption As String = m_sGroupBoxCaption
+            If (Len(sGroupBoxCaption) = 0) Then
                 ' If DB is Nothing, DB.Name throws here. The catch below shows the message box and
                 ' the function returns Nothing.
-                m_sGroupBoxCaption = String.Format(My.Resources.clsDBLookupFuzzy_lng.DefaultGroupCaption, DB.Name)
+                sGroupBoxCaption = String.Format(My.Resources.clsDBLookupFuzzy_lng.DefaultGroupCaption, DB.Name)
             End If
 
             frm.Caption = m_sDialogCaption
-            frm.CaptionGroupBox = m_sGroupBoxCaption
+            frm.CaptionGroupBox = sGroupBoxCaption
             frm.FieldValues = m_sFieldValues
             frm.SearchImmediately = m_bSearchImmediately
             frm.SearchAsYouType = m_bSearchAsYouType
