@@ -73,7 +73,7 @@ Public Class ctlDocumentReviewRules
             e.RowArea = Infragistics.Win.UltraWinGrid.RowArea.Row Then
             ' Column 0 holds the editable name, so a double click there is left to cell editing
             ' and does not open the dialog.
-            If e.RowArea = Infragistics.Win.UltraWinGrid.RowArea.Cell AndAlso DocReviewRulesGrid.ActiveCell.Column.Index = 0 Then
+            If e.RowArea = Infragistics.Win.UltraWinGrid.RowArea.Cell AndAlso DocReviewRulesGrid.ActiveCell IsNot Nothing AndAlso DocReviewRulesGrid.ActiveCell.Column.Index = 0 Then
                 Exit Sub
             End If
             OnDocReviewRuleProperties()
