@@ -503,7 +503,7 @@ Public Class ctlProfiles
                     Else
                         _profile.Name = newName
                         RaiseEvent SettingsChanged()
-                        ProfileList_Update(, e.index)
+                        ProfileList_Update(profileId)
                     End If
                 Catch exc As Exception
                     e.cancel = True
