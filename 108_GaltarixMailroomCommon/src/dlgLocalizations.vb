@@ -235,6 +235,8 @@ Public Class dlgLocalizations
         ' This assumes an active cell exists whenever edit mode ends.
         If Grid.ActiveCell.Column.Index = nCOLTRANSLATION Then
             Dim sLanguageID As String = Me.Grid.ActiveRow.Cells(1).Text
+            Dim bWasDefined As Boolean = m_oLocalizations.IsDefined(sLanguageID)
+            Dim sOldText As String = m_oLocalizations.GetLocalization(sLanguageID, True)
             Try
                 ' When the edit is cancelled nothing is written, but the rows are still rebuilt
                 ' from m_oLocalizations. This puts back the text that BeforeEnterEditMode cleared
@@ -255,8 +257,9 @@ Public Class dlgLocalizations
                 Next
 
                 UpdateColoring()
-                ' Once set, the flag stays True, and cancelled edits never set it.
-                If Not m_bChanged Then m_bChanged = Not e.CancellingEditOperation
+                ' Once set, the flag stays True; cancelled edits and edits that leave the localization
+                ' as it was never set it.
+                If Not m_bChanged Then m_bChanged = Not e.CancellingEditOperation AndAlso (bWasDefined <> m_oLocalizations.IsDefined(sLanguageID) OrElse sOldText <> m_oLocalizations.GetLocalization(sLanguageID, True))
 
             Catch
                 MessageBox.Show(Err.Description, m_sMsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
