@@ -159,10 +159,20 @@ Public Class dlgDateValidation
         Dim oField As CscXDocField = New CscXDocField
 
         oField.Text = txtInput.Text
+        Dim bCheckPast As Boolean = m_oDateValidation.CheckPast
+        Dim oCheckFuture As Object = m_oDateValidation.CheckFuture
+        Dim iMaxDaysPast As Integer = m_oDateValidation.MaxDaysPast
+        Dim oMaxDaysFuture As Object = m_oDateValidation.MaxDaysFuture
+        Dim iRefDay As Integer = m_oDateValidation.RefDateDay
+        Dim iRefMonth As Integer = m_oDateValidation.RefDateMonth
+        Dim iRefYear As Integer = m_oDateValidation.RefDateYear
+        Dim sFormatterName As String = m_oDateValidation.DateFormatterName
+        Dim eRefDateType As CscReferenceDateType = m_oDateValidation.ReferenceDateType
+        Dim oAllowEmptyField As Object = m_oDateValidation.AllowEmptyField
 
         Try
             ' The current control values are copied into the validation object so the test uses
-            ' them. They stay there even if the dialog is later cancelled.
+            ' them. The stored values are put back after the test, so only OK keeps them.
             Save()
             Dim bValid As Boolean
             bValid = m_oDateValidation.ValidateSingleField(oField, strMessage)
@@ -184,6 +194,15 @@ Public Class dlgDateValidation
 
         Catch exc As Exception
             MsgBox(exc.Message, , MsgBoxTitle)
+        Finally
+            m_oDateValidation.CheckPast = bCheckPast
+            m_oDateValidation.CheckFuture = oCheckFuture
+            m_oDateValidation.MaxDaysPast = iMaxDaysPast
+            m_oDateValidation.MaxDaysFuture = oMaxDaysFuture
+            m_oDateValidation.SetReferenceDate(iRefDay, iRefMonth, iRefYear)
+            m_oDateValidation.DateFormatterName = sFormatterName
+            m_oDateValidation.ReferenceDateType = eRefDateType
+            m_oDateValidation.AllowEmptyField = oAllowEmptyField
         End Try
 
     End Sub
