@@ -87,8 +87,8 @@ Public Class dlgScriptFormatter
     End Function
 
     ''' <summary>
-    ''' Only the event type is written back. TestFormat also calls this, so after a test the
-    ''' formatter already holds the selected type, even if the dialog is then cancelled.
+    ''' Only the event type is written back. TestFormat also calls this and puts the stored type
+    ''' back after the test, so only OK keeps the selected type.
     ''' </summary>
     Sub Save()
         m_oScriptFormatter.ScriptEventType = CType(uceEventType.SelectedItem.DataValue, CscScriptFormatterEventType)
@@ -104,6 +104,7 @@ Public Class dlgScriptFormatter
         Dim FormattedValue As String = Nothing
         Dim ErrDescription As String = Nothing
         Dim bValid As Boolean
+        Dim eOldEventType As CscScriptFormatterEventType = m_oScriptFormatter.ScriptEventType
 
 
         ' save current settings so the test uses the code created in the dlg box
@@ -120,6 +121,8 @@ Public Class dlgScriptFormatter
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, modMain.MsgBoxTitle)
             Exit Sub
+        Finally
+            m_oScriptFormatter.ScriptEventType = eOldEventType
         End Try
 
         txtOutput.Text = FormattedValue
