@@ -96,8 +96,9 @@ Public NotInheritable Class dlgDatabaseSettingsRemoteFuzzy
             Next
 
         Catch
-            ' If the server list cannot be read, the combo keeps only the placeholder, and no
-            ' selection or change flag is set here.
+            ' If the server list cannot be read, the placeholder is selected, and no change flag
+            ' is set here.
+            cbDatabaseName.SelectedItem = cbDatabaseName.Items(0)
             Return
         End Try
 
@@ -774,7 +775,7 @@ Public NotInheritable Class dlgDatabaseSettingsRemoteFuzzy
         End If
     End Function
     ''' <summary>
-    ''' Success here means only that the probe call did not throw. Each call builds and discards
+    ''' Success here means the probe returned True without throwing. Each call builds and discards
     ''' its own temporary database, so m_oDatabase is never touched.
     ''' </summary>
     Private Function Probe(sHostName As String, nPort As Integer, credential As CscNetworkCredential) As RemoteDatabaseProbeResult
@@ -782,9 +783,9 @@ Public NotInheritable Class dlgDatabaseSettingsRemoteFuzzy
         Try
             Cursor = Cursors.WaitCursor
             Dim db As CscDatabase = CreateTempDB(sHostName, String.Empty, nPort, credential)
-            db.ADBSProbeForServerByIndex(0)
+            Dim bHostRet As Boolean = db.ADBSProbeForServerByIndex(0)
             db.ADBSResetHosts()
-            Return New RemoteDatabaseProbeResult(True, Nothing)
+            Return New RemoteDatabaseProbeResult(bHostRet, Nothing)
         Catch ex As Exception
             Return New RemoteDatabaseProbeResult(False, ex)
         Finally
