@@ -114,6 +114,12 @@ Dim sPath As String
 Dim result As DialogResult
 Dim bProjectCleared As Boolean = False
 
+    ' An empty name, or one of spaces only, would make the project folder the root folder itself.
+    If GetProjName().Length = 0 Then
+        MessageBox.Show(m_oResMgr.GetString("EmptyProjectName"), m_IOEM.MsgBoxTitle)
+        Exit Sub
+    End If
+
     sPath = GetProjPath()
 
     If Directory.Exists(sPath) Then 'Basic folder or project folder already exists
