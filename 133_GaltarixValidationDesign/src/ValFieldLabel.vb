@@ -110,8 +110,7 @@ Public Class ValFieldLabel
         Me.CreateGrabHandles()
 
         If bSelected <> Microsoft.VisualBasic.TriState.UseDefault Then
-            ' This calls the base directly, so the label border stays dotted.
-            MyBase.SetSelected(bSelected, True)
+            Me.SetSelected(bSelected, True)
         End If
     End Sub
 

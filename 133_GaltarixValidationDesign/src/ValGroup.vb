@@ -89,7 +89,7 @@ Public Class ValGroup
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
         CreateGrabHandles()
-        ' Goes through SetSelected rather than MyBase.SetSelected, unlike the label constructor.
+        ' Goes through SetSelected rather than MyBase.SetSelected.
         If bSelected <> TriState.UseDefault Then
             SetSelected(bSelected, True)
         End If
