@@ -369,7 +369,7 @@ Public Class ctlFolderPanelDesigner
 
                 Dim tb As Infragistics.Win.UltraWinToolbars.ButtonTool = e.Tool
                 For i As Integer = 0 To UltraToolbarsManager1.Tools.Count - 1
-                    If tb.Key <> "Tab Mode" Then
+                    If UltraToolbarsManager1.Tools(i).Key <> tb.Key Then
                         UltraToolbarsManager1.Tools(i).SharedProps.Enabled = False
                     End If
                 Next
