@@ -26,9 +26,10 @@ Public Module modColorLabel
     Public GLOBALCOLUMN_BACKCOLOR As Color = Color.FromArgb(247, 233, 194)
 
     ''' <summary>
-    ''' Caches the caption colour last applied. These start at 0, so the first call recomputes
-    ''' for any caption colour except pure black (0,0,0).
+    ''' Caches the caption colour last applied. The flag below makes the first call recompute
+    ''' for any caption colour, pure black (0,0,0) included.
     ''' </summary>
+    Private m_LabelColorsComputed As Boolean
     Private m_LastActiveCaptionColorRed As Byte
     Private m_LastActiveCaptionColorBlue As Byte
     Private m_LastActiveCaptionColorGreen As Byte
@@ -36,11 +37,11 @@ Public Module modColorLabel
     Public BRUSH_GRADIENT As LinearGradientBrush
 
     ''' <summary>
-    ''' Recomputes when any channel differs from the cache; otherwise it keeps the current
-    ''' palette.
+    ''' Recomputes on the first call or when any channel differs from the cache; otherwise it
+    ''' keeps the current palette.
     ''' </summary>
     Private Sub RefreshLabelColors()
-        If Not (m_LastActiveCaptionColorRed = SystemColors.ActiveCaption.R And m_LastActiveCaptionColorGreen = SystemColors.ActiveCaption.G And m_LastActiveCaptionColorBlue = SystemColors.ActiveCaption.B) Then
+        If Not m_LabelColorsComputed OrElse Not (m_LastActiveCaptionColorRed = SystemColors.ActiveCaption.R And m_LastActiveCaptionColorGreen = SystemColors.ActiveCaption.G And m_LastActiveCaptionColorBlue = SystemColors.ActiveCaption.B) Then
             ' Specific caption colours each select their own palette; any other colour falls
             ' through to the Else branch.
             If SystemColors.ActiveCaption.R = 139 And SystemColors.ActiveCaption.G = 161 And SystemColors.ActiveCaption.B = 105 Then
@@ -127,6 +128,7 @@ Public Module modColorLabel
             m_LastActiveCaptionColorRed = SystemColors.ActiveCaption.R
             m_LastActiveCaptionColorGreen = SystemColors.ActiveCaption.G
             m_LastActiveCaptionColorBlue = SystemColors.ActiveCaption.B
+            m_LabelColorsComputed = True
         End If
     End Sub
 
