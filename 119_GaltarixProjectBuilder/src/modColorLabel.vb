@@ -18,6 +18,7 @@ Public Module modColorLabel
     ''' Last ActiveCaption RGB the palette was built for. RefreshLabelColors compares against it to
     ''' skip rebuilding.
     ''' </summary>
+    Private m_LabelColorsComputed As Boolean
     Private m_LastActiveCaptionColorRed As Byte
     Private m_LastActiveCaptionColorBlue As Byte
     Private m_LastActiveCaptionColorGreen As Byte
@@ -27,7 +28,7 @@ Public Module modColorLabel
 
         ' Only R, G and B are compared; alpha is ignored. If the scheme is unchanged, the fields
         ' keep their current colours.
-        If (System.Drawing.SystemColors.ActiveCaption.R = m_LastActiveCaptionColorRed) And (System.Drawing.SystemColors.ActiveCaption.G = m_LastActiveCaptionColorGreen) And (System.Drawing.SystemColors.ActiveCaption.B = m_LastActiveCaptionColorBlue) Then
+        If m_LabelColorsComputed And (System.Drawing.SystemColors.ActiveCaption.R = m_LastActiveCaptionColorRed) And (System.Drawing.SystemColors.ActiveCaption.G = m_LastActiveCaptionColorGreen) And (System.Drawing.SystemColors.ActiveCaption.B = m_LastActiveCaptionColorBlue) Then
         
             ' The color scheme is not changed, do not reset any color variables
             Exit Sub
@@ -122,6 +123,7 @@ Public Module modColorLabel
         m_LastActiveCaptionColorRed = System.Drawing.SystemColors.ActiveCaption.R
         m_LastActiveCaptionColorGreen = System.Drawing.SystemColors.ActiveCaption.G
         m_LastActiveCaptionColorBlue = System.Drawing.SystemColors.ActiveCaption.B
+        m_LabelColorsComputed = True
 
     End Sub
 
