@@ -26,6 +26,7 @@ Public Module modColorLabel
     ''' The ActiveCaption components seen on the last refresh. They let repeated calls skip
     ''' recomputing the colours.
     ''' </summary>
+    Dim m_LabelColorsComputed As Boolean
     Dim m_LastActiveCaptionColorRed, _
     m_LastActiveCaptionColorBlue, _
     m_LastActiveCaptionColorGreen As Byte
@@ -42,7 +43,7 @@ Public Module modColorLabel
         ' changes value to one of the hard coded ones associated with a visual
         ' theme, then the label colour is changed.
 
-        If System.Drawing.SystemColors.ActiveCaption.R = m_LastActiveCaptionColorRed And System.Drawing.SystemColors.ActiveCaption.G = m_LastActiveCaptionColorGreen And System.Drawing.SystemColors.ActiveCaption.B = m_LastActiveCaptionColorBlue Then Exit Sub
+        If m_LabelColorsComputed And System.Drawing.SystemColors.ActiveCaption.R = m_LastActiveCaptionColorRed And System.Drawing.SystemColors.ActiveCaption.G = m_LastActiveCaptionColorGreen And System.Drawing.SystemColors.ActiveCaption.B = m_LastActiveCaptionColorBlue Then Exit Sub
         ' RGB packs the components with red in the low byte, which is the OLE colour layout.
         ' ColorTranslator.FromOle turns that into a Color.
         If System.Drawing.SystemColors.ActiveCaption.R = 139 And System.Drawing.SystemColors.ActiveCaption.G = 161 And System.Drawing.SystemColors.ActiveCaption.B = 105 Then
@@ -112,6 +113,7 @@ Public Module modColorLabel
         m_LastActiveCaptionColorRed = System.Drawing.SystemColors.ActiveCaption.R
         m_LastActiveCaptionColorGreen = System.Drawing.SystemColors.ActiveCaption.G
         m_LastActiveCaptionColorBlue = System.Drawing.SystemColors.ActiveCaption.B
+        m_LabelColorsComputed = True
     End Sub
 
     ''' <summary>
