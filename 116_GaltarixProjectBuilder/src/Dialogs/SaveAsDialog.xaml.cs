@@ -188,7 +188,7 @@ namespace Galtarix.ProjectBuilder.Dialogs
             
             if (Directory.Exists(path))
             {
-                if (string.Equals(this.txtProjRoot.Text, this._oldLocation, StringComparison.OrdinalIgnoreCase)
+                if (string.Equals(this.txtProjRoot.Text.TrimEnd('\\', '/'), this._oldLocation?.TrimEnd('\\', '/'), StringComparison.OrdinalIgnoreCase)
                     && string.Equals(this.txtProjName.Text, this._oldName, StringComparison.OrdinalIgnoreCase))
                 {
                     MessageBox.Show(SaveAsDialog_lng.Same, modMain.m_IOEM.MsgBoxTitle,
