@@ -90,11 +90,7 @@ Partial Class frmMain
                     Try
                         ' Written to the same XML path the view is loaded from. A failure is
                         ' reported and the loop continues with the next view.
-                        If Len(m_Project.ViewFDSXmlPath(xL - 1)) = 0 Then
-                            cDocset.Save(m_ProjOptions.ProjBasePath & "\" & x.ViewName & ".xml")
-                        Else
-                            cDocset.Save(m_ProjOptions.ProjBasePath & "\" & m_Project.ViewFDSXmlPath(xL - 1))
-                        End If
+                        cDocset.Save(ViewLearnsetXmlPath(xL - 1, x.ViewName))
                     Catch ex As Exception
                         MsgBox(ex.Message, MsgBoxStyle.Exclamation, m_IOEM.MsgBoxTitle)
                     End Try
@@ -104,6 +100,17 @@ Partial Class frmMain
         DisplayStatusMessage("")
 
     End Sub
+
+    ''' <summary>
+    ''' The XML file of a view's learnset, which it is loaded from and saved to: the project's stored
+    ''' path for the view (0-based index) under the base path, else ViewName.xml there.
+    ''' </summary>
+    Private Function ViewLearnsetXmlPath(ByVal nViewIndex As Integer, ByVal sViewName As String) As String
+        If Len(m_Project.ViewFDSXmlPath(nViewIndex)) = 0 Then
+            Return m_ProjOptions.ProjBasePath & "\" & sViewName & ".xml"
+        End If
+        Return m_ProjOptions.ProjBasePath & "\" & m_Project.ViewFDSXmlPath(nViewIndex)
+    End Function
 
     Private Sub LoadAllViews()
         Dim c As clsViewOptions
@@ -159,11 +166,7 @@ Partial Class frmMain
 
                 ' Load learnset
                 Try
-                    If Len(m_Project.ViewFDSXmlPath(cL - 1)) = 0 Then
-                        sPath = m_ProjOptions.ProjBasePath & "\" & c.ViewName & ".xml"
-                    Else
-                        sPath = m_ProjOptions.ProjBasePath & "\" & m_Project.ViewFDSXmlPath(cL - 1)
-                    End If
+                    sPath = ViewLearnsetXmlPath(cL - 1, c.ViewName)
                     If Len(m_Project.ViewLearnsetPath(cL - 1)) > 0 Then
                         ' The stored learnset path is appended to the base path with no separator,
                         ' so it must begin with a backslash. For example, "D:\Proj" and "\Learn\A"
@@ -186,11 +189,7 @@ Partial Class frmMain
                     c.Learnset = New CscFileDocSet
                 End If
                 ' Load learnset from xml path
-                If Len(m_Project.ViewFDSXmlPath(cL - 1)) = 0 Then
-                    sPath = m_ProjOptions.ProjBasePath & "\" & c.ViewName & ".xml"
-                Else
-                    sPath = m_ProjOptions.ProjBasePath & "\" & m_Project.ViewFDSXmlPath(cL - 1)
-                End If
+                sPath = ViewLearnsetXmlPath(cL - 1, c.ViewName)
                 Try
                     If Len(m_Project.ViewLearnsetPath(cL - 1)) > 0 Then
                         ' In reference mode the stored learnset path is used as it stands, not

@@ -172,6 +172,9 @@ Public Class ctlFieldGroups
         m_ShowExtractionFields = bShowExtractionFields
         m_ShowXDocFields = bShowXDocFields
         m_oFieldGroups = New clsFieldGroupArray(Me)
+        ' Set before the controls are made, so each new control gets it (and a value set before
+        ' the first DisplayFields call is applied).
+        m_oFieldGroups.AllowFieldEditing = m_bAllowFieldEditing
         ' m_bOnInit is True only while DisplayFields or one of the Display...Values methods is
         ' running.
         m_bOnInit = True
@@ -179,7 +182,6 @@ Public Class ctlFieldGroups
         ' again for each field.
         Me.SuspendLayout()
         m_oFieldGroups.DisplayFieldGroups(oFieldGroups, oXDoc, oProj, oClass, bShowExtractionFields, bShowXDocFields, oParent)
-        m_oFieldGroups.AllowFieldEditing = m_bAllowFieldEditing
         Me.ResumeLayout(False)
         m_bOnInit = False
 

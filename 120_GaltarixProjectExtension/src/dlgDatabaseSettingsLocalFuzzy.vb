@@ -1073,6 +1073,17 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
 
 #Region "Import/Export database fuzzy list Handling"
 
+    ''' <summary>
+    ''' Empties the substitution pair grid and removes every pair from the database. Pairs are removed
+    ''' from the last index down so the remaining indexes stay valid: with 3 pairs, 2, then 1, then 0.
+    ''' </summary>
+    Private Sub ClearSubstitutionPairs()
+        Me.DataGridViewSubstitutionPairs.Rows.Clear()
+        While _cscCurrentDatabase.SubstitutionPairCount > 0
+            _cscCurrentDatabase.RemoveSubstitutionPair(_cscCurrentDatabase.SubstitutionPairCount - 1)
+        End While
+    End Sub
+
     Private Sub btnImport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnImport.Click
         If Not _eventsAllowed Then Exit Sub
         Try
@@ -1093,12 +1104,7 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
             Using SdlFile As StreamReader = File.OpenText(OpenFileDialog1.FileName)
 
             ' remove existing substitution strings
-            Me.DataGridViewSubstitutionPairs.Rows.Clear()
-            For i = 0 To _cscCurrentDatabase.SubstitutionPairCount - 1
-                ' Pairs are removed from the last index down so the remaining indexes stay valid.
-                ' With 3 pairs, this removes 2, then 1, then 0.
-                _cscCurrentDatabase.RemoveSubstitutionPair(_cscCurrentDatabase.SubstitutionPairCount - 1)
-            Next
+            ClearSubstitutionPairs()
 
             ' File.OpenText reads UTF-8, matching File.CreateText in btnExport_Click, so the
             ' separator survives the round trip.
@@ -1111,10 +1117,7 @@ Partial Public Class dlgDatabaseSettingsLocalFuzzy
                 ' warning.
                 If Not s.Contains(SdlFileSeparator) Then
                     MessageBox.Show(dlgDatabaseSettingsLocalFuzzy_lng.InvalidSDLFile, ProjectExtension.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                    DataGridViewSubstitutionPairs.Rows.Clear()
-                    While _cscCurrentDatabase.SubstitutionPairCount > 0
-                        _cscCurrentDatabase.RemoveSubstitutionPair(_cscCurrentDatabase.SubstitutionPairCount - 1)
-                    End While
+                    ClearSubstitutionPairs()
                     SdlFile.Close()
                     Return
                 End If

@@ -94,11 +94,7 @@ Partial Public Class DesignerPanel
         If Not oDP Is Nothing Then
             ' Measured in this panel's displayed coordinates, which is why iScrollPos is added
             ' to each stored Top below.
-            If bMoveSelectedItemsOnly Then
-                iMinTop = GetMinTopOfSelectedItems()
-            Else
-                iMinTop = GetMinTopOfAllItems()
-            End If
+            iMinTop = GetMinTopOfItems(bMoveSelectedItemsOnly)
         Else
             iMinTop = 0
         End If
@@ -390,10 +386,10 @@ Partial Public Class DesignerPanel
     End Function
 
     ''' <summary>
-    ''' Smallest displayed Top among selected items, with no scroll correction, unlike
-    ''' GetMaxBottom. With nothing selected it returns 99999999.
+    ''' Smallest displayed Top among the selected items (or all items), with no scroll correction,
+    ''' unlike GetMaxBottom. With no such item it returns 99999999.
     ''' </summary>
-    Public Function GetMinTopOfSelectedItems() As Integer
+    Public Function GetMinTopOfItems(ByVal bSelectedOnly As Boolean) As Integer
 
         Dim oControl As Control
         Dim iTop As Integer
@@ -402,24 +398,10 @@ Partial Public Class DesignerPanel
         For i = 0 To Me.Controls.Count - 1
             oControl = Me.Controls(i)
             If IsItem(oControl) Then
-                If DirectCast(oControl, ValItem).GetSelected() Then
+                If Not bSelectedOnly OrElse DirectCast(oControl, ValItem).GetSelected() Then
                     If oControl.Top < iTop Then iTop = oControl.Top
                 End If
             End If
-        Next
-
-        Return iTop
-
-    End Function
-
-    ''' <summary>
-    ''' Smallest displayed Top among all items, measured like GetMinTopOfSelectedItems.
-    ''' </summary>
-    Private Function GetMinTopOfAllItems() As Integer
-
-        Dim iTop As Integer = 99999999
-        For Each oControl As Control In Me.Controls
-            If IsItem(oControl) AndAlso oControl.Top < iTop Then iTop = oControl.Top
         Next
 
         Return iTop
