@@ -92,19 +92,14 @@ Public Class dlgOCRErrors
             m_oProject.GetOCRError(sErr, sRepl, i)
             aOld.Add(New String() {sErr, sRepl})
         Next
-        ' Deletes from the end so the remaining indexes stay valid while removing.
-        For i = m_oProject.GetOCRErrorCount() - 1 To 0 Step -1
-            m_oProject.DeleteOCRError(i)
-        Next
+        ClearOCRErrors()
         ' Writes the grid back, so text edited directly in cells is saved.
         Try
             For i = 0 To UltraGrid1.Rows.Count - 1
                 m_oProject.AddOCRError(UltraGrid1.Rows(i).Cells(0).Text, UltraGrid1.Rows(i).Cells(1).Text)
             Next
         Catch ex As Exception
-            For i = m_oProject.GetOCRErrorCount() - 1 To 0 Step -1
-                m_oProject.DeleteOCRError(i)
-            Next
+            ClearOCRErrors()
             For Each aPair As String() In aOld
                 m_oProject.AddOCRError(aPair(0), aPair(1))
             Next
@@ -112,6 +107,13 @@ Public Class dlgOCRErrors
             Exit Sub
         End Try
         Me.Close()
+    End Sub
+
+    Private Sub ClearOCRErrors()
+        ' Deletes from the end so the remaining indexes stay valid while removing.
+        For i As Integer = m_oProject.GetOCRErrorCount() - 1 To 0 Step -1
+            m_oProject.DeleteOCRError(i)
+        Next
     End Sub
 
     Private Shared Sub btnHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHelp.Click
