@@ -8,10 +8,6 @@ Public Class MainWindowTests
 
     ''' <summary>frmMain made with the product object and shown, as the start does; gives what its loading showed.</summary>
     Friend Shared Function OpenMainWindow(ByRef window As frmMain) As List(Of String)
-        ' The fonts that earlier windows left are released now, while nothing draws: libgdiplus releasing a font on Mono's
-        ' finalizer thread while a window drew crashed the test host now and then (in GdipDeleteFont, from Font.Finalize).
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
         Product()
         If window Is Nothing Then window = New frmMain()
         Dim opened As frmMain = window
