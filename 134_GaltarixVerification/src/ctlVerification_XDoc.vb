@@ -97,7 +97,7 @@ Partial Public Class ctlVerification
         End If
 
         For iPanelIndex = 0 To m_Panels.Count - 1
-            i = 0
+            i = iPanelIndex
             oPanel = m_Panels(i)
 
             If iPanelIndex > 0 Then
