@@ -106,17 +106,17 @@ namespace InstallSvc
             StreamReader streamReader;
             try
             {
-                string text = Path.Combine(KTTFlagFolder, "KTT.Flag");
-                if (!File.Exists(text))
+                string flagFile = Path.Combine(KTTFlagFolder, "KTT.Flag");
+                if (!File.Exists(flagFile))
                 {
                     result = false;
                 }
                 else
                 {
-                    streamReader = MyProject.Computer.FileSystem.OpenTextFileReader(text);
-                    string text2 = streamReader.ReadToEnd();
+                    streamReader = MyProject.Computer.FileSystem.OpenTextFileReader(flagFile);
+                    string flagContent = streamReader.ReadToEnd();
                     streamReader.Close();
-                    result = text2.StartsWith("1");
+                    result = flagContent.StartsWith("1");
                 }
             }
             catch (Exception ex)
@@ -223,14 +223,14 @@ namespace InstallSvc
             if (Directory.Exists(sSALPath))
             {
                 sSALserverExePath = Path.Combine(sSALPath, "KSALicenseService.exe");
-                string text = Path.Combine(sSALPath, "SALicImp.dll");
+                string sLicImpDllPath = Path.Combine(sSALPath, "SALicImp.dll");
                 if (File.Exists(sSALserverExePath))
                 {
-                    if (File.Exists(text))
+                    if (File.Exists(sLicImpDllPath))
                     {
                         // The COM library is registered before the service. If the DLL is missing,
                         // this step is skipped and the service is still installed.
-                        sCmd = "regsvr32.exe /s \"" + text + "\"";
+                        sCmd = "regsvr32.exe /s \"" + sLicImpDllPath + "\"";
                         // Shell waits with -1, which is no timeout, so each step finishes before
                         // the next one starts.
                         Interaction.Shell("cmd.exe /c \"" + sCmd + "\"", AppWinStyle.Hide, true, -1);
