@@ -452,17 +452,17 @@ Public Module modOnlineTraining
         Else
             Subfield.Confidence = 0.0#
         End If
-        Dim i2 As Integer
+        Dim iKeyword As Integer
         ' Keywords are replaced. New keyword objects carry only the WordId of the field's
         ' keywords.
         Subfield.Keywords.Clear()
         Subfield.KeywordState = Field.KeywordState
-        Dim i3 As Integer = Field.Keywords.Count - 1
-        For i2 = 0 To i3
+        Dim iLastKeyword As Integer = Field.Keywords.Count - 1
+        For iKeyword = 0 To iLastKeyword
             keyword = New Galtarix.Cascade.XDoc.CscXDocKeywordClass
-            keyword.WordId = Field.Keywords(i2).WordId
+            keyword.WordId = Field.Keywords(iKeyword).WordId
             Subfield.Keywords.Add(keyword)
-        Next i2
+        Next iKeyword
     End Sub
 
     Private Sub CopyFieldTableToLocatorTable(ByVal oFieldTable As Galtarix.Cascade.XDoc.CscXDocTable, ByVal oLocatorTable As Galtarix.Cascade.XDoc.CscXDocTable, ByVal TableModelName As String)
