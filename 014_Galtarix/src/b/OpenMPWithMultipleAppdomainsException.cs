@@ -1,7 +1,7 @@
 using System;
 using System.Runtime.Serialization;
 
-namespace b {
+namespace CrtImplementationDetails {
 
     /// <summary>
     /// Serializable plus the protected constructor let this exception cross AppDomain boundaries.
