@@ -23,8 +23,6 @@ using Galtarix.Shared;
 using FileFunctions = Galtarix.Shared.FileFunctions;
 using CscXDocument = Galtarix.Cascade.XDoc.CscXDocument;
 using CscXFolder = Galtarix.Cascade.XDoc.CscXFolder;
-using ProjectXDocument = Galtarix.Cascade.XDoc.CscXDocument;
-using ProjectXFolder = Galtarix.Cascade.XDoc.CscXFolder;
 using IMpsRecogProfile = Galtarix.Memphis.FR.IMpsRecogProfile;
 using modMain = Galtarix.Mailroom.Common.modMain;
 
@@ -396,10 +394,10 @@ namespace Galtarix.Server.Extraction
                         batchCloseMode == CscBatchCloseMode.CscBatchCloseModeClosed ||
                         batchCloseMode == CscBatchCloseMode.CscBatchCloseModeValidate)
                     {
-                        _projectLoader.Project.get_FolderByLevel(0).ValidateRules((ProjectXFolder)RootFolder);
+                        _projectLoader.Project.get_FolderByLevel(0).ValidateRules(RootFolder);
                     }
                     // Raise event that batch has been closed even if there are no changes to the batch. Always touch the batch
-                    _projectLoader.Project.RaiseEventBatchClose((ProjectXFolder)RootFolder, batchCloseMode);
+                    _projectLoader.Project.RaiseEventBatchClose(RootFolder, batchCloseMode);
                     ModifiedInfo modifiedInfo = folderInfo.ModifiedInfo;
                     {
                         // A non-short-circuit "&" is used, so IsSomethingModified is evaluated
@@ -477,7 +475,7 @@ namespace Galtarix.Server.Extraction
                     // The snapshot is taken before the open event, so changes the event makes to
                     // the structure show up in ModifiedInfo.
                     folderInfo.Initialize(RootFolder, true, true, true, true);
-                    _projectLoader.Project.RaiseEventBatchOpen((ProjectXFolder)RootFolder);
+                    _projectLoader.Project.RaiseEventBatchOpen(RootFolder);
                     ModifiedInfo modifiedInfo = folderInfo.ModifiedInfo;
                     {
                         if (_projectLoader.Project.ValidateAfterBatchRestructuring & modifiedInfo.IsSomethingModified())
@@ -582,7 +580,7 @@ namespace Galtarix.Server.Extraction
 
                 if (bExtract)
                 {
-                    this._projectLoader.Project.PerformAutoFoldering((ProjectXFolder)this.RootFolder);
+                    this._projectLoader.Project.PerformAutoFoldering(this.RootFolder);
 
                     message = "InternalProcessFolder[InternalExtractFolder](sFilename:" + folderFilename + ")";
                     modMain.ExtractAllFoldersBottomUp(this._projectLoader.Project, this.RootFolder);
@@ -864,7 +862,7 @@ namespace Galtarix.Server.Extraction
                 oRootFolder.SetFolderAccessPermission(CscXFolderAccessPermissions.CscXFolderAccessAllowAll);
 
                 // Raise event once to initialize project state and variables
-                _projectLoader.Project.RaiseEventApplicationInitializeBatch((ProjectXFolder)oRootFolder);
+                _projectLoader.Project.RaiseEventApplicationInitializeBatch(oRootFolder);
             }
             finally
             {
@@ -959,7 +957,7 @@ namespace Galtarix.Server.Extraction
                 {
                     message = "BeforeClassifyXDoc";
                     int localTimeOcr = oXDoc.TimeOCR;
-                    _projectLoader.Project.ClassifyXDoc((ProjectXDocument)oXDoc);
+                    _projectLoader.Project.ClassifyXDoc(oXDoc);
                     // Classification time leaves out any OCR that ran inside ClassifyXDoc.
                     // Example: 900 ms elapsed and TimeOCR rose by 300 ms gives 600 ms.
                     oXDoc.TimeClassification += (int)stopwatch.ElapsedMilliseconds - (oXDoc.TimeOCR - localTimeOcr);
@@ -982,7 +980,7 @@ namespace Galtarix.Server.Extraction
                     if (bExtract)
                     {
                         message = "BeforeMarkPagesForOCR";
-                        oClass.MarkPagesForOCR((ProjectXDocument)oXDoc);
+                        oClass.MarkPagesForOCR(oXDoc);
                         int ocrProfileId = oClass.PageRecogProfileId;
                         message = "BeforePerformingOCR";
                         //if we don't have any OCR data in the document already
@@ -1022,7 +1020,7 @@ namespace Galtarix.Server.Extraction
                         try
                         {
                             TODO = "BeforeExtract";
-                            oClass.Extract((ProjectXDocument)oXDoc);
+                            oClass.Extract(oXDoc);
                             // Extract can change the document's extraction class, so the class is
                             // looked up again by its new name before validation uses it.
                             if (oClass.Name != oXDoc.ExtractionClass)
@@ -1055,7 +1053,7 @@ namespace Galtarix.Server.Extraction
                         {
                             //CHANGE IN STANDARD AT Dec 2010
                             TODO2 = "BeforeValidateAll";
-                            oClass.ValidateAll((ProjectXDocument)oXDoc);
+                            oClass.ValidateAll(oXDoc);
 
                             //CHANGE IN STANDARD At Apr 2011
                             TODO2 = "BeforeSaveOriginals";
@@ -1132,7 +1130,7 @@ namespace Galtarix.Server.Extraction
                 oRootFolder.SetFolderAccessPermission(CscXFolderAccessPermissions.CscXFolderAccessAllowAll);
                 Stopwatch stopwatch = Stopwatch.StartNew();
                 int localTimeOcr = oXDoc.TimeOCR;
-                _projectLoader.Project.SeparatePages((ProjectXDocument)oXDoc);
+                _projectLoader.Project.SeparatePages(oXDoc);
                 // Separation time leaves out any OCR added by SeparatePages.
                 oXDoc.TimeClassSeparation = (int)stopwatch.ElapsedMilliseconds - (oXDoc.TimeOCR - localTimeOcr);
             }
@@ -1390,7 +1388,7 @@ namespace Galtarix.Server.Extraction
                 _xDoc.CDoc.Pages.get_ItemByIndex(index).Rotate(recognizedXDocRotation);
             }
 
-            _projectLoader.Project.RaiseEventRotateXDocPage(CscAutoRotation.CscAutoRotationIter, (ProjectXDocument)_xDoc, index, recognizedXDocRotation, out bCancel, out bDocPageRotated);
+            _projectLoader.Project.RaiseEventRotateXDocPage(CscAutoRotation.CscAutoRotationIter, _xDoc, index, recognizedXDocRotation, out bCancel, out bDocPageRotated);
 
             if (bCancel)
             {
@@ -1418,7 +1416,7 @@ namespace Galtarix.Server.Extraction
         private void RootFolderFolderAdded(int globalParentFolderIndex, int globalFolderIndex)
         {
             CscXFolder addedFolder = RootFolder.GetFolderByGlobalIndex(globalFolderIndex);
-            _projectLoader.Project.InitializeFolderFieldsRecursive((ProjectXFolder)addedFolder);
+            _projectLoader.Project.InitializeFolderFieldsRecursive(addedFolder);
         }
         #endregion
 
