@@ -35,13 +35,13 @@ namespace Galtarix.QUANODOR.Server
             for (int i = 0; i < searchQuery.Text.Count; i++)
             {
                 string unit = searchQuery.Text[i];
-                int unitWeight = searchQuery.FieldWeights != null && searchQuery.FieldWeights.Count > 0 ? searchQuery.FieldWeights[i] : (int)0;
+                int unitWeight = searchQuery.FieldWeights != null && searchQuery.FieldWeights.Count > 0 ? searchQuery.FieldWeights[i] : 0;
                 ushort fieldTarget = searchQuery.DatabaseFieldTargets != null && searchQuery.DatabaseFieldTargets.Count > 0 ? (ushort)searchQuery.DatabaseFieldTargets[i] : (ushort)0;
 
                 eStrType eSearchStringStyle = searchQuery.QuerySearchStringTypes != null && searchQuery.QuerySearchStringTypes.Count > 0 ? ConvertStringType(searchQuery.QuerySearchStringTypes[i]) : eStrType.Auto;
 
                 // The integer weight is passed as a float. The last argument is always 0 here.
-                result.InsertQueryWord(unit, (float)unitWeight, (eStrType)eSearchStringStyle, fieldTarget, (ushort)0);
+                result.InsertQueryWord(unit, (float)unitWeight, eSearchStringStyle, fieldTarget, (ushort)0);
             }
 
 
