@@ -109,11 +109,11 @@ Public Class ctlCustomizeHotkeysGrid
                 Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.OnCellActivate
                 Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).CellClickAction = CellClickAction.Edit
                 Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).CellActivation = Activation.AllowEdit
-                Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).Header.ToolTipText = CType(resMgr.GetString("ColumnShortcutTooltip"), String)
+                Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).Header.ToolTipText = resMgr.GetString("ColumnShortcutTooltip")
                 Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).ButtonDisplayStyle = UltraWinGrid.ButtonDisplayStyle.OnCellActivate
                 Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).CellClickAction = CellClickAction.Edit
                 Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).CellActivation = Activation.AllowEdit
-                Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).Header.ToolTipText = CType(resMgr.GetString("ColumnHotkeyTooltip"), String)
+                Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).Header.ToolTipText = resMgr.GetString("ColumnHotkeyTooltip")
                 Me.grid.DisplayLayout.Override.AllowUpdate = DefaultableBoolean.True
 
                 Dim i As Integer
@@ -125,10 +125,10 @@ Public Class ctlCustomizeHotkeysGrid
             Else
                 Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).CellClickAction = CellClickAction.RowSelect
                 Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).CellActivation = Activation.NoEdit
-                Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).Header.ToolTipText = CType(resMgr.GetString("DisabledColumnShortcutTooltip"), String)
+                Me.grid.DisplayLayout.Bands(0).Columns(colShortcutKey).Header.ToolTipText = resMgr.GetString("DisabledColumnShortcutTooltip")
                 Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).CellClickAction = CellClickAction.RowSelect
                 Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).CellActivation = Activation.NoEdit
-                Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).Header.ToolTipText = CType(resMgr.GetString("DisabledColumnHotkeyTooltip"), String)
+                Me.grid.DisplayLayout.Bands(0).Columns(colHotkeyKey).Header.ToolTipText = resMgr.GetString("DisabledColumnHotkeyTooltip")
                 Me.grid.DisplayLayout.Override.AllowUpdate = DefaultableBoolean.False
 
                 Dim i As Integer
@@ -187,9 +187,9 @@ Public Class ctlCustomizeHotkeysGrid
     ''' </summary>
     Public Function GetItemName(ByVal itemType As eRenamedItem) As String
         If itemType = eRenamedItem.eMenu Then
-            Return CType(resMgr.GetString("ColumnMenuHeader"), String)
+            Return resMgr.GetString("ColumnMenuHeader")
         Else
-            Return CType(resMgr.GetString("ColumnToolHeader"), String)
+            Return resMgr.GetString("ColumnToolHeader")
         End If
     End Function
 
@@ -241,7 +241,7 @@ Public Class ctlCustomizeHotkeysGrid
                             End If
                         Case DialogResult.No
                             customization.CustomMenues.Remove(customOfImported)
-                            MessageBox.Show(String.Format(CType(resMgr.GetString("HotkeySettingsFileSuccessfullyImported"), String), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show(String.Format(resMgr.GetString("HotkeySettingsFileSuccessfullyImported"), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Case Else
                             bMergeCutomMenues = False
 
@@ -255,10 +255,10 @@ Public Class ctlCustomizeHotkeysGrid
                             ' This is the only place it is set, and nothing in this class resets
                             ' it, so it stays True for the rest of the control's life.
                             m_ImportIrreversible = True
-                            MessageBox.Show(String.Format(CType(resMgr.GetString("HotkeyCustomMenuSettingsFileSuccessfullyImported"), String), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show(String.Format(resMgr.GetString("HotkeyCustomMenuSettingsFileSuccessfullyImported"), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End Select
                 Else
-                    MessageBox.Show(String.Format(CType(resMgr.GetString("HotkeySettingsFileSuccessfullyImported"), String), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(String.Format(resMgr.GetString("HotkeySettingsFileSuccessfullyImported"), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
             ' The current custom menu was read before the file was loaded. It is added back at the
@@ -278,7 +278,7 @@ Public Class ctlCustomizeHotkeysGrid
         Catch exc As Exception
             ' Any failure, from loading, the dialog or the row build, shows one error message and
             ' returns Nothing. Callers must handle a result of Nothing.
-            MessageBox.Show(String.Format(CType(resMgr.GetString("ErrorLoadingFile"), String), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(String.Format(resMgr.GetString("ErrorLoadingFile"), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
     End Function
@@ -462,12 +462,12 @@ Public Class ctlCustomizeHotkeysGrid
                 End If
                 menuCustomization.SaveXML(fileName)
                 If showMessage Then
-                    MessageBox.Show(String.Format(CType(resMgr.GetString("HotkeySettingsFileSuccessfullyExported"), String), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(String.Format(resMgr.GetString("HotkeySettingsFileSuccessfullyExported"), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             Else
                 menuCustomization.SaveXML(fileName)
                 If showMessage Then
-                    MessageBox.Show(String.Format(CType(resMgr.GetString("HotkeyCustomMenuSettingsFileSuccessfullyExported"), String), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(String.Format(resMgr.GetString("HotkeyCustomMenuSettingsFileSuccessfullyExported"), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
 
             End If
@@ -475,7 +475,7 @@ Public Class ctlCustomizeHotkeysGrid
             Return True
 
         Catch exc As Exception
-            MessageBox.Show(String.Format(CType(resMgr.GetString("ErrorSavingFile"), String), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(String.Format(resMgr.GetString("ErrorSavingFile"), fileName), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
     End Function
@@ -670,7 +670,7 @@ Public Class ctlCustomizeHotkeysGrid
             ' The first custom row that is also the last row is the only custom row. It is never
             ' removed, so the grid keeps its custom menu.
             If (rowIndex = uiRowList.Count - 1) Then
-                MessageBox.Show(CType(resMgr.GetString("LastMenuDeletion"), String), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(resMgr.GetString("LastMenuDeletion"), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return String.Empty
             End If
             uiRowList(rowIndex + 1).IsFirst = True
@@ -808,8 +808,8 @@ Public Class ctlCustomizeHotkeysGrid
             Dim menuName As UltraGridColumn
             menuName = e.Layout.Bands(0).Columns.Add
             menuName.Key = colMenuKey
-            menuName.Header.Caption = CType(resMgr.GetString("ColumnMenuHeader"), String)
-            menuName.Header.ToolTipText = CType(resMgr.GetString("ColumnMenuTooltip"), String)
+            menuName.Header.Caption = resMgr.GetString("ColumnMenuHeader")
+            menuName.Header.ToolTipText = resMgr.GetString("ColumnMenuTooltip")
             menuName.Width = 120
             menuName.DataType = GetType(String)
             menuName.DefaultCellValue = String.Empty
@@ -819,8 +819,8 @@ Public Class ctlCustomizeHotkeysGrid
             Dim toolName As UltraGridColumn
             toolName = e.Layout.Bands(0).Columns.Add
             toolName.Key = colToolKey
-            toolName.Header.Caption = CType(resMgr.GetString("ColumnToolHeader"), String)
-            toolName.Header.ToolTipText = CType(resMgr.GetString("ColumnToolTooltip"), String)
+            toolName.Header.Caption = resMgr.GetString("ColumnToolHeader")
+            toolName.Header.ToolTipText = resMgr.GetString("ColumnToolTooltip")
             toolName.Width = 120
             toolName.DataType = GetType(String)
             toolName.DefaultCellValue = String.Empty
@@ -830,8 +830,8 @@ Public Class ctlCustomizeHotkeysGrid
             Dim shortcutKey As UltraGridColumn
             shortcutKey = e.Layout.Bands(0).Columns.Add
             shortcutKey.Key = colShortcutKey
-            shortcutKey.Header.Caption = CType(resMgr.GetString("ColumnShortcutHeader"), String)
-            shortcutKey.Header.ToolTipText = CType(resMgr.GetString("ColumnShortcutTooltip"), String)
+            shortcutKey.Header.Caption = resMgr.GetString("ColumnShortcutHeader")
+            shortcutKey.Header.ToolTipText = resMgr.GetString("ColumnShortcutTooltip")
             shortcutKey.Width = 120
             shortcutKey.DataType = GetType(Integer)
             shortcutKey.Style = UltraWinGrid.ColumnStyle.DropDownList
@@ -841,8 +841,8 @@ Public Class ctlCustomizeHotkeysGrid
             Dim hotkey As UltraGridColumn
             hotkey = e.Layout.Bands(0).Columns.Add
             hotkey.Key = colHotkeyKey
-            hotkey.Header.Caption = CType(resMgr.GetString("ColumnHotkeyHeader"), String)
-            hotkey.Header.ToolTipText = CType(resMgr.GetString("ColumnHotkeyTooltip"), String)
+            hotkey.Header.Caption = resMgr.GetString("ColumnHotkeyHeader")
+            hotkey.Header.ToolTipText = resMgr.GetString("ColumnHotkeyTooltip")
             hotkey.Width = 120
             hotkey.DataType = GetType(Integer)
             hotkey.Style = UltraWinGrid.ColumnStyle.DropDownList
@@ -898,17 +898,17 @@ Public Class ctlCustomizeHotkeysGrid
             ' Tooltips are set only on disabled cells, with different texts for "none assigned"
             ' (value 0) and a fixed value.
             If ((e.Row.Cells(colShortcutKey).Activation = Activation.Disabled) And (uiRow.ShortcutKeyCode = 0)) Then
-                e.Row.Cells(colShortcutKey).ToolTipText = CType(resMgr.GetString("ShortcutsDisabledNone"), String)
+                e.Row.Cells(colShortcutKey).ToolTipText = resMgr.GetString("ShortcutsDisabledNone")
             Else
                 If ((e.Row.Cells(colShortcutKey).Activation = Activation.Disabled) And (Not uiRow.ShortcutKeyCode = 0)) Then
-                    e.Row.Cells(colShortcutKey).ToolTipText = CType(resMgr.GetString("ShortcutsDisabled"), String)
+                    e.Row.Cells(colShortcutKey).ToolTipText = resMgr.GetString("ShortcutsDisabled")
                 End If
             End If
             If ((e.Row.Cells(colHotkeyKey).Activation = Activation.Disabled) And (uiRow.HotkeyKeyCode = 0)) Then
-                e.Row.Cells(colHotkeyKey).ToolTipText = CType(resMgr.GetString("HotkeysDisabledNone"), String)
+                e.Row.Cells(colHotkeyKey).ToolTipText = resMgr.GetString("HotkeysDisabledNone")
             Else
                 If ((e.Row.Cells(colHotkeyKey).Activation = Activation.Disabled) And (Not uiRow.HotkeyKeyCode = 0)) Then
-                    e.Row.Cells(colHotkeyKey).ToolTipText = CType(resMgr.GetString("HotkeysDisabled"), String)
+                    e.Row.Cells(colHotkeyKey).ToolTipText = resMgr.GetString("HotkeysDisabled")
                 End If
             End If
 
@@ -942,7 +942,7 @@ Public Class ctlCustomizeHotkeysGrid
                                 ' Only the first conflict asks the user. Every later conflicting
                                 ' row follows that answer: it is cleared after a Yes and left
                                 ' alone after a No. After a No, the new value is not stored.
-                                If (bFirstAssignment AndAlso bDoChange) OrElse (Not bFirstAssignment AndAlso DialogResult.Yes = MessageBox.Show(CType(resMgr.GetString("ShortcutKeyAlreadyAssigned"), String), AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question)) Then
+                                If (bFirstAssignment AndAlso bDoChange) OrElse (Not bFirstAssignment AndAlso DialogResult.Yes = MessageBox.Show(resMgr.GetString("ShortcutKeyAlreadyAssigned"), AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question)) Then
                                     CType(Me.DataSource, List(Of CustomKeyCodeUIRow))(row.Index).ShortcutKeyCode = 0
                                     Me.grid.Rows(row.Index).Refresh(RefreshRow.FireInitializeRow)
                                 Else
@@ -962,7 +962,7 @@ Public Class ctlCustomizeHotkeysGrid
                                 If (Not newShortcutVal.Equals(CInt(Keys.Enter))) OrElse _
                                     (((Not e.Cell.Row.Cells(colToolKey).Value.Equals(CustomTool.Document_Confirm_Class.Name)) OrElse (Not row.Cells(colToolKey).Value.Equals(CustomTool.Document_Next_Problem.Name))) AndAlso _
                                      ((Not e.Cell.Row.Cells(colToolKey).Value.Equals(CustomTool.Document_Next_Problem.Name)) OrElse (Not row.Cells(colToolKey).Value.Equals(CustomTool.Document_Confirm_Class.Name)))) Then
-                                    If (bFirstAssignment AndAlso bDoChange) OrElse (Not bFirstAssignment AndAlso DialogResult.Yes = MessageBox.Show(CType(resMgr.GetString("HotKeyAlreadyAssigned"), String), AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question)) Then
+                                    If (bFirstAssignment AndAlso bDoChange) OrElse (Not bFirstAssignment AndAlso DialogResult.Yes = MessageBox.Show(resMgr.GetString("HotKeyAlreadyAssigned"), AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question)) Then
                                         CType(Me.DataSource, List(Of CustomKeyCodeUIRow))(row.Index).HotkeyKeyCode = 0
                                         Me.grid.Rows(row.Index).Refresh(RefreshRow.FireInitializeRow)
                                     Else
@@ -1107,7 +1107,7 @@ Public Class ctlCustomizeHotkeysGrid
             Dim i As Integer
             ' Grid row i is taken to be list item i. Only custom rows are touched, so regular rows
             ' keep their activation.
-            For i = 0 To CInt(uiRowList.Count - 1)
+            For i = 0 To uiRowList.Count - 1
                 If (uiRowList.Item(i).IsCustom) Then
                     If (bEnabled) Then
                         Me.grid.Rows(i).Activation = Activation.AllowEdit
