@@ -400,7 +400,7 @@ namespace Galtarix.QUANODOR.Server
                 Database db;
                 if (this._databasesMap.TryGetValue(dbName, out db))
                 {
-                    result = (eDatabaseConfigurationStatus)db.GetStatus() == eDatabaseConfigurationStatus.Ready;
+                    result = db.GetStatus() == eDatabaseConfigurationStatus.Ready;
                     // Deletion happens before the map entry is removed. If DeleteDabase throws,
                     // the entry stays in the map and the error is wrapped.
                     db.DeleteDabase(forceDeletion);
