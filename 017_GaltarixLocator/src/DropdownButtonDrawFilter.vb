@@ -13,7 +13,7 @@ Class DropdownButtonDrawFilter
         End If
 
         ' Zero requests no phases, so DrawElement is never called for other elements.
-        Return CType(0, Infragistics.Win.DrawPhase)
+        Return Infragistics.Win.DrawPhase.None
 
     End Function
 
