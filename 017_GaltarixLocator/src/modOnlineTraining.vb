@@ -94,8 +94,8 @@ Public Module modOnlineTraining
 
 
                                 Dim OldTable As Galtarix.Cascade.XDoc.CscXDocTable
-                                OldTable = CType(Locator.Table, Galtarix.Cascade.XDoc.CscXDocTable)
-                                CopyFieldTableToLocatorTable(CType(XDoc.Fields.ItemByIndex(locIdx).Table, Galtarix.Cascade.XDoc.CscXDocTable), OldTable, oFieldDef.TableModelName)
+                                OldTable = Locator.Table
+                                CopyFieldTableToLocatorTable(XDoc.Fields.ItemByIndex(locIdx).Table, OldTable, oFieldDef.TableModelName)
                                 ' The locator itself takes the field's training flag here, because
                                 ' table content is held by the locator and not by a subfield.
                                 Locator.SuppressTraining = XDoc.Fields.ItemByIndex(locIdx).SuppressTraining '(F) Fields should not be exported by training, only locators.
@@ -133,8 +133,8 @@ Public Module modOnlineTraining
                                     ' it keeps SuppressTraining = True from the first pass.
                                     If Len(CurLoc.SubFieldName) > 0 AndAlso LocatorDef.SubFieldNameExists(CurLoc.SubFieldName) Then
                                         Dim SubField As Galtarix.Cascade.XDoc.CscXDocSubField
-                                        SubField = CType(Locator.SubFields.ItemByName(CurLoc.SubFieldName), Galtarix.Cascade.XDoc.CscXDocSubField)
-                                        CopyFieldToSubField(CType(XDoc.Fields.ItemByIndex(locIdx), Galtarix.Cascade.XDoc.CscXDocField), SubField, XDoc)
+                                        SubField = Locator.SubFields.ItemByName(CurLoc.SubFieldName)
+                                        CopyFieldToSubField(XDoc.Fields.ItemByIndex(locIdx), SubField, XDoc)
                                     End If
                                 Next
                             End If
@@ -444,7 +444,7 @@ Public Module modOnlineTraining
         Subfield.PageIndex = Field.PageIndex
         Subfield.SuppressTraining = Field.SuppressTraining
 
-        GetMaxGapsToNeighborWords(CType(Field, CscXDocField), Subfield, XDoc)
+        GetMaxGapsToNeighborWords(Field, Subfield, XDoc)
 
         ' Confidence is all or nothing: 1 only with text, a positive width and a valid page index.
         If Len(Field.Text) > 0 And Field.Width > 0 And Field.PageIndex >= 0 Then
@@ -556,7 +556,7 @@ Public Module modOnlineTraining
             Return
         End If
 
-        Words = CType(xDoc.GetWordsInRect(field.PageIndex, field.Left, field.Top, field.Width, field.Height), Galtarix.Cascade.XDoc.CscXDocWords)
+        Words = xDoc.GetWordsInRect(field.PageIndex, field.Left, field.Top, field.Width, field.Height)
         If Words.Count = 0 Then
             Return
         End If
@@ -585,7 +585,7 @@ Public Module modOnlineTraining
         WordR = Words.ItemByIndex(Words.Count - 1)
         ' The last word in the text line has no right neighbour, so MaxGapRight is left unchanged.
         If WordR.IndexInTextLine < xDoc.TextLines.ItemByIndex(line).Words.Count - 1 Then
-            Dim WordNext As Galtarix.Cascade.XDoc.CscXDocWord = CType(xDoc.TextLines.ItemByIndex(line).Words.ItemByIndex(WordR.IndexInTextLine + 1), Galtarix.Cascade.XDoc.CscXDocWord)
+            Dim WordNext As Galtarix.Cascade.XDoc.CscXDocWord = xDoc.TextLines.ItemByIndex(line).Words.ItemByIndex(WordR.IndexInTextLine + 1)
             ' Example: a word at Left 100 with Width 40 ends at 140. A neighbour at 160 gives 160
             ' - 140 - 5 = 15, and a neighbour at 142 gives -3, which is clamped to 0.
             subfield.MaxGapRight = Math.Max(0, WordNext.Left - (WordR.Left + WordR.Width) - 5)
@@ -595,7 +595,7 @@ Public Module modOnlineTraining
         WordL = Words.ItemByIndex(0)
         ' The first word in the text line has no left neighbour, so MaxGapLeft is left unchanged.
         If WordL.IndexInTextLine > 0 Then
-            Dim WordPrev As Galtarix.Cascade.XDoc.CscXDocWord = CType(xDoc.TextLines.ItemByIndex(line).Words.ItemByIndex(WordL.IndexInTextLine - 1), Galtarix.Cascade.XDoc.CscXDocWord)
+            Dim WordPrev As Galtarix.Cascade.XDoc.CscXDocWord = xDoc.TextLines.ItemByIndex(line).Words.ItemByIndex(WordL.IndexInTextLine - 1)
             subfield.MaxGapLeft = Math.Max(0, WordL.Left - (WordPrev.Left + WordPrev.Width) - 5)
         End If
 
