@@ -42,11 +42,11 @@ namespace Galtarix.QUANODOR.Server.Helper
             {
                 // Encoding.Unicode is UTF-16, so the same text always gives the same bytes and
                 // hash; a null input throws and is rethrown as QUANODORInternalPurposeException.
-                var text = Encoding.Unicode.GetBytes(input);
+                var inputBytes = Encoding.Unicode.GetBytes(input);
                 byte[] hash;
                 using (var sha1 = SHA1.Create())
                 {
-                    hash = sha1.ComputeHash(text);
+                    hash = sha1.ComputeHash(inputBytes);
                 }
                 var sb = new StringBuilder();
                 foreach (var b in hash)
