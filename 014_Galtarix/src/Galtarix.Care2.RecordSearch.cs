@@ -43,7 +43,7 @@ internal partial class Module1
     [SuppressUnmanagedCodeSecurity]
     [DllImport("ResSearch_Interface.dll", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
     [MethodImpl(MethodImplOptions.Unmanaged)]
-    internal static extern unsafe uint AddQueryCondition(CareQuery* p0, std.ca* p1, float p2, eStrType p3, ushort p4, ushort p5);
+    internal static extern unsafe uint AddQueryCondition(CareQuery* p0, std.wstring* p1, float p2, eStrType p3, ushort p4, ushort p5);
 
     /// <summary>
     /// The U1 return marshals a one-byte native bool. The outputs behind p2 to p5 are read only
@@ -53,7 +53,7 @@ internal partial class Module1
     [MethodImpl(MethodImplOptions.Unmanaged)]
     [SuppressUnmanagedCodeSecurity]
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static extern unsafe bool TryGetQueryCondition(CareQuery* p0, uint p1, std.ca* p2, float* p3, eStrType* p4, ushort* p5);
+    internal static extern unsafe bool TryGetQueryCondition(CareQuery* p0, uint p1, std.wstring* p2, float* p3, eStrType* p4, ushort* p5);
 
     /// <summary>
     /// Pairs with CreateCareQuery. After this call the query pointer must not be passed to any
@@ -76,17 +76,17 @@ internal partial class Module1
     [DllImport("ResSearch_Interface.dll", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
     [MethodImpl(MethodImplOptions.Unmanaged)]
     [SuppressUnmanagedCodeSecurity]
-    internal static extern unsafe RecordSearch* CreateRecordSearch(std.ca* p0, [MarshalAs(UnmanagedType.U1)] bool p1, [MarshalAs(UnmanagedType.U1)] bool p2, [MarshalAs(UnmanagedType.U1)] bool p3, std.ca* p4);
+    internal static extern unsafe RecordSearch* CreateRecordSearch(std.wstring* p0, [MarshalAs(UnmanagedType.U1)] bool p1, [MarshalAs(UnmanagedType.U1)] bool p2, [MarshalAs(UnmanagedType.U1)] bool p3, std.wstring* p4);
 
     [MethodImpl(MethodImplOptions.Unmanaged)]
     [SuppressUnmanagedCodeSecurity]
     [DllImport("ResSearch_Interface.dll", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
-    internal static extern unsafe RecordSearch* CreateRecordSearch([MarshalAs(UnmanagedType.U1)] bool p0, std.ca* p1);
+    internal static extern unsafe RecordSearch* CreateRecordSearch([MarshalAs(UnmanagedType.U1)] bool p0, std.wstring* p1);
 
     [SuppressUnmanagedCodeSecurity]
     [DllImport("ResSearch_Interface.dll", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
     [MethodImpl(MethodImplOptions.Unmanaged)]
-    internal static extern unsafe void SetSearchText(RecordSearch* p0, std.ca* p1);
+    internal static extern unsafe void SetSearchText(RecordSearch* p0, std.wstring* p1);
 
     [DllImport("ResSearch_Interface.dll", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
     [MethodImpl(MethodImplOptions.Unmanaged)]
@@ -130,7 +130,7 @@ internal partial class Module1
     [SuppressUnmanagedCodeSecurity]
     [MethodImpl(MethodImplOptions.Unmanaged)]
     [DllImport("ResSearch_Interface.dll", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
-    internal static extern unsafe uint ExecuteSearch(RecordSearch* p0, std.ca* p1, uint p2, eStrType p3, [MarshalAs(UnmanagedType.U1)] bool p4);
+    internal static extern unsafe uint ExecuteSearch(RecordSearch* p0, std.wstring* p1, uint p2, eStrType p3, [MarshalAs(UnmanagedType.U1)] bool p4);
 
     [DllImport("ResSearch_Interface.dll", SetLastError = true, CallingConvention = CallingConvention.Cdecl)]
     [MethodImpl(MethodImplOptions.Unmanaged)]

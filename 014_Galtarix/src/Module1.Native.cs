@@ -18,12 +18,12 @@ internal partial class Module1
     {
     }
 
-    internal static unsafe void ReserveCareString(std.ca* target, ulong count)
+    internal static unsafe void ReserveCareString(std.wstring* target, ulong count)
     {
         target->reserve(count);
     }
 
-    internal static unsafe void AppendToCareString(std.ca* target, ulong count, char c)
+    internal static unsafe void AppendToCareString(std.wstring* target, ulong count, char c)
     {
         target->append(count, c);
     }

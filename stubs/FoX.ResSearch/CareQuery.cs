@@ -46,7 +46,7 @@ namespace FoX
             get { return (List<Term>)NativeObject.State(_terms); }
         }
 
-        public uint AddQueryCondition(std.ca* text, float weight, eStrType type, ushort field, ushort subfield)
+        public uint AddQueryCondition(std.wstring* text, float weight, eStrType type, ushort field, ushort subfield)
         {
             Terms.Add(new Term { Text = text->ToString(), Weight = weight, Type = type, Field = field, Subfield = subfield });
             return (uint)Terms.Count - 1;
@@ -57,7 +57,7 @@ namespace FoX
             return (uint)Terms.Count;
         }
 
-        public bool TryGetQueryCondition(uint index, std.ca* text, float* weight, eStrType* type, ushort* field)
+        public bool TryGetQueryCondition(uint index, std.wstring* text, float* weight, eStrType* type, ushort* field)
         {
             if (index >= Terms.Count)
                 return false;

@@ -32,7 +32,7 @@ namespace FoX.Care2
         }
 
         /// <summary>Opens the record file <paramref name="fileName"/> when <paramref name="load"/> is set, else starts empty.</summary>
-        public static RecordSearch* Create(std.ca* fileName, bool option, bool load)
+        public static RecordSearch* Create(std.wstring* fileName, bool option, bool load)
         {
             var records = new Records();
             if (load)
@@ -50,7 +50,7 @@ namespace FoX.Care2
             State.Current = new Record { Id = id };
         }
 
-        public void InsertItem(std.ca* text, uint field, eStrType type, bool key)
+        public void InsertItem(std.wstring* text, uint field, eStrType type, bool key)
         {
             State.Current.Items.Add(new KeyValuePair<uint, string>(field, text->ToString()));
         }
@@ -74,7 +74,7 @@ namespace FoX.Care2
             return (uint)State.All.Count;
         }
 
-        public void Save(std.ca* fileName)
+        public void Save(std.wstring* fileName)
         {
             File.WriteAllLines(fileName->ToString(), State.All.Select(WriteRecord), Encoding.UTF8);
         }

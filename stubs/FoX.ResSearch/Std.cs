@@ -1,4 +1,4 @@
-// Stand-in for the native C++ library types that the engine's interface passes: std.ca is a wide string (the
+// Stand-in for the native C++ library types that the engine's interface passes: std.wstring is a wide string (the
 // engine's text argument), the others are containers that the wrapper's imports name but that the stand-in
 // does not hand out.
 using System;
@@ -6,7 +6,7 @@ using System.Runtime.InteropServices;
 
 namespace std
 {
-    public unsafe struct ca
+    public unsafe struct wstring
     {
         private char* _chars;
         private ulong _length;
@@ -37,7 +37,7 @@ namespace std
         {
             if (_chars != null)
                 Marshal.FreeHGlobal((IntPtr)_chars);
-            this = default(ca);
+            this = default(wstring);
         }
     }
 

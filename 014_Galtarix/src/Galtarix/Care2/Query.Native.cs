@@ -49,7 +49,7 @@ namespace Galtarix.Care2
 
         public unsafe uint InsertQueryWord(string word, float weight, eStrType stringType, ushort field, ushort subfield)
         {
-            std.ca text = default(std.ca);
+            std.wstring text = default(std.wstring);
             try
             {
                 Tools.ManagedStringToCareString(word, &text);
@@ -68,7 +68,7 @@ namespace Galtarix.Care2
 
         public unsafe string GetQueryWordByIndex(uint index)
         {
-            std.ca text = default(std.ca);
+            std.wstring text = default(std.wstring);
             float weight;
             FoX.Care2.eStrType stringType;
             ushort field;

@@ -15,7 +15,7 @@ namespace Galtarix.Care2
         public unsafe RecordSearch(string fileName, bool option, bool load)
         {
             _fuzzyIndexFilePath = fileName;
-            std.ca file = default(std.ca);
+            std.wstring file = default(std.wstring);
             try
             {
                 Tools.ManagedStringToCareString(fileName, &file);
@@ -34,7 +34,7 @@ namespace Galtarix.Care2
 
         public unsafe void InsertItem(string text, uint field, eStrType stringType, bool option)
         {
-            std.ca item = default(std.ca);
+            std.wstring item = default(std.wstring);
             try
             {
                 Tools.ManagedStringToCareString(text, &item);
@@ -58,7 +58,7 @@ namespace Galtarix.Care2
 
         public unsafe void Save(string fileName)
         {
-            std.ca file = default(std.ca);
+            std.wstring file = default(std.wstring);
             try
             {
                 Tools.ManagedStringToCareString(fileName, &file);

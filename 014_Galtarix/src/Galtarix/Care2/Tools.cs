@@ -72,7 +72,7 @@ namespace Galtarix.Care2
         // static set of methods to transform managed strings to native (actually std strings)
         // this is slow but workable. const char * won't do for us because we must have
         // a string we *own*, not some temporary. 
-        public static unsafe void ManagedStringToCareString(string source, std.ca* target)
+        public static unsafe void ManagedStringToCareString(string source, std.wstring* target)
         {
             // Reserving Length + 1 up front lets the per-character appends avoid regrowth; an
             // empty source reserves 1 and appends nothing. A null source throws.
