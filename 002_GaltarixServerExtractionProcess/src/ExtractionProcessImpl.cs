@@ -242,15 +242,15 @@ namespace Galtarix.Server.ExtractionProcess
 						actionItems.Save(schedulerTask.TrackingFilename);
 					}
 				}
-				catch (Exception ex2)
+				catch (Exception ex)
 				{
-					Console.WriteLine("Error in ProcessTask: " + ex2.Message);
-					_logger.LogExtractionProcess(LogLevel.Warning, _processId, ex2.Message);
-					Exception innerException2 = ex2.InnerException;
-					while (innerException2 != null)
+					Console.WriteLine("Error in ProcessTask: " + ex.Message);
+					_logger.LogExtractionProcess(LogLevel.Warning, _processId, ex.Message);
+					Exception innerException = ex.InnerException;
+					while (innerException != null)
 					{
-						_logger.LogExtractionProcess(LogLevel.Warning, _processId, string.Format("(next) inner exception:\n{0}", innerException2.Message));
-						innerException2 = innerException2.InnerException;
+						_logger.LogExtractionProcess(LogLevel.Warning, _processId, string.Format("(next) inner exception:\n{0}", innerException.Message));
+						innerException = innerException.InnerException;
 					}
 				}
 			}
@@ -531,9 +531,9 @@ namespace Galtarix.Server.ExtractionProcess
 			{
 				return (T)Activator.CreateInstance(type);
 			}
-			catch (TargetInvocationException ex2)
+			catch (TargetInvocationException ex)
 			{
-				_logger.LogExtractionProcess(LogLevel.Error, _processId, ((ex2.InnerException != null) ? ex2.InnerException.Message : ex2.Message));
+				_logger.LogExtractionProcess(LogLevel.Error, _processId, ((ex.InnerException != null) ? ex.InnerException.Message : ex.Message));
 				return default(T);
 			}
 		}

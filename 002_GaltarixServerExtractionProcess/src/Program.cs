@@ -47,9 +47,9 @@ namespace Galtarix.Server.ExtractionProcess
 					{
 						logger.LogExtractionProcess(LogLevel.Warning, Process.GetCurrentProcess().Id, $"Extraction process is called with global mutex name \"{args[1]}\", but mutex is not created.\n{ex}");
 					}
-					catch (UnauthorizedAccessException ex2)
+					catch (UnauthorizedAccessException ex)
 					{
-						logger.LogExtractionProcess(LogLevel.Error, Process.GetCurrentProcess().Id, $"Incorrect access rights to global mutex with the name \"{args[1]}\".\n{ex2}");
+						logger.LogExtractionProcess(LogLevel.Error, Process.GetCurrentProcess().Id, $"Incorrect access rights to global mutex with the name \"{args[1]}\".\n{ex}");
 						// Without access to the event the starter cannot be told the process is
 						// ready, so the process quits at once.
 						ServiceQuitSignal.Set();
@@ -57,11 +57,11 @@ namespace Galtarix.Server.ExtractionProcess
 				}
 				ServiceQuitSignal.WaitOne();
 			}
-			catch (Exception ex3)
+			catch (Exception ex)
 			{
-				Console.WriteLine(ex3.Message);
-				logger.LogExtractionProcess(LogLevel.Error, Process.GetCurrentProcess().Id, $"Error in Main:\n{ex3.Message}");
-				Exception innerException = ex3.InnerException;
+				Console.WriteLine(ex.Message);
+				logger.LogExtractionProcess(LogLevel.Error, Process.GetCurrentProcess().Id, $"Error in Main:\n{ex.Message}");
+				Exception innerException = ex.InnerException;
 				while (innerException != null)
 				{
 					logger.LogExtractionProcess(LogLevel.Error, Process.GetCurrentProcess().Id, $"(next) inner exception:\n{innerException.Message}");
