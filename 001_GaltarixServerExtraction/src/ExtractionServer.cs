@@ -921,7 +921,7 @@ namespace Galtarix.Server.Extraction
         {
             string message = null;
             bool pagesToOcr = false;
-            uint localULONG = 0;
+            uint savedAccessPermissions = 0;
             this._isFrError = false;
             this._sOcrError = string.Empty;
             this.StartMetrics(oXDoc);
@@ -947,9 +947,9 @@ namespace Galtarix.Server.Extraction
                 }
 
                 // The folder permissions are read before the try body changes them, because the
-                // finally block puts back localULONG. If an exception is thrown before this line,
-                // localULONG is still 0 and 0 is what gets restored.
-                localULONG = oRootFolder.GetFolderAccessPermissions();
+                // finally block puts back savedAccessPermissions. If an exception is thrown before this line,
+                // savedAccessPermissions is still 0 and 0 is what gets restored.
+                savedAccessPermissions = oRootFolder.GetFolderAccessPermissions();
                 oRootFolder.SetSingleDocumentMode(true);
                 oRootFolder.SetFolderAccessPermission(CscXFolderAccessPermissions.CscXFolderAccessAllowAll);
                 Stopwatch stopwatch = Stopwatch.StartNew();
@@ -1101,7 +1101,7 @@ namespace Galtarix.Server.Extraction
             }
             finally
             {
-                oRootFolder.SetFolderAccessPermissions(localULONG);
+                oRootFolder.SetFolderAccessPermissions(savedAccessPermissions);
                 oRootFolder.SetSingleDocumentMode(false);
 
                 if (oXDoc != null)
@@ -1123,7 +1123,7 @@ namespace Galtarix.Server.Extraction
         {
             StartMetrics(oXDoc);
 
-            uint localULONG = oRootFolder.GetFolderAccessPermissions();
+            uint savedAccessPermissions = oRootFolder.GetFolderAccessPermissions();
             try
             {
                 oRootFolder.SetSingleDocumentMode(true);
@@ -1140,7 +1140,7 @@ namespace Galtarix.Server.Extraction
             }
             finally
             {
-                oRootFolder.SetFolderAccessPermissions(localULONG);
+                oRootFolder.SetFolderAccessPermissions(savedAccessPermissions);
                 oRootFolder.SetSingleDocumentMode(false);
             }
 
