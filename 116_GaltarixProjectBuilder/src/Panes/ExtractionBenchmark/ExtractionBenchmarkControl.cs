@@ -87,9 +87,7 @@ namespace Galtarix.ProjectBuilder.Panes.ExtractionBenchmark
         {
             var project = ServiceLocator.GetService<ISharedViewModel>().CurrentProject.CscProject;
             var documentProcessingsService = new DocumentProcessing(project);
-            // The double cast through object converts between the two CscXDocument types this call
-            // expects.
-            documentProcessingsService.ExtractDocument((Galtarix.Cascade.XDoc.CscXDocument)(object)xdocument, extractionclass, null);
+            documentProcessingsService.ExtractDocument(xdocument, extractionclass, null);
             
         }
 
