@@ -242,10 +242,10 @@ Public Class ctlLocatorAnchorType
             _anchorTypeProxy.AnchorWidth = cscAlternative.Width
             _anchorTypeProxy.AnchorHeight = cscAlternative.Height
         Else
-            _anchorTypeProxy.AnchorLeft = CInt(0)
-            _anchorTypeProxy.AnchorTop = CInt(0)
-            _anchorTypeProxy.AnchorWidth = CInt(0)
-            _anchorTypeProxy.AnchorHeight = CInt(0)
+            _anchorTypeProxy.AnchorLeft = 0
+            _anchorTypeProxy.AnchorTop = 0
+            _anchorTypeProxy.AnchorWidth = 0
+            _anchorTypeProxy.AnchorHeight = 0
         End If
     End Sub
 

@@ -204,7 +204,7 @@ namespace Galtarix.ProjectBuilder.Ribbon
             {
                 // Split buttons carry the hint on SecondaryKeyTip and use a different margin from
                 // other controls.
-                var splitButton = (object)keyTipElement as SplitButton;
+                var splitButton = keyTipElement as SplitButton;
                 if (splitButton != null)
                 {
                     splitButton.SecondaryKeyTip = keyTip;
