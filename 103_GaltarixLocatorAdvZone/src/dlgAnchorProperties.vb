@@ -152,47 +152,47 @@ Public Class dlgAnchorProperties
         ' type seeds its slot; the other slots start from new zones. The order must match
         ' SelectedId, because OnTypeChanged looks up _anchorZoneProxies(SelectedId).
         For i = 0 To 3
-            If i = 0 Then
+            If i = TYPE_STRUCTURAL Then
                 Dim anchorZoneProxy As New AnchorZoneProxy(_anchorWrapper.AnchorZone.Id, _referencePage.XResolution, _referencePage.YResolution)
                 ' Any anchor type other than 13, 50 or 51 counts as structural, matching the
                 ' fallback in SelectedId and in the radio selection at the end of Init.
-                If _anchorWrapper.AnchorZone.AnchorType <> 13 And _anchorWrapper.AnchorZone.AnchorType <> 50 And _anchorWrapper.AnchorZone.AnchorType <> 51 Then
+                If _anchorWrapper.AnchorZone.AnchorType <> CscAdvZoneLocAnchorType.ALAT_Blob And _anchorWrapper.AnchorZone.AnchorType <> CscAdvZoneLocAnchorType.ALAT_Text And _anchorWrapper.AnchorZone.AnchorType <> CscAdvZoneLocAnchorType.ALAT_Locator Then
                     anchorZoneProxy.FromAnchorZone(_anchorWrapper.AnchorZone)
                 Else
                     Dim _cscAnchorZone As CscAdvZoneLocAnchorZone = New CscAdvZoneLocAnchorZone
-                    _cscAnchorZone.AnchorType = 0
+                    _cscAnchorZone.AnchorType = CscAdvZoneLocAnchorType.ALAT_None
                     anchorZoneProxy.FromAnchorZone(_cscAnchorZone)
                 End If
                 _anchorZoneProxies.Add(anchorZoneProxy)
-            ElseIf i = 1 Then
+            ElseIf i = TYPE_GRAPHIC Then
                 Dim anchorZoneProxy As New AnchorZoneProxy(_anchorWrapper.AnchorZone.Id, _referencePage.XResolution, _referencePage.YResolution)
-                If _anchorWrapper.AnchorZone.AnchorType = 13 Then
+                If _anchorWrapper.AnchorZone.AnchorType = CscAdvZoneLocAnchorType.ALAT_Blob Then
                     anchorZoneProxy.FromAnchorZone(_anchorWrapper.AnchorZone)
                 Else
                     Dim _cscAnchorZone As CscAdvZoneLocAnchorZone = New CscAdvZoneLocAnchorZone
                     ' A new graphic zone starts with a threshold of 0.7.
                     _cscAnchorZone.Threshold = 0.7
-                    _cscAnchorZone.AnchorType = 13
+                    _cscAnchorZone.AnchorType = CscAdvZoneLocAnchorType.ALAT_Blob
                     anchorZoneProxy.FromAnchorZone(_cscAnchorZone)
                 End If
                 _anchorZoneProxies.Add(anchorZoneProxy)
-            ElseIf i = 2 Then
+            ElseIf i = TYPE_TEXT Then
                 Dim anchorZoneProxy As New AnchorZoneProxy(_anchorWrapper.AnchorZone.Id, _referencePage.XResolution, _referencePage.YResolution)
-                If _anchorWrapper.AnchorZone.AnchorType = 50 Then
+                If _anchorWrapper.AnchorZone.AnchorType = CscAdvZoneLocAnchorType.ALAT_Text Then
                     anchorZoneProxy.FromAnchorZone(_anchorWrapper.AnchorZone)
                 Else
                     Dim _cscAnchorZone As CscAdvZoneLocAnchorZone = New CscAdvZoneLocAnchorZone
-                    _cscAnchorZone.AnchorType = 50
+                    _cscAnchorZone.AnchorType = CscAdvZoneLocAnchorType.ALAT_Text
                     anchorZoneProxy.FromAnchorZone(_cscAnchorZone)
                 End If
                 _anchorZoneProxies.Add(anchorZoneProxy)
-            ElseIf i = 3 Then
+            ElseIf i = TYPE_LOCATOR Then
                 Dim anchorZoneProxy As New AnchorZoneProxy(_anchorWrapper.AnchorZone.Id, _referencePage.XResolution, _referencePage.YResolution)
-                If _anchorWrapper.AnchorZone.AnchorType = 51 Then
+                If _anchorWrapper.AnchorZone.AnchorType = CscAdvZoneLocAnchorType.ALAT_Locator Then
                     anchorZoneProxy.FromAnchorZone(_anchorWrapper.AnchorZone)
                 Else
                     Dim _cscAnchorZone As CscAdvZoneLocAnchorZone = New CscAdvZoneLocAnchorZone
-                    _cscAnchorZone.AnchorType = 51
+                    _cscAnchorZone.AnchorType = CscAdvZoneLocAnchorType.ALAT_Locator
                     anchorZoneProxy.FromAnchorZone(_cscAnchorZone)
                 End If
                 _anchorZoneProxies.Add(anchorZoneProxy)
@@ -229,11 +229,11 @@ Public Class dlgAnchorProperties
 
         ' Now that _isInitializing is False, this check fires OnTypeChanged, which builds the type
         ' control for the zone's current type.
-        If _anchorWrapper.AnchorZone.AnchorType = 13 Then
+        If _anchorWrapper.AnchorZone.AnchorType = CscAdvZoneLocAnchorType.ALAT_Blob Then
             rbGraphicType.Checked = True
-        ElseIf _anchorWrapper.AnchorZone.AnchorType = 50 Then
+        ElseIf _anchorWrapper.AnchorZone.AnchorType = CscAdvZoneLocAnchorType.ALAT_Text Then
             rbTextType.Checked = True
-        ElseIf _anchorWrapper.AnchorZone.AnchorType = 51 Then
+        ElseIf _anchorWrapper.AnchorZone.AnchorType = CscAdvZoneLocAnchorType.ALAT_Locator Then
             rbLocatorType.Checked = True
         Else
             rbStructuralType.Checked = True
