@@ -234,7 +234,7 @@ Public Class ctlSubfields
                     End If
                 Next
                 If Not bFound Then
-                    strError = strError & " " & CType(Subfield, CscA2iAZoneLocSubfield).Name & ","
+                    strError = strError & " " & Subfield.Name & ","
                 End If
             End If
         Next

@@ -567,7 +567,7 @@ Public Class ctlAnchors
             ' If the pane is not found, the cache stays Nothing and the lookup is retried on the
             ' next call.
             If _docViewerPane Is Nothing Then
-                Dim win As System.Windows.Window = DirectCast(System.Windows.Application.Current.MainWindow, System.Windows.Window)
+                Dim win As System.Windows.Window = System.Windows.Application.Current.MainWindow
                 _docViewerPane = CType(win.FindName("ViewerPane"), System.Windows.UIElement)
 
                 If _docViewerPane Is Nothing Then

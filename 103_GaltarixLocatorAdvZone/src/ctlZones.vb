@@ -274,7 +274,7 @@ Public Class ctlZones
             myPages = New List(Of Integer)(New Integer() {aZoneList.Item(0).PageNr})
 
             Dim settingsDialog As New dlgZoneSettings
-            settingsDialog.Init(aZoneList, _advZoneLoc, CType(_xDoc, Galtarix.Cascade.XDoc.CscXDocument), _cscProject, _dlgLocZone, False)
+            settingsDialog.Init(aZoneList, _advZoneLoc, _xDoc, _cscProject, _dlgLocZone, False)
             AddHandler settingsDialog.ShowHelp, AddressOf OnShowHelp
             settingsDialog.ShowDialog(Me)
 

@@ -140,7 +140,7 @@ Public Class dlgAnchorProperties
         _isInitializing = True
         DialogSizeFromUserRegistry.Load(Me, MODINFO.REG_ROOT, MODINFO.REG_SEC_SETTINGS, REGISTRY_KEY_PREFIX)
         _anchorWrapper = New AnchorZoneWrapper(advZoneLocAnchor)
-        _referenceXDoc = CType(xDoc, Galtarix.Cascade.XDoc.CscXDocument)
+        _referenceXDoc = xDoc
         _referencePage.InitFromXDocument(xDoc, _anchorWrapper.PageIndex, cscProject.ColorConversion)
         _cscProject = cscProject
         _advZoneLoc = advZoneLoc

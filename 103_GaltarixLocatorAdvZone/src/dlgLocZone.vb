@@ -706,7 +706,7 @@ Partial Public Class dlgLocZone
             If sPath <> "" Then
                 Try
                     xDoc.Load(Path.Combine(sPath, "Sample0.xdc"))
-                    CheckXDocForOCR(CType(xDoc, Galtarix.Cascade.XDoc.CscXDocument))
+                    CheckXDocForOCR(xDoc)
                 Catch ex As Exception
                     xDoc = Nothing
                 End Try

@@ -268,11 +268,11 @@ Public Class dlgLocBarcode
             ' Only the exact codes 1, 2, 4, 8 and 15 map to a button. Any other combination, such
             ' as 3, leaves the option set at its previous value. The strings must match the items'
             ' DataValue, not their localized display text.
-            Case Is = 1 : optBarcodeOrientation.Value = DirectCast("Left to right", String)
-            Case Is = 2 : optBarcodeOrientation.Value = DirectCast("Down to top", String)
-            Case Is = 4 : optBarcodeOrientation.Value = DirectCast("Right to left", String)
-            Case Is = 8 : optBarcodeOrientation.Value = DirectCast("Top to down", String)
-            Case Is = 15 : optBarcodeOrientation.Value = DirectCast("Auto detect", String)
+            Case Is = 1 : optBarcodeOrientation.Value = "Left to right"
+            Case Is = 2 : optBarcodeOrientation.Value = "Down to top"
+            Case Is = 4 : optBarcodeOrientation.Value = "Right to left"
+            Case Is = 8 : optBarcodeOrientation.Value = "Top to down"
+            Case Is = 15 : optBarcodeOrientation.Value = "Auto detect"
         End Select
 
         ' Engine mode (FineReader, EnhancedBarcode, Both(Voting))
@@ -308,13 +308,13 @@ Public Class dlgLocBarcode
         VotingEnable(False)
         Select Case m_oBarLoc.BarcodeMode
             Case CscLocatorBarcodeMode.FineReader
-                optEngines.Value = DirectCast("FineReader", String)
+                optEngines.Value = "FineReader"
                 ShowOrHideWarning(False)
             Case CscLocatorBarcodeMode.EnhancedBarcode
-                optEngines.Value = DirectCast("EnhancedBarcode", String)
+                optEngines.Value = "EnhancedBarcode"
                 EnableFineReaderSettings(False)
             Case CscLocatorBarcodeMode.Both
-                optEngines.Value = DirectCast("Both", String)
+                optEngines.Value = "Both"
                 VotingEnable(True)
         End Select
 
@@ -322,11 +322,11 @@ Public Class dlgLocBarcode
         ' and reappears when Both is chosen.
         Select Case m_oBarLoc.BarcodeResultVoting
             Case CscLocatorBarcodeResultVoting.UseFRResult
-                optVotingOption.Value = DirectCast("UseFRResult", String)
+                optVotingOption.Value = "UseFRResult"
             Case CscLocatorBarcodeResultVoting.UseEbcResult
-                optVotingOption.Value = DirectCast("UseEBCResult", String)
+                optVotingOption.Value = "UseEBCResult"
             Case CscLocatorBarcodeResultVoting.UseBothResults
-                optVotingOption.Value = DirectCast("UseBothResults", String)
+                optVotingOption.Value = "UseBothResults"
         End Select
 
         m_OnInit = False   '*** Enable calling event handlers

@@ -493,7 +493,7 @@ Partial Public Class dlgLocTable
 
             ' Input locators run before Locate so their results are in the document when the table
             ' locator reads them.
-            Testing.ExecuteInputLocators(eTestMode, Me.m_oClass, Me.m_oLocatorDef, CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), GetInputLocators)
+            Testing.ExecuteInputLocators(eTestMode, Me.m_oClass, Me.m_oLocatorDef, m_oXDoc, GetInputLocators)
 
             ' AndAlso keeps Length from being read when the order number locator name is Nothing.
             If m_oTableLoc.SearchOrderNumbers = True And m_oTableLoc.OrderNumberLocatorName Is Nothing = False AndAlso m_oTableLoc.OrderNumberLocatorName.Length > 0 Then
@@ -529,7 +529,7 @@ Partial Public Class dlgLocTable
 
             ' 0 comes from the normal test button, 1 to 5 from the debug panel buttons.
             m_oTableLoc.Algorithm = algorithm
-            m_oClass.Locate(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), m_oLocatorDef.Index)
+            m_oClass.Locate(m_oXDoc, m_oLocatorDef.Index)
 
             If m_oXDoc.Locators.ItemByName(m_oLocatorDef.Name).Alternatives.Count > 0 Then
                 ' Debug text is taken from the first alternative's table only.
@@ -563,17 +563,17 @@ Partial Public Class dlgLocTable
         Dim inputLocatorName As String
         'input locators for amounts locator
         If m_oTableLoc.TableDefSettings.Mode = CscTableMode.eSemiAutomatic Then
-            inputLocatorName = Testing.CheckLocatorName(Testing.GetLocatorName(CType(m_oTableLoc, CscTableLocator).AmountsLocatorName), m_oXDoc)
+            inputLocatorName = Testing.CheckLocatorName(Testing.GetLocatorName(m_oTableLoc.AmountsLocatorName), m_oXDoc)
             If Not String.IsNullOrEmpty(inputLocatorName) Then
                 locList.Add(inputLocatorName)
             End If
-            inputLocatorName = Testing.CheckLocatorName(Testing.GetLocatorName(CType(m_oTableLoc, CscTableLocator).LimLocatorName), m_oXDoc)
+            inputLocatorName = Testing.CheckLocatorName(Testing.GetLocatorName(m_oTableLoc.LimLocatorName), m_oXDoc)
             If Not String.IsNullOrEmpty(inputLocatorName) Then
                 locList.Add(inputLocatorName)
             End If
         End If
         If m_oTableLoc.SearchOrderNumbers Then
-            inputLocatorName = Testing.CheckLocatorName(Testing.GetLocatorName(CType(m_oTableLoc, CscTableLocator).OrderNumberLocatorName), m_oXDoc)
+            inputLocatorName = Testing.CheckLocatorName(Testing.GetLocatorName(m_oTableLoc.OrderNumberLocatorName), m_oXDoc)
             If Not String.IsNullOrEmpty(inputLocatorName) Then
                 locList.Add(inputLocatorName)
             End If
