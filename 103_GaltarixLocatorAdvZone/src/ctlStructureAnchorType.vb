@@ -82,22 +82,22 @@ Public Class ctlStructureAnchorType
 
         _anchorDrawer = New AnchorDrawer(_viewer)
 
-        ToolTipManager.ToolTipTextStyle = CType(2, Infragistics.Win.ToolTipTextStyle)
+        ToolTipManager.ToolTipTextStyle = Infragistics.Win.ToolTipTextStyle.Formatted
         Dim canTouchBorderTooltip = My.Resources.ctlStructureAnchorType_lng.TTI_CanTouchBorder
         Dim ui_ctlAdvZone_TTI_CanTouchBorder = _
-            New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("TTI_Header", CType(3, Infragistics.Win.ToolTipImage), _
+            New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("TTI_Header", Infragistics.Win.ToolTipImage.Info, _
                                                                   canTouchBorderTooltip, Infragistics.Win.DefaultableBoolean.True)
         Dim widthTooltip = My.Resources.ctlStructureAnchorType_lng.TTI_Width
         Dim ui_ctlAdvZone_TTI_Width = _
-            New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("TTI_Header", CType(3, Infragistics.Win.ToolTipImage), _
+            New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("TTI_Header", Infragistics.Win.ToolTipImage.Info, _
                                                                   widthTooltip, Infragistics.Win.DefaultableBoolean.True)
         Dim heightTooltip = My.Resources.ctlStructureAnchorType_lng.TTI_Height
         Dim ui_ctlAdvZone_TTI_Height = _
-            New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("TTI_Header", CType(3, Infragistics.Win.ToolTipImage), _
+            New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("TTI_Header", Infragistics.Win.ToolTipImage.Info, _
                                                                   heightTooltip, Infragistics.Win.DefaultableBoolean.True)
         Dim thresholdTooltip = My.Resources.Anchoring_lng.TTI_Threshold
         Dim ui_Anchoring_TTI_Threshold = _
-            New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("TTI_Header", CType(3, Infragistics.Win.ToolTipImage), _
+            New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("TTI_Header", Infragistics.Win.ToolTipImage.Info, _
                                                                   thresholdTooltip, Infragistics.Win.DefaultableBoolean.True)
 
         ToolTipManager.SetUltraToolTip(CBCanTouchBorder, ui_ctlAdvZone_TTI_CanTouchBorder)
@@ -166,7 +166,7 @@ Public Class ctlStructureAnchorType
         _lineFinder.MaxWidthMM = _anchorTypeProxy.MaxAnchorWidth
         _lineFinder.MinHeightMM = _anchorTypeProxy.MinAnchorHeight
         _lineFinder.MinWidthMM = _anchorTypeProxy.MinAnchorWidth
-        _lineFinder.Find(CType(-1, CscLinePatternType), image, 0, 0, 0, 0)
+        _lineFinder.Find(CscLinePatternType.CscPTAll, image, 0, 0, 0, 0)
         _anchorDrawer.AddResultsFromLinePatternFinder(_lineFinder, 0, 0)
 
         ' init and run box finder

@@ -250,7 +250,7 @@ Partial Public Class frmZoneView
       If Not m_CurrentXDoc Is Nothing Then
          If m_CurrentXDoc.CDoc.SourceFiles.ItemByIndex(m_CurrentXDoc.CDoc.Pages.ItemByIndex(m_CurrentDisplayPage).IndexOfSourceFile).FileType.ToLower() = "pdf" Then
             IsImageColor = True
-         ElseIf (New CscImage).StgFilterControl(CType(1, CscImageFileFormat), CType(6, CscStgControlOptions), m_CurrentXDoc.CDoc.SourceFiles.ItemByIndex(m_CurrentXDoc.CDoc.Pages.ItemByIndex(m_CurrentDisplayPage).IndexOfSourceFile).FileName, m_CurrentDisplayPage, 0) = 1 Then
+         ElseIf (New CscImage).StgFilterControl(CscImageFileFormat.CscImgFileFormatTIFFUncompressed, CscStgControlOptions.CscStgCtrlTIFFColorType, m_CurrentXDoc.CDoc.SourceFiles.ItemByIndex(m_CurrentXDoc.CDoc.Pages.ItemByIndex(m_CurrentDisplayPage).IndexOfSourceFile).FileName, m_CurrentDisplayPage, 0) = 1 Then
             IsImageColor = False
          Else
             IsImageColor = True
@@ -312,7 +312,7 @@ Partial Public Class frmZoneView
       m_dlgLocZone.UpdateZones(False, True)
       ' Selection by ForeignId must come after UpdateViewerZones, because the pasted zones only
       ' exist in the viewer from then on.
-      SelectViewerZonesByForeignId(PastedIds, CType(1, MpsZoneType))
+      SelectViewerZonesByForeignId(PastedIds, MpsZoneType.MpsZoneTypeZone)
       Return Result
    End Function
 

@@ -469,7 +469,7 @@ Partial Public Class BatchEditing
             InternalLog(LogLevels.Info, "BatchEditing.AddPages", "START Get page count")
             ' The page count is only queried for formats that support multiple pages. Other
             ' formats are always treated as single-page.
-            nPageCount = oImage.StgFilterControl(CType(1, CscImageFileFormat), CType(3, CscStgControlOptions), sImageFilename)
+            nPageCount = oImage.StgFilterControl(CscImageFileFormat.CscImgFileFormatTIFFUncompressed, CscStgControlOptions.CscStgCtrlTIFFGetPageCount, sImageFilename)
             InternalLog(LogLevels.Info, "BatchEditing.AddPages", "END   Get page count")
 
             InternalLog(LogLevels.Debug, "BatchEditing.AddPages", String.Format("Page count: {0}", nPageCount))
@@ -507,7 +507,7 @@ Partial Public Class BatchEditing
             InternalLog(LogLevels.Info, "BatchEditing.AddPages", String.Format("START Add new page to the document [{0}], allows multi page tifs.", oXDocInfo.FileName))
             ' m_oScriptBatch has no null check here, so it must be assigned before AddPages is
             ' called.
-            m_oScriptBatch.AddPageMulti(oXDocInfo, sImageFilename, CType(1, CscXDocSourceFileType), nPageIndex)
+            m_oScriptBatch.AddPageMulti(oXDocInfo, sImageFilename, CscXDocSourceFileType.cmpSFT_IMG, nPageIndex)
             InternalLog(LogLevels.Info, "BatchEditing.AddPages", String.Format("END   Add new page to the document [{0}], allows multi page tifs.", oXDocInfo.FileName))
 
             ' This is the number of pages the call actually inserted, which may be more than one
