@@ -538,17 +538,17 @@ Partial Friend Class frmMain
     End Sub
 
     Private Function CountControlsOnTab(ByVal oTab As Galtarix.Cascade.Project.CscValidationTab) As Integer
-        Dim num As Integer = 0
+        Dim nCount As Integer = 0
 
         ' This is the total of all six control kinds on the tab, e.g. 2 fields and 1 label give 3.
-        num = num + oTab.ValidationButtons.Count
-        num = num + oTab.ValidationFields.Count
-        num = num + oTab.ValidationGroups.Count
-        num = num + oTab.ValidationLabels.Count
-        num = num + oTab.ValidationTables.Count
-        num = num + oTab.ValidationViewers.Count
+        nCount = nCount + oTab.ValidationButtons.Count
+        nCount = nCount + oTab.ValidationFields.Count
+        nCount = nCount + oTab.ValidationGroups.Count
+        nCount = nCount + oTab.ValidationLabels.Count
+        nCount = nCount + oTab.ValidationTables.Count
+        nCount = nCount + oTab.ValidationViewers.Count
 
-        Return num
+        Return nCount
     End Function
 
     'SCR 37179

@@ -76,8 +76,8 @@ Partial Friend Class frmMain
     End Sub
     Private Sub InitializeProjectViewOptions()
         Dim ii As Integer
-        Dim i2 As Short
-        Dim i3 As Integer
+        Dim iDisplayColumn As Short
+        Dim iWidth As Integer
         Dim oTool As StateButtonTool
         Dim s As String = ""
 
@@ -101,8 +101,8 @@ Partial Friend Class frmMain
         End If
         For ii = 1 To 6
             'set single column position
-            i2 = ClassTree.get_DisplayColumn(CShort(ii))
-            ClassTree.MoveColumn(i2, CShort(sa(ii - 1)))
+            iDisplayColumn = ClassTree.get_DisplayColumn(CShort(ii))
+            ClassTree.MoveColumn(iDisplayColumn, CShort(sa(ii - 1)))
         Next ii
 
         ' Default widths: 200 for column 0, 80 for columns 1..3, and 0 (hidden) for columns 4..6.
@@ -123,13 +123,13 @@ Partial Friend Class frmMain
 
         'initialize column width
         For ii = 0 To 6
-            i3 = CInt(sw(ii))
+            iWidth = CInt(sw(ii))
             ' A zero or negative width is kept as 80, so a column switched on later gets a usable
             ' width; the checked state below still uses the raw value.
-            If (i3 <= 0) Then
-                i3 = COL_DFLT_WIDTH
+            If (iWidth <= 0) Then
+                iWidth = COL_DFLT_WIDTH
             End If
-            COL_Width(ii) = i3
+            COL_Width(ii) = iWidth
         Next ii
 
         'initialize class tree 1st column width
@@ -140,14 +140,14 @@ Partial Friend Class frmMain
         For ii = 1 To 6
             ' Expects tools "Col_1".."Col_6".
             oTool = CType(utmMain.Tools("Col_" & CStr(ii)), StateButtonTool)
-            i3 = CInt(sw(ii))
+            iWidth = CInt(sw(ii))
             ' A saved width of 0 means the column was hidden, so its tool starts unchecked.
-            If (i3 = 0) Then
+            If (iWidth = 0) Then
                 oTool.Checked = False
             Else
                 oTool.Checked = True
             End If
-            ChangeClassTreeCols(ii, i3)
+            ChangeClassTreeCols(ii, iWidth)
         Next ii
 
         m_bIgnoreToolEvents = False
