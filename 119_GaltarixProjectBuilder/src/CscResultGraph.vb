@@ -159,7 +159,7 @@ Public Class CscResultGraph
         ' The icon and tooltip are set only when a parent control is assigned; otherwise the
         ' ErrorProvider keeps its last state.
         If Not m_MyParentCtl Is Nothing Then
-            iconResult = CType(m_MyParentCtl.GetIconFromResType(ResultType, True), System.Drawing.Icon)
+            iconResult = m_MyParentCtl.GetIconFromResType(ResultType, True)
             errorText = m_MyParentCtl.GetStringFromResType(ResultType)
             If bUnconfidentClass = True Then
                 errorText = errorText & m_MyParentCtl.GetStringFromRes("(unconfident)")

@@ -760,7 +760,7 @@ Partial Public Class clsBenchmarkExtraction
         If Not text Is Nothing Then
             For Each c As Char In text
                 If (Not (Char.IsLetterOrDigit(c))) Then
-                    sb.Append(String.Format("&#{0};", CInt(AscW(c))))
+                    sb.Append(String.Format("&#{0};", AscW(c)))
                 Else
                     sb.Append(c)
                 End If

@@ -337,7 +337,7 @@ Public Class ctlClassOptions
 
         ' Reverses the inverted mapping. With confidence 80, bar 60 gives distance 20. The result
         ' is clamped to 0..confidence, and the bar is moved back only when clamping happened.
-        Dim Value As Double = m_SubClsMinConf - CInt(tbSubClsMinDist.Value)
+        Dim Value As Double = m_SubClsMinConf - tbSubClsMinDist.Value
 
         Fired = False
         If (Value < 0) Then

@@ -276,7 +276,7 @@ Public Class ctlClassificationResults
                 End If
                 nNewID = Me.MpsResults.AddItem(ClsChildConf)
                 Me.MpsResults.set_ItemData(nNewID, nNewID)
-                Me.MpsResults.set_CellText(nNewID, CInt(idx), oRes.Confidence(nID).ToString("0.0%"))
+                Me.MpsResults.set_CellText(nNewID, idx, oRes.Confidence(nID).ToString("0.0%"))
                 ConfIdx = ConfIdx + 1
             Loop While ConfIdx <= ClassCount
             Me.MpsResults.MakeColumnOptimal(CShort(1))
@@ -286,14 +286,14 @@ Public Class ctlClassificationResults
                 ' Grid row ConfIdx matches class ID ConfIdx because rows were added in ID order
                 ' after the header.
                 For i = 1 To ViewCount
-                    Me.MpsResults.set_CellText(0, CInt(idx), oProject.Views(i).Name & " (" & oProject.Views(i).TypeDisplayName & ")")
+                    Me.MpsResults.set_CellText(0, idx, oProject.Views(i).Name & " (" & oProject.Views(i).TypeDisplayName & ")")
                     NewClsRes = oProject.Views(i).ClsResultRepTag
                     oRes = Doc.GetResult(NewClsRes)
                     If Not oRes Is Nothing Then
                         For ConfIdx = 1 To ClassCount
                             nID = ConfIdx
                             On Error Resume Next
-                            Me.MpsResults.set_CellText(ConfIdx, CInt(idx), oRes.Confidence(nID).ToString("0.0%"))
+                            Me.MpsResults.set_CellText(ConfIdx, idx, oRes.Confidence(nID).ToString("0.0%"))
                         Next
                     End If
                     Me.MpsResults.MakeColumnOptimal(CShort(idx))
@@ -400,13 +400,13 @@ Public Class ctlClassificationResults
         If oRes IsNot Nothing Then
             If oRes.FinalClassCount > 0 Then
                 nID = oRes.FinalClassId(0)
-                CClass = oProject.ClassByID(CInt(nID))
+                CClass = oProject.ClassByID(nID)
                 If CClass IsNot Nothing Then
                     Cls = CClass.Name
                 Else
                     Cls = m_oResMgr.GetString("ClassId") & " " & nID
                 End If
-                ClsMultiviewConf = GetResultMessageFromResType(oRes.ResultType(CInt(nID)), oRes.Confidence(CInt(nID)))
+                ClsMultiviewConf = GetResultMessageFromResType(oRes.ResultType(nID), oRes.Confidence(nID))
             Else
                 Cls = "< " & m_oResMgr.GetString("not classified") & " >"
                 ClsMultiviewConf = ""
@@ -431,10 +431,10 @@ Public Class ctlClassificationResults
             Me.MpsResults.set_ItemData(li, li)
 
             If oRes Is Nothing Then
-                Me.MpsResults.set_CellText(li, CInt(idx), "-")
+                Me.MpsResults.set_CellText(li, idx, "-")
                 Me.MpsResults.set_CellPicture(li, 0, Nothing)
             Else
-                Me.MpsResults.set_CellText(li, CInt(idx), oRes.Confidence(nID).ToString("0.0%"))
+                Me.MpsResults.set_CellText(li, idx, oRes.Confidence(nID).ToString("0.0%"))
                 ' False is passed, so a class whose result has none of the tested flags gets no
                 ' icon rather than the weighted one.
                 Me.MpsResults.set_CellPicture(li, 0, GetPicFromResType(oRes.ResultType(nID), False))
@@ -462,7 +462,7 @@ Public Class ctlClassificationResults
                     nID = oProject.ClassByIndex(i).ClassID
                     ' Setup the confidences for that class.
                     If i + 1 < MpsResults.ListCount Then
-                        Me.MpsResults.set_CellText(CInt(i + 1), CInt(idx), oRes.Confidence(nID).ToString("0.0%"))
+                        Me.MpsResults.set_CellText(i + 1, idx, oRes.Confidence(nID).ToString("0.0%"))
                     End If
                 Next
             End If
@@ -474,7 +474,7 @@ Public Class ctlClassificationResults
                     For idx3 = 0 To ClassCount - 1
                         nID = oProject.ClassByIndex(idx3).ClassID
                         If idx3 + 1 < Me.MpsResults.ListCount Then
-                            Me.MpsResults.set_CellText(CInt(idx3 + 1), CInt(idx), oRes.Confidence(nID).ToString("0.0%"))
+                            Me.MpsResults.set_CellText(idx3 + 1, idx, oRes.Confidence(nID).ToString("0.0%"))
                         End If
                     Next
                 End If
@@ -498,11 +498,11 @@ Public Class ctlClassificationResults
             DisplayClassificationResultDocNode(oDoc, oProject)
             Me.lblHeader.Text = " " & (m_oResMgr.GetString("ClassificationResults"))
         Else
-            DisplayClassificationResultXDoc(CType(oXDocNode.XDoc, CscXDocument), oProject)
+            DisplayClassificationResultXDoc(oXDocNode.XDoc, oProject)
             ' When the file name is empty or ends in "xdoc.xdc", the header shows the source file
             ' name of the first page.
             If Len(oXDocNode.FileName) = 0 OrElse oXDocNode.FileName.ToLower.EndsWith("xdoc.xdc") Then
-                Me.lblHeader.Text = " " & String.Format(m_oResMgr.GetString("ClassificationResultsFor"), CType(oXDocNode.XDoc, CscXDocument).CDoc.Pages.ItemByIndex(0).SourceFileName)
+                Me.lblHeader.Text = " " & String.Format(m_oResMgr.GetString("ClassificationResultsFor"), oXDocNode.XDoc.CDoc.Pages.ItemByIndex(0).SourceFileName)
             Else
                 Me.lblHeader.Text = " " & String.Format(m_oResMgr.GetString("ClassificationResultsFor"), oXDocNode.FileName)
             End If
@@ -529,7 +529,7 @@ Public Class ctlClassificationResults
 
     Public Sub SetFrameColor(ByVal c As Integer)
         ' The value is an OLE color in 0x00BBGGRR order. For example, 255 (&HFF) gives red.
-        Me.Panel_Frame.ForeColor = System.Drawing.ColorTranslator.FromOle(CType(c, Int32))
+        Me.Panel_Frame.ForeColor = System.Drawing.ColorTranslator.FromOle(c)
     End Sub
 
     Public Sub Clear()

@@ -216,7 +216,7 @@ Partial Public Class ctlFieldDef
 
         ' Derived locators can be copied but never moved. Own locators can be moved but not
         ' copied.
-        If CType(m_oClass.Locators.Item(nRow), CscLocatorDef).Derived Then
+        If m_oClass.Locators.Item(nRow).Derived Then
             oUpButton.SharedProps.Enabled = False
             oDownButton.SharedProps.Enabled = False
             oCopyButton.SharedProps.Enabled = True
@@ -228,7 +228,7 @@ Partial Public Class ctlFieldDef
             ' A locator may not move above a derived one, so derived entries keep their place at
             ' the top. For example, with rows [derived, derived, own, own], row 2 cannot move up
             ' because row 1 is derived.
-            If CType(m_oClass.Locators.Item(nRow - 1), CscLocatorDef).Derived Then
+            If m_oClass.Locators.Item(nRow - 1).Derived Then
                 oUpButton.SharedProps.Enabled = False
             End If
         End If
@@ -262,13 +262,13 @@ Partial Public Class ctlFieldDef
         FieldGrid.Selected.Rows.Clear()
         FieldGrid.Rows(nRow).Selected = True
 
-        If CType(m_oClass.Fields.Item(nRow), CscFieldDef).Derived Then
+        If m_oClass.Fields.Item(nRow).Derived Then
             oUpButton.SharedProps.Enabled = False
             oDownButton.SharedProps.Enabled = False
         End If
 
         If nRow > 0 Then
-            If CType(m_oClass.Fields.Item(nRow - 1), CscFieldDef).Derived Then
+            If m_oClass.Fields.Item(nRow - 1).Derived Then
                 oUpButton.SharedProps.Enabled = False
             End If
         End If
@@ -283,7 +283,7 @@ Partial Public Class ctlFieldDef
         FieldGrid.ActiveRow.Selected = True
 
         Dim oField As CscFieldDef
-        oField = CType(m_oClass.Fields.Item(FieldGrid.ActiveRow.Index), CscFieldDef)
+        oField = m_oClass.Fields.Item(FieldGrid.ActiveRow.Index)
         ' Keeps the field-type menu button in step with the activated field.
         SetFieldTypeMenuButton(oField.FieldType)
 
@@ -461,7 +461,7 @@ Partial Public Class ctlFieldDef
         If m_bFieldCellListIsOpen Then Exit Sub
 
         Dim sLocatorName As String
-        sLocatorName = CType(m_oClass.Fields.Item(e.Cell.Row.Index), CscFieldDef).Locator
+        sLocatorName = m_oClass.Fields.Item(e.Cell.Row.Index).Locator
         ' Check if this value from the drop down list box is in fact allowed as in the case
         ' cell default value for non inherited values.
         If sLocatorName = "" Then

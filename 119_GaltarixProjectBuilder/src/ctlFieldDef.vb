@@ -229,7 +229,7 @@ Partial Public Class ctlFieldDef
 
     ''' <summary>Whether the locator of the row is one that the class takes over from the project (a class above it).</summary>
     Private Function IsDerivedProjectLocator(ByVal oClass As CscClass, ByVal nIndex As Integer) As Boolean
-        Return CType(oClass.Locators.Item(nIndex), CscLocatorDef).Derived
+        Return oClass.Locators.Item(nIndex).Derived
     End Function
 
     ''' <summary>The internal name of a locator method from the name the method cell shows.</summary>

@@ -115,7 +115,7 @@ Partial Public Class ctlFieldDef
 			Dim oItem As clsNameMappingItem
 
 			For iIndex = 0 To m_vMapping.Count - 1
-				oItem = CType(m_vMapping.Item(iIndex), clsNameMappingItem)
+				oItem = m_vMapping.Item(iIndex)
 				If oItem.DisplayName = DisplayName Then
 					Return oItem.InternalName
 				End If
@@ -135,7 +135,7 @@ Partial Public Class ctlFieldDef
 
 			sTemp = ""
 			For iIndex = 0 To m_vMapping.Count - 1
-				oItem = CType(m_vMapping.Item(iIndex), clsNameMappingItem)
+				oItem = m_vMapping.Item(iIndex)
 				sTemp = sTemp & oItem.DisplayName
 				If sTemp.Length > 0 Then
 					sTemp = sTemp & DelimiterChar

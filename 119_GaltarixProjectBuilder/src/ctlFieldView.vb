@@ -213,7 +213,7 @@ Public Class ctlFieldView
         With Tree_Results
             nRow = .AddItem(oField.Name)
             If oField.ForcedValid Then
-                .CellPicture(nRow, 3) = CType(picForce.Image, System.Drawing.Image)
+                .CellPicture(nRow, 3) = picForce.Image
                 ' An empty description falls back to a generic localized note.
                 If oField.ForcedValidDescription = "" Then
                     .CellText(nRow, 3) = m_oResMgr.GetString("This field was forced to be valid")
@@ -222,16 +222,16 @@ Public Class ctlFieldView
                 End If
             End If
             If oField.FieldType = CscExtractionFieldType.cscFTTable Then
-                .CellPicture(nRow, 1) = CType(picTable.Image, System.Drawing.Image)
+                .CellPicture(nRow, 1) = picTable.Image
             Else
                 .CellText(nRow, 1) = oField.Text
             End If
             ' The "%" format multiplies by 100, so a confidence of 0.875 shows as "87.50%".
             .CellText(nRow, 2) = Format(oField.Confidence, "0.00%")
             If oField.Valid Then
-                .CellPicture(nRow, 0) = CType(picValid.Image, System.Drawing.Image)
+                .CellPicture(nRow, 0) = picValid.Image
             Else
-                .CellPicture(nRow, 0) = CType(picInvalid.Image, System.Drawing.Image)
+                .CellPicture(nRow, 0) = picInvalid.Image
             End If
         End With
     End Sub
@@ -247,12 +247,12 @@ Public Class ctlFieldView
             .CellText(nRow, 1) = oField.Text
 
             If oField.Valid Then
-                .CellPicture(nRow, 0) = CType(picValid.Image, System.Drawing.Image)
+                .CellPicture(nRow, 0) = picValid.Image
             Else
-                .CellPicture(nRow, 0) = CType(picInvalid.Image, System.Drawing.Image)
+                .CellPicture(nRow, 0) = picInvalid.Image
             End If
             If oField.ForcedValid Then
-                .CellPicture(nRow, 2) = CType(picForce.Image, System.Drawing.Image)
+                .CellPicture(nRow, 2) = picForce.Image
                 If oField.ForcedValidDescription = "" Then
                     .CellText(nRow, 2) = m_oResMgr.GetString("This field was forced to be valid")
                 Else
@@ -327,7 +327,7 @@ Public Class ctlFieldView
     Private Sub Tree_Results_CaretChange(ByVal sender As System.Object, ByVal e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_CaretChangeEvent) Handles Tree_Results.CaretChange
         ' The row index is used directly as the field index, because the tree holds one row per
         ' field in field order.
-        DoHighlight(CInt(e.index))
+        DoHighlight(e.index)
 
         If Not m_oDlgTableView Is Nothing Then
             If m_oXDoc.Fields.ItemByIndex(e.index).FieldType = CscExtractionFieldType.cscFTTable Then
@@ -380,7 +380,7 @@ Public Class ctlFieldView
     End Sub
 
     Private Sub Tree_Results_ItemClick(ByVal sender As System.Object, ByVal e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_ItemClickEvent) Handles Tree_Results.ItemClick
-        DoHighlight(CInt(e.index))
+        DoHighlight(e.index)
     End Sub
 
     ''' <summary>

@@ -45,7 +45,7 @@ Friend Partial Class ctlFileLists
             ElseIf ComboTool.SelectedIndex = 0 Then
                 LoadExractionTrainingFolder("")
             Else
-                Dim oItem As ValueListItem = CType(ComboTool.SelectedItem, ValueListItem)
+                Dim oItem As ValueListItem = ComboTool.SelectedItem
                 If Len(oItem.DisplayText) > 0 Then
                     LoadExractionTrainingFolder(oItem.DisplayText)
                 End If
@@ -231,7 +231,7 @@ Friend Partial Class ctlFileLists
             FillBatchView(m_CurrentTestFolder)
             ' Folder fields can only be initialized after FillBatchView has created the root
             ' folder.
-            If TestFolder IsNot Nothing AndAlso TestFolder.DocType = clsTestFolder.eFileType.ftXFD Then Me.m_oProject.InitializeFolderFieldsRecursive(DirectCast(BatchView.XRootFolder, CscXFolder))
+            If TestFolder IsNot Nothing AndAlso TestFolder.DocType = clsTestFolder.eFileType.ftXFD Then Me.m_oProject.InitializeFolderFieldsRecursive(BatchView.XRootFolder)
             EnableTools()
             RaiseEvent DisplayClassName("", 0)
             RaiseEvent UpdateStatusBarPanel2("")
@@ -490,7 +490,7 @@ Friend Partial Class ctlFileLists
     End Function
 
     Public Function GetFileListSelectedDocument(ByVal Index As Integer) As CscXDocInfo
-        Return DirectCast(BatchView.GetSelectedDocument(Index), CscXDocInfo)
+        Return BatchView.GetSelectedDocument(Index)
     End Function
 
     Public Function GetFileListSelectedFoldersCount() As Integer
@@ -498,7 +498,7 @@ Friend Partial Class ctlFileLists
     End Function
 
     Public Function GetFileListSelectedFolder(ByVal Index As Integer) As CscXFolder
-        Return DirectCast(BatchView.GetSelectedFolder(Index), CscXFolder)
+        Return BatchView.GetSelectedFolder(Index)
     End Function
 
     Public Function IsBatchMultiSelected() As Boolean

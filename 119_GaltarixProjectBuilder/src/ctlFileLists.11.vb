@@ -655,7 +655,7 @@ Partial Friend Class ctlFileLists
             'this is the actual index within the treegrid
             TreeIndex = Me.Tree_Extraction.get_ListSelection(lSelIndex)
             'this is the itemdata - the index of the associated doc in the CDoc
-            NodeIndex = CInt(Me.Tree_Extraction.get_ItemData(TreeIndex))
+            NodeIndex = Me.Tree_Extraction.get_ItemData(TreeIndex)
             'this is the associated DocNode
             oSelectedNode = m_ExtractionTrainingFDS.RootDoc.Subnodes.ItemByIndex(NodeIndex)
 
@@ -802,7 +802,7 @@ Partial Friend Class ctlFileLists
 
         'Fill in our document list
         For Index = 0 To (Tree_Extraction.ListCount - 1)
-            NodeIndex = CInt(Tree_Extraction.get_ItemData(Index))
+            NodeIndex = Tree_Extraction.get_ItemData(Index)
 
             'this is the associated DocNode
             oSelectedNode = m_ExtractionTrainingFDS.RootDoc.Subnodes.ItemByIndex(NodeIndex)
@@ -895,7 +895,7 @@ Partial Friend Class ctlFileLists
         If m_CurrentFileList = modMain.DocViewerSource.DocViewerFromExtrationTrainset Then
             'This is for ExtractionTrainingFolder
             DocWriteLock = Not m_oProject.ReadOnly
-            NodeIndex = CInt(Me.Tree_Extraction.get_ItemData(TreeIndex))
+            NodeIndex = Me.Tree_Extraction.get_ItemData(TreeIndex)
 
             ' The handler fills EditResult through ByRef. Only a deleted document needs the list
             ' to be reloaded and a new row selected.
@@ -922,7 +922,7 @@ Partial Friend Class ctlFileLists
                 Case Galtarix.ProjectExtension.dlgEditDocument.EditResult.Modified
             End Select
         ElseIf m_CurrentFileList = modMain.DocViewerSource.DocViewerFromMyNewSamples Then
-            NodeIndex = CInt(Me.Tree_NewSamples.get_ItemData(TreeIndex))
+            NodeIndex = Me.Tree_NewSamples.get_ItemData(TreeIndex)
             ' New samples are always opened without a write lock.
             RaiseEvent EditExtractionTrainingDocument(m_oTrainDocNodes.Item(NodeIndex), False, EditResult)
         End If

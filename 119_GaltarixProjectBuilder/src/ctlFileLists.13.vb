@@ -383,7 +383,7 @@ Partial Friend Class ctlFileLists
                         ' Conflicts on table locators are left out of the list and only recorded
                         ' in the skipped flag. Cancel is also checked here, so a file holding only
                         ' table conflicts can still be stopped.
-                        If DirectCast(oFieldDef.FieldType, Galtarix.Cascade.XDoc.CscExtractionFieldType) = Galtarix.Cascade.XDoc.CscExtractionFieldType.CscExtractionFieldTypeTable Then
+                        If oFieldDef.FieldType = Galtarix.Cascade.XDoc.CscExtractionFieldType.CscExtractionFieldTypeTable Then
                             bTableConflictsSkipped = True
 
                             Try

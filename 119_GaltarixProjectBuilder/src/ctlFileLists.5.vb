@@ -301,7 +301,7 @@ Partial Friend Class ctlFileLists
                 If Tree_Selection.ListIndex < 0 Then Exit Sub
                 ' ItemData holds the index into the backing list, not the row position, so it
                 ' stays valid after the tree is sorted.
-                ViewIndex = CInt(Tree_Selection.ItemData(Tree_Selection.ListIndex))
+                ViewIndex = Tree_Selection.ItemData(Tree_Selection.ListIndex)
                 ' The index refers to m_SelNodeList or m_SelNodesClustered depending on the
                 ' selection mode. Any other mode opens nothing.
                 Select Case m_SelListMode
@@ -312,13 +312,13 @@ Partial Friend Class ctlFileLists
                 End Select
             Case DocViewerSource.DocViewerFromTrainset
                 If Tree_Trainset.ListIndex < 0 Then Exit Sub
-                ViewIndex = CInt(Tree_Trainset.ItemData(Tree_Trainset.ListIndex))
-                RaiseEvent DisplayDocNode(CType(m_TrainList(ViewIndex), Galtarix.Cascade.Project.CscDocNode), True)
+                ViewIndex = Tree_Trainset.ItemData(Tree_Trainset.ListIndex)
+                RaiseEvent DisplayDocNode(m_TrainList(ViewIndex), True)
             Case DocViewerSource.DocViewerFromExtrationTrainset
                 If Tree_Extraction.ListIndex < 0 Then Exit Sub
-                ViewIndex = CInt(Tree_Extraction.ItemData(Tree_Extraction.ListIndex))
+                ViewIndex = Tree_Extraction.ItemData(Tree_Extraction.ListIndex)
                 bWritable = Not m_oProject.ReadOnly
-                RaiseEvent EditExtractionTrainingDocument(CType(m_ExtractionTrainingFDS.RootDoc.Subnodes.ItemByIndex(ViewIndex), CscDocNode), bWritable, EditResult)
+                RaiseEvent EditExtractionTrainingDocument(m_ExtractionTrainingFDS.RootDoc.Subnodes.ItemByIndex(ViewIndex), bWritable, EditResult)
                 ' A changed or deleted document (the editor tells no class change apart) reloads the
                 ' extraction folder list. An unchanged one leaves the list as it is.
                 Select Case EditResult
@@ -330,8 +330,8 @@ Partial Friend Class ctlFileLists
 
             Case DocViewerSource.DocViewerFromMyNewSamples
                 If Tree_NewSamples.ListIndex < 0 Then Exit Sub
-                ViewIndex = CInt(Tree_NewSamples.ItemData(Tree_NewSamples.ListIndex))
-                RaiseEvent EditNewSamplesDocument(CType(m_oTrainDocNodes(ViewIndex), CscDocNode), False, EditResult)
+                ViewIndex = Tree_NewSamples.ItemData(Tree_NewSamples.ListIndex)
+                RaiseEvent EditNewSamplesDocument(m_oTrainDocNodes(ViewIndex), False, EditResult)
         End Select
     End Sub
 

@@ -65,7 +65,7 @@ Partial Class ctlFileLists
 
     Private Sub Tree_Selection_KeyPressEvent(ByVal sender As Object, ByVal e As _IMpsTreeGridEvents_KeyPressEvent) Handles Tree_Selection.KeyPressEvent
 
-        Dim KeyAscii As Short = CShort(e.keyAscii)
+        Dim KeyAscii As Short = e.keyAscii
         If (KeyAscii = 1) Then ' CONTROL-A: Select All
             OnSelectAll()
         End If

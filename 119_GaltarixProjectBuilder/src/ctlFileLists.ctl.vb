@@ -34,7 +34,7 @@ Partial Friend Class ctlFileLists
         hInstance = Tree_NewSamples.ItemData(TreeIndex)
         ' The row's ItemData is used as the index into m_oTrainDocs. InsertNewSampleFiles sets
         ' it to the document's index in m_oTrainDocs.
-        oTrainDoc = CType(m_oTrainDocs.Item(Tree_NewSamples.ItemData(TreeIndex)), TrainDoc)
+        oTrainDoc = m_oTrainDocs.Item(Tree_NewSamples.ItemData(TreeIndex))
         ' The handler receives a new document object loaded from the sample's XDC file.
         oTmpXDoc = New Galtarix.Cascade.XDoc.CscXDocument
         oTmpXDoc.Load(oTrainDoc.XDCFilePath)
@@ -53,8 +53,8 @@ Partial Friend Class ctlFileLists
             If Not m_oTrainDocs Is Nothing Then
                 Dim oTrainDoc As TrainDoc
 
-                For i = 0 To CInt(m_oTrainDocs.Count) - 1 Step +1
-                    oTrainDoc = CType(m_oTrainDocs.Item(i), TrainDoc)
+                For i = 0 To m_oTrainDocs.Count - 1 Step +1
+                    oTrainDoc = m_oTrainDocs.Item(i)
 
                     If oTrainDoc.IsDeleted = False Then
                         'Display amount files
@@ -128,12 +128,12 @@ Partial Friend Class ctlFileLists
         End If
 
         Dim i As Integer
-        For i = 0 To CInt(Tree_NewSamples.ListCount) - 1 Step +1
+        For i = 0 To Tree_NewSamples.ListCount - 1 Step +1
             ' Selected rows take priority. The caret row is only used below when no row at all
             ' is selected.
             If Tree_NewSamples.Selected(i) Then
                 bListItemFound = True
-                oTrainDoc = CType(m_oTrainDocs.Item(Tree_NewSamples.ItemData(i)), TrainDoc)
+                oTrainDoc = m_oTrainDocs.Item(Tree_NewSamples.ItemData(i))
 
                 ' UpdateCompleted is only called when the state actually changes, so repeating
                 ' the command leaves unchanged documents alone.
@@ -157,7 +157,7 @@ Partial Friend Class ctlFileLists
         '  no sel item found in list => set caret item
         If Not bListItemFound Then
             If Tree_NewSamples.ListIndex >= 0 Then
-                oTrainDoc = CType(m_oTrainDocs.Item(Tree_NewSamples.ItemData(Tree_NewSamples.ListIndex)), TrainDoc)
+                oTrainDoc = m_oTrainDocs.Item(Tree_NewSamples.ItemData(Tree_NewSamples.ListIndex))
 
                 If Not bCompleted = oTrainDoc.Completed Then
 
@@ -278,11 +278,11 @@ Partial Friend Class ctlFileLists
     End Sub
 
     Public Function GetTrainsetCount() As Integer
-        Return CInt(Tree_Trainset.ListCount)
+        Return Tree_Trainset.ListCount
     End Function
 
     Public Function GetTrainsetIndex() As Integer
-        Return CInt(Tree_Trainset.ListIndex)
+        Return Tree_Trainset.ListIndex
     End Function
 
     Public Function GetTrainsetPath() As String
@@ -338,7 +338,7 @@ Partial Friend Class ctlFileLists
                     m_TrainList = New Generic.List(Of CscDocNode)
 
                     Dim iCount As Integer
-                    iCount = CInt(oClassNode.Subnodes.Count)
+                    iCount = oClassNode.Subnodes.Count
                     For i As Integer = 0 To iCount - 1
 
                         Dim oFileNode As CscDocNode

@@ -86,8 +86,8 @@ Public Class ctlResultMatrixControl
     Private Sub ClearCalculation()
         ' The settings are reset first so that the text boxes show the reset trackbar values.
         ResetSettings()
-        txtMinConfidence.Text = CStr(tbMinConfidence.Value.ToString("0"))
-        txtMinDistance.Text = CStr(tbMinDistance.Value.ToString("0"))
+        txtMinConfidence.Text = tbMinConfidence.Value.ToString("0")
+        txtMinDistance.Text = tbMinDistance.Value.ToString("0")
         lblDocCount.Text = CStr(0)
         lblCorrectDocs.Text = CStr(0)
         lblIncorrectDocs.Text = CStr(0)
@@ -558,7 +558,7 @@ Public Class ctlResultMatrixControl
             Return
         End If
 
-        itm = CType(cbx.SelectedItem, Infragistics.Win.ValueListItem)
+        itm = cbx.SelectedItem
         cvID = CType(itm.DataValue, Integer)
         viewName = m_oProject.Views.Item(cvID).Name
 

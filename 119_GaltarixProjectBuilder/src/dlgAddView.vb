@@ -220,7 +220,7 @@ Friend Class dlgAddView
 
             m_ViewOptions.ViewName = txtViewName.Text
             If cmbClassifierComboBox.SelectedIndex >= 0 Then
-                m_ViewOptions.ClassifierType = CStr(m_Project.ViewTypes.Name(cmbClassifierComboBox.SelectedIndex))
+                m_ViewOptions.ClassifierType = m_Project.ViewTypes.Name(cmbClassifierComboBox.SelectedIndex)
                 m_ViewOptions.ClassifierDocType = m_Project.ViewTypes.ExternalRepTag(cmbClassifierComboBox.SelectedIndex)
                 RegistryAccessor.Instance.SetValue(REG_ROOT & "\\" & REG_SEC_SETTINGS, "LastClassifierUsed", CStr(cmbClassifierComboBox.SelectedIndex))
                 ' This compares the displayed text, while the check in the selection handler

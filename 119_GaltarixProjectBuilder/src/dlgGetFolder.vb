@@ -162,7 +162,7 @@ Public Class dlgGetFolder
             ' result never carries it without recursion.
             If chkReadRecursive.Checked = False Then chkReadRecursiveAsFolders.Checked = False
             ret = New clsTestFolder(chkReadRecursive.Checked, chkReadRecursiveAsFolders.Checked)
-            ret.Path = CStr(cboFolder.Text)
+            ret.Path = cboFolder.Text
             ' Removes a single trailing backslash, so "D:\Tests\" becomes "D:\Tests".
             If ret.Path.EndsWith("\") AndAlso Not ret.Path.EndsWith(":\") Then ret.Path = ret.Path.Substring(0, ret.Path.Length - 1)
             ret.DocType = CType(optFileExt.CheckedItem.DataValue, clsTestFolder.eFileType)
@@ -170,9 +170,9 @@ Public Class dlgGetFolder
             ' starting from ftNone. For example, image plus PDF gives ftTIF Or ftPDF.
             If ret.DocType = clsTestFolder.eFileType.ftSource Then
                 ret.DocType = clsTestFolder.eFileType.ftNone
-                If chkImageFiles.Checked Then ret.DocType = CType(ret.DocType Or clsTestFolder.eFileType.ftTIF, clsTestFolder.eFileType)
-                If chkTextFiles.Checked Then ret.DocType = CType(ret.DocType Or clsTestFolder.eFileType.ftTXT, clsTestFolder.eFileType)
-                If chkPdfFiles.Checked Then ret.DocType = CType(ret.DocType Or clsTestFolder.eFileType.ftPDF, clsTestFolder.eFileType)
+                If chkImageFiles.Checked Then ret.DocType = ret.DocType Or clsTestFolder.eFileType.ftTIF
+                If chkTextFiles.Checked Then ret.DocType = ret.DocType Or clsTestFolder.eFileType.ftTXT
+                If chkPdfFiles.Checked Then ret.DocType = ret.DocType Or clsTestFolder.eFileType.ftPDF
             End If
             Return ret
         End If
@@ -211,7 +211,7 @@ Public Class dlgGetFolder
             .ShowNewFolderButton = False
             ' Starts browsing at the typed folder only if it exists.
             If System.IO.Directory.Exists(cboFolder.Text) Then
-                .SelectedPath = CStr(cboFolder.Text)
+                .SelectedPath = cboFolder.Text
             Else
                 .SelectedPath = ""
             End If

@@ -496,7 +496,7 @@ End Sub
         Dim iGeoID As Integer
 
         iGeoID = CInt(e.Item.Key)
-        taxModel = CType(cscProject.CountrySettings.ItemByGeoID(iGeoID), Galtarix.Cascade.Project.CscCountrySetting).TaxModel
+        taxModel = cscProject.CountrySettings.ItemByGeoID(iGeoID).TaxModel
 
         ' Any model other than VAT is shown as sales tax.
         If taxModel = Galtarix.Cascade.Project.CscTaxModel.CT_VAT Then

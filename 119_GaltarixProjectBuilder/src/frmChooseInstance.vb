@@ -38,7 +38,7 @@ Public Class frmChooseInstance
         Dim i As Integer
         For i = 0 To oProj.ValidationInstances - 1
             ' OrElse skips the class lookup when no class name is given.
-            If classname = "" OrElse CType(oProj.ClassByName(classname), Cscp.CscClass).LocalValidationForm(i).Initialized Then
+            If classname = "" OrElse oProj.ClassByName(classname).LocalValidationForm(i).Initialized Then
                 Me.cmbInstances.Items.Add(i + 1)
             End If
         Next

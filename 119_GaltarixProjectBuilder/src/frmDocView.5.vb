@@ -204,7 +204,7 @@ Partial Public Class frmDocView
             Exit Sub
         ElseIf UBound(m_ClassIdsByLine) >= 0 Then '<>-1 Sonst ist der RangeCheck kaputt
             clngChar = RichTextBox1.GetCharIndexFromPosition(New Point(e.X, e.Y))
-            csngLine = CType(RichTextBox1.GetLineFromCharIndex(clngChar), Int32)
+            csngLine = RichTextBox1.GetLineFromCharIndex(clngChar)
             ' Lines past the end of m_ClassIdsByLine keep an empty tooltip, and that empty text is
             ' still applied below.
             If csngLine <= UBound(m_ClassIdsByLine) Then

@@ -60,7 +60,7 @@ Partial Public Class frmDocView
         cscXDocNode = CType(DocNode.GetRepresentation("XDoc"), CscXDocNode)
         If Not cscXDocNode Is Nothing Then
             Try
-                XDoc = CType(cscXDocNode.XDoc, CscXDocument)
+                XDoc = cscXDocNode.XDoc
                 DisplayXDoc(XDoc)
             Catch ex As System.Exception
                 MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle)

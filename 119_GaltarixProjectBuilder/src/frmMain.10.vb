@@ -237,7 +237,7 @@ Partial Friend Class frmMain
                 Call Me.ResetCutClass(m_CurrentCutClass)
             End If
             m_CurrentCutClass = ClassTree.CellText(ClassTree.ListIndex, 0)
-            ClassTree.CellForeColor(ClassTree.ListIndex, 0) = CUInt(System.Convert.ToUInt32(RGB(120, 120, 120)))
+            ClassTree.CellForeColor(ClassTree.ListIndex, 0) = System.Convert.ToUInt32(RGB(120, 120, 120))
             ClassTree.ItemPicture(ClassTree.ListIndex) = My.Resources.ClassNode_Cut_16_256.ToBitmap
             utmMain.Tools("PasteClass").SharedProps.Enabled = True
         End If
@@ -248,7 +248,7 @@ Partial Friend Class frmMain
         nIndex = ClassTree.FindStringExact(0, 0, sClassName)
         ' If the name isn't found, nothing changes, including the Paste button.
         If (nIndex > -1) Then
-            ClassTree.CellForeColor(nIndex, 0) = CUInt(System.Convert.ToUInt32(RGB(0, 0, 0)))
+            ClassTree.CellForeColor(nIndex, 0) = System.Convert.ToUInt32(RGB(0, 0, 0))
             'Getting class object for class name so that appropriate picture can be set based on class type.
             Dim classObj As CscClass = m_Project.ClassByName(sClassName)
             If classObj IsNot Nothing Then

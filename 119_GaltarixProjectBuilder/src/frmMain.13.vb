@@ -50,8 +50,8 @@ Partial Class frmMain
         InternalCleanDocNode = False
 
         ' Check childs
-        For c = CType(oDocNode.Subnodes, CscDocNodes).Count - 1 To 0 Step -1
-            Child = (CType(oDocNode.Subnodes, CscDocNodes)).ItemByIndex(c)
+        For c = oDocNode.Subnodes.Count - 1 To 0 Step -1
+            Child = oDocNode.Subnodes.ItemByIndex(c)
             ' Children are cleaned depth-first before their own class is checked. The result is
             ' True if anything was removed at any depth.
             If InternalCleanDocNode(Child) Then
@@ -63,7 +63,7 @@ Partial Class frmMain
             ClassParent = m_Project.ClassByID(Child.DefClassID)
             If ClassParent Is Nothing Then
                 ' We must delete this subnode
-                CType(Child.Parent.Subnodes, CscDocNodes).Remove(c)
+                Child.Parent.Subnodes.Remove(c)
                 bRemoved = True
                 InternalCleanDocNode = True
             End If

@@ -121,7 +121,7 @@ Partial Friend Class frmMain
             If bSeparate Then
                 If Not DocSep Is Nothing Then
                     Try
-                        CType(m_Project, CscProject).SeparatePages(DocSep)
+                        m_Project.SeparatePages(DocSep)
                     Catch ex As System.Exception
                         MessageBox.Show(FrmMainResources.frmMain_lng.ERROR_SepFailed & ex.Message, m_IOEM.MsgBoxTitle)
                     End Try

@@ -985,7 +985,7 @@ Partial Friend Class frmMain
 
         ' Folder fields are reinitialized only when the batch view has a root folder loaded.
         If Not CtlFileLists.BatchView.XRootFolder Is Nothing Then
-            m_Project.InitializeFolderFieldsRecursive(CType(CtlFileLists.BatchView.XRootFolder, Galtarix.Cascade.XDoc.CscXFolder))
+            m_Project.InitializeFolderFieldsRecursive(CtlFileLists.BatchView.XRootFolder)
         End If
 
     End Sub

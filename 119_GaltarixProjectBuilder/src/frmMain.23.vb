@@ -259,7 +259,7 @@ Partial Friend Class frmMain
                 pClass.ValidateAll(XDoc)
                 'set OriginalValid OriginalText and OriginalVerified
                 For iField = 0 To XDoc.Fields.Count - 1
-                    Dim xField As Galtarix.Cascade.XDoc.CscXDocField = CType(XDoc.Fields.ItemByIndex(iField), Galtarix.Cascade.XDoc.CscXDocField)
+                    Dim xField As Galtarix.Cascade.XDoc.CscXDocField = XDoc.Fields.ItemByIndex(iField)
                     xField.OriginalValid = xField.Valid
                     xField.OriginalText = xField.Text
                     xField.OriginalVerified = xField.Verified
@@ -488,7 +488,7 @@ Partial Friend Class frmMain
         Dim idx As Integer
 
         For idx = 0 To XFolders.Count - 1
-            XFolder = CType(XFolders(idx), CscXFolder)
+            XFolder = XFolders(idx)
 
             'get all needed objects or skip
             FolderDef = m_Project.FolderByLevel(XFolder.Level)
@@ -510,7 +510,7 @@ Partial Friend Class frmMain
 
             Dim iField As Integer
             For iField = 0 To oXFolder.Fields.Count - 1
-                Dim xFolderField = CType(oXFolder.Fields.ItemByIndex(iField), Galtarix.Cascade.XDoc.CscXFolderField)
+                Dim xFolderField = oXFolder.Fields.ItemByIndex(iField)
                 xFolderField.OriginalValid = xFolderField.Valid
                 xFolderField.OriginalText = xFolderField.Text
                 xFolderField.OriginalVerified = xFolderField.Verified

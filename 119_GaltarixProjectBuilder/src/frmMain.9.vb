@@ -31,7 +31,7 @@ Partial Friend Class frmMain
         Dim bExistClass As Boolean
         ' AndAlso keeps m_Project and the class collections from being read when m_Project is
         ' Nothing or empty. BaseClasses is addressed from index 1.
-        bExistClass = CBool(Not m_Project Is Nothing AndAlso m_Project.BaseClasses.Count > 0 AndAlso m_Project.BaseClasses(1).SubClasses.Count > 0)
+        bExistClass = Not m_Project Is Nothing AndAlso m_Project.BaseClasses.Count > 0 AndAlso m_Project.BaseClasses(1).SubClasses.Count > 0
 
         ' Adding a template stays enabled whatever bEnable is.
         utmMain.Tools("Add Template").SharedProps.Enabled = True
@@ -465,7 +465,7 @@ Partial Friend Class frmMain
         ' Walks backwards so that RemoveByIndex does not shift the entries still to be visited.
         ' Every exception with this destination is removed, not just the first one.
         For i As Integer = m_Project.ResultMatrixExceptions.Count - 1 To 0 Step -1
-            If CType(m_Project.ResultMatrixExceptions.ItemByIndex(i), CscResultMatrixException).DestinationClassID.Equals(destId) Then
+            If m_Project.ResultMatrixExceptions.ItemByIndex(i).DestinationClassID.Equals(destId) Then
                 m_Project.ResultMatrixExceptions.RemoveByIndex(i)
             End If
         Next

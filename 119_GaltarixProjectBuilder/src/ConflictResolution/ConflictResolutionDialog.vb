@@ -417,7 +417,7 @@ Public Class ConflictResolutionDialog
     Private Sub DeleteDocument(ByVal document As IDocument)
         ' Only the type of the first source file is checked, so the document must have at least
         ' one source file.
-        If CType(document, IDocument).XDocument.CDoc.SourceFiles.ItemByIndex(0).FileType = "PDF" Then
+        If document.XDocument.CDoc.SourceFiles.ItemByIndex(0).FileType = "PDF" Then
             ' If PDF, remove the cached images so that the document can be deleted by the DeleteDocument call.
             document.XDocument.CDoc.UnloadImages()
             ' Both viewers are cleared because either one may be showing pages of the document.
@@ -1055,8 +1055,8 @@ Public Class ConflictResolutionDialog
         Dim zone As MpsSelectionZone
         ' Example: a field at Left 100, Top 200, Width 50, Height 20 gives a zone at 90, 190, size
         ' 70 x 40.
-        zone = viewer.Zones.Append(CType((xDocField.Left - FIELD_PADDING), Integer), CType((xDocField.Top - FIELD_PADDING), Integer), _
-         CType((xDocField.Width + (2 * FIELD_PADDING)), Integer), CType((xDocField.Height + (2 * FIELD_PADDING)), Integer), xDocField.Name & ": " & xDocField.Text)
+        zone = viewer.Zones.Append(xDocField.Left - FIELD_PADDING, xDocField.Top - FIELD_PADDING, _
+         xDocField.Width + (2 * FIELD_PADDING), xDocField.Height + (2 * FIELD_PADDING), xDocField.Name & ": " & xDocField.Text)
         zone.LongTag = longTag
         zone.StringTag = xDocField.Name
         zone.BackgroundColor = COLOR_TRANSPARENT
