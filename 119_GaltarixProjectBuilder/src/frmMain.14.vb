@@ -267,11 +267,11 @@ Partial Friend Class frmMain
             Case ButtonConstants.eButtonLeft
                 Try
                     If eventArgs.index >= 0 Then
-                        If eventArgs.areaType = 10S AndAlso eventArgs.colNum = 1 AndAlso _
-                            ClassTree.CellPicture(eventArgs.index, 1S) IsNot Nothing Then
+                        If eventArgs.areaType = 10S AndAlso eventArgs.colNum = COL_SCRIPT AndAlso _
+                            ClassTree.CellPicture(eventArgs.index, COL_SCRIPT) IsNot Nothing Then
                             OnShowScript()
-                        ElseIf eventArgs.areaType = 10S AndAlso eventArgs.colNum = 2 AndAlso _
-                               ClassTree.CellPicture(eventArgs.index, 2S) IsNot Nothing Then
+                        ElseIf eventArgs.areaType = 10S AndAlso eventArgs.colNum = COL_VALFORM_CLASS AndAlso _
+                               ClassTree.CellPicture(eventArgs.index, COL_VALFORM_CLASS) IsNot Nothing Then
                             DisplayValidationFormOrMenu()
                         End If
                     End If
@@ -337,11 +337,11 @@ Partial Friend Class frmMain
             Case ButtonConstants.eButtonLeft
                 Try
                     If eventArgs.index >= 0 Then
-                        If eventArgs.areaType = 10S AndAlso eventArgs.colNum = 1 AndAlso _
-                            FolderTree.CellPicture(eventArgs.index, 1S) IsNot Nothing Then
+                        If eventArgs.areaType = 10S AndAlso eventArgs.colNum = COL_SCRIPT AndAlso _
+                            FolderTree.CellPicture(eventArgs.index, COL_SCRIPT) IsNot Nothing Then
                             OnShowScript()
-                        ElseIf eventArgs.areaType = 10S AndAlso eventArgs.colNum = 2 AndAlso _
-                        FolderTree.CellPicture(eventArgs.index, 2S) IsNot Nothing Then
+                        ElseIf eventArgs.areaType = 10S AndAlso eventArgs.colNum = COL_VALFORM_FOLDER AndAlso _
+                        FolderTree.CellPicture(eventArgs.index, COL_VALFORM_FOLDER) IsNot Nothing Then
                             OnFolderValidationPanel()
                         End If
                     End If
@@ -660,7 +660,7 @@ Partial Friend Class frmMain
             ' lDropClassId stays 0 when the drop lands on the project row (index 0) or on no row
             ' (-1). Column 6 holds the class id as text.
             If lHightlightIndex > 0 Then
-                lDropClassId = CInt(ClassTree.CellText(lHightlightIndex, 6S))
+                lDropClassId = CInt(ClassTree.CellText(lHightlightIndex, COL_CLASSID))
             End If
             ' --- Check for text data
             If eventArgs.pData.GetFormat(1) Then
@@ -772,7 +772,7 @@ Partial Friend Class frmMain
                 ' --- Check for add or delete image
                 lHighlightIndex = ClassTree.DropHighlight
                 If lHighlightIndex > 0 Then
-                    lDropClassId = CInt(ClassTree.CellText(lHighlightIndex, 6S))
+                    lDropClassId = CInt(ClassTree.CellText(lHighlightIndex, COL_CLASSID))
                 End If
                 ' --- Check for "select" text files and add document to selected class
                 If lDropClassId > 0 Then

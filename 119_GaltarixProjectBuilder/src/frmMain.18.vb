@@ -210,68 +210,68 @@ Partial Friend Class frmMain
                     Dim iCurrentWidth As Integer
 
                     If (t.Checked = True) Then
-                        iCurrentWidth = COL_Width(1)
+                        iCurrentWidth = COL_Width(COL_SCRIPT)
                     Else
                         iCurrentWidth = 0
                     End If
 
-                    ChangeClassTreeCols(1, iCurrentWidth)
+                    ChangeClassTreeCols(COL_SCRIPT, iCurrentWidth)
 
                 Case "Col_" & 2
                     Dim t As StateButtonTool = DirectCast(utmMain.Tools("Col_" & 2), Infragistics.Win.UltraWinToolbars.StateButtonTool)
                     Dim iCurrentWidth As Integer
 
                     If (t.Checked = True) Then
-                        iCurrentWidth = COL_Width(2)
+                        iCurrentWidth = COL_Width(COL_VALFORM_CLASS)
                     Else
                         iCurrentWidth = 0
                     End If
 
-                    ChangeClassTreeCols(2, iCurrentWidth)
+                    ChangeClassTreeCols(COL_VALFORM_CLASS, iCurrentWidth)
 
                 Case "Col_" & 3
                     Dim t As StateButtonTool = DirectCast(utmMain.Tools("Col_" & 3), Infragistics.Win.UltraWinToolbars.StateButtonTool)
                     Dim iCurrentWidth As Integer
 
                     If (t.Checked = True) Then
-                        iCurrentWidth = COL_Width(3)
+                        iCurrentWidth = COL_Width(COL_NOLEARNDOCS)
                     Else
                         iCurrentWidth = 0
                     End If
-                    ChangeClassTreeCols(3, iCurrentWidth)
+                    ChangeClassTreeCols(COL_NOLEARNDOCS, iCurrentWidth)
 
                 Case "Col_" & 4
                     Dim t As StateButtonTool = DirectCast(utmMain.Tools("Col_" & 4), Infragistics.Win.UltraWinToolbars.StateButtonTool)
                     Dim iCurrentWidth As Integer
 
                     If (t.Checked = True) Then
-                        iCurrentWidth = COL_Width(4)
+                        iCurrentWidth = COL_Width(COL_DEFFIELDS)
                     Else
                         iCurrentWidth = 0
                     End If
-                    ChangeClassTreeCols(4, iCurrentWidth)
+                    ChangeClassTreeCols(COL_DEFFIELDS, iCurrentWidth)
 
                 Case "Col_" & 5
                     Dim t As StateButtonTool = DirectCast(utmMain.Tools("Col_" & 5), Infragistics.Win.UltraWinToolbars.StateButtonTool)
                     Dim iCurrentWidth As Integer
 
                     If (t.Checked = True) Then
-                        iCurrentWidth = COL_Width(5)
+                        iCurrentWidth = COL_Width(COL_FIELDCOUNT)
                     Else
                         iCurrentWidth = 0
                     End If
-                    ChangeClassTreeCols(5, iCurrentWidth)
+                    ChangeClassTreeCols(COL_FIELDCOUNT, iCurrentWidth)
 
                 Case "Col_" & 6
                     Dim t As StateButtonTool = DirectCast(utmMain.Tools("Col_" & 6), Infragistics.Win.UltraWinToolbars.StateButtonTool)
                     Dim iCurrentWidth As Integer
 
                     If (t.Checked = True) Then
-                        iCurrentWidth = COL_Width(6)
+                        iCurrentWidth = COL_Width(COL_CLASSID)
                     Else
                         iCurrentWidth = 0
                     End If
-                    ChangeClassTreeCols(6, iCurrentWidth)
+                    ChangeClassTreeCols(COL_CLASSID, iCurrentWidth)
 
                 Case "TrainProject"
                     Call TrainProject()

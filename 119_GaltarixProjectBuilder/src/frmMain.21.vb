@@ -866,9 +866,9 @@ Partial Friend Class frmMain
         If ClassTree.ListIndex > 0 Then
             If m_SelectedClass Is Nothing Then
                 ' With no class selected the count passed with the event is shown as is.
-                ClassTree.set_CellText(ClassTree.ListIndex, 3, CStr(nLearnDocCount))
+                ClassTree.set_CellText(ClassTree.ListIndex, COL_NOLEARNDOCS, CStr(nLearnDocCount))
             Else
-                ClassTree.set_CellText(ClassTree.ListIndex, 3, CStr(GetNoLearnDocs(m_SelectedClass)))
+                ClassTree.set_CellText(ClassTree.ListIndex, COL_NOLEARNDOCS, CStr(GetNoLearnDocs(m_SelectedClass)))
             End If
         End If
     End Sub

@@ -229,15 +229,15 @@ Partial Friend Class frmMain
         ClassTree.SelectStyle = SelectStyleConstants.SS_Explorer
         ' Columns 0-6 must match the cell indices written by InsertClassInformation: script 1,
         ' validation form 2, learn docs 3, defined 4, field count 5, class ID 6.
-        ClassTree.Columns = 7
+        ClassTree.Columns = COL_COUNT
         ClassTree.set_ColumnText(0, frmMain_lng.COLUMNHEADER_ProjectStructure)
         ClassTree.set_ColumnStyle(0, TextStyleConstants.CC_TS_LINE_LEFT_SHOW_PICTURE)
-        ClassTree.set_ColumnText(1, frmMain_lng.COLUMNHEADER_Script)
-        ClassTree.set_ColumnText(2, frmMain_lng.COLUMNHEADER_ValForm)
-        ClassTree.set_ColumnText(3, frmMain_lng.COLUMNHEADER_LearnDocs)
-        ClassTree.set_ColumnText(4, frmMain_lng.COLUMNHEADER_DefinedFields)
-        ClassTree.set_ColumnText(5, frmMain_lng.COLUMNHEADER_FieldCount)
-        ClassTree.set_ColumnText(6, frmMain_lng.COLUMNHEADER_ClassID)
+        ClassTree.set_ColumnText(COL_SCRIPT, frmMain_lng.COLUMNHEADER_Script)
+        ClassTree.set_ColumnText(COL_VALFORM_CLASS, frmMain_lng.COLUMNHEADER_ValForm)
+        ClassTree.set_ColumnText(COL_NOLEARNDOCS, frmMain_lng.COLUMNHEADER_LearnDocs)
+        ClassTree.set_ColumnText(COL_DEFFIELDS, frmMain_lng.COLUMNHEADER_DefinedFields)
+        ClassTree.set_ColumnText(COL_FIELDCOUNT, frmMain_lng.COLUMNHEADER_FieldCount)
+        ClassTree.set_ColumnText(COL_CLASSID, frmMain_lng.COLUMNHEADER_ClassID)
         ClassTree.OLEDropMode = OLEDropModeConstants.OLD_Manual
         ClassTree.DropHighlightStyle = DropHighlightStyleConstants.DHH_Dotted
         ClassTree.DragMethod = DragMethodConstants.DM_Immediate
@@ -268,8 +268,8 @@ Partial Friend Class frmMain
         ' within these three columns.
         FolderTree.Columns = 3
         FolderTree.set_ColumnText(0, frmMain_lng.COLUMNHEADER_FolderClasses)
-        FolderTree.set_ColumnText(1, frmMain_lng.COLUMNHEADER_Script)
-        FolderTree.set_ColumnText(2, frmMain_lng.COLUMNHEADER_ValForm)
+        FolderTree.set_ColumnText(COL_SCRIPT, frmMain_lng.COLUMNHEADER_Script)
+        FolderTree.set_ColumnText(COL_VALFORM_FOLDER, frmMain_lng.COLUMNHEADER_ValForm)
 
         Dim idx As Integer = FolderTree.AddItem(m_Project.RootFolder.Name)
         FolderTree.set_ItemPicture(idx, My.Resources.Folder_16.ToBitmap)
@@ -293,7 +293,7 @@ Partial Friend Class frmMain
 
 
         ' Fill classtree
-        If m_Project.HasScriptCode Then ClassTree.set_CellPicture(idx, 1, My.Resources.Script_16_256.ToBitmap)
+        If m_Project.HasScriptCode Then ClassTree.set_CellPicture(idx, COL_SCRIPT, My.Resources.Script_16_256.ToBitmap)
 
         InsertSubClasses(ClassTree, m_Project.BaseClasses, 1)
 
@@ -406,11 +406,11 @@ Partial Friend Class frmMain
     Private Sub SetClassScriptIcon(ByVal Tree As AxMpsTreeGrid, ByVal TreeIndex As Integer, ByVal bHasScript As Boolean)
         If bHasScript Then
             ' An existing script picture is kept and only an empty cell is filled.
-            If Tree.get_CellPicture(TreeIndex, 1) Is Nothing Then
-                Tree.set_CellPicture(TreeIndex, 1, My.Resources.Script_16_256.ToBitmap)
+            If Tree.get_CellPicture(TreeIndex, COL_SCRIPT) Is Nothing Then
+                Tree.set_CellPicture(TreeIndex, COL_SCRIPT, My.Resources.Script_16_256.ToBitmap)
             End If
         Else
-            Tree.set_CellPicture(TreeIndex, 1, Nothing)
+            Tree.set_CellPicture(TreeIndex, COL_SCRIPT, Nothing)
         End If
     End Sub
 
@@ -426,49 +426,49 @@ Partial Friend Class frmMain
 
     Private Sub InsertClassInformation(ByVal Tree As AxMpsTreeGrid, ByVal pClass As CscClass, ByVal Index As Integer)
         If pClass.HasScriptCode Then
-            If Tree.get_CellPicture(Index, 1) Is Nothing Then
-                Tree.set_CellPicture(Index, 1, My.Resources.Script_16_256.ToBitmap)
+            If Tree.get_CellPicture(Index, COL_SCRIPT) Is Nothing Then
+                Tree.set_CellPicture(Index, COL_SCRIPT, My.Resources.Script_16_256.ToBitmap)
                 ' A script icon that appears newly marks the project modified, except while a
                 ' project is loading. A row that already shows the icon is left unchanged.
                 If Not m_bOnLoadProject Then ProjectModified()
             End If
         Else
-            Tree.set_CellPicture(Index, 1, Nothing)
+            Tree.set_CellPicture(Index, COL_SCRIPT, Nothing)
         End If
 
         If HasLocalValidationForm(pClass) Then
-            If Tree.get_CellPicture(Index, 2) Is Nothing Then
-                Tree.set_CellPicture(Index, 2, My.Resources.ValidationForm_256_32.ToBitmap)
+            If Tree.get_CellPicture(Index, COL_VALFORM_CLASS) Is Nothing Then
+                Tree.set_CellPicture(Index, COL_VALFORM_CLASS, My.Resources.ValidationForm_256_32.ToBitmap)
                 If Not m_bOnLoadProject Then ProjectModified()
             End If
         Else
-            Tree.set_CellPicture(Index, 2, Nothing)
+            Tree.set_CellPicture(Index, COL_VALFORM_CLASS, Nothing)
         End If
 
-        Tree.set_CellText(Index, 3, CStr(GetNoLearnDocs(pClass)))
+        Tree.set_CellText(Index, COL_NOLEARNDOCS, CStr(GetNoLearnDocs(pClass)))
         ' GetDefined returns a Boolean, so this column shows the text "True" or "False".
-        Tree.set_CellText(Index, 4, CStr(GetDefined(pClass)))
-        Tree.set_CellText(Index, 5, CStr(pClass.Fields.Count))
-        Tree.set_CellText(Index, 6, CStr(pClass.ClassID))
+        Tree.set_CellText(Index, COL_DEFFIELDS, CStr(GetDefined(pClass)))
+        Tree.set_CellText(Index, COL_FIELDCOUNT, CStr(pClass.Fields.Count))
+        Tree.set_CellText(Index, COL_CLASSID, CStr(pClass.ClassID))
     End Sub
 
     Private Sub InsertFolderInformation(ByVal Tree As AxMpsTreeGrid, ByVal pFolderDef As CscFolderDef, ByVal Index As Integer)
         If pFolderDef.HasScriptCode Then
-            If Tree.get_CellPicture(Index, 1) Is Nothing Then
-                Tree.set_CellPicture(Index, 1, My.Resources.Script_16_256.ToBitmap)
+            If Tree.get_CellPicture(Index, COL_SCRIPT) Is Nothing Then
+                Tree.set_CellPicture(Index, COL_SCRIPT, My.Resources.Script_16_256.ToBitmap)
                 If Not m_bOnLoadProject Then ProjectModified()
             End If
         Else
-            Tree.set_CellPicture(Index, 1, Nothing)
+            Tree.set_CellPicture(Index, COL_SCRIPT, Nothing)
         End If
 
         If Not pFolderDef.LocalFolderValidationPanel Is Nothing Then
-            If Tree.get_CellPicture(Index, 2) Is Nothing Then
-                Tree.set_CellPicture(Index, 2, My.Resources.ValidationForm_256_32.ToBitmap)
+            If Tree.get_CellPicture(Index, COL_VALFORM_FOLDER) Is Nothing Then
+                Tree.set_CellPicture(Index, COL_VALFORM_FOLDER, My.Resources.ValidationForm_256_32.ToBitmap)
                 If Not m_bOnLoadProject Then ProjectModified()
             End If
         Else
-            Tree.set_CellPicture(Index, 2, Nothing)
+            Tree.set_CellPicture(Index, COL_VALFORM_FOLDER, Nothing)
         End If
     End Sub
 
