@@ -194,27 +194,27 @@ Partial Friend Class ctlFileLists
             ' last index below this count.
             .Columns = 11
             ' set column text
-            .ColumnText(0) = m_oResMgr.GetString("ColNewSamplesTreeFilename")
-            .ColumnText(1) = m_oResMgr.GetString("ColNewSamplesTreeTrainClassification")
-            .ColumnText(2) = m_oResMgr.GetString("ColNewSamplesTreeTrainExtraction")
-            .ColumnText(3) = m_oResMgr.GetString("ColNewSamplesTreeComment")
-            .ColumnText(4) = m_oResMgr.GetString("ColNewSamplesTreeNTUsername")
-            .ColumnText(5) = m_oResMgr.GetString("ColNewSamplesTreeNTStation")
-            .ColumnText(6) = m_oResMgr.GetString("ColNewSamplesTreeBatchClassName")
-            .ColumnText(7) = m_oResMgr.GetString("ColNewSamplesTreeBatchName")
-            .ColumnText(8) = m_oResMgr.GetString("ColNewSamplesTreeGroupValue")
-            .ColumnText(9) = m_oResMgr.GetString("ColNewSamplesTreePageCount")
+            .ColumnText(COL_NEWSAMPLES_FILENAME) = m_oResMgr.GetString("ColNewSamplesTreeFilename")
+            .ColumnText(COL_NEWSAMPLES_TRAINCLS) = m_oResMgr.GetString("ColNewSamplesTreeTrainClassification")
+            .ColumnText(COL_NEWSAMPLES_TRAINEXTR) = m_oResMgr.GetString("ColNewSamplesTreeTrainExtraction")
+            .ColumnText(COL_NEWSAMPLES_COMMENT) = m_oResMgr.GetString("ColNewSamplesTreeComment")
+            .ColumnText(COL_NEWSAMPLES_NTUSERNAME) = m_oResMgr.GetString("ColNewSamplesTreeNTUsername")
+            .ColumnText(COL_NEWSAMPLES_NTSTATION) = m_oResMgr.GetString("ColNewSamplesTreeNTStation")
+            .ColumnText(COL_NEWSAMPLES_BATCHCLASSNAME) = m_oResMgr.GetString("ColNewSamplesTreeBatchClassName")
+            .ColumnText(COL_NEWSAMPLES_BATCHNAME) = m_oResMgr.GetString("ColNewSamplesTreeBatchName")
+            .ColumnText(COL_NEWSAMPLES_GROUPVALUE) = m_oResMgr.GetString("ColNewSamplesTreeGroupValue")
+            .ColumnText(COL_NEWSAMPLES_PAGECOUNT) = m_oResMgr.GetString("ColNewSamplesTreePageCount")
             .ColumnText(COL_NEWSAMPLES_INSERTDATE) = m_oResMgr.GetString("ColNewSamplesTreeInsertDate")
 
-            .ColumnStyle(1) = TextStyleConstants.MpsBtn
-            .ColumnStyle(2) = TextStyleConstants.MpsBtn
+            .ColumnStyle(COL_NEWSAMPLES_TRAINCLS) = TextStyleConstants.MpsBtn
+            .ColumnStyle(COL_NEWSAMPLES_TRAINEXTR) = TextStyleConstants.MpsBtn
             .OpenEnded = True
             .ColHeaderAppearance = HeaderAppearanceConstants.MpsSunken
             .NoFocusStyle = NoFocusStyleConstants.MpsNoFocusInvisible
             .RowColText = " "
             .MultiSelect = MultiSelectConstants.MpsSimpleMultiSelect
             .ItemLines = 5
-            .ColumnTextStyle(3) = TextStyleConstants.MpsWordWrapLargeText ' No DropDown
+            .ColumnTextStyle(COL_NEWSAMPLES_COMMENT) = TextStyleConstants.MpsWordWrapLargeText ' No DropDown
             .DragMethod = DragMethodConstants.MpsCustomDrag
         End With
     End Sub

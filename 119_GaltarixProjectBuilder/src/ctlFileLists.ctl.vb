@@ -65,28 +65,28 @@ Partial Friend Class ctlFileLists
                         .ItemData(nListIdx) = i
                         .ItemDataTag(nListIdx) = oTrainDoc.XDCFilePath
                         If oTrainDoc.Completed Then .ItemPicture(nListIdx) = picTrained.Image
-                        .CellText(nListIdx, 7) = oTrainDoc.BatchName
-                        .CellText(nListIdx, 6) = oTrainDoc.BatchClassName
-                        .CellText(nListIdx, 3) = oTrainDoc.TrainComment
+                        .CellText(nListIdx, COL_NEWSAMPLES_BATCHNAME) = oTrainDoc.BatchName
+                        .CellText(nListIdx, COL_NEWSAMPLES_BATCHCLASSNAME) = oTrainDoc.BatchClassName
+                        .CellText(nListIdx, COL_NEWSAMPLES_COMMENT) = oTrainDoc.TrainComment
                         .CellText(nListIdx, COL_NEWSAMPLES_INSERTDATE) = oTrainDoc.InsertDate
-                        .CellText(nListIdx, 5) = oTrainDoc.NTStation
-                        .CellText(nListIdx, 4) = oTrainDoc.NTUsername
-                        .CellText(nListIdx, 8) = oTrainDoc.GroupValue
-                        .CellText(nListIdx, 9) = oTrainDoc.PageCount
+                        .CellText(nListIdx, COL_NEWSAMPLES_NTSTATION) = oTrainDoc.NTStation
+                        .CellText(nListIdx, COL_NEWSAMPLES_NTUSERNAME) = oTrainDoc.NTUsername
+                        .CellText(nListIdx, COL_NEWSAMPLES_GROUPVALUE) = oTrainDoc.GroupValue
+                        .CellText(nListIdx, COL_NEWSAMPLES_PAGECOUNT) = oTrainDoc.PageCount
                         If oTrainDoc.TrainClassification Then
-                            .CellPicture(nListIdx, 1) = picTrain.Image
+                            .CellPicture(nListIdx, COL_NEWSAMPLES_TRAINCLS) = picTrain.Image
                             ' The trained state gets one space and the untrained state two, so
                             ' the cell text alone still tells them apart.
-                            .CellText(nListIdx, 1) = " "
+                            .CellText(nListIdx, COL_NEWSAMPLES_TRAINCLS) = " "
                         Else
-                            .CellText(nListIdx, 1) = "  "
+                            .CellText(nListIdx, COL_NEWSAMPLES_TRAINCLS) = "  "
                         End If
 
                         If oTrainDoc.TrainExtraction Then
-                            .CellPicture(nListIdx, 2) = picTrain.Image
-                            .CellText(nListIdx, 2) = " "
+                            .CellPicture(nListIdx, COL_NEWSAMPLES_TRAINEXTR) = picTrain.Image
+                            .CellText(nListIdx, COL_NEWSAMPLES_TRAINEXTR) = " "
                         Else
-                            .CellText(nListIdx, 2) = "  "
+                            .CellText(nListIdx, COL_NEWSAMPLES_TRAINEXTR) = "  "
                         End If
 
                     End If
@@ -242,19 +242,19 @@ Partial Friend Class ctlFileLists
         ' Specific samples hide columns 1-3 by setting their width to 0 and their style to
         ' Hidden. Generic samples show them again at their optimal width.
         If m_bDisplaySpecificSamples Then
-            Tree_NewSamples.ColumnWidth(1) = 0
-            Tree_NewSamples.ColumnWidth(2) = 0
-            Tree_NewSamples.ColumnWidth(3) = 0
-            Tree_NewSamples.ColumnStyle(1) = TextStyleConstants.Hidden
-            Tree_NewSamples.ColumnStyle(2) = TextStyleConstants.Hidden
-            Tree_NewSamples.ColumnStyle(3) = TextStyleConstants.Hidden
+            Tree_NewSamples.ColumnWidth(COL_NEWSAMPLES_TRAINCLS) = 0
+            Tree_NewSamples.ColumnWidth(COL_NEWSAMPLES_TRAINEXTR) = 0
+            Tree_NewSamples.ColumnWidth(COL_NEWSAMPLES_COMMENT) = 0
+            Tree_NewSamples.ColumnStyle(COL_NEWSAMPLES_TRAINCLS) = TextStyleConstants.Hidden
+            Tree_NewSamples.ColumnStyle(COL_NEWSAMPLES_TRAINEXTR) = TextStyleConstants.Hidden
+            Tree_NewSamples.ColumnStyle(COL_NEWSAMPLES_COMMENT) = TextStyleConstants.Hidden
         Else
-            Tree_NewSamples.ColumnStyle(1) = TextStyleConstants.White
-            Tree_NewSamples.ColumnStyle(2) = TextStyleConstants.White
-            Tree_NewSamples.ColumnStyle(3) = TextStyleConstants.White
-            Tree_NewSamples.MakeColumnOptimal(1)
-            Tree_NewSamples.MakeColumnOptimal(2)
-            Tree_NewSamples.MakeColumnOptimal(3)
+            Tree_NewSamples.ColumnStyle(COL_NEWSAMPLES_TRAINCLS) = TextStyleConstants.White
+            Tree_NewSamples.ColumnStyle(COL_NEWSAMPLES_TRAINEXTR) = TextStyleConstants.White
+            Tree_NewSamples.ColumnStyle(COL_NEWSAMPLES_COMMENT) = TextStyleConstants.White
+            Tree_NewSamples.MakeColumnOptimal(COL_NEWSAMPLES_TRAINCLS)
+            Tree_NewSamples.MakeColumnOptimal(COL_NEWSAMPLES_TRAINEXTR)
+            Tree_NewSamples.MakeColumnOptimal(COL_NEWSAMPLES_COMMENT)
         End If
 
         Tree_NewSamples.MakeRowHeaderOptimal()
