@@ -153,7 +153,7 @@ Partial Class ctlFileLists
         Dim lSampleLoop As Integer
         ' Clipboard format 1 is plain text. Text drops are refused for a TiffClassifier view and
         ' otherwise go to AddText2Trainset after the user confirms.
-        If eventArgs.pData.GetFormat(1) Then
+        If eventArgs.pData.GetFormat(vbCFText) Then
 
             If oViewOptions.ClassifierType = "TiffClassifier" Then
                 eventArgs.effect = DROPEFFECT_NONE
@@ -163,7 +163,7 @@ Partial Class ctlFileLists
             If MessageBox.Show(String.Format(m_oResMgr.GetString("Add dropped text?"), m_oClass.Name), m_IOEM.MsgBoxTitle, MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.Yes Then
                 eventArgs.effect = 1
 
-                modClsTrainSet.AddText2Trainset(m_oProject, oViewOptions.LearnsetPath, eventArgs.pData.GetData(1), lClassId, _
+                modClsTrainSet.AddText2Trainset(m_oProject, oViewOptions.LearnsetPath, eventArgs.pData.GetData(vbCFText), lClassId, _
                                          oViewOptions.ExistingLearnsetFilemask, _
                                          oViewOptions.Learnset.RootDoc)
 
@@ -342,7 +342,7 @@ Partial Class ctlFileLists
     End Sub
 
     Private Sub Tree_NewSamples_OLEDragOver(ByVal sender As Object, ByVal e As _IMpsTreeGridEvents_OLEDragOverEvent) Handles Tree_NewSamples.OLEDragOver
-        e.effect = 0 'Explorer view window cannot accept drag-dropped objects
+        e.effect = DROPEFFECT_NONE 'Explorer view window cannot accept drag-dropped objects
     End Sub
 #End Region
 

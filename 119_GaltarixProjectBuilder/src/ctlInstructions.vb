@@ -380,7 +380,7 @@ Public Class ctlInstructions
             End If
         End If
 
-        eventArgs.effect = 0
+        eventArgs.effect = DROPEFFECT_NONE
         Dim nClassID As Integer = m_oClass.ClassID
 
         ' The drop is accepted only for a class with a positive ID and only when text is offered.
@@ -434,7 +434,7 @@ Public Class ctlInstructions
     End Function
 
     Private Sub Tree_Instructions_OLEDragOver(ByVal eventSender As System.Object, ByVal eventArgs As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_OLEDragOverEvent) Handles Tree_Instructions.OLEDragOver
-        eventArgs.effect = 0
+        eventArgs.effect = DROPEFFECT_NONE
         If eventArgs.pData.GetFormat(vbCFText) Then
             eventArgs.effect = 1
         End If

@@ -651,11 +651,11 @@ Partial Friend Class frmMain
                         Call OnPasteClass(lHightlightIndex)
                     End If
                     ClassTree.DropHighlight = -1
-                    eventArgs.effect = 0
+                    eventArgs.effect = DROPEFFECT_NONE
                     Exit Sub
                 End If
             End If
-            eventArgs.effect = 0
+            eventArgs.effect = DROPEFFECT_NONE
         Else
             ' lDropClassId stays 0 when the drop lands on the project row (index 0) or on no row
             ' (-1). Column 6 holds the class id as text.
@@ -663,7 +663,7 @@ Partial Friend Class frmMain
                 lDropClassId = CInt(ClassTree.CellText(lHightlightIndex, COL_CLASSID))
             End If
             ' --- Check for text data
-            If eventArgs.pData.GetFormat(1) Then
+            If eventArgs.pData.GetFormat(vbCFText) Then
                 ' --- Check if drop is allowed
                 If MessageBox.Show(String.Format(FrmMainResources.frmMain_lng.MESSAGE_AddTextToClass, m_Project.ClassByID(lDropClassId).Name), m_IOEM.MsgBoxTitle, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
                     ' The copy effect is reported as soon as the user says yes, even if the
@@ -679,7 +679,7 @@ Partial Friend Class frmMain
                         ' --- Check fails, if referenced learnset is given
                         MessageBox.Show(FrmMainResources.frmMain_lng.WARNING_CannotAddIfLearnsetIsReferenced, m_IOEM.MsgBoxTitle)
                     Else
-                        modClsTrainSet.AddText2Trainset(m_Project, tmpLS.LearnsetPath, CStr(eventArgs.pData.GetData(1)), _
+                        modClsTrainSet.AddText2Trainset(m_Project, tmpLS.LearnsetPath, CStr(eventArgs.pData.GetData(vbCFText)), _
                                                         lDropClassId, tmpLS.ExistingLearnsetFilemask, tmpLS.Learnset.RootDoc)
                         ' Class id 0 is the project row and has no class row to refresh.
                         If lDropClassId > 0 Then
@@ -694,7 +694,7 @@ Partial Friend Class frmMain
                         SaveAllViews()
                     End If
                 Else
-                    eventArgs.effect = 0
+                    eventArgs.effect = DROPEFFECT_NONE
                 End If
             ElseIf eventArgs.pData.GetFormat(vbCFFiles) Then
                 bAllowXDC = False
@@ -761,14 +761,14 @@ Partial Friend Class frmMain
             ' The default is no drop. A class move is accepted over any row, including the project
             ' row (index 0). Files and text need a real class with an id above 0, which matches
             ' what OLEDragDrop accepts.
-            eventArgs.effect = 0
+            eventArgs.effect = DROPEFFECT_NONE
             ' --- Check for move of a class
             If eventArgs.pData.GetFormat(666) Then
                 lHighlightIndex = ClassTree.DropHighlight
                 If lHighlightIndex >= 0 Then
                     eventArgs.effect = 2
                 End If
-            ElseIf eventArgs.pData.GetFormat(vbCFFiles) OrElse eventArgs.pData.GetFormat(1) Then
+            ElseIf eventArgs.pData.GetFormat(vbCFFiles) OrElse eventArgs.pData.GetFormat(vbCFText) Then
                 ' --- Check for add or delete image
                 lHighlightIndex = ClassTree.DropHighlight
                 If lHighlightIndex > 0 Then
