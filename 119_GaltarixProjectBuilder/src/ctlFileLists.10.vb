@@ -171,25 +171,25 @@ Friend Partial Class ctlFileLists
 
         If Len(ClassName) > 0 Then
             TreeGrid.set_CellPicture(Index, 0, Me.picClassified.Image)
-            TreeGrid.set_CellText(Index, 1, ClassName)
+            TreeGrid.set_CellText(Index, COL_CLASS, ClassName)
             If Not Res Is Nothing Then
                 ' A result with no confidences resets the row to unknown even though a class name
                 ' was passed.
                 If Res.NumberOfConfidences > 0 Then
                     If Res.FinalClassCount > 0 Then Confidence = Res.Confidence(Res.FinalClassId(0)) Else Confidence = Res.BestConfidence(0)
-                    TreeGrid.set_CellText(Index, 2, Confidence.ToString("0.0%"))
+                    TreeGrid.set_CellText(Index, COL_CONFIDENCE, Confidence.ToString("0.0%"))
                 Else
-                    TreeGrid.set_CellText(Index, 1, " ")
+                    TreeGrid.set_CellText(Index, COL_CLASS, " ")
                     TreeGrid.set_CellPicture(Index, 0, Me.picFileUnknown.Image)
-                    TreeGrid.set_CellPicture(Index, 1, Nothing)
-                    TreeGrid.set_CellText(Index, 2, " ")
+                    TreeGrid.set_CellPicture(Index, COL_CLASS, Nothing)
+                    TreeGrid.set_CellText(Index, COL_CONFIDENCE, " ")
                 End If
             End If
         Else
-            TreeGrid.set_CellText(Index, 1, " ")
-            TreeGrid.set_CellText(Index, 2, " ")
+            TreeGrid.set_CellText(Index, COL_CLASS, " ")
+            TreeGrid.set_CellText(Index, COL_CONFIDENCE, " ")
             TreeGrid.set_CellPicture(Index, 0, Me.picFileUnknown.Image)
-            TreeGrid.set_CellPicture(Index, 1, Nothing)
+            TreeGrid.set_CellPicture(Index, COL_CLASS, Nothing)
         End If
 
     End Sub
@@ -426,22 +426,22 @@ Friend Partial Class ctlFileLists
                     ' unknown instead of failing on ClassByID.
                     If ClassId > 0 AndAlso ClassExistById(ClassId) Then
                         ClsValue = m_oProject.ClassByID(ClassId).Name
-                        Tree_Selection.set_CellText(ItemData, 1, ClsValue)
+                        Tree_Selection.set_CellText(ItemData, COL_CLASS, ClsValue)
                         Tree_Selection.set_CellPicture(ItemData, 0, Me.picClassified.Image)
                         ' The confidence is read from the result stored under the project's
                         ' classification tag.
                         Res = DocNode.GetResult(m_oProject.ClsResultRepTag)
                         If Res.NumberOfConfidences > 0 Then
                             If Res.FinalClassCount > 0 Then Confidence = Res.Confidence(Res.FinalClassId(0)) Else Confidence = Res.BestConfidence(0)
-                            Tree_Selection.set_CellText(ItemData, 2, Confidence.ToString("0.0%"))
+                            Tree_Selection.set_CellText(ItemData, COL_CONFIDENCE, Confidence.ToString("0.0%"))
                         Else
-                            Tree_Selection.set_CellText(ItemData, 1, " ")
-                            Tree_Selection.set_CellText(ItemData, 2, " ")
+                            Tree_Selection.set_CellText(ItemData, COL_CLASS, " ")
+                            Tree_Selection.set_CellText(ItemData, COL_CONFIDENCE, " ")
                             Tree_Selection.set_CellPicture(ItemData, 0, Me.picFileUnknown.Image)
                         End If
                     Else
-                        Tree_Selection.set_CellText(ItemData, 1, " ")
-                        Tree_Selection.set_CellText(ItemData, 2, " ")
+                        Tree_Selection.set_CellText(ItemData, COL_CLASS, " ")
+                        Tree_Selection.set_CellText(ItemData, COL_CONFIDENCE, " ")
                         Tree_Selection.set_CellPicture(ItemData, 0, Me.picFileUnknown.Image)
                     End If
                 Next

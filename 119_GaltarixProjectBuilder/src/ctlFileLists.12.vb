@@ -826,7 +826,7 @@ Partial Friend Class ctlFileLists
                     ' listed XDoc are ignored.
                     FoundRowIndex = Tree_Extraction.FindStringExact(0, 0, FilenameXDoc)
                     If FoundRowIndex >= 0 Then
-                        Tree_Extraction.CellText(FoundRowIndex, 5) = ErrorText
+                        Tree_Extraction.CellText(FoundRowIndex, COL_VALERROR) = ErrorText
                         items.Add(FoundRowIndex)
                     End If
 
@@ -846,7 +846,7 @@ Partial Friend Class ctlFileLists
                         ConflictText = ""
                         SeparateTooltipText = ""
                         BuildConflictText(KbConflictList, ConflictText, SeparateTooltipText)
-                        Tree_Extraction.CellText(foundIndex, 4) = ConflictText
+                        Tree_Extraction.CellText(foundIndex, COL_CONFLICTS) = ConflictText
                         lItemData = Tree_Extraction.ItemData(foundIndex)
                         ' Tooltips are keyed by ItemData, which is the node index, not by row
                         ' index.

@@ -20,8 +20,8 @@ Partial Friend Class ctlFileLists
 
         ' Column 4 holds the conflict text and column 5 the error text. Error adds 1 and conflict
         ' adds 2, so both present gives 3 and the combined image.
-        Dim sConflictText As String = Tree_Extraction.CellText(Idx, 4S)
-        Dim sErrorText As String = Tree_Extraction.CellText(Idx, 5S)
+        Dim sConflictText As String = Tree_Extraction.CellText(Idx, COL_CONFLICTS)
+        Dim sErrorText As String = Tree_Extraction.CellText(Idx, COL_VALERROR)
         Dim nState As Integer = 0
         If String.IsNullOrEmpty(sErrorText) = False Then nState += 1
         If String.IsNullOrEmpty(sConflictText) = False Then nState += 2
@@ -541,7 +541,7 @@ Partial Friend Class ctlFileLists
         BuildConflictText(oList, sConflictText, sConflictTooltip)
 
         ' Update the view
-        Tree_Extraction.CellText(nIndex, 4S) = sConflictText
+        Tree_Extraction.CellText(nIndex, COL_CONFLICTS) = sConflictText
 
         ' Store the tooltip
         Dim lItemData As Integer = Tree_Extraction.ItemData(nIndex)

@@ -652,7 +652,7 @@ Partial Friend Class ctlFileLists
             End If
 
             sClassName = oClass.Name
-            pTree.CellText(nRowIdx, 1) = sClassName
+            pTree.CellText(nRowIdx, COL_CLASS) = sClassName
 
             ' A result with no confidences is shown as not classified, even though the node
             ' has a class id above 0.
@@ -665,22 +665,22 @@ Partial Friend Class ctlFileLists
                     dConf = pResult.BestConfidence(0)
                 End If
 
-                pTree.CellText(nRowIdx, 2) = dConf.ToString("0.0%")
+                pTree.CellText(nRowIdx, COL_CONFIDENCE) = dConf.ToString("0.0%")
 
             Else
                 ' not classified
-                pTree.CellText(nRowIdx, 1) = " "
-                pTree.CellText(nRowIdx, 2) = " "
+                pTree.CellText(nRowIdx, COL_CLASS) = " "
+                pTree.CellText(nRowIdx, COL_CONFIDENCE) = " "
                 pTree.CellPicture(nRowIdx, 0) = picFileUnknown.Image
-                pTree.CellPicture(nRowIdx, 1) = Nothing
+                pTree.CellPicture(nRowIdx, COL_CLASS) = Nothing
             End If
 
         Else
             ' not classified
-            pTree.CellText(nRowIdx, 1) = " "
-            pTree.CellText(nRowIdx, 2) = " "
+            pTree.CellText(nRowIdx, COL_CLASS) = " "
+            pTree.CellText(nRowIdx, COL_CONFIDENCE) = " "
             pTree.CellPicture(nRowIdx, 0) = picFileUnknown.Image
-            pTree.CellPicture(nRowIdx, 1) = Nothing
+            pTree.CellPicture(nRowIdx, COL_CLASS) = Nothing
         End If
 
     End Sub
