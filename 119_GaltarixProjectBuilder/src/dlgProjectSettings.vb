@@ -39,7 +39,7 @@ Public Class dlgProjectSettings
     ''' Shows the settings of the project, starting on the tab of the name given; OK saves them. The pages change the
     ''' project itself, so documents need no update here (bAllowUpdateDocuments stays False).
     ''' </summary>
-    Public Function ShowOptionsDialog(ByVal oProject As CscProject, ByVal ViewOptions As Collection, ByVal oParent As Object, ByVal nStartTab As String, ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByRef oMenuCustomization As Object, ByRef bAllowUpdateDocuments As Boolean) As DialogResult
+    Public Function ShowOptionsDialog(ByVal oProject As CscProject, ByVal ViewOptions As Collection, ByVal oParent As Object, ByVal sStartTab As String, ByVal oXDoc As Galtarix.Cascade.XDoc.CscXDocument, ByRef oMenuCustomization As Object, ByRef bAllowUpdateDocuments As Boolean) As DialogResult
         AddPage("General", My.Resources.dlgProjectSettings_lng.TabGeneral, New ctlProjectGeneral, oProject)
         AddPage("DocumentSeparation", My.Resources.dlgProjectSettings_lng.TabDocumentSeparation, New ctlDocumentSeparation, oProject)
         ' The document review page edits the main window's hotkeys and custom menus; OK hands them back for the project's save.
@@ -55,7 +55,7 @@ Public Class dlgProjectSettings
         AddPage("Validation", My.Resources.dlgProjectSettings_lng.TabValidation, New ctlValidationMethods, oProject)
         AddPage("Tables", My.Resources.dlgProjectSettings_lng.TabTables, New ctlTableSettings, oProject)
         ' The designer names the tab to start on ("Formatting", "RecogProfiles", ...); another name starts on the first.
-        If Tabs.TabPages.ContainsKey(nStartTab) Then Tabs.SelectedTab = Tabs.TabPages(nStartTab)
+        If Tabs.TabPages.ContainsKey(sStartTab) Then Tabs.SelectedTab = Tabs.TabPages(sStartTab)
         bAllowUpdateDocuments = False
         Dim eResult As DialogResult = ShowDialog()
         If eResult = DialogResult.OK Then

@@ -372,7 +372,7 @@ Partial Class frmMain
 #End Region
 
 #Region "Project Options"
-    Public Function OnProjectSettings(Optional ByVal nStartTab As String = "General", Optional ByVal bCalledByMenu As Boolean = False) As Boolean
+    Public Function OnProjectSettings(Optional ByVal sStartTab As String = "General", Optional ByVal bCalledByMenu As Boolean = False) As Boolean
 
         Dim foldering As Boolean
         Dim oldFoldering As Boolean
@@ -419,7 +419,7 @@ Partial Class frmMain
         oldClassCount = m_Project.ClassCount
 
         bAllowUpdateDocuments = False
-        dlgResult = dialog.ShowOptionsDialog(m_Project, m_ViewOptions, New MetaWindowWinForms(Me), nStartTab, cXDoc, m_DRMenuCustomization, bAllowUpdateDocuments)
+        dlgResult = dialog.ShowOptionsDialog(m_Project, m_ViewOptions, New MetaWindowWinForms(Me), sStartTab, cXDoc, m_DRMenuCustomization, bAllowUpdateDocuments)
         dialog.Dispose()
         ' Cancel returns False before any UI is refreshed.
         If dlgResult = DialogResult.Cancel Then
