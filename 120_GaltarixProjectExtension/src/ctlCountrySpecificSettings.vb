@@ -70,7 +70,7 @@ Public Class ctlCountrySpecificSettings
         ' List position i is also the index into CountrySettings; every handler below relies on
         ' lstCountries.SelectedIndex to find the setting, so the order must stay the same.
         For i As Integer = 0 To m_oProject.CountrySettings.Count - 1
-            lstCountries.Items.Add(Culture.GeoID2CountryName(CType(m_oProject.CountrySettings.ItemByIndex(i), CscCountrySetting).GeoID))
+            lstCountries.Items.Add(Culture.GeoID2CountryName(m_oProject.CountrySettings.ItemByIndex(i).GeoID))
         Next i
 
         If m_oProject.CountrySettings.Count > 0 Then
@@ -107,13 +107,13 @@ Public Class ctlCountrySpecificSettings
         For i As Integer = 0 To m_oProject.CountrySettings.Count - 1
             ' The GeoIDs already in use are passed to the dialog; a negative result counts as no
             ' country chosen.
-            existingCountryList.Add(CType(m_oProject.CountrySettings.ItemByIndex(i), CscCountrySetting).GeoID)
+            existingCountryList.Add(m_oProject.CountrySettings.ItemByIndex(i).GeoID)
         Next i
 
         newGeoId = frm.Start(existingCountryList)
 
         If newGeoId >= 0 Then
-            CType(m_oProject.CountrySettings.Create, CscCountrySetting).GeoID = newGeoId
+            m_oProject.CountrySettings.Create.GeoID = newGeoId
             InitCountryList()
             RaiseEvent Modified()
         End If
@@ -163,7 +163,7 @@ Public Class ctlCountrySpecificSettings
     ''' <remarks></remarks>
     Private Sub InitCountry()
         grpCountry.Text = String.Format(ctlCountrySpecificSettings_lng.CountryGroupTitle, lstCountries.SelectedItem.ToString)
-        Dim oCS As CscCountrySetting = CType(m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex), CscCountrySetting)
+        Dim oCS As CscCountrySetting = m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex)
         ' Suppresses the ValueChanged handlers while the stored values are loaded, so loading does
         ' not count as a modification.
         m_bInitializing = True
@@ -189,7 +189,7 @@ Public Class ctlCountrySpecificSettings
     Private Sub uneRounding_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uneRounding.ValueChanged
         If m_bInitializing = False AndAlso lstCountries.SelectedIndex >= 0 Then
             ' The editor limits the value to 0.01 through 0.99.
-            CType(m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex), CscCountrySetting).MaxRoundingError = CType(uneRounding.Value, Double)
+            m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex).MaxRoundingError = CType(uneRounding.Value, Double)
             RaiseEvent Modified()
         End If
     End Sub
@@ -204,7 +204,7 @@ Public Class ctlCountrySpecificSettings
         If m_bInitializing = False AndAlso lstCountries.SelectedIndex >= 0 Then
             ' The combo position is cast straight to the enum, so item i must be the rounding mode
             ' whose value is i.
-            CType(m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex), CscCountrySetting).RoundingMode = CType(cmbRoundingMode.SelectedIndex, CscRoundingMode)
+            m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex).RoundingMode = CType(cmbRoundingMode.SelectedIndex, CscRoundingMode)
             RaiseEvent Modified()
         End If
     End Sub
@@ -280,7 +280,7 @@ Public Class ctlCountrySpecificSettings
             Exit Sub
         End If
 
-        oCS = CType(m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex), CscCountrySetting)
+        oCS = m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex)
 
         For iCounter = 0 To oCS.TaxCount - 1
             ' The fractions are compared with a tolerance of 0.00001, so 19 and 19.0005 percent
@@ -308,7 +308,7 @@ Public Class ctlCountrySpecificSettings
 
         ' The list position is used as the tax index, so listTaxes must stay in the same order as
         ' the stored taxes.
-        CType(m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex), CscCountrySetting).DeleteTax(listTaxes.SelectedIndex)
+        m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex).DeleteTax(listTaxes.SelectedIndex)
 
         listTaxes.Items.Remove(listTaxes.SelectedItem)
         ' Clearing the selection empties txtTax through the selection handler before the first
@@ -361,7 +361,7 @@ Public Class ctlCountrySpecificSettings
     ''' <remarks></remarks>
     Private Sub optTaxModel_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optTaxModel.ValueChanged
         If m_bInitializing = False AndAlso lstCountries.SelectedIndex >= 0 Then
-            Dim oCS As CscCountrySetting = CType(m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex), CscCountrySetting)
+            Dim oCS As CscCountrySetting = m_oProject.CountrySettings.ItemByIndex(lstCountries.SelectedIndex)
 
             If optTaxModel.CheckedIndex = 0 Then
                 oCS.TaxModel = CscTaxModel.cscTaxModelBasic

@@ -238,7 +238,7 @@ Public Class ctlCustomizeHotkeys
         ' the first entry whose Default equals the removed name is dropped.
         For intLoop = 0 To ( _
                            m_CustomMenuLocalizations.Count - 1)
-            If CBool(m_CustomMenuLocalizations.Item(intLoop).Default = s) Then
+            If m_CustomMenuLocalizations.Item(intLoop).Default = s Then
                 m_CustomMenuLocalizations.RemoveAt(intLoop)
                 Exit For
             End If
@@ -336,7 +336,7 @@ Public Class ctlCustomizeHotkeys
     Private Function InternalFindLocalizations(ByVal sName As String) As CscLocalizations
         Dim intLoop As Integer
         For intLoop = 0 To (m_CustomMenuLocalizations.Count - 1)
-            If CBool(m_CustomMenuLocalizations.Item(intLoop).Default = sName) Then
+            If m_CustomMenuLocalizations.Item(intLoop).Default = sName Then
                 Return m_CustomMenuLocalizations.Item(intLoop)
             End If
         Next intLoop

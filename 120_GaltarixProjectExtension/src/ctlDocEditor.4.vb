@@ -41,7 +41,7 @@ Partial Public Class ctlDocEditor
                 With m_InternalField
                     If .FieldType = CscExtractionFieldType.CscTableField Then
                         For x As Integer = 0 To .Table.Rows.Count - 1
-                            Dim objRow As CscXDocTableRow = TryCast(.Table.Rows(x), CscXDocTableRow)
+                            Dim objRow As CscXDocTableRow = .Table.Rows(x)
 
                             ' Only rows starting on the displayed page are outlined. Table fields
                             ' never cause a page jump.
@@ -166,7 +166,7 @@ Partial Public Class ctlDocEditor
                 If fields(x).FieldType = CscExtractionFieldType.CscTableField Then
 
                     For nRow As Integer = 0 To fields(x).Table.Rows.Count - 1
-                        Dim objRow As CscXDocTableRow = TryCast(fields(x).Table.Rows(nRow), CscXDocTableRow)
+                        Dim objRow As CscXDocTableRow = fields(x).Table.Rows(nRow)
 
                         ' Rows are drawn with the coordinates of their start page, and only on
                         ' that page.

@@ -455,9 +455,9 @@ Public Class ctlField
 
             Else
                 If m_FieldVal.Table.LineItemTemplate.Initialized() Then
-                    If CType(m_FieldVal.Table.LineItemTemplate, CscXDocTableLineItemTemplate).Page < 0 Then
+                    If m_FieldVal.Table.LineItemTemplate.Page < 0 Then
                         lblTable.Text = My.Resources.ctlField_lng.INFO_InvalidLineItemTemplate
-                    ElseIf CType(m_FieldVal.Table.LineItemTemplate, CscXDocTableLineItemTemplate).MasterCells.Count = 0 Then
+                    ElseIf m_FieldVal.Table.LineItemTemplate.MasterCells.Count = 0 Then
                         lblTable.Text = My.Resources.ctlField_lng.INFO_InvalidLineItemTemplate
                     Else
                         lblTable.Text = My.Resources.ctlField_lng.INFO_LineItemTemplate

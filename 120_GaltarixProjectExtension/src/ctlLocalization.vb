@@ -435,7 +435,7 @@ Public Class ctlLocalization
 
     Private Function LanguageIDExists(ByVal collList As List(Of LangEntry), ByVal id As String) As Boolean
         For i As Integer = 0 To collList.Count - 1
-            If TypeOf collList.Item(i) Is LangEntry AndAlso DirectCast(collList.Item(i), LangEntry).LanguageID = id Then
+            If TypeOf collList.Item(i) Is LangEntry AndAlso collList.Item(i).LanguageID = id Then
                 Return True
             End If
         Next

@@ -151,7 +151,7 @@ Public Class ctlStructureMethods
         ' Index 0 turns navigation off, 1 uses the project mode and any other index uses the
         ' keying mode. Index 0 still writes the keying mode, so the stored mode is never left
         ' unset.
-        m_Project.DocumentReviewAutomaticNavigation = CBool(optAutoNav.CheckedIndex <> 0)
+        m_Project.DocumentReviewAutomaticNavigation = optAutoNav.CheckedIndex <> 0
         If optAutoNav.CheckedIndex = 1 Then
             m_Project.DocumentReviewAutomaticNavigationMode = CscAutoNavMode.CscAutoNavModeProject
         Else

@@ -101,8 +101,8 @@ Public Class dlgDatabaseSettingsSql
             ' An error-provider text from ValidateData gives a generic message. With no connection
             ' selected, CheckConnection clears both errors, so ThrowMessages reports the missing
             ' input instead.
-            If (CStr(ep1.GetError(cbTableViewName)) <> String.Empty) Or _
-                (CStr(ep1.GetError(cbConnection)) <> String.Empty) Then
+            If (ep1.GetError(cbTableViewName) <> String.Empty) Or _
+                (ep1.GetError(cbConnection) <> String.Empty) Then
                 MessageBox.Show(My.Resources.dlgDatabaseSqlSettings_lng.ErrorAviable, MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             Else

@@ -156,7 +156,7 @@ Public Class dlgDateFormatter
         Me.m_oDateFormatter.MinAcceptableYear = Me.nudMinYear.Value
         Me.m_oDateFormatter.MaxAcceptableYear = Me.nudMaxYear.Value
         Me.m_oDateFormatter.TwoDigitSwitchYear = Me.nudSwicthYear.Value
-        Me.m_oDateFormatter.AmbiguousDateDetection = CInt(Me.optAmbFormats.CheckedIndex)
+        Me.m_oDateFormatter.AmbiguousDateDetection = Me.optAmbFormats.CheckedIndex
 
     End Sub
 

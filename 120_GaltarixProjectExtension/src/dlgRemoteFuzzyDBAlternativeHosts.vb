@@ -457,7 +457,7 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
             dsHosts.Rows(nRow).SetCellValue(COLPORT, nPort.ToString)
 
             m_oDatabase.SetADBSHostname(nRow, sHostname)
-            m_oDatabase.SetADBSDatabasePort(nRow, CInt(nPort))
+            m_oDatabase.SetADBSDatabasePort(nRow, nPort)
             ' Discovery supplies only a name and a port, so the instance is reset to the default.
             m_oDatabase.SetADBSInstance(nRow, INSTNAMEDEFAULT)
 

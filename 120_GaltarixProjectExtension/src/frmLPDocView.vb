@@ -710,7 +710,7 @@ Public Class frmLPDocView
             ' If the XDoc cannot be loaded, the message is shown and nothing is retrained or
             ' classified.
             Try
-                oXDoc = CType(oXDocNode.XDoc, CscXDocument)
+                oXDoc = oXDocNode.XDoc
             Catch ex As Exception
                 System.Windows.Forms.MessageBox.Show(ex.Message, modMain.MsgBoxTitle)
                 oXDoc = Nothing
