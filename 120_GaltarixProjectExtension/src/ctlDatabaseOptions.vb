@@ -94,7 +94,7 @@ Public Class ctlDatabaseOptions
         MpsDBList.ColumnText(0) = ctlDatabaseOptions_lng.Database_Name
         MpsDBList.ColumnText(1) = ctlDatabaseOptions_lng.Data_source
         MpsDBList.ColumnWidth(1) = 300
-        MpsDBList.ColumnText(2) = ctlDatabaseOptions_lng.Database_Type
+        MpsDBList.ColumnText(DB_TYPE) = ctlDatabaseOptions_lng.Database_Type
         MpsDBList.RowHeaderAppearance = RowHeaderAppearanceConstants.mpsNoRowHeader
 
         MpsConnections.Clear()
@@ -460,7 +460,7 @@ Public Class ctlDatabaseOptions
     Private Sub UpdateDatabaseRow(ByVal rowIndex As Integer, ByVal database As CscDatabase)
         If database.DatabaseType = CscDatabaseType.CscLocalFUZZY Then
             MpsDBList.CellText(rowIndex, 1) = database.ImportFilename
-            MpsDBList.CellText(rowIndex, 2) = ctlDatabaseOptions_lng.CscLocalFUZZYType
+            MpsDBList.CellText(rowIndex, DB_TYPE) = ctlDatabaseOptions_lng.CscLocalFUZZYType
             Try
                 If Exists(New Uri(database.ImportFilename), database.Credentials) Then
                     SetStateImage(CscInitializationState.CscInitOK, rowIndex, MpsDBList)
@@ -473,14 +473,14 @@ Public Class ctlDatabaseOptions
 
         ElseIf database.DatabaseType = CscDatabaseType.CscSQL Then
             MpsDBList.CellText(rowIndex, 1) = database.Connection.Name
-            MpsDBList.CellText(rowIndex, 2) = ctlDatabaseOptions_lng.CscSQLType
+            MpsDBList.CellText(rowIndex, DB_TYPE) = ctlDatabaseOptions_lng.CscSQLType
             SetStateImage(database.State, rowIndex, MpsDBList)
         ElseIf database.DatabaseType = CscDatabaseType.CscREMOTEFUZZY Then
 
             ' Shows only the first host, for example "srv" with port 4000 and database "vendors"
             ' gives "srv:4000/vendors". No state icon is set for this type.
             MpsDBList.CellText(rowIndex, 1) = database.GetADBSHostname(0) & ":" & database.GetADBSDatabasePort(0).ToString() & "/" & database.ADBSDatabaseName
-            MpsDBList.CellText(rowIndex, 2) = ctlDatabaseOptions_lng.CscRemoteFUZZYType
+            MpsDBList.CellText(rowIndex, DB_TYPE) = ctlDatabaseOptions_lng.CscRemoteFUZZYType
         ElseIf database.DatabaseType = CscDatabaseType.CscAssociativeSearch Then
             Dim associativeSearchDatabase As CscAssociativeSearchDatabase = database.AssociativeSearch
             If associativeSearchDatabase.ImportType = CscAssociativeSearchDatabaseImportType.CscAssociativeSearchDatabaseImportFromConnection Then
@@ -495,7 +495,7 @@ Public Class ctlDatabaseOptions
             Else
                 SetStateImage(CscInitializationState.CscInitOK, rowIndex, MpsDBList)
             End If
-            MpsDBList.CellText(rowIndex, 2) = ctlDatabaseOptions_lng.CscAssociativeSearchType
+            MpsDBList.CellText(rowIndex, DB_TYPE) = ctlDatabaseOptions_lng.CscAssociativeSearchType
         End If
     End Sub
 

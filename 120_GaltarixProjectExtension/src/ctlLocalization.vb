@@ -456,9 +456,9 @@ Public Class ctlLocalization
     Private Sub gridProjectLanguages_InitializeLayout(ByVal sender As Object, _
             ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles gridProjectLanguages.InitializeLayout
 
-        e.Layout.Bands(0).Columns(0).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DropDownList
-        e.Layout.Bands(0).Columns(1).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Edit
-        e.Layout.Bands(0).Columns(2).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.CheckBox
+        e.Layout.Bands(0).Columns(nCOLLANGUAGE).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DropDownList
+        e.Layout.Bands(0).Columns(nCOLLANGUAGEID).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Edit
+        e.Layout.Bands(0).Columns(nCOLINSTALLED).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.CheckBox
 
         e.Layout.Bands(0).Columns(nCOLLANGUAGE).TabStop = True
         e.Layout.Bands(0).Columns(nCOLLANGUAGEID).TabStop = False

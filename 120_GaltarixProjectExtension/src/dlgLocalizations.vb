@@ -218,14 +218,14 @@ Public Class dlgLocalizations
             Dim bDefined, bIsDefault As Boolean
             ' Cells(1) holds the language ID and Cells(2) the translation, matching the column
             ' order built in InitGUI.
-            sLang = Grid.ActiveRow.Cells(1).Text
+            sLang = Grid.ActiveRow.Cells(nCOLLANGUAGEID).Text
             bIsDefault = m_oLocalizations.IsDefault(sLang)
             bDefined = m_oLocalizations.IsDefined(sLang)
 
             ' delete the text for the default localization and for undefined localizations
             If bIsDefault Or Not (bDefined) Then
-                Grid.ActiveRow.Cells(2).Appearance.ForeColor = Color.Black
-                Grid.ActiveRow.Cells(2).Value = ""
+                Grid.ActiveRow.Cells(nCOLTRANSLATION).Appearance.ForeColor = Color.Black
+                Grid.ActiveRow.Cells(nCOLTRANSLATION).Value = ""
             End If
         End If
 
@@ -236,25 +236,25 @@ Public Class dlgLocalizations
         Dim nCol As Integer
 
         ' column 0: Language
-        e.Layout.Bands(0).Columns(0).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
+        e.Layout.Bands(0).Columns(nCOLLANGUAGE).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
         'Retrieve the width if saved
         nCol = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue("SOFTWARE\Galtarix\Transformation\4.0" & "\\" & REGSECTIONSETTINGS, "LocalizationDlg.ColLang", "-1"))
         ' -1 means no width was saved; any saved value from 0 up is applied.
         If nCol > -1 Then
-            e.Layout.Bands(0).Columns(0).Width = nCol
+            e.Layout.Bands(0).Columns(nCOLLANGUAGE).Width = nCol
         End If
 
 
         ' column 1: Language-ID
-        e.Layout.Bands(0).Columns(1).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
+        e.Layout.Bands(0).Columns(nCOLLANGUAGEID).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
         'Retrieve the width if saved
         nCol = CInt(Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.GetValue("SOFTWARE\Galtarix\Transformation\4.0" & "\\" & REGSECTIONSETTINGS, "LocalizationDlg.ColLangID", "-1"))
         If nCol > -1 Then
-            e.Layout.Bands(0).Columns(1).Width = nCol
+            e.Layout.Bands(0).Columns(nCOLLANGUAGEID).Width = nCol
         End If
 
         'column 2 ' translation
-        e.Layout.Bands(0).Columns(2).CellActivation = Infragistics.Win.UltraWinGrid.Activation.AllowEdit
+        e.Layout.Bands(0).Columns(nCOLTRANSLATION).CellActivation = Infragistics.Win.UltraWinGrid.Activation.AllowEdit
 
 
         ' Overrides the designer's ResizeAllColumns and SortMulti, so saved widths for the first
@@ -266,7 +266,7 @@ Public Class dlgLocalizations
     Private Sub Grid_BeforeExitEditMode(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.BeforeExitEditModeEventArgs) Handles Grid.BeforeExitEditMode
 
         If Grid.ActiveCell.Column.Index = 2 Then
-            Dim sLang As String = Grid.ActiveRow.Cells(1).Text
+            Dim sLang As String = Grid.ActiveRow.Cells(nCOLLANGUAGEID).Text
             Dim bWasDefined As Boolean = m_oLocalizations.IsDefined(sLang)
             Dim sOldText As String = m_oLocalizations.GetLocalization(sLang, True)
 
@@ -382,17 +382,17 @@ Public Class dlgLocalizations
         Dim bDefined, bIsDefault As Boolean
 
         For i As Integer = 0 To Grid.Rows.Count - 1
-            sLang = Grid.Rows(i).Cells(1).GetText(Infragistics.Win.UltraWinMaskedEdit.MaskMode.Raw)
+            sLang = Grid.Rows(i).Cells(nCOLLANGUAGEID).GetText(Infragistics.Win.UltraWinMaskedEdit.MaskMode.Raw)
             bIsDefault = m_oLocalizations.IsDefault(sLang)
             bDefined = m_oLocalizations.IsDefined(sLang)
             ' Dark blue marks a language with no translation, black a translation of its own, and
             ' dark gray the default language whether defined or not.
             If Not bIsDefault And Not bDefined Then
-                Grid.Rows(i).Cells(2).Appearance.ForeColor = Color.DarkBlue
+                Grid.Rows(i).Cells(nCOLTRANSLATION).Appearance.ForeColor = Color.DarkBlue
             ElseIf Not bIsDefault And bDefined Then
-                Grid.Rows(i).Cells(2).Appearance.ForeColor = Color.Black
+                Grid.Rows(i).Cells(nCOLTRANSLATION).Appearance.ForeColor = Color.Black
             Else
-                Grid.Rows(i).Cells(2).Appearance.ForeColor = Color.DarkGray
+                Grid.Rows(i).Cells(nCOLTRANSLATION).Appearance.ForeColor = Color.DarkGray
             End If
         Next i
     End Sub
@@ -415,7 +415,7 @@ Public Class dlgLocalizations
 
         If e.KeyCode = Keys.F2 Then
             If Not Grid.ActiveRow Is Nothing Then
-                Grid.ActiveRow.Cells(2).Activate()
+                Grid.ActiveRow.Cells(nCOLTRANSLATION).Activate()
             End If
         Else
             ' Delete with no active cell is swallowed so it does not act on the selected row.
@@ -509,8 +509,8 @@ Public Class dlgLocalizations
         Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue("SOFTWARE\Galtarix\Transformation\4.0" & "\\" & REGSECTIONSETTINGS, "LocalizationDlg.YPos", CStr(Me.Location.Y))
         Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue("SOFTWARE\Galtarix\Transformation\4.0" & "\\" & REGSECTIONSETTINGS, "LocalizationDlg.Height", CStr(Me.Size.Height))
         Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue("SOFTWARE\Galtarix\Transformation\4.0" & "\\" & REGSECTIONSETTINGS, "LocalizationDlg.Width", CStr(Me.Size.Width))
-        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue("SOFTWARE\Galtarix\Transformation\4.0" & "\\" & REGSECTIONSETTINGS, "LocalizationDlg.ColLang", CStr(Me.Grid.DisplayLayout.Bands(0).Columns(0).Width))
-        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue("SOFTWARE\Galtarix\Transformation\4.0" & "\\" & REGSECTIONSETTINGS, "LocalizationDlg.ColLangID", CStr(Me.Grid.DisplayLayout.Bands(0).Columns(1).Width))
+        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue("SOFTWARE\Galtarix\Transformation\4.0" & "\\" & REGSECTIONSETTINGS, "LocalizationDlg.ColLang", CStr(Me.Grid.DisplayLayout.Bands(0).Columns(nCOLLANGUAGE).Width))
+        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue("SOFTWARE\Galtarix\Transformation\4.0" & "\\" & REGSECTIONSETTINGS, "LocalizationDlg.ColLangID", CStr(Me.Grid.DisplayLayout.Bands(0).Columns(nCOLLANGUAGEID).Width))
     End Sub
 
     Private Sub dlgLocalizations_SystemColorsChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SystemColorsChanged

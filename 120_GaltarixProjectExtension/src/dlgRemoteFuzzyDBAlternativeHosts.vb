@@ -183,7 +183,7 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
 
         ' Activates the new row's first cell and opens the editor so the host name can be typed at
         ' once.
-        ugHostGrid.Rows(ugHostGrid.Rows.Count - 1).Cells(0).Activate()
+        ugHostGrid.Rows(ugHostGrid.Rows.Count - 1).Cells(COLHOSTNAME).Activate()
         ugHostGrid.PerformAction(UltraWinGrid.UltraGridAction.EnterEditMode)
     End Sub
 
