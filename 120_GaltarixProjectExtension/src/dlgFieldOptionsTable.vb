@@ -343,7 +343,7 @@ Public Class dlgFieldOptionsTable
             Grid.Rows(Count).Cells(0).Tag = m_oProject.GlobalColumns.ItemByID(iGlobalColID).DisplayNameLocalizations.Default
             ' The editable cells of column 16000 are disabled, and its always-valid flag is forced
             ' on below.
-            If iGlobalColID = 16000 Then
+            If iGlobalColID = GlobalColumnID.MatchRemark Then
                 'Line Column
                 Grid.Rows(Count).Cells(1).Activation = Activation.Disabled
                 Grid.Rows(Count).Cells(2).Activation = Activation.Disabled
@@ -389,7 +389,7 @@ Public Class dlgFieldOptionsTable
             If m_FieldDef.ColumnAlwaysValid(Grid.Rows(Count).Cells(0).Tag.ToString) = True Then
                 Grid.Rows(Count).Cells(3).Value = True
             Else
-                If iGlobalColID = 16000 Then
+                If iGlobalColID = GlobalColumnID.MatchRemark Then
                     ' Recorded as a change so that saving writes True for column 16000 even when
                     ' the user touches nothing.
                     m_bColumnAlwaysValidChanged(Grid.Rows(Count).Cells(0).Tag.ToString) = True
