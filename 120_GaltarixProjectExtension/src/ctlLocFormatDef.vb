@@ -336,8 +336,8 @@ Public Class ctlLocFormatDef
 
     ' tree event handler
     Private Sub Tree_RegExps_KeyDownEvent(ByVal sender As Object, ByVal e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_KeyDownEvent) Handles Tree_RegExps.KeyDownEvent
-        ' 46 is the Delete key code, so Delete removes the selected format after confirmation.
-        If e.keyCode = 46 Then
+        ' Delete removes the selected format after confirmation.
+        If e.keyCode = Keys.Delete Then
             DeleteRegExp()
         End If
     End Sub

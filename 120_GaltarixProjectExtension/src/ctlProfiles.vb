@@ -206,17 +206,16 @@ Public Class ctlProfiles
     End Sub
 
     Private Sub ProfileList_KeyDownEvent(ByVal sender As System.Object, ByVal e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_KeyDownEvent) Handles ProfileList.KeyDownEvent
-        ' Windows key codes: 13 is Enter, 38/33 are Up/Page Up, 40/34 are Down/Page Down. The
-        ' button states are checked for the neighbouring row the key moves towards.
-        If (e.keyCode = 13) Then
+        ' The button states are checked for the neighbouring row the key moves towards.
+        If (e.keyCode = Keys.Enter) Then
             DoProperties(ProfileList.ItemData(ProfileList.ListIndex), False)
         End If
 
-        If (e.keyCode = 38 Or e.keyCode = 33) AndAlso ProfileList.ListIndex > 0 Then
+        If (e.keyCode = Keys.Up Or e.keyCode = Keys.PageUp) AndAlso ProfileList.ListIndex > 0 Then
             CheckReadOnlyProfileStatus(ProfileList.ItemData(ProfileList.ListIndex - 1))
         End If
 
-        If (e.keyCode = 40 Or e.keyCode = 34) AndAlso ProfileList.ListIndex < ProfileList.ListCount - 1 Then
+        If (e.keyCode = Keys.Down Or e.keyCode = Keys.PageDown) AndAlso ProfileList.ListIndex < ProfileList.ListCount - 1 Then
             CheckReadOnlyProfileStatus(ProfileList.ItemData(ProfileList.ListIndex + 1))
         End If
     End Sub
