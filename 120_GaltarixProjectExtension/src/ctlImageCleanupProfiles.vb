@@ -516,10 +516,10 @@ Partial Public Class ctlImageCleanupProfiles
     Private Sub ProfileList_ItemClick(sender As Object, _
            e As Galtarix.Memphis.TreeGrid._IMpsTreeGridEvents_ItemClickEvent) _
            Handles ProfileList.ItemClick
-        ' Only clicks with areaType 6 re-sort, and the clicked column becomes the sort column for
+        ' Only header clicks re-sort, and the clicked column becomes the sort column for
         ' later refreshes. The selected profile is then found again by ID, because sorting moves
         ' rows.
-        If e.areaType = 6 Then
+        If e.areaType = Galtarix.Memphis.TreeGrid.AreaTypeConstants.mpsHeaderArea Then
             m_SortColumn = e.colNum
             Dim prevId As Integer = ProfileList.ItemData(ProfileList.ListIndex)
             ProfileList.SortDependents(-1, e.colNum)
