@@ -445,16 +445,16 @@ namespace Galtarix.Reporting.Configuration.Server
             // type, and the walk descends from it.
             foreach (TreeListNode nodeKR in this.treeList1.Nodes)		// Reporting
             {
-                if (nodeKR.GetValue((int)0) is clsConfigurations)
+                if (nodeKR.GetValue(0) is clsConfigurations)
                 {
                     if (nodeKR.HasChildren)		// Configurations
                     {
                         foreach (TreeListNode nodeConfig in nodeKR.Nodes)
                         {
-                            if (nodeConfig.GetValue((int)0) is clsConfiguration)
+                            if (nodeConfig.GetValue(0) is clsConfiguration)
                             {
                                 // Configuration
-                                if ((nodeConfig.GetValue((int)0) as clsConfiguration) == config)
+                                if ((nodeConfig.GetValue(0) as clsConfiguration) == config)
                                 {
                                     this.treeList1.SetFocusedNode(nodeConfig);
                                     return;
@@ -464,38 +464,38 @@ namespace Galtarix.Reporting.Configuration.Server
                                 {
                                     foreach (TreeListNode nodeObject in nodeConfig.Nodes)
                                     {
-                                        if (nodeObject.GetValue((int)0) is clsStagingDB)	// Staging database
+                                        if (nodeObject.GetValue(0) is clsStagingDB)	// Staging database
                                         {
-                                            if (nodeObject.GetValue((int)0) as clsStagingDB == collReport)
+                                            if (nodeObject.GetValue(0) as clsStagingDB == collReport)
                                             {
                                                 this.treeList1.SetFocusedNode(nodeObject);
                                                 return;
                                             }
                                         }
 
-                                        if (nodeObject.GetValue((int)0) is clsWarehouseDB)	// Warehouse database
+                                        if (nodeObject.GetValue(0) is clsWarehouseDB)	// Warehouse database
                                         {
-                                            if (nodeObject.GetValue((int)0) as clsWarehouseDB == surveyReport)
+                                            if (nodeObject.GetValue(0) as clsWarehouseDB == surveyReport)
                                             {
                                                 this.treeList1.SetFocusedNode(nodeObject);
                                                 return;
                                             }
                                         }
 
-                                        if (nodeObject.GetValue((int)0) is clsEtlSetting)		// ETL settings
+                                        if (nodeObject.GetValue(0) is clsEtlSetting)		// ETL settings
                                         {
-                                            if (nodeObject.GetValue((int)0) as clsEtlSetting == configReport &&
-                                                nodeObject.GetValue((int)0) as clsEtlSetting == configReport)
+                                            if (nodeObject.GetValue(0) as clsEtlSetting == configReport &&
+                                                nodeObject.GetValue(0) as clsEtlSetting == configReport)
                                             {
                                                 this.treeList1.SetFocusedNode(nodeObject);
                                                 return;
                                             }
                                         }
 
-                                        if (nodeObject.GetValue((int)0) is clsWorkstations)		// Workstation Settings
+                                        if (nodeObject.GetValue(0) is clsWorkstations)		// Workstation Settings
                                         {
-                                            if (nodeObject.GetValue((int)0) as clsWorkstations == wSetting &&
-                                               nodeObject.GetValue((int)0) as clsWorkstations == wSetting)
+                                            if (nodeObject.GetValue(0) as clsWorkstations == wSetting &&
+                                               nodeObject.GetValue(0) as clsWorkstations == wSetting)
                                             {
                                                 this.treeList1.SetFocusedNode(nodeObject);
                                                 return;
@@ -529,19 +529,19 @@ namespace Galtarix.Reporting.Configuration.Server
         /// </summary>
         private TreeListNode getConfigurationNode(TreeListNode node)
         {
-            if (node.GetValue((int)0) is clsConfiguration) return node;
+            if (node.GetValue(0) is clsConfiguration) return node;
 
-            if (node.GetValue((int)0) is clsStagingDB) return node.ParentNode;
+            if (node.GetValue(0) is clsStagingDB) return node.ParentNode;
 
-            if (node.GetValue((int)0) is clsWarehouseDB) return node.ParentNode;
+            if (node.GetValue(0) is clsWarehouseDB) return node.ParentNode;
 
-            if (node.GetValue((int)0) is clsEtlSetting) return node.ParentNode;
+            if (node.GetValue(0) is clsEtlSetting) return node.ParentNode;
 
-            if (node.GetValue((int)0) is clsWorkstations) return node.ParentNode;
+            if (node.GetValue(0) is clsWorkstations) return node.ParentNode;
 
-            if (node.GetValue((int)0) is clsSite) return node.ParentNode.ParentNode;
+            if (node.GetValue(0) is clsSite) return node.ParentNode.ParentNode;
 
-            if (node.GetValue((int)0) is clsWorkstation) return node.ParentNode.ParentNode.ParentNode;
+            if (node.GetValue(0) is clsWorkstation) return node.ParentNode.ParentNode.ParentNode;
             
             return null;
         }
@@ -555,9 +555,9 @@ namespace Galtarix.Reporting.Configuration.Server
         {
             TreeListNode nodeKR = this.getConfigurationNode(treeList1.FocusedNode);
 
-            if (nodeKR.GetValue((int)0) is clsConfiguration)
+            if (nodeKR.GetValue(0) is clsConfiguration)
             {
-                clsConfiguration config = nodeKR.GetValue((int)0) as clsConfiguration;
+                clsConfiguration config = nodeKR.GetValue(0) as clsConfiguration;
                 bool saved = false;
 
                 try
@@ -608,7 +608,7 @@ namespace Galtarix.Reporting.Configuration.Server
                     // reflect the saved or failed state. The ribbon page is not changed.
                     this.refreshObjectData(treeList1.FocusedNode, false);
                     if (saved)
-                        barStatus.Caption = String.Format(AppResources.ConfigurationStatusBarSaved, (nodeKR.GetValue((int)0) as clsConfiguration).Name);
+                        barStatus.Caption = String.Format(AppResources.ConfigurationStatusBarSaved, (nodeKR.GetValue(0) as clsConfiguration).Name);
                 }
             }
         }
@@ -622,11 +622,11 @@ namespace Galtarix.Reporting.Configuration.Server
         {
             TreeListNode nodeKR = this.getConfigurationNode(treeList1.FocusedNode);
 
-            if (nodeKR.GetValue((int)0) is clsConfiguration)
+            if (nodeKR.GetValue(0) is clsConfiguration)
             {
-               if ((nodeKR.GetValue((int)0) as clsConfiguration).Status == clsNotifyPropertyChangedBase.enStatus.Modified) 
+               if ((nodeKR.GetValue(0) as clsConfiguration).Status == clsNotifyPropertyChangedBase.enStatus.Modified) 
                {
-                   DialogResult sr = XtraMessageBox.Show(String.Format(AppResources.ModifiedConfiguration, (nodeKR.GetValue((int)0) as clsConfiguration).Name), 
+                   DialogResult sr = XtraMessageBox.Show(String.Format(AppResources.ModifiedConfiguration, (nodeKR.GetValue(0) as clsConfiguration).Name), 
                        AppResources.CloseConfigurationCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question);
                    // A modified configuration is closed only on Yes. The changes are discarded,
                    // not saved.
@@ -719,13 +719,13 @@ namespace Galtarix.Reporting.Configuration.Server
                 if (hitInfo.HitInfoType == DevExpress.XtraTreeList.HitInfoType.Cell)
                 {
                     treeList1.SetFocusedNode(hitInfo.Node);
-                    if (hitInfo.Node.GetValue((int)0) is clsConfiguration)
+                    if (hitInfo.Node.GetValue(0) is clsConfiguration)
                         pmConfiguration.ShowPopup(System.Windows.Forms.Control.MousePosition);
 
-                    if (hitInfo.Node.GetValue((int)0) is clsConfigurations)
+                    if (hitInfo.Node.GetValue(0) is clsConfigurations)
                         pmConfigurations.ShowPopup(System.Windows.Forms.Control.MousePosition);
 
-                    if (hitInfo.Node.GetValue((int)0) is clsWorkstations)
+                    if (hitInfo.Node.GetValue(0) is clsWorkstations)
                         pmRefreshWorkstations.ShowPopup(System.Windows.Forms.Control.MousePosition);
                     
                 }
@@ -743,7 +743,7 @@ namespace Galtarix.Reporting.Configuration.Server
         /// </summary>
         private void refreshObjectData(TreeListNode node, bool setRibbonPage)
         {
-            object c = node.GetValue((int)0);
+            object c = node.GetValue(0);
 
             // Clears the old editor first, so its event handlers are detached before a new control
             // is added.
@@ -1076,7 +1076,7 @@ namespace Galtarix.Reporting.Configuration.Server
                 if (node.ParentNode == null) break;
                 node = node.ParentNode;
             }
-            this.galtarixReporting.Configurations[0].CurrentRootNode = node.GetValue((int)0);
+            this.galtarixReporting.Configurations[0].CurrentRootNode = node.GetValue(0);
 
         }
 
@@ -1218,7 +1218,7 @@ namespace Galtarix.Reporting.Configuration.Server
         {
             // This remembers which configuration is being renamed. HiddenEditor uses it to focus
             // that configuration again after the tree is rebuilt.
-            editConf = treeList1.FocusedNode.GetValue((int)0) as clsConfiguration;
+            editConf = treeList1.FocusedNode.GetValue(0) as clsConfiguration;
             if(sender is TextEdit)
             (sender as TextEdit).SelectAll();
             
@@ -1245,7 +1245,7 @@ namespace Galtarix.Reporting.Configuration.Server
                 if (node.ParentNode == null) { break; }
                 node = node.ParentNode;
             }
-            if (node.GetValue((int)0) is clsConfiguration)
+            if (node.GetValue(0) is clsConfiguration)
             {
                 treeList1.FocusedNode = node;
                 treeList1.FocusedNode.Selected = true;
@@ -1274,66 +1274,66 @@ namespace Galtarix.Reporting.Configuration.Server
             // number of open configurations without a separate hook.
             this.enableSaveCloseAllButtons();
 
-            if (e.Node.GetValue((int)0) is clsConfigurations) e.Node.StateImageIndex = (int)treeIcons.configurations_neutral;
+            if (e.Node.GetValue(0) is clsConfigurations) e.Node.StateImageIndex = (int)treeIcons.configurations_neutral;
             // check configuration status
-            else if (e.Node.GetValue((int)0) is clsConfiguration)
+            else if (e.Node.GetValue(0) is clsConfiguration)
             {
-                if ((e.Node.GetValue((int)0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Modified)
+                if ((e.Node.GetValue(0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Modified)
                 { e.Node.StateImageIndex = (int)treeIcons.configurations_yellow; }
-                else if ((e.Node.GetValue((int)0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Saved)
+                else if ((e.Node.GetValue(0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Saved)
                 { e.Node.StateImageIndex = (int)treeIcons.configurations_green; }
                 else { e.Node.StateImageIndex = (int)treeIcons.configurations_neutral; }
             }
 
             // check staging database status
-            else if (e.Node.GetValue((int)0) is clsStagingDB)
+            else if (e.Node.GetValue(0) is clsStagingDB)
             {
-                if ((e.Node.GetValue((int)0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Modified)
+                if ((e.Node.GetValue(0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Modified)
                 { e.Node.StateImageIndex = (int)treeIcons.database_yellow; }
-                else if ((e.Node.GetValue((int)0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Saved)
+                else if ((e.Node.GetValue(0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Saved)
                 { e.Node.StateImageIndex = (int)treeIcons.database_green; }
                 else { e.Node.StateImageIndex = (int)treeIcons.database_neutral; }
             }
 
             // check warehouse database status
-            else if (e.Node.GetValue((int)0) is clsWarehouseDB)
+            else if (e.Node.GetValue(0) is clsWarehouseDB)
             {
-                if ((e.Node.GetValue((int)0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Modified)
+                if ((e.Node.GetValue(0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Modified)
                 { e.Node.StateImageIndex = (int)treeIcons.database_yellow; }
-                else if ((e.Node.GetValue((int)0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Saved)
+                else if ((e.Node.GetValue(0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Saved)
                 { e.Node.StateImageIndex = (int)treeIcons.database_green; }
                 else { e.Node.StateImageIndex = (int)treeIcons.database_neutral; }
             }
 
             // check ETL setting status
-            else if (e.Node.GetValue((int)0) is clsEtlSetting)
+            else if (e.Node.GetValue(0) is clsEtlSetting)
             {
-                if ((e.Node.GetValue((int)0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Modified)
+                if ((e.Node.GetValue(0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Modified)
                 { e.Node.StateImageIndex = (int)treeIcons.etl_yellow; }
-                else if ((e.Node.GetValue((int)0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Saved)
+                else if ((e.Node.GetValue(0) as clsNotifyPropertyChangedBase).Status == clsNotifyPropertyChangedBase.enStatus.Saved)
                 { e.Node.StateImageIndex = (int)treeIcons.etl_green; }
                 else { e.Node.StateImageIndex = (int)treeIcons.etl_neutral; }
             }
 
-            else if (e.Node.GetValue((int)0) is clsWorkstations)
+            else if (e.Node.GetValue(0) is clsWorkstations)
             {
                 // The workstations node turns red only when it has no children and IsError is set.
                 // Once workstations are loaded, it stays neutral.
                 if (e.Node.HasChildren) e.Node.StateImageIndex = (int)treeIcons.workstations_neutral;
                 else
                 {
-                    if ((e.Node.GetValue((int)0) as clsWorkstations).IsError) e.Node.StateImageIndex = (int)treeIcons.workstations_red;
+                    if ((e.Node.GetValue(0) as clsWorkstations).IsError) e.Node.StateImageIndex = (int)treeIcons.workstations_red;
                     else e.Node.StateImageIndex = (int)treeIcons.workstations_neutral;
 
                 }
             }
-            else if (e.Node.GetValue((int)0) is clsSite) e.Node.StateImageIndex = (int)treeIcons.site_neutral;
+            else if (e.Node.GetValue(0) is clsSite) e.Node.StateImageIndex = (int)treeIcons.site_neutral;
 
-            else if (e.Node.GetValue((int)0) is clsWorkstation) e.Node.StateImageIndex = (int)treeIcons.client_neutral;
+            else if (e.Node.GetValue(0) is clsWorkstation) e.Node.StateImageIndex = (int)treeIcons.client_neutral;
 
-            else if (e.Node.GetValue((int)0) is clsTools) e.Node.StateImageIndex = (int)treeIcons.tools_neutral;
+            else if (e.Node.GetValue(0) is clsTools) e.Node.StateImageIndex = (int)treeIcons.tools_neutral;
 
-            else if (e.Node.GetValue((int)0) is clsWSAServerTool) e.Node.StateImageIndex = (int)treeIcons.wsa_neutral;
+            else if (e.Node.GetValue(0) is clsWSAServerTool) e.Node.StateImageIndex = (int)treeIcons.wsa_neutral;
 
         }
 
@@ -1457,14 +1457,14 @@ namespace Galtarix.Reporting.Configuration.Server
         {
             TreeListNode nodeKR = this.getConfigurationNode(treeList1.FocusedNode);
 
-            if (nodeKR.GetValue((int)0) is clsConfiguration)
+            if (nodeKR.GetValue(0) is clsConfiguration)
             {
                 // The status bar reports a reload only when Reload did not throw. The pane is
                 // rebuilt either way.
                 bool result = true;
                 try
                 {
-                    (nodeKR.GetValue((int)0) as clsConfiguration).Reload();
+                    (nodeKR.GetValue(0) as clsConfiguration).Reload();
                 }
                 catch (Exception ex)
                 {
@@ -1478,7 +1478,7 @@ namespace Galtarix.Reporting.Configuration.Server
                     this.refreshObjectData(treeList1.FocusedNode, false);
 
                     if(result)
-                      barStatus.Caption = String.Format(AppResources.ConfigurationStatusBarReloaded, (nodeKR.GetValue((int)0) as clsConfiguration).Name);
+                      barStatus.Caption = String.Format(AppResources.ConfigurationStatusBarReloaded, (nodeKR.GetValue(0) as clsConfiguration).Name);
                 }
             }
         }
@@ -1495,11 +1495,11 @@ namespace Galtarix.Reporting.Configuration.Server
             // that caused it.
             clsConfiguration conf = null;
 
-            if (rootTree.GetValue((int)0) is clsConfigurations)
+            if (rootTree.GetValue(0) is clsConfigurations)
             {
                 try
                 {
-                    clsConfigurations configs = rootTree.GetValue((int)0) as clsConfigurations;
+                    clsConfigurations configs = rootTree.GetValue(0) as clsConfigurations;
                     foreach (clsConfiguration config in configs.Configurations)
                     {
                         conf = config;
@@ -1588,19 +1588,19 @@ namespace Galtarix.Reporting.Configuration.Server
 
             try
             {
-                if (treeList1.FocusedNode.GetValue((int)0) is clsWorkstations)
+                if (treeList1.FocusedNode.GetValue(0) is clsWorkstations)
                 {
-                    cWks = treeList1.FocusedNode.GetValue((int)0) as clsWorkstations;
+                    cWks = treeList1.FocusedNode.GetValue(0) as clsWorkstations;
                 }
-                else if (treeList1.FocusedNode.GetValue((int)0) is clsSite)
+                else if (treeList1.FocusedNode.GetValue(0) is clsSite)
                 {
                     // A site is one step below its workstations node, and a workstation is two
                     // steps below it.
-                    cWks = treeList1.FocusedNode.ParentNode.GetValue((int)0) as clsWorkstations;
+                    cWks = treeList1.FocusedNode.ParentNode.GetValue(0) as clsWorkstations;
                 }
-                else if (treeList1.FocusedNode.GetValue((int)0) is clsWorkstation)
+                else if (treeList1.FocusedNode.GetValue(0) is clsWorkstation)
                 {
-                    cWks = treeList1.FocusedNode.ParentNode.ParentNode.GetValue((int)0) as clsWorkstations;
+                    cWks = treeList1.FocusedNode.ParentNode.ParentNode.GetValue(0) as clsWorkstations;
                 }
                 
                 cdb = cWks.Configuration.StagingDB[0];
@@ -1655,17 +1655,17 @@ namespace Galtarix.Reporting.Configuration.Server
             
             if (((splitContainerControl1.Panel2).Controls[0].Controls[0]) as ctlEtlAgent != null)
             {
-                etlServerURL = ((ctlEtlAgent)(((splitContainerControl1.Panel2).Controls[0].Controls[0]) as ctlEtlAgent)).GetSelectedURL();
+                etlServerURL = (((splitContainerControl1.Panel2).Controls[0].Controls[0]) as ctlEtlAgent).GetSelectedURL();
             }
 
             try
             {
-                if (treeList1.FocusedNode.GetValue((int)0) is clsEtlSetting)
+                if (treeList1.FocusedNode.GetValue(0) is clsEtlSetting)
                 {
                     this.Cursor = Cursors.WaitCursor;
                     // Success is reported only when TestETL returns true. A false result shows
                     // nothing.
-                    if ((treeList1.FocusedNode.GetValue((int)0) as clsEtlSetting).TestETL(etlServerURL))
+                    if ((treeList1.FocusedNode.GetValue(0) as clsEtlSetting).TestETL(etlServerURL))
                     {
                         this.Cursor = Cursors.Default;
                         XtraMessageBox.Show(String.Format(AppResources.ETLServerURL, etlServerURL) + '\n' + AppResources.ConnectionOK, AppResources.ConnectToServerCaption,
@@ -1699,17 +1699,17 @@ namespace Galtarix.Reporting.Configuration.Server
             bool deleted = false;
             TreeListNode nodeKR = this.getConfigurationNode(treeList1.FocusedNode);
 
-            if (nodeKR.GetValue((int)0) is clsConfiguration)
+            if (nodeKR.GetValue(0) is clsConfiguration)
             {
                 try
                 {
-                    s = (nodeKR.GetValue((int)0) as clsConfiguration).Name;
+                    s = (nodeKR.GetValue(0) as clsConfiguration).Name;
                     sr = XtraMessageBox.Show(String.Format(AppResources.ConfirmationDeleteConfiguration, s), AppResources.DeleteConfigurationCaption,
                            MessageBoxButtons.YesNo, MessageBoxIcon.Question);
 
                     if (sr == DialogResult.Yes)
                     {
-                        galtarixReporting.Configurations[0].DeleteConfiguration((nodeKR.GetValue((int)0) as clsConfiguration));
+                        galtarixReporting.Configurations[0].DeleteConfiguration((nodeKR.GetValue(0) as clsConfiguration));
                         deleted = true;
                     }
                 }
@@ -1774,7 +1774,7 @@ namespace Galtarix.Reporting.Configuration.Server
             TextEdit txtEdit = (TextEdit)sender;
             // The configuration's name follows every keystroke, trimmed of outer spaces, rather
             // than waiting for the editor to close.
-            if (treeList1.FocusedNode.GetValue((int)0) is clsConfiguration) (treeList1.FocusedNode.GetValue((int)0) as clsConfiguration).Name = txtEdit.Text.ToString().Trim();
+            if (treeList1.FocusedNode.GetValue(0) is clsConfiguration) (treeList1.FocusedNode.GetValue(0) as clsConfiguration).Name = txtEdit.Text.ToString().Trim();
         }
 
         private void repositoryItemTextEdit_Validating(object sender, CancelEventArgs e)

@@ -64,7 +64,7 @@ namespace Galtarix.Transformation
 			//order them using the_DOCUMENT.SequenceNumber values.
 			foreach( DataRow row in _documentsTable.Rows )
 			{
-				SequenceNumbers.Add( (long)row.Field<long>( Constants.Col_Document_SequenceNumber ) );
+				SequenceNumbers.Add( row.Field<long>( Constants.Col_Document_SequenceNumber ) );
 			}
 
 			//if the document set is new, add the -Constants.SequenceStepSize so that the first sequence nr will become 0

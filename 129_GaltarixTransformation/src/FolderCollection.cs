@@ -304,7 +304,7 @@ using Interfaces;
         }
         else
         {
-          newSequenceNumber = (long)((long)_subFolderDataRows[_subFolderDataRows.Count - 1][Constants.Col_Folder_SequenceNumber] + Constants.SequenceStepSize);
+          newSequenceNumber = (long)_subFolderDataRows[_subFolderDataRows.Count - 1][Constants.Col_Folder_SequenceNumber] + Constants.SequenceStepSize;
         }
         this._subFolderDataRows.Add(folderDataRow);
       }

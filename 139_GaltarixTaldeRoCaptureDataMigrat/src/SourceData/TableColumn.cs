@@ -207,7 +207,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
 
             foreach (var rect in _pageRectangles)
             {
-                instance._pageRectangles.Add((PageRectangle)rect.Clone());
+                instance._pageRectangles.Add(rect.Clone());
             }
             return instance;
         }

@@ -200,7 +200,7 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
 				InternalId = new Galtarix.CEBPM.DataLayer.Api.InternalId(sourceBinary.Id),
 				Length = sourceBinary.Length,
 				ContentReference = sourceBinary.ContentReference,
-				ContentSource = BinaryContentSource.CreateFromValue((ushort)sourceBinary.ContentSource),
+				ContentSource = BinaryContentSource.CreateFromValue(sourceBinary.ContentSource),
 				IsDeleted = false,
 				IsOrphan = false,
 				MimeType = sourceBinary.MimeType

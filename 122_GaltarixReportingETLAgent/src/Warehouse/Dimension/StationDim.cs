@@ -82,7 +82,7 @@ namespace Galtarix.Reporting.ETLAgent.Warehouse.Dimension
             // so older data never replaces newer.
             foreach (KeyValuePair<string, ISCDim> kvp in _registry)
             {
-                ISCDim scDim = (ISCDim)kvp.Value;
+                ISCDim scDim = kvp.Value;
                 IDimension dim = (IDimension)scDim;
                 IDataParameter[] parameters = dim.GetUpdateParameters(provider);
 
