@@ -109,7 +109,7 @@ Public Class clsMainSettings
                 For i = 0 To g_oProject.LanguagesCount - 1
                     ' we found our language ?
                     If value = GetLanguageEntry(g_oProject.GetLanguage(i)) Then
-                        _displayLanguage = CStr(value)
+                        _displayLanguage = value
                         g_oProject.ActiveLanguage = g_oProject.GetLanguage(i)
                         Exit For
                     End If

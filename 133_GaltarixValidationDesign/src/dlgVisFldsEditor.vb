@@ -176,7 +176,7 @@ Public Class dlgVisFldsEditor
                 End If
             Next
             If Not bOneVisible Then
-                MessageBox.Show(CStr(My.Resources.dlgVisFldsEditor_lng.AtLeastOneVisibile), m_sMsgBoxTitle)
+                MessageBox.Show(My.Resources.dlgVisFldsEditor_lng.AtLeastOneVisibile, m_sMsgBoxTitle)
                 e.Cell.Value = True
                 Exit Sub
             Else

@@ -148,7 +148,7 @@ Public Class frmColumnHeaders
 
     Private Sub Grid_ClickCellButton(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles Grid.ClickCellButton
 
-        Dim sColName As String = CStr(e.Cell.Row.Cells(COLHEADERNAME).Text)
+        Dim sColName As String = e.Cell.Row.Cells(COLHEADERNAME).Text
         Dim objColumnHeader As Galtarix.Validation.Design.ColumnHeader = ColumnHeadersObject.ColumnHeaders(sColName)
 
         ' Text still being typed in the cell is copied to the model before the translations dialog
@@ -164,7 +164,7 @@ Public Class frmColumnHeaders
 
     Private Sub ShowTranslations(ByVal row As Infragistics.Win.UltraWinGrid.UltraGridRow)
 
-        Dim sColName As String = CStr(row.Cells(COLHEADERNAME).Text)
+        Dim sColName As String = row.Cells(COLHEADERNAME).Text
         Dim objColumnHeader As Galtarix.Validation.Design.ColumnHeader = ColumnHeadersObject.ColumnHeaders(sColName)
         Dim localizations As Galtarix.Cascade.Project.CscLocalizations
 
@@ -196,7 +196,7 @@ Public Class frmColumnHeaders
         End If
 
         ' The row is matched to its model entry by the text in the name column.
-        Dim sColName As String = CStr(Grid.ActiveCell.Row.Cells(COLHEADERNAME).Text)
+        Dim sColName As String = Grid.ActiveCell.Row.Cells(COLHEADERNAME).Text
         Dim objColumnHeader As Galtarix.Validation.Design.ColumnHeader = ColumnHeadersObject.ColumnHeaders(sColName)
 
         objColumnHeader.DisplayName = Grid.ActiveCell.Text

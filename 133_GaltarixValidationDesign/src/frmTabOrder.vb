@@ -298,7 +298,7 @@ Public Class frmTabOrder
 		End If
 
 		' For group children the tag is the encoded group and item index, not a plain index.
-		RaiseEvent SelectionChanged(CType(CInt(Me.FieldList.ItemDataTag(Me.FieldList.ListIndex)), Integer), Me.FieldList.ItemDataString(Me.FieldList.ListIndex))
+		RaiseEvent SelectionChanged(CInt(Me.FieldList.ItemDataTag(Me.FieldList.ListIndex)), Me.FieldList.ItemDataString(Me.FieldList.ListIndex))
 
 	End Sub
 

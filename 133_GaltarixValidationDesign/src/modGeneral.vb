@@ -262,7 +262,7 @@ Friend Module modGeneral
                     ' Grows by one per match; counter is the next free index.
                     ReDim Preserve sReturn(counter)
                     newName = prj.Databases.Item(i).Name
-                    sReturn.SetValue(newName, CInt(counter))
+                    sReturn.SetValue(newName, counter)
                     counter += 1
                 End If
             Next i

@@ -504,7 +504,7 @@ Partial Public Class ctlVerification
                 If Not Me.m_oXDoc Is Nothing Then
                     ' Annotations are reloaded only when a page is current (index 0 or more).
                     If m_CurrentPage >= 0 Then
-                        AnnotationProvider1.SyncXDocToViewer(Me.m_oXDoc, CInt(Me.m_CurrentPage), False)
+                        AnnotationProvider1.SyncXDocToViewer(Me.m_oXDoc, Me.m_CurrentPage, False)
                     End If
                 End If
 
