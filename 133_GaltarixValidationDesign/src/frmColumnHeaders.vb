@@ -283,7 +283,7 @@ Public Class frmColumnHeaders
         Registry.RegistryAccessor.Instance().SetValue("SOFTWARE\Galtarix\Transformation\4.0\\" & REG_SECTIONSETTINGS, REG_DIALOGNAME & ".Height", CStr(Me.Size.Height))
         Registry.RegistryAccessor.Instance().SetValue("SOFTWARE\Galtarix\Transformation\4.0\\" & REG_SECTIONSETTINGS, REG_DIALOGNAME & ".Width", CStr(Me.Size.Width))
         ' Column 0 width is stored under ColKey and read back in Grid_InitializeLayout.
-        Registry.RegistryAccessor.Instance().SetValue("SOFTWARE\Galtarix\Transformation\4.0\\" & REG_SECTIONSETTINGS, REG_DIALOGNAME & ".ColKey", CStr(Grid.DisplayLayout.Bands(0).Columns(0).Width))
+        Registry.RegistryAccessor.Instance().SetValue("SOFTWARE\Galtarix\Transformation\4.0\\" & REG_SECTIONSETTINGS, REG_DIALOGNAME & ".ColKey", CStr(Grid.DisplayLayout.Bands(0).Columns(COLHEADERNAME).Width))
     End Sub
 
 #End Region
