@@ -157,8 +157,8 @@ namespace Galtarix.Reporting.Integration.Internal
 			}
 			// One thread per 100 messages, plus one: 250 messages gives 3, capped at ThreadsCount
 			// (10).
-			int num = numMessages / 100 + 1;
-			int num2 = 0;
+			int sendersWanted = numMessages / 100 + 1;
+			int sendersStarted = 0;
 			if (EvStopped.WaitOne(0))
 			{
 				return 0;
@@ -173,7 +173,7 @@ namespace Galtarix.Reporting.Integration.Internal
 				{
 					InitializeSenders();
 				}
-				for (int i = 0; i < ThreadsCount && i < num; i++)
+				for (int i = 0; i < ThreadsCount && i < sendersWanted; i++)
 				{
 					// Only empty or finished slots get a new thread, so live senders are never
 					// duplicated; the return value counts only new ones.
@@ -184,15 +184,15 @@ namespace Galtarix.Reporting.Integration.Internal
 							Runnable.BgSender((BgSenderParams)o);
 						});
 						_senders[i].Start(CreateSenderParameter(i, EvStopped));
-						num2++;
+						sendersStarted++;
 					}
 				}
 			}
-			if (num2 > 0)
+			if (sendersStarted > 0)
 			{
-				Reporting.Logger.LogDebug(typeof(BgProcessing), $"restarted {num2} senders (total: {num})");
+				Reporting.Logger.LogDebug(typeof(BgProcessing), $"restarted {sendersStarted} senders (total: {sendersWanted})");
 			}
-			return num2;
+			return sendersStarted;
 		}
 
 		public virtual void CleanUp()
