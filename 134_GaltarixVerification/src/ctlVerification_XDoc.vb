@@ -156,21 +156,21 @@ Partial Public Class ctlVerification
 
         Dim iReturn As Boolean
 
-        Dim b1, b2, b3 As Integer
+        Dim iNoControl, iFolderControl, iNoOrFolderControl As Integer
 
         Dim bCompX As Boolean
 
         bCompX = c Is Nothing
 
-        b1 = If(bCompX, 1, 0)
+        iNoControl = If(bCompX, 1, 0)
 
         If c Is Nothing Then
-            b2 = 0
+            iFolderControl = 0
         Else
-            b2 = If(c.Name.StartsWith("§$§FOLDER"), 1, 0)
+            iFolderControl = If(c.Name.StartsWith("§$§FOLDER"), 1, 0)
         End If
 
-        b3 = b1 Or b2
+        iNoOrFolderControl = iNoControl Or iFolderControl
 
         Return iReturn
     End Function
