@@ -311,22 +311,22 @@ namespace ServiceConfiguration
 		}
 
 		/// <summary>
-		/// Picks the message by which flags are set. Scheduler only gives text1, learning service
-		/// only gives text2, both give text3, and neither gives an empty string.
+		/// Picks the message by which flags are set. Scheduler only gives schedulerText, learning service
+		/// only gives kbLearningText, both give bothText, and neither gives an empty string.
 		/// </summary>
-		private string GetRestartText(string text1, string text2, string text3)
+		private string GetRestartText(string schedulerText, string kbLearningText, string bothText)
 		{
 			if (_restartServerScheduler && !_restartKblService)
 			{
-				return text1;
+				return schedulerText;
 			}
 			if (!_restartServerScheduler && _restartKblService)
 			{
-				return text2;
+				return kbLearningText;
 			}
 			if (_restartServerScheduler)
 			{
-				return text3;
+				return bothText;
 			}
 			return string.Empty;
 		}
