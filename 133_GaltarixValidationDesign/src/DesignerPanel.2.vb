@@ -81,10 +81,10 @@ Partial Public Class DesignerPanel
         iScrollPos = Me.AutoScrollPosition.Y
 
         ' Get the active tab of the target panel or clear it
-        Dim oTab As CscValidationTab = DirectCast(oDP.GetTab(), CscValidationTab)
+        Dim oTab As CscValidationTab = oDP.GetTab()
 
         ' Get the active group of the target panel or clear it.
-        Dim oGroup As CscValidationGroup = DirectCast(oDP.GetGroup(), CscValidationGroup)
+        Dim oGroup As CscValidationGroup = oDP.GetGroup()
 
         ' The target keeps Top|Left anchoring while items are added; ResumeAnchoring at the
         ' end restores each item's stored anchoring.
@@ -327,14 +327,14 @@ Partial Public Class DesignerPanel
 
         For Each oControl As Control In Me.Controls
             If (IsButton(oControl)) Then
-                oControl.Anchor = CType(DirectCast(DirectCast(oControl, ValButton).GetValidationButton(), CscValidationButton).Anchoring, AnchorStyles)
+                oControl.Anchor = CType(DirectCast(oControl, ValButton).GetValidationButton().Anchoring, AnchorStyles)
             ElseIf (IsField(oControl)) Then
-                oControl.Anchor = CType(DirectCast(DirectCast(oControl, ValField).GetValidationField(), CscValidationField).Anchoring, AnchorStyles)
+                oControl.Anchor = CType(DirectCast(oControl, ValField).GetValidationField().Anchoring, AnchorStyles)
             ElseIf (IsTable(oControl)) Then
                 Dim oValTable = DirectCast(oControl, ValGrid)
                 ' Decided once per table; TableSizeInitialized is set below, so later calls
                 ' just apply the stored value.
-                If Not DirectCast(oValTable.GetValidationTable(), CscValidationTable).TableSizeInitialized Then
+                If Not oValTable.GetValidationTable().TableSizeInitialized Then
                     ' If the table is near the bottom of the viewable window, do not stick it to the bottom of the designer panel
                     ' otherwise the user cannot size it except by scrolling down
                     If (oValTable.Top - Me.AutoScrollPosition.Y > m_ParentSize.Height - 100) Then
@@ -344,18 +344,18 @@ Partial Public Class DesignerPanel
                         CType(oValTable.GetValidationTable(), CscValidationTable).Anchoring = CInt(AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right)
                         oValTable.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
                     Else
-                        oValTable.Anchor = CType(DirectCast(oValTable.GetValidationTable(), CscValidationTable).Anchoring, AnchorStyles)
+                        oValTable.Anchor = CType(oValTable.GetValidationTable().Anchoring, AnchorStyles)
                     End If
                     DirectCast(oValTable.GetValidationTable(), CscValidationTable).TableSizeInitialized = True
                 Else
-                    oValTable.Anchor = CType(DirectCast(oValTable.GetValidationTable(), CscValidationTable).Anchoring, AnchorStyles)
+                    oValTable.Anchor = CType(oValTable.GetValidationTable().Anchoring, AnchorStyles)
                 End If
             ElseIf (IsGroup(oControl)) Then
-                oControl.Anchor = CType(DirectCast(DirectCast(oControl, ValGroup).GetValidationGroup(), CscValidationGroup).Anchoring, AnchorStyles)
+                oControl.Anchor = CType(DirectCast(oControl, ValGroup).GetValidationGroup().Anchoring, AnchorStyles)
             ElseIf (IsLabel(oControl)) Then
-                oControl.Anchor = CType(DirectCast(DirectCast(oControl, ValLabel).GetValidationLabel(), CscValidationLabel).Anchoring, AnchorStyles)
+                oControl.Anchor = CType(DirectCast(oControl, ValLabel).GetValidationLabel().Anchoring, AnchorStyles)
             ElseIf (IsViewer(oControl)) Then
-                oControl.Anchor = CType(DirectCast(DirectCast(oControl, ValViewer).GetValidationViewer(), CscValidationViewer).Anchoring, AnchorStyles)
+                oControl.Anchor = CType(DirectCast(oControl, ValViewer).GetValidationViewer().Anchoring, AnchorStyles)
             End If
         Next
 

@@ -78,7 +78,7 @@ Partial Public Class DesignerPanel
 					Else
 						index = m_oValForm.ActiveTabIndex
 					End If
-					Dim buttonToolLoop0 As ButtonTool = New ButtonTool("FromGroup" & DirectCast(m_oValGroup, CscValidationGroup).Index.ToString & "MoveToTabTool_" & index.ToString)
+					Dim buttonToolLoop0 As ButtonTool = New ButtonTool("FromGroup" & m_oValGroup.Index.ToString & "MoveToTabTool_" & index.ToString)
 					buttonToolLoop0.SharedProps.Caption = m_oResMgr.GetString("TOOL_MoveOutOfGroup")
 					m_oToolbarManager.Tools.AddRange(New ToolBase() {buttonToolLoop0})
 					popMoveToTab.Tools.AddRange(New ToolBase() {buttonToolLoop0})
@@ -86,7 +86,7 @@ Partial Public Class DesignerPanel
 						Dim buttonToolLoop As ButtonTool
 						Dim i As Integer
 						For i = 0 To m_oValForm.ValidationTabs.Count - 1
-							buttonToolLoop = New ButtonTool("FromGroup" & DirectCast(m_oValGroup, CscValidationGroup).Index.ToString & "MoveToTabTool_" & i.ToString)
+							buttonToolLoop = New ButtonTool("FromGroup" & m_oValGroup.Index.ToString & "MoveToTabTool_" & i.ToString)
 							' The active tab is skipped here because the move-out entry above
 							' already names it.
 							If i <> m_oValForm.ActiveTabIndex Then
@@ -105,10 +105,10 @@ Partial Public Class DesignerPanel
 								If Not SelectionContainsGroup() And Not SelectionContainsTable() Then
 									' The group's own entry is skipped by Name, so any group
 									' sharing that name is skipped too.
-									If DirectCast(m_oValGroup, CscValidationGroup).Name <> DirectCast(m_oValForm.ValidationTabs.ItemByIndex(j).ValidationGroups.ItemByIndex(i), CscValidationGroup).Name Then
+									If m_oValGroup.Name <> DirectCast(m_oValForm.ValidationTabs.ItemByIndex(j).ValidationGroups.ItemByIndex(i), CscValidationGroup).Name Then
 										' Group 3 moving to group 2 on tab 0 gives
 										' "FromGroup3MoveToTabTool_0MoveToGroupTool_2".
-										buttonToolLoop2 = New ButtonTool("FromGroup" & DirectCast(m_oValGroup, CscValidationGroup).Index.ToString & "MoveToTabTool_" & j.ToString & "MoveToGroupTool_" & i.ToString)
+										buttonToolLoop2 = New ButtonTool("FromGroup" & m_oValGroup.Index.ToString & "MoveToTabTool_" & j.ToString & "MoveToGroupTool_" & i.ToString)
 										buttonToolLoop2.SharedProps.Caption = String.Format(m_oResMgr.GetString("TOOL_MoveToGroup"), DirectCast(m_oValForm.ValidationTabs.ItemByIndex(j).ValidationGroups.ItemByIndex(i), CscValidationGroup).Name, DirectCast(m_oValForm.ValidationTabs.ItemByIndex(j), CscValidationTab).Text)
 										m_oToolbarManager.Tools.AddRange(New ToolBase() {buttonToolLoop2})
 										popMoveToTab.Tools.AddRange(New ToolBase() {buttonToolLoop2})
@@ -123,8 +123,8 @@ Partial Public Class DesignerPanel
 							' Unlike the tab groups above, only a selected group blocks these
 							' entries; a selected table does not.
 							If Not SelectionContainsGroup() Then
-								If DirectCast(m_oValGroup, CscValidationGroup).Name <> DirectCast(DirectCast(m_oFolder.FolderValidationPanel, CscFolderValidationPanel).ValidationGroups, CscValidationGroups).ItemByIndex(i).Name Then
-									buttonToolLoop0 = New ButtonTool("FromGroup" & DirectCast(m_oValGroup, CscValidationGroup).Index.ToString & "MoveToGroupTool_" & i.ToString)
+								If m_oValGroup.Name <> DirectCast(DirectCast(m_oFolder.FolderValidationPanel, CscFolderValidationPanel).ValidationGroups, CscValidationGroups).ItemByIndex(i).Name Then
+									buttonToolLoop0 = New ButtonTool("FromGroup" & m_oValGroup.Index.ToString & "MoveToGroupTool_" & i.ToString)
 									buttonToolLoop0.SharedProps.Caption = String.Format(m_oResMgr.GetString("TOOL_MoveToGroup"), DirectCast(DirectCast(m_oFolder.FolderValidationPanel, CscFolderValidationPanel).ValidationGroups, CscValidationGroups).ItemByIndex(i).Name)
 									m_oToolbarManager.Tools.AddRange(New ToolBase() {buttonToolLoop0})
 									popMoveToTab.Tools.AddRange(New ToolBase() {buttonToolLoop0})
@@ -407,7 +407,7 @@ Partial Public Class DesignerPanel
 		Next
 		' With no hits TableSelected is Nothing, and AndAlso skips the call on it. A single table
 		' with auto-fitting columns also gives Nothing.
-		If hits = 1 AndAlso Not DirectCast(TableSelected.GetValidationTable(), CscValidationTable).AutoFittingColumns Then
+		If hits = 1 AndAlso Not TableSelected.GetValidationTable().AutoFittingColumns Then
 			Return TableSelected
 		Else
 			Return Nothing

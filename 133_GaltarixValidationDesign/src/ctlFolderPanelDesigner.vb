@@ -217,7 +217,7 @@ Public Class ctlFolderPanelDesigner
         newsettings.PropertyCommands.ItemByName("Anchoring").Visible = False
 
         Dim oVField As ValField = c
-        newsettings.InitFromValidationField(_cscProject, CType(oVField, ValField), Nothing)
+        newsettings.InitFromValidationField(_cscProject, oVField, Nothing)
         Return newsettings
 
     End Function

@@ -87,7 +87,7 @@ Partial Public Class ctlVerification
         m_bProcessingDocumentLoadedEvent = True
 
         Try
-            m_oVerificationForm.ScriptFireDocumentLoaded(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument))
+            m_oVerificationForm.ScriptFireDocumentLoaded(m_oXDoc)
         Catch ue As Exception
             MsgBox(ue.Message, MsgBoxStyle.Exclamation, Main.m_sMsgBoxTitle)
         End Try
@@ -108,7 +108,7 @@ Partial Public Class ctlVerification
                 ' folder field leaves oNextFocusField unchanged.
                 If oNextFocusField.OwnerType <> CscValidationItemOwnerType.CscVIOwnerDocType Then Exit Try
 
-                m_oVerificationForm.ScriptFireBeforeFieldGetFocus(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), "", sName)
+                m_oVerificationForm.ScriptFireBeforeFieldGetFocus(m_oXDoc, "", sName)
                 ' oNextFocusField is replaced with the document field currently named sName, so
                 ' the caller gets the item the lookup returns after the script ran.
                 oNextFocusField = m_oXDoc.Fields.ItemByName(sName)
@@ -117,7 +117,7 @@ Partial Public Class ctlVerification
                     ' Fires only when moving from a document field to another document field or to
                     ' no field. Moves into or out of folder fields never reach the script.
                     If oNextFocusField Is Nothing OrElse oNextFocusField.OwnerType = CscValidationItemOwnerType.CscVIOwnerDocType Then
-                        m_oVerificationForm.ScriptFireBeforeFieldGetFocus(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), oLastFocusField.Name, sName)
+                        m_oVerificationForm.ScriptFireBeforeFieldGetFocus(m_oXDoc, oLastFocusField.Name, sName)
                         oNextFocusField = m_oXDoc.Fields.ItemByName(sName)
                     End If
                 End If
@@ -141,9 +141,9 @@ Partial Public Class ctlVerification
                 Case CscValidationItemOwnerType.CscVIOwnerDocType
                     ' The cast goes through Object, so it is checked at run time. An item of
                     ' another class raises InvalidCastException, which the Catch reports.
-                    m_oVerificationForm.ScriptFireAfterFieldConfirmed(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXDocField))
+                    m_oVerificationForm.ScriptFireAfterFieldConfirmed(m_oXDoc, CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXDocField))
                 Case CscValidationItemOwnerType.CscVIOwnerFolderType
-                    m_oFolderPanel.ScriptFireAfterFieldConfirmed(CType(m_oXFolder, Galtarix.Cascade.XDoc.CscXFolder), CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXFolderField))
+                    m_oFolderPanel.ScriptFireAfterFieldConfirmed(m_oXFolder, CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXFolderField))
             End Select
         Catch ue As Exception
             MsgBox(ue.Message, MsgBoxStyle.Exclamation, Main.m_sMsgBoxTitle)
@@ -167,9 +167,9 @@ Partial Public Class ctlVerification
         Try
             Select Case oVerItem.OwnerType
                 Case CscValidationItemOwnerType.CscVIOwnerDocType
-                    m_oVerificationForm.ScriptFireAfterFieldChanged(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXDocField))
+                    m_oVerificationForm.ScriptFireAfterFieldChanged(m_oXDoc, CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXDocField))
                 Case CscValidationItemOwnerType.CscVIOwnerFolderType
-                    m_oFolderPanel.ScriptFireAfterFieldChanged(CType(m_oXFolder, Galtarix.Cascade.XDoc.CscXFolder), CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXFolderField))
+                    m_oFolderPanel.ScriptFireAfterFieldChanged(m_oXFolder, CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXFolderField))
             End Select
         Catch ue As Exception
             MsgBox(ue.Message, MsgBoxStyle.Exclamation, Main.m_sMsgBoxTitle)
@@ -190,9 +190,9 @@ Partial Public Class ctlVerification
         Try
             Select Case oVerItem.OwnerType
                 Case CscValidationItemOwnerType.CscVIOwnerDocType
-                    m_oVerificationForm.ScriptFireFieldGotFocus(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXDocField))
+                    m_oVerificationForm.ScriptFireFieldGotFocus(m_oXDoc, CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXDocField))
                 Case CscValidationItemOwnerType.CscVIOwnerFolderType
-                    m_oFolderPanel.ScriptFireFieldGotFocus(CType(m_oXFolder, Galtarix.Cascade.XDoc.CscXFolder), CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXFolderField))
+                    m_oFolderPanel.ScriptFireFieldGotFocus(m_oXFolder, CType(CType(oVerItem, Object), Galtarix.Cascade.XDoc.CscXFolderField))
             End Select
         Catch ue As Exception
             MsgBox(ue.Message, MsgBoxStyle.Exclamation, Main.m_sMsgBoxTitle)
@@ -208,7 +208,7 @@ Partial Public Class ctlVerification
 
         m_bProcessingFireFolderLoadedEvent = True
         Try
-            m_oFolderPanel.ScriptFireFolderLoaded(CType(m_oXFolder, Galtarix.Cascade.XDoc.CscXFolder))
+            m_oFolderPanel.ScriptFireFolderLoaded(m_oXFolder)
         Catch ue As Exception
             MsgBox(ue.Message, MsgBoxStyle.Exclamation, Main.m_sMsgBoxTitle)
         End Try
@@ -221,7 +221,7 @@ Partial Public Class ctlVerification
 
         m_bProcessingFireAnnotationSavedEvent = True
         Try
-            m_oProj.RaiseEventAnnotationSaved(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), p_iAntIndex)
+            m_oProj.RaiseEventAnnotationSaved(m_oXDoc, p_iAntIndex)
             ' Syncs after the project event, so any annotation changes made by handlers are drawn
             ' on m_CurrentPage. If the event throws, the sync is skipped.
             AnnotationProvider1.SyncXDocToViewer(m_oXDoc, m_CurrentPage, False)
@@ -238,7 +238,7 @@ Partial Public Class ctlVerification
 
         m_bProcessingFireAnnotationCreatedEvent = True
         Try
-            m_oProj.RaiseEventAnnotationCreated(CType(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument), p_iAntIndex)
+            m_oProj.RaiseEventAnnotationCreated(m_oXDoc, p_iAntIndex)
             ' Syncs after the project event, so any annotation changes made by handlers are drawn
             ' on m_CurrentPage. If the event throws, the sync is skipped.
             AnnotationProvider1.SyncXDocToViewer(m_oXDoc, m_CurrentPage, False)

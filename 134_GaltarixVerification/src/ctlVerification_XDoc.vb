@@ -853,7 +853,7 @@ Partial Public Class ctlVerification
         ' Only the counts are compared. Fields are re-initialised with existing values kept
         ' when the class and the XDoc disagree in number.
         If m_oClass.Fields.Count <> m_oXDoc.Fields.Count Then
-            m_oClass.InitializeXDocFieldsPreserve(DirectCast(m_oXDoc, Galtarix.Cascade.XDoc.CscXDocument))
+            m_oClass.InitializeXDocFieldsPreserve(m_oXDoc)
         End If
     End Sub
 
