@@ -256,37 +256,37 @@ Public Class dlgFieldsEditor
   ''' Marks mapped fields bold in the grid
   ''' </summary>
   Private Sub MappingGrid_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs) Handles MappingGrid.InitializeRow
-    Dim field As String = e.Row.Cells(0).Value.ToString()
+    Dim field As String = e.Row.Cells(COL_DESTINATION_FIELD).Value.ToString()
     ' A destination whose Destinations value is True is shown bold.
-    If MappingObject.Destinations(field) Then e.Row.Cells(0).Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
+    If MappingObject.Destinations(field) Then e.Row.Cells(COL_DESTINATION_FIELD).Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
   End Sub
 
   Private Sub MappingGrid_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles MappingGrid.InitializeLayout
     Dim band As Infragistics.Win.UltraWinGrid.UltraGridBand = e.Layout.Bands(0)
-    band.Columns(0).Header.Caption = My.Resources.dlgFieldsEditor_lng.Destination
-    band.Columns(0).Header.ToolTipText = My.Resources.dlgFieldsEditor_lng.Destination_tooltip
-    band.Columns(1).Header.Caption = My.Resources.dlgFieldsEditor_lng.Source
-    band.Columns(1).Header.ToolTipText = My.Resources.dlgFieldsEditor_lng.Source_tooltip
-    band.Columns(2).Header.Caption = My.Resources.dlgFieldsEditor_lng.InitQuery
-    band.Columns(2).Header.ToolTipText = My.Resources.dlgFieldsEditor_lng.InitQuery_tooltip
-    band.Columns(3).Header.Caption = My.Resources.dlgFieldsEditor_lng.InitQueryForAllColumn
-    band.Columns(3).Header.ToolTipText = My.Resources.dlgFieldsEditor_lng.InitQueryForAllColumn_tooltip
+    band.Columns(COL_DESTINATION_FIELD).Header.Caption = My.Resources.dlgFieldsEditor_lng.Destination
+    band.Columns(COL_DESTINATION_FIELD).Header.ToolTipText = My.Resources.dlgFieldsEditor_lng.Destination_tooltip
+    band.Columns(COL_SOURCE).Header.Caption = My.Resources.dlgFieldsEditor_lng.Source
+    band.Columns(COL_SOURCE).Header.ToolTipText = My.Resources.dlgFieldsEditor_lng.Source_tooltip
+    band.Columns(COL_IMMEDIATE_SEARCH).Header.Caption = My.Resources.dlgFieldsEditor_lng.InitQuery
+    band.Columns(COL_IMMEDIATE_SEARCH).Header.ToolTipText = My.Resources.dlgFieldsEditor_lng.InitQuery_tooltip
+    band.Columns(COL_IMMEDIATE_SEARCH_FOR_ALL_COLUMNS).Header.Caption = My.Resources.dlgFieldsEditor_lng.InitQueryForAllColumn
+    band.Columns(COL_IMMEDIATE_SEARCH_FOR_ALL_COLUMNS).Header.ToolTipText = My.Resources.dlgFieldsEditor_lng.InitQueryForAllColumn_tooltip
     ' Destinations are fixed. Sources can only be picked from cmbSources, which also holds an
     ' empty entry for clearing.
-    band.Columns(0).CellActivation = Infragistics.Win.UltraWinGrid.Activation.Disabled
-    band.Columns(1).EditorComponent = cmbSources
-    band.Columns(1).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DropDownList
-    band.Columns(1).ButtonDisplayStyle = Infragistics.Win.UltraWinGrid.ButtonDisplayStyle.Always
+    band.Columns(COL_DESTINATION_FIELD).CellActivation = Infragistics.Win.UltraWinGrid.Activation.Disabled
+    band.Columns(COL_SOURCE).EditorComponent = cmbSources
+    band.Columns(COL_SOURCE).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DropDownList
+    band.Columns(COL_SOURCE).ButtonDisplayStyle = Infragistics.Win.UltraWinGrid.ButtonDisplayStyle.Always
     ' Without immediate search, both flag columns and the group box are hidden and the check box
     ' is cleared. The all-columns column and the mode buttons appear only for relational lookups.
     If Not (MappingObject.ShowImmediateSearch) Then
-      band.Columns(2).Hidden = True
-      band.Columns(3).Hidden = True
+      band.Columns(COL_IMMEDIATE_SEARCH).Hidden = True
+      band.Columns(COL_IMMEDIATE_SEARCH_FOR_ALL_COLUMNS).Hidden = True
       chkImmediateSearch.Checked = False
       ugbImmediateSearch.Visible = False
     Else
-      band.Columns(2).Hidden = False
-      band.Columns(3).Hidden = Not (MappingObject.DbLookupConnectionType = CscDBLookupConnectionType.DBLookupRelationalDB)
+      band.Columns(COL_IMMEDIATE_SEARCH).Hidden = False
+      band.Columns(COL_IMMEDIATE_SEARCH_FOR_ALL_COLUMNS).Hidden = Not (MappingObject.DbLookupConnectionType = CscDBLookupConnectionType.DBLookupRelationalDB)
       ugbImmediateSearch.Visible = True
       Dim isRelationalDB As Boolean = MappingObject.DbLookupConnectionType = CscDBLookupConnectionType.DBLookupRelationalDB
       lblSearchMode.Visible = isRelationalDB
