@@ -54,14 +54,14 @@ Public Class ctlInvoiceAdvanced
         Me.tbEvalConf.Value = CInt(m_oDateLoc.EvalConfidence * 100)
         Me.txtEvalConf.Text = (m_oDateLoc.EvalConfidence * 100).ToString
 
-        Me.optTrainingType.Items(0).DisplayText = CStr(m_oResMgr.GetString("TTGeneral"))
-        Me.optTrainingType.Items(1).DisplayText = CStr(m_oResMgr.GetString("TTSpecific"))
-        Me.optTrainingType.Items(2).DisplayText = CStr(m_oResMgr.GetString("TTBoth"))
+        Me.optTrainingType.Items(0).DisplayText = m_oResMgr.GetString("TTGeneral")
+        Me.optTrainingType.Items(1).DisplayText = m_oResMgr.GetString("TTSpecific")
+        Me.optTrainingType.Items(2).DisplayText = m_oResMgr.GetString("TTBoth")
         ' Item order (general, specific, both) must match the CscIGLTrainingType values, because
         ' the index is cast straight to and from the enum.
         Me.optTrainingType.CheckedIndex = CInt(m_oDateLoc.TrainingType)
         FillDictionaryCombobox()
-        Me.UltraToolTipManager1.SetUltraToolTip(Me.cmbWeakKeywordDict, New UltraToolTipInfo(CStr(m_oResMgr.GetString("TTWeakKeywords")), ToolTipImage.Info, CStr(m_oResMgr.GetString("TTWeakKeywordTitle")), DefaultableBoolean.True))
+        Me.UltraToolTipManager1.SetUltraToolTip(Me.cmbWeakKeywordDict, New UltraToolTipInfo(m_oResMgr.GetString("TTWeakKeywords"), ToolTipImage.Info, m_oResMgr.GetString("TTWeakKeywordTitle"), DefaultableBoolean.True))
         Me.UltraToolTipManager1.Enabled = False
 
         m_bInitializing = False
@@ -78,7 +78,7 @@ Public Class ctlInvoiceAdvanced
 
         Me.cmbWeakKeywordDict.Items.Clear()
 
-        Me.cmbWeakKeywordDict.Items.Add(CStr(m_oResMgr.GetString("NoDictionary")))
+        Me.cmbWeakKeywordDict.Items.Add(m_oResMgr.GetString("NoDictionary"))
 
         iEntries = m_oProject.Dictionaries.Count - 1
         For i = 0 To iEntries
@@ -215,7 +215,7 @@ Public Class ctlInvoiceAdvanced
         If Not m_bInitializing Then
             ' Compares by display text, so a dictionary named like the localized "no dictionary"
             ' entry is stored as empty.
-            If Me.cmbWeakKeywordDict.Text = CStr(m_oResMgr.GetString("NoDictionary")) Then
+            If Me.cmbWeakKeywordDict.Text = m_oResMgr.GetString("NoDictionary") Then
                 m_oDateLoc.WeakKeywordDictionary = ""
             Else
                 m_oDateLoc.WeakKeywordDictionary = Me.cmbWeakKeywordDict.Text

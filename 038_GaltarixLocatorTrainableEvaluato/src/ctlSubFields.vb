@@ -143,7 +143,7 @@ Public Class ctlSubFields
 
         Dim rowindex = e.Cell.Row.Index
         If e.Cell.Column.Key = COLKEY_INPUTLOCATOR Then
-            Dim inputLocator = CStr(gridSubfields.ActiveCell.Text)
+            Dim inputLocator = gridSubfields.ActiveCell.Text
             If GetInputLocator(rowindex) <> inputLocator Then
                 SetInputLocator(rowindex, inputLocator)
                 RaiseEventModified()

@@ -1333,7 +1333,7 @@ Public Class ctlLocFormatDef
     ''' SetUseForAllFormatDefinitions, one message appears per refused row.
     ''' </summary>
     Private Sub SetUseForFormatDefinition(ByVal cell As Infragistics.Win.UltraWinTree.UltraTreeNodeCell, ByVal useFlag As Boolean)
-        cell.Value = CType(useFlag, Boolean)
+        cell.Value = useFlag
         With CType(_locatorDef.LocatorMethod, CscFormatLocator)
             Dim formatDefinition As CscFormatDefinition = .FormatDefinitions()(cell.Node.Index)
             formatDefinition.Enabled = CType(cell.Value, Boolean)
@@ -1501,9 +1501,9 @@ Public Class ctlLocFormatDef
                 Dim ptTree As Point = Tree.PointToScreen(header.Rect.Location)
                 If header.ChildElements.Count <> 0 AndAlso header.ChildElements(0).GetType().Name = "ImageUIElement" Then
                     With CType(header.ChildElements(0), Infragistics.Win.ImageUIElement)
-                        Dim sTitle As String = CType(.Image, Image).Tag.ToString
+                        Dim sTitle As String = .Image.Tag.ToString
                         Dim sText As String = String.Empty
-                        Select Case CStr(CType(.Image, Image).Tag)
+                        Select Case CStr(.Image.Tag)
                             Case My.Resources.dlgLocFormat_lng.Col_Use
                                 sText = My.Resources.dlgLocFormat_lng.ToolTipText_Col_Use
                             Case My.Resources.dlgLocFormat_lng.Col_WholeWord

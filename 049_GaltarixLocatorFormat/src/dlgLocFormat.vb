@@ -234,7 +234,7 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
       _cscClass.Locate(_xDocument, _locatorDef.Index)
       _viewer.CurrentLocatorIndex = _locatorDef.Index
       _viewer.HighlightKeywords = True
-      CtlLocatorTest1.DisplayAlternatives(_viewer, _locatorDef, DirectCast(_xDocument.Locators.ItemByName(_locatorDef.Name), Galtarix.Cascade.XDoc.CscXDocField))
+      CtlLocatorTest1.DisplayAlternatives(_viewer, _locatorDef, _xDocument.Locators.ItemByName(_locatorDef.Name))
     Catch ex As System.Exception
       Cursor = Cursors.Default
       dlgErrorMessage.ShowErrorEx(ex, Me, AppTitle, "")
@@ -310,7 +310,7 @@ Private Const REG_LOCNAME As String = "LocFormatLoc"
         CtlLocatorRegions1.Deactivate()
         If _xDocument Is Nothing Then Exit Sub
         If _xDocument.Locators.Exists(_locatorDef.Name) Then
-          CtlLocatorTest1.DisplayAlternatives(_viewer, _locatorDef, DirectCast(_xDocument.Locators.ItemByName(_locatorDef.Name), Galtarix.Cascade.XDoc.CscXDocField))
+          CtlLocatorTest1.DisplayAlternatives(_viewer, _locatorDef, _xDocument.Locators.ItemByName(_locatorDef.Name))
         End If
     End Select
 

@@ -74,7 +74,7 @@ Public Class ctlOCRMappingGrid
         nNumOfLocators = 0
         If Not IsNothing(s) Then
             For i = 0 To s.Count - 1
-                Dim strFieldName As String = CType(s(i), String)
+                Dim strFieldName As String = s(i)
                 Dim locDef As CscLocatorDef
                 locDef = oClass.Locators.ItemByName(strFieldName)
                 ' This first pass only counts entries so the array can be sized once. A locator
@@ -93,7 +93,7 @@ Public Class ctlOCRMappingGrid
             ' Filling starts after the no-locator entry.
             nNumOfLocators = 1
             For i = 0 To s.Count - 1
-                Dim strFieldName As String = CType(s(i), String)
+                Dim strFieldName As String = s(i)
                 Dim locDef As CscLocatorDef
                 locDef = oClass.Locators.ItemByName(strFieldName)
                 If locDef.SubFieldCount > 0 Then 'Account number , Account number.aa, Account number.bb
@@ -146,7 +146,7 @@ Public Class ctlOCRMappingGrid
             nSuffix = nSuffix + 1
         End While
         OCRMappingGrid.Rows(dt.Tables(0).Rows.Count - 1).Cells(2).Value = sFieldName & nSuffix.ToString
-        Dim confidence As Double = CDbl(0.5)
+        Dim confidence As Double = 0.5
         m_Locs1Confidence.Add(confidence)
         m_Locs2Confidence.Add(confidence)
         ' Same defaults as GetDataSource uses when nothing is saved.
@@ -337,7 +337,7 @@ Public Class ctlOCRMappingGrid
             txtMinConfLoc2.Text = "50"
             ' Index 1 is the medium item, matching the OCRVotingEval_Medium stored below.
             optEvaluationType.CheckedIndex = 1
-            Dim confidence As Double = CDbl(0.5)
+            Dim confidence As Double = 0.5
             m_Locs1Confidence.Add(confidence)
             m_Locs2Confidence.Add(confidence)
             m_EvaluationTypes.Add(CscOCRVotingEvalType.OCRVotingEval_Medium)
@@ -404,10 +404,10 @@ Public Class ctlOCRMappingGrid
         Dim bWasUpdating As Boolean = m_UpdateData
         m_bDuringLoad = True
         m_UpdateData = True
-        confidence = CDbl(m_Locs1Confidence(OCRMappingGrid.Selected.Rows(0).Index))
+        confidence = m_Locs1Confidence(OCRMappingGrid.Selected.Rows(0).Index)
         tbMinConfLoc1.Value = CInt(confidence * 100)
         txtMinConfLoc1.Text = (confidence * 100).ToString
-        confidence = CDbl(m_Locs2Confidence(OCRMappingGrid.Selected.Rows(0).Index))
+        confidence = m_Locs2Confidence(OCRMappingGrid.Selected.Rows(0).Index)
         tbMinConfLoc2.Value = CInt(confidence * 100)
         txtMinConfLoc2.Text = (confidence * 100).ToString
         optEvaluationType.CheckedIndex = CInt(m_EvaluationTypes(OCRMappingGrid.Selected.Rows(0).Index))
@@ -443,7 +443,7 @@ Public Class ctlOCRMappingGrid
                     ' Convert.ToInt32 rounds halves to even: "62.5" sets the slider to 62 and
                     ' stores 0.62. The stored value follows the slider, not the typed decimals.
                     tbMinConfLoc1.Value = Convert.ToInt32(i)
-                    Dim confidence As Double = CDbl(tbMinConfLoc1.Value / 100)
+                    Dim confidence As Double = tbMinConfLoc1.Value / 100
                     m_Locs1Confidence(OCRMappingGrid.Selected.Rows(0).Index) = confidence
                     SetModified()
                 End If
@@ -471,7 +471,7 @@ Public Class ctlOCRMappingGrid
                 If (bOk) Then
                     ErrorProvider1.SetError(txtMinConfLoc2, "")
                     tbMinConfLoc2.Value = Convert.ToInt32(i)
-                    Dim confidence As Double = CDbl(tbMinConfLoc2.Value / 100)
+                    Dim confidence As Double = tbMinConfLoc2.Value / 100
                     m_Locs2Confidence(OCRMappingGrid.Selected.Rows(0).Index) = confidence
                     SetModified()
                 End If
@@ -491,7 +491,7 @@ Public Class ctlOCRMappingGrid
         If Not m_bDuringLoad Then
             m_bDuringLoad = True
             txtMinConfLoc1.Text = tbMinConfLoc1.Value.ToString
-            Dim confidence As Double = CDbl(tbMinConfLoc1.Value / 100)
+            Dim confidence As Double = tbMinConfLoc1.Value / 100
             m_Locs1Confidence(OCRMappingGrid.Selected.Rows(0).Index) = confidence
             ErrorProvider1.SetError(txtMinConfLoc1, "")
 
@@ -508,7 +508,7 @@ Public Class ctlOCRMappingGrid
         If Not m_bDuringLoad Then
             m_bDuringLoad = True
             txtMinConfLoc2.Text = tbMinConfLoc2.Value.ToString
-            Dim confidence As Double = CDbl(tbMinConfLoc2.Value / 100)
+            Dim confidence As Double = tbMinConfLoc2.Value / 100
             m_Locs2Confidence(OCRMappingGrid.Selected.Rows(0).Index) = confidence
             ErrorProvider1.SetError(txtMinConfLoc2, "")
 

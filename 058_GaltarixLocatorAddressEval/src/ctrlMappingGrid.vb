@@ -343,9 +343,9 @@ Public Class ctrlMappingGrid
         '*              in the GUI is different from the values stored in the DB
         '*************************************************************************************************
         Me.m_strFieldNames = arrFieldNames
-        Dim nFieldTypeArr(CType(Me.m_strFieldNames.GetLength(0) - 1, Integer)) As Integer
+        Dim nFieldTypeArr(Me.m_strFieldNames.GetLength(0) - 1) As Integer
         Dim i As Integer
-        For i = 0 To CType(Me.m_strFieldNames.GetLength(0) - 1, Integer)
+        For i = 0 To Me.m_strFieldNames.GetLength(0) - 1
             If m_nFieldTypes Is Nothing Then
                 nFieldTypeArr(i) = 3
             Else
@@ -357,9 +357,9 @@ Public Class ctrlMappingGrid
             End If
         Next i
 
-        Dim strLocatorNamesArr(CType(Me.m_strFieldNames.GetLength(0) - 1, Integer)) As String
+        Dim strLocatorNamesArr(Me.m_strFieldNames.GetLength(0) - 1) As String
         Dim k As Integer
-        For k = 0 To CType(Me.m_strFieldNames.GetLength(0) - 1, Integer)
+        For k = 0 To Me.m_strFieldNames.GetLength(0) - 1
             If m_LocatorNamesInGrid Is Nothing Then
                 ' m_strLocFields(0) is the "no locator" entry set by Init.
                 strLocatorNamesArr(k) = m_strLocFields(0)
