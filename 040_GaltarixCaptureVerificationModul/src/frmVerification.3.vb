@@ -188,9 +188,9 @@ Partial Public Class frmVerification
 
         '...Init user setings
         m_oBatchSettings = New BatchSettings(String.Format("SOFTWARE\Galtarix\Transformation\4.0"), _
-                                               CType("BatchSettings", String))
+                                               "BatchSettings")
         m_oUserSettings = New VerificationUserSettings(String.Format("SOFTWARE\Galtarix\Transformation\4.0\Verification"), _
-                                               CType("Settings", String))
+                                               "Settings")
 
         '...(Re)load docking manager config
         Try

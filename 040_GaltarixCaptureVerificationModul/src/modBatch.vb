@@ -1029,7 +1029,7 @@ Friend Module modBatch
                     BatchLogging.Log(LogLevels.Info, "modBatch.InitBatch", My.Resources.modBatch_lng.Msg_Info_BatchNotValidAfterBatchRestructuring)
                     ' Unlike the earlier validity failure, this reject raises the closing
                     ' events, because the open events have already run.
-                    InternalRejectBatch(CStr(My.Resources.modBatch_lng.Msg_Info_BatchNotValidAfterBatchRestructuring))
+                    InternalRejectBatch(My.Resources.modBatch_lng.Msg_Info_BatchNotValidAfterBatchRestructuring)
 
                     If Main.m_ofrmVerification.TerminateOnCloseBatch Then
                         InitBatch(Nothing)

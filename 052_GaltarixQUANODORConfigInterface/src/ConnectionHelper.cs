@@ -226,7 +226,7 @@ namespace Galtarix.QUANODOR.ConfigInterface
 			// fail deserialization.
 			foreach (OperationDescription od in proxy.Endpoint.Contract.Operations)
         {
-          System.ServiceModel.Description.DataContractSerializerOperationBehavior dcsOperationBehavior = od.Behaviors.Find<System.ServiceModel.Description.DataContractSerializerOperationBehavior>() as System.ServiceModel.Description.DataContractSerializerOperationBehavior;
+          System.ServiceModel.Description.DataContractSerializerOperationBehavior dcsOperationBehavior = od.Behaviors.Find<System.ServiceModel.Description.DataContractSerializerOperationBehavior>();
           if (dcsOperationBehavior != null)
             dcsOperationBehavior.MaxItemsInObjectGraph = Int32.MaxValue;
         }

@@ -450,7 +450,7 @@ Public Class frmMain
     Private Sub UpdateCPUUsage()
         Dim value As Long = 0
         If (Not (m_ExtractionProcessesUtilization) Is Nothing) Then
-            value = CType(m_ExtractionProcessesUtilization.RawValue, Long)
+            value = m_ExtractionProcessesUtilization.RawValue
         End If
         prbCPUUsage.Value = CInt(Math.Min(100, value))
         prbCPUUsage.Update()
