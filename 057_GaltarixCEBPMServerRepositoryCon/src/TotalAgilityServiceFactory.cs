@@ -69,8 +69,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
       ICaptureProjectService captureProjectService1;
       if (bindingForStreaming != null)
       {
-        ICaptureProjectService captureProjectService2 = new CaptureProjectService(bindingForStreaming);
-        captureProjectService1 = captureProjectService2;
+        captureProjectService1 = new CaptureProjectService(bindingForStreaming);
       }
       else
       {
@@ -89,8 +88,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
       ICaptureProjectService captureProjectService1;
       if (binding != null)
       {
-        ICaptureProjectService captureProjectService2 = new CaptureProjectService(binding);
-        captureProjectService1 = captureProjectService2;
+        captureProjectService1 = new CaptureProjectService(binding);
       }
       else
       {
@@ -131,9 +129,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
       {
         // Only the document service takes an extra endpoint behavior, and only on the HTTPS path.
         WebRequestBehavior webRequestBehavior = new WebRequestBehavior();
-        Binding binding2 = binding1;
-        IEndpointBehavior endpointBehavior = (IEndpointBehavior) webRequestBehavior;
-        serviceWrapper = new CaptureDocumentService(binding2, endpointBehavior);
+        serviceWrapper = new CaptureDocumentService(binding1, webRequestBehavior);
       }
       serviceWrapper.SetServiceLocation(endpointConfig.ServiceLocation);
       return serviceWrapper;
@@ -146,8 +142,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
       IClientService clientService1;
       if (binding != null)
       {
-        IClientService clientService2 = new ClientService(binding);
-        clientService1 = clientService2;
+        clientService1 = new ClientService(binding);
       }
       else
       {
@@ -235,8 +230,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
     {
       if (string.IsNullOrEmpty(uri))
         return false;
-      Uri uri1 = new Uri(uri);
-      return uri1.Scheme == Uri.UriSchemeHttps;
+      return new Uri(uri).Scheme == Uri.UriSchemeHttps;
     }
 
     /// <summary>
