@@ -66,36 +66,36 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
       TotalAgilityEndpointConfiguration endpointConfig)
     {
       Binding bindingForStreaming = GetBindingForStreaming(endpointConfig);
-      ICaptureProjectService captureProjectService1;
+      ICaptureProjectService captureProjectService;
       if (bindingForStreaming != null)
       {
-        captureProjectService1 = new CaptureProjectService(bindingForStreaming);
+        captureProjectService = new CaptureProjectService(bindingForStreaming);
       }
       else
       {
-        captureProjectService1 = IoC.Resolve<ICaptureProjectService>();
+        captureProjectService = IoC.Resolve<ICaptureProjectService>();
       }
       // The service location is set after construction in both branches, so an IoC-resolved
       // instance also points at the configured endpoint.
-      captureProjectService1.SetServiceLocation(endpointConfig.ServiceLocation);
-      return captureProjectService1;
+      captureProjectService.SetServiceLocation(endpointConfig.ServiceLocation);
+      return captureProjectService;
     }
 
     public static ICaptureProjectService GetProjectService(
       TotalAgilityEndpointConfiguration endpointConfig)
     {
       Binding binding = GetBinding(endpointConfig);
-      ICaptureProjectService captureProjectService1;
+      ICaptureProjectService captureProjectService;
       if (binding != null)
       {
-        captureProjectService1 = new CaptureProjectService(binding);
+        captureProjectService = new CaptureProjectService(binding);
       }
       else
       {
-        captureProjectService1 = IoC.Resolve<ICaptureProjectService>();
+        captureProjectService = IoC.Resolve<ICaptureProjectService>();
       }
-      captureProjectService1.SetServiceLocation(endpointConfig.ServiceLocation);
-      return captureProjectService1;
+      captureProjectService.SetServiceLocation(endpointConfig.ServiceLocation);
+      return captureProjectService;
     }
 
     public static IUserService GetUserService(
@@ -119,9 +119,9 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
     public static ICaptureDocumentService GetDocumentService(
       TotalAgilityEndpointConfiguration endpointConfig)
     {
-      Binding binding1 = GetBinding(endpointConfig);
+      Binding binding = GetBinding(endpointConfig);
       CaptureDocumentService serviceWrapper;
-      if (binding1 == null)
+      if (binding == null)
       {
         serviceWrapper = new CaptureDocumentService();
       }
@@ -129,7 +129,7 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
       {
         // Only the document service takes an extra endpoint behavior, and only on the HTTPS path.
         WebRequestBehavior webRequestBehavior = new WebRequestBehavior();
-        serviceWrapper = new CaptureDocumentService(binding1, webRequestBehavior);
+        serviceWrapper = new CaptureDocumentService(binding, webRequestBehavior);
       }
       serviceWrapper.SetServiceLocation(endpointConfig.ServiceLocation);
       return serviceWrapper;
@@ -139,17 +139,17 @@ namespace Galtarix.CEBPM.Server.Repository.Connector
       TotalAgilityEndpointConfiguration endpointConfig)
     {
       Binding binding = GetBinding(endpointConfig);
-      IClientService clientService1;
+      IClientService clientService;
       if (binding != null)
       {
-        clientService1 = new ClientService(binding);
+        clientService = new ClientService(binding);
       }
       else
       {
-        clientService1 = IoC.Resolve<IClientService>();
+        clientService = IoC.Resolve<IClientService>();
       }
-      clientService1.SetServiceLocation(endpointConfig.ServiceLocation);
-      return clientService1;
+      clientService.SetServiceLocation(endpointConfig.ServiceLocation);
+      return clientService;
     }
 
     public static IServerService GetServerService(
