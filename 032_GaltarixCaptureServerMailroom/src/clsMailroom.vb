@@ -36,10 +36,6 @@ Public Class clsMailroom
 
 #Region "Public fields"
     Public Enum eBatchMode
-        ''' <summary>
-        ''' Both must stay 0: LoginInstance and SwitchActiveBatchManagerInstance test CInt of
-        ''' the mode against 0.
-        ''' </summary>
         Both = 0
         Server1 = 1
         Server2 = 2
@@ -664,7 +660,7 @@ Public Class clsMailroom
         ' The version and login banner is written once per process setup. In Server1 or
         ' Server2 mode it is written for the single instance; in Both mode only for the first
         ' instance.
-        If CInt(m_eBatchMode) <> 0 Or (m_eBatchMode = eBatchMode.Both And moduleId = "LCI.Mailroom") Then
+        If m_eBatchMode <> eBatchMode.Both Or (m_eBatchMode = eBatchMode.Both And moduleId = "LCI.Mailroom") Then
             m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "LoginInstance", String.Format("{0} (Product Version: {1} - Components Version: {2})", Me.OEM.MsgBoxTitle, Me.OEM.ProductGaltarixVersion, Me.OEM.ComponentGaltarixVersion), MethodStartEnd.None, True)
             m_ServerLogger.Log(LogLevels.Info, "clsMailroom", "LoginInstance", String.Format(My.Resources.clsMailroom_lng.Info_LoginToAscentSuccessful, m_sCaptureAppTitle), MethodStartEnd.None, True)
             m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "LoginInstance", String.Format(My.Resources.clsMailroom_lng.Info_KCSupportsReporting, oBatchManager.SupportsReporting.ToString()), MethodStartEnd.None, False)
@@ -769,8 +765,7 @@ Public Class clsMailroom
             Return
         End If
 
-        ' Relies on Both being 0 in eBatchMode.
-        If CInt(Me.m_eBatchMode) = 0 Then
+        If Me.m_eBatchMode = eBatchMode.Both Then
 
             If Me.ActiveServerInstance = 0 Then
                 SetActiveBatchManagerInstance(1)
