@@ -79,11 +79,11 @@ Namespace Galtarix.Capture.Mailroom.BatchData
                 If (Not m_oMailDoc.XDocInfo Is Nothing) Then
                     With m_oMailDoc.XDocInfo
                         ' Reject page
-                        Call CType(.XValues, ICscXValues).Set("AC_REJECTED_PAGE" & Me.PageIndex.ToString(), "1")
-                        Dim RejectedPageValue = CType(.XValues, ICscXValues).ItemByName("AC_REJECTED_PAGE" & Me.PageIndex.ToString())
+                        Call .XValues.Set("AC_REJECTED_PAGE" & Me.PageIndex.ToString(), "1")
+                        Dim RejectedPageValue = .XValues.ItemByName("AC_REJECTED_PAGE" & Me.PageIndex.ToString())
                         ' Set reject note
-                        Call CType(.XValues, ICscXValues).Set("AC_REJECTED_PAGE_NOTE" & Me.PageIndex.ToString(), sNote)
-                        Dim RejectedPageNoteValue = CType(.XValues, ICscXValues).ItemByName("AC_REJECTED_PAGE_NOTE" & Me.PageIndex.ToString())
+                        Call .XValues.Set("AC_REJECTED_PAGE_NOTE" & Me.PageIndex.ToString(), sNote)
+                        Dim RejectedPageNoteValue = .XValues.ItemByName("AC_REJECTED_PAGE_NOTE" & Me.PageIndex.ToString())
                     End With
                 End If
             End If
@@ -101,11 +101,11 @@ Namespace Galtarix.Capture.Mailroom.BatchData
                 If (Not m_oMailDoc.XDocInfo Is Nothing) Then
                     With m_oMailDoc.XDocInfo
                         ' Remove reject page keyword
-                        If CType(.XValues, ICscXValues).ItemExists("AC_REJECTED_PAGE" & Me.PageIndex.ToString()) Then
-                            Call CType(.XValues, ICscXValues).Delete("AC_REJECTED_PAGE" & Me.PageIndex.ToString())
+                        If .XValues.ItemExists("AC_REJECTED_PAGE" & Me.PageIndex.ToString()) Then
+                            Call .XValues.Delete("AC_REJECTED_PAGE" & Me.PageIndex.ToString())
                         End If
-                        If CType(.XValues, ICscXValues).ItemExists("AC_REJECTED_PAGE_NOTE" & Me.PageIndex.ToString()) Then
-                            Call CType(.XValues, ICscXValues).Delete("AC_REJECTED_PAGE_NOTE" & Me.PageIndex.ToString())
+                        If .XValues.ItemExists("AC_REJECTED_PAGE_NOTE" & Me.PageIndex.ToString()) Then
+                            Call .XValues.Delete("AC_REJECTED_PAGE_NOTE" & Me.PageIndex.ToString())
                         End If
                     End With
                 End If
