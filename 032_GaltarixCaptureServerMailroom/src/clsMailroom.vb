@@ -2356,7 +2356,7 @@ Public Class clsMailroom
     Friend Sub ProcessResults(ByVal DocResult As ResultClass)
         Dim oMailDoc As MailroomDocument
         Dim iDocIndex As Integer
-        Dim try_Renamed As Integer
+        Dim iTotalNumberOfFields As Integer
         Dim iDocPageCount As Integer
         Dim oXDoc As Galtarix.Cascade.XDoc.CscXDocument
         Dim sClass As String
@@ -2467,7 +2467,7 @@ Public Class clsMailroom
         ' When the document is no longer loaded, the field count stays 0 and the class shows
         ' as not classified.
         If oMailDoc.XDocInfo.IsDocumentLoaded Then
-            try_Renamed = oXDoc.Fields.Count
+            iTotalNumberOfFields = oXDoc.Fields.Count
             bDocumentValid = CBool(oXDoc.Valid)
             sClass = CStr(oXDoc.ExtractionClass)
         Else
@@ -2491,7 +2491,7 @@ Public Class clsMailroom
             End If
 
 
-            RaiseEvent ExtractionFinished(iDocIndex + 1, iServiceID, oMailDoc.Filename, sClass, oMailDoc.PageCount, try_Renamed, oMailDoc.NumberOfValidFields, bDocumentValid)
+            RaiseEvent ExtractionFinished(iDocIndex + 1, iServiceID, oMailDoc.Filename, sClass, oMailDoc.PageCount, iTotalNumberOfFields, oMailDoc.NumberOfValidFields, bDocumentValid)
         End If
 
         oXDoc = Nothing
