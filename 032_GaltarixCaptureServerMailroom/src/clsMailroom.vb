@@ -2375,7 +2375,7 @@ Public Class clsMailroom
         'Change to use XValues which are saved back with the document
         'Set the DocumentClassificationModified flag now that we are updating the values
 
-        Dim sGuidValue As String = CType(m_oBatch.XRootFolder.GetDocInfoByGlobalIndex(iDocIndex), Galtarix.Cascade.XDoc.CscXDocInfo).XValues.Item("__DOCGUID")
+        Dim sGuidValue As String = m_oBatch.XRootFolder.GetDocInfoByGlobalIndex(iDocIndex).XValues.Item("__DOCGUID")
 
         m_ServerLogger.Log(LogLevels.Debug, "clsMailroom", "ProcessResults", String.Format("Getting xDoc with GUID: {0} from the batch", sGuidValue), MethodStartEnd.None, False)
 
@@ -2403,11 +2403,11 @@ Public Class clsMailroom
 
             If DocResult.State = ServiceState.Success Then
                 'get the documentkey
-                Dim sGUIDold = CStr(oMailDoc.XDocInfo.XValues.Item("__DOCGUID"))
+                Dim sGUIDold = oMailDoc.XDocInfo.XValues.Item("__DOCGUID")
 
                 oMailDoc.XDocInfo.ReloadValuesFromXDoc()
 
-                Dim sGUIDnew = CStr(oMailDoc.XDocInfo.XValues.Item("__DOCGUID"))
+                Dim sGUIDnew = oMailDoc.XDocInfo.XValues.Item("__DOCGUID")
 
                 ' __DOCGUID is the key GetMailroomDocByGUID relies on. Reloading values from
                 ' the XDocument must not change it, so a changed value is set back.
@@ -2468,8 +2468,8 @@ Public Class clsMailroom
         ' as not classified.
         If oMailDoc.XDocInfo.IsDocumentLoaded Then
             iTotalNumberOfFields = oXDoc.Fields.Count
-            bDocumentValid = CBool(oXDoc.Valid)
-            sClass = CStr(oXDoc.ExtractionClass)
+            bDocumentValid = oXDoc.Valid
+            sClass = oXDoc.ExtractionClass
         Else
             sClass = My.Resources.clsMailroom_lng.NotClassified
         End If

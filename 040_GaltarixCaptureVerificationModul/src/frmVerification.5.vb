@@ -184,7 +184,7 @@ Partial Public Class frmVerification
       If Me.BatchView1.GetSelectionCount() = 1 Then
         ' The document is found through the "__DOCGUID" value of the selected XDocument. If no
         ' match is found, the else branch below runs.
-        Dim oMailroomDoc As MailroomDocument = MailroomBatch.GetMailroomDocByGUID(CStr(Me.BatchView1.XDocInfo.XValues.Item("__DOCGUID")))
+        Dim oMailroomDoc As MailroomDocument = MailroomBatch.GetMailroomDocByGUID(Me.BatchView1.XDocInfo.XValues.Item("__DOCGUID"))
         If Not oMailroomDoc Is Nothing Then
           'Get the page level note if there is one, otherwise
           'get the document level note if there is one.
