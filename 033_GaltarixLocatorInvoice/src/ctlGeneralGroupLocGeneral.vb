@@ -347,8 +347,8 @@ Public Class ctlGeneralGroupLocGeneral
         ' Loop through the locators and see if any are of the same type/subtype
         For iCounter = 0 To m_oClass.Locators.Count - 1
 
-            locCheck = CType(m_oClass.Locators.Item(iCounter), CscLocatorDef)
-            locMeth = CType(m_oClass.Locators.Item(iCounter), CscLocatorDef).LocatorMethod
+            locCheck = m_oClass.Locators.Item(iCounter)
+            locMeth = m_oClass.Locators.Item(iCounter).LocatorMethod
             If Not locMeth Is Nothing And Not m_oLocatorDef Is Nothing Then
                 If locMeth.GetSubTypeName = sSubtypeName And m_oLocatorDef.Index <> iCounter Then
                     Me.ErrorProvider2.SetIconAlignment(Me.ugSubFieldParent, ErrorIconAlignment.BottomRight)
