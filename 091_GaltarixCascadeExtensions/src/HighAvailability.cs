@@ -314,12 +314,12 @@ namespace Galtarix.Cascade.Extensions
                 // leaves as a name relative to the current directory.
                 var prefix = Path.Combine(path, Path.GetFileNameWithoutExtension(filename));
                 var suffix = Path.GetExtension(filename);
-                var num = 0;
+                var suffixNumber = 0;
                 string newFilename;
 
                 do
                 {
-                    newFilename = prefix + "_" + (num++) + suffix;
+                    newFilename = prefix + "_" + (suffixNumber++) + suffix;
                 } while (File.Exists(newFilename));
 
                 return newFilename;

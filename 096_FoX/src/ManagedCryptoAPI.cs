@@ -24,38 +24,38 @@ public class ManagedCryptoAPI : IDisposable
 	/// </summary>
 	public static unsafe void EncryptFileToFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
 	{
-		string fileName = Module1.sp(srcFileName);
-		string destinationPath = Module1.sp(dstFileName);
-		string encryptionKey2 = Module1.sp(encryptionKey);
-		string initializationVector2 = Module1.sp(initializationVector);
-		FileCryptoAPI.EncryptFileToFile(fileName, destinationPath, encryptionKey2, initializationVector2);
+		string fileName = Module1.ToManagedString(srcFileName);
+		string destinationPath = Module1.ToManagedString(dstFileName);
+		string symmetricKey = Module1.ToManagedString(encryptionKey);
+		string iv = Module1.ToManagedString(initializationVector);
+		FileCryptoAPI.EncryptFileToFile(fileName, destinationPath, symmetricKey, iv);
 	}
 
 	public static unsafe void DecryptFileToFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
 	{
-		string fileName = Module1.sp(srcFileName);
-		string destinationPath = Module1.sp(dstFileName);
-		string encryptionKey2 = Module1.sp(encryptionKey);
-		string initializationVector2 = Module1.sp(initializationVector);
-		FileCryptoAPI.DecryptFileToFile(fileName, destinationPath, encryptionKey2, initializationVector2);
+		string fileName = Module1.ToManagedString(srcFileName);
+		string destinationPath = Module1.ToManagedString(dstFileName);
+		string symmetricKey = Module1.ToManagedString(encryptionKey);
+		string iv = Module1.ToManagedString(initializationVector);
+		FileCryptoAPI.DecryptFileToFile(fileName, destinationPath, symmetricKey, iv);
 	}
 
 	public static unsafe void EncryptTextFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
 	{
-		string fileName = Module1.sp(srcFileName);
-		string destinationPath = Module1.sp(dstFileName);
-		string encryptionKey2 = Module1.sp(encryptionKey);
-		string initializationVector2 = Module1.sp(initializationVector);
-		FileCryptoAPI.EncryptTextFile(fileName, destinationPath, encryptionKey2, initializationVector2);
+		string fileName = Module1.ToManagedString(srcFileName);
+		string destinationPath = Module1.ToManagedString(dstFileName);
+		string symmetricKey = Module1.ToManagedString(encryptionKey);
+		string iv = Module1.ToManagedString(initializationVector);
+		FileCryptoAPI.EncryptTextFile(fileName, destinationPath, symmetricKey, iv);
 	}
 
 	public static unsafe void DecryptTextFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
 	{
-		string fileName = Module1.sp(srcFileName);
-		string destinationPath = Module1.sp(dstFileName);
-		string encryptionKey2 = Module1.sp(encryptionKey);
-		string initializationVector2 = Module1.sp(initializationVector);
-		FileCryptoAPI.DecryptTextFile(fileName, destinationPath, encryptionKey2, initializationVector2);
+		string fileName = Module1.ToManagedString(srcFileName);
+		string destinationPath = Module1.ToManagedString(dstFileName);
+		string symmetricKey = Module1.ToManagedString(encryptionKey);
+		string iv = Module1.ToManagedString(initializationVector);
+		FileCryptoAPI.DecryptTextFile(fileName, destinationPath, symmetricKey, iv);
 	}
 
 	/// <summary>

@@ -21,7 +21,7 @@ internal static class Module1
     /// <summary>
     /// The managed string of a native std::wstring.
     /// </summary>
-    internal static unsafe string sp(std.aw* text)
+    internal static unsafe string ToManagedString(std.aw* text)
     {
         char* chars = text->_Myres < 8 ? text->_Buf : text->_Ptr;
         return new string(chars, 0, (int)text->_Mysize);

@@ -103,7 +103,7 @@ namespace Galtarix.Database.Forms
 		}
 		private void FillODBC()
 		{
-			int num = 0;
+			int duplicateCount = 0;
 			this.cboDataSrc.Items.Clear();
 			try
 			{
@@ -137,10 +137,10 @@ namespace Galtarix.Database.Forms
 						}
 						else
 						{
-							num++;
+							duplicateCount++;
 						}
 					}
-					if (num > 0)
+					if (duplicateCount > 0)
 					{
 						// Any duplicate name marks the connection as failed before any test runs.
 						this._connectionState = CscDatabaseConnectionState.CscDatabaseConnectionStateFailed;
