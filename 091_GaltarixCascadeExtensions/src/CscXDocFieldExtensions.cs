@@ -1,5 +1,5 @@
 using System.Collections.Generic;
-using IProject = Galtarix.Cascade.XDoc;
+using IXDoc = Galtarix.Cascade.XDoc;
 using ProjectPoco = Galtarix.Cascade.Project;
 
 namespace Galtarix.Cascade.Extensions
@@ -13,9 +13,9 @@ namespace Galtarix.Cascade.Extensions
         /// Clears the for extraction training.
         /// </summary>
         /// <param name="cscXDocField">The CSC xDocField</param>
-        public static void ClearForExtractionTraining(this IProject.CscXDocField cscXDocField)
+        public static void ClearForExtractionTraining(this IXDoc.CscXDocField cscXDocField)
         {
-            IProject.CscXDocWords words = cscXDocField.Words;
+            IXDoc.CscXDocWords words = cscXDocField.Words;
 
             // Words are removed from the last index down. Removing upward would shift the later
             // words and skip every second one.
@@ -41,7 +41,7 @@ namespace Galtarix.Cascade.Extensions
         /// <param name="cscXDocField">Current xdoc field</param>
         /// <param name="cscXDocument">Current document</param>
         /// <param name="trainableExtractionMethod">CSC trainable extraction method</param>
-        public static void DetectKeywords(this IProject.ICscXDocField cscXDocField, IProject.CscXDocument cscXDocument, ProjectPoco.ICscTrainableExtractionMethod trainableExtractionMethod)
+        public static void DetectKeywords(this IXDoc.ICscXDocField cscXDocField, IXDoc.CscXDocument cscXDocument, ProjectPoco.ICscTrainableExtractionMethod trainableExtractionMethod)
         {
             if (trainableExtractionMethod == null)
                 return;
@@ -53,10 +53,10 @@ namespace Galtarix.Cascade.Extensions
             if (subFieldIndex == -1)
                 return;
 
-            trainableExtractionMethod.DetectKeywords((IProject.CscXDocument) cscXDocument, cscXDocField.Index, subFieldIndex);
+            trainableExtractionMethod.DetectKeywords((IXDoc.CscXDocument) cscXDocument, cscXDocField.Index, subFieldIndex);
         }
 
-        public static int GetSubFieldIndexFromLocatorType(this IProject.ICscXDocField cscXDocField)
+        public static int GetSubFieldIndexFromLocatorType(this IXDoc.ICscXDocField cscXDocField)
         {
             string locatorType = cscXDocField.LocatorType;
 
@@ -88,7 +88,7 @@ namespace Galtarix.Cascade.Extensions
         /// </summary>
         /// <param name="cscXDocField">The CscXDocField.</param>
         /// <returns>True if extraction training needed for this field otherwise False.</returns>
-        public static bool IsExtractionTrainingNeeded(this IProject.ICscXDocField cscXDocField)
+        public static bool IsExtractionTrainingNeeded(this IXDoc.ICscXDocField cscXDocField)
         {
             // Training is needed when the field is flagged, or when its position, size or page
             // differs from the original.
@@ -105,7 +105,7 @@ namespace Galtarix.Cascade.Extensions
         /// </summary>
         /// <param name="current">The current.</param>
         /// <returns>A generator with suggested and definitive change</returns>
-        public static IEnumerable<IProject.CscXDocPropertyChanges> GetPropertyChanges(this IProject.CscXDocField current)
+        public static IEnumerable<IXDoc.CscXDocPropertyChanges> GetPropertyChanges(this IXDoc.CscXDocField current)
         {
             // The count is read once before the loop. Changes added during enumeration are not
             // returned, and removing changes can make the index run past the end.
