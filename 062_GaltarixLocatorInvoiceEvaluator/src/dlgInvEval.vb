@@ -196,7 +196,7 @@ Public Class dlgInvEval
         tab.Appearance.BackColor = Color.LightSteelBlue
         Dim subFieldSettings As New SubFieldSettings()
 
-        DirectCast(tab.TabPage.Controls, System.Windows.Forms.Control.ControlCollection).Add(subFieldSettings)
+        tab.TabPage.Controls.Add(subFieldSettings)
         subFieldSettings.Dock = System.Windows.Forms.DockStyle.Fill
         ' The subfield must already exist in m_oInvEval, or ItemByName finds nothing.
         subFieldSettings.Init(m_oInvEval.SubFields.ItemByName(sSubField), m_oClass, m_oLocatorDef, m_oProject)

@@ -324,7 +324,7 @@ Public Class dlgLocDatabase
                     _cscXDocument.Locators.Exists(_cscLocatorDef.Name) Then
                     CtlLocatorTest1.DisplayAlternatives _
                         (_documentViewer, _cscLocatorDef,
-                        CType(_cscXDocument.Locators.ItemByName(_cscLocatorDef.Name), CscXDocField))
+                        _cscXDocument.Locators.ItemByName(_cscLocatorDef.Name))
                 End If
             Else
                 CtlLocatorRegions1.Deactivate()
@@ -346,7 +346,7 @@ Public Class dlgLocDatabase
                 ' toss results into display window
                 CtlLocatorTest1.DisplayAlternatives _
                     (_documentViewer, _cscLocatorDef,
-                    CType(_cscXDocument.Locators.ItemByIndex(_cscLocatorDef.Index), CscXDocField))
+                    _cscXDocument.Locators.ItemByIndex(_cscLocatorDef.Index))
 
             Catch ex As Exception
                 ' The cursor is reset before the error dialog so the wait cursor is not shown over

@@ -248,7 +248,7 @@ Friend Class frmDBLookupSQL
         Tree_Alternatives.BulkUpdate = True
 
         'Assign space character to cell, otherwise second column is always selected with zero-length string cell
-        Tree_Alternatives.RowColText = CStr(" ")
+        Tree_Alternatives.RowColText = " "
 
         Tree_Alternatives.CellEventHandling = False
         Tree_Alternatives.SelectStyle = CType(2, SelectStyleConstants)

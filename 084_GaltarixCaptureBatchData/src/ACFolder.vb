@@ -581,7 +581,7 @@ Public MustInherit Class ACFolder
         BatchLogger.LogDebug("ACFolder", "GetFieldByName", "Get folder field by name", MethodStartEnd.None)
         InitializeFields()
 
-        Return CType(m_IndexFields.Item(sName), ACIndexField)
+        Return m_IndexFields.Item(sName)
     End Function
 
     '''
@@ -611,7 +611,7 @@ Public MustInherit Class ACFolder
         InitializeFields()
 
         ' Index is 1-based and is shifted to 0-based for Values.
-        Return CType(m_IndexFields.Values.Item(Index - 1), ACIndexField)
+        Return m_IndexFields.Values.Item(Index - 1)
     End Function
 
 

@@ -410,8 +410,8 @@ Public Class ACSetup
                     Dim attribValue As String = cssElement.Attributes.Item("Name")
                     If attribValue = cssName Then
                         value = cssElement.Attributes.Item("Value")
-                        If GetUseUTF7Encoding() Then value = DoUTF7Decoding(CStr(value))
-                        Return CStr(value)
+                        If GetUseUTF7Encoding() Then value = DoUTF7Decoding(value)
+                        Return value
                     End If
                 Next
                 Return String.Empty

@@ -505,8 +505,8 @@ Module modBatch
 
             If oDocInfo.Modified Then
 
-                oDocument = DirectCast(oDocInfo.XDocument, Galtarix.Cascade.XDoc.CscXDocument)
-                oClass = DirectCast(Main.m_ofrmCorrection.Project.ClassByName(oDocInfo.ExtractionClass), Galtarix.Cascade.Project.CscClass)
+                oDocument = oDocInfo.XDocument
+                oClass = Main.m_ofrmCorrection.Project.ClassByName(oDocInfo.ExtractionClass)
 
                 If oClass IsNot Nothing Then
                     oClass.Validate(oDocument)

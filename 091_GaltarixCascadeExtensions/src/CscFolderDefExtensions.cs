@@ -24,9 +24,7 @@ namespace Galtarix.Cascade.Extensions
         /// <param name="xFolder"></param>
         public static void ValidateFolderBottomUp(this CscFolderDef current, Galtarix.Cascade.XDoc.CscXFolder xFolder)
         {
-            // The folder type from the XDoc namespace is cast through object to the Project type
-            // of the same name, which works only if both name the same runtime COM object.
-            var flag = current.Validate((Galtarix.Cascade.XDoc.CscXFolder)(object)xFolder);
+            var flag = current.Validate(xFolder);
             if (!flag)
             {
                 //stops if any validation returns false, i.e. cancels the rest.

@@ -53,7 +53,7 @@ namespace Galtarix.Cascade.Extensions
             if (subFieldIndex == -1)
                 return;
 
-            trainableExtractionMethod.DetectKeywords((IXDoc.CscXDocument) cscXDocument, cscXDocField.Index, subFieldIndex);
+            trainableExtractionMethod.DetectKeywords(cscXDocument, cscXDocField.Index, subFieldIndex);
         }
 
         public static int GetSubFieldIndexFromLocatorType(this IXDoc.ICscXDocField cscXDocField)

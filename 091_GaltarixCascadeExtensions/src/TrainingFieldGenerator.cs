@@ -58,9 +58,9 @@ namespace Galtarix.Cascade.Extensions
                     // later mappings for this locator are ignored.
                     if (fieldDefinition.FieldType == CscExtractionFieldType.ceftTable)
                     {
-                        var trainedFieldTable = (XDoc.CscXDocTable)trainedField.Table;
+                        var trainedFieldTable = trainedField.Table;
                         // The table is looked up again by name; it is the same field as xdocField.
-                        CopyXDocFieldTableToTrainingDataTable((XDoc.CscXDocTable)xDocument.Fields.get_ItemByName(fieldDefinition.Name).Table, trainedFieldTable);
+                        CopyXDocFieldTableToTrainingDataTable(xDocument.Fields.get_ItemByName(fieldDefinition.Name).Table, trainedFieldTable);
 
                         // cpy needed suppress training props
                         trainedField.SuppressTraining = xdocField.SuppressTraining;
@@ -148,7 +148,7 @@ namespace Galtarix.Cascade.Extensions
             if (field.PageIndex < 0 || field.PageIndex >= xDoc.Pages.Count)
                 return;
 
-            var words = (XDoc.CscXDocWords)xDoc.GetWordsInRect(field.PageIndex, field.Left, field.Top, field.Width, field.Height);
+            var words = xDoc.GetWordsInRect(field.PageIndex, field.Left, field.Top, field.Width, field.Height);
             if (words.Count == 0)
                 return;
 
@@ -178,7 +178,7 @@ namespace Galtarix.Cascade.Extensions
             var endWord = words.get_ItemByIndex(words.Count - 1);
             if (endWord.IndexInTextLine < xDoc.TextLines.get_ItemByIndex(skewedWordsLineIndex).Words.Count - 1) //not last word in the line
             {
-                var rightNeighborWord = (XDoc.CscXDocWord)xDoc.TextLines.get_ItemByIndex(skewedWordsLineIndex).Words.get_ItemByIndex(endWord.IndexInTextLine + 1);
+                var rightNeighborWord = xDoc.TextLines.get_ItemByIndex(skewedWordsLineIndex).Words.get_ItemByIndex(endWord.IndexInTextLine + 1);
                 // Gap is the space between the field's last word and the next word, less a 5-unit
                 // margin, clamped at 0. Example: end word at Left 100, Width 40, neighbour at 160:
                 // 160 - 140 - 5 = 15.
@@ -188,7 +188,7 @@ namespace Galtarix.Cascade.Extensions
             var beginWord = words.get_ItemByIndex(0);
             if (beginWord.IndexInTextLine > 0) //not first word in the line
             {
-                var leftNeighborWord = (XDoc.CscXDocWord)xDoc.TextLines.get_ItemByIndex(skewedWordsLineIndex).Words.get_ItemByIndex(beginWord.IndexInTextLine - 1);
+                var leftNeighborWord = xDoc.TextLines.get_ItemByIndex(skewedWordsLineIndex).Words.get_ItemByIndex(beginWord.IndexInTextLine - 1);
                 // Same rule on the left: begin word at 200, neighbour at Left 150, Width 30: 200 -
                 // 180 - 5 = 15. The first word of a line gets no left gap.
                 subfield.MaxGapLeft = Math.Max(0, beginWord.Left - (leftNeighborWord.Left + leftNeighborWord.Width) - 5);

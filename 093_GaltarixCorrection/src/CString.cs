@@ -356,7 +356,7 @@ namespace Galtarix.Correction
                     }
 
                     g.DrawImage(snippet,
-                        new Rectangle((int)offset - scroll + destrect.Left, (int)(destrect.Top), destrect.Width, destrect.Height),
+                        new Rectangle((int)offset - scroll + destrect.Left, destrect.Top, destrect.Width, destrect.Height),
                         c.Left, c.Top, c.Width, c.Height,
                         GraphicsUnit.Pixel, myImageAttributes
                     );

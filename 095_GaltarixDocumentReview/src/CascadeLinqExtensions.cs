@@ -79,7 +79,7 @@ namespace Galtarix.DocumentReview
                 if (members.Length != 1)
                     throw new Exception("No default members are available, or more than one default member.");
 
-                member = (PropertyInfo)((MemberInfo)members[0]);
+                member = (PropertyInfo)members[0];
                 count = (int)parentType.GetProperty(countProperty).GetValue(parent, null);
             }
             catch (Exception ex)

@@ -134,7 +134,7 @@ namespace Galtarix.DocumentReview
             {
                 // The validator's count comes first. The script-driven count below can only raise
                 // it, never lower it.
-                this._numberOfProblems = ((CscProject)this._cscProject).get_FolderByLevel(0).ValidateRules((Galtarix.Cascade.XDoc.CscXFolder)this.XFolder);//validate running consistency rules here, whenever review pane is opened
+                this._numberOfProblems = this._cscProject.get_FolderByLevel(0).ValidateRules(this.XFolder);//validate running consistency rules here, whenever review pane is opened
 
                 // The document recount only runs when someone handles UpdateConsistencyRules,
                 // because only those handlers can change the per-document problem state after the
@@ -217,7 +217,7 @@ namespace Galtarix.DocumentReview
         /// <returns></returns>
         private bool IsForcingAllowed()
         {
-            return (((CscProject)this.Project).DocumentReviewAllowForce);
+            return (this.Project.DocumentReviewAllowForce);
         }
 
         /// <summary>
@@ -228,7 +228,7 @@ namespace Galtarix.DocumentReview
         {
             get
             {
-                return ((CscProject)this.Project).DocumentReviewShowConfidence;
+                return this.Project.DocumentReviewShowConfidence;
             }
         }
 
@@ -242,11 +242,11 @@ namespace Galtarix.DocumentReview
             {
                 // Maps the project settings to three modes. Navigation switched off gives
                 // Disabled; any mode other than Legacy becomes Default.
-                if (!((CscProject)this.Project).DocumentReviewAutomaticNavigation)
+                if (!this.Project.DocumentReviewAutomaticNavigation)
                 {
                     return AutoNavMode.Disabled;
                 }
-                if (((CscProject)this.Project).DocumentReviewAutomaticNavigationMode != CscAutoNavMode.Legacy)
+                if (this.Project.DocumentReviewAutomaticNavigationMode != CscAutoNavMode.Legacy)
                 {
                     return AutoNavMode.Default;
                 }
@@ -304,9 +304,9 @@ namespace Galtarix.DocumentReview
         {
             var classNames = new List<string>();
 
-            for (var i = 0; i < ((CscProject)this._cscProject).ClassCount; i++)
+            for (var i = 0; i < this._cscProject.ClassCount; i++)
             {
-                var cscClass = ((CscProject)this._cscProject).get_ClassByIndex(i);
+                var cscClass = this._cscProject.get_ClassByIndex(i);
 
                 // With filtering on, only classes marked ShowInKeyingModules are listed. The
                 // result is sorted by name in every case.
@@ -418,7 +418,7 @@ namespace Galtarix.DocumentReview
                 defaultClassName = oNewXDocInfo.ExtractionClass;
                 // A class named in ExtractionClass is looked up by name. Without one, the default
                 // class name and ID -1 are used.
-                var cscClass = ((CscProject)this._cscProject).get_ClassByName(defaultClassName);
+                var cscClass = this._cscProject.get_ClassByName(defaultClassName);
                 if (cscClass != null)
                 {
                     classId = cscClass.ClassID;
@@ -664,7 +664,7 @@ namespace Galtarix.DocumentReview
             {
                 // The script runs inside ExecuteWithFolderAccessDenied, so the folder cannot be
                 // changed while it runs. The returned flag stays false when the script throws.
-                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventBeforeCustomMenuDropDown(menuName, (Galtarix.Cascade.XDoc.CscXFolder)rootXFolder, docIndex, pageIndex,
+                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventBeforeCustomMenuDropDown(menuName, rootXFolder, docIndex, pageIndex,
                      ref disable));
             }
             catch (Exception ex)
@@ -689,7 +689,7 @@ namespace Galtarix.DocumentReview
                     return;     //exception for menu item clicked from annotation ctx menu with no page selected
                 }
 
-                xRootFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventCustomMenuClicked(menuName, (Galtarix.Cascade.XDoc.CscXFolder)xRootFolder, docIndex, pageIndex, bDocSelected,
+                xRootFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventCustomMenuClicked(menuName, xRootFolder, docIndex, pageIndex, bDocSelected,
                     ref localMustRefreshUi));
             }
             catch (Exception ex)
@@ -711,7 +711,7 @@ namespace Galtarix.DocumentReview
 
             try
             {
-                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventAnnotationSaved((Galtarix.Cascade.XDoc.CscXDocument)xDoc, antIndex));
+                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventAnnotationSaved(xDoc, antIndex));
             }
             catch (Exception ex)
             {
@@ -734,7 +734,7 @@ namespace Galtarix.DocumentReview
 
             try
             {
-                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventAnnotationCreated((Galtarix.Cascade.XDoc.CscXDocument)xDoc, antIndex));
+                rootXFolder.ExecuteWithFolderAccessDenied(() => this._cscProject.RaiseEventAnnotationCreated(xDoc, antIndex));
             }
             catch (Exception ex)
             {

@@ -418,7 +418,7 @@ namespace Galtarix.DocumentReview
 
 		private void UnForceDocument( DocReviewNode node )
 		{
-			if ( _treeModel.RaiseEventBeforeUnForceDocument( node.XDocInfo as Galtarix.Cascade.XDoc.CscXDocInfo ) )
+			if ( _treeModel.RaiseEventBeforeUnForceDocument( node.XDocInfo ) )
 			{
 				// The reason is cleared before the flag, so a later force falls back to the
 				// default reason.
@@ -438,7 +438,7 @@ namespace Galtarix.DocumentReview
 
 		private void UnForceFolder( DocReviewBatchNode node )
 		{
-			if ( _treeModel.RaiseEventBeforeUnForceFolder( (Galtarix.Cascade.XDoc.CscXFolder) node.XFolder ) )
+			if ( _treeModel.RaiseEventBeforeUnForceFolder( node.XFolder ) )
 			{
 				node.XFolder.DocumentReviewForceValidReason = "";
 				node.XFolder.SetDocumentReviewForceValid( false );
@@ -460,7 +460,7 @@ namespace Galtarix.DocumentReview
 				return;
 			}
 			// Subscribers can veto forcing. UpdateProblems still runs when they do.
-			if ( _treeModel.RaiseEventBeforeForceDocument( node.XDocInfo as Galtarix.Cascade.XDoc.CscXDocInfo ) )
+			if ( _treeModel.RaiseEventBeforeForceDocument( node.XDocInfo ) )
 			{
 				node.XDocInfo.XDocument.SetDocumentReviewForceValid( true );
 				// An existing reason is kept. The default is used only when no reason was given.
@@ -484,7 +484,7 @@ namespace Galtarix.DocumentReview
 
 		private void ForceFolder( DocReviewBatchNode node )
 		{
-			if ( _treeModel.RaiseEventBeforeForceFolder( (Galtarix.Cascade.XDoc.CscXFolder) node.XFolder ) )
+			if ( _treeModel.RaiseEventBeforeForceFolder( node.XFolder ) )
 			{
 				node.XFolder.SetDocumentReviewForceValid( true );
 				if ( node.XFolder.DocumentReviewForceValidReason == "" )
@@ -524,7 +524,7 @@ namespace Galtarix.DocumentReview
 						}
 						else
 						{
-							var image = _docViewer.ShowBitonalPageImage( xdocInfo.XDocument, pageIndex, _treeModel.Project.ColorConversion as ICscColorConversion );
+							var image = _docViewer.ShowBitonalPageImage( xdocInfo.XDocument, pageIndex, _treeModel.Project.ColorConversion );
 							annotationProvider1.SyncXDocToViewer( xdocInfo.XDocument, pageIndex, false, image );
 						}
 					}
@@ -556,7 +556,7 @@ namespace Galtarix.DocumentReview
 							else
 							{
 								var image = _docViewer.ShowBitonalPageImage( xdocInfo.XDocument, pageIndex,
-									_treeModel.Project.ColorConversion as ICscColorConversion );
+									_treeModel.Project.ColorConversion );
 								annotationProvider1.SyncXDocToViewer( xdocInfo.XDocument, pageIndex, false, image );
 							}
 						}

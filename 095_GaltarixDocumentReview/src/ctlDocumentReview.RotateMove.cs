@@ -381,7 +381,7 @@ namespace Galtarix.DocumentReview
             {
                 var scib = (CscImage)selectedDoc.XDocument.CDoc.Pages
                     .get_ItemByIndex(selectedPage)
-                    .GetBitonalImage(_treeModel.Project.ColorConversion as ICscColorConversion);
+                    .GetBitonalImage(_treeModel.Project.ColorConversion);
                 _docViewer.Document = scib;
             }
 

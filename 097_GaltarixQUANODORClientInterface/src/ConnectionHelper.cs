@@ -273,8 +273,7 @@ namespace Galtarix.QUANODOR.ClientInterface
       foreach (System.ServiceModel.Description.OperationDescription op in quanodorQueryProxy.Endpoint.Contract.Operations)
       {
         System.ServiceModel.Description.DataContractSerializerOperationBehavior
-          dataContractBehavior = op.Behaviors.Find<System.ServiceModel.Description.DataContractSerializerOperationBehavior>()
-          as System.ServiceModel.Description.DataContractSerializerOperationBehavior;
+          dataContractBehavior = op.Behaviors.Find<System.ServiceModel.Description.DataContractSerializerOperationBehavior>();
         if (dataContractBehavior != null)
         {
           dataContractBehavior.MaxItemsInObjectGraph = Int32.MaxValue;

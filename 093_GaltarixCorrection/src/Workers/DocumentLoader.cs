@@ -287,7 +287,7 @@ namespace Galtarix.Correction.Workers
                 case eLoadThreading.HalfProcessors:
                     // Halves the processor count and rounds up: 4 processors give 2, 3 give 2, and
                     // 1 gives 1.
-                    int cnt = (int)Environment.ProcessorCount;
+                    int cnt = Environment.ProcessorCount;
                     if (cnt % 2 != 0)
                     {
                         return (int)((double)cnt / 2) + 1;

@@ -135,7 +135,7 @@ namespace FoX.QUANODOR
                 // repeat the ping proccess.
                 for (int i = 0; i < m_plHosts.Count; i++)
                 {
-                    p = (Host)m_plHosts[i];
+                    p = m_plHosts[i];
                     if ((p.GetDBExecutionMode() & eMode) > 0)
                     {
                         if (!p.IsDead() && p.GetPing() == -1)
@@ -156,7 +156,7 @@ namespace FoX.QUANODOR
                 l = new List<Host>();
                 for (int i = 0; i < m_plHosts.Count; i++)
                 {
-                    p = (Host)m_plHosts[i];
+                    p = m_plHosts[i];
 
                     if (((int) p.GetDBExecutionMode() & (int) eMode) > 0 && !p.IsDead())
                     {
