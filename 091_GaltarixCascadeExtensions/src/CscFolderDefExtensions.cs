@@ -24,8 +24,7 @@ namespace Galtarix.Cascade.Extensions
         /// <param name="xFolder"></param>
         public static void ValidateFolderBottomUp(this CscFolderDef current, Galtarix.Cascade.XDoc.CscXFolder xFolder)
         {
-            var flag = current.Validate(xFolder);
-            if (!flag)
+            if (!current.Validate(xFolder))
             {
                 //stops if any validation returns false, i.e. cancels the rest.
                 return;

@@ -136,8 +136,7 @@ namespace Galtarix.Correction.Workers
                 {
                     // OrderBy is a stable sort, so pairs with the same field name keep their load
                     // order. Each read builds a new sorted copy.
-                    var temp = docfieldpairs.OrderBy(f => f.Field.Name);
-                    return new DocumentFieldPairs(temp.ToList());
+                    return new DocumentFieldPairs(docfieldpairs.OrderBy(f => f.Field.Name).ToList());
                 }
                 else
                 {

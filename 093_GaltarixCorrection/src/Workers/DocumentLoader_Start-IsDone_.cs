@@ -115,8 +115,7 @@ namespace Galtarix.Correction.Workers
             loadingthreads.Clear();
             // Counts only documents that have correction fields, matching the documents Load
             // actually processes.
-            int num = getNestedDocInfos(xfolder);
-            this.info = new LoadInfo(num);
+            this.info = new LoadInfo(getNestedDocInfos(xfolder));
             // ReadyToStart then needs PercentLoaded >= 100. startalerted is never reset, so a
             // second Start cannot raise ReadyToStart again.
             this.StartThreshold = 100;
