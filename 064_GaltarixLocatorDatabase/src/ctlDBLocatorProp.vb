@@ -135,7 +135,7 @@ Public Class ctlDBLocatorProp
     Dim databaseType As CscDatabaseType
 
     ' Same default type that is reported when no database is chosen.
-    databaseType = CType(3, CscDatabaseType)
+    databaseType = CscDatabaseType.CscUndefinedType
     If currentDatabase IsNot Nothing Then
       databaseType = currentDatabase.DatabaseType
     End If
@@ -143,7 +143,7 @@ Public Class ctlDBLocatorProp
     Dim bShow As Boolean
     ' Database type 4 disables own records, penalty, optimization and concatenation distance.
     ' Alternatives and confidence are always enabled.
-    bShow = (databaseType <> CType(4, CscDatabaseType))
+    bShow = (databaseType <> CscDatabaseType.CscAssociativeSearchType)
     lblOwnDatabase.Enabled = bShow
     cmbOwnRecords.Enabled = bShow
 
@@ -154,21 +154,21 @@ Public Class ctlDBLocatorProp
     tbMinConf.Enabled = True
     txtMinConf.Enabled = True
 
-    bShow = (databaseType <> CType(4, CscDatabaseType))
+    bShow = (databaseType <> CscDatabaseType.CscAssociativeSearchType)
     lblPenaltyForEmptyFields.Enabled = bShow
     tbPenalty.Enabled = bShow
     txtPenalty.Enabled = bShow
 
-    bShow = (databaseType <> CType(4, CscDatabaseType))
+    bShow = (databaseType <> CscDatabaseType.CscAssociativeSearchType)
     If bShow AndAlso currentDatabase IsNot Nothing Then
       ' Optimization is also disabled when the selected database has CareVersion 1.
-      bShow = (currentDatabase.CareVersion <> CType(1, CscCareVersion))
+      bShow = (currentDatabase.CareVersion <> CscCareVersion.eCARE_1)
     End If
     lblOptimization.Enabled = bShow
     rbOptForAcc.Enabled = bShow
     rbOptForPerf.Enabled = bShow
 
-    bShow = (databaseType <> CType(4, CscDatabaseType))
+    bShow = (databaseType <> CscDatabaseType.CscAssociativeSearchType)
     lblMaxDistanceForNumberConcatenation.Enabled = bShow
     MaxNumeralConcatenationDistanceEditor.Enabled = bShow
 
@@ -188,7 +188,7 @@ Public Class ctlDBLocatorProp
 
     For i = 0 To _cscProject.Databases.Count - 1
       ' Databases of type 1 are never offered, here or in the own-records list.
-      If _cscProject.Databases(i).DatabaseType <> CType(1, CscDatabaseType) Then
+      If _cscProject.Databases(i).DatabaseType <> CscDatabaseType.CscSQLType Then
         val = _cscProject.Databases(i).Name
         Me.comboboxDatabaseForLocator.Items.Add(val)
       End If
@@ -206,7 +206,7 @@ Public Class ctlDBLocatorProp
       If Len(OwnRecordsDBName) > 0 Then
         _cscDatabaseLoc.DatabaseName = ""
         SetModified()
-        RaiseEvent DatabaseChanged(CType(3, CscDatabaseType))
+        RaiseEvent DatabaseChanged(CscDatabaseType.CscUndefinedType)
       End If
     End If
 
@@ -226,7 +226,7 @@ Public Class ctlDBLocatorProp
     Me.cmbOwnRecords.Items.Add(My.Resources.ctlDBLocatorProp_lng.NoDatabase)
 
     For i = 0 To _cscProject.Databases.Count - 1
-      If _cscProject.Databases(i).DatabaseType <> CType(1, CscDatabaseType) Then
+      If _cscProject.Databases(i).DatabaseType <> CscDatabaseType.CscSQLType Then
         strDescription = _cscProject.Databases(i).Name
         ' The current lookup database is left out, so it cannot also be picked for own records.
         If strDescription <> CurrentDB Then
@@ -389,7 +389,7 @@ Public Class ctlDBLocatorProp
 
     Try
       If Not _duringLoad Then
-        Dim databaseType As CscDatabaseType = CType(3, CscDatabaseType)
+        Dim databaseType As CscDatabaseType = CscDatabaseType.CscUndefinedType
         If Me.comboboxDatabaseForLocator.Text = My.Resources.ctlDBLocatorProp_lng.NoDatabase Then
           _cscDatabaseLoc.DatabaseName = String.Empty
         Else

@@ -380,7 +380,7 @@ Partial Public Class frmCorrection
 	''' <returns>Filename</returns>
 	Private Shared Function GetToolbarFilename() As String
 		' Gives "CorrectionToolbar1.xml".
-		Return FILE_CORRECTIONTOOLBAR & 1.ToString + ".xml"
+		Return FILE_CORRECTIONTOOLBAR & FILE_CORRECTIONTOOLBAR_VERSION.ToString + ".xml"
 	End Function
 #End Region
 

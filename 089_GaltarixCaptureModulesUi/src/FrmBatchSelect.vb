@@ -78,7 +78,7 @@ Public Class FrmBatchSelect
 		' SortOrder are stored as the integer values written on closing.
 		sortColumnIndex = CInt(RegistryAccessor.Instance.GetValue(_regRoot, "SortColumnIndex", DEFAULT_SORT_COLUMN_INDEX))
 		' Default 1 is SortOrder.Ascending.
-		sortDirection = CInt(RegistryAccessor.Instance.GetValue(_regRoot, "SortOrder", CInt(1).ToString))
+		sortDirection = CInt(RegistryAccessor.Instance.GetValue(_regRoot, "SortOrder", CInt(SortOrder.Ascending).ToString))
 		ApplicationLogger.LogDebug(THIS_FILE, "InitializeSorting", "Sort the batches by priority")
 		Dim comparer As New ListViewItemComparer(sortColumnIndex)
 

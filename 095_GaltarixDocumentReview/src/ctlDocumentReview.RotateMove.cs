@@ -44,7 +44,7 @@ namespace Galtarix.DocumentReview
                 // A multi-frame TIFF may add several pages, so the node's pages are reloaded from
                 // the document. A single frame is inserted as one image.
                 if (IsTiff(ci.FileFormat))
-                    nFrameCount = ci.StgFilterControl((CscImageFileFormat) 1, (CscStgControlOptions) 3, imageFilename, 0, 0);
+                    nFrameCount = ci.StgFilterControl(CscImageFileFormat.CscImgFileFormatTIFFUncompressed, CscStgControlOptions.CscStgCtrlTIFFGetPageCount, imageFilename, 0, 0);
 
                 // The action is recorded as soon as the copy succeeds. A null node or a failed
                 // tree update afterwards does not take it back.

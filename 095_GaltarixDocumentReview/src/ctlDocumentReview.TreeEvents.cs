@@ -53,12 +53,12 @@ namespace Galtarix.DocumentReview
             // The font restarts at 15 each time, so text that became shorter can grow again. It
             // then shrinks 1 point at a time, remeasured with word wrap, until the text fits or
             // the size falls below 8.
-            ReplaceProblemFont(new Font(lblProblem.Font.FontFamily, 15, lblProblem.Font.Style, lblProblem.Font.Unit));
+            ReplaceProblemFont(new Font(lblProblem.Font.FontFamily, MAX_FONT_SIZE, lblProblem.Font.Style, lblProblem.Font.Unit));
             Size proposedSize = TextRenderer.MeasureText(lblProblem.Text, lblProblem.Font, lblProblem.Size, TextFormatFlags.WordBreak);
             
-            if (lblProblem.Font.Size > 8)
+            if (lblProblem.Font.Size > MIN_FONT_SIZE)
             {
-                while ((proposedSize.Width > lblProblem.Width || proposedSize.Height > lblProblem.Height) && lblProblem.Font.Size >= 8 )
+                while ((proposedSize.Width > lblProblem.Width || proposedSize.Height > lblProblem.Height) && lblProblem.Font.Size >= MIN_FONT_SIZE )
                 {
                     ReplaceProblemFont(new Font(lblProblem.Font.FontFamily, (lblProblem.Font.Size - 1), lblProblem.Font.Style, lblProblem.Font.Unit));
                     proposedSize = TextRenderer.MeasureText(lblProblem.Text, lblProblem.Font, lblProblem.Size, TextFormatFlags.WordBreak);
