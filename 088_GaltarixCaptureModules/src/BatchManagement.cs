@@ -1015,17 +1015,16 @@ namespace Galtarix.Capture.Modules
 
         if (eventArgs.Close || eventArgs.Reject)
         {
-          // The variable is named closingCanceled but it is true when the script did not cancel.
-          // The close or reject below runs only while it stays true, and
+          // The close or reject below runs only while closingAllowed stays true, and
           // InteractiveClosingCanceled returning true clears it.
-          bool closingCanceled = true;
+          bool closingAllowed = true;
           CloseMode mode = eventArgs.Reject ? CloseMode.Reject : CloseMode.Close;
           errMessage = string.Empty;
           try
           {
             if (InteractiveClosingCanceled(mode))
             {
-              closingCanceled = false;
+              closingAllowed = false;
             }
           }
           catch (Exception exc)
@@ -1036,7 +1035,7 @@ namespace Galtarix.Capture.Modules
             eventArgs.Reject = true;
           }
 
-          if (closingCanceled)
+          if (closingAllowed)
           {
             if (eventArgs.Close)
             {
