@@ -18,33 +18,33 @@ namespace Galtarix.Database.Forms
 		{
 			add
 			{
-				HelpCalledEeventHandler helpCalled;
-				HelpCalledEeventHandler helpCalled2 = this.HelpEvent;
+				HelpCalledEeventHandler expectedHandler;
+				HelpCalledEeventHandler currentHandler = this.HelpEvent;
 				do
 				{
-					helpCalled = helpCalled2;
+					expectedHandler = currentHandler;
 					// Lock-free update: if another thread changed the delegate in the meantime,
 					// the loop retries with the newer value.
-					helpCalled2 = System.Threading.Interlocked.CompareExchange(
+					currentHandler = System.Threading.Interlocked.CompareExchange(
 						ref this.HelpEvent,
-						(HelpCalledEeventHandler)Delegate.Combine(helpCalled, value),
-						helpCalled2);
+						(HelpCalledEeventHandler)Delegate.Combine(expectedHandler, value),
+						currentHandler);
 				}
-				while (helpCalled2 != helpCalled);
+				while (currentHandler != expectedHandler);
 			}
 			remove
 			{
-				HelpCalledEeventHandler helpCalled;
-				HelpCalledEeventHandler helpCalled2 = this.HelpEvent;
+				HelpCalledEeventHandler expectedHandler;
+				HelpCalledEeventHandler currentHandler = this.HelpEvent;
 				do
 				{
-					helpCalled = helpCalled2;
-					helpCalled2 = System.Threading.Interlocked.CompareExchange(
+					expectedHandler = currentHandler;
+					currentHandler = System.Threading.Interlocked.CompareExchange(
 						ref this.HelpEvent,
-						(HelpCalledEeventHandler)Delegate.Remove(helpCalled, value),
-						helpCalled2);
+						(HelpCalledEeventHandler)Delegate.Remove(expectedHandler, value),
+						currentHandler);
 				}
-				while (helpCalled2 != helpCalled);
+				while (currentHandler != expectedHandler);
 			}
 		}
 		protected virtual void OnHelpCalled()
