@@ -977,7 +977,7 @@ namespace Galtarix.Capture.Modules
         return;
       }
 
-      var batchInfo = (IBatchInfo)ActiveBatch.CreateBatchInfo();
+      var batchInfo = ActiveBatch.CreateBatchInfo();
       
       // Reporting opens only after the initialize script has succeeded, which matches the
       // EndDocumentReview calls in the close paths.
