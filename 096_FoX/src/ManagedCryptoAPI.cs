@@ -22,7 +22,7 @@ public class ManagedCryptoAPI : IDisposable
 	/// All four native arguments are converted first, then passed on in source, destination, key,
 	/// IV order. The other three entry points follow the same pattern.
 	/// </summary>
-	public static unsafe void EncryptFileToFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
+	public static unsafe void EncryptFileToFile(std.wstring* srcFileName, std.wstring* dstFileName, std.wstring* encryptionKey, std.wstring* initializationVector)
 	{
 		string fileName = Module1.ToManagedString(srcFileName);
 		string destinationPath = Module1.ToManagedString(dstFileName);
@@ -31,7 +31,7 @@ public class ManagedCryptoAPI : IDisposable
 		FileCryptoAPI.EncryptFileToFile(fileName, destinationPath, symmetricKey, iv);
 	}
 
-	public static unsafe void DecryptFileToFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
+	public static unsafe void DecryptFileToFile(std.wstring* srcFileName, std.wstring* dstFileName, std.wstring* encryptionKey, std.wstring* initializationVector)
 	{
 		string fileName = Module1.ToManagedString(srcFileName);
 		string destinationPath = Module1.ToManagedString(dstFileName);
@@ -40,7 +40,7 @@ public class ManagedCryptoAPI : IDisposable
 		FileCryptoAPI.DecryptFileToFile(fileName, destinationPath, symmetricKey, iv);
 	}
 
-	public static unsafe void EncryptTextFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
+	public static unsafe void EncryptTextFile(std.wstring* srcFileName, std.wstring* dstFileName, std.wstring* encryptionKey, std.wstring* initializationVector)
 	{
 		string fileName = Module1.ToManagedString(srcFileName);
 		string destinationPath = Module1.ToManagedString(dstFileName);
@@ -49,7 +49,7 @@ public class ManagedCryptoAPI : IDisposable
 		FileCryptoAPI.EncryptTextFile(fileName, destinationPath, symmetricKey, iv);
 	}
 
-	public static unsafe void DecryptTextFile(std.aw* srcFileName, std.aw* dstFileName, std.aw* encryptionKey, std.aw* initializationVector)
+	public static unsafe void DecryptTextFile(std.wstring* srcFileName, std.wstring* dstFileName, std.wstring* encryptionKey, std.wstring* initializationVector)
 	{
 		string fileName = Module1.ToManagedString(srcFileName);
 		string destinationPath = Module1.ToManagedString(dstFileName);

@@ -9,9 +9,9 @@ namespace FoX.Tests
   public class ManagedCryptoAPITests
   {
     // The native caller's std::wstring: a short text in the string itself, a longer one behind its pointer.
-    private static unsafe std.aw Native(string text)
+    private static unsafe std.wstring Native(string text)
     {
-      var native = new std.aw { _Mysize = (ulong)text.Length, _Myres = 7 };
+      var native = new std.wstring { _Mysize = (ulong)text.Length, _Myres = 7 };
       if (text.Length < 8)
       {
         for (int i = 0; i < text.Length; i++)
@@ -33,8 +33,8 @@ namespace FoX.Tests
       try
       {
         File.WriteAllBytes(Path.Combine(dir, "in"), new byte[] { 1, 2, 3, 250 });
-        std.aw plain = Native(Path.Combine(dir, "in")), cipher = Native(Path.Combine(dir, "c")), back = Native(Path.Combine(dir, "back"));
-        std.aw key = Native(SymmetricKeyGenerator.GenerateRandomSymmetricKey()), iv = Native("0123456789abcdef");
+        std.wstring plain = Native(Path.Combine(dir, "in")), cipher = Native(Path.Combine(dir, "c")), back = Native(Path.Combine(dir, "back"));
+        std.wstring key = Native(SymmetricKeyGenerator.GenerateRandomSymmetricKey()), iv = Native("0123456789abcdef");
 
         ManagedCryptoAPI.EncryptFileToFile(&plain, &cipher, &key, &iv);
         ManagedCryptoAPI.DecryptFileToFile(&cipher, &back, &key, &iv);
