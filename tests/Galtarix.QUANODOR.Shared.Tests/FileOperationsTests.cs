@@ -31,6 +31,10 @@ namespace Galtarix.QUANODOR.Shared.Tests
             Zip.UnzipDirectory(PathOf("db.zip"), PathOf("out"));
 
             Assert.Equal("Name;City", File.ReadAllText(PathOf("out", "Vendors", "data.csv")));
+            // unzipped again into the folder that now holds its files and the user's own: it fails, the folder stays
+            File.WriteAllText(PathOf("out", "notes.txt"), "mine");
+            Assert.ThrowsAny<IOException>(() => Zip.UnzipDirectory(PathOf("db.zip"), PathOf("out")));
+            Assert.Equal("mine", File.ReadAllText(PathOf("out", "notes.txt")));
             Assert.Throws<ArgumentNullException>(() => Zip.UnzipDirectory(PathOf("missing.zip"), PathOf("out2")));
         }
 
@@ -51,6 +55,10 @@ namespace Galtarix.QUANODOR.Shared.Tests
 
             Assert.ThrowsAny<Exception>(() => Zip.UnzipDirectory(PathOf("export.zip"), PathOf("wrong"), "guess"));
             Assert.False(Directory.Exists(PathOf("wrong")));
+            Directory.CreateDirectory(PathOf("import"));
+            File.WriteAllText(PathOf("import", "notes.txt"), "mine");
+            Assert.ThrowsAny<Exception>(() => Zip.UnzipDirectory(PathOf("export.zip"), PathOf("import"), "guess"));
+            Assert.Equal("mine", File.ReadAllText(PathOf("import", "notes.txt")));
 
             Zip.UnzipDirectory(PathOf("export.zip"), PathOf("import"), "secret");
             Assert.Equal("Name;City", File.ReadAllText(PathOf("import", "Vendors", "data.csv")));

@@ -138,20 +138,23 @@ namespace Galtarix.QUANODOR.Shared.FileOperations
                 throw new ArgumentNullException("zipFilePath");
             }
 
+            bool outputDirectoryExisted = Directory.Exists(outputDirectoryPath);
             try
             {
                 ZipFile.ExtractToDirectory(zipFilePath, outputDirectoryPath);
             }
             catch (InvalidDataException e)
             {
-                // The output folder is deleted on any extraction failure, so no partial content is
-                // left. This also happens if the folder existed before.
-                FileOperation.DeleteFolder(outputDirectoryPath, new HighAvailabilitySettings(true, new TimeSpan(0, 0, 5)));
+                // An output folder that the extraction made is deleted on any extraction failure, so
+                // no partial content is left. A folder that existed before stays, with its content.
+                if (!outputDirectoryExisted)
+                    FileOperation.DeleteFolder(outputDirectoryPath, new HighAvailabilitySettings(true, new TimeSpan(0, 0, 5)));
                 throw new Exception(string.Format(Shared_lng.ZipInvalidDataExceptionByOpening, zipFilePath, e.Message, Shared_lng.AskToUnzipAndZipWhenRequired));
             }
             catch (Exception)
             {
-                FileOperation.DeleteFolder(outputDirectoryPath, new HighAvailabilitySettings(true, new TimeSpan(0, 0, 5)));
+                if (!outputDirectoryExisted)
+                    FileOperation.DeleteFolder(outputDirectoryPath, new HighAvailabilitySettings(true, new TimeSpan(0, 0, 5)));
                 throw;
             }
         }
@@ -202,7 +205,7 @@ namespace Galtarix.QUANODOR.Shared.FileOperations
 
         /// <summary>
         /// Extracts a zip that may be password protected; as with the form above, a failure leaves
-        /// no output folder behind.
+        /// no output folder behind that the extraction made.
         /// </summary>
         public static void UnzipDirectory(string zipFilePath, string outputDirectoryPath, string password)
         {
@@ -212,13 +215,15 @@ namespace Galtarix.QUANODOR.Shared.FileOperations
                 throw new ArgumentNullException("zipFilePath");
             }
 
+            bool outputDirectoryExisted = Directory.Exists(outputDirectoryPath);
             try
             {
                 new FastZip { Password = string.IsNullOrEmpty(password) ? null : password }.ExtractZip(zipFilePath, outputDirectoryPath, null);
             }
             catch (Exception)
             {
-                FileOperation.DeleteFolder(outputDirectoryPath, new HighAvailabilitySettings(true, new TimeSpan(0, 0, 5)));
+                if (!outputDirectoryExisted)
+                    FileOperation.DeleteFolder(outputDirectoryPath, new HighAvailabilitySettings(true, new TimeSpan(0, 0, 5)));
                 throw;
             }
         }
