@@ -119,8 +119,8 @@ namespace Galtarix.QUANODOR.Shared
         /// </summary>
         private List<SubstitutionPair> _originalSubstitutionPairs;
         /// <summary>
-        /// The same pairs after filtering, case folding and predefined substitution, so they match
-        /// text that has gone through FormatField.
+        /// The same pairs after filtering, case folding and, when handled, predefined substitution,
+        /// so they match text that has gone through FormatField.
         /// </summary>
         private List<SelectableSubstitutionPair> _formattedSelectableSubstitutionPairs;
         public bool UseMultipleDelimiters = true;
@@ -183,18 +183,18 @@ namespace Galtarix.QUANODOR.Shared
         /// <summary>
         /// Normalises each pair the way field text is normalised. A pair is left unselected when
         /// its search text equals its replacement (a no-op) or when an earlier pair already has the
-        /// same search text, so the first pair wins. For example, with ignoreCharacterCase on,
-        /// pairs ("Ä","x") and ("ae","y") both become search text "ae", and only the first stays
-        /// selected.
+        /// same search text, so the first pair wins. For example, with ignoreCharacterCase and the
+        /// predefined table on, pairs ("Ä","x") and ("ae","y") both become search text "ae", and
+        /// only the first stays selected.
         /// </summary>
-        public static List<SelectableSubstitutionPair> CreateFormattedSelectableSubstitutionPairs(List<SubstitutionPair> substitutionPairs, bool ignoreCharacterCase, string removeCharacters)
+        public static List<SelectableSubstitutionPair> CreateFormattedSelectableSubstitutionPairs(List<SubstitutionPair> substitutionPairs, bool ignoreCharacterCase, string removeCharacters, bool handlePredefinedSubstitutionStrings)
         {
             if (substitutionPairs == null)
                 return null;
             var formattedSelectableSubstitutionPairs = new List<SelectableSubstitutionPair>();
             foreach (SubstitutionPair substitutionPair in substitutionPairs)
             {
-                SelectableSubstitutionPair selectableSubstitutionPair = CreateSelectableSubstitutionPairFromSubstitutionPair(substitutionPair, ignoreCharacterCase, removeCharacters);
+                SelectableSubstitutionPair selectableSubstitutionPair = CreateSelectableSubstitutionPairFromSubstitutionPair(substitutionPair, ignoreCharacterCase, removeCharacters, handlePredefinedSubstitutionStrings);
 
                 string formattedSearchText = selectableSubstitutionPair.Pair.SearchText;
                 string replaceText = selectableSubstitutionPair.Pair.ReplaceText;
@@ -209,18 +209,20 @@ namespace Galtarix.QUANODOR.Shared
 
         public List<SelectableSubstitutionPair> CreateFormattedSelectableSubstitutionPairs(List<SubstitutionPair> substitutionPairs)
         {
-            return CreateFormattedSelectableSubstitutionPairs(substitutionPairs, _ignoreCharacterCase, _removeCharacters);
+            return CreateFormattedSelectableSubstitutionPairs(substitutionPairs, _ignoreCharacterCase, _removeCharacters, HandlePredefinedSubstitutionStrings);
         }
 
         /// <summary>
-        /// Search and replace texts both go through FilterString and then the predefined table.
-        /// Here the table is applied even when HandlePredefinedSubstitutionStrings is off.
+        /// Search and replace texts both go through FilterString and then, when
+        /// handlePredefinedSubstitutionStrings is on, the predefined table, as field text does.
         /// </summary>
-        public static SelectableSubstitutionPair CreateSelectableSubstitutionPairFromSubstitutionPair(SubstitutionPair substitutionPair, bool ignoreCharacterCase, string removeCharacters)
+        public static SelectableSubstitutionPair CreateSelectableSubstitutionPairFromSubstitutionPair(SubstitutionPair substitutionPair, bool ignoreCharacterCase, string removeCharacters, bool handlePredefinedSubstitutionStrings)
         {
             if (substitutionPair == null)
                 return null;
-            List<SubstitutionPair> predefinedSubstitutionPairs = ignoreCharacterCase ? PredefinedSubstitutionStringsLowerCase : PredefinedSubstitutionStrings;
+            List<SubstitutionPair> predefinedSubstitutionPairs = null;
+            if (handlePredefinedSubstitutionStrings)
+                predefinedSubstitutionPairs = ignoreCharacterCase ? PredefinedSubstitutionStringsLowerCase : PredefinedSubstitutionStrings;
             string filteredSearchText = FilterString(substitutionPair.SearchText, removeCharacters, ignoreCharacterCase);
             string formattedSearchText = SubstituteString(filteredSearchText, null, predefinedSubstitutionPairs);
             string filteredReplaceText = FilterString(substitutionPair.ReplaceText, removeCharacters, ignoreCharacterCase);
@@ -235,7 +237,7 @@ namespace Galtarix.QUANODOR.Shared
 
         public SelectableSubstitutionPair CreateSelectableSubstitutionPairFromSubstitutionPair(SubstitutionPair substitutionPair)
         {
-            return CreateSelectableSubstitutionPairFromSubstitutionPair(substitutionPair, _ignoreCharacterCase, RemoveCharacters);
+            return CreateSelectableSubstitutionPairFromSubstitutionPair(substitutionPair, _ignoreCharacterCase, RemoveCharacters, HandlePredefinedSubstitutionStrings);
         }
 
         /// <summary>

@@ -46,6 +46,18 @@ namespace Galtarix.QUANODOR.Shared.Tests
         }
 
         [Fact]
+        public void SubstitutionWithAnAccentedLetterMatchesTheFieldWithTheTableOnAndOff()
+        {
+            RecordFilter filter = VendorFilter();
+            filter.AddSubstitutionString(new SubstitutionPair("Köln", "cologne"));
+            var transliterating = new RecordFilter { HandlePredefinedSubstitutionStrings = true };
+            transliterating.AddSubstitutionString(new SubstitutionPair("Köln", "cologne"));
+
+            Assert.Equal(new List<string> { "müller", "cologne" }, filter.SplitLine("Müller;Köln"));
+            Assert.Equal(new List<string> { "mueller", "cologne" }, transliterating.SplitLine("Müller;Köln"));
+        }
+
+        [Fact]
         public void DatabaseFileReadInChunksAndLinesFetchedAgainByPosition()
         {
             string file = Path.GetTempFileName();
