@@ -18,7 +18,7 @@ namespace Galtarix.Cascade.Extensions
         /// <returns></returns>
         public static IndexedCollection<Galtarix.Cascade.Project.IMpsRecogProfiles, Galtarix.Cascade.Project.IMpsRecogProfile> AsEnumerable(this Galtarix.Cascade.Project.IMpsRecogProfiles indexedCollection)
         {
-            return new IndexedCollection<Galtarix.Cascade.Project.IMpsRecogProfiles, Galtarix.Cascade.Project.IMpsRecogProfile>(indexedCollection, () => indexedCollection.Count, index => indexedCollection.get_ItemByID(index));
+            return new IndexedCollection<Galtarix.Cascade.Project.IMpsRecogProfiles, Galtarix.Cascade.Project.IMpsRecogProfile>(indexedCollection, () => indexedCollection.Count, index => indexedCollection[index]);
         }
 
         /// <summary>

@@ -92,6 +92,20 @@ namespace Galtarix.Cascade.Extensions.Tests
         }
 
         [Fact]
+        public void AsEnumerable_WalksTheRecognitionProfilesByPosition_NotById()
+        {
+            var page = new Mock<Project.IMpsRecogProfile>().Object;
+            var zone = new Mock<Project.IMpsRecogProfile>().Object;
+            var profiles = new Mock<Project.IMpsRecogProfiles>();
+            profiles.Setup(p => p.Count).Returns(2);
+            profiles.Setup(p => p[0]).Returns(page);
+            profiles.Setup(p => p[1]).Returns(zone);
+            profiles.Setup(p => p.get_ItemByID(1)).Returns(page);
+
+            Assert.Equal(new[] { page, zone }, profiles.Object.AsEnumerable());
+        }
+
+        [Fact]
         public void IndexedCollection_OverAManagedContainer_IsDisposedWithoutReleasingIt()
         {
             var numbers = new[] { 4, 5 };
