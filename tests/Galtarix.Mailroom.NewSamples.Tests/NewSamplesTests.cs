@@ -130,5 +130,36 @@ namespace Galtarix.Mailroom.NewSamples.Tests
             Assert.Equal(1, new NewSamplesDocSet(new TerminateWaitingSignal()).CountAllGenericSamples(OlPath));
             Assert.False(new OnlineLearningInfo(batch.DocInfos[0].FileName).IsFileMarkedForOnlineLearning());
         }
+
+        [Fact]
+        public void DskbOnlineLearning_TrainsTheLocatorsKnowledgeBaseWithTheAlgorithmItSupports()
+        {
+            var method = new Mock<ICscTrainableExtractionMethod>();
+            method.Setup(m => m.SupportKnowledgeBases(CscKnowledgeBaseAlgo.CKBA_FOX4)).Returns(true);
+            method.Setup(m => m.SupportOnlineLearning()).Returns(true);
+            method.Setup(m => m.DefaultKBFileExtension).Returns("kbi");
+            var locator = new Mock<CscLocatorDef>();
+            locator.Setup(l => l.Name).Returns("Dates");
+            locator.Setup(l => l.LocatorMethod).Returns(method.Object);
+            var locators = new Mock<CscLocatorDefs>();
+            locators.Setup(l => l.Count).Returns(1);
+            locators.Setup(l => l[0]).Returns(locator.Object);
+            var invoice = new Mock<CscClass> { DefaultValue = DefaultValue.Mock };
+            invoice.Setup(c => c.Name).Returns("Invoice");
+            invoice.Setup(c => c.Locators).Returns(locators.Object);
+            var project = Project(10, 10);
+            project.Setup(p => p.get_ClassByName("Invoice")).Returns(invoice.Object);
+            var xDoc = new Mock<CscXDocument> { DefaultValue = DefaultValue.Mock };
+            xDoc.Setup(d => d.ExtractionClass).Returns("Invoice");
+            var learning = new Dskb.DskbOnlineLearning(null, new TerminateWaitingSignal());
+
+            learning.InitBatch(project.Object);
+            learning.ProcessDoc(xDoc.Object, new OnlineLearningInfoDto(), new Mock<INewSamplesManager>().Object, new OnlineLearningProcessingResult());
+            Assert.True(learning.DeinitBatch());
+
+            var knowledgeBase = new CscKnowledgeBaseInfoClass();
+            knowledgeBase.Load(Path.Combine(OlPath, "Gen1", "Invoice", "Dates.kbi"));
+            Assert.True(method.Object.SupportKnowledgeBases(knowledgeBase.KnowledgeBaseAlgo));
+        }
     }
 }

@@ -344,7 +344,7 @@ namespace Galtarix.Mailroom.NewSamples.Dskb
           InitDSKB(dskb, filename, fullName);
         }
         // Training mode stays open until SaveDynamicSpecificKnowledgeBases stops it.
-        dskb.StartTraining(CscKnowledgeBaseAlgo.CKBA_FOX5);
+        dskb.StartTraining(CscKnowledgeBaseAlgo.CKBA_FOX4);
         return dskb;
       } catch (Exception)
       {
