@@ -319,20 +319,20 @@ namespace Galtarix.Memphis.Viewer {
     public virtual extern void Clear();
     
     /// <summary>
-    /// Both parameters are out, so the marshaler sends nothing from the caller's variables to the
-    /// component. The converted coordinates exist only in what comes back.
+    /// Both parameters are in and out: the component converts the caller's client coordinates in
+    /// place, so the document coordinates come back in the same variables.
     /// </summary>
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
     [System.Runtime.InteropServices.DispId(30)]
-    public virtual extern void Client2Doc(out int x, out int y);
+    public virtual extern void Client2Doc(ref int x, ref int y);
     
     /// <summary>
-    /// Like Client2Doc, this passes x and y as out only, so values the caller sets beforehand never
-    /// reach the component.
+    /// Like Client2Doc, this converts the caller's x and y in place, from document to client
+    /// coordinates.
     /// </summary>
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
     [System.Runtime.InteropServices.DispId(31)]
-    public virtual extern void Doc2Client(out int x, out int y);
+    public virtual extern void Doc2Client(ref int x, ref int y);
     
     /// <summary>
     /// The int returned identifies the zone found at the point. Check what the component returns

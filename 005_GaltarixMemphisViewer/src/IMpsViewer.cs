@@ -24,13 +24,13 @@ namespace Galtarix.Memphis.Viewer
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(20)]
 		void Clear();
 		/// <summary>
-		/// Both coordinates are out parameters. The converted point is read back from x and y once
-		/// the call returns.
+		/// Both coordinates go in and come out: the point given in x and y is converted in place and
+		/// read back from them once the call returns.
 		/// </summary>
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(30)]
-		void Client2Doc(out int x, out int y);
+		void Client2Doc(ref int x, ref int y);
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(31)]
-		void Doc2Client(out int x, out int y);
+		void Doc2Client(ref int x, ref int y);
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(38)]
 		int GetZoneAt([In] int x, [In] int y);
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(41)]
