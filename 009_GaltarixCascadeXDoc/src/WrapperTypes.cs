@@ -1232,7 +1232,7 @@ namespace Galtarix.Cascade.XDoc
         string SaveToString();
 
         [DispId(20)] [MethodImpl(MethodImplOptions.InternalCall)] 
-        void LoadFromString([In][MarshalAs(UnmanagedType.BStr)] string xmlText);
+        void LoadFromString([In][MarshalAs(UnmanagedType.BStr)] ref string xmlText);
     }
 
     [ComImport, Guid("EA5FC80C-EF01-3950-B5A3-79FA99C57463"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]

@@ -545,7 +545,7 @@ namespace Galtarix.Cascade.XDoc
 		//     void ICscXDocChars::LoadFromString( [in] BSTR* xmlText)
 		[DispId(20)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
-		public virtual extern void LoadFromString([In][MarshalAs(UnmanagedType.BStr)] string xmlText);
+		public virtual extern void LoadFromString([In][MarshalAs(UnmanagedType.BStr)] ref string xmlText);
 	}
 	[Guid("2276FEB8-CD3C-43A5-A643-75E179EB465E")]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]

@@ -3989,7 +3989,7 @@ namespace Galtarix.Cascade.Engine
         public virtual void Remove(int Index) { var args = new object[] { Index }; Call("Remove", args); }
         public virtual void ParseXml(string xmlText) { var args = new object[] { xmlText }; Call("ParseXml", args); }
         public virtual string SaveToString() { var args = new object[] {  }; var result = Call<string>("SaveToString", args); return result; }
-        public virtual void LoadFromString(string xmlText) { var args = new object[] { xmlText }; Call("LoadFromString", args); }
+        public virtual void LoadFromString(ref string xmlText) { var args = new object[] { xmlText }; Call("LoadFromString", args); xmlText = Out<string>(args[0]); }
     }
 
     /// <summary>Stands in for the engine class Galtarix.Cascade.XDoc.CscXDocFieldAlternativeClass.</summary>
