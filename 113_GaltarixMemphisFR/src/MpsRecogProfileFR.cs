@@ -9,14 +9,29 @@ namespace Galtarix.Memphis.FR
 	#region also referenced profiles // 
 
 	/// <summary>
-	/// Base profile contract. Methods are declared in native vtable order, not in DispId order, so
-	/// keep the hidden members ahead of the visible ones.
+	/// Base profile contract. Methods are declared in native vtable order, not in DispId order: the
+	/// order in which the derived profile interfaces repeat them.
 	/// </summary>
 	[ComImport, Guid("E5F4B606-289B-4EAE-9461-65F68BDEFCA4"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
 	public partial interface IMpsRecogProfile
 	{
 		[DispId(6), MethodImpl(MethodImplOptions.InternalCall), TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		void ActivateLicense([In, MarshalAs(UnmanagedType.BStr)] string CompanyName, [In, MarshalAs(UnmanagedType.BStr)] string DeveloperName, [In, MarshalAs(UnmanagedType.BStr)] string ExpirationDate, [In] int CheckSum);
+
+		#region IMpsRecogProfile methods still needed // 
+
+		[DispId(7), MethodImpl(MethodImplOptions.InternalCall)]
+		void GetControlInfo([MarshalAs(UnmanagedType.BStr)] out string pDllname, [MarshalAs(UnmanagedType.BStr)] out string pClassname);
+
+		/// <summary>
+		/// Returns a SAFEARRAY of BSTR GUID strings for the profiles this one depends on. Callers
+		/// should handle an empty array.
+		/// </summary>
+		[DispId(13), MethodImpl(MethodImplOptions.InternalCall)]
+		[return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
+		string[] GetDependentProfileGuids();
+
+		#endregion IMpsRecogProfile methods still needed // 
 
 		/// <summary>
 		/// This COM Equals takes another profile, so it overloads object.Equals rather than
@@ -34,20 +49,6 @@ namespace Galtarix.Memphis.FR
 		[DispId(997), MethodImpl(MethodImplOptions.InternalCall), TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[return: MarshalAs(UnmanagedType.Interface)]
 		IMpsRecogProfile Clone();
-		#region IMpsRecogProfile methods still needed // 
-
-		[DispId(7), MethodImpl(MethodImplOptions.InternalCall)]
-		void GetControlInfo([MarshalAs(UnmanagedType.BStr)] out string pDllname, [MarshalAs(UnmanagedType.BStr)] out string pClassname);
-
-		/// <summary>
-		/// Returns a SAFEARRAY of BSTR GUID strings for the profiles this one depends on. Callers
-		/// should handle an empty array.
-		/// </summary>
-		[DispId(13), MethodImpl(MethodImplOptions.InternalCall)]
-		[return: MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_BSTR)]
-		string[] GetDependentProfileGuids();
-
-		#endregion IMpsRecogProfile methods still needed // 
 
 	}
 	/// <summary>
