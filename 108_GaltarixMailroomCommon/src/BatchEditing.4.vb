@@ -383,6 +383,7 @@ Partial Public Class BatchEditing
 		End Try
 		InternalLog(LogLevels.Debug, "BatchEditing.ChangeClass", String.Format("END   Change class", New Object() {}))
 
+		Return True
 	End Function
 #End Region
 
@@ -442,6 +443,7 @@ Partial Public Class BatchEditing
 		End Try
 
 		InternalLog(LogLevels.Debug, "BatchEditing.ConfirmClass", String.Format("END   Confirm class of the specified document", New Object() {}))
+		Return True
 	End Function
 #End Region
 

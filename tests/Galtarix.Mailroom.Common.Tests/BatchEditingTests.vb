@@ -126,6 +126,19 @@ Public Class BatchEditingTests
     End Sub
 
     <Fact>
+    Public Sub ChangeAndConfirmClass_ReportADoneChangeApartFromACancelledOne()
+        Dim receipt As String = "Receipt"
+
+        Assert.True(_editing.ChangeClass(2, False, True, receipt, "Invoice"))
+        Assert.True(_editing.ConfirmClass(2, "Receipt"))
+
+        _scriptBatch.Verify(Sub(b) b.ChangeClassDocReview(_document.Object, "Receipt", False, True), Times.Once())
+        _scriptBatch.Verify(Sub(b) b.ConfirmClass(_document.Object, "Receipt"), Times.Once())
+        AddHandler _editing.BeforeClassChanged, Sub(document As CscXDocInfo, ByRef name As String, ByRef cancel As Boolean) cancel = True
+        Assert.False(_editing.ChangeClass(2, False, True, receipt, "Invoice"))
+    End Sub
+
+    <Fact>
     Public Sub AnEditBeforeInit_IsRefused()
         Dim editing As New BatchEditing()
 
