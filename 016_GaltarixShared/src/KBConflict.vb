@@ -129,13 +129,12 @@ Public Class KBConflict
         Dim Subfolder As String = Path.GetDirectoryName(FileName)
         ' Remove prepending path till subfolder
         Dim Arr() As String = Subfolder.Split(Path.DirectorySeparatorChar)
-        ' Needs a directory part with at least two segments; a second segment of "Training" marks
-        ' the root.
-        If Arr(1) = "Training" Then
+        ' The last segment of the directory part is the subfolder; "Training" there marks the root.
+        If Arr(Arr.Length - 1) = "Training" Then
             ' Root path, no subfolder
             Return String.Empty
         End If
-        Return Arr(0)
+        Return Arr(Arr.Length - 1)
     End Function
 
     Public Function FilesExists(ByVal DirectoryName As String) As Boolean

@@ -62,6 +62,23 @@ Public Class MenuAndDialogTests
     End Sub
 
     <Fact>
+    Public Sub AMovedDocumentsConflictsNameItsNewSubfolder()
+        Dim training As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"), "Training")
+        IO.Directory.CreateDirectory(IO.Path.Combine(training, "New"))
+        Dim conflicts As New KBConflictList()
+        conflicts.Add(New KBConflict With {.Id = "7", .FileName1 = "a.xdc", .Subfolder1 = "Old"})
+        conflicts.Save(IO.Path.Combine(training, "New", "a.conflict.xml"))
+
+        Try
+            KBConflictList.MoveFile(IO.Path.Combine(training, "Old", "a.xdc"), IO.Path.Combine(training, "New", "a.xdc"))
+
+            Assert.Equal("New", KBConflictList.Load(IO.Path.Combine(training, "New", "a.conflict.xml")).GetConflict("7").Subfolder1)
+        Finally
+            IO.Directory.Delete(IO.Path.GetDirectoryName(training), True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ChosenLanguageIsStoredAfterConfirmation()
         Using languages As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(_key)
             languages.SetValue("de-DE", "Deutsch (Deutschland)")
