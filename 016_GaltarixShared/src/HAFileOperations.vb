@@ -631,8 +631,9 @@ sleepDelete:
             oImage.StgFilterControl(oImage.FileFormat, Galtarix.Cascade.XDoc.CscStgControlOptions.CscSTGControl_Restore, sourceTif)
         Else
             ' With one page or fewer, this is a plain copy under the HA retry rules, and copiedTif
-            ' is never assigned.
+            ' holds the destination alone.
             HA_CopyFile(sourceTif, destinationTif)
+            copiedTif = New String() {destinationTif}
         End If
         Return True
     End Function

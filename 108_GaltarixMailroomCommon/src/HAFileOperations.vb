@@ -496,8 +496,8 @@ Public Class HAFileOperations
         End If
 
         ' A page count of 1 or less is copied file for file. HA_CopyFile does not overwrite here,
-        ' so an existing destination fails after retries. sCopiedTIF is left as the caller passed
-        ' it.
+        ' so an existing destination fails after retries. sCopiedTIF then holds sDestinationTIF
+        ' alone.
         If nPageCount > 1 Then
             ' Example: 3 pages give indexes 0 to 2. Index 0 is sDestinationTIF, and 1 and 2 hold
             ' the names from GetUniqueFilename.
@@ -526,6 +526,7 @@ Public Class HAFileOperations
             End Try
         Else
             HA_CopyFile(sSourceTIF, sDestinationTIF)
+            sCopiedTIF = New String() {sDestinationTIF}
         End If
 
         Return True

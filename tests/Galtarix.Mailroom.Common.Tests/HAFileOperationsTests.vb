@@ -53,4 +53,19 @@ Public Class HAFileOperationsTests
         Assert.True(Now.Subtract(started).TotalSeconds < 1)
     End Sub
 
+    <Fact>
+    Public Sub CopyTIF_ASinglePageNamesItsCopy()
+        Dim source As String = Path.Combine(_folder, "scan.tif")
+        Dim target As String = Path.Combine(_folder, "copy.tif")
+        Using page As New Drawing.Bitmap(20, 30)
+            page.Save(source, Drawing.Imaging.ImageFormat.Tiff)
+        End Using
+        Dim copied As String() = Nothing
+
+        Assert.True(HAFileOperations.HA_CopyTIF(source, target, copied))
+
+        Assert.Equal(New String() {target}, copied)
+        Assert.True(File.Exists(target))
+    End Sub
+
 End Class
