@@ -76,6 +76,18 @@ namespace Galtarix.Transformation.Tests
         }
     
         [Fact]
+        public void DocumentSet_FileNameHoldingALaterColumnsParameterName_IsSavedAsItIs()
+        {
+            var set = TrainingSet("names", "Invoice", "scan@PageCount");
+            set.Dispose();
+
+            var loaded = new DocumentSet();
+            loaded.Load(set.BaseDir, eDocumentSetType.SQLite);
+
+            Assert.Equal("scan@PageCount.xdc", Path.GetFileName(loaded.GetDocumentSubSet("Training").RootFolder.Documents[0].Filename));
+        }
+
+        [Fact]
         public void DocumentSetMerge_AddsTheSourceDocumentsToTheDestinationSubSet_OnceOnly()
         {
             var source = TrainingSet("source", "", "invoice");

@@ -167,21 +167,28 @@ namespace Galtarix.Transformation.SQLite
         private static string ConvertCommandParamatersToLiteralValues(SQLiteCommand cmd)
         {
             string cmdText = cmd.CommandText;
+            // Each name is replaced once, after the values already written, so a text value that
+            // holds a later parameter's name stays as it is.
+            int position = 0;
             foreach (SQLiteParameter parameter in cmd.Parameters)
             {
+                string literal;
                 switch (parameter.DbType)
                 {
                     case DbType.Binary:
                     case DbType.Boolean:
-                        cmdText = cmdText.Replace(parameter.ParameterName, string.Format("{0}", ((bool)parameter.Value? 1 : 0)));
+                        literal = string.Format("{0}", ((bool)parameter.Value? 1 : 0));
                         break;
                     case DbType.Int64:
-                        cmdText = cmdText.Replace(parameter.ParameterName, string.Format("{0}", parameter.Value));
+                        literal = string.Format("{0}", parameter.Value);
                         break;
                     default:
-                        cmdText = cmdText.Replace(parameter.ParameterName, string.Format("'{0}'", parameter.Value.ToString().Replace("'", "''")));
+                        literal = string.Format("'{0}'", parameter.Value.ToString().Replace("'", "''"));
                         break;
                 }
+                position = cmdText.IndexOf(parameter.ParameterName, position, StringComparison.Ordinal);
+                cmdText = cmdText.Remove(position, parameter.ParameterName.Length).Insert(position, literal);
+                position += literal.Length;
             }
             return cmdText;
         }
