@@ -56,7 +56,9 @@ namespace Galtarix.QUANODOR.LoadBalancerService {
             bool retVal;
             try
             {
-                GlobalSettings.ServiceRunningMode = QuanodorRegistryKeyReader.ServiceRunningMode();
+                // The /restrictedmode switch wins over the registry's mode.
+                if (GlobalSettings.ServiceRunningMode != ServiceMode.Restricted)
+                    GlobalSettings.ServiceRunningMode = QuanodorRegistryKeyReader.ServiceRunningMode();
                 GlobalSettings.QuanodorGroupName = ConfigFile.GetQuanodorAdministratorsGroupNameIfExistsOrSetDefault("QUANODORAdministrators");
                 var port = ReadLoadBalancerPortRegistry();
                 var machineName = Environment.MachineName;

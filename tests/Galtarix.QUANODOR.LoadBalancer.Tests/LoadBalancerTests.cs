@@ -133,6 +133,24 @@ namespace Galtarix.QUANODOR.LoadBalancer.Tests
     }
 
     [Fact]
+    public void TheRestrictedModeSwitchOutlivesTheStart()
+    {
+      int port;
+      // as Main sets it for /restrictedmode, with no mode in the registry
+      GlobalSettings.ServiceRunningMode = ServiceMode.Restricted;
+      var service = StartLoadBalancer(out port);
+      try
+      {
+        Assert.Equal(ServiceMode.Restricted, GlobalSettings.ServiceRunningMode);
+      }
+      finally
+      {
+        service.CloseServiceHost();
+        GlobalSettings.ServiceRunningMode = ServiceMode.Normal;
+      }
+    }
+
+    [Fact]
     public void ConfigurationIsRefusedOutsideTheAdministratorsGroup()
     {
       int port;
