@@ -467,7 +467,9 @@ namespace Galtarix.QUANODOR.AdministrationUI
 				case eMasterState.ready:
 					break;
 			}
-			CloseQuanodorConnection();
+			// A cancelled close keeps the dialog open, and the connection with it.
+			if (!e.Cancel)
+				CloseQuanodorConnection();
 		}
 
 		private void ClusterDialog_HelpRequested(object sender, HelpEventArgs hlpevent)
