@@ -59,8 +59,8 @@ namespace Galtarix.QUANODOR.ClientInterface
                 {                    
                     proxy.Ping(); // the first call gets the exception if authentication fails
                 }
-                catch (Exception)
-                { // retry without security if the secure connection fails
+                catch (ProtocolException)
+                { // retry without security only if the server refuses the secure connection (it runs without security)
                     proxy.Abort();
                     proxy = null;
                     binding = CreateTcpBinding(); // No security
