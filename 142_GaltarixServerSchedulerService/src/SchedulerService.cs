@@ -87,7 +87,8 @@ namespace Galtarix.Server.SchedulerService
                 channel.ReceiveTimeout = new TimeSpan(24, 0, 0);
                 channel.OpenTimeout = new TimeSpan(0, 10, 0);
 
-                Uri baseAddress = new Uri("net.tcp://localhost:" + iPort + "/SchedulerSessionPipe");
+                // Clients connect on this machine only (net.tcp://localhost): listen on the loopback address alone
+                Uri baseAddress = new Uri("net.tcp://127.0.0.1:" + iPort + "/SchedulerSessionPipe");
 
                 SchedulerServiceHost.AddServiceEndpoint(
                                                        typeof(Galtarix.Server.Scheduler.Interface.IScheduler),
