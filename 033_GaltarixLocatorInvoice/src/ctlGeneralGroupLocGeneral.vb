@@ -238,13 +238,13 @@ Public Class ctlGeneralGroupLocGeneral
             Return
         End If
 
-        ' This is the first row in selection order, read before sorting. The row above it is
-        ' reselected after the delete.
-        Dim iIndex As Integer = ugSubFieldGrid.Selected.Rows(0).Index
-
         ' Sorting by row order lets the reverse loop delete from the bottom up. Lower indexes stay
         ' valid for both the grid and the locator.
         Me.ugSubFieldGrid.Selected.Rows.Sort()
+
+        ' This is the topmost selected row, read after sorting. The row above it is not deleted and
+        ' is reselected after the delete.
+        Dim iIndex As Integer = ugSubFieldGrid.Selected.Rows(0).Index
 
         For i As Integer = ugSubFieldGrid.Selected.Rows.Count - 1 To 0 Step -1
             ' The name is read before the delete so SubfieldDeleted can report it.

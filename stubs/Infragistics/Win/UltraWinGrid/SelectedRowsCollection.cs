@@ -1,5 +1,5 @@
 // Stand-in for Infragistics.Win.UltraWinGrid.SelectedRowsCollection: the selected rows of a grid, in
-// row order; Clear unselects them all.
+// the order in which they were selected (Sort puts them in row order); Clear unselects them all.
 using System.Collections;
 using System.Collections.Generic;
 using System.Linq;
@@ -25,9 +25,14 @@ namespace Infragistics.Win.UltraWinGrid
             get { return this.ElementAt(index); }
         }
 
-        /// <summary>The rows are kept in row order already.</summary>
+        /// <summary>Puts the selected rows in row order.</summary>
         public void Sort()
         {
+            foreach (UltraGridRow row in this.OrderBy(row => row.Index).ToList())
+            {
+                row.IsSelected = false;
+                row.IsSelected = true;
+            }
         }
 
         public void Clear()
@@ -37,7 +42,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         public IEnumerator<UltraGridRow> GetEnumerator()
         {
-            return grid.Rows.Where(row => row.Selected).GetEnumerator();
+            return grid.Rows.Where(row => row.Selected).OrderBy(row => row.SelectedAt).GetEnumerator();
         }
 
         IEnumerator IEnumerable.GetEnumerator()

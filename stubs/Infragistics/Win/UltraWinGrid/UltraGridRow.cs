@@ -8,6 +8,7 @@ namespace Infragistics.Win.UltraWinGrid
     {
         private Activation activation;
         private bool hidden;
+        private static long selections;
 
         internal UltraGridRow(UltraGrid grid, object listObject)
         {
@@ -87,7 +88,15 @@ namespace Infragistics.Win.UltraWinGrid
 
         internal UltraGrid Grid { get; }
 
-        internal bool IsSelected { get; set; }
+        /// <summary>Whether the row is selected; a row newly selected comes after the rows selected before it.</summary>
+        internal bool IsSelected
+        {
+            get { return SelectedAt != 0; }
+            set { if (value != IsSelected) SelectedAt = value ? ++selections : 0; }
+        }
+
+        /// <summary>When the row was selected, counted over all selections; 0 while it is not selected.</summary>
+        internal long SelectedAt { get; private set; }
 
         internal UltraGridBand Band
         {
