@@ -584,7 +584,10 @@ Friend Class dlgProgress
 
         ProjectExtension.modInvoiceTraining.StartBatchTraining(oExtrClass)
         Application.DoEvents()
-        If m_bCancel Then Exit Sub
+        If m_bCancel Then
+            ProjectExtension.modInvoiceTraining.StopBatchTraining(oExtrClass)
+            Exit Sub
+        End If
 
         ' One dictionary serves every document of the class, and TrainBatchDocument updates its
         ' entries. The notice names the first class that has reached its maximum while still
@@ -617,7 +620,7 @@ Friend Class dlgProgress
             Me.ProgressBar1.Value = iCurFileIndex + 1
             lblCount.Text = CStr(iCurFileIndex + 1) & " / " & CStr(iFiles)
             Application.DoEvents()
-            If m_bCancel Then Exit Sub
+            If m_bCancel Then Exit For
         Next
 
         ProjectExtension.modInvoiceTraining.StopBatchTraining(oExtrClass)
