@@ -162,9 +162,24 @@ Public NotInheritable Class dlgDatabaseSettingsRemoteFuzzy
             Me.Text = String.Format(dlgDatabaseSettingsRemoteFuzzy_lng.DialogCaption, m_oDatabase.Name)
         End If
 
+        ' Picking a database in the combo writes host 0 and the database name at once, so Cancel
+        ' puts back what they held when the dialog opened.
+        Dim sOldHostname As String = Nothing
+        Dim nOldPort As Integer
+        If m_oDatabase.GetADBSHostCount > 0 Then
+            sOldHostname = m_oDatabase.GetADBSHostname(0)
+            nOldPort = m_oDatabase.GetADBSDatabasePort(0)
+        End If
+        Dim sOldDatabaseName As String = m_oDatabase.ADBSDatabaseName
+
         Dim dlgResult = Me.ShowDialog(owner)
 
         If dlgResult = DialogResult.Cancel Then
+            If sOldHostname IsNot Nothing Then
+                m_oDatabase.SetADBSHostname(0, sOldHostname)
+                m_oDatabase.SetADBSDatabasePort(0, nOldPort)
+            End If
+            m_oDatabase.ADBSDatabaseName = sOldDatabaseName
             Return False
         Else
             ' Returns True only when the user did not cancel and something was modified. OK
