@@ -639,11 +639,11 @@ namespace Galtarix.Database
                 {
                     if (reader != null)
                     {
-                        // Only the reader is closed here; conn is not closed here.
                         reader.Close();
                     }
                 }
                 catch { }
+                conn.Dispose();
             }
         }
         /// <summary>
