@@ -66,6 +66,8 @@ Public Class ctlDisambiguate
     End Sub
 
     Private Sub btnUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnUp.Click
+        ' With no active row, for example in an empty list, nothing moves.
+        If gridDisambiguation.ActiveRow Is Nothing Then Exit Sub
         Dim nOriginalPosition As Integer = gridDisambiguation.ActiveRow.Index - 1
         Dim nNewPosition As Integer = nOriginalPosition
         ' Rows hidden by the Mapped filter have VisibleIndex -1 and are skipped, so the row moves
@@ -83,6 +85,8 @@ Public Class ctlDisambiguate
     End Sub
 
     Private Sub btnDown_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDown.Click
+        ' With no active row, for example in an empty list, nothing moves.
+        If gridDisambiguation.ActiveRow Is Nothing Then Exit Sub
         Dim nOriginalPosition As Integer = gridDisambiguation.ActiveRow.Index + 1
         Dim nNewPosition As Integer = nOriginalPosition
         ' Same skip as btnUp, searching downward. Past the last row, nothing moves.

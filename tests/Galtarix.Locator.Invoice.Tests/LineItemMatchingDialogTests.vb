@@ -115,4 +115,17 @@ Public Class LineItemMatchingDialogTests
         Assert.Equal(5, fields.Count(Function(f) f.Enabled))
     End Sub
 
+    <Fact>
+    Public Sub UpAndDownOnAnEmptyDisambiguationList_MoveNothing()
+        Dim method As New CscLineItemMatchingLocatorClass()
+        method.DisambiguationFields.Clear()
+        Using dialog = Started(method)
+            Dim tabs = Find(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(dialog, "tabLocator")
+            tabs.SelectedTab = tabs.Tabs("TAB_DISAMBIGUATION")
+            Find(Of Button)(dialog, "btnUp").PerformClick()
+            Find(Of Button)(dialog, "btnDown").PerformClick()
+        End Using
+        Assert.Equal(0, method.DisambiguationFields.Count)
+    End Sub
+
 End Class
