@@ -131,9 +131,15 @@ Public Class dlgImportKnowledgeBase
                Else
                   returnVal = 0
                End If
-            ' Type and owner are compared as plain display text.
+            ' Type and owner are compared as plain display text. Rows whose info could not be loaded
+            ' end before the type cell, and rows of another type one cell short, so a missing cell
+            ' is compared as empty.
             Case 4, 5
-               returnVal = [String].Compare(itmX.SubItems(col).Text, itmY.SubItems(col).Text)
+               Dim textX As String = ""
+               Dim textY As String = ""
+               If col < itmX.SubItems.Count Then textX = itmX.SubItems(col).Text
+               If col < itmY.SubItems.Count Then textY = itmY.SubItems(col).Text
+               returnVal = [String].Compare(textX, textY)
          End Select
 
          Return returnVal
