@@ -482,7 +482,11 @@ Public Class dlgImportKnowledgeBase
       ' The lists are single-select, so at most one item can be selected here.
       If Me.lviewKnowledgeBases.SelectedItems.Count = 1 Then
          Dim itmTag As ListViewItemTag = CType(Me.lviewKnowledgeBases.SelectedItems.Item(0).Tag, ListViewItemTag)
-         AddItemToSelectedList(itmTag.FileInfo, itmTag.KBInfo)
+         ' A row whose info could not be loaded shows its error and is not taken into the import
+         ' list, as Browse does with such a file.
+         If Not itmTag.KBInfo Is Nothing Then
+            AddItemToSelectedList(itmTag.FileInfo, itmTag.KBInfo)
+         End If
       End If
       ' Select stays disabled until the top-list selection changes again, which stops the same
       ' click from being repeated.
