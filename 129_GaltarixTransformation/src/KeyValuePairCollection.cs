@@ -458,7 +458,7 @@ namespace Galtarix.Transformation
             var keyValuesParentRow = keyValuesMappingRow.GetParentRow(Constants.TableRelationKeyValuePairsMappingKeyId);
             var keyValueName = (string)keyValuesParentRow[Constants.Col_KeyValues_Name];
             
-            keyValuesParentRow.Delete();
+            keyValuesMappingRow.Delete();
 
             _keyValuesPairsList.RemoveAt(index);
             _keyValuesPairsDict.Remove(keyValueName);

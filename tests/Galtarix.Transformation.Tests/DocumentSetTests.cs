@@ -140,6 +140,25 @@ namespace Galtarix.Transformation.Tests
             Assert.Equal(new[] { "a.xdc", "a_1.xdc", "b.xdc" }, names);
         }
 
+        [Fact]
+        public void KeyValuePairs_PairRemovedByPositionFromOneDocument_StaysOnTheOtherDocumentWhenLoaded()
+        {
+            var set = TrainingSet("keys", "Invoice", "a", "b");
+            var documents = set.GetDocumentSubSet("Training").RootFolder.Documents;
+            documents[0].KeyValuePairs["Reviewer"] = "Ann";
+            documents[1].KeyValuePairs["Reviewer"] = "Bob";
+
+            documents[0].KeyValuePairs.RemoveAt(documents[0].KeyValuePairs.Count - 1);
+            set.Save();
+            set.Dispose();
+
+            var loaded = new DocumentSet();
+            loaded.Load(set.BaseDir, eDocumentSetType.SQLite);
+            var loadedDocuments = loaded.GetDocumentSubSet("Training").RootFolder.Documents;
+            Assert.False(loadedDocuments[0].KeyValuePairs.Contains("Reviewer"));
+            Assert.Equal("Bob", loadedDocuments[1].KeyValuePairs["Reviewer"]);
+        }
+
         /// <summary>A training set file (Invoices.lst) of text documents of the project's class Invoice, one node per
         /// file name, saved by the engine; gives the project.</summary>
         private CscProject TextTrainingSet(string lst, params string[] files)
