@@ -434,7 +434,8 @@ namespace Galtarix.Transformation
                 DecreaseDictionaryIndicesAbove(index);
 
                 ParentDocument.SetModified(true);
-                OnListItemChanged(index);
+                OnListChangedItemDeleted(index);
+                OnPropertyChanged("Item[]");
             }
             else
                 throw new DocumentSetException("Internal error: The key value search is not contained in the keyValuePairs collection.");

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.ComponentModel;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
@@ -157,6 +158,23 @@ namespace Galtarix.Transformation.Tests
             var loadedDocuments = loaded.GetDocumentSubSet("Training").RootFolder.Documents;
             Assert.False(loadedDocuments[0].KeyValuePairs.Contains("Reviewer"));
             Assert.Equal("Bob", loadedDocuments[1].KeyValuePairs["Reviewer"]);
+        }
+
+        [Fact]
+        public void KeyValuePairs_PairRemovedByName_IsReportedToListenersAsDeletedAtItsPosition()
+        {
+            var set = TrainingSet("notices", "Invoice", "a");
+            var pairs = set.GetDocumentSubSet("Training").RootFolder.Documents[0].KeyValuePairs;
+            pairs["Reviewer"] = "Ann";
+            int position = pairs.Count - 1;
+            var notices = new List<ListChangedEventArgs>();
+            pairs.ListChanged += (sender, e) => notices.Add(e);
+
+            pairs.Remove("Reviewer");
+
+            var notice = Assert.Single(notices);
+            Assert.Equal(ListChangedType.ItemDeleted, notice.ListChangedType);
+            Assert.Equal(position, notice.NewIndex);
         }
 
         /// <summary>A training set file (Invoices.lst) of text documents of the project's class Invoice, one node per
