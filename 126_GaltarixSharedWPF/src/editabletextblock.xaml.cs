@@ -251,9 +251,10 @@ namespace Galtarix.Shared.WPF
 
                     // If an exception was thrown we get past the update above, otherwise we have valid input
                     BindingExpression be1 = this.GetBindingExpression(IsTextValidProperty);
-                    // IsTextValid is expected to be bound. Refreshing it from its source lets the
-                    // host's verdict on the new Text decide the branch below.
-                    be1.UpdateTarget();
+                    // Where IsTextValid is bound, refreshing it from its source lets the host's
+                    // verdict on the new Text decide the branch below; unbound, it keeps its own value.
+                    if (be1 != null)
+                        be1.UpdateTarget();
 
                     if (IsTextValid == true)
                     {
