@@ -19,8 +19,8 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
         /// Reads every document of the current chunk in one query and attaches each one, as a new
         /// destination row, under its root hierarchy. A document whose root or parent cannot be
         /// resolved is logged, dropped from AllHierarchyObjects and skipped. The whole read is
-        /// retried as one unit, so nothing is written to shared state that a retry would need to
-        /// undo beyond what the loop itself adds.
+        /// retried as one unit: a retry keeps the documents that an earlier attempt added to their
+        /// hierarchy, and reads the others anew over what that attempt left of them.
         /// </summary>
         public static async Task Read(ReadingContext context)
         {
@@ -56,6 +56,9 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
                                     hierarchyInfo.AllHierarchyObjects.Remove(id);
                                     continue;
                                 }
+                                // A document that an earlier attempt already added stays as it is.
+                                if (root.Hierarchy.DocIdReferences != null && root.Hierarchy.DocIdReferences.ContainsKey(id))
+                                    continue;
 
                                 // The parent must also be present inside that root's hierarchy,
                                 // not merely somewhere in the chunk.
@@ -67,10 +70,11 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
                                     continue;
                                 }
                                 var newDocRow = DestinationDocument.GetNewRow(context.IdProvider.GenerateDocumentIdentity(), id);
-                                // The mapping is added before the parent lookup. A document that
-                                // fails the next check still keeps its entry here, and Add throws
-                                // if the same source id is read twice.
-                                hierarchyInfo.IdMapping.Add(id, newDocRow.InternalId);
+                                // The mapping is set before the parent lookup. A document that
+                                // fails the next check still keeps its entry here, and a retry
+                                // replaces the entry of a document that an earlier attempt left
+                                // half read.
+                                hierarchyInfo.IdMapping[id] = newDocRow.InternalId;
                                 // The parent must already have a new id, so parents have to be
                                 // read and mapped before their documents.
                                 if (hierarchyInfo.IdMapping.TryGetValue(parentId, out var newParentInternalId))
@@ -93,10 +97,10 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceDataReader
                                 {
                                     // The dictionary is created lazily and written back to the
                                     // context, so that every document in the chunk adds to the
-                                    // same instance. Add throws if two entries share an
-                                    // OriginalId.
+                                    // same instance. A retry replaces the entry that an earlier
+                                    // attempt made for this document.
                                     binaryReferences = context.ChunkHierarchiesInfo.BinaryReferences = binaryReferences ?? new Dictionary<Guid, BinaryRefs>();
-                                    binaryReferences.Add(repoDocument.OriginalId, new BinaryRefs() { Parent = repoDocument, Type = ObjType.Document, SourceId = fileId });
+                                    binaryReferences[repoDocument.OriginalId] = new BinaryRefs() { Parent = repoDocument, Type = ObjType.Document, SourceId = fileId };
                                 }
 
                                 ReadPlainDocumentProperties(newDocRow, reader);
