@@ -415,7 +415,7 @@ Partial Public Class BatchEditing
         End If
 
         ' if last page then delete the document
-        If oXDocInfo.PageCount = 1 Then
+        If oXDocInfo.PageCount = 1 AndAlso nPageIndex < 1 Then
             ' Last page of document, delete the document
             InternalLog(LogLevels.Debug, "BatchEditing.DeletePage", $"Delete the document with index: {nGlobalDocumentIndex}")
             Return DeleteDocument(nGlobalDocumentIndex, False)

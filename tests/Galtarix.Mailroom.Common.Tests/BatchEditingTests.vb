@@ -78,6 +78,16 @@ Public Class BatchEditingTests
     End Sub
 
     <Fact>
+    Public Sub DeletePage_APageBeyondTheOnlyPageOfADocumentIsRefusedAndTheDocumentStays()
+        _document.Setup(Function(d) d.PageCount).Returns(1)
+
+        Assert.False(_editing.DeletePage(2, 1))
+
+        _scriptBatch.Verify(Sub(b) b.DeleteDocument(It.IsAny(Of CscXFolder), It.IsAny(Of Integer)), Times.Never())
+        _scriptBatch.Verify(Sub(b) b.DeletePage(It.IsAny(Of CscXDocInfo), It.IsAny(Of Integer)), Times.Never())
+    End Sub
+
+    <Fact>
     Public Sub RotatePage_RotatesAnExistingPageThroughTheScriptBatch()
         Dim rotated As Integer = -1
         AddHandler _editing.AfterRotatePage, Sub(document, page, rotation) rotated = page
