@@ -278,9 +278,11 @@ Public Class ACTableMapping
 
         BatchLogger.LogDebug("ACTableMapping", "GetColumnByExtractionColumnName", "Get the column info object for the specified extraction column name", MethodStartEnd.None, False)
         If m_bRuntimeMode Then
-            ' Runtime keys are the Cascade column names, so a direct lookup applies. No
-            ' ContainsKey check is made first.
-            Return m_oColInfos.Item(sExtractionColumnName)
+            ' Runtime keys are the Cascade column names, so a direct lookup applies. A name
+            ' without a mapping gives Nothing, as in setup mode.
+            If m_oColInfos.ContainsKey(sExtractionColumnName) Then
+                Return m_oColInfos.Item(sExtractionColumnName)
+            End If
         Else
             For i = 0 To m_oColInfos.Count - 1
                 If m_oColInfos.Values.Item(i).CscColumnName = sExtractionColumnName Then
