@@ -419,9 +419,9 @@ namespace Galtarix.DocumentReview
 				});
 			}
 
-			// This is the destination's page count after all merges. For example, 3 pages plus a
-			// 2-page source gives 5.
-			destinationNode.SelectedPageIndex = destinationXDocInfo.PageCount;
+			// This is the destination's last page after all merges. For example, 3 pages plus a
+			// 2-page source gives 5 pages and index 4.
+			destinationNode.SelectedPageIndex = destinationXDocInfo.PageCount - 1;
 			destinationNode.SelectNodeAndImage();
 			destinationNode.Expand();
 			destinationNode.RefreshPages();
