@@ -83,8 +83,7 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
 
     ''' <summary>
     ''' Host 0 is written back into the primary host, and the rest become the alternative list. The
-    ''' caller's oHosts is cleared first. Every alternative gets m_oDatabase.Credentials rather than
-    ''' per-host credentials.
+    ''' caller's oHosts is cleared first. Each alternative keeps its own host's credentials.
     ''' </summary>
     Public Sub GetChangedDB(ByRef fuzzyDatabaseHost As FuzzyDatabaseHost, ByRef oHosts As List(Of FuzzyDatabaseHost))
         'Fill list of hosts;
@@ -100,7 +99,7 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
                                              m_oDatabase.GetADBSDatabasePort(nHostCounter),
                                              m_oDatabase.GetADBSDBMode(nHostCounter),
                                              m_oDatabase.GetADBSInstance(nHostCounter),
-                                             m_oDatabase.Credentials))
+                                             m_oDatabase.GetHostCredentials(nHostCounter)))
         Next
     End Sub
 

@@ -4,10 +4,10 @@
 // gives is answered from the stand-in's own data: the highest class ID, the classes below a class, the folder chain
 // (folders by name, a child folder made, renamed and deleted, levels), a document's class and parent, a representation
 // by its tag, a rule's validation methods and dependent fields, a field definition's column formatting and reread
-// profiles, a document's text and pages, a profile copied into a collection, the project's use of licensed features
-// (as the capture suite's licence helper, 108 LicenseHelper, reads them from a project). The settings that the settings
-// dialogs cannot show empty start as those dialogs offer them. Licensing itself, classification, training and server
-// checks are the engine's: they give no result.
+// profiles, a remote database's hosts, a document's text and pages, a profile copied into a collection, the project's
+// use of licensed features (as the capture suite's licence helper, 108 LicenseHelper, reads them from a project). The
+// settings that the settings dialogs cannot show empty start as those dialogs offer them. Licensing itself,
+// classification, training and server checks are the engine's: they give no result.
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -358,6 +358,18 @@ namespace Galtarix.Cascade.Engine
         }
 
         public override void SetHostCredentials(int nHostIndex, CscNetworkCredential Credentials) => SetIndexed("HostCredentials", new object[] { nHostIndex }, Credentials);
+
+        /// <summary>A remote database's hosts, in the order added: each one's name, port, mode, instance and credentials.</summary>
+        public override void ADBSAddHostWithCredentials(string Text, decimal NewValue, CscRemoteFuzzyDBMode RemoteFuzzyDBMode, string Masterinstance, CscNetworkCredential CurrentCredentials)
+        {
+            SetHostCredentials(GetADBSHostCount(), CurrentCredentials);
+            Call("AddADBSHostname", new object[] { Text });
+            Call("AddADBSDatabasePort", new object[] { (int)NewValue });
+            Call("AddADBSDBMode", new object[] { RemoteFuzzyDBMode });
+            Call("AddADBSInstance", new object[] { Masterinstance });
+        }
+
+        public override int GetADBSHostCount() => Call<int>("GetADBSHostnameCount", new object[0]);
 
         /// <summary>Whether a remote database's settings changed on its server is the server's to say: no change known here.</summary>
         public override bool ADBSCheckForSettingChanges() => false;
