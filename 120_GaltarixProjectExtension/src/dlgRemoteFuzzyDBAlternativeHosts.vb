@@ -541,9 +541,9 @@ Public Class dlgRemoteFuzzyDBAlternativeHosts
                 If ProbeServer(Me.m_oDatabase, nIndexToTest) Then
                     Dim oTempDatabase As CscDatabase
 
-                    ' The temporary database for the alternative is built without credentials,
-                    ' unlike the one for the primary host.
-                    oTempDatabase = CreateTempDB(m_oDatabase.GetADBSHostname(nIndexToTest), m_oDatabase.GetADBSInstance(nIndexToTest), m_oDatabase.GetADBSDatabasePort(nIndexToTest), Nothing)
+                    ' The temporary database for the alternative is built with that host's
+                    ' credentials, as the one for the primary host is.
+                    oTempDatabase = CreateTempDB(m_oDatabase.GetADBSHostname(nIndexToTest), m_oDatabase.GetADBSInstance(nIndexToTest), m_oDatabase.GetADBSDatabasePort(nIndexToTest), m_oDatabase.GetHostCredentials(nIndexToTest))
                     oTempDatabase.ADBSDatabaseName = m_oDatabase.ADBSDatabaseName
 
                     If DatabaseExists(oTempDatabase.GetADBSHostname(0), oTempDatabase.GetADBSDatabasePort((0)), oTempDatabase.ADBSDatabaseName, oTempDatabase.GetHostCredentials(0)) Then
