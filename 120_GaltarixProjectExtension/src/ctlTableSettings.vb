@@ -630,10 +630,11 @@ Public Class ctlTableSettings
 
         Try
             ' The folder is stored only after Save returns. A failing save leaves the stored
-            ' folder unchanged and shows no message.
+            ' folder unchanged and shows the message.
             oLP.Save(LastPath)
             RegistryAccessor.Instance.SetValue(RegRoot & "\\Settings", "LPExportFolder", LastPath)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, MsgBoxTitle)
         End Try
     End Sub
 

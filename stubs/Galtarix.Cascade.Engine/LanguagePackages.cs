@@ -1,6 +1,7 @@
 // Stand-in for the native document engine (see EngineObject.cs): a table header language package. It keeps the header
 // and non-header lines that it is trained with (each kind also as one text, a line each) and the header words of each
-// global column, by the column's ID; its quality is the engine's training work, which the stand-in does not do.
+// global column, by the column's ID, and is saved to a folder as a file named by its language; its quality is the
+// engine's training work, which the stand-in does not do.
 using Galtarix.Cascade.Project;
 
 namespace Galtarix.Cascade.Engine
@@ -18,6 +19,8 @@ namespace Galtarix.Cascade.Engine
         private string Text(string list) => Values.TryGetValue(list, out object lines) ? string.Join("\r\n", (object[])lines) : "";
 
         public override CscHeaderWords HeaderWords(int GCID) => Child<CscHeaderWords>("HeaderWords" + GCID, () => new CscHeaderWordsClass());
+
+        public override void Save(string path) => EngineFile.Save(this, System.IO.Path.Combine(path, LanguageName + ".llp"));
     }
 
     internal partial class CscHeaderWordsClass

@@ -3,7 +3,8 @@ Imports Galtarix.ProjectExtension
 
 ' The tables page's language packages (ctlTableSettings): Add opens the training viewer (frmLPDocView) in the host's
 ' viewer place, at the host viewer's size, on the document selected there; header words typed for a global column in its
-' grid, and its notes, are the package's after the project is saved and opened again.
+' grid, and its notes, are the package's after the project is saved and opened again. Export writes a package to the
+' folder chosen, and says so where it cannot.
 Public Class LanguagePackageTests
 
     Private Const WM_KEYDOWN As Integer = &H100, WM_CHAR As Integer = &H102, WM_LBUTTONDOWN As Integer = &H201, WM_LBUTTONUP As Integer = &H202
@@ -120,6 +121,45 @@ Public Class LanguagePackageTests
         Finally
             IO.File.Delete(text)
             IO.File.Delete(IO.Path.ChangeExtension(text, "xdc"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LanguagePackageExportedToAFolderWhereItsFileCannotBeWritten_TheUserIsTold()
+        Dim invoice As CscClass = Nothing
+        Dim project As CscProject = Host.ProjectWithFields(invoice)
+        project.LanguagePackages.Add(New CscLanguagePackageClass() With {.LanguageName = "German"})
+        ' The folder chosen holds a folder of the package file's name, so the file cannot be written there.
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectExtension.Tests-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(folder, "German.llp"))
+        Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(modMain.RegRoot & "\\Settings", "LPExportFolder", folder)
+        Dim browser As Form = Nothing, message As Form = Nothing
+
+        Try
+            Host.OnPage(Of ctlTableSettings)(project,
+                Function(page, settings)
+                    Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                    Dim toolbars = DirectCast(GetType(ctlTableSettings).GetProperty("utmLPs", hidden).GetValue(page), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
+                    Host.Later(page, Sub() GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", hidden).Invoke(toolbars, {toolbars.Tools("Export")}))
+                    Return True
+                End Function,
+                Function(page, settings)
+                    browser = Host.TopFormOtherThan(settings)
+                    If browser Is Nothing Then Return False
+                    Host.FindAll(Of Button)(browser).Single(Function(b) b.Text = "OK").PerformClick()
+                    Return True
+                End Function,
+                Function(page, settings)
+                    If Host.TopFormOtherThan(settings) Is browser Then Return False
+                    message = Host.TopFormOtherThan(settings, browser)
+                    If message IsNot Nothing Then message.Close()
+                    settings.DialogResult = DialogResult.Cancel
+                    Return True
+                End Function)
+
+            Assert.NotNull(message)
+        Finally
+            IO.Directory.Delete(folder, True)
         End Try
     End Sub
 
