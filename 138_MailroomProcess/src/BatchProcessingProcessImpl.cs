@@ -353,6 +353,7 @@ namespace MailroomProcess
                             Thread.Sleep(1000);
                             if (m_bExit)
                             {
+                                m_STAThreadTerminated.Set();
                                 return;
                             }
                         }

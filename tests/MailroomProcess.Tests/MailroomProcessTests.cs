@@ -4,6 +4,7 @@ using System.IO;
 using System.ServiceModel;
 using System.Threading;
 using Galtarix.Server.Scheduler.Interface;
+using Microsoft.Win32;
 using Xunit;
 
 namespace MailroomProcess.Tests
@@ -42,6 +43,46 @@ namespace MailroomProcess.Tests
                     {
                         scheduler.Kill();
                     }
+                }
+            }
+        }
+
+        [Fact]
+        public void MailroomProcess_QuitWhileItsLoginToTheCaptureHostIsRetried_EndsTheProcess()
+        {
+            string address = WorkerChannel.Address("net.pipe://localhost/Scheduler-" + Guid.NewGuid());
+            string exe = Path.Combine(Path.GetDirectoryName(typeof(WorkerChannel).Assembly.Location), "MailroomProcess.exe");
+            // The capture host's local path is missing, so the worker's login fails and is retried until the quit.
+            using (RegistryKey key = Registry.LocalMachine.CreateSubKey(@"SOFTWARE\Galtarix Image Products\Ascent Capture\3.0"))
+            {
+                key.SetValue("LocalPath", Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N")));
+                key.SetValue("CurrentVersion", "10.2");
+                key.SetValue("AppTitle", "Galtarix Capture 10.2");
+            }
+            using (Process worker = Process.Start(new ProcessStartInfo(exe, address + " ready-event") { UseShellExecute = false }))
+            {
+                try
+                {
+                    Assert.True(WorkerChannel.WaitForReady(null, worker, address, TimeSpan.FromSeconds(60)));
+                    var factory = new ChannelFactory<IBatchProcessingProcess>(WorkerChannel.CreateBinding(new Uri(address)), new EndpointAddress(address));
+                    IBatchProcessingProcess process = factory.CreateChannel();
+                    using (new Timer(state => factory.Abort(), null, TimeSpan.FromMinutes(1), Timeout.InfiniteTimeSpan))
+                    {
+                        process.InitializeProcess(new BatchProcessingInfo { SchedulerProcessID = Process.GetCurrentProcess().Id, BatchMode = BatchMode.Server1 });
+                        process.StartProcessNextBatch();
+                        process.QuitProcess();
+                    }
+                    factory.Abort();
+
+                    Assert.True(worker.WaitForExit(60000));
+                }
+                finally
+                {
+                    if (!worker.HasExited)
+                    {
+                        worker.Kill();
+                    }
+                    Registry.LocalMachine.DeleteSubKeyTree(@"SOFTWARE\Galtarix Image Products");
                 }
             }
         }
