@@ -61,6 +61,10 @@ namespace Galtarix.Server.Scheduler.Interface
             try {
                 DateTime timestamp = DateTime.Now;
                 FloatingAverageCounterItem item = new FloatingAverageCounterItem( value, timestamp );
+                // An insert into an empty list starts the window at its own time.
+                if( _items.Count == 0 ) {
+                    _dateTimeFirstItem = timestamp;
+                }
                 _items.AddLast( item );
                 _sumCount += value;
                 // Pruning runs after the add, so the list holds at least the new item when the

@@ -44,5 +44,17 @@ namespace Galtarix.Server.Scheduler.Interface.Tests
 
             Assert.Equal(3.0, counter.GetFloatingAverageCounter());
         }
+
+        [Fact]
+        public void FloatingAverageKeepsTheValuesInsertedAfterAnIntervalWithoutValues()
+        {
+            FloatingAverageCounter counter = new FloatingAverageCounter(TimeSpan.FromMilliseconds(500));
+            Thread.Sleep(800);
+
+            counter.InsertItem(2);
+            counter.InsertItem(4);
+
+            Assert.Equal(3.0, counter.GetFloatingAverageCounter());
+        }
     }
 }
