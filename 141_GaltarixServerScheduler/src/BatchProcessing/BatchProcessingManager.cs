@@ -53,8 +53,9 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
         /// <param name="newValue">Desired number of batch processing processes </param>
         public void SetTargetBatchCount(int newValue)
         {
-            // The target is stored before clamping, so a value outside [min..max] is briefly
-            // visible until LimitTargetBatchCount corrects it.
+            // The target is stored before clamping; the mutex keeps a value outside [min..max]
+            // from MustStopProxy until LimitTargetBatchCount corrects it.
+            _mutex.WaitOne();
             _targetBatchCount = newValue;
 
             LimitTargetBatchCount();
@@ -68,6 +69,7 @@ namespace Galtarix.Server.Scheduler.BatchProcessing
 
             //add missing processes or request termination from others
             var diff = _targetBatchCount - _activeProxyPool.Count;
+            _mutex.ReleaseMutex();
             // Growing the pool starts processes right away. Shrinking only lowers the target, and
             // each proxy removes itself through MustStopProxy once its current batch is no longer
             // running.
