@@ -133,14 +133,17 @@ Public Class LanguagePackageTests
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "Galtarix.ProjectExtension.Tests-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(IO.Path.Combine(folder, "German.llp"))
         Galtarix.Transformation.Shared.Registry.RegistryAccessor.Instance.SetValue(modMain.RegRoot & "\\Settings", "LPExportFolder", folder)
-        Dim browser As Form = Nothing, message As Form = Nothing
+        Dim browser As Form = Nothing, message As Form = Nothing, exported As Boolean = False
 
         Try
             Host.OnPage(Of ctlTableSettings)(project,
                 Function(page, settings)
                     Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
                     Dim toolbars = DirectCast(GetType(ctlTableSettings).GetProperty("utmLPs", hidden).GetValue(page), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
-                    Host.Later(page, Sub() GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", hidden).Invoke(toolbars, {toolbars.Tools("Export")}))
+                    Host.Later(page, Sub()
+                                         GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetMethod("OnToolClick", hidden).Invoke(toolbars, {toolbars.Tools("Export")})
+                                         exported = True
+                                     End Sub)
                     Return True
                 End Function,
                 Function(page, settings)
@@ -151,7 +154,9 @@ Public Class LanguagePackageTests
                 End Function,
                 Function(page, settings)
                     If Host.TopFormOtherThan(settings) Is browser Then Return False
+                    ' The message, if any, is up before the export ends.
                     message = Host.TopFormOtherThan(settings, browser)
+                    If message Is Nothing AndAlso Not exported Then Return False
                     If message IsNot Nothing Then message.Close()
                     settings.DialogResult = DialogResult.Cancel
                     Return True
