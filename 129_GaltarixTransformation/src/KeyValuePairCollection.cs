@@ -106,15 +106,15 @@ namespace Galtarix.Transformation
                     {
                         // Delete from collection
                         keyValue.Delete();
-                        // The list entry is removed before ItemDeleted is raised, so listeners see
-                        // the list without it at the reported index.
+                        // The list and dictionary entries are removed before ItemDeleted is raised,
+                        // so listeners see the collection without it at the reported index.
                         _keyValuesPairsList.RemoveAt(index);
-                        OnListChangedItemDeleted(index);
 
                         _keyValuesPairsDict.Remove(key);
                         // Positions above the removed one shift down by one in the list, so the
                         // dictionary must follow, or later lookups would hit the wrong row.
                         DecreaseDictionaryIndicesAbove(index);
+                        OnListChangedItemDeleted(index);
                     }
                     else
                     {

@@ -240,5 +240,23 @@ namespace Galtarix.Transformation.Tests
             Assert.True(ignoreAllErrors);
             Assert.Equal(1, RuntimeDocumentSet.GetDocumentCount(set.BaseDir, eDocumentSetType.SQLite, "Invoices"));
         }
+
+        [Fact]
+        public void KeyValuePairs_PairDeletedByEmptyValue_IsGoneFromTheCollectionWhenListenersHearOfIt()
+        {
+            var set = TrainingSet("emptied", "Invoice", "a");
+            var pairs = set.GetDocumentSubSet("Training").RootFolder.Documents[0].KeyValuePairs;
+            pairs["Reviewer"] = "Ann";
+            pairs["Approver"] = "Bob";
+            int count = pairs.Count;
+            int heardCount = -1;
+            string heardApprover = null;
+            pairs.ListChanged += (sender, e) => { heardCount = pairs.Count; heardApprover = pairs["Approver"]; };
+
+            pairs["Reviewer"] = "";
+
+            Assert.Equal(count - 1, heardCount);
+            Assert.Equal("Bob", heardApprover);
+        }
     }
 }
