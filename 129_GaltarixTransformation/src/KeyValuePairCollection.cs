@@ -484,6 +484,10 @@ namespace Galtarix.Transformation
 
             _keyValuesPairsList.Clear();
             _keyValuesPairsDict.Clear();
+
+            ParentDocument.SetModified(true);
+            OnListChangedCollectionCleared();
+            OnPropertyChanged("Item[]");
         }
 
         /// <summary>Not Supported</summary>

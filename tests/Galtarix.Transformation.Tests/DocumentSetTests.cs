@@ -258,5 +258,24 @@ namespace Galtarix.Transformation.Tests
             Assert.Equal(count - 1, heardCount);
             Assert.Equal("Bob", heardApprover);
         }
+
+        [Fact]
+        public void KeyValuePairs_ClearedOnALoadedDocument_IsReportedAsResetAndMarksTheDocumentModified()
+        {
+            var set = TrainingSet("cleared", "Invoice", "a");
+            set.GetDocumentSubSet("Training").RootFolder.Documents[0].KeyValuePairs["Reviewer"] = "Ann";
+            set.Save();
+            set.Dispose();
+            var loaded = new DocumentSet();
+            loaded.Load(set.BaseDir, eDocumentSetType.SQLite);
+            var document = loaded.GetDocumentSubSet("Training").RootFolder.Documents[0];
+            var notices = new List<ListChangedEventArgs>();
+            document.KeyValuePairs.ListChanged += (sender, e) => notices.Add(e);
+
+            document.KeyValuePairs.Clear();
+
+            Assert.Equal(ListChangedType.Reset, Assert.Single(notices).ListChangedType);
+            Assert.True(document.Modified);
+        }
     }
 }
