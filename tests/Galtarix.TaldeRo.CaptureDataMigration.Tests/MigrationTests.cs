@@ -283,6 +283,21 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.Tests
             Assert.Equal(1, converted[0].Confidence);
         }
 
+        [Fact]
+        public void AStoredTableColumnsPageRectanglesAreReadWithTheTable()
+        {
+            var column = new SourceData.TableColumn("1", "Amount", Galtarix.CEBPM.DataLayer.Api.FieldType.Text, null, 0);
+            var rectangles = (System.Collections.ObjectModel.Collection<PageRectangle>)typeof(SourceData.TableColumn).GetField("_pageRectangles", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(column);
+            rectangles.Add(new PageRectangle(1, 10, 20, 30, 40));
+            var table = new SourceData.Table();
+            table.ColumnsList.Add(column);
+            var stored = new MemoryStream();
+            new TableSerializer().Serialize(table, stored);
+
+            var read = Assert.Single(SourceData.Table.DeserializeTable(Convert.ToBase64String(stored.ToArray())).ColumnsList[0].PageRectangles);
+            Assert.Equal(new[] { 1, 10, 20, 30, 40 }, new[] { read.PageIndex, read.Left, read.Top, read.Width, read.Height });
+        }
+
         private class SyncProgress : IProgress<MigrationProgressStatus>
         {
             private readonly Action<MigrationProgressStatus> _report;

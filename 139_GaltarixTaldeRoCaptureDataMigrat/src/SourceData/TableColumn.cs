@@ -155,7 +155,10 @@ namespace Galtarix.TaldeRo.CaptureDataMigration.SourceData
         /// <summary>
         /// Gets the page rectangles of a multipage field.
         /// </summary>
-        public Galtarix.CEBPM.DataLayer.Api.IReadOnlyCollection<IPageRectangle> PageRectangles { get; }
+        public Galtarix.CEBPM.DataLayer.Api.IReadOnlyCollection<IPageRectangle> PageRectangles
+        {
+            get { return new ReadOnlyCollection<IPageRectangle>(_pageRectangles); }
+        }
 
         /// <summary>
         /// Indicates the column is ignored. This property is used for RRT. 
