@@ -114,9 +114,10 @@ namespace Galtarix.Shared.WPF.DragDrop
         return;
       }
 
+      int removeIndex = -1;
+      int targetCount = -1;
       try
       {
-        int removeIndex = -1;
         int targetIndex = data.InsertionIndex;
 
         if ((data.Operation & DragDropEffects.Move) != 0)
@@ -140,11 +141,18 @@ namespace Galtarix.Shared.WPF.DragDrop
           }
         }
 
+        targetCount = ((IList)data.TargetItemsSource).Count;
         Utilities.InsertItemsInItemsControl(data.TargetItemsSource, data.DraggedData, targetIndex);
       }
       catch (Exception ex)
       {
-        // Errors are shown, not rethrown. Items a move already removed stay removed.
+        // Errors are shown, not rethrown. Items that a move removed and the insert did not place go
+        // back into the source, from the first removed index on.
+        if (removeIndex != -1)
+        {
+          int inserted = targetCount == -1 ? 0 : ((IList)data.TargetItemsSource).Count - targetCount;
+          Utilities.InsertItemsInItemsControl(data.SourceItemsSource, Utilities.ItemsOf(data.DraggedData).Cast<object>().Skip(inserted).ToList(), removeIndex);
+        }
         MessageBox.Show(ex.Message, "Failure in drag and drop", MessageBoxButton.OK, MessageBoxImage.Exclamation);
       }
     }

@@ -67,7 +67,7 @@ namespace Galtarix.Shared.WPF.DragDrop
       }
     }
 
-    private static IEnumerable ItemsOf(object draggedData)
+    internal static IEnumerable ItemsOf(object draggedData)
     {
       return draggedData is IList ? ((IList)draggedData).Cast<object>().ToList() : (IEnumerable)new[] { draggedData };
     }
