@@ -86,5 +86,42 @@ namespace MailroomProcess.Tests
                 }
             }
         }
+
+        [Fact]
+        public void MailroomProcess_WhoseCaptureHostIsNotInstalled_TellsTheSchedulerAndQuits()
+        {
+            string address = WorkerChannel.Address("net.pipe://localhost/Scheduler-" + Guid.NewGuid());
+            string exe = Path.Combine(Path.GetDirectoryName(typeof(WorkerChannel).Assembly.Location), "MailroomProcess.exe");
+            // The worker reads an empty machine registry, so the capture host's key is missing and the worker cannot
+            // create its mailroom.
+            var start = new ProcessStartInfo(exe, address + " ready-event") { UseShellExecute = false };
+            start.EnvironmentVariables["MONO_REGISTRY_PATH"] = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"));
+            using (Process worker = Process.Start(start))
+            {
+                try
+                {
+                    Assert.True(WorkerChannel.WaitForReady(null, worker, address, TimeSpan.FromSeconds(60)));
+                    var factory = new ChannelFactory<IBatchProcessingProcess>(WorkerChannel.CreateBinding(new Uri(address)), new EndpointAddress(address));
+                    IBatchProcessingProcess process = factory.CreateChannel();
+                    using (new Timer(state => factory.Abort(), null, TimeSpan.FromMinutes(1), Timeout.InfiniteTimeSpan))
+                    {
+                        process.InitializeProcess(new BatchProcessingInfo { SchedulerProcessID = Process.GetCurrentProcess().Id, BatchMode = BatchMode.Server1 });
+                        process.StartProcessNextBatch();
+                        Assert.ThrowsAny<FaultException>(() => process.WaitForBatchCompletion(TimeSpan.FromSeconds(10)));
+                        process.QuitProcess();
+                    }
+                    factory.Abort();
+
+                    Assert.True(worker.WaitForExit(60000));
+                }
+                finally
+                {
+                    if (!worker.HasExited)
+                    {
+                        worker.Kill();
+                    }
+                }
+            }
+        }
     }
 }
