@@ -72,7 +72,7 @@ Public Interface INewSamplesDatabase
     ''' This function compacts the NewSamples DB file tp reduce filesize.
     ''' </summary>
     ''' <param name="sDBFileName">DB filename to compact. </param>
-    ''' <remarks>No exception are thrown. Try-Catch included in method.</remarks>
+    ''' <remarks>Errors while compacting are passed on to the caller.</remarks>
     Sub CompactDatabase(ByVal sDBFileName As String)
 
 #End Region ' Technical Methods

@@ -98,6 +98,7 @@ Public Class NewSamplesDatabase
                 If oFileStream IsNot Nothing Then
                     oFileStream.Close()
                 End If
+                Throw
             End Try
             oJetEngine = Nothing
         End If

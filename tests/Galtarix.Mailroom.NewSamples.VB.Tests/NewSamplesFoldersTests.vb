@@ -58,4 +58,13 @@ Public Class NewSamplesFoldersTests
         Assert.Null(loaded(2).Value2)
         Assert.Null(New TrainDocFilterOptions(Path.Combine(_folder, "none")).GetByType(FilterOption.FilterOptionType.BatchName).Value1)
     End Sub
+
+    <Fact>
+    Public Sub CompactDatabase_ThatTheEngineCannotCompact_TellsTheCaller()
+        Dim db As String = Path.Combine(_folder, NewSamplesDatabase.GALTARIX_NS_DB_DFLT_FNAME)
+        File.WriteAllText(db, "samples")
+
+        Assert.Throws(Of NotSupportedException)(Sub() Call New NewSamplesDatabase().CompactDatabase(db))
+        Assert.Equal("samples", File.ReadAllText(db))
+    End Sub
 End Class
