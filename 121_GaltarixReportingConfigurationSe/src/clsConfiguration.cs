@@ -317,66 +317,66 @@ namespace Galtarix.Reporting.Configuration.Server
 						if (reader.Name == "ConnectionType")
 						{
 							if (isStaging)
-								_stagingDB[0].OracleConnectionType = (clsDatabase.enOracleConnectionType)Enum.Parse(typeof(clsDatabase.enOracleConnectionType), reader.ReadElementString());
+								_stagingDB[0].OracleConnectionType = (clsDatabase.enOracleConnectionType)Enum.Parse(typeof(clsDatabase.enOracleConnectionType), reader.ReadString());
 							else if (isWarehouse)
-								_warehouseDB[0].OracleConnectionType = (clsDatabase.enOracleConnectionType)Enum.Parse(typeof(clsDatabase.enOracleConnectionType), reader.ReadElementString());
+								_warehouseDB[0].OracleConnectionType = (clsDatabase.enOracleConnectionType)Enum.Parse(typeof(clsDatabase.enOracleConnectionType), reader.ReadString());
 						}
 
 						if (reader.Name == "Server")
 						{
 							if (isStaging)
-								_stagingDB[0].Server = reader.ReadElementString();
+								_stagingDB[0].Server = reader.ReadString();
 							else if (isWarehouse)
-								_warehouseDB[0].Server = reader.ReadElementString();
+								_warehouseDB[0].Server = reader.ReadString();
 						}
 						if (reader.Name == "Port")
 						{
 							if (isStaging)
-								_stagingDB[0].Port = reader.ReadElementString();
+								_stagingDB[0].Port = reader.ReadString();
 							else if (isWarehouse)
-								_warehouseDB[0].Port = reader.ReadElementString();
+								_warehouseDB[0].Port = reader.ReadString();
 						}
 						if (reader.Name == "UseSQLServerUser")
 						{
 							if (isStaging)
-								_stagingDB[0].WindowsAuthentication = !Convert.ToBoolean(reader.ReadElementString());
+								_stagingDB[0].WindowsAuthentication = !Convert.ToBoolean(reader.ReadString());
 							else if (isWarehouse)
-								_warehouseDB[0].WindowsAuthentication = !Convert.ToBoolean(reader.ReadElementString());
+								_warehouseDB[0].WindowsAuthentication = !Convert.ToBoolean(reader.ReadString());
 						}
 						if (reader.Name == "UserName")
 						{
 							if (isStaging)
-								_stagingDB[0].UserName = reader.ReadElementString();
+								_stagingDB[0].UserName = reader.ReadString();
 							else if (isWarehouse)
-								_warehouseDB[0].UserName = reader.ReadElementString();
+								_warehouseDB[0].UserName = reader.ReadString();
 						}
 						if (reader.Name == "Password")
 						{
 							if (isStaging)
-								_stagingDB[0].Password = Encryption.DecryptString(reader.ReadElementString(), PASS_PHRASE);
+								_stagingDB[0].Password = Encryption.DecryptString(reader.ReadString(), PASS_PHRASE);
 							else if (isWarehouse)
-								_warehouseDB[0].Password = Encryption.DecryptString(reader.ReadElementString(), PASS_PHRASE);
+								_warehouseDB[0].Password = Encryption.DecryptString(reader.ReadString(), PASS_PHRASE);
 						}
 						if (reader.Name == "Database")
 						{
 							if (isStaging)
-								_stagingDB[0].DatabaseName = reader.ReadElementString();
+								_stagingDB[0].DatabaseName = reader.ReadString();
 							else if (isWarehouse)
-								_warehouseDB[0].DatabaseName = reader.ReadElementString();
+								_warehouseDB[0].DatabaseName = reader.ReadString();
 						}
 						if (reader.Name == "ServiceName")
 						{
 							if (isStaging)
-								_stagingDB[0].DatabaseName = reader.ReadElementString();
+								_stagingDB[0].DatabaseName = reader.ReadString();
 							else if (isWarehouse)
-								_warehouseDB[0].DatabaseName = reader.ReadElementString();
+								_warehouseDB[0].DatabaseName = reader.ReadString();
 						}
 						if (reader.Name == "TargetSchema")
 						{
 							if (isStaging)
-								_stagingDB[0].TargetShema = reader.ReadElementString();
+								_stagingDB[0].TargetShema = reader.ReadString();
 							else if (isWarehouse)
-								_warehouseDB[0].TargetShema = reader.ReadElementString();
+								_warehouseDB[0].TargetShema = reader.ReadString();
 						}
 						if (reader.Name == "ETLSettings")
 						{
@@ -387,28 +387,28 @@ namespace Galtarix.Reporting.Configuration.Server
 						if (reader.Name == "RunDailyFrom")
 						{
 							if (isEtl)
-								_etlSettings[0].TimeFrom = Convert.ToDateTime(reader.ReadElementString()).TimeOfDay;
+								_etlSettings[0].TimeFrom = Convert.ToDateTime(reader.ReadString()).TimeOfDay;
 						}
 						if (reader.Name == "RunDailyTo")
 						{
 							if (isEtl)
-								_etlSettings[0].TimeTo = Convert.ToDateTime(reader.ReadElementString()).TimeOfDay;
+								_etlSettings[0].TimeTo = Convert.ToDateTime(reader.ReadString()).TimeOfDay;
 						}
 						if (reader.Name == "WaitTimeBetweenJobs")
 						{
 							if (isEtl)
-								_etlSettings[0].WaitTime = reader.ReadElementString();
+								_etlSettings[0].WaitTime = reader.ReadString();
 						}
 						if (reader.Name == "PurgeInterval")
 						{
 							if (isEtl)
-								_etlSettings[0].PurgeInterval = reader.ReadElementString();
+								_etlSettings[0].PurgeInterval = reader.ReadString();
 						}
 						if (reader.Name == "URL")
 						{
 							if (isEtl)
 							{
-								string url = reader.ReadElementString();
+								string url = reader.ReadString();
 								_etlSettings[0].WSAUrls.Add(url);
 							}
 						}

@@ -150,103 +150,103 @@ namespace Galtarix.Reporting.Configuration.Server
                         {
                             if (lInStaging)
                             {
-                                lConfiguration.StagingDB[0].OracleConnectionType = (clsDatabase.enOracleConnectionType)Enum.Parse(typeof(clsDatabase.enOracleConnectionType), reader.ReadElementString());
+                                lConfiguration.StagingDB[0].OracleConnectionType = (clsDatabase.enOracleConnectionType)Enum.Parse(typeof(clsDatabase.enOracleConnectionType), reader.ReadString());
                             }
                             else if(lInWarehouse)
                             {
-                                lConfiguration.WarehouseDB[0].OracleConnectionType = (clsDatabase.enOracleConnectionType)Enum.Parse(typeof(clsDatabase.enOracleConnectionType), reader.ReadElementString());
+                                lConfiguration.WarehouseDB[0].OracleConnectionType = (clsDatabase.enOracleConnectionType)Enum.Parse(typeof(clsDatabase.enOracleConnectionType), reader.ReadString());
                             }
                         }
                         if (reader.Name == "Server")
                         {
                             if (lInStaging)
                             {
-                                lConfiguration.StagingDB[0].Server = reader.ReadElementString();
+                                lConfiguration.StagingDB[0].Server = reader.ReadString();
 
                             }
                             else if (lInWarehouse)
                             {
-                                lConfiguration.WarehouseDB[0].Server = reader.ReadElementString();
+                                lConfiguration.WarehouseDB[0].Server = reader.ReadString();
                             }
                         }
                         if (reader.Name == "Port")
                         {
                             if (lInStaging)
                             {
-                                lConfiguration.StagingDB[0].Port = reader.ReadElementString();
+                                lConfiguration.StagingDB[0].Port = reader.ReadString();
                             }
                             else if (lInWarehouse)
                             {
-                                lConfiguration.WarehouseDB[0].Port = reader.ReadElementString();
+                                lConfiguration.WarehouseDB[0].Port = reader.ReadString();
                             }
                         }
                         if (reader.Name == "UseSQLServerUser")
                         {
                             if (lInStaging)
                             {
-                                lConfiguration.StagingDB[0].WindowsAuthentication = !Convert.ToBoolean(reader.ReadElementString());
+                                lConfiguration.StagingDB[0].WindowsAuthentication = !Convert.ToBoolean(reader.ReadString());
 
                             }
                             else if (lInWarehouse)
                             {
-                                lConfiguration.WarehouseDB[0].WindowsAuthentication = !Convert.ToBoolean(reader.ReadElementString());
+                                lConfiguration.WarehouseDB[0].WindowsAuthentication = !Convert.ToBoolean(reader.ReadString());
                             }
                         }
                         if (reader.Name == "UserName")
                         {
                             if (lInStaging)
                             {
-                                lConfiguration.StagingDB[0].UserName = reader.ReadElementString();
+                                lConfiguration.StagingDB[0].UserName = reader.ReadString();
                             }
                             else if (lInWarehouse)
                             {
-                                lConfiguration.WarehouseDB[0].UserName = reader.ReadElementString();
+                                lConfiguration.WarehouseDB[0].UserName = reader.ReadString();
                             }
                         }
                         if (reader.Name == "Password")
                         {
                             if (lInStaging)
                             {
-                                lConfiguration.StagingDB[0].Password = Encryption.DecryptString(reader.ReadElementString(), clsConfiguration.PASS_PHRASE);
+                                lConfiguration.StagingDB[0].Password = Encryption.DecryptString(reader.ReadString(), clsConfiguration.PASS_PHRASE);
 
                             }
                             else if (lInWarehouse)
                             {
-                                lConfiguration.WarehouseDB[0].Password = Encryption.DecryptString(reader.ReadElementString(), clsConfiguration.PASS_PHRASE);
+                                lConfiguration.WarehouseDB[0].Password = Encryption.DecryptString(reader.ReadString(), clsConfiguration.PASS_PHRASE);
                             }
                         }
                         if (reader.Name == "Database")
                         {
                             if (lInStaging)
                             {
-                                lConfiguration.StagingDB[0].DatabaseName = reader.ReadElementString();
+                                lConfiguration.StagingDB[0].DatabaseName = reader.ReadString();
                             }
                             else if (lInWarehouse)
                             {
-                                lConfiguration.WarehouseDB[0].DatabaseName = reader.ReadElementString();
+                                lConfiguration.WarehouseDB[0].DatabaseName = reader.ReadString();
                             }
                         }
                         if (reader.Name == "ServiceName")
                         {
                             if (lInStaging)
                             {
-                                lConfiguration.StagingDB[0].DatabaseName = reader.ReadElementString();
+                                lConfiguration.StagingDB[0].DatabaseName = reader.ReadString();
                             }
                             else if (lInWarehouse)
                             {
-                                lConfiguration.WarehouseDB[0].DatabaseName = reader.ReadElementString();
+                                lConfiguration.WarehouseDB[0].DatabaseName = reader.ReadString();
                             }
                         }
                         if (reader.Name == "TargetSchema")
                         {
                             if (lInStaging)
                             {
-                                lConfiguration.StagingDB[0].TargetShema = reader.ReadElementString();
+                                lConfiguration.StagingDB[0].TargetShema = reader.ReadString();
 
                             }
                             else if (lInWarehouse)
                             {
-                                lConfiguration.WarehouseDB[0].TargetShema = reader.ReadElementString();
+                                lConfiguration.WarehouseDB[0].TargetShema = reader.ReadString();
                             }
                         }
                         #endregion
@@ -262,28 +262,28 @@ namespace Galtarix.Reporting.Configuration.Server
                         {
                             if (lInETLSettings)
                             {
-                                lConfiguration.ETLSettings[0].TimeFrom = Convert.ToDateTime(reader.ReadElementString()).TimeOfDay;
+                                lConfiguration.ETLSettings[0].TimeFrom = Convert.ToDateTime(reader.ReadString()).TimeOfDay;
                             }
                         }
                         if (reader.Name == "RunDailyTo")
                         {
                             if (lInETLSettings)
                             {
-                                lConfiguration.ETLSettings[0].TimeTo = Convert.ToDateTime(reader.ReadElementString()).TimeOfDay;
+                                lConfiguration.ETLSettings[0].TimeTo = Convert.ToDateTime(reader.ReadString()).TimeOfDay;
                             }
                         }
                         if (reader.Name == "WaitTimeBetweenJobs")
                         {
                             if (lInETLSettings)
                             {
-                                lConfiguration.ETLSettings[0].WaitTime = reader.ReadElementString();
+                                lConfiguration.ETLSettings[0].WaitTime = reader.ReadString();
                             }
                         }
                         if (reader.Name == "PurgeInterval")
                         {
                             if (lInETLSettings)
                             {
-                                lConfiguration.ETLSettings[0].PurgeInterval = reader.ReadElementString();
+                                lConfiguration.ETLSettings[0].PurgeInterval = reader.ReadString();
                             }
                         }
 
@@ -291,7 +291,7 @@ namespace Galtarix.Reporting.Configuration.Server
                         {
                             if (lInETLSettings)
                             {
-                                lWSAUrl = reader.ReadElementString();
+                                lWSAUrl = reader.ReadString();
                                 lConfiguration.ETLSettings[0].WSAUrls.Add(lWSAUrl);
                             }
                         }

@@ -170,6 +170,37 @@ namespace Galtarix.Reporting.Configuration.Server.Tests
         }
 
         [Fact]
+        public void ConfigurationWrittenWithoutWhitespaceIsOpenedAndReloadedWhole()
+        {
+            clsConfiguration configuration = new clsConfiguration("Plant A", _folder);
+            Complete(configuration);
+            configuration.WarehouseDB[0].Port = "1522";
+            configuration.ETLSettings[0].TimeFrom = new TimeSpan(22, 30, 0);
+            configuration.ETLSettings[0].WaitTime = "15";
+            configuration.ETLSettings[0].WSAUrls.Add("http://wsa2/soap/wsa");
+            configuration.Save();
+            // The same settings, with no whitespace between the elements.
+            string file = Path.Combine(_folder, clsConfiguration.CONFIG_FILE_NAME);
+            XmlDocument xml = new XmlDocument();
+            xml.Load(file);
+            File.WriteAllText(file, xml.OuterXml);
+
+            clsConfiguration reloaded = new clsConfiguration("", _folder);
+            reloaded.Reload();
+            foreach (clsConfiguration read in new[] { new clsConfigurations().OpenConfiguration(_folder), reloaded })
+            {
+                Assert.Equal(new[] { "sql01", "1433", "Staging", "etl", "s3cret" },
+                    new[] { read.StagingDB[0].Server, read.StagingDB[0].Port, read.StagingDB[0].DatabaseName, read.StagingDB[0].UserName, read.StagingDB[0].Password });
+                Assert.False(read.StagingDB[0].WindowsAuthentication);
+                Assert.Equal(new[] { "ora01", "1522", "wh", "pw", "ORCL", "DORVOLIN" },
+                    new[] { read.WarehouseDB[0].Server, read.WarehouseDB[0].Port, read.WarehouseDB[0].UserName, read.WarehouseDB[0].Password, read.WarehouseDB[0].DatabaseName, read.WarehouseDB[0].TargetShema });
+                Assert.Equal(new TimeSpan(22, 30, 0), read.ETLSettings[0].TimeFrom);
+                Assert.Equal("15", read.ETLSettings[0].WaitTime);
+                Assert.Equal(new[] { "http://wsa/soap/wsa", "http://wsa2/soap/wsa" }, read.ETLSettings[0].WSAUrls);
+            }
+        }
+
+        [Fact]
         public void NamesAndFoldersAlreadyTakenAreRefused()
         {
             clsConfigurations tree = new clsConfigurations();
