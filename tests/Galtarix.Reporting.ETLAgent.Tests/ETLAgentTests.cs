@@ -200,6 +200,22 @@ namespace Galtarix.Reporting.ETLAgent.Tests
         }
     }
 
+    /// <summary>
+    /// The temp tables that the staged and transformed rows are bulk copied into.
+    /// </summary>
+    public class TempTableTests
+    {
+        [Fact]
+        public void DecimalAndDoubleColumnsKeepTheirDigits()
+        {
+            DataTable schema = new DataTable();
+            schema.Columns.Add("amount", typeof(decimal));
+            schema.Columns.Add("rate", typeof(double));
+
+            Assert.Equal("create table [tmp]([amount] DECIMAL(38,10) ,[rate] FLOAT )", new SqlDataProvider("srv", "db", 1433, 30).GetTableDDL("tmp", schema));
+        }
+    }
+
     public class LicenseTests
     {
         [Fact]

@@ -586,7 +586,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
 
         private string SQLGetType(DataColumn column)
         {
-            return SQLGetType(column.DataType, column.MaxLength, 10, 2);
+            return SQLGetType(column.DataType, column.MaxLength, 38, 10);
         }
 
         private string SQLGetType(object type, int columnSize, int numericPrecision, int numericScale)
@@ -606,15 +606,16 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
                         return string.Format("NVARCHAR({0})", size);
                     }
                 case "System.Decimal":
-                    // This overload is always called with precision 10 and scale 2, so every
-                    // Decimal column becomes REAL.
+                    // This overload is always called with precision 38 and scale 10, so every
+                    // Decimal column becomes DECIMAL(38,10).
                     if (numericScale > 0)
-                        return "REAL";
+                        return string.Format("DECIMAL({0},{1})", numericPrecision, numericScale);
                     else if (numericPrecision > 10)
                         return "BIGINT";
                     else
                         return "INT";
                 case "System.Double":
+                    return "FLOAT";
                 case "System.Single":
                     return "REAL";
                 case "System.Int64":
