@@ -11,6 +11,7 @@ using Galtarix.Reporting.ETLAgent.DataAccess;
 using Galtarix.Reporting.ETLAgent.Licensing;
 using Galtarix.Reporting.ETLAgent.Services;
 using Galtarix.Reporting.ETLAgent.Staging;
+using Galtarix.Reporting.ETLAgent.Staging.DataTables;
 using Galtarix.Reporting.ETLAgent.Warehouse.Transform;
 using Galtarix.Reporting.Integration.DTO;
 using Galtarix.Reporting.Integration.DTO.Interfaces;
@@ -213,6 +214,15 @@ namespace Galtarix.Reporting.ETLAgent.Tests
             schema.Columns.Add("rate", typeof(double));
 
             Assert.Equal("create table [tmp]([amount] DECIMAL(38,10) ,[rate] FLOAT )", new SqlDataProvider("srv", "db", 1433, 30).GetTableDDL("tmp", schema));
+        }
+
+        [Fact]
+        public void DocumentFieldRowsGetATempTable()
+        {
+            DataTable fields = new DataTableFactory().CreateTable(typeof(StatusKcDocField), "status_kc_doc_field");
+
+            Assert.Contains("[is_sys_extracted] INT ,", new SqlDataProvider("srv", "db", 1433, 30).GetTableDDL("tmp", fields));
+            Assert.Contains("is_sys_extracted NUMBER(10),", new OracleDataProvider("orcl", "etl", "pw", "etl", 30).GetTableDDL("tmp", fields));
         }
     }
 

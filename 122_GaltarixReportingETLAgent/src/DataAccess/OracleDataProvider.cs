@@ -441,6 +441,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
             {
                 case "System.String":
                     return string.Format("NVARCHAR2({0})", column.MaxLength == -1 ? 255 : Math.Min(column.MaxLength, 2000));
+                case "System.Byte":
                 case "System.Int16":
                 case "System.Int32":
                 case "System.Boolean":

@@ -620,6 +620,7 @@ namespace Galtarix.Reporting.ETLAgent.DataAccess
                     return "REAL";
                 case "System.Int64":
                     return "BIGINT";
+                case "System.Byte":
                 case "System.Int16":
                 case "System.Int32":
                 case "System.Boolean":
