@@ -706,9 +706,9 @@ namespace Galtarix.Database
                 servername = connStr.DataSource;
                 username = connStr.UserID;
                 password = connStr.Password;
-                // Maps Persist Security Info onto the auth type: true gives SQL auth, otherwise
+                // A user name gives SQL auth; none, or "/" (the operating system account), gives
                 // Windows auth.
-                if (connStr.PersistSecurityInfo)
+                if (connStr.UserID.Length > 0 && connStr.UserID != "/")
                 {
                     authtype = (int)authTyp.eSQLAuth;
                 }

@@ -39,6 +39,21 @@ namespace Galtarix.Database.Tests
         }
 
         [Fact]
+        public void OracleStringWithUserParsesAsDatabaseLogin()
+        {
+            var database = new DBGeneral("Data Source=orcl;User Id=scott;Password=tiger", CnTyp.eCTORACLE);
+            string server = null, catalog = null, user = null, password = null;
+            int auth = -1;
+
+            Assert.True(database.ParseConnStr("Data Source=orcl;User Id=scott;Password=tiger", ref server, ref catalog, ref auth, ref user, ref password));
+            Assert.Equal(new[] { "orcl", "scott", "tiger" }, new[] { server, user, password });
+            Assert.Equal((int)authTyp.eSQLAuth, auth);
+            // "/" is Oracle's sign-in by the operating system account.
+            Assert.True(database.ParseConnStr("Data Source=orcl;User Id=/", ref server, ref catalog, ref auth, ref user, ref password));
+            Assert.Equal((int)authTyp.eWinAuth, auth);
+        }
+
+        [Fact]
         public void OracleConnectionIsRefusedWithoutTheProviderAndItsPasswordMaskedByHand()
         {
             Assert.False(Oracle.checkOracleProviderComponent());
