@@ -357,10 +357,10 @@ namespace Galtarix.QUANODOR.Global
                 }
                 else
                 {
-                    // If the configured path is not an existing directory, its parent is used, on
-                    // the view that the value may name a file. For example, C:\Logs\x.log becomes
-                    // C:\Logs.
-                    if (!Directory.Exists(OutputPath))
+                    // If the configured path names an existing file, its parent is used. For
+                    // example, C:\Logs\x.log becomes C:\Logs. A folder that does not exist yet
+                    // is kept, and the appender creates it.
+                    if (File.Exists(OutputPath))
                         OutputPath = Path.GetDirectoryName(OutputPath);
                     string PathAndFilename = Path.Combine(OutputPath, filename);
 
