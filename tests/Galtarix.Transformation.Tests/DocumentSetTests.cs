@@ -11,7 +11,7 @@ using Xunit;
 
 namespace Galtarix.Transformation.Tests
 {
-    public class DocumentSetTests : IDisposable
+    public partial class DocumentSetTests : IDisposable
     {
         private readonly string folder = Path.Combine(Path.GetTempPath(), "galtarix-docset-" + Guid.NewGuid().ToString("N"));
 

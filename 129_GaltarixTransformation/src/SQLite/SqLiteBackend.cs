@@ -1124,13 +1124,13 @@ namespace Galtarix.Transformation.SQLite
 
                         dataSet.EnforceConstraints = true; // We need to enforce constraints for the query SQLSelectFolderReferenceCount to work properly.
 
-                        // Delete unreferenced files
-                        DeleteUnreferencedFiles(dataSet, fileDeletionCandidates);
-
                         // VACUUM cannot run inside a transaction, so it runs after the commit. It
                         // runs only when more than 100 document rows were passed in, to avoid
                         // rewriting the file on small saves.
                         transaction.Commit();
+
+                        // Delete unreferenced files, once the commit has succeeded
+                        DeleteUnreferencedFiles(dataSet, fileDeletionCandidates);
 
                         // Try to VACUUM if we have saved more than 100 documents
                         if (docCount > 100)
@@ -1386,18 +1386,18 @@ namespace Galtarix.Transformation.SQLite
                             SaveSubSetMappings(connection, transaction, changes.Tables[Constants.TableName_SubSetMapping].AsEnumerable());
 
                             SavePages(connection, transaction, changes.Tables[Constants.TableName_PageInfo].AsEnumerable());
+                            // The changes are accepted and files deleted only once the commit has
+                            // succeeded, so a failed commit leaves both as they were.
+                            transaction.Commit();
                             // AcceptChanges removes deleted rows from the data set. The reference
                             // lookups in DeleteUnreferencedFiles then only see pages that still
                             // exist.
                             data.AcceptChanges();
 
-                            // Files are deleted before the commit, using the state of the data set
-                            // after AcceptChanges.
                             DeleteUnreferencedFiles(data, fileDeletionCandidates);
 
                             // VACUUM needs the transaction to be finished, which is why it comes
                             // after the commit.
-                            transaction.Commit();
                             if (count > 100)
                                 Vacuum(connection);
                         }
