@@ -45,5 +45,20 @@ namespace Galtarix.Transformation.Tests
             Assert.Equal(0, RuntimeDocumentSet.GetDocumentCount(set.BaseDir, eDocumentSetType.SQLite, null));
             Assert.False(File.Exists(file));
         }
+
+        [Fact]
+        public void SqLiteBackend_DocumentRowWhoseInsertFails_StaysUnsaved()
+        {
+            var first = TrainingSet("shared", "Invoice", "a");
+            var second = new DocumentSet();
+            second.Load(first.BaseDir, eDocumentSetType.SQLite);
+            first.Add(XDoc("b"), "Invoice", false);
+            first.Save();
+            // The second session's new document gets the id that the first session's has taken.
+            var document = (Document)second.Add(XDoc("c"), "Invoice", false);
+
+            Assert.Throws<SQLiteException>(() => second.Backend.Save(new[] { document.DocDataRow }));
+            Assert.True(document.Modified);
+        }
     }
 }

@@ -90,10 +90,6 @@ namespace Galtarix.Transformation.SQLite
                         }
                         nrows++;
                     }
-
-                    // Rows are marked Unchanged as their tuple is built, before the statement that
-                    // carries them has run.
-                    row.AcceptChanges();
                 }
 
                 // Sends the remainder. nrows is zero here only when the last row closed a batch,
@@ -107,6 +103,12 @@ namespace Galtarix.Transformation.SQLite
                         insertQueryBuilder);
                     command.CommandText = command_text;
                     command.ExecuteNonQuery();
+                }
+
+                // Rows are marked Unchanged only once every statement that carries them has run.
+                foreach (DataRow row in rowsToInsert)
+                {
+                    row.AcceptChanges();
                 }
             }
         }
