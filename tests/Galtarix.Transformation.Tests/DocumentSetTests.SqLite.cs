@@ -1,7 +1,9 @@
 using System;
+using System.Collections.Generic;
 using System.Data;
 using System.Data.SQLite;
 using System.IO;
+using System.Reflection;
 using Galtarix.Cascade.Project;
 using Xunit;
 
@@ -59,6 +61,29 @@ namespace Galtarix.Transformation.Tests
 
             Assert.Throws<SQLiteException>(() => second.Backend.Save(new[] { document.DocDataRow }));
             Assert.True(document.Modified);
+        }
+
+        [Fact]
+        public void SqlCompoundInsert_ByteArrayColumn_IsWrittenAsABlob()
+        {
+            using (var connection = new SQLiteConnection("Data Source=:memory:"))
+            {
+                connection.Open();
+                new SQLiteCommand("CREATE TABLE T_Data (Value BLOB, Name TEXT);", connection).ExecuteNonQuery();
+                var rows = new DataTable();
+                rows.Columns.Add("Value", typeof(byte[]));
+                rows.Columns.Add("Name", typeof(string));
+                rows.Rows.Add(new byte[] { 0x00, 0x1B, 0xFF }, "a");
+                // The inserter is internal to the backend, which gives it only the set's own columns.
+                var type = typeof(DocumentSet).Assembly.GetType("Galtarix.Transformation.SQLite.SqlCompoundInsert");
+                var insert = Activator.CreateInstance(type, BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic, null,
+                    new object[] { "T_Data", connection, null, new[] { "Value", "Name" }, new[] { "Value", "Name" } }, null);
+
+                type.GetMethod("MultiInsert").Invoke(insert, new object[] { new List<DataRow> { rows.Rows[0] } });
+
+                var stored = new SQLiteCommand("SELECT quote(Value) || ' ' || Name FROM T_Data;", connection).ExecuteScalar();
+                Assert.Equal("X'001BFF' a", stored);
+            }
         }
     }
 }

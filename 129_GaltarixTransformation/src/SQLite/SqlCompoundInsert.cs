@@ -164,7 +164,8 @@ namespace Galtarix.Transformation.SQLite
 
         /// <summary>
         /// Text values are quoted with embedded single quotes doubled, so O'Brien becomes
-        /// 'O''Brien'. Booleans become 1 or 0, and Int64 values are written bare.
+        /// 'O''Brien'. Booleans become 1 or 0, byte arrays a blob literal such as X'001BFF', and Int64
+        /// values are written bare.
         /// </summary>
         private static string ConvertCommandParamatersToLiteralValues(SQLiteCommand cmd)
         {
@@ -178,6 +179,8 @@ namespace Galtarix.Transformation.SQLite
                 switch (parameter.DbType)
                 {
                     case DbType.Binary:
+                        literal = string.Format("X'{0}'", BitConverter.ToString((byte[])parameter.Value).Replace("-", string.Empty));
+                        break;
                     case DbType.Boolean:
                         literal = string.Format("{0}", ((bool)parameter.Value? 1 : 0));
                         break;
