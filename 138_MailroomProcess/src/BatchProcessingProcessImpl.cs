@@ -44,9 +44,6 @@ namespace MailroomProcess
         // value returned by m_MailroomServer.ProcessBatch()
         private bool m_bBatchProcessed = false;
 
-        // error that ended the STA thread's create or login, passed to the scheduler by WaitForBatchCompletion
-        private Exception m_STAThreadError = null;
-
         // Scheduler signals to start batch processing
         private AutoResetEvent m_StartBatchEvent;
 
@@ -200,10 +197,6 @@ namespace MailroomProcess
                 // next batch finishes returns bcsTimeout. m_bBatchProcessed is written before the
                 // event is set, so it holds this batch's result here.
                 bool bFinished = m_BatchFinshedEvent.WaitOne(WaitTimout);
-                if (m_STAThreadError != null)
-                {
-                    throw new FaultException(m_STAThreadError.Message);
-                }
                 if (!bFinished)
                 {
                     // A timeout does not stop the batch. The scheduler calls again at its next
@@ -369,8 +362,10 @@ namespace MailroomProcess
                 catch (Exception e)
                 {
                     m_Logger.LogMailroomProcess(LogLevel.Error, m_ProcessId, e.Message);
-                    m_STAThreadError = e;
+                    // Without a mailroom the process cannot work: it ends, and the scheduler sees that
+                    // and starts another, as for a process that died.
                     m_STAThreadTerminated.Set();
+                    Program.ServiceQuitSignal.Set();
                     return;
                 }
             }

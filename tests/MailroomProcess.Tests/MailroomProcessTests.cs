@@ -88,7 +88,7 @@ namespace MailroomProcess.Tests
         }
 
         [Fact]
-        public void MailroomProcess_WhoseCaptureHostIsNotInstalled_TellsTheSchedulerAndQuits()
+        public void MailroomProcess_WhoseCaptureHostIsNotInstalled_EndsWithoutAnUnhandledError()
         {
             string address = WorkerChannel.Address("net.pipe://localhost/Scheduler-" + Guid.NewGuid());
             string exe = Path.Combine(Path.GetDirectoryName(typeof(WorkerChannel).Assembly.Location), "MailroomProcess.exe");
@@ -103,16 +103,13 @@ namespace MailroomProcess.Tests
                     Assert.True(WorkerChannel.WaitForReady(null, worker, address, TimeSpan.FromSeconds(60)));
                     var factory = new ChannelFactory<IBatchProcessingProcess>(WorkerChannel.CreateBinding(new Uri(address)), new EndpointAddress(address));
                     IBatchProcessingProcess process = factory.CreateChannel();
-                    using (new Timer(state => factory.Abort(), null, TimeSpan.FromMinutes(1), Timeout.InfiniteTimeSpan))
-                    {
-                        process.InitializeProcess(new BatchProcessingInfo { SchedulerProcessID = Process.GetCurrentProcess().Id, BatchMode = BatchMode.Server1 });
-                        process.StartProcessNextBatch();
-                        Assert.ThrowsAny<FaultException>(() => process.WaitForBatchCompletion(TimeSpan.FromSeconds(10)));
-                        process.QuitProcess();
-                    }
+                    process.InitializeProcess(new BatchProcessingInfo { SchedulerProcessID = Process.GetCurrentProcess().Id, BatchMode = BatchMode.Server1 });
+                    process.StartProcessNextBatch();
                     factory.Abort();
 
+                    // The scheduler sees the process end and starts another; an unhandled error would end it with 1.
                     Assert.True(worker.WaitForExit(60000));
+                    Assert.Equal(0, worker.ExitCode);
                 }
                 finally
                 {
