@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Data;
 using System.Data.SQLite;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using Galtarix.Cascade.Project;
 using Xunit;
@@ -61,6 +62,29 @@ namespace Galtarix.Transformation.Tests
 
             Assert.Throws<SQLiteException>(() => second.Backend.Save(new[] { document.DocDataRow }));
             Assert.True(document.Modified);
+        }
+
+        [Fact]
+        public void SqLiteBackend_AddedDocumentsChangedAfterTheirSave_AreSavedAgain()
+        {
+            var set = TrainingSet("reclassified", "Invoice", "a");
+            var other = TrainingSet("other", "Invoice", "b");
+            set.Add(other.GetDocumentSubSet("Training").RootFolder.Documents[0], "Invoice", false, 0);
+            set.Save();
+
+            foreach (var document in set.AllDocumentsSubSet.RootFolder.Documents)
+            {
+                document.Classname = "Letter";
+                document.Pages[0].Ignore = true;
+            }
+            set.Save();
+            set.Dispose();
+
+            var loaded = new DocumentSet();
+            loaded.Load(set.BaseDir, eDocumentSetType.SQLite);
+            var documents = loaded.AllDocumentsSubSet.RootFolder.Documents;
+            Assert.Equal(new[] { "Letter", "Letter" }, documents.Select(d => d.Classname));
+            Assert.Equal(new[] { true, true }, documents.Select(d => d.Pages[0].Ignore));
         }
 
         [Fact]
