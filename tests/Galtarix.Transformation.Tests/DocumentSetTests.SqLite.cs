@@ -88,6 +88,21 @@ namespace Galtarix.Transformation.Tests
         }
 
         [Fact]
+        public void SqlCompoundInsert_PageWithoutATextFile_IsStoredWithANullTextFilename()
+        {
+            var set = TrainingSet("nulls", "Invoice");
+            var other = TrainingSet("other", "Invoice", "b");
+            set.Add(other.GetDocumentSubSet("Training").RootFolder.Documents[0], "Invoice", false, 0);
+            set.Save();
+
+            using (var connection = new SQLiteConnection("Data Source=" + set.StorageFilename))
+            {
+                connection.Open();
+                Assert.Equal("NULL", new SQLiteCommand("SELECT quote(TextFilename) FROM T_PageInfo;", connection).ExecuteScalar());
+            }
+        }
+
+        [Fact]
         public void SqlCompoundInsert_ByteArrayColumn_IsWrittenAsABlob()
         {
             using (var connection = new SQLiteConnection("Data Source=:memory:"))

@@ -164,8 +164,8 @@ namespace Galtarix.Transformation.SQLite
 
         /// <summary>
         /// Text values are quoted with embedded single quotes doubled, so O'Brien becomes
-        /// 'O''Brien'. Booleans become 1 or 0, byte arrays a blob literal such as X'001BFF', and Int64
-        /// values are written bare.
+        /// 'O''Brien'. Booleans become 1 or 0, byte arrays a blob literal such as X'001BFF', Int64
+        /// values are written bare, and a null value as NULL.
         /// </summary>
         private static string ConvertCommandParamatersToLiteralValues(SQLiteCommand cmd)
         {
@@ -188,7 +188,7 @@ namespace Galtarix.Transformation.SQLite
                         literal = string.Format("{0}", parameter.Value);
                         break;
                     default:
-                        literal = string.Format("'{0}'", parameter.Value.ToString().Replace("'", "''"));
+                        literal = parameter.Value == DBNull.Value ? "NULL" : string.Format("'{0}'", parameter.Value.ToString().Replace("'", "''"));
                         break;
                 }
                 position = cmdText.IndexOf(parameter.ParameterName, position, StringComparison.Ordinal);
