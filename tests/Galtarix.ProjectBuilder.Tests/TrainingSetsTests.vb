@@ -184,7 +184,8 @@ Public Class TrainingSetsTests
                 document.Import(text, "TEXT")
                 document.SaveAs(IO.Path.Combine(folder, "order.xdc"), False)
                 Dim shown = Answering(Sub() MainWindowTests.Click(window, "Train Extraction"), New Action(Of Form)(Sub(progress) Return))
-                Assert.True(shown.SequenceEqual({"dlgProgress"}), String.Join(" | ", shown))
+                ' The progress dialog runs its job from a timer, which can end it before the first idle notes it; no other dialog may come up.
+                Assert.True(shown.All(Function(s) s = "dlgProgress"), String.Join(" | ", shown))
                 Assert.Equal(expected, String.Join(" ", method.Calls))
             End Sub)
     End Sub
